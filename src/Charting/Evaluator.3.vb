@@ -1,0 +1,164 @@
+Namespace Charting
+Partial Module Evaluator
+    ''' <summary>
+    ''' Moves focus to the next or previous usable field by walking the step table. Direction 1
+    ''' moves forward and 2 moves back. Step kinds not handled below end the walk where they stand.
+    ''' </summary>
+    Public Sub NavigateFields(ByRef direction As Integer, ByRef nav As PassStructures.ColorSet, ByRef fields() As PassStructures.WorksheetData, ByRef panel As PASS_2010.PanelFrm)
+        Dim result As Integer
+        Dim emptyColor As Color
+        ' Only an end step sets Completed again, so callers can read it as "this call reached the
+        ' end".
+        nav.Completed = 0
+        If direction = 2 Then
+            ' Lands one step before the recorded back-link, because the loop below always adds one
+            ' first. For example, PreviousStep 5 sets CurrentStep to 4 and the walk starts at 5.
+            nav.CurrentStep = nav.Steps(nav.CurrentStep).PreviousStep - 1
+        End If
+NextStep:
+        ' Each pass moves one step; a step that sets skip makes the loop try the following one.
+        Dim stepIndex, skip As Integer
+        skip = 0
+        nav.CurrentStep = nav.CurrentStep + 1
+        Select Case nav.Steps(nav.CurrentStep).ItemType
+            Case 1
+                If fields(nav.Steps(nav.CurrentStep).FieldIndex).IsEnabled = 1 Then
+                    ' Un-highlight the field of the last visited step before PreviousStep is
+                    ' overwritten. emptyColor is never assigned, so it holds the default Color
+                    ' value.
+                    HighlightField( _
+                            nav.Steps(nav.PreviousStep).FieldIndex, nav.NormalColor, emptyColor, fields, panel)
+                    If direction = 1 Then
+                        ' Back-links are recorded only when moving forward, so stepping back does
+                        ' not rewrite the chain it follows.
+                        nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                    End If
+                    FocusField( _
+                        nav.Steps(nav.CurrentStep).FieldIndex, fields, panel)
+                    ' The next call un-highlights this step's field, so this must stay in step
+                    ' with the focus just set.
+                    nav.PreviousStep = nav.CurrentStep
+                    HighlightField( _
+                            nav.Steps(nav.CurrentStep).FieldIndex, nav.HighlightColor, nav.NormalColor, fields, panel)
+                Else
+                    skip = 1
+                End If
+            Case 2
+                skip = 1
+            Case 3
+                ' Jumps to the kind-2 step with the same FieldIndex. The skip then resumes just
+                ' after that marker.
+                For stepIndex = 1 To nav.StepCount
+                    If nav.Steps(stepIndex).ItemType = 2 Then
+                        If nav.Steps(stepIndex).FieldIndex = _
+                                nav.Steps(nav.CurrentStep).FieldIndex Then
+                            nav.CurrentStep = stepIndex
+                            skip = 1
+                            Exit For
+                        End If
+                    End If
+                Next
+            Case 4
+                nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                nav.Completed = 1
+            Case 11
+                ' A result of 0 passes over this step; otherwise it acts like a kind-1 field step.
+                Execute(result, fields, nav)
+                If result = 0 Then
+                    skip = 1
+                ElseIf fields(nav.Steps(nav.CurrentStep).FieldIndex).IsEnabled = 1 Then
+                    HighlightField( _
+                            nav.Steps(nav.PreviousStep).FieldIndex, nav.NormalColor, emptyColor, fields, panel)
+                    If direction = 1 Then
+                        nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                    End If
+                    FocusField( _
+                        nav.Steps(nav.CurrentStep).FieldIndex, fields, panel)
+                    nav.PreviousStep = nav.CurrentStep
+                    HighlightField( _
+                            nav.Steps(nav.CurrentStep).FieldIndex, nav.HighlightColor, nav.NormalColor, fields, panel)
+                Else
+                    skip = 1
+                End If
+            Case 13
+                ' A result of 0 passes over this step; otherwise it makes the same jump as kind 3.
+                Execute(result, fields, nav)
+                If result = 0 Then
+                    skip = 1
+                Else
+                    For stepIndex = 1 To nav.StepCount
+                        If nav.Steps(stepIndex).ItemType = 2 Then
+                            If nav.Steps(stepIndex).FieldIndex = _
+                                    nav.Steps(nav.CurrentStep).FieldIndex Then
+                                nav.CurrentStep = stepIndex
+                                skip = 1
+                                Exit For
+                            End If
+                        End If
+                    Next
+                End If
+            Case 14
+                Execute(result, fields, nav)
+                If result = 0 Then
+                    skip = 1
+                Else
+                    nav.Completed = 1
+                End If
+            Case 5, 6, 7, 8, 9, 10, 12
+        End Select
+        If skip = 1 Then GoTo NextStep
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Shows the field's tab if needed, then focuses its control. Item types without a control here
+    ''' keep the current focus, but the tab switch still happens.
+    ''' </summary>
+    Public Sub FocusField(ByRef index As Integer, ByRef fields() As PassStructures.WorksheetData, ByRef panel As PASS_2010.PanelFrm)
+        With panel
+            ' TabNumber counts from 0 while tab buttons count from 1. A simulated left mouse-down
+            ' reuses the panel's own tab-switch handler.
+            If fields(index).TabNumber <> .ActiveTabIndex - 1 Then .TabButton_MouseDown(.TabButton1(fields(index).TabNumber + 1), New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
+            Select Case fields(index).ItemType
+                Case 0, 30
+                    .Textbox1(index).Focus()
+                Case 1, 42
+                    .Combobox1(index).Focus()
+                Case 2
+                    .Checkbox1(index).Focus()
+                Case 3, 32
+                    .Textbox1(index).Focus()
+                Case 33
+                    .Textbox1(index).Focus()
+                Case 4, 43, 44, 45
+                    .Combobox1(index).Focus()
+                Case 5, 13, 31
+                    .Textbox1(index).Focus()
+                Case 6
+                Case 7
+                    .Textbox1(index).Focus()
+                Case 8, 9, 10, 11, 12
+                    .Textbox1(index).Focus()
+                Case 14, 21
+                    .Checkbox1(index).Focus()
+                Case 15, 16
+                    .Picturebox1(index).Focus()
+                Case 17
+                Case 18
+                    .Picturebox1(index).Focus()
+                Case 19
+                    .Picturebox1(index).Focus()
+                Case 20
+                    .Picturebox1(index).Focus()
+                Case 22
+                Case 23
+                    .Picturebox1(index).Focus()
+                Case 24, 25, 26, 27, 28, 29
+                Case 34, 35, 36, 37, 38, 39, 40, 41
+            End Select
+        End With
+    End Sub
+
+End Module
+End Namespace

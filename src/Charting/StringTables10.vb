@@ -1,0 +1,196 @@
+Namespace Charting
+Module StringTables10
+    ''' <summary>
+    ''' Fills caption, lastIndex and captions for the screen given by formId; formId itself is only
+    ''' read. Each call that matches a screen builds a new array, so callers must not expect entries
+    ''' from an earlier call to survive.
+    ''' </summary>
+    Public Sub PopulateStrings(ByRef formId As Integer, ByRef caption As String, ByRef lastIndex As Integer, ByRef captions() As String)
+        ' There is no Case Else, so an unknown formId leaves all three outputs exactly as the
+        ' caller passed them, including a Nothing array if that is what came in.
+        Select Case formId
+            Case 117
+                ' All three screens use the same caption resource and differ only in their
+                ' entries.
+                caption = StringTable5.GetResourceId(457693)
+                ' lastIndex must equal the highest entry index written below (310 here). A larger
+                ' index would throw IndexOutOfRangeException, and a smaller lastIndex would too.
+                lastIndex = 310
+                ' ReDim without Preserve drops the old array and makes lastIndex + 1 slots, so 311
+                ' here (0 to 310), all Nothing. Index 0 and every index not assigned below, such
+                ' as 29 to 44 and 299, stay Nothing. Callers must handle those empty slots.
+                ReDim captions(lastIndex)
+                ' The entries are written in no particular order. Each index is assigned once, so
+                ' reordering these lines changes nothing. Assigning an index twice would silently
+                ' keep only the later value.
+                captions(291) = StringTable5.GetResourceId(421752)
+                captions(1) = StringTable5.GetResourceId(813176)
+                captions(292) = StringTable5.GetResourceId(564399)
+                captions(8) = StringTable5.GetResourceId(813301)
+                captions(7) = StringTable5.GetResourceId(813453)
+                captions(293) = StringTable5.GetResourceId(813583)
+                captions(2) = StringTable5.GetResourceId(813692)
+                captions(6) = StringTable5.GetResourceId(813805)
+                captions(5) = StringTable5.GetResourceId(813932)
+                captions(294) = StringTable5.GetResourceId(658103)
+                captions(308) = StringTable5.GetResourceId(347964)
+                captions(3) = StringTable5.GetResourceId(814078)
+                captions(309) = StringTable5.GetResourceId(814195)
+                captions(9) = StringTable5.GetResourceId(814300)
+                captions(10) = StringTable5.GetResourceId(814440)
+                captions(310) = StringTable5.GetResourceId(814553)
+                captions(4) = StringTable5.GetResourceId(814683)
+                captions(45) = StringTable5.GetResourceId(442331)
+                captions(295) = StringTable5.GetResourceId(459480)
+                captions(11) = StringTable5.GetResourceId(459581)
+                captions(161) = StringTable5.GetResourceId(459674)
+                captions(47) = StringTable5.GetResourceId(459759)
+                captions(112) = StringTable5.GetResourceId(472166)
+                captions(28) = StringTable5.GetResourceId(472247)
+                captions(46) = StringTable5.GetResourceId(472362)
+                captions(12) = StringTable5.GetResourceId(472431)
+                captions(20) = StringTable5.GetResourceId(472508)
+                captions(21) = StringTable5.GetResourceId(472638)
+                captions(22) = StringTable5.GetResourceId(804118)
+                captions(13) = StringTable5.GetResourceId(771537)
+                captions(296) = StringTable5.GetResourceId(444190)
+                captions(297) = StringTable5.GetResourceId(452971)
+                captions(298) = StringTable5.GetResourceId(655994)
+                captions(300) = StringTable5.GetResourceId(614057)
+                captions(301) = StringTable5.GetResourceId(814827)
+                captions(15) = StringTable5.GetResourceId(444752)
+                captions(27) = StringTable5.GetResourceId(444853)
+                captions(23) = StringTable5.GetResourceId(814916)
+                captions(24) = StringTable5.GetResourceId(815037)
+                captions(26) = StringTable5.GetResourceId(445180)
+                captions(16) = StringTable5.GetResourceId(445297)
+                captions(17) = StringTable5.GetResourceId(445366)
+                captions(25) = StringTable5.GetResourceId(445445)
+                captions(150) = StringTable5.GetResourceId(804471)
+                captions(154) = StringTable5.GetResourceId(815142)
+                captions(153) = StringTable5.GetResourceId(804697)
+                captions(155) = StringTable5.GetResourceId(804814)
+                captions(156) = StringTable5.GetResourceId(815261)
+                captions(157) = StringTable5.GetResourceId(815354)
+                captions(151) = StringTable5.GetResourceId(815451)
+                captions(152) = StringTable5.GetResourceId(815564)
+                captions(290) = StringTable5.GetResourceId(485027)
+                captions(18) = StringTable5.GetResourceId(485144)
+                captions(19) = StringTable5.GetResourceId(620687)
+            Case 114
+                caption = StringTable5.GetResourceId(457693)
+                ' The highest index set on this screen is 302, so the array holds 303 slots.
+                lastIndex = 302
+                ' If a lookup below throws, the caller's variables already hold the new caption,
+                ' lastIndex and a partly filled array, because the parameters are ByRef.
+                ReDim captions(lastIndex)
+                captions(1) = StringTable5.GetResourceId(815679)
+                captions(9) = StringTable5.GetResourceId(815804)
+                captions(8) = StringTable5.GetResourceId(815956)
+                captions(6) = StringTable5.GetResourceId(816086)
+                captions(2) = StringTable5.GetResourceId(816218)
+                captions(10) = StringTable5.GetResourceId(816325)
+                captions(3) = StringTable5.GetResourceId(816446)
+                captions(291) = StringTable5.GetResourceId(421752)
+                captions(292) = StringTable5.GetResourceId(564399)
+                captions(293) = StringTable5.GetResourceId(564488)
+                captions(294) = StringTable5.GetResourceId(564579)
+                captions(295) = StringTable5.GetResourceId(816565)
+                captions(45) = StringTable5.GetResourceId(442331)
+                ' Index 302 is the top slot on this screen and fixes lastIndex. Moving or removing
+                ' it without updating lastIndex leaves a trailing Nothing or breaks the bounds.
+                captions(302) = StringTable5.GetResourceId(459480)
+                captions(11) = StringTable5.GetResourceId(491774)
+                captions(161) = StringTable5.GetResourceId(459674)
+                captions(47) = StringTable5.GetResourceId(459759)
+                captions(28) = StringTable5.GetResourceId(816642)
+                captions(22) = StringTable5.GetResourceId(459963)
+                captions(12) = StringTable5.GetResourceId(460032)
+                captions(20) = StringTable5.GetResourceId(669342)
+                captions(21) = StringTable5.GetResourceId(555127)
+                captions(46) = StringTable5.GetResourceId(816757)
+                captions(13) = StringTable5.GetResourceId(476697)
+                captions(296) = StringTable5.GetResourceId(444190)
+                captions(297) = StringTable5.GetResourceId(452971)
+                captions(298) = StringTable5.GetResourceId(565316)
+                captions(300) = StringTable5.GetResourceId(565395)
+                captions(301) = StringTable5.GetResourceId(565492)
+                captions(15) = StringTable5.GetResourceId(444752)
+                captions(27) = StringTable5.GetResourceId(444853)
+                captions(23) = StringTable5.GetResourceId(816854)
+                captions(24) = StringTable5.GetResourceId(816975)
+                captions(26) = StringTable5.GetResourceId(445180)
+                captions(16) = StringTable5.GetResourceId(445297)
+                captions(17) = StringTable5.GetResourceId(445366)
+                captions(25) = StringTable5.GetResourceId(445445)
+                captions(153) = StringTable5.GetResourceId(817080)
+                captions(154) = StringTable5.GetResourceId(817177)
+                captions(155) = StringTable5.GetResourceId(817270)
+                captions(156) = StringTable5.GetResourceId(817359)
+                captions(150) = StringTable5.GetResourceId(817452)
+                captions(151) = StringTable5.GetResourceId(817567)
+                captions(152) = StringTable5.GetResourceId(817676)
+                captions(290) = StringTable5.GetResourceId(485027)
+                captions(18) = StringTable5.GetResourceId(485144)
+                captions(19) = StringTable5.GetResourceId(620687)
+            Case 115
+                caption = StringTable5.GetResourceId(457693)
+                ' The highest index set here is 301, so the array holds 302 slots (0 to 301).
+                lastIndex = 301
+                ReDim captions(lastIndex)
+                captions(1) = StringTable5.GetResourceId(817761)
+                captions(9) = StringTable5.GetResourceId(817893)
+                captions(8) = StringTable5.GetResourceId(818045)
+                captions(5) = StringTable5.GetResourceId(818177)
+                captions(6) = StringTable5.GetResourceId(818333)
+                captions(3) = StringTable5.GetResourceId(818477)
+                captions(2) = StringTable5.GetResourceId(818639)
+                captions(4) = StringTable5.GetResourceId(818746)
+                ' Index 123 is filled only on this screen. The other two screens leave that slot
+                ' Nothing.
+                captions(123) = StringTable5.GetResourceId(818908)
+                captions(291) = StringTable5.GetResourceId(421752)
+                captions(292) = StringTable5.GetResourceId(564399)
+                captions(293) = StringTable5.GetResourceId(564488)
+                captions(294) = StringTable5.GetResourceId(612464)
+                captions(45) = StringTable5.GetResourceId(442331)
+                captions(295) = StringTable5.GetResourceId(459480)
+                captions(11) = StringTable5.GetResourceId(459581)
+                captions(161) = StringTable5.GetResourceId(459674)
+                captions(47) = StringTable5.GetResourceId(459759)
+                captions(28) = StringTable5.GetResourceId(459848)
+                captions(46) = StringTable5.GetResourceId(459963)
+                captions(12) = StringTable5.GetResourceId(460032)
+                captions(20) = StringTable5.GetResourceId(809960)
+                captions(21) = StringTable5.GetResourceId(810090)
+                captions(22) = StringTable5.GetResourceId(819038)
+                captions(13) = StringTable5.GetResourceId(476697)
+                captions(296) = StringTable5.GetResourceId(444190)
+                captions(297) = StringTable5.GetResourceId(452971)
+                captions(298) = StringTable5.GetResourceId(565316)
+                captions(300) = StringTable5.GetResourceId(565395)
+                captions(301) = StringTable5.GetResourceId(565492)
+                captions(15) = StringTable5.GetResourceId(444752)
+                captions(27) = StringTable5.GetResourceId(444853)
+                captions(23) = StringTable5.GetResourceId(819133)
+                captions(24) = StringTable5.GetResourceId(819254)
+                captions(26) = StringTable5.GetResourceId(445180)
+                captions(16) = StringTable5.GetResourceId(445297)
+                captions(17) = StringTable5.GetResourceId(445366)
+                captions(25) = StringTable5.GetResourceId(445445)
+                captions(154) = StringTable5.GetResourceId(819359)
+                captions(155) = StringTable5.GetResourceId(819470)
+                captions(156) = StringTable5.GetResourceId(819589)
+                captions(157) = StringTable5.GetResourceId(819684)
+                captions(158) = StringTable5.GetResourceId(819775)
+                captions(150) = StringTable5.GetResourceId(819870)
+                captions(151) = StringTable5.GetResourceId(819989)
+                captions(152) = StringTable5.GetResourceId(820100)
+                captions(153) = StringTable5.GetResourceId(820215)
+                captions(290) = StringTable5.GetResourceId(485027)
+                captions(18) = StringTable5.GetResourceId(485144)
+                captions(19) = StringTable5.GetResourceId(620687)
+        End Select
+    End Sub
+End Module
+End Namespace

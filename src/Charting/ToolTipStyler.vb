@@ -1,0 +1,115 @@
+Imports System.Drawing.Drawing2D
+
+Namespace Charting
+Partial Module ToolTipStyler
+
+    ''' <summary>
+    ''' Filled by OnPopup and read by OnDrawToolTip, so drawing depends on Popup having loaded the
+    ''' same tip first.
+    ''' </summary>
+    Dim currentBuffer As RichTextFormatter.FormatBuffer
+
+    Dim gradientTopColor As Color = Color.White
+    Dim gradientBottomColor As Color = Color.FromArgb(201, 217, 239)
+    Dim borderColor As Color = Color.FromArgb(127, 157, 185)
+
+    Dim maxTipWidth As Integer = ScreenLayoutHelper.ScaleX(400)
+    ''' <summary>
+    ''' Text area is the tip width less a scaled margin, e.g. 400 - 30 = 370 at unscaled size.
+    ''' </summary>
+    Dim textAreaWidth As Integer = maxTipWidth - ScreenLayoutHelper.ScaleX(30)
+
+    Friend Sub ConfigureToolTip(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control)
+
+        With d
+            ' Without OwnerDraw the Draw handler never runs and the default look is shown.
+            .OwnerDraw = True
+            .IsBalloon = False
+            .ShowAlways = True
+            .AutomaticDelay = 10000
+            .InitialDelay = 2000
+            .ReshowDelay = 200
+            AddHandler .Popup, AddressOf OnPopup
+            AddHandler .Draw, AddressOf OnDrawToolTip
+        End With
+        ApplyToChildControls(d, e)
+
+    End Sub
+
+    Friend Sub OnDrawToolTip(ByVal d As Object, ByVal e As System.Windows.Forms.DrawToolTipEventArgs)
+
+        Using bg = New LinearGradientBrush(e.Bounds, gradientTopColor, gradientBottomColor, LinearGradientMode.Vertical)
+            e.Graphics.FillRectangle(bg, e.Bounds)
+        End Using
+        ' Width and height are reduced by one so the right and bottom edges stay inside the
+        ' bounds.
+        e.Graphics.DrawRectangle(New Pen(borderColor), New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+
+        ' Segments are numbered from 1 through LastSegment.
+        For i As Integer = 1 To currentBuffer.LastSegment
+            e.Graphics.DrawString(currentBuffer.Segments(i).Text, currentBuffer.Segments(i).Font, New SolidBrush(currentBuffer.Segments(i).TextColor), currentBuffer.Segments(i).X, currentBuffer.Segments(i).Y)
+        Next
+
+    End Sub
+
+    Friend Sub OnPopup(ByVal d As Object, ByVal e As System.Windows.Forms.PopupEventArgs)
+
+        LoadBuffer(currentBuffer, DirectCast(d, System.Windows.Forms.ToolTip).GetToolTip(e.AssociatedControl))
+        e.ToolTipSize = currentBuffer.PageSize
+
+    End Sub
+
+    Private Sub LoadBuffer(ByRef d As RichTextFormatter.FormatBuffer, ByRef e As System.String)
+
+        RichTextFormatter.Reset(d)
+        If IsNumeric(e) Then
+            d.Source = AppGlobals.UnitList(e)
+        Else
+            d.Source = e
+        End If
+
+        RichTextFormatter.ParseSegments(d, False)
+        MeasureSegments(d)
+
+    End Sub
+
+    Private Sub ApplyToChildControls(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control)
+
+        For Each c1 As System.Windows.Forms.Control In e.Controls
+            ' Nested containers are only recursed into and never get a tip of their own.
+            If RichTextFormatter.IsNestedContainer(c1) Then ApplyToChildControls(d, c1) : Continue For
+            Dim tx As String = d.GetToolTip(c1)
+            If Len(tx) <= 0 Then Continue For
+            FormatTipText(tx)
+            d.SetToolTip(c1, tx)
+        Next
+
+    End Sub
+
+    Friend Sub SetTipTextSafely(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control, ByVal g As System.String)
+        FormatTipText(g)
+        d.Active = False
+        d.SetToolTip(e, g)
+        d.Active = True
+    End Sub
+
+    Public Sub FormatTipText(ByRef d As System.String)
+
+        ' Empty text is left unchanged.
+        If Len(d) <= 0 Then Exit Sub
+        Dim d1 As RichTextFormatter.FormatBuffer
+        d1.Source = d : d = ""
+        If IsNumeric(d1.Source) Then d1.Source = AppGlobals.UnitList(d1.Source)
+        RichTextFormatter.ParseSegments(d1, True)
+        MeasureSegments(d1)
+
+        For ii As Integer = 1 To d1.LastSegment
+            ' Each trimmed segment is followed by Chr(8), and Chr(27) ends the whole string.
+            d = d & Trim(d1.Segments(ii).Text) & Chr(8)
+        Next
+        d = d & Chr(27)
+
+    End Sub
+
+End Module
+End Namespace

@@ -1,0 +1,133 @@
+Imports System.ComponentModel
+
+Namespace PASS_2010
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public NotInheritable Class ChiSquareFrm
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        InitializeComponent()
+        StartPosition = System.Windows.Forms.FormStartPosition.Manual
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private _components As System.ComponentModel.IContainer
+
+    Friend WithEvents _panelFormBack1 As Controls.PanelFormBack
+    Friend WithEvents _panelNC1 As Controls.PanelNC
+    Friend WithEvents _btnClose As Controls.ButtonNC
+    Friend WithEvents _splitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents _panelBlueBorder1 As Controls.PanelBlueBorder
+    Friend WithEvents _panelNC5 As Controls.PanelNC
+    Friend WithEvents _panelNC6 As Controls.PanelNC
+    Friend WithEvents _panelBlueBorder3 As Controls.PanelBlueBorder
+    Friend WithEvents _tabControlNC1 As Controls.TabControlNC
+    Friend WithEvents _tabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents _tabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents _panelChiSquareStuff As Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _panelBlueBorder2 As Controls.PanelBlueBorder
+    Friend WithEvents _fpSpread1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents _fpSpread1Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents _tb2WayN As Controls.TextBoxNC
+    Friend WithEvents _tb2WayCols As Controls.TextBoxNC
+    Friend WithEvents _tb2WayProbLevel As Controls.TextBoxNC
+    Friend WithEvents _tb2WayEffectSize As Controls.TextBoxNC
+    Friend WithEvents _tb2WayDf As Controls.TextBoxNC
+    Friend WithEvents _tb2WayChiSquare As Controls.TextBoxNC
+    Friend WithEvents _labelNC3 As Controls.LabelNC
+    Friend WithEvents _btn2WayResetTable As Controls.ButtonNC
+    Friend WithEvents _tb2WayRows As Controls.TextBoxNC
+    Friend WithEvents _labelNC9 As Controls.LabelNC
+    Friend WithEvents _labelNC8 As Controls.LabelNC
+    Friend WithEvents _labelNC7 As Controls.LabelNC
+    Friend WithEvents _labelNC6 As Controls.LabelNC
+    Friend WithEvents _labelNC5 As Controls.LabelNC
+    Friend WithEvents _labelNC4 As Controls.LabelNC
+    Friend WithEvents _contextEditChiSquare As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents _chiSquareMenuUndo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuRedo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _chiSquareMenuCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _chiSquareMenuDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _chiSquareMenuReset As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _btn2WayTableCopyW As Controls.ButtonNC
+    Friend WithEvents _panelMultStuff As Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _panelBlueBorder4 As Controls.PanelBlueBorder
+    Friend WithEvents _fpSpread2 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents _fpSpread2Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents _btnMultResetTable As Controls.ButtonNC
+    Friend WithEvents _labelNC13 As Controls.LabelNC
+    Friend WithEvents _panelNC7 As Controls.PanelNC
+    Friend WithEvents _panelNC8 As Controls.PanelNC
+    Friend WithEvents _spinboxEstParms As Controls.SpinBoxNC
+    Friend WithEvents _btnMultTableCopyW As Controls.ButtonNC
+    Friend WithEvents _tbMultTableRows As Controls.TextBoxNC
+    Friend WithEvents _labelNC11 As Controls.LabelNC
+    Friend WithEvents _tbMultTableN As Controls.TextBoxNC
+    Friend WithEvents _tbMultTableProbLevel As Controls.TextBoxNC
+    Friend WithEvents _tbMultTableEffectSize As Controls.TextBoxNC
+    Friend WithEvents _tbMultTableDf As Controls.TextBoxNC
+    Friend WithEvents _labelNC12 As Controls.LabelNC
+    Friend WithEvents _labelNC14 As Controls.LabelNC
+    Friend WithEvents _labelNC15 As Controls.LabelNC
+    Friend WithEvents _labelNC16 As Controls.LabelNC
+    Friend WithEvents _tbMultTableChiSquare As Controls.TextBoxNC
+    Friend WithEvents _labelNC17 As Controls.LabelNC
+    Friend WithEvents _contextEditMult As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents _multMenuUndo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuRedo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _multMenuCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _multMenuDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _multMenuReset As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _panelNC2 As Controls.PanelNC
+    Friend WithEvents _labelNC1 As Controls.LabelNC
+    Friend WithEvents _panelNC9 As Controls.PanelNC
+    Friend WithEvents _labelNC2 As Controls.LabelNC
+    Friend WithEvents _panelNC10 As Controls.PanelNC
+    Friend WithEvents _panelHeadingUnderlineTop1 As Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _panelBlueBorder6 As Controls.PanelBlueBorder
+    Friend WithEvents _panelNC11 As Controls.PanelNC
+    Friend WithEvents _panelBlueBorder5 As Controls.PanelBlueBorder
+    Friend WithEvents _panelNC3 As Controls.PanelNC
+    Friend WithEvents _panelHeadingUnderlineTop2 As Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _panelBlueBorder8 As Controls.PanelBlueBorder
+    Friend WithEvents _panelNC12 As Controls.PanelNC
+    Friend WithEvents _panelBlueBorder7 As Controls.PanelBlueBorder
+    Friend WithEvents _panelNC4 As Controls.PanelNC
+    Friend WithEvents _panelNC13 As Controls.PanelNC
+    Friend WithEvents _panelNC14 As Controls.PanelNC
+    Friend WithEvents _panelNC17 As Controls.PanelNC
+    Friend WithEvents _richTextBoxNotes As System.Windows.Forms.RichTextBox
+    Friend WithEvents _panelHelp As Controls.PanelNC
+    Friend WithEvents _btnPdf As Controls.ButtonOrange
+    Friend WithEvents _btnHelp As Controls.ButtonOrange
+    Friend WithEvents _btnAddToFav As Controls.ButtonOrange
+    Friend WithEvents _toolTipNC1 As Controls.ToolTipNC
+
+    Private _lastRowIndex As Integer
+    Private _isLoaded As Boolean
+    Private _lastColumnIndex As Integer
+    Private _initialSplitterDistance As Integer
+    Private _lastSelectionIndex As Integer
+    Friend IsDirty As Boolean
+End Class
+End Namespace

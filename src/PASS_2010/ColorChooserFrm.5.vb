@@ -1,0 +1,265 @@
+Imports Charting
+
+Namespace PASS_2010
+Partial Public NotInheritable Class ColorChooserFrm
+    Inherits Form
+
+#Region " Defined Variables "
+
+#End Region
+
+    ''' <summary>
+    ''' Moves the hue marker one step left. The picture boxes shift by the same pixel amount as the
+    ''' hue, so their offset follows the hue value. At hue 0 it wraps: hue becomes 255 and the boxes
+    ''' jump 255 pixels right.
+    ''' </summary>
+    Private Sub SlideLeft()
+        If _selectedColor.Hue > 0 Then
+            GetHuePictureBox().Left -= 1
+            HuePickerBox.Left -= 1
+            GetSamplePictureBox().Left -= 1
+            SaturationPickerBox.Left -= 1
+
+            _selectedColor.Hue -= 1
+        Else
+            GetHuePictureBox().Left += 255
+            HuePickerBox.Left += 255
+            GetSamplePictureBox().Left += 255
+            SaturationPickerBox.Left += 255
+
+            _selectedColor.Hue += 255
+        End If
+
+        ' Hue changed, so the RGB channels are rederived from HSL before the boxes and preview are
+        ' refreshed.
+        Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
+        _selectedColor.Red = oCol.R
+        _selectedColor.Green = oCol.G
+        _selectedColor.Blue = oCol.B
+
+        SyncNumericBoxes()
+        PaintColorLines(_selectedColor.Hue, _selectedColor.Saturation)
+        ApplySelectedColor()
+    End Sub
+
+    ''' <summary>
+    ''' Screen y grows downward, so raising saturation moves the boxes up. At 255 nothing happens,
+    ''' with no wrap.
+    ''' </summary>
+    Private Sub SlideUp()
+        If _selectedColor.Saturation < 255 Then
+            GetHuePictureBox().Top -= 1
+            HuePickerBox.Top -= 1
+            GetSamplePictureBox().Top -= 1
+            SaturationPickerBox.Top -= 1
+
+            _selectedColor.Saturation += 1
+
+            Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
+            _selectedColor.Red = oCol.R
+            _selectedColor.Green = oCol.G
+            _selectedColor.Blue = oCol.B
+
+            SyncNumericBoxes()
+            PaintColorLines(_selectedColor.Hue, _selectedColor.Saturation)
+            ApplySelectedColor()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' At saturation 0 the call does nothing.
+    ''' </summary>
+    Private Sub SlideDown()
+        If _selectedColor.Saturation > 0 Then
+            GetHuePictureBox().Top += 1
+            HuePickerBox.Top += 1
+            GetSamplePictureBox().Top += 1
+            SaturationPickerBox.Top += 1
+
+            _selectedColor.Saturation -= 1
+
+            Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
+            _selectedColor.Red = oCol.R
+            _selectedColor.Green = oCol.G
+            _selectedColor.Blue = oCol.B
+
+            SyncNumericBoxes()
+            PaintColorLines(_selectedColor.Hue, _selectedColor.Saturation)
+            ApplySelectedColor()
+        End If
+    End Sub
+
+    Private Sub OnChannelValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The counter starts at 1 on load. The first three changes only count it up (2, 3, then 4
+        ' resets it to 0). Once it is 0 it never increments again, so every later change rebuilds
+        ' the swatches.
+        If _blueValue <= 0 Then
+            CreateSwatchImages()
+        Else
+            _blueValue += 1
+        End If
+
+        If _blueValue >= 4 Then
+            _blueValue = 0
+        End If
+
+        ' only enter if number box changed by user
+        If CType(sender, System.Windows.Forms.NumericUpDown).Focused = True Then
+            ' clamping of the values
+            If GetSolidRadioButton().Checked = True Then
+                ' In RGB mode, red stops at the range ends.
+                If GetRedSpinBox().Value = 256 Then GetRedSpinBox().Value = 255
+                If GetRedSpinBox().Value = -1 Then GetRedSpinBox().Value = 0
+                _selectedColor.Red = CInt(GetRedSpinBox().Value)
+                _selectedColor.Green = CInt(GetGreenSpinBox().Value)
+                _selectedColor.Blue = CInt(GetBlueSpinBox().Value)
+                ' now we do the translations
+                Dim oHsl As ColorConversion.HslValue
+                oHsl = ColorConversion.RgbToHsl(_selectedColor.Red, _selectedColor.Green, _selectedColor.Blue)
+                _selectedColor.Hue = oHsl.Hue
+                _selectedColor.Saturation = oHsl.Saturation
+                _selectedColor.Luminosity = oHsl.Luminosity
+            Else
+                ' In HSL mode the red box carries hue, which is circular: 256 wraps to 0 and -1
+                ' wraps to 255.
+                If GetRedSpinBox().Value = 256 Then GetRedSpinBox().Value = 0
+                If GetRedSpinBox().Value = -1 Then GetRedSpinBox().Value = 255
+
+                _selectedColor.Hue = CInt(GetRedSpinBox().Value)
+                _selectedColor.Saturation = CInt(GetGreenSpinBox().Value)
+                _selectedColor.Luminosity = CInt(GetBlueSpinBox().Value)
+
+                Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
+                _selectedColor.Red = oCol.R
+                _selectedColor.Green = oCol.G
+                _selectedColor.Blue = oCol.B
+            End If
+
+            ' Values set by SyncNumericBoxes raise this event again. The Focused test above stops
+            ' those programmatic changes from being treated as user input.
+            SyncNumericBoxes()
+            PositionIndicators()
+            PositionValueIndicator()
+
+            _selectedIndex = -1
+            ApplySelectedColor()
+        End If
+    End Sub
+
+    Private Sub OnModeSevenChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+        _activeArea = 7
+
+        SetIndicatorsWhite()
+        RefreshDisplay()
+    End Sub
+
+    Private Sub OnModeEightChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+        _activeArea = 8
+
+        SetIndicatorsWhite()
+        RefreshDisplay()
+    End Sub
+
+    Private Sub OnModeNineChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+        _activeArea = 9
+
+        SetIndicatorsWhite()
+        RefreshDisplay()
+    End Sub
+
+    ''' <summary>
+    ''' Unlike OnChannelValueChanged, this clamps every channel to 0..255 in both modes, so hue does
+    ''' not wrap here.
+    ''' </summary>
+    Private Sub ClampChannelInputs(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' make sure that the numeric up down is within bounds
+        If GetRedSpinBox().Value > 255 Then GetRedSpinBox().Value = 255
+        If GetGreenSpinBox().Value > 255 Then GetGreenSpinBox().Value = 255
+        If GetBlueSpinBox().Value > 255 Then GetBlueSpinBox().Value = 255
+        If GetRedSpinBox().Value < 0 Then GetRedSpinBox().Value = 0
+        If GetGreenSpinBox().Value < 0 Then GetGreenSpinBox().Value = 0
+        If GetBlueSpinBox().Value < 0 Then GetBlueSpinBox().Value = 0
+
+        If GetSolidRadioButton().Checked = True Then
+            _selectedColor.Red = CInt(GetRedSpinBox().Value)
+            _selectedColor.Green = CInt(GetGreenSpinBox().Value)
+            _selectedColor.Blue = CInt(GetBlueSpinBox().Value)
+
+            ' now we do the translations
+            Dim oHsl As ColorConversion.HslValue
+            oHsl = ColorConversion.RgbToHsl(_selectedColor.Red, _selectedColor.Green, _selectedColor.Blue)
+            _selectedColor.Hue = oHsl.Hue
+            _selectedColor.Saturation = oHsl.Saturation
+            _selectedColor.Luminosity = oHsl.Luminosity
+        Else
+            _selectedColor.Hue = CInt(GetRedSpinBox().Value)
+            _selectedColor.Saturation = CInt(GetGreenSpinBox().Value)
+            _selectedColor.Luminosity = CInt(GetBlueSpinBox().Value)
+
+            Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
+            _selectedColor.Red = oCol.R
+            _selectedColor.Green = oCol.G
+            _selectedColor.Blue = oCol.B
+        End If
+
+        SyncNumericBoxes()
+        PositionIndicators()
+        PositionValueIndicator()
+        ApplySelectedColor()
+    End Sub
+
+    ''' <summary>
+    ''' Seeds the swatch counter used by OnChannelValueChanged.
+    ''' </summary>
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+        _blueValue = 1
+        _activeArea = 6
+
+        If GetSolidRadioButton().Checked Then
+            GetRedSpinBox().Value = _selectedColor.Red
+            GetGreenSpinBox().Value = _selectedColor.Green
+            GetBlueSpinBox().Value = _selectedColor.Blue
+            GetTitleLabel().Text = StringTable5.GetResourceId(20718)
+            GetHexLabel().Text = StringTable5.GetResourceId(20727)
+            GetRgbLabel().Text = StringTable5.GetResourceId(20740)
+            ' The boxes line up 3 pixels right of a label whose text has just been localized. The
+            ' label used for alignment differs between the two modes.
+            GetBlueSpinBox().Left = GetHexLabel().Right + 3
+            GetRedSpinBox().Left = GetBlueSpinBox().Left
+            GetGreenSpinBox().Left = GetBlueSpinBox().Left
+        Else
+            GetRedSpinBox().Value = _selectedColor.Hue
+            GetGreenSpinBox().Value = _selectedColor.Saturation
+            GetBlueSpinBox().Value = _selectedColor.Luminosity
+            GetTitleLabel().Text = StringTable5.GetResourceId(16023)
+            GetHexLabel().Text = StringTable5.GetResourceId(16047)
+            GetRgbLabel().Text = StringTable5.GetResourceId(16071)
+            GetBlueSpinBox().Left = GetRgbLabel().Right + 3
+            GetRedSpinBox().Left = GetBlueSpinBox().Left
+            GetGreenSpinBox().Left = GetBlueSpinBox().Left
+        End If
+
+        ' Widens the form when a long label pushes the boxes past the panel. For example, a box
+        ' right edge of 310 against a panel width of 300 adds 15 pixels.
+        If GetBlueSpinBox().Right > GetPanel2().Width Then
+            Me.Width += GetBlueSpinBox().Right - GetPanel2().Width + 5
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The same three boxes show R, G, B when the solid option is checked, and H, S, L otherwise.
+    ''' </summary>
+    Private Sub SyncNumericBoxes()
+        If GetSolidRadioButton().Checked Then
+            GetRedSpinBox().Value = _selectedColor.Red
+            GetGreenSpinBox().Value = _selectedColor.Green
+            GetBlueSpinBox().Value = _selectedColor.Blue
+        Else
+            GetRedSpinBox().Value = _selectedColor.Hue
+            GetGreenSpinBox().Value = _selectedColor.Saturation
+            GetBlueSpinBox().Value = _selectedColor.Luminosity
+        End If
+    End Sub
+
+End Class
+End Namespace

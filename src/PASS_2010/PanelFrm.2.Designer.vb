@@ -1,0 +1,62 @@
+Namespace PASS_2010
+Partial Public NotInheritable Class PanelFrm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents P_194_PropsTwoEquivProps As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_226_PropsTwoEquivDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_227_PropsTwoEquivRatios As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_228_PropsTwoEquivORs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator30 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_017_PropsTwoCIProps As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_022_PropsTwoCIDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_023_PropsTwoCIRatios As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_024_PropsTwoCIORs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Proportions_TwoCorrelated As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_239_PropsTwoCorrIneqDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_240_PropsTwoCorrIneqORs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_115_PropsTwoCorrIneqMatchedCC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator31 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_235_PropsTwoCorrNIDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_236_PropsTwoCorrNIRatios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator32 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_237_PropsTwoCorrEquivDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_238_PropsTwoCorrEquivRatios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuProportionsTwoCrDesign As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_195_PropsTwoCRDIneqProps As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_229_PropsTwoCRDIneqDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_230_PropsTwoCRDIneqRatios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_196_PropsTwoCRDNIProps As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_231_PropsTwoCRDNIDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_232_PropsTwoCRDNIRatios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_197_PropsTwoCRDEquivProps As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_233_PropsTwoCRDEquivDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_234_PropsTwoCRDEquivRatios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuProportionsMultiple As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_114_PropsMultChiSquare As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_040_PropsMultCATTrend As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_041_PropsMultKappa As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_288_MixedModels As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Means_Microarray As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_292_MicroOneSamplePaired As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_293_MicroTwoSample As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Means_Multivariate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_169_MultiHotelT2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_167_MultiMANOVA As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuMeansSimulation As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_199_SimDataSimulator As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_198_SimMeansOneIneqDiffs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_202_SimMeansTwoIneqDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_200_SimMeansPairedIneq As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_203_SimMeansTwoEquivDiffs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents P_201_SimMeansPairedEquiv As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_241_SimOneWayANOVA As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents P_242_SimPairwiseMCs As System.Windows.Forms.ToolStripMenuItem
+End Class
+End Namespace

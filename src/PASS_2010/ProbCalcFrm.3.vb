@@ -1,0 +1,99 @@
+Namespace PASS_2010
+Partial Public NotInheritable Class ProbCalcFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents _rbValToProb As Global.Controls.RadioButtonNC
+    Friend WithEvents _probToValueRadio As Global.Controls.RadioButtonNC
+    Friend WithEvents _outputPanel As Global.Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _outputBodyPanel As Global.Controls.PanelNC
+    Friend WithEvents _lblOutputHeading As Global.Controls.LabelNC
+    Friend WithEvents _inputPanel As Global.Controls.PanelHeadingUnderlineTop
+    Friend WithEvents _inputBodyPanel As Global.Controls.PanelNC
+    Friend WithEvents _calcValueHeadingLabel As Global.Controls.LabelNC
+    Friend WithEvents _inValue1Label As Global.Controls.LabelNC
+    Friend WithEvents _inValue2TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _inValue1TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _inValue2Label As Global.Controls.LabelNC
+    Friend WithEvents _distParamsPanel As Global.Controls.PanelNC
+    Friend WithEvents _distParamsHeadingLabel As Global.Controls.LabelNC
+    Friend WithEvents _distParam1TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _distParam1Label As Global.Controls.LabelNC
+    Friend WithEvents _distParam3Label As Global.Controls.LabelNC
+    Friend WithEvents _distParam3TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _distParam4TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _distParam4Label As Global.Controls.LabelNC
+    Friend WithEvents _distParam2Label As Global.Controls.LabelNC
+    Friend WithEvents _distParam2TextBox As Global.Controls.TextBoxNC
+    Friend WithEvents _panelResize As Global.Controls.PanelNC
+    Friend WithEvents _backPanel As Global.Controls.PanelNC
+    Friend WithEvents _helpPanel As Global.Controls.PanelNC
+    Friend WithEvents _btnPdf As Global.Controls.ButtonOrange
+    Friend WithEvents _btnHelp As Global.Controls.ButtonOrange
+    Friend WithEvents _toolTip As Global.Controls.ToolTipNC
+
+    Private Sub ProbCalcFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        ' Setup runs only once per instance, so scaling and the image resizes below are never
+        ' applied twice and compounded.
+        If Not _isLoaded Then
+
+            InitializeComponent2()
+
+            If Charting.AppGlobals.AnalysisData.UseScaling Then
+                Charting.ScreenLayoutHelper.ScaleForm(Me)
+                _btnHelp.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnHelp.Image, 1, True)
+                _btnPdf.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnPdf.Image, 1, True)
+            End If
+
+            ' This shrink to 90% applies whether or not scaling is on, and would compound on each
+            ' repeat.
+            GetOrangeButton.Image = Charting.ScreenLayoutHelper.ResizeImage(GetOrangeButton.Image, 0.9, True)
+
+            Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 580, 738, 580, 738, "")
+
+            ' Record 72 goes to 1 here and back to 0 on close; the visible-panel index is rebuilt
+            ' after each change so it matches.
+            Charting.AppGlobals.RegionRecords(72).ShowStatus = 1
+            Charting.PanelLayout.IndexVisiblePanels()
+
+            ' Set after scaling and placement, so the cap is the final scaled size; the form can
+            ' shrink but never grow past it.
+            Me.MaximumSize = New Size(Me.Width, Me.Height)
+            ' Undocked first, because a docked panel's size is set by its parent and the explicit
+            ' size would not hold.
+            _panelResize.Dock = DockStyle.None
+            _panelResize.Size = _backPanel.Size
+            ' Centres the footer, e.g. back 700 and footer 500 give a border width of 100.
+            GetSecondaryBorderPanel.Width = CInt((_backPanel.Width - GetFooterPanel.Width) / 2)
+
+            Charting.ToolTipStyler.ConfigureToolTip(_toolTip, Me)
+
+            _isLoaded = True
+        End If
+
+        ' Outside the guard, so every Load marks the form open again.
+        IsFormOpen = True
+
+    End Sub
+
+    Private Sub ProbCalcFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+        Charting.ScreenLayoutHelper.SaveWindowState(Me)
+
+        IsFormOpen = False
+
+    End Sub
+
+    Private Sub ProbCalcFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+
+        Charting.AppGlobals.RegionRecords(72).ShowStatus = 0
+        Charting.PanelLayout.IndexVisiblePanels()
+
+    End Sub
+
+    Private Sub Btn_Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Close()
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,305 @@
+Imports Controls
+Imports Charting
+
+Namespace PASS_2010
+Partial Public NotInheritable Class ProbCalcFrm
+	Inherits System.Windows.Forms.Form
+
+#Region "Declarations"
+#End Region
+
+#Region "Initialize"
+
+	Private Sub InitializeComponent2()
+		Dim i As Integer
+		Try
+			If AppGlobals.ProbCount = 0 Then
+				LoadCalcTable()
+			End If
+
+			ReDim ParmLabels(4)
+			ParmLabels(1) = GetParmLabel1()
+			ParmLabels(2) = GetParmLabel2()
+			ParmLabels(3) = GetParmLabel3()
+			ParmLabels(4) = GetParmLabel4()
+
+			ReDim RegInputLabels(2)
+			RegInputLabels(1) = GetRegInLabel1()
+			RegInputLabels(2) = GetRegInLabel2()
+
+			ReDim RegOutputLabels(4)
+			RegOutputLabels(1) = GetCaptionLabel()
+			RegOutputLabels(2) = GetResultLabel()
+			RegOutputLabels(3) = GetUnitLabel()
+			RegOutputLabels(4) = GetTitleLabel()
+
+			ReDim ParmValueBoxes(4)
+			ParmValueBoxes(1) = GetParmTextBox1()
+			ParmValueBoxes(2) = GetParmTextBox2()
+			ParmValueBoxes(3) = GetParmTextBox3()
+			ParmValueBoxes(4) = GetParmTextBox4()
+			For i = 1 To 4
+				AddHandler ParmValueBoxes(i).TextChanged, AddressOf OnValueTextChanged
+			Next i
+
+			ReDim RegInputBoxes(2)
+			RegInputBoxes(1) = GetRegInTextBox1()
+			RegInputBoxes(2) = GetRegInTextBox2()
+			For i = 1 To 2
+				AddHandler RegInputBoxes(i).TextChanged, AddressOf OnValueTextChanged
+			Next i
+
+			ReDim RegOutputBoxes(4)
+			RegOutputBoxes(1) = GetInputTextBox()
+			RegOutputBoxes(2) = GetValueTextBox()
+			RegOutputBoxes(3) = GetDescriptionTextBox()
+			RegOutputBoxes(4) = GetNameTextBox()
+			For i = 1 To 4
+				AppHelpers.SetTextBoxMode(RegOutputBoxes(i), AppHelpers.TextBoxMode.Locked)
+			Next i
+
+			ReDim TypeRadioButtons(AppGlobals.ProbLimit)
+			TypeRadioButtons(1) = GetRadioOption1()
+			TypeRadioButtons(2) = GetRadioOption2()
+			TypeRadioButtons(3) = GetRadioOption8()
+			TypeRadioButtons(4) = GetRadioOption7()
+			TypeRadioButtons(5) = GetRadioOption6()
+			TypeRadioButtons(6) = GetRadioOption5()
+			TypeRadioButtons(7) = GetRadioOption4()
+			TypeRadioButtons(8) = GetRadioOption14()
+			TypeRadioButtons(9) = GetRadioOption11()
+			TypeRadioButtons(10) = GetRadioOption16()
+			TypeRadioButtons(11) = GetRadioOption15()
+			TypeRadioButtons(12) = GetRadioOption13()
+			TypeRadioButtons(13) = GetRadioOption9()
+			TypeRadioButtons(14) = GetRadioOption10()
+			TypeRadioButtons(15) = GetRadioOption3()
+			TypeRadioButtons(16) = GetRadioOption12()
+			For i = 1 To AppGlobals.ProbLimit
+				AddHandler TypeRadioButtons(i).CheckedChanged, AddressOf OnTypeRadioChanged
+			Next i
+
+			GetRegressionRadio().Checked = True
+			AddHandler GetRegressionRadio().CheckedChanged, AddressOf OnTypeRadioChanged
+			AddHandler GetInverseRadio().CheckedChanged, AddressOf OnTypeRadioChanged
+
+			If AppGlobals.ProbIndex < 1 Then
+				AppGlobals.ProbIndex = 8
+			End If
+			TypeRadioButtons(AppGlobals.ProbIndex).Checked = True
+
+		Catch ex As Exception
+		End Try
+	End Sub
+
+	''' <summary>
+	''' ReDim replaces the whole array, so earlier entries are lost and entries below firstIndex are
+	''' left unset. Each entry gets 1-based room for 4 parameters, 2 inputs and 4 outputs, which
+	''' matches the form's fields.
+	''' </summary>
+	Private Sub ResetProbTypes(ByRef firstIndex As Integer, ByRef lastIndex As Integer, ByRef types() As ProbCalcType)
+		ReDim types(lastIndex)
+		Dim i As Integer
+		For i = firstIndex To lastIndex
+			With types(i)
+				.NumDistParms = 0
+				ReDim .DistParmLabel(4)
+				ReDim .DistParmValue(4)
+				.NumRegInputs = 0
+				ReDim .RegInLabel(2)
+				ReDim .RegInValue(2)
+				.NumRegOutputs = 0
+				ReDim .RegOutLabel(4)
+				.NumInvInputs = 0
+				ReDim .InvInLabel(2)
+				ReDim .InvInValue(2)
+				.NumInvOutputs = 0
+				ReDim .InvOutLabel(4)
+			End With
+		Next i
+	End Sub
+
+#End Region
+
+#Region "Radio Button"
+
+	Private Sub OnTypeRadioChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+		If Not _isInitialized Then
+			' Checking one radio button also raises CheckedChanged on the button being unchecked.
+			' Only the newly checked sender is handled.
+			If CType(sender, RadioButton).Checked = True Then
+				_isInitialized = True
+				Dim i As Integer
+				' If no type button is checked, ProbIndex keeps its previous value.
+				For i = 1 To AppGlobals.ProbLimit
+					If TypeRadioButtons(i).Checked Then
+						AppGlobals.ProbIndex = i
+					End If
+				Next i
+				Dim k As Integer = AppGlobals.ProbIndex
+				Select Case AppGlobals.ProbIndex
+					Case 3, 12
+						GetHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268386)
+					Case Else
+						GetHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268407)
+				End Select
+				GetSubHeadingPanel().LabelText = StringTable5.GetResourceId(80930)
+
+				Select Case AppGlobals.ProbIndex
+					' These types have no inverse mode, so the regression view is forced. The
+					' nested CheckedChanged this raises is ignored by the guard.
+					Case 3, 10, 11, 12
+						GetRegressionRadio().Checked = True
+						GetInverseRadio().Enabled = False
+					Case Else
+						GetInverseRadio().Enabled = True
+				End Select
+
+				' Unused slots are hidden and cleared before the used ones are filled. When a type
+				' uses all 4, this loop does not run.
+				For i = AppGlobals.ProbCalcTypes(k).NumDistParms + 1 To 4
+					ParmLabels(i).Visible = False
+					ParmValueBoxes(i).Text = ""
+					ParmValueBoxes(i).Visible = False
+				Next
+				For i = 1 To AppGlobals.ProbCalcTypes(k).NumDistParms
+					ParmLabels(i).Text = AppGlobals.ProbCalcTypes(k).DistParmLabel(i) & StringTable5.GetResourceId(78953)
+					ParmValueBoxes(i).Text = AppGlobals.ProbCalcTypes(k).DistParmValue(i)
+					ParmLabels(i).Visible = True
+					ParmValueBoxes(i).Visible = True
+				Next i
+
+				'*=*=*=*= DISPLAY REGRESSION RELATED INFO *=*=*=*=
+				If GetRegressionRadio().Checked = True Then
+					GetIOLabel1().LabelText = StringTable5.GetResourceId(12501)
+					GetIOLabel2().LabelText = StringTable5.GetResourceId(13354)
+
+					Select Case AppGlobals.ProbIndex
+						Case 3 : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
+						Case Else : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268455)
+					End Select
+
+					Select Case AppGlobals.ProbIndex
+						Case 3 : GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
+						Case Else : GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
+					End Select
+
+					For i = AppGlobals.ProbCalcTypes(k).NumRegInputs + 1 To 2
+						RegInputLabels(i).Visible = False
+						RegInputBoxes(i).Text = ""
+						RegInputBoxes(i).Visible = False
+					Next
+					For i = 1 To AppGlobals.ProbCalcTypes(k).NumRegInputs
+						RegInputLabels(i).Text = AppGlobals.ProbCalcTypes(k).RegInLabel(i) &
+							StringTable5.GetResourceId(78953)
+						RegInputBoxes(i).Text = AppGlobals.ProbCalcTypes(k).RegInValue(i)
+						RegInputLabels(i).Visible = True
+						RegInputBoxes(i).Visible = True
+					Next i
+
+					For i = AppGlobals.ProbCalcTypes(k).NumRegOutputs + 1 To 4
+						RegOutputLabels(i).Visible = False
+						RegOutputBoxes(i).Text = ""
+						RegOutputBoxes(i).Visible = False
+					Next
+					' Visible output boxes keep their current text here. Only their labels and
+					' visibility change.
+					For i = 1 To AppGlobals.ProbCalcTypes(k).NumRegOutputs
+						RegOutputLabels(i).Text = AppGlobals.ProbCalcTypes(k).RegOutLabel(i) &
+							StringTable5.GetResourceId(78953)
+						RegOutputLabels(i).Visible = True
+						RegOutputBoxes(i).Visible = True
+					Next i
+				Else
+					GetIOLabel1().LabelText = StringTable5.GetResourceId(12501)
+					GetIOLabel2().LabelText = StringTable5.GetResourceId(13354)
+
+					Select Case AppGlobals.ProbIndex
+						Case 8 : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
+						Case Else : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
+					End Select
+
+					GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
+
+					For i = AppGlobals.ProbCalcTypes(k).NumInvInputs + 1 To 2
+						RegInputLabels(i).Visible = False
+						RegInputBoxes(i).Text = ""
+						RegInputBoxes(i).Visible = False
+					Next
+					For i = 1 To AppGlobals.ProbCalcTypes(k).NumInvInputs
+						RegInputLabels(i).Text = AppGlobals.ProbCalcTypes(k).InvInLabel(i) & StringTable5.GetResourceId(78953)
+						RegInputBoxes(i).Text = AppGlobals.ProbCalcTypes(k).InvInValue(i)
+						RegInputLabels(i).Visible = True
+						RegInputBoxes(i).Visible = True
+					Next i
+
+					For i = AppGlobals.ProbCalcTypes(k).NumInvOutputs + 1 To 4
+						RegOutputLabels(i).Visible = False
+						RegOutputBoxes(i).Text = ""
+						RegOutputBoxes(i).Visible = False
+					Next
+					For i = 1 To AppGlobals.ProbCalcTypes(k).NumInvOutputs
+						RegOutputLabels(i).Text = AppGlobals.ProbCalcTypes(k).InvOutLabel(i) & StringTable5.GetResourceId(78953)
+						RegOutputLabels(i).Visible = True
+						RegOutputBoxes(i).Visible = True
+					Next i
+				End If
+
+				ShowAutoDist1()
+
+				' Cleared after the single recalculation so that later user edits recalculate
+				' again.
+				_isInitialized = False
+			End If
+		End If
+	End Sub
+
+#End Region
+
+#Region "Changed"
+
+	Private Sub OnValueTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+		If Not _isInitialized Then
+			ShowAutoDist1()
+		End If
+	End Sub
+
+#End Region
+
+#Region "Click"
+
+	''' <summary>
+	''' IndexC(0) holds the number of entries, and 72 marks this calculator. It is added only if not
+	''' already listed, and only then is the layout rebuilt.
+	''' </summary>
+	Private Sub OnAddEntryClick(sender As Object, e As EventArgs)
+		Dim IsIn As Integer = 0
+		For i As Integer = 1 To UBound(AppGlobals.IndexC)
+			If AppGlobals.IndexC(i) = 72 Then
+				IsIn = 1
+				Exit For
+			End If
+		Next
+		If IsIn = 0 Then
+			ReDim Preserve AppGlobals.IndexC(UBound(AppGlobals.IndexC) + 1)
+			AppGlobals.IndexC(UBound(AppGlobals.IndexC)) = 72
+			AppGlobals.IndexC(0) += 1
+			PanelLayout.InitializeLayout()
+		End If
+	End Sub
+
+	Private Sub OnLookupClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+		Dim i As Integer = 0
+		Dim ProbCalcTxt As String = StringTable5.GetResourceId(268341)
+		ShellHelper.OpenPath(i, ProbCalcTxt)
+	End Sub
+
+	Private Sub OnShowMessageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+		Dim MessageTxt As String = StringTable5.GetResourceId(268512)
+		LabelFormatter.ApplyLabelTemplate(MessageTxt, 0)
+	End Sub
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,250 @@
+Imports Charting
+
+Namespace PASS_2010
+Partial Public NotInheritable Class SigmaFrm
+    Inherits System.Windows.Forms.Form
+
+#Region "Variables"
+    'Flags
+    Dim _isBusy As Boolean
+
+    'Stored text
+
+
+#End Region 'Variables
+
+#Region "Form Methods"
+
+    '---- Support Methods -------------
+    '----------------------------------------------------------------------------------
+    Private Sub frmPass11_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+
+        '----Testing Edit Mode - Toolbar showing or not
+        If GetDataSpread().EditMode = True Then
+            ' In edit mode the redo item, export item and second separator are hidden and the
+            ' print item reads "Undo". Exit Sub leaves the print item's Enabled state as it was.
+            GetExportMenuItem().Visible = False
+
+            GetPrintMenuItem().Text = "Undo"
+            GetRedoMenuItem().Visible = False
+            GetSecondSeparator().Visible = False
+            Exit Sub
+        Else
+            GetRedoMenuItem().Visible = True
+            GetExportMenuItem().Visible = True
+            GetSecondSeparator().Visible = True
+
+            ' This caption differs from the edit-mode one only by a trailing space.
+            GetPrintMenuItem().Text = "Undo "
+
+            '----Checking to see if there is anything in the undo buffer -----
+            If GetDataSpread().UndoManager.CanUndo Then
+
+                ' The print item is enabled only when CanUndo reports something to undo.
+                GetPrintMenuItem().Enabled = True
+            Else
+                GetPrintMenuItem().Enabled = False
+            End If
+
+            '----Checking to see if there is anything in the redo buffer -----
+            If GetDataSpread().UndoManager.CanRedo Then
+                ' The export item follows CanRedo in the same way.
+                GetExportMenuItem().Enabled = True
+            Else
+                GetExportMenuItem().Enabled = False
+            End If
+        End If
+    End Sub
+
+
+    '--------------------------------------------------------------------------------------
+    Private Sub frmpass11_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        ' While _isBusy is True, handlers that check it skip their work, so grid setup raises no
+        ' recalculation.
+        _isBusy = True 'This flag is telling us to ignore changes made by the program
+
+        Call GetDataSheet().Reset() ' clear screen
+
+        '-- format grid
+        Dim spread As FarPoint.Win.Spread.FpSpread = GetDataSpread()
+        ' Order matters: the grid is cleared of undo and redo history, formatted and written back
+        ' before _isBusy is released.
+        Call SpreadHelpers.ClearUndoRedo(spread)
+        Call SetDataSpread(spread)
+        Dim sheet As FarPoint.Win.Spread.SheetView = GetDataSheet()
+        Call Init_xfpGrid1(sheet)
+        Call SetDataSheet(sheet)
+        Call GetDataSpread().Focus()
+
+        ' _isBusy must be False again here, or optLevCombo2 ignores every later user change.
+        _isBusy = False 'Set this back to false so program will accept user changes
+        Call RunCalculation(CalcMode.Full)
+    End Sub
+
+    '---------------------------------------------------------------------------------------
+    Private Sub Init_xfpGrid1(ByRef T As FarPoint.Win.Spread.SheetView)
+        ' T is formatted in place, and the caller then writes it back with SetDataSheet.
+        With T
+            ' Sizes are given at base scale: header height 22, column widths 125 and 58, each
+            ' passed through ScaleX or ScaleY.
+            .RowCount = 1000
+            .ColumnCount = 2
+            .ColumnHeader.Rows(0).Height = ScreenLayoutHelper.ScaleY(22)
+            .SetColumnLabel(0, 0, "Page")
+            .SetColumnWidth(0, ScreenLayoutHelper.ScaleX(125))
+
+            .SetColumnLabel(0, 1, "Level")
+            .SetColumnWidth(1, ScreenLayoutHelper.ScaleX(58))
+        End With
+        ' The style is applied after the size and labels are set.
+        StatTransferBridge.ApplySheetViewStyle(T)
+    End Sub
+
+#End Region 'Form Methods
+
+#Region "Other Stuff"
+
+    '---------------------------------------------------------------------------------------------
+    Private Sub optLevCombo1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        ' This recalculates only while _isSilent is True.
+        If _isSilent = False Then Exit Sub
+
+        Call RunCalculation(CalcMode.Input)
+    End Sub
+
+    '----------------------------------------------------------------------------------------------
+    Private Sub optLevCombo2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        ' This needs _isSilent True and _isBusy False, so it does nothing during form load or the
+        ' cmb2 refill.
+        If Not (_isSilent And Not _isBusy) Then Exit Sub
+
+        Call RunCalculation(CalcMode.Levels)
+    End Sub
+
+
+    '---- This is for the first Sigma Combo box
+    '-------------------------------------------------------------------------------------------
+    Private Sub Combo1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+
+        ' A sender that is not a RadioButton throws InvalidCastException here.
+        Dim opt As RadioButton = eventSender
+
+        ' The button being unchecked also raises this event, so the check gives one recalculation
+        ' per switch.
+        If opt.Checked Then
+            Select Case opt.Name
+                Case GetPrimaryRadio().Name
+
+                    GetCaptionLabel().Text = "Changed Value"
+
+                Case GetSecondaryRadio().Name
+
+                    GetCaptionLabel().Text = "Re-entry Value"
+            End Select
+            ' The calculation runs even when the name matches neither case.
+            Call RunCalculation(CalcMode.Full)
+        End If
+
+    End Sub
+
+    Private Sub Combo2_Changed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        If _isSilent = False Then Exit Sub
+
+        Call RunCalculation(CalcMode.Help)
+    End Sub
+
+    '-----------------------------------------------------------------------------
+    Private Sub cmb2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+
+        Dim opt As RadioButton = eventSender
+        If opt.Checked Then
+
+            ' _isBusy stays True while labels, texts and tags are refilled, then a single Levels
+            ' calculation runs.
+            _isBusy = True
+            Select Case opt.Name
+                Case GetRadioButtonNc1().Name
+                    GetLabelNc3().Text = "Level 11 Value"
+                    GetLabelNc2().Text = StringTable5.GetResourceId(296121)
+                    GetLabelNc1().Text = StringTable5.GetResourceId(296160)
+                    ' Nc1 shows _outputText and _helpText, while Nc2 shows _inputText and
+                    ' _notesText.
+                    GetTextBoxNc3().Text = _outputText
+                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291944)
+                    GetTextBoxNc2().Text = _helpText
+                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296223)
+                Case GetRadioButtonNc2().Name
+                    GetLabelNc3().Text = "Level 12 Value"
+                    GetLabelNc2().Text = StringTable5.GetResourceId(291860)
+                    GetLabelNc1().Text = StringTable5.GetResourceId(290289)
+                    GetTextBoxNc3().Text = _inputText
+                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291980)
+                    GetTextBoxNc2().Text = _notesText
+                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296267)
+            End Select
+            _isBusy = False
+            Call RunCalculation(CalcMode.Levels)
+        End If
+    End Sub
+
+
+#End Region 'Other Stuff
+
+#Region "Sigma"
+    '------------------------------------------------------------------------------
+    Private Sub xtxtUserID_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
+        If _isSilent = False Then Exit Sub
+
+        Call RunCalculation(CalcMode.Notes)
+    End Sub
+
+    '-------------------------------------------
+    Private Sub xtxtPassword_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
+        If _isSilent = False Then Exit Sub
+
+        Call RunCalculation(CalcMode.Output)
+    End Sub
+
+    Private Sub optLevSigmaCmb_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+        If _isSilent = False Then Exit Sub
+
+        Call RunCalculation(CalcMode.Report)
+        ' The formatter runs after the Report calculation and only when _isSilent is True.
+        RichTextFormatter.OnPageEnter(eventSender, eventArgs)
+    End Sub
+
+    '-------------------------------------------------------------------------------------------
+    Private Sub optExpiry_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+
+        Dim opt As RadioButton = eventSender
+
+        If opt.Checked Then
+            Select Case opt.Name
+                Case OptionRadioButton.Name
+
+                    ExpiryLabel.Text = StringTable5.GetResourceId(296274)
+
+                Case AltOptionRadioButton.Name
+
+                    ExpiryLabel.Text = StringTable5.GetResourceId(296466)
+            End Select
+            Call RunCalculation(CalcMode.Report)
+        End If
+
+    End Sub
+
+#End Region 'Sigma
+
+    Private Enum CalcMode As Integer
+        Full = 0
+        Input = 1
+        Levels = 2
+        Help = 3
+        Notes = 4
+        Output = 5
+        Report = 6
+    End Enum
+
+End Class
+End Namespace

@@ -1,0 +1,287 @@
+Imports Charting
+
+Namespace PASS_2010
+Partial Public NotInheritable Class SurviveFrm
+    Inherits System.Windows.Forms.Form
+
+#Region "Variable Definitions"
+		Structure SurvFrmType
+        Public H1 As Double			'Hazard function group 1
+        Public H2 As Double			'Hazard function group 2
+        Public M1 As Double			'Median survival if group 1
+        Public M2 As Double			'Median survival if group 2
+        Public MST1 As Double		'Probabilty On survival to time T0 group 1
+        Public MST2 As Double		'Probabilty On survival to time T0 group 2
+        Public S1 As Double			'Survival function group 1
+        Public S2 As Double			'Survival function group 2
+        Public HR12 As Double		'Hazard ratio 1 vs 2
+        Public HR21 As Double		'Hazard ratio 2 vs 1
+        Public MR12 As Double		'Acceleration distance ratio 1 vs 2
+        Public MR21 As Double		'Acceleration distance ratio 2 vs 1
+        Public T0 As Double			'Duration of survival study
+        Public Init As Boolean		'Initialization needed or not
+        Public Recalc As Boolean	'Recalculate hazard functions from values, not vice versa
+
+        ' Cost values
+        Public NumUnits As Double 'total number of disease units indicence per year
+        Public PropMain As Double 'proportion of units to which main therapy is applied
+        Public PropSub As Double 'proportion of units to which sub therapy is applied
+        Public RateMain As Double 'cost per unit of applying main therapy
+        Public RateSub As Double 'cost per unit of applying sub therapy
+
+    End Structure
+
+#End Region
+
+#Region "Form loading, resizing, and closing events"
+
+	Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+		' 305 is the id this screen uses both here and in IndexC. It is marked closed before the
+		' visible panels are reindexed.
+		AppGlobals.RegionRecords(305).IsOpen = 0
+		PanelLayout.IndexVisiblePanels()
+	End Sub
+
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
+        Dim s As String = ""
+        LabelFormatter.ApplyLabelTemplate(s, 0)
+    End Sub
+
+    Private Sub HandleFormResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+
+
+        Dim frmID As Integer
+        frmID = _activeTabIndex
+        Dim splitter As SplitContainer = GetMainSplitter()
+        AppHelpers.SetSplitPanelCollapsed(frmID, splitter)
+        ' The splitter is written back after the collapse setting is applied to it.
+        SetMainSplitter(splitter)
+
+        With GetPageTabs()
+            ' The tabs fill the status panel's inner area, e.g. height 400 with padding 5 top and
+            ' 5 bottom gives 390.
+            .Height = (GetStatusPanel().Height - GetStatusPanel().Padding.Top) - GetStatusPanel().Padding.Bottom
+            .Width = (GetStatusPanel().Width - GetStatusPanel().Padding.Left) - GetStatusPanel().Padding.Right
+            .Refresh()
+        End With
+    End Sub
+
+    Private Sub HandleCloseClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Close()
+    End Sub
+
+    Private Sub HandleAddEntry(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Dim FoundFrm As Integer, I As Integer
+
+        FoundFrm = 0
+        ' IndexC(0) holds the count of entries, and the ids start at index 1.
+        For I = 1 To UBound(AppGlobals.IndexC)
+            If AppGlobals.IndexC(I) = 305 Then
+                FoundFrm = 1
+                Exit For
+            End If
+        Next I
+        ' 305 is appended only if absent, so the list never holds it twice. The count in IndexC(0)
+        ' is raised with it.
+        If FoundFrm = 0 Then
+            ReDim Preserve AppGlobals.IndexC(UBound(AppGlobals.IndexC) + 1)
+            AppGlobals.IndexC(UBound(AppGlobals.IndexC)) = 305
+            AppGlobals.IndexC(0) = AppGlobals.IndexC(0) + 1
+            PanelLayout.InitializeLayout()
+        End If
+    End Sub
+
+    Private Sub HandleLoadLabel(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim index As Integer = 0
+        Dim path As String = ""
+        ShellHelper.OpenPath(index, path)
+    End Sub
+
+    Private Sub HandleShowText(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim s As String = ""
+        LabelFormatter.ApplyLabelTemplate(s, 0)
+    End Sub
+
+    Private Sub HandleSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+        If _isRefreshing Then
+            ' The splitter distance is capped at _minSplitDistance and then stored in
+            ' _activeTabIndex. Resize reuses that value.
+            If GetMainSplitter().SplitterDistance > _minSplitDistance Then
+                GetMainSplitter().SplitterDistance = _minSplitDistance
+            End If
+            _activeTabIndex = GetMainSplitter().SplitterDistance
+            Dim splitter As SplitContainer = GetMainSplitter()
+            AppHelpers.SetSplitPanelCollapsed(_activeTabIndex, splitter)
+            SetMainSplitter(splitter)
+
+            With GetPageTabs()
+                .Width = (GetStatusPanel().Width - GetStatusPanel().Padding.Left) - GetStatusPanel().Padding.Right
+                .Refresh()
+            End With
+        End If
+    End Sub
+
+#End Region
+
+#Region "display the fields of the type object that is a global variable"
+
+    Private Sub InitializeValueBoxes()
+        'Collects the measurement textboxes, loads the starting values
+        'and joins each textbox's TextChanged event.
+        Dim d As Integer
+
+        ' Indexes 0 to 17, matching the loop bound below.
+        ReDim _textBoxes(17)
+        _textBoxes(0) = GetFilterTextBox()
+        _textBoxes(1) = GetCodeTextBox()
+        _textBoxes(2) = GetValueTextBox()
+        _textBoxes(3) = GetNameTextBox()
+        _textBoxes(4) = GetSearchInputBox()
+        _textBoxes(5) = GetExtraTextBox()
+        _textBoxes(6) = GetNoteTextBox()
+        _textBoxes(7) = GetEmailTextBox()
+        _textBoxes(8) = GetSearchTextBox()
+        _textBoxes(9) = GetCommentTextBox()
+        _textBoxes(10) = GetAddressTextBox()
+        _textBoxes(11) = GetUserTextBox()
+        _textBoxes(12) = GetPasswordTextBox()
+        _textBoxes(13) = get_TotalTextBox()
+        _textBoxes(14) = get_CodeTextBox()
+        _textBoxes(15) = get_NameTextBox()
+        _textBoxes(16) = get_DateTextBox()
+        _textBoxes(17) = get_AmountTextBox()
+
+        ' Presets are loaded before handlers are joined, so these first writes do not raise
+        ' HandleValueTextChanged.
+        LoadPreset(1)
+        LoadPreset(2)
+
+        For d = 0 To 17
+            AddHandler _textBoxes(d).TextChanged, AddressOf HandleValueTextChanged
+        Next d
+    End Sub
+
+	Private Sub LoadPreset(ByVal d As Integer)
+        'This procedure sets the structure to some initial
+		'values and puts those values into the text boxes on the front panel.
+
+        _state.Init = True
+        _state.Recalc = True
+
+		Select Case d
+            Case 1
+
+                ' 0.693147180559945 is ln 2, so exp(-H1 * T0) with T0 = 1 gives 0.5, the value
+                ' placed in S1.
+                _state.H1 = 0.693147180559945
+                _state.MST1 = 1.0#
+                _state.S1 = 0.5
+                ' Group 2 copies group 1, so every hazard and acceleration ratio starts at 1.
+                _state.H2 = _state.H1
+                _state.MST2 = _state.MST1
+                _state.S2 = _state.S1
+                _state.M1 = _state.S1
+                _state.M2 = _state.S1
+                _state.HR12 = 1
+                _state.HR21 = 1
+                _state.MR12 = 1
+                _state.MR21 = 1
+                _state.T0 = 1
+
+                ' Box indexes do not follow field order. Reads through ParseBoxValue must use this
+                ' same mapping.
+                _textBoxes(0).Text = CStr(_state.H1)
+                _textBoxes(4).Text = CStr(_state.H2)
+                _textBoxes(1).Text = CStr(_state.S1)
+                _textBoxes(6).Text = CStr(_state.S2)
+                _textBoxes(2).Text = CStr(_state.MST1)
+                _textBoxes(5).Text = CStr(_state.MST2)
+                _textBoxes(3).Text = CStr(_state.T0)
+                _textBoxes(7).Text = CStr(_state.HR12)
+                _textBoxes(8).Text = CStr(_state.HR21)
+                _textBoxes(9).Text = CStr(_state.MR12)
+                _textBoxes(10).Text = CStr(_state.MR21)
+                _textBoxes(11).Text = CStr(_state.M1)
+                _textBoxes(12).Text = CStr(_state.M2)
+
+            Case 2
+                _state.NumUnits = 12
+                _state.RateMain = 1
+                _state.RateSub = 0.08333333333333
+                _state.PropMain = 0.5
+                _state.PropSub = 0.05612568731831
+                _textBoxes(13).Text = CStr(_state.NumUnits)
+                _textBoxes(14).Text = CStr(_state.RateMain)
+                _textBoxes(15).Text = CStr(_state.RateSub)
+                _textBoxes(16).Text = CStr(_state.PropMain)
+                _textBoxes(17).Text = CStr(_state.PropSub)
+        
+
+            Case Else
+
+		End Select
+
+		' Recalc stays True while the box writes and any queued messages are handled, and is
+		' cleared only afterward.
+		Application.DoEvents()
+        _state.Recalc = False
+    End Sub
+
+#End Region
+
+#Region "user input, get values from textboxes"
+
+    ''' <summary>
+    ''' Negative entries come back positive because of Math.Abs, so a valid result is never below
+    ''' zero. Non-numeric text returns -1.7E+308 instead, and callers can detect it as any negative
+    ''' result.
+    ''' </summary>
+    Private Function ParseBoxValue(ByRef d As Integer) As Double 'gets values from textboxes and checks that they are numbers.
+        If IsNumeric(_textBoxes(d).Text) Then
+            ParseBoxValue = Math.Abs(CType(_textBoxes(d).Text, Double))
+        Else
+            ParseBoxValue = -1.7E+308
+        End If
+    End Function
+
+    Private Function ComputeUnitRate(ByVal d As Double, ByVal e As Double) As Double
+        ' A duration of zero or less gives 0 when e is also zero or less, and 1 otherwise.
+        If d <= 0.0# Then
+            If e <= 0.0# Then
+                ComputeUnitRate = 0.0#
+                Exit Function
+            Else
+                ComputeUnitRate = 1.0#
+                Exit Function
+            End If
+        End If
+
+        ' Clamping e to 0 and 1 keeps 1 - e from going negative, which a fractional power would
+        ' turn into NaN.
+        If e <= 0.0# Then
+            ComputeUnitRate = 0.0#
+        ElseIf e >= 1.0# Then
+            ComputeUnitRate = 1.0#
+        Else
+            ' Turns a probability e over d periods into a per-period probability, e.g. e = 0.75, d
+            ' = 2 gives 1 - 0.25 ^ 0.5 = 0.5.
+            ComputeUnitRate = 1.0# - (1 - e) ^ (1 / d)
+        End If
+    End Function
+
+    Private Sub HandlePresetOneClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        LoadPreset(1) 'Initialize all values to starting values.
+
+    End Sub
+
+    Private Sub HandlePresetTwoClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        LoadPreset(2) 'Initialize all values to starting values.
+
+
+    End Sub
+
+
+#End Region
+
+End Class
+End Namespace

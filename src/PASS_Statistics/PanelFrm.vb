@@ -1,0 +1,178 @@
+#Region "Imports statements"
+Imports Charting
+#End Region
+
+Namespace PASS_Statistics
+Partial Public Class PanelFrm
+    Inherits System.Windows.Forms.Form
+
+    Private SPREAD() As PassStructures.WorksheetData
+    Public ProcIdNum As Integer
+
+    Public NumFields As Integer
+    Private TheAnalysis As PassStructures.ColorSet
+    Public tfilename As String
+
+    Friend Spreadsheet As SpreadsheetFrm
+
+    Public WithEvents RichTextBox_Notes As System.Windows.Forms.RichTextBox
+    Public WithEvents Menu_Help_GuideMe_Start As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Help_GuideMe_Forward As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Help_GuideMe_Backward As System.Windows.Forms.ToolStripMenuItem
+
+    ''' <summary>
+    ''' Runs one guided-walkthrough action: "SHOW" starts or stops the walkthrough, "NEXT" and
+    ''' "PREVIOUS" step it. The text is upper-cased, so case does not matter.
+    ''' </summary>
+    Private Sub MacroStuff(ByVal d As String)
+        Dim oldColor As Color
+        Dim JJ As Integer
+        Dim backOFF As Color
+
+        Select Case UCase(d)
+            Case "SHOW"
+                ' The close button's caption is the running/stopped flag here. If it reads
+                ' cancel_wizard, this press stops the walkthrough; otherwise it starts it.
+                If GetCloseButton().Text = Language.cancel_wizard Then
+                    JJ = 0
+                    TheAnalysis.MacroHold = 0
+                    If TheAnalysis.MacroSize = 1 Then
+                        ' Must run before MacroIndex is zeroed below, so the highlighted grid row
+                        ' is the one for the current step.
+                        Evaluator.SetGrid(TheAnalysis.MacroVariable(TheAnalysis.MacroIndex).MacroVariableIndex, TheAnalysis.MacroColor, oldColor, SPREAD, Me)
+                    End If
+                    TheAnalysis.MacroPosition = 0
+                    TheAnalysis.MacroColor = Nothing
+                    TheAnalysis.MacroIndex = 0
+
+                    GetCloseButton().Text = GuideMe
+                    GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
+                    GetGreenButton().BackColor = Color.Transparent
+                    GetGreenButton().ForeColor = Color.White
+                    GetPrintMenuItem().BackColor = backOFF
+                    GetExportMenuItem().BackColor = backOFF
+                    GetApplyButton().Enabled = False
+                    GetCancelButton().Enabled = False
+
+                    Menu_Help_GuideMe_Start.Text = Language.guide_me_menu
+                    Menu_Help_GuideMe_Start.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
+                    Menu_Help_GuideMe_Forward.Enabled = False
+                    Menu_Help_GuideMe_Backward.Enabled = False
+                    Exit Sub
+                Else
+                    ' JJ selects the direction for NavigateFields: 0 when stopping, 1 to go
+                    ' forward, 2 to go back.
+                    JJ = 1
+                    GetApplyButton().Enabled = True
+                    GetCloseButton().Text = Language.cancel_wizard
+                    GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
+                    Menu_Help_GuideMe_Forward.Enabled = True
+                    Menu_Help_GuideMe_Start.Text = Language.guide_me_stop_menu
+                    Menu_Help_GuideMe_Start.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
+                End If
+            Case "NEXT"
+                Select Case TheAnalysis.MacroPosition
+                    ' Back stays disabled while MacroPosition is 0 or below.
+                    Case Is <= 0
+                        GetCancelButton().Enabled = False
+                        Menu_Help_GuideMe_Backward.Enabled = False
+                    Case Else
+                        GetCancelButton().Enabled = True
+                        Menu_Help_GuideMe_Backward.Enabled = True
+                End Select
+                JJ = 1
+            Case "PREVIOUS"
+                Select Case TheAnalysis.MacroPosition
+                    ' When stepping back, Back is disabled from MacroPosition 2 down, not 0.
+                    Case Is <= 2
+                        GetCancelButton().Enabled = False
+                        Menu_Help_GuideMe_Backward.Enabled = False
+                    Case Else
+                        GetCancelButton().Enabled = True
+                        Menu_Help_GuideMe_Backward.Enabled = True
+                End Select
+                JJ = 2
+        End Select
+
+        ' Panel items are reloaded only on the first page.
+        If TheAnalysis.CurrentPage = 0 Then
+            Evaluator.LoadPanelItems(Me, TheAnalysis)
+        End If
+
+        ' With no walkthrough running, the button and menu states below keep whatever was set
+        ' above.
+        If TheAnalysis.MacroRunning = 0 Then Exit Sub
+
+        Evaluator.NavigateFields(JJ, TheAnalysis, SPREAD, Me)
+
+        ' MacroHold 1 pauses at the current field. Apply and Forward are disabled and focus moves
+        ' to the green button until the hold is cleared.
+        If TheAnalysis.MacroHold = 1 Then
+            GetApplyButton().Enabled = False
+            GetGreenButton().ForeColor = Color.Yellow
+            GetPrintMenuItem().BackColor = TheAnalysis.MacroTextBackColor
+            GetExportMenuItem().BackColor = TheAnalysis.MacroTextBackColor
+            Menu_Help_GuideMe_Forward.Enabled = False
+            GetGreenButton().Focus()
+            If TheAnalysis.MacroSize = 1 Then
+                Evaluator.SetGrid(TheAnalysis.MacroVariable(TheAnalysis.MacroIndex).MacroVariableIndex, TheAnalysis.MacroColor, oldColor, SPREAD, Me)
+            End If
+        Else
+            GetGreenButton().ForeColor = Color.White
+            GetPrintMenuItem().BackColor = backOFF
+            GetExportMenuItem().BackColor = backOFF
+            GetApplyButton().Enabled = True
+            Menu_Help_GuideMe_Forward.Enabled = True
+        End If
+    End Sub
+
+    Public Sub MacroSaveTemplate()
+        Dim tI0 As Integer
+
+        ' Saving sets WarningCount to 1, while loading clears it to 0.
+        AppGlobals.WarningCount = 1
+        tfilename = System.IO.Path.Combine(AppGlobals.ColorSettings.OpenPath, Trim(AppGlobals.ColorSettings.ProjectName))
+        ScriptRunner.SendChunks(tI0, 2, tfilename, NumFields, SPREAD, ProcIdNum)
+        ' Only a status of 1 counts as saved. tI0 starts at 0, so anything SendChunks does not set
+        ' to 1 reports failure.
+        If (tI0 = 1) Then
+            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "saved as " + "portion of file name")
+        Else
+            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "The file " + "given file name" + " could not be saved (it may be open)")
+        End If
+    End Sub
+
+    Public Sub LoadMacro()
+        ' Any pending error count skips the load.
+        If AppGlobals.ErrorCount <> 0 Then Exit Sub
+        AppGlobals.WarningCount = 0
+        tfilename = AppGlobals.ColorSettings.Full
+        ScriptRunner.LoadRecords(tfilename, NumFields, ProcIdNum, SPREAD)
+        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+        RichTextFormatter.SetFormattedText(RichTextBox_Notes, "Opening " + tfilename + " ...")
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+    End Sub
+
+    Public Sub PanelResetStuff()
+        If AppGlobals.ErrorCount <> 0 Then Exit Sub
+        Call ScriptRunner.ResetPage(SPREAD, NumFields, Spreadsheet)
+        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+    End Sub
+
+    Public Sub MacroOptionUpdate()
+        Dim tI As Integer
+        Dim tJ As Integer
+
+        tI = AppGlobals.ColorSettings.CurrentField
+        ' Field numbers are 1-based, 1 to NumFields. Out-of-range values change nothing.
+        If tI < 1 Or tI > NumFields Then Exit Sub
+        For tJ = 1 To AppGlobals.ColorSettings.NumOptions
+            ' Source options are 1-based and target options are 0-based, so option 3 goes to
+            ' OptionButton(2). If NumOptions is 0, only the labels refresh.
+            SPREAD(tI).OptionButton(tJ - 1) = AppGlobals.ColorSettings.OptionButton(tJ)
+        Next
+        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+    End Sub
+End Class
+End Namespace
