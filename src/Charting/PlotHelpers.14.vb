@@ -87,7 +87,7 @@ Partial Module PlotHelpers
         AppGlobals.FooterText = Trim(Str(CSng(stats.Slope)))
 
         If stats.RSquared >= 0.0# Then
-            AppGlobals.TitleText = FormattingHelpers.FormatNumeric(stats.RSquared * 100.0#, ResourceStrings.GetResourceId(323339))
+            AppGlobals.TitleText = FormattingHelpers.FormatNumeric(stats.RSquared * 100.0#, StringTable5.GetResourceId(323339))
         Else
             AppGlobals.TitleText = ""
         End If

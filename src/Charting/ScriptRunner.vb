@@ -44,8 +44,8 @@ Module ScriptRunner
                 ' A file name equal to this resource string is turned into the project's numbered
                 ' path ending in fileNumber. Str puts a leading space before a positive number,
                 ' which Trim removes. Any other name is used as the full path.
-                If UCase(fileName) = ResourceStrings.GetResourceId(311027) Then
-                    path = AppGlobals.ProjectName & ResourceStrings.GetResourceId(21941) & fileName & ResourceStrings.GetResourceId(21961) & Trim(Str(fileNumber))
+                If UCase(fileName) = StringTable5.GetResourceId(311027) Then
+                    path = AppGlobals.ProjectName & StringTable5.GetResourceId(21941) & fileName & StringTable5.GetResourceId(21961) & Trim(Str(fileNumber))
                 Else
                     path = fileName
                 End If
@@ -159,7 +159,7 @@ Module ScriptRunner
             End If
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox(ResourceStrings.GetResourceId(328178), MsgBoxStyle.OkOnly)
+            MsgBox(StringTable5.GetResourceId(328178), MsgBoxStyle.OkOnly)
         End Try
         ' Closing the file and resetting the cursor run after both the normal path and the error
         ' message.
@@ -191,7 +191,7 @@ Module ScriptRunner
                 If mode = 0 Or mode = 2 Then
                     path = fileName
                 Else
-                    path = AppGlobals.ProjectName & ResourceStrings.GetResourceId(21941) & fileName & ResourceStrings.GetResourceId(21961) & Trim(Str(fileNumber))
+                    path = AppGlobals.ProjectName & StringTable5.GetResourceId(21941) & fileName & StringTable5.GetResourceId(21961) & Trim(Str(fileNumber))
                 End If
                 dataFile.Open(FileUtilities.CopyStatus.Copying, path)
                 version = 4
@@ -270,12 +270,12 @@ Module ScriptRunner
                 ' message only shows in mode 0.
                 Cursor.Current = Cursors.Default
                 If mode = 0 Then
-                    MsgBox(ResourceStrings.GetResourceId(328237), MsgBoxStyle.OkOnly)
+                    MsgBox(StringTable5.GetResourceId(328237), MsgBoxStyle.OkOnly)
                 End If
             End If
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox(ResourceStrings.GetResourceId(328290), MsgBoxStyle.OkOnly)
+            MsgBox(StringTable5.GetResourceId(328290), MsgBoxStyle.OkOnly)
         End Try
         dataFile.Close()
         ' Other modes never set the wait cursor, so only mode 0 resets it.
@@ -413,7 +413,7 @@ Module ScriptRunner
             If Len(lines(itemIndex)) > 1 Then
                 ' A four-character prefix matching this resource string is stripped before the
                 ' line is split.
-                If Left(lines(itemIndex), 4) = ResourceStrings.GetResourceId(328488) Then
+                If Left(lines(itemIndex), 4) = StringTable5.GetResourceId(328488) Then
                     data(itemIndex).Editable = 1
                     lines(itemIndex) = Right(lines(itemIndex), lines(itemIndex).Length - 4)
                 Else
@@ -424,10 +424,10 @@ Module ScriptRunner
                 ' 4 panel index, 5 range, 6 width, 7 position pair, 8 item name, 9 default value
                 ' and 10 caption. Some branches below shift these. fieldCount tells whether an
                 ' optional data-set field follows the last fixed one.
-                fieldCount = TextUtilities.SplitWithLimits(lines(itemIndex), ResourceStrings.GetResourceId(268574), fields, 8, 1)
+                fieldCount = TextUtilities.SplitWithLimits(lines(itemIndex), StringTable5.GetResourceId(268574), fields, 8, 1)
                 ' The entry index is appended to the item name. Str puts a leading space before a
                 ' positive number, so index 3 adds " 3".
-                fields(8) = fields(8) & ResourceStrings.GetResourceId(78962) & Str(itemIndex)
+                fields(8) = fields(8) & StringTable5.GetResourceId(78962) & Str(itemIndex)
                 With data(itemIndex)
                     .ItemType = CInt(SpecialFunctions.NormalizeNumericString(fields(2)))
                     .SubType = CInt(SpecialFunctions.NormalizeNumericString(fields(3)))
@@ -443,7 +443,7 @@ Module ScriptRunner
                             ' A leading prefix character sets HasPrefix and is cut from the
                             ' caption. The first number of the position pair then goes to
                             ' PositionY, and PositionX keeps its value.
-                            If Left(caption, 1) = ResourceStrings.GetResourceId(311314) Then
+                            If Left(caption, 1) = StringTable5.GetResourceId(311314) Then
                                 .HasPrefix = 1
                                 .Caption = Right(caption, Len(caption) - 1)
                                 PanelModule.ParseRoundedPair(fields(7), .PositionY, unusedValue)
@@ -555,7 +555,7 @@ Module ScriptRunner
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             caption = Trim(fields(10))
-                            If Left(caption, 1) = ResourceStrings.GetResourceId(311314) Then
+                            If Left(caption, 1) = StringTable5.GetResourceId(311314) Then
                                 .HasPrefix = 1
                                 .Caption = Right(caption, Len(caption) - 1)
                             Else
@@ -999,7 +999,7 @@ Module ScriptRunner
                             .DefaultValues(0) = UnescapeMarker(fields(9))
                             ' The caption is only set when field 11 matches this resource string.
                             ' Field 12 is used when TimeStamp is 0, field 13 otherwise.
-                            If fields(11) = ResourceStrings.GetResourceId(328497) Then
+                            If fields(11) = StringTable5.GetResourceId(328497) Then
                                 If AppGlobals.TimeStamp = 0 Then
                                     .Caption = Trim(fields(12))
                                 Else
@@ -1090,8 +1090,8 @@ Module ScriptRunner
         If Len(upperText) = 0 Then
             Exit Sub
         End If
-        hasFirstMark = InStr(upperText, ResourceStrings.GetResourceId(317735))
-        Dim hasSecondMark As Integer = InStr(upperText, ResourceStrings.GetResourceId(317740))
+        hasFirstMark = InStr(upperText, StringTable5.GetResourceId(317735))
+        Dim hasSecondMark As Integer = InStr(upperText, StringTable5.GetResourceId(317740))
         hasFirstMark = Math.Abs(CInt(hasFirstMark > 0))
         hasSecondMark = Math.Abs(CInt(hasSecondMark > 0))
         ' Text that carries only one of the two marks is left unchanged.
@@ -1106,7 +1106,7 @@ Module ScriptRunner
                 Exit Sub
             End If
             ' Marks in the other order, or any other layout, fall through with no change.
-            If Trim(parts(2)) = ResourceStrings.GetResourceId(317740) And Trim(parts(4)) = ResourceStrings.GetResourceId(317735) Then
+            If Trim(parts(2)) = StringTable5.GetResourceId(317740) And Trim(parts(4)) = StringTable5.GetResourceId(317735) Then
                 SpecialFunctions.ToDoubleOrZero(parts(1), first, firstStatus)
                 SpecialFunctions.ToDoubleOrZero(parts(3), second, secondStatus)
                 If firstStatus + secondStatus + thirdStatus > 0 Then
@@ -1124,7 +1124,7 @@ Module ScriptRunner
                 ' second 0.3 come out as 0.7 then 0.8.
                 parts(1) = CStr(1 - second)
                 parts(3) = CStr(1 - first)
-                text = parts(1) & ResourceStrings.GetResourceId(328504) & parts(3) & ResourceStrings.GetResourceId(328513) & parts(5)
+                text = parts(1) & StringTable5.GetResourceId(328504) & parts(3) & StringTable5.GetResourceId(328513) & parts(5)
                 Exit Sub
             End If
         Else
@@ -1149,7 +1149,7 @@ Module ScriptRunner
             For index = count To 1 Step -1
                 ' CStr formats with the current culture, so the decimal separator in the rebuilt
                 ' text follows the system settings.
-                text = text & CStr(1 - values(index)) & ResourceStrings.GetResourceId(80413)
+                text = text & CStr(1 - values(index)) & StringTable5.GetResourceId(80413)
             Next index
             text = Trim(text)
         End If
@@ -1160,8 +1160,8 @@ Module ScriptRunner
     ''' display text is the default marker itself, the text comes back unchanged.
     ''' </summary>
     Public Function UnescapeMarker(ByVal text As String) As String
-        If AppGlobals.DisplayText <> ResourceStrings.GetResourceId(136506) Then
-            Return Replace(text, ResourceStrings.GetResourceId(136506), AppGlobals.DisplayText)
+        If AppGlobals.DisplayText <> StringTable5.GetResourceId(136506) Then
+            Return Replace(text, StringTable5.GetResourceId(136506), AppGlobals.DisplayText)
         End If
         Return text
     End Function
@@ -1221,7 +1221,7 @@ Module ScriptRunner
                                 ' The placeholder becomes the new default text at the end.
                                 ' Separators are only converted in values that also contain the
                                 ' old marker.
-                                data(itemIndex).Values(slot) = Replace(CStr(data(itemIndex).Values(slot)), oldSeparator, ResourceStrings.GetResourceId(328522))
+                                data(itemIndex).Values(slot) = Replace(CStr(data(itemIndex).Values(slot)), oldSeparator, StringTable5.GetResourceId(328522))
                                 For slotDigit = 0 To 9
                                     token = oldMarker & CStr(slotDigit)
                                     replacement = AppGlobals.DisplayText & CStr(slotDigit)
@@ -1230,7 +1230,7 @@ Module ScriptRunner
                                         Exit For
                                     End If
                                 Next slotDigit
-                                data(itemIndex).Values(slot) = Replace(CStr(data(itemIndex).Values(slot)), ResourceStrings.GetResourceId(328522), SpreadDefaults.DefaultText)
+                                data(itemIndex).Values(slot) = Replace(CStr(data(itemIndex).Values(slot)), StringTable5.GetResourceId(328522), SpreadDefaults.DefaultText)
                             End If
                         End If
                     Next slot
