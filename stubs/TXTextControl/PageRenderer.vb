@@ -1,0 +1,195 @@
+' Replacement of the outside rich-text control: lays the document out on pages (for printing and PDF).
+Imports System.Drawing.Printing
+
+Namespace TXTextControl
+
+    ''' <summary>A piece of text or a picture placed on a page; places and sizes in points from the page's corner.</summary>
+    Friend Class PlacedItem
+        Friend Page As Integer
+        Friend X As Single
+        Friend Y As Single
+        Friend Width As Single
+        Friend Height As Single
+        Friend Text As String
+        Friend Format As TextFormat
+        Friend Image As Image
+    End Class
+
+    Friend Class LaidOutDocument
+        Friend ReadOnly Items As New List(Of PlacedItem)
+        Friend PageCount As Integer = 1
+        ''' <summary>Page size in points.</summary>
+        Friend PageWidth As Single
+        Friend PageHeight As Single
+        Friend Header As HeaderFooter
+        Friend HeaderFormat As TextFormat
+        Friend HeaderY As Single
+        Friend Left As Single
+    End Class
+
+    Friend Module PageRenderer
+
+        ''' <summary>Lays out the document: words wrap at the margins, tabs go to the paragraph's stops, pages break when full or at a page break character.</summary>
+        Friend Function Layout(ByVal tc As TextControl, Optional ByVal measure As Func(Of String, TextFormat, Single) = Nothing) As LaidOutDocument
+            Dim size As Size = tc.PrintedPageSize, m As PageMargins = tc.PageMargins
+            Dim doc As New LaidOutDocument With {.PageWidth = size.Width * 0.72F, .PageHeight = size.Height * 0.72F,
+                .Header = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header), .Left = m.Left * 0.72F,
+                .HeaderFormat = New TextFormat(tc.Font.Name, tc.Font.SizeInPoints, False, Color.Black), .HeaderY = m.Top * 0.72F / 3}
+            Dim left As Single = m.Left * 0.72F, top As Single = m.Top * 0.72F
+            Dim width As Single = Math.Max(36, doc.PageWidth - left - m.Right * 0.72F)
+            Dim bottom As Single = doc.PageHeight - m.Bottom * 0.72F
+            Dim page As Integer = 1, y As Single = top
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                g.PageUnit = GraphicsUnit.Point
+                Dim fmt As New StringFormat(StringFormat.GenericTypographic)
+                fmt.FormatFlags = fmt.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+                For Each p As DocParagraph In DocumentModel.Read(tc)
+                    Dim stops = p.TabStops()
+                    Dim line As New List(Of PlacedItem)
+                    Dim x As Single = 0, lineHeight As Single = 0
+                    Dim rightStop As Single = -1, rightFirst As Integer = 0, rightStartX As Single = 0
+                    Dim breakPage As Boolean = False
+                    ' Moves the text after a right tab so that it ends at the stop.
+                    Dim settleRight As Action =
+                        Sub()
+                            If rightStop < 0 Then Return
+                            Dim used As Single = x - rightStartX
+                            Dim newStart As Single = Math.Max(rightStartX, rightStop - used)
+                            For k As Integer = rightFirst To line.Count - 1
+                                line(k).X += newStart - rightStartX
+                            Next
+                            x = newStart + used
+                            rightStop = -1
+                        End Sub
+                    Dim flush As Action =
+                        Sub()
+                            settleRight()
+                            If lineHeight = 0 Then lineHeight = p.Runs.Where(Function(r) r.Format IsNot Nothing).Select(Function(r) r.Format.Size * 1.2F).DefaultIfEmpty(tc.Font.SizeInPoints * 1.2F).First()
+                            If y + lineHeight > bottom AndAlso y > top Then
+                                page += 1
+                                y = top
+                            End If
+                            Dim shift As Single = If(p.Alignment = System.Windows.Forms.HorizontalAlignment.Center, Math.Max(0, (width - x) / 2), If(p.Alignment = System.Windows.Forms.HorizontalAlignment.Right, Math.Max(0, width - x), 0))
+                            For Each it In line
+                                it.Page = page
+                                it.X += left + shift
+                                it.Y = y + lineHeight - it.Height
+                                doc.Items.Add(it)
+                            Next
+                            y += lineHeight
+                            line.Clear()
+                            x = 0
+                            lineHeight = 0
+                            If breakPage Then
+                                page += 1
+                                y = top
+                                breakPage = False
+                            End If
+                        End Sub
+                    Dim place As Action(Of PlacedItem) =
+                        Sub(it As PlacedItem)
+                            If x + it.Width > width AndAlso line.Count > 0 AndAlso rightStop < 0 Then flush()
+                            it.X = x
+                            line.Add(it)
+                            x += it.Width
+                            lineHeight = Math.Max(lineHeight, it.Height)
+                        End Sub
+                    For Each r As DocRun In p.Runs
+                        If r.Image IsNot Nothing Then
+                            Dim s As SizeF = r.Image.SizeInPoints
+                            Dim scale As Single = Math.Min(1, Math.Min(width / s.Width, (bottom - top) / s.Height))
+                            place(New PlacedItem With {.Image = r.Image, .Width = s.Width * scale, .Height = s.Height * scale})
+                        ElseIf r.Format IsNot Nothing Then
+                            Using f As Font = r.Format.ToFont()
+                                Dim h As Single = r.Format.Size * 1.2F
+                                For Each piece As String In SplitWords(r.Text)
+                                    If piece = vbTab Then
+                                        settleRight()
+                                        Dim stopAt = stops.FirstOrDefault(Function(s) s.Key / 20.0F > x + 0.5F)
+                                        If stopAt.Key > 0 Then
+                                            If stopAt.Value Then
+                                                rightStop = stopAt.Key / 20.0F
+                                                rightFirst = line.Count
+                                                rightStartX = x
+                                            Else
+                                                x = stopAt.Key / 20.0F
+                                            End If
+                                        Else
+                                            x = (Math.Floor(x / 36) + 1) * 36
+                                        End If
+                                        lineHeight = Math.Max(lineHeight, h)
+                                    ElseIf piece = ChrW(12) Then
+                                        breakPage = True
+                                    Else
+                                        place(New PlacedItem With {.Text = piece, .Format = r.Format, .Width = If(measure Is Nothing, g.MeasureString(piece, f, PointF.Empty, fmt).Width, measure(piece, r.Format)), .Height = h})
+                                    End If
+                                Next
+                            End Using
+                        End If
+                    Next
+                    flush()
+                Next
+            End Using
+            doc.PageCount = Math.Max(1, doc.Items.Select(Function(i) i.Page).DefaultIfEmpty(1).Max())
+            Return doc
+        End Function
+
+        ''' <summary>Words with their trailing spaces, and tabs and page breaks on their own.</summary>
+        Private Function SplitWords(ByVal s As String) As List(Of String)
+            Dim result As New List(Of String)
+            Dim cur As New Text.StringBuilder()
+            For Each ch As Char In s
+                If ch = vbTab OrElse ch = ChrW(12) Then
+                    If cur.Length > 0 Then result.Add(cur.ToString())
+                    cur.Clear()
+                    result.Add(ch)
+                ElseIf ch <> " "c AndAlso cur.Length > 0 AndAlso cur(cur.Length - 1) = " "c Then
+                    result.Add(cur.ToString())
+                    cur.Clear()
+                    cur.Append(ch)
+                Else
+                    cur.Append(ch)
+                End If
+            Next
+            If cur.Length > 0 Then result.Add(cur.ToString())
+            Return result
+        End Function
+
+        ''' <summary>A print document that draws the laid out pages, the header on each.</summary>
+        Friend Function CreatePrintDocument(ByVal tc As TextControl, ByVal docName As String) As PrintDocument
+            Dim doc As New PrintDocument With {.DocumentName = docName}
+            Dim laid As LaidOutDocument = Nothing
+            Dim page As Integer = 0
+            Dim size As Size = tc.PrintedPageSize
+            doc.DefaultPageSettings.PaperSize = New PaperSize("Custom", size.Width, size.Height)
+            AddHandler doc.BeginPrint, Sub(s, e)
+                                           laid = Layout(tc)
+                                           page = 0
+                                       End Sub
+            AddHandler doc.PrintPage,
+                Sub(s As Object, e As PrintPageEventArgs)
+                    page += 1
+                    Dim g As Graphics = e.Graphics
+                    g.PageUnit = GraphicsUnit.Point
+                    If laid.Header IsNot Nothing Then
+                        Using f As Font = laid.HeaderFormat.ToFont()
+                            g.DrawString(laid.Header.TextForPage(page), f, Brushes.Black, laid.Left, laid.HeaderY)
+                        End Using
+                    End If
+                    For Each it In laid.Items.Where(Function(i) i.Page = page)
+                        If it.Image IsNot Nothing Then
+                            g.DrawImage(it.Image.Picture, it.X, it.Y, it.Width, it.Height)
+                        Else
+                            Using f As Font = it.Format.ToFont(), b As New SolidBrush(it.Format.Color)
+                                g.DrawString(it.Text, f, b, it.X, it.Y, StringFormat.GenericTypographic)
+                            End Using
+                        End If
+                    Next
+                    e.HasMorePages = page < laid.PageCount
+                End Sub
+            Return doc
+        End Function
+
+    End Module
+
+End Namespace

@@ -1,0 +1,83 @@
+' Replacement of the outside rich-text control: PDF export, handed on to the PDFsharp package.
+Imports PdfSharp.Drawing
+Imports PdfSharp.Fonts
+Imports PdfSharp.Pdf
+
+Namespace TXTextControl
+
+    Friend Module PdfWriter
+
+        ''' <summary>Writes the laid out pages, with the header on each, as a PDF file.</summary>
+        Friend Sub Write(ByVal tc As TextControl, ByVal fileName As String)
+            If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New FontFileResolver()
+            Dim measurer As XGraphics = XGraphics.CreateMeasureContext(New XSize(2000, 2000), XGraphicsUnit.Point, XPageDirection.Downwards)
+            Dim laid As LaidOutDocument = PageRenderer.Layout(tc, Function(s, f) CSng(measurer.MeasureString(s, PdfFont(f)).Width))
+            Using pdf As New PdfDocument()
+                For n As Integer = 1 To laid.PageCount
+                    Dim page As PdfPage = pdf.AddPage()
+                    page.Width = XUnit.FromPoint(laid.PageWidth)
+                    page.Height = XUnit.FromPoint(laid.PageHeight)
+                    Using g As XGraphics = XGraphics.FromPdfPage(page)
+                        If laid.Header IsNot Nothing Then DrawText(g, laid.Header.TextForPage(n), laid.HeaderFormat, laid.Left, laid.HeaderY)
+                        Dim pageNumber As Integer = n
+                        For Each it In laid.Items.Where(Function(i) i.Page = pageNumber)
+                            If it.Image IsNot Nothing Then
+                                Using ms As New System.IO.MemoryStream(it.Image.ToPng()), xi As XImage = XImage.FromStream(ms)
+                                    g.DrawImage(xi, it.X, it.Y, it.Width, it.Height)
+                                End Using
+                            Else
+                                DrawText(g, it.Text, it.Format, it.X, it.Y)
+                            End If
+                        Next
+                    End Using
+                Next
+                pdf.Save(fileName)
+            End Using
+        End Sub
+
+        Private Sub DrawText(ByVal g As XGraphics, ByVal text As String, ByVal format As TextFormat, ByVal x As Single, ByVal y As Single)
+            If text.Trim() = "" Then Return
+            g.DrawString(text, PdfFont(format), New XSolidBrush(XColor.FromArgb(format.Color.ToArgb())), x, y, XStringFormats.TopLeft)
+        End Sub
+
+        Private Function PdfFont(ByVal format As TextFormat) As XFont
+            Return New XFont(format.FontName, format.Size, If(format.Bold, XFontStyleEx.Bold, XFontStyleEx.Regular))
+        End Function
+
+        ''' <summary>Finds TrueType files for font names in the usual font folders; a font not there is replaced by a common one.</summary>
+        Private Class FontFileResolver
+            Implements IFontResolver
+            Private ReadOnly _files As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+
+            Friend Sub New()
+                Dim home As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
+                For Each dir As String In {Environment.GetFolderPath(Environment.SpecialFolder.Fonts), "/usr/share/fonts", "/usr/local/share/fonts",
+                                            System.IO.Path.Combine(home, ".fonts"), System.IO.Path.Combine(home, ".local/share/fonts")}
+                    If String.IsNullOrEmpty(dir) OrElse Not System.IO.Directory.Exists(dir) Then Continue For
+                    For Each f As String In System.IO.Directory.GetFiles(dir, "*.ttf", System.IO.SearchOption.AllDirectories)
+                        Dim key As String = System.IO.Path.GetFileNameWithoutExtension(f).Replace("-", "").Replace("_", "")
+                        If Not _files.ContainsKey(key) Then _files(key) = f
+                    Next
+                Next
+            End Sub
+
+            Public Function ResolveTypeface(ByVal familyName As String, ByVal bold As Boolean, ByVal italic As Boolean) As FontResolverInfo Implements IFontResolver.ResolveTypeface
+                For Each family As String In {familyName, "Arial", "Liberation Sans", "DejaVu Sans"}
+                    Dim name As String = family.Replace(" ", "")
+                    Dim keys As String() = If(bold, {name & "Bold", name & "bd", name & "b"}, {name, name & "Regular"})
+                    For Each k As String In keys
+                        If _files.ContainsKey(k) Then Return New FontResolverInfo(k)
+                    Next
+                Next
+                If _files.Count = 0 Then Return Nothing
+                Return New FontResolverInfo(_files.Keys.First())
+            End Function
+
+            Public Function GetFont(ByVal faceName As String) As Byte() Implements IFontResolver.GetFont
+                Return System.IO.File.ReadAllBytes(_files(faceName))
+            End Function
+        End Class
+
+    End Module
+
+End Namespace

@@ -1,0 +1,343 @@
+' Replacement of the outside rich-text control: reads RTF (the part the writer writes and the common
+' rest: fonts, sizes, bold, colours, alignment, tab stops, pictures, bookmarks, header, page format).
+Imports System.Text
+
+Namespace TXTextControl
+
+    Friend Module RtfReader
+
+        Private Enum Dest
+            Main
+            Header
+            Skip
+            FontTable
+            ColorTable
+            Picture
+            FieldInstruction
+            Bookmark
+        End Enum
+
+        Private Class State
+            Friend Dest As Dest = Dest.Main
+            Friend Font As Integer
+            Friend HalfPoints As Integer = 24
+            Friend Bold As Boolean
+            Friend ColorIndex As Integer
+            Friend SkipResult As Boolean
+
+            Friend Function Clone() As State
+                Return DirectCast(MemberwiseClone(), State)
+            End Function
+        End Class
+
+        ''' <summary>Inserts the RTF at the input position; takePageFormat also takes its page size, margins and header.</summary>
+        Friend Sub Read(ByVal tc As TextControl, ByVal rtf As String, ByVal takePageFormat As Boolean)
+            Dim fonts As New Dictionary(Of Integer, String)
+            Dim colors As New List(Of Color)
+            Dim text As New StringBuilder()
+            Dim formats As New List(Of KeyValuePair(Of Integer, TextFormat))
+            Dim paraAlign As New List(Of System.Windows.Forms.HorizontalAlignment)
+            Dim paraTabs As New List(Of TabMark)
+            Dim images As New List(Of Image)
+            Dim targets As New List(Of DocumentTarget)
+            Dim headerText As New StringBuilder()
+            Dim hasHeader As Boolean = False
+            Dim pageW As Integer = tc.PageSize.Width * 144 \ 10, pageH As Integer = tc.PageSize.Height * 144 \ 10
+            Dim mar As Integer() = {tc.PageMargins.Left * 144 \ 10, tc.PageMargins.Top * 144 \ 10, tc.PageMargins.Right * 144 \ 10, tc.PageMargins.Bottom * 144 \ 10}
+            Dim landscape As Boolean = tc.Landscape
+            Dim align As System.Windows.Forms.HorizontalAlignment = System.Windows.Forms.HorizontalAlignment.Left
+            Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTabRight As Boolean = False
+            Dim st As New State(), stack As New Stack(Of State)
+            Dim fontName As New StringBuilder(), fontNumber As Integer = 0
+            Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
+            Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}
+            Dim instr As New StringBuilder(), bookmark As New StringBuilder()
+            Dim ucSkip As Integer = 1, skipChars As Integer = 0
+            Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
+
+            ' Adds text to where the current group's text goes.
+            Dim emit As Action(Of String) =
+                Sub(s As String)
+                    If skipChars > 0 Then
+                        Dim n As Integer = Math.Min(skipChars, s.Length)
+                        skipChars -= n
+                        s = s.Substring(n)
+                        If s = "" Then Return
+                    End If
+                    Select Case st.Dest
+                        Case Dest.Main
+                            If st.SkipResult Then Return
+                            Dim f As New TextFormat(If(fonts.ContainsKey(st.Font), fonts(st.Font), tc.Font.Name), st.HalfPoints / 2.0F, st.Bold,
+                                                    If(st.ColorIndex > 0 AndAlso st.ColorIndex < colors.Count, colors(st.ColorIndex), Color.Black))
+                            formats.Add(New KeyValuePair(Of Integer, TextFormat)(text.Length, f))
+                            For Each ch As Char In s
+                                text.Append(ch)
+                                If ch = vbLf Then
+                                    paraAlign.Add(align)
+                                    paraTabs.Add(New TabMark With {.Positions = tabPos.ToArray(), .Types = tabTypes.ToArray()})
+                                End If
+                            Next
+                        Case Dest.Header
+                            If Not st.SkipResult AndAlso s <> vbLf Then headerText.Append(s)
+                        Case Dest.FontTable
+                            fontName.Append(s)
+                            If fontName.ToString().Contains(";") Then
+                                fonts(fontNumber) = fontName.ToString().Split(";"c)(0).Trim()
+                                fontName.Clear()
+                            End If
+                        Case Dest.ColorTable
+                            For Each ch As Char In s.Where(Function(x) x = ";"c)
+                                colors.Add(Color.FromArgb(red, green, blue))
+                                red = 0 : green = 0 : blue = 0
+                            Next
+                        Case Dest.Picture
+                            pictHex.Append(s)
+                        Case Dest.FieldInstruction
+                            instr.Append(s)
+                        Case Dest.Bookmark
+                            bookmark.Append(s)
+                    End Select
+                End Sub
+
+            ' Adds the picture read from bytes at the end of the main text.
+            Dim addPicture As Action(Of Byte()) =
+                Sub(data As Byte())
+                    Dim img As New Image With {.Data = data, .HorizontalScaling = pictScale(0), .VerticalScaling = pictScale(1)}
+                    Try
+                        img.LoadPicture()
+                    Catch ex As ArgumentException
+                        Return
+                    End Try
+                    img.Position = text.Length
+                    images.Add(img)
+                    Dim keep As Integer = st.HalfPoints
+                    st.HalfPoints = CInt(Math.Max(2, Math.Min(3000, img.SizeInPoints.Height / 1.17F * 2)))
+                    Dim keepDest As Dest = st.Dest
+                    st.Dest = Dest.Main
+                    emit(TextControl.ImageChar)
+                    st.Dest = keepDest
+                    st.HalfPoints = keep
+                End Sub
+
+            Dim i As Integer = 0
+            Do While i < rtf.Length
+                Dim c As Char = rtf(i)
+                Select Case c
+                    Case "{"c
+                        stack.Push(st.Clone())
+                        i += 1
+                    Case "}"c
+                        Dim closing As State = st
+                        st = If(stack.Count > 0, stack.Pop(), New State())
+                        If closing.Dest = Dest.Picture AndAlso st.Dest <> Dest.Picture Then
+                            Dim hex As String = New String(pictHex.ToString().Where(AddressOf Uri.IsHexDigit).ToArray())
+                            Dim bytes((hex.Length \ 2) - 1) As Byte
+                            For b As Integer = 0 To bytes.Length - 1
+                                bytes(b) = Convert.ToByte(hex.Substring(b * 2, 2), 16)
+                            Next
+                            pictHex.Clear()
+                            If bytes.Length > 0 Then addPicture(bytes)
+                        ElseIf closing.Dest = Dest.FieldInstruction AndAlso st.Dest <> Dest.FieldInstruction Then
+                            Dim ins As String = instr.ToString().Trim()
+                            instr.Clear()
+                            If ins.StartsWith("PAGE", StringComparison.OrdinalIgnoreCase) AndAlso Not ins.StartsWith("PAGEREF", StringComparison.OrdinalIgnoreCase) Then
+                                If st.Dest = Dest.Header Then headerText.Append(HeaderFooter.PageNumberMark)
+                                st.SkipResult = True
+                            ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
+                                Dim q As String() = ins.Split(""""c)
+                                Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
+                                If IO.File.Exists(path) Then
+                                    addPicture(IO.File.ReadAllBytes(path))
+                                    images(images.Count - 1).FileName = path
+                                End If
+                                st.SkipResult = True
+                            End If
+                        ElseIf closing.Dest = Dest.Bookmark AndAlso st.Dest <> Dest.Bookmark Then
+                            Dim name As String = bookmark.ToString().Trim()
+                            bookmark.Clear()
+                            If name <> "" AndAlso Not targets.Any(Function(t) t.TargetName = name) Then targets.Add(New DocumentTarget(name) With {.Position = text.Length})
+                        ElseIf closing.Dest = Dest.FontTable AndAlso st.Dest = Dest.FontTable AndAlso fontName.Length > 0 Then
+                            fonts(fontNumber) = fontName.ToString().Trim()
+                            fontName.Clear()
+                        End If
+                        i += 1
+                    Case "\"c
+                        i += 1
+                        If i >= rtf.Length Then Exit Do
+                        Dim n As Char = rtf(i)
+                        If Char.IsLetter(n) Then
+                            Dim w As Integer = i
+                            Do While i < rtf.Length AndAlso Char.IsLetter(rtf(i))
+                                i += 1
+                            Loop
+                            Dim word As String = rtf.Substring(w, i - w)
+                            Dim p As Integer = i
+                            If i < rtf.Length AndAlso (rtf(i) = "-"c OrElse Char.IsDigit(rtf(i))) Then
+                                i += 1
+                                Do While i < rtf.Length AndAlso Char.IsDigit(rtf(i))
+                                    i += 1
+                                Loop
+                            End If
+                            Dim hasParam As Boolean = i > p
+                            Dim param As Integer = If(hasParam, CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, CLng(rtf.Substring(p, i - p))))), 0)
+                            If i < rtf.Length AndAlso rtf(i) = " "c Then i += 1
+                            Dim inPict As Boolean = st.Dest = Dest.Picture
+                            Dim inMain As Boolean = st.Dest = Dest.Main
+                            If st.Dest = Dest.Skip Then word = ""
+                            Select Case word
+                                Case "fonttbl" : st.Dest = Dest.FontTable
+                                Case "colortbl" : st.Dest = Dest.ColorTable
+                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100}
+                                Case "fldinst" : st.Dest = Dest.FieldInstruction
+                                Case "bkmkstart" : st.Dest = Dest.Bookmark
+                                Case "header", "headerl", "headerr", "headerf"
+                                    If takePageFormat Then
+                                        st.Dest = Dest.Header
+                                        hasHeader = True
+                                    Else
+                                        st.Dest = Dest.Skip
+                                    End If
+                                Case "fldrslt"
+                                Case "stylesheet", "info", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "object", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
+                                    st.Dest = Dest.Skip
+                                Case "red" : red = param
+                                Case "green" : green = param
+                                Case "blue" : blue = param
+                                Case "f"
+                                    If st.Dest = Dest.FontTable Then
+                                        fontNumber = param
+                                        fontName.Clear()
+                                    Else
+                                        st.Font = param
+                                    End If
+                                Case "fs" : st.HalfPoints = If(hasParam, param, 24)
+                                Case "b" : st.Bold = Not hasParam OrElse param <> 0
+                                Case "cf" : st.ColorIndex = param
+                                Case "plain" : st.Font = 0 : st.HalfPoints = 24 : st.Bold = False : st.ColorIndex = 0
+                                Case "pard"
+                                    If Not inMain Then Exit Select
+                                    align = System.Windows.Forms.HorizontalAlignment.Left
+                                    tabPos.Clear() : tabTypes.Clear()
+                                Case "ql" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Left
+                                Case "qc" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Center
+                                Case "qr" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Right
+                                Case "tqr" : nextTabRight = inMain
+                                Case "tx"
+                                    If Not inMain Then Exit Select
+                                    tabPos.Add(param)
+                                    tabTypes.Add(If(nextTabRight, TabType.RightTab, TabType.LeftTab))
+                                    nextTabRight = False
+                                Case "par", "line" : If Not inPict Then emit(vbLf)
+                                Case "tab" : emit(vbTab)
+                                Case "page" : emit(ChrW(12))
+                                Case "emdash" : emit(ChrW(&H2014))
+                                Case "endash" : emit(ChrW(&H2013))
+                                Case "bullet" : emit(ChrW(&H2022))
+                                Case "lquote" : emit(ChrW(&H2018))
+                                Case "rquote" : emit(ChrW(&H2019))
+                                Case "ldblquote" : emit(ChrW(&H201C))
+                                Case "rdblquote" : emit(ChrW(&H201D))
+                                Case "uc" : ucSkip = param
+                                Case "u"
+                                    emit(ChrW(If(param < 0, param + 65536, param)))
+                                    skipChars = ucSkip
+                                Case "picscalex" : pictScale(0) = param
+                                Case "picscaley" : pictScale(1) = param
+                                Case "paperw" : pageW = param
+                                Case "paperh" : pageH = param
+                                Case "margl" : mar(0) = param
+                                Case "margt" : mar(1) = param
+                                Case "margr" : mar(2) = param
+                                Case "margb" : mar(3) = param
+                                Case "landscape" : landscape = True
+                            End Select
+                        ElseIf n = "'"c AndAlso i + 2 < rtf.Length Then
+                            Dim code As Byte = Convert.ToByte(rtf.Substring(i + 1, 2), 16)
+                            i += 3
+                            emit(cp1252.GetString(New Byte() {code}))
+                        ElseIf n = "*"c Then
+                            ' An ignorable destination: skipped unless its word is one read above.
+                            i += 1
+                            Dim w As Integer = i + 1
+                            Dim k As Integer = w
+                            Do While k < rtf.Length AndAlso Char.IsLetter(rtf(k))
+                                k += 1
+                            Loop
+                            Dim word As String = If(i < rtf.Length AndAlso rtf(i) = "\"c, rtf.Substring(w, k - w), "")
+                            If word <> "fldinst" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" Then st.Dest = Dest.Skip
+                        Else
+                            i += 1
+                            Select Case n
+                                Case "\"c, "{"c, "}"c : emit(n)
+                                Case "~"c : emit(ChrW(160))
+                                Case "_"c : emit("-")
+                                Case vbCr, vbLf : emit(vbLf)
+                            End Select
+                        End If
+                    Case vbCr, vbLf
+                        i += 1
+                    Case Else
+                        Dim w As Integer = i
+                        Do While i < rtf.Length AndAlso rtf(i) <> "\"c AndAlso rtf(i) <> "{"c AndAlso rtf(i) <> "}"c AndAlso rtf(i) <> vbCr AndAlso rtf(i) <> vbLf
+                            i += 1
+                        Loop
+                        If st.Dest <> Dest.Skip Then emit(rtf.Substring(w, i - w))
+                End Select
+            Loop
+
+            ' The text goes in at once; then formats, paragraphs, pictures and targets are laid on it.
+            Dim all As String = text.ToString()
+            If all.Length > 0 AndAlso all(all.Length - 1) <> vbLf Then
+                paraAlign.Add(align)
+                paraTabs.Add(New TabMark With {.Positions = tabPos.ToArray(), .Types = tabTypes.ToArray()})
+            End If
+            Dim at As Integer = tc.Editor.SelectionStart
+            tc.ReplaceRange(at, tc.Editor.SelectionLength, all)
+            For f As Integer = 0 To formats.Count - 1
+                Dim start As Integer = formats(f).Key
+                Dim [end] As Integer = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
+                Do While f + 1 < formats.Count AndAlso formats(f + 1).Value.SameAs(formats(f).Value)
+                    f += 1
+                    [end] = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
+                Loop
+                If [end] > start Then tc.ApplyFormat(at + start, [end] - start, formats(f).Value)
+            Next
+            Dim paraStart As Integer = 0
+            Dim lastTabs As TabMark = Nothing
+            For p As Integer = 0 To paraAlign.Count - 1
+                tc.Editor.Select(at + paraStart, 0)
+                tc.Editor.SelectionAlignment = paraAlign(p)
+                Dim t As TabMark = paraTabs(p)
+                If lastTabs Is Nothing OrElse Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
+                    If t.Positions.Length > 0 OrElse lastTabs IsNot Nothing Then
+                        t.Position = at + paraStart
+                        tc.TabMarks.Add(t)
+                    End If
+                    lastTabs = t
+                End If
+                Dim nextBreak As Integer = all.IndexOf(vbLf, paraStart)
+                If nextBreak < 0 Then Exit For
+                paraStart = nextBreak + 1
+            Next
+            For Each img In images
+                img.Position += at
+                tc.Images.Items.Add(img)
+            Next
+            For Each t In targets
+                t.Position += at
+                If Not tc.DocumentTargets.Items.Any(Function(x) x.TargetName = t.TargetName) Then tc.DocumentTargets.Items.Add(t)
+            Next
+            tc.Editor.Select(at + all.Length, 0)
+            If takePageFormat Then
+                tc.Landscape = landscape
+                tc.SetPageFormat(New Size(CInt(pageW / 14.4), CInt(pageH / 14.4)), New PageMargins(CInt(mar(0) / 14.4), CInt(mar(1) / 14.4), CInt(mar(2) / 14.4), CInt(mar(3) / 14.4)))
+                If hasHeader Then
+                    tc.HeadersAndFooters.Add(HeaderFooterType.Header)
+                    tc.HeadersAndFooters.GetItem(HeaderFooterType.Header).Content = headerText.ToString()
+                End If
+            End If
+        End Sub
+
+    End Module
+
+End Namespace

@@ -1,0 +1,812 @@
+' Replacement of the outside rich-text control: the text control itself, a RichTextBox inside a Control.
+Imports System.Windows.Forms
+
+Namespace TXTextControl
+
+    ''' <summary>
+    ''' A rich-text control holding one document: text with fonts, sizes, bold, colours, paragraph
+    ''' alignment and tab stops, pictures, named targets, a header, page size and margins (1/100 inch),
+    ''' zoom, printing, and Save / Load / Append in RTF and plain text (export to PDF, DOCX and HTML).
+    ''' Text positions count characters from 0; the line break is one character.
+    ''' </summary>
+    Public Class TextControl
+        Inherits Control
+
+        Friend Const ImageChar As Char = ChrW(&HFFFC)
+        Friend ReadOnly Editor As ImageTextBox
+        Friend InputFormat As TextFormat
+        Friend ReadOnly TabMarks As New List(Of TabMark)
+        Private ReadOnly _selection As Selection
+        Private ReadOnly _targets As DocumentTargetCollection
+        Private ReadOnly _images As ImageCollection
+        Private ReadOnly _headers As New HeaderFooterCollection()
+        Private _pageSize As New Size(850, 1100)
+        Private _pageMargins As New PageMargins()
+        Private _landscape As Boolean
+        Private _zoom As Integer = 100
+        Private _viewMode As ViewMode = ViewMode.PageView
+        Private _lastLength As Integer
+        Private _ownEdit As Boolean
+        Private _dirty As Boolean
+        Private _allowUndo As Boolean = True
+        Private _ruler As RulerBar
+
+        Public Event Changed As EventHandler
+        Public Event InputPositionChanged As EventHandler
+        Public Event PageFormatChanged As EventHandler
+        Public Event Zoomed As EventHandler
+        Public Event VScroll As EventHandler
+        Public Event ImageRightClicked As ImageEventHandler
+        Public Event ImageDoubleClicked As EventHandler
+
+        Public Sub New()
+            Editor = New ImageTextBox(Me)
+            Editor.Dock = DockStyle.Fill
+            Editor.HideSelection = False
+            Editor.WordWrap = False
+            Editor.BorderStyle = System.Windows.Forms.BorderStyle.None
+            Controls.Add(Editor)
+            InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
+            _selection = New Selection(Me)
+            _targets = New DocumentTargetCollection(Me)
+            _images = New ImageCollection(Me)
+            AddHandler Editor.TextChanged, AddressOf OnEditorTextChanged
+            AddHandler Editor.SelectionChanged, Sub(s, e)
+                                                    RaiseEvent InputPositionChanged(Me, EventArgs.Empty)
+                                                    If _ruler IsNot Nothing Then _ruler.Invalidate()
+                                                End Sub
+            AddHandler Editor.VScroll, Sub(s, e) RaiseEvent VScroll(Me, EventArgs.Empty)
+            AddHandler Editor.KeyDown, Sub(s, e) OnKeyDown(e)
+            AddHandler Editor.KeyUp, Sub(s, e) OnKeyUp(e)
+            AddHandler Editor.MouseUp, AddressOf OnEditorMouseUp
+            AddHandler Editor.DoubleClick, AddressOf OnEditorDoubleClick
+            AddHandler Editor.MouseWheel, AddressOf OnEditorMouseWheel
+        End Sub
+
+#Region "Text and format"
+
+        Public Property InputPosition As InputPosition
+            Get
+                Return New InputPosition(Me, Editor.SelectionStart)
+            End Get
+            Set(ByVal value As InputPosition)
+                Dim pos As Integer = value.TextPosition
+                If value.PageLineColumn IsNot Nothing Then pos = PositionOf(value.PageLineColumn(0), value.PageLineColumn(1), value.PageLineColumn(2))
+                Editor.Select(Math.Max(0, Math.Min(pos, Editor.TextLength)), 0)
+            End Set
+        End Property
+
+        Public ReadOnly Property Selection As Selection
+            Get
+                Return _selection
+            End Get
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return Editor.Text
+            End Get
+            Set(ByVal value As String)
+                ResetContents()
+                InsertText(value, New TextFormat(InputFormat))
+            End Set
+        End Property
+
+        Public Overrides Property Font As Font
+            Get
+                Return MyBase.Font
+            End Get
+            Set(ByVal value As Font)
+                MyBase.Font = value
+                Editor.Font = value
+                If InputFormat IsNot Nothing Then InputFormat = New TextFormat(value.Name, value.SizeInPoints, value.Bold, InputFormat.Color)
+            End Set
+        End Property
+
+        ''' <summary>Replaces the selection by text in the given format; the input position goes after it.</summary>
+        Friend Sub InsertText(ByVal value As String, ByVal format As TextFormat)
+            value = If(value, "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
+            Dim start As Integer = Editor.SelectionStart
+            ReplaceRange(start, Editor.SelectionLength, value)
+            If value.Length > 0 Then ApplyFormat(start, value.Length, format)
+            Editor.Select(start + value.Length, 0)
+        End Sub
+
+        ''' <summary>Replaces a range of the text, moving the targets, pictures and tab marks behind it.</summary>
+        Friend Sub ReplaceRange(ByVal start As Integer, ByVal length As Integer, ByVal value As String)
+            _ownEdit = True
+            Try
+                Editor.Select(start, length)
+                Editor.SelectedText = value
+            Finally
+                _ownEdit = False
+            End Try
+            ShiftAnchors(start, length, value.Length)
+            _lastLength = Editor.TextLength
+            MarkChanged()
+        End Sub
+
+        Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
+            Editor.Select(start, length)
+            Editor.SelectionFont = format.ToFont()
+            Editor.SelectionColor = format.Color
+        End Sub
+
+        ''' <summary>Applies the input format to selected text (a format set on an empty selection waits for the next text).</summary>
+        Friend Sub FormatSelection()
+            If Editor.SelectionLength = 0 Then Return
+            Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
+            ApplyFormat(start, length, InputFormat)
+            Editor.Select(start, length)
+            MarkChanged()
+        End Sub
+
+        ''' <summary>The format of the character at a position.</summary>
+        Friend Function FormatAt(ByVal position As Integer) As TextFormat
+            Editor.Select(position, 1)
+            Dim f As Font = If(Editor.SelectionFont, Font)
+            Return New TextFormat(f.Name, f.SizeInPoints, f.Bold, Editor.SelectionColor)
+        End Function
+
+        Private Sub OnEditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If _ownEdit Then Return
+            ' An edit by the user: the text changed by delta characters just before the caret.
+            Dim delta As Integer = Editor.TextLength - _lastLength
+            If delta > 0 Then
+                ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
+            ElseIf delta < 0 Then
+                ShiftAnchors(Editor.SelectionStart, -delta, 0)
+            End If
+            _lastLength = Editor.TextLength
+            MarkChanged()
+        End Sub
+
+        Private Sub MarkChanged()
+            _dirty = True
+            Editor.Invalidate()
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Moves every anchor behind an edit that removed some characters at start and inserted others.</summary>
+        Private Sub ShiftAnchors(ByVal start As Integer, ByVal removed As Integer, ByVal inserted As Integer)
+            Dim delta As Integer = inserted - removed
+            For Each img As Image In _images.Items.ToList()
+                If img.Position >= start + removed Then
+                    img.Position += delta
+                ElseIf img.Position >= start Then
+                    _images.Items.Remove(img)
+                End If
+            Next
+            Dim others As New List(Of TextAnchor)(_targets.Items)
+            others.AddRange(TabMarks)
+            For Each a As TextAnchor In others
+                If a.Position >= start + removed AndAlso (a.Position > start OrElse removed > 0) Then
+                    a.Position += delta
+                ElseIf a.Position > start Then
+                    a.Position = start
+                End If
+            Next
+        End Sub
+
+#End Region
+
+#Region "Paragraphs and tabs"
+
+        ''' <summary>First and last position (the line break's) of the paragraph at a position.</summary>
+        Friend Function ParagraphBounds(ByVal position As Integer) As Integer()
+            Dim t As String = Editor.Text
+            position = Math.Min(position, t.Length)
+            Dim s As Integer = If(position = 0, 0, t.LastIndexOf(vbLf, position - 1) + 1)
+            Dim e As Integer = t.IndexOf(vbLf, position)
+            Return New Integer() {s, If(e < 0, t.Length, e)}
+        End Function
+
+        ''' <summary>The tab stops of the paragraph at a position.</summary>
+        Friend Function TabsAt(ByVal position As Integer) As TabMark
+            Dim paraEnd As Integer = ParagraphBounds(position)(1)
+            Dim found As TabMark = Nothing
+            For Each m As TabMark In TabMarks.OrderBy(Function(x) x.Position)
+                If m.Position <= paraEnd Then found = m
+            Next
+            Return If(found, New TabMark With {.Positions = New Integer() {}, .Types = New TabType() {}})
+        End Function
+
+        ''' <summary>Sets the tab positions (twips) or types from the paragraph at the input position on.</summary>
+        Friend Sub SetTabs(ByVal positions As Integer(), ByVal types As TabType())
+            Dim bounds = ParagraphBounds(Editor.SelectionStart)
+            Dim mark As TabMark = TabMarks.FirstOrDefault(Function(m) m.Position >= bounds(0) AndAlso m.Position <= bounds(1))
+            If mark Is Nothing Then
+                Dim before As TabMark = TabsAt(Editor.SelectionStart)
+                mark = New TabMark With {.Position = Editor.SelectionStart, .Positions = before.Positions, .Types = before.Types}
+                TabMarks.Add(mark)
+            End If
+            If positions IsNot Nothing Then mark.Positions = positions
+            If types IsNot Nothing Then mark.Types = types
+            Try
+                Editor.SelectionTabs = mark.Positions.Where(Function(p) p > 0).Distinct().OrderBy(Function(p) p).Select(Function(p) CInt(p / 15)).ToArray()
+            Catch ex As NotImplementedException
+            End Try
+            If _ruler IsNot Nothing Then _ruler.Invalidate()
+        End Sub
+
+#End Region
+
+#Region "Lines, pages and scrolling"
+
+        Public ReadOnly Property Lines As LineCollection
+            Get
+                Return New LineCollection(Editor)
+            End Get
+        End Property
+
+        Private ReadOnly Property TwipsPerPixel As Single
+            Get
+                Using g As Graphics = Editor.CreateGraphics()
+                    Return 1440.0F / g.DpiY
+                End Using
+            End Get
+        End Property
+
+        ''' <summary>Vertical place of a position in the text, in pixels from the top of the text.</summary>
+        Private Function DocumentY(ByVal position As Integer) As Integer
+            Return Editor.GetPositionFromCharIndex(position).Y - Editor.GetPositionFromCharIndex(0).Y
+        End Function
+
+        ''' <summary>Height in pixels of the text that fits on one page.</summary>
+        Private ReadOnly Property PageTextHeight As Single
+            Get
+                Dim h As Integer = If(_landscape, Math.Min(_pageSize.Width, _pageSize.Height), _pageSize.Height)
+                Return Math.Max(1, (h - _pageMargins.Top - _pageMargins.Bottom) * 14.4F / TwipsPerPixel)
+            End Get
+        End Property
+
+        Friend Function PageOf(ByVal position As Integer) As Integer
+            Return 1 + CInt(Math.Floor(DocumentY(position) / PageTextHeight))
+        End Function
+
+        Friend Function LocationOf(ByVal position As Integer) As Point
+            Dim tp As Single = TwipsPerPixel
+            Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(DocumentY(position) * tp))
+        End Function
+
+        ''' <summary>The position of a column on a line (from 1) of a page.</summary>
+        Private Function PositionOf(ByVal page As Integer, ByVal line As Integer, ByVal column As Integer) As Integer
+            Dim top As Single = (Math.Max(1, page) - 1) * PageTextHeight
+            Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
+            Dim first As Integer = 0
+            Do While first < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(first)) < top
+                first += 1
+            Loop
+            Dim n As Integer = Math.Min(count - 1, first + Math.Max(1, line) - 1)
+            Return Math.Min(Editor.TextLength, Editor.GetFirstCharIndexFromLine(n) + column)
+        End Function
+
+        Public ReadOnly Property Pages As Integer
+            Get
+                Return PageOf(Editor.TextLength)
+            End Get
+        End Property
+
+        ''' <summary>The scrolled place of the text, in twips.</summary>
+        Public Property ScrollLocation As Point
+            Get
+                Return New Point(0, CInt(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel))
+            End Get
+            Set(ByVal value As Point)
+                Dim y As Single = Math.Max(0, value.Y) / TwipsPerPixel
+                Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
+                Dim line As Integer = 0
+                Do While line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line + 1)) <= y
+                    line += 1
+                Loop
+                Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
+                Editor.Select(Editor.TextLength, 0)
+                Editor.ScrollToCaret()
+                Editor.Select(Editor.GetFirstCharIndexFromLine(line), 0)
+                Editor.ScrollToCaret()
+                Editor.Select(start, length)
+            End Set
+        End Property
+
+        ''' <summary>Zoom in percent, 10 to 400.</summary>
+        Public Property ZoomFactor As Integer
+            Get
+                Return _zoom
+            End Get
+            Set(ByVal value As Integer)
+                value = Math.Max(10, Math.Min(400, value))
+                If value = _zoom Then Return
+                _zoom = value
+                Try
+                    Editor.ZoomFactor = value / 100.0F
+                Catch ex As ArgumentException
+                End Try
+                Editor.Invalidate()
+                RaiseEvent Zoomed(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Private Sub OnEditorMouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
+            If (Control.ModifierKeys And Keys.Control) = Keys.Control Then ZoomFactor = _zoom + If(e.Delta > 0, 10, -10)
+        End Sub
+
+        Public Property ViewMode As ViewMode
+            Get
+                Return _viewMode
+            End Get
+            Set(ByVal value As ViewMode)
+                _viewMode = value
+                Editor.WordWrap = False
+                Editor.Invalidate()
+            End Set
+        End Property
+
+#End Region
+
+#Region "Page format"
+
+        ''' <summary>Page size in 1/100 inch.</summary>
+        Public Property PageSize As Size
+            Get
+                Return _pageSize
+            End Get
+            Set(ByVal value As Size)
+                _pageSize = value
+                RaiseEvent PageFormatChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Page margins in 1/100 inch.</summary>
+        Public Property PageMargins As PageMargins
+            Get
+                Return _pageMargins
+            End Get
+            Set(ByVal value As PageMargins)
+                _pageMargins = value
+                RaiseEvent PageFormatChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property Landscape As Boolean
+            Get
+                Return _landscape
+            End Get
+            Set(ByVal value As Boolean)
+                _landscape = value
+                RaiseEvent PageFormatChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>The page size as printed, in 1/100 inch.</summary>
+        Friend ReadOnly Property PrintedPageSize As Size
+            Get
+                Dim w As Integer = _pageSize.Width, h As Integer = _pageSize.Height
+                If _landscape = (h > w) Then Return New Size(h, w)
+                Return New Size(w, h)
+            End Get
+        End Property
+
+        Public ReadOnly Property HeadersAndFooters As HeaderFooterCollection
+            Get
+                Return _headers
+            End Get
+        End Property
+
+        ''' <summary>Shows the page setup dialog and takes the page size and margins chosen.</summary>
+        Public Sub SectionFormatDialog(ByVal page As Integer)
+            Using dlg As New PageSetupDialog()
+                dlg.PageSettings = New Drawing.Printing.PageSettings()
+                dlg.PageSettings.PaperSize = New Drawing.Printing.PaperSize("Custom", _pageSize.Width, _pageSize.Height)
+                dlg.PageSettings.Margins = New Drawing.Printing.Margins(_pageMargins.Left, _pageMargins.Right, _pageMargins.Top, _pageMargins.Bottom)
+                dlg.PageSettings.Landscape = _landscape
+                If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+                Dim m = dlg.PageSettings.Margins
+                _pageSize = New Size(dlg.PageSettings.PaperSize.Width, dlg.PageSettings.PaperSize.Height)
+                _pageMargins = New PageMargins(m.Left, m.Top, m.Right, m.Bottom)
+                Landscape = dlg.PageSettings.Landscape
+            End Using
+        End Sub
+
+#End Region
+
+#Region "Targets and pictures"
+
+        Public ReadOnly Property DocumentTargets As DocumentTargetCollection
+            Get
+                Return _targets
+            End Get
+        End Property
+
+        Public Property DocumentTargetMarkers As Boolean
+
+        Public ReadOnly Property Images As ImageCollection
+            Get
+                Return _images
+            End Get
+        End Property
+
+        ''' <summary>Puts a picture at a position: one placeholder character, sized so its line is as tall as the picture.</summary>
+        Friend Sub InsertImage(ByVal image As Image, ByVal position As Integer)
+            Editor.Select(Math.Min(position, Editor.TextLength), 0)
+            Dim at As Integer = Editor.SelectionStart
+            Dim f As New TextFormat(InputFormat) With {.Size = Math.Max(1, Math.Min(1500, image.SizeInPoints.Height / 1.17F))}
+            InsertText(ImageChar, f)
+            image.Position = at
+            _images.Items.Add(image)
+        End Sub
+
+        Private Function ImageAt(ByVal location As Point) As Image
+            Return _images.Items.FirstOrDefault(Function(i) Editor.ImageBounds(i).Contains(location))
+        End Function
+
+        Private Sub OnEditorMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Dim img As Image = ImageAt(e.Location)
+            If img Is Nothing Then Return
+            Editor.Select(img.Position, 1)
+            If e.Button = MouseButtons.Right Then RaiseEvent ImageRightClicked(Me, New ImageEventArgs(img))
+        End Sub
+
+        Private Sub OnEditorDoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+            Dim img As Image = ImageAt(Editor.PointToClient(Cursor.Position))
+            If img Is Nothing Then Return
+            Editor.Select(img.Position, 1)
+            RaiseEvent ImageDoubleClicked(Me, EventArgs.Empty)
+        End Sub
+
+#End Region
+
+#Region "Editing"
+
+        Public Overloads Sub [Select](ByVal start As Integer, ByVal length As Integer)
+            Editor.Select(start, length)
+        End Sub
+
+        Public Sub SelectAll()
+            Editor.SelectAll()
+        End Sub
+
+        ''' <summary>Deletes the selected text.</summary>
+        Public Sub Clear()
+            ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
+        End Sub
+
+        ''' <summary>Empties the document and its targets, pictures, tabs and headers.</summary>
+        Public Sub ResetContents()
+            _ownEdit = True
+            Editor.Clear()
+            _ownEdit = False
+            _targets.Items.Clear()
+            _images.Items.Clear()
+            TabMarks.Clear()
+            _headers.Clear()
+            _lastLength = 0
+            InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
+            Editor.SelectionAlignment = System.Windows.Forms.HorizontalAlignment.Left
+            MarkChanged()
+        End Sub
+
+        Public Sub Cut()
+            Copy()
+            Clear()
+        End Sub
+
+        Public Sub Copy()
+            If Editor.SelectionLength > 0 Then Editor.Copy()
+        End Sub
+
+        Public Sub Paste()
+            If Clipboard.ContainsText() Then
+                InsertText(Clipboard.GetText(), New TextFormat(InputFormat))
+            ElseIf Clipboard.ContainsImage() Then
+                Dim ms As New IO.MemoryStream()
+                Clipboard.GetImage().Save(ms, Imaging.ImageFormat.Png)
+                Dim img As New Image With {.Data = ms.ToArray()}
+                img.LoadPicture()
+                InsertImage(img, Editor.SelectionStart)
+            End If
+        End Sub
+
+        Public Sub Undo()
+            Editor.Undo()
+        End Sub
+
+        Public Sub Redo()
+            Editor.Redo()
+        End Sub
+
+        Public ReadOnly Property CanCopy As Boolean
+            Get
+                Return Editor.SelectionLength > 0
+            End Get
+        End Property
+
+        Public ReadOnly Property CanPaste As Boolean
+            Get
+                Return Clipboard.ContainsText() OrElse Clipboard.ContainsImage()
+            End Get
+        End Property
+
+        Public ReadOnly Property CanUndo As Boolean
+            Get
+                Return _allowUndo AndAlso Editor.CanUndo
+            End Get
+        End Property
+
+        Public ReadOnly Property CanRedo As Boolean
+            Get
+                Return _allowUndo AndAlso Editor.CanRedo
+            End Get
+        End Property
+
+        Public ReadOnly Property UndoActionName As String
+            Get
+                Return If(Editor.UndoActionName, "")
+            End Get
+        End Property
+
+        Public ReadOnly Property RedoActionName As String
+            Get
+                Return If(Editor.RedoActionName, "")
+            End Get
+        End Property
+
+        ''' <summary>While False, edits are not kept for undo.</summary>
+        Public Property AllowUndo As Boolean
+            Get
+                Return _allowUndo
+            End Get
+            Set(ByVal value As Boolean)
+                _allowUndo = value
+                Editor.ClearUndo()
+            End Set
+        End Property
+
+        ''' <summary>True after a change since the last save or load.</summary>
+        Public ReadOnly Property DocumentDirty As Boolean
+            Get
+                Return _dirty
+            End Get
+        End Property
+
+        ''' <summary>Asks for a text and selects its next occurrence after the input position.</summary>
+        Public Sub Find()
+            Dim what As String = Interaction.InputBox("Find what:", "Find")
+            If what = "" Then Return
+            Dim at As Integer = Editor.Text.IndexOf(what, Math.Min(Editor.TextLength, Editor.SelectionStart + Editor.SelectionLength), StringComparison.CurrentCultureIgnoreCase)
+            If at < 0 Then at = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+            If at < 0 Then
+                MessageBox.Show(Me, "The text was not found.", "Find")
+                Return
+            End If
+            Editor.Select(at, what.Length)
+            Editor.ScrollToCaret()
+        End Sub
+
+        ''' <summary>Asks for a text and its replacement and replaces every occurrence.</summary>
+        Public Sub Replace()
+            Dim what As String = Interaction.InputBox("Find what:", "Replace")
+            If what = "" Then Return
+            Dim [with] As String = Interaction.InputBox("Replace with:", "Replace")
+            Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+            Do While at >= 0
+                Dim f As TextFormat = FormatAt(at)
+                Editor.Select(at, what.Length)
+                InsertText([with], f)
+                at = Editor.Text.IndexOf(what, at + [with].Length, StringComparison.CurrentCultureIgnoreCase)
+            Loop
+        End Sub
+
+        ''' <summary>Shows the font dialog and applies the font chosen to the selection and the text set next.</summary>
+        Public Function FontDialog() As DialogResult
+            Using dlg As New System.Windows.Forms.FontDialog()
+                dlg.ShowColor = True
+                dlg.Font = InputFormat.ToFont()
+                dlg.Color = InputFormat.Color
+                Dim result As DialogResult = dlg.ShowDialog(Me)
+                If result = DialogResult.OK Then
+                    InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color)
+                    FormatSelection()
+                End If
+                Return result
+            End Using
+        End Function
+
+#End Region
+
+#Region "Look"
+
+        Public Property RulerBar As RulerBar
+            Get
+                Return _ruler
+            End Get
+            Set(ByVal value As RulerBar)
+                _ruler = value
+                If value IsNot Nothing Then value.Linked = Me
+            End Set
+        End Property
+
+        Public ReadOnly Property DisplayColors As New DisplayColors()
+
+        Public Property TextBackColor As Color
+            Get
+                Return Editor.BackColor
+            End Get
+            Set(ByVal value As Color)
+                Editor.BackColor = value
+            End Set
+        End Property
+
+        Public Property BorderStyle As BorderStyle
+            Get
+                Return If(Editor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle, BorderStyle.FixedSingle, CType(0, BorderStyle))
+            End Get
+            Set(ByVal value As BorderStyle)
+                Editor.BorderStyle = If(value = BorderStyle.FixedSingle, System.Windows.Forms.BorderStyle.FixedSingle, System.Windows.Forms.BorderStyle.None)
+            End Set
+        End Property
+
+        Public Property ScrollBars As ScrollBars
+            Get
+                Select Case Editor.ScrollBars
+                    Case RichTextBoxScrollBars.None : Return ScrollBars.None
+                    Case RichTextBoxScrollBars.Horizontal : Return ScrollBars.Horizontal
+                    Case RichTextBoxScrollBars.Vertical : Return ScrollBars.Vertical
+                    Case Else : Return ScrollBars.Both
+                End Select
+            End Get
+            Set(ByVal value As ScrollBars)
+                Select Case value
+                    Case ScrollBars.None : Editor.ScrollBars = RichTextBoxScrollBars.None
+                    Case ScrollBars.Horizontal : Editor.ScrollBars = RichTextBoxScrollBars.Horizontal
+                    Case ScrollBars.Vertical : Editor.ScrollBars = RichTextBoxScrollBars.Vertical
+                    Case Else : Editor.ScrollBars = RichTextBoxScrollBars.Both
+                End Select
+            End Set
+        End Property
+
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Editor.Focus()
+        End Sub
+
+        Protected Overrides Sub OnForeColorChanged(ByVal e As EventArgs)
+            MyBase.OnForeColorChanged(e)
+            Editor.ForeColor = ForeColor
+        End Sub
+
+#End Region
+
+#Region "Files and printing"
+
+        ''' <summary>Saves the document in a format; settings, when given, supply the page format and get the file and format written.</summary>
+        Public Sub Save(ByVal fileName As String, ByVal streamType As StreamType, Optional ByVal settings As SaveSettings = Nothing)
+            If settings IsNot Nothing Then
+                If settings.PageMargins IsNot Nothing Then _pageMargins = settings.PageMargins
+                If Not settings.PageSize.IsEmpty Then _pageSize = settings.PageSize
+            End If
+            Select Case streamType
+                Case StreamType.RichTextFormat
+                    IO.File.WriteAllText(fileName, RtfWriter.Write(Me), System.Text.Encoding.ASCII)
+                Case StreamType.PlainText
+                    IO.File.WriteAllText(fileName, Editor.Text.Replace(ImageChar, "").Replace(vbLf, vbCrLf), System.Text.Encoding.UTF8)
+                Case StreamType.HTMLFormat
+                    IO.File.WriteAllText(fileName, RtfPipe.Rtf.ToHtml(RtfWriter.Write(Me, True)), System.Text.Encoding.UTF8)
+                Case StreamType.WordprocessingML
+                    WordWriter.Write(Me, fileName)
+                Case StreamType.AdobePDF
+                    PdfWriter.Write(Me, fileName)
+                Case Else
+                    Throw New NotSupportedException("This control does not write the " & streamType.ToString() & " format.")
+            End Select
+            If streamType = StreamType.RichTextFormat Then _dirty = False
+            If settings IsNot Nothing Then
+                settings.SavedFile = fileName
+                settings.SavedStreamType = streamType
+            End If
+        End Sub
+
+        ''' <summary>Replaces the document by a file in RTF or plain text.</summary>
+        Public Sub Load(ByVal fileName As String, ByVal streamType As StreamType, Optional ByVal settings As LoadSettings = Nothing)
+            ResetContents()
+            ReadFile(fileName, streamType, True)
+            Editor.Select(0, 0)
+            _dirty = False
+            If settings IsNot Nothing Then
+                settings.LoadedFile = fileName
+                settings.PageMargins = _pageMargins
+                settings.PageSize = _pageSize
+            End If
+        End Sub
+
+        ''' <summary>Adds a file in RTF or plain text at the end of the document.</summary>
+        Public Sub Append(ByVal fileName As String, ByVal streamType As StreamType, ByVal settings As AppendSettings)
+            Editor.Select(Editor.TextLength, 0)
+            ReadFile(fileName, streamType, False)
+        End Sub
+
+        Private Sub ReadFile(ByVal fileName As String, ByVal streamType As StreamType, ByVal takePageFormat As Boolean)
+            Select Case streamType
+                Case StreamType.RichTextFormat
+                    RtfReader.Read(Me, IO.File.ReadAllText(fileName, System.Text.Encoding.Default), takePageFormat)
+                Case StreamType.PlainText
+                    InsertText(IO.File.ReadAllText(fileName), New TextFormat(InputFormat))
+                Case Else
+                    Throw New NotSupportedException("This control does not read the " & streamType.ToString() & " format.")
+            End Select
+        End Sub
+
+        Friend Sub SetPageFormat(ByVal size As Size, ByVal margins As PageMargins)
+            _pageSize = size
+            _pageMargins = margins
+            RaiseEvent PageFormatChanged(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Prints the document after the print dialog.</summary>
+        Public Sub Print(ByVal docName As String)
+            Using doc As Drawing.Printing.PrintDocument = PageRenderer.CreatePrintDocument(Me, docName)
+                Using dlg As New PrintDialog()
+                    dlg.Document = doc
+                    dlg.UseEXDialog = True
+                    If dlg.ShowDialog(Me) = DialogResult.OK Then doc.Print()
+                End Using
+            End Using
+        End Sub
+
+        Public Sub PrintPreview(ByVal docName As String)
+            Using doc As Drawing.Printing.PrintDocument = PageRenderer.CreatePrintDocument(Me, docName)
+                Using dlg As New PrintPreviewDialog()
+                    dlg.Document = doc
+                    dlg.ShowDialog(Me)
+                End Using
+            End Using
+        End Sub
+
+#End Region
+
+    End Class
+
+    ''' <summary>The RichTextBox inside the control; it draws the pictures over their placeholder characters.</summary>
+    Friend Class ImageTextBox
+        Inherits RichTextBox
+        Private ReadOnly _owner As TextControl
+
+        Friend Sub New(ByVal owner As TextControl)
+            _owner = owner
+        End Sub
+
+        ''' <summary>Where a picture shows, in client pixels.</summary>
+        Friend Function ImageBounds(ByVal img As Image) As Rectangle
+            Dim p As Point = GetPositionFromCharIndex(img.Position)
+            Dim s As SizeF = img.SizeInPoints
+            Using g As Graphics = CreateGraphics()
+                Return New Rectangle(p.X, p.Y, CInt(s.Width * g.DpiX / 72 * _owner.ZoomFactor / 100), CInt(s.Height * g.DpiY / 72 * _owner.ZoomFactor / 100))
+            End Using
+        End Function
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            MyBase.WndProc(m)
+            If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
+                Using g As Graphics = CreateGraphics()
+                    DrawImages(g)
+                End Using
+            End If
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            DrawImages(e.Graphics)
+        End Sub
+
+        Private Sub DrawImages(ByVal g As Graphics)
+            For Each img As Image In _owner.Images.Items
+                Dim r As Rectangle = ImageBounds(img)
+                If r.IntersectsWith(ClientRectangle) Then
+                    g.FillRectangle(Brushes.White, r)
+                    g.DrawImage(img.Picture, r)
+                    If SelectionLength = 1 AndAlso SelectionStart = img.Position Then g.DrawRectangle(Pens.DarkGray, r.X, r.Y, r.Width - 1, r.Height - 1)
+                End If
+            Next
+        End Sub
+    End Class
+
+End Namespace
