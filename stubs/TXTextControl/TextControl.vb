@@ -21,7 +21,7 @@ Namespace TXTextControl
         Private ReadOnly _images As ImageCollection
         Private ReadOnly _headers As New HeaderFooterCollection()
         Private _pageSize As New Size(850, 1100)
-        Private _pageMargins As New PageMargins()
+        Private _pageMargins As New PageMargins(100, 100, 100, 100)
         Private _landscape As Boolean
         Private _zoom As Integer = 100
         Private _viewMode As ViewMode = ViewMode.PageView
@@ -177,13 +177,18 @@ Namespace TXTextControl
                     _images.Items.Remove(img)
                 End If
             Next
-            Dim others As New List(Of TextAnchor)(_targets.Items)
-            others.AddRange(TabMarks)
-            For Each a As TextAnchor In others
-                If a.Position >= start + removed AndAlso (a.Position > start OrElse removed > 0) Then
-                    a.Position += delta
-                ElseIf a.Position > start Then
-                    a.Position = start
+            For Each t As DocumentTarget In _targets.Items.ToList()
+                If t.Position >= start + removed AndAlso (t.Position > start OrElse removed > 0) Then
+                    t.Position += delta
+                ElseIf t.Position >= start AndAlso removed > 0 Then
+                    _targets.Items.Remove(t)
+                End If
+            Next
+            For Each m As TabMark In TabMarks
+                If m.Position >= start + removed AndAlso (m.Position > start OrElse removed > 0) Then
+                    m.Position += delta
+                ElseIf m.Position > start Then
+                    m.Position = start
                 End If
             Next
         End Sub
@@ -744,20 +749,28 @@ Namespace TXTextControl
         ''' <summary>Prints the document after the print dialog.</summary>
         Public Sub Print(ByVal docName As String)
             Using doc As Drawing.Printing.PrintDocument = PageRenderer.CreatePrintDocument(Me, docName)
-                Using dlg As New PrintDialog()
-                    dlg.Document = doc
-                    dlg.UseEXDialog = True
-                    If dlg.ShowDialog(Me) = DialogResult.OK Then doc.Print()
-                End Using
+                Try
+                    Using dlg As New PrintDialog()
+                        dlg.Document = doc
+                        dlg.UseEXDialog = True
+                        If dlg.ShowDialog(Me) = DialogResult.OK Then doc.Print()
+                    End Using
+                Catch ex As Drawing.Printing.InvalidPrinterException
+                    MessageBox.Show(Me, ex.Message, docName)
+                End Try
             End Using
         End Sub
 
         Public Sub PrintPreview(ByVal docName As String)
             Using doc As Drawing.Printing.PrintDocument = PageRenderer.CreatePrintDocument(Me, docName)
-                Using dlg As New PrintPreviewDialog()
-                    dlg.Document = doc
-                    dlg.ShowDialog(Me)
-                End Using
+                Try
+                    Using dlg As New PrintPreviewDialog()
+                        dlg.Document = doc
+                        dlg.ShowDialog(Me)
+                    End Using
+                Catch ex As Drawing.Printing.InvalidPrinterException
+                    MessageBox.Show(Me, ex.Message, docName)
+                End Try
             End Using
         End Sub
 

@@ -63,10 +63,6 @@ Namespace TXTextControl
         Public Property Right As Integer
         Public Property Bottom As Integer
 
-        Public Sub New()
-            Me.New(100, 100, 100, 100)
-        End Sub
-
         Public Sub New(ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer)
             Me.Left = left
             Me.Top = top
@@ -199,7 +195,7 @@ Namespace TXTextControl
         Friend Const PageNumberMark As Char = ChrW(1)
         Friend Content As String = ""
         Friend FirstPageNumber As Integer = 1
-        Public ReadOnly Property Type As HeaderFooterType
+        Friend ReadOnly Type As HeaderFooterType
         Public ReadOnly Property Selection As Selection
         Public ReadOnly Property PageNumberFields As PageNumberFieldCollection
 
@@ -216,7 +212,6 @@ Namespace TXTextControl
     End Class
 
     Public Class HeaderFooterCollection
-        Implements IEnumerable
         Private ReadOnly _items As New List(Of HeaderFooter)
 
         ''' <summary>Adds a header or footer of this type; False when there is one already.</summary>
@@ -233,10 +228,6 @@ Namespace TXTextControl
         Friend Sub Clear()
             _items.Clear()
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>The paragraph format at the input position.</summary>
@@ -329,14 +320,12 @@ Namespace TXTextControl
 
     ''' <summary>One shown line of text.</summary>
     Public Class Line
-        Public ReadOnly Property Number As Integer
         ''' <summary>Text position (0-based) of the line's first character.</summary>
         Public ReadOnly Property Start As Integer
         ''' <summary>Characters in the line, its line break included.</summary>
         Public ReadOnly Property Length As Integer
 
-        Friend Sub New(ByVal number As Integer, ByVal start As Integer, ByVal length As Integer)
-            Me.Number = number
+        Friend Sub New(ByVal start As Integer, ByVal length As Integer)
             Me.Start = start
             Me.Length = length
         End Sub
@@ -362,7 +351,7 @@ Namespace TXTextControl
                 If number < 1 OrElse number > Count Then Throw New ArgumentOutOfRangeException(NameOf(number))
                 Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
                 Dim [next] As Integer = If(number = Count, _editor.TextLength, _editor.GetFirstCharIndexFromLine(number))
-                Return New Line(number, start, [next] - start)
+                Return New Line(start, [next] - start)
             End Get
         End Property
 
@@ -405,7 +394,6 @@ Namespace TXTextControl
     End Class
 
     Public Class ImageCollection
-        Implements IEnumerable
         Friend ReadOnly Items As New List(Of Image)
         Private ReadOnly _owner As TextControl
 
@@ -422,7 +410,7 @@ Namespace TXTextControl
         ''' <summary>The selected picture, or Nothing.</summary>
         Public Function GetItem() As Image
             Dim ed = _owner.Editor
-            If ed.SelectionLength > 1 Then Return Nothing
+            If ed.SelectionLength <> 1 Then Return Nothing
             Return Items.FirstOrDefault(Function(i) i.Position = ed.SelectionStart)
         End Function
 
@@ -432,10 +420,6 @@ Namespace TXTextControl
             _owner.Editor.SelectedText = ""
             Items.Remove(image)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Items.OrderBy(Function(i) i.Position).ToList().GetEnumerator()
-        End Function
     End Class
 
     Public Class RulerBar
@@ -470,7 +454,7 @@ Namespace TXTextControl
 
     Public Class ImageEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Image As Image
+        Friend ReadOnly Image As Image
 
         Friend Sub New(ByVal image As Image)
             Me.Image = image
@@ -487,7 +471,7 @@ Namespace TXTextControl
         Inherits EventArgs
         Public ReadOnly Property HypertextLink As HypertextLink
 
-        Public Sub New(ByVal link As HypertextLink)
+        Friend Sub New(ByVal link As HypertextLink)
             HypertextLink = link
         End Sub
     End Class
@@ -512,7 +496,7 @@ Namespace TXTextControl
         Inherits EventArgs
         Public ReadOnly Property DocumentLink As DocumentLink
 
-        Public Sub New(ByVal link As DocumentLink)
+        Friend Sub New(ByVal link As DocumentLink)
             DocumentLink = link
         End Sub
     End Class

@@ -63,7 +63,7 @@ Namespace TXTextControl
                 Dim pageSize As New PageSize With {.Width = CUInt(size.Width * 14.4), .Height = CUInt(size.Height * 14.4)}
                 If size.Width > size.Height Then pageSize.Orient = PageOrientationValues.Landscape
                 section.Append(pageSize)
-                section.Append(New PageMargin With {.Left = CUInt(m.Left * 14.4), .Right = CUInt(m.Right * 14.4), .Top = CInt(m.Top * 14.4), .Bottom = CInt(m.Bottom * 14.4)})
+                section.Append(New PageMargin With {.Left = CUInt(m.Left * 14.4), .Right = CUInt(m.Right * 14.4), .Top = CInt(m.Top * 14.4), .Bottom = CInt(m.Bottom * 14.4), .Header = 720UI, .Footer = 720UI, .Gutter = 0UI})
                 body.Append(section)
                 main.Document.Save()
             End Using
