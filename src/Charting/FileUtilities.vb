@@ -145,6 +145,11 @@ Partial Module FileUtilities
 
   End Sub
 
+  Public Function FileExists(ByRef filePath As String) As Integer
+    ' returns 1 if the file specified in filePath exists, else 0
+    If IO.File.Exists(filePath) Then Return 1 Else Return 0
+  End Function
+
   Public Function DirectoryExists(ByRef folderPath As String) As Boolean
     ' returns True if the folder specified in folderPath exists
 

@@ -4,22 +4,22 @@ Partial Module LicenseChecker
         ' Uses the later of today and the stored last run date, so turning the clock back cannot
         ' extend a licence. Today 45000 with stored 45010 gives 45010.
         Dim ld_Today As Double = SpecialFunctions.Maximum(Today.ToOADate, AppGlobals.PageLayoutSettings.LastRunDate)
-        Select Case AppGlobals.PageLayoutSettings.Mode
+        Select Case AppGlobals.PageLayoutSettings.LicenseStage
             Case ProcessStates.ViewMode2.Trial
                 ' A trial clears the warning on every call, while the other modes clear it only
                 ' when they expire.
                 AppGlobals.PageLayoutSettings.WarningShown = False
                 ' The comparison is strict, so the expiry day itself is still inside the period.
-                If ld_Today > AppGlobals.PageLayoutSettings.ExpirationDate Then AppGlobals.PageLayoutSettings.Mode = ProcessStates.ViewMode2.TrialExpired
+                If ld_Today > AppGlobals.PageLayoutSettings.ExpiryDate Then AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.TrialExpired
             Case ProcessStates.ViewMode2.Evaluation
-                If ld_Today > AppGlobals.PageLayoutSettings.ExpirationDate Then
+                If ld_Today > AppGlobals.PageLayoutSettings.ExpiryDate Then
                     AppGlobals.PageLayoutSettings.WarningShown = False
-                    AppGlobals.PageLayoutSettings.Mode = ProcessStates.ViewMode2.EvaluationExpired
+                    AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.EvaluationExpired
                 End If
             Case ProcessStates.ViewMode2.Subscription
-                If ld_Today > AppGlobals.PageLayoutSettings.ExpirationDate Then
+                If ld_Today > AppGlobals.PageLayoutSettings.ExpiryDate Then
                     AppGlobals.PageLayoutSettings.WarningShown = False
-                    AppGlobals.PageLayoutSettings.Mode = ProcessStates.ViewMode2.SubscriptionExpired
+                    AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.SubscriptionExpired
                 End If
         End Select
     End Sub
@@ -27,7 +27,7 @@ Partial Module LicenseChecker
     Public Sub Initialize()
         Dim li_Index As Integer
 
-        li_Index = FileUtilities.FindFile(AppGlobals.StatusText)
+        li_Index = FileUtilities.FileExists(AppGlobals.StatusText)
         ' A result of 0 writes the default entries first.
         If li_Index = 0 Then
             Call SaveToday()

@@ -170,7 +170,7 @@ Partial Module LicenseChecker
 
         For K = 1 To AppGlobals.MaxRecords
             ' Only records with status 1 have their panel forms closed.
-            If AppGlobals.RegionRecords(K).Status = 1 Then
+            If AppGlobals.RegionRecords(K).Entered = 1 Then
                 Select Case K
                     ' Panels with these numbers are left open by this loop.
                     Case 72, 137, 138, 144, 305, 75

@@ -447,7 +447,7 @@ Namespace Charting
                         ' Only forms whose region record has CurrentIndex = 1 are moved. Six
                         ' procedure numbers use dedicated forms instead of PanelForms. This list
                         ' must stay the same as the one in command 17.
-                        If AppGlobals.RegionRecords(formNo).CurrentIndex = 1 Then
+                        If AppGlobals.RegionRecords(formNo).Entered = 1 Then
                             Select Case formNo
                                 Case 72
                                     My.Forms.ProbCalcForm.Left = index
@@ -475,7 +475,7 @@ Namespace Charting
                     AppGlobals.ActiveOutputForm.Top = index
                     AppGlobals.OutputForm.Top = index
                     For formIndex As Integer = 1 To AppGlobals.MaxRecords
-                        If AppGlobals.RegionRecords(formIndex).CurrentIndex = 1 Then
+                        If AppGlobals.RegionRecords(formIndex).Entered = 1 Then
                             Select Case formIndex
                                 Case 72
                                     My.Forms.ProbCalcForm.Top = index

@@ -23,7 +23,7 @@ Partial Module PanelLayout
         Call SetPanelState(GefahrSheet, passForm, False)
         Call formSet.SetPassForm(CType(passForm, PASS_2010.PassFrm))
         For i = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(i).Sign <> 0 Then
+            If AppGlobals.RegionRecords(i).Entered <> 0 Then
                 ' These panel numbers are always left out of the layout change.
                 If i <> 72 And i <> 75 And i <> 137 And i <> 138 And i <> 144 And i <> 72 And i <> 305 Then
                     Call SetPanelState(ValueKind.Zero, AppGlobals.PanelForms(i), False)
@@ -83,7 +83,7 @@ Partial Module PanelLayout
         Call SetPanelState(ValueKind.One, passForm, False)
         Call formSet.SetPassForm(CType(passForm, PASS_2010.PassFrm))
         For i = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(i).Sign <> 0 Then
+            If AppGlobals.RegionRecords(i).Entered <> 0 Then
                 If i <> 72 And i <> 75 And i <> 137 And i <> 138 And i <> 144 And i <> 72 And i <> 305 Then
                     Call SetPanelState(ValueKind.One, AppGlobals.PanelForms(i), False)
                 End If
@@ -115,7 +115,7 @@ Partial Module PanelLayout
         Dim i As Integer
         For i = 1 To AppGlobals.MaxRecords
             ' Only Sign = 1 is counted here, while the layout loops below act on any nonzero Sign.
-            If AppGlobals.RegionRecords(i).Sign = 1 Then
+            If AppGlobals.RegionRecords(i).Entered = 1 Then
                 snr = snr + 1
                 AppGlobals.IndexE(snr) = i
             End If
@@ -127,7 +127,7 @@ Partial Module PanelLayout
         Call SetPanelState(ValueKind.Two, passForm, False)
         Call formSet.SetPassForm(CType(passForm, PASS_2010.PassFrm))
         For i = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(i).Sign <> 0 Then
+            If AppGlobals.RegionRecords(i).Entered <> 0 Then
                 If i <> 72 And i <> 137 And i <> 138 And i <> 144 And i <> 305 And i <> 75 Then
                     Call SetPanelState(ValueKind.Two, AppGlobals.PanelForms(i), False)
                 End If
@@ -153,7 +153,7 @@ Partial Module PanelLayout
         Call SetFormProperties(passForm)
         Call formSet.SetPassForm(CType(passForm, PASS_2010.PassFrm))
         For i = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(i).Sign <> 0 Then
+            If AppGlobals.RegionRecords(i).Entered <> 0 Then
                 If i <> 138 And i <> 144 And i <> 72 And i <> 137 And i <> 305 And i <> 75 Then
                     Call SetFormProperties(AppGlobals.PanelForms(i))
                 End If

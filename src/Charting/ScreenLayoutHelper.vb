@@ -15,17 +15,10 @@ Module ScreenLayoutHelper
     '========================================================================================
     'Get special folder (AppData, Desktop, My Documents etc) path
     '========================================================================================
-    Public Declare Function GetFolderPath Lib "shfolder" Alias "SHGetFolderPathA" (ByVal hwndOwner As Integer, ByVal nFolder As Integer, ByVal hToken As Integer, ByVal dwFlags As Integer, ByVal pszPath As String) As Integer
 
     '========================================================================================
     'Win API calls - unicode
     '========================================================================================
-    Public Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' The buffer passed as lpReturnedString must be at least nSize characters long, because the
-    ''' API writes into it.
-    ''' </summary>
-    Public Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 #End Region
 
 #Region "form & control resize/reposition functions"
@@ -117,7 +110,7 @@ Module ScreenLayoutHelper
             If AppGlobals.RegionRecords(i).SourceImage Is Nothing Then Continue For
             ' 0.12 is combined with the screen factor. Example: screen factor 1.5 gives 0.18, so a
             ' 200-pixel-wide image becomes 36 pixels wide.
-            AppGlobals.RegionRecords(i).ScaledImage = ResizeImage(AppGlobals.RegionRecords(i).SourceImage, 0.12, True)
+            AppGlobals.RegionRecords(i).Image = ResizeImage(AppGlobals.RegionRecords(i).SourceImage, 0.12, True)
         Next i
     End Sub
 

@@ -39,7 +39,7 @@ Partial Public NotInheritable Class ChiSquareFrm
             ScreenLayoutHelper.PlaceFormOnScreen(Me, 848, 677, 619, 677, Me.MainTabs.SelectedIndex, 0)
             ' The flag is cleared again in OnFormClosed, and the visible panels are re-indexed
             ' after each change.
-            AppGlobals.RegionRecords(138).IsOpen = 1
+            AppGlobals.RegionRecords(138).Entered = 1
             PanelLayout.IndexVisiblePanels()
 
             ' The scaled designer splitter distance becomes the upper limit that OnSplitterMoved
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class ChiSquareFrm
         IsDirty = False
     End Sub
     Private Sub OnFormClosed(ByVal d As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        AppGlobals.RegionRecords(138).IsOpen = 0
+        AppGlobals.RegionRecords(138).Entered = 0
         PanelLayout.IndexVisiblePanels()
     End Sub
 

@@ -34,7 +34,7 @@ Partial Public NotInheritable Class Means2SmFrm
 
         ' Record 75 is marked active while the form is open and set back to 0 in FormClosed. Each
         ' change is followed by a reindex of the visible panels.
-        AppGlobals.RegionRecords(75).CfgByte = 1 : PanelLayout.IndexVisiblePanels()
+        AppGlobals.RegionRecords(75).Entered = 1 : PanelLayout.IndexVisiblePanels()
 
         _isLoaded = True
         Modified = True
@@ -48,7 +48,7 @@ Partial Public NotInheritable Class Means2SmFrm
     End Sub
 
     Private Sub HandleFormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        AppGlobals.RegionRecords(75).CfgByte = 0 : PanelLayout.IndexVisiblePanels()
+        AppGlobals.RegionRecords(75).Entered = 0 : PanelLayout.IndexVisiblePanels()
     End Sub
 
     Private Sub HandleCancelPrompt(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked

@@ -26,7 +26,7 @@ Partial Public Class OddsRatioFrm
 
             ' This open flag for record 144 must be reset on close (see OnFormClosed), and panels
             ' re-indexed each time it changes.
-            Charting.AppGlobals.RegionRecords(144).IsOpen = 1
+            Charting.AppGlobals.RegionRecords(144).Entered = 1
             Charting.PanelLayout.IndexVisiblePanels()
 
             ' The cap is taken after placement has sized the form, so the user can shrink the form
@@ -55,7 +55,7 @@ Partial Public Class OddsRatioFrm
 
         ' This is paired with the flag set in LayoutForm. Without it the panel list would still
         ' count this form as open.
-        Charting.AppGlobals.RegionRecords(144).IsOpen = 0
+        Charting.AppGlobals.RegionRecords(144).Entered = 0
         Charting.PanelLayout.IndexVisiblePanels()
 
     End Sub

@@ -158,7 +158,7 @@ Partial Public NotInheritable Class PanelFrm
         End If
 
         ' Cleared whether or not the closing log and send ran.
-        AppGlobals.RegionRecords(ProcIdNum).IsRunning = 0
+        AppGlobals.RegionRecords(ProcIdNum).Entered = 0
 
         PanelLayout.IndexVisiblePanels()
 

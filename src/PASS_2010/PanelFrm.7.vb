@@ -12,7 +12,7 @@ Partial Public NotInheritable Class PanelFrm
         ' Or, not OrElse, so both sides are evaluated. A run is allowed when the settings report a
         ' registration or when the status is Active. Every other status goes to the licence
         ' message and the registration dialog.
-        If AppGlobals.PageLayoutSettings.IsRegistered Or AppGlobals.PageLayoutSettings.Status = ProcessStates.ViewMode2.Active Then
+        If AppGlobals.PageLayoutSettings.IsRegistered Or AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Active Then
             _macroState.Counter = 0
             ' A pending macro action is evaluated before CurrentIndex and HighlightColor are reset
             ' below, because Evaluate reads both. Reversing the order would evaluate entry 0 with
@@ -65,7 +65,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' active procedure form is disabled so no second procedure can be started
                     ' during this run. The running form keeps its own state.
                     For I = 1 To AppGlobals.MaxRecords
-                        If AppGlobals.RegionRecords(I).Active <> 0 Then
+                        If AppGlobals.RegionRecords(I).Entered <> 0 Then
                             If ProcIdNum <> I Then
                                 Select Case I
                                     ' These IDs are never disabled. The same set is used when
@@ -254,7 +254,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' above. Any active form outside the excluded IDs other than this one ends up
                     ' enabled, even if it was disabled before the run.
                     For I = 1 To AppGlobals.MaxRecords
-                        If AppGlobals.RegionRecords(I).Active <> 0 Then
+                        If AppGlobals.RegionRecords(I).Entered <> 0 Then
                             If ProcIdNum <> I Then
                                 Select Case I
                                     ' This list must stay the same as the exclusion list used when
@@ -281,13 +281,13 @@ Partial Public NotInheritable Class PanelFrm
             StopFlag = False
         Else
             ' Statuses not listed here show no message, but the registration dialog still opens.
-            Select Case AppGlobals.PageLayoutSettings.Status
+            Select Case AppGlobals.PageLayoutSettings.LicenseStage
                 Case ProcessStates.ViewMode2.Expired
                     ' ExpirationDate is an OLE Automation date stored as a Double. It is shown
                     ' with the current culture's short date format.
-                    MsgBox(StringTable5.GetResourceId(136454) & AppGlobals.LastMessage & StringTable5.GetResourceId(136465) & DateTime.FromOADate(AppGlobals.PageLayoutSettings.ExpirationDate).ToShortDateString() & StringTable5.GetResourceId(136506), MsgBoxStyle.OkOnly, AppGlobals.LastMessage & StringTable5.GetResourceId(136509))
+                    MsgBox(StringTable5.GetResourceId(136454) & AppGlobals.LastMessage & StringTable5.GetResourceId(136465) & DateTime.FromOADate(AppGlobals.PageLayoutSettings.ExpiryDate).ToShortDateString() & StringTable5.GetResourceId(136506), MsgBoxStyle.OkOnly, AppGlobals.LastMessage & StringTable5.GetResourceId(136509))
                 Case ProcessStates.ViewMode2.SubscriptionExpired
-                    MsgBox(StringTable5.GetResourceId(136454) & AppGlobals.LastMessage & StringTable5.GetResourceId(136562) & DateTime.FromOADate(AppGlobals.PageLayoutSettings.ExpirationDate).ToShortDateString() & StringTable5.GetResourceId(136506), MsgBoxStyle.OkOnly, AppGlobals.LastMessage & StringTable5.GetResourceId(136509))
+                    MsgBox(StringTable5.GetResourceId(136454) & AppGlobals.LastMessage & StringTable5.GetResourceId(136562) & DateTime.FromOADate(AppGlobals.PageLayoutSettings.ExpiryDate).ToShortDateString() & StringTable5.GetResourceId(136506), MsgBoxStyle.OkOnly, AppGlobals.LastMessage & StringTable5.GetResourceId(136509))
                 Case ProcessStates.ViewMode2.Invalid
                     ' An invalid licence message includes SelectedRow as a number, not the
                     ' expiration date.

@@ -45,13 +45,13 @@ Partial Public Class PassFrm
         ReDim ButtonCats(0)
 
         'Display the User Message type
-        DirectCast(GetLabel19(), Label).Text = ThisCategory.LongName & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
+        DirectCast(GetLabel19(), Label).Text = ThisCategory.Caption & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
 
         Dim i As Integer
 
         ' Slot 0 of ShortPrompts is never used, so the question count above is Length - 1.
         For i = 1 To ThisCategory.ShortPrompts.Length - 1
-            Call AddProcButton(AppGlobals.RegionRecords(ThisCategory.ShortPrompts(i)).Text, ThisCategory.ShortPrompts(i))
+            Call AddProcButton(AppGlobals.RegionRecords(ThisCategory.ShortPrompts(i)).Name, ThisCategory.ShortPrompts(i))
         Next
 
         ExportMenu.Text = ""
@@ -65,7 +65,7 @@ Partial Public Class PassFrm
 
         For temp = 1 To AppGlobals.MaxRecords
             ' Appends onto what strMsg already holds, one "index: " per record with text.
-            If AppGlobals.RegionRecords(temp).Text <> "" Then
+            If AppGlobals.RegionRecords(temp).Name <> "" Then
                 strMsg = strMsg & temp & ": "
             End If
 

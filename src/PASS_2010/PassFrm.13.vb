@@ -27,11 +27,11 @@ Partial Public NotInheritable Class PassFrm
         Next
         Charting.SortRoutines.ArgSortMixedStrings(0, n, _itemNames, arrayindexes)
 
-        TocaoNode.ItemIndexes = New Integer(n) {}
+        TocaoNode.ShortPrompts = New Integer(n) {}
         For i = 1 To n
             ' Takes each part at the position the sort put in arrayindexes, so ItemIndexes keeps
             ' the part numbers in the sorted name order rather than their order in NodeText.
-            TocaoNode.ItemIndexes(i) = CInt(TOCparts(arrayindexes(i)))
+            TocaoNode.ShortPrompts(i) = CInt(TOCparts(arrayindexes(i)))
         Next
 
     End Sub

@@ -364,9 +364,9 @@ Partial Public NotInheritable Class PassFrm
         For rowIndex = 1 To AppGlobals.MaxRecords
             ' Only rows with more than one entry contribute. Entries(0) is never collected,
             ' because the inner loop starts at 1.
-            If _pageRows(rowIndex).Entries.Length > 1 Then
-                For valueIndex = 1 To _pageRows(rowIndex).Entries.Length - 1
-                    allValues(valueCount) = _pageRows(rowIndex).Entries(valueIndex)
+            If _pageRows(rowIndex).ClassificationArray.Length > 1 Then
+                For valueIndex = 1 To _pageRows(rowIndex).ClassificationArray.Length - 1
+                    allValues(valueCount) = _pageRows(rowIndex).ClassificationArray(valueIndex)
                     valueCount = valueCount + 1
                     ' Growth happens when the next free index reaches the last slot, so that slot
                     ' is still empty at that moment. For example, after 1000 values the bounds go

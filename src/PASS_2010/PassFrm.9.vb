@@ -242,7 +242,7 @@ Partial Public NotInheritable Class PassFrm
 
             'Collect the captions
             For AddDB = 1 To ButtonQty
-                _itemNames(AddDB) = AppGlobals.RegionRecords(CInt(SelArray(AddDB))).FormID
+                _itemNames(AddDB) = AppGlobals.RegionRecords(CInt(SelArray(AddDB))).Name
             Next
 
             ' Nodes 30 and 31 keep the order their lists were built in. Every other node is
@@ -265,7 +265,7 @@ Partial Public NotInheritable Class PassFrm
                 ' The caption and the record number are both read through SortIndex, so each
                 ' button stays paired with its own record. With SelArray "12","5","40" and
                 ' SortIndex 2,1,3, the buttons are added for records 5, 12 and 40.
-                AddProcButton(AppGlobals.RegionRecords(CInt(SelArray(SortIndex(AddDB)))).FormID, CInt(SelArray(SortIndex(AddDB))))
+                AddProcButton(AppGlobals.RegionRecords(CInt(SelArray(SortIndex(AddDB)))).Name, CInt(SelArray(SortIndex(AddDB))))
             Next
 
             ' This runs only when the list has items. For an empty list, _configPath keeps the

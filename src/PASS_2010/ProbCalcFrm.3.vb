@@ -53,7 +53,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
             ' Record 72 goes to 1 here and back to 0 on close; the visible-panel index is rebuilt
             ' after each change so it matches.
-            Charting.AppGlobals.RegionRecords(72).ShowStatus = 1
+            Charting.AppGlobals.RegionRecords(72).Entered = 1
             Charting.PanelLayout.IndexVisiblePanels()
 
             ' Set after scaling and placement, so the cap is the final scaled size; the form can
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
     Private Sub ProbCalcFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
-        Charting.AppGlobals.RegionRecords(72).ShowStatus = 0
+        Charting.AppGlobals.RegionRecords(72).Entered = 0
         Charting.PanelLayout.IndexVisiblePanels()
 
     End Sub

@@ -43,12 +43,12 @@ Public NotInheritable Class RegistrationFrm
     End Sub
 
     Sub SetLicenseStatusText()
-        If AppGlobals.PageLayoutSettings.IsUnLimited = True Or AppGlobals.PageLayoutSettings.ValidationStatus = ProcessStates.ViewMode2.Valid Then
+        If AppGlobals.PageLayoutSettings.IsUnLimited = True Or AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Valid Then
             SnStatusLabel.Text = "لایسنس نامحدود"
             SnStatusLabel.ForeColor = Color.Green
             LicenseStatusPictureBox.Image = ImageResources.License_Accepted
         Else
-            Select Case AppGlobals.PageLayoutSettings.ValidationStatus
+            Select Case AppGlobals.PageLayoutSettings.LicenseStage
                 Case ProcessStates.ViewMode2.Trial
                     SnStatusLabel.Text = "نسخه آزمایشی"
                 Case Else
@@ -82,8 +82,8 @@ Public NotInheritable Class RegistrationFrm
 
         ' Slots run from 1 to MaxRecords. Slots with ItemState 0 keep their title.
         For ModuleCnt = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(ModuleCnt).ItemState <> 0 Then
-                AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).DisplayString & " " & AppGlobals.PageLayoutSettings.ConfigName)
+            If AppGlobals.RegionRecords(ModuleCnt).Entered <> 0 Then
+                AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).ProcName & " " & AppGlobals.PageLayoutSettings.ConfigName)
             End If
         Next
 

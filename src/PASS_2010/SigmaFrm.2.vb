@@ -36,7 +36,7 @@ Partial Public NotInheritable Class SigmaFrm
             ToolTipStyler.ConfigureToolTip(InfoToolTip, Me)
             ' Marks region 137 as open while the form exists; OnFormClosed clears it, and the
             ' visible panels are re-indexed after each change.
-            AppGlobals.RegionRecords(137).Loaded = 1
+            AppGlobals.RegionRecords(137).Entered = 1
             PanelLayout.IndexVisiblePanels()
             ' The scaled designer distance becomes both the upper limit and the current position
             ' of the splitter.
@@ -67,7 +67,7 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
 
     Private Sub OnFormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        AppGlobals.RegionRecords(137).Loaded = 0
+        AppGlobals.RegionRecords(137).Entered = 0
         PanelLayout.IndexVisiblePanels()
     End Sub
 

@@ -64,7 +64,7 @@ Partial Public NotInheritable Class SurviveFrm
             RichTextFormatter.AttachHandlers(Me, RichTextFormatter.ContentKind.Page)
 
             ToolTipStyler.ConfigureToolTip(HelpToolTip, Me)
-            AppGlobals.RegionRecords(305).Status = 1
+            AppGlobals.RegionRecords(305).Entered = 1
             PanelLayout.IndexVisiblePanels()
             ' The design-time splitter distance is scaled once and kept as the minimum, then
             ' applied back to the splitter.

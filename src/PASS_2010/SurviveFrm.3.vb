@@ -38,7 +38,7 @@ Partial Public NotInheritable Class SurviveFrm
 	Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		' 305 is the id this screen uses both here and in IndexC. It is marked closed before the
 		' visible panels are reindexed.
-		AppGlobals.RegionRecords(305).IsOpen = 0
+		AppGlobals.RegionRecords(305).Entered = 0
 		PanelLayout.IndexVisiblePanels()
 	End Sub
 
