@@ -1,0 +1,60 @@
+Imports Charting
+
+Public Class LicenceTests
+
+    ' A fresh, empty settings folder with the licence (Layout) settings file path in it, and a
+    ' licence state that nothing has set, as at the first start.
+    Private Shared Function FreshLayoutFile() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        AppGlobals.PageLayoutSettings = New Codes.PageLayout2
+        AppGlobals.SelectedRow = 7
+        AppGlobals.StatusText = IO.Path.Combine(folder, "layout.ini")
+        Return AppGlobals.StatusText
+    End Function
+
+    Private Shared Function Layout(ByVal section As Integer, ByVal key As Integer) As String
+        Return ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Layout, StringTable5.GetResourceId(section), StringTable5.GetResourceId(key), "")
+    End Function
+
+    <Fact>
+    Public Sub FirstStartFromEmptySettingsFolderIsUnregistered()
+        Dim file As String = FreshLayoutFile()
+        Dim today As String = CStr(CInt(Date.Today.ToOADate))
+
+        ' The start's licence steps, in RunStartup's order.
+        LicenseChecker.Initialize()
+        LicenseChecker.UpdateConfig(0)
+        LicenseChecker.CheckLicense()
+
+        With AppGlobals.PageLayoutSettings
+            Assert.False(.IsRegistered)
+            Assert.False(.IsValid)
+            Assert.Equal(ProcessStates.ViewMode2.Invalid, .LicenseStage)
+            Assert.Equal(StringTable5.GetResourceId(1949), .SerialText)
+        End With
+        ' The Layout file holds the default serial, the first-run day and the last run day.
+        Assert.True(IO.File.Exists(file))
+        Assert.Equal(StringTable5.GetResourceId(1949), Layout(324697, 324658))
+        Assert.Equal(today, Layout(290210, 324658))
+        Assert.Equal(today, Layout(290210, 326109))
+    End Sub
+
+    <Fact>
+    Public Sub WindingTheClockBackDoesNotReopenAnExpiredTrial()
+        FreshLayoutFile()
+        Dim later As Double = Date.Today.AddDays(30).ToOADate
+        ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Layout, StringTable5.GetResourceId(290210), StringTable5.GetResourceId(326109), CStr(later), True)
+
+        LicenseChecker.Initialize()
+        Assert.Equal(later, AppGlobals.PageLayoutSettings.LastRunDate)
+        Assert.Equal(CStr(later), Layout(290210, 326109))
+
+        ' A trial that ends before the stored last run day has expired, though today is earlier.
+        AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Trial
+        AppGlobals.PageLayoutSettings.ExpiryDate = Date.Today.AddDays(10).ToOADate
+        LicenseChecker.RunDailyStep()
+        Assert.Equal(ProcessStates.ViewMode2.TrialExpired, AppGlobals.PageLayoutSettings.LicenseStage)
+    End Sub
+
+End Class
