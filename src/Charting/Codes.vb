@@ -45,7 +45,6 @@ Public Module Codes
         Public DescriptionMessage As String
         Public SerialText As String
         Public SerialNumber As String
-        Public SerialNumberValue As Double
         Public SerialFlag As Boolean
         Public SettingNumber As Integer
         Public SNConfig As String
@@ -78,6 +77,8 @@ Public Module Codes
         Public Image As Image
         Public UsesTree As Integer
         Public Entered As Integer
+        Public InUse As Integer
+        Public ItemState As Integer
         Public Flag As Integer
         Public RecordCount As Integer
     End Structure

@@ -188,7 +188,7 @@ Partial Friend Module MenuCommands
 
 
                 Case My.Forms.GetPassForm().Menu_Help_SerialNumber.Name, My.Forms.GetPanelForm().Menu_Help_SerialNumber.Name
-                    My.Forms.GetRegistrationForm().ShowRegistration()
+                    My.Forms.GetRegistrationForm().ShowDialogAndDispose()
                 Case My.Forms.GetPassForm().Menu_Help_Citation.Name
                     My.Forms.GetCitationForm().ShowCitation()
                 Case My.Forms.GetPassForm().GetContactUsMenuItem().Name

@@ -286,7 +286,7 @@ Public Class MacroFrm
         MacroRunner.UpdateMenuItem(My.Forms.PassFrm.Menu_Tools_Macros_Play)
         ' Records run from 1 to MaxRecords. Only in-use records have a panel menu to update.
         For iCount As Integer = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(iCount).Entered <> 0 Then
+            If AppGlobals.RegionRecords(iCount).InUse <> 0 Then
                 MacroRunner.UpdateMenuItem(AppGlobals.PanelForms(iCount).Menu_Tools_Macros_Play)
             End If
         Next

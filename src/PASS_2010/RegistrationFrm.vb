@@ -16,8 +16,8 @@ Public NotInheritable Class RegistrationFrm
         End If
 
         ' "Not Found" marks a missing serial, and the box is then left empty.
-        If AppGlobals.PageLayoutSettings.SerialNumber <> "Not Found" Then
-            SerialNumberTextBox.Text = AppGlobals.PageLayoutSettings.SerialNumber
+        If AppGlobals.PageLayoutSettings.SerialText <> "Not Found" Then
+            SerialNumberTextBox.Text = AppGlobals.PageLayoutSettings.SerialText
         End If
 
         SetLicenseStatusText()
@@ -32,8 +32,8 @@ Public NotInheritable Class RegistrationFrm
         ' Setting the text in Load fires this handler, and the guard stops it from saving the
         ' serial or re-checking the licence then. After Load, every keystroke does both.
         If FormLoadCompleted = True Then
-            AppGlobals.PageLayoutSettings.SerialNumber = Trim(SerialNumberTextBox.Text)
-            AppGlobals.PageLayoutSettings.SerialNumberValue = ScreenLayoutHelper.ParseNumericString(AppGlobals.PageLayoutSettings.SerialNumber)
+            AppGlobals.PageLayoutSettings.SerialText = Trim(SerialNumberTextBox.Text)
+            AppGlobals.PageLayoutSettings.SerialNumber = ScreenLayoutHelper.ParseNumericString(AppGlobals.PageLayoutSettings.SerialText)
 
             LicenseChecker.CheckLicense()
             SetLicenseStatusText()
@@ -82,7 +82,7 @@ Public NotInheritable Class RegistrationFrm
 
         ' Slots run from 1 to MaxRecords. Slots with ItemState 0 keep their title.
         For ModuleCnt = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(ModuleCnt).Entered <> 0 Then
+            If AppGlobals.RegionRecords(ModuleCnt).ItemState <> 0 Then
                 AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).ProcName & " " & AppGlobals.PageLayoutSettings.ConfigName)
             End If
         Next

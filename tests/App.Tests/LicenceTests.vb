@@ -41,6 +41,24 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
+    Public Sub AnEnteredSerialIsStoredAndReadBackButRegistersNothing()
+        FreshLayoutFile()
+        LicenseChecker.Initialize()
+        AppGlobals.PageLayoutSettings.SerialText = " 1234-5678 "
+
+        ' As the registration dialog does on close, then as the next start reads it.
+        LicenseChecker.UpdateConfig(1)
+        AppGlobals.PageLayoutSettings = New Codes.PageLayout2
+        LicenseChecker.UpdateConfig(0)
+        LicenseChecker.CheckLicense()
+
+        Assert.Equal("1234-5678", AppGlobals.PageLayoutSettings.SerialText)
+        Assert.Equal("12345678", AppGlobals.PageLayoutSettings.SerialNumber)
+        Assert.False(AppGlobals.PageLayoutSettings.IsRegistered)
+        Assert.Equal(ProcessStates.ViewMode2.Invalid, AppGlobals.PageLayoutSettings.LicenseStage)
+    End Sub
+
+    <Fact>
     Public Sub WindingTheClockBackDoesNotReopenAnExpiredTrial()
         FreshLayoutFile()
         Dim later As Double = Date.Today.AddDays(30).ToOADate
