@@ -1,0 +1,407 @@
+' Replacement of the outside custom control library "Controls": the buttons that open a popup
+' grid of image or text buttons (SplitButton, DropDownButton, DropDownButtonOrange) and that
+' popup grid itself, which the program reaches as the button's DDWT.
+
+Namespace Controls
+
+    ''' <summary>A button that opens the popup grid DDWT when clicked. GetWindowReady is raised just
+    ''' before the grid opens, so that its handler can size the grid and fill DDWT.B(1 ...
+    ''' ButtonCount). Picking a cell sets SelectedIndex (0 for B(1)) and raises ButtonClicked; the
+    ''' custom button under the grid raises CustomButtonClicked.</summary>
+    Public MustInherit Class PopupGridButton
+        Inherits Button
+
+        Public ReadOnly DDWT As New DDWTWindow()
+        Public popupHelper As Object
+        Private _selectedIndex As Integer = -1
+
+        Public Event GetWindowReady As EventHandler
+        Public Event ButtonClicked As EventHandler
+        Public Event CustomButtonClicked As EventHandler
+
+        ''' <summary>The 0-based index of the last cell picked in the grid; -1 before any pick.</summary>
+        Public ReadOnly Property SelectedIndex As Integer
+            Get
+                Return _selectedIndex
+            End Get
+        End Property
+
+        Public Property ButtonCount As Integer
+            Get
+                Return DDWT.ButtonCount
+            End Get
+            Set(value As Integer)
+                DDWT.ButtonCount = value
+            End Set
+        End Property
+
+        Public Property ButtonHeight As Integer
+            Get
+                Return DDWT.ButtonHeight
+            End Get
+            Set(value As Integer)
+                DDWT.ButtonHeight = value
+            End Set
+        End Property
+
+        Public Property ButtonWidth As Integer
+            Get
+                Return DDWT.ButtonWidth
+            End Get
+            Set(value As Integer)
+                DDWT.ButtonWidth = value
+            End Set
+        End Property
+
+        Public Property ColumnCount As Integer
+            Get
+                Return DDWT.ColumnCount
+            End Get
+            Set(value As Integer)
+                DDWT.ColumnCount = value
+            End Set
+        End Property
+
+        Public Property SeparatorHeight As Integer
+            Get
+                Return DDWT.SeparatorHeight
+            End Get
+            Set(value As Integer)
+                DDWT.SeparatorHeight = value
+            End Set
+        End Property
+
+        Public Property ButtonTextColor As Color
+            Get
+                Return DDWT.ButtonTextColor
+            End Get
+            Set(value As Color)
+                DDWT.ButtonTextColor = value
+            End Set
+        End Property
+
+        Public Property CustomButtonShow As Boolean
+            Get
+                Return DDWT.CustomButtonShow
+            End Get
+            Set(value As Boolean)
+                DDWT.CustomButtonShow = value
+            End Set
+        End Property
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            MyBase.OnClick(e)
+            RaiseEvent GetWindowReady(Me, EventArgs.Empty)
+            DDWT.Open(Me, AddressOf OnCellPicked, AddressOf OnCustomPicked)
+        End Sub
+
+        Private Sub OnCellPicked(index As Integer)
+            _selectedIndex = index - 1
+            RaiseEvent ButtonClicked(Me, EventArgs.Empty)
+        End Sub
+
+        Private Sub OnCustomPicked()
+            RaiseEvent CustomButtonClicked(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Draws the drop-down arrow at the right edge.</summary>
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim x As Integer = Width - 10
+            Dim y As Integer = Height \ 2 - 1
+            If x < 4 Then Exit Sub
+            Dim arrow() As Point = {New Point(x - 3, y), New Point(x + 4, y), New Point(x, y + 4)}
+            e.Graphics.FillPolygon(If(Enabled, Brushes.Black, Brushes.Gray), arrow)
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then DDWT.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+
+    ''' <summary>The colour and style grid button of the chart dialogs.</summary>
+    Public Class SplitButton
+        Inherits PopupGridButton
+
+        Public Property CustomButtonHeight As Integer
+            Get
+                Return DDWT.CustomButtonHeight
+            End Get
+            Set(value As Integer)
+                DDWT.CustomButtonHeight = value
+            End Set
+        End Property
+
+        Public Property CustomButtonText As String
+            Get
+                Return DDWT.CustomButtonText
+            End Get
+            Set(value As String)
+                DDWT.CustomButtonText = value
+            End Set
+        End Property
+
+        Public Property SeparatorColor As Color
+            Get
+                Return DDWT.SeparatorColor
+            End Get
+            Set(value As Color)
+                DDWT.SeparatorColor = value
+            End Set
+        End Property
+
+        Public Property LabelBackgroundColor As Color
+            Get
+                Return DDWT.LabelBackgroundColor
+            End Get
+            Set(value As Color)
+                DDWT.LabelBackgroundColor = value
+            End Set
+        End Property
+
+        Public Property LabelForeColor As Color
+            Get
+                Return DDWT.LabelForeColor
+            End Get
+            Set(value As Color)
+                DDWT.LabelForeColor = value
+            End Set
+        End Property
+
+        Public Property LabelLayoutString As String
+            Get
+                Return DDWT.LabelLayoutString
+            End Get
+            Set(value As String)
+                DDWT.LabelLayoutString = value
+            End Set
+        End Property
+
+        Public Property LabelTextString As String
+            Get
+                Return DDWT.LabelTextString
+            End Get
+            Set(value As String)
+                DDWT.LabelTextString = value
+            End Set
+        End Property
+
+        Public Property ButtonTextFont As Font
+            Get
+                Return DDWT.ButtonTextFont
+            End Get
+            Set(value As Font)
+                DDWT.ButtonTextFont = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>The grid button of the line, fill and symbol dialogs.</summary>
+    Public Class DropDownButton
+        Inherits PopupGridButton
+
+        ''' <summary>Width in pixels of the frame around the popup grid.</summary>
+        Public Property BorderWidth As Integer
+            Get
+                Return DDWT.BorderWidth
+            End Get
+            Set(value As Integer)
+                DDWT.BorderWidth = value
+            End Set
+        End Property
+
+        ''' <summary>Kept as set; the grid's layout comes from ButtonCount and ColumnCount.</summary>
+        Public Property ButtonLayoutString As String
+    End Class
+
+    ''' <summary>The orange drop-down button of the main windows' tool bars.</summary>
+    Public Class DropDownButtonOrange
+        Inherits DropDownButton
+    End Class
+
+    ''' <summary>The popup grid: ButtonCount buttons B(1) ... B(ButtonCount) in ColumnCount columns,
+    ''' under a label strip (the first text of the "~"-separated LabelTextString) and over an
+    ''' optional custom button. B(i) keeps its Image between openings.</summary>
+    Public Class DDWTWindow
+        Implements IDisposable
+
+        Public B() As Button = {New Button()}
+        Private _buttonCount As Integer
+
+        Public ButtonHeight As Integer
+        Public ButtonWidth As Integer
+        Public ButtonHeightInc As Integer
+        Public ButtonWidthInc As Integer
+        Public ColumnCount As Integer = 1
+        Public SeparatorHeight As Integer
+        Public SeparatorColor As Color = SystemColors.ControlLight
+        Public LabelLayoutString As String = ""
+        Public LabelTextString As String = ""
+        Public LabelBackgroundColor As Color = SystemColors.Control
+        Public LabelForeColor As Color = SystemColors.ControlText
+        Public LabelFont As Font
+        Public ButtonTextString As String = ""
+        Public ButtonTextColor As Color = SystemColors.ControlText
+        Public ButtonTextFont As Font
+        Public CustomButtonShow As Boolean
+        Public CustomButtonText As String = ""
+        Public CustomButtonHeight As Integer
+        Public CustomButtonImageAlign As ContentAlignment = ContentAlignment.MiddleCenter
+        Public CustomButtonPadding As Padding
+        Friend BorderWidth As Integer = 1
+
+        Private _popup As ToolStripDropDown
+        Private _panel As Panel
+        Private _customButton As Button
+        Private _onPick As Action(Of Integer)
+        Private _onCustom As Action
+
+        ''' <summary>The number of grid buttons; B is resized to hold B(1) ... B(ButtonCount).</summary>
+        Public Property ButtonCount As Integer
+            Get
+                Return _buttonCount
+            End Get
+            Set(value As Integer)
+                If value < 0 Then value = 0
+                Dim old As Integer = B.Length
+                ReDim Preserve B(value)
+                For i As Integer = old To value
+                    B(i) = NewCell(i)
+                Next
+                _buttonCount = value
+            End Set
+        End Property
+
+        Private Function NewCell(index As Integer) As Button
+            Dim cell As New Button()
+            cell.FlatStyle = FlatStyle.Flat
+            cell.FlatAppearance.BorderColor = SystemColors.ControlLight
+            cell.Margin = Padding.Empty
+            cell.ImageAlign = ContentAlignment.MiddleCenter
+            AddHandler cell.Click, Sub() Pick(index)
+            Return cell
+        End Function
+
+        Private Sub Pick(index As Integer)
+            Close()
+            If _onPick IsNot Nothing Then _onPick(index)
+        End Sub
+
+        Private Sub PickCustom()
+            Close()
+            If _onCustom IsNot Nothing Then _onCustom()
+        End Sub
+
+        Private Sub Close()
+            If _popup IsNot Nothing AndAlso _popup.Visible Then _popup.Close()
+        End Sub
+
+        ''' <summary>Lays the grid out from the current settings and shows it under owner.</summary>
+        Friend Sub Open(owner As Control, onPick As Action(Of Integer), onCustom As Action)
+            _onPick = onPick
+            _onCustom = onCustom
+            If _popup Is Nothing Then
+                _panel = New Panel()
+                _customButton = New Button()
+                AddHandler _customButton.Click, Sub() PickCustom()
+                Dim host As New ToolStripControlHost(_panel)
+                host.Margin = Padding.Empty
+                host.Padding = Padding.Empty
+                host.AutoSize = False
+                _popup = New ToolStripDropDown()
+                _popup.Padding = Padding.Empty
+                _popup.Items.Add(host)
+            End If
+            Dim size As Size = Layout(owner.Font)
+            Dim host2 As ToolStripItem = _popup.Items(0)
+            host2.Size = size
+            _popup.Size = size
+            _popup.Show(owner, New Point(0, owner.Height))
+        End Sub
+
+        Private Function Layout(ownerFont As Font) As Size
+            _panel.SuspendLayout()
+            _panel.Controls.Clear()
+            Dim border As Integer = Math.Max(0, BorderWidth)
+            Dim columns As Integer = Math.Max(1, ColumnCount)
+            Dim rows As Integer = (_buttonCount + columns - 1) \ columns
+            Dim texts() As String = If(ButtonTextString, "").Split("~"c)
+            Dim textFont As Font = If(ButtonTextFont, ownerFont)
+            Dim cellWidth As Integer = If(ButtonWidth > 0, ButtonWidth, 24) + ButtonWidthInc
+            Dim cellHeight As Integer = If(ButtonHeight > 0, ButtonHeight, If(ButtonTextString <> "", textFont.Height, 24)) + ButtonHeightInc
+            Dim gridWidth As Integer = columns * cellWidth
+            Dim y As Integer = border
+
+            Dim heading As String = ""
+            For Each part As String In If(LabelTextString, "").Split("~"c)
+                If part <> "" Then heading = part : Exit For
+            Next
+            If heading <> "" Then
+                Dim label As New Label()
+                label.AutoSize = False
+                label.Text = heading
+                label.Font = If(LabelFont, ownerFont)
+                label.ForeColor = LabelForeColor
+                label.BackColor = LabelBackgroundColor
+                label.TextAlign = ContentAlignment.MiddleLeft
+                label.SetBounds(border, y, gridWidth, label.Font.Height + 6)
+                _panel.Controls.Add(label)
+                y += label.Height
+                y = AddSeparator(border, y, gridWidth)
+            End If
+
+            For i As Integer = 1 To _buttonCount
+                Dim cell As Button = B(i)
+                If i - 1 < texts.Length AndAlso texts(i - 1) <> "" Then
+                    cell.Text = texts(i - 1)
+                    cell.Font = textFont
+                    cell.ForeColor = ButtonTextColor
+                    cell.TextAlign = ContentAlignment.MiddleLeft
+                End If
+                cell.SetBounds(border + ((i - 1) Mod columns) * cellWidth, y + ((i - 1) \ columns) * cellHeight, cellWidth, cellHeight)
+                _panel.Controls.Add(cell)
+            Next
+            y += rows * cellHeight
+
+            If CustomButtonShow Then
+                y = AddSeparator(border, y, gridWidth)
+                _customButton.Text = CustomButtonText
+                _customButton.Font = If(ButtonTextFont, ownerFont)
+                _customButton.ForeColor = ButtonTextColor
+                _customButton.ImageAlign = CustomButtonImageAlign
+                _customButton.TextAlign = ContentAlignment.MiddleCenter
+                _customButton.Padding = CustomButtonPadding
+                _customButton.FlatStyle = FlatStyle.Flat
+                _customButton.SetBounds(border, y, gridWidth, If(CustomButtonHeight > 0, CustomButtonHeight, 24))
+                _panel.Controls.Add(_customButton)
+                y += _customButton.Height
+            End If
+
+            _panel.BackColor = If(border > 0, SystemColors.ControlDark, SystemColors.Control)
+            _panel.Padding = New Padding(border)
+            _panel.Size = New Size(gridWidth + 2 * border, y + border)
+            _panel.ResumeLayout()
+            Return _panel.Size
+        End Function
+
+        Private Function AddSeparator(x As Integer, y As Integer, width As Integer) As Integer
+            If SeparatorHeight <= 0 Then Return y
+            Dim line As New Label()
+            line.AutoSize = False
+            line.BackColor = SeparatorColor
+            line.SetBounds(x, y, width, SeparatorHeight)
+            _panel.Controls.Add(line)
+            Return y + SeparatorHeight
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If _popup IsNot Nothing Then
+                _panel.Controls.Clear()
+                _popup.Dispose()
+                _popup = Nothing
+            End If
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,74 @@
+' Replacement of the outside custom control library "Controls": the controls that add nothing
+' the program uses to the Windows Forms control they stand for.
+
+Namespace Controls
+
+    Public Class PanelNC
+        Inherits Panel
+    End Class
+
+    Public Class LabelNC
+        Inherits Label
+    End Class
+
+    Public Class ButtonNC
+        Inherits Button
+    End Class
+
+    Public Class CheckBoxNC
+        Inherits CheckBox
+    End Class
+
+    Public Class PictureBoxNC
+        Inherits PictureBox
+    End Class
+
+    Public Class SpinBoxNC
+        Inherits NumericUpDown
+    End Class
+
+    Public Class RadioButtonNC
+        Inherits RadioButton
+    End Class
+
+    Public Class ComboBoxNC
+        Inherits ComboBox
+    End Class
+
+    Public Class TextBoxNC
+        Inherits TextBox
+    End Class
+
+    Public Class ListBoxNC
+        Inherits ListBox
+    End Class
+
+    Public Class TabControlNC
+        Inherits TabControl
+    End Class
+
+    Public Class ToolTipNC
+        Inherits ToolTip
+    End Class
+
+    Public Class PanelBlueBorder
+        Inherits Panel
+    End Class
+
+    Public Class PanelBlueTop
+        Inherits Panel
+    End Class
+
+    Public Class PanelFormBack
+        Inherits Panel
+    End Class
+
+    Public Class ButtonGreen
+        Inherits Button
+    End Class
+
+    Public Class ButtonRed
+        Inherits Button
+    End Class
+
+End Namespace
