@@ -278,6 +278,7 @@ Namespace Controls
             cell.FlatStyle = FlatStyle.Flat
             cell.FlatAppearance.BorderColor = SystemColors.ControlLight
             cell.Margin = Padding.Empty
+            cell.BackColor = SystemColors.Control
             cell.ImageAlign = ContentAlignment.MiddleCenter
             AddHandler cell.Click, Sub() Pick(index)
             Return cell
@@ -308,20 +309,19 @@ Namespace Controls
                 Dim host As New ToolStripControlHost(_panel)
                 host.Margin = Padding.Empty
                 host.Padding = Padding.Empty
-                host.AutoSize = False
                 _popup = New ToolStripDropDown()
                 _popup.Padding = Padding.Empty
                 _popup.Items.Add(host)
             End If
-            Dim size As Size = Layout(owner.Font)
-            Dim host2 As ToolStripItem = _popup.Items(0)
-            host2.Size = size
-            _popup.Size = size
+            Layout(owner.Font)
             _popup.Show(owner, New Point(0, owner.Height))
         End Sub
 
-        Private Function Layout(ownerFont As Font) As Size
+        Private Sub Layout(ownerFont As Font)
             _panel.SuspendLayout()
+            For i As Integer = _panel.Controls.Count - 1 To 0 Step -1
+                If TypeOf _panel.Controls(i) Is Label Then _panel.Controls(i).Dispose()
+            Next
             _panel.Controls.Clear()
             Dim border As Integer = Math.Max(0, BorderWidth)
             Dim columns As Integer = Math.Max(1, ColumnCount)
@@ -373,6 +373,7 @@ Namespace Controls
                 _customButton.TextAlign = ContentAlignment.MiddleCenter
                 _customButton.Padding = CustomButtonPadding
                 _customButton.FlatStyle = FlatStyle.Flat
+                _customButton.BackColor = SystemColors.Control
                 _customButton.SetBounds(border, y, gridWidth, If(CustomButtonHeight > 0, CustomButtonHeight, 24))
                 _panel.Controls.Add(_customButton)
                 y += _customButton.Height
@@ -382,8 +383,7 @@ Namespace Controls
             _panel.Padding = New Padding(border)
             _panel.Size = New Size(gridWidth + 2 * border, y + border)
             _panel.ResumeLayout()
-            Return _panel.Size
-        End Function
+        End Sub
 
         Private Function AddSeparator(x As Integer, y As Integer, width As Integer) As Integer
             If SeparatorHeight <= 0 Then Return y
