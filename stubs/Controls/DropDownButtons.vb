@@ -220,13 +220,19 @@ Namespace Controls
         Inherits DropDownButton
     End Class
 
-    ''' <summary>The popup grid: ButtonCount buttons B(1) ... B(ButtonCount) in ColumnCount columns,
-    ''' under a label strip (the first text of the "~"-separated LabelTextString) and over an
-    ''' optional custom button. B(i) keeps its Image between openings.</summary>
+    ''' <summary>One cell of the popup grid: the image its button shows.</summary>
+    Public Structure DDWTCell
+        Public Image As Image
+    End Structure
+
+    ''' <summary>The popup grid: ButtonCount buttons showing B(1).Image ... B(ButtonCount).Image in
+    ''' ColumnCount columns, under a label strip (the first text of the "~"-separated
+    ''' LabelTextString) and over an optional custom button. B keeps its images between openings;
+    ''' the program may also ReDim it itself to clear them.</summary>
     Public Class DDWTWindow
         Implements IDisposable
 
-        Public B() As Button = {New Button()}
+        Public B() As DDWTCell = {}
         Private _buttonCount As Integer
 
         Public ButtonHeight As Integer
@@ -254,34 +260,37 @@ Namespace Controls
         Private _popup As ToolStripDropDown
         Private _panel As Panel
         Private _customButton As Button
+        Private ReadOnly _cells As New List(Of Button)
         Private _onPick As Action(Of Integer)
         Private _onCustom As Action
 
-        ''' <summary>The number of grid buttons; B is resized to hold B(1) ... B(ButtonCount).</summary>
+        ''' <summary>The number of grid buttons. B grows to hold B(0) ... B(ButtonCount + 1): the
+        ''' line-style menus fill one image past their count.</summary>
         Public Property ButtonCount As Integer
             Get
                 Return _buttonCount
             End Get
             Set(value As Integer)
                 If value < 0 Then value = 0
-                Dim old As Integer = B.Length
-                ReDim Preserve B(value)
-                For i As Integer = old To value
-                    B(i) = NewCell(i)
-                Next
+                If B Is Nothing OrElse B.Length < value + 2 Then ReDim Preserve B(value + 1)
                 _buttonCount = value
             End Set
         End Property
 
-        Private Function NewCell(index As Integer) As Button
-            Dim cell As New Button()
-            cell.FlatStyle = FlatStyle.Flat
-            cell.FlatAppearance.BorderColor = SystemColors.ControlLight
-            cell.Margin = Padding.Empty
-            cell.BackColor = SystemColors.Control
-            cell.ImageAlign = ContentAlignment.MiddleCenter
-            AddHandler cell.Click, Sub() Pick(index)
-            Return cell
+        ''' <summary>The button of grid cell number index (from 1), made on first use.</summary>
+        Private Function Cell(index As Integer) As Button
+            While _cells.Count < index
+                Dim number As Integer = _cells.Count + 1
+                Dim c As New Button()
+                c.FlatStyle = FlatStyle.Flat
+                c.FlatAppearance.BorderColor = SystemColors.ControlLight
+                c.Margin = Padding.Empty
+                c.BackColor = SystemColors.Control
+                c.ImageAlign = ContentAlignment.MiddleCenter
+                AddHandler c.Click, Sub() Pick(number)
+                _cells.Add(c)
+            End While
+            Return _cells(index - 1)
         End Function
 
         Private Sub Pick(index As Integer)
@@ -352,15 +361,14 @@ Namespace Controls
             End If
 
             For i As Integer = 1 To _buttonCount
-                Dim cell As Button = B(i)
-                If i - 1 < texts.Length AndAlso texts(i - 1) <> "" Then
-                    cell.Text = texts(i - 1)
-                    cell.Font = textFont
-                    cell.ForeColor = ButtonTextColor
-                    cell.TextAlign = ContentAlignment.MiddleLeft
-                End If
-                cell.SetBounds(border + ((i - 1) Mod columns) * cellWidth, y + ((i - 1) \ columns) * cellHeight, cellWidth, cellHeight)
-                _panel.Controls.Add(cell)
+                Dim button As Button = Cell(i)
+                button.Image = If(B IsNot Nothing AndAlso i < B.Length, B(i).Image, Nothing)
+                button.Text = If(i - 1 < texts.Length, texts(i - 1), "")
+                button.Font = textFont
+                button.ForeColor = ButtonTextColor
+                button.TextAlign = ContentAlignment.MiddleLeft
+                button.SetBounds(border + ((i - 1) Mod columns) * cellWidth, y + ((i - 1) \ columns) * cellHeight, cellWidth, cellHeight)
+                _panel.Controls.Add(button)
             Next
             y += rows * cellHeight
 
@@ -380,7 +388,6 @@ Namespace Controls
             End If
 
             _panel.BackColor = If(border > 0, SystemColors.ControlDark, SystemColors.Control)
-            _panel.Padding = New Padding(border)
             _panel.Size = New Size(gridWidth + 2 * border, y + border)
             _panel.ResumeLayout()
         End Sub
@@ -397,10 +404,13 @@ Namespace Controls
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If _popup IsNot Nothing Then
-                _panel.Controls.Clear()
                 _popup.Dispose()
                 _popup = Nothing
             End If
+            For Each c As Button In _cells
+                c.Dispose()
+            Next
+            _cells.Clear()
         End Sub
     End Class
 
