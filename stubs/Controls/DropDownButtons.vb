@@ -285,6 +285,7 @@ Namespace Controls
                 c.FlatStyle = FlatStyle.Flat
                 c.FlatAppearance.BorderColor = SystemColors.ControlLight
                 c.Margin = Padding.Empty
+                c.Padding = Padding.Empty
                 c.BackColor = SystemColors.Control
                 c.ImageAlign = ContentAlignment.MiddleCenter
                 AddHandler c.Click, Sub() Pick(number)
@@ -338,7 +339,7 @@ Namespace Controls
             Dim texts() As String = If(ButtonTextString, "").Split("~"c)
             Dim textFont As Font = If(ButtonTextFont, ownerFont)
             Dim cellWidth As Integer = If(ButtonWidth > 0, ButtonWidth, 24) + ButtonWidthInc
-            Dim cellHeight As Integer = If(ButtonHeight > 0, ButtonHeight, If(ButtonTextString <> "", textFont.Height, 24)) + ButtonHeightInc
+            Dim cellHeight As Integer = If(ButtonHeight > 0, ButtonHeight, If(ButtonTextString <> "", textFont.Height + 4, 24)) + ButtonHeightInc
             Dim gridWidth As Integer = columns * cellWidth
             Dim y As Integer = border
 
