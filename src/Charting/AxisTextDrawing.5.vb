@@ -188,7 +188,7 @@ Partial Module AxisTextDrawing
                 ' The background covers the whole image, from 0 to RightEdge and from 0 to Bottom.
                 ' The interior fill is drawn after it, on top.
                 If sp.PD.ShowBackgroundFill <> 0 Then
-                    PlotLayoutHelpers.DrawFilledRectangle(sp.PD.BackgroundTransparency, sp.PD.BackgroundFill, 0, sp.Meta.RightEdge, 0, sp.Meta.Bottom, canvas)
+                    PlotLayoutHelpers.FillPlotArea(sp.PD.BackgroundTransparency, sp.PD.BackgroundFill, 0, sp.Meta.RightEdge, 0, sp.Meta.Bottom, canvas)
                 End If
                 If sp.PD.ShowBackgroundFrame <> 0 Then
                     PlotLayoutHelpers.DrawRectangleOutline(sp.PD.BackgroundFrame.Group(0).Transparency, sp.PD.BackgroundFrame, 0, sp.Meta.RightEdge, 0, sp.Meta.Bottom, canvas)
@@ -201,7 +201,7 @@ Partial Module AxisTextDrawing
                 interiorTop = sp.Meta.AxisTop - sp.Meta.ExtendYBottom
                 interiorBottom = sp.Meta.AxisBottom + sp.Meta.ExtendYTop
                 If sp.PD.ShowInteriorFill <> 0 Then
-                    PlotLayoutHelpers.DrawFilledRectangle(sp.PD.InteriorTransparency, sp.PD.InteriorFill, interiorLeft, interiorRight, interiorTop, interiorBottom, canvas)
+                    PlotLayoutHelpers.FillPlotArea(sp.PD.InteriorTransparency, sp.PD.InteriorFill, interiorLeft, interiorRight, interiorTop, interiorBottom, canvas)
                 End If
 
                 ' Y is passed bottom edge first, X left edge first, so each data minimum is paired

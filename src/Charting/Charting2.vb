@@ -18,6 +18,15 @@ Public Module Charting2
         g_Linear = 0
     End Enum
 
+    ''' <summary>FillStructure.GradientType: 0 is a linear gradient along Angle, 7 a circular path.</summary>
+    Public Enum PassLinearGradientModeConstants
+        pLinearGradientModeVertical = 0
+    End Enum
+
+    Public Enum LinearGradientModeEnum
+        InternalRadial = 7
+    End Enum
+
     ''' <summary>Kinds of fitted lines and plots that the regression code tells apart.</summary>
     Public NotInheritable Class Def
         Public Enum Lines
@@ -229,9 +238,9 @@ Public Module Charting2
         End Enum
         Public Enum PositionTypes
             Top = 0
+            Bottom = 1
+            Left = 0
             Right = 1
-            Bottom = 2
-            Left = 3
         End Enum
         Dim Version As Integer
         Dim Active As Integer
@@ -591,7 +600,7 @@ Public Module Charting2
         Dim MaxTitleWidth() As Double
         Dim NumColumns As Integer
         Dim NumSections As Integer
-        Dim RowsThisColumn As Integer
+        Dim RowsThisColumn() As Integer
         Dim SectionCount() As Integer
     End Structure
 
@@ -931,11 +940,11 @@ Public Module Charting2
         Dim DecimalsIn As Integer
         Dim ExtendMinorTicks As Integer
         Dim Label As TextLineStructure
-        Dim MaxHold As Boolean
+        Dim MaxHold As String
         Dim MaxLineStr As String
         Dim MaxRefPtStr As String
         Dim Maximum As Double
-        Dim MinHold As Boolean
+        Dim MinHold As String
         Dim MinLineStr As String
         Dim MinRefPtStr As String
         Dim Minimum As Double
@@ -1272,6 +1281,18 @@ Public Module Charting2
         Dim Code() As Integer
         Dim N As Integer
         Dim FixedFontName As String
+    End Structure
+    <Serializable()> Public Structure XYMinMaxType
+        Dim NotFirst As Integer
+        Dim XMin As Integer
+        Dim XMax As Integer
+        Dim YMin As Integer
+        Dim YMax As Integer
+    End Structure
+
+    Public Structure PointApiType
+        Dim X As Integer
+        Dim Y As Integer
     End Structure
 
 End Module

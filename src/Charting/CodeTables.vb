@@ -8,19 +8,19 @@ Friend Module CodeTables
     ''' Every member below has an explicit value, so reordering lines changes no value, but changing
     ''' a number changes the meaning of every stored or compared code.
     ''' </summary>
-    Public Enum CodeSet01
-        Value0 = 0
-        Value1 = 1
+    Public Enum WidthTypes
+        Custom = 0
+        Line_Default = 1
     End Enum
-    Public Enum CodeSet02
-        Value0 = 0
-        Value1 = 1
+    Public Enum StyleTypes
+        Custom = 0
+        Line_Default = 1
     End Enum
-    Public Enum CodeSet03
-        Value0 = 0
-        Value1 = 1
-        Value2 = 2
-        Value3 = 3
+    Public Enum Axis
+        TOP = 0
+        BOTTOM = 1
+        LEFT = 2
+        RIGHT = 3
     End Enum
     Public Enum CodeSet04
         Value0 = 0
@@ -30,9 +30,9 @@ Friend Module CodeTables
         Value5 = 5
         Value16 = 16
     End Enum
-    Public Enum CodeSet05
-        Value0 = 0
-        Value1 = 1
+    Public Enum TransparencyTypes
+        Custom = 0
+        Line_Default = 1
     End Enum
     Public Enum CodeSet06
         Value0 = 0
@@ -87,53 +87,53 @@ Friend Module CodeTables
         Value1 = 1
         Value100 = 100
     End Enum
-    Public Enum CodeSet11
-        Value0 = 0
-        Value1 = 1
-        Value2 = 2
+    Public Enum FillTypes
+        Solid = 0
+        None = 1
+        Hatch = 2
     End Enum
-    Public Enum CodeSet12
-        Value0 = 0
-        Value1 = 1
-        Value2 = 2
+    Public Enum PassFillStyleConstants
+        pTransparent = 0
+        pSolid = 1
+        pGradient = 2
     End Enum
-    Public Enum CodeSet13
+    Public Enum TotalFunctions
         ''' <summary>
         ''' -1 sits below the contiguous run 0 to 30. Enum.GetValues sorts by unsigned magnitude, so
         ''' -1 comes last, after 30.
         ''' </summary>
         Minus1 = -1
-        Value0 = 0
-        Value1 = 1
-        Value2 = 2
-        Value3 = 3
-        Value4 = 4
-        Value5 = 5
-        Value6 = 6
-        Value7 = 7
-        Value8 = 8
-        Value9 = 9
-        Value10 = 10
-        Value11 = 11
-        Value12 = 12
-        Value13 = 13
-        Value14 = 14
-        Value15 = 15
-        Value16 = 16
-        Value17 = 17
-        Value18 = 18
-        Value19 = 19
-        Value20 = 20
-        Value21 = 21
-        Value22 = 22
-        Value23 = 23
-        Value24 = 24
-        Value25 = 25
-        Value26 = 26
-        Value27 = 27
-        Value28 = 28
-        Value29 = 29
-        Value30 = 30
+        Box = 0
+        Border = 1
+        Axis_Top = 2
+        Axis_Line = 3
+        Axis_Major_Tick_Marks = 4
+        Axis_Major_Grid_Lines = 5
+        Axis_Left = 6
+        Axis_Left_Line = 7
+        Axis_Left_Major_Tick_Marks = 8
+        Axis_Left_Major_Grid_Lines = 9
+        Lines = 10
+        External_Positions = 11
+        Poly_Data_Point = 12
+        Data_Bars = 13
+        Data_Line = 14
+        Data_Tick = 15
+        Residual_Line = 16
+        Regression_Line = 17
+        Class_Mean = 18
+        Class_Individual = 19
+        Mean_Line_Vertical = 20
+        Mean_Line_Horiz = 21
+        Polygon = 22
+        LOWESS = 23
+        Med_Smooth = 24
+        SPLINE = 25
+        Connect_Points = 26
+        SUN_GRAPH = 27
+        Graph_Frame = 28
+        Axis_Annotation_Text = 29
+        Text_Comment = 30
     End Enum
     Public Enum CodeSet14
         Value0 = 0
@@ -569,15 +569,15 @@ Friend Module CodeTables
         Value2 = 2
         Value3 = 3
     End Enum
-    Public Enum CodeSet68
-        Value0 = 0
-        Value1 = 1
-        Value2 = 2
-        Value3 = 3
-        Value4 = 4
-        Value5 = 5
-        Value6 = 6
-        Value7 = 7
+    Public Enum FT
+        Axis_Line = 0
+        Axis_Major_Tick_Marks = 1
+        Axis_Grid_Lines = 2
+        Axis_Numeric_Labelel = 3
+        Axis_Left_Line = 4
+        Axis_Left_Numeric_Labelel = 5
+        Axis_Left_Major_Tick_Marks = 6
+        Axis_Left_Major_Grid_Lines = 7
     End Enum
     Public Enum CodeSet69
         ''' <summary>

@@ -43,7 +43,7 @@ Partial Module HistogramLayout
                     Call PlotParameterReader.ParseTextLine(StringTable5.GetResourceId(80413), .Label2)
                     Call PlotParameterReader.ParseLineGroups(StringTable5.GetResourceId(80413), .Frame)
                     .FrameAddEnds.Active = 0
-                    Call PlotParameterReader.ParseFill(StringTable5.GetResourceId(80413), .Fill)
+                    Call PlotParameterReader.ReadFillSettings(StringTable5.GetResourceId(80413), .Fill)
                     .GLabColorSource = 0
                     .GLabTextSource = 1
                     .NumGLab = 0
@@ -205,7 +205,7 @@ Partial Module HistogramLayout
           ' Fill, frame and frame ends are read in this order, which differs from the order the
           ' defaults assign them. Only the positions in the record matter, so inserting or moving
           ' a field shifts every later one.
-          Call PlotParameterReader.ParseFill(S(iWork), ILeg.Fill)
+          Call PlotParameterReader.ReadFillSettings(S(iWork), ILeg.Fill)
           iWork = iWork + 1
           Call PlotParameterReader.ParseLineGroups(S(iWork), ILeg.Frame)
           iWork = iWork + 1

@@ -28,7 +28,7 @@ Partial Module HistogramLayout
         index = index + 1
         lineFill.ActiveLine = CInt(RenderHelpers.ParseDoubleOrZero(parts(index)))
         index = index + 1
-        PlotParameterReader.ReadFillStructure(parts(index), lineFill.Fill)
+        PlotParameterReader.ReadFillSettings(parts(index), lineFill.Fill)
         index = index + 1
         lineFill.FillTransparency = CInt(RenderHelpers.ParseDoubleOrZero(parts(index)))
         index = index + 1

@@ -423,7 +423,7 @@ hist.PD.DataHeight, hist.Legend)
 
 									If hist.PD.ShowBackgroundFill <> 0 Then
 
-										PlotLayoutHelpers.ShadeRectangle(hist.PD.BackgroundTransparency, hist.PD.BackgroundFill,
+										PlotLayoutHelpers.FillPlotArea(hist.PD.BackgroundTransparency, hist.PD.BackgroundFill,
 0, hist.Meta.RightEdge,
 0, hist.Meta.Bottom, g1)
 
@@ -452,7 +452,7 @@ hist.PD.DataHeight, hist.Legend)
 
 									If hist.PD.ShowInteriorFill <> 0 Then
 
-										PlotLayoutHelpers.ShadeRectangle(hist.PD.InteriorTransparency, hist.PD.InteriorFill,
+										PlotLayoutHelpers.FillPlotArea(hist.PD.InteriorTransparency, hist.PD.InteriorFill,
 XLeft, XRight, YTop, YBottom, g1)
 
 									End If

@@ -160,11 +160,11 @@ Partial Module HistogramLayout
                                         Select Case .FillColorSource
 
                                             Case 0
-                                                PlotLayoutHelpers.DrawFilledBox(.Histo.FillTransparency, .Histo.Fill, left, right, top, bottom, gr)
+                                                PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, .Histo.Fill, left, right, top, bottom, gr)
 
                                             Case 1
                                                 fillStyle = AppHelpers.DeepClone(symbols.Group(group).Fill)
-                                                PlotLayoutHelpers.DrawFilledBox(.Histo.FillTransparency, fillStyle, left, right, top, bottom, gr)
+                                                PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, fillStyle, left, right, top, bottom, gr)
 
                                         End Select
 
@@ -336,11 +336,11 @@ Partial Module HistogramLayout
                                         Select Case .FillColorSource
 
                                             Case 0
-                                                PlotLayoutHelpers.DrawFilledBox(.Histo.FillTransparency, .Histo.Fill, left, right, top, bottom, gr)
+                                                PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, .Histo.Fill, left, right, top, bottom, gr)
 
                                             Case 1
                                                 fillStyle = AppHelpers.DeepClone(symbols.Group(group2).Fill)
-                                                PlotLayoutHelpers.DrawFilledBox(.Histo.FillTransparency, fillStyle, left, right, top, bottom, gr)
+                                                PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, fillStyle, left, right, top, bottom, gr)
 
                                         End Select
 

@@ -138,7 +138,7 @@ Partial Module HistogramLayout
             ' Fill before frame so the fill does not cover the outline. Labels and entries are
             ' drawn last, on top.
             If H.Legend.ShowFill <> 0 Then
-                FillBox(H.Legend.Transparency, H.Legend.Fill, x1, x2, H.Legend.Top, y2, g)
+                FillPlotArea(H.Legend.Transparency, H.Legend.Fill, x1, x2, H.Legend.Top, y2, g)
             End If
 
             If H.Legend.ShowFrame <> 0 Then

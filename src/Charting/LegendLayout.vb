@@ -106,7 +106,7 @@ Namespace Charting
                 'Draw fill first
                 If plot.Legend.ShowFill Then
                     ' The fill is painted before the frame so the outline stays on top of it.
-                    PlotLayoutHelpers.DrawRectangleFill(plot.Legend.Transparency, plot.Legend.Fill, boxLeft, boxRight, plot.Legend.Top, boxBottom, gr)
+                    PlotLayoutHelpers.FillPlotArea(plot.Legend.Transparency, plot.Legend.Fill, boxLeft, boxRight, plot.Legend.Top, boxBottom, gr)
                 End If
 
                 'If frame selected

@@ -146,7 +146,7 @@ Partial Module PlotHelpers
                         (ln.X1, ln.Y1, ln.X2, ln.Y2, lstgrp.Group(CurGrp).Style.Width, CapS, CapE, minx, maxx, maxy, miny)
                 ' A gradient with a nonzero GradientType uses the exact extent; every other fill
                 ' gets the half-pixel padding.
-                If TheFill.BrushType = BrushMode.Gradient And TheFill.GradientType <> 0 Then
+                If TheFill.BrushType = PassFillStyleConstants.pGradient And TheFill.GradientType <> 0 Then
                     TheFill.Bounds.Y = maxy
                     TheFill.Bounds.Height = Math.Abs(maxy - miny)
                     TheFill.Bounds.X = minx

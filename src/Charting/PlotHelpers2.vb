@@ -343,7 +343,7 @@ Module PlotHelpers2
         ' ------------------------------------------------------
         fill.SolidColor = Color.AliceBlue
         fill.Bounds = bounds
-        fill.BrushType = FillStyleEnum.TwoColorGradient
+        fill.BrushType = PassFillStyleConstants.pGradient
         fill.GradientType = LinearGradientModeEnum.InternalRadial
         fill.Center.X = 50
         fill.Center.Y = 50
@@ -939,7 +939,7 @@ Module PlotHelpers2
         With fill
             .Initialized = True
             .SolidColor = Color.Black
-            .BrushType = FillStyleEnum.SolidColor
+            .BrushType = PassFillStyleConstants.pSolid
             .GradientType = LinearGradientModeEnum.InternalRadial
             .Center.X = 50
             .Center.Y = 50
@@ -2323,10 +2323,10 @@ Module PlotHelpers2
         With fill
             Select Case .BrushType
 
-                Case FillStyleEnum.SolidColor
+                Case PassFillStyleConstants.pSolid
                     GetFillArgb = .SolidColor.ToArgb
 
-                Case FillStyleEnum.TwoColorGradient
+                Case PassFillStyleConstants.pGradient
                     Dim i As Integer
                     ' A gradient uses a middle stop: N of 1–2 uses color 1, 3–4 color 2, and so
                     ' on. Above 8, CInt(N/2) rounds halves to even, so N 9 gives 4 and N 11 gives

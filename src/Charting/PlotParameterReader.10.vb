@@ -272,7 +272,7 @@ Partial Friend Module PlotParameterReader
         Count += 1 : Symbols.Shape.Value = CInt(RenderHelpers.ParseDoubleOrZero(Values(Count)))
         Count += 1 : Symbols.Shape.FontName = Values(Count)
         Count += 1 : Symbols.Shape.Text = Values(Count)
-        Count += 1 : ReadAndAssignFillValues(Values(Count), Symbols.Fill)
+        Count += 1 : ReadFillSettings(Values(Count), Symbols.Fill)
 
         ' Each early exit here leaves the fields of all later optional steps as they were before
         ' the call.

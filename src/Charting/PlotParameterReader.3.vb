@@ -338,8 +338,8 @@ Partial Module PlotParameterReader
             DeserializeBarWidth(bi_clear, S.BarWidth)
             S.BorderColor = 0
             S.BorderColor1 = 0
-            DeserializeFill(bi_clear, S.Fill)
-            DeserializeFill(bi_clear, S.Fill1)
+            ReadFillSettings(bi_clear, S.Fill)
+            ReadFillSettings(bi_clear, S.Fill1)
             S.Position = 0
             ParseSymbolType(bi_clear, S.Sym)
             ReadSymbolSettings(bi_clear, S.Symbol)
@@ -350,8 +350,8 @@ Partial Module PlotParameterReader
             J += 1 : DeserializeBarWidth(SA(J), S.BarWidth)
             J += 1 : S.BorderColor = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : S.BorderColor1 = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
-            J += 1 : DeserializeFill(SA(J), S.Fill)
-            J += 1 : DeserializeFill(SA(J), S.Fill1)
+            J += 1 : ReadFillSettings(SA(J), S.Fill)
+            J += 1 : ReadFillSettings(SA(J), S.Fill1)
             J += 1 : S.Position = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : ParseSymbolType(SA(J), S.Sym)
             J += 1 : ReadSymbolSettings(SA(J), S.Symbol)
@@ -377,7 +377,7 @@ Partial Module PlotParameterReader
             J += 1 : S.BorderColorTransparency = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : S.BorderType = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : S.BorderWidth = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
-            J += 1 : DeserializeFill(SA(J), S.Fill)
+            J += 1 : ReadFillSettings(SA(J), S.Fill)
             J += 1 : S.FillTransparency = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : S.FillType = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))
             J += 1 : S.Width = CInt(RenderHelpers.ParseDoubleOrZero(SA(J)))

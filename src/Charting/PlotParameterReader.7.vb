@@ -35,7 +35,7 @@ Partial Module PlotParameterReader
 				
 				ParseLineGroups(StringTable5.GetResourceId(80413), legend.Frame)
 				legend.FrameAddEnds.Active = 0
-				ParseFill(StringTable5.GetResourceId(80413), legend.Fill)
+				ReadFillSettings(StringTable5.GetResourceId(80413), legend.Fill)
 				
 				legend.GLabColorSource = 0
 				legend.GLabTextSource = 1
@@ -236,7 +236,7 @@ Partial Module PlotParameterReader
 				pos = pos + 1
 				' In the string, Fill precedes Frame, the reverse of the order the defaults are
 				' set in. This block must follow the string order.
-				ParseFill(parts(pos), legend.Fill)
+				ReadFillSettings(parts(pos), legend.Fill)
 				
 				pos = pos + 1
 				ParseLineGroups(parts(pos), legend.Frame)

@@ -206,10 +206,10 @@ Partial Module PlotParameterReader
 				target.Style.Pattern.Dash8 = RenderHelpers.ParseDoubleOrZero(parts(index))
 			End If
 		End If
-		' The fill is a single field, read last and passed whole to ParseFill.
+		' The fill is a single field, read last and passed whole to ReadFillSettings.
 		If target.FillType = 0 Then
 			index = index + 1
-			ParseFill(parts(index), target.Fill)
+			ReadFillSettings(parts(index), target.Fill)
 		End If
 	End Sub
 	

@@ -43,15 +43,15 @@ Partial Module PlotParameterReader
                 plotData.Alpha = 0.05#
                 plotData.N = 100
                 ' Nested structures are reset by parsing an empty string, so their defaults come
-                ' from ParseFill and ParseLineGroups rather than from this method.
-                ParseFill("", plotData.BackgroundFill)
+                ' from ReadFillSettings and ParseLineGroups rather than from this method.
+                ReadFillSettings("", plotData.BackgroundFill)
                 plotData.BackgroundTransparency = 0
                 plotData.InteriorTransparency = 0
                 plotData.ShowBackgroundFill = 1
                 plotData.ShowBackgroundFrame = 0
                 plotData.ShowInteriorFill = 1
                 ParseLineGroups("", plotData.BackgroundFrame)
-                ParseFill("", plotData.InteriorFill)
+                ReadFillSettings("", plotData.InteriorFill)
                 plotData.NumPolys = 2
                 plotData.NumConfLimits = 100
                 plotData.NumSplines = 100
@@ -141,13 +141,13 @@ Partial Module PlotParameterReader
                 ' these two reads would hand each string to the wrong parser.
                 ParseLineGroups(fields(position), plotData.BackgroundFrame)
                 position += 1
-                ParseFill(fields(position), plotData.BackgroundFill)
+                ReadFillSettings(fields(position), plotData.BackgroundFill)
                 position += 1
                 plotData.BackgroundTransparency = CInt(RenderHelpers.ParseDoubleOrZero(fields(position)))
                 position += 1
                 plotData.InteriorTransparency = CInt(RenderHelpers.ParseDoubleOrZero(fields(position)))
                 position += 1
-                ParseFill(fields(position), plotData.InteriorFill)
+                ReadFillSettings(fields(position), plotData.InteriorFill)
                 position += 1
                 plotData.NumPolys = CInt(RenderHelpers.ParseDoubleOrZero(fields(position)))
                 position += 1

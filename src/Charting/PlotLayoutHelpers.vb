@@ -1,0 +1,207 @@
+Imports System.Drawing.Drawing2D
+
+Namespace Charting
+''' <summary>
+''' Measuring, layout and rectangle drawing shared by the scatter plot, the histogram, the border
+''' plots and the legend. Pixel positions follow the layout code: Y grows downward, left/right and
+''' top/bottom may come in either order. Transparencies are percentages (0 opaque, 100 clear).
+''' </summary>
+Module PlotLayoutHelpers
+
+    ''' <summary>
+    ''' Size of the line's text in its own font, in the units of gr.
+    ''' </summary>
+    Public Sub MeasureTextLine(ByRef line As ChartStructures.TextLineStructure, ByRef width As Single, ByRef height As Single, ByRef gr As Graphics)
+        Dim style As FontStyle = FontStyle.Regular
+        If line.Font.Bold Then style = style Or FontStyle.Bold
+        If line.Font.Italics Then style = style Or FontStyle.Italic
+        If line.Font.Underline Then style = style Or FontStyle.Underline
+        Using textFont As New Font(line.Font.FontName, line.Font.Size, style)
+            Dim size As SizeF = gr.MeasureString(line.Text, textFont)
+            width = size.Width
+            height = size.Height
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Slope and intercept of the straight map that sends dataMin to pixelMin and dataMax to
+    ''' pixelMax: pixel = value * slope + intercept.
+    ''' </summary>
+    Public Sub ComputeLinearFit(ByVal dataMin As Double, ByVal dataMax As Double, ByVal pixelMin As Double, ByVal pixelMax As Double, ByRef intercept As Double, ByRef slope As Double)
+        slope = (pixelMax - pixelMin) / (dataMax - dataMin)
+        intercept = pixelMin - slope * dataMin
+    End Sub
+
+    ''' <summary>
+    ''' Pixel of the midpoint of value1 and value2 on a map made by ComputeLinearFit.
+    ''' </summary>
+    Public Function EvaluateLinear(ByVal value1 As Double, ByVal value2 As Double, ByVal intercept As Double, ByVal slope As Double) As Double
+        Return (value1 + value2) / 2 * slope + intercept
+    End Function
+
+    ''' <summary>
+    ''' Where an axis line is drawn. A numeric crossesAxis puts it at that value of the opposite
+    ''' axis, kept between the two axis lines; any other text leaves it at axisLine.
+    ''' </summary>
+    Public Function ComputeExactAxisPosition(ByVal crossesAxis As String, ByVal scaleOpposite As Integer, ByVal logBaseIdOpposite As Integer, ByVal axisLine As Integer, ByVal axisLineOpposite As Integer, ByVal intercept As Double, ByVal slope As Double) As Integer
+        If Not IsNumeric(crossesAxis) Then Return axisLine
+        Dim position As Double = AxisTextDrawing.ConvertToScaledValue(CDbl(crossesAxis), scaleOpposite, logBaseIdOpposite) * slope + intercept
+        position = Math.Max(position, Math.Min(axisLine, axisLineOpposite))
+        position = Math.Min(position, Math.Max(axisLine, axisLineOpposite))
+        Return CInt(position)
+    End Function
+
+    ''' <summary>
+    ''' Sets the band of a border plot that sits on this side (0 top or left, 1 bottom or right):
+    ''' cursor moves past marginBefore, the band (leftOrTop, width wide, plus its frame) and
+    ''' marginAfter. Inactive plots and plots on the other side leave everything unchanged.
+    ''' </summary>
+    Public Sub LayoutBorderSegment(ByRef cursor As Integer, ByVal active As Integer, ByVal position As Integer, ByVal side As Integer, ByVal marginBefore As Integer, ByRef leftOrTop As Double, ByVal width As Integer, ByVal frameWidth As Integer, ByVal marginAfter As Integer)
+        If active = 0 Or position <> side Then Exit Sub
+        cursor = cursor + marginBefore
+        leftOrTop = cursor
+        cursor = cursor + width + frameWidth + marginAfter
+    End Sub
+
+    ''' <summary>
+    ''' The same for a border box plot: one box per group (one pooled box for GroupType 1), spaced
+    ''' by MarginBetween and the frame width. The outside margin comes first on side 0.
+    ''' </summary>
+    Public Sub LayoutBorderBox(ByRef cursor As Integer, ByRef box As ChartStructures.BorderBoxPlotType, ByVal side As Integer, ByVal numGroups As Integer)
+        If box.Active = 0 Or box.Position <> side Then Exit Sub
+        Dim boxes As Integer = numGroups
+        If box.GroupType = 1 Then boxes = 1
+        If side = 0 Then cursor = cursor + box.MarginOutside Else cursor = cursor + box.MarginInside
+        box.FrameLeftOrTop = cursor
+        box.BoxLeftOrTop = cursor
+        cursor = cursor + boxes * box.BoxWidth + (boxes - 1) * (box.MarginBetween + box.FrameWidth)
+        box.FrameRightOrBottom = cursor
+        If side = 0 Then cursor = cursor + box.MarginInside Else cursor = cursor + box.MarginOutside
+    End Sub
+
+    ''' <summary>
+    ''' Lays out a scatter plot with the histogram layout, which places the titles, axes, legend
+    ''' and horizontal border plots the two share, then records beside each axis where its
+    ''' reference labels go (Level1, read by DrawAxisLabels).
+    ''' </summary>
+    Public Sub LayoutPlotArea(ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Graphics)
+        Dim layout As HistogramLayout.HistogramType
+        layout.AxisTop = sp.AxisTop : layout.AxisBottom = sp.AxisBottom
+        layout.AxisLeft = sp.AxisLeft : layout.AxisRight = sp.AxisRight
+        layout.BorderBoxHort = sp.BorderBoxHort : layout.BorderDotHort = sp.BorderDotHort
+        layout.BorderOrderHort = sp.BorderOrderHort
+        layout.Labs = sp.Labs : layout.Legend = sp.Legend : layout.Meta = sp.Meta : layout.PD = sp.PD
+        HistogramLayout.LayoutPlotArea(layout, gr)
+        sp.AxisTop = layout.AxisTop : sp.AxisBottom = layout.AxisBottom
+        sp.AxisLeft = layout.AxisLeft : sp.AxisRight = layout.AxisRight
+        sp.BorderBoxHort = layout.BorderBoxHort : sp.BorderDotHort = layout.BorderDotHort
+        sp.Labs = layout.Labs : sp.Legend = layout.Legend : sp.Meta = layout.Meta : sp.PD = layout.PD
+        sp.AxisTop.Level1 = sp.Meta.AxisLineTop - TickDepth(sp.AxisTop)
+        sp.AxisBottom.Level1 = sp.Meta.AxisLineBottom + TickDepth(sp.AxisBottom)
+        sp.AxisLeft.Level1 = sp.Meta.AxisLineLeft - TickDepth(sp.AxisLeft)
+        sp.AxisRight.Level1 = sp.Meta.AxisLineRight + TickDepth(sp.AxisRight)
+    End Sub
+
+    Private Function TickDepth(ByVal axis As ChartStructures.AxisParmsType) As Integer
+        Return Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2
+    End Function
+
+    ''' <summary>
+    ''' Draws the reference labels RefLab(1..MajorCount) at their values RefValue along the axis
+    ''' (pixel = value * Slope + Intercept), beside the axis at Level1: above a top axis, below a
+    ''' bottom one, left of a left one and right of a right one.
+    ''' </summary>
+    Public Sub DrawAxisLabels(ByVal axis As ChartStructures.AxisParmsType, ByRef gr As Graphics)
+        Dim width, height As Single, along As Integer
+        Dim label As ChartStructures.TextLineStructure = axis.Ref.Label
+        For i As Integer = 1 To axis.Ref.MajorCount
+            label.Text = axis.Ref.RefLab(i)
+            MeasureTextLine(label, width, height, gr)
+            along = CInt(axis.Ref.RefValue(i) * axis.Slope + axis.Intercept)
+            Select Case axis.WhichAxis
+                Case CodeTables.Axis.TOP : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 2, gr)
+                Case CodeTables.Axis.BOTTOM : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 3, gr)
+                Case CodeTables.Axis.LEFT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 0, gr)
+                Case CodeTables.Axis.RIGHT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 1, gr)
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Fills the rectangle with the fill, its bounds set to the rectangle.
+    ''' </summary>
+    Public Sub FillPlotArea(ByVal transparency As Integer, ByVal fill As ChartStructures.FillStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByRef gr As Graphics)
+        Dim area As RectangleF = ToRectangle(left, right, top, bottom)
+        If area.Width <= 0 Or area.Height <= 0 Then Exit Sub
+        Dim fillBrush As Brush = Nothing
+        fill.Bounds = area
+        PlotHelpers.CreateFillBrushWithOpacity(1, fill, transparency, fillBrush)
+        gr.FillRectangle(fillBrush, area)
+        fillBrush.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Outlines the rectangle with the first line format of lines.
+    ''' </summary>
+    Public Sub DrawRectangleOutline(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByRef gr As Graphics)
+        Dim area As RectangleF = ToRectangle(left, right, top, bottom)
+        Using linePen As Pen = CreateOutlinePen(transparency, lines, area)
+            gr.DrawRectangle(linePen, area.X, area.Y, area.Width, area.Height)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Outlines a bar on three sides, leaving open the side it stands on: openSide 0 bottom,
+    ''' 1 top, 2 right, 3 left (ChartRenderer.GetFrameSide gives it).
+    ''' </summary>
+    Public Sub DrawSymbolShape(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal openSide As Integer, ByRef gr As Graphics)
+        Dim area As RectangleF = ToRectangle(left, right, top, bottom)
+        Dim x1 As Single = area.Left, x2 As Single = area.Right, y1 As Single = area.Top, y2 As Single = area.Bottom
+        Using linePen As Pen = CreateOutlinePen(transparency, lines, area)
+            If openSide <> 1 Then gr.DrawLine(linePen, x1, y1, x2, y1)
+            If openSide <> 0 Then gr.DrawLine(linePen, x1, y2, x2, y2)
+            If openSide <> 3 Then gr.DrawLine(linePen, x1, y1, x1, y2)
+            If openSide <> 2 Then gr.DrawLine(linePen, x2, y1, x2, y2)
+        End Using
+    End Sub
+
+    Private Function ToRectangle(ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer) As RectangleF
+        Return New RectangleF(Math.Min(left, right), Math.Min(top, bottom), Math.Abs(right - left), Math.Abs(bottom - top))
+    End Function
+
+    Private Function CreateOutlinePen(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal area As RectangleF) As Pen
+        Dim format As ChartStructures.LineFormatStructure = lines.Group(0)
+        Dim lineFill As ChartStructures.FillStructure = format.Fill
+        Dim lineBrush As Brush = Nothing
+        lineFill.Bounds = New RectangleF(area.X - format.Style.Width, area.Y - format.Style.Width, area.Width + 2 * format.Style.Width + 1, area.Height + 2 * format.Style.Width + 1)
+        PlotHelpers.CreateFillBrushWithOpacity(1, lineFill, transparency, lineBrush)
+        CreateOutlinePen = New Pen(lineBrush, Math.Max(format.Style.Width, 1))
+        lineBrush.Dispose()
+    End Function
+
+    ''' <summary>
+    ''' Splits the legend's entries, counted per section in sectionCount(1..numSections), into
+    ''' numColumns columns of consecutive entries whose lengths differ by at most one; the first
+    ''' columns take the extra entries. rowsThisColumn(1..numColumns) receives the lengths.
+    ''' </summary>
+    Public Sub PartitionIntegerGroups(ByVal numColumns As Integer, ByVal numSections As Integer, ByVal sectionCount() As Integer, ByRef rowsThisColumn() As Integer)
+        Dim total As Integer
+        For section As Integer = 1 To numSections
+            total = total + sectionCount(section)
+        Next
+        ReDim rowsThisColumn(Math.Max(numColumns, 0))
+        For column As Integer = 1 To numColumns
+            rowsThisColumn(column) = total \ numColumns
+            If column <= total Mod numColumns Then rowsThisColumn(column) = rowsThisColumn(column) + 1
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Puts a brush record back to its defaults, those of an empty brush record.
+    ''' </summary>
+    Public Sub ResetBrush(ByRef brush As ChartStructures.BrushType)
+        PlotParameterReader.ReadBrushSettings(PlotParameterReader.bi_clear, brush)
+    End Sub
+
+End Module
+End Namespace
