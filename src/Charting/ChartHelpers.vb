@@ -17,36 +17,37 @@ Module ChartHelpers
     ''' only in the element type of the three color arrays: line format, fill, symbol and gradient.
     ''' </summary>
     Public Structure ColumnOptions
-        Dim Levels As Integer
-        Dim NColors As Integer
-        Dim ResetColors As Integer
-        Dim ScatterLevelColors() As Charting2.LineFormatStructure                                                             '  holds ScatterLevelColors for a page set
-        Dim ScatterOutlineColors() As Charting2.LineFormatStructure                                                             '  holds ScatterOutlineColors for a page set
-        Dim ScatterLineColors() As Charting2.LineFormatStructure                                                             '  holds ScatterLineColors for a page set
+        Dim PrimaryCount As Integer
+        Dim SecondaryCount As Integer
+        Dim TertiaryCount As Integer
+        Dim PrimaryFormats() As Charting2.LineFormatStructure
+        Dim SecondaryFormats() As Charting2.LineFormatStructure
+        Dim TertiaryFormats() As Charting2.LineFormatStructure
     End Structure
     Public Structure ChartOptions
-        Dim Levels As Integer
-        Dim NColors As Integer
-        Dim ResetColors As Integer
-        Dim ScatterLevelColors() As Charting2.FillStructure                                                             '  holds ScatterLevelColors for a page set
-        Dim ScatterOutlineColors() As Charting2.FillStructure                                                             '  holds ScatterOutlineColors for a page set
-        Dim ScatterLineColors() As Charting2.FillStructure                                                             '  holds ScatterLineColors for a page set
+        Dim FillCount As Integer
+        Dim AltFillCount As Integer
+        Dim ExtraFillCount As Integer
+        Dim Fills() As Charting2.FillStructure
+        Dim AltFills() As Charting2.FillStructure
+        Dim ExtraFills() As Charting2.FillStructure
+        Dim StruColorArray() As Charting2.FillStructure
     End Structure
     Public Structure ReportOptions
-        Dim Levels As Integer
-        Dim NColors As Integer
-        Dim ResetColors As Integer
-        Dim ScatterLevelColors() As Charting2.SymbolStructure                                                             '  holds ScatterLevelColors for a page set
-        Dim ScatterOutlineColors() As Charting2.SymbolStructure                                                             '  holds ScatterOutlineColors for a page set
-        Dim ScatterLineColors() As Charting2.SymbolStructure                                                             '  holds ScatterLineColors for a page set
+        Dim PrimaryCount As Integer
+        Dim SecondaryCount As Integer
+        Dim TertiaryCount As Integer
+        Dim PrimaryFormats() As Charting2.SymbolStructure
+        Dim SecondaryFormats() As Charting2.SymbolStructure
+        Dim TertiaryFormats() As Charting2.SymbolStructure
     End Structure
     Public Structure PrintOptions
-        Dim Levels As Integer
-        Dim NColors As Integer
-        Dim ResetColors As Integer
-        Dim ScatterLevelColors() As Charting2.GradientStructure                                                             '  holds ScatterLevelColors for a page set
-        Dim ScatterOutlineColors() As Charting2.GradientStructure                                                             '  holds ScatterOutlineColors for a page set
-        Dim ScatterLineColors() As Charting2.GradientStructure                                                             '  holds ScatterLineColors for a page set
+        Dim PrimaryCount As Integer
+        Dim SecondaryCount As Integer
+        Dim TertiaryCount As Integer
+        Dim PrimaryFormats() As Charting2.GradientStructure
+        Dim SecondaryFormats() As Charting2.GradientStructure
+        Dim TertiaryFormats() As Charting2.GradientStructure
     End Structure
     ''' <summary>
     ''' Unlike the other option groups, the three color arrays here hold plain Integers, and two
@@ -55,12 +56,27 @@ Module ChartHelpers
     Public Structure GridOptions
         Dim LastColor1 As System.Drawing.Color
         Dim LastColor2 As System.Drawing.Color
-        Dim Levels As Integer
-        Dim NColors As Integer
-        Dim ResetColors As Integer
-        Dim ScatterLevelColors() As Integer                                                             '  holds ScatterLevelColors for a page set
-        Dim ScatterOutlineColors() As Integer                                                             '  holds ScatterOutlineColors for a page set
-        Dim ScatterLineColors() As Integer                                                             '  holds ScatterLineColors for a page set
+        Dim ColorCount As Integer
+        Dim SecondaryCount As Integer
+        Dim TertiaryCount As Integer
+        Dim ArgbColors() As Integer
+        Dim SecondaryFormats() As Integer
+        Dim TertiaryFormats() As Integer
+        Dim BackColor As System.Drawing.Color
+        Dim BackgroundColor As System.Drawing.Color
+        Dim BodyBackColor As System.Drawing.Color
+        Dim PlotAreaColor As System.Drawing.Color
+        Dim ReportBackColor As System.Drawing.Color
+        Dim PanelBackColor As System.Drawing.Color
+        Dim FormBackColor As System.Drawing.Color
+        Dim DefaultDialogBackColor As System.Drawing.Color
+        Dim Dsd_Grey As System.Drawing.Color
+        Dim white As System.Drawing.Color
+        Dim SwatchWidth As Integer
+        Dim SwatchHeight As Integer
+        Dim ColorsSaved() As Integer
+        Dim ColorsIni() As Integer
+        Dim ReportColors() As Integer
     End Structure
     Public Structure ValueSeries
         Dim CountY As Double
@@ -74,15 +90,15 @@ Module ChartHelpers
         Dim Scale As String
     End Structure
     Public Structure FitContext
-        Dim Count As Double
-        Dim nTitle As Integer
-        Dim Levels As Integer
-        Dim BoxPlotWidthType As Integer
-        Dim NGroupsToPlot As Integer
-        Dim RetainYDates As Double
-        Dim Scale As Double
-        Dim [Step] As Double
-        Dim FitCount As Integer
+        Dim XValue As Double
+        Dim NumPoints As Integer
+        Dim Degree As Integer
+        Dim NumNeighbors As Integer
+        Dim NumOutput As Integer
+        Dim SpanFraction As Double
+        Dim XMin As Double
+        Dim XMax As Double
+        Dim RobustIterations As Integer
     End Structure
     Public Structure ChartDefinition
         Dim BinType As ChartHelpers.BinCollection
@@ -101,12 +117,12 @@ Module ChartHelpers
     End Structure
 
     Public Structure ExportOptions
-        Dim Col As Integer
-        Dim Mean() As ChartHelpers.DashPatternEntry
+        Dim IconCount As Integer
+        Dim DashPatterns() As ChartHelpers.DashPatternEntry
     End Structure
     Public Structure DashPatternEntry
-        Dim Col1 As Integer
-        Dim Mean() As Single
+        Dim Nodes As Integer
+        Dim X() As Single
     End Structure
     <Serializable()> Public Structure BinDataType
         Dim Count As Double
@@ -317,8 +333,8 @@ Done:
                 ' and after the space check below resets it.
                 Select Case RowStarted
                     Case 0                          ' Put the label in if it will fit . . .
-                        Output.CurrentRuler = Ruler
-                        Output.Caption.Line1a = Active
+                        Output.Ruler = Ruler
+                        Output.PageTitle.Line1a = Active
                         SaveLeft = AppGlobals.MarginLeft
                         SaveTop = AppGlobals.MarginTop
                         ' Margins are zeroed only when ClearMargins is nonzero, but they are

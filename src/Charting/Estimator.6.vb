@@ -15,8 +15,8 @@ Partial Module Estimator
       Case 1 '   TextType = Header
 
         Call ReportWriter.ApplyTabStops(y(1), x)
-        x.CurrentRuler = y(1)
-        x.Caption.Line1a = r.Title
+        x.Ruler = y(1)
+        x.PageTitle.Line1a = r.Title
         ' The global margins are zeroed only while WriteReport runs and are restored afterwards in
         ' reverse order. Every case repeats this preamble, so a change to it must be made in all
         ' five.
@@ -70,8 +70,8 @@ Partial Module Estimator
       Case 2 '   TextType = Unit
 
         Call ReportWriter.ApplyTabStops(y(1), x)
-        x.CurrentRuler = y(1)
-        x.Caption.Line1a = r.Title
+        x.Ruler = y(1)
+        x.PageTitle.Line1a = r.Title
         count1 = AppGlobals.MarginLeft
         count2 = AppGlobals.MarginTop
         AppGlobals.MarginLeft = 0
@@ -101,8 +101,8 @@ Partial Module Estimator
       Case 3 '   TextType = Explanation
 
         Call ReportWriter.ApplyTabStops(y(1), x)
-        x.CurrentRuler = y(1)
-        x.Caption.Line1a = r.Title
+        x.Ruler = y(1)
+        x.PageTitle.Line1a = r.Title
         count1 = AppGlobals.MarginLeft
         count2 = AppGlobals.MarginTop
         AppGlobals.MarginLeft = 0
@@ -138,8 +138,8 @@ Partial Module Estimator
       Case 4 '   TextType = question with reference to Unit
 
         Call ReportWriter.ApplyTabStops(y(1), x)
-        x.CurrentRuler = y(1)
-        x.Caption.Line1a = r.Title
+        x.Ruler = y(1)
+        x.PageTitle.Line1a = r.Title
         count1 = AppGlobals.MarginLeft
         count2 = AppGlobals.MarginTop
         AppGlobals.MarginLeft = 0
@@ -197,8 +197,8 @@ Partial Module Estimator
       Case 5 '   TextType = start IF THEN
 
         Call ReportWriter.ApplyTabStops(y(1), x)
-        x.CurrentRuler = y(1)
-        x.Caption.Line1a = r.Title
+        x.Ruler = y(1)
+        x.PageTitle.Line1a = r.Title
         count1 = AppGlobals.MarginLeft
         count2 = AppGlobals.MarginTop
         AppGlobals.MarginLeft = 0

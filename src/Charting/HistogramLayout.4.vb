@@ -154,19 +154,19 @@ Partial Module HistogramLayout
                             ' Color.FromArgb(Integer) treats the stored value as packed ARGB, so
                             ' its top byte becomes the alpha. A stored value whose top byte is 0
                             ' draws fully transparent.
-                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.RefSColor(j + 1 - 10)))
+                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(j + 1 - 10)))
                         Case 21 To 40
                             .Shape.Value = -4
-                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.RefSColor(j + 1 - 20)))
+                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(j + 1 - 20)))
                         Case 41 To 60
                             .Shape.Value = -5
-                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.RefSColor(j + 1 - 40)))
+                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(j + 1 - 40)))
                         Case 61 To 80
                             .Shape.Value = -6
-                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.RefSColor(j + 1 - 60)))
+                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(j + 1 - 60)))
                         Case Else
                             .Shape.Value = -17
-                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.RefSColor(j + 1 - 80)))
+                            PlotHelpers.SetColorToWhiteGradient(.Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(j + 1 - 80)))
                     End Select
                 End With
             Next

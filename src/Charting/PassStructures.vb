@@ -667,17 +667,37 @@ Namespace Charting
         End Structure
 
         Public Structure PlotRange
-            Public X1 As Single
-            Public Y1 As Single
-            Public X2 As Single
-            Public Y2 As Single
-            Public MinValue As Double
-            Public MaxValue As Double
+            Public ScaleFactorX As Single
+            Public ScaleFactorY As Single
+            Public DpiX As Single
+            Public DpiY As Single
+            Public PrimaryScale As Double
+            Public SecondaryScale As Double
             ''' <summary>
-            ''' AutoScale starts False in a new PlotRange. X1 through Y2 are Single, holding about
-            ''' seven significant digits, while MinValue and MaxValue are Double.
+            ''' ScalingActive starts False in a new PlotRange. ScaleFactorX through DpiY are Single,
+            ''' holding about seven significant digits, while PrimaryScale and SecondaryScale are Double.
             ''' </summary>
-            Public AutoScale As Boolean
+            Public ScalingActive As Boolean
+            Public Width As Single
+            Public Height As Single
+            Public HiddenScale_X As Double
+            Public HiddenScale_Y As Double
+            Public HiddenScaleReset As Boolean
+            Public ScaledPageWidth As Double
+            Public UseScaling As Boolean
+            Public UseScaledImages As Boolean
+            Public ScaleToScreen As Boolean
+            Public ScaleToDpi As Boolean
+            Public ScaleIcons As Boolean
+            Public ScaleEnabled As Boolean
+            Public ScreenPixelsPerInch As Single
+            Public ScreenHeight As Integer
+            Public DocumentHeight As Integer
+            Public DoubleSized As Boolean
+            Public DoResize As Boolean
+            Public MdiChildMaximize As Boolean
+            Public IsVista As Boolean
+            Public Statusbar As Boolean
         End Structure
 
         Public Structure Dimensions
@@ -840,9 +860,9 @@ Namespace Charting
         End Structure
 
         Public Structure BoundsPair
-            Public Lower As Double
-            Public Upper As Double
-            Public Kind As Int32
+            Public Intercept As Double
+            Public Slope As Double
+            Public UsePrevious As Int32
         End Structure
 
         Public Structure FileInfo2
@@ -936,11 +956,11 @@ Namespace Charting
         End Structure
 
         Public Structure TextSet
-            Public Title As String
-            Public Heading As String
-            Public Body As String
-            Public Footnote As String
-            Public Note As String
+            Public Text1 As String
+            Public Text2 As String
+            Public Text3 As String
+            Public Text4 As String
+            Public Text5 As String
             Public Reference As String
         End Structure
 
@@ -1276,8 +1296,8 @@ Namespace Charting
         End Structure
 
         Public Structure ValueArrays
-            Public Values() As Double
-            Public Labels() As Object
+            Public fValue() As Double
+            Public fAlphaValue() As Object
         End Structure
 
         Public Structure FontStyle2
@@ -1390,6 +1410,7 @@ Namespace Charting
             Public PageTitle As PageTitleType
             Public Alignment As Int32
             Public Spacing As Int32
+            Public RowActive As Int32
         End Structure
 
         Public Structure NamedEntry
@@ -1405,18 +1426,24 @@ Namespace Charting
         End Structure
 
         Public Structure SummaryStats
-            Public Mean As Double
-            Public Count As Int32
-            Public Valid As Int32
-            Public Missing As Int32
+            Public UnitFactor As Double
+            Public CursorPosition As Int32
+            Public PageLimit As Int32
+            Public Increment As Int32
             ''' <summary>
-            ''' Minimum, Maximum and Range are Int32 while Mean is Double. A fractional value
+            ''' PageNumber, TabColumn and TabRow are Int32 while UnitFactor is Double. A fractional value
             ''' assigned to them rounds to the nearest even integer, so 2.5 becomes 2 and 3.5
             ''' becomes 4.
             ''' </summary>
-            Public Minimum As Int32
-            Public Maximum As Int32
-            Public Range As Int32
+            Public PageNumber As Int32
+            Public TabColumn As Int32
+            Public TabRow As Int32
+            Public PageRow As Int32
+            Public PageColumn As Int32
+            Public Start As Int32
+            Public PageBreakFlag As Int32
+            Public MarkStart As Int32
+            Public MarkEnd As Int32
         End Structure
 #End Region
 

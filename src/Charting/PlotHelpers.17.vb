@@ -156,9 +156,9 @@ Partial Module PlotHelpers
 				Case 11, 12, 13, 14, 15, 16, 17, 18, 19
 					d.Symbols.Group(symIdx).Shape.Value = -3
 					' The Colors index is r + 1 - 10, so r = 11..19 reads entries 2..10.
-					' AppGlobals.GridSettings.Colors must reach at least index 10 here, and each
+					' AppGlobals.GridSettings.ArgbColors must reach at least index 10 here, and each
 					' entry is taken as a packed ARGB integer.
-					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.Colors(r + 1 - 10)))
+					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(r + 1 - 10)))
 				Case 20
 					d.Symbols.Group(symIdx).Shape.Value = -3
 					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.Gold)
@@ -167,19 +167,19 @@ Partial Module PlotHelpers
 					' From here on, each block of twenty groups reuses Colors entries 2..21 and
 					' only the shape value changes. For example, r = 21 gives 21 + 1 - 20 = 2 and
 					' r = 40 gives 21, so Colors must reach index 21.
-					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.Colors(r + 1 - 20)))
+					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(r + 1 - 20)))
 				Case 41, 42, 43, 44, 45, 46, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 60
 					d.Symbols.Group(symIdx).Shape.Value = -5
-					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.Colors(r + 1 - 40)))
+					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(r + 1 - 40)))
 				Case 61, 62, 63, 64, 65, 66, 67, 68, 69, 70, 71, 72, 73, 74, 75, 76, 77, 78, 79, 80
 					d.Symbols.Group(symIdx).Shape.Value = -6
-					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.Colors(r + 1 - 60)))
+					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(r + 1 - 60)))
 				Case Else
 					d.Symbols.Group(symIdx).Shape.Value = -17
 					' This covers r = 81..NumSyms. With NumSyms = 100 the index tops out at 100 +
 					' 1 - 80 = 21; raising NumSyms past 100 reads further entries, for example 110
 					' gives index 31.
-					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.Colors(r + 1 - 80)))
+					SetColorToWhiteGradient(d.Symbols.Group(symIdx).Fill, Color.FromArgb(AppGlobals.GridSettings.ArgbColors(r + 1 - 80)))
 			End Select
 		Next r
 		

@@ -58,7 +58,7 @@ Namespace Charting
             Dim bmp As Bitmap
             Dim height As Integer
             Dim width As Integer
-            Dim fill As FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Primary(1)), FillStructure)
+            Dim fill As FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), FillStructure)
             Dim gfx As Graphics
             Dim fillBrush As Brush
 
@@ -72,13 +72,13 @@ Namespace Charting
                 Case styleIndex
                     Select Case styleIndex
                         Case 1 To 30
-                            argb = AppGlobals.GridSettings.Primary(styleIndex)
+                            argb = AppGlobals.GridSettings.ArgbColors(styleIndex)
                             RenderHelpers.MoveToFront(argb)
                         Case 31 To 50
-                            argb = AppGlobals.GridSettings.Secondary(styleIndex - 30)
+                            argb = AppGlobals.GridSettings.SecondaryFormats(styleIndex - 30)
                             RenderHelpers.MoveToFront(argb)
                         Case 51 To 70
-                            argb = AppGlobals.GridSettings.Tertiary(styleIndex - 50)
+                            argb = AppGlobals.GridSettings.TertiaryFormats(styleIndex - 50)
                             RenderHelpers.MoveToFront(argb)
                     End Select
             End Select
@@ -116,7 +116,7 @@ Namespace Charting
             Dim bmp As Bitmap
             Dim height As Integer
             Dim width As Integer
-            Dim fill As FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Primary(1)), FillStructure)
+            Dim fill As FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), FillStructure)
             Dim gfx As Graphics
             Dim fillBrush As Brush
 
@@ -129,13 +129,13 @@ Namespace Charting
                 Case styleIndex
                     Select Case styleIndex
                         Case 1 To 30
-                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.Primary(styleIndex))
+                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.ArgbColors(styleIndex))
                             RenderHelpers.MoveToFront(swatchColor)
                         Case 31 To 50
-                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.Secondary(styleIndex - 30))
+                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.SecondaryFormats(styleIndex - 30))
                             RenderHelpers.MoveToFront(swatchColor)
                         Case 51 To 70
-                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.Tertiary(styleIndex - 50))
+                            swatchColor = Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(styleIndex - 50))
                             RenderHelpers.MoveToFront(swatchColor)
                     End Select
             End Select
@@ -190,13 +190,13 @@ Namespace Charting
                     ConfigureSplitButtonItems(0, target)
                 Case 0
                 Case 1 To 60
-                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Primary(fillIndex)), FillStructure)
+                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(fillIndex)), FillStructure)
                     RenderHelpers.SortFills(fill)
                 Case 61 To 80
-                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Secondary(fillIndex - 60)), FillStructure)
+                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.AltFills(fillIndex - 60)), FillStructure)
                     RenderHelpers.SortFills(fill)
                 Case 81 To 100
-                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Tertiary(fillIndex - 80)), FillStructure)
+                    fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.ExtraFills(fillIndex - 80)), FillStructure)
                     RenderHelpers.SortFills(fill)
             End Select
 

@@ -128,26 +128,26 @@ Partial Module PlotHelpers
 		End With
 		width = 36
 		height = width
-		For firstIndex = 1 To AppGlobals.GridSettings.Count1
+		For firstIndex = 1 To AppGlobals.GridSettings.ColorCount
 			' Items1(1) supplies every fill property except brush type and colour, so all swatches
 			' share its other settings.
-			firstFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Items1(1)), Charting2.FillStructure)
+			firstFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
 			firstFill.BrushType = 1
 			' The stored integer is read as packed ARGB, so its alpha byte counts too.
-			firstFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.Items1(firstIndex))
+			firstFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.ArgbColors(firstIndex))
 			RenderSwatchImage(0, width, height, Color.LightGray, firstFill, button.DDWT.B(firstIndex).Image)
 		Next
-		For secondIndex = 1 To AppGlobals.GridSettings.Count2
-			secondFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Items1(1)), Charting2.FillStructure)
+		For secondIndex = 1 To AppGlobals.GridSettings.SecondaryCount
+			secondFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
 			secondFill.BrushType = 1
-			secondFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.Items2(secondIndex))
-			RenderSwatchImage(0, width, height, Color.LightGray, secondFill, button.DDWT.B(secondIndex + AppGlobals.GridSettings.Count1).Image)
+			secondFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.SecondaryFormats(secondIndex))
+			RenderSwatchImage(0, width, height, Color.LightGray, secondFill, button.DDWT.B(secondIndex + AppGlobals.GridSettings.ColorCount).Image)
 		Next
-		For thirdIndex = 1 To AppGlobals.GridSettings.Count3
-			thirdFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Items1(1)), Charting2.FillStructure)
+		For thirdIndex = 1 To AppGlobals.GridSettings.TertiaryCount
+			thirdFill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
 			thirdFill.BrushType = 1
-			thirdFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.Items3(thirdIndex))
-			RenderSwatchImage(0, width, height, Color.LightGray, thirdFill, button.DDWT.B(thirdIndex + AppGlobals.GridSettings.Count1 + AppGlobals.GridSettings.Count2).Image)
+			thirdFill.SolidColor = Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(thirdIndex))
+			RenderSwatchImage(0, width, height, Color.LightGray, thirdFill, button.DDWT.B(thirdIndex + AppGlobals.GridSettings.ColorCount + AppGlobals.GridSettings.SecondaryCount).Image)
 		Next
 	End Sub
 
@@ -250,21 +250,21 @@ Partial Module PlotHelpers
 				.DDWT.CustomButtonImageAlign = ContentAlignment.MiddleLeft
 				.DDWT.CustomButtonPadding.All = 0
 			End With
-			For firstIndex = 1 To AppGlobals.ChartSettings.Count1
-				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.Items1(firstIndex), button.DDWT.B(firstIndex).Image)
+			For firstIndex = 1 To AppGlobals.ChartSettings.FillCount
+				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.Fills(firstIndex), button.DDWT.B(firstIndex).Image)
 			Next
 		End If
 		' Mode 0 sets up the drop-down and fills all three groups. Mode 2 redraws only the second
 		' group and mode 1 only the third. The slot offsets always include Count1 (and Count2), so
 		' a partial redraw lands on the same buttons as a full one.
 		If MatchesAny(mode, 0, 2) Then
-			For secondIndex = 1 To AppGlobals.ChartSettings.Count2
-				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.Items2(secondIndex), button.DDWT.B(AppGlobals.ChartSettings.Count1 + secondIndex).Image)
+			For secondIndex = 1 To AppGlobals.ChartSettings.AltFillCount
+				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.AltFills(secondIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + secondIndex).Image)
 			Next
 		End If
 		If MatchesAny(mode, 0, 1) Then
-			For thirdIndex = 1 To AppGlobals.ChartSettings.Count3
-				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.Items3(thirdIndex), button.DDWT.B(AppGlobals.ChartSettings.Count1 + AppGlobals.ChartSettings.Count2 + thirdIndex).Image)
+			For thirdIndex = 1 To AppGlobals.ChartSettings.ExtraFillCount
+				RenderSwatchImage(1, width, height, Color.LightGray, AppGlobals.ChartSettings.ExtraFills(thirdIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.AltFillCount + thirdIndex).Image)
 			Next
 		End If
 	End Sub

@@ -196,27 +196,27 @@ Partial Module PlotHelpers
         ' Buttons are 1-based and the palettes sit back to back. For example, FirstCount=40 and
         ' SecondCount=20 put the first third-palette swatch at B(61). The three counts together
         ' must fit ButtonCount.
-        For I = 1 To AppGlobals.GridSettings.FirstCount
+        For I = 1 To AppGlobals.GridSettings.ColorCount
             ' Only SolidColor and BrushType are replaced. Every other fill field comes from
-            ' ChartSettings.FirstColors(1).
-            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.FirstColors(1))
+            ' ChartSettings.Fills(1).
+            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1))
             ' Grid palette entries are stored as ARGB integers.
-            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.FirstColors(I))
+            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.ArgbColors(I))
             ' BrushType is set to 1 for every swatch, whatever the template holds.
             FS.BrushType = 1
             PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, FS, B.DDWT.B(I).Image)
         Next I
-        For I = 1 To AppGlobals.GridSettings.SecondCount
-            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.FirstColors(1))
-            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.SecondColors(I))
+        For I = 1 To AppGlobals.GridSettings.SecondaryCount
+            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1))
+            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.SecondaryFormats(I))
             FS.BrushType = 1
-            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, FS, B.DDWT.B(I + AppGlobals.GridSettings.FirstCount).Image)
+            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, FS, B.DDWT.B(I + AppGlobals.GridSettings.ColorCount).Image)
         Next I
-        For J = 1 To AppGlobals.GridSettings.ThirdCount
-            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.FirstColors(1))
-            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.ThirdColors(J))
+        For J = 1 To AppGlobals.GridSettings.TertiaryCount
+            FS = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1))
+            FS.SolidColor = Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(J))
             FS.BrushType = 1
-            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, FS, B.DDWT.B(J + AppGlobals.GridSettings.FirstCount + AppGlobals.GridSettings.SecondCount).Image)
+            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, FS, B.DDWT.B(J + AppGlobals.GridSettings.ColorCount + AppGlobals.GridSettings.SecondaryCount).Image)
         Next J
 
     End Sub
@@ -264,16 +264,16 @@ Partial Module PlotHelpers
             .DDWT.CustomButtonImageAlign = ContentAlignment.MiddleLeft
             .DDWT.CustomButtonPadding.All = 0
         End With
-        For I = 1 To AppGlobals.ChartSettings.FirstCount
+        For I = 1 To AppGlobals.ChartSettings.FillCount
             ' Chart palette entries are already fills, so they are passed as they are, with 1 as
             ' the first argument instead of 0.
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.FirstColors(I), B.DDWT.B(I).Image)
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.Fills(I), B.DDWT.B(I).Image)
         Next I
-        For J = 1 To AppGlobals.ChartSettings.SecondCount
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.SecondColors(J), B.DDWT.B(AppGlobals.ChartSettings.FirstCount + J).Image)
+        For J = 1 To AppGlobals.ChartSettings.AltFillCount
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.AltFills(J), B.DDWT.B(AppGlobals.ChartSettings.FillCount + J).Image)
         Next J
-        For J = 1 To AppGlobals.ChartSettings.ThirdCount
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.ThirdColors(J), B.DDWT.B(AppGlobals.ChartSettings.FirstCount + AppGlobals.ChartSettings.SecondCount + J).Image)
+        For J = 1 To AppGlobals.ChartSettings.ExtraFillCount
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.ExtraFills(J), B.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.AltFillCount + J).Image)
         Next J
 
     End Sub
@@ -300,14 +300,14 @@ Partial Module PlotHelpers
             .DDWT.CustomButtonImageAlign = ContentAlignment.MiddleLeft
             .DDWT.CustomButtonPadding.All = 0
         End With
-        For I = 1 To AppGlobals.ChartSettings.FirstCount
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.FirstColors(I), B.DDWT.B(I).Image)
+        For I = 1 To AppGlobals.ChartSettings.FillCount
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.Fills(I), B.DDWT.B(I).Image)
         Next I
-        For J = 1 To AppGlobals.ChartSettings.SecondCount
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.SecondColors(J), B.DDWT.B(AppGlobals.ChartSettings.FirstCount + J).Image)
+        For J = 1 To AppGlobals.ChartSettings.AltFillCount
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.AltFills(J), B.DDWT.B(AppGlobals.ChartSettings.FillCount + J).Image)
         Next J
-        For J = 1 To AppGlobals.ChartSettings.ThirdCount
-            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.ThirdColors(J), B.DDWT.B(AppGlobals.ChartSettings.FirstCount + AppGlobals.ChartSettings.SecondCount + J).Image)
+        For J = 1 To AppGlobals.ChartSettings.ExtraFillCount
+            PlotHelpers.RenderSwatchImage(1, K, I1, Color.LightGray, AppGlobals.ChartSettings.ExtraFills(J), B.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.AltFillCount + J).Image)
         Next J
 
     End Sub
@@ -335,16 +335,16 @@ Partial Module PlotHelpers
         I1 = K
 
 
-        For I = 1 To AppGlobals.PrintSettings.FirstCount
+        For I = 1 To AppGlobals.PrintSettings.PrimaryCount
             ' Print palette colours are converted to fills before rendering.
-            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.FirstColors(I)), B.DDWT.B(I).Image)
+            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.PrimaryFormats(I)), B.DDWT.B(I).Image)
         Next I
 
-        For J = 1 To AppGlobals.PrintSettings.SecondCount
-            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.SecondColors(J)), B.DDWT.B(J + AppGlobals.PrintSettings.FirstCount).Image)
+        For J = 1 To AppGlobals.PrintSettings.SecondaryCount
+            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.SecondaryFormats(J)), B.DDWT.B(J + AppGlobals.PrintSettings.PrimaryCount).Image)
         Next J
-        For J = 1 To AppGlobals.PrintSettings.SecondCount
-            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.ThirdColors(J)), B.DDWT.B(J + AppGlobals.PrintSettings.FirstCount + AppGlobals.PrintSettings.SecondCount).Image)
+        For J = 1 To AppGlobals.PrintSettings.SecondaryCount
+            PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.TertiaryFormats(J)), B.DDWT.B(J + AppGlobals.PrintSettings.PrimaryCount + AppGlobals.PrintSettings.SecondaryCount).Image)
         Next J
 
     End Sub

@@ -82,15 +82,15 @@ Partial Module PlotHelpers
         If MatchesAny(mode, 0, 3, 2) Then
             For tertiaryIndex = 1 To AppGlobals.ColumnSettings.TertiaryCount
                 ' Tertiary buttons come straight after the primary block. Their offset is counted
-                ' with ChartSettings.PrimaryCount.
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.PrimaryCount + tertiaryIndex).Image)
+                ' with ChartSettings.FillCount.
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + tertiaryIndex).Image)
             Next tertiaryIndex
         End If
         If MatchesAny(mode, 0, 3, 1) Then
             For secondaryIndex = 1 To AppGlobals.ColumnSettings.SecondaryCount
                 ' Secondary buttons follow the primary and tertiary blocks. For example, with 10
                 ' primary and 20 tertiary, the first secondary image goes to B(31).
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.PrimaryCount + AppGlobals.ChartSettings.TertiaryCount + secondaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.ExtraFillCount + secondaryIndex).Image)
             Next secondaryIndex
         End If
     End Sub
@@ -131,12 +131,12 @@ Partial Module PlotHelpers
         End If
         If MatchesAny(mode, 0, 3, 2) Then
             For tertiaryIndex = 1 To AppGlobals.ColumnSettings.TertiaryCount
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.PrimaryCount + tertiaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + tertiaryIndex).Image)
             Next tertiaryIndex
         End If
         If MatchesAny(mode, 0, 3, 1) Then
             For secondaryIndex = 1 To AppGlobals.ColumnSettings.SecondaryCount
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.PrimaryCount + AppGlobals.ChartSettings.TertiaryCount + secondaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.ExtraFillCount + secondaryIndex).Image)
             Next secondaryIndex
         End If
     End Sub
@@ -269,7 +269,7 @@ Partial Module PlotHelpers
         ' fill, border, radius and size.
         Dim symbol As Charting2.SymbolStructure
         symbol.Shape.FontName = StringTable5.GetResourceId(28276)
-        symbol.Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.PrimaryFormats(21))
+        symbol.Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(21))
         symbol.BorderColor = AppHelpers.DeepClone(Color.Black)
         symbol.Radius = AppGlobals.SingleScale
         symbol.BorderWidth = 0

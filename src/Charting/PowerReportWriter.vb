@@ -116,7 +116,7 @@ headerDone = 0
 For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 ' This is the line amount set before the page header is written. With NGroups = 4 and ShowDefs = 1
 ' it is 8 + 4 + 12 = 24.
@@ -205,7 +205,7 @@ headerDone = 0
 For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
 savedLeft = AppGlobals.MarginLeft
@@ -351,7 +351,7 @@ lastGroup = firstGroup + settings.Grps(groupIdx) - 1
 If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
@@ -541,7 +541,7 @@ layout.SectionStarted = 1
 ' ShowCI = 1 gives 8 + 4 + 12 + 4 = 28.
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12 + settings.NGroups * settings.ShowCI
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
@@ -592,7 +592,7 @@ For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 12 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
@@ -762,7 +762,7 @@ For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 12 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
-layout.CurrentRuler = rulers(1)
+layout.Ruler = rulers(1)
 layout.PageHeader.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop

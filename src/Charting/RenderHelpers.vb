@@ -631,13 +631,13 @@ Namespace Charting
         ''' </summary>
         Public Sub FillLabelTable()
             Dim key As String
-            For index As Integer = 1 To AppGlobals.ChartSettings.SecondaryCount
+            For index As Integer = 1 To AppGlobals.ChartSettings.AltFillCount
                 key = StringTable5.GetResourceId(92433) & Trim(Str(index))
-                WriteFillEntry(StringTable5.GetResourceId(321718), key, AppGlobals.ChartSettings.SecondaryFormats(index))
+                WriteFillEntry(StringTable5.GetResourceId(321718), key, AppGlobals.ChartSettings.AltFills(index))
             Next index
-            For groupIndex As Integer = 1 To AppGlobals.ChartSettings.TertiaryCount
+            For groupIndex As Integer = 1 To AppGlobals.ChartSettings.ExtraFillCount
                 key = StringTable5.GetResourceId(321707) & Trim(Str(groupIndex))
-                WriteFillEntry(StringTable5.GetResourceId(321718), key, AppGlobals.ChartSettings.TertiaryFormats(groupIndex))
+                WriteFillEntry(StringTable5.GetResourceId(321718), key, AppGlobals.ChartSettings.ExtraFills(groupIndex))
             Next groupIndex
         End Sub
 
@@ -1180,15 +1180,15 @@ Namespace Charting
             ' other fields, and the new fill takes that entry's place at slot 1. Other fills must
             ' match in serialised form.
             If fill.BrushType = 0 Then
-                For index = 1 To AppGlobals.ChartSettings.SecondaryCount
-                    If AppGlobals.ChartSettings.SecondaryFormats(index).BrushType = 0 Then
+                For index = 1 To AppGlobals.ChartSettings.AltFillCount
+                    If AppGlobals.ChartSettings.AltFills(index).BrushType = 0 Then
                         found = index
                         Exit For
                     End If
                 Next index
             Else
-                For index = 1 To AppGlobals.ChartSettings.SecondaryCount
-                    current = PlotParameterReader.SerializeFill(AppGlobals.ChartSettings.SecondaryFormats(index))
+                For index = 1 To AppGlobals.ChartSettings.AltFillCount
+                    current = PlotParameterReader.SerializeFill(AppGlobals.ChartSettings.AltFills(index))
                     If current = key Then
                         found = index
                         Exit For
@@ -1196,16 +1196,16 @@ Namespace Charting
                 Next index
             End If
             If found = 0 Then
-                For index = AppGlobals.ChartSettings.SecondaryCount To 2 Step -1
-                    AppGlobals.ChartSettings.SecondaryFormats(index) = AppHelpers.DeepClone(AppGlobals.ChartSettings.SecondaryFormats(index - 1))
+                For index = AppGlobals.ChartSettings.AltFillCount To 2 Step -1
+                    AppGlobals.ChartSettings.AltFills(index) = AppHelpers.DeepClone(AppGlobals.ChartSettings.AltFills(index - 1))
                 Next index
-                AppGlobals.ChartSettings.SecondaryFormats(1) = AppHelpers.DeepClone(fill)
+                AppGlobals.ChartSettings.AltFills(1) = AppHelpers.DeepClone(fill)
             Else
                 If found <> 1 Then
                     For index = found To 2 Step -1
-                        AppGlobals.ChartSettings.SecondaryFormats(index) = AppHelpers.DeepClone(AppGlobals.ChartSettings.SecondaryFormats(index - 1))
+                        AppGlobals.ChartSettings.AltFills(index) = AppHelpers.DeepClone(AppGlobals.ChartSettings.AltFills(index - 1))
                     Next index
-                    AppGlobals.ChartSettings.SecondaryFormats(1) = AppHelpers.DeepClone(fill)
+                    AppGlobals.ChartSettings.AltFills(1) = AppHelpers.DeepClone(fill)
                 End If
             End If
             WriteFillSection(1)
@@ -1408,16 +1408,16 @@ Namespace Charting
             Dim key, section As String
             Select Case kind
                 Case 1
-                    For index = 1 To AppGlobals.ChartSettings.SecondaryCount
+                    For index = 1 To AppGlobals.ChartSettings.AltFillCount
                         key = StringTable5.GetResourceId(92433) & Trim(Str(index))
                         section = StringTable5.GetResourceId(321718)
-                        WriteFillDefinition(section, key, AppGlobals.ChartSettings.SecondaryFormats(index))
+                        WriteFillDefinition(section, key, AppGlobals.ChartSettings.AltFills(index))
                     Next index
                 Case 2
-                    For groupIndex = 1 To AppGlobals.ChartSettings.TertiaryCount
+                    For groupIndex = 1 To AppGlobals.ChartSettings.ExtraFillCount
                         key = StringTable5.GetResourceId(321707) & Trim(Str(groupIndex))
                         section = StringTable5.GetResourceId(321718)
-                        WriteFillDefinition(section, key, AppGlobals.ChartSettings.TertiaryFormats(groupIndex))
+                        WriteFillDefinition(section, key, AppGlobals.ChartSettings.ExtraFills(groupIndex))
                     Next groupIndex
             End Select
         End Sub

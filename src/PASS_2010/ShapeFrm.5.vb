@@ -216,7 +216,7 @@ Partial Public NotInheritable Class ShapeFrm
                         .Radius = AppGlobals.SingleScale
                         .Shape.Value = 0
                         .Shape.FontName = StringTable5.GetResourceId(28276)
-                        .Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.FS(21))
+                        .Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(21))
                         .BorderColor = AppHelpers.DeepClone(Color.Black)
                         For X As Integer = 0 To _canvasSize
                             ' The value is decremented before each draw, so the tags run from -1

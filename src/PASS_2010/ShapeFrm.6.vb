@@ -242,7 +242,7 @@ Partial Public NotInheritable Class ShapeFrm
 
     Private Sub ApplyFillAndImage()
         Dim tempFillStruc As New Charting2.FillStructure
-        tempFillStruc = AppHelpers.DeepClone(AppGlobals.ChartSettings.ShapeFills(21))
+        tempFillStruc = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(21))
         Symbol.Fill = tempFillStruc
         Symbol.BorderColor = Color.Black
         ' The preview is drawn before ApplyShape passes the shape to the chart at SymbolIndex, so
