@@ -77,6 +77,28 @@ Partial Module BlendCalculator
         ''' </summary>
         Dim ChartType As PassStructures.PassChartType
         Dim PlotType As PassStructures.PassPlotType
+        ''' <summary>
+        ''' Interval methods chosen by Position; each MethodN has the value N.
+        ''' </summary>
+        Enum SubMode
+            Method0 = 0
+            Method1 = 1
+            Method2 = 2
+            Method3 = 3
+            Method4 = 4
+            Method5 = 5
+            Method6 = 6
+            Method19 = 19
+            Method119 = 119
+            Method219 = 219
+        End Enum
+        ''' <summary>
+        ''' Interval sides chosen by Maximum; any other value is the lower one-sided limit.
+        ''' </summary>
+        Enum Mode2
+            TwoSided = 0
+            UpperOneSided = 1
+        End Enum
     End Structure
 
     ''' <summary>

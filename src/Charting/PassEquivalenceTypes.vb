@@ -94,5 +94,15 @@ Module PassEquivalenceTypes
         ''' </summary>
         Public Values(,) As Double
     End Structure
+
+    ''' <summary>
+    ''' Alternative of the stratified trend test (PowerCalculator2.CalculateStratifiedPower), read
+    ''' from AltHypo: Ascending is the upper one-sided test, Constant the lower one-sided test, and
+    ''' any other value two-sided.
+    ''' </summary>
+    Enum PASSTrendAlt
+        Ascending = 1
+        Constant = 2
+    End Enum
 End Module
 End Namespace

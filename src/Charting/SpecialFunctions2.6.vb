@@ -564,5 +564,67 @@ Partial Module SpecialFunctions2
         tr = r
         TransformDeviate = tr
     End Function
+    ''' <summary>
+    ''' Owen's T function T(h, a) = 1/(2π) ∫0..a exp(−h²(1 + x²)/2) / (1 + x²) dx. For |a| ≤ 1 it sums
+    ''' the series in powers of a² used in BivariateNormalProbability; a larger |a| goes through
+    ''' T(h, a) + T(ah, 1/a) = (Φ(h) + Φ(ah))/2 − Φ(h)Φ(ah). T is even in h and odd in a.
+    ''' </summary>
+    Public Function OwenT(ByRef h As Double, ByRef a As Double) As Double
+        Dim absH As Double = Math.Abs(h)
+        Dim absA As Double = Math.Abs(a)
+        Dim result As Double
+        If absA = 0 Then Return 0
+        If absA > 1 Then
+            Dim ah As Double = absA * absH
+            Dim cdfH As Double = NormalCdf(absH)
+            Dim cdfAH As Double = NormalCdf(ah)
+            Dim inverse As Double = 1 / absA
+            result = (cdfH + cdfAH) / 2 - cdfH * cdfAH - OwenT(ah, inverse)
+        Else
+            Dim halfH2 As Double = absH * absH / 2
+            Dim poissonTerm As Double = Math.Exp(-halfH2)
+            Dim remainder As Double = 1 - poissonTerm
+            Dim powerTerm As Double = 1
+            Dim seriesSum As Double = 0
+            Dim term As Double
+            Dim j As Integer = 0
+            Do
+                ' remainder is 1 minus the first j+1 Poisson weights e^(−h²/2)(h²/2)^i/i!.
+                term = powerTerm * remainder / (2 * j + 1)
+                seriesSum = seriesSum + term
+                If Math.Abs(term) <= 1.0E-17 Or j > 2000 Then Exit Do
+                j = j + 1
+                poissonTerm = poissonTerm * halfH2 / j
+                remainder = remainder - poissonTerm
+                powerTerm = -powerTerm * absA * absA
+            Loop
+            result = (Math.Atan(absA) - absA * seriesSum) / (2 * Math.PI)
+        End If
+        If a < 0 Then result = -result
+        Return result
+    End Function
+    ''' <summary>
+    ''' Distribution function P(W ≤ w) of the Wilcoxon signed-rank statistic W for n ranks, counting
+    ''' the subsets of 1…n by their sum (2^n equally likely). w below 0 gives 0 and w at or above
+    ''' n(n+1)/2 gives 1. The first argument selects the tail; the callers pass 0, the lower one.
+    ''' </summary>
+    Public Function WilcoxonCumulative(ByRef tail As Integer, ByRef n As Integer, ByRef w As Double) As Double
+        Dim maxSum As Integer = n * (n + 1) \ 2
+        If w < 0 Then Return 0
+        If w >= maxSum Then Return 1
+        Dim counts(maxSum) As Double
+        Dim rank As Integer, s As Integer
+        counts(0) = 1
+        For rank = 1 To n
+            For s = maxSum To rank Step -1
+                counts(s) = counts(s) + counts(s - rank)
+            Next
+        Next
+        Dim total As Double = 0
+        For s = 0 To CInt(Int(w))
+            total = total + counts(s)
+        Next
+        Return total / 2.0# ^ n
+    End Function
 End Module
 End Namespace
