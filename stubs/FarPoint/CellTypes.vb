@@ -1,0 +1,102 @@
+' Replacement of the outside spreadsheet grid control: the cell types that paint and edit cells, and the
+' text box that edits a cell.
+Namespace FarPoint.Win.Spread.CellType
+    ''' <summary>
+    ''' Paints a value as text, formatted by FormatString when it is a number, and moves values between
+    ''' a cell and its editor; numeric editor text comes back as a Double.
+    ''' </summary>
+    Public Class GeneralCellType
+        Private _formatString As String = ""
+        ''' <summary>The text box editing a cell with this type, set by the grid while it edits.</summary>
+        Friend EditorControl As GeneralEditor
+
+        Public Property NumberFormat As Globalization.NumberFormatInfo
+        Public Property IsDateFormat As Boolean
+
+        Public Overridable Property FormatString As String
+            Get
+                Return _formatString
+            End Get
+            Set(ByVal value As String)
+                _formatString = value
+            End Set
+        End Property
+
+        ''' <summary>The text a value is shown as.</summary>
+        Friend Function FormatValue(ByVal value As Object) As String
+            If value Is Nothing Then Return ""
+            If TypeOf value Is Date AndAlso IsDateFormat AndAlso _formatString <> "" Then
+                Return CDate(value).ToString(_formatString)
+            End If
+            If TypeOf value Is IFormattable AndAlso Not TypeOf value Is Date AndAlso IsNumeric(value) AndAlso _formatString <> "" Then
+                Try
+                    Return CType(value, IFormattable).ToString(_formatString, If(NumberFormat, Globalization.NumberFormatInfo.CurrentInfo))
+                Catch ex As FormatException
+                End Try
+            End If
+            Return CStr(value)
+        End Function
+
+        Public Overridable Sub PaintCell(ByVal g As Graphics, ByVal r As Rectangle, ByVal appearance As Appearance, ByVal value As Object, ByVal isSelected As Boolean, ByVal isLocked As Boolean, ByVal zoomFactor As Single)
+            Dim text As String = FormatValue(value)
+            If text = "" Then Return
+            Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix Or TextFormatFlags.EndEllipsis
+            Select Case appearance.HorizontalAlignment
+                Case CellHorizontalAlignment.Center, CellHorizontalAlignment.Justify
+                    flags = flags Or TextFormatFlags.HorizontalCenter
+                Case CellHorizontalAlignment.Right
+                    flags = flags Or TextFormatFlags.Right
+                Case Else
+                    ' General: numbers to the right, text to the left.
+                    If IsNumeric(value) AndAlso Not TypeOf value Is String Then flags = flags Or TextFormatFlags.Right
+            End Select
+            TextRenderer.DrawText(g, text, appearance.Font, Rectangle.Inflate(r, -2, 0), appearance.ForeColor, flags)
+        End Sub
+
+        Public Overridable Sub SetEditorValue(ByVal value As Object)
+            If EditorControl Is Nothing Then Return
+            EditorControl.Text = If(value Is Nothing, "", CStr(value))
+            EditorControl.SelectAll()
+        End Sub
+
+        ''' <summary>Empty text gives Nothing, numeric text a Double, other text the text.</summary>
+        Public Overridable Function GetEditorValue() As Object
+            If EditorControl Is Nothing OrElse EditorControl.Text = "" Then Return Nothing
+            If IsNumeric(EditorControl.Text) Then Return CDbl(EditorControl.Text)
+            Return EditorControl.Text
+        End Function
+    End Class
+
+    ''' <summary>A cell type whose editor hands its text back unchanged, up to MaxLength characters.</summary>
+    Public Class TextCellType
+        Inherits GeneralCellType
+
+        Public Property MaxLength As Integer = 255
+
+        Public Overrides Sub SetEditorValue(ByVal value As Object)
+            If EditorControl IsNot Nothing Then EditorControl.MaxLength = MaxLength
+            MyBase.SetEditorValue(value)
+        End Sub
+
+        Public Overrides Function GetEditorValue() As Object
+            If EditorControl Is Nothing OrElse EditorControl.Text = "" Then Return Nothing
+            Return EditorControl.Text
+        End Function
+    End Class
+
+    ''' <summary>The text box in which a cell is edited.</summary>
+    Public Class GeneralEditor
+        Inherits DataGridViewTextBoxEditingControl
+    End Class
+
+    ''' <summary>A grid cell edited in a GeneralEditor.</summary>
+    Friend Class SheetCell
+        Inherits DataGridViewTextBoxCell
+
+        Public Overrides ReadOnly Property EditType As Type
+            Get
+                Return GetType(GeneralEditor)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,372 @@
+' Replacement of the outside spreadsheet grid control: the grid itself, a DataGridView in virtual mode that
+' shows the first of its sheets. It reads and writes the sheet's values, paints cells through the sheet's
+' cell type, edits them through its editor cell type, keeps an undo list and performs bound key actions.
+Imports FarPoint.Win.Spread.CellType
+Imports FarPoint.Win.Spread.UndoRedo
+
+Namespace FarPoint.Win.Spread
+    Public Delegate Sub CellClickEventHandler(ByVal sender As Object, ByVal e As CellClickEventArgs)
+    Public Delegate Sub EditorNotifyEventHandler(ByVal sender As Object, ByVal e As EditorNotifyEventArgs)
+
+    Public Class CellClickEventArgs
+        Inherits EventArgs
+        ''' <summary>True when a column header was clicked.</summary>
+        Public ReadOnly Property ColumnHeader As Boolean
+        ''' <summary>Set to True to stop the grid's own handling (editing the cell).</summary>
+        Public Property Cancel As Boolean
+
+        Friend Sub New(ByVal columnHeader As Boolean)
+            Me.ColumnHeader = columnHeader
+        End Sub
+    End Class
+
+    Public Class EditorNotifyEventArgs
+        Inherits EventArgs
+    End Class
+
+    ''' <summary>The view of a sheet in the grid: the active cell, the visible rows and columns, the key actions.</summary>
+    Public Class SpreadView
+        Inherits DataGridView
+
+        Private _sheet As SheetView
+        Private _syncing As Boolean
+        Private _editType As GeneralCellType
+        Private _hookedEditor As GeneralEditor
+        Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
+        Private ReadOnly _actionMap As New ActionMap
+        Private Shared ReadOnly DefaultCellType As New GeneralCellType
+        Friend ReadOnly SheetList As SheetViewCollection
+        Friend ReadOnly Undos As UndoManager
+        Public Property AllowUndo As Boolean = True
+
+        ''' <summary>Raised when a cell starts being edited.</summary>
+        Public Event EditModeOn As EventHandler
+        Public Event EditModeOff As EventHandler
+        ''' <summary>Raised when the text in the cell editor changes.</summary>
+        Public Event EditChange As EditorNotifyEventHandler
+        Public Shadows Event CellDoubleClick As CellClickEventHandler
+
+        Public Sub New()
+            SheetList = New SheetViewCollection(Me)
+            Undos = New UndoManager(Me)
+            VirtualMode = True
+            AllowUserToAddRows = False
+            AllowUserToDeleteRows = False
+            AllowUserToOrderColumns = False
+            MultiSelect = True
+            SelectionMode = DataGridViewSelectionMode.CellSelect
+            MyBase.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
+            ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+            RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing
+            DefaultCellStyle.SelectionBackColor = Color.FromArgb(201, 222, 245)
+            DefaultCellStyle.SelectionForeColor = SystemColors.WindowText
+        End Sub
+
+        Public Function GetSheetView() As SheetView
+            Return _sheet
+        End Function
+
+        ''' <summary>True while a cell is being edited.</summary>
+        Public Shadows ReadOnly Property EditMode As Boolean
+            Get
+                Return IsCurrentCellInEditMode
+            End Get
+        End Property
+
+#Region "Showing a sheet"
+        Friend Sub ShowSheet(ByVal sheet As SheetView)
+            If _sheet IsNot Nothing Then _sheet.View = Nothing
+            _sheet = sheet
+            Dim row As Integer = sheet.ActiveRowIndex, column As Integer = sheet.ActiveColumnIndex
+            sheet.View = Me
+            SyncLayout()
+            sheet.SetActiveCell(row, column)
+        End Sub
+
+        ''' <summary>Brings the grid's columns, rows, sizes and colours in line with the sheet.</summary>
+        Friend Sub SyncLayout()
+            If _sheet Is Nothing OrElse _syncing Then Return
+            _syncing = True
+            Try
+                Dim columnCount As Integer = _sheet.ColumnCount
+                While Columns.Count > columnCount
+                    Columns.RemoveAt(Columns.Count - 1)
+                End While
+                If Columns.Count < columnCount Then
+                    Dim added(columnCount - Columns.Count - 1) As DataGridViewColumn
+                    For i As Integer = 0 To added.Length - 1
+                        added(i) = New DataGridViewColumn(New SheetCell) With {.SortMode = DataGridViewColumnSortMode.NotSortable, .FillWeight = 1}
+                    Next
+                    Columns.AddRange(added)
+                End If
+                Dim height As Integer = Math.Max(2, CInt(_sheet.Rows.Default.Height))
+                If RowTemplate.Height <> height Then
+                    RowTemplate.Height = height
+                    MyBase.RowCount = 0
+                End If
+                If MyBase.RowCount <> _sheet.RowCount Then MyBase.RowCount = _sheet.RowCount
+                For i As Integer = 0 To columnCount - 1
+                    Dim column As Column = _sheet.Columns.Find(i)
+                    Dim width As Integer = Math.Max(2, CInt(If(column, _sheet.Columns.Default).Width))
+                    If Columns(i).Width <> width Then Columns(i).Width = width
+                    Columns(i).Resizable = If(If(column, _sheet.Columns.Default).Resizable, DataGridViewTriState.True, DataGridViewTriState.False)
+                Next
+                ColumnHeadersHeight = Math.Max(4, CInt(_sheet.ColumnHeader.Rows(0).Height))
+                RowHeadersWidth = Math.Max(4, CInt(_sheet.RowHeader.Columns(0).Width))
+                BackgroundColor = _sheet.GrayAreaBackColor
+                [ReadOnly] = _sheet.OperationMode = OperationMode.ReadOnly
+                Invalidate()
+            Finally
+                _syncing = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
+            If _sheet IsNot Nothing Then e.Value = _sheet.GetValue(e.RowIndex, e.ColumnIndex)
+            MyBase.OnCellValueNeeded(e)
+        End Sub
+
+        ''' <summary>The cell type that paints the sheet's cells.</summary>
+        Private Function PaintType() As GeneralCellType
+            Return If(TryCast(_sheet.DefaultStyle.CellType, GeneralCellType), DefaultCellType)
+        End Function
+
+        Protected Overrides Sub OnCellPainting(ByVal e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            If _sheet Is Nothing OrElse e.Handled Then Return
+            Dim parts As DataGridViewPaintParts = DataGridViewPaintParts.Background Or DataGridViewPaintParts.Border Or DataGridViewPaintParts.SelectionBackground Or DataGridViewPaintParts.Focus
+            Dim headerFlags As TextFormatFlags = TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix
+            If e.RowIndex < 0 AndAlso e.ColumnIndex >= 0 Then
+                e.Paint(e.ClipBounds, parts)
+                TextRenderer.DrawText(e.Graphics, _sheet.ColumnHeaderText(e.ColumnIndex), e.CellStyle.Font, e.CellBounds, e.CellStyle.ForeColor, headerFlags)
+            ElseIf e.ColumnIndex < 0 AndAlso e.RowIndex >= 0 Then
+                e.Paint(e.ClipBounds, parts)
+                TextRenderer.DrawText(e.Graphics, _sheet.RowHeaderText(e.RowIndex), e.CellStyle.Font, e.CellBounds, e.CellStyle.ForeColor, headerFlags)
+            ElseIf e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
+                Dim cell As Cell = _sheet.Cells.Find(e.RowIndex, e.ColumnIndex)
+                If cell IsNot Nothing AndAlso Not cell.BackColor.IsEmpty Then
+                    e.CellStyle.BackColor = cell.BackColor
+                ElseIf Not _sheet.DefaultStyle.BackColor.IsEmpty Then
+                    e.CellStyle.BackColor = _sheet.DefaultStyle.BackColor
+                End If
+                e.Paint(e.ClipBounds, parts)
+                Dim look As New Appearance With {
+                    .Font = e.CellStyle.Font,
+                    .ForeColor = If(_sheet.DefaultStyle.ForeColor.IsEmpty, e.CellStyle.ForeColor, _sheet.DefaultStyle.ForeColor),
+                    .HorizontalAlignment = If(cell IsNot Nothing AndAlso cell.HorizontalAlignment <> CellHorizontalAlignment.General, cell.HorizontalAlignment, _sheet.DefaultStyle.HorizontalAlignment)}
+                Dim isSelected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
+                PaintType().PaintCell(e.Graphics, e.CellBounds, look, _sheet.GetValue(e.RowIndex, e.ColumnIndex), isSelected, [ReadOnly], 1.0F)
+            Else
+                Return
+            End If
+            e.Handled = True
+        End Sub
+#End Region
+
+#Region "Editing"
+        ''' <summary>The cell type that edits the sheet's cells: its Editor, else its CellType.</summary>
+        Private Function EditType() As GeneralCellType
+            Return If(TryCast(_sheet.DefaultStyle.Editor, GeneralCellType), PaintType())
+        End Function
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnCellBeginEdit(e)
+            If Not e.Cancel Then RaiseEvent EditModeOn(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            Dim editor As GeneralEditor = TryCast(e.Control, GeneralEditor)
+            If editor Is Nothing OrElse _sheet Is Nothing Then Return
+            If editor IsNot _hookedEditor Then
+                AddHandler editor.TextChanged, AddressOf EditorTextChanged
+                _hookedEditor = editor
+            End If
+            _editType = EditType()
+            _editType.EditorControl = editor
+            _editType.SetEditorValue(_sheet.GetValue(CurrentCell.RowIndex, CurrentCell.ColumnIndex))
+        End Sub
+
+        Private Sub EditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If IsCurrentCellInEditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
+        End Sub
+
+        ''' <summary>The edited value comes from the editor cell type and is set as an undoable action.</summary>
+        Protected Overrides Sub OnCellValuePushed(ByVal e As DataGridViewCellValueEventArgs)
+            MyBase.OnCellValuePushed(e)
+            If _sheet Is Nothing Then Return
+            Dim value As Object = If(_editType IsNot Nothing AndAlso _editType.EditorControl IsNot Nothing, _editType.GetEditorValue(), e.Value)
+            If Not Object.Equals(value, _sheet.GetValue(e.RowIndex, e.ColumnIndex)) Then
+                Undos.PerformUndoAction(New EditUndoAction(_sheet, e.RowIndex, e.ColumnIndex, value))
+            End If
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            If _editType IsNot Nothing Then _editType.EditorControl = Nothing
+            _editType = Nothing
+            RaiseEvent EditModeOff(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellDoubleClick(e)
+            Dim args As New CellClickEventArgs(e.RowIndex < 0)
+            RaiseEvent CellDoubleClick(Me, args)
+            If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not IsCurrentCellInEditMode Then BeginEdit(False)
+        End Sub
+#End Region
+
+#Region "Key actions"
+        Friend Function InputMapFor(ByVal mode As InputMapMode) As InputMap
+            If Not _inputMaps.ContainsKey(mode) Then _inputMaps(mode) = New InputMap
+            Return _inputMaps(mode)
+        End Function
+
+        Friend ReadOnly Property Actions As ActionMap
+            Get
+                Return _actionMap
+            End Get
+        End Property
+
+        ''' <summary>Performs what the input map binds to a keystroke: while editing the WhenAncestorOfFocused map, else WhenFocused.</summary>
+        Private Function PerformKey(ByVal keystroke As Keystroke) As Boolean
+            If _sheet Is Nothing Then Return False
+            Dim editing As Boolean = IsCurrentCellInEditMode
+            Dim actionKey As Object = InputMapFor(If(editing, InputMapMode.WhenAncestorOfFocused, InputMapMode.WhenFocused)).Find(keystroke)
+            If actionKey Is Nothing Then Return False
+            Dim target As Object = If(TypeOf actionKey Is Action OrElse TypeOf actionKey Is UndoAction, actionKey, _actionMap.Find(actionKey))
+            If target Is Nothing Then Return False
+            If editing Then EndEdit()
+            If TypeOf target Is Action Then
+                CType(target, Action).PerformAction(Me)
+            ElseIf TypeOf target Is UndoAction Then
+                ' The bound undo action is a pattern: each key press does a new one, so that each keeps its own undo state.
+                Undos.PerformUndoAction(CType(Activator.CreateInstance(target.GetType(), True), UndoAction))
+            End If
+            Return True
+        End Function
+
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) Then Return True
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+            Const WM_CHAR As Integer = &H102
+            If m.Msg = WM_CHAR AndAlso Not IsCurrentCellInEditMode AndAlso PerformKey(New Keystroke(ChrW(m.WParam.ToInt32()))) Then Return True
+            Return MyBase.ProcessKeyEventArgs(m)
+        End Function
+
+        Friend Sub MoveActiveCell(ByVal rows As Integer, ByVal columns As Integer)
+            Dim row As Integer = Math.Max(0, Math.Min(_sheet.RowCount - 1, _sheet.ActiveRowIndex + rows))
+            Dim column As Integer = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, _sheet.ActiveColumnIndex + columns))
+            _sheet.SetActiveCell(row, column)
+        End Sub
+
+        ''' <summary>Moves to (or selects up to) the last cell with data: of the sheet, or of the active row.</summary>
+        Friend Sub MoveToLastData(ByVal wholeSheet As Boolean, ByVal extend As Boolean)
+            Dim row As Integer = If(wholeSheet, Math.Max(0, _sheet.NonEmptyRowCount - 1), _sheet.ActiveRowIndex)
+            Dim column As Integer = Math.Max(0, _sheet.NonEmptyColumnCount - 1)
+            If Not wholeSheet Then
+                While column > 0 AndAlso _sheet.GetValue(row, column) Is Nothing
+                    column -= 1
+                End While
+            End If
+            If extend Then _sheet.Models.Selection.ExtendSelection(row, column) Else _sheet.SetActiveCell(row, column)
+        End Sub
+#End Region
+
+#Region "Viewport"
+        Public Function GetActiveRowViewportIndex() As Integer
+            Return 0
+        End Function
+
+        Public Function GetActiveColumnViewportIndex() As Integer
+            Return 0
+        End Function
+
+        Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
+            Return Math.Max(0, FirstDisplayedScrollingRowIndex)
+        End Function
+
+        Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
+            Return GetViewportTopRow(viewport) + Math.Max(1, DisplayedRowCount(False)) - 1
+        End Function
+
+        Public Function GetViewportLeftColumn(ByVal viewport As Integer) As Integer
+            Return Math.Max(0, FirstDisplayedScrollingColumnIndex)
+        End Function
+
+        Public Function GetViewportRightColumn(ByVal viewport As Integer) As Integer
+            Return GetViewportLeftColumn(viewport) + Math.Max(1, DisplayedColumnCount(False)) - 1
+        End Function
+
+        ''' <summary>Scrolls so that the row is the top (or bottom) visible one.</summary>
+        Public Sub ShowRow(ByVal viewport As Integer, ByVal row As Integer, ByVal position As VerticalPosition)
+            If row < 0 OrElse row >= MyBase.RowCount Then Return
+            If position = VerticalPosition.Bottom Then row = Math.Max(0, row - Math.Max(1, DisplayedRowCount(False)) + 1)
+            FirstDisplayedScrollingRowIndex = row
+        End Sub
+
+        Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
+            If column < 0 OrElse column >= MyBase.ColumnCount Then Return
+            If position = HorizontalPosition.Right Then column = Math.Max(0, column - Math.Max(1, DisplayedColumnCount(False)) + 1)
+            FirstDisplayedScrollingColumnIndex = column
+        End Sub
+
+        Public Sub ShowActiveCell(ByVal vertical As VerticalPosition, ByVal horizontal As HorizontalPosition)
+            If _sheet Is Nothing Then Return
+            ShowRow(0, _sheet.ActiveRowIndex, vertical)
+            ShowColumn(0, _sheet.ActiveColumnIndex, horizontal)
+        End Sub
+#End Region
+    End Class
+
+    ''' <summary>The grid control: its sheets, undo list, key maps and settings.</summary>
+    Public Class FpSpread
+        Inherits SpreadView
+
+        Public ReadOnly Property Sheets As SheetViewCollection
+            Get
+                Return SheetList
+            End Get
+        End Property
+
+        Public ReadOnly Property UndoManager As UndoManager
+            Get
+                Return Undos
+            End Get
+        End Property
+
+        Public ReadOnly Property NamedStyles As New NamedStyleCollection
+
+        Public Function GetInputMap(ByVal mode As InputMapMode) As InputMap
+            Return InputMapFor(mode)
+        End Function
+
+        Public Function GetActionMap() As ActionMap
+            Return Actions
+        End Function
+
+        Public Property Skin As SpreadSkin
+        Public Property FocusRenderer As Object
+        Public Property ClipboardOptions As ClipboardOptions
+        Public Property HorizontalScrollBarPolicy As ScrollBarPolicy
+        Public Property VerticalScrollBarPolicy As ScrollBarPolicy
+        Public Property ColumnSplitBoxPolicy As SplitBoxPolicy
+        Public Property RowSplitBoxPolicy As SplitBoxPolicy
+        Public Property ScrollTipPolicy As ScrollTipPolicy
+        Public Property ScrollBarTrackPolicy As ScrollBarTrackPolicy
+        Public Property AllowUserZoom As Boolean
+        Public Property ScrollBarShowMax As Boolean
+        Public Property ScrollBarMaxAlign As Boolean
+        Public Property AllowCellOverflow As Boolean
+        Public Property AllowDragDrop As Boolean
+        Public Property AllowDragFill As Boolean
+        Public Property AllowEditOverflow As Boolean
+        Public Property AllowUserFormulas As Boolean
+        Public Property ClipboardPasteToFill As Boolean
+        Public Property EditModeReplace As Boolean
+        Public Property SuspendAnimations As Boolean
+    End Class
+End Namespace

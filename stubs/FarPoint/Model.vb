@@ -1,0 +1,146 @@
+' Replacement of the outside spreadsheet grid control: cell ranges, the selection of a sheet, and the
+' saved contents of a range that an undo puts back.
+Imports FarPoint.Win.Spread.Model
+
+Namespace FarPoint.Win.Spread.Model
+    ''' <summary>A block of cells; Row -1 means whole columns, Column -1 whole rows.</summary>
+    Public Class CellRange
+        Public ReadOnly Property Row As Integer
+        Public ReadOnly Property Column As Integer
+        Public ReadOnly Property RowCount As Integer
+        Public ReadOnly Property ColumnCount As Integer
+
+        Public Sub New(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer)
+            Me.Row = row
+            Me.Column = column
+            Me.RowCount = rowCount
+            Me.ColumnCount = columnCount
+        End Sub
+
+        ''' <summary>True when the range lies inside the sheet (a whole-row or whole-column range always does).</summary>
+        Public Function IsValidRange(ByVal sheet As SheetView, ByVal allowEmpty As Boolean) As Boolean
+            If Not allowEmpty AndAlso (RowCount = 0 OrElse ColumnCount = 0) Then Return False
+            Dim rowsFit As Boolean = Row = -1 OrElse (Row >= 0 AndAlso Row + RowCount <= sheet.RowCount)
+            Dim columnsFit As Boolean = Column = -1 OrElse (Column >= 0 AndAlso Column + ColumnCount <= sheet.ColumnCount)
+            Return rowsFit AndAlso columnsFit
+        End Function
+    End Class
+
+    Public Class SheetViewModels
+        Public ReadOnly Property Selection As SelectionModel
+
+        Friend Sub New(ByVal sheet As SheetView)
+            Selection = New SelectionModel(sheet)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The selected ranges of a sheet. While a grid shows the sheet they are read from the grid's
+    ''' selected cells: each column's runs of selected rows, joined across neighbouring columns with the
+    ''' same runs.
+    ''' </summary>
+    Public Class SelectionModel
+        Private ReadOnly _sheet As SheetView
+        Private ReadOnly _stored As New List(Of CellRange)
+
+        Friend Sub New(ByVal sheet As SheetView)
+            _sheet = sheet
+        End Sub
+
+        Friend ReadOnly Property Ranges As List(Of CellRange)
+            Get
+                Dim view As SpreadView = _sheet.View
+                If view Is Nothing Then Return _stored
+                Dim runs As New SortedDictionary(Of Integer, List(Of Integer))
+                For Each cell As DataGridViewCell In view.SelectedCells
+                    If Not runs.ContainsKey(cell.ColumnIndex) Then runs(cell.ColumnIndex) = New List(Of Integer)
+                    runs(cell.ColumnIndex).Add(cell.RowIndex)
+                Next
+                Dim found As New List(Of CellRange)
+                Dim open As New Dictionary(Of String, Integer)
+                For Each pair In runs
+                    pair.Value.Sort()
+                    Dim i As Integer = 0
+                    While i < pair.Value.Count
+                        Dim j As Integer = i
+                        While j + 1 < pair.Value.Count AndAlso pair.Value(j + 1) = pair.Value(j) + 1
+                            j += 1
+                        End While
+                        Dim top As Integer = pair.Value(i), count As Integer = j - i + 1
+                        Dim key As String = top & ":" & count
+                        Dim index As Integer
+                        If open.TryGetValue(key, index) AndAlso found(index).Column + found(index).ColumnCount = pair.Key Then
+                            found(index) = New CellRange(top, found(index).Column, count, found(index).ColumnCount + 1)
+                        Else
+                            found.Add(New CellRange(top, pair.Key, count, 1))
+                            open(key) = found.Count - 1
+                        End If
+                        i = j + 1
+                    End While
+                Next
+                ' The active cell alone is no selection.
+                If found.Count = 1 AndAlso found(0).RowCount = 1 AndAlso found(0).ColumnCount = 1 AndAlso
+                        found(0).Row = _sheet.ActiveRowIndex AndAlso found(0).Column = _sheet.ActiveColumnIndex Then found.Clear()
+                Return found
+            End Get
+        End Property
+
+        Public Sub ClearSelection()
+            _stored.Clear()
+            If _sheet.View IsNot Nothing Then _sheet.View.ClearSelection()
+        End Sub
+
+        Public Sub SetSelection(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer)
+            _stored.Clear()
+            _stored.Add(New CellRange(row, column, rowCount, columnCount))
+            Dim view As SpreadView = _sheet.View
+            If view Is Nothing Then Return
+            view.ClearSelection()
+            For r As Integer = Math.Max(row, 0) To Math.Min(row + rowCount, view.RowCount) - 1
+                For c As Integer = Math.Max(column, 0) To Math.Min(column + columnCount, view.ColumnCount) - 1
+                    view(c, r).Selected = True
+                Next
+            Next
+        End Sub
+
+        ''' <summary>Selects the block from the active cell to the given cell.</summary>
+        Public Sub ExtendSelection(ByVal row As Integer, ByVal column As Integer)
+            Dim activeRow As Integer = _sheet.ActiveRowIndex, activeColumn As Integer = _sheet.ActiveColumnIndex
+            SetSelection(Math.Min(row, activeRow), Math.Min(column, activeColumn), Math.Abs(row - activeRow) + 1, Math.Abs(column - activeColumn) + 1)
+        End Sub
+    End Class
+End Namespace
+
+Namespace FarPoint.Win.Spread
+    ''' <summary>The values of a range, taken so that they can be pasted back.</summary>
+    <Serializable()> Public Class CellInfoRange
+        Friend Values As Object(,)
+
+        Public Shared Function FromCellRange(ByVal sheet As SheetView, ByVal range As CellRange, ByVal rowInfo As RowClipInfoRange, ByVal columnInfo As ColumnClipInfoRange) As CellInfoRange
+            Dim info As New CellInfoRange
+            ReDim info.Values(range.RowCount - 1, range.ColumnCount - 1)
+            For r As Integer = 0 To range.RowCount - 1
+                For c As Integer = 0 To range.ColumnCount - 1
+                    info.Values(r, c) = sheet.GetValue(range.Row + r, range.Column + c)
+                Next
+            Next
+            Return info
+        End Function
+
+        Friend Sub PasteInto(ByVal sheet As SheetView, ByVal row As Integer, ByVal column As Integer)
+            For r As Integer = 0 To Values.GetLength(0) - 1
+                For c As Integer = 0 To Values.GetLength(1) - 1
+                    sheet.SetValue(row + r, column + c, Values(r, c))
+                Next
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>Row settings saved with a range; the program passes none.</summary>
+    Public Class RowClipInfoRange
+    End Class
+
+    ''' <summary>Column settings saved with a range; the program passes none.</summary>
+    Public Class ColumnClipInfoRange
+    End Class
+End Namespace
