@@ -16,8 +16,8 @@ Public NotInheritable Class RegistrationFrm
         End If
 
         ' "Not Found" marks a missing serial, and the box is then left empty.
-        If AppGlobals.PageLayoutSettings.SerialNumber <> "Not Found" Then
-            SerialNumberTextBox.Text = AppGlobals.PageLayoutSettings.SerialNumber
+        If AppGlobals.PageLayoutSettings.SerialText <> "Not Found" Then
+            SerialNumberTextBox.Text = AppGlobals.PageLayoutSettings.SerialText
         End If
 
         SetLicenseStatusText()
@@ -32,8 +32,8 @@ Public NotInheritable Class RegistrationFrm
         ' Setting the text in Load fires this handler, and the guard stops it from saving the
         ' serial or re-checking the licence then. After Load, every keystroke does both.
         If FormLoadCompleted = True Then
-            AppGlobals.PageLayoutSettings.SerialNumber = Trim(SerialNumberTextBox.Text)
-            AppGlobals.PageLayoutSettings.SerialNumberValue = ScreenLayoutHelper.ParseNumericString(AppGlobals.PageLayoutSettings.SerialNumber)
+            AppGlobals.PageLayoutSettings.SerialText = Trim(SerialNumberTextBox.Text)
+            AppGlobals.PageLayoutSettings.SerialNumber = ScreenLayoutHelper.ParseNumericString(AppGlobals.PageLayoutSettings.SerialText)
 
             LicenseChecker.CheckLicense()
             SetLicenseStatusText()
@@ -43,12 +43,12 @@ Public NotInheritable Class RegistrationFrm
     End Sub
 
     Sub SetLicenseStatusText()
-        If AppGlobals.PageLayoutSettings.IsUnLimited = True Or AppGlobals.PageLayoutSettings.ValidationStatus = ProcessStates.ViewMode2.Valid Then
+        If AppGlobals.PageLayoutSettings.IsUnLimited = True Or AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Valid Then
             SnStatusLabel.Text = "لایسنس نامحدود"
             SnStatusLabel.ForeColor = Color.Green
             LicenseStatusPictureBox.Image = ImageResources.License_Accepted
         Else
-            Select Case AppGlobals.PageLayoutSettings.ValidationStatus
+            Select Case AppGlobals.PageLayoutSettings.LicenseStage
                 Case ProcessStates.ViewMode2.Trial
                     SnStatusLabel.Text = "نسخه آزمایشی"
                 Case Else
@@ -83,7 +83,7 @@ Public NotInheritable Class RegistrationFrm
         ' Slots run from 1 to MaxRecords. Slots with ItemState 0 keep their title.
         For ModuleCnt = 1 To AppGlobals.MaxRecords
             If AppGlobals.RegionRecords(ModuleCnt).ItemState <> 0 Then
-                AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).DisplayString & " " & AppGlobals.PageLayoutSettings.ConfigName)
+                AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).ProcName & " " & AppGlobals.PageLayoutSettings.ConfigName)
             End If
         Next
 
