@@ -36,6 +36,7 @@ Namespace TXTextControl
         Friend Function Read(ByVal tc As TextControl) As List(Of DocParagraph)
             Dim ed = tc.Editor
             Dim keepStart As Integer = ed.SelectionStart, keepLength As Integer = ed.SelectionLength
+            tc.Reading = True
             Dim text As String = ed.Text
             Dim targets = tc.DocumentTargets.Items.OrderBy(Function(t) t.Position).ToList()
             Dim images = tc.Images.Items.ToDictionary(Function(i) i.Position)
@@ -75,6 +76,7 @@ Namespace TXTextControl
             Next
             If para IsNot Nothing AndAlso para.Runs.Count = 0 AndAlso result.Count > 1 Then result.Remove(para)
             ed.Select(keepStart, keepLength)
+            tc.Reading = False
             Return result
         End Function
 

@@ -30,6 +30,8 @@ Namespace TXTextControl
         Private _dirty As Boolean
         Private _allowUndo As Boolean = True
         Private _ruler As RulerBar
+        ''' <summary>True while the text is read out for a file; the input position moves then without events.</summary>
+        Friend Reading As Boolean
 
         Public Event Changed As EventHandler
         Public Event InputPositionChanged As EventHandler
@@ -52,6 +54,7 @@ Namespace TXTextControl
             _images = New ImageCollection(Me)
             AddHandler Editor.TextChanged, AddressOf OnEditorTextChanged
             AddHandler Editor.SelectionChanged, Sub(s, e)
+                                                    If Reading Then Return
                                                     RaiseEvent InputPositionChanged(Me, EventArgs.Empty)
                                                     If _ruler IsNot Nothing Then _ruler.Invalidate()
                                                 End Sub
