@@ -46,7 +46,7 @@ Namespace TXTextControl
             Dim ti As Integer = 0
             For i As Integer = 0 To text.Length
                 If para Is Nothing Then
-                    para = New DocParagraph With {.Tabs = tc.TabsAt(i)}
+                    para = New DocParagraph With {.Tabs = tc.TabsAt(i, text)}
                     ed.Select(i, 0)
                     para.Alignment = ed.SelectionAlignment
                     result.Add(para)

@@ -291,22 +291,39 @@ Namespace TXTextControl
                 paraAlign.Add(align)
                 paraTabs.Add(New TabMark With {.Positions = tabPos.ToArray(), .Types = tabTypes.ToArray()})
             End If
-            Dim at As Integer = tc.Editor.SelectionStart
-            tc.ReplaceRange(at, tc.Editor.SelectionLength, all)
+            ' Runs of one format: start, end and format.
+            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
             For f As Integer = 0 To formats.Count - 1
                 Dim start As Integer = formats(f).Key
-                Dim [end] As Integer = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
                 Do While f + 1 < formats.Count AndAlso formats(f + 1).Value.SameAs(formats(f).Value)
                     f += 1
-                    [end] = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
                 Loop
-                If [end] > start Then tc.ApplyFormat(at + start, [end] - start, formats(f).Value)
+                Dim [end] As Integer = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
+                If [end] > start Then runs.Add(Tuple.Create(start, [end], formats(f).Value))
+            Next
+            Dim at As Integer = tc.Editor.SelectionStart
+            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign)) Then
+                For Each r In runs
+                    tc.MarkFormat(at + r.Item1, r.Item2 - r.Item1, r.Item3)
+                Next
+            Else
+                ' The box did not take the text as given: it goes in run by run.
+                tc.Editor.Select(at, 0)
+                For Each r In runs
+                    tc.InsertText(all.Substring(r.Item1, r.Item2 - r.Item1), r.Item3)
+                Next
+            End If
+            ' Paragraphs whose alignment the box did not take get it here (each change lays out the whole text again).
+            Dim ps As Integer = 0
+            For Each a As System.Windows.Forms.HorizontalAlignment In paraAlign
+                tc.Editor.Select(at + ps, 0)
+                If tc.Editor.SelectionAlignment <> a Then tc.Editor.SelectionAlignment = a
+                ps = all.IndexOf(vbLf, ps) + 1
+                If ps = 0 Then Exit For
             Next
             Dim paraStart As Integer = 0
             Dim lastTabs As TabMark = Nothing
             For p As Integer = 0 To paraAlign.Count - 1
-                tc.Editor.Select(at + paraStart, 0)
-                tc.Editor.SelectionAlignment = paraAlign(p)
                 Dim t As TabMark = paraTabs(p)
                 If lastTabs Is Nothing OrElse Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
                     If t.Positions.Length > 0 OrElse lastTabs IsNot Nothing Then
@@ -337,6 +354,46 @@ Namespace TXTextControl
                 End If
             End If
         End Sub
+
+        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it.</summary>
+        Private Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
+                                    ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment)) As String
+            Dim fonts As List(Of String) = runs.Select(Function(r) r.Item3.FontName).Distinct().ToList()
+            Dim colors As List(Of Integer) = runs.Select(Function(r) r.Item3.Color.ToArgb()).Distinct().ToList()
+            Dim sb As New StringBuilder("{\rtf1\ansi\deff0{\fonttbl")
+            For i As Integer = 0 To fonts.Count - 1
+                sb.Append("{\f").Append(i).Append(" ").Append(RtfWriter.Escape(fonts(i))).Append(";}")
+            Next
+            sb.Append("}{\colortbl;")
+            For Each c In colors
+                Dim col As Color = Color.FromArgb(c)
+                sb.Append("\red").Append(col.R).Append("\green").Append(col.G).Append("\blue").Append(col.B).Append(";")
+            Next
+            sb.Append("}")
+            Dim para As Integer = 0
+            Dim startPara As Action = Sub()
+                                          sb.Append("\pard")
+                                          If para < aligns.Count AndAlso aligns(para) = System.Windows.Forms.HorizontalAlignment.Center Then sb.Append("\qc")
+                                          If para < aligns.Count AndAlso aligns(para) = System.Windows.Forms.HorizontalAlignment.Right Then sb.Append("\qr")
+                                          sb.Append(" ")
+                                      End Sub
+            startPara()
+            For Each r In runs
+                Dim f As TextFormat = r.Item3
+                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "") & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
+                Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
+                For k As Integer = 0 To parts.Length - 1
+                    If k > 0 Then
+                        sb.Append("\par").Append(vbCrLf)
+                        para += 1
+                        startPara()
+                    End If
+                    If parts(k) <> "" Then sb.Append(head).Append(RtfWriter.Escape(parts(k))).Append("}")
+                Next
+            Next
+            sb.Append("}")
+            Return sb.ToString()
+        End Function
 
     End Module
 

@@ -16,6 +16,8 @@ Namespace TXTextControl
         Friend ReadOnly Editor As ImageTextBox
         Friend InputFormat As TextFormat
         Friend ReadOnly TabMarks As New List(Of TabMark)
+        ''' <summary>Where the character format changes, in text order.</summary>
+        Friend ReadOnly FormatMarks As New List(Of FormatMark)
         Private ReadOnly _selection As Selection
         Private ReadOnly _targets As DocumentTargetCollection
         Private ReadOnly _images As ImageCollection
@@ -129,10 +131,50 @@ Namespace TXTextControl
             MarkChanged()
         End Sub
 
+        ''' <summary>Gives a range its format: on screen, and as format marks (the box shows formats but cannot tell them back quickly).</summary>
+        ''' <summary>
+        ''' Inserts RTF through the box's own reader, which is quick; True when the box then holds the
+        ''' expected text there, otherwise the insertion is taken out again.
+        ''' </summary>
+        Friend Function InsertRtf(ByVal start As Integer, ByVal expected As String, ByVal rtf As String) As Boolean
+            Dim before As Integer = Editor.TextLength
+            Dim ok As Boolean
+            _ownEdit = True
+            Try
+                Editor.Select(start, 0)
+                Editor.SelectedRtf = rtf
+                ok = Editor.TextLength - before = expected.Length AndAlso Editor.Text.Substring(start, expected.Length) = expected
+            Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
+                ok = False
+            End Try
+            If Not ok AndAlso Editor.TextLength > before Then
+                Editor.Select(start, Editor.TextLength - before)
+                Editor.SelectedText = ""
+            End If
+            _ownEdit = False
+            If ok Then
+                ShiftAnchors(start, 0, expected.Length)
+                _lastLength = Editor.TextLength
+                MarkChanged()
+            End If
+            Return ok
+        End Function
+
         Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
             Editor.Select(start, length)
             Editor.SelectionFont = format.ToFont()
             Editor.SelectionColor = format.Color
+            MarkFormat(start, length, format)
+        End Sub
+
+        ''' <summary>Records the format of a range in the format marks.</summary>
+        Friend Sub MarkFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
+            Dim after As TextFormat = FormatAt(start + length)
+            FormatMarks.RemoveAll(Function(m) m.Position >= start AndAlso m.Position <= start + length)
+            Dim i As Integer = FormatMarks.FindIndex(Function(m) m.Position > start)
+            If i < 0 Then i = FormatMarks.Count
+            FormatMarks.Insert(i, New FormatMark With {.Position = start, .Format = format})
+            FormatMarks.Insert(i + 1, New FormatMark With {.Position = start + length, .Format = after})
         End Sub
 
         ''' <summary>Applies the input format to selected text (a format set on an empty selection waits for the next text).</summary>
@@ -144,12 +186,27 @@ Namespace TXTextControl
             MarkChanged()
         End Sub
 
-        ''' <summary>The format of the character at a position.</summary>
+        ''' <summary>The format of the character at a position: that of the last format mark at or before it.</summary>
         Friend Function FormatAt(ByVal position As Integer) As TextFormat
-            Editor.Select(position, 1)
-            Dim f As Font = If(Editor.SelectionFont, Font)
-            Return New TextFormat(f.Name, f.SizeInPoints, f.Bold, Editor.SelectionColor)
+            Dim lo As Integer = 0, hi As Integer = FormatMarks.Count - 1, found As TextFormat = DefaultFormat
+            Do While lo <= hi
+                Dim mid As Integer = (lo + hi) \ 2
+                If FormatMarks(mid).Position <= position Then
+                    found = FormatMarks(mid).Format
+                    lo = mid + 1
+                Else
+                    hi = mid - 1
+                End If
+            Loop
+            Return found
         End Function
+
+        ''' <summary>The format of text that no mark reaches.</summary>
+        Private ReadOnly Property DefaultFormat As TextFormat
+            Get
+                Return New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
+            End Get
+        End Property
 
         Private Sub OnEditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
             If _ownEdit Then Return
@@ -194,6 +251,17 @@ Namespace TXTextControl
                     m.Position = start
                 End If
             Next
+            ' Inserted text takes the format before it; of the format marks in a deleted range, the last one stays.
+            For Each m As FormatMark In FormatMarks
+                If m.Position >= start + removed Then
+                    m.Position += delta
+                ElseIf m.Position > start Then
+                    m.Position = start
+                End If
+            Next
+            For k As Integer = FormatMarks.Count - 2 To 0 Step -1
+                If FormatMarks(k).Position >= FormatMarks(k + 1).Position Then FormatMarks.RemoveAt(k)
+            Next
         End Sub
 
 #End Region
@@ -201,8 +269,8 @@ Namespace TXTextControl
 #Region "Paragraphs and tabs"
 
         ''' <summary>First and last position (the line break's) of the paragraph at a position.</summary>
-        Friend Function ParagraphBounds(ByVal position As Integer) As Integer()
-            Dim t As String = Editor.Text
+        Friend Function ParagraphBounds(ByVal position As Integer, Optional ByVal t As String = Nothing) As Integer()
+            If t Is Nothing Then t = Editor.Text
             position = Math.Min(position, t.Length)
             Dim s As Integer = If(position = 0, 0, t.LastIndexOf(vbLf, position - 1) + 1)
             Dim e As Integer = t.IndexOf(vbLf, position)
@@ -210,8 +278,8 @@ Namespace TXTextControl
         End Function
 
         ''' <summary>The tab stops of the paragraph at a position.</summary>
-        Friend Function TabsAt(ByVal position As Integer) As TabMark
-            Dim paraEnd As Integer = ParagraphBounds(position)(1)
+        Friend Function TabsAt(ByVal position As Integer, Optional ByVal text As String = Nothing) As TabMark
+            Dim paraEnd As Integer = ParagraphBounds(position, text)(1)
             Dim found As TabMark = Nothing
             For Each m As TabMark In TabMarks.OrderBy(Function(x) x.Position)
                 If m.Position <= paraEnd Then found = m
@@ -486,6 +554,7 @@ Namespace TXTextControl
             _targets.Items.Clear()
             _images.Items.Clear()
             TabMarks.Clear()
+            FormatMarks.Clear()
             _headers.Clear()
             _lastLength = 0
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)

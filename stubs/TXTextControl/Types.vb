@@ -170,6 +170,12 @@ Namespace TXTextControl
         Friend Types As TabType()
     End Class
 
+    ''' <summary>The character format from a text position on, until the next such mark.</summary>
+    Friend Class FormatMark
+        Inherits TextAnchor
+        Friend Format As TextFormat
+    End Class
+
     Public Class PageNumberField
         Public Property NumberFormat As NumberFormat = NumberFormat.ArabicNumbers
         Public Property StartNumber As Integer = 1
