@@ -251,7 +251,9 @@ Namespace TXTextControl
             End Get
             Set(ByVal value As HorizontalAlignment)
                 If _owner Is Nothing Then Return
-                _owner.Editor.SelectionAlignment = If(value = HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Left)
+                Dim wanted = If(value = HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Left)
+                ' Each change lays out the whole text again, so an alignment already there is left alone.
+                If _owner.Editor.SelectionAlignment <> wanted Then _owner.Editor.SelectionAlignment = wanted
             End Set
         End Property
 
