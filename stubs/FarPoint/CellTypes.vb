@@ -86,17 +86,6 @@ Namespace FarPoint.Win.Spread.CellType
 
     ''' <summary>The text box in which a cell is edited.</summary>
     Public Class GeneralEditor
-        Inherits DataGridViewTextBoxEditingControl
-    End Class
-
-    ''' <summary>A grid cell edited in a GeneralEditor.</summary>
-    Friend Class SheetCell
-        Inherits DataGridViewTextBoxCell
-
-        Public Overrides ReadOnly Property EditType As Type
-            Get
-                Return GetType(GeneralEditor)
-            End Get
-        End Property
+        Inherits TextBox
     End Class
 End Namespace

@@ -31,7 +31,9 @@ Namespace FarPoint.Win.Spread
         Private _sheet As SheetView
         Private _syncing As Boolean
         Private _editType As GeneralCellType
-        Private _hookedEditor As GeneralEditor
+        Private _editor As GeneralEditor
+        Private _editRow As Integer
+        Private _editColumn As Integer
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
@@ -55,7 +57,7 @@ Namespace FarPoint.Win.Spread
             AllowUserToOrderColumns = False
             MultiSelect = True
             SelectionMode = DataGridViewSelectionMode.CellSelect
-            MyBase.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
+            MyBase.EditMode = DataGridViewEditMode.EditProgrammatically
             ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
             RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing
             DefaultCellStyle.SelectionBackColor = Color.FromArgb(201, 222, 245)
@@ -65,13 +67,6 @@ Namespace FarPoint.Win.Spread
         Public Function GetSheetView() As SheetView
             Return _sheet
         End Function
-
-        ''' <summary>True while a cell is being edited.</summary>
-        Public Shadows ReadOnly Property EditMode As Boolean
-            Get
-                Return IsCurrentCellInEditMode
-            End Get
-        End Property
 
 #Region "Showing a sheet"
         Friend Sub ShowSheet(ByVal sheet As SheetView)
@@ -95,7 +90,7 @@ Namespace FarPoint.Win.Spread
                 If Columns.Count < columnCount Then
                     Dim added(columnCount - Columns.Count - 1) As DataGridViewColumn
                     For i As Integer = 0 To added.Length - 1
-                        added(i) = New DataGridViewColumn(New SheetCell) With {.SortMode = DataGridViewColumnSortMode.NotSortable, .FillWeight = 1}
+                        added(i) = New DataGridViewTextBoxColumn With {.SortMode = DataGridViewColumnSortMode.NotSortable, .FillWeight = 1}
                     Next
                     Columns.AddRange(added)
                 End If
@@ -169,51 +164,123 @@ Namespace FarPoint.Win.Spread
             Return If(TryCast(_sheet.DefaultStyle.Editor, GeneralCellType), PaintType())
         End Function
 
-        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
-            MyBase.OnCellBeginEdit(e)
-            If Not e.Cancel Then RaiseEvent EditModeOn(Me, EventArgs.Empty)
+        ''' <summary>True while a cell is being edited.</summary>
+        Public Shadows ReadOnly Property EditMode As Boolean
+            Get
+                Return _editType IsNot Nothing
+            End Get
+        End Property
+
+        ''' <summary>The text box editing the active cell, while one is edited.</summary>
+        Public Shadows ReadOnly Property EditingControl As Control
+            Get
+                Return If(EditMode, _editor, Nothing)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Opens the editor over the active cell with the cell's value, handed over by the editor cell type;
+        ''' typed text, if given, replaces it.
+        ''' </summary>
+        Private Sub BeginCellEdit(ByVal typed As String)
+            If _sheet Is Nothing OrElse EditMode OrElse [ReadOnly] OrElse CurrentCell Is Nothing Then Return
+            If _editor Is Nothing Then
+                _editor = New GeneralEditor With {.Visible = False, .BorderStyle = BorderStyle.None}
+                AddHandler _editor.TextChanged, AddressOf EditorTextChanged
+                AddHandler _editor.Validating, Sub(sender, e) EndCellEdit(True)
+                Controls.Add(_editor)
+            End If
+            _editRow = CurrentCell.RowIndex
+            _editColumn = CurrentCell.ColumnIndex
+            Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
+            _editor.SetBounds(bounds.X + 1, bounds.Y + 1, Math.Max(bounds.Width - 2, 8), Math.Max(bounds.Height - 2, 8))
+            _editor.Font = Font
+            Dim editType As GeneralCellType = Me.EditType()
+            editType.EditorControl = _editor
+            editType.SetEditorValue(_sheet.GetValue(_editRow, _editColumn))
+            If typed IsNot Nothing Then
+                _editor.Text = typed
+                _editor.SelectionStart = _editor.TextLength
+            End If
+            _editType = editType
+            _editor.Visible = True
+            _editor.Focus()
+            RaiseEvent EditModeOn(Me, EventArgs.Empty)
+            If typed IsNot Nothing Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
 
-        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
-            MyBase.OnEditingControlShowing(e)
-            Dim editor As GeneralEditor = TryCast(e.Control, GeneralEditor)
-            If editor Is Nothing OrElse _sheet Is Nothing Then Return
-            If editor IsNot _hookedEditor Then
-                AddHandler editor.TextChanged, AddressOf EditorTextChanged
-                _hookedEditor = editor
+        ''' <summary>Closes the editor; with commit True its value is set as an undoable action.</summary>
+        Friend Sub EndCellEdit(ByVal commit As Boolean)
+            If Not EditMode Then Return
+            Dim editType As GeneralCellType = _editType
+            If commit Then
+                Dim value As Object = editType.GetEditorValue()
+                If Not Object.Equals(value, _sheet.GetValue(_editRow, _editColumn)) Then
+                    Undos.PerformUndoAction(New EditUndoAction(_sheet, _editRow, _editColumn, value))
+                End If
             End If
-            _editType = EditType()
-            _editType.EditorControl = editor
-            _editType.SetEditorValue(_sheet.GetValue(CurrentCell.RowIndex, CurrentCell.ColumnIndex))
+            _editType = Nothing
+            editType.EditorControl = Nothing
+            _editor.Visible = False
+            Focus()
+            RaiseEvent EditModeOff(Me, EventArgs.Empty)
         End Sub
 
         Private Sub EditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If IsCurrentCellInEditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
+            If EditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
 
-        ''' <summary>The edited value comes from the editor cell type and is set as an undoable action.</summary>
-        Protected Overrides Sub OnCellValuePushed(ByVal e As DataGridViewCellValueEventArgs)
-            MyBase.OnCellValuePushed(e)
-            If _sheet Is Nothing Then Return
-            Dim value As Object = If(_editType IsNot Nothing AndAlso _editType.EditorControl IsNot Nothing, _editType.GetEditorValue(), e.Value)
-            If Not Object.Equals(value, _sheet.GetValue(e.RowIndex, e.ColumnIndex)) Then
-                Undos.PerformUndoAction(New EditUndoAction(_sheet, e.RowIndex, e.ColumnIndex, value))
-            End If
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            If e.Handled OrElse Char.IsControl(e.KeyChar) Then Return
+            BeginCellEdit(e.KeyChar.ToString())
+            e.Handled = True
         End Sub
 
-        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnCellEndEdit(e)
-            If _editType IsNot Nothing Then _editType.EditorControl = Nothing
-            _editType = Nothing
-            RaiseEvent EditModeOff(Me, EventArgs.Empty)
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            EndCellEdit(True)
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
+            EndCellEdit(True)
+            MyBase.OnScroll(e)
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
             Dim args As New CellClickEventArgs(e.RowIndex < 0)
             RaiseEvent CellDoubleClick(Me, args)
-            If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not IsCurrentCellInEditMode Then BeginEdit(False)
+            If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
         End Sub
+
+        ''' <summary>
+        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab and the up and down arrows set
+        ''' the value and move, Escape drops it.
+        ''' </summary>
+        Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
+            If Not EditMode Then
+                If keyData <> Keys.F2 Then Return False
+                BeginCellEdit(Nothing)
+                Return True
+            End If
+            Select Case keyData
+                Case Keys.Escape
+                    EndCellEdit(False)
+                Case Keys.Enter, Keys.Down
+                    EndCellEdit(True)
+                    MoveActiveCell(1, 0)
+                Case Keys.Up
+                    EndCellEdit(True)
+                    MoveActiveCell(-1, 0)
+                Case Keys.Tab
+                    EndCellEdit(True)
+                    MoveActiveCell(0, 1)
+                Case Else
+                    Return False
+            End Select
+            Return True
+        End Function
 #End Region
 
 #Region "Key actions"
@@ -231,12 +298,12 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Performs what the input map binds to a keystroke: while editing the WhenAncestorOfFocused map, else WhenFocused.</summary>
         Private Function PerformKey(ByVal keystroke As Keystroke) As Boolean
             If _sheet Is Nothing Then Return False
-            Dim editing As Boolean = IsCurrentCellInEditMode
+            Dim editing As Boolean = EditMode
             Dim actionKey As Object = InputMapFor(If(editing, InputMapMode.WhenAncestorOfFocused, InputMapMode.WhenFocused)).Find(keystroke)
             If actionKey Is Nothing Then Return False
             Dim target As Object = If(TypeOf actionKey Is Action OrElse TypeOf actionKey Is UndoAction, actionKey, _actionMap.Find(actionKey))
             If target Is Nothing Then Return False
-            If editing Then EndEdit()
+            If editing Then EndCellEdit(True)
             If TypeOf target Is Action Then
                 CType(target, Action).PerformAction(Me)
             ElseIf TypeOf target Is UndoAction Then
@@ -247,13 +314,13 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) Then Return True
+            If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) OrElse ProcessEditKey(keyData) Then Return True
             Return MyBase.ProcessCmdKey(msg, keyData)
         End Function
 
         Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
             Const WM_CHAR As Integer = &H102
-            If m.Msg = WM_CHAR AndAlso Not IsCurrentCellInEditMode AndAlso PerformKey(New Keystroke(ChrW(m.WParam.ToInt32()))) Then Return True
+            If m.Msg = WM_CHAR AndAlso Not EditMode AndAlso PerformKey(New Keystroke(ChrW(m.WParam.ToInt32()))) Then Return True
             Return MyBase.ProcessKeyEventArgs(m)
         End Function
 
