@@ -116,6 +116,27 @@ Namespace FarPoint.Win.Spread
             End Try
         End Sub
 
+        ''' <summary>A width the user drags is kept in the sheet.</summary>
+        Protected Overrides Sub OnColumnWidthChanged(ByVal e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnWidthChanged(e)
+            If Not _syncing AndAlso _sheet IsNot Nothing Then _sheet.Columns(e.Column.Index).Width = e.Column.Width
+        End Sub
+
+        ''' <summary>A click on a column (or row) header selects the whole column (or row).</summary>
+        Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnColumnHeaderMouseClick(e)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
+            _sheet.SetActiveCell(0, e.ColumnIndex)
+            _sheet.Models.Selection.SetSelection(0, e.ColumnIndex, _sheet.RowCount, 1)
+        End Sub
+
+        Protected Overrides Sub OnRowHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnRowHeaderMouseClick(e)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 Then Return
+            _sheet.SetActiveCell(e.RowIndex, 0)
+            _sheet.Models.Selection.SetSelection(e.RowIndex, 0, 1, _sheet.ColumnCount)
+        End Sub
+
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
             If _sheet IsNot Nothing Then e.Value = _sheet.GetValue(e.RowIndex, e.ColumnIndex)
             MyBase.OnCellValueNeeded(e)

@@ -69,6 +69,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(ByVal value As Integer)
                 _rowCount = Math.Max(0, value)
+                _cells.Truncate(_rowCount, _columnCount)
                 Changed(True)
             End Set
         End Property
@@ -79,6 +80,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(ByVal value As Integer)
                 _columnCount = Math.Max(0, value)
+                _cells.Truncate(_rowCount, _columnCount)
                 Changed(True)
             End Set
         End Property
@@ -429,6 +431,17 @@ Namespace FarPoint.Win.Spread
             Return last
         End Function
 
+        ''' <summary>Drops the cells outside the given number of rows and columns.</summary>
+        Friend Sub Truncate(ByVal rowCount As Integer, ByVal columnCount As Integer)
+            Dim outside As New List(Of Long)
+            For Each pair In _items
+                If pair.Value.Row >= rowCount OrElse pair.Value.Column >= columnCount Then outside.Add(pair.Key)
+            Next
+            For Each key In outside
+                _items.Remove(key)
+            Next
+        End Sub
+
         ''' <summary>Moves the cells from index on by count rows (or columns).</summary>
         Friend Sub Shift(ByVal byRow As Boolean, ByVal index As Integer, ByVal count As Integer)
             Dim moved As New Dictionary(Of Long, Cell)
@@ -541,7 +554,7 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly _sheet As SheetView
         Private ReadOnly _owner As Columns
         Private _width As Single = -1
-        Private _resizable As Boolean = True
+        Private _resizable As Boolean?
         Friend Index As Integer
 
         Friend Sub New(ByVal sheet As SheetView, ByVal owner As Columns, ByVal index As Integer)
@@ -564,8 +577,8 @@ Namespace FarPoint.Win.Spread
 
         Public Property Resizable As Boolean
             Get
-                If Index >= 0 AndAlso _owner.Find(Index) Is Nothing Then Return _owner.Default.Resizable
-                Return _resizable
+                If _resizable.HasValue Then Return _resizable.Value
+                Return Index < 0 OrElse _owner.Default.Resizable
             End Get
             Set(ByVal value As Boolean)
                 _resizable = value
