@@ -208,7 +208,7 @@ Namespace FarPoint.Win.Spread
             If _editor Is Nothing Then
                 _editor = New GeneralEditor With {.Visible = False, .BorderStyle = BorderStyle.None}
                 AddHandler _editor.TextChanged, AddressOf EditorTextChanged
-                AddHandler _editor.Validating, Sub(sender, e) EndCellEdit(True)
+                AddHandler _editor.Validating, Sub(sender, e) EndCellEdit(True, False)
                 Controls.Add(_editor)
             End If
             _editRow = CurrentCell.RowIndex
@@ -230,8 +230,11 @@ Namespace FarPoint.Win.Spread
             If typed IsNot Nothing Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
 
-        ''' <summary>Closes the editor; with commit True its value is set as an undoable action.</summary>
-        Friend Sub EndCellEdit(ByVal commit As Boolean)
+        ''' <summary>
+        ''' Closes the editor; with commit True its value is set as an undoable action. The grid takes the
+        ''' focus back unless it is moving to another control.
+        ''' </summary>
+        Friend Sub EndCellEdit(ByVal commit As Boolean, Optional ByVal refocus As Boolean = True)
             If Not EditMode Then Return
             Dim editType As GeneralCellType = _editType
             If commit Then
@@ -243,7 +246,7 @@ Namespace FarPoint.Win.Spread
             _editType = Nothing
             editType.EditorControl = Nothing
             _editor.Visible = False
-            Focus()
+            If refocus Then Focus()
             RaiseEvent EditModeOff(Me, EventArgs.Empty)
         End Sub
 
