@@ -104,7 +104,8 @@ Namespace FarPoint.Win.Spread
                     Dim column As Column = _sheet.Columns.Find(i)
                     Dim width As Integer = Math.Max(2, CInt(If(column, _sheet.Columns.Default).Width))
                     If Columns(i).Width <> width Then Columns(i).Width = width
-                    Columns(i).Resizable = If(If(column, _sheet.Columns.Default).Resizable, DataGridViewTriState.True, DataGridViewTriState.False)
+                    Dim resizable As DataGridViewTriState = If(If(column, _sheet.Columns.Default).Resizable, DataGridViewTriState.True, DataGridViewTriState.False)
+                    If Columns(i).Resizable <> resizable Then Columns(i).Resizable = resizable
                 Next
                 ColumnHeadersHeight = Math.Max(4, CInt(_sheet.ColumnHeader.Rows(0).Height))
                 RowHeadersWidth = Math.Max(4, CInt(_sheet.RowHeader.Columns(0).Width))

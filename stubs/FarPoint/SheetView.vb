@@ -253,12 +253,14 @@ Namespace FarPoint.Win.Spread
             End Get
         End Property
 
-        ''' <summary>Makes a cell the active one; the selection becomes that cell.</summary>
+        ''' <summary>Makes a cell the active one; with clearSelection True nothing else stays selected.</summary>
         Public Sub SetActiveCell(ByVal row As Integer, ByVal column As Integer, Optional ByVal clearSelection As Boolean = False)
             _activeRow = row
             _activeColumn = column
+            If clearSelection Then _models.Selection.ClearSelection()
             If View IsNot Nothing AndAlso row >= 0 AndAlso column >= 0 AndAlso row < View.RowCount AndAlso column < View.ColumnCount Then
                 View.CurrentCell = View(column, row)
+                View.CurrentCell.Selected = True
             End If
         End Sub
 
@@ -415,6 +417,15 @@ Namespace FarPoint.Win.Spread
 
         Friend Function KeysIn(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer) As List(Of Long)
             Dim keys As New List(Of Long)
+            If CLng(rowCount) * columnCount <= _items.Count Then
+                ' A small range is looked up cell by cell rather than by going through every cell.
+                For r As Integer = row To row + rowCount - 1
+                    For c As Integer = column To column + columnCount - 1
+                        If _items.ContainsKey(KeyOf(r, c)) Then keys.Add(KeyOf(r, c))
+                    Next
+                Next
+                Return keys
+            End If
             For Each pair In _items
                 Dim c As Cell = pair.Value
                 If c.Row >= row AndAlso c.Row < row + rowCount AndAlso c.Column >= column AndAlso c.Column < column + columnCount Then keys.Add(pair.Key)
