@@ -37,7 +37,7 @@ Namespace FarPoint.Win.Spread
         Public Property SelectionPolicy As SelectionPolicy
         Public Property AutoCalculation As Boolean
         Public Property AutoUpdateNotes As Boolean
-        Public Property ColumnFooter As New ColumnFooter
+        Public ReadOnly Property ColumnFooter As New ColumnFooter
 
         Public Sub New()
             _models = New SheetViewModels(Me)
@@ -59,6 +59,7 @@ Namespace FarPoint.Win.Spread
             _grayAreaBackColor = SystemColors.ControlDark
             _operationMode = OperationMode.Normal
             RowHeaderAutoText = HeaderAutoText.Numbers
+            _models.Selection.ClearSelection()
             Changed(True)
         End Sub
 
