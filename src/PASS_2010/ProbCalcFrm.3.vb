@@ -2,34 +2,6 @@ Namespace PASS_2010
 Partial Public NotInheritable Class ProbCalcFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents _rbValToProb As Global.Controls.RadioButtonNC
-    Friend WithEvents _probToValueRadio As Global.Controls.RadioButtonNC
-    Friend WithEvents _outputPanel As Global.Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _outputBodyPanel As Global.Controls.PanelNC
-    Friend WithEvents _lblOutputHeading As Global.Controls.LabelNC
-    Friend WithEvents _inputPanel As Global.Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _inputBodyPanel As Global.Controls.PanelNC
-    Friend WithEvents _calcValueHeadingLabel As Global.Controls.LabelNC
-    Friend WithEvents _inValue1Label As Global.Controls.LabelNC
-    Friend WithEvents _inValue2TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _inValue1TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _inValue2Label As Global.Controls.LabelNC
-    Friend WithEvents _distParamsPanel As Global.Controls.PanelNC
-    Friend WithEvents _distParamsHeadingLabel As Global.Controls.LabelNC
-    Friend WithEvents _distParam1TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam1Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam3Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam3TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam4TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam4Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam2Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam2TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _panelResize As Global.Controls.PanelNC
-    Friend WithEvents _backPanel As Global.Controls.PanelNC
-    Friend WithEvents _helpPanel As Global.Controls.PanelNC
-    Friend WithEvents _btnPdf As Global.Controls.ButtonOrange
-    Friend WithEvents _btnHelp As Global.Controls.ButtonOrange
-    Friend WithEvents _toolTip As Global.Controls.ToolTipNC
 
     Private Sub ProbCalcFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -53,7 +25,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
             ' Record 72 goes to 1 here and back to 0 on close; the visible-panel index is rebuilt
             ' after each change so it matches.
-            Charting.AppGlobals.RegionRecords(72).ShowStatus = 1
+            Charting.AppGlobals.RegionRecords(72).Entered = 1
             Charting.PanelLayout.IndexVisiblePanels()
 
             ' Set after scaling and placement, so the cap is the final scaled size; the form can
@@ -86,7 +58,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
     Private Sub ProbCalcFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
-        Charting.AppGlobals.RegionRecords(72).ShowStatus = 0
+        Charting.AppGlobals.RegionRecords(72).Entered = 0
         Charting.PanelLayout.IndexVisiblePanels()
 
     End Sub
