@@ -372,7 +372,7 @@ Module ModelSolver
      ''' best determinant and Weights(Trial) each trial's value. On return Num_Swapped holds the
      ''' chosen point numbers.
      ''' </summary>
-     Public Sub UpdatePanelResults(ByRef Comp_Mode As ReportUtilities.ReportLayout, ByRef Y_Deriv As Double(,), ByRef Jacobian_J_File As Double(,), ByRef Num_Swapped As Integer(), ByRef Frm As PASS_Statistics.PanelFrm)
+     Public Sub UpdatePanelResults(ByRef Comp_Mode As ReportUtilities.ReportLayout, ByRef Y_Deriv As Double(,), ByRef Jacobian_J_File As Double(,), ByRef Num_Swapped As Integer(), ByRef Frm As PASS_2010.PanelFrm)
 
           Dim Det_Value As Double
           Dim Pivot_Rows(), Pivot_Cols() As Integer

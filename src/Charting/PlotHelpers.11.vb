@@ -10,7 +10,7 @@ Partial Module PlotHelpers
         ' be put back.
         original = CType(AppHelpers.DeepClone(textLine), Charting2.TextLineStructure)
 
-        Dim frm As PASS_Statistics.TextFormatFrm
+        Dim frm As PASS_2010.TextFormatFrm
         frm = My.Forms.TextFormatFrm
 
         frm._lastLoadState = 0
@@ -41,7 +41,7 @@ Partial Module PlotHelpers
         Dim original As Charting2.TickmarkStructure
         original = CType(AppHelpers.DeepClone(tickmark), Charting2.TickmarkStructure)
 
-        Dim frm As PASS_Statistics.TickmarksFrm
+        Dim frm As PASS_2010.TickmarksFrm
         frm = My.Forms.TickmarksFrm
 
         frm._title = StringTable5.GetResourceId(323226) & title
@@ -73,7 +73,7 @@ Partial Module PlotHelpers
         originalAxis = CType(AppHelpers.DeepClone(axisParms), Charting2.AxisParmsType)
         originalTarget = CType(AppHelpers.DeepClone(targetAxisParms), Charting2.AxisParmsType)
 
-        Dim frm As PASS_Statistics.TicksScaleNumberFrm
+        Dim frm As PASS_2010.TicksScaleNumberFrm
         frm = My.Forms.TicksScaleNumberFrm
         frm._caption = caption
 

@@ -98,30 +98,11 @@ Partial Public NotInheritable Class ChiSquareFrm
     Friend WithEvents _multMenuSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _multMenuDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _multMenuReset As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _panelNC2 As Controls.PanelNC
-    Friend WithEvents _labelNC1 As Controls.LabelNC
-    Friend WithEvents _panelNC9 As Controls.PanelNC
-    Friend WithEvents _labelNC2 As Controls.LabelNC
-    Friend WithEvents _panelNC10 As Controls.PanelNC
-    Friend WithEvents _panelHeadingUnderlineTop1 As Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _panelBlueBorder6 As Controls.PanelBlueBorder
-    Friend WithEvents _panelNC11 As Controls.PanelNC
-    Friend WithEvents _panelBlueBorder5 As Controls.PanelBlueBorder
-    Friend WithEvents _panelNC3 As Controls.PanelNC
-    Friend WithEvents _panelHeadingUnderlineTop2 As Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _panelBlueBorder8 As Controls.PanelBlueBorder
-    Friend WithEvents _panelNC12 As Controls.PanelNC
-    Friend WithEvents _panelBlueBorder7 As Controls.PanelBlueBorder
-    Friend WithEvents _panelNC4 As Controls.PanelNC
-    Friend WithEvents _panelNC13 As Controls.PanelNC
-    Friend WithEvents _panelNC14 As Controls.PanelNC
-    Friend WithEvents _panelNC17 As Controls.PanelNC
     Friend WithEvents _richTextBoxNotes As System.Windows.Forms.RichTextBox
     Friend WithEvents _panelHelp As Controls.PanelNC
     Friend WithEvents _btnPdf As Controls.ButtonOrange
     Friend WithEvents _btnHelp As Controls.ButtonOrange
     Friend WithEvents _btnAddToFav As Controls.ButtonOrange
-    Friend WithEvents _toolTipNC1 As Controls.ToolTipNC
 
     Private _lastRowIndex As Integer
     Private _isLoaded As Boolean

@@ -37,52 +37,6 @@ Partial Public NotInheritable Class LineDetailFrm
     ''' These are WithEvents fields, so assigning a different control to one moves any
     ''' Handles-clause handlers onto the new control and detaches them from the old one.
     ''' </summary>
-    Friend WithEvents _panelFormBack As Global.Controls.PanelFormBack
-    Friend WithEvents _panel As System.Windows.Forms.Panel
-    Friend WithEvents _cancelButton As Global.Controls.ButtonNC
-    Friend WithEvents _okButton As Global.Controls.ButtonNC
-    Friend WithEvents _panelNc2 As Global.Controls.PanelNC
-    Friend WithEvents _panelNc6 As Global.Controls.PanelNC
-    Friend WithEvents _splitButton3 As Global.Controls.SplitButton
-    Friend WithEvents _headingLine4 As Global.Controls.HeadingLine
-    Friend WithEvents _radioButton8 As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioButton9 As Global.Controls.RadioButtonNC
-    Friend WithEvents _panelNc7 As Global.Controls.PanelNC
-    Friend WithEvents _spinBoxNc2 As Global.Controls.SpinBoxNC
-    Friend WithEvents _headingLine5 As Global.Controls.HeadingLine
-    Friend WithEvents _radioButton10 As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioButton11 As Global.Controls.RadioButtonNC
-    Friend WithEvents _panelNc8 As Global.Controls.PanelNC
-    Friend WithEvents _headingLine6 As Global.Controls.HeadingLine
-    Friend WithEvents _radioButton12 As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioButton13 As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioButton14 As Global.Controls.RadioButtonNC
-    Friend WithEvents _splitButton4 As Global.Controls.SplitButton
-    Friend WithEvents _panelNc15 As Global.Controls.PanelNC
-    Friend WithEvents _radioColorGroup As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioColorLineDefault As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioColorCustom As Global.Controls.RadioButtonNC
-    Friend WithEvents _fillButton As Global.Controls.SplitButton
-    Friend WithEvents _panelNc16 As Global.Controls.PanelNC
-    Friend WithEvents _spinWidth As Global.Controls.SpinBoxNC
-    Friend WithEvents _radioWidthLineDefault As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioWidthCustom As Global.Controls.RadioButtonNC
-    Friend WithEvents _panelNc17 As Global.Controls.PanelNC
-    Friend WithEvents _radioStyleLineDefault As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioStyleCustom As Global.Controls.RadioButtonNC
-    Friend WithEvents _panelBlueBorder1 As Global.Controls.PanelBlueBorder
-    Friend WithEvents _panelNc1 As Global.Controls.PanelNC
-    Friend WithEvents _presetsButton As Global.Controls.DropDownButton
-    Friend WithEvents _saveButton As Global.Controls.ButtonNC
-    Friend WithEvents _labelNc5 As Global.Controls.LabelNC
-    Friend WithEvents _labelNc4 As Global.Controls.LabelNC
-    Friend WithEvents _panelBlueBorder3 As Global.Controls.PanelBlueBorder
-    Friend WithEvents _currentPicBox As Global.Controls.PictureBoxNC
-    Friend WithEvents _panelBlueBorder2 As Global.Controls.PanelBlueBorder
-    Friend WithEvents _newPicBox As Global.Controls.PictureBoxNC
-    Friend WithEvents _stylePanel As Global.Controls.PanelNC
-    Friend WithEvents _panelNc3 As Global.Controls.PanelNC
-    Friend WithEvents _spinTransparency As Global.Controls.SpinBoxNC
     Friend WithEvents _radioTransparencyLineDefault As Global.Controls.RadioButtonNC
     Friend WithEvents _radioTransparencyCustom As Global.Controls.RadioButtonNC
     Friend WithEvents _labelNc2 As Global.Controls.LabelNC

@@ -8,20 +8,6 @@ Namespace PASS_2010
     Partial Public NotInheritable Class PanelFrm
         Inherits System.Windows.Forms.Form
 
-        Private Sub OnTextBoxChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim Index As Integer = Array.IndexOf(Me.Textbox1, sender)
-            If _busyFlag <> 0 Then Exit Sub
-            _busyFlag = 1
-            Dim TempEnterVar As String = Textbox1(Index).Text
-
-            FormattingHelpers.RemoveFirst(TempEnterVar, StringTable5.GetResourceId(102634))
-            FormattingHelpers.RemoveFirst(TempEnterVar, StringTable5.GetResourceId(137492))
-
-            Textbox1(Index).Text = TempEnterVar
-            _busyFlag = 0
-            Records(Index).Value(0) = UCase(Trim(Textbox1(Index).Text))
-            If Records(Index).Active > 0 Then If Textbox1(Index).Enabled Then PanelModule.DispatchPanelState(3, Index, Records, Me)
-        End Sub
 
         Private Sub OnFieldEdit(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim Index As Integer

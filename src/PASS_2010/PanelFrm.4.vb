@@ -35,9 +35,6 @@ Partial Public NotInheritable Class PanelFrm
     Public WithEvents Menu_Tools_Means2Sm As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents menuFileOptions As System.Windows.Forms.ToolStripMenuItem
 
-    Public WithEvents RecentList As System.Windows.Forms.ContextMenuStrip
-    Public WithEvents FavoritesList As System.Windows.Forms.ContextMenuStrip
-    Public WithEvents CurrentsList As System.Windows.Forms.ContextMenuStrip
 
     Private Sub InitializePanel(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Layout is suspended so the many size and splitter changes below apply in one pass.

@@ -2,34 +2,6 @@ Namespace PASS_2010
 Partial Public NotInheritable Class ProbCalcFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents _rbValToProb As Global.Controls.RadioButtonNC
-    Friend WithEvents _probToValueRadio As Global.Controls.RadioButtonNC
-    Friend WithEvents _outputPanel As Global.Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _outputBodyPanel As Global.Controls.PanelNC
-    Friend WithEvents _lblOutputHeading As Global.Controls.LabelNC
-    Friend WithEvents _inputPanel As Global.Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _inputBodyPanel As Global.Controls.PanelNC
-    Friend WithEvents _calcValueHeadingLabel As Global.Controls.LabelNC
-    Friend WithEvents _inValue1Label As Global.Controls.LabelNC
-    Friend WithEvents _inValue2TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _inValue1TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _inValue2Label As Global.Controls.LabelNC
-    Friend WithEvents _distParamsPanel As Global.Controls.PanelNC
-    Friend WithEvents _distParamsHeadingLabel As Global.Controls.LabelNC
-    Friend WithEvents _distParam1TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam1Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam3Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam3TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam4TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _distParam4Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam2Label As Global.Controls.LabelNC
-    Friend WithEvents _distParam2TextBox As Global.Controls.TextBoxNC
-    Friend WithEvents _panelResize As Global.Controls.PanelNC
-    Friend WithEvents _backPanel As Global.Controls.PanelNC
-    Friend WithEvents _helpPanel As Global.Controls.PanelNC
-    Friend WithEvents _btnPdf As Global.Controls.ButtonOrange
-    Friend WithEvents _btnHelp As Global.Controls.ButtonOrange
-    Friend WithEvents _toolTip As Global.Controls.ToolTipNC
 
     Private Sub ProbCalcFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

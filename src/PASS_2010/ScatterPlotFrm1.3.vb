@@ -21,7 +21,6 @@ Partial Public Class ScatterPlotFrm1
 	Friend WithEvents _spinLegendShiftV As SpinBoxNC
 	Friend WithEvents _spinDataWidth As SpinBoxNC
 	Friend WithEvents _spinDataHeight As SpinBoxNC
-	Friend WithEvents _contextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
 	''' <summary>
 	''' The _tsmMenu and _tmsMenu fields are separate members that differ only in the order of two
 	''' prefix letters. Check the spelling when wiring a handler to either set.
@@ -38,12 +37,6 @@ Partial Public Class ScatterPlotFrm1
 	Friend WithEvents _tsmMenu10 As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents _tsmMenu11 As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents _spinLegendMarginLeft As SpinBoxNC
-	Friend WithEvents _label167 As LabelNC
-	Friend WithEvents _panel7 As PanelNC
 	Friend WithEvents _spinExNumGroups As SpinBoxNC
-	Friend WithEvents _headingUnderline50 As HeadingUnderline
-	Friend WithEvents _label169 As LabelNC
-	Friend WithEvents _panel8 As PanelNC
-	Friend WithEvents _headingUnderline51 As HeadingUnderline
 End Class
 End Namespace

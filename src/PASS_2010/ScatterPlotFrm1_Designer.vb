@@ -3,7 +3,6 @@ Partial NotInheritable Class ScatterPlotFrm1
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents AutoCheckBox As Controls.CheckBoxNC
-    Friend WithEvents OrangeButton As Controls.ButtonOrange
     Friend WithEvents CurvedPanel As Controls.PanelCurvedNC
     Friend WithEvents NavButton As Controls.ButtonNC
     Friend WithEvents ContentPanel2 As Controls.PanelNC

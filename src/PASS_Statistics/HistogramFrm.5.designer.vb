@@ -1,10 +1,7 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Class HistogramFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents label163 As Controls.LabelNC
-    Friend WithEvents headingUnderline8 As Controls.HeadingUnderline
-    Friend WithEvents panelNc115 As Controls.PanelNC
     Friend WithEvents radio25 As Controls.RadioButtonNC
     Friend WithEvents radio24 As Controls.RadioButtonNC
     Friend WithEvents radio23 As Controls.RadioButtonNC
@@ -30,20 +27,11 @@ Partial Class HistogramFrm
     Friend WithEvents radio7 As Controls.RadioButtonNC
     Friend WithEvents radio6 As Controls.RadioButtonNC
     Friend WithEvents radio5 As Controls.RadioButtonNC
-    Friend WithEvents shapeContainer2 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
-    Friend WithEvents rectangleShape1 As Microsoft.VisualBasic.PowerPacks.RectangleShape
     Friend WithEvents spinLegendShiftV As Controls.SpinBoxNC
-    Friend WithEvents label167 As Controls.LabelNC
-    Friend WithEvents label218 As Controls.LabelNC
     Friend WithEvents spinLegendMarginTop As Controls.SpinBoxNC
-    Friend WithEvents label231 As Controls.LabelNC
-    Friend WithEvents label220 As Controls.LabelNC
     Friend WithEvents spinLegendMarginRight As Controls.SpinBoxNC
     Friend WithEvents spinLegendMarginLeft As Controls.SpinBoxNC
     Friend WithEvents spinLegendMarginBottom As Controls.SpinBoxNC
-    Friend WithEvents label219 As Controls.LabelNC
-    Friend WithEvents tabPage16 As System.Windows.Forms.TabPage
-    Friend WithEvents panelNc133 As Controls.PanelNC
     Friend WithEvents btnLegendEntryOrderDown As Controls.ButtonNC
     Friend WithEvents btnLegendEntryOrderUp As Controls.ButtonNC
     Friend WithEvents dropDownLegendTextOrder As Controls.ComboBoxNC

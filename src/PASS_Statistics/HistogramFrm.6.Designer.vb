@@ -1,6 +1,6 @@
 Imports Controls
 
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public NotInheritable Class HistogramFrm
     Inherits System.Windows.Forms.Form
 

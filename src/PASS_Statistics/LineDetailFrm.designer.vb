@@ -1,4 +1,4 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Class LineDetailFrm
     Inherits System.Windows.Forms.Form
 

@@ -1,8 +1,7 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Class LineFormatFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents btnSym25 As Controls.SplitButton
     Friend WithEvents btnSym84 As Controls.SplitButton
     Friend WithEvents btnSym26 As Controls.SplitButton
     Friend WithEvents btnSym79 As Controls.SplitButton
@@ -17,26 +16,10 @@ Partial Class LineFormatFrm
     Friend WithEvents btnSym28 As Controls.SplitButton
     Friend WithEvents btnSym142 As Controls.SplitButton
     Friend WithEvents btnSym22 As Controls.SplitButton
-    Friend WithEvents label99 As System.Windows.Forms.Label
-    Friend WithEvents label54 As System.Windows.Forms.Label
-    Friend WithEvents label100 As System.Windows.Forms.Label
-    Friend WithEvents label53 As System.Windows.Forms.Label
-    Friend WithEvents label101 As System.Windows.Forms.Label
-    Friend WithEvents label52 As System.Windows.Forms.Label
-    Friend WithEvents label102 As System.Windows.Forms.Label
-    Friend WithEvents label49 As System.Windows.Forms.Label
     Friend WithEvents btnSym76 As Controls.SplitButton
-    Friend WithEvents label103 As System.Windows.Forms.Label
     Friend WithEvents btnSym75 As Controls.SplitButton
-    Friend WithEvents label48 As System.Windows.Forms.Label
     Friend WithEvents btnSym74 As Controls.SplitButton
-    Friend WithEvents label105 As System.Windows.Forms.Label
     Friend WithEvents btnSym73 As Controls.SplitButton
-    Friend WithEvents label46 As System.Windows.Forms.Label
-    Friend WithEvents label106 As System.Windows.Forms.Label
-    Friend WithEvents label40 As System.Windows.Forms.Label
-    Friend WithEvents label110 As System.Windows.Forms.Label
-    Friend WithEvents label27 As System.Windows.Forms.Label
     Friend WithEvents btnSym70 As Controls.SplitButton
     Friend WithEvents btnSym33 As Controls.SplitButton
     Friend WithEvents btnSym34 As Controls.SplitButton

@@ -3,10 +3,9 @@ Option Explicit On
 
 Imports Controls
 Imports System.Math
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public NotInheritable Class OddsRatioFrm
 	Inherits System.Windows.Forms.Form
-    Dim _numberFormat As String
     '==============================================================================================================================
     Private Sub ShowFourValues(ByVal firstValue As Double, ByVal secondValue As Double, ByVal thirdValue As Double, ByVal fourthValue As Double)
         ' -1.7E+308 marks a value that could not be computed, and its box is left empty. The test

@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread
 Imports System.Drawing.Printing
 Imports System.Math
 
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public NotInheritable Class OutputFrm
     Inherits System.Windows.Forms.Form
 
@@ -18,7 +18,6 @@ Partial Public NotInheritable Class OutputFrm
     ''' </summary>
     Friend WithEvents ClickMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClickMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Separator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents OutputLabel As Controls.LabelNC
     Friend WithEvents OutputButton As Controls.ButtonOrange
     Friend WithEvents ClickMenuItem3 As System.Windows.Forms.ToolStripMenuItem

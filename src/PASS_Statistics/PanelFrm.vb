@@ -2,23 +2,15 @@
 Imports Charting
 #End Region
 
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public Class PanelFrm
     Inherits System.Windows.Forms.Form
 
     Private SPREAD() As PassStructures.WorksheetData
-    Public ProcIdNum As Integer
 
-    Public NumFields As Integer
     Private TheAnalysis As PassStructures.ColorSet
-    Public tfilename As String
 
-    Friend Spreadsheet As SpreadsheetFrm
 
-    Public WithEvents RichTextBox_Notes As System.Windows.Forms.RichTextBox
-    Public WithEvents Menu_Help_GuideMe_Start As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents Menu_Help_GuideMe_Forward As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents Menu_Help_GuideMe_Backward As System.Windows.Forms.ToolStripMenuItem
 
     ''' <summary>
     ''' Runs one guided-walkthrough action: "SHOW" starts or stops the walkthrough, "NEXT" and

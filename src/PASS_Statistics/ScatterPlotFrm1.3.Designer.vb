@@ -1,4 +1,4 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Class ScatterPlotFrm1
     Inherits System.Windows.Forms.Form
 
@@ -19,17 +19,10 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents SplitButton07 As Global.Controls.SplitButton
     Friend WithEvents SplitButton08 As Global.Controls.SplitButton
     Friend WithEvents SplitButton09 As Global.Controls.SplitButton
-    Friend WithEvents SplitButton10 As Global.Controls.SplitButton
     Friend WithEvents SplitButton11 As Global.Controls.SplitButton
     Friend WithEvents SplitButton12 As Global.Controls.SplitButton
     Friend WithEvents Label09 As Global.Controls.LabelNC
-    Friend WithEvents Label10 As Global.Controls.LabelNC
-    Friend WithEvents Label11 As Global.Controls.LabelNC
-    Friend WithEvents Label12 As Global.Controls.LabelNC
-    Friend WithEvents Label13 As Global.Controls.LabelNC
-    Friend WithEvents Label14 As Global.Controls.LabelNC
     Friend WithEvents Label15 As Global.Controls.LabelNC
-    Friend WithEvents Label16 As Global.Controls.LabelNC
     Friend WithEvents SplitButton13 As Global.Controls.SplitButton
     Friend WithEvents SplitButton14 As Global.Controls.SplitButton
     Friend WithEvents SplitButton15 As Global.Controls.SplitButton
@@ -38,14 +31,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents SplitButton18 As Global.Controls.SplitButton
     Friend WithEvents SplitButton19 As Global.Controls.SplitButton
     Friend WithEvents SplitButton20 As Global.Controls.SplitButton
-    Friend WithEvents Label17 As Global.Controls.LabelNC
-    Friend WithEvents Label18 As Global.Controls.LabelNC
-    Friend WithEvents Label19 As Global.Controls.LabelNC
-    Friend WithEvents Label20 As Global.Controls.LabelNC
-    Friend WithEvents Label21 As Global.Controls.LabelNC
-    Friend WithEvents Label22 As Global.Controls.LabelNC
-    Friend WithEvents Label23 As Global.Controls.LabelNC
-    Friend WithEvents Label24 As Global.Controls.LabelNC
     Friend WithEvents SplitButton21 As Global.Controls.SplitButton
     Friend WithEvents SplitButton22 As Global.Controls.SplitButton
 End Class

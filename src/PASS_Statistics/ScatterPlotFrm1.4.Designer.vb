@@ -1,4 +1,4 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public NotInheritable Class ScatterPlotFrm1
     Inherits System.Windows.Forms.Form
 
@@ -8,7 +8,6 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Friend WithEvents ChartTypeBox As Controls.ComboBoxNC
     Friend WithEvents SaveButton As Controls.ButtonNC
     Friend WithEvents ExportButton As Controls.ButtonNC
-    Friend WithEvents ResetButton As Controls.ButtonNC
     Friend WithEvents ApplyButton As Controls.ButtonNC
     Friend WithEvents CloseButton As Controls.ButtonNC
     Friend WithEvents HelpButton As Controls.ButtonNC
@@ -32,7 +31,6 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Friend WithEvents AxisLabel As Controls.LabelNC
     Friend WithEvents MinLabel As Controls.LabelNC
     Friend WithEvents MaxLabel As Controls.LabelNC
-    Friend WithEvents StatusLabel As Controls.LabelNC
     Friend WithEvents XMinSpinBox As Controls.SpinBoxNC
     Friend WithEvents XMaxSpinBox As Controls.SpinBoxNC
     Friend WithEvents YMinSpinBox As Controls.SpinBoxNC

@@ -1,4 +1,4 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Class ScatterPlotFrm1
     Inherits System.Windows.Forms.Form
 
@@ -35,17 +35,11 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents btnSym10 As Controls.SplitButton
     Friend WithEvents btnSym9 As Controls.SplitButton
     Friend WithEvents btnSym8 As Controls.SplitButton
-    Friend WithEvents label36 As Controls.LabelNC
     Friend WithEvents btnSym7 As Controls.SplitButton
-    Friend WithEvents label41 As Controls.LabelNC
     Friend WithEvents btnSym6 As Controls.SplitButton
-    Friend WithEvents label45 As Controls.LabelNC
     Friend WithEvents btnSym5 As Controls.SplitButton
-    Friend WithEvents label37 As Controls.LabelNC
     Friend WithEvents btnSym4 As Controls.SplitButton
-    Friend WithEvents label32 As Controls.LabelNC
     Friend WithEvents btnSym3 As Controls.SplitButton
-    Friend WithEvents label33 As Controls.LabelNC
     Friend WithEvents btnSym20 As Controls.SplitButton
 End Class
 End Namespace

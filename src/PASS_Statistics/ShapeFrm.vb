@@ -1,4 +1,4 @@
-Namespace PASS_Statistics
+Namespace PASS_2010
 Partial Public NotInheritable Class ShapeFrm
     Inherits System.Windows.Forms.Form
 
@@ -16,7 +16,6 @@ Partial Public NotInheritable Class ShapeFrm
     Friend WithEvents CaptionLabel As Controls.LabelNC
     Friend WithEvents MainSplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents InnerBorderPanel As Controls.PanelBlueBorder
-    Friend WithEvents ContentPanel As Controls.PanelNC
     Friend WithEvents SideBorderPanel As Controls.PanelBlueBorder
     Friend WithEvents FooterPanel As Controls.PanelNC
     Friend WithEvents TitleUnderline As Controls.HeadingUnderline
