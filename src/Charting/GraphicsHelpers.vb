@@ -83,7 +83,7 @@ Module GraphicsHelpers
     ''' `metafileGraphics` and `outMetafile`.
     ''' </summary>
     Public Sub CreateMetafile(ByRef fileName As String, ByRef metafileGraphics As Graphics, ByRef outMetafile As Metafile, ByVal frameSize As Integer)
-        Dim FormGraphics As Graphics = My.Forms.MainForm.CreateGraphics
+        Dim FormGraphics As Graphics = My.Forms.PassFrm.CreateGraphics
 
         Dim Hdc As IntPtr = FormGraphics.GetHdc
         Dim Frame As New RectangleF(0.0F, 0.0F, frameSize, frameSize)

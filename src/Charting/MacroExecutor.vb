@@ -440,7 +440,7 @@ Namespace Charting
                     ' CInt on non-numeric text throws a conversion exception rather than raising
                     ' error 33000. Text such as "120.5" rounds to 120.
                     index = CInt(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    My.Forms.PassForm.Left = index
+                    My.Forms.PassFrm.Left = index
                     AppGlobals.ActiveOutputForm.Left = index
                     AppGlobals.OutputForm.Left = index
                     For formNo As Integer = 1 To AppGlobals.MaxRecords
@@ -450,17 +450,17 @@ Namespace Charting
                         If AppGlobals.RegionRecords(formNo).CurrentIndex = 1 Then
                             Select Case formNo
                                 Case 72
-                                    My.Forms.ProbCalcForm.Left = index
+                                    My.Forms.ProbCalcFrm.Left = index
                                 Case 137
-                                    My.Forms.SigmaForm.Left = index
+                                    My.Forms.SigmaFrm.Left = index
                                 Case 138
-                                    My.Forms.ChiSquareForm.Left = index
+                                    My.Forms.ChiSquareFrm.Left = index
                                 Case 144
-                                    My.Forms.OddsRatioForm.Left = index
+                                    My.Forms.OddsRatioFrm.Left = index
                                 Case 305
-                                    My.Forms.SurviveForm.Left = index
+                                    My.Forms.SurviveFrm.Left = index
                                 Case 75
-                                    My.Forms.Means2SmForm.Left = index
+                                    My.Forms.Means2SmFrm.Left = index
                                 Case Else
                                     AppGlobals.PanelForms(formNo).Left = index
                             End Select
@@ -471,24 +471,24 @@ Namespace Charting
                     ' The same screen coordinate is applied as Top to every open window. It must
                     ' match the form list in command 16.
                     index = CInt(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    My.Forms.PassForm.Top = index
+                    My.Forms.PassFrm.Top = index
                     AppGlobals.ActiveOutputForm.Top = index
                     AppGlobals.OutputForm.Top = index
                     For formIndex As Integer = 1 To AppGlobals.MaxRecords
                         If AppGlobals.RegionRecords(formIndex).CurrentIndex = 1 Then
                             Select Case formIndex
                                 Case 72
-                                    My.Forms.ProbCalcForm.Top = index
+                                    My.Forms.ProbCalcFrm.Top = index
                                 Case 137
-                                    My.Forms.SigmaForm.Top = index
+                                    My.Forms.SigmaFrm.Top = index
                                 Case 138
-                                    My.Forms.ChiSquareForm.Top = index
+                                    My.Forms.ChiSquareFrm.Top = index
                                 Case 144
-                                    My.Forms.OddsRatioForm.Top = index
+                                    My.Forms.OddsRatioFrm.Top = index
                                 Case 305
-                                    My.Forms.SurviveForm.Top = index
+                                    My.Forms.SurviveFrm.Top = index
                                 Case 75
-                                    My.Forms.Means2SmForm.Top = index
+                                    My.Forms.Means2SmFrm.Top = index
                                 Case Else
                                     AppGlobals.PanelForms(formIndex).Top = index
                             End Select

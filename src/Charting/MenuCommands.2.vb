@@ -25,7 +25,7 @@ Partial Friend Module MenuCommands
         ' FavoritesList item, so both lists must keep the same order.
         Select Case g
             Case -1
-                My.Forms.GetFavoritesForm().ShowFavorites()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
             Case Else
                 My.Forms.GetPassForm().FavoritesList.Items(g).PerformClick()
         End Select
@@ -50,7 +50,7 @@ Partial Friend Module MenuCommands
         If g > 0 Then PanelModule.OpenSelectedForm(g) : Exit Sub
         Select Case g
             Case -1
-                My.Forms.GetFavoritesForm().ShowFavorites()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
             Case Else
                 AppGlobals.PanelForms(Math.Abs(g)).RegisterCurrentProc()
         End Select
@@ -188,9 +188,9 @@ Partial Friend Module MenuCommands
 
 
                 Case My.Forms.GetPassForm().Menu_Help_SerialNumber.Name, My.Forms.GetPanelForm().Menu_Help_SerialNumber.Name
-                    My.Forms.GetRegistrationForm().ShowRegistration()
+                    My.Forms.GetRegistrationForm().ShowDialogAndDispose()
                 Case My.Forms.GetPassForm().Menu_Help_Citation.Name
-                    My.Forms.GetCitationForm().ShowCitation()
+                    My.Forms.GetCitationForm().ShowAndDispose()
                 Case My.Forms.GetPassForm().GetContactUsMenuItem().Name
                     My.Forms.GetContactUsForm().ShowContactUs()
                 Case My.Forms.GetPassForm().Menu_Help_Support.Name, My.Forms.GetPanelForm().Menu_Help_Support.Name

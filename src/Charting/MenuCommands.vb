@@ -7,7 +7,7 @@ Friend Module MenuCommands
     Public Sub InitializeMainMenu(ByVal d As Object)
         ' Recent lists and the Tools menu are wired only for a PanelFrm or the main form itself;
         ' the File menu and window list below are wired for any form passed in.
-        If TypeOf d Is PASS_2010.PanelFrm Or d Is My.Forms._passForm Then
+        If TypeOf d Is PASS_2010.PanelFrm Or d Is My.Forms.PassFrm Then
             For Each e As ToolStripItem In CType(d.Menu_File_Recent, ToolStripMenuItem).DropDownItems
                 MenuIcons.WireClickHandlers(e, MenuIcons.MenuAction.OptionThree)
             Next

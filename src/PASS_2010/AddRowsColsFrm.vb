@@ -1,0 +1,28 @@
+Namespace PASS_2010
+''' <summary>Adds the given numbers of rows and columns to the spreadsheet.</summary>
+Public Class AddRowsColsFrm
+    Inherits System.Windows.Forms.Form
+
+    Private ReadOnly _sheet As SpreadsheetFrm
+    Private ReadOnly _rowsBox As New NumericUpDown With {.Maximum = 100000, .Location = New Point(10, 10)}
+    Private ReadOnly _columnsBox As New NumericUpDown With {.Maximum = 10000, .Location = New Point(10, 40)}
+
+    Public Sub New(ByVal sheet As SpreadsheetFrm)
+        _sheet = sheet
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.ClientSize = New Size(220, 110)
+        Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 75)}
+        Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(110, 75), .DialogResult = DialogResult.Cancel}
+        AddHandler okButton.Click, AddressOf OnOkClick
+        Me.Controls.AddRange(New Control() {_rowsBox, _columnsBox, okButton, cancelButton})
+        Me.AcceptButton = okButton
+        Me.CancelButton = cancelButton
+    End Sub
+
+    Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
+        _sheet.FpSpread1_Sheet1.RowCount += CInt(_rowsBox.Value)
+        _sheet.FpSpread1_Sheet1.ColumnCount += CInt(_columnsBox.Value)
+        Me.DialogResult = DialogResult.OK
+    End Sub
+End Class
+End Namespace

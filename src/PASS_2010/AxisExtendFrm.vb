@@ -1,0 +1,50 @@
+Imports Charting
+
+Namespace PASS_2010
+''' <summary>
+''' Edits how far the axes of a plot extend (sMetaChange.ExtendXLeft/ExtendXRight/ExtendYBottom/ExtendYTop). The
+''' caller hands in its copy, the item number nItem and the custom text sCustom, and reads bCancel after the dialog.
+''' </summary>
+Public Class AxisExtendFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend sMetaChange As Charting2.MetaType
+    Friend sCustom As String
+    Friend nItem As Integer
+    Friend bCancel As Boolean = True
+    Private ReadOnly _extendBoxes(3) As NumericUpDown
+
+    Public Sub New()
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.ClientSize = New Size(200, 160)
+        For i As Integer = 0 To 3
+            _extendBoxes(i) = New NumericUpDown With {.Minimum = -1000, .Maximum = 1000, .Location = New Point(10, 10 + 28 * i)}
+            Me.Controls.Add(_extendBoxes(i))
+        Next
+        Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 125)}
+        Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(100, 125), .DialogResult = DialogResult.Cancel}
+        AddHandler okButton.Click, AddressOf OnOkClick
+        Me.Controls.Add(okButton)
+        Me.Controls.Add(cancelButton)
+        Me.AcceptButton = okButton
+        Me.CancelButton = cancelButton
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        _extendBoxes(0).Value = sMetaChange.ExtendXLeft
+        _extendBoxes(1).Value = sMetaChange.ExtendXRight
+        _extendBoxes(2).Value = sMetaChange.ExtendYBottom
+        _extendBoxes(3).Value = sMetaChange.ExtendYTop
+    End Sub
+
+    Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
+        sMetaChange.ExtendXLeft = CInt(_extendBoxes(0).Value)
+        sMetaChange.ExtendXRight = CInt(_extendBoxes(1).Value)
+        sMetaChange.ExtendYBottom = CInt(_extendBoxes(2).Value)
+        sMetaChange.ExtendYTop = CInt(_extendBoxes(3).Value)
+        bCancel = False
+        Me.DialogResult = DialogResult.OK
+    End Sub
+End Class
+End Namespace

@@ -1,0 +1,13 @@
+Namespace PASS_2010
+''' <summary>The Help menu's Contact window: the maker's name from the program's assembly.</summary>
+Public Class ContactUsFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend Sub ShowContactUs()
+        Me.ClientSize = New Size(300, 60)
+        Me.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = My.Application.Info.CompanyName})
+        Me.ShowDialog()
+        Me.Dispose()
+    End Sub
+End Class
+End Namespace
