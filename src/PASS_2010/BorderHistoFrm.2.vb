@@ -94,27 +94,27 @@ Partial Public NotInheritable Class BorderHistoFrm
         SetCheckBoxNc1(CType(boundCheckBox, CheckBoxNC))
 
         boundCheckBox = GetCheckBoxNc2()
-        boundPanel = GetPanelNc5()
+        boundPanel = panelNc5
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowHistoFrame)
-        SetPanelNc5(CType(boundPanel, PanelNC))
+        panelNc5 = CType(boundPanel, PanelNC)
         SetCheckBoxNc2(CType(boundCheckBox, CheckBoxNC))
 
         boundCheckBox = GetCheckBoxNc3()
-        boundPanel = GetPanelNc6()
+        boundPanel = panelNc6
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowPlotFill)
-        SetPanelNc6(CType(boundPanel, PanelNC))
+        panelNc6 = CType(boundPanel, PanelNC)
         SetCheckBoxNc3(CType(boundCheckBox, CheckBoxNC))
 
         boundCheckBox = GetCheckBoxNc4()
-        boundPanel = GetPanelNc7()
+        boundPanel = panelNc7
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowPlotFrame)
-        SetPanelNc7(CType(boundPanel, PanelNC))
+        panelNc7 = CType(boundPanel, PanelNC)
         SetCheckBoxNc4(CType(boundCheckBox, CheckBoxNC))
 
         boundCheckBox = GetCheckBoxNc5()
-        boundPanel = GetPanelNc10()
+        boundPanel = panelNc10
         BindCheckBoxToPanelInverted(boundCheckBox, boundPanel, BorderHistoSettings.FillColorSource)
-        SetPanelNc10(CType(boundPanel, PanelNC))
+        panelNc10 = CType(boundPanel, PanelNC)
         SetCheckBoxNc5(CType(boundCheckBox, CheckBoxNC))
 
         Call BindCheckBox(LineColorCheckBox, BorderHistoSettings.LineColorSource)

@@ -23,8 +23,8 @@ Partial Public NotInheritable Class ChiSquareFrm
 		ReDim Cntngncy(0, 0)
 		Select Case T0
 			Case ChiSquareFrm.CalculationMode.Independence
-				MaxRow = get_ActiveSheet().NonEmptyRowCount
-				MaxCol = get_ActiveSheet().NonEmptyColumnCount
+				MaxRow = ActiveSheet.NonEmptyRowCount
+				MaxCol = ActiveSheet.NonEmptyColumnCount
 				' Row 0 and column 0 hold the totals and (0,0) the grand total, so data cells run
 				' from 1.
 				ReDim Cntngncy(MaxRow, MaxCol)
@@ -32,7 +32,7 @@ Partial Public NotInheritable Class ChiSquareFrm
 				MaxECol = 0
 				For Col = 1 To MaxCol
 					For Row = 1 To MaxRow
-						V = Charting.StatTransferBridge.GetCellValue(get_ActiveSheet(), Row, Col)
+						V = Charting.StatTransferBridge.GetCellValue(ActiveSheet, Row, Col)
 						Cntngncy(Row, Col) = 0
 						If Not Len(V) <= 0 Then
 							If IsNumeric(V) Then
@@ -62,14 +62,14 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Next Col
 
 				'All input entered. The rest is automatic calculation.
-				get_TotalTextBox().Text = ""
-				get_ExpectedTextBox().Text = ""
-				get_ResultTextBox().Text = ""
-				get_SampleTextBox().Text = ""
+				TotalTextBox.Text = ""
+				ExpectedTextBox.Text = ""
+				ResultTextBox.Text = ""
+				SampleTextBox.Text = ""
 
-				get_NameTextBox().Text = CStr(Cntngncy(0, 0))
-				get_DegreesTextBox().Text = CStr(MaxERow)
-				get_ValueTextBox().Text = CStr(MaxECol)
+				NameTextBox.Text = CStr(Cntngncy(0, 0))
+				DegreesTextBox.Text = CStr(MaxERow)
+				ValueTextBox.Text = CStr(MaxECol)
 
 				ChiSq = 0.0
 				' A table smaller than 2x2, or with no counts, leaves the result boxes blank.
@@ -89,15 +89,15 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Next Row
 				DF = CDbl(MaxERow - 1) * CDbl(MaxECol - 1)
 				If (DF < 1) Then DF = 0
-				get_ExpectedTextBox().Text = CStr(DF)
-				get_TotalTextBox().Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
+				ExpectedTextBox.Text = CStr(DF)
+				TotalTextBox.Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
 
 				If (DF > 0) Then
 					' For example, a statistic of 4 with 100 counts gives sqrt(0.04) = 0.2.
 					Temp = Math.Sqrt(Math.Abs(ChiSq / Cntngncy(0, 0)))
-					get_ResultTextBox().Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
+					ResultTextBox.Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
 					Prob = 1 - Charting.SpecialFunctions2.ChiSquareCdf(ChiSq, DF)
-					get_SampleTextBox().Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
+					SampleTextBox.Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
 				End If
 			Case ChiSquareFrm.CalculationMode.GoodnessOfFit
 				'Goodness of Fit

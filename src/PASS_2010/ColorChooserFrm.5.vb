@@ -241,8 +241,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 
         ' Widens the form when a long label pushes the boxes past the panel. For example, a box
         ' right edge of 310 against a panel width of 300 adds 15 pixels.
-        If GetBlueSpinBox().Right > GetPanel2().Width Then
-            Me.Width += GetBlueSpinBox().Right - GetPanel2().Width + 5
+        If GetBlueSpinBox().Right > Panel2.Width Then
+            Me.Width += GetBlueSpinBox().Right - Panel2.Width + 5
         End If
     End Sub
 

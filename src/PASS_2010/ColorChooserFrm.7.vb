@@ -246,7 +246,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 
                     Case 20
                         _activeArea = 21
-                        GetCancelButton().Focus()
+                        CancelButton.Focus()
 
                     Case 21
                         ' _columnCount picks which page-specific sequence follows the tab control:
@@ -266,7 +266,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                                 _activeArea = 10
 
                         End Select
-                        GetTabControl1().Focus()
+                        TabControl1.Focus()
 
                     Case 22
                         _activeArea = 23
@@ -305,7 +305,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                         BasicColorsPB(1).Image = dr
                     Case 1
                         _activeArea = 21
-                        GetCancelButton().Focus()
+                        CancelButton.Focus()
                     Case 2
 
                         _activeArea = 1
@@ -333,14 +333,14 @@ Partial Public NotInheritable Class ColorChooserFrm
                             End Select
                         Next
 
-                        GetTabControl1().Focus()
+                        TabControl1.Focus()
                     Case 3
                         _activeArea = 21
-                        GetCancelButton().Focus()
+                        CancelButton.Focus()
                     Case 4
                         _activeArea = 3
                         SetIndicatorsWhite()
-                        GetTabControl1().Focus()
+                        TabControl1.Focus()
                     Case 5
                         _activeArea = 4
                         SetIndicatorsBlack()
@@ -386,10 +386,10 @@ Partial Public NotInheritable Class ColorChooserFrm
                         RefreshDisplay()
                     Case 10
                         _activeArea = 21
-                        GetCancelButton().Focus()
+                        CancelButton.Focus()
                     Case 11
                         _activeArea = 10
-                        GetTabControl1().Focus()
+                        TabControl1.Focus()
                     Case 12
                         _activeArea = 11
                         AlphaSpinBox.Focus()
@@ -462,11 +462,11 @@ Partial Public NotInheritable Class ColorChooserFrm
 
                     Case 22
                         _activeArea = 21
-                        GetCancelButton().Focus()
+                        CancelButton.Focus()
 
                     Case 23
                         _activeArea = 22
-                        GetTabControl1().Focus()
+                        TabControl1.Focus()
                     Case Else
 
                 End Select

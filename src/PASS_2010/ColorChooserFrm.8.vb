@@ -49,7 +49,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     Private Sub OnTabSelectionChanged(ByVal d As Object, ByVal e As System.EventArgs)
         ' SelectedIndex is zero-based, so the first tab gives 1. With no tab selected it gives 0,
         ' which falls to Case Else and keeps the previous area.
-        _columnCount = CType(GetTabControl1(), TabControl).SelectedIndex + 1
+        _columnCount = CType(TabControl1, TabControl).SelectedIndex + 1
         Select Case _columnCount
             Case 1
                 _activeArea = 1

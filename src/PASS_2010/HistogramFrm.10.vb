@@ -41,16 +41,16 @@ Partial Public NotInheritable Class HistogramFrm
                     Case GetTextBox14().Name
                         _histogram.Line(GetCheckedList1().SelectedIndex + 1).Y2 = GetTextBox14().Text
 
-                    Case get_TextBoxSlot2().Name
-                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Text = get_TextBoxSlot2().Text
+                    Case TextBoxSlot2.Name
+                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Text = TextBoxSlot2.Text
                         ' Keeps the list caption in step with the comment text.
-                        GetCheckedList2().Items(GetCheckedList2().SelectedIndex) = get_TextBoxSlot2().Text
+                        GetCheckedList2().Items(GetCheckedList2().SelectedIndex) = TextBoxSlot2.Text
 
                     Case GetTextBox5().Name
                         _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationV = GetTextBox5().Text
 
-                    Case get_TextBoxSlot1().Name
-                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationH = get_TextBoxSlot1().Text
+                    Case TextBoxSlot1.Name
+                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationH = TextBoxSlot1.Text
 
                     Case GetTextBox13().Name
                         ' _tLabIndexes maps the 1-based list position to the TLab entry, so list

@@ -36,9 +36,9 @@ Partial Public NotInheritable Class HistogramFrm
 
             _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).ShiftH = SpinBoxSlot1.Value
 
-         Case GetSpinBox2().Name
+         Case SpinBox2.Name
 
-            _histogram.PD.DataWidth = GetSpinBox2().Value
+            _histogram.PD.DataWidth = SpinBox2.Value
 
          Case GetSpinBox16().Name
 
@@ -110,9 +110,9 @@ Partial Public NotInheritable Class HistogramFrm
             ' match TLab order.
             _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).VerticalSpace = GetSpinBox14().Value
 
-         Case GetSpinBox1().Name
+         Case SpinBox1.Name
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).VerticalSpace = GetSpinBox1().Value
+            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).VerticalSpace = SpinBox1.Value
 
          Case GetSpinBox42().Name
 
@@ -168,9 +168,9 @@ Partial Public NotInheritable Class HistogramFrm
 
             _histogram.DTraceLine.FillTransparency = SpinBox2.Value
 
-         Case GetSpinBox3().Name
+         Case SpinBox3.Name
 
-            _histogram.DTraceLine.NumCalcs = GetSpinBox3().Value
+            _histogram.DTraceLine.NumCalcs = SpinBox3.Value
 
          Case GetSpinBox45().Name
 

@@ -406,7 +406,7 @@ Partial Public Class HistogramFrm
         Dim lineButton As Global.Controls.SplitButton = GetSplitButton19()
         Call Charting.PlotHelpers.DrawLineStyleButton(0, lineButton, _histogram.Line(lineIndex).Line)
         ' The button is redrawn through a local copy and then stored back through SetSplitButton1.
-        SetSplitButton1(lineButton)
+        SplitButton1 = lineButton
     End Sub
 
     Private Sub OnCommentSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -414,18 +414,18 @@ Partial Public Class HistogramFrm
         Dim index As Integer = GetCheckedList2().SelectedIndex + 1
         ' Only 0 counts as inactive; any other stored value enables the comment panel.
         If _histogram.Labs.Comments(index).Active = 0 Then
-            GetPanel6().Enabled = False
+            Panel6.Enabled = False
         Else
-            GetPanel6().Enabled = True
+            Panel6.Enabled = True
         End If
-        get_TextBoxSlot2().Text = _histogram.Labs.Comments(index).Text
+        TextBoxSlot2.Text = _histogram.Labs.Comments(index).Text
         GetTextBox5().Text = _histogram.Labs.Comments(index).LocationV
-        get_TextBoxSlot1().Text = _histogram.Labs.Comments(index).LocationH
+        TextBoxSlot1.Text = _histogram.Labs.Comments(index).LocationH
         ' NumericUpDown.Value is Decimal. Unlike ClampSpinValue, these assignments do not clamp,
         ' so a stored value outside the box's range throws here.
-        get_SpinBoxSlot2().Value = CDec(_histogram.Labs.Comments(index).Rotation)
+        SpinBoxSlot2.Value = CDec(_histogram.Labs.Comments(index).Rotation)
         GetSpinBox13().Value = CDec(_histogram.Labs.Comments(index).ShiftV)
-        get_SpinBoxSlot1().Value = CDec(_histogram.Labs.Comments(index).ShiftH)
+        SpinBoxSlot1.Value = CDec(_histogram.Labs.Comments(index).ShiftH)
         StartBackgroundWork()
     End Sub
 End Class

@@ -36,17 +36,17 @@ Partial Public NotInheritable Class HistogramFrm
             ' enabled only for shown labels.
             If Cnt = True Then
                 _histogram.Legend.TLab(BLab).Show = 1
-                GetPanel22().Enabled = True
-                GetPanel11().Enabled = True
+                Panel22.Enabled = True
+                panel11.Enabled = True
             Else
                 _histogram.Legend.TLab(BLab).Show = 0
-                GetPanel22().Enabled = False
-                GetPanel11().Enabled = False
+                Panel22.Enabled = False
+                panel11.Enabled = False
             End If
             If _histogram.Legend.TLab(BLab).ShowByGroups = 0 Then GetCheckBox15().Checked = False Else GetCheckBox15().Checked = True
             If _histogram.Legend.TLab(BLab).CustomFont = 0 Then GetCheckBox83().Checked = False Else GetCheckBox83().Checked = True
             If _histogram.Legend.TLab(BLab).CustomLayout = 0 Then GetCheckBox73().Checked = False Else GetCheckBox73().Checked = True
-            If _histogram.Legend.TLab(BLab).CustomTitle = 0 Then GetCheckBox2().Checked = False Else GetCheckBox2().Checked = True
+            If _histogram.Legend.TLab(BLab).CustomTitle = 0 Then CheckBox2.Checked = False Else CheckBox2.Checked = True
             If _histogram.Legend.TLab(BLab).CustomWidth = 0 Then GetCheckBox63().Checked = False Else GetCheckBox63().Checked = True
             If _histogram.Legend.TLab(BLab).CustomLength = 0 Then GetCheckBox52().Checked = False Else GetCheckBox52().Checked = True
             ' Stored values are used directly as combo positions, so they must lie within the
@@ -83,9 +83,9 @@ Partial Public NotInheritable Class HistogramFrm
                 GetPanel33().Enabled = True
             End If
             If _histogram.Legend.VLab(BLab).CustomFont = 0 Then GetCheckBox72().Checked = False Else GetCheckBox72().Checked = True
-            If _histogram.Legend.VLab(BLab).CustomLayout = 0 Then GetCheckBox6().Checked = False Else GetCheckBox6().Checked = True
-            If _histogram.Legend.VLab(BLab).CustomTitle = 0 Then GetCheckBox1().Checked = False Else GetCheckBox1().Checked = True
-            If _histogram.Legend.VLab(BLab).CustomWidth = 0 Then GetCheckBox5().Checked = False Else GetCheckBox5().Checked = True
+            If _histogram.Legend.VLab(BLab).CustomLayout = 0 Then CheckBox6.Checked = False Else CheckBox6.Checked = True
+            If _histogram.Legend.VLab(BLab).CustomTitle = 0 Then CheckBox1.Checked = False Else CheckBox1.Checked = True
+            If _histogram.Legend.VLab(BLab).CustomWidth = 0 Then CheckBox5.Checked = False Else CheckBox5.Checked = True
             If _histogram.Legend.VLab(BLab).CustomLength = 0 Then GetCheckBox45().Checked = False Else GetCheckBox45().Checked = True
             If _histogram.Legend.VLab(BLab).NewColumn = 0 Then GetCheckBox35().Checked = False Else GetCheckBox35().Checked = True
             If _histogram.Legend.VLab(BLab).ShowVertSpace = 0 Then GetCheckBox26().Checked = False Else GetCheckBox26().Checked = True
@@ -93,7 +93,7 @@ Partial Public NotInheritable Class HistogramFrm
             GetTextBox1().Text = _histogram.Legend.VLab(BLab).Title.Text
             GetSpinBox32().Value = _histogram.Legend.VLab(BLab).Width
             GetSpinBox24().Value = _histogram.Legend.VLab(BLab).Length
-            GetSpinBox1().Value = _histogram.Legend.VLab(BLab).VerticalSpace
+            SpinBox1.Value = _histogram.Legend.VLab(BLab).VerticalSpace
         End If
 
     End Sub

@@ -147,29 +147,29 @@ Partial Public NotInheritable Class HistogramFrm
             _histogram.HP.BinType = 0
 
             GetPanel56().Enabled = False
-            GetPanel72().Enabled = False
+            Panel72.Enabled = False
 
-            GetLabel52().Enabled = True
+            Label52.Enabled = True
             GetSpinBox53().Enabled = True
         ElseIf GetRadioButton3().Checked = True Then
             _histogram.HP.BinType = 1
 
             GetPanel56().Enabled = True
-            GetPanel72().Enabled = False
+            Panel72.Enabled = False
 
             ' The bin count is taken from the spin box only once the form is ready, so loading
             ' does not overwrite the stored value. Math.Abs keeps it non-negative.
             If _isReady = True Then _histogram.HP.BinCountIn = Math.Abs(CInt(GetSpinBox62().Value))
 
-            GetLabel52().Enabled = False
+            Label52.Enabled = False
             GetSpinBox53().Enabled = False
         ElseIf GetRadioButton2().Checked = True Then
             _histogram.HP.BinType = 2
 
             GetPanel56().Enabled = False
-            GetPanel72().Enabled = True
+            Panel72.Enabled = True
 
-            GetLabel52().Enabled = False
+            Label52.Enabled = False
             GetSpinBox53().Enabled = False
         End If
     End Sub
@@ -249,17 +249,17 @@ Partial Public NotInheritable Class HistogramFrm
         Dim J As Integer
 
         'First reset list box to new ordering
-        get_ListBoxSlot1().Items.Clear()
+        ListBoxSlot1.Items.Clear()
         J = 0
         ' Exactly two border entries; each BorderOrderHort value must index BorderLabels.
         While J <= 1
-            get_ListBoxSlot1().Items.Add(BorderLabels(_histogram.BorderOrderHort(J)))
+            ListBoxSlot1.Items.Add(BorderLabels(_histogram.BorderOrderHort(J)))
 
             J = J + 1
         End While
 
         'Intialize list box selection
-        get_ListBoxSlot1().SelectedIndex = I
+        ListBoxSlot1.SelectedIndex = I
     End Sub
 
     Private Sub RebuildSeriesList()
@@ -277,8 +277,8 @@ Partial Public NotInheritable Class HistogramFrm
         GetCheckedListBox1().Items.Clear()
 
         J = 0
-        GetPanel22().Enabled = False
-        GetPanel11().Enabled = False
+        Panel22.Enabled = False
+        panel11.Enabled = False
 
         ' _tLabIndexes maps each 1-based list position to its TLab entry (1 to 5), so list index =
         ' position - 1. Entries past J are left stale and are not read.

@@ -30,18 +30,18 @@ Partial Public NotInheritable Class HistogramFrm
                 GetHeading32().LabelText = Charting.StringTable5.GetResourceId(61993)
                 GetPanel65().Visible = False
                 GetCheckBox47().Visible = False
-                GetPanel2().Visible = False
+                Panel2.Visible = False
                 GetLabel15().Visible = False
                 GetComboBox().Visible = False
                 Panel42.Top = 103
                 GetButton22().Visible = False
                 GetButton17().Visible = False
-                GetLabel72().Visible = False
+                label72.Visible = False
                 GetComboBox42().Visible = False
-                GetLabel63().Visible = False
-                GetComboBox3().Visible = False
-                GetPanel11().Visible = False
-                GetTabPage13().Text = "Summary and Reports"
+                label63.Visible = False
+                ComboBox3.Visible = False
+                panel11.Visible = False
+                tabPage13.Text = "Summary and Reports"
             Case 100
                 GetOrangeButton13().Visible = True
         End Select
@@ -130,7 +130,7 @@ Partial Public NotInheritable Class HistogramFrm
                     _splitButtonArray(QQ) = CType(ctlx, SplitButton)
                 End If
             Next
-            For Each ctly In GetPanel21().Controls
+            For Each ctly In Panel21.Controls
                 Dim X As SplitButton = TryCast(ctly, SplitButton)
                 If X Is Nothing Then
                 Else
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class HistogramFrm
                 Dim tabcontrolHeight As Integer = GetButton32().Height
                 ButtonHelp.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonHelp.Image, 1, True)
                 ButtonPdf.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonPdf.Image, 1, True)
-                GetSpinBox53().Left = GetLabel52().Right + 2
+                GetSpinBox53().Left = Label52.Right + 2
                 Charting.ScreenLayoutHelper.ResizeNamedButtons(GetSideSplitter().Panel2, Charting.StringTable5.GetResourceId(2779), tabcontrolHeight, tabcontrolHeight)
             End If
         End If

@@ -37,7 +37,7 @@ Partial Public Class HistogramFrm
 				_intField3 = 102
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62153), _histogram.Labs.TitleTop2, _digitLimit)
 
-			Case GetButton9().Name
+			Case Button9.Name
 				_intField3 = 103
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62190), _histogram.Labs.TitleBottom1, _digitLimit)
 
@@ -61,11 +61,11 @@ Partial Public Class HistogramFrm
 				_intField3 = 108
 				Call PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62395), _histogram.Labs.TitleRight2, _digitLimit)
 
-			Case get_Button3().Name
+			Case Button3.Name
 				_intField3 = 109
 				Call PlotHelpers.EditTextLayout(0, 2, StringTable5.GetResourceId(62436), _histogram.AxisLeft.Label, _digitLimit)
 
-			Case get_Button1().Name
+			Case Button1.Name
 				_intField3 = 110
 				Call PlotHelpers.EditTextLayout(1, 2, StringTable5.GetResourceId(62481), _histogram.AxisRight.Label, _digitLimit)
 
@@ -101,19 +101,19 @@ Partial Public Class HistogramFrm
 				_intField3 = 118
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62887), _histogram.Legend.Label2, _digitLimit)
 
-			Case GetButton4().Name
+			Case Button4.Name
 				_intField3 = 1
 				' The button goes to the editor and is then written back through its setter. The
 				' cast requires it to be a ButtonNC.
-				Btn = GetButton4()
+				Btn = Button4
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop1, StringTable5.GetResourceId(62930), _digitLimit) 'Title
 				SetButton44(CType(Btn, ButtonNC))
 
-			Case GetButton8().Name
+			Case Button8.Name
 				_intField3 = 2
-				Btn = GetButton8()
+				Btn = Button8
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop2, StringTable5.GetResourceId(62997), _digitLimit) 'Title
-				SetButton8(CType(Btn, ButtonNC))
+				Button8 = CType(Btn, ButtonNC)
 
 			Case GetButton10().Name
 				_intField3 = 3
@@ -121,11 +121,11 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom1, StringTable5.GetResourceId(63064), _digitLimit) 'Title
 				SetButton10(CType(Btn, ButtonNC))
 
-			Case GetButton6().Name
+			Case Button6.Name
 				_intField3 = 4
-				Btn = GetButton6()
+				Btn = Button6
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom2, StringTable5.GetResourceId(63137), _digitLimit) 'Title
-				SetButton6(CType(Btn, ButtonNC))
+				Button6 = CType(Btn, ButtonNC)
 
 			Case GetNcButton6().Name
 				_intField3 = 5
@@ -187,17 +187,17 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Ref.Label, StringTable5.GetResourceId(63841), _digitLimit) 'Title
 				Button3(CType(Btn, ButtonNC))
 
-			Case get_Button4().Name
+			Case Button4.Name
 				_intField3 = 14
-				Btn = get_Button4()
+				Btn = Button4
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisLeft.Label, StringTable5.GetResourceId(63920), _digitLimit) 'Title
-				set_Button4(CType(Btn, ButtonNC))
+				Button4 = CType(Btn, ButtonNC)
 
-			Case get_Button2().Name
+			Case Button2.Name
 				_intField3 = 15
-				Btn = get_Button2()
+				Btn = Button2
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisRight.Label, StringTable5.GetResourceId(63995), _digitLimit) 'Title
-				set_Button2(CType(Btn, ButtonNC))
+				Button2 = CType(Btn, ButtonNC)
 
 			Case Button8().Name
 				_intField3 = 16
@@ -252,7 +252,7 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(Num).TxT, StringTable5.GetResourceId(64606) & Num.ToString & StringTable5.GetResourceId(64643), _digitLimit) 'Title
 				SetButton62(CType(Btn, ButtonNC))
 
-			Case GetButton7().Name
+			Case Button7.Name
 				_intField3 = 28
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _histogram.Legend.VLab(0).TxT, _digitLimit)
 
@@ -267,7 +267,7 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(L).Title, StringTable5.GetResourceId(64788), _digitLimit) 'Title
 				SetButton22(CType(Btn, ButtonNC))
 
-			Case GetButton1().Name
+			Case Button1.Name
 				_intField3 = 38
 				J = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64881) & J.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.TLab(J).Title, _digitLimit)
@@ -276,9 +276,9 @@ Partial Public Class HistogramFrm
 				K = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
 				Btn = GetButton42()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(K).Title, StringTable5.GetResourceId(64959), _digitLimit) 'Title
-				SetButton4(CType(Btn, ButtonNC))
+				Button4 = CType(Btn, ButtonNC)
 
-			Case GetButton3().Name
+			Case Button3.Name
 				_intField3 = 40
 				Num = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & Num.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.VLab(Num).Title, _digitLimit)
@@ -355,24 +355,24 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditAxisExtension(_histogram.Meta, StringTable5.GetResourceId(65609), _digitLimit)
 
 			' This opens the same editor and caption as Button9 but records a different code.
-			Case get_Button5().Name
+			Case Button5.Name
 				_intField3 = 220
 				Call PlotHelpers.EditAxisExtension(_histogram.Meta, StringTable5.GetResourceId(65609), _digitLimit)
 
-			Case get_ButtonSlot3().Name
+			Case ButtonSlot3.Name
 				_intField3 = 314
-				Call PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), get_ButtonSlot3(), _histogram.BorderBoxHort, _digitLimit)
+				Call PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), ButtonSlot3, _histogram.BorderBoxHort, _digitLimit)
 
-			Case get_ButtonSlot2().Name
+			Case ButtonSlot2.Name
 				_intField3 = 316
-				Call PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), get_ButtonSlot2(), _histogram.BorderDotHort, _digitLimit)
+				Call PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), ButtonSlot2, _histogram.BorderDotHort, _digitLimit)
 
-			Case get_ButtonSlot1().Name
+			Case ButtonSlot1.Name
 				_intField3 = 321
-				Btn = get_ButtonSlot1()
+				Btn = ButtonSlot1
 				' Comments are numbered from 1, so the zero-based row is shifted by one.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1), StringTable5.GetResourceId(65696), _digitLimit) 'Title
-				set_ButtonSlot1(CType(Btn, ButtonNC))
+				ButtonSlot1 = CType(Btn, ButtonNC)
 
 			Case GetButton16().Name
 				_intField3 = 620
@@ -501,15 +501,15 @@ Partial Public Class HistogramFrm
 						Call SpecialFunctions.SwapIntValues(_histogram.Legend.GroupOrder(Vec), _histogram.Legend.GroupOrder(Vec + 1))
 						OnIndexChanged(Vec)
 				End Select
-			Case get_ButtonSlot5().Name
-				Lst = get_ListBoxSlot1()
+			Case ButtonSlot5.Name
+				Lst = ListBoxSlot1
 				' OK is checked after the Select, so if this helper clears it there is no redraw.
 				Call PlotHelpers.ReorderListBoxItems(0, 1, _histogram.BorderOrderHort, Lst, OK)
-				set_ListBoxSlot1(Lst)
-			Case get_ButtonSlot4().Name
-				Lst = get_ListBoxSlot1()
+				ListBoxSlot1 = Lst
+			Case ButtonSlot4.Name
+				Lst = ListBoxSlot1
 				Call PlotHelpers.ReorderListBoxItems(1, 1, _histogram.BorderOrderHort, Lst, OK)
-				set_ListBoxSlot1(Lst)
+				ListBoxSlot1 = Lst
 
 			Case GetButton02().Name
 				Lst = GetListBox12()
@@ -536,7 +536,7 @@ Partial Public Class HistogramFrm
 				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(3, _histogram.NumOrder, _histogram.Order, Lst, OK)
 				SetListBox12(Lst)
-			Case GetButton5().Name
+			Case Button5.Name
 
 				' _intField3 keeps its previous value in this case.
 				ExpressionChanged = 1

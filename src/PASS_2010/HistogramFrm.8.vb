@@ -18,12 +18,12 @@ Partial Public NotInheritable Class HistogramFrm
             ' This edits the label of the item currently selected in the checked list, not the one
             ' most recently checked.
             Case GetComboBox36().Name : _histogram.Legend.TLab(_tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)).TxT.Text = GetComboBox36().Text
-            Case get_ComboBox4().Name : _histogram.AxisLeft.Label.Text = get_ComboBox4().Text
-            Case get_ComboBox3().Name : _histogram.AxisRight.Label.Text = get_ComboBox3().Text
+            Case ComboBox4.Name : _histogram.AxisLeft.Label.Text = ComboBox4.Text
+            Case ComboBox3.Name : _histogram.AxisRight.Label.Text = ComboBox3.Text
             Case ComboBox7().Name : _histogram.AxisTop.Label.Text = ComboBox7().Text
             Case ComboBox6().Name : _histogram.AxisBottom.Label.Text = ComboBox6().Text
             Case GetComboBox24().Name : _histogram.Labs.TitleTop1.Text = GetComboBox24().Text
-            Case GetComboBox4().Name : _histogram.Labs.TitleTop2.Text = GetComboBox4().Text
+            Case ComboBox4.Name : _histogram.Labs.TitleTop2.Text = ComboBox4.Text
             Case GetComboBox52().Name : _histogram.Labs.TitleBottom1.Text = GetComboBox52().Text
             Case GetComboBox33().Name : _histogram.Labs.TitleBottom2.Text = GetComboBox33().Text
             Case GetNcComboBox3().Name : _histogram.Labs.TitleLeft1.Text = GetNcComboBox3().Text
@@ -32,10 +32,10 @@ Partial Public NotInheritable Class HistogramFrm
             Case GetNcComboBox1().Name : _histogram.Labs.TitleRight2.Text = GetNcComboBox1().Text
             Case GetComboBoxNC64().Name : _histogram.Legend.Label.Text = GetComboBoxNC64().Text
             Case GetComboBoxNC74().Name : _histogram.Legend.Label2.Text = GetComboBoxNC74().Text
-            Case get_ComboBox6().Name
+            Case ComboBox6.Name
                 ' Left and right share one reference maximum; the right axis copies the left after
                 ' assignment so the two stay equal.
-                _histogram.AxisLeft.Ref.MaxHold = get_ComboBox6().Text
+                _histogram.AxisLeft.Ref.MaxHold = ComboBox6.Text
                 _histogram.AxisRight.Ref.MaxHold = _histogram.AxisLeft.Ref.MaxHold
             Case ComboBox8().Name
                 ' Bottom and top are kept in step the same way for their limits and reference
@@ -59,8 +59,8 @@ Partial Public NotInheritable Class HistogramFrm
                 _histogram.AxisTop.Ref.MinLineStr = _histogram.AxisBottom.Ref.MinLineStr
             Case ComboBox5().Name : _histogram.AxisBottom.CrossesAxis = ComboBox5().Text
             Case ComboBox4().Name : _histogram.AxisTop.CrossesAxis = ComboBox4().Text
-            Case get_ComboBox1().Name : _histogram.AxisLeft.CrossesAxis = get_ComboBox1().Text
-            Case get_ComboBox2().Name : _histogram.AxisRight.CrossesAxis = get_ComboBox2().Text
+            Case ComboBox1.Name : _histogram.AxisLeft.CrossesAxis = ComboBox1.Text
+            Case ComboBox2.Name : _histogram.AxisRight.CrossesAxis = ComboBox2.Text
             Case GetComboBox18().Name
                 ' The flag is set before the conversion, and CType throws InvalidCastException
                 ' when the text is empty or not a number.
@@ -73,8 +73,8 @@ Partial Public NotInheritable Class HistogramFrm
             ' full; the legend labels are rebuilt afterward.
             Case GetComboBox27().Name : _histogram.Line1Hort.Txt = GetComboBox27().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
             Case GetComboBox13().Name : _histogram.Line2Hort.Txt = GetComboBox13().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
-            Case get_ComboBox8().Name : _histogram.Line1Vert.Txt = get_ComboBox8().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
-            Case get_ComboBox7().Name : _histogram.Line2Vert.Txt = get_ComboBox7().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case ComboBox8.Name : _histogram.Line1Vert.Txt = ComboBox8.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case ComboBox7.Name : _histogram.Line2Vert.Txt = ComboBox7.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
         End Select
         ' This redraws after every box handled here, including boxes that match no case.
         StartBackgroundWork()
@@ -96,10 +96,10 @@ Partial Public NotInheritable Class HistogramFrm
                         Case CheckState.Unchecked
                             _histogram.Legend.TLab(SomeVar).Show = 0
                             ' These panels are enabled or disabled to match the item just toggled.
-                            GetPanel22().Enabled = False : GetPanel11().Enabled = False
+                            Panel22.Enabled = False : panel11.Enabled = False
                         Case Else
                             _histogram.Legend.TLab(SomeVar).Show = 1
-                            GetPanel22().Enabled = True : GetPanel11().Enabled = True
+                            Panel22.Enabled = True : panel11.Enabled = True
                     End Select
                     StartBackgroundWork()
                 End If
@@ -134,10 +134,10 @@ Partial Public NotInheritable Class HistogramFrm
                 Select Case e.NewValue
                     Case CheckState.Unchecked
                         _histogram.Labs.Comments(SomeVar).Active = 0
-                        GetPanel6().Enabled = False
+                        Panel6.Enabled = False
                     Case Else
                         _histogram.Labs.Comments(SomeVar).Active = 1
-                        GetPanel6().Enabled = True
+                        Panel6.Enabled = True
                 End Select
                 StartBackgroundWork()
         End Select

@@ -161,8 +161,8 @@ Inherits System.Windows.Forms.Form
                 ' must therefore match the setting values it stands for.
                 _histogram.Legend.VLabColorSource = GetComboBox35().SelectedIndex
 
-            Case GetComboBox2().Name
-                _histogram.Legend.VLabWidthSource = GetComboBox2().SelectedIndex
+            Case ComboBox2.Name
+                _histogram.Legend.VLabWidthSource = ComboBox2.SelectedIndex
                 ' A width source of 0 disables the matching panel. Any other value enables it. The
                 ' same rule applies to the TLab width source below.
                 If _histogram.Legend.VLabWidthSource = 0 Then
@@ -194,8 +194,8 @@ Inherits System.Windows.Forms.Form
             Case GetComboBox26().Name
                 _histogram.Legend.NumColumns = GetComboBox26().SelectedIndex
 
-            Case GetComboBox5().Name
-                _histogram.Legend.TLabColorSource = GetComboBox5().SelectedIndex
+            Case ComboBox5.Name
+                _histogram.Legend.TLabColorSource = ComboBox5.SelectedIndex
 
             Case GetComboBox43().Name
                 _histogram.Legend.TLabWidthSource = GetComboBox43().SelectedIndex
@@ -208,8 +208,8 @@ Inherits System.Windows.Forms.Form
             Case GetComboBox42().Name
                 _histogram.Legend.GLabColorSource = GetComboBox42().SelectedIndex
 
-            Case GetComboBox3().Name
-                _histogram.Legend.GLabTextSource = GetComboBox3().SelectedIndex
+            Case ComboBox3.Name
+                _histogram.Legend.GLabTextSource = ComboBox3.SelectedIndex
 
             Case GetComboBox22().Name
                 _histogram.Legend.GLabUseActualSymSize = GetComboBox22().SelectedIndex
@@ -217,8 +217,8 @@ Inherits System.Windows.Forms.Form
             Case GetComboBox15().Name
                 _histogram.Legend.GLabDisplayAsSquares = GetComboBox15().SelectedIndex
 
-            Case GetComboBox1().Name
-                _histogram.Legend.VertSpacingType = GetComboBox1().SelectedIndex
+            Case ComboBox1.Name
+                _histogram.Legend.VertSpacingType = ComboBox1.SelectedIndex
 
             Case GetComboOne().Name
                 _histogram.AxisLeft.Ref.DecimalsIn = GetComboOne().SelectedIndex
@@ -229,8 +229,8 @@ Inherits System.Windows.Forms.Form
             Case ComboBox1.Name
                 _histogram.AxisBottom.Ref.DecimalsIn = ComboBox1.SelectedIndex
 
-            Case GetComboBox6().Name
-                _histogram.AxisTop.Ref.DecimalsIn = GetComboBox6().SelectedIndex
+            Case ComboBox6.Name
+                _histogram.AxisTop.Ref.DecimalsIn = ComboBox6.SelectedIndex
 
             Case ComboBox5.Name
                 _histogram.HP.HistoScale = ComboBox5.SelectedIndex

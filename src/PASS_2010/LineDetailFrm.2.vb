@@ -73,15 +73,15 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler EndCapsButton.GetWindowReady, AddressOf OnStyleSelectClick
             AddHandler EndCapsButton.ButtonClicked, AddressOf OnStyleButtonClick
 
-            AddHandler GetSplitButton3.GetWindowReady, AddressOf OnStyleSelectClick
-            AddHandler GetSplitButton3.ButtonClicked, AddressOf OnStyleButtonClick
-            AddHandler GetSplitButton3.CustomButtonClicked, AddressOf OnFillButtonClick
+            AddHandler splitButton3.GetWindowReady, AddressOf OnStyleSelectClick
+            AddHandler splitButton3.ButtonClicked, AddressOf OnStyleButtonClick
+            AddHandler splitButton3.CustomButtonClicked, AddressOf OnFillButtonClick
 
             AddHandler GetButton3.Click, AddressOf OnStyleButtonClick
             AddHandler GetButton2.Click, AddressOf OnOkCancelClick
             AddHandler GetButton.Click, AddressOf OnOkCancelClick
 
-            GetRadioButton8.Text = "&Line Style " + _lineGroups.Grp.ToString + "..."
+            radioButton8.Text = "&Line Style " + _lineGroups.Grp.ToString + "..."
 
             ' There is no Case Else, so any other fill type leaves the radio buttons and split
             ' button as they were.
@@ -160,12 +160,12 @@ Partial Public NotInheritable Class LineDetailFrm
             End Select
 
             ' Handle the CheckChanged event for the various radio buttons.
-            AddHandler GetRadioButton10.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler radioButton10.CheckedChanged, AddressOf OnOptionCheckedChanged
             ' These handlers are added only after the Checked states above are set, so loading
             ' those states does not raise OnOptionCheckedChanged.
-            AddHandler GetRadioButton8.CheckedChanged, AddressOf OnOptionCheckedChanged
-            AddHandler GetRadioButton12.CheckedChanged, AddressOf OnOptionCheckedChanged
-            AddHandler GetRadioButton14.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler radioButton8.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler radioButton12.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler radioButton14.CheckedChanged, AddressOf OnOptionCheckedChanged
             AddHandler _radioTransparencyCustom.CheckedChanged, AddressOf OnOptionCheckedChanged
 
             ' Handle the ValueChanged event for the two spin controls.

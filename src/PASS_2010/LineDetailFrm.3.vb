@@ -13,40 +13,40 @@ Partial Public NotInheritable Class LineDetailFrm
         If _isChanging Then
             Dim dropDown As DropDownButton
             Select Case CType(sender, Button).Name
-                Case GetPatternButton().Name
+                Case PatternButton.Name
                     ' Pattern choices are 1-based, so menu index 0 is stored as PatternChoice 1.
-                    _lineGroups.Group(_lineGroups.Grp).Style.Pattern.PatternChoice = GetPatternButton().SelectedIndex + 1
-                    dropDown = GetPatternButton()
+                    _lineGroups.Group(_lineGroups.Grp).Style.Pattern.PatternChoice = PatternButton.SelectedIndex + 1
+                    dropDown = PatternButton
                     ' Each button is read, updated from the group, then written back through its
                     ' setter, so the shown icon matches the stored value.
                     PlotHelpers.SetDropDownPattern(_lineGroups, dropDown)
-                    SetPatternButton(dropDown)
-                Case GetStartCapsButton().Name
+                    PatternButton = dropDown
+                Case StartCapsButton.Name
                     ' Arrow caps store the menu index as is (0-based), unlike pattern and fill.
-                    _lineGroups.Group(_lineGroups.Grp).Style.BeginArrow = GetStartCapsButton().SelectedIndex
+                    _lineGroups.Group(_lineGroups.Grp).Style.BeginArrow = StartCapsButton.SelectedIndex
                     Dim beginArrow As Integer = _lineGroups.Group(_lineGroups.Grp).Style.BeginArrow
-                    dropDown = GetStartCapsButton()
+                    dropDown = StartCapsButton
                     PlotHelpers.UpdateDropDownIcon(beginArrow, dropDown)
-                    SetStartCapsButton(dropDown)
-                Case GetEndCapsButton().Name
-                    _lineGroups.Group(_lineGroups.Grp).Style.EndArrow = GetEndCapsButton().SelectedIndex
+                    StartCapsButton = dropDown
+                Case EndCapsButton.Name
+                    _lineGroups.Group(_lineGroups.Grp).Style.EndArrow = EndCapsButton.SelectedIndex
                     Dim endArrow As Integer = _lineGroups.Group(_lineGroups.Grp).Style.EndArrow
-                    dropDown = GetEndCapsButton()
+                    dropDown = EndCapsButton
                     PlotHelpers.ApplyDropDownImage(endArrow, dropDown)
-                    SetEndCapsButton(dropDown)
-                Case GetSplitButton3().Name
+                    EndCapsButton = dropDown
+                Case splitButton3.Name
                     ' Fill choices are 1-based like patterns; LoadGroupSettings passes 0 instead.
-                    Dim fillIndex As Integer = GetSplitButton3().SelectedIndex + 1
-                    Dim fillButton As SplitButton = GetSplitButton3()
+                    Dim fillIndex As Integer = splitButton3.SelectedIndex + 1
+                    Dim fillButton As SplitButton = splitButton3
                     PlotHelpers.SetSplitButtonFill(1, fillIndex, fillButton, _lineGroups.Group(_lineGroups.Grp).Fill)
-                    SetSplitButton3(fillButton)
+                    splitButton3 = fillButton
                 Case GetDropDownButton().Name
                     PlotHelpers.ApplyLineFormatStyle(GetDropDownButton().SelectedIndex + 1, _lineGroups.Group(_lineGroups.Grp))
                     ' Choosing these radios sets every type flag of the group to 0 (the custom
                     ' choice), so the values the preset just wrote are the ones used.
-                    GetRadioButton10().Checked = True
-                    GetRadioButton14().Checked = True
-                    GetRadioButton12().Checked = True
+                    radioButton10.Checked = True
+                    radioButton14.Checked = True
+                    radioButton12.Checked = True
                     GetTransparencyCustomRadio().Checked = True
                     RenderHelpers.SortLineGroups(_lineGroups)
                     ' Reloads all controls, because a preset changes fill, width, pattern and
@@ -67,9 +67,9 @@ Partial Public NotInheritable Class LineDetailFrm
     End Sub
 
     Private Sub OnFillButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim fillButton As Button = GetSplitButton3()
+        Dim fillButton As Button = splitButton3
         PlotHelpers.EditFill(fillButton, _lineGroups.Group(_lineGroups.Grp).Fill, _defaultStep)
-        SetSplitButton3(CType(fillButton, SplitButton))
+        splitButton3 = CType(fillButton, SplitButton)
         RefreshPreview()
     End Sub
 
@@ -77,22 +77,22 @@ Partial Public NotInheritable Class LineDetailFrm
         Dim dropDown As DropDownButton
 
         Select Case CType(sender, Button).Name
-            Case GetPatternButton().Name
-                dropDown = GetPatternButton()
+            Case PatternButton.Name
+                dropDown = PatternButton
                 PlotHelpers.ConfigureCompactMenu(dropDown)
-                SetPatternButton(dropDown)
-            Case GetStartCapsButton().Name
-                dropDown = GetStartCapsButton()
+                PatternButton = dropDown
+            Case StartCapsButton.Name
+                dropDown = StartCapsButton
                 PlotHelpers.ConfigureNumberedMenu(dropDown)
-                SetStartCapsButton(dropDown)
-            Case GetEndCapsButton().Name
-                dropDown = GetEndCapsButton()
+                StartCapsButton = dropDown
+            Case EndCapsButton.Name
+                dropDown = EndCapsButton
                 PlotHelpers.ConfigureDropDownButton(dropDown)
-                SetEndCapsButton(dropDown)
-            Case GetSplitButton3().Name
-                Dim fillButton As SplitButton = GetSplitButton3()
+                EndCapsButton = dropDown
+            Case splitButton3.Name
+                Dim fillButton As SplitButton = splitButton3
                 PlotHelpers.ConfigureButtonColors(fillButton)
-                SetSplitButton3(fillButton)
+                splitButton3 = fillButton
             Case GetDropDownButton().Name
                 dropDown = GetDropDownButton()
                 PlotHelpers.ConfigureButtonMode(3, dropDown)
@@ -131,45 +131,45 @@ Partial Public NotInheritable Class LineDetailFrm
         Select Case CType(sender, RadioButton).Name
             ' CheckedChanged also fires on the button being unchecked, so checking RadioButton9
             ' reaches this case through RadioButton10 and sets FillType 1.
-            Case GetRadioButton10().Name, GetRadioButton8().Name
+            Case radioButton10.Name, radioButton8.Name
                 With _lineGroups
                     Dim GroupNum As Integer = .Grp
-                    If GetRadioButton10().Checked Then
+                    If radioButton10.Checked Then
                         ' Only FillType 0 uses the fill button; types 1 and 2 disable it.
                         .Group(GroupNum).FillType = 0
-                        GetSplitButton3().Enabled = True
+                        splitButton3.Enabled = True
                     End If
-                    If GetRadioButton9().Checked Then
+                    If radioButton9.Checked Then
                         .Group(GroupNum).FillType = 1
-                        GetSplitButton3().Enabled = False
+                        splitButton3.Enabled = False
                     End If
-                    If GetRadioButton8().Checked Then
+                    If radioButton8.Checked Then
                         .Group(GroupNum).FillType = 2
-                        GetSplitButton3().Enabled = False
+                        splitButton3.Enabled = False
                     End If
                 End With
             ' RadioButton11 is handled here through RadioButton12 unchecking.
-            Case GetRadioButton12().Name
+            Case radioButton12.Name
                 With _lineGroups
                     Dim GroupNum As Integer = .Grp
-                    If GetRadioButton12().Checked Then
+                    If radioButton12.Checked Then
                         .Group(GroupNum).WidthType = 0
                         GetSpinBox2().Enabled = True
                     End If
-                    If GetRadioButton11().Checked Then
+                    If radioButton11.Checked Then
                         .Group(GroupNum).WidthType = 1
                         GetSpinBox2().Enabled = False
                     End If
                 End With
             ' RadioButton13 is handled here through RadioButton14 unchecking.
-            Case GetRadioButton14().Name
+            Case radioButton14.Name
                 With _lineGroups
                     Dim GroupNum As Integer = .Grp
-                    If GetRadioButton14().Checked Then
+                    If radioButton14.Checked Then
                         .Group(GroupNum).StyleType = 0
                         GetPanelNC9().Enabled = True
                     End If
-                    If GetRadioButton13().Checked Then
+                    If radioButton13.Checked Then
                         .Group(GroupNum).StyleType = 1
                         GetPanelNC9().Enabled = False
                     End If
@@ -195,28 +195,28 @@ Partial Public NotInheritable Class LineDetailFrm
         ' All reads below use the group selected by Grp at load time.
         Dim GroupNum As Integer = _lineGroups.Grp
 
-        Dim fillButton As SplitButton = GetSplitButton3()
+        Dim fillButton As SplitButton = splitButton3
         PlotHelpers.SetSplitButtonFill(1, 0, fillButton, _lineGroups.Group(GroupNum).Fill)
-        SetSplitButton3(fillButton)
+        splitButton3 = fillButton
 
         ' Width is kept at least 1 in the group itself, so a stored 0 becomes 1 and the spin box
         ' gets a value it can hold.
         If _lineGroups.Group(GroupNum).Style.Width < 1 Then _lineGroups.Group(GroupNum).Style.Width = 1
         GetSpinBox2().Value = SpecialFunctions.Maximum(_lineGroups.Group(GroupNum).Style.Width, 1)
 
-        Dim dropDown As DropDownButton = GetPatternButton()
+        Dim dropDown As DropDownButton = PatternButton
         PlotHelpers.SetDropDownPattern(_lineGroups, dropDown)
-        SetPatternButton(dropDown)
+        PatternButton = dropDown
 
         Dim beginArrow As Integer = _lineGroups.Group(GroupNum).Style.BeginArrow
-        dropDown = GetStartCapsButton()
+        dropDown = StartCapsButton
         PlotHelpers.UpdateDropDownIcon(beginArrow, dropDown)
-        SetStartCapsButton(dropDown)
+        StartCapsButton = dropDown
 
         Dim endArrow As Integer = _lineGroups.Group(GroupNum).Style.EndArrow
-        dropDown = GetEndCapsButton()
+        dropDown = EndCapsButton
         PlotHelpers.ApplyDropDownImage(endArrow, dropDown)
-        SetEndCapsButton(dropDown)
+        EndCapsButton = dropDown
     End Sub
 
     Private Sub ValidateOnClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) _

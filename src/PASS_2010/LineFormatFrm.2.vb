@@ -30,14 +30,14 @@ Partial Public NotInheritable Class LineFormatFrm
         ' line panel and the form, so no empty strip is left.
         If LineAddEnds.Active = 0 Then
             BottomPanel.Visible = False
-            GetLinePanel8().Height -= BottomPanel.Height
+            LinePanel8.Height -= BottomPanel.Height
             Me.Height -= BottomPanel.Height
         Else
             BottomPanel.Visible = True
         End If
 
-        GetTickTimer().Interval = 10
-        GetTickTimer().Enabled = True
+        TickTimer.Interval = 10
+        TickTimer.Enabled = True
         ' On the first Load these values are set before the handlers below are attached, so they
         ' do not raise OnAddSpinValueChanged. On later loads the handlers are already attached and
         ' will fire.
@@ -121,24 +121,24 @@ Partial Public NotInheritable Class LineFormatFrm
         _groupButtons(42) = GetActionButton07()
         _groupButtons(43) = GetActionButton11()
         _groupButtons(44) = GetActionButton15()
-        _groupButtons(45) = GetFormatSplitButton8()
-        _groupButtons(46) = GetFormatSplitButton16()
-        _groupButtons(47) = GetFormatSplitButton12()
-        _groupButtons(48) = GetFormatSplitButton6()
-        _groupButtons(49) = GetFormatSplitButton2()
+        _groupButtons(45) = FormatSplitButton8
+        _groupButtons(46) = FormatSplitButton16
+        _groupButtons(47) = FormatSplitButton12
+        _groupButtons(48) = FormatSplitButton6
+        _groupButtons(49) = FormatSplitButton2
 
-        _groupButtons(50) = GetFormatSplitButton4()
-        _groupButtons(51) = GetFormatSplitButton10()
-        _groupButtons(52) = GetFormatSplitButton14()
-        _groupButtons(53) = GetFormatSplitButton9()
-        _groupButtons(54) = GetFormatSplitButton1()
-        _groupButtons(55) = GetFormatSplitButton5()
-        _groupButtons(56) = GetFormatSplitButton11()
-        _groupButtons(57) = GetFormatSplitButton15()
-        _groupButtons(58) = GetFormatSplitButton13()
-        _groupButtons(59) = GetFormatSplitButton7()
+        _groupButtons(50) = FormatSplitButton4
+        _groupButtons(51) = FormatSplitButton10
+        _groupButtons(52) = FormatSplitButton14
+        _groupButtons(53) = FormatSplitButton9
+        _groupButtons(54) = FormatSplitButton1
+        _groupButtons(55) = FormatSplitButton5
+        _groupButtons(56) = FormatSplitButton11
+        _groupButtons(57) = FormatSplitButton15
+        _groupButtons(58) = FormatSplitButton13
+        _groupButtons(59) = FormatSplitButton7
 
-        _groupButtons(60) = GetFormatSplitButton3()
+        _groupButtons(60) = FormatSplitButton3
         _groupButtons(61) = GetActionButton10()
         _groupButtons(62) = GetActionButton02()
         _groupButtons(63) = GetActionButton06()

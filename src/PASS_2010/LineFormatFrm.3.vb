@@ -205,7 +205,7 @@ Partial Public NotInheritable Class LineFormatFrm
 
     End Sub
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetTickTimer().Enabled = False
+        TickTimer.Enabled = False
         Dim i As Integer
         If _isInitialized Then
         Else

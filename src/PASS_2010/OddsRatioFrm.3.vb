@@ -131,23 +131,23 @@ Partial Public NotInheritable Class OddsRatioFrm
             'New effect size type has been selected
             Select Case RadioButton.Name
                 ' Matching is by control name, so each radio button needs a distinct Name.
-                Case GetRadioButton2().Name
+                Case RadioButton2.Name
                     _columnPair = AnalysisMode.Column0
-                Case GetRadioButton3().Name
+                Case RadioButton3.Name
                     _columnPair = AnalysisMode.Column1
-                Case GetRadioButton8().Name
+                Case RadioButton8.Name
                     _columnPair = AnalysisMode.Column3
-                Case GetRadioButton6().Name
+                Case RadioButton6.Name
                     _columnPair = AnalysisMode.Column5
-                Case GetRadioButton4().Name
+                Case RadioButton4.Name
                     _columnPair = AnalysisMode.Column7
-                Case GetRadioButton1().Name
+                Case RadioButton1.Name
                     _columnPair = AnalysisMode.Column2
-                Case GetRadioButton9().Name
+                Case RadioButton9.Name
                     _columnPair = AnalysisMode.Column4
-                Case GetRadioButton7().Name
+                Case RadioButton7.Name
                     _columnPair = AnalysisMode.Column6
-                Case GetRadioButton5().Name
+                Case RadioButton5.Name
                     _columnPair = AnalysisMode.Column8
             End Select
 
@@ -226,12 +226,12 @@ Partial Public NotInheritable Class OddsRatioFrm
     ''' </summary>
     Private Sub SetLabelTexts(ByVal firstText As String, ByVal secondText As String, ByVal thirdText As String, _
                               ByVal fourthText As String, ByVal fifthText As String, ByVal sixthText As String)
-        GetLabel3().Text = firstText
-        GetLabel2().Text = secondText
+        Label3.Text = firstText
+        Label2.Text = secondText
         CaptionLabel.Text = thirdText
         HintLabel.Text = fourthText
-        GetLabel1().Text = fifthText
-        GetLabel4().Text = sixthText
+        Label1.Text = fifthText
+        Label4.Text = sixthText
     End Sub
 #End Region
 

@@ -31,32 +31,32 @@ Partial Public NotInheritable Class OddsRatioFrm
 			' Only the two entered values are read here. The other fields keep what they held
 			' until the reset below overwrites them.
 			Case AnalysisMode.Column0
-				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column1
-				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_propOutputValue3 = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_propOutputValue3 = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column3
-				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_propOutputValue4 = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_propOutputValue4 = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column5
-				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_oddsRatioValue = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_oddsRatioValue = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column7
-				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_proportionValue = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue2 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_proportionValue = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column2
-				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_propOutputValue3 = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_propOutputValue3 = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column4
-				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_propOutputValue4 = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_propOutputValue4 = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column6
-				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_oddsRatioValue = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_oddsRatioValue = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 			Case AnalysisMode.Column8
-				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(GetTextBox3().Text)
-				_proportionValue = SpecialFunctions.NormalizeNumericString(GetTextBox4().Text)
+				_propOutputValue1 = SpecialFunctions.NormalizeNumericString(TextBox3.Text)
+				_proportionValue = SpecialFunctions.NormalizeNumericString(TextBox4.Text)
 		End Select
 
 		'Reset undefined values

@@ -68,21 +68,21 @@ Partial Public NotInheritable Class OutputFrm
 
 
     Private Sub InitializeMenus()
-        get_ClickMenuItem2().Checked = AppGlobals.IsLoaded
+        ClickMenuItem2.Checked = AppGlobals.IsLoaded
         If _dataStore = ScreenLayoutHelper.DpiMode.PerMonitorAware Then
             GetWindowMenuItemE().Text = "Output File"
-            get_ClickMenuItem2().Visible = False
-            get_FavoritesMenuItem().Image = Nothing
+            ClickMenuItem2.Visible = False
+            FavoritesMenuItem.Image = Nothing
         Else
-            get_ClickMenuItem4().Text = "Gallery File"
-            get_ClickMenuItem2().Checked = AppGlobals.IsLoaded
+            ClickMenuItem4.Text = "Gallery File"
+            ClickMenuItem2.Checked = AppGlobals.IsLoaded
             If _dataStore = ScreenLayoutHelper.DpiMode.Unaware Then
-                get_RecentFilesClearItem().Visible = False
-                get_Separator4().Visible = False
+                RecentFilesClearItem.Visible = False
+                Separator4.Visible = False
                 GetTenthMenuItem().Visible = False
                 GetMenuItem().Visible = False
             Else
-                get_FavoritesMenuItem().Image = Nothing
+                FavoritesMenuItem.Image = Nothing
             End If
         End If
 
@@ -113,7 +113,7 @@ Partial Public NotInheritable Class OutputFrm
         ' The menu item is handed over on every opening, before the recent list is rebuilt.
         _fileHandler.RecentFilesMenuItem = GetMenuItem()
         _fileHandler.InitRecentFiles()
-        GetOpenMenuItem().Checked = AppGlobals.MarginRight
+        openMenuItem.Checked = AppGlobals.MarginRight
     End Sub
 
 
@@ -123,41 +123,41 @@ Partial Public NotInheritable Class OutputFrm
         Application.DoEvents()
         ' Dispatch is by item name, so each menu item needs a distinct Name.
         Select Case CType(sender, ToolStripMenuItem).Name
-            Case get_ClickMenuItem3().Name
+            Case ClickMenuItem3.Name
                 Clear()
             Case GetTenthMenuItem().Name
                 Dim fileOpenRes As Boolean = FileOpen("")
                 UpdateSaveState()
-            Case get_ClickMenuItem6().Name
+            Case ClickMenuItem6.Name
                 Dim rbRes As Integer = ReportWriter.OpenOutputFrame(False)
                 PanelLayout.ResetPanels()
-            Case get_MenuFileOpenInNewWindow().Name
+            Case MenuFileOpenInNewWindow.Name
                 Dim fRes As Integer = ReportWriter.OpenOutputFrame(True)
             Case GetWindowMenuItemE().Name
                 SaveTempCopy(_dataStore)
-            Case get_ClickMenuItem2().Name
+            Case ClickMenuItem2.Name
                 ' Clicks are ignored until the form is initialized.
                 If _initialized Then ToggleCheckedState()
-            Case get_RecentFilesClearItem().Name
+            Case RecentFilesClearItem.Name
                 FileSave()
                 UpdateSaveState()
-            Case get_FavoritesMenuItem().Name
+            Case FavoritesMenuItem.Name
                 FileSaveAs()
                 UpdateSaveState()
-            Case get_FavoritesClearItem().Name
+            Case FavoritesClearItem.Name
                 FileExport()
-            Case get_CurrentsSaveItem().Name
+            Case CurrentsSaveItem.Name
                 Print()
-            Case get_CurrentsClearItem().Name
+            Case CurrentsClearItem.Name
                 PrintPreview()
             Case GetSaveMenuItem().Name
                 textControl1.SectionFormatDialog(0)
-            Case GetOpenMenuItem().Name
+            Case openMenuItem.Name
                 ' Flips 0 and 1 (0 gives 1, 1 gives 0). Any other value moves toward them, e.g. 2
                 ' gives 1.
                 AppGlobals.MarginRight = Math.Abs(AppGlobals.MarginRight - 1)
                 ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), "LifeStatus", AppGlobals.MarginRight.ToString, True)
-            Case get_CurrentsMenuItem().Name
+            Case CurrentsMenuItem.Name
                 Dim optionsForm As Form = MyServices.Forms.GetOptionsForm()
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, optionsForm)
                 MyServices.Forms.SetOptionsForm(CType(optionsForm, OptionsFrm))
@@ -169,10 +169,10 @@ Partial Public NotInheritable Class OutputFrm
                 ' The options form is disposed after each showing.
                 MyServices.Forms.GetOptionsForm().Dispose()
                 AppGlobals.IsDirty = False
-            Case get_ClickMenuItem4().Name
+            Case ClickMenuItem4.Name
                 Me.Close()
 
-            Case get_MenuFileExit().Name
+            Case MenuFileExit.Name
                 LicenseChecker.CloseAllWindows()
 
         End Select
@@ -338,11 +338,11 @@ Partial Public NotInheritable Class OutputFrm
     ''' <remarks></remarks>
     Private Sub OnViewMenuOpening(ByVal sender As Object,
                                     ByVal e As System.EventArgs)
-        get_HelpMenu().Checked = textControl1.ViewMode = 512
-        get_MenuViewPageLayout().Checked = textControl1.ViewMode = 256
+        HelpMenu.Checked = textControl1.ViewMode = 512
+        MenuViewPageLayout.Checked = textControl1.ViewMode = 256
         ' A view item is checked when its toolbar button is disabled. The disabled button marks
         ' the active choice.
-        GetPrintMenuItem().Checked = Not GetButtonOrange().Enabled
+        PrintMenuItem.Checked = Not GetButtonOrange().Enabled
         GetSaveMenuItem2().Checked = Not GetFourteenthButton().Enabled
         GetExitMenuItem().Checked = Not GetFifthButton().Enabled
     End Sub

@@ -31,7 +31,7 @@ Partial Public NotInheritable Class OutputFrm
                 SetViewMode(1)
             Case MenuViewPageLayout.Name
                 SetViewMode(0)
-            Case GetPrintMenuItem().Name
+            Case PrintMenuItem.Name
                 SetPageFitState(_PageFit.Normal, True)
             Case GetSaveMenuItem2().Name
                 SetPageFitState(_PageFit.FitToWidth, True)

@@ -53,7 +53,7 @@ Partial Public NotInheritable Class OutputFrm
             GetFifthButton().Image = ScreenLayoutHelper.ResizeImage(GetFifthButton().Image, 1.0#, True)
             GetSecondButton().Image = ScreenLayoutHelper.ResizeImage(GetSecondButton().Image, 1.0#, True)
             GetThirdButton2().Image = ScreenLayoutHelper.ResizeImage(GetThirdButton2().Image, 1.0#, True)
-            get_OutputButton().Image = ScreenLayoutHelper.ResizeImage(get_OutputButton().Image, 1.0#, True)
+            OutputButton.Image = ScreenLayoutHelper.ResizeImage(OutputButton.Image, 1.0#, True)
             GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(GetCloseButton().Image, 1.0#, True)
             GetMinimizeButton().Image = ScreenLayoutHelper.ResizeImage(GetMinimizeButton().Image, 1.0#, True)
             ' These controls carry their picture in BackgroundImage, not Image.
@@ -72,16 +72,16 @@ Partial Public NotInheritable Class OutputFrm
             GetSecondButton().Height = GetThirdButton().Height
             GetSecondButton().Width += ScreenLayoutHelper.ScaleX(20)
             GetThirdButton2().Visible = True
-            get_OutputButton().Visible = True
+            OutputButton.Visible = True
             ' Each control in the group moves left by half the output button's width. For example,
             ' a width of 80 shifts each one 40 pixels. The output button moves last, so every
             ' shift uses the same width.
-            GetSeventhButton().Left = CInt(GetSeventhButton().Left - 0.5 * get_OutputButton().Width)
-            FavoritesButton.Left = CInt(FavoritesButton.Left - 0.5 * get_OutputButton().Width)
-            RecentButton.Left = CInt(RecentButton.Left - 0.5 * get_OutputButton().Width)
-            CurrentButton.Left = CInt(CurrentButton.Left - 0.5 * get_OutputButton().Width)
-            GetThirdButton2().Left = CInt(GetThirdButton2().Left - 0.5 * get_OutputButton().Width)
-            get_OutputButton().Left = CInt(get_OutputButton().Left - 0.5 * get_OutputButton().Width)
+            GetSeventhButton().Left = CInt(GetSeventhButton().Left - 0.5 * OutputButton.Width)
+            FavoritesButton.Left = CInt(FavoritesButton.Left - 0.5 * OutputButton.Width)
+            RecentButton.Left = CInt(RecentButton.Left - 0.5 * OutputButton.Width)
+            CurrentButton.Left = CInt(CurrentButton.Left - 0.5 * OutputButton.Width)
+            GetThirdButton2().Left = CInt(GetThirdButton2().Left - 0.5 * OutputButton.Width)
+            OutputButton.Left = CInt(OutputButton.Left - 0.5 * OutputButton.Width)
         Else
             If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
                 GetFirstButton().Text = StringTable5.GetResourceId(101954)
@@ -96,10 +96,10 @@ Partial Public NotInheritable Class OutputFrm
                 GetCheckBox().Left += ScreenLayoutHelper.ScaleX(14)
                 GetThirdButton2().Visible = False
                 ' The output button takes the place of the hidden third button.
-                get_OutputButton().Location = GetThirdButton2().Location
+                OutputButton.Location = GetThirdButton2().Location
             Else
                 ' Modes other than Large and Standard show no output button.
-                get_OutputButton().Visible = False
+                OutputButton.Visible = False
             End If
             GetCheckBox().Checked = AppGlobals.IsLoaded
         End If
@@ -125,18 +125,18 @@ Partial Public NotInheritable Class OutputFrm
             ' different text.
             Case (GetFirstButton().Name)
                 If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
-                    get_FavoritesMenuItem().PerformClick()
+                    FavoritesMenuItem.PerformClick()
                 Else
-                    get_RecentFilesClearItem().PerformClick()
+                    RecentFilesClearItem.PerformClick()
                 End If
 
             Case (GetSecondButton2().Name)
-                get_CurrentsSaveItem().PerformClick()
+                CurrentsSaveItem.PerformClick()
 
             Case (GetSixthButton().Name)
                 ' Focus moves to the text control before the export command runs.
                 textControl1.Focus()
-                get_ExportCsvItem().PerformClick()
+                ExportCsvItem.PerformClick()
 
             Case (GetFifthButton2().Name)
                 GetMenuItem2().PerformClick()
@@ -145,7 +145,7 @@ Partial Public NotInheritable Class OutputFrm
                 GetSecondMenuItem().PerformClick()
 
             Case (GetThirdButton().Name)
-                get_ViewMenuItem().PerformClick()
+                ViewMenuItem.PerformClick()
 
             Case (GetSeventhButton().Name)
                 Menu_Window_PASSHome.PerformClick()
@@ -171,7 +171,7 @@ Partial Public NotInheritable Class OutputFrm
                 GetSaveMenuItem2().PerformClick()
 
             Case (GetButtonOrange().Name)
-                GetPrintMenuItem().PerformClick()
+                PrintMenuItem.PerformClick()
 
             Case (GetFifthButton().Name)
                 GetExitMenuItem().PerformClick()
@@ -182,14 +182,14 @@ Partial Public NotInheritable Class OutputFrm
             Case (GetThirdButton2().Name)
                 Menu_Window_Output.PerformClick()
 
-            Case (get_OutputButton().Name)
+            Case (OutputButton.Name)
                 Menu_Window_OutputGallery.PerformClick()
 
             Case (GetCloseButton().Name)
-                get_MenuViewPageLayout().PerformClick()
+                MenuViewPageLayout.PerformClick()
 
             Case (GetMinimizeButton().Name)
-                get_HelpMenu().PerformClick()
+                HelpMenu.PerformClick()
 
         End Select
     End Sub
@@ -224,7 +224,7 @@ Partial Public NotInheritable Class OutputFrm
 
     Private Sub OnPrimaryButtonClick(sender As Object, e As EventArgs)
         'Performs the same fn as clicking the menu item
-        get_ClickMenuItem2().PerformClick()
+        ClickMenuItem2.PerformClick()
     End Sub   
 
     '''<summary>

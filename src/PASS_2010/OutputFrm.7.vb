@@ -30,12 +30,12 @@ Partial Public NotInheritable Class OutputFrm
             GetFileMenuItem().Text = StringTable5.GetResourceId(101971)
         End If
 
-        Dim Tip As ToolTip = GetToolTip()
+        Dim Tip As ToolTip = toolTip
         Dim TipButton As Control = GetButton()
         ' The button's tooltip follows the menu text just set, with resource 101998 removed.
         ToolTipStyler.SetTipTextSafely(Tip, TipButton, Replace(GetFileMenuItem().Text, StringTable5.GetResourceId(101998), ""))
         BindNcButtonEvents(CType(TipButton, ButtonNC))
-        SetToolTip(Tip)
+        toolTip = Tip
     End Sub
 
     Private Sub ToggleTreeView()
@@ -136,22 +136,22 @@ Partial Public NotInheritable Class OutputFrm
         ' The slider scale has two linear parts: 100..1000 is 10..100% at 10 ticks per percent,
         ' and 1000..1900 is 100..400% at 3 ticks per percent. Each branch adds 10%. The middle
         ' branch crosses 100%, so 950 (95%) becomes 1015 (105%).
-        If GetZoomTrackBar().Value <= 900 Then
-            GetZoomTrackBar().Value = GetZoomTrackBar().Value + 100
-        ElseIf GetZoomTrackBar().Value <= 1000 Then
-            GetZoomTrackBar().Value = ((GetZoomTrackBar().Value + 1000) - GetZoomTrackBar().Value) + (10 - (1000 - GetZoomTrackBar().Value) / 10) * 3
-        ElseIf GetZoomTrackBar().Value <= 1870 Then
-            GetZoomTrackBar().Value = GetZoomTrackBar().Value + 30
+        If zoomTrackBar.Value <= 900 Then
+            zoomTrackBar.Value = zoomTrackBar.Value + 100
+        ElseIf zoomTrackBar.Value <= 1000 Then
+            zoomTrackBar.Value = ((zoomTrackBar.Value + 1000) - zoomTrackBar.Value) + (10 - (1000 - zoomTrackBar.Value) / 10) * 3
+        ElseIf zoomTrackBar.Value <= 1870 Then
+            zoomTrackBar.Value = zoomTrackBar.Value + 30
         Else
-            GetZoomTrackBar().Value = 1900
+            zoomTrackBar.Value = 1900
         End If
 
         Dim dZoomValue As Integer
 
-        If GetZoomTrackBar().Value <= 1000 Then
-            dZoomValue = GetZoomTrackBar().Value / 10
+        If zoomTrackBar.Value <= 1000 Then
+            dZoomValue = zoomTrackBar.Value / 10
         Else
-            dZoomValue = 100 + (GetZoomTrackBar().Value - 1000) / 3
+            dZoomValue = 100 + (zoomTrackBar.Value - 1000) / 3
         End If
 
         ' Rounding down after the step makes a click land on the next multiple of 10 above: 105%
@@ -196,22 +196,22 @@ Partial Public NotInheritable Class OutputFrm
 
         ' This mirrors the plus steps: -30 ticks from 1030 up, -100 below 1000. The 1000..1029
         ' branch crosses below 100%, so 1015 (105%) becomes 950 (95%).
-        If GetZoomTrackBar().Value >= 1030 Then
-            GetZoomTrackBar().Value = GetZoomTrackBar().Value - 30
-        ElseIf GetZoomTrackBar().Value >= 1000 Then
-            GetZoomTrackBar().Value = GetZoomTrackBar().Value - (GetZoomTrackBar().Value - 1000) - (100 - ((GetZoomTrackBar().Value - 1000) * 10) / 3)
-        ElseIf GetZoomTrackBar().Value >= 200 Then
-            GetZoomTrackBar().Value = GetZoomTrackBar().Value - 100
+        If zoomTrackBar.Value >= 1030 Then
+            zoomTrackBar.Value = zoomTrackBar.Value - 30
+        ElseIf zoomTrackBar.Value >= 1000 Then
+            zoomTrackBar.Value = zoomTrackBar.Value - (zoomTrackBar.Value - 1000) - (100 - ((zoomTrackBar.Value - 1000) * 10) / 3)
+        ElseIf zoomTrackBar.Value >= 200 Then
+            zoomTrackBar.Value = zoomTrackBar.Value - 100
         Else
-            GetZoomTrackBar().Value = 100
+            zoomTrackBar.Value = 100
         End If
 
         Dim dZoomValue As Integer
 
-        If GetZoomTrackBar().Value <= 1000 Then
-            dZoomValue = GetZoomTrackBar().Value / 10
+        If zoomTrackBar.Value <= 1000 Then
+            dZoomValue = zoomTrackBar.Value / 10
         Else
-            dZoomValue = 100 + (GetZoomTrackBar().Value - 1000) / 3
+            dZoomValue = 100 + (zoomTrackBar.Value - 1000) / 3
         End If
 
         ' Rounding up here makes a click land on the next multiple of 10 below: 105% reaches 95%,
@@ -258,12 +258,12 @@ Partial Public NotInheritable Class OutputFrm
         Dim ZoomInt As Integer
         ' This acts only while the slider has focus. Leaving a fit mode without recalculating
         ' keeps the slider value instead of the combo text.
-        If GetZoomTrackBar().Focused Then
+        If zoomTrackBar.Focused Then
 
-            If GetZoomTrackBar().Value <= 1000 Then
-                ZoomInt = GetZoomTrackBar().Value / 10
+            If zoomTrackBar.Value <= 1000 Then
+                ZoomInt = zoomTrackBar.Value / 10
             Else
-                ZoomInt = 100 + (GetZoomTrackBar().Value - 1000) / 3
+                ZoomInt = 100 + (zoomTrackBar.Value - 1000) / 3
             End If
 
             Select Case PageFit
@@ -325,7 +325,7 @@ Partial Public NotInheritable Class OutputFrm
 
         Dim ZoomIncr As Boolean = False
         If TimeFlag Then
-            If GetZoomTrackBar().Value < 1900 Then
+            If zoomTrackBar.Value < 1900 Then
                 ' Repeat starts once the button has been held 600 ms, then steps at most once per
                 ' 20 ms.
                 If StopWatch.ElapsedMilliseconds >= 600L Then
@@ -341,18 +341,18 @@ Partial Public NotInheritable Class OutputFrm
         ' A 10-tick step is 1% on either side of 1000, because UpdateZoomControls re-derives the
         ' slider. For example, 1009 + 10 = 1019 gives 106%, which is written back as 1018.
         Do While ZoomIncr
-            If GetZoomTrackBar().Value <= 1890 Then
-                GetZoomTrackBar().Value = GetZoomTrackBar().Value + 10
+            If zoomTrackBar.Value <= 1890 Then
+                zoomTrackBar.Value = zoomTrackBar.Value + 10
             Else
-                GetZoomTrackBar().Value = 1900
+                zoomTrackBar.Value = 1900
             End If
 
             Dim dZoomValue As Integer
 
-            If GetZoomTrackBar().Value <= 1000 Then
-                dZoomValue = GetZoomTrackBar().Value / 10
+            If zoomTrackBar.Value <= 1000 Then
+                dZoomValue = zoomTrackBar.Value / 10
             Else
-                dZoomValue = 100 + (GetZoomTrackBar().Value - 1000) / 3
+                dZoomValue = 100 + (zoomTrackBar.Value - 1000) / 3
             End If
 
             UpdateZoomControls(dZoomValue)
@@ -361,7 +361,7 @@ Partial Public NotInheritable Class OutputFrm
             ' The loop runs again only if another 20 ms has passed. Otherwise control returns to
             ' the DoEvents loop in the mouse-down handler.
             If TimeFlag Then
-                If GetZoomTrackBar().Value < 1900 Then
+                If zoomTrackBar.Value < 1900 Then
                     If StopWatch.ElapsedMilliseconds >= 600L Then
                         NumMilliSecs = StopWatch.ElapsedMilliseconds - LastTime
                         If NumMilliSecs > 20L Then
@@ -379,7 +379,7 @@ Partial Public NotInheritable Class OutputFrm
 
         Dim ZoomIncr As Boolean = False
         If TimeFlag Then
-            If GetZoomTrackBar().Value < 1900 Then
+            If zoomTrackBar.Value < 1900 Then
                 If StopWatch.ElapsedMilliseconds >= 600L Then
                     NumMilliSecs = StopWatch.ElapsedMilliseconds - LastTime
                     If NumMilliSecs > 20L Then
@@ -391,18 +391,18 @@ Partial Public NotInheritable Class OutputFrm
         End If
 
         Do While ZoomIncr
-            If GetZoomTrackBar().Value >= 110 Then
-                GetZoomTrackBar().Value = GetZoomTrackBar().Value - 10
+            If zoomTrackBar.Value >= 110 Then
+                zoomTrackBar.Value = zoomTrackBar.Value - 10
             Else
-                GetZoomTrackBar().Value = 100
+                zoomTrackBar.Value = 100
             End If
 
             Dim dZoomValue As Integer
 
-            If GetZoomTrackBar().Value <= 1000 Then
-                dZoomValue = GetZoomTrackBar().Value / 10
+            If zoomTrackBar.Value <= 1000 Then
+                dZoomValue = zoomTrackBar.Value / 10
             Else
-                dZoomValue = 100 + (GetZoomTrackBar().Value - 1000) / 3
+                dZoomValue = 100 + (zoomTrackBar.Value - 1000) / 3
             End If
 
             UpdateZoomControls(dZoomValue)
@@ -410,7 +410,7 @@ Partial Public NotInheritable Class OutputFrm
             ZoomIncr = False
 
             If TimeFlag Then
-                If GetZoomTrackBar().Value > 100 Then
+                If zoomTrackBar.Value > 100 Then
                     If StopWatch.ElapsedMilliseconds >= 600L Then
                         NumMilliSecs = StopWatch.ElapsedMilliseconds - LastTime
                         If NumMilliSecs > 20L Then
@@ -507,9 +507,9 @@ Partial Public NotInheritable Class OutputFrm
         Me.textControl1.ZoomFactor = zoom
         If Me.textControl1.ZoomFactor > 100 Then
             ' For example, 150% gives 1150 ticks and 50% gives 500.
-            GetZoomTrackBar().Value = 1000 + (Me.textControl1.ZoomFactor - 100) * 3
+            zoomTrackBar.Value = 1000 + (Me.textControl1.ZoomFactor - 100) * 3
         Else
-            GetZoomTrackBar().Value = Me.textControl1.ZoomFactor * 10
+            zoomTrackBar.Value = Me.textControl1.ZoomFactor * 10
         End If
 
         GetComboBox().Text = Me.textControl1.ZoomFactor & StringTable5.GetResourceId(48075)

@@ -328,7 +328,7 @@ Partial Public Class OutputFrm
     End Sub
 
     Private Sub OnImageClick(ByVal sender As Object, ByVal e As TXTextControl.ImageEventArgs) Handles textControl1.ImageRightClicked
-        get_ContextMenuEdit().Show(Me, Me.PointToClient(Cursor.Position))
+        ContextMenuEdit.Show(Me, Me.PointToClient(Cursor.Position))
     End Sub
     Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles textControl1.ImageDoubleClicked
         Call ExportPageImage()

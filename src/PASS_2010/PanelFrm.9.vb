@@ -77,7 +77,7 @@ Partial Public Class PanelFrm
                 Case GetNextButton().Name
                     GetViewMenuItem().PerformClick()
 
-                Case GetRunButton().Name
+                Case RunButton.Name
                     Menu_Window_PASSHome.PerformClick()
 
                 Case GetStopButton().Name

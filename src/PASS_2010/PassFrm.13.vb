@@ -41,8 +41,8 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub WireMenuClicks()
-        AddHandler get_ViewMenu().Click, AddressOf OnMenuItemClick
-        AddHandler get_ExportMenu().Click, AddressOf OnMenuItemClick
+        AddHandler ViewMenu.Click, AddressOf OnMenuItemClick
+        AddHandler ExportMenu.Click, AddressOf OnMenuItemClick
         AddHandler GetDoeGroup().Click, AddressOf OnMenuItemClick
     End Sub
 
@@ -61,29 +61,29 @@ Partial Public NotInheritable Class PassFrm
         'Rev 6.0.9.50; Closeing event will be called on outer menu, but apparently not on
         'inner so that needs to go back here
         If Not _focusSuppressed Then Exit Sub
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
         _focusSuppressed = False
     End Sub
 
     Private Sub OnMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Matches on Name, so the three menu items need distinct names.
         Select Case CType(sender, System.Windows.Forms.ToolStripMenuItem).Name
-            Case get_ViewMenu().Name : SelectProcedure(CStr(_currentProcName))
-            Case get_ExportMenu().Name : UpdateRecentList(CStr(_currentProcName))
+            Case ViewMenu.Name : SelectProcedure(CStr(_currentProcName))
+            Case ExportMenu.Name : UpdateRecentList(CStr(_currentProcName))
             Case GetDoeGroup().Name : OpenProcedure(CStr(_currentProcName))
         End Select
 
     End Sub
 
     Private Sub FocusPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
     End Sub
 
     Private Sub OnProcButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Ignores a click that arrives while an earlier one is still being handled.
         If _clickInProgress Then Exit Sub
         _clickInProgress = True
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
 
         _currentProcName = CType(sender, System.Windows.Forms.Button).Text
         CType(Me, PassFrm).SelectProcedure(CType(sender, System.Windows.Forms.Button).Text)
@@ -120,7 +120,7 @@ Partial Public NotInheritable Class PassFrm
             'added with 7.1.0.1
             ApplyButtonStyle(lbtn, _buttonBinder)
 
-            GetContentPanel().Controls.Add(lbtn)
+            ContentPanel.Controls.Add(lbtn)
             AddHandler .Click, AddressOf OnProcButtonClick
             AddHandler .MouseDown, AddressOf OnProcButtonMouseDown
         End With
@@ -140,7 +140,7 @@ Partial Public NotInheritable Class PassFrm
 
     Private Sub ClearProcButtons()
         ' added 12/13/05
-        With GetContentPanel().Controls
+        With ContentPanel.Controls
             .Clear()
         End With
         GetButtonNine().Visible = False

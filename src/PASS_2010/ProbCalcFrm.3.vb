@@ -19,7 +19,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
             ' This shrink to 90% applies whether or not scaling is on, and would compound on each
             ' repeat.
-            GetOrangeButton.Image = Charting.ScreenLayoutHelper.ResizeImage(GetOrangeButton.Image, 0.9, True)
+            OrangeButton.Image = Charting.ScreenLayoutHelper.ResizeImage(OrangeButton.Image, 0.9, True)
 
             Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 580, 738, 580, 738, "")
 
@@ -36,7 +36,7 @@ Partial Public NotInheritable Class ProbCalcFrm
             _panelResize.Dock = DockStyle.None
             _panelResize.Size = _backPanel.Size
             ' Centres the footer, e.g. back 700 and footer 500 give a border width of 100.
-            GetSecondaryBorderPanel.Width = CInt((_backPanel.Width - GetFooterPanel.Width) / 2)
+            SecondaryBorderPanel.Width = CInt((_backPanel.Width - FooterPanel.Width) / 2)
 
             Charting.ToolTipStyler.ConfigureToolTip(_toolTip, Me)
 

@@ -28,10 +28,10 @@ Partial Public NotInheritable Class ProbCalcFrm
 			RegInputLabels(2) = GetRegInLabel2()
 
 			ReDim RegOutputLabels(4)
-			RegOutputLabels(1) = GetCaptionLabel()
-			RegOutputLabels(2) = GetResultLabel()
-			RegOutputLabels(3) = GetUnitLabel()
-			RegOutputLabels(4) = GetTitleLabel()
+			RegOutputLabels(1) = CaptionLabel
+			RegOutputLabels(2) = ResultLabel
+			RegOutputLabels(3) = UnitLabel
+			RegOutputLabels(4) = TitleLabel
 
 			ReDim ParmValueBoxes(4)
 			ParmValueBoxes(1) = GetParmTextBox1()
@@ -50,31 +50,31 @@ Partial Public NotInheritable Class ProbCalcFrm
 			Next i
 
 			ReDim RegOutputBoxes(4)
-			RegOutputBoxes(1) = GetInputTextBox()
-			RegOutputBoxes(2) = GetValueTextBox()
-			RegOutputBoxes(3) = GetDescriptionTextBox()
-			RegOutputBoxes(4) = GetNameTextBox()
+			RegOutputBoxes(1) = InputTextBox
+			RegOutputBoxes(2) = ValueTextBox
+			RegOutputBoxes(3) = DescriptionTextBox
+			RegOutputBoxes(4) = NameTextBox
 			For i = 1 To 4
 				AppHelpers.SetTextBoxMode(RegOutputBoxes(i), AppHelpers.TextBoxMode.Locked)
 			Next i
 
 			ReDim TypeRadioButtons(AppGlobals.ProbLimit)
-			TypeRadioButtons(1) = GetRadioOption1()
-			TypeRadioButtons(2) = GetRadioOption2()
-			TypeRadioButtons(3) = GetRadioOption8()
-			TypeRadioButtons(4) = GetRadioOption7()
-			TypeRadioButtons(5) = GetRadioOption6()
-			TypeRadioButtons(6) = GetRadioOption5()
-			TypeRadioButtons(7) = GetRadioOption4()
-			TypeRadioButtons(8) = GetRadioOption14()
-			TypeRadioButtons(9) = GetRadioOption11()
-			TypeRadioButtons(10) = GetRadioOption16()
-			TypeRadioButtons(11) = GetRadioOption15()
-			TypeRadioButtons(12) = GetRadioOption13()
-			TypeRadioButtons(13) = GetRadioOption9()
-			TypeRadioButtons(14) = GetRadioOption10()
-			TypeRadioButtons(15) = GetRadioOption3()
-			TypeRadioButtons(16) = GetRadioOption12()
+			TypeRadioButtons(1) = RadioOption1
+			TypeRadioButtons(2) = RadioOption2
+			TypeRadioButtons(3) = RadioOption8
+			TypeRadioButtons(4) = RadioOption7
+			TypeRadioButtons(5) = RadioOption6
+			TypeRadioButtons(6) = RadioOption5
+			TypeRadioButtons(7) = RadioOption4
+			TypeRadioButtons(8) = RadioOption14
+			TypeRadioButtons(9) = RadioOption11
+			TypeRadioButtons(10) = RadioOption16
+			TypeRadioButtons(11) = RadioOption15
+			TypeRadioButtons(12) = RadioOption13
+			TypeRadioButtons(13) = RadioOption9
+			TypeRadioButtons(14) = RadioOption10
+			TypeRadioButtons(15) = RadioOption3
+			TypeRadioButtons(16) = RadioOption12
 			For i = 1 To AppGlobals.ProbLimit
 				AddHandler TypeRadioButtons(i).CheckedChanged, AddressOf OnTypeRadioChanged
 			Next i
@@ -143,7 +143,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 					Case Else
 						GetHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268407)
 				End Select
-				GetSubHeadingPanel().LabelText = StringTable5.GetResourceId(80930)
+				SubHeadingPanel.LabelText = StringTable5.GetResourceId(80930)
 
 				Select Case AppGlobals.ProbIndex
 					' These types have no inverse mode, so the regression view is forced. The

@@ -46,11 +46,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             ' list item (SelectedIndex 2) reads ExtraSymbolIndexMap(3).
             Case GetSpinBox06().Name : _plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).SymbolSize = CInt(GetSpinBox06().Value)
             Case GetSpinBox12().Name : _plot.Legend.GLab(0).SymbolSize = CInt(GetSpinBox12().Value)
-            Case get_IntervalSpinBox().Name
+            Case IntervalSpinBox.Name
                 ' GroupOrder turns the displayed row into the group number that GLab is indexed
                 ' by.
                 GrpNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                _plot.Legend.GLab(GrpNum).SymbolSize = CInt(get_IntervalSpinBox().Value)
+                _plot.Legend.GLab(GrpNum).SymbolSize = CInt(IntervalSpinBox.Value)
             Case GetSpinBox13().Name
                 GrpCode = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 _plot.Legend.GLab(GrpCode).VerticalSpace = CInt(GetSpinBox13().Value)
@@ -67,10 +67,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case GetSpinBox1().Name : _plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).Length = CInt(GetSpinBox1().Value)
             ' Each box writes only the field on its own Case line, whatever the box's getter is
             ' called.
-            Case get_XMinSpinBox().Name : _plot.PD.BorderTop = CInt(get_XMinSpinBox().Value)
-            Case get_XMaxSpinBox().Name : _plot.PD.BorderBottom = CInt(get_XMaxSpinBox().Value)
-            Case get_YMaxSpinBox().Name : _plot.PD.BorderLeft = CInt(get_YMaxSpinBox().Value)
-            Case get_YMinSpinBox().Name : _plot.PD.BorderRight = CInt(get_YMinSpinBox().Value)
+            Case XMinSpinBox.Name : _plot.PD.BorderTop = CInt(XMinSpinBox.Value)
+            Case XMaxSpinBox.Name : _plot.PD.BorderBottom = CInt(XMaxSpinBox.Value)
+            Case YMaxSpinBox.Name : _plot.PD.BorderLeft = CInt(YMaxSpinBox.Value)
+            Case YMinSpinBox.Name : _plot.PD.BorderRight = CInt(YMinSpinBox.Value)
             Case GetSpinBoxNC2().Name : _plot.PD.BackgroundTransparency = CInt(GetSpinBoxNC2().Value)
             Case GetSpinBoxNC1().Name : _plot.PD.InteriorTransparency = CInt(GetSpinBoxNC1().Value)
             Case GetSpinBoxNC3().Name : _plot.Legend.Transparency = CInt(GetSpinBoxNC3().Value)

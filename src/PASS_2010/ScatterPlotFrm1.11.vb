@@ -149,8 +149,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Case GetComboBox08().Name
                     _plot.Legend.NumColumns = GetComboBox08().SelectedIndex
 
-                Case GetComboBox4().Name
-                    _plot.Legend.TLabColorSource = GetComboBox4().SelectedIndex
+                Case comboBox4.Name
+                    _plot.Legend.TLabColorSource = comboBox4.SelectedIndex
 
                 Case GetComboBox32().Name
                     _plot.Legend.TLabWidthSource = GetComboBox32().SelectedIndex
@@ -178,8 +178,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     _plot.AxisLeft.Ref.DecimalsIn = GetComboBoxNC3().SelectedIndex
                 Case GetUnitComboBox().Name
                     _plot.AxisRight.Ref.DecimalsIn = GetUnitComboBox().SelectedIndex
-                Case GetComboBoxNC4().Name
-                    _plot.AxisBottom.Ref.DecimalsIn = GetComboBoxNC4().SelectedIndex
+                Case ComboBoxNC4.Name
+                    _plot.AxisBottom.Ref.DecimalsIn = ComboBoxNC4.SelectedIndex
                 Case ChartTypeBox.Name
                     _plot.AxisTop.Ref.DecimalsIn = ChartTypeBox.SelectedIndex
                 Case ReadComboBox58().Name

@@ -196,9 +196,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         ' The box is the image size plus the panel's right and bottom padding. For example, a
         ' 400x300 image with 10 px padding gives a 410x310 box placed at (10, 10).
-        GetPreviewBox().Size = New System.Drawing.Size(GetPreviewBox().Image.Width + GetFooterPanel().Padding.Right, GetPreviewBox().Image.Height + GetFooterPanel().Padding.Bottom)
+        GetPreviewBox().Size = New System.Drawing.Size(GetPreviewBox().Image.Width + FooterPanel.Padding.Right, GetPreviewBox().Image.Height + FooterPanel.Padding.Bottom)
 
-        GetPreviewBox().Location = New System.Drawing.Point(GetFooterPanel().Padding.Left, GetFooterPanel().Padding.Top)
+        GetPreviewBox().Location = New System.Drawing.Point(FooterPanel.Padding.Left, FooterPanel.Padding.Top)
 
 
         ' With no series, the splash form is closed instead of showing the display.

@@ -29,7 +29,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
       _isClosing = True
 
       If _busyState = 1 Then
-         get_Worker().CancelAsync()    '  Cancel work
+         Worker.CancelAsync()    '  Cancel work
       End If
 
       ' The picture file is deleted only when _busyState is 0, so it stays while background

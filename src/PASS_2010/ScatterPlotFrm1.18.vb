@@ -34,7 +34,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' This exits before any control or label setting is touched.
         If lp <= 0 Then Exit Sub
 
-        Dim cb As ComboBox = GetComboBox5()
+        Dim cb As ComboBox = comboBox5
         ' s holds keys for label numbers 1 to 11, so label lp uses s(lp - 1). The key for label 1
         ' depends on ModeSwitch and stays Nothing for any other state.
         AppHelpers.LoadComboFromKey(cb, s(lp - 1))
@@ -46,20 +46,20 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             If g = True Then
                 .TLab(lp).Show = 1
                 GetPanel103().Enabled = True
-                GetPanel6().Enabled = True
+                Panel6.Enabled = True
             Else
                 .TLab(lp).Show = 0
                 GetPanel103().Enabled = False
-                GetPanel6().Enabled = False
+                Panel6.Enabled = False
             End If
             ' Flags are stored as integers, and any nonzero value counts as checked.
             If .TLab(lp).ShowByGroups = 0 Then GetCheckBox34().Checked = False Else GetCheckBox34().Checked = True
 
             If .TLab(lp).CustomFont = 0 Then GetCheckBox52().Checked = False Else GetCheckBox52().Checked = True
             If .TLab(lp).CustomLayout = 0 Then GetCheckBox43().Checked = False Else GetCheckBox43().Checked = True
-            If .TLab(lp).CustomTitle = 0 Then GetCheckBox8().Checked = False Else GetCheckBox8().Checked = True
+            If .TLab(lp).CustomTitle = 0 Then CheckBox8.Checked = False Else CheckBox8.Checked = True
             If .TLab(lp).CustomWidth = 0 Then GetCheckBox72().Checked = False Else GetCheckBox72().Checked = True
-            If .TLab(lp).CustomLength = 0 Then GetCheckBox6().Checked = False Else GetCheckBox6().Checked = True
+            If .TLab(lp).CustomLength = 0 Then CheckBox6.Checked = False Else CheckBox6.Checked = True
 
             ' The stored values are used directly as combo indexes, so they must lie within each
             ' combo's item range.
@@ -68,9 +68,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             GetTextBox01().Text = .TLab(lp).CombiningText
 
             If .TLab(lp).NewColumn = 0 Then GetCheckBox25().Checked = False Else GetCheckBox25().Checked = True
-            If .TLab(lp).ShowVertSpace = 0 Then GetCheckBox4().Checked = False Else GetCheckBox4().Checked = True
+            If .TLab(lp).ShowVertSpace = 0 Then checkBox4.Checked = False Else checkBox4.Checked = True
             GetTextBox2().Text = .TLab(lp).Title.Text
-            GetComboBox5().Text = .TLab(lp).TxT.Text
+            comboBox5.Text = .TLab(lp).TxT.Text
             GetSpinBox23().Value = .TLab(lp).Width
             GetSpinBox35().Value = .TLab(lp).Length
             GetSpinBox24().Value = .TLab(lp).VerticalSpace
@@ -91,16 +91,16 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         With _plot.Legend
             ' Unlike text labels, the panel follows the stored Show flag, and the list checkbox is
             ' not written back.
-            If .VLab(lp).Show = 0 Then GetPanel15().Enabled = False Else GetPanel15().Enabled = True
+            If .VLab(lp).Show = 0 Then panel15.Enabled = False Else panel15.Enabled = True
 
             If .VLab(lp).CustomFont = 0 Then GetCheckBox42().Checked = False Else GetCheckBox42().Checked = True
-            If .VLab(lp).CustomLayout = 0 Then GetCheckBox3().Checked = False Else GetCheckBox3().Checked = True
-            If .VLab(lp).CustomTitle = 0 Then GetCheckBox9().Checked = False Else GetCheckBox9().Checked = True
-            If .VLab(lp).CustomWidth = 0 Then GetCheckBox2().Checked = False Else GetCheckBox2().Checked = True
-            If .VLab(lp).CustomLength = 0 Then GetCheckBox13().Checked = False Else GetCheckBox13().Checked = True
+            If .VLab(lp).CustomLayout = 0 Then checkBox3.Checked = False Else checkBox3.Checked = True
+            If .VLab(lp).CustomTitle = 0 Then CheckBox9.Checked = False Else CheckBox9.Checked = True
+            If .VLab(lp).CustomWidth = 0 Then checkBox2.Checked = False Else checkBox2.Checked = True
+            If .VLab(lp).CustomLength = 0 Then CheckBox13.Checked = False Else CheckBox13.Checked = True
 
             If .VLab(lp).NewColumn = 0 Then GetCheckBox02().Checked = False Else GetCheckBox02().Checked = True
-            If .VLab(lp).ShowVertSpace = 0 Then GetCheckBox5().Checked = False Else GetCheckBox5().Checked = True
+            If .VLab(lp).ShowVertSpace = 0 Then checkBox5.Checked = False Else checkBox5.Checked = True
             GetTextBox13().Text = .VLab(lp).TxT.Text
             GetTextBox3().Text = .VLab(lp).Title.Text
 

@@ -23,7 +23,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         GetCheckedListBox1().Items.Clear()
         I = 0
         GetPanel103().Enabled = False
-        GetPanel6().Enabled = False
+        Panel6.Enabled = False
         'Regression line:
         If Not _plot.RegLine.Active = 0 Then
             I = I + 1
@@ -122,7 +122,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     End Sub
 
     Private Sub DisableOptionTab()
-        GetPanel15().Enabled = False
+        panel15.Enabled = False
     End Sub
 
     Private Sub ApplyLegendSelection()

@@ -128,12 +128,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 GetFifthOrangeButton().Text = StringTable5.GetResourceId(278644)
                 GetFourthTopLabelPanel().LabelText = StringTable5.GetResourceId(278613)
                 ChartTab.Text = StringTable5.GetResourceId(278644)
-                GetHeadingUnderline4().LabelText = StringTable5.GetResourceId(278659)
-                GetHeadingUnderline52().LabelText = StringTable5.GetResourceId(278702)
-                GetLabel46().Visible = False
+                HeadingUnderline4.LabelText = StringTable5.GetResourceId(278659)
+                headingUnderline52.LabelText = StringTable5.GetResourceId(278702)
+                Label46.Visible = False
                 GetComboBox2().Visible = False
                 GetPanel74().Height = 47
-                GetPanel19().Height = 104
+                panel19.Height = 104
             Case Else
         End Select
 
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Dim CurrPicButHeight As Integer
                 ' The print button's height is read before any resizing. It is passed as both
                 ' width and height, so the named buttons come out square and match it.
-                CurrPicButHeight = GetPrintButton().Height
+                CurrPicButHeight = PrintButton.Height
 
                 ResetButton.Image = ScreenLayoutHelper.ResizeImage(ResetButton.Image, 1, True)
                 CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)

@@ -37,12 +37,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' the setters. Keep the setters after the helper call so the stored references are
                 ' whatever the locals hold once the helper returns. The CType to PanelNC and
                 ' CheckBoxNC throws InvalidCastException if the control is not of that type.
-                Case GetGridCheckBox().Name
-                    cb = GetGridCheckBox()
-                    pan = GetLegendPanel()
+                Case GridCheckBox.Name
+                    cb = GridCheckBox
+                    pan = LegendPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowBackgroundFrame)
-                    SetLegendPanel2(CType(pan, PanelNC))
-                    SetGridCheckBox(CType(cb, CheckBoxNC))
+                    LegendPanel2 = CType(pan, PanelNC)
+                    GridCheckBox = CType(cb, CheckBoxNC)
 
                 Case GetAutoScaleCheckBox().Name
                     cb = GetAutoScaleCheckBox()
@@ -62,9 +62,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' UpdateAxisControlStates, unlike the reference, tick and grid branches.
                 Case GetCheckBoxNC5().Name
                     cb = GetCheckBoxNC5()
-                    pan = GetPanelNC12()
+                    pan = panelNc12
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Label.Active)
-                    SetPanelNC12(CType(pan, PanelNC))
+                    panelNc12 = CType(pan, PanelNC)
                     SetCheckBoxNC5(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC4().Name
@@ -74,12 +74,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPreviewPanel(CType(pan, PanelNC))
                     SetCheckBoxNC4(CType(cb, CheckBoxNC))
 
-                Case get_CheckBox13().Name
-                    cb = get_CheckBox13()
-                    pan = GetFooterPanel2()
+                Case CheckBox13.Name
+                    cb = CheckBox13
+                    pan = FooterPanel2
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Label.Active)
-                    SetFooterPanel(CType(pan, PanelNC))
-                    set_CheckBox13(CType(cb, CheckBoxNC))
+                    FooterPanel = CType(pan, PanelNC)
+                    CheckBox13 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBoxNC3().Name
                     cb = GetCheckBoxNC3()
@@ -90,9 +90,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case GetCheckBoxNC7().Name
                     cb = GetCheckBoxNC7()
-                    pan = GetPanelNC13()
+                    pan = panelNc13
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Line.Active)
-                    SetPanelNC13(CType(pan, PanelNC))
+                    panelNc13 = CType(pan, PanelNC)
                     SetCheckBoxNC7(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC6().Name
@@ -102,59 +102,59 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetFilterPanel(CType(pan, PanelNC))
                     SetCheckBoxNC6(CType(cb, CheckBoxNC))
 
-                Case get_CheckBox6().Name
-                    cb = get_CheckBox6()
+                Case CheckBox6.Name
+                    cb = CheckBox6
                     pan = GetPanel172()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Line.Active)
                     SetPanel172(CType(pan, PanelNC))
-                    set_CheckBox6(CType(cb, CheckBoxNC))
+                    CheckBox6 = CType(cb, CheckBoxNC)
 
-                Case get_CheckBox5().Name
-                    cb = get_CheckBox5()
-                    pan = GetPanel16()
+                Case checkBox5.Name
+                    cb = checkBox5
+                    pan = Panel16
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Line.Active)
                     SetPanel162(CType(pan, PanelNC))
-                    set_CheckBox5(CType(cb, CheckBoxNC))
+                    checkBox5 = CType(cb, CheckBoxNC)
 
                 ' Reference-line branch. The label's Active is copied from the line's Active only
                 ' after the helper has run, so it mirrors the value just taken from the checkbox.
                 ' Moved above the helper, it would copy the previous state. Turning a reference
                 ' line off therefore always turns its label off as well.
-                Case get_CheckBox4().Name
-                    cb = get_CheckBox4()
-                    pan = get_Panel1()
+                Case checkBox4.Name
+                    cb = checkBox4
+                    pan = Panel1
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Ref.Active)
-                    set_Panel1(CType(pan, PanelNC))
-                    set_CheckBox4(CType(cb, CheckBoxNC))
+                    Panel1 = CType(pan, PanelNC)
+                    checkBox4 = CType(cb, CheckBoxNC)
                     _plot.AxisLeft.Ref.Label.Active = _plot.AxisLeft.Ref.Active
                     ' Runs after the label flag is set, so the axis controls are refreshed against
                     ' both the line and label state.
                     UpdateAxisControlStates()
 
-                Case get_CheckBox3().Name
-                    cb = get_CheckBox3()
+                Case checkBox3.Name
+                    cb = checkBox3
                     pan = GetOptionsPanel2()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Ref.Active)
-                    SetOptionsPanel(CType(pan, PanelNC))
-                    set_CheckBox3(CType(cb, CheckBoxNC))
+                    OptionsPanel = CType(pan, PanelNC)
+                    checkBox3 = CType(cb, CheckBoxNC)
                     _plot.AxisRight.Ref.Label.Active = _plot.AxisRight.Ref.Active
                     UpdateAxisControlStates()
 
-                Case get_CheckBox8().Name
-                    cb = get_CheckBox8()
+                Case CheckBox8.Name
+                    cb = CheckBox8
                     pan = GetFooterBarPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Ref.Active)
-                    set_ScatterPanel(CType(pan, PanelNC))
-                    set_CheckBox8(CType(cb, CheckBoxNC))
+                    ScatterPanel = CType(pan, PanelNC)
+                    CheckBox8 = CType(cb, CheckBoxNC)
                     _plot.AxisTop.Ref.Label.Active = _plot.AxisTop.Ref.Active
                     UpdateAxisControlStates()
 
-                Case get_CheckBox7().Name
-                    cb = get_CheckBox7()
-                    pan = GetHeaderPanel()
+                Case CheckBox7.Name
+                    cb = CheckBox7
+                    pan = HeaderPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Ref.Active)
-                    SetHeaderPanel(CType(pan, PanelNC))
-                    set_CheckBox7(CType(cb, CheckBoxNC))
+                    HeaderPanel = CType(pan, PanelNC)
+                    CheckBox7 = CType(cb, CheckBoxNC)
                     _plot.AxisBottom.Ref.Label.Active = _plot.AxisBottom.Ref.Active
                     UpdateAxisControlStates()
 
@@ -172,56 +172,56 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox16()
                     pan = GetPanel113()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMajor.Active)
-                    SetPanel11(CType(pan, PanelNC))
+                    Panel11 = CType(pan, PanelNC)
                     SetCheckBox15(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case get_CheckBox10().Name
-                    cb = get_CheckBox10()
-                    pan = GetPanel21()
+                Case CheckBox10.Name
+                    cb = CheckBox10
+                    pan = Panel21
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMajor.Active)
                     SetPanel213(CType(pan, PanelNC))
-                    set_CheckBox10(CType(cb, CheckBoxNC))
+                    CheckBox10 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case get_CheckBox9().Name
-                    cb = get_CheckBox9()
+                Case CheckBox9.Name
+                    cb = CheckBox9
                     pan = GetPanel193()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.TickMajor.Active)
                     SetPanel193(CType(pan, PanelNC))
-                    set_CheckBox9(CType(cb, CheckBoxNC))
+                    CheckBox9 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case get_CheckBox2().Name
-                    cb = get_CheckBox2()
+                Case checkBox2.Name
+                    cb = checkBox2
                     pan = GetPanel123()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMinor.Active)
                     SetPanel124(CType(pan, PanelNC))
-                    set_CheckBox2(CType(cb, CheckBoxNC))
+                    checkBox2 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case get_CheckBox1().Name
-                    cb = get_CheckBox1()
+                Case CheckBox1.Name
+                    cb = CheckBox1
                     pan = GetPanel102()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMinor.Active)
                     SetPanel104(CType(pan, PanelNC))
-                    set_CheckBox1(CType(cb, CheckBoxNC))
+                    CheckBox1 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case get_CheckBox12().Name
-                    cb = get_CheckBox12()
+                Case CheckBox12.Name
+                    cb = CheckBox12
                     pan = GetPanel202()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMinor.Active)
-                    SetPanel20(CType(pan, PanelNC))
-                    set_CheckBox12(CType(cb, CheckBoxNC))
+                    panel20 = CType(pan, PanelNC)
+                    CheckBox12 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case get_CheckBox11().Name
-                    cb = get_CheckBox11()
-                    pan = GetPanel18()
+                Case CheckBox11.Name
+                    cb = CheckBox11
+                    pan = panel18
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.TickMinor.Active)
-                    SetPanel18(CType(pan, PanelNC))
-                    set_CheckBox11(CType(cb, CheckBoxNC))
+                    panel18 = CType(pan, PanelNC)
+                    CheckBox11 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
                 ' The border branches use SetPanelEnabledOnCheck instead of SetPanelEnabled. A new
@@ -255,19 +255,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPanel173(CType(pan, PanelNC))
                     SetCheckBoxSlot25(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox12().Name
-                    cb = GetCheckBox12()
-                    pan = GetPanel44()
+                Case CheckBox12.Name
+                    cb = CheckBox12
+                    pan = panel44
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceVert.Active)
-                    SetPanel46(CType(pan, PanelNC))
-                    SetCheckBox13(CType(cb, CheckBoxNC))
+                    panel46 = CType(pan, PanelNC)
+                    CheckBox13 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox23().Name
                     cb = GetCheckBox23()
                     pan = GetPanel36()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceHort.Active)
-                    SetPanel35(CType(pan, PanelNC))
-                    SetCheckBox2(CType(cb, CheckBoxNC))
+                    panel35 = CType(pan, PanelNC)
+                    checkBox2 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox36().Name
                     cb = GetCheckBox36()
@@ -280,8 +280,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox45()
                     pan = GetPanel153()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoHort.Active)
-                    SetPanel15(CType(pan, PanelNC))
-                    SetCheckBox4(CType(cb, CheckBoxNC))
+                    panel15 = CType(pan, PanelNC)
+                    checkBox4 = CType(cb, CheckBoxNC)
 
                 ' From here to the grid branches, each option only toggles its panel and needs no
                 ' further refresh.
@@ -294,9 +294,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case GetCheckBoxSlot23().Name
                     cb = GetCheckBoxSlot23()
-                    pan = GetPanel4()
+                    pan = panel4
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineLeft.Active)
-                    SetPanel42(CType(pan, PanelNC))
+                    panel42 = CType(pan, PanelNC)
                     SetCheckBoxSlot23(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC12().Name
@@ -310,7 +310,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot24()
                     pan = GetPanel32()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineTop.Active)
-                    SetPanel33(CType(pan, PanelNC))
+                    panel33 = CType(pan, PanelNC)
                     SetCheckBoxSlot24(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC22().Name
@@ -322,21 +322,21 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case GetCheckBoxSlot18().Name
                     cb = GetCheckBoxSlot18()
-                    pan = GetPanel12()
+                    pan = Panel12
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarLeft.Active)
                     SetPanel122(CType(pan, PanelNC))
                     SetCheckBoxSlot18(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot19().Name
                     cb = GetCheckBoxSlot19()
-                    pan = GetPanel13()
+                    pan = Panel13
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarRight.Active)
                     SetPanel134(CType(pan, PanelNC))
                     SetCheckBoxSlot19(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot20().Name
                     cb = GetCheckBoxSlot20()
-                    pan = GetPanel11()
+                    pan = Panel11
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarTop.Active)
                     SetPanel112(CType(pan, PanelNC))
                     SetCheckBoxSlot20(CType(cb, CheckBoxNC))
@@ -345,7 +345,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot21()
                     pan = GetPanel104()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarBottom.Active)
-                    SetPanel10(CType(pan, PanelNC))
+                    panel10 = CType(pan, PanelNC)
                     SetCheckBoxSlot21(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot22().Name
@@ -369,8 +369,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPanel85(CType(pan, PanelNC))
                     SetCheckBoxNC8(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox1().Name
-                    cb = GetCheckBox1()
+                Case CheckBox1.Name
+                    cb = CheckBox1
                     pan = GetPanel73()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickBottom.Active)
                     SetPanel76(CType(pan, PanelNC))
@@ -404,7 +404,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case GetCheckBoxSlot16().Name
                     cb = GetCheckBoxSlot16()
-                    pan = GetPanel14()
+                    pan = Panel14
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMinor.Active)
                     SetPanel143(CType(pan, PanelNC))
                     SetCheckBoxSlot16(CType(cb, CheckBoxNC))
@@ -459,27 +459,27 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel052()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label.Active)
                     SetPanel053(CType(pan, PanelNC))
-                    SetCheckBox1(CType(cb, CheckBoxNC))
+                    CheckBox1 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox07().Name
                     cb = GetCheckBox07()
                     pan = GetPanel062()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label2.Active)
-                    SetPanel12(CType(pan, PanelNC))
+                    Panel12 = CType(pan, PanelNC)
                     SetCheckBox07(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC1().Name
                     cb = GetCheckBoxNC1()
-                    pan = GetPanelNC72()
+                    pan = PanelNC72
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFrame)
-                    SetPanelNC72(CType(pan, PanelNC))
+                    PanelNC72 = CType(pan, PanelNC)
                     SetCheckBoxNC12(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC2().Name
                     cb = GetCheckBoxNC2()
-                    pan = GetPanelNC8()
+                    pan = PanelNC8
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFill)
-                    SetPanelNC8(CType(pan, PanelNC))
+                    PanelNC8 = CType(pan, PanelNC)
                     SetCheckBoxNC22(CType(cb, CheckBoxNC))
 
                 ' Per-entry legend options act on the entry selected in the matching
@@ -529,23 +529,23 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox35()
                     pan = GetPanel210()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).ShowVertSpace)
-                    SetPanel2(CType(pan, PanelNC))
-                    SetCheckBox3(CType(cb, CheckBoxNC))
+                    panel2 = CType(pan, PanelNC)
+                    checkBox3 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox4().Name
+                Case checkBox4.Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox4()
-                    pan = GetPanel35()
+                    cb = checkBox4
+                    pan = panel35
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowVertSpace)
                     SetPanel34(CType(pan, PanelNC))
                     SetCheckBox45(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox5().Name
+                Case checkBox5.Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox5()
-                    pan = GetPanel43()
+                    cb = checkBox5
+                    pan = panel43
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).ShowVertSpace)
-                    SetPanel4(CType(pan, PanelNC))
+                    panel4 = CType(pan, PanelNC)
                     SetCheckBox52(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox62().Name
@@ -556,26 +556,26 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPanel55(CType(pan, PanelNC))
                     SetCheckBox62(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox7().Name
+                Case CheckBox7.Name
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox7()
+                    cb = CheckBox7
                     pan = GetPanel83()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomTitle)
                     SetPanel83(CType(pan, PanelNC))
                     SetCheckBox72(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox8().Name
+                Case CheckBox8.Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox8()
+                    cb = CheckBox8
                     pan = GetPanel92()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomTitle)
                     SetPanel93(CType(pan, PanelNC))
-                    SetCheckBox8(CType(cb, CheckBoxNC))
+                    CheckBox8 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox9().Name
+                Case CheckBox9.Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox9()
-                    pan = GetPanel10()
+                    cb = CheckBox9
+                    pan = panel10
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomTitle)
                     SetPanel102(CType(pan, PanelNC))
                     SetCheckBox14(CType(cb, CheckBoxNC))
@@ -604,9 +604,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     ' the list selection at the time of this Leave.
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                     cb = GetCheckBox26()
-                    pan = GetPanel45()
+                    pan = panel45
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomFont)
-                    SetPanel47(CType(pan, PanelNC))
+                    panel47 = CType(pan, PanelNC)
                     SetCheckBox27(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox15().Name
@@ -620,9 +620,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Case GetCheckBox32().Name
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                     cb = GetCheckBox32()
-                    pan = GetPanel3()
+                    pan = panel3
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLayout)
-                    SetPanel3(CType(pan, PanelNC))
+                    panel3 = CType(pan, PanelNC)
                     SetCheckBox36(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox01().Name
@@ -636,10 +636,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Case GetCheckBox52().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                     cb = GetCheckBox52()
-                    pan = GetPanel9()
+                    pan = panel9
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomFont)
-                    SetPanel9(CType(pan, PanelNC))
-                    SetCheckBox5(CType(cb, CheckBoxNC))
+                    panel9 = CType(pan, PanelNC)
+                    checkBox5 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox34().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
@@ -652,9 +652,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Case GetCheckBox43().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                     cb = GetCheckBox43()
-                    pan = GetPanel8()
+                    pan = Panel8
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLayout)
-                    SetPanel8(CType(pan, PanelNC))
+                    Panel8 = CType(pan, PanelNC)
                     SetCheckBox43(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox72().Name
@@ -662,16 +662,16 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox72()
                     pan = GetPanel76()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomWidth)
-                    SetPanel7(CType(pan, PanelNC))
-                    SetCheckBox7(CType(cb, CheckBoxNC))
+                    Panel7 = CType(pan, PanelNC)
+                    CheckBox7 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox6().Name
+                Case CheckBox6.Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox6()
+                    cb = CheckBox6
                     pan = GetPanel62()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLength)
                     SetPanel64(CType(pan, PanelNC))
-                    SetCheckBox6(CType(cb, CheckBoxNC))
+                    CheckBox6 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox42().Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
@@ -681,42 +681,42 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPanel192(CType(pan, PanelNC))
                     SetCheckBox44(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox3().Name
+                Case checkBox3.Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox3()
+                    cb = checkBox3
                     pan = GetPanel182()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLayout)
                     SetPanel182(CType(pan, PanelNC))
                     SetCheckBox35(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox2().Name
+                Case checkBox2.Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox2()
-                    pan = GetPanel17()
+                    cb = checkBox2
+                    pan = panel17
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomWidth)
                     SetPanel174(CType(pan, PanelNC))
                     SetCheckBox22(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox13().Name
+                Case CheckBox13.Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox13()
+                    cb = CheckBox13
                     pan = GetPanel162()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLength)
-                    SetPanel16(CType(pan, PanelNC))
-                    SetCheckBox12(CType(cb, CheckBoxNC))
+                    Panel16 = CType(pan, PanelNC)
+                    CheckBox12 = CType(cb, CheckBoxNC)
 
                 Case GetCheckBox27().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                     cb = GetCheckBox27()
-                    pan = GetPanel42()
+                    pan = panel42
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomFont)
-                    SetPanel43(CType(pan, PanelNC))
+                    panel43 = CType(pan, PanelNC)
                     SetCheckBox26(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox14().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                     cb = GetCheckBox14()
-                    pan = GetPanel33()
+                    pan = panel33
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomLayout)
                     SetPanel32(CType(pan, PanelNC))
                     SetCheckBox18(CType(cb, CheckBoxNC))
@@ -759,106 +759,106 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     SetPanel04(CType(pan, PanelNC))
                     SetCheckBoxSlot2(CType(cb, CheckBoxNC))
 
-                Case get_TrendCheckBox().Name
-                    cb = get_TrendCheckBox()
+                Case TrendCheckBox.Name
+                    cb = TrendCheckBox
                     pan = GetPanel03()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft1.Active)
                     SetPanel032(CType(pan, PanelNC))
-                    set_TrendCheckBox(CType(cb, CheckBoxNC))
+                    TrendCheckBox = CType(cb, CheckBoxNC)
 
-                Case get_LabelCheckBox().Name
-                    cb = get_LabelCheckBox()
+                Case LabelCheckBox.Name
+                    cb = LabelCheckBox
                     pan = GetPanel022()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft2.Active)
                     SetPanel02(CType(pan, PanelNC))
-                    set_LabelCheckBox(CType(cb, CheckBoxNC))
+                    LabelCheckBox = CType(cb, CheckBoxNC)
 
-                Case get_GridCheckBox().Name
-                    cb = get_GridCheckBox()
+                Case GridCheckBox.Name
+                    cb = GridCheckBox
                     pan = GetPanel09()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight1.Active)
                     SetPanel09(CType(pan, PanelNC))
-                    set_GridCheckBox(CType(cb, CheckBoxNC))
+                    GridCheckBox = CType(cb, CheckBoxNC)
 
-                Case get_LegendCheckBox().Name
-                    cb = get_LegendCheckBox()
+                Case LegendCheckBox.Name
+                    cb = LegendCheckBox
                     pan = GetPanel08()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight2.Active)
                     SetPanel08(CType(pan, PanelNC))
-                    set_LegendCheckBox(CType(cb, CheckBoxNC))
+                    LegendCheckBox = CType(cb, CheckBoxNC)
 
                 ' These branches refill the legend combo after the toggle so its choices follow
                 ' the new Active flag. The refill must come after the helper, which sets that
                 ' flag.
                 Case GetCheckBoxNc02().Name
                     cb = GetCheckBoxNc02()
-                    pan = GetPanelNC11()
+                    pan = panelNc11
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.RegLine.Active)
-                    SetPanelNC11(CType(pan, PanelNC))
+                    panelNc11 = CType(pan, PanelNC)
                     SetCheckBoxNc02(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc10().Name
                     cb = GetCheckBoxNc10()
-                    pan = GetPanelNC10()
+                    pan = PanelNC10
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ResidLine.Active)
-                    SetPanelNC10(CType(pan, PanelNC))
+                    PanelNC10 = CType(pan, PanelNC)
                     SetCheckBoxNc10(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc09().Name
                     cb = GetCheckBoxNc09()
-                    pan = GetPanelNC9()
+                    pan = panelNc9
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLInd.Active)
-                    SetPanelNC9(CType(pan, PanelNC))
+                    panelNc9 = CType(pan, PanelNC)
                     SetCheckBoxNc09(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc08().Name
                     cb = GetCheckBoxNc08()
-                    pan = GetPanelNC82()
+                    pan = PanelNC82
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLMean.Active)
-                    SetPanelNC82(CType(pan, PanelNC))
+                    PanelNC82 = CType(pan, PanelNC)
                     SetCheckBoxNc08(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc07().Name
                     cb = GetCheckBoxNc07()
-                    pan = GetPanelNC7()
+                    pan = panelNc7
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Poly.Active)
-                    SetPanelNC7(CType(pan, PanelNC))
+                    panelNc7 = CType(pan, PanelNC)
                     SetCheckBoxNc07(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc06().Name
                     cb = GetCheckBoxNc06()
-                    pan = GetPanelNC6()
+                    pan = panelNc6
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Lowess.Active)
-                    SetPanelNC6(CType(pan, PanelNC))
+                    panelNc6 = CType(pan, PanelNC)
                     SetCheckBoxNc06(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc05().Name
                     cb = GetCheckBoxNc05()
-                    pan = GetPanelNC52()
+                    pan = PanelNC52
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MedSmooth.Active)
-                    SetPanelNC52(CType(pan, PanelNC))
+                    PanelNC52 = CType(pan, PanelNC)
                     SetCheckBoxNc05(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc04().Name
                     cb = GetCheckBoxNc04()
-                    pan = GetPanelNC4()
+                    pan = PanelNC4
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Spline.Active)
-                    SetPanelNC4(CType(pan, PanelNC))
+                    PanelNC4 = CType(pan, PanelNC)
                     SetCheckBoxNc04(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxNc03().Name
                     cb = GetCheckBoxNc03()
-                    pan = GetPanelNC3()
+                    pan = PanelNC3
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ConnLine.Active)
-                    SetPanelNC32(CType(pan, PanelNC))
+                    PanelNC32 = CType(pan, PanelNC)
                     SetCheckBoxNc03(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
@@ -866,17 +866,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' branches above.
                 Case GetCheckBoxSlot28().Name
                     cb = GetCheckBoxSlot28()
-                    pan = GetPanelNC22()
+                    pan = PanelNC22
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineVert.Active)
-                    SetPanelNC22(CType(pan, PanelNC))
+                    PanelNC22 = CType(pan, PanelNC)
                     SetCheckBoxSlot28(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 Case GetCheckBoxSlot27().Name
                     cb = GetCheckBoxSlot27()
-                    pan = GetPanelNC1()
+                    pan = PanelNC1
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineHort.Active)
-                    SetPanelNC14(CType(pan, PanelNC))
+                    PanelNC14 = CType(pan, PanelNC)
                     SetCheckBoxSlot27(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 

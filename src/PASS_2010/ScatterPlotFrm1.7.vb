@@ -31,7 +31,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' Name. The first case whose Name equals buttonName runs, so a later case with the same
         ' name never runs.
         Select Case buttonName
-            Case GetPrintButton().Name
+            Case PrintButton.Name
                 ' SelectedSymbolKind records which element the last editor targeted. The ranges
                 ' are 101–118 for text layout, 1–42 for single text lines, 201–220 for ticks, bars
                 ' and axis scale, 313–327 for borders and side lines, and 601–620 for fitted lines
@@ -40,14 +40,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' In the shown calls the first EditTextLayout argument follows the side: left 0,
                 ' right 1, top 2, bottom 3. Legend entries also use 2.
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62116), _plot.Labs.TitleTop1, SymbolColor)
-            Case GetCancelButton().Name
+            Case CancelButton.Name
                 SelectedSymbolKind = 102
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62153), _plot.Labs.TitleTop2, SymbolColor)
 
-            Case GetRefreshButton().Name
+            Case RefreshButton.Name
                 SelectedSymbolKind = 103
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62190), _plot.Labs.TitleBottom1, SymbolColor)
-            Case GetExportButton().Name
+            Case ExportButton.Name
                 SelectedSymbolKind = 104
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62233), _plot.Labs.TitleBottom2, SymbolColor)
 
@@ -65,21 +65,21 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 108
                 PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62395), _plot.Labs.TitleRight2, SymbolColor)
 
-            Case GetResetButton().Name
+            Case ResetButton.Name
                 SelectedSymbolKind = 109
                 PlotHelpers.EditTextLayout(0, 2, StringTable5.GetResourceId(62436), _plot.AxisLeft.Label, SymbolColor)
-            Case GetUndoButton().Name
+            Case UndoButton.Name
                 SelectedSymbolKind = 110
                 PlotHelpers.EditTextLayout(1, 2, StringTable5.GetResourceId(62481), _plot.AxisRight.Label, SymbolColor)
 
-            Case GetApplyButton().Name
+            Case ApplyButton.Name
                 SelectedSymbolKind = 111
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62528), _plot.AxisTop.Label, SymbolColor)
-            Case GetSaveButton().Name
+            Case SaveButton.Name
                 SelectedSymbolKind = 112
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62571), _plot.AxisBottom.Label, SymbolColor)
 
-            Case GetHelpButton().Name
+            Case HelpButton.Name
                 SelectedSymbolKind = 113
                 PlotHelpers.EditTextLayout(0, 3, StringTable5.GetResourceId(62620), _plot.AxisLeft.Ref.Label, SymbolColor)
             Case GetDefaultButton().Name
@@ -144,11 +144,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 buttonTemp = GetButtonNc03()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label, StringTable5.GetResourceId(63490), SymbolColor)
                 SetButtonNc03(CType(buttonTemp, ButtonNC))
-            Case GetButton2().Name
+            Case Button2.Name
                 SelectedSymbolKind = 34
-                buttonTemp = GetButton2()
+                buttonTemp = Button2
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label2, StringTable5.GetResourceId(63553), SymbolColor)
-                SetButton2(CType(buttonTemp, ButtonNC))
+                Button2 = CType(buttonTemp, ButtonNC)
 
             Case GetButtonNC7().Name
                 SelectedSymbolKind = 10
@@ -186,17 +186,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 buttonTemp = GetButtonNC2()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisTop.Label, StringTable5.GetResourceId(64072), SymbolColor)
                 SetButtonNC2(CType(buttonTemp, ButtonNC))
-            Case GetZoomButton().Name
+            Case ZoomButton.Name
                 SelectedSymbolKind = 17
-                buttonTemp = GetZoomButton()
+                buttonTemp = ZoomButton
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisBottom.Label, StringTable5.GetResourceId(64145), SymbolColor)
-                SetZoomButton(CType(buttonTemp, ButtonNC))
+                ZoomButton = CType(buttonTemp, ButtonNC)
 
-            Case GetButton14().Name
+            Case Button14.Name
                 SelectedSymbolKind = 18
-                buttonTemp = GetButton14()
+                buttonTemp = Button14
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(0).TxT, StringTable5.GetResourceId(278743), SymbolColor)
-                SetButton12(CType(buttonTemp, ButtonNC))
+                Button12 = CType(buttonTemp, ButtonNC)
 
             Case GetButton35().Name
                 SelectedSymbolKind = 19
@@ -252,7 +252,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTxtNo).TxT, StringTable5.GetResourceId(64606) & vLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
                 SetButton63(CType(buttonTemp, ButtonNC))
 
-            Case GetButton1().Name
+            Case button1.Name
                 SelectedSymbolKind = 28
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _plot.Legend.VLab(0).TxT, SymbolColor)
             Case GetButton52().Name
@@ -285,7 +285,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 gLabTitleNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 buttonTemp = GetButton44()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(gLabTitleNo).Title, StringTable5.GetResourceId(279118), SymbolColor)
-                SetButton4(CType(buttonTemp, ButtonNC))
+                Button4 = CType(buttonTemp, ButtonNC)
             Case GetButton36().Name
                 SelectedSymbolKind = 36
                 gLabTitleValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
@@ -295,28 +295,28 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 tLabTitleNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 buttonTemp = GetButton65()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTitleNo).Title, StringTable5.GetResourceId(64788), SymbolColor)
-                SetButton6(CType(buttonTemp, ButtonNC))
+                Button6 = CType(buttonTemp, ButtonNC)
 
-            Case GetButton5().Name
+            Case Button5.Name
                 SelectedSymbolKind = 38
                 tLabTitleValNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(80413) & tLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.TLab(tLabTitleValNo).Title, SymbolColor)
-            Case GetButton8().Name
+            Case Button8.Name
                 SelectedSymbolKind = 39
                 vLabTitleNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                buttonTemp = GetButton8()
+                buttonTemp = Button8
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
-                SetButton8(CType(buttonTemp, ButtonNC))
-            Case GetButton7().Name
+                Button8 = CType(buttonTemp, ButtonNC)
+            Case Button7.Name
                 SelectedSymbolKind = 40
                 vLabTitleValNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & vLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.VLab(vLabTitleValNo).Title, SymbolColor)
             Case GetButton27().Name
                 SelectedSymbolKind = 41
                 sLabTitleNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                buttonTemp = GetButton8()
+                buttonTemp = Button8
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
-                SetButton8(CType(buttonTemp, ButtonNC))
+                Button8 = CType(buttonTemp, ButtonNC)
             Case GetButton110().Name
                 SelectedSymbolKind = 42
                 sLabTitleValNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
@@ -377,26 +377,26 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 buttonTemp = GetButton33()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisBottom.Line, _plot.DataTickBottom, StringTable5.GetResourceId(279340), 1, SymbolColor)
                 SetButton34(CType(buttonTemp, ButtonNC))
-            Case GetButton11().Name
+            Case Button11.Name
                 SelectedSymbolKind = 213
-                buttonTemp = GetButton11()
+                buttonTemp = Button11
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarLeft, StringTable5.GetResourceId(279391), SymbolColor)
-                SetButton11(CType(buttonTemp, ButtonNC))
-            Case GetButton12().Name
+                Button11 = CType(buttonTemp, ButtonNC)
+            Case Button12.Name
                 SelectedSymbolKind = 214
-                buttonTemp = GetButton12()
+                buttonTemp = Button12
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarRight, StringTable5.GetResourceId(279430), SymbolColor)
                 SetButton122(CType(buttonTemp, ButtonNC))
-            Case GetButton10().Name
+            Case button10.Name
                 SelectedSymbolKind = 215
-                buttonTemp = GetButton10()
+                buttonTemp = button10
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarTop, StringTable5.GetResourceId(279471), SymbolColor)
-                SetButton10(CType(buttonTemp, ButtonNC))
-            Case GetButton9().Name
+                button10 = CType(buttonTemp, ButtonNC)
+            Case Button9.Name
                 SelectedSymbolKind = 216
-                buttonTemp = GetButton9()
+                buttonTemp = Button9
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarBottom, StringTable5.GetResourceId(279508), SymbolColor)
-                SetButton9(CType(buttonTemp, ButtonNC))
+                Button9 = CType(buttonTemp, ButtonNC)
             Case ReadButton22().Name, ReadButton50().Name
                 SelectedSymbolKind = 217
                 ' Either of two buttons opens one scale editor that covers the top and bottom axes
@@ -418,19 +418,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' The border editors take the button straight from its getter, with no local and
                 ' no write-back.
                 PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(279551), GetButton142(), _plot.BorderBoxVert, SymbolColor)
-            Case GetButton15().Name
+            Case Button15.Name
                 SelectedSymbolKind = 314
-                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), GetButton15(), _plot.BorderBoxHort, SymbolColor)
-            Case GetButton17().Name
+                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), Button15, _plot.BorderBoxHort, SymbolColor)
+            Case Button17.Name
                 SelectedSymbolKind = 315
-                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(279582), GetButton17(), _plot.BorderDotVert, SymbolColor)
-            Case GetButton16().Name
+                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(279582), Button17, _plot.BorderDotVert, SymbolColor)
+            Case Button16.Name
                 SelectedSymbolKind = 316
-                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), GetButton16(), _plot.BorderDotHort, SymbolColor)
+                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), Button16, _plot.BorderDotHort, SymbolColor)
             Case GetButton82().Name
                 SelectedSymbolKind = 317
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279613), _plot.DataLineLeft.Line, _plot.DataLineLeft.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case GetButton6().Name
+            Case Button6.Name
                 SelectedSymbolKind = 318
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279668), _plot.DataLineRight.Line, _plot.DataLineRight.LineAddEnds, _plot.Symbols, SymbolColor)
             Case GetButtonNcSlot43().Name
@@ -444,18 +444,18 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case GetButton55().Name
                 SelectedSymbolKind = 323
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279837), _plot.DataLineBottom.Line, _plot.DataLineBottom.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case GetButton19().Name
+            Case Button19.Name
                 SelectedSymbolKind = 324
-                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279896), GetButton19(), _plot.BorderHistoVert, SymbolColor)
-            Case GetButton18().Name
+                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279896), Button19, _plot.BorderHistoVert, SymbolColor)
+            Case Button18.Name
                 SelectedSymbolKind = 325
-                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279929), GetButton18(), _plot.BorderHistoHort, SymbolColor)
+                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279929), Button18, _plot.BorderHistoHort, SymbolColor)
             Case GetButton22().Name
                 SelectedSymbolKind = 326
                 PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(279962), GetButton22(), _plot.BorderDTraceVert, SymbolColor)
-            Case GetButton13().Name
+            Case Button13.Name
                 SelectedSymbolKind = 327
-                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(280003), GetButton13(), _plot.BorderDTraceHort, SymbolColor)
+                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(280003), Button13, _plot.BorderDTraceHort, SymbolColor)
             Case Button2.Name
                 SelectedSymbolKind = 601
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(280044), _plot.RegLine.Line, _plot.RegLine.LineAddEnds, _plot.Symbols, SymbolColor)
@@ -701,11 +701,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 listTemp = GetListBox2()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderHort, listTemp, redraw)
                 SetListBox2(listTemp)
-            Case GetButton4().Name
+            Case Button4.Name
                 listTemp = GetListBox1()
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderVert, listTemp, redraw)
                 SetListBox1(listTemp)
-            Case GetButton3().Name
+            Case Button3.Name
                 listTemp = GetListBox1()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderVert, listTemp, redraw)
                 SetListBox1(listTemp)
@@ -733,7 +733,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(3, _plot.NumOrder, _plot.Order, listTemp, redraw)
                 SetListBox51(listTemp)
-            Case GetCloseButton().Name
+            Case CloseButton.Name
                 ' Only the active tab changes here, but redraw is still True, so the plot is
                 ' redrawn.
                 _activeTab = 1

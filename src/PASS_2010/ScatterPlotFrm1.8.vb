@@ -21,11 +21,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' distinct name; with duplicates only the first matching Case runs. A sender that is not a
         ' ComboBox throws InvalidCastException here.
         Select Case DirectCast(sender, ComboBox).Name
-            Case GetComboBox5().Name
+            Case comboBox5.Name
                 ' The +1 offset maps the list position to the legend entry, e.g. selected item 2
                 ' reads _indexesA(3). With nothing selected, SelectedIndex is -1, so _indexesA(0)
                 ' is used.
-                _plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).TxT.Text = GetComboBox5().Text
+                _plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).TxT.Text = comboBox5.Text
             Case GetComboBoxNC1().Name
                 _plot.AxisLeft.Label.Text = GetComboBoxNC1().Text
             Case GetSeriesComboBox().Name
@@ -43,14 +43,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 _plot.Labs.TitleBottom1.Text = GetComboBoxNc07().Text
             Case GetComboBoxNc06().Name
                 _plot.Labs.TitleBottom2.Text = GetComboBoxNc06().Text
-            Case get_MarkerBox().Name
-                _plot.Labs.TitleLeft1.Text = get_MarkerBox().Text
-            Case get_ColorBox().Name
-                _plot.Labs.TitleLeft2.Text = get_ColorBox().Text
-            Case get_SeriesBox().Name
-                _plot.Labs.TitleRight1.Text = get_SeriesBox().Text
-            Case get_XAxisBox().Name
-                _plot.Labs.TitleRight2.Text = get_XAxisBox().Text
+            Case MarkerBox.Name
+                _plot.Labs.TitleLeft1.Text = MarkerBox.Text
+            Case ColorBox.Name
+                _plot.Labs.TitleLeft2.Text = ColorBox.Text
+            Case SeriesBox.Name
+                _plot.Labs.TitleRight1.Text = SeriesBox.Text
+            Case XAxisBox.Name
+                _plot.Labs.TitleRight2.Text = XAxisBox.Text
                 'Change Legend Title Text'
             Case GetComboBoxNc05().Name
                 _plot.Legend.Label.Text = GetComboBoxNc05().Text

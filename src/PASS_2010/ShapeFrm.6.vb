@@ -22,7 +22,7 @@ Partial Public NotInheritable Class ShapeFrm
         Select Case ShapeType
             Case 0
                 TitlePanel.LabelText = StringTable5.GetResourceId(289941)
-                GetInputsPanel().Visible = False
+                InputsPanel.Visible = False
                 GetSymbolsPanel().Visible = True
                 SectionUnderline.LabelText = StringTable5.GetResourceId(282959)
                 CaptionLabel.Visible = False
@@ -36,7 +36,7 @@ Partial Public NotInheritable Class ShapeFrm
                 NotesTextBox.Visible = False
                 ScaleComboBox.Visible = False
                 UnitComboBox.Visible = False
-                ReadButton20().Text = ""
+                Button20.Text = ""
             Case 1
                 With ScaleComboBox
                     .Left = ScreenLayoutHelper.ScaleX(107)
@@ -44,7 +44,7 @@ Partial Public NotInheritable Class ShapeFrm
                     .Visible = True
                 End With
                 TitlePanel.LabelText = StringTable5.GetResourceId(289954)
-                GetInputsPanel().Visible = True
+                InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(289975)
                 SectionUnderline.LabelText = StringTable5.GetResourceId(290020)
                 GetSymbolsPanel().Visible = True
@@ -92,10 +92,10 @@ Partial Public NotInheritable Class ShapeFrm
                 End Select
                 NotesTextBox.Visible = False
                 ReadPanel().Visible = True
-                ReadButton20().Text = ""
+                Button20.Text = ""
             Case 2
                 TitlePanel.LabelText = StringTable5.GetResourceId(290057)
-                GetInputsPanel().Visible = True
+                InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(290076)
                 GetSymbolsPanel().Visible = True
                 SectionUnderline.LabelText = StringTable5.GetResourceId(290020)
@@ -129,7 +129,7 @@ Partial Public NotInheritable Class ShapeFrm
                 ReadSpinBox().Visible = False
                 NotesTextBox.Visible = False
                 ReadPanel().Visible = True
-                ReadButton20().Text = ""
+                Button20.Text = ""
                 ' This must stay after the earlier Visible = True lines for ValueLabel and
                 ' StyleComboBox, because indices 1, 2 and 5 hide them again.
                 Select Case UnitComboBox.SelectedIndex
@@ -157,7 +157,7 @@ Partial Public NotInheritable Class ShapeFrm
                     .Visible = True
                 End With
                 TitlePanel.LabelText = StringTable5.GetResourceId(278100)
-                GetInputsPanel().Visible = True
+                InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(290143)
                 GetSymbolsPanel().Visible = False
                 ShapeComboBox.Visible = False
@@ -177,7 +177,7 @@ Partial Public NotInheritable Class ShapeFrm
                 ReadPanel().Visible = False
                 ScaleComboBox.Visible = False
                 UnitComboBox.Visible = False
-                ReadButton20().Text = ""
+                Button20.Text = ""
         End Select
     End Sub
 

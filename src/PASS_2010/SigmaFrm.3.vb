@@ -136,11 +136,11 @@ Partial Public NotInheritable Class SigmaFrm
             Select Case opt.Name
                 Case GetPrimaryRadio().Name
 
-                    GetCaptionLabel().Text = "Changed Value"
+                    CaptionLabel.Text = "Changed Value"
 
                 Case GetSecondaryRadio().Name
 
-                    GetCaptionLabel().Text = "Re-entry Value"
+                    CaptionLabel.Text = "Re-entry Value"
             End Select
             ' The calculation runs even when the name matches neither case.
             Call RunCalculation(CalcMode.Full)
@@ -165,9 +165,9 @@ Partial Public NotInheritable Class SigmaFrm
             _isBusy = True
             Select Case opt.Name
                 Case GetRadioButtonNc1().Name
-                    GetLabelNc3().Text = "Level 11 Value"
-                    GetLabelNc2().Text = StringTable5.GetResourceId(296121)
-                    GetLabelNc1().Text = StringTable5.GetResourceId(296160)
+                    labelNC3.Text = "Level 11 Value"
+                    labelNC2.Text = StringTable5.GetResourceId(296121)
+                    labelNC1.Text = StringTable5.GetResourceId(296160)
                     ' Nc1 shows _outputText and _helpText, while Nc2 shows _inputText and
                     ' _notesText.
                     GetTextBoxNc3().Text = _outputText
@@ -175,9 +175,9 @@ Partial Public NotInheritable Class SigmaFrm
                     GetTextBoxNc2().Text = _helpText
                     GetTextBoxNc2().Tag = StringTable5.GetResourceId(296223)
                 Case GetRadioButtonNc2().Name
-                    GetLabelNc3().Text = "Level 12 Value"
-                    GetLabelNc2().Text = StringTable5.GetResourceId(291860)
-                    GetLabelNc1().Text = StringTable5.GetResourceId(290289)
+                    labelNC3.Text = "Level 12 Value"
+                    labelNC2.Text = StringTable5.GetResourceId(291860)
+                    labelNC1.Text = StringTable5.GetResourceId(290289)
                     GetTextBoxNc3().Text = _inputText
                     GetTextBoxNc3().Tag = StringTable5.GetResourceId(291980)
                     GetTextBoxNc2().Text = _notesText

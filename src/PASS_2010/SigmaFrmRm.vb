@@ -54,7 +54,7 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
 
             Case CalcMode.eMeanS
-                GetSearchTextBox().Text = ""
+                SearchTextBox.Text = ""
                 If IsNumeric(GetEntryTextBox().Text) Then
                     n = GetEntryTextBox().Text
                     If n > 0 Then
@@ -63,7 +63,7 @@ Partial Public NotInheritable Class SigmaFrm
                             If se >= 0 Then
                                 ' With SE = 2 and n = 25, SD = 2 × 5 = 10.
                                 sd = se * Math.Sqrt(n)
-                                GetSearchTextBox().Text = sd
+                                SearchTextBox.Text = sd
                             End If
                         End If
                     End If

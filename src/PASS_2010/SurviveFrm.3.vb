@@ -133,9 +133,9 @@ Partial Public NotInheritable Class SurviveFrm
         ' Indexes 0 to 17, matching the loop bound below.
         ReDim _textBoxes(17)
         _textBoxes(0) = GetFilterTextBox()
-        _textBoxes(1) = GetCodeTextBox()
+        _textBoxes(1) = CodeTextBox
         _textBoxes(2) = GetValueTextBox()
-        _textBoxes(3) = GetNameTextBox()
+        _textBoxes(3) = NameTextBox
         _textBoxes(4) = GetSearchInputBox()
         _textBoxes(5) = GetExtraTextBox()
         _textBoxes(6) = GetNoteTextBox()
@@ -145,11 +145,11 @@ Partial Public NotInheritable Class SurviveFrm
         _textBoxes(10) = GetAddressTextBox()
         _textBoxes(11) = GetUserTextBox()
         _textBoxes(12) = GetPasswordTextBox()
-        _textBoxes(13) = get_TotalTextBox()
-        _textBoxes(14) = get_CodeTextBox()
-        _textBoxes(15) = get_NameTextBox()
-        _textBoxes(16) = get_DateTextBox()
-        _textBoxes(17) = get_AmountTextBox()
+        _textBoxes(13) = TotalTextBox
+        _textBoxes(14) = CodeTextBox
+        _textBoxes(15) = NameTextBox
+        _textBoxes(16) = DateTextBox
+        _textBoxes(17) = AmountTextBox
 
         ' Presets are loaded before handlers are joined, so these first writes do not raise
         ' HandleValueTextChanged.
