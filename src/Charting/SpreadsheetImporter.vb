@@ -67,7 +67,7 @@ Friend NotInheritable Class SpreadsheetImporter
         ' says how much of it holds data.
         WorkString = Space(255)
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-        _spreadsheet.GetFpSpread1().SuspendLayout()
+        _spreadsheet.FpSpread1.SuspendLayout()
         Try
             ' TestStart turns 1 only after OpenEnvironment returns, so FinishImport closes the
             ' environment only if it was opened.
@@ -177,7 +177,7 @@ FinishImport:
 
 
         ' Every path arrives here, so layout and cursor are always restored.
-        _spreadsheet.GetFpSpread1().ResumeLayout()
+        _spreadsheet.FpSpread1.ResumeLayout()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
 

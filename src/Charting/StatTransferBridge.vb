@@ -115,7 +115,7 @@ Module StatTransferBridge
             .ColumnSplitBoxPolicy = FarPoint.Win.Spread.SplitBoxPolicy.Never
             .RowSplitBoxPolicy = FarPoint.Win.Spread.SplitBoxPolicy.Never
             .SuspendAnimations = True
-            .Skin = MyServices.Forms.GetSpreadsheetForm().GetFpSpread1().Skin
+            .Skin = MyServices.Forms.GetSpreadsheetForm().FpSpread1.Skin
         End With
 
         ConfigureKeyMap(spread)
@@ -186,7 +186,7 @@ Module StatTransferBridge
             End If
 
             Try
-                cellValue = GetCellValue(sheetForm.GetFpSpread1_Sheet1(), variable.Row, variable.VarNo)
+                cellValue = GetCellValue(sheetForm.FpSpread1_Sheet1, variable.Row, variable.VarNo)
                 ' valueClass is 0 for nothing usable, 1 for a number and 2 for non-empty text. The
                 ' Select on InternalType below depends on these three codes.
                 If cellValue Is Nothing Then
@@ -523,7 +523,7 @@ Module StatTransferBridge
         End If
 
         ' The value is converted to the Number kind before it is stored.
-        SetCellValue(sheetForm.GetFpSpread1_Sheet1(), row, column, SpreadHelpers.ConvertToValueKind(value, SpreadDefaults.ValueKind.Number))
+        SetCellValue(sheetForm.FpSpread1_Sheet1, row, column, SpreadHelpers.ConvertToValueKind(value, SpreadDefaults.ValueKind.Number))
     End Sub
     ''' <summary>
     ''' The grid header, ColumnNames and UpperColumnNames must be written together. MakeUniqueLabel
@@ -543,7 +543,7 @@ Module StatTransferBridge
             labelText = MakeUniqueLabel(labelText, column, sheetForm._sheetData.UpperColumnNames, sheetForm._sheetData.LastIndex)
         End If
 
-        sheetForm.GetFpSpread1_Sheet1().Columns(column - 1).Label = labelText
+        sheetForm.FpSpread1_Sheet1.Columns(column - 1).Label = labelText
         sheetForm._sheetData.ColumnNames(column) = labelText
         sheetForm._sheetData.UpperColumnNames(column) = UCase(labelText)
 
@@ -627,9 +627,9 @@ Module StatTransferBridge
         Dim cellType As VariantType = VariantType.Empty   'vartype of vbEmpty is intentionally 0
         Dim lastRow As Integer = 0
         Dim row As Integer
-        For row = sheetForm.GetFpSpread1_Sheet1().NonEmptyRowCount To 1 Step -1
-            If GetCellValue(sheetForm.GetFpSpread1_Sheet1(), row, column) IsNot Nothing Then
-                cellType = VarType(GetCellValue(sheetForm.GetFpSpread1_Sheet1(), row, column))
+        For row = sheetForm.FpSpread1_Sheet1.NonEmptyRowCount To 1 Step -1
+            If GetCellValue(sheetForm.FpSpread1_Sheet1, row, column) IsNot Nothing Then
+                cellType = VarType(GetCellValue(sheetForm.FpSpread1_Sheet1, row, column))
             Else
                 cellType = VariantType.Empty
             End If
@@ -644,11 +644,11 @@ Module StatTransferBridge
     End Function
 
     Public Function GetNonEmptyRowCount(ByRef sheetForm As SpreadsheetFrm) As Integer
-        GetNonEmptyRowCount = sheetForm.GetFpSpread1_Sheet1().NonEmptyRowCount
+        GetNonEmptyRowCount = sheetForm.FpSpread1_Sheet1.NonEmptyRowCount
 
     End Function
     Public Function GetNonEmptyColumnCount(ByRef sheetForm As SpreadsheetFrm) As Integer
-        GetNonEmptyColumnCount = sheetForm.GetFpSpread1_Sheet1().NonEmptyColumnCount
+        GetNonEmptyColumnCount = sheetForm.FpSpread1_Sheet1.NonEmptyColumnCount
 
     End Function
 
@@ -665,7 +665,7 @@ Module StatTransferBridge
         Dim lastNewColumn As Integer = startColumn - 1 + count
         Dim insertAt As Integer = startColumn - 1
         With sheetForm
-            .GetFpSpread1_Sheet1().AddColumns(insertAt, count)
+            .FpSpread1_Sheet1.AddColumns(insertAt, count)
             ._sheetData.LastIndex = ._sheetData.LastIndex + count
             ReDim Preserve ._sheetData.ColumnNames(._sheetData.LastIndex)
             ReDim Preserve ._sheetData.UpperColumnNames(._sheetData.LastIndex)
@@ -697,11 +697,11 @@ Module StatTransferBridge
         'required row (Case) label 
         Dim insertAt As Integer = startRow - 1
         With sheetForm
-            .GetFpSpread1_Sheet1().AddRows(insertAt, count)
+            .FpSpread1_Sheet1.AddRows(insertAt, count)
             ._sheetData.FirstIndex = ._sheetData.FirstIndex + count
             ' This must run after FirstIndex is updated so that the width is measured for the new
             ' row count.
-            .GetFpSpread1_Sheet1().RowHeader.Columns(0).Width = MeasureColumnWidth(sheetForm)
+            .FpSpread1_Sheet1.RowHeader.Columns(0).Width = MeasureColumnWidth(sheetForm)
 
         End With
     End Sub
@@ -714,7 +714,7 @@ Module StatTransferBridge
         Try
             Dim canvas As Graphics = sheetForm.CreateGraphics()
 
-            Dim measuredWidth As Integer = CInt(canvas.MeasureString(rowText, sheetForm.GetFpSpread1().Font).Width + 4.0F)
+            Dim measuredWidth As Integer = CInt(canvas.MeasureString(rowText, sheetForm.FpSpread1.Font).Width + 4.0F)
             Return CType(measuredWidth, Single)
         Catch ex As Exception
             Dim fallbackWidth As Integer = ScreenLayoutHelper.ScaleX(25 + 7 * Len(rowText))
@@ -744,9 +744,9 @@ Module StatTransferBridge
 
                 .Spreadsheet._isShown = True
                 .Spreadsheet.Visible = True
-                .Spreadsheet.GetFpSpread1_Sheet1().SetActiveCell(0, 0, True)
-                .Spreadsheet.GetFpSpread1().ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
-                Dim focused As Boolean = .Spreadsheet.GetFpSpread1().Focus()
+                .Spreadsheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+                .Spreadsheet.FpSpread1.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
+                Dim focused As Boolean = .Spreadsheet.FpSpread1.Focus()
             End If
 
             AppHelpers.RestoreAndShow(.Spreadsheet)

@@ -40,99 +40,99 @@ Partial Public NotInheritable Class BorderHistoFrm
         Me.Text = _histogramTitle
         ' These values are set before the ValueChanged handlers are attached, so loading them does
         ' not fire OnMarginValueChanged.
-        GetSpinBoxNc4().Value = BorderHistoSettings.Width
-        GetSpinBoxNc1().Value = BorderHistoSettings.MarginInside
-        GetSpinBoxNc2().Value = BorderHistoSettings.MarginOutside
-        GetSpinBoxNc5().Value = BorderHistoSettings.HistoFillTransparency
-        GetSpinBoxNc3().Value = BorderHistoSettings.PlotFillTransparency
-        GetComboBoxNc1().Text = BorderHistoSettings.NumBars
+        SpinBoxNc4.Value = BorderHistoSettings.Width
+        SpinBoxNc1.Value = BorderHistoSettings.MarginInside
+        SpinBoxNc2.Value = BorderHistoSettings.MarginOutside
+        SpinBoxNc5.Value = BorderHistoSettings.HistoFillTransparency
+        SpinBoxNc3.Value = BorderHistoSettings.PlotFillTransparency
+        ComboBoxNc1.Text = BorderHistoSettings.NumBars
 
         ' Handlers are attached only on the first load; _isInitializing is True after that, so a
         ' later Load does not attach them twice.
         If _isInitializing = False Then
-            AddHandler GetSpinBoxNc4().ValueChanged, AddressOf OnMarginValueChanged
-            AddHandler GetSpinBoxNc1().ValueChanged, AddressOf OnMarginValueChanged
-            AddHandler GetSpinBoxNc2().ValueChanged, AddressOf OnMarginValueChanged
+            AddHandler SpinBoxNc4.ValueChanged, AddressOf OnMarginValueChanged
+            AddHandler SpinBoxNc1.ValueChanged, AddressOf OnMarginValueChanged
+            AddHandler SpinBoxNc2.ValueChanged, AddressOf OnMarginValueChanged
 
-            AddHandler GetSpinBoxNc5().ValueChanged, AddressOf OnMarginValueChanged
-            AddHandler GetSpinBoxNc3().ValueChanged, AddressOf OnMarginValueChanged
+            AddHandler SpinBoxNc5.ValueChanged, AddressOf OnMarginValueChanged
+            AddHandler SpinBoxNc3.ValueChanged, AddressOf OnMarginValueChanged
             Dim DC As String = "10"
-            Dim boundComboBox As ComboBox = GetComboBoxNc1()
+            Dim boundComboBox As ComboBox = ComboBoxNc1
             AppHelpers.LoadComboFromKey(boundComboBox, DC)
-            SetComboBoxNc1(CType(boundComboBox, ComboBoxNC))
+            ComboBoxNc1 = CType(boundComboBox, ComboBoxNC)
 
             ' NumBars is also committed on Leave, so text typed into the box is kept, not just a
             ' picked item.
-            AddHandler GetComboBoxNc1().Leave, AddressOf Any_ComboBoxTextChanged
+            AddHandler ComboBoxNc1.Leave, AddressOf Any_ComboBoxTextChanged
 
-            AddHandler GetComboBoxNc1().SelectedIndexChanged, _
+            AddHandler ComboBoxNc1.SelectedIndexChanged, _
                         AddressOf OnComboSelectionChanged
 
-            AddHandler GetButtonNc1().Click, AddressOf OnDialogButtonClick
-            AddHandler GetButtonNc2().Click, AddressOf OnDialogButtonClick
+            AddHandler ButtonNc1.Click, AddressOf OnDialogButtonClick
+            AddHandler ButtonNc2.Click, AddressOf OnDialogButtonClick
 
             RichTextFormatter.AttachHandlers(Me, RichTextFormatter.ContentKind.Page)
         End If
 
-        Dim boundCombo As ComboBoxNC = GetComboBoxNc4()
+        Dim boundCombo As ComboBoxNC = ComboBoxNc4
         ' Position must be bound before ArrangeControls, which places the margin boxes by
         ' Position.
         BindComboBox(boundCombo, PositionSTR, BorderHistoSettings.Position)
-        SetComboBoxNc4(boundCombo)
+        ComboBoxNc4 = boundCombo
         ArrangeControls()
-        boundCombo = GetComboBoxNc2()
+        boundCombo = ComboBoxNc2
         BindComboBox(boundCombo, StringTable5.GetResourceId(12309), BorderHistoSettings.HistoType)
-        SetComboBoxNc2(boundCombo)
-        boundCombo = GetComboBoxNc3()
+        ComboBoxNc2 = boundCombo
+        boundCombo = ComboBoxNc3
         BindComboBox(boundCombo, StringTable5.GetResourceId(11546), BorderHistoSettings.Faces)
-        SetComboBoxNc3(boundCombo)
+        ComboBoxNc3 = boundCombo
 
-        Dim boundCheckBox As CheckBox = GetCheckBoxNc1()
-        Dim boundPanel As Panel = GetPanelNc9()
+        Dim boundCheckBox As CheckBox = CheckBoxNc1
+        Dim boundPanel As Panel = PanelNc9
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowHistoFill)
-        SetPanelNc9(CType(boundPanel, PanelNC))
-        SetCheckBoxNc1(CType(boundCheckBox, CheckBoxNC))
+        PanelNc9 = CType(boundPanel, PanelNC)
+        CheckBoxNc1 = CType(boundCheckBox, CheckBoxNC)
 
-        boundCheckBox = GetCheckBoxNc2()
+        boundCheckBox = CheckBoxNc2
         boundPanel = panelNc5
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowHistoFrame)
         panelNc5 = CType(boundPanel, PanelNC)
-        SetCheckBoxNc2(CType(boundCheckBox, CheckBoxNC))
+        CheckBoxNc2 = CType(boundCheckBox, CheckBoxNC)
 
-        boundCheckBox = GetCheckBoxNc3()
+        boundCheckBox = CheckBoxNc3
         boundPanel = panelNc6
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowPlotFill)
         panelNc6 = CType(boundPanel, PanelNC)
-        SetCheckBoxNc3(CType(boundCheckBox, CheckBoxNC))
+        CheckBoxNc3 = CType(boundCheckBox, CheckBoxNC)
 
-        boundCheckBox = GetCheckBoxNc4()
+        boundCheckBox = CheckBoxNc4
         boundPanel = panelNc7
         BindCheckBoxToPanel(boundCheckBox, boundPanel, BorderHistoSettings.ShowPlotFrame)
         panelNc7 = CType(boundPanel, PanelNC)
-        SetCheckBoxNc4(CType(boundCheckBox, CheckBoxNC))
+        CheckBoxNc4 = CType(boundCheckBox, CheckBoxNC)
 
-        boundCheckBox = GetCheckBoxNc5()
+        boundCheckBox = CheckBoxNc5
         boundPanel = panelNc10
         BindCheckBoxToPanelInverted(boundCheckBox, boundPanel, BorderHistoSettings.FillColorSource)
         panelNc10 = CType(boundPanel, PanelNC)
-        SetCheckBoxNc5(CType(boundCheckBox, CheckBoxNC))
+        CheckBoxNc5 = CType(boundCheckBox, CheckBoxNC)
 
         Call BindCheckBox(LineColorCheckBox, BorderHistoSettings.LineColorSource)
 
         Call BindCheckBox(FrameBaseCheckBox, BorderHistoSettings.ShowFrameBaseOnly)
 
-        Dim boundButton As SplitButton = GetSplitButton4()
+        Dim boundButton As SplitButton = SplitButton4
         BindFillButton(boundButton, BorderHistoSettings.HistoFill)
-        SetSplitButton4(boundButton)
-        boundButton = GetSplitButton2()
+        SplitButton4 = boundButton
+        boundButton = SplitButton2
         BindFillButton(boundButton, BorderHistoSettings.PlotFill)
-        SetSplitButton2(boundButton)
-        boundButton = GetSplitButton1()
+        SplitButton2 = boundButton
+        boundButton = SplitButton1
         BindLineButton(boundButton, BorderHistoSettings.HistoFrame)
-        SetSplitButton1(boundButton)
-        boundButton = GetSplitButton3()
+        SplitButton1 = boundButton
+        boundButton = SplitButton3
         BindLineButton(boundButton, BorderHistoSettings.PlotFrame)
-        SetSplitButton3(boundButton)
+        SplitButton3 = boundButton
 
         ' Applies the loaded settings to the chart at once, with _isInitializing still False on
         ' the first load.
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class BorderHistoFrm
     ''' Handles Leave on the bar count box: saves the text as typed and reapplies the style.
     ''' </summary>
     Public Sub Any_ComboBoxTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        BorderHistoSettings.NumBars = GetComboBoxNc1().Text
+        BorderHistoSettings.NumBars = ComboBoxNc1.Text
         PersistSettings()
     End Sub
     ''' <summary>
@@ -209,17 +209,17 @@ Partial Public NotInheritable Class BorderHistoFrm
         Dim sndr As ComboBox = sender
         Dim meas_name As String = sndr.Name
         Select Case meas_name
-            Case GetComboBoxNc4().Name
+            Case ComboBoxNc4.Name
                 ' Stored as SelectedIndex, so the list order must match the Position codes 0 and 1
                 ' used by ArrangeControls.
-                BorderHistoSettings.Position = GetComboBoxNc4().SelectedIndex
+                BorderHistoSettings.Position = ComboBoxNc4.SelectedIndex
                 ArrangeControls()
-            Case GetComboBoxNc1().Name
-                BorderHistoSettings.NumBars = GetComboBoxNc1().Text
-            Case GetComboBoxNc2().Name
-                BorderHistoSettings.HistoType = GetComboBoxNc2().SelectedIndex
-            Case GetComboBoxNc3().Name
-                BorderHistoSettings.Faces = GetComboBoxNc3().SelectedIndex
+            Case ComboBoxNc1.Name
+                BorderHistoSettings.NumBars = ComboBoxNc1.Text
+            Case ComboBoxNc2.Name
+                BorderHistoSettings.HistoType = ComboBoxNc2.SelectedIndex
+            Case ComboBoxNc3.Name
+                BorderHistoSettings.Faces = ComboBoxNc3.SelectedIndex
         End Select
         PersistSettings()
     End Sub
@@ -253,10 +253,10 @@ Partial Public NotInheritable Class BorderHistoFrm
         Dim sndr As Button = sender
         Dim meas_name As String = sndr.Name
         Select Case meas_name
-            Case GetButtonNc1().Name
+            Case ButtonNc1.Name
                 _isActive = False
                 Me.Close()
-            Case GetButtonNc2().Name
+            Case ButtonNc2.Name
                 Me.Close()
         End Select
     End Sub

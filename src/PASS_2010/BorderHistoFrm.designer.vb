@@ -762,5 +762,38 @@ Partial Class BorderHistoFrm
         Me.ResumeLayout(False)
 
     End Sub
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents PanelBlueBorder As Global.Controls.PanelBlueBorder
+    Friend WithEvents ComboBoxNc3 As Global.Controls.ComboBoxNC
+    Friend WithEvents ComboBoxNc2 As Global.Controls.ComboBoxNC
+    Friend WithEvents LabelNc9 As Global.Controls.LabelNC
+    Friend WithEvents LabelNc7 As Global.Controls.LabelNC
+    Friend WithEvents CheckBoxNc1 As Global.Controls.CheckBoxNC
+    Friend WithEvents ComboBoxNc1 As Global.Controls.ComboBoxNC
+    Friend WithEvents CheckBoxNc2 As Global.Controls.CheckBoxNC
+    Friend WithEvents SplitButton1 As Global.Controls.SplitButton
+    Friend WithEvents PanelNc9 As Global.Controls.PanelNC
+    Friend WithEvents CheckBoxNc5 As Global.Controls.CheckBoxNC
+    Friend WithEvents SplitButton4 As Global.Controls.SplitButton
+    Friend WithEvents LabelNc6 As Global.Controls.LabelNC
+    Friend WithEvents SpinBoxNc5 As Global.Controls.SpinBoxNC
+    Friend WithEvents LabelNc3 As Global.Controls.LabelNC
+    Friend WithEvents SplitButton2 As Global.Controls.SplitButton
+    Friend WithEvents LabelNc4 As Global.Controls.LabelNC
+    Friend WithEvents SpinBoxNc3 As Global.Controls.SpinBoxNC
+    Friend WithEvents CheckBoxNc3 As Global.Controls.CheckBoxNC
+    Friend WithEvents SplitButton3 As Global.Controls.SplitButton
+    Friend WithEvents CheckBoxNc4 As Global.Controls.CheckBoxNC
+    Friend WithEvents PanelNc11 As Global.Controls.PanelNC
+    Friend WithEvents ComboBoxNc4 As Global.Controls.ComboBoxNC
+    Friend WithEvents SpinBoxNc1 As Global.Controls.SpinBoxNC
+    Friend WithEvents LabelNc8 As Global.Controls.LabelNC
+    Friend WithEvents LabelNc1 As Global.Controls.LabelNC
+    Friend WithEvents SpinBoxNc2 As Global.Controls.SpinBoxNC
+    Friend WithEvents LabelNc2 As Global.Controls.LabelNC
+    Friend WithEvents LabelNc5 As Global.Controls.LabelNC
+    Friend WithEvents SpinBoxNc4 As Global.Controls.SpinBoxNC
+    Friend WithEvents ButtonNc1 As Global.Controls.ButtonNC
+    Friend WithEvents ButtonNc2 As Global.Controls.ButtonNC
 End Class
 End Namespace

@@ -1208,5 +1208,37 @@ Partial NotInheritable Class ChiSquareFrm
         Me.ResumeLayout(False)
 
     End Sub
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents MenuItemTwo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemThree As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorOne As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuItemFour As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemFive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonOne As Global.Controls.ButtonNC
+    Friend WithEvents ButtonThree As Global.Controls.ButtonNC
+    Friend WithEvents TextBoxOne As Global.Controls.TextBoxNC
+    Friend WithEvents LabelFour As Global.Controls.LabelNC
+    Friend WithEvents LabelTwo As Global.Controls.LabelNC
+    Friend WithEvents LabelSeven As Global.Controls.LabelNC
+    Friend WithEvents TextBoxTwo As Global.Controls.TextBoxNC
+    Friend WithEvents TextBoxSix As Global.Controls.TextBoxNC
+    Friend WithEvents TextBoxThree As Global.Controls.TextBoxNC
+    Friend WithEvents LabelSix As Global.Controls.LabelNC
+    Friend WithEvents TextBoxFour As Global.Controls.TextBoxNC
+    Friend WithEvents LabelFive As Global.Controls.LabelNC
+    Friend WithEvents TextBoxFive As Global.Controls.TextBoxNC
+    Friend WithEvents LabelThree As Global.Controls.LabelNC
+    Friend WithEvents GridHeadingPanel As Global.Controls.PanelHeadingUnderlineTop
+    Friend WithEvents PanelTwo As Global.Controls.PanelNC
+    Friend WithEvents GridBorderPanel As Global.Controls.PanelBlueBorder
+    Friend WithEvents SpreadSheet As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents SheetContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItemSix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemSeven As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SheetView As FarPoint.Win.Spread.SheetView
+    Friend WithEvents PanelOne As Global.Controls.PanelNC
+    Friend WithEvents SpinBox As Global.Controls.SpinBoxNC
+    Friend WithEvents ButtonTwo As Global.Controls.ButtonNC
+    Friend WithEvents LabelOne As Global.Controls.LabelNC
 End Class
 End Namespace

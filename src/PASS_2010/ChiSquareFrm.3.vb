@@ -105,18 +105,18 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Dim FSum, FDF, ActualValue, A1, Pvalue As Double
 				Dim Expected() As Double
 				Dim Actual() As Double
-				MaxRow = GetSheetView().NonEmptyRowCount
+				MaxRow = SheetView.NonEmptyRowCount
 				ReDim Actual(MaxRow)
 				ReDim Expected(MaxRow)
 				FTotalFreq = 0
 				FSum = 0.0
 				A1 = 0.0
 				For I = 1 To MaxRow
-					V = Charting.StatTransferBridge.GetCellValue(GetSheetView(), I, 1)
+					V = Charting.StatTransferBridge.GetCellValue(SheetView, I, 1)
 					If Not Len(V) <= 0 Then
 						If IsNumeric(V) Then
 							ActualValue = Math.Abs(CDbl(V))
-							V = Charting.StatTransferBridge.GetCellValue(GetSheetView(), I, 2)
+							V = Charting.StatTransferBridge.GetCellValue(SheetView, I, 2)
 							If Not Len(V) <= 0 Then
 								If IsNumeric(V) Then
 									ExpectedValue = Math.Abs(CDbl(V))
@@ -135,17 +135,17 @@ Partial Public NotInheritable Class ChiSquareFrm
 					End If
 				Next I
 				'All Frequencies Entered. Begin the calculation.
-				V = GetSpinBox().Value
+				V = SpinBox.Value
 				Pvalue = 0.0
 				Pvalue = Math.Abs(CDbl(V))
 				' For example, 5 kept rows with a spin value of 1 give 3.
 				FDF = FTotalFreq - 1.0 - Pvalue
-				GetTextBoxOne().Text = CStr(FTotalFreq)
-				GetTextBoxFive().Text = CStr(FDF)
-				GetTextBoxSix().Text = ""
-				GetTextBoxThree().Text = ""
-				GetTextBoxFour().Text = ""
-				GetTextBoxTwo().Text = CStr(A1)
+				TextBoxOne.Text = CStr(FTotalFreq)
+				TextBoxFive.Text = CStr(FDF)
+				TextBoxSix.Text = ""
+				TextBoxThree.Text = ""
+				TextBoxFour.Text = ""
+				TextBoxTwo.Text = CStr(A1)
 				If Not (FSum > 0) Then Exit Sub
 				For J = 1 To FTotalFreq
 					' This turns the weights into proportions; for example, weights 1, 1 and 2
@@ -160,12 +160,12 @@ Partial Public NotInheritable Class ChiSquareFrm
 					ExpectedValue = A1 * Expected(J)
 					ChiSq = ChiSq + (Math.Pow(ExpectedValue - Actual(J), 2)) / ExpectedValue
 				Next J
-				GetTextBoxSix().Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
+				TextBoxSix.Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
 				Temp = Math.Sqrt(Math.Abs(ChiSq / A1))
-				GetTextBoxFour().Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
+				TextBoxFour.Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
 				If (FDF > 0) Then
 					Prob = 1 - Charting.SpecialFunctions2.ChiSquareCdf(ChiSq, FDF)
-					GetTextBoxThree().Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
+					TextBoxThree.Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
 				End If
 		End Select
 	End Sub

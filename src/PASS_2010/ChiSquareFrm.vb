@@ -23,14 +23,14 @@ Partial Public NotInheritable Class ChiSquareFrm
             Me.Btn_AddtoFav.Image = ScreenLayoutHelper.ResizeImage(Me.Btn_AddtoFav.Image, 0.9, True)
 
             StatTransferBridge.FormatSpread(Me.DataSheet, False)
-            Dim spread As FpSpread = GetSpreadSheet()
+            Dim spread As FpSpread = SpreadSheet
             StatTransferBridge.FormatSpread(spread, False)
-            SetSpreadSheet(spread)
+            SpreadSheet = spread
 
             ConfigureSheetLayout(Me.ActiveSheet)
-            Dim sheet As SheetView = GetSheetView()
+            Dim sheet As SheetView = SheetView
             ConfigureSheetLayout(sheet)
-            SetSheetView(sheet)
+            SheetView = sheet
 
             ResetTextBoxes()
             WireEventHandlers()
@@ -115,16 +115,16 @@ Partial Public NotInheritable Class ChiSquareFrm
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         Select Case keyData
             Case (Keys.Tab)
-                If Me.DataSheet.Focused Or GetSpreadSheet().Focused Then
+                If Me.DataSheet.Focused Or SpreadSheet.Focused Then
                     If Me.MainTabs.SelectedIndex = 0 Then
                         Me.CalculateButton.Focus()
                     Else
-                        GetButtonTwo().Focus()
+                        ButtonTwo.Focus()
                     End If
                     Return True
                 End If
             Case (Keys.Tab Or Keys.Shift)
-                If Me.DataSheet.Focused Or GetSpreadSheet().Focused Then
+                If Me.DataSheet.Focused Or SpreadSheet.Focused Then
                     Me.MainTabs.Focus()
                     Return True
                 End If
@@ -211,9 +211,9 @@ Partial Public NotInheritable Class ChiSquareFrm
                 Select Case CType(d, System.Windows.Forms.ToolStripMenuItem).Name
                     Case Me.PrintMenuItem.Name
                         .Cut()
-                    Case GetMenuItemTwo().Name
+                    Case MenuItemTwo.Name
                         .Copy()
-                    Case GetMenuItemThree().Name
+                    Case MenuItemThree.Name
                         .Paste()
                     Case Me.CopyMenuItem.Name
                         .Undo()
@@ -229,19 +229,19 @@ Partial Public NotInheritable Class ChiSquareFrm
                     ' changes no data and is called directly.
                     CCUA = New FarPoint.Win.Spread.UndoRedo.ClipboardCutUndoAction
                     Me.DataSheet.UndoManager.PerformUndoAction(CCUA)
-                Case GetMenuItemTwo().Name
+                Case MenuItemTwo.Name
                     Me.ActiveSheet.ClipboardCopy()
-                Case GetMenuItemThree().Name
+                Case MenuItemThree.Name
                     CPUA = New FarPoint.Win.Spread.UndoRedo.ClipboardPasteUndoAction
                     Me.DataSheet.UndoManager.PerformUndoAction(CPUA)
-                Case GetMenuItemFour().Name
+                Case MenuItemFour.Name
                     ERRCCD = New ClearRangeUndoAction
                     Me.DataSheet.UndoManager.PerformUndoAction(ERRCCD)
                 Case Me.CopyMenuItem.Name
                     Me.DataSheet.UndoManager.Undo()
                 Case Me.PasteMenuItem.Name
                     Me.DataSheet.UndoManager.Redo()
-                Case GetMenuItemFive().Name
+                Case MenuItemFive.Name
                     Me.CalculateButton.PerformClick()
 
             End Select
@@ -255,12 +255,12 @@ Partial Public NotInheritable Class ChiSquareFrm
         If Me.DataSheet.EditMode = True Then
             Me.PasteMenuItem.Visible = False
             Me.CopyMenuItem.Text = StringTable5.GetResourceId(15486)
-            GetMenuItemFour().Visible = False
-            GetSeparatorOne().Visible = False
+            MenuItemFour.Visible = False
+            SeparatorOne.Visible = False
         Else
-            GetMenuItemFour().Visible = True
+            MenuItemFour.Visible = True
             Me.PasteMenuItem.Visible = True
-            GetSeparatorOne().Visible = True
+            SeparatorOne.Visible = True
             Me.CopyMenuItem.Text = StringTable5.GetResourceId(12679)
 
             If Me.DataSheet.UndoManager.CanUndo = True Then
@@ -298,15 +298,15 @@ Partial Public NotInheritable Class ChiSquareFrm
     End Sub
 
     Private Sub OnSecondSpreadDefaultRendererClick(ByVal d As Object, ByVal e As EventArgs)
-        GetSpreadSheet().FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
+        SpreadSheet.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
 
     Private Sub OnSecondSpreadAlternateRendererClick(ByVal d As Object, ByVal e As EventArgs)
-        GetSpreadSheet().FocusRenderer = SpreadDefaults.SolidFocusRenderer
+        SpreadSheet.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 
     Private Sub OnSecondEditorNotify(ByVal d As Object, ByVal e As EditorNotifyEventArgs)
-        GetMenuItemSix().Enabled = True
+        MenuItemSix.Enabled = True
     End Sub
 
     Private Sub OnSecondSheetViewChanged(ByVal d As Object, ByVal e As SheetViewEventArgs)
@@ -314,8 +314,8 @@ Partial Public NotInheritable Class ChiSquareFrm
         CalculateChiSquare(CalculationMode.GoodnessOfFit)
     End Sub
     Private Sub OnSecondEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs)
-        GetSpreadSheet().EditingControl.ContextMenuStrip = GetContextMenu()
-        GetMenuItemSix().Enabled = False
+        SpreadSheet.EditingControl.ContextMenuStrip = GetContextMenu()
+        MenuItemSix.Enabled = False
     End Sub
 
     Private Sub OnThirdSheetViewChanged(ByVal d As Object, ByVal e As System.EventArgs)

@@ -1376,5 +1376,60 @@ Partial Public NotInheritable Class FillColorFrm
 
 #End Region
 
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuB As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItem16 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem18 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem19 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem20 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorPreviewBox As Global.Controls.PictureBoxNC
+    Friend WithEvents SecondSpinBox2 As Global.Controls.SpinBoxNC
+    Friend WithEvents ContextMenuA As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem15 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ValueSpinBox As Global.Controls.SpinBoxNC
+    Friend WithEvents MenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApplySplitButton As Global.Controls.SplitButton
+    Friend WithEvents ColorDropDownButton As Global.Controls.DropDownButton
+    Friend WithEvents StyleDropDownButton As Global.Controls.DropDownButton
+    Friend WithEvents OkButton As Global.Controls.ButtonNC
+    Friend WithEvents CancelButton As Global.Controls.ButtonNC
+    Friend WithEvents SwatchBox As Global.Controls.PictureBoxNC
+    Friend WithEvents PreviewBox As Global.Controls.PictureBoxNC
+    Friend WithEvents ResetButton As Global.Controls.ButtonNC
+    Friend WithEvents ConfirmSplitButton As Global.Controls.SplitButton
+    Friend WithEvents SecondLabel2 As Global.Controls.LabelNC
+    Friend WithEvents TitleLabel As Global.Controls.LabelNC
+    Friend WithEvents ValueLabel As Global.Controls.LabelNC
+    Friend WithEvents ColorPanel As Global.Controls.PanelNC
+    Friend WithEvents InfoLabel As Global.Controls.LabelNC
+    Friend WithEvents StatusLabel As Global.Controls.LabelNC
+    Friend WithEvents CaptionLabel As Global.Controls.LabelNC
+    Friend WithEvents BorderPanel As Global.Controls.PanelBlueBorder
+    Friend WithEvents ContentPanel As Global.Controls.PanelNC
+    Friend WithEvents ThirdLabel2 As Global.Controls.LabelNC
+    Friend WithEvents SidePanel As Global.Controls.PanelNC
+    Friend WithEvents HintLabel As Global.Controls.LabelNC
+    Friend WithEvents BackPanel As Global.Controls.PanelFormBack
+    Friend WithEvents HeaderPanel As Global.Controls.PanelNC
+    Friend WithEvents FooterPanel As Global.Controls.PanelNC
 End Class
 End Namespace

@@ -4,7 +4,7 @@ Partial Public NotInheritable Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
     'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
+    Private _components As System.ComponentModel.IContainer
 
     ''' <summary>
     ''' Every control field is WithEvents, so assigning a new instance to one detaches its
@@ -206,8 +206,8 @@ Partial Public NotInheritable Class FillColorFrm
             ' components stays Nothing when the designer adds nothing that needs it, which the
             ' check allows for. When disposing is False the call comes from the finalizer, so
             ' other managed objects are left alone.
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)

@@ -27,7 +27,7 @@ Partial Public NotInheritable Class LineDetailFrm
     Friend Sub RefreshPreview()
 
         ' Draw the image to the target PictureBox.
-        Call PlotHelpers.DrawPreviewIcon(Me.GetPictureBox2, _lineGroups, _symbolGroups)
+        Call PlotHelpers.DrawPreviewIcon(Me.PictureBox2, _lineGroups, _symbolGroups)
 
         Call AxisTextDrawing.ApplyLineGroups(_isChanging, _currentGroup, _lineGroups)
 
@@ -64,8 +64,8 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler PatternButton.GetWindowReady, AddressOf OnStyleSelectClick
             AddHandler PatternButton.ButtonClicked, AddressOf OnStyleButtonClick
 
-            AddHandler GetDropDownButton.GetWindowReady, AddressOf OnStyleSelectClick
-            AddHandler GetDropDownButton.ButtonClicked, AddressOf OnStyleButtonClick
+            AddHandler DropDownButton.GetWindowReady, AddressOf OnStyleSelectClick
+            AddHandler DropDownButton.ButtonClicked, AddressOf OnStyleButtonClick
 
             AddHandler StartCapsButton.GetWindowReady, AddressOf OnStyleSelectClick
             AddHandler StartCapsButton.ButtonClicked, AddressOf OnStyleButtonClick
@@ -77,9 +77,9 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler splitButton3.ButtonClicked, AddressOf OnStyleButtonClick
             AddHandler splitButton3.CustomButtonClicked, AddressOf OnFillButtonClick
 
-            AddHandler GetButton3.Click, AddressOf OnStyleButtonClick
-            AddHandler GetButton2.Click, AddressOf OnOkCancelClick
-            AddHandler GetButton.Click, AddressOf OnOkCancelClick
+            AddHandler Button3.Click, AddressOf OnStyleButtonClick
+            AddHandler Button2.Click, AddressOf OnOkCancelClick
+            AddHandler Button.Click, AddressOf OnOkCancelClick
 
             radioButton8.Text = "&Line Style " + _lineGroups.Grp.ToString + "..."
 
@@ -109,7 +109,7 @@ Partial Public NotInheritable Class LineDetailFrm
 
             ' Runs whatever the fill type, so the split button shows the group's fill even while
             ' it is disabled.
-            Call PlotHelpers.SetSplitButtonFill(1, 0, Me.GetSplitButton3, Me._lineGroups.Group(Me._lineGroups.Grp).Fill)
+            Call PlotHelpers.SetSplitButtonFill(1, 0, Me.splitButton3, Me._lineGroups.Group(Me._lineGroups.Grp).Fill)
 
             Select Case _lineGroups.Group(_lineGroups.Grp).WidthType
 
@@ -169,12 +169,12 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler _radioTransparencyCustom.CheckedChanged, AddressOf OnOptionCheckedChanged
 
             ' Handle the ValueChanged event for the two spin controls.
-            GetSpinBox2.Value = CType(_lineGroups.Group(_lineGroups.Grp).Style.Width, Decimal)
+            SpinBox2.Value = CType(_lineGroups.Group(_lineGroups.Grp).Style.Width, Decimal)
             ' Both spin values are loaded before their ValueChanged handlers are added, so loading
             ' them does not call OnWidthValueChanged.
             GetSpinBox3.Value = CType(_lineGroups.Group(_lineGroups.Grp).Transparency, Decimal)
 
-            AddHandler GetSpinBox2.ValueChanged, AddressOf OnWidthValueChanged
+            AddHandler SpinBox2.ValueChanged, AddressOf OnWidthValueChanged
             ' Width and transparency share one handler.
             AddHandler GetSpinBox3.ValueChanged, AddressOf OnWidthValueChanged
 
@@ -186,7 +186,7 @@ Partial Public NotInheritable Class LineDetailFrm
             Call RefreshPreview()
 
             ' Copy the base PictureBox to the drop-down picture box.
-            GetPictureBox.Image = GetPictureBox2.Image
+            PictureBox.Image = PictureBox2.Image
 
         End If
 

@@ -40,19 +40,19 @@ Partial Public NotInheritable Class LineDetailFrm
                     Dim fillButton As SplitButton = splitButton3
                     PlotHelpers.SetSplitButtonFill(1, fillIndex, fillButton, _lineGroups.Group(_lineGroups.Grp).Fill)
                     splitButton3 = fillButton
-                Case GetDropDownButton().Name
-                    PlotHelpers.ApplyLineFormatStyle(GetDropDownButton().SelectedIndex + 1, _lineGroups.Group(_lineGroups.Grp))
+                Case DropDownButton.Name
+                    PlotHelpers.ApplyLineFormatStyle(DropDownButton.SelectedIndex + 1, _lineGroups.Group(_lineGroups.Grp))
                     ' Choosing these radios sets every type flag of the group to 0 (the custom
                     ' choice), so the values the preset just wrote are the ones used.
                     radioButton10.Checked = True
                     radioButton14.Checked = True
                     radioButton12.Checked = True
-                    GetTransparencyCustomRadio().Checked = True
+                    TransparencyCustomRadio.Checked = True
                     RenderHelpers.SortLineGroups(_lineGroups)
                     ' Reloads all controls, because a preset changes fill, width, pattern and
                     ' arrows together.
                     LoadGroupSettings()
-                Case GetButton3().Name
+                Case Button3.Name
                     GraphicsHelpers.ResolveLineFormat(_lineGroups, _symbolGroups, lineFormat)
                     ' The save dialog gets a clone rather than lineFormat itself.
                     My.Forms.SaveLineFrm._lineFormat = CType(AppHelpers.DeepClone(lineFormat), Charting2.LineFormatStructure)
@@ -93,23 +93,23 @@ Partial Public NotInheritable Class LineDetailFrm
                 Dim fillButton As SplitButton = splitButton3
                 PlotHelpers.ConfigureButtonColors(fillButton)
                 splitButton3 = fillButton
-            Case GetDropDownButton().Name
-                dropDown = GetDropDownButton()
+            Case DropDownButton.Name
+                dropDown = DropDownButton
                 PlotHelpers.ConfigureButtonMode(3, dropDown)
-                SetDropDownButton(dropDown)
+                DropDownButton = dropDown
         End Select
     End Sub
 
     Private Sub OnOkCancelClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Select Case CType(sender, Button).Name
-            Case GetButton2().Name
+            Case Button2.Name
                 ' Lets the caller tell Cancel from OK once the form has closed.
                 _accepted = False
                 Dim TempLineGroup As New Charting2.LineFormatStructure()
                 GraphicsHelpers.ResolveLineFormat(_lineGroups, _symbolGroups, TempLineGroup)
                 RenderHelpers.SortLineFormats(TempLineGroup)
                 Me.Close()
-            Case GetButton().Name
+            Case Button.Name
                 _accepted = True
                 Me.Close()
         End Select
@@ -117,9 +117,9 @@ Partial Public NotInheritable Class LineDetailFrm
 
     Private Sub OnWidthValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Select Case CType(sender, NumericUpDown).Name
-            Case GetSpinBox2().Name
+            Case SpinBox2.Name
                 ' CInt rounds a Decimal to even, so 2.5 becomes 2.
-                _lineGroups.Group(_lineGroups.Grp).Style.Width = CInt(GetSpinBox2().Value)
+                _lineGroups.Group(_lineGroups.Grp).Style.Width = CInt(SpinBox2.Value)
             Case GetSpinBox3().Name
                 _lineGroups.Group(_lineGroups.Grp).Transparency = CInt(GetSpinBox3().Value)
         End Select
@@ -154,11 +154,11 @@ Partial Public NotInheritable Class LineDetailFrm
                     Dim GroupNum As Integer = .Grp
                     If radioButton12.Checked Then
                         .Group(GroupNum).WidthType = 0
-                        GetSpinBox2().Enabled = True
+                        SpinBox2.Enabled = True
                     End If
                     If radioButton11.Checked Then
                         .Group(GroupNum).WidthType = 1
-                        GetSpinBox2().Enabled = False
+                        SpinBox2.Enabled = False
                     End If
                 End With
             ' RadioButton13 is handled here through RadioButton14 unchecking.
@@ -167,22 +167,22 @@ Partial Public NotInheritable Class LineDetailFrm
                     Dim GroupNum As Integer = .Grp
                     If radioButton14.Checked Then
                         .Group(GroupNum).StyleType = 0
-                        GetPanelNC9().Enabled = True
+                        PanelNC9.Enabled = True
                     End If
                     If radioButton13.Checked Then
                         .Group(GroupNum).StyleType = 1
-                        GetPanelNC9().Enabled = False
+                        PanelNC9.Enabled = False
                     End If
                 End With
             ' The line-default radio is handled here through the custom radio unchecking.
-            Case GetTransparencyCustomRadio().Name
+            Case TransparencyCustomRadio.Name
                 With _lineGroups
                     Dim GroupNum As Integer = .Grp
-                    If GetTransparencyCustomRadio().Checked Then
+                    If TransparencyCustomRadio.Checked Then
                         .Group(GroupNum).TransparencyType = 0
                         GetSpinBox3().Enabled = True
                     End If
-                    If GetTransparencyLineDefaultRadio().Checked Then
+                    If TransparencyLineDefaultRadio.Checked Then
                         .Group(GroupNum).TransparencyType = 1
                         GetSpinBox3().Enabled = False
                     End If
@@ -202,7 +202,7 @@ Partial Public NotInheritable Class LineDetailFrm
         ' Width is kept at least 1 in the group itself, so a stored 0 becomes 1 and the spin box
         ' gets a value it can hold.
         If _lineGroups.Group(GroupNum).Style.Width < 1 Then _lineGroups.Group(GroupNum).Style.Width = 1
-        GetSpinBox2().Value = SpecialFunctions.Maximum(_lineGroups.Group(GroupNum).Style.Width, 1)
+        SpinBox2.Value = SpecialFunctions.Maximum(_lineGroups.Group(GroupNum).Style.Width, 1)
 
         Dim dropDown As DropDownButton = PatternButton
         PlotHelpers.SetDropDownPattern(_lineGroups, dropDown)

@@ -854,5 +854,38 @@ Partial Class LineDetailFrm
 
     End Sub
 
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents PanelBlueBorder As Global.Controls.PanelBlueBorder
+    Friend WithEvents PanelNC10 As Global.Controls.PanelNC
+    Friend WithEvents TransparencySpin As Global.Controls.SpinBoxNC
+    Friend WithEvents TransparencyLineDefaultRadio As Global.Controls.RadioButtonNC
+    Friend WithEvents TransparencyCustomRadio As Global.Controls.RadioButtonNC
+    Friend WithEvents PanelNC9 As Global.Controls.PanelNC
+    Friend WithEvents TransparencyHintLabel As Global.Controls.LabelNC
+    Friend WithEvents SpinBox2 As Global.Controls.SpinBoxNC
+    Friend WithEvents PanelNC5 As Global.Controls.PanelNC
+    Friend WithEvents DropDownButton As Global.Controls.DropDownButton
+    Friend WithEvents Label As Global.Controls.LabelNC
+    Friend WithEvents Label2 As Global.Controls.LabelNC
+    Friend WithEvents PictureBox As Global.Controls.PictureBoxNC
+    Friend WithEvents PictureBox2 As Global.Controls.PictureBoxNC
+    Friend WithEvents Button As Global.Controls.ButtonNC
+    Friend WithEvents Button3 As Global.Controls.ButtonNC
+    Friend WithEvents Button2 As Global.Controls.ButtonNC
+    Friend WithEvents PanelNC As Global.Controls.PanelNC
+    Friend WithEvents SplitButton As Global.Controls.SplitButton
+    Friend WithEvents HeadingLine As Global.Controls.HeadingLine
+    Friend WithEvents RadioButton As Global.Controls.RadioButtonNC
+    Friend WithEvents RadioButton2 As Global.Controls.RadioButtonNC
+    Friend WithEvents SpinBox As Global.Controls.SpinBoxNC
+    Friend WithEvents HeadingLine2 As Global.Controls.HeadingLine
+    Friend WithEvents RadioButton3 As Global.Controls.RadioButtonNC
+    Friend WithEvents RadioButton4 As Global.Controls.RadioButtonNC
+    Friend WithEvents PanelNC4 As Global.Controls.PanelNC
+    Friend WithEvents HeadingLine3 As Global.Controls.HeadingLine
+    Friend WithEvents RadioButton5 As Global.Controls.RadioButtonNC
+    Friend WithEvents RadioButton6 As Global.Controls.RadioButtonNC
+    Friend WithEvents RadioButton7 As Global.Controls.RadioButtonNC
+    Friend WithEvents SplitButton2 As Global.Controls.SplitButton
 End Class
 End Namespace

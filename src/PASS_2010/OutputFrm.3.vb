@@ -47,9 +47,9 @@ Partial Public NotInheritable Class OutputFrm
 		Me.SetViewMode(CInt(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101254), CStr(1), 500)))
 		Me.GetComboBox().Text = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101271), StringTable5.GetResourceId(93823), 500)
 		Me.SetPageFitState(CType(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101288), CStr(0), 500), _PageFit), True)
-		Dim tip As ToolTip = Me.GetToolTip()
+		Dim tip As ToolTip = Me.toolTip
 		ToolTipStyler.ConfigureToolTip(tip, Me)
-		Me.SetToolTip(tip)
+		toolTip = tip
 		Me.textControl1.AllowUndo = True
 		_initialized = True
 

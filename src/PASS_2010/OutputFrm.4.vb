@@ -161,7 +161,7 @@ Partial Public NotInheritable Class OutputFrm
                 Dim optionsForm As Form = MyServices.Forms.GetOptionsForm()
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, optionsForm)
                 MyServices.Forms.SetOptionsForm(CType(optionsForm, OptionsFrm))
-                MyServices.Forms.GetOptionsForm().GetMainTabControl().SelectedIndex = 2
+                MyServices.Forms.GetOptionsForm().MainTabControl.SelectedIndex = 2
                 ' The flag is set while the dialog is open and cleared afterwards, whatever the
                 ' dialog result.
                 AppGlobals.IsDirty = True

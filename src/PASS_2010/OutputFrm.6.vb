@@ -240,9 +240,9 @@ Partial Public NotInheritable Class OutputFrm
             ' Both OutputForm and ActiveOutputForm get the same checkbox and menu check state, so
             ' the two windows always show IsLoaded the same way.
             AppGlobals.OutputForm.GetCheckBox().Checked = AppGlobals.IsLoaded
-            AppGlobals.OutputForm.get_ClickMenuItem2().Checked = AppGlobals.IsLoaded
+            AppGlobals.OutputForm.ClickMenuItem2.Checked = AppGlobals.IsLoaded
             AppGlobals.ActiveOutputForm.GetCheckBox().Checked = AppGlobals.IsLoaded
-            AppGlobals.ActiveOutputForm.get_ClickMenuItem2().Checked = AppGlobals.IsLoaded
+            AppGlobals.ActiveOutputForm.ClickMenuItem2.Checked = AppGlobals.IsLoaded
             AppGlobals.IsSaved = False
         End If
     End Sub

@@ -19,7 +19,7 @@ Partial Public NotInheritable Class PassFrm
                 btn = Me.GetButtonOrange1()
                 tb.Image = AppGlobals.RegionRecords(CInt(tb.Tag)).Image
             Case ButtonState.Standard
-                btn = Me.GetOkButton()
+                btn = Me.OkButton
                 tb.Image = ScreenLayoutHelper.ResizeImage(AppGlobals.RegionRecords(CInt(tb.Tag)).ImageLarge, 0.5, True)
             Case ButtonState.Advanced
                 btn = Me.GetSelectedButton()
@@ -291,7 +291,7 @@ Partial Public NotInheritable Class PassFrm
                 Me.GetMenuItemThree().PerformClick()
                 Me.GetPanelTwo().Focus()
             Case Me.GetButtonOrange3().Name
-                Me.GetToolStripMenuItem3().PerformClick()
+                Me.ToolStripMenuItem3.PerformClick()
             Case Me.GetButtonOrange2().Name
                 Me.Menu_Help_Support.PerformClick()
         End Select

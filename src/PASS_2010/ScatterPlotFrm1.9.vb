@@ -62,7 +62,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							Me.GetPanel103().Enabled = False
 
-							Me.GetPanel6().Enabled = False
+							Me.Panel6.Enabled = False
 
 						Case Else
 
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							Me.GetPanel103().Enabled = True
 
-							Me.GetPanel6().Enabled = True
+							Me.Panel6.Enabled = True
 
 					End Select
 
@@ -92,13 +92,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.VLab(TempS1Index).Show = 0
 
-							Me.GetPanel15().Enabled = False
+							Me.panel15.Enabled = False
 
 						Case Else
 
 							_plot.Legend.VLab(TempS1Index).Show = 1
 
-							Me.GetPanel15().Enabled = True
+							Me.panel15.Enabled = True
 					End Select
 
 					Call StartBackgroundWork()

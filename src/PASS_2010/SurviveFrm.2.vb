@@ -57,7 +57,7 @@ Partial Public NotInheritable Class SurviveFrm
             ' The Submit image is shrunk to 0.9 even when screen scaling is off.
             SubmitButton.Image = ScreenLayoutHelper.ResizeImage(SubmitButton.Image, 0.9, True)
 
-            ScreenLayoutHelper.PlaceFormOnScreen(Me, 762, 815, 539, 815, GetPageTabs().SelectedIndex, 0)
+            ScreenLayoutHelper.PlaceFormOnScreen(Me, 762, 815, 539, 815, PageTabs.SelectedIndex, 0)
 
             InitializeValueBoxes()
 
@@ -68,21 +68,21 @@ Partial Public NotInheritable Class SurviveFrm
             PanelLayout.IndexVisiblePanels()
             ' The design-time splitter distance is scaled once and kept as the minimum, then
             ' applied back to the splitter.
-            _minSplitDistance = ScreenLayoutHelper.ScaleX(GetMainSplitter().SplitterDistance)
+            _minSplitDistance = ScreenLayoutHelper.ScaleX(MainSplitter.SplitterDistance)
             _activeTabIndex = _minSplitDistance
-            GetMainSplitter().SplitterDistance = _minSplitDistance
-            GetMainSplitter().IsSplitterFixed = False
+            MainSplitter.SplitterDistance = _minSplitDistance
+            MainSplitter.IsSplitterFixed = False
 
             _propertyIndex = Me.Height
 
-            GetPageTabs().MinimumSize = New System.Drawing.Size(ScreenLayoutHelper.ScaleX(498), ScreenLayoutHelper.ScaleY(680))
+            PageTabs.MinimumSize = New System.Drawing.Size(ScreenLayoutHelper.ScaleX(498), ScreenLayoutHelper.ScaleY(680))
 
             ' Undock first so the explicit Height below sticks; a docked control is sized by its
             ' parent's layout instead.
-            GetPageTabs().Dock = System.Windows.Forms.DockStyle.None
+            PageTabs.Dock = System.Windows.Forms.DockStyle.None
             ' This fills the status panel's inner height, e.g. 700 high with 10 top and 10 bottom
             ' padding gives 680.
-            GetPageTabs().Height = GetStatusPanel().Height - GetStatusPanel().Padding.Top - GetStatusPanel().Padding.Bottom
+            PageTabs.Height = StatusPanel.Height - StatusPanel.Padding.Top - StatusPanel.Padding.Bottom
 
             _isRefreshing = True
 
@@ -93,7 +93,7 @@ Partial Public NotInheritable Class SurviveFrm
     Private Overloads Sub OnFormClosing(ByVal d As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' The selected tab index is stored as text alongside the window state.
-        ScreenLayoutHelper.SaveWindowState(Me, CStr(GetPageTabs().SelectedIndex))
+        ScreenLayoutHelper.SaveWindowState(Me, CStr(PageTabs.SelectedIndex))
         _isCalculated = False
     End Sub
 

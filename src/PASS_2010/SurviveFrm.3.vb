@@ -52,16 +52,16 @@ Partial Public NotInheritable Class SurviveFrm
 
         Dim frmID As Integer
         frmID = _activeTabIndex
-        Dim splitter As SplitContainer = GetMainSplitter()
+        Dim splitter As SplitContainer = MainSplitter
         AppHelpers.SetSplitPanelCollapsed(frmID, splitter)
         ' The splitter is written back after the collapse setting is applied to it.
-        SetMainSplitter(splitter)
+        MainSplitter = splitter
 
-        With GetPageTabs()
+        With PageTabs
             ' The tabs fill the status panel's inner area, e.g. height 400 with padding 5 top and
             ' 5 bottom gives 390.
-            .Height = (GetStatusPanel().Height - GetStatusPanel().Padding.Top) - GetStatusPanel().Padding.Bottom
-            .Width = (GetStatusPanel().Width - GetStatusPanel().Padding.Left) - GetStatusPanel().Padding.Right
+            .Height = (StatusPanel.Height - StatusPanel.Padding.Top) - StatusPanel.Padding.Bottom
+            .Width = (StatusPanel.Width - StatusPanel.Padding.Left) - StatusPanel.Padding.Right
             .Refresh()
         End With
     End Sub
@@ -106,16 +106,16 @@ Partial Public NotInheritable Class SurviveFrm
         If _isRefreshing Then
             ' The splitter distance is capped at _minSplitDistance and then stored in
             ' _activeTabIndex. Resize reuses that value.
-            If GetMainSplitter().SplitterDistance > _minSplitDistance Then
-                GetMainSplitter().SplitterDistance = _minSplitDistance
+            If MainSplitter.SplitterDistance > _minSplitDistance Then
+                MainSplitter.SplitterDistance = _minSplitDistance
             End If
-            _activeTabIndex = GetMainSplitter().SplitterDistance
-            Dim splitter As SplitContainer = GetMainSplitter()
+            _activeTabIndex = MainSplitter.SplitterDistance
+            Dim splitter As SplitContainer = MainSplitter
             AppHelpers.SetSplitPanelCollapsed(_activeTabIndex, splitter)
-            SetMainSplitter(splitter)
+            MainSplitter = splitter
 
-            With GetPageTabs()
-                .Width = (GetStatusPanel().Width - GetStatusPanel().Padding.Left) - GetStatusPanel().Padding.Right
+            With PageTabs
+                .Width = (StatusPanel.Width - StatusPanel.Padding.Left) - StatusPanel.Padding.Right
                 .Refresh()
             End With
         End If
@@ -132,19 +132,19 @@ Partial Public NotInheritable Class SurviveFrm
 
         ' Indexes 0 to 17, matching the loop bound below.
         ReDim _textBoxes(17)
-        _textBoxes(0) = GetFilterTextBox()
+        _textBoxes(0) = FilterTextBox
         _textBoxes(1) = CodeTextBox
-        _textBoxes(2) = GetValueTextBox()
+        _textBoxes(2) = ValueTextBox
         _textBoxes(3) = NameTextBox
-        _textBoxes(4) = GetSearchInputBox()
+        _textBoxes(4) = SearchInputBox
         _textBoxes(5) = GetExtraTextBox()
-        _textBoxes(6) = GetNoteTextBox()
-        _textBoxes(7) = GetEmailTextBox()
-        _textBoxes(8) = GetSearchTextBox()
-        _textBoxes(9) = GetCommentTextBox()
-        _textBoxes(10) = GetAddressTextBox()
-        _textBoxes(11) = GetUserTextBox()
-        _textBoxes(12) = GetPasswordTextBox()
+        _textBoxes(6) = NoteTextBox
+        _textBoxes(7) = EmailTextBox
+        _textBoxes(8) = SearchTextBox
+        _textBoxes(9) = CommentTextBox
+        _textBoxes(10) = AddressTextBox
+        _textBoxes(11) = UserTextBox
+        _textBoxes(12) = PasswordTextBox
         _textBoxes(13) = TotalTextBox
         _textBoxes(14) = CodeTextBox
         _textBoxes(15) = NameTextBox

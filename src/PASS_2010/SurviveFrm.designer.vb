@@ -937,5 +937,49 @@ Partial Class SurviveFrm
         Me.ResumeLayout(False)
 
     End Sub
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents FormBackPanel As Global.Controls.PanelFormBack
+    Friend WithEvents MainSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolbarPanel As Global.Controls.PanelNC
+    Friend WithEvents StatusPanel As Global.Controls.PanelNC
+    Friend WithEvents PageTabs As Global.Controls.TabControlNC
+    Friend WithEvents FirstTabPage As System.Windows.Forms.TabPage
+    Friend WithEvents LowerBorderPanel As Global.Controls.PanelBlueBorder
+    Friend WithEvents BodyPanel As Global.Controls.PanelNC
+    Friend WithEvents ErrorMessageLabel As Global.Controls.LabelNC
+    Friend WithEvents InfoLabel As Global.Controls.LabelNC
+    Friend WithEvents ValueTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents StatusLabel As Global.Controls.LabelNC
+    Friend WithEvents CountLabel As Global.Controls.LabelNC
+    Friend WithEvents UserTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents SummaryLabel As Global.Controls.LabelNC
+    Friend WithEvents PasswordTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents ResultLabel As Global.Controls.LabelNC
+    Friend WithEvents FilterTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents SearchInputBox As Global.Controls.TextBoxNC
+    Friend WithEvents AddressTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents PhoneLabel As Global.Controls.LabelNC
+    Friend WithEvents CommentTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents ErrorLabel As Global.Controls.LabelNC
+    Friend WithEvents SearchTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents WarningLabel As Global.Controls.LabelNC
+    Friend WithEvents HintLabel As Global.Controls.LabelNC
+    Friend WithEvents NoteTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents CaptionLabel As Global.Controls.LabelNC
+    Friend WithEvents EmailTextBox As Global.Controls.TextBoxNC
+    Friend WithEvents AccentBorderPanel As Global.Controls.PanelBlueBorder
+    Friend WithEvents SidebarPanel As Global.Controls.PanelNC
+    Friend WithEvents TopHeadingUnderline As Global.Controls.PanelHeadingUnderlineTop
+    Friend WithEvents BlueBorderPanel2 As Global.Controls.PanelBlueBorder
+    Friend WithEvents HeadingUnderlinePanel2 As Global.Controls.PanelHeadingUnderlineTop
+    Friend WithEvents TitleLabel2 As Global.Controls.LabelNC
+    Friend WithEvents NameTextBox2 As Global.Controls.TextBoxNC
+    Friend WithEvents DescriptionLabel2 As Global.Controls.LabelNC
+    Friend WithEvents CodeTextBox2 As Global.Controls.TextBoxNC
+    Friend WithEvents FooterPanel2 As Global.Controls.PanelNC
+    Friend WithEvents SubtitleLabel2 As Global.Controls.LabelNC
+    Friend WithEvents SideBorderPanel As Global.Controls.PanelBlueBorder
+    Friend WithEvents TopPanel As Global.Controls.PanelNC
+    Friend WithEvents ActionButton As Global.Controls.ButtonNC
 End Class
 End Namespace
