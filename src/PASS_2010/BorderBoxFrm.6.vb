@@ -119,7 +119,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 		SaveState()
 
 	End Sub
-	Private Sub SetupPopupFill(ByRef Control As SplitButton, ByRef FlData As Charting2.FillStructure)
+	Private Sub InitializeFillButton(ByRef Control As SplitButton, ByRef FlData As Charting2.FillStructure)
 		' Handlers are attached only while _isInitialized is False, so later setup calls just
 		' redraw the button and never stack duplicate handlers that would run SaveState more than
 		' once per click.
@@ -131,7 +131,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 
 		PlotHelpers.SetSplitButtonFill(1, 0, Control, FlData)
 	End Sub
-	Private Sub SetupPopupLine(ByRef XbtnLineData As SplitButton, ByRef LnData As Charting2.LineGroupsStructure)
+	Private Sub InitializeLineButton(ByRef XbtnLineData As SplitButton, ByRef LnData As Charting2.LineGroupsStructure)
 		If Not _isInitialized Then
 			AddHandler XbtnLineData.GetWindowReady, AddressOf OnSplitButtonClick
 			AddHandler XbtnLineData.ButtonClicked, AddressOf SetPopupBoxFrame
@@ -140,12 +140,12 @@ Partial Public NotInheritable Class BorderBoxFrm
 
 		PlotHelpers.DrawLineStyleButton(0, XbtnLineData, LnData)
 	End Sub
-	Private Sub SetupPopupWall(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel As System.Windows.Forms.Panel, ByRef Value As Integer)
+	Private Sub InitializeColorSourceCheckBox(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel As System.Windows.Forms.Panel, ByRef Value As Integer)
 		If Not _isInitialized Then
 			AddHandler Control.CheckedChanged, AddressOf OnShowOptionCheckChanged
 		End If
 
-		' This is the reverse of SetupPopupCheck: a zero value enables the panel and leaves the
+		' This is the reverse of InitializeCheckBox: a zero value enables the panel and leaves the
 		' box unchecked.
 		If Value = 0 Then
 			Panel.Enabled = True
@@ -156,7 +156,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 		End If
 
 	End Sub
-	Private Sub SetupPopupColor(ByRef XbtnOutsideColorData As SplitButton, ByRef OutData As Integer)
+	Private Sub InitializePointButton(ByRef XbtnOutsideColorData As SplitButton, ByRef OutData As Integer)
 		If Not _isInitialized Then
 			AddHandler XbtnOutsideColorData.ButtonClicked, AddressOf SetPopupBoxFrame
 			AddHandler XbtnOutsideColorData.CustomButtonClicked, AddressOf CustomSetPopupBoxFrame
@@ -165,7 +165,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 
 		PlotHelpers.DrawButtonPattern(0, XbtnOutsideColorData, OutData)
 	End Sub
-	Private Sub SetupPopupCheck(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel1 As System.Windows.Forms.Panel, ByRef Panel2 As System.Windows.Forms.Panel, ByRef Value As Integer)
+	Private Sub InitializeCheckBox(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel1 As System.Windows.Forms.Panel, ByRef Panel2 As System.Windows.Forms.Panel, ByRef Value As Integer)
 		' The handler is attached before Checked is set, so if this changes the checked state on
 		' first setup, OnShowOptionCheckChanged runs too.
 		If Not _isInitialized Then
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 		End If
 
 	End Sub
-	Private Sub SetupPopupCheck(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel As System.Windows.Forms.Panel, ByRef Value As Integer)
+	Private Sub InitializeCheckBox(ByRef Control As System.Windows.Forms.CheckBox, ByRef Panel As System.Windows.Forms.Panel, ByRef Value As Integer)
 		If Not _isInitialized Then
 			AddHandler Control.CheckedChanged, AddressOf OnShowOptionCheckChanged
 		End If
@@ -198,7 +198,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 		End If
 
 	End Sub
-	Private Sub SetupPopupCheck(ByRef Control As System.Windows.Forms.CheckBox, ByRef Value As Integer)
+	Private Sub InitializeCheckBox(ByRef Control As System.Windows.Forms.CheckBox, ByRef Value As Integer)
 		If Not _isInitialized Then
 			AddHandler Control.CheckedChanged, AddressOf OnShowOptionCheckChanged
 		End If

@@ -314,7 +314,7 @@ Partial Public NotInheritable Class ChiSquareFrm
         CalculateChiSquare(CalculationMode.GoodnessOfFit)
     End Sub
     Private Sub OnSecondEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs)
-        SpreadSheet.EditingControl.ContextMenuStrip = GetContextMenu()
+        SpreadSheet.EditingControl.ContextMenuStrip = SheetContextMenu
         MenuItemSix.Enabled = False
     End Sub
 
@@ -322,5 +322,11 @@ Partial Public NotInheritable Class ChiSquareFrm
         If _isLoaded = False Then Return
         CalculateChiSquare(CalculationMode.GoodnessOfFit)
     End Sub
+    ''' <summary>True while the form is shown; CloseAllWindows closes the open tool forms.</summary>
+    Friend ReadOnly Property IsOpen As Boolean
+        Get
+            Return Me.Visible
+        End Get
+    End Property
 End Class
 End Namespace

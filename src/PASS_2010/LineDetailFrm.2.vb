@@ -149,13 +149,13 @@ Partial Public NotInheritable Class LineDetailFrm
 
                     _radioTransparencyCustom.Checked = True
 
-                    GetSpinBox3.Enabled = True
+                    TransparencySpin.Enabled = True
 
                 Case TransparencyTypes.Line_Default
 
                     _radioTransparencyLineDefault.Checked = True
 
-                    GetSpinBox3.Enabled = False
+                    TransparencySpin.Enabled = False
 
             End Select
 
@@ -172,11 +172,11 @@ Partial Public NotInheritable Class LineDetailFrm
             SpinBox2.Value = CType(_lineGroups.Group(_lineGroups.Grp).Style.Width, Decimal)
             ' Both spin values are loaded before their ValueChanged handlers are added, so loading
             ' them does not call OnWidthValueChanged.
-            GetSpinBox3.Value = CType(_lineGroups.Group(_lineGroups.Grp).Transparency, Decimal)
+            TransparencySpin.Value = CType(_lineGroups.Group(_lineGroups.Grp).Transparency, Decimal)
 
             AddHandler SpinBox2.ValueChanged, AddressOf OnWidthValueChanged
             ' Width and transparency share one handler.
-            AddHandler GetSpinBox3.ValueChanged, AddressOf OnWidthValueChanged
+            AddHandler TransparencySpin.ValueChanged, AddressOf OnWidthValueChanged
 
             Call PlotHelpers.SetDropDownPattern(_lineGroups, Me.PatternButton)
 

@@ -120,8 +120,8 @@ Partial Public NotInheritable Class LineDetailFrm
             Case SpinBox2.Name
                 ' CInt rounds a Decimal to even, so 2.5 becomes 2.
                 _lineGroups.Group(_lineGroups.Grp).Style.Width = CInt(SpinBox2.Value)
-            Case GetSpinBox3().Name
-                _lineGroups.Group(_lineGroups.Grp).Transparency = CInt(GetSpinBox3().Value)
+            Case TransparencySpin.Name
+                _lineGroups.Group(_lineGroups.Grp).Transparency = CInt(TransparencySpin.Value)
         End Select
 
         RefreshPreview()
@@ -180,11 +180,11 @@ Partial Public NotInheritable Class LineDetailFrm
                     Dim GroupNum As Integer = .Grp
                     If TransparencyCustomRadio.Checked Then
                         .Group(GroupNum).TransparencyType = 0
-                        GetSpinBox3().Enabled = True
+                        TransparencySpin.Enabled = True
                     End If
                     If TransparencyLineDefaultRadio.Checked Then
                         .Group(GroupNum).TransparencyType = 1
-                        GetSpinBox3().Enabled = False
+                        TransparencySpin.Enabled = False
                     End If
                 End With
         End Select

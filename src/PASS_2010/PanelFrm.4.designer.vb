@@ -14,7 +14,7 @@ Partial Class PanelFrm
     Friend WithEvents openTemplateButton As Global.Controls.ButtonOrange
     Public WithEvents Menu_Procedures As System.Windows.Forms.ToolStripMenuItem
 
-    Friend WithEvents splitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents panel_SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents labelBase As Global.Controls.LabelNC
     Friend WithEvents textBoxBase As Global.Controls.TextBoxNC
     Friend WithEvents comboBoxBase As Global.Controls.ComboBoxNC

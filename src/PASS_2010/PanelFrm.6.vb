@@ -81,7 +81,7 @@ Partial Public NotInheritable Class PanelFrm
 
                     ' Handlers are attached only after every property is set and the control is on
                     ' the panel, so building the control raises none of them.
-                    AddHandler .TextChanged, AddressOf OnTextBoxTextChanged
+                    AddHandler .TextChanged, AddressOf OnTextboxChanged
                     AddHandler .DoubleClick, AddressOf OnFieldEdit
                 End With
 

@@ -126,5 +126,11 @@ Partial Public NotInheritable Class ProbCalcFrm
         End Try
     End Sub
 
+    ''' <summary>True while the form is shown; CloseAllWindows closes the open tool forms.</summary>
+    Friend ReadOnly Property IsOpen As Boolean
+        Get
+            Return Me.Visible
+        End Get
+    End Property
 End Class
 End Namespace

@@ -45,5 +45,11 @@ Partial Public NotInheritable Class SigmaFrm
 	Friend WithEvents tbSEInputSE As Global.Controls.TextBoxNC
 	Friend WithEvents panelBlueBorder9 As Global.Controls.PanelBlueBorder
 #End Region 
+	''' <summary>True while the form is shown; CloseAllWindows closes the open tool forms.</summary>
+	Friend ReadOnly Property IsOpen As Boolean
+		Get
+			Return Me.Visible
+		End Get
+	End Property
 End Class
 End Namespace

@@ -102,5 +102,11 @@ Namespace PASS_2010
             End Try
         End Sub
 
-    End Class
+        ''' <summary>True while the form is shown; CloseAllWindows closes the open tool forms.</summary>
+    Friend ReadOnly Property IsOpen As Boolean
+        Get
+            Return Me.Visible
+        End Get
+    End Property
+End Class
 End Namespace

@@ -16,7 +16,7 @@ Partial Public Class PanelFrm
     ''' Runs one guided-walkthrough action: "SHOW" starts or stops the walkthrough, "NEXT" and
     ''' "PREVIOUS" step it. The text is upper-cased, so case does not matter.
     ''' </summary>
-    Private Sub MacroStuff(ByVal d As String)
+    Private Sub UpdateGuideMeButtons(ByVal d As String)
         Dim oldColor As Color
         Dim JJ As Integer
         Dim backOFF As Color
