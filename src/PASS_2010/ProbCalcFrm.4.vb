@@ -18,14 +18,14 @@ Partial Public NotInheritable Class ProbCalcFrm
 			End If
 
 			ReDim ParmLabels(4)
-			ParmLabels(1) = GetParmLabel1()
-			ParmLabels(2) = GetParmLabel2()
-			ParmLabels(3) = GetParmLabel3()
-			ParmLabels(4) = GetParmLabel4()
+			ParmLabels(1) = LabelNC10
+			ParmLabels(2) = LabelNC13
+			ParmLabels(3) = LabelNC11
+			ParmLabels(4) = LabelNC12
 
 			ReDim RegInputLabels(2)
-			RegInputLabels(1) = GetRegInLabel1()
-			RegInputLabels(2) = GetRegInLabel2()
+			RegInputLabels(1) = LabelNC7
+			RegInputLabels(2) = LabelNC8
 
 			ReDim RegOutputLabels(4)
 			RegOutputLabels(1) = CaptionLabel
@@ -34,17 +34,17 @@ Partial Public NotInheritable Class ProbCalcFrm
 			RegOutputLabels(4) = TitleLabel
 
 			ReDim ParmValueBoxes(4)
-			ParmValueBoxes(1) = GetParmTextBox1()
-			ParmValueBoxes(2) = GetParmTextBox2()
-			ParmValueBoxes(3) = GetParmTextBox3()
-			ParmValueBoxes(4) = GetParmTextBox4()
+			ParmValueBoxes(1) = TextBoxNC7
+			ParmValueBoxes(2) = TextBoxNC10
+			ParmValueBoxes(3) = TextBoxNC8
+			ParmValueBoxes(4) = TextBoxNC9
 			For i = 1 To 4
 				AddHandler ParmValueBoxes(i).TextChanged, AddressOf OnValueTextChanged
 			Next i
 
 			ReDim RegInputBoxes(2)
-			RegInputBoxes(1) = GetRegInTextBox1()
-			RegInputBoxes(2) = GetRegInTextBox2()
+			RegInputBoxes(1) = TextBoxNC6
+			RegInputBoxes(2) = TextBoxNC5
 			For i = 1 To 2
 				AddHandler RegInputBoxes(i).TextChanged, AddressOf OnValueTextChanged
 			Next i
@@ -79,9 +79,9 @@ Partial Public NotInheritable Class ProbCalcFrm
 				AddHandler TypeRadioButtons(i).CheckedChanged, AddressOf OnTypeRadioChanged
 			Next i
 
-			GetRegressionRadio().Checked = True
-			AddHandler GetRegressionRadio().CheckedChanged, AddressOf OnTypeRadioChanged
-			AddHandler GetInverseRadio().CheckedChanged, AddressOf OnTypeRadioChanged
+			RadioButtonNC16.Checked = True
+			AddHandler RadioButtonNC16.CheckedChanged, AddressOf OnTypeRadioChanged
+			AddHandler RadioButtonNC15.CheckedChanged, AddressOf OnTypeRadioChanged
 
 			If AppGlobals.ProbIndex < 1 Then
 				AppGlobals.ProbIndex = 8
@@ -139,9 +139,9 @@ Partial Public NotInheritable Class ProbCalcFrm
 				Dim k As Integer = AppGlobals.ProbIndex
 				Select Case AppGlobals.ProbIndex
 					Case 3, 12
-						GetHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268386)
+						LabelNC9.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268386)
 					Case Else
-						GetHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268407)
+						LabelNC9.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268407)
 				End Select
 				SubHeadingPanel.LabelText = StringTable5.GetResourceId(80930)
 
@@ -149,10 +149,10 @@ Partial Public NotInheritable Class ProbCalcFrm
 					' These types have no inverse mode, so the regression view is forced. The
 					' nested CheckedChanged this raises is ignored by the guard.
 					Case 3, 10, 11, 12
-						GetRegressionRadio().Checked = True
-						GetInverseRadio().Enabled = False
+						RadioButtonNC16.Checked = True
+						RadioButtonNC15.Enabled = False
 					Case Else
-						GetInverseRadio().Enabled = True
+						RadioButtonNC15.Enabled = True
 				End Select
 
 				' Unused slots are hidden and cleared before the used ones are filled. When a type
@@ -170,18 +170,18 @@ Partial Public NotInheritable Class ProbCalcFrm
 				Next i
 
 				'*=*=*=*= DISPLAY REGRESSION RELATED INFO *=*=*=*=
-				If GetRegressionRadio().Checked = True Then
-					GetIOLabel1().LabelText = StringTable5.GetResourceId(12501)
-					GetIOLabel2().LabelText = StringTable5.GetResourceId(13354)
+				If RadioButtonNC16.Checked = True Then
+					PanelHeadingUnderlineTop1.LabelText = StringTable5.GetResourceId(12501)
+					PanelHeadingUnderlineTop2.LabelText = StringTable5.GetResourceId(13354)
 
 					Select Case AppGlobals.ProbIndex
-						Case 3 : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
-						Case Else : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268455)
+						Case 3 : LabelNC6.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
+						Case Else : LabelNC6.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268455)
 					End Select
 
 					Select Case AppGlobals.ProbIndex
-						Case 3 : GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
-						Case Else : GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
+						Case 3 : LabelNC1.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
+						Case Else : LabelNC1.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
 					End Select
 
 					For i = AppGlobals.ProbCalcTypes(k).NumRegInputs + 1 To 2
@@ -211,15 +211,15 @@ Partial Public NotInheritable Class ProbCalcFrm
 						RegOutputBoxes(i).Visible = True
 					Next i
 				Else
-					GetIOLabel1().LabelText = StringTable5.GetResourceId(12501)
-					GetIOLabel2().LabelText = StringTable5.GetResourceId(13354)
+					PanelHeadingUnderlineTop1.LabelText = StringTable5.GetResourceId(12501)
+					PanelHeadingUnderlineTop2.LabelText = StringTable5.GetResourceId(13354)
 
 					Select Case AppGlobals.ProbIndex
-						Case 8 : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
-						Case Else : GetInputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
+						Case 8 : LabelNC6.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268484)
+						Case Else : LabelNC6.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268499)
 					End Select
 
-					GetOutputHeadingLabel().Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
+					LabelNC1.Text = AppGlobals.ProbCalcTypes(k).DistName & StringTable5.GetResourceId(268430)
 
 					For i = AppGlobals.ProbCalcTypes(k).NumInvInputs + 1 To 2
 						RegInputLabels(i).Visible = False

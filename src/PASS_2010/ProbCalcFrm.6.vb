@@ -10,7 +10,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 	''' the current distribution. It then validates per distribution and writes results to
 	''' RegOutputBoxes. Any failed check leaves the output boxes blank.
 	''' </summary>
-	Private Sub cmdCalc_Click()
+	Private Sub ShowAutoDist1()
         Dim LowerA, UpperA As Double
 		Dim Per As Double
 		Dim Z As Double
@@ -39,7 +39,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 		Next i
 		' Probability mode reads NumRegInputs values and inverse mode reads NumInvInputs values;
 		' both come from the same RegInputBoxes.
-		If CType(GetProbabilityOption(), RadioButton).Checked Then
+		If CType(RadioButtonNC16, RadioButton).Checked Then
 			ReDim PVal1(AppGlobals.ProbCalcTypes(DistNum).NumRegInputs)
 			For i = 1 To AppGlobals.ProbCalcTypes(DistNum).NumRegInputs
 				AppGlobals.ProbCalcTypes(DistNum).RegInValue(i) = CType(RegInputBoxes(i), TextBox).Text
