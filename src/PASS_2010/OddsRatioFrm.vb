@@ -103,8 +103,8 @@ Partial Public NotInheritable Class OddsRatioFrm
    Dim _selectedIndex As Integer
    Dim _currentTab As Integer
 
-   Dim _calcMode As ViewMode2 = ViewMode2.Standard2
-   Dim _columnPair As AnalysisMode = AnalysisMode.BothProportions
+   Dim _calcMode As ViewMode2 = ViewMode2.Option0
+   Dim _columnPair As AnalysisMode = AnalysisMode.Column0
    ''' <summary>
    ''' This is looked up once per instance when the form is built, so later changes to the resource
    ''' source do not reach an open form.
