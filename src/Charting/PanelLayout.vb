@@ -45,7 +45,7 @@ Partial Module PanelLayout
         Next i
         Call ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, ResourceStrings.GetString(320984), ResourceStrings.GetString(321005), sList, True)
         ' The list box is refilled only when the label's first 19 characters match this text.
-        If Left(MyServices.Forms.GetPassForm().GetLabel19().Text, 19) = ResourceStrings.GetString(143090) Then
+        If Left(MyServices.Forms.GetPassForm().Label19.Text, 19) = ResourceStrings.GetString(143090) Then
             Call MyServices.Forms.GetPassForm().FillListBoxfromNode(30)
         End If
 

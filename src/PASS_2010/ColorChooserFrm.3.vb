@@ -11,7 +11,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		' Slots 1-20 are used and slot 0 stays empty. RecentColorsCount must not exceed 20 or the
 		' loop below indexes past the array.
 		ReDim RecentColorsPB(20)
-		RecentColorsPB(1) = GetPictureBox162()
+		RecentColorsPB(1) = PictureBox162
 		RecentColorsPB(2) = GetPictureBox15()
 		RecentColorsPB(3) = GetPictureBox142()
 		RecentColorsPB(4) = GetPictureBox13()
@@ -57,7 +57,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		Dim PgraphicRecent As System.Drawing.Bitmap
 		' Same layout as the recent boxes: slots 1-20, and ShadeColorsCount must not exceed 20.
 		ReDim PicBox(20)
-		PicBox(1) = GetSwatch29()
+		PicBox(1) = Swatch29
 		PicBox(2) = GetSwatch28()
 		PicBox(3) = GetSwatch27()
 		PicBox(4) = GetSwatch26()
@@ -186,9 +186,9 @@ Partial Public NotInheritable Class ColorChooserFrm
 		Dim HSV As ColorConversion.HslValue
 		HSV = ColorConversion.RgbToHsl(ColorConversion.HighlightColor.R, ColorConversion.HighlightColor.G, ColorConversion.HighlightColor.B)
 		AlphaSpinBox.Value = ColorConversion.HueSectors
-		GetSpinBox3().Value = HSV.Hue
-		GetSpinBox2().Value = HSV.Saturation
-		GetSpinBox1().Value = HSV.Luminosity
+		SpinBox3.Value = HSV.Hue
+		SpinBox2.Value = HSV.Saturation
+		SpinBox1.Value = HSV.Luminosity
 		ColorWheelLoadFlag = True
 	End Sub
 	''' <summary>
@@ -385,8 +385,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 	Private Sub ApplySelectedColor()
 		' The three-argument FromArgb gives an opaque color, and the chart receives that opaque
 		' value as an ARGB integer.
-		GetMainPictureBox().BackColor = System.Drawing.Color.FromArgb(_selectedColor.Red, _selectedColor.Green, _selectedColor.Blue)
-		AxisTextDrawing.ApplyFillColor(_isBusy, _wheelRadius, GetMainPictureBox().BackColor.ToArgb())
+		MainPictureBox.BackColor = System.Drawing.Color.FromArgb(_selectedColor.Red, _selectedColor.Green, _selectedColor.Blue)
+		AxisTextDrawing.ApplyFillColor(_isBusy, _wheelRadius, MainPictureBox.BackColor.ToArgb())
 	End Sub
 End Class
 End Namespace

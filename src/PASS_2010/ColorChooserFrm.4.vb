@@ -290,28 +290,28 @@ Partial Public NotInheritable Class ColorChooserFrm
         _activeArea = 4
         RefreshDisplay()
         MouseIsDownQuad = True
-        GetHuePictureBox().BackColor = Color.Black
-        GetSamplePictureBox().BackColor = Color.Black
+        HuePictureBox.BackColor = Color.Black
+        SamplePictureBox.BackColor = Color.Black
         HuePickerBox.BackColor = Color.Black
         SaturationPickerBox.BackColor = Color.Black
         UpdateFromQuadCursor()
-        GetPreviewPictureBox().Focus()
+        PreviewPictureBox.Focus()
     End Sub
     Private Sub OnQuadMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
         If MouseIsDownQuad Then
             UpdateFromQuadCursor()
-            GetPreviewPictureBox().Focus()
+            PreviewPictureBox.Focus()
         End If
     End Sub
     Private Sub OnQuadMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
         MouseIsDownQuad = False
-        GetPreviewPictureBox().Focus()
+        PreviewPictureBox.Focus()
     End Sub
     Private Sub UpdateFromQuadCursor()
         Dim CurPos As Point = Cursor.Position
         ' Both axes are clamped to 0..255 and measured relative to the preview box.
-        CursorXYY = GetPreviewPictureBox().PointToClient(CurPos).Y
-        CursorXYX = GetPreviewPictureBox().PointToClient(CurPos).X
+        CursorXYY = PreviewPictureBox.PointToClient(CurPos).Y
+        CursorXYX = PreviewPictureBox.PointToClient(CurPos).X
         If CursorXYY < 0 Then
             CursorXYY = 0
         End If
@@ -340,15 +340,15 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' Each step moves the four panels right by one pixel and adds 1 to the hue. At 255 the hue
         ' wraps to 0 and the panels move back 255 pixels, so their offset keeps tracking the hue.
         If _selectedColor.Hue < 255 Then
-            GetHuePictureBox().Left = GetHuePictureBox().Left + 1
+            HuePictureBox.Left = HuePictureBox.Left + 1
             HuePickerBox.Left = HuePickerBox.Left + 1
-            GetSamplePictureBox().Left = GetSamplePictureBox().Left + 1
+            SamplePictureBox.Left = SamplePictureBox.Left + 1
             SaturationPickerBox.Left = SaturationPickerBox.Left + 1
             _selectedColor.Hue = _selectedColor.Hue + 1
         Else
-            GetHuePictureBox().Left = GetHuePictureBox().Left - 255
+            HuePictureBox.Left = HuePictureBox.Left - 255
             HuePickerBox.Left = HuePickerBox.Left - 255
-            GetSamplePictureBox().Left = GetSamplePictureBox().Left - 255
+            SamplePictureBox.Left = SamplePictureBox.Left - 255
             SaturationPickerBox.Left = SaturationPickerBox.Left - 255
             _selectedColor.Hue = _selectedColor.Hue - 255
         End If

@@ -15,16 +15,16 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' </summary>
     Private Sub SlideLeft()
         If _selectedColor.Hue > 0 Then
-            GetHuePictureBox().Left -= 1
+            HuePictureBox.Left -= 1
             HuePickerBox.Left -= 1
-            GetSamplePictureBox().Left -= 1
+            SamplePictureBox.Left -= 1
             SaturationPickerBox.Left -= 1
 
             _selectedColor.Hue -= 1
         Else
-            GetHuePictureBox().Left += 255
+            HuePictureBox.Left += 255
             HuePickerBox.Left += 255
-            GetSamplePictureBox().Left += 255
+            SamplePictureBox.Left += 255
             SaturationPickerBox.Left += 255
 
             _selectedColor.Hue += 255
@@ -48,9 +48,9 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' </summary>
     Private Sub SlideUp()
         If _selectedColor.Saturation < 255 Then
-            GetHuePictureBox().Top -= 1
+            HuePictureBox.Top -= 1
             HuePickerBox.Top -= 1
-            GetSamplePictureBox().Top -= 1
+            SamplePictureBox.Top -= 1
             SaturationPickerBox.Top -= 1
 
             _selectedColor.Saturation += 1
@@ -71,9 +71,9 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' </summary>
     Private Sub SlideDown()
         If _selectedColor.Saturation > 0 Then
-            GetHuePictureBox().Top += 1
+            HuePictureBox.Top += 1
             HuePickerBox.Top += 1
-            GetSamplePictureBox().Top += 1
+            SamplePictureBox.Top += 1
             SaturationPickerBox.Top += 1
 
             _selectedColor.Saturation -= 1
@@ -106,13 +106,13 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' only enter if number box changed by user
         If CType(sender, System.Windows.Forms.NumericUpDown).Focused = True Then
             ' clamping of the values
-            If GetSolidRadioButton().Checked = True Then
+            If SolidRadioButton.Checked = True Then
                 ' In RGB mode, red stops at the range ends.
-                If GetRedSpinBox().Value = 256 Then GetRedSpinBox().Value = 255
-                If GetRedSpinBox().Value = -1 Then GetRedSpinBox().Value = 0
-                _selectedColor.Red = CInt(GetRedSpinBox().Value)
-                _selectedColor.Green = CInt(GetGreenSpinBox().Value)
-                _selectedColor.Blue = CInt(GetBlueSpinBox().Value)
+                If RedSpinBox.Value = 256 Then RedSpinBox.Value = 255
+                If RedSpinBox.Value = -1 Then RedSpinBox.Value = 0
+                _selectedColor.Red = CInt(RedSpinBox.Value)
+                _selectedColor.Green = CInt(GreenSpinBox.Value)
+                _selectedColor.Blue = CInt(BlueSpinBox.Value)
                 ' now we do the translations
                 Dim oHsl As ColorConversion.HslValue
                 oHsl = ColorConversion.RgbToHsl(_selectedColor.Red, _selectedColor.Green, _selectedColor.Blue)
@@ -122,12 +122,12 @@ Partial Public NotInheritable Class ColorChooserFrm
             Else
                 ' In HSL mode the red box carries hue, which is circular: 256 wraps to 0 and -1
                 ' wraps to 255.
-                If GetRedSpinBox().Value = 256 Then GetRedSpinBox().Value = 0
-                If GetRedSpinBox().Value = -1 Then GetRedSpinBox().Value = 255
+                If RedSpinBox.Value = 256 Then RedSpinBox.Value = 0
+                If RedSpinBox.Value = -1 Then RedSpinBox.Value = 255
 
-                _selectedColor.Hue = CInt(GetRedSpinBox().Value)
-                _selectedColor.Saturation = CInt(GetGreenSpinBox().Value)
-                _selectedColor.Luminosity = CInt(GetBlueSpinBox().Value)
+                _selectedColor.Hue = CInt(RedSpinBox.Value)
+                _selectedColor.Saturation = CInt(GreenSpinBox.Value)
+                _selectedColor.Luminosity = CInt(BlueSpinBox.Value)
 
                 Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
                 _selectedColor.Red = oCol.R
@@ -173,17 +173,17 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' </summary>
     Private Sub ClampChannelInputs(ByVal sender As Object, ByVal e As System.EventArgs)
         ' make sure that the numeric up down is within bounds
-        If GetRedSpinBox().Value > 255 Then GetRedSpinBox().Value = 255
-        If GetGreenSpinBox().Value > 255 Then GetGreenSpinBox().Value = 255
-        If GetBlueSpinBox().Value > 255 Then GetBlueSpinBox().Value = 255
-        If GetRedSpinBox().Value < 0 Then GetRedSpinBox().Value = 0
-        If GetGreenSpinBox().Value < 0 Then GetGreenSpinBox().Value = 0
-        If GetBlueSpinBox().Value < 0 Then GetBlueSpinBox().Value = 0
+        If RedSpinBox.Value > 255 Then RedSpinBox.Value = 255
+        If GreenSpinBox.Value > 255 Then GreenSpinBox.Value = 255
+        If BlueSpinBox.Value > 255 Then BlueSpinBox.Value = 255
+        If RedSpinBox.Value < 0 Then RedSpinBox.Value = 0
+        If GreenSpinBox.Value < 0 Then GreenSpinBox.Value = 0
+        If BlueSpinBox.Value < 0 Then BlueSpinBox.Value = 0
 
-        If GetSolidRadioButton().Checked = True Then
-            _selectedColor.Red = CInt(GetRedSpinBox().Value)
-            _selectedColor.Green = CInt(GetGreenSpinBox().Value)
-            _selectedColor.Blue = CInt(GetBlueSpinBox().Value)
+        If SolidRadioButton.Checked = True Then
+            _selectedColor.Red = CInt(RedSpinBox.Value)
+            _selectedColor.Green = CInt(GreenSpinBox.Value)
+            _selectedColor.Blue = CInt(BlueSpinBox.Value)
 
             ' now we do the translations
             Dim oHsl As ColorConversion.HslValue
@@ -192,9 +192,9 @@ Partial Public NotInheritable Class ColorChooserFrm
             _selectedColor.Saturation = oHsl.Saturation
             _selectedColor.Luminosity = oHsl.Luminosity
         Else
-            _selectedColor.Hue = CInt(GetRedSpinBox().Value)
-            _selectedColor.Saturation = CInt(GetGreenSpinBox().Value)
-            _selectedColor.Luminosity = CInt(GetBlueSpinBox().Value)
+            _selectedColor.Hue = CInt(RedSpinBox.Value)
+            _selectedColor.Saturation = CInt(GreenSpinBox.Value)
+            _selectedColor.Luminosity = CInt(BlueSpinBox.Value)
 
             Dim oCol As System.Drawing.Color = ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
             _selectedColor.Red = oCol.R
@@ -215,34 +215,34 @@ Partial Public NotInheritable Class ColorChooserFrm
         _blueValue = 1
         _activeArea = 6
 
-        If GetSolidRadioButton().Checked Then
-            GetRedSpinBox().Value = _selectedColor.Red
-            GetGreenSpinBox().Value = _selectedColor.Green
-            GetBlueSpinBox().Value = _selectedColor.Blue
+        If SolidRadioButton.Checked Then
+            RedSpinBox.Value = _selectedColor.Red
+            GreenSpinBox.Value = _selectedColor.Green
+            BlueSpinBox.Value = _selectedColor.Blue
             GetTitleLabel().Text = StringTable5.GetResourceId(20718)
             GetHexLabel().Text = StringTable5.GetResourceId(20727)
-            GetRgbLabel().Text = StringTable5.GetResourceId(20740)
+            RgbLabel.Text = StringTable5.GetResourceId(20740)
             ' The boxes line up 3 pixels right of a label whose text has just been localized. The
             ' label used for alignment differs between the two modes.
-            GetBlueSpinBox().Left = GetHexLabel().Right + 3
-            GetRedSpinBox().Left = GetBlueSpinBox().Left
-            GetGreenSpinBox().Left = GetBlueSpinBox().Left
+            BlueSpinBox.Left = GetHexLabel().Right + 3
+            RedSpinBox.Left = BlueSpinBox.Left
+            GreenSpinBox.Left = BlueSpinBox.Left
         Else
-            GetRedSpinBox().Value = _selectedColor.Hue
-            GetGreenSpinBox().Value = _selectedColor.Saturation
-            GetBlueSpinBox().Value = _selectedColor.Luminosity
+            RedSpinBox.Value = _selectedColor.Hue
+            GreenSpinBox.Value = _selectedColor.Saturation
+            BlueSpinBox.Value = _selectedColor.Luminosity
             GetTitleLabel().Text = StringTable5.GetResourceId(16023)
             GetHexLabel().Text = StringTable5.GetResourceId(16047)
-            GetRgbLabel().Text = StringTable5.GetResourceId(16071)
-            GetBlueSpinBox().Left = GetRgbLabel().Right + 3
-            GetRedSpinBox().Left = GetBlueSpinBox().Left
-            GetGreenSpinBox().Left = GetBlueSpinBox().Left
+            RgbLabel.Text = StringTable5.GetResourceId(16071)
+            BlueSpinBox.Left = RgbLabel.Right + 3
+            RedSpinBox.Left = BlueSpinBox.Left
+            GreenSpinBox.Left = BlueSpinBox.Left
         End If
 
         ' Widens the form when a long label pushes the boxes past the panel. For example, a box
         ' right edge of 310 against a panel width of 300 adds 15 pixels.
-        If GetBlueSpinBox().Right > Panel2.Width Then
-            Me.Width += GetBlueSpinBox().Right - Panel2.Width + 5
+        If BlueSpinBox.Right > Panel2.Width Then
+            Me.Width += BlueSpinBox.Right - Panel2.Width + 5
         End If
     End Sub
 
@@ -250,14 +250,14 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' The same three boxes show R, G, B when the solid option is checked, and H, S, L otherwise.
     ''' </summary>
     Private Sub SyncNumericBoxes()
-        If GetSolidRadioButton().Checked Then
-            GetRedSpinBox().Value = _selectedColor.Red
-            GetGreenSpinBox().Value = _selectedColor.Green
-            GetBlueSpinBox().Value = _selectedColor.Blue
+        If SolidRadioButton.Checked Then
+            RedSpinBox.Value = _selectedColor.Red
+            GreenSpinBox.Value = _selectedColor.Green
+            BlueSpinBox.Value = _selectedColor.Blue
         Else
-            GetRedSpinBox().Value = _selectedColor.Hue
-            GetGreenSpinBox().Value = _selectedColor.Saturation
-            GetBlueSpinBox().Value = _selectedColor.Luminosity
+            RedSpinBox.Value = _selectedColor.Hue
+            GreenSpinBox.Value = _selectedColor.Saturation
+            BlueSpinBox.Value = _selectedColor.Luminosity
         End If
     End Sub
 

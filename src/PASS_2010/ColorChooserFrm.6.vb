@@ -7,17 +7,17 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' Saturation runs upward from the bottom of the preview box and hue runs left to right.
         ' For example, with the box at Y 10 and saturation 200, the top is 10 + 255 - 200 - 9 =
         ' 56. The fixed offsets place the four markers around that point.
-        GetHuePictureBox().Top = GetPreviewPictureBox().Location.Y + 255 - _selectedColor.Saturation - 9
-        GetHuePictureBox().Left = GetPreviewPictureBox().Location.X + _selectedColor.Hue - 1
+        HuePictureBox.Top = PreviewPictureBox.Location.Y + 255 - _selectedColor.Saturation - 9
+        HuePictureBox.Left = PreviewPictureBox.Location.X + _selectedColor.Hue - 1
 
-        HuePickerBox.Top = GetPreviewPictureBox().Location.Y + 255 - _selectedColor.Saturation - 1
-        HuePickerBox.Left = GetPreviewPictureBox().Location.X + _selectedColor.Hue - 9
+        HuePickerBox.Top = PreviewPictureBox.Location.Y + 255 - _selectedColor.Saturation - 1
+        HuePickerBox.Left = PreviewPictureBox.Location.X + _selectedColor.Hue - 9
 
-        GetSamplePictureBox().Top = GetPreviewPictureBox().Location.Y + 255 - _selectedColor.Saturation + 5
-        GetSamplePictureBox().Left = GetPreviewPictureBox().Location.X + _selectedColor.Hue - 1
+        SamplePictureBox.Top = PreviewPictureBox.Location.Y + 255 - _selectedColor.Saturation + 5
+        SamplePictureBox.Left = PreviewPictureBox.Location.X + _selectedColor.Hue - 1
 
-        SaturationPickerBox.Top = GetPreviewPictureBox().Location.Y + 255 - _selectedColor.Saturation - 1
-        SaturationPickerBox.Left = GetPreviewPictureBox().Location.X + _selectedColor.Hue + 5
+        SaturationPickerBox.Top = PreviewPictureBox.Location.Y + 255 - _selectedColor.Saturation - 1
+        SaturationPickerBox.Left = PreviewPictureBox.Location.X + _selectedColor.Hue + 5
 
         PaintColorLines(_selectedColor.Hue, _selectedColor.Saturation)
     End Sub
@@ -33,7 +33,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 
         ' The recent swatches are refilled after MoveToFront, so they show the list as it stands
         ' after this colour is added. The loop starts at index 1.
-        Charting.RenderHelpers.MoveToFront(GetMainPictureBox().BackColor)
+        Charting.RenderHelpers.MoveToFront(MainPictureBox.BackColor)
         For ActiveCol = 1 To Charting.AppGlobals.GridSettings.ColorsCount
             RecentColorsPB(ActiveCol).BackColor = Color.FromArgb(Charting.AppGlobals.GridSettings.ColorsIni(ActiveCol))
         Next
@@ -42,13 +42,13 @@ Partial Public NotInheritable Class ColorChooserFrm
         Charting.ColorConversion.HueSectors = Charting.ColorConversion.DefaultAlpha
         ' MyColor and Cancelled are set before Close so that the caller can read them once
         ' ShowDialog returns.
-        MyColor = GetMainPictureBox().BackColor
+        MyColor = MainPictureBox.BackColor
         Cancelled = False
         Me.Close()
     End Sub
     Private Sub OnCancelClick(ByVal d As Object, ByVal e As System.EventArgs)
         ' The main box takes back the secondary box colour. MyColor is left unchanged on cancel.
-        GetMainPictureBox().BackColor = GetSecondaryPictureBox().BackColor
+        MainPictureBox.BackColor = SecondaryPictureBox.BackColor
         Cancelled = True
         Me.Close()
     End Sub
@@ -61,12 +61,12 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
     Private Sub OnEditComponentsClick(ByVal d As Object, ByVal e As System.EventArgs)
         _activeArea = 12
-        Charting.ColorConversion.HighlightColor = GetMainPictureBox().BackColor
+        Charting.ColorConversion.HighlightColor = MainPictureBox.BackColor
 
         Dim tmp As Charting.ColorConversion.HslValue = Charting.ColorConversion.RgbToHsl(Charting.ColorConversion.HighlightColor.R, Charting.ColorConversion.HighlightColor.G, Charting.ColorConversion.HighlightColor.B)
-        GetSpinBox3().Value = tmp.Hue
-        GetSpinBox2().Value = tmp.Saturation
-        GetSpinBox1().Value = tmp.Luminosity
+        SpinBox3.Value = tmp.Hue
+        SpinBox2.Value = tmp.Saturation
+        SpinBox1.Value = tmp.Luminosity
         PaintColorWheel()
     End Sub
     Private Sub OnComponentValueChanged(ByVal d As Object, ByVal e As System.EventArgs)
@@ -208,14 +208,14 @@ Partial Public NotInheritable Class ColorChooserFrm
         Next
     End Sub
     Private Sub SetIndicatorsWhite()
-        GetHuePictureBox().BackColor = Color.White
-        GetSamplePictureBox().BackColor = Color.White
+        HuePictureBox.BackColor = Color.White
+        SamplePictureBox.BackColor = Color.White
         HuePickerBox.BackColor = Color.White
         SaturationPickerBox.BackColor = Color.White
     End Sub
     Private Sub SetIndicatorsBlack()
-        GetHuePictureBox().BackColor = Color.Black
-        GetSamplePictureBox().BackColor = Color.Black
+        HuePictureBox.BackColor = Color.Black
+        SamplePictureBox.BackColor = Color.Black
         HuePickerBox.BackColor = Color.Black
         SaturationPickerBox.BackColor = Color.Black
     End Sub

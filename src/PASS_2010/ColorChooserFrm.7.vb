@@ -125,39 +125,39 @@ Partial Public NotInheritable Class ColorChooserFrm
                         _activeArea = 6
                         _selectedIndex = -1
 
-                        If GetTransparentRadioButton().Checked = True Then
-                            GetTransparentRadioButton().Focus()
+                        If TransparentRadioButton.Checked = True Then
+                            TransparentRadioButton.Focus()
                         Else
-                            GetSolidRadioButton().Focus()
+                            SolidRadioButton.Focus()
                         End If
                     Case 3
                         _activeArea = 4
                         SetIndicatorsBlack()
-                        GetPreviewPictureBox().Focus()
+                        PreviewPictureBox.Focus()
                     Case 4
                         _activeArea = 5
                         PaintRightArrowButton()
                         GetSwatchPictureBox().Focus()
                     Case 5
                         _activeArea = 6
-                        If GetTransparentRadioButton().Checked = True Then
-                            GetTransparentRadioButton().Focus()
+                        If TransparentRadioButton.Checked = True Then
+                            TransparentRadioButton.Focus()
                         Else
-                            GetSolidRadioButton().Focus()
+                            SolidRadioButton.Focus()
                         End If
                     Case 6
                         _activeArea = 7
-                        GetRedSpinBox().Focus()
+                        RedSpinBox.Focus()
                         SetIndicatorsWhite()
                         RefreshDisplay()
                     Case 7
                         _activeArea = 8
-                        GetGreenSpinBox().Focus()
+                        GreenSpinBox.Focus()
                         SetIndicatorsWhite()
                         RefreshDisplay()
                     Case 8
                         _activeArea = 9
-                        GetBlueSpinBox().Focus()
+                        BlueSpinBox.Focus()
                         SetIndicatorsWhite()
                         RefreshDisplay()
                     Case 9
@@ -177,13 +177,13 @@ Partial Public NotInheritable Class ColorChooserFrm
                         CancelButton.Focus()
                     Case 12
                         _activeArea = 13
-                        GetSpinBox3().Focus()
+                        SpinBox3.Focus()
                     Case 13
                         _activeArea = 14
-                        GetSpinBox2().Focus()
+                        SpinBox2.Focus()
                     Case 14
                         _activeArea = 15
-                        GetSpinBox1().Focus()
+                        SpinBox1.Focus()
                     Case 15
                         _activeArea = 16
                         ResetButton.Focus()
@@ -191,10 +191,10 @@ Partial Public NotInheritable Class ColorChooserFrm
                     Case 16
                         _activeArea = 6
                         _selectedIndex = -1
-                        If GetTransparentRadioButton().Checked = True Then
-                            GetTransparentRadioButton().Focus()
+                        If TransparentRadioButton.Checked = True Then
+                            TransparentRadioButton.Focus()
                         Else
-                            GetSolidRadioButton().Focus()
+                            SolidRadioButton.Focus()
                         End If
                     Case 17
                         ' Entering the recent grid selects index 109 = RecentColorsPB(1). This
@@ -242,7 +242,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                         OkButton.Focus()
                     Case 19
                         _activeArea = 20
-                        GetConfirmButton().Focus()
+                        ConfirmButton.Focus()
 
                     Case 20
                         _activeArea = 21
@@ -275,10 +275,10 @@ Partial Public NotInheritable Class ColorChooserFrm
                     Case 23
                         _activeArea = 6
                         _selectedIndex = -1
-                        If GetTransparentRadioButton().Checked = True Then
-                            GetTransparentRadioButton().Focus()
+                        If TransparentRadioButton.Checked = True Then
+                            TransparentRadioButton.Focus()
                         Else
-                            GetSolidRadioButton().Focus()
+                            SolidRadioButton.Focus()
                         End If
 
                     Case Else
@@ -345,7 +345,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                         _activeArea = 4
                         SetIndicatorsBlack()
                         RefreshDisplay()
-                        GetPreviewPictureBox().Focus()
+                        PreviewPictureBox.Focus()
                     Case 6
                         ' This reverses the page-specific sequences. Area 6 goes back to the last
                         ' control of the page chosen by _columnCount.
@@ -369,19 +369,19 @@ Partial Public NotInheritable Class ColorChooserFrm
                         End Select
                     Case 7
                         _activeArea = 6
-                        If GetTransparentRadioButton().Checked = True Then
-                            GetTransparentRadioButton().Focus()
+                        If TransparentRadioButton.Checked = True Then
+                            TransparentRadioButton.Focus()
                         Else
-                            GetSolidRadioButton().Focus()
+                            SolidRadioButton.Focus()
                         End If
                     Case 8
                         _activeArea = 7
-                        GetRedSpinBox().Focus()
+                        RedSpinBox.Focus()
                         SetIndicatorsWhite()
                         RefreshDisplay()
                     Case 9
                         _activeArea = 8
-                        GetGreenSpinBox().Focus()
+                        GreenSpinBox.Focus()
                         SetIndicatorsWhite()
                         RefreshDisplay()
                     Case 10
@@ -398,16 +398,16 @@ Partial Public NotInheritable Class ColorChooserFrm
                         CancelButton.Focus()
                     Case 14
                         _activeArea = 13
-                        GetSpinBox3().Focus()
+                        SpinBox3.Focus()
                     Case 15
                         _activeArea = 14
-                        GetSpinBox2().Focus()
+                        SpinBox2.Focus()
                     Case 16
                         _activeArea = 15
-                        GetSpinBox1().Focus()
+                        SpinBox1.Focus()
                     Case 17
                         _activeArea = 9
-                        GetBlueSpinBox().Focus()
+                        BlueSpinBox.Focus()
                         ' Going back from the shade grid to the blue control clears the shade
                         ' selection frame but keeps the marker.
                         For i As Integer = 1 To 20
@@ -458,7 +458,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                         OkButton.Focus()
                     Case 21
                         _activeArea = 20
-                        GetConfirmButton().Focus()
+                        ConfirmButton.Focus()
 
                     Case 22
                         _activeArea = 21
@@ -476,7 +476,7 @@ Partial Public NotInheritable Class ColorChooserFrm
             Case Keys.Right
                 ' Focus on the preview box takes priority over the area checks. The arrow keys
                 ' then slide the panels instead of moving a swatch frame.
-                If GetPreviewPictureBox().Focused = True Then
+                If PreviewPictureBox.Focused = True Then
                     Call SlideQuadPanels()
                     bHandled = True
                     Return bHandled
@@ -608,7 +608,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 
 
             Case Keys.Left
-                If GetPreviewPictureBox().Focused = True Then
+                If PreviewPictureBox.Focused = True Then
                     Call SlideLeft()
                     bHandled = True
                     Return bHandled
@@ -720,7 +720,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                 End If
 
             Case Keys.Up
-                If GetPreviewPictureBox().Focused = True Then
+                If PreviewPictureBox.Focused = True Then
                     Call SlideUp()
                     bHandled = True
                     Return bHandled
@@ -836,9 +836,9 @@ Partial Public NotInheritable Class ColorChooserFrm
                         ' In the radio area, Up always selects Transparent and consumes the key.
                         ' So the default radio-button arrow handling never runs for Up and Down.
                         Case 6
-                            If GetSolidRadioButton().Checked = True Then
-                                GetTransparentRadioButton().Checked = True
-                                GetTransparentRadioButton().Focus()
+                            If SolidRadioButton.Checked = True Then
+                                TransparentRadioButton.Checked = True
+                                TransparentRadioButton.Focus()
                             End If
                             bHandled = True
                         Case Else
@@ -847,7 +847,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                 End If
 
             Case Keys.Down
-                If GetPreviewPictureBox().Focused = True Then
+                If PreviewPictureBox.Focused = True Then
                     Call SlideDown()
                     bHandled = True
                     Return bHandled
@@ -965,9 +965,9 @@ Partial Public NotInheritable Class ColorChooserFrm
                     Select Case _activeArea
                         Case 6
                             ' Down always selects Solid in the radio area.
-                            If GetTransparentRadioButton().Checked = True Then
-                                GetSolidRadioButton().Checked = True
-                                GetSolidRadioButton().Focus()
+                            If TransparentRadioButton.Checked = True Then
+                                SolidRadioButton.Checked = True
+                                SolidRadioButton.Focus()
                             End If
                             bHandled = True
                         Case Else
@@ -984,14 +984,14 @@ Partial Public NotInheritable Class ColorChooserFrm
 
                         ' HighlightColor must be set first, because the next line reads its R, G
                         ' and B.
-                        Charting.ColorConversion.HighlightColor = GetMainPictureBox().BackColor
+                        Charting.ColorConversion.HighlightColor = MainPictureBox.BackColor
                         Dim r As Charting.ColorConversion.HslValue = Charting.ColorConversion.RgbToHsl(Charting.ColorConversion.HighlightColor.R, Charting.ColorConversion.HighlightColor.G, Charting.ColorConversion.HighlightColor.B)
 
                         ' The HSL parts go into spin boxes 3, 2 and 1 as hue, saturation and
                         ' luminosity, before the wheel is repainted.
-                        GetSpinBox3().Value = r.Hue
-                        GetSpinBox2().Value = r.Saturation
-                        GetSpinBox1().Value = r.Luminosity
+                        SpinBox3.Value = r.Hue
+                        SpinBox2.Value = r.Saturation
+                        SpinBox1.Value = r.Luminosity
 
 
                         PaintColorWheel()
@@ -1015,7 +1015,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 
                         ' In area 20, Enter copies the secondary preview's color into the main
                         ' preview.
-                        GetMainPictureBox().BackColor = GetSecondaryPictureBox().BackColor
+                        MainPictureBox.BackColor = SecondaryPictureBox.BackColor
 
                     Case Else
                         ' In every other area, including the swatch grids, Enter or Space accepts

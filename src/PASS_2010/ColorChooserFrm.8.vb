@@ -9,8 +9,8 @@ Partial Public NotInheritable Class ColorChooserFrm
     Private Sub ClampChannelValues(ByVal d As Object, ByVal e As System.EventArgs)
         ' Spin box 3 wraps at both ends, so 256 becomes 0 and -1 becomes 255. Its range must reach
         ' -1 and 256, or these values never occur.
-        If CType(GetSpinBox3(), NumericUpDown).Value = 256 Then CType(GetSpinBox3(), NumericUpDown).Value = 0
-        If CType(GetSpinBox3(), NumericUpDown).Value = -1 Then CType(GetSpinBox3(), NumericUpDown).Value = 255
+        If CType(SpinBox3, NumericUpDown).Value = 256 Then CType(SpinBox3, NumericUpDown).Value = 0
+        If CType(SpinBox3, NumericUpDown).Value = -1 Then CType(SpinBox3, NumericUpDown).Value = 255
         UpdateColorFromChannels()
     End Sub
     Private Sub HandleColorWheelChanged(ByVal d As Object, ByVal e As System.EventArgs)
@@ -25,7 +25,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         If Not ColorWheelLoadFlag Then Exit Sub
         Dim NewColor As Color
         NewColor = ColorConversion. _
-            HslToColor(CDbl(CType(GetSpinBox3(), NumericUpDown).Value), CDbl(CType(GetSpinBox2(), NumericUpDown).Value), CDbl(CType(GetSpinBox1(), NumericUpDown).Value))
+            HslToColor(CDbl(CType(SpinBox3, NumericUpDown).Value), CDbl(CType(SpinBox2, NumericUpDown).Value), CDbl(CType(SpinBox1, NumericUpDown).Value))
 
         _secondaryColorState.Red = NewColor.R 'Red...
         _secondaryColorState.Green = NewColor.G 'Green...

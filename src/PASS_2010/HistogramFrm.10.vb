@@ -30,16 +30,16 @@ Partial Public NotInheritable Class HistogramFrm
                     Case GetTextBox4().Name
                         ' List positions start at 0 while Line is indexed from 1, hence the +1;
                         ' with nothing selected, index 0 is used.
-                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).X1 = GetTextBox4().Text
+                        _histogram.Line(CheckedList1.SelectedIndex + 1).X1 = GetTextBox4().Text
 
                     Case GetTextBox3().Name
-                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).X2 = GetTextBox3().Text
+                        _histogram.Line(CheckedList1.SelectedIndex + 1).X2 = GetTextBox3().Text
 
                     Case GetTextBox22().Name
-                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).Y1 = GetTextBox22().Text
+                        _histogram.Line(CheckedList1.SelectedIndex + 1).Y1 = GetTextBox22().Text
 
                     Case GetTextBox14().Name
-                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).Y2 = GetTextBox14().Text
+                        _histogram.Line(CheckedList1.SelectedIndex + 1).Y2 = GetTextBox14().Text
 
                     Case TextBoxSlot2.Name
                         _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Text = TextBoxSlot2.Text

@@ -204,7 +204,7 @@ Partial Public NotInheritable Class HistogramFrm
             Case 319 : _histogram.Legend.Frame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
             ' The chart's Line collection is read with SelectedIndex + 1, so list row 0 maps to
             ' Line(1).
-            Case 320 : _histogram.Line(CType(GetCheckedList1(), ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 320 : _histogram.Line(CType(CheckedList1, ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
             ' Comments are indexed the same way: list row 0 maps to Comments(1).
             Case 321 : _histogram.Labs.Comments(CType(GetCheckedList2(), ListBox).SelectedIndex + 1) = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 322 To 328

@@ -388,8 +388,8 @@ Partial Public Class HistogramFrm
     ''' </summary>
     Private Sub OnLineSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim isChecked As Boolean
-        Dim index As Integer = GetCheckedList1().SelectedIndex
-        isChecked = GetCheckedList1().GetItemChecked(index)
+        Dim index As Integer = CheckedList1.SelectedIndex
+        isChecked = CheckedList1.GetItemChecked(index)
         Dim lineIndex As Integer = index + 1
         If isChecked Then
             _histogram.Line(lineIndex).Active = 1

@@ -20,14 +20,14 @@ Partial Public NotInheritable Class HistogramFrm
             ' serves four buttons. Behaviour that differs per control has to come from the sender
             ' argument, not from the handler itself.
             AddHandler GetCheckedList2.SelectedIndexChanged, AddressOf OnCommentSelected
-            AddHandler GetCheckedList1.SelectedIndexChanged, AddressOf OnLineSelected
+            AddHandler CheckedList1.SelectedIndexChanged, AddressOf OnLineSelected
             AddHandler GetCheckedListBox12.SelectedIndexChanged, AddressOf LoadVerticalLabelSettings
             AddHandler GetCheckedListBox1.SelectedIndexChanged, AddressOf LoadHorizontalLabelSettings
             AddHandler GetCheckedListBox13.SelectedIndexChanged, AddressOf OnEmptyEvent
             AddHandler GetCheckedListBox12.ItemCheck, AddressOf CheckedListItemChanged
             AddHandler GetCheckedListBox1.ItemCheck, AddressOf CheckedListItemChanged
             AddHandler GetCheckedListBox13.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler GetCheckedList1.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler CheckedList1.ItemCheck, AddressOf CheckedListItemChanged
             AddHandler GetCheckedList2.ItemCheck, AddressOf CheckedListItemChanged
             AddHandler GetButton33.Click, AddressOf OnSettingsButtonClick
             AddHandler GetButton23.Click, AddressOf OnSettingsButtonClick
@@ -293,10 +293,10 @@ Partial Public NotInheritable Class HistogramFrm
         BindButtonClick(GetButton13)
         BindButtonClick(Button4A)
         BindButtonClick(GetButton122)
-        BindButtonClick(GetButton142)
-        BindButtonClick(GetButtonFour)
-        BindButtonClick(GetButton11)
-        BindButtonClick(GetButtonTwo)
+        BindButtonClick(Button142)
+        BindButtonClick(ButtonFour)
+        BindButtonClick(Button11)
+        BindButtonClick(ButtonTwo)
 #End Region
 
 #Region " Symbols "
@@ -355,7 +355,7 @@ Partial Public NotInheritable Class HistogramFrm
         SyncEnabledWithCheck(GetCheckBox14, PanelSlot7, _histogram.PD.ShowBackgroundFill)
         SyncEnabledWithCheck(CheckBoxSlot3, PanelSlot5, _histogram.PD.ShowInteriorFill)
         BindLineGroupsButton(SplitButton22, _histogram.PD.BackgroundFrame)
-        BindFillButton(GetSplitButton13, _histogram.PD.BackgroundFill)
+        BindFillButton(SplitButton13, _histogram.PD.BackgroundFill)
         BindFillButton(SplitButtonSlot1, _histogram.PD.InteriorFill)
         ClampSpinValue(SpinBoxSlot4, _histogram.PD.BackgroundTransparency)
         ClampSpinValue(SpinBoxSlot3, _histogram.PD.InteriorTransparency)
@@ -557,7 +557,7 @@ Partial Public NotInheritable Class HistogramFrm
         BindLineGroupsButton(SplitButton42, _histogram.Line1Vert.Line)
         BindLineGroupsButton(SplitButton3, _histogram.Line2Vert.Line)
         BindLineGroupsButton(SplitButton6, _histogram.AxisBottom.GridMajor.Line)
-        BindLineGroupsButton(GetSplitButton4, _histogram.AxisBottom.GridMinor.Line)
+        BindLineGroupsButton(SplitButton4, _histogram.AxisBottom.GridMinor.Line)
         BindLineGroupsButton(SplitButton5, _histogram.Line1Hort.Line)
         BindLineGroupsButton(SplitButton3, _histogram.Line2Hort.Line)
         BindLineGroupsButton(SplitButton4, _histogram.DTraceLine.Line)

@@ -50,11 +50,11 @@ Partial Public NotInheritable Class HistogramFrm
         ' only in Zoom.
         Select Case Charting.AppGlobals.PictureSizeMode
             Case PictureBoxSizeMode.Zoom
-                GetCheckBox562().Checked = False
-                GetPictureBox52().Dock = DockStyle.Fill
+                CheckBox562.Checked = False
+                PictureBox52.Dock = DockStyle.Fill
             Case Else
-                GetCheckBox562().Checked = True
-                GetPictureBox52().Dock = DockStyle.None
+                CheckBox562.Checked = True
+                PictureBox52.Dock = DockStyle.None
         End Select
 
         ' Mode 0 uses defaults only and ignores InString. Modes 1 and 2 read InString, but only

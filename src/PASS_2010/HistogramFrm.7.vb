@@ -341,12 +341,12 @@ Partial Public Class HistogramFrm
 				SetButton122(CType(Btn, ButtonNC))
 
 			' Either button opens the same horizontal axis dialog.
-			Case GetButton142().Name, GetButton11().Name
+			Case Button142.Name, Button11.Name
 				_intField3 = 217
 				Call HistogramLayout.ShowHistogramDialog(_histogram.AxisTop, _histogram.AxisBottom, _histogram.HP, _intField17, _intField19, StringTable5.GetResourceId(65479), _digitLimit)
 
 			' Either button opens the same vertical axis scale editor.
-			Case GetButtonFour().Name, GetButtonTwo().Name
+			Case ButtonFour.Name, ButtonTwo.Name
 				_intField3 = 218
 				Call PlotHelpers.EditAxisScale(_histogram.AxisLeft, _histogram.AxisRight, _intField18, _intField20, StringTable5.GetResourceId(65544), _digitLimit)
 
@@ -437,7 +437,7 @@ Partial Public Class HistogramFrm
 				PopulateLinesList(_histogram.NumLines - 1)
 				FillLineList(_histogram.NumLines - 1)
 			Case GetButton23().Name
-				Vec = GetCheckedList1().SelectedIndex + 1
+				Vec = CheckedList1.SelectedIndex + 1
 				' At least one line is always kept. The same position is removed from both the
 				' lines and the legend's vertical labels, so the two stay aligned.
 				If _histogram.NumLines > 1 And Vec >= 0 Then

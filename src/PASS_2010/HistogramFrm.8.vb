@@ -116,7 +116,7 @@ Partial Public NotInheritable Class HistogramFrm
                     End Select
                     StartBackgroundWork()
                 End If
-            Case GetCheckedList1().Name
+            Case CheckedList1.Name
                 Select Case e.NewValue
                     Case CheckState.Unchecked
                         ' Lines are numbered from 1, so list index 2 toggles Line(3).

@@ -45,7 +45,7 @@ Partial Public Class PassFrm
         ReDim ButtonCats(0)
 
         'Display the User Message type
-        DirectCast(GetLabel19(), Label).Text = ThisCategory.LongName & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
+        DirectCast(Label19, Label).Text = ThisCategory.LongName & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
 
         Dim i As Integer
 

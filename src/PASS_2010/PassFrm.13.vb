@@ -125,12 +125,12 @@ Partial Public NotInheritable Class PassFrm
             AddHandler .MouseDown, AddressOf OnProcButtonMouseDown
         End With
 
-        If InStr(GetLabel19().Text, Charting.StringTable5.GetResourceId(143090)) <> 0 Then
-            Charting.ToolTipStyler.SetTipTextSafely(GetToolTipNC(), lbtn, Charting.StringTable5.GetResourceId(161756)) 'added with 7.2.0.4
-            SetToolTipNC(GetToolTipNC())
+        If InStr(Label19.Text, Charting.StringTable5.GetResourceId(143090)) <> 0 Then
+            Charting.ToolTipStyler.SetTipTextSafely(ToolTipNC, lbtn, Charting.StringTable5.GetResourceId(161756)) 'added with 7.2.0.4
+            ToolTipNC = ToolTipNC
         Else
-            Charting.ToolTipStyler.SetTipTextSafely(GetToolTipNC(), lbtn, Charting.StringTable5.GetResourceId(161946)) 'added with 7.2.0.4
-            SetToolTipNC(GetToolTipNC())
+            Charting.ToolTipStyler.SetTipTextSafely(ToolTipNC, lbtn, Charting.StringTable5.GetResourceId(161946)) 'added with 7.2.0.4
+            ToolTipNC = ToolTipNC
         End If
 
         'added with 6.0.5.0 to store the cat list

@@ -159,7 +159,7 @@ Partial Public NotInheritable Class PassFrm
             _firstNodeTitle = StringTable5.GetResourceId(266021) & Trim(CType(GetComboBox(), ComboBox).Text) & StringTable5.GetResourceId(266018)
         End If
 
-        GetTree().SelectedNode = Nothing
+        Tree.SelectedNode = Nothing
 
         ExportMenu.Text = StringTable5.GetResourceId(143187)
 

@@ -57,7 +57,7 @@ Partial Public NotInheritable Class PassFrm
         ' unchanged.
         If j <= AppGlobals.MaxRecords And j > 0 Then
 
-            If Strings.Left(GetLabel19().Text, 19) = "Recently Accessed" Then
+            If Strings.Left(Label19.Text, 19) = "Recently Accessed" Then
                 'Remove this instance from the list
                 Dim l As Integer
                 ' Compacts the array in place by shifting every entry other than j down. For
@@ -187,11 +187,11 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub OnExpandAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetTree().ExpandAll()
+        Me.Tree.ExpandAll()
     End Sub
 
     Private Sub OnCollapseAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetTree().CollapseAll()
+        Me.Tree.CollapseAll()
     End Sub
 
     Private Sub OnToggleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class PassFrm
         Me.CurrentButton.Image = ScreenLayoutHelper.ResizeImage(Me.CurrentButton.Image, 1.0F, True)
 
         'Toggletoolbar button uses a non-ButtonOrange control so needs to be reset
-        Me.GetButton01().Image = ScreenLayoutHelper.ResizeImage(Me.GetButton01().Image, 1.0F, True)
+        Me.Button01.Image = ScreenLayoutHelper.ResizeImage(Me.Button01.Image, 1.0F, True)
 
         ScreenLayoutHelper.ApplyPanelBackground(Me.HeaderPanel)
 
@@ -300,22 +300,22 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub OnToggleToolbarClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetMenuItem01().PerformClick()
+        Me.MenuItem01.PerformClick()
         ' After the toggle menu item runs, the button goes back to the ToggleToolbar3 image.
-        Me.GetButton01().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
+        Me.Button01.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
     End Sub
 
     Private Sub OnToolbarMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetButton01().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
+        Me.Button01.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
     End Sub
 
     Private Sub OnToolbarToolOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' ToggleToolbar1 is shown until mouse leave or a checked change restores ToggleToolbar3.
-        Me.GetButton01().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1.0F, True)
+        Me.Button01.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1.0F, True)
     End Sub
 
     Private Sub OnToolbarCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetButton01().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
+        Me.Button01.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0F, True)
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -326,18 +326,18 @@ Partial Public NotInheritable Class PassFrm
         Me.HandleNodeSelection(CStr(30))
         ' Clearing the tree selection means a later click on the same node counts as a new
         ' selection.
-        Me.GetTree().SelectedNode = Nothing
+        Me.Tree.SelectedNode = Nothing
     End Sub
 
     Private Sub OnSearchRecentClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.HandleNodeSelection(CStr(31))
-        Me.GetTree().SelectedNode = Nothing
+        Me.Tree.SelectedNode = Nothing
         Me.ExportMenu.Text = "Recently Accessed PASS Searches"
     End Sub
 
     Private Sub OnSearchFavoritesClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.HandleNodeSelection(CStr(32))
-        Me.GetTree().SelectedNode = Nothing
+        Me.Tree.SelectedNode = Nothing
         Me.ExportMenu.Text = "Recently Accessed PASS Searches"
     End Sub
 

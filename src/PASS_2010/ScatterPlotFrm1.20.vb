@@ -155,8 +155,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Private Sub ApplyAxisScale(ByVal i As Integer)
         Select Case (i)
             Case 0
-                _plot.AxisBottom.Scale = ReadComboBox52().SelectedIndex + 1
-                _plot.AxisTop.Scale = ReadComboBox52().SelectedIndex + 1
+                _plot.AxisBottom.Scale = ComboBox52.SelectedIndex + 1
+                _plot.AxisTop.Scale = ComboBox52.SelectedIndex + 1
                 Select Case (_plot.AxisTop.Scale)
                     Case (1)
                         ReadPanel54().Enabled = False
@@ -173,8 +173,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     Case Else
                 End Select
             Case (1)
-                _plot.AxisLeft.Scale = ReadComboBox76().SelectedIndex + 1
-                _plot.AxisRight.Scale = ReadComboBox76().SelectedIndex + 1
+                _plot.AxisLeft.Scale = ComboBox76.SelectedIndex + 1
+                _plot.AxisRight.Scale = ComboBox76.SelectedIndex + 1
                 Select Case (_plot.AxisRight.Scale)
                     Case (1)
                         ReadPanel78().Enabled = False

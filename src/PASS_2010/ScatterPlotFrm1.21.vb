@@ -19,10 +19,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim IsChecked As Boolean
         ' Read the previous selection before Clear. _indexesA is 1-based, so list position + 1
         ' gives the line code. With nothing selected this reads _indexesA(0).
-        AlreadySelectedLine = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-        GetCheckedListBox1().Items.Clear()
+        AlreadySelectedLine = _indexesA(CheckedListBox1.SelectedIndex + 1)
+        CheckedListBox1.Items.Clear()
         I = 0
-        GetPanel103().Enabled = False
+        Panel103.Enabled = False
         Panel6.Enabled = False
         'Regression line:
         If Not _plot.RegLine.Active = 0 Then
@@ -32,77 +32,77 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             _indexesA(I) = 1
             ' Show = 0 leaves the item unchecked. Any other value checks it.
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50493), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50493), IsChecked)
         End If
         'Residual Line:
         If Not _plot.ResidLine.Active = 0 Then
             I = I + 1
             _indexesA(I) = 2
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50528), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50528), IsChecked)
         End If
         'Confidence Lines:
         If Not _plot.CLInd.Active = 0 Then
             I = I + 1
             _indexesA(I) = 3
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282842), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282842), IsChecked)
         End If
         'Confidence for mean of Y:
         If Not _plot.CLMean.Active = 0 Then
             I = I + 1
             _indexesA(I) = 4
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50582), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50582), IsChecked)
         End If
         'Polygon:
         If Not _plot.Poly.Active = 0 Then
             I = I + 1
             _indexesA(I) = 5
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50617), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50617), IsChecked)
         End If
         'Lowess:
         If Not _plot.Lowess.Active = 0 Then
             I = I + 1
             _indexesA(I) = 6
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50638), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50638), IsChecked)
         End If
         'Median Smooth:
         If Not _plot.MedSmooth.Active = 0 Then
             I = I + 1
             _indexesA(I) = 7
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50663), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50663), IsChecked)
         End If
         'Cubic Spline:
         If Not _plot.Spline.Active = 0 Then
             I = I + 1
             _indexesA(I) = 8
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50690), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50690), IsChecked)
         End If
         'Connecting lines:
         If Not _plot.ConnLine.Active = 0 Then
             I = I + 1
             _indexesA(I) = 9
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50717), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50717), IsChecked)
         End If
         'Mean Line Vertical:
         If Not _plot.MeanLineVert.Active = 0 Then
             I = I + 1
             _indexesA(I) = 10
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282875), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282875), IsChecked)
         End If
         'Mean Line Horizontal:
         If Not _plot.MeanLineHort.Active = 0 Then
             I = I + 1
             _indexesA(I) = 11
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282888), IsChecked)
+            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282888), IsChecked)
         End If
         ' Background rendering starts only when at least one line is listed.
         If I > 0 Then
@@ -111,12 +111,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' Reselect the same line type if it is still active. Otherwise fall back to the
                 ' first item.
                 If _indexesA(Z) = AlreadySelectedLine Then
-                    GetCheckedListBox1().SelectedIndex = Z - 1
+                    CheckedListBox1.SelectedIndex = Z - 1
                     J = 1
                     Exit For
                 End If
             Next Z
-            If J = 0 Then GetCheckedListBox1().SelectedIndex = 0
+            If J = 0 Then CheckedListBox1.SelectedIndex = 0
             Call StartBackgroundWork()
         End If
     End Sub
@@ -127,11 +127,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub ApplyLegendSelection()
         Dim AlreadySelectedRef As Integer
-        AlreadySelectedRef = GetCheckedListBox2().SelectedIndex + 1
+        AlreadySelectedRef = CheckedListBox2.SelectedIndex + 1
         ' A list position of 0 means nothing was selected and is passed on as 0. Otherwise
         ' ExtraSymbolIndexMap turns the 1-based position into the reference index.
         If AlreadySelectedRef > 0 Then AlreadySelectedRef = ExtraSymbolIndexMap(AlreadySelectedRef)
-        GetPanel23().Enabled = False
+        Panel23.Enabled = False
         ' The symbol label count follows the reference count. ReDim Preserve keeps the existing
         ' labels and gives indexes 0 to NumRefs.
         _plot.Legend.NumSLab = _plot.ExtraSymbols.NumRefs

@@ -131,8 +131,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 HeadingUnderline4.LabelText = StringTable5.GetResourceId(278659)
                 headingUnderline52.LabelText = StringTable5.GetResourceId(278702)
                 Label46.Visible = False
-                GetComboBox2().Visible = False
-                GetPanel74().Height = 47
+                ComboBox2.Visible = False
+                Panel74.Height = 47
                 panel19.Height = 104
             Case Else
         End Select

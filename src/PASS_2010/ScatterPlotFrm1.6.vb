@@ -44,35 +44,35 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     LegendPanel2 = CType(pan, PanelNC)
                     GridCheckBox = CType(cb, CheckBoxNC)
 
-                Case GetAutoScaleCheckBox().Name
-                    cb = GetAutoScaleCheckBox()
-                    pan = GetButtonsPanel()
+                Case AutoScaleCheckBox.Name
+                    cb = AutoScaleCheckBox
+                    pan = ButtonsPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowBackgroundFill)
-                    SetButtonsPanel(CType(pan, PanelNC))
-                    SetAutoScaleCheckBox(CType(cb, CheckBoxNC))
+                    ButtonsPanel = CType(pan, PanelNC)
+                    AutoScaleCheckBox = CType(cb, CheckBoxNC)
 
-                Case GetEnableCheckBox().Name
-                    cb = GetEnableCheckBox()
-                    pan = GetDetailsPanel()
+                Case EnableCheckBox.Name
+                    cb = EnableCheckBox
+                    pan = DetailsPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowInteriorFill)
-                    SetDetailsPanel(CType(pan, PanelNC))
-                    SetEnableCheckBox(CType(cb, CheckBoxNC))
+                    DetailsPanel = CType(pan, PanelNC)
+                    EnableCheckBox = CType(cb, CheckBoxNC)
 
                 ' Axis label and axis line branches only toggle their own panel. They do not call
                 ' UpdateAxisControlStates, unlike the reference, tick and grid branches.
-                Case GetCheckBoxNC5().Name
-                    cb = GetCheckBoxNC5()
+                Case CheckBoxNC5.Name
+                    cb = CheckBoxNC5
                     pan = panelNc12
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Label.Active)
                     panelNc12 = CType(pan, PanelNC)
-                    SetCheckBoxNC5(CType(cb, CheckBoxNC))
+                    CheckBoxNC5 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC4().Name
-                    cb = GetCheckBoxNC4()
-                    pan = GetPreviewPanel()
+                Case CheckBoxNC4.Name
+                    cb = CheckBoxNC4
+                    pan = PreviewPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Label.Active)
-                    SetPreviewPanel(CType(pan, PanelNC))
-                    SetCheckBoxNC4(CType(cb, CheckBoxNC))
+                    PreviewPanel = CType(pan, PanelNC)
+                    CheckBoxNC4 = CType(cb, CheckBoxNC)
 
                 Case CheckBox13.Name
                     cb = CheckBox13
@@ -81,39 +81,39 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     FooterPanel = CType(pan, PanelNC)
                     CheckBox13 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC3().Name
-                    cb = GetCheckBoxNC3()
-                    pan = GetDetailPanel()
+                Case CheckBoxNC3.Name
+                    cb = CheckBoxNC3
+                    pan = DetailPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Label.Active)
-                    SetDetailPanel(CType(pan, PanelNC))
-                    SetCheckBoxNC3(CType(cb, CheckBoxNC))
+                    DetailPanel = CType(pan, PanelNC)
+                    CheckBoxNC3 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC7().Name
-                    cb = GetCheckBoxNC7()
+                Case CheckBoxNC7.Name
+                    cb = CheckBoxNC7
                     pan = panelNc13
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Line.Active)
                     panelNc13 = CType(pan, PanelNC)
-                    SetCheckBoxNC7(CType(cb, CheckBoxNC))
+                    CheckBoxNC7 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC6().Name
-                    cb = GetCheckBoxNC6()
-                    pan = GetFilterPanel()
+                Case CheckBoxNC6.Name
+                    cb = CheckBoxNC6
+                    pan = FilterPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Line.Active)
-                    SetFilterPanel(CType(pan, PanelNC))
-                    SetCheckBoxNC6(CType(cb, CheckBoxNC))
+                    FilterPanel = CType(pan, PanelNC)
+                    CheckBoxNC6 = CType(cb, CheckBoxNC)
 
                 Case CheckBox6.Name
                     cb = CheckBox6
-                    pan = GetPanel172()
+                    pan = Panel172
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Line.Active)
-                    SetPanel172(CType(pan, PanelNC))
+                    Panel172 = CType(pan, PanelNC)
                     CheckBox6 = CType(cb, CheckBoxNC)
 
                 Case checkBox5.Name
                     cb = checkBox5
                     pan = Panel16
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Line.Active)
-                    SetPanel162(CType(pan, PanelNC))
+                    Panel162 = CType(pan, PanelNC)
                     checkBox5 = CType(cb, CheckBoxNC)
 
                 ' Reference-line branch. The label's Active is copied from the line's Active only
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case checkBox3.Name
                     cb = checkBox3
-                    pan = GetOptionsPanel2()
+                    pan = OptionsPanel2
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Ref.Active)
                     OptionsPanel = CType(pan, PanelNC)
                     checkBox3 = CType(cb, CheckBoxNC)
@@ -160,20 +160,20 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 ' Major and minor tick branches also call UpdateAxisControlStates after the
                 ' helper, so the refresh sees the new Active value.
-                Case GetCheckBox22().Name
-                    cb = GetCheckBox22()
-                    pan = GetPanel132()
+                Case CheckBox22.Name
+                    cb = CheckBox22
+                    pan = Panel132
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMajor.Active)
                     SetPanel133(CType(pan, PanelNC))
-                    SetCheckBox25(CType(cb, CheckBoxNC))
+                    CheckBox25 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case GetCheckBox16().Name
-                    cb = GetCheckBox16()
-                    pan = GetPanel113()
+                Case CheckBox16.Name
+                    cb = CheckBox16
+                    pan = Panel113
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMajor.Active)
                     Panel11 = CType(pan, PanelNC)
-                    SetCheckBox15(CType(cb, CheckBoxNC))
+                    CheckBox15 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
                 Case CheckBox10.Name
@@ -186,15 +186,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case CheckBox9.Name
                     cb = CheckBox9
-                    pan = GetPanel193()
+                    pan = Panel193
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.TickMajor.Active)
-                    SetPanel193(CType(pan, PanelNC))
+                    Panel193 = CType(pan, PanelNC)
                     CheckBox9 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
                 Case checkBox2.Name
                     cb = checkBox2
-                    pan = GetPanel123()
+                    pan = Panel123
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMinor.Active)
                     SetPanel124(CType(pan, PanelNC))
                     checkBox2 = CType(cb, CheckBoxNC)
@@ -202,15 +202,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case CheckBox1.Name
                     cb = CheckBox1
-                    pan = GetPanel102()
+                    pan = Panel102
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMinor.Active)
-                    SetPanel104(CType(pan, PanelNC))
+                    Panel104 = CType(pan, PanelNC)
                     CheckBox1 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
                 Case CheckBox12.Name
                     cb = CheckBox12
-                    pan = GetPanel202()
+                    pan = Panel202
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMinor.Active)
                     panel20 = CType(pan, PanelNC)
                     CheckBox12 = CType(cb, CheckBoxNC)
@@ -227,33 +227,33 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' The border branches use SetPanelEnabledOnCheck instead of SetPanelEnabled. A new
                 ' border option added here should use the same helper so it behaves like its
                 ' neighbours. None of these branches refreshes axis controls or legend choices.
-                Case GetCheckBoxSlot9().Name
-                    cb = GetCheckBoxSlot9()
-                    pan = GetPanel24()
+                Case CheckBoxSlot9.Name
+                    cb = CheckBoxSlot9
+                    pan = Panel24
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxVert.Active)
-                    SetPanel212(CType(pan, PanelNC))
-                    SetCheckBoxSlot9(CType(cb, CheckBoxNC))
+                    Panel212 = CType(pan, PanelNC)
+                    CheckBoxSlot9 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot8().Name
-                    cb = GetCheckBoxSlot8()
-                    pan = GetPanel194()
+                Case CheckBoxSlot8.Name
+                    cb = CheckBoxSlot8
+                    pan = Panel194
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxHort.Active)
                     SetPanel111(CType(pan, PanelNC))
-                    SetCheckBoxSlot8(CType(cb, CheckBoxNC))
+                    CheckBoxSlot8 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot26().Name
-                    cb = GetCheckBoxSlot26()
-                    pan = GetPanel183()
+                Case CheckBoxSlot26.Name
+                    cb = CheckBoxSlot26
+                    pan = Panel183
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDotVert.Active)
-                    SetPanel183(CType(pan, PanelNC))
-                    SetCheckBoxSlot26(CType(cb, CheckBoxNC))
+                    Panel183 = CType(pan, PanelNC)
+                    CheckBoxSlot26 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot25().Name
-                    cb = GetCheckBoxSlot25()
-                    pan = GetPanel173()
+                Case CheckBoxSlot25.Name
+                    cb = CheckBoxSlot25
+                    pan = Panel173
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDotHort.Active)
-                    SetPanel173(CType(pan, PanelNC))
-                    SetCheckBoxSlot25(CType(cb, CheckBoxNC))
+                    Panel173 = CType(pan, PanelNC)
+                    CheckBoxSlot25 = CType(cb, CheckBoxNC)
 
                 Case CheckBox12.Name
                     cb = CheckBox12
@@ -262,225 +262,225 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     panel46 = CType(pan, PanelNC)
                     CheckBox13 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox23().Name
-                    cb = GetCheckBox23()
-                    pan = GetPanel36()
+                Case CheckBox23.Name
+                    cb = CheckBox23
+                    pan = Panel36
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceHort.Active)
                     panel35 = CType(pan, PanelNC)
                     checkBox2 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox36().Name
-                    cb = GetCheckBox36()
-                    pan = GetPanel163()
+                Case CheckBox36.Name
+                    cb = CheckBox36
+                    pan = Panel163
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoVert.Active)
-                    SetPanel163(CType(pan, PanelNC))
-                    SetCheckBox34(CType(cb, CheckBoxNC))
+                    Panel163 = CType(pan, PanelNC)
+                    CheckBox34 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox45().Name
-                    cb = GetCheckBox45()
-                    pan = GetPanel153()
+                Case CheckBox45.Name
+                    cb = CheckBox45
+                    pan = Panel153
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoHort.Active)
                     panel15 = CType(pan, PanelNC)
                     checkBox4 = CType(cb, CheckBoxNC)
 
                 ' From here to the grid branches, each option only toggles its panel and needs no
                 ' further refresh.
-                Case GetCheckBoxNc01().Name
-                    cb = GetCheckBoxNc01()
-                    pan = GetFifthNcPanel()
+                Case CheckBoxNc01.Name
+                    cb = CheckBoxNc01
+                    pan = FifthNcPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Sun.Active)
-                    SetFifthNcPanel(CType(pan, PanelNC))
-                    SetCheckBoxNc01(CType(cb, CheckBoxNC))
+                    FifthNcPanel = CType(pan, PanelNC)
+                    CheckBoxNc01 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot23().Name
-                    cb = GetCheckBoxSlot23()
+                Case CheckBoxSlot23.Name
+                    cb = CheckBoxSlot23
                     pan = panel4
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineLeft.Active)
                     panel42 = CType(pan, PanelNC)
-                    SetCheckBoxSlot23(CType(cb, CheckBoxNC))
+                    CheckBoxSlot23 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC12().Name
-                    cb = GetCheckBoxNC12()
-                    pan = GetPanel52()
+                Case CheckBoxNC12.Name
+                    cb = CheckBoxNC12
+                    pan = Panel52
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineRight.Active)
-                    SetPanel54(CType(pan, PanelNC))
-                    SetCheckBoxNC1(CType(cb, CheckBoxNC))
+                    Panel54 = CType(pan, PanelNC)
+                    CheckBoxNC1 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot24().Name
-                    cb = GetCheckBoxSlot24()
-                    pan = GetPanel32()
+                Case CheckBoxSlot24.Name
+                    cb = CheckBoxSlot24
+                    pan = Panel32
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineTop.Active)
                     panel33 = CType(pan, PanelNC)
-                    SetCheckBoxSlot24(CType(cb, CheckBoxNC))
+                    CheckBoxSlot24 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC22().Name
-                    cb = GetCheckBoxNC22()
-                    pan = GetPanel29()
+                Case CheckBoxNC22.Name
+                    cb = CheckBoxNC22
+                    pan = Panel29
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineBottom.Active)
-                    SetPanel210(CType(pan, PanelNC))
-                    SetCheckBoxNC2(CType(cb, CheckBoxNC))
+                    Panel210 = CType(pan, PanelNC)
+                    CheckBoxNC2 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot18().Name
-                    cb = GetCheckBoxSlot18()
+                Case CheckBoxSlot18.Name
+                    cb = CheckBoxSlot18
                     pan = Panel12
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarLeft.Active)
                     SetPanel122(CType(pan, PanelNC))
-                    SetCheckBoxSlot18(CType(cb, CheckBoxNC))
+                    CheckBoxSlot18 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot19().Name
-                    cb = GetCheckBoxSlot19()
+                Case CheckBoxSlot19.Name
+                    cb = CheckBoxSlot19
                     pan = Panel13
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarRight.Active)
                     SetPanel134(CType(pan, PanelNC))
-                    SetCheckBoxSlot19(CType(cb, CheckBoxNC))
+                    CheckBoxSlot19 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot20().Name
-                    cb = GetCheckBoxSlot20()
+                Case CheckBoxSlot20.Name
+                    cb = CheckBoxSlot20
                     pan = Panel11
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarTop.Active)
-                    SetPanel112(CType(pan, PanelNC))
-                    SetCheckBoxSlot20(CType(cb, CheckBoxNC))
+                    Panel112 = CType(pan, PanelNC)
+                    CheckBoxSlot20 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot21().Name
-                    cb = GetCheckBoxSlot21()
-                    pan = GetPanel104()
+                Case CheckBoxSlot21.Name
+                    cb = CheckBoxSlot21
+                    pan = Panel104
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarBottom.Active)
                     panel10 = CType(pan, PanelNC)
-                    SetCheckBoxSlot21(CType(cb, CheckBoxNC))
+                    CheckBoxSlot21 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot22().Name
-                    cb = GetCheckBoxSlot22()
-                    pan = GetPanel65()
+                Case CheckBoxSlot22.Name
+                    cb = CheckBoxSlot22
+                    pan = Panel65
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickLeft.Active)
-                    SetPanel65(CType(pan, PanelNC))
-                    SetCheckBoxSlot22(CType(cb, CheckBoxNC))
+                    Panel65 = CType(pan, PanelNC)
+                    CheckBoxSlot22 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC9().Name
-                    cb = GetCheckBoxNC9()
-                    pan = GetPanel93()
+                Case CheckBoxNC9.Name
+                    cb = CheckBoxNC9
+                    pan = Panel93
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickRight.Active)
-                    SetPanel92(CType(pan, PanelNC))
-                    SetCheckBoxNC9(CType(cb, CheckBoxNC))
+                    Panel92 = CType(pan, PanelNC)
+                    CheckBoxNC9 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC8().Name
-                    cb = GetCheckBoxNC8()
-                    pan = GetPanel85()
+                Case CheckBoxNC8.Name
+                    cb = CheckBoxNC8
+                    pan = Panel85
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickTop.Active)
-                    SetPanel85(CType(pan, PanelNC))
-                    SetCheckBoxNC8(CType(cb, CheckBoxNC))
+                    Panel85 = CType(pan, PanelNC)
+                    CheckBoxNC8 = CType(cb, CheckBoxNC)
 
                 Case CheckBox1.Name
                     cb = CheckBox1
-                    pan = GetPanel73()
+                    pan = Panel73
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickBottom.Active)
-                    SetPanel76(CType(pan, PanelNC))
-                    SetCheckBox16(CType(cb, CheckBoxNC))
+                    Panel76 = CType(pan, PanelNC)
+                    CheckBox16 = CType(cb, CheckBoxNC)
 
                 ' Grid options exist here only for the bottom and left axes. Like the tick
                 ' branches, they refresh the axis control states after the helper has run.
-                Case GetCheckBoxSlot10().Name
-                    cb = GetCheckBoxSlot10()
-                    pan = GetPanel232()
+                Case CheckBoxSlot10.Name
+                    cb = CheckBoxSlot10
+                    pan = Panel232
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMajor.Active)
-                    SetPanel23(CType(pan, PanelNC))
-                    SetCheckBoxSlot10(CType(cb, CheckBoxNC))
+                    Panel23 = CType(pan, PanelNC)
+                    CheckBoxSlot10 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case GetCheckBoxSlot11().Name
-                    cb = GetCheckBoxSlot11()
-                    pan = GetPanel222()
+                Case CheckBoxSlot11.Name
+                    cb = CheckBoxSlot11
+                    pan = Panel222
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMinor.Active)
                     SetPanel22(CType(pan, PanelNC))
-                    SetCheckBoxSlot11(CType(cb, CheckBoxNC))
+                    CheckBoxSlot11 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case GetCheckBoxSlot14().Name
-                    cb = GetCheckBoxSlot14()
-                    pan = GetPanel152()
+                Case CheckBoxSlot14.Name
+                    cb = CheckBoxSlot14
+                    pan = Panel152
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMajor.Active)
-                    SetPanel153(CType(pan, PanelNC))
-                    SetCheckBoxSlot14(CType(cb, CheckBoxNC))
+                    Panel153 = CType(pan, PanelNC)
+                    CheckBoxSlot14 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
-                Case GetCheckBoxSlot16().Name
-                    cb = GetCheckBoxSlot16()
+                Case CheckBoxSlot16.Name
+                    cb = CheckBoxSlot16
                     pan = Panel14
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMinor.Active)
                     SetPanel143(CType(pan, PanelNC))
-                    SetCheckBoxSlot16(CType(cb, CheckBoxNC))
+                    CheckBoxSlot16 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
                 ' After any of the four extra lines is toggled, the extra-line data is rebuilt
                 ' from all four line settings, not only the one that changed. This keeps
                 ' NumExtraLines and ExtraLines consistent with every Active flag. The rebuild must
                 ' come after the helper so it reads the new Active value.
-                Case GetCheckBoxSlot15().Name
-                    cb = GetCheckBoxSlot15()
-                    pan = GetPanel27()
+                Case CheckBoxSlot15.Name
+                    cb = CheckBoxSlot15
+                    pan = Panel27
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line1Vert.Active)
-                    SetPanel27(CType(pan, PanelNC))
-                    SetCheckBoxSlot15(CType(cb, CheckBoxNC))
+                    Panel27 = CType(pan, PanelNC)
+                    CheckBoxSlot15 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case GetCheckBoxSlot13().Name
-                    cb = GetCheckBoxSlot13()
-                    pan = GetPanel26()
+                Case CheckBoxSlot13.Name
+                    cb = CheckBoxSlot13
+                    pan = Panel26
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line2Vert.Active)
-                    SetPanel26(CType(pan, PanelNC))
-                    SetCheckBoxSlot13(CType(cb, CheckBoxNC))
+                    Panel26 = CType(pan, PanelNC)
+                    CheckBoxSlot13 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case GetCheckBoxSlot12().Name
-                    cb = GetCheckBoxSlot12()
-                    pan = GetPanel252()
+                Case CheckBoxSlot12.Name
+                    cb = CheckBoxSlot12
+                    pan = Panel252
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line1Hort.Active)
                     SetPanel25(CType(pan, PanelNC))
-                    SetCheckBoxSlot12(CType(cb, CheckBoxNC))
+                    CheckBoxSlot12 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case GetCheckBoxSlot17().Name
-                    cb = GetCheckBoxSlot17()
-                    pan = GetPanel28()
+                Case CheckBoxSlot17.Name
+                    cb = CheckBoxSlot17
+                    pan = Panel28
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line2Hort.Active)
                     SetPanel282(CType(pan, PanelNC))
-                    SetCheckBoxSlot17(CType(cb, CheckBoxNC))
+                    CheckBoxSlot17 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
                 ' Legend.Active has no dependent panel, so only the value is copied.
-                Case GetCheckBoxNc15().Name
-                    cb = GetCheckBoxNc15()
+                Case CheckBoxNc15.Name
+                    cb = CheckBoxNc15
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.Active)
-                    SetCheckBoxNc15(CType(cb, CheckBoxNC))
+                    CheckBoxNc15 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox17().Name
-                    cb = GetCheckBox17()
+                Case CheckBox17.Name
+                    cb = CheckBox17
                     ' The legend label, second label, frame and fill branches toggle their own
                     ' panel only. They do not rebuild the legend lists.
-                    pan = GetPanel052()
+                    pan = Panel052
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label.Active)
                     SetPanel053(CType(pan, PanelNC))
                     CheckBox1 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox07().Name
-                    cb = GetCheckBox07()
-                    pan = GetPanel062()
+                Case CheckBox07.Name
+                    cb = CheckBox07
+                    pan = Panel062
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label2.Active)
                     Panel12 = CType(pan, PanelNC)
-                    SetCheckBox07(CType(cb, CheckBoxNC))
+                    CheckBox07 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC1().Name
-                    cb = GetCheckBoxNC1()
+                Case CheckBoxNC1.Name
+                    cb = CheckBoxNC1
                     pan = PanelNC72
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFrame)
                     PanelNC72 = CType(pan, PanelNC)
-                    SetCheckBoxNC12(CType(cb, CheckBoxNC))
+                    CheckBoxNC12 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNC2().Name
-                    cb = GetCheckBoxNC2()
+                Case CheckBoxNC2.Name
+                    cb = CheckBoxNC2
                     pan = PanelNC8
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFill)
                     PanelNC8 = CType(pan, PanelNC)
-                    SetCheckBoxNC22(CType(cb, CheckBoxNC))
+                    CheckBoxNC22 = CType(cb, CheckBoxNC)
 
                 ' Per-entry legend options act on the entry selected in the matching
                 ' CheckedListBox at the moment this handler runs. SelectedIndex is zero-based and
@@ -488,417 +488,417 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' (SelectedIndex 2) reads element 3 of GroupOrder, and that value is the group
                 ' number used in GLab. With no row selected, SelectedIndex is -1 and the lookup
                 ' reads element 0.
-                Case GetCheckBox06().Name
+                Case CheckBox06.Name
                     ' Group entries always pair CheckedListBox4 with GroupOrder and GLab. Pairing
                     ' a list with another map would edit the wrong entry.
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox06()
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox06
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.GLab(GroupNum).NewColumn)
-                    SetCheckBox06(CType(cb, CheckBoxNC))
+                    CheckBox06 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox25().Name
+                Case CheckBox25.Name
                     ' Trend entries always pair CheckedListBox1 with _indexesA, and the result
                     ' indexes TLab.
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox25()
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                    cb = CheckBox25
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.TLab(CurveNum).NewColumn)
-                    SetCheckBox24(CType(cb, CheckBoxNC))
+                    CheckBox24 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox02().Name
+                Case CheckBox02.Name
                     ' These entries always pair CheckedListBox3 with SymbolIndexMap, and the
                     ' result indexes VLab.
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox02()
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
+                    cb = CheckBox02
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.VLab(ParmNum).NewColumn)
-                    SetCheckBox02(CType(cb, CheckBoxNC))
+                    CheckBox02 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox03().Name
+                Case CheckBox03.Name
                     ' These entries always pair CheckedListBox2 with ExtraSymbolIndexMap, and the
                     ' result indexes SLab.
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox03()
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox03
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.SLab(LegNum).NewColumn)
-                    SetCheckBox03(CType(cb, CheckBoxNC))
+                    CheckBox03 = CType(cb, CheckBoxNC)
 
                 ' The ShowVertSpace, CustomTitle, CustomFont, CustomLabel, CustomLayout,
                 ' CustomSize, CustomWidth, CustomLength and ShowByGroups branches follow the same
                 ' lookup. They also toggle a panel for the selected entry, so the panel state
                 ' reflects only that entry until another row is chosen.
-                Case GetCheckBox35().Name
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox35()
-                    pan = GetPanel210()
+                Case CheckBox35.Name
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox35
+                    pan = Panel210
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).ShowVertSpace)
                     panel2 = CType(pan, PanelNC)
                     checkBox3 = CType(cb, CheckBoxNC)
 
                 Case checkBox4.Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
                     cb = checkBox4
                     pan = panel35
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowVertSpace)
                     SetPanel34(CType(pan, PanelNC))
-                    SetCheckBox45(CType(cb, CheckBoxNC))
+                    CheckBox45 = CType(cb, CheckBoxNC)
 
                 Case checkBox5.Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                     cb = checkBox5
                     pan = panel43
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).ShowVertSpace)
                     panel4 = CType(pan, PanelNC)
-                    SetCheckBox52(CType(cb, CheckBoxNC))
+                    CheckBox52 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox62().Name
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox62()
-                    pan = GetPanel53()
+                Case CheckBox62.Name
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox62
+                    pan = Panel53
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).ShowVertSpace)
                     SetPanel55(CType(pan, PanelNC))
-                    SetCheckBox62(CType(cb, CheckBoxNC))
+                    CheckBox62 = CType(cb, CheckBoxNC)
 
                 Case CheckBox7.Name
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
                     cb = CheckBox7
-                    pan = GetPanel83()
+                    pan = Panel83
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomTitle)
-                    SetPanel83(CType(pan, PanelNC))
-                    SetCheckBox72(CType(cb, CheckBoxNC))
+                    Panel83 = CType(pan, PanelNC)
+                    CheckBox72 = CType(cb, CheckBoxNC)
 
                 Case CheckBox8.Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
                     cb = CheckBox8
-                    pan = GetPanel92()
+                    pan = Panel92
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomTitle)
-                    SetPanel93(CType(pan, PanelNC))
+                    Panel93 = CType(pan, PanelNC)
                     CheckBox8 = CType(cb, CheckBoxNC)
 
                 Case CheckBox9.Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                     cb = CheckBox9
                     pan = panel10
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomTitle)
-                    SetPanel102(CType(pan, PanelNC))
-                    SetCheckBox14(CType(cb, CheckBoxNC))
+                    Panel102 = CType(pan, PanelNC)
+                    CheckBox14 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox24().Name
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox24()
-                    pan = GetPanel110()
+                Case CheckBox24.Name
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox24
+                    pan = Panel110
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomTitle)
-                    SetPanel110(CType(pan, PanelNC))
-                    SetCheckBox23(CType(cb, CheckBoxNC))
+                    Panel110 = CType(pan, PanelNC)
+                    CheckBox23 = CType(cb, CheckBoxNC)
 
                 ' ShowGroups drives two panels at once, so both are passed to the helper and both
                 ' are stored back afterwards.
-                Case GetCheckBox04().Name
-                    cb = GetCheckBox04()
-                    pan = GetPanel02()
-                    PanelBorder2 = GetPanel74()
+                Case CheckBox04.Name
+                    cb = CheckBox04
+                    pan = Panel02
+                    PanelBorder2 = Panel74
                     PlotHelpers.DeriveIndexFromCheckBoxAndPanels(cb, pan, PanelBorder2, _plot.Legend.ShowGroups)
                     SetPanel72(CType(PanelBorder2, PanelNC))
-                    SetPanel022(CType(pan, PanelNC))
-                    SetCheckBox04(CType(cb, CheckBoxNC))
+                    Panel022 = CType(pan, PanelNC)
+                    CheckBox04 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox26().Name
+                Case CheckBox26.Name
                     ' The index is looked up inside each branch, not shared, so it always reflects
                     ' the list selection at the time of this Leave.
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox26()
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox26
                     pan = panel45
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomFont)
                     panel47 = CType(pan, PanelNC)
-                    SetCheckBox27(CType(cb, CheckBoxNC))
+                    CheckBox27 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox15().Name
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox15()
-                    pan = GetPanel54()
+                Case CheckBox15.Name
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox15
+                    pan = Panel54
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLabel)
                     SetPanel56(CType(pan, PanelNC))
-                    SetCheckBox17(CType(cb, CheckBoxNC))
+                    CheckBox17 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox32().Name
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox32()
+                Case CheckBox32.Name
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox32
                     pan = panel3
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLayout)
                     panel3 = CType(pan, PanelNC)
-                    SetCheckBox36(CType(cb, CheckBoxNC))
+                    CheckBox36 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox01().Name
-                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                    cb = GetCheckBox01()
-                    pan = GetPanel01()
+                Case CheckBox01.Name
+                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                    cb = CheckBox01
+                    pan = Panel01
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomSize)
-                    SetPanel01(CType(pan, PanelNC))
-                    SetCheckBox01(CType(cb, CheckBoxNC))
+                    Panel01 = CType(pan, PanelNC)
+                    CheckBox01 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox52().Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox52()
+                Case CheckBox52.Name
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                    cb = CheckBox52
                     pan = panel9
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomFont)
                     panel9 = CType(pan, PanelNC)
                     checkBox5 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox34().Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox34()
-                    pan = GetPanel04()
+                Case CheckBox34.Name
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                    cb = CheckBox34
+                    pan = Panel04
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowByGroups)
-                    SetPanel042(CType(pan, PanelNC))
-                    SetCheckBox32(CType(cb, CheckBoxNC))
+                    Panel042 = CType(pan, PanelNC)
+                    CheckBox32 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox43().Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox43()
+                Case CheckBox43.Name
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                    cb = CheckBox43
                     pan = Panel8
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLayout)
                     Panel8 = CType(pan, PanelNC)
-                    SetCheckBox43(CType(cb, CheckBoxNC))
+                    CheckBox43 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox72().Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                    cb = GetCheckBox72()
-                    pan = GetPanel76()
+                Case CheckBox72.Name
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                    cb = CheckBox72
+                    pan = Panel76
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomWidth)
                     Panel7 = CType(pan, PanelNC)
                     CheckBox7 = CType(cb, CheckBoxNC)
 
                 Case CheckBox6.Name
-                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
                     cb = CheckBox6
-                    pan = GetPanel62()
+                    pan = Panel62
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLength)
                     SetPanel64(CType(pan, PanelNC))
                     CheckBox6 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox42().Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                    cb = GetCheckBox42()
-                    pan = GetPanel192()
+                Case CheckBox42.Name
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
+                    cb = CheckBox42
+                    pan = Panel192
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomFont)
-                    SetPanel192(CType(pan, PanelNC))
+                    Panel192 = CType(pan, PanelNC)
                     SetCheckBox44(CType(cb, CheckBoxNC))
 
                 Case checkBox3.Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                     cb = checkBox3
-                    pan = GetPanel182()
+                    pan = Panel182
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLayout)
-                    SetPanel182(CType(pan, PanelNC))
-                    SetCheckBox35(CType(cb, CheckBoxNC))
+                    Panel182 = CType(pan, PanelNC)
+                    CheckBox35 = CType(cb, CheckBoxNC)
 
                 Case checkBox2.Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                     cb = checkBox2
                     pan = panel17
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomWidth)
                     SetPanel174(CType(pan, PanelNC))
-                    SetCheckBox22(CType(cb, CheckBoxNC))
+                    CheckBox22 = CType(cb, CheckBoxNC)
 
                 Case CheckBox13.Name
-                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                     cb = CheckBox13
-                    pan = GetPanel162()
+                    pan = Panel162
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLength)
                     Panel16 = CType(pan, PanelNC)
                     CheckBox12 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox27().Name
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox27()
+                Case CheckBox27.Name
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox27
                     pan = panel42
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomFont)
                     panel43 = CType(pan, PanelNC)
-                    SetCheckBox26(CType(cb, CheckBoxNC))
+                    CheckBox26 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBox14().Name
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox14()
+                Case CheckBox14.Name
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox14
                     pan = panel33
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomLayout)
-                    SetPanel32(CType(pan, PanelNC))
+                    Panel32 = CType(pan, PanelNC)
                     SetCheckBox18(CType(cb, CheckBoxNC))
 
-                Case GetCheckBox05().Name
-                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                    cb = GetCheckBox05()
-                    pan = GetPanel032()
+                Case CheckBox05.Name
+                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                    cb = CheckBox05
+                    pan = Panel032
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomSize)
-                    SetPanel03(CType(pan, PanelNC))
-                    SetCheckBox05(CType(cb, CheckBoxNC))
+                    Panel03 = CType(pan, PanelNC)
+                    CheckBox05 = CType(cb, CheckBoxNC)
 
                 ' The title branches toggle their own panel only. Each title slot has its own
                 ' Active flag and panel.
-                Case GetCheckBoxNc16().Name
-                    cb = GetCheckBoxNc16()
-                    pan = GetPanel07()
+                Case CheckBoxNc16.Name
+                    cb = CheckBoxNc16
+                    pan = Panel07
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleTop1.Active)
-                    SetPanel07(CType(pan, PanelNC))
-                    SetCheckBoxNc16(CType(cb, CheckBoxNC))
+                    Panel07 = CType(pan, PanelNC)
+                    CheckBoxNc16 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxNc17().Name
-                    cb = GetCheckBoxNc17()
-                    pan = GetPanel06()
+                Case CheckBoxNc17.Name
+                    cb = CheckBoxNc17
+                    pan = Panel06
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleTop2.Active)
-                    SetPanel06(CType(pan, PanelNC))
-                    SetCheckBoxNc17(CType(cb, CheckBoxNC))
+                    Panel06 = CType(pan, PanelNC)
+                    CheckBoxNc17 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot3().Name
-                    cb = GetCheckBoxSlot3()
-                    pan = GetPanel05()
+                Case CheckBoxSlot3.Name
+                    cb = CheckBoxSlot3
+                    pan = Panel05
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom1.Active)
-                    SetPanel052(CType(pan, PanelNC))
-                    SetCheckBoxSlot3(CType(cb, CheckBoxNC))
+                    Panel052 = CType(pan, PanelNC)
+                    CheckBoxSlot3 = CType(cb, CheckBoxNC)
 
-                Case GetCheckBoxSlot2().Name
-                    cb = GetCheckBoxSlot2()
-                    pan = GetPanel042()
+                Case CheckBoxSlot2.Name
+                    cb = CheckBoxSlot2
+                    pan = Panel042
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom2.Active)
-                    SetPanel04(CType(pan, PanelNC))
-                    SetCheckBoxSlot2(CType(cb, CheckBoxNC))
+                    Panel04 = CType(pan, PanelNC)
+                    CheckBoxSlot2 = CType(cb, CheckBoxNC)
 
                 Case TrendCheckBox.Name
                     cb = TrendCheckBox
-                    pan = GetPanel03()
+                    pan = Panel03
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft1.Active)
-                    SetPanel032(CType(pan, PanelNC))
+                    Panel032 = CType(pan, PanelNC)
                     TrendCheckBox = CType(cb, CheckBoxNC)
 
                 Case LabelCheckBox.Name
                     cb = LabelCheckBox
-                    pan = GetPanel022()
+                    pan = Panel022
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft2.Active)
-                    SetPanel02(CType(pan, PanelNC))
+                    Panel02 = CType(pan, PanelNC)
                     LabelCheckBox = CType(cb, CheckBoxNC)
 
                 Case GridCheckBox.Name
                     cb = GridCheckBox
-                    pan = GetPanel09()
+                    pan = Panel09
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight1.Active)
-                    SetPanel09(CType(pan, PanelNC))
+                    Panel09 = CType(pan, PanelNC)
                     GridCheckBox = CType(cb, CheckBoxNC)
 
                 Case LegendCheckBox.Name
                     cb = LegendCheckBox
-                    pan = GetPanel08()
+                    pan = Panel08
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight2.Active)
-                    SetPanel08(CType(pan, PanelNC))
+                    Panel08 = CType(pan, PanelNC)
                     LegendCheckBox = CType(cb, CheckBoxNC)
 
                 ' These branches refill the legend combo after the toggle so its choices follow
                 ' the new Active flag. The refill must come after the helper, which sets that
                 ' flag.
-                Case GetCheckBoxNc02().Name
-                    cb = GetCheckBoxNc02()
+                Case CheckBoxNc02.Name
+                    cb = CheckBoxNc02
                     pan = panelNc11
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.RegLine.Active)
                     panelNc11 = CType(pan, PanelNC)
-                    SetCheckBoxNc02(CType(cb, CheckBoxNC))
+                    CheckBoxNc02 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc10().Name
-                    cb = GetCheckBoxNc10()
+                Case CheckBoxNc10.Name
+                    cb = CheckBoxNc10
                     pan = PanelNC10
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ResidLine.Active)
                     PanelNC10 = CType(pan, PanelNC)
-                    SetCheckBoxNc10(CType(cb, CheckBoxNC))
+                    CheckBoxNc10 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc09().Name
-                    cb = GetCheckBoxNc09()
+                Case CheckBoxNc09.Name
+                    cb = CheckBoxNc09
                     pan = panelNc9
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLInd.Active)
                     panelNc9 = CType(pan, PanelNC)
-                    SetCheckBoxNc09(CType(cb, CheckBoxNC))
+                    CheckBoxNc09 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc08().Name
-                    cb = GetCheckBoxNc08()
+                Case CheckBoxNc08.Name
+                    cb = CheckBoxNc08
                     pan = PanelNC82
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLMean.Active)
                     PanelNC82 = CType(pan, PanelNC)
-                    SetCheckBoxNc08(CType(cb, CheckBoxNC))
+                    CheckBoxNc08 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc07().Name
-                    cb = GetCheckBoxNc07()
+                Case CheckBoxNc07.Name
+                    cb = CheckBoxNc07
                     pan = panelNc7
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Poly.Active)
                     panelNc7 = CType(pan, PanelNC)
-                    SetCheckBoxNc07(CType(cb, CheckBoxNC))
+                    CheckBoxNc07 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc06().Name
-                    cb = GetCheckBoxNc06()
+                Case CheckBoxNc06.Name
+                    cb = CheckBoxNc06
                     pan = panelNc6
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Lowess.Active)
                     panelNc6 = CType(pan, PanelNC)
-                    SetCheckBoxNc06(CType(cb, CheckBoxNC))
+                    CheckBoxNc06 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc05().Name
-                    cb = GetCheckBoxNc05()
+                Case CheckBoxNc05.Name
+                    cb = CheckBoxNc05
                     pan = PanelNC52
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MedSmooth.Active)
                     PanelNC52 = CType(pan, PanelNC)
-                    SetCheckBoxNc05(CType(cb, CheckBoxNC))
+                    CheckBoxNc05 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc04().Name
-                    cb = GetCheckBoxNc04()
+                Case CheckBoxNc04.Name
+                    cb = CheckBoxNc04
                     pan = PanelNC4
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Spline.Active)
                     PanelNC4 = CType(pan, PanelNC)
-                    SetCheckBoxNc04(CType(cb, CheckBoxNC))
+                    CheckBoxNc04 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxNc03().Name
-                    cb = GetCheckBoxNc03()
+                Case CheckBoxNc03.Name
+                    cb = CheckBoxNc03
                     pan = PanelNC3
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ConnLine.Active)
                     PanelNC32 = CType(pan, PanelNC)
-                    SetCheckBoxNc03(CType(cb, CheckBoxNC))
+                    CheckBoxNc03 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
                 ' The mean-line branches also refill the legend combo, in the same order as the
                 ' branches above.
-                Case GetCheckBoxSlot28().Name
-                    cb = GetCheckBoxSlot28()
+                Case CheckBoxSlot28.Name
+                    cb = CheckBoxSlot28
                     pan = PanelNC22
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineVert.Active)
                     PanelNC22 = CType(pan, PanelNC)
-                    SetCheckBoxSlot28(CType(cb, CheckBoxNC))
+                    CheckBoxSlot28 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
-                Case GetCheckBoxSlot27().Name
-                    cb = GetCheckBoxSlot27()
+                Case CheckBoxSlot27.Name
+                    cb = CheckBoxSlot27
                     pan = PanelNC1
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineHort.Active)
                     PanelNC14 = CType(pan, PanelNC)
-                    SetCheckBoxSlot27(CType(cb, CheckBoxNC))
+                    CheckBoxSlot27 = CType(cb, CheckBoxNC)
                     FillLegendCombo()
 
                 ' ShowSymbols has no dependent panel, so only the value is copied.
-                Case GetCheckBox33().Name
-                    cb = GetCheckBox33()
+                Case CheckBox33.Name
+                    cb = CheckBox33
                     PlotHelpers.SetValueFromCheck(cb, _plot.Symbols.ShowSymbols)
-                    SetCheckBox33(CType(cb, CheckBoxNC))
+                    CheckBox33 = CType(cb, CheckBoxNC)
 
                 ' These two branches set _activeTab to 1 before copying XIntsOnly or YIntsOnly.
                 ' The value is in place before StartBackgroundWork runs below.
-                Case GetShowGridCheckBox().Name
+                Case ShowGridCheckBox.Name
                     _activeTab = 1
-                    cb = GetShowGridCheckBox()
+                    cb = ShowGridCheckBox
                     PlotHelpers.SetValueFromCheck(cb, _plot.Ex.XIntsOnly)
-                    SetShowGridCheckBox(CType(cb, CheckBoxNC))
+                    ShowGridCheckBox = CType(cb, CheckBoxNC)
 
-                Case GetShowLegendCheckBox().Name
+                Case ShowLegendCheckBox.Name
                     _activeTab = 1
-                    cb = GetShowLegendCheckBox()
+                    cb = ShowLegendCheckBox
                     PlotHelpers.SetValueFromCheck(cb, _plot.Ex.YIntsOnly)
-                    SetShowLegendCheckBox(CType(cb, CheckBoxNC))
+                    ShowLegendCheckBox = CType(cb, CheckBoxNC)
 
             End Select
             ' Runs once per Leave after whichever branch ran. It also runs when no case matched or

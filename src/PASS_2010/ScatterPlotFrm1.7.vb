@@ -82,48 +82,48 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case HelpButton.Name
                 SelectedSymbolKind = 113
                 PlotHelpers.EditTextLayout(0, 3, StringTable5.GetResourceId(62620), _plot.AxisLeft.Ref.Label, SymbolColor)
-            Case GetDefaultButton().Name
+            Case DefaultButton.Name
                 SelectedSymbolKind = 114
                 PlotHelpers.EditTextLayout(1, 3, StringTable5.GetResourceId(62675), _plot.AxisRight.Ref.Label, SymbolColor)
 
             Case PrimaryButton.Name
                 SelectedSymbolKind = 115
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62732), _plot.AxisTop.Ref.Label, SymbolColor)
-            Case GetCloseButton2().Name
+            Case CloseButton2.Name
                 SelectedSymbolKind = 116
                 PlotHelpers.EditTextLayout(3, 3, StringTable5.GetResourceId(62785), _plot.AxisBottom.Ref.Label, SymbolColor)
 
-            Case GetBrowseButton().Name
+            Case BrowseButton.Name
                 SelectedSymbolKind = 117
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62844), _plot.Legend.Label, SymbolColor)
-            Case GetButton112().Name
+            Case Button112.Name
                 SelectedSymbolKind = 118
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62887), _plot.Legend.Label2, SymbolColor)
 
-            Case GetButtonNc04().Name
+            Case ButtonNc04.Name
                 SelectedSymbolKind = 1
                 ' The button goes through a local so the editor can take it as an argument. The
                 ' setter then stores it back, and that CType throws if the local does not hold a
                 ' ButtonNC.
-                buttonTemp = GetButtonNc04()
+                buttonTemp = ButtonNc04
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleTop1, StringTable5.GetResourceId(62930), SymbolColor)
-                SetButtonNc04(CType(buttonTemp, ButtonNC))
-            Case GetButtonNc06().Name
+                ButtonNc04 = CType(buttonTemp, ButtonNC)
+            Case ButtonNc06.Name
                 SelectedSymbolKind = 2
-                buttonTemp = GetButtonNc06()
+                buttonTemp = ButtonNc06
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleTop2, StringTable5.GetResourceId(62997), SymbolColor)
-                SetButtonNc06(CType(buttonTemp, ButtonNC))
+                ButtonNc06 = CType(buttonTemp, ButtonNC)
 
-            Case GetButtonSlot5().Name
+            Case ButtonSlot5.Name
                 SelectedSymbolKind = 3
-                buttonTemp = GetButtonSlot5()
+                buttonTemp = ButtonSlot5
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleBottom1, StringTable5.GetResourceId(63064), SymbolColor)
-                SetButtonSlot5(CType(buttonTemp, ButtonNC))
-            Case GetButtonNc05().Name
+                ButtonSlot5 = CType(buttonTemp, ButtonNC)
+            Case ButtonNc05.Name
                 SelectedSymbolKind = 4
-                buttonTemp = GetButtonNc05()
+                buttonTemp = ButtonNc05
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleBottom2, StringTable5.GetResourceId(63137), SymbolColor)
-                SetButtonNc05(CType(buttonTemp, ButtonNC))
+                ButtonNc05 = CType(buttonTemp, ButtonNC)
 
             Case NextButton.Name
                 SelectedSymbolKind = 5
@@ -139,53 +139,53 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 8
                 PlotHelpers.EditTextLine(ClearButton, _plot.Labs.TitleRight2, StringTable5.GetResourceId(63419), SymbolColor)
 
-            Case GetButtonNc03().Name
+            Case ButtonNc03.Name
                 SelectedSymbolKind = 9
-                buttonTemp = GetButtonNc03()
+                buttonTemp = ButtonNc03
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label, StringTable5.GetResourceId(63490), SymbolColor)
-                SetButtonNc03(CType(buttonTemp, ButtonNC))
+                ButtonNc03 = CType(buttonTemp, ButtonNC)
             Case Button2.Name
                 SelectedSymbolKind = 34
                 buttonTemp = Button2
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label2, StringTable5.GetResourceId(63553), SymbolColor)
                 Button2 = CType(buttonTemp, ButtonNC)
 
-            Case GetButtonNC7().Name
+            Case ButtonNC7.Name
                 SelectedSymbolKind = 10
-                buttonTemp = GetButtonNC7()
+                buttonTemp = ButtonNC7
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisLeft.Ref.Label, StringTable5.GetResourceId(63616), SymbolColor)
-                SetButtonNC7(CType(buttonTemp, ButtonNC))
-            Case GetDismissButton().Name
+                ButtonNC7 = CType(buttonTemp, ButtonNC)
+            Case DismissButton.Name
                 SelectedSymbolKind = 11
-                buttonTemp = GetDismissButton()
+                buttonTemp = DismissButton
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisRight.Ref.Label, StringTable5.GetResourceId(63691), SymbolColor)
-                SetDismissButton(CType(buttonTemp, ButtonNC))
+                DismissButton = CType(buttonTemp, ButtonNC)
 
             Case SaveButton.Name
                 SelectedSymbolKind = 12
                 PlotHelpers.EditTextLine(SaveButton, _plot.AxisTop.Ref.Label, StringTable5.GetResourceId(63768), SymbolColor)
-            Case GetButtonNC8().Name
+            Case ButtonNC8.Name
                 SelectedSymbolKind = 13
-                buttonTemp = GetButtonNC8()
+                buttonTemp = ButtonNC8
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisBottom.Ref.Label, StringTable5.GetResourceId(63841), SymbolColor)
-                SetButtonNC8(CType(buttonTemp, ButtonNC))
+                ButtonNC8 = CType(buttonTemp, ButtonNC)
 
-            Case GetButtonNC1().Name
+            Case ButtonNC1.Name
                 SelectedSymbolKind = 14
-                buttonTemp = GetButtonNC1()
+                buttonTemp = ButtonNC1
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisLeft.Label, StringTable5.GetResourceId(63920), SymbolColor)
-                SetButtonNC1(CType(buttonTemp, ButtonNC))
-            Case GetRedoButton().Name
+                ButtonNC1 = CType(buttonTemp, ButtonNC)
+            Case RedoButton.Name
                 SelectedSymbolKind = 15
-                buttonTemp = GetRedoButton()
+                buttonTemp = RedoButton
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisRight.Label, StringTable5.GetResourceId(63995), SymbolColor)
-                SetRedoButton(CType(buttonTemp, ButtonNC))
+                RedoButton = CType(buttonTemp, ButtonNC)
 
-            Case GetButtonNC2().Name
+            Case ButtonNC2.Name
                 SelectedSymbolKind = 16
-                buttonTemp = GetButtonNC2()
+                buttonTemp = ButtonNC2
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisTop.Label, StringTable5.GetResourceId(64072), SymbolColor)
-                SetButtonNC2(CType(buttonTemp, ButtonNC))
+                ButtonNC2 = CType(buttonTemp, ButtonNC)
             Case ZoomButton.Name
                 SelectedSymbolKind = 17
                 buttonTemp = ZoomButton
@@ -198,185 +198,185 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(0).TxT, StringTable5.GetResourceId(278743), SymbolColor)
                 Button12 = CType(buttonTemp, ButtonNC)
 
-            Case GetButton35().Name
+            Case Button35.Name
                 SelectedSymbolKind = 19
                 ' Index 0 of GLab, TLab, VLab and SLab has its own buttons. Per-item entries start
                 ' at 1, which is why every list SelectedIndex below has 1 added.
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278824), _plot.Legend.GLab(0).TxT, SymbolColor)
-            Case GetButton23().Name
+            Case Button23.Name
                 SelectedSymbolKind = 20
                 ' GroupOrder maps a display position to a group number, so moving rows changes the
                 ' order without moving GLab data. For example, selected row 2 gives GroupOrder(3).
                 ' With no selection SelectedIndex is -1, so position 0 is read.
-                gLabTxtValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                gLabTxtValNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278875) & gLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.GLab(gLabTxtValNo).TxT, SymbolColor)
             Case ApplyButton2.Name
                 SelectedSymbolKind = 21
-                gLabTxtNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                gLabTxtNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
                 PlotHelpers.EditTextLine(ApplyButton2, _plot.Legend.GLab(gLabTxtNo).TxT, StringTable5.GetResourceId(278875) & gLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
 
-            Case GetButton53().Name
+            Case Button53.Name
                 SelectedSymbolKind = 22
-                buttonTemp = GetButton53()
+                buttonTemp = Button53
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(0).TxT, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(64643), SymbolColor)
-                SetButton53(CType(buttonTemp, ButtonNC))
+                Button53 = CType(buttonTemp, ButtonNC)
 
-            Case GetButton73().Name
+            Case Button73.Name
                 SelectedSymbolKind = 23
                 ' _indexesA turns the 1-based list row into a TLab index. The same index also
                 ' selects the name from _labels.
-                tLabTxtNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                buttonTemp = GetButton73()
+                tLabTxtNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                buttonTemp = Button73
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTxtNo).TxT, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(147461) & _labels(tLabTxtNo) & StringTable5.GetResourceId(64362), SymbolColor)
-                SetButton72(CType(buttonTemp, ButtonNC))
+                Button72 = CType(buttonTemp, ButtonNC)
 
-            Case GetButton43().Name
+            Case Button43.Name
                 SelectedSymbolKind = 24
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(64761), _plot.Legend.TLab(0).TxT, SymbolColor)
-            Case GetButton64().Name
+            Case Button64.Name
                 SelectedSymbolKind = 25
-                tLabTxtValNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                tLabTxtValNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(147461) & _labels(tLabTxtValNo) & StringTable5.GetResourceId(64486), _plot.Legend.TLab(tLabTxtValNo).TxT, SymbolColor)
 
-            Case GetButton24().Name
+            Case Button24.Name
                 SelectedSymbolKind = 26
-                buttonTemp = GetButton24()
+                buttonTemp = Button24
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), SymbolColor)
-                SetButton23(CType(buttonTemp, ButtonNC))
-            Case GetButton63().Name
+                Button23 = CType(buttonTemp, ButtonNC)
+            Case Button63.Name
                 SelectedSymbolKind = 27
                 ' SymbolIndexMap turns the 1-based row of the third checked list into a VLab
                 ' index.
-                vLabTxtNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
-                buttonTemp = GetButton63()
+                vLabTxtNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
+                buttonTemp = Button63
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTxtNo).TxT, StringTable5.GetResourceId(64606) & vLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
-                SetButton63(CType(buttonTemp, ButtonNC))
+                Button63 = CType(buttonTemp, ButtonNC)
 
             Case button1.Name
                 SelectedSymbolKind = 28
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _plot.Legend.VLab(0).TxT, SymbolColor)
-            Case GetButton52().Name
+            Case Button52.Name
                 SelectedSymbolKind = 29
-                vLabTxtValNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                vLabTxtValNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64606) & vLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.VLab(vLabTxtValNo).TxT, SymbolColor)
-            Case GetButton42().Name
+            Case Button42.Name
                 SelectedSymbolKind = 30
-                buttonTemp = GetButton42()
+                buttonTemp = Button42
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(0).TxT, StringTable5.GetResourceId(278917), SymbolColor)
-                SetButton42(CType(buttonTemp, ButtonNC))
-            Case GetButton25().Name
+                Button42 = CType(buttonTemp, ButtonNC)
+            Case Button25.Name
                 SelectedSymbolKind = 31
                 ' ExtraSymbolIndexMap turns the 1-based row of the second checked list into an
                 ' SLab index.
-                sLabTxtNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
-                buttonTemp = GetButton25()
+                sLabTxtNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                buttonTemp = Button25
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTxtNo).TxT, StringTable5.GetResourceId(279012) & sLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
-                SetButton25(CType(buttonTemp, ButtonNC))
-            Case GetButton32().Name
+                Button25 = CType(buttonTemp, ButtonNC)
+            Case Button32.Name
                 SelectedSymbolKind = 32
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279053), _plot.Legend.SLab(0).TxT, SymbolColor)
-            Case GetButton111().Name
+            Case Button111.Name
                 SelectedSymbolKind = 33
-                sLabTxtValNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                sLabTxtValNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279012) & sLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.SLab(sLabTxtValNo).TxT, SymbolColor)
 
-            Case GetButton44().Name
+            Case Button44.Name
                 SelectedSymbolKind = 35
-                gLabTitleNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
-                buttonTemp = GetButton44()
+                gLabTitleNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                buttonTemp = Button44
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(gLabTitleNo).Title, StringTable5.GetResourceId(279118), SymbolColor)
                 Button4 = CType(buttonTemp, ButtonNC)
-            Case GetButton36().Name
+            Case Button36.Name
                 SelectedSymbolKind = 36
-                gLabTitleValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                gLabTitleValNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278875) & gLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.GLab(gLabTitleValNo).Title, SymbolColor)
-            Case GetButton65().Name
+            Case Button65.Name
                 SelectedSymbolKind = 37
-                tLabTitleNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
-                buttonTemp = GetButton65()
+                tLabTitleNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                buttonTemp = Button65
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTitleNo).Title, StringTable5.GetResourceId(64788), SymbolColor)
                 Button6 = CType(buttonTemp, ButtonNC)
 
             Case Button5.Name
                 SelectedSymbolKind = 38
-                tLabTitleValNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                tLabTitleValNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(80413) & tLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.TLab(tLabTitleValNo).Title, SymbolColor)
             Case Button8.Name
                 SelectedSymbolKind = 39
-                vLabTitleNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                vLabTitleNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                 buttonTemp = Button8
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
                 Button8 = CType(buttonTemp, ButtonNC)
             Case Button7.Name
                 SelectedSymbolKind = 40
-                vLabTitleValNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                vLabTitleValNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & vLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.VLab(vLabTitleValNo).Title, SymbolColor)
-            Case GetButton27().Name
+            Case Button27.Name
                 SelectedSymbolKind = 41
-                sLabTitleNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                sLabTitleNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
                 buttonTemp = Button8
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
                 Button8 = CType(buttonTemp, ButtonNC)
-            Case GetButton110().Name
+            Case Button110.Name
                 SelectedSymbolKind = 42
-                sLabTitleValNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                sLabTitleValNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279012) & sLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.SLab(sLabTitleValNo).Title, SymbolColor)
 
-            Case GetButtonNC5().Name
+            Case ButtonNC5.Name
                 SelectedSymbolKind = 201
-                buttonTemp = GetButtonNC5()
+                buttonTemp = ButtonNC5
                 ' The first EditTickmarks argument is 0 for axis ticks and 1 for data ticks. The
                 ' argument before SymbolColor is 0 for the left and right axes and 1 for top and
                 ' bottom.
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisLeft.Line, _plot.AxisLeft.TickMajor, StringTable5.GetResourceId(65079), 0, SymbolColor)
-                SetButtonNC5(CType(buttonTemp, ButtonNC))
-            Case GetButtonNC6().Name
+                ButtonNC5 = CType(buttonTemp, ButtonNC)
+            Case ButtonNC6.Name
                 SelectedSymbolKind = 202
-                buttonTemp = GetButtonNC6()
+                buttonTemp = ButtonNC6
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisLeft.Line, _plot.AxisLeft.TickMinor, StringTable5.GetResourceId(65128), 0, SymbolColor)
-                SetButtonNC6(CType(buttonTemp, ButtonNC))
+                ButtonNC6 = CType(buttonTemp, ButtonNC)
             Case ResetButton2.Name
                 SelectedSymbolKind = 203
                 PlotHelpers.EditTickmarks(0, ResetButton2, _plot.AxisRight.Line, _plot.AxisRight.TickMajor, StringTable5.GetResourceId(65177), 0, SymbolColor)
             Case ExportButton.Name
                 SelectedSymbolKind = 204
                 PlotHelpers.EditTickmarks(0, ExportButton, _plot.AxisRight.Line, _plot.AxisRight.TickMinor, StringTable5.GetResourceId(65228), 0, SymbolColor)
-            Case GetButtonNC4().Name
+            Case ButtonNC4.Name
                 SelectedSymbolKind = 205
-                buttonTemp = GetButtonNC4()
+                buttonTemp = ButtonNC4
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisTop.Line, _plot.AxisTop.TickMajor, StringTable5.GetResourceId(65279), 1, SymbolColor)
-                SetButtonNC4(CType(buttonTemp, ButtonNC))
-            Case GetButtonNC3().Name
+                ButtonNC4 = CType(buttonTemp, ButtonNC)
+            Case ButtonNC3.Name
                 SelectedSymbolKind = 206
-                buttonTemp = GetButtonNC3()
+                buttonTemp = ButtonNC3
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisTop.Line, _plot.AxisTop.TickMinor, StringTable5.GetResourceId(65326), 1, SymbolColor)
-                SetButtonNC3(CType(buttonTemp, ButtonNC))
+                ButtonNC3 = CType(buttonTemp, ButtonNC)
             Case CloseButton.Name
                 SelectedSymbolKind = 207
                 PlotHelpers.EditTickmarks(0, CloseButton, _plot.AxisBottom.Line, _plot.AxisBottom.TickMajor, StringTable5.GetResourceId(65373), 1, SymbolColor)
             Case ApplyButton.Name
                 SelectedSymbolKind = 208
                 PlotHelpers.EditTickmarks(0, ApplyButton, _plot.AxisBottom.Line, _plot.AxisBottom.TickMinor, StringTable5.GetResourceId(65426), 1, SymbolColor)
-            Case GetButtonNC10().Name
+            Case ButtonNC10.Name
                 SelectedSymbolKind = 209
-                buttonTemp = GetButtonNC10()
+                buttonTemp = ButtonNC10
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisLeft.Line, _plot.DataTickLeft, StringTable5.GetResourceId(279199), 0, SymbolColor)
-                SetButtonNC10(CType(buttonTemp, ButtonNC))
-            Case GetButton45().Name
+                ButtonNC10 = CType(buttonTemp, ButtonNC)
+            Case Button45.Name
                 SelectedSymbolKind = 210
-                buttonTemp = GetButton45()
+                buttonTemp = Button45
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisRight.Line, _plot.DataTickRight, StringTable5.GetResourceId(279246), 0, SymbolColor)
-                SetButton44(CType(buttonTemp, ButtonNC))
-            Case GetButtonNC9().Name
+                Button44 = CType(buttonTemp, ButtonNC)
+            Case ButtonNC9.Name
                 SelectedSymbolKind = 211
-                buttonTemp = GetButtonNC9()
+                buttonTemp = ButtonNC9
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisTop.Line, _plot.DataTickTop, StringTable5.GetResourceId(279295), 1, SymbolColor)
-                SetButtonNC9(CType(buttonTemp, ButtonNC))
-            Case GetButton33().Name
+                ButtonNC9 = CType(buttonTemp, ButtonNC)
+            Case Button33.Name
                 SelectedSymbolKind = 212
-                buttonTemp = GetButton33()
+                buttonTemp = Button33
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisBottom.Line, _plot.DataTickBottom, StringTable5.GetResourceId(279340), 1, SymbolColor)
-                SetButton34(CType(buttonTemp, ButtonNC))
+                Button34 = CType(buttonTemp, ButtonNC)
             Case Button11.Name
                 SelectedSymbolKind = 213
                 buttonTemp = Button11
@@ -397,27 +397,27 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 buttonTemp = Button9
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarBottom, StringTable5.GetResourceId(279508), SymbolColor)
                 Button9 = CType(buttonTemp, ButtonNC)
-            Case ReadButton22().Name, ReadButton50().Name
+            Case Button22.Name, Button50.Name
                 SelectedSymbolKind = 217
                 ' Either of two buttons opens one scale editor that covers the top and bottom axes
                 ' together.
                 PlotHelpers.EditAxisScale(_plot.AxisTop, _plot.AxisBottom, TopAxisMarksEnabled, HorizontalMinorTicks, StringTable5.GetResourceId(65479), SymbolColor)
-            Case ReadButton24().Name, GetButton06().Name
+            Case Button24.Name, Button06.Name
                 SelectedSymbolKind = 218
                 PlotHelpers.EditAxisScale(_plot.AxisLeft, _plot.AxisRight, LeftAxisMarksEnabled, VerticalMinorTicks, StringTable5.GetResourceId(65544), SymbolColor)
-            Case ReadButton30().Name
+            Case Button30.Name
                 SelectedSymbolKind = 219
                 ' This button and the next open the same editor on _plot.Meta with the same title,
                 ' and differ only in the kind code they record.
                 PlotHelpers.EditAxisExtension(_plot.Meta, StringTable5.GetResourceId(65609), SymbolColor)
-            Case ReadButton28().Name
+            Case Button28.Name
                 SelectedSymbolKind = 220
                 PlotHelpers.EditAxisExtension(_plot.Meta, StringTable5.GetResourceId(65609), SymbolColor)
-            Case GetButton142().Name
+            Case Button142.Name
                 SelectedSymbolKind = 313
                 ' The border editors take the button straight from its getter, with no local and
                 ' no write-back.
-                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(279551), GetButton142(), _plot.BorderBoxVert, SymbolColor)
+                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(279551), Button142, _plot.BorderBoxVert, SymbolColor)
             Case Button15.Name
                 SelectedSymbolKind = 314
                 PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), Button15, _plot.BorderBoxHort, SymbolColor)
@@ -427,21 +427,21 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case Button16.Name
                 SelectedSymbolKind = 316
                 PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), Button16, _plot.BorderDotHort, SymbolColor)
-            Case GetButton82().Name
+            Case Button82.Name
                 SelectedSymbolKind = 317
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279613), _plot.DataLineLeft.Line, _plot.DataLineLeft.LineAddEnds, _plot.Symbols, SymbolColor)
             Case Button6.Name
                 SelectedSymbolKind = 318
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279668), _plot.DataLineRight.Line, _plot.DataLineRight.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case GetButtonNcSlot43().Name
+            Case ButtonNcSlot43.Name
                 SelectedSymbolKind = 321
-                buttonTemp = GetButtonNcSlot43()
-                PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1), StringTable5.GetResourceId(279725), SymbolColor)
+                buttonTemp = ButtonNcSlot43
+                PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1), StringTable5.GetResourceId(279725), SymbolColor)
                 SetButtonNcSlot44(CType(buttonTemp, ButtonNC))
-            Case GetButton72().Name
+            Case Button72.Name
                 SelectedSymbolKind = 322
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279784), _plot.DataLineTop.Line, _plot.DataLineTop.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case GetButton55().Name
+            Case Button55.Name
                 SelectedSymbolKind = 323
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279837), _plot.DataLineBottom.Line, _plot.DataLineBottom.LineAddEnds, _plot.Symbols, SymbolColor)
             Case Button19.Name
@@ -450,9 +450,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case Button18.Name
                 SelectedSymbolKind = 325
                 PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279929), Button18, _plot.BorderHistoHort, SymbolColor)
-            Case GetButton22().Name
+            Case Button22.Name
                 SelectedSymbolKind = 326
-                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(279962), GetButton22(), _plot.BorderDTraceVert, SymbolColor)
+                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(279962), Button22, _plot.BorderDTraceVert, SymbolColor)
             Case Button13.Name
                 SelectedSymbolKind = 327
                 PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(280003), Button13, _plot.BorderDTraceHort, SymbolColor)
@@ -515,7 +515,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case Button5.Name
                 SelectedSymbolKind = 619
                 PlotHelpers.EditEstimation(8, _plot.ConnLine.Option1, 0, 0, 0, 0.0, SymbolColor)
-            Case GetButton132().Name
+            Case Button132.Name
                 SelectedSymbolKind = 620
                 ' The symbol groups are kept aside before the editor runs, because the editor is
                 ' given _maxValue, _step, _selectedIndex and _currentPage and may change the
@@ -536,7 +536,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         AxisTextDrawing.DrawSymbolByShape(3, _plot.Symbols.Group(symbolNo), SymbolButtons(symbolNo).Image)
                     Next symbolNo
                 End If
-            Case GetButtonNcSlot21().Name
+            Case ButtonNcSlot21.Name
                 ' Lines are 1-based with slot 0 kept. ReDim Preserve to the new count adds exactly
                 ' one slot at the end.
                 _plot.NumLines = _plot.NumLines + 1
@@ -584,8 +584,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' NumLines - 1 is the new line in the list's 0-based rows.
                 FillLineList(_plot.NumLines - 1)
                 FillVerticalLabelList(_plot.NumLines - 1)
-            Case GetButton38().Name
-                lineIndex = GetCheckedListBox5().SelectedIndex + 1
+            Case Button38.Name
+                lineIndex = CheckedListBox5.SelectedIndex + 1
                 ' Removal needs more than one line, so at least one line always remains. The
                 ' line's vertical legend entry is removed at the same index so the two stay
                 ' aligned.
@@ -595,7 +595,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     FillLineList(_plot.NumLines - 1)
                     FillVerticalLabelList(_plot.NumLines - 1)
                 End If
-            Case GetButtonNcSlot39().Name
+            Case ButtonNcSlot39.Name
                 ' Comments are 1-based. The new comment copies its formatting from the last one,
                 ' then has its offsets, rotation and location cleared.
                 _plot.Labs.NumComments = _plot.Labs.NumComments + 1
@@ -612,15 +612,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' prefix followed by "3".
                 _plot.Labs.Comments(newCommentNo).Text = StringTable5.GetResourceId(65749) & _plot.Labs.NumComments.ToString()
                 FillCommentList(_plot.Labs.NumComments - 1)
-            Case GetButton422().Name
-                commentIndex = GetCheckedListBox7().SelectedIndex + 1
+            Case Button422.Name
+                commentIndex = CheckedListBox7.SelectedIndex + 1
                 ' At least one comment always remains.
                 If (_plot.Labs.NumComments > 1) And (commentIndex >= 0) Then
                     AxisTextDrawing.RemoveAt(_plot.Labs.NumComments, commentIndex, _plot.Labs.Comments)
                     FillCommentList(commentIndex - 1)
                 End If
-            Case GetButtonNcSlot61().Name
-                addIndex = GetCheckedListBox6().SelectedIndex + 1
+            Case ButtonNcSlot61.Name
+                addIndex = CheckedListBox6.SelectedIndex + 1
                 ' Groups and refs each grow by one. Group and Value are sized by NumGroups, Ref by
                 ' NumRefs.
                 _plot.ExtraSymbols.NumGroups = _plot.ExtraSymbols.NumGroups + 1
@@ -642,8 +642,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 PlotHelpers.ConfigureLegendGroup(4, _plot.ExtraSymbols.NumRefs, _plot.Legend.SLab(_plot.ExtraSymbols.NumRefs))
                 FillExtraSymbolList(addIndex)
                 FillSymbolRefList(_plot.ExtraSymbols.NumRefs)
-            Case GetButton40().Name
-                removeIndex = GetCheckedListBox6().SelectedIndex + 1
+            Case Button40.Name
+                removeIndex = CheckedListBox6.SelectedIndex + 1
                 numGroups = _plot.ExtraSymbols.NumGroups
                 newSelection = removeIndex
                 ' The selection is clamped to numGroups - 1 because the list shrinks by one. For
@@ -663,8 +663,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     FillExtraSymbolList(newSelection)
                     FillSymbolRefList(newSelection)
                 End If
-            Case GetButton28().Name
-                upPos = GetCheckedListBox4().SelectedIndex + 1
+            Case Button28.Name
+                upPos = CheckedListBox4.SelectedIndex + 1
                 ' Position 0 (no selection) or 1 (already first) cannot move up, so nothing is
                 ' swapped and the plot is not redrawn.
                 Select Case upPos
@@ -678,9 +678,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         SpecialFunctions.SwapIntValues(_plot.Legend.GroupOrder(upPos), _plot.Legend.GroupOrder(upPos - 1))
                         FillGroupLabelList(upPos - 2)
                 End Select
-            Case GetButton26().Name
+            Case Button26.Name
                 numSyms = _plot.NumSyms
-                downPos = GetCheckedListBox4().SelectedIndex + 1
+                downPos = CheckedListBox4.SelectedIndex + 1
                 Select Case downPos
                     ' The last position, NumSyms, cannot move down and clears redraw.
                     Case numSyms
@@ -690,14 +690,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         ' downPos in 0-based terms is the row the moved group now occupies.
                         FillGroupLabelList(downPos)
                 End Select
-            Case GetButton62().Name
+            Case Button62.Name
                 listTemp = GetListBox2()
                 ' The list box is fetched, reordered and stored back. The first argument picks the
                 ' move: border and legend-entry orders use 0 and 1 over 3 items, and the plot
                 ' order uses 0 to 3 over NumOrder items.
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderHort, listTemp, redraw)
                 SetListBox2(listTemp)
-            Case GetButton54().Name
+            Case Button54.Name
                 listTemp = GetListBox2()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderHort, listTemp, redraw)
                 SetListBox2(listTemp)
@@ -709,27 +709,27 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 listTemp = GetListBox1()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderVert, listTemp, redraw)
                 SetListBox1(listTemp)
-            Case GetButton34().Name
+            Case Button34.Name
                 listTemp = GetListBox36()
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.Legend.EntryOrder, listTemp, redraw)
                 SetListBox37(listTemp)
-            Case GetButton322().Name
+            Case Button322.Name
                 listTemp = GetListBox36()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.Legend.EntryOrder, listTemp, redraw)
                 SetListBox37(listTemp)
-            Case GetButton48().Name
+            Case Button48.Name
                 listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(0, _plot.NumOrder, _plot.Order, listTemp, redraw)
                 SetListBox51(listTemp)
-            Case GetButton46().Name
+            Case Button46.Name
                 listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(1, _plot.NumOrder, _plot.Order, listTemp, redraw)
                 SetListBox51(listTemp)
-            Case GetButton60().Name
+            Case Button60.Name
                 listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(2, _plot.NumOrder, _plot.Order, listTemp, redraw)
                 SetListBox51(listTemp)
-            Case GetButton58().Name
+            Case Button58.Name
                 listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(3, _plot.NumOrder, _plot.Order, listTemp, redraw)
                 SetListBox51(listTemp)

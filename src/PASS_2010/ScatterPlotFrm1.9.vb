@@ -17,7 +17,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 		' Name.
 		Select Case TempName
 
-			Case GetCheckedListBox4().Name
+			Case CheckedListBox4.Name
 
 				' CheckedListBox rows are zero-based while the plot's label and line arrays are
 				' indexed from 1, so every list index gets +1. GroupOrder then maps the row
@@ -32,19 +32,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Legend.GLab(_plot.Legend.GroupOrder(TempIndex)).Show = 0
 
-						Me.GetPanel112().Enabled = False
+						Me.Panel112.Enabled = False
 
 					Case Else
 
 						_plot.Legend.GLab(_plot.Legend.GroupOrder(TempIndex)).Show = 1
 
-						Me.GetPanel112().Enabled = True
+						Me.Panel112.Enabled = True
 
 				End Select
 
 				Call StartBackgroundWork()
 
-			Case GetCheckedListBox1().Name
+			Case CheckedListBox1.Name
 
 				Dim TempSIndex As Integer
 
@@ -60,7 +60,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.TLab(TempSIndex).Show = 0
 
-							Me.GetPanel103().Enabled = False
+							Me.Panel103.Enabled = False
 
 							Me.Panel6.Enabled = False
 
@@ -68,7 +68,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.TLab(TempSIndex).Show = 1
 
-							Me.GetPanel103().Enabled = True
+							Me.Panel103.Enabled = True
 
 							Me.Panel6.Enabled = True
 
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				End If
 
-			Case GetCheckedListBox3().Name
+			Case CheckedListBox3.Name
 
 				Dim TempS1Index As Integer
 
@@ -105,7 +105,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				End If
 
-			Case GetCheckedListBox2().Name
+			Case CheckedListBox2.Name
 
 				Dim TempLIndex As Integer
 
@@ -119,13 +119,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.SLab(TempLIndex).Show = 0
 
-							Me.GetPanel23().Enabled = False
+							Me.Panel23.Enabled = False
 
 						Case Else
 
 							_plot.Legend.SLab(TempLIndex).Show = 1
 
-							Me.GetPanel23().Enabled = True
+							Me.Panel23.Enabled = True
 
 					End Select
 
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				End If
 
-			Case GetCheckedListBox5().Name
+			Case CheckedListBox5.Name
 
 				TempIndex = e.Index + 1
 
@@ -158,7 +158,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				Call StartBackgroundWork()
 
-			Case GetCheckedListBox6().Name
+			Case CheckedListBox6.Name
 
 				TempIndex = e.Index + 1
 
@@ -182,7 +182,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				Call StartBackgroundWork()
 
-			Case GetCheckedListBox7().Name
+			Case CheckedListBox7.Name
 
 				TempIndex = e.Index + 1
 
@@ -234,90 +234,90 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 			Select Case TempName
 
-				Case GetTextBoxNcSlot17().Name
+				Case TextBoxNcSlot17.Name
 
-					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).X1 = GetTextBoxNcSlot17().Text
+					_plot.Line(CheckedListBox5.SelectedIndex + 1).X1 = TextBoxNcSlot17.Text
 
-				Case GetTextBoxNcSlot9().Name
+				Case TextBoxNcSlot9.Name
 
-					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).X2 = GetTextBoxNcSlot9().Text
+					_plot.Line(CheckedListBox5.SelectedIndex + 1).X2 = TextBoxNcSlot9.Text
 
-				Case GetTextBoxNcSlot13().Name
+				Case TextBoxNcSlot13.Name
 
-					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).Y1 = GetTextBoxNcSlot13().Text
+					_plot.Line(CheckedListBox5.SelectedIndex + 1).Y1 = TextBoxNcSlot13.Text
 
-				Case GetTextBoxNcSlot5().Name
+				Case TextBoxNcSlot5.Name
 
-					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).Y2 = GetTextBoxNcSlot5().Text
+					_plot.Line(CheckedListBox5.SelectedIndex + 1).Y2 = TextBoxNcSlot5.Text
 
 					' --- S Y M B O L S ---
 
-				Case GetTextBoxNcSlot45().Name
+				Case TextBoxNcSlot45.Name
 
-					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).Text = GetTextBoxNcSlot45().Text
+					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).Text = TextBoxNcSlot45.Text
 
 					' Keeps the list caption in step with the comment text just stored.
-					GetCheckedListBox7().Items.Item(GetCheckedListBox7().SelectedIndex) = GetTextBoxNcSlot45().Text
+					CheckedListBox7.Items.Item(CheckedListBox7.SelectedIndex) = TextBoxNcSlot45.Text
 
-				Case GetTextBoxNcSlot49().Name
+				Case TextBoxNcSlot49.Name
 
-					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).LocationV = GetTextBoxNcSlot49().Text
+					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).LocationV = TextBoxNcSlot49.Text
 
-				Case GetTextBoxNcSlot47().Name
+				Case TextBoxNcSlot47.Name
 
-					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).LocationH = GetTextBoxNcSlot47().Text
+					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).LocationH = TextBoxNcSlot47.Text
 
-				Case GetTextBoxNcSlot73().Name
+				Case TextBoxNcSlot73.Name
 
-					TempIndexI = GetCheckedListBox6().SelectedIndex + 1
+					TempIndexI = CheckedListBox6.SelectedIndex + 1
 
-					_plot.ExtraSymbols.Ref(TempIndexI).LocationX = GetTextBoxNcSlot73().Text
+					_plot.ExtraSymbols.Ref(TempIndexI).LocationX = TextBoxNcSlot73.Text
 
-				Case GetTextBoxNcSlot69().Name
+				Case TextBoxNcSlot69.Name
 
-					TempIndexJ = GetCheckedListBox6().SelectedIndex + 1
+					TempIndexJ = CheckedListBox6.SelectedIndex + 1
 
-					_plot.ExtraSymbols.Ref(TempIndexJ).LocationY = GetTextBoxNcSlot69().Text
+					_plot.ExtraSymbols.Ref(TempIndexJ).LocationY = TextBoxNcSlot69.Text
 
 					' --- L E G E N D ---
 
-				Case GetTextBoxNcSlot89().Name
+				Case TextBoxNcSlot89.Name
 
-					Dim Texti As Integer = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+					Dim Texti As Integer = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
 
-					_plot.Legend.GLab(Texti).TxT.Text = GetTextBoxNcSlot89().Text
+					_plot.Legend.GLab(Texti).TxT.Text = TextBoxNcSlot89.Text
 
-				Case GetTextBox01().Name
+				Case TextBox01.Name
 
-					_plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).CombiningText = GetTextBox01().Text
+					_plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).CombiningText = TextBox01.Text
 
-				Case GetTextBox13().Name
+				Case TextBox13.Name
 
-					_plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).TxT.Text = GetTextBox13().Text
+					_plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).TxT.Text = TextBox13.Text
 
-				Case GetTextBox22().Name
+				Case TextBox22.Name
 
-					_plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).TxT.Text = GetTextBox22().Text
+					_plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).TxT.Text = TextBox22.Text
 
-				Case GetTextBox12().Name
+				Case TextBox12.Name
 
 					Dim Titlei As Integer
 
-					Titlei = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+					Titlei = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
 
-					_plot.Legend.GLab(Titlei).Title.Text = GetTextBox12().Text
+					_plot.Legend.GLab(Titlei).Title.Text = TextBox12.Text
 
-				Case GetTextBox2().Name
+				Case TextBox2.Name
 
-					_plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).Title.Text = GetTextBox2().Text
+					_plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).Title.Text = TextBox2.Text
 
-				Case GetTextBox3().Name
+				Case TextBox3.Name
 
-					_plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).Title.Text = GetTextBox3().Text
+					_plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).Title.Text = TextBox3.Text
 
-				Case GetTextBox1().Name
+				Case TextBox1.Name
 
-					_plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).Title.Text = GetTextBox1().Text
+					_plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).Title.Text = TextBox1.Text
 
 				' Any other text box refills the group label list for the selected group, then
 				' still triggers a redraw.
@@ -325,7 +325,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 					Dim GNum As Integer
 
-					GNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+					GNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
 
 					Call FillGroupLabelList(GNum)
 

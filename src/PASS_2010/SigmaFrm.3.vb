@@ -20,7 +20,7 @@ Partial Public NotInheritable Class SigmaFrm
     Private Sub frmPass11_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
         '----Testing Edit Mode - Toolbar showing or not
-        If GetDataSpread().EditMode = True Then
+        If DataSpread.EditMode = True Then
             ' In edit mode the redo item, export item and second separator are hidden and the
             ' print item reads "Undo". Exit Sub leaves the print item's Enabled state as it was.
             GetExportMenuItem().Visible = False
@@ -38,7 +38,7 @@ Partial Public NotInheritable Class SigmaFrm
             GetPrintMenuItem().Text = "Undo "
 
             '----Checking to see if there is anything in the undo buffer -----
-            If GetDataSpread().UndoManager.CanUndo Then
+            If DataSpread.UndoManager.CanUndo Then
 
                 ' The print item is enabled only when CanUndo reports something to undo.
                 GetPrintMenuItem().Enabled = True
@@ -47,7 +47,7 @@ Partial Public NotInheritable Class SigmaFrm
             End If
 
             '----Checking to see if there is anything in the redo buffer -----
-            If GetDataSpread().UndoManager.CanRedo Then
+            If DataSpread.UndoManager.CanRedo Then
                 ' The export item follows CanRedo in the same way.
                 GetExportMenuItem().Enabled = True
             Else
@@ -64,18 +64,18 @@ Partial Public NotInheritable Class SigmaFrm
         ' recalculation.
         _isBusy = True 'This flag is telling us to ignore changes made by the program
 
-        Call GetDataSheet().Reset() ' clear screen
+        Call DataSheet.Reset() ' clear screen
 
         '-- format grid
-        Dim spread As FarPoint.Win.Spread.FpSpread = GetDataSpread()
+        Dim spread As FarPoint.Win.Spread.FpSpread = DataSpread
         ' Order matters: the grid is cleared of undo and redo history, formatted and written back
         ' before _isBusy is released.
         Call SpreadHelpers.ClearUndoRedo(spread)
-        Call SetDataSpread(spread)
-        Dim sheet As FarPoint.Win.Spread.SheetView = GetDataSheet()
+        DataSpread = spread
+        Dim sheet As FarPoint.Win.Spread.SheetView = DataSheet
         Call Init_xfpGrid1(sheet)
-        Call SetDataSheet(sheet)
-        Call GetDataSpread().Focus()
+        DataSheet = sheet
+        Call DataSpread.Focus()
 
         ' _isBusy must be False again here, or optLevCombo2 ignores every later user change.
         _isBusy = False 'Set this back to false so program will accept user changes
@@ -134,7 +134,7 @@ Partial Public NotInheritable Class SigmaFrm
         ' per switch.
         If opt.Checked Then
             Select Case opt.Name
-                Case GetPrimaryRadio().Name
+                Case PrimaryRadio.Name
 
                     CaptionLabel.Text = "Changed Value"
 
@@ -164,7 +164,7 @@ Partial Public NotInheritable Class SigmaFrm
             ' calculation runs.
             _isBusy = True
             Select Case opt.Name
-                Case GetRadioButtonNc1().Name
+                Case RadioButtonNc1.Name
                     labelNC3.Text = "Level 11 Value"
                     labelNC2.Text = StringTable5.GetResourceId(296121)
                     labelNC1.Text = StringTable5.GetResourceId(296160)

@@ -21,10 +21,10 @@ Partial Public NotInheritable Class SigmaFrm
             Case CalcMode.eSM
                 ' The arrays are used from index 1, and index 0 stays unused. n1 counts only rows
                 ' whose first cell is numeric, so blank or text rows are skipped.
-                rowCount = GetDataSheet().NonEmptyRowCount : ReDim values(rowCount), Wght(rowCount)
+                rowCount = DataSheet.NonEmptyRowCount : ReDim values(rowCount), Wght(rowCount)
                 n1 = 0
                 For row = 1 To rowCount
-                    xCell = StatTransferBridge.GetCellValue(GetDataSheet(), row, 1) : wCell = StatTransferBridge.GetCellValue(GetDataSheet(), row, 2)
+                    xCell = StatTransferBridge.GetCellValue(DataSheet, row, 1) : wCell = StatTransferBridge.GetCellValue(DataSheet, row, 2)
                     If xCell IsNot Nothing Then
                         If IsNumeric(xCell) Then
                             n1 = n1 + 1 : values(n1) = CDbl(xCell) : Wght(n1) = 1
@@ -41,25 +41,25 @@ Partial Public NotInheritable Class SigmaFrm
                     End If
                 Next row
 
-                GetCodeTextBox().Text = "" : GetNameTextBox2().Text = "" : GetNameTextBox().Text = ""
+                CodeTextBox.Text = "" : NameTextBox2.Text = "" : NameTextBox.Text = ""
                 If n > 0 Then
                     AV = sumX / n : SS = 0
                     For ux = 1 To n1 : t = values(ux) - AV : SS = SS + Wght(ux) * t * t : Next ux
                     ' The primary option divides by the total weight n, and the other option by n
                     ' - 1. With values 2 and 4 at weight 1, the mean is 3 and SS is 2, giving 1
                     ' and 1.414.
-                    If GetPrimaryRadio().Checked Then sd = Math.Sqrt(SS / n) Else If n > 1 Then sd = Math.Sqrt(SS / (n - 1))
+                    If PrimaryRadio.Checked Then sd = Math.Sqrt(SS / n) Else If n > 1 Then sd = Math.Sqrt(SS / (n - 1))
                     ' When n is 1 no SD is shown, even under the n divisor.
-                    GetCodeTextBox().Text = n : GetNameTextBox2().Text = AV : If n > 1 Then GetNameTextBox().Text = sd
+                    CodeTextBox.Text = n : NameTextBox2.Text = AV : If n > 1 Then NameTextBox.Text = sd
                 End If
 
             Case CalcMode.eMeanS
                 SearchTextBox.Text = ""
-                If IsNumeric(GetEntryTextBox().Text) Then
-                    n = GetEntryTextBox().Text
+                If IsNumeric(EntryTextBox.Text) Then
+                    n = EntryTextBox.Text
                     If n > 0 Then
-                        If IsNumeric(GetDetailTextBox().Text) Then
-                            se = GetDetailTextBox().Text
+                        If IsNumeric(DetailTextBox.Text) Then
+                            se = DetailTextBox.Text
                             If se >= 0 Then
                                 ' With SE = 2 and n = 25, SD = 2 × 5 = 10.
                                 sd = se * Math.Sqrt(n)
@@ -72,11 +72,11 @@ Partial Public NotInheritable Class SigmaFrm
             Case CalcMode.eRange
                 rangeStr = GetTextBoxNc3().Text
                 nStr = GetTextBoxNc2().Text
-                GetTextBoxNc1().Text = ""
+                TextBoxNc1.Text = ""
                 sd = -1.7E+308
                 ' Whichever option is selected, the typed range and count are stored before any
                 ' check, even when the inputs later prove invalid.
-                If GetRadioButtonNc1().Checked Then
+                If RadioButtonNc1.Checked Then
                     _outputText = rangeStr
                     _helpText = nStr
                 Else
@@ -97,27 +97,27 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
                 If divisor > 0 Then
                     sd = rangeVal / divisor
-                    GetTextBoxNc1().Text = sd
+                    TextBoxNc1.Text = sd
                 End If
 
             Case CalcMode.eProb
-                GetTextBox1().Text = ""
-                If IsNumeric(GetTextBoxNc5().Text) Then
-                    pa = Math.Abs(CDbl(GetTextBoxNc5().Text))
+                TextBox1.Text = ""
+                If IsNumeric(TextBoxNc5.Text) Then
+                    pa = Math.Abs(CDbl(TextBoxNc5.Text))
                     If pa > 0 And pa < 100 Then
-                        If IsNumeric(GetTextBoxNc7().Text) Then
-                            pb = Math.Abs(CDbl(GetTextBoxNc7().Text))
+                        If IsNumeric(TextBoxNc7.Text) Then
+                            pb = Math.Abs(CDbl(TextBoxNc7.Text))
                             If pb > 0 And pb < 100 Then
-                                If IsNumeric(GetTextBoxNc4().Text) Then
-                                    If IsNumeric(GetTextBoxNc6().Text) Then
-                                        v1 = GetTextBoxNc4().Text : v2 = GetTextBoxNc6().Text
+                                If IsNumeric(TextBoxNc4.Text) Then
+                                    If IsNumeric(TextBoxNc6.Text) Then
+                                        v1 = TextBoxNc4.Text : v2 = TextBoxNc6.Text
                                         ' Equal percentiles would give a zero denominator. With
                                         ' quantiles za and zb, SD = |v2 - v1| / |zb - za|.
                                         If pa <> pb Then
                                             pa = SpecialFunctions2.NormalQuantileIterative(pa / 100)
                                             pb = SpecialFunctions2.NormalQuantileIterative(pb / 100)
                                             sd = Math.Abs((v2 - v1) / (pb - pa))
-                                            GetTextBox1().Text = sd
+                                            TextBox1.Text = sd
                                         End If
                                     End If
                                 End If
@@ -127,23 +127,23 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
 
             Case CalcMode.eCV
-                GetTextBox2().Text = ""
-                If IsNumeric(GetTextBox4().Text) Then
-                    cv1 = Math.Abs(CDbl(GetTextBox4().Text))
+                TextBox2.Text = ""
+                If IsNumeric(TextBox4.Text) Then
+                    cv1 = Math.Abs(CDbl(TextBox4.Text))
                     If cv1 > 0 Then
-                        If IsNumeric(GetTextBox3().Text) Then
-                            AV = Math.Abs(CDbl(GetTextBox3().Text))
+                        If IsNumeric(TextBox3.Text) Then
+                            AV = Math.Abs(CDbl(TextBox3.Text))
                             If AV <> 0 Then
                                 ' The CV is used as a fraction, not a percent: 0.2 × 50 = 10.
                                 sd = cv1 * AV
-                                GetTextBox2().Text = sd
+                                TextBox2.Text = sd
                             End If
                         End If
                     End If
                 End If
 
             Case CalcMode.eRatio
-                GetTextBox5().Text = "" : GetTextBox8().Text = ""
+                TextBox5.Text = "" : TextBox8.Text = ""
                 GetLabel6().Text = ""
                 GetLabel10().Text = ""
                 If IsNumeric(SearchTextBox.Text) Then
@@ -153,11 +153,11 @@ Partial Public NotInheritable Class SigmaFrm
                         ' 0.05 shows 95.
                         GetLabel6().Text = "" & Format(100 * (1 - p), "") & ""
                         GetLabel10().Text = "" & Format(100 * (1 - p), "") & ""
-                        If IsNumeric(GetTextBox6().Text) Then
-                            n = GetTextBox6().Text
+                        If IsNumeric(TextBox6.Text) Then
+                            n = TextBox6.Text
                             If n > 1 Then
-                                If IsNumeric(GetTextBox7().Text) Then
-                                    sd = GetTextBox7().Text
+                                If IsNumeric(TextBox7.Text) Then
+                                    sd = TextBox7.Text
                                     If sd > 0 Then
                                         ' The quantiles use n - 1 degrees of freedom, which is why
                                         ' n must exceed 1.
@@ -167,8 +167,8 @@ Partial Public NotInheritable Class SigmaFrm
                                         ' the upper limit by the lower-tail one.
                                         v1 = sd * Math.Sqrt(Math.Abs((n - 1) / tail2))
                                         v2 = sd * Math.Sqrt(Math.Abs((n - 1) / tail1))
-                                        GetTextBox5().Text = v1
-                                        GetTextBox8().Text = v2
+                                        TextBox5.Text = v1
+                                        TextBox8.Text = v2
                                     End If
                                 End If
                             End If
@@ -227,10 +227,10 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
 
     Private Sub EnableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetDataSpread().FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
+        DataSpread.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
     Private Sub DisableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetDataSpread().FocusRenderer = SpreadDefaults.SolidFocusRenderer
+        DataSpread.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 
     Private Sub HandleEditorNotify(ByVal sender As Object, ByVal e As EditorNotifyEventArgs)
@@ -242,7 +242,7 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
     Private Sub HandleEditModeStarted(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The cell editor gets the grid's menu so these edit commands also work while typing.
-        GetDataSpread().EditingControl.ContextMenuStrip = GetGridContextMenu()
+        DataSpread.EditingControl.ContextMenuStrip = GetGridContextMenu()
         GetPrintMenuItem().Enabled = False
         GetExportMenuItem().Visible = False
     End Sub
@@ -251,9 +251,9 @@ Partial Public NotInheritable Class SigmaFrm
         ' In edit mode commands act on the cell editor's text. Otherwise they act on the sheet
         ' through undo actions, so cut, paste and clear can be undone. Copy changes nothing and is
         ' not recorded.
-        If GetDataSpread().EditMode Then
+        If DataSpread.EditMode Then
             ' CType throws if the editing control is not a GeneralEditor.
-            Dim g As GeneralEditor = CType(GetDataSpread().EditingControl, GeneralEditor)
+            Dim g As GeneralEditor = CType(DataSpread.EditingControl, GeneralEditor)
             With g
                 Select Case CType(sender, ToolStripMenuItem).Name
                     Case GetCloseMenuItem().Name
@@ -276,22 +276,22 @@ Partial Public NotInheritable Class SigmaFrm
             Select Case CType(sender, ToolStripMenuItem).Name
                 Case GetCloseMenuItem().Name
                     cutAction = New ClipboardCutUndoAction
-                    GetDataSpread().UndoManager.PerformUndoAction(cutAction)
+                    DataSpread.UndoManager.PerformUndoAction(cutAction)
                 Case GetHelpMenuItem().Name
-                    GetDataSheet().ClipboardCopy()
+                    DataSheet.ClipboardCopy()
                 Case GetUndoMenuItem().Name
                     pasteAction = New ClipboardPasteUndoAction
-                    GetDataSpread().UndoManager.PerformUndoAction(pasteAction)
+                    DataSpread.UndoManager.PerformUndoAction(pasteAction)
                 Case GetRedoMenuItem().Name
                     clearAction = New ClearRangeUndoAction
-                    GetDataSpread().UndoManager.PerformUndoAction(clearAction)
+                    DataSpread.UndoManager.PerformUndoAction(clearAction)
                 Case GetPrintMenuItem().Name
-                    GetDataSpread().UndoManager.Undo()
+                    DataSpread.UndoManager.Undo()
                 Case GetExportMenuItem().Name
-                    GetDataSpread().UndoManager.Redo()
+                    DataSpread.UndoManager.Redo()
                 Case GetPasteMenuItem().Name
                     ' Runs the SaveButton's Click handler.
-                    GetSaveButton().PerformClick()
+                    SaveButton.PerformClick()
             End Select
         End If
     End Sub
