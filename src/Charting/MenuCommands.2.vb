@@ -191,7 +191,7 @@ Partial Friend Module MenuCommands
                     My.Forms.GetRegistrationForm().ShowDialogAndDispose()
                 Case My.Forms.GetPassForm().Menu_Help_Citation.Name
                     My.Forms.GetCitationForm().ShowAndDispose()
-                Case My.Forms.GetPassForm().GetContactUsMenuItem().Name
+                Case My.Forms.GetPassForm().ContactUsMenuItem.Name
                     My.Forms.GetContactUsForm().ShowContactUs()
                 Case My.Forms.GetPassForm().Menu_Help_Support.Name, My.Forms.GetPanelForm().Menu_Help_Support.Name
                     OpenHelpDocument(MenuCommands.HelpTopic.Support)

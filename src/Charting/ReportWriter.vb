@@ -249,8 +249,8 @@ Namespace Charting
             ' Undo is off during bulk output so the update is not recorded;
             ' RestoreFramesAfterUpdate turns it back on.
             AppGlobals.ActiveOutputForm.textControl1.AllowUndo = False
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = False
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = False
+            AppGlobals.ActiveOutputForm.Label.Visible = False
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = False
             ' ViewState 0 clears the output on every update; other states clear it only on the
             ' first update after a view change.
             Select Case AppGlobals.ColorSettings.ViewState
@@ -283,8 +283,8 @@ Namespace Charting
         Public Sub RestoreFramesAfterUpdate()
             AppGlobals.ActiveOutputForm.Enabled = True
             AppGlobals.OutputForm.Enabled = True
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = True
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = True
+            AppGlobals.ActiveOutputForm.Label.Visible = True
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = True
 
             AppGlobals.ActiveOutputForm.ProcNotRunning = True
             AppGlobals.OutputForm.ProcNotRunning = True
@@ -300,7 +300,7 @@ Namespace Charting
                     ' done before the update.
                     AppGlobals.ActiveOutputForm.textControl1.InputPosition = New InputPosition(0)
             End Select
-            AppGlobals.ActiveOutputForm.GetLabel().Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
+            AppGlobals.ActiveOutputForm.Label.Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
             ' Pending messages are handled so the resumed layout settles before the temporary copy
             ' is saved.
             Application.DoEvents()

@@ -249,7 +249,7 @@ KeyFound:
         If g <= 0 Then Exit Sub
         ' Runs only when the tag carries a positive second field. The hosting form must be a
         ' PanelFrm.
-        CType(CType(CType(d, Control).FindForm, PanelFrm).GetSecondLabel(), Label).Text = StringTable5.GetResourceId(314359) & CStr(g)
+        CType(CType(CType(d, Control).FindForm, PanelFrm).SecondLabel, Label).Text = StringTable5.GetResourceId(314359) & CStr(g)
     End Sub
     Friend Sub SetFormattedText(ByRef d As Windows.Forms.RichTextBox, ByVal e As String)
         Dim g As New FormatBuffer

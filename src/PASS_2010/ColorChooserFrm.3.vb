@@ -12,25 +12,25 @@ Partial Public NotInheritable Class ColorChooserFrm
 		' loop below indexes past the array.
 		ReDim RecentColorsPB(20)
 		RecentColorsPB(1) = PictureBox162
-		RecentColorsPB(2) = GetPictureBox15()
-		RecentColorsPB(3) = GetPictureBox142()
-		RecentColorsPB(4) = GetPictureBox13()
-		RecentColorsPB(5) = GetPictureBox122()
-		RecentColorsPB(6) = GetPictureBox112()
-		RecentColorsPB(7) = GetPictureBox10()
-		RecentColorsPB(8) = GetPictureBox9()
-		RecentColorsPB(9) = GetPictureBox8()
-		RecentColorsPB(10) = GetPictureBox7()
-		RecentColorsPB(11) = GetPictureBox6()
-		RecentColorsPB(12) = GetPictureBox5()
-		RecentColorsPB(13) = GetPictureBox4()
-		RecentColorsPB(14) = GetPictureBox3()
-		RecentColorsPB(15) = GetPictureBox2()
-		RecentColorsPB(16) = GetPictureBox1()
-		RecentColorsPB(17) = GetSwatch45()
-		RecentColorsPB(18) = GetSwatch44()
-		RecentColorsPB(19) = GetSwatch43()
-		RecentColorsPB(20) = GetSwatch42()
+		RecentColorsPB(2) = PictureBox15
+		RecentColorsPB(3) = PictureBox142
+		RecentColorsPB(4) = PictureBox13
+		RecentColorsPB(5) = PictureBox122
+		RecentColorsPB(6) = PictureBox112
+		RecentColorsPB(7) = PictureBox10
+		RecentColorsPB(8) = PictureBox9
+		RecentColorsPB(9) = PictureBox8
+		RecentColorsPB(10) = PictureBox7
+		RecentColorsPB(11) = PictureBox6
+		RecentColorsPB(12) = PictureBox5
+		RecentColorsPB(13) = PictureBox4
+		RecentColorsPB(14) = PictureBox3
+		RecentColorsPB(15) = PictureBox2
+		RecentColorsPB(16) = PictureBox1
+		RecentColorsPB(17) = Swatch45
+		RecentColorsPB(18) = Swatch44
+		RecentColorsPB(19) = Swatch43
+		RecentColorsPB(20) = Swatch42
 		' One border bitmap is shared by every recent swatch and sized from the first, so all
 		' swatches are taken to be the same size as RecentColorsPB(1).
 		PgraphicRecent = New System.Drawing.Bitmap(RecentColorsPB(1).Width, RecentColorsPB(1).Height)
@@ -58,25 +58,25 @@ Partial Public NotInheritable Class ColorChooserFrm
 		' Same layout as the recent boxes: slots 1-20, and ShadeColorsCount must not exceed 20.
 		ReDim PicBox(20)
 		PicBox(1) = Swatch29
-		PicBox(2) = GetSwatch28()
-		PicBox(3) = GetSwatch27()
-		PicBox(4) = GetSwatch26()
-		PicBox(5) = GetSwatch25()
-		PicBox(6) = GetSwatch24()
-		PicBox(7) = GetSwatch23()
-		PicBox(8) = GetSwatch22()
-		PicBox(9) = GetSwatch37()
-		PicBox(10) = GetSwatch36()
-		PicBox(11) = GetSwatch35()
-		PicBox(12) = GetSwatch34()
-		PicBox(13) = GetSwatch33()
-		PicBox(14) = GetSwatch32()
-		PicBox(15) = GetSwatch31()
-		PicBox(16) = GetSwatch30()
-		PicBox(17) = GetSwatch41()
-		PicBox(18) = GetSwatch40()
-		PicBox(19) = GetSwatch39()
-		PicBox(20) = GetSwatch38()
+		PicBox(2) = Swatch28
+		PicBox(3) = Swatch27
+		PicBox(4) = Swatch26
+		PicBox(5) = Swatch25
+		PicBox(6) = Swatch24
+		PicBox(7) = Swatch23
+		PicBox(8) = Swatch22
+		PicBox(9) = Swatch37
+		PicBox(10) = Swatch36
+		PicBox(11) = Swatch35
+		PicBox(12) = Swatch34
+		PicBox(13) = Swatch33
+		PicBox(14) = Swatch32
+		PicBox(15) = Swatch31
+		PicBox(16) = Swatch30
+		PicBox(17) = Swatch41
+		PicBox(18) = Swatch40
+		PicBox(19) = Swatch39
+		PicBox(20) = Swatch38
 		' This border bitmap is sized from RecentColorsPB(1), so CreateRecentColorBoxes must run
 		' before this method or RecentColorsPB is still Nothing.
 		PgraphicRecent = New System.Drawing.Bitmap(RecentColorsPB(1).Width, RecentColorsPB(1).Height)
@@ -120,16 +120,16 @@ Partial Public NotInheritable Class ColorChooserFrm
 		Dim PgraphicOut As System.Drawing.Bitmap
 		Dim Pen As System.Drawing.Pen
 		Dim LoopH As Integer
-		PgraphicOut = New System.Drawing.Bitmap(GetSwatchPictureBox().Width, GetSwatchPictureBox().Height)
+		PgraphicOut = New System.Drawing.Bitmap(SwatchPictureBox.Width, SwatchPictureBox.Height)
 		Using NewPictureOut As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PgraphicOut)
 			Pen = New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 			For LoopH = 0 To 255
 				' Luminosity rises upward: LoopH 0 draws at y = 257 and LoopH 255 at y = 2.
 				Pen.Color = ColorConversion.HslToColor(HueValue, SatValue, LoopH)
-				NewPictureOut.DrawLine(Pen, 1, 256 - LoopH + 1, GetSwatchPictureBox().Width, 256 - LoopH + 1)
+				NewPictureOut.DrawLine(Pen, 1, 256 - LoopH + 1, SwatchPictureBox.Width, 256 - LoopH + 1)
 			Next
 		End Using
-		GetSwatchPictureBox().BackgroundImage = PgraphicOut
+		SwatchPictureBox.BackgroundImage = PgraphicOut
 	End Sub
 	''' <summary>
 	''' Same triangle as PaintRightArrowButton; the two differ only in fill, light gray here and
@@ -139,7 +139,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		Dim Pgraphic As System.Drawing.Bitmap
 		Dim Pen As System.Drawing.Pen
 		Dim BrushBack As System.Drawing.SolidBrush
-		Pgraphic = New System.Drawing.Bitmap(GetColorWheelButton().Width, GetColorWheelButton().Height)
+		Pgraphic = New System.Drawing.Bitmap(ColorWheelButton.Width, ColorWheelButton.Height)
 		Using NewPicture As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Pgraphic)
 			Pen = New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 			BrushBack = New System.Drawing.SolidBrush(System.Drawing.Color.LightGray)
@@ -153,14 +153,14 @@ Partial Public NotInheritable Class ColorChooserFrm
 			NewPicture.FillPolygon(BrushBack, Parallelogram)
 			NewPicture.DrawPolygon(Pen, Parallelogram)
 		End Using
-		GetColorWheelButton().BackColor = System.Drawing.Color.Transparent
-		GetColorWheelButton().Image = Pgraphic
+		ColorWheelButton.BackColor = System.Drawing.Color.Transparent
+		ColorWheelButton.Image = Pgraphic
 	End Sub
 	Private Sub PaintRightArrowButton()
 		Dim Pgraphic As System.Drawing.Bitmap
 		Dim Pen As System.Drawing.Pen
 		Dim BrushBack As System.Drawing.SolidBrush
-		Pgraphic = New System.Drawing.Bitmap(GetColorWheelButton().Width, GetColorWheelButton().Height)
+		Pgraphic = New System.Drawing.Bitmap(ColorWheelButton.Width, ColorWheelButton.Height)
 		Using NewPicture As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Pgraphic)
 			Pen = New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 			BrushBack = New System.Drawing.SolidBrush(System.Drawing.Color.Black)
@@ -174,8 +174,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 			NewPicture.FillPolygon(BrushBack, Parallelogram)
 			NewPicture.DrawPolygon(Pen, Parallelogram)
 		End Using
-		GetColorWheelButton().BackColor = System.Drawing.Color.Transparent
-		GetColorWheelButton().Image = Pgraphic
+		ColorWheelButton.BackColor = System.Drawing.Color.Transparent
+		ColorWheelButton.Image = Pgraphic
 	End Sub
 	''' <summary>
 	''' Assigning a NumericUpDown Value outside its Minimum..Maximum throws

@@ -231,13 +231,13 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
     Private Sub OnSpectrumMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
         MouseIsDown = False
-        GetSwatchPictureBox().Focus()
+        SwatchPictureBox.Focus()
     End Sub
     Private Sub UpdateFromSpectrumCursor()
         ' The screen cursor is converted to the swatch box's own coordinates, so the value is
         ' relative to that box whichever control raised the event.
         Dim CurPos As Point = Cursor.Position
-        CursorY = GetSwatchPictureBox().PointToClient(CurPos).Y
+        CursorY = SwatchPictureBox.PointToClient(CurPos).Y
         ' Y is clamped to 0..255 so that luminosity stays within 0..255 while the drag runs past
         ' the bar.
         If CursorY < 0 Then
@@ -246,7 +246,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         If CursorY > 255 Then
             CursorY = 255
         End If
-        GetColorWheelButton().Top = CursorY
+        ColorWheelButton.Top = CursorY
         ' Luminosity is inverted so the top of the bar is brightest: a Y of 40 gives a luminosity
         ' of 215. Hue and saturation are kept.
         _selectedColor.Luminosity = 255 - CursorY
@@ -261,7 +261,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' Moving the arrow up by one pixel raises luminosity by one, matching Luminosity = 255 -
         ' Top. The guard stops it at 255.
         If _selectedColor.Luminosity < 255 Then
-            GetColorWheelButton().Top = GetColorWheelButton().Top - 1
+            ColorWheelButton.Top = ColorWheelButton.Top - 1
             _selectedColor.Luminosity = _selectedColor.Luminosity + 1
             Dim NewColor As Color = Charting.ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
             _selectedColor.Red = NewColor.R
@@ -274,7 +274,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     Private Sub StepSpectrumDown()
         ' The guard stops the value at 0, so the arrow never moves below the bar.
         If _selectedColor.Luminosity > 0 Then
-            GetColorWheelButton().Top = GetColorWheelButton().Top + 1
+            ColorWheelButton.Top = ColorWheelButton.Top + 1
             _selectedColor.Luminosity = _selectedColor.Luminosity - 1
             Dim NewColor As Color = Charting.ColorConversion.HslToColor(_selectedColor.Hue, _selectedColor.Saturation, _selectedColor.Luminosity)
             _selectedColor.Red = NewColor.R

@@ -219,20 +219,20 @@ Partial Public NotInheritable Class ColorChooserFrm
             RedSpinBox.Value = _selectedColor.Red
             GreenSpinBox.Value = _selectedColor.Green
             BlueSpinBox.Value = _selectedColor.Blue
-            GetTitleLabel().Text = StringTable5.GetResourceId(20718)
-            GetHexLabel().Text = StringTable5.GetResourceId(20727)
+            TitleLabel.Text = StringTable5.GetResourceId(20718)
+            HexLabel.Text = StringTable5.GetResourceId(20727)
             RgbLabel.Text = StringTable5.GetResourceId(20740)
             ' The boxes line up 3 pixels right of a label whose text has just been localized. The
             ' label used for alignment differs between the two modes.
-            BlueSpinBox.Left = GetHexLabel().Right + 3
+            BlueSpinBox.Left = HexLabel.Right + 3
             RedSpinBox.Left = BlueSpinBox.Left
             GreenSpinBox.Left = BlueSpinBox.Left
         Else
             RedSpinBox.Value = _selectedColor.Hue
             GreenSpinBox.Value = _selectedColor.Saturation
             BlueSpinBox.Value = _selectedColor.Luminosity
-            GetTitleLabel().Text = StringTable5.GetResourceId(16023)
-            GetHexLabel().Text = StringTable5.GetResourceId(16047)
+            TitleLabel.Text = StringTable5.GetResourceId(16023)
+            HexLabel.Text = StringTable5.GetResourceId(16047)
             RgbLabel.Text = StringTable5.GetResourceId(16071)
             BlueSpinBox.Left = RgbLabel.Right + 3
             RedSpinBox.Left = BlueSpinBox.Left

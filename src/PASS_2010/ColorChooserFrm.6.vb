@@ -23,7 +23,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
     Private Sub PositionValueIndicator()
         ' Luminosity 255 puts the button at Top 0, and luminosity 0 puts it at 255.
-        GetColorWheelButton().Top = 255 - _selectedColor.Luminosity
+        ColorWheelButton.Top = 255 - _selectedColor.Luminosity
     End Sub
     Private Sub OnOkClick(ByVal d As Object, ByVal e As System.EventArgs)
         AcceptSelectedColor()

@@ -137,7 +137,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                     Case 4
                         _activeArea = 5
                         PaintRightArrowButton()
-                        GetSwatchPictureBox().Focus()
+                        SwatchPictureBox.Focus()
                     Case 5
                         _activeArea = 6
                         If TransparentRadioButton.Checked = True Then
@@ -361,7 +361,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                             Case 3
                                 _activeArea = 5
                                 PaintRightArrowButton()
-                                GetSwatchPictureBox().Focus()
+                                SwatchPictureBox.Focus()
                             Case 4
                                 _activeArea = 16
                                 ResetButton.Focus()
@@ -726,7 +726,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                     Return bHandled
                 End If
                 ' Up and Down on the swatch picture box step the spectrum instead.
-                If GetSwatchPictureBox().Focused = True Then
+                If SwatchPictureBox.Focused = True Then
                     Call StepSpectrumUp()
                     bHandled = True
                     Return bHandled
@@ -852,7 +852,7 @@ Partial Public NotInheritable Class ColorChooserFrm
                     bHandled = True
                     Return bHandled
                 End If
-                If GetSwatchPictureBox().Focused = True Then
+                If SwatchPictureBox.Focused = True Then
                     Call StepSpectrumDown()
                     bHandled = True
                     Return bHandled

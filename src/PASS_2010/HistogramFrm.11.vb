@@ -26,143 +26,143 @@ Partial Public NotInheritable Class HistogramFrm
 
             ' Comments are addressed one past the list position. With no selection, SelectedIndex
             ' is -1, so Comments(0) is written.
-            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Rotation = SpinBoxSlot2.Value
+            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).Rotation = SpinBoxSlot2.Value
 
-         Case GetSpinBox13().Name
+         Case SpinBox13.Name
 
-            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).ShiftV = GetSpinBox13().Value
+            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).ShiftV = SpinBox13.Value
 
          Case SpinBoxSlot1.Name
 
-            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).ShiftH = SpinBoxSlot1.Value
+            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).ShiftH = SpinBoxSlot1.Value
 
          Case SpinBox2.Name
 
             _histogram.PD.DataWidth = SpinBox2.Value
 
-         Case GetSpinBox16().Name
+         Case SpinBox16.Name
 
-            _histogram.PD.DataHeight = GetSpinBox16().Value
+            _histogram.PD.DataHeight = SpinBox16.Value
 
-         Case GetSpinBox8().Name
+         Case SpinBox8.Name
 
-            _histogram.Legend.MarginInsideLeft = GetSpinBox8().Value
+            _histogram.Legend.MarginInsideLeft = SpinBox8.Value
 
-         Case GetSpinBox44().Name
+         Case SpinBox44.Name
 
-            _histogram.Legend.MarginInsideRight = GetSpinBox44().Value
+            _histogram.Legend.MarginInsideRight = SpinBox44.Value
 
-         Case GetSpinBox52().Name
+         Case SpinBox52.Name
 
-            _histogram.Legend.MarginInsideTop = GetSpinBox52().Value
+            _histogram.Legend.MarginInsideTop = SpinBox52.Value
 
-         Case GetSpinBox34().Name
+         Case SpinBox34.Name
 
-            _histogram.Legend.MarginInsideBottom = GetSpinBox34().Value
+            _histogram.Legend.MarginInsideBottom = SpinBox34.Value
 
-         Case GetSpinBox9().Name
+         Case SpinBox9.Name
 
-            _histogram.Legend.MarginInsideBetweenColumns = GetSpinBox9().Value
+            _histogram.Legend.MarginInsideBetweenColumns = SpinBox9.Value
 
-         Case GetSpinBox6().Name
+         Case SpinBox6.Name
 
-            _histogram.Legend.MarginBetweenRowSections = GetSpinBox6().Value
+            _histogram.Legend.MarginBetweenRowSections = SpinBox6.Value
 
-         Case GetSpinBox7().Name
+         Case SpinBox7.Name
 
-            _histogram.Legend.MarginInsideBetweenSymText = GetSpinBox7().Value
+            _histogram.Legend.MarginInsideBetweenSymText = SpinBox7.Value
 
-         Case GetSpinBox04().Name
+         Case SpinBox04.Name
 
-            _histogram.Legend.MarginLeft = GetSpinBox04().Value
+            _histogram.Legend.MarginLeft = SpinBox04.Value
 
-         Case GetSpinBox03().Name
+         Case SpinBox03.Name
 
-            _histogram.Legend.MarginRight = GetSpinBox03().Value
+            _histogram.Legend.MarginRight = SpinBox03.Value
 
-         Case GetSpinBox02().Name
+         Case SpinBox02.Name
 
-            _histogram.Legend.MarginTop = GetSpinBox02().Value
+            _histogram.Legend.MarginTop = SpinBox02.Value
 
-         Case GetSpinBox05().Name
+         Case SpinBox05.Name
 
-            _histogram.Legend.MarginBottom = GetSpinBox05().Value
+            _histogram.Legend.MarginBottom = SpinBox05.Value
 
-         Case GetSpinBox15().Name
+         Case SpinBox15.Name
 
-            _histogram.Legend.SpacingAfter = GetSpinBox15().Value
+            _histogram.Legend.SpacingAfter = SpinBox15.Value
 
-         Case GetSpinBox22().Name
+         Case SpinBox22.Name
 
-            _histogram.Legend.SpacingBefore = GetSpinBox22().Value
+            _histogram.Legend.SpacingBefore = SpinBox22.Value
 
-         Case GetSpinBox01().Name
+         Case SpinBox01.Name
 
-            _histogram.Legend.ShiftV = GetSpinBox01().Value
+            _histogram.Legend.ShiftV = SpinBox01.Value
 
-         Case GetSpinBoxNC86().Name
+         Case SpinBoxNC86.Name
 
-            _histogram.Legend.ShiftH = GetSpinBoxNC86().Value
+            _histogram.Legend.ShiftH = SpinBoxNC86.Value
 
-         Case GetSpinBox14().Name
+         Case SpinBox14.Name
 
             ' The selected list position goes through _tLabIndexes, so the list order need not
             ' match TLab order.
-            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).VerticalSpace = GetSpinBox14().Value
+            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).VerticalSpace = SpinBox14.Value
 
          Case SpinBox1.Name
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).VerticalSpace = SpinBox1.Value
+            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).VerticalSpace = SpinBox1.Value
 
-         Case GetSpinBox42().Name
+         Case SpinBox42.Name
 
-            _histogram.Legend.TLab(0).Width = GetSpinBox42().Value
+            _histogram.Legend.TLab(0).Width = SpinBox42.Value
 
-         Case GetSpinBox33().Name
+         Case SpinBox33.Name
 
-            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).Width = GetSpinBox33().Value
-
-
-         Case GetSpinBox5().Name
-
-            _histogram.Legend.TLab(0).Length = GetSpinBox5().Value
-
-         Case GetSpinBox27().Name
-
-            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).Length = GetSpinBox27().Value
+            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).Width = SpinBox33.Value
 
 
-         Case GetSpinBox4().Name
+         Case SpinBox5.Name
 
-            _histogram.Legend.VLab(0).Width = GetSpinBox4().Value
+            _histogram.Legend.TLab(0).Length = SpinBox5.Value
 
-         Case GetSpinBox32().Name
+         Case SpinBox27.Name
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).Width = GetSpinBox32().Value
+            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).Length = SpinBox27.Value
 
-         Case GetSpinBox55().Name
 
-            _histogram.Legend.VLab(0).Length = GetSpinBox55().Value
+         Case SpinBox4.Name
 
-         Case GetSpinBox24().Name
+            _histogram.Legend.VLab(0).Width = SpinBox4.Value
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).Length = GetSpinBox24().Value
+         Case SpinBox32.Name
 
-         Case GetSpinBox63().Name
+            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).Width = SpinBox32.Value
 
-            _histogram.PD.BorderTop = GetSpinBox63().Value
+         Case SpinBox55.Name
 
-         Case GetSpinBox54().Name
+            _histogram.Legend.VLab(0).Length = SpinBox55.Value
 
-            _histogram.PD.BorderBottom = GetSpinBox54().Value
+         Case SpinBox24.Name
 
-         Case GetSpinBox43().Name
+            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).Length = SpinBox24.Value
 
-            _histogram.PD.BorderLeft = GetSpinBox43().Value
+         Case SpinBox63.Name
 
-         Case GetSpinBox36().Name
+            _histogram.PD.BorderTop = SpinBox63.Value
 
-            _histogram.PD.BorderRight = GetSpinBox36().Value
+         Case SpinBox54.Name
+
+            _histogram.PD.BorderBottom = SpinBox54.Value
+
+         Case SpinBox43.Name
+
+            _histogram.PD.BorderLeft = SpinBox43.Value
+
+         Case SpinBox36.Name
+
+            _histogram.PD.BorderRight = SpinBox36.Value
 
          Case SpinBox2.Name
 
@@ -172,29 +172,29 @@ Partial Public NotInheritable Class HistogramFrm
 
             _histogram.DTraceLine.NumCalcs = SpinBox3.Value
 
-         Case GetSpinBox45().Name
+         Case SpinBox45.Name
 
-            _histogram.DTraceLine.iOption2 = GetSpinBox45().Value
+            _histogram.DTraceLine.iOption2 = SpinBox45.Value
 
-         Case GetSpinBox53().Name
+         Case SpinBox53.Name
 
-            _histogram.HP.MaxUniques = GetSpinBox53().Value
+            _histogram.HP.MaxUniques = SpinBox53.Value
 
-         Case GetSpinBox62().Name
+         Case SpinBox62.Name
 
-            _histogram.HP.BinCountIn = GetSpinBox62().Value
+            _histogram.HP.BinCountIn = SpinBox62.Value
 
-         Case GetSpinBox12().Name
+         Case SpinBox12.Name
 
-            _histogram.FreqPoly.FillTransparency = GetSpinBox12().Value
+            _histogram.FreqPoly.FillTransparency = SpinBox12.Value
 
          Case SpinBox3.Name
 
             _histogram.Normal.FillTransparency = SpinBox3.Value
 
-         Case GetSpinBox23().Name
+         Case SpinBox23.Name
 
-            _histogram.Normal.NumCalcs = GetSpinBox23().Value
+            _histogram.Normal.NumCalcs = SpinBox23.Value
 
          Case SpinBoxSlot3.Name
 
@@ -204,22 +204,22 @@ Partial Public NotInheritable Class HistogramFrm
 
             _histogram.PD.BackgroundTransparency = SpinBoxSlot4.Value
 
-         Case GetSpinBoxNC46().Name
+         Case SpinBoxNC46.Name
 
-            _histogram.Legend.Transparency = GetSpinBoxNC46().Value
+            _histogram.Legend.Transparency = SpinBoxNC46.Value
 
-         Case GetSpinBox28().Name
+         Case SpinBox28.Name
 
             ' Marks that the expression settings changed before the group count is stored.
             ExpressionChanged = 1
 
-            _histogram.Ex.NumGroups = GetSpinBox28().Value
+            _histogram.Ex.NumGroups = SpinBox28.Value
 
-         Case GetSpinBox26().Name
+         Case SpinBox26.Name
 
             ExpressionChanged = 1
 
-            _histogram.Ex.NumPointsPerGroup = GetSpinBox26().Value
+            _histogram.Ex.NumPointsPerGroup = SpinBox26.Value
 
       End Select
 

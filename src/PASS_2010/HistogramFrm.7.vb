@@ -29,11 +29,11 @@ Partial Public Class HistogramFrm
 		' Cases are tested in order, so if two buttons share a Name, the first matching case wins.
 		' A sender that is not a Button throws InvalidCastException here.
 		Select Case CType(d, System.Windows.Forms.Button).Name
-			Case GetButton32().Name
+			Case Button32.Name
 				_intField3 = 101
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62116), _histogram.Labs.TitleTop1, _digitLimit)
 
-			Case GetButton73().Name
+			Case Button73.Name
 				_intField3 = 102
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62153), _histogram.Labs.TitleTop2, _digitLimit)
 
@@ -41,23 +41,23 @@ Partial Public Class HistogramFrm
 				_intField3 = 103
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62190), _histogram.Labs.TitleBottom1, _digitLimit)
 
-			Case GetButton54().Name
+			Case Button54.Name
 				_intField3 = 104
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62233), _histogram.Labs.TitleBottom2, _digitLimit)
 
-			Case GetNcButton5().Name
+			Case NcButton5.Name
 				_intField3 = 105
 				Call PlotHelpers.EditTextLayout(0, 1, StringTable5.GetResourceId(62276), _histogram.Labs.TitleLeft1, _digitLimit)
 
-			Case GetButton110().Name
+			Case Button110.Name
 				_intField3 = 106
 				Call PlotHelpers.EditTextLayout(0, 1, StringTable5.GetResourceId(62315), _histogram.Labs.TitleLeft2, _digitLimit)
 
-			Case GetNcButton3().Name
+			Case NcButton3.Name
 				_intField3 = 107
 				Call PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62354), _histogram.Labs.TitleRight1, _digitLimit)
 
-			Case GetNcButton1().Name
+			Case NcButton1.Name
 				_intField3 = 108
 				Call PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62395), _histogram.Labs.TitleRight2, _digitLimit)
 
@@ -77,15 +77,15 @@ Partial Public Class HistogramFrm
 				_intField3 = 112
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62571), _histogram.AxisBottom.Label, _digitLimit)
 
-			Case GetButtonFive().Name
+			Case ButtonFive.Name
 				_intField3 = 113
 				Call PlotHelpers.EditTextLayout(0, 3, StringTable5.GetResourceId(62620), _histogram.AxisLeft.Ref.Label, _digitLimit)
 
-			Case GetButtonEight().Name
+			Case ButtonEight.Name
 				_intField3 = 114
 				Call PlotHelpers.EditTextLayout(1, 3, StringTable5.GetResourceId(62675), _histogram.AxisRight.Ref.Label, _digitLimit)
 
-			Case GetButton152().Name
+			Case Button152.Name
 				_intField3 = 115
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62732), _histogram.AxisTop.Ref.Label, _digitLimit)
 
@@ -93,11 +93,11 @@ Partial Public Class HistogramFrm
 				_intField3 = 116
 				Call PlotHelpers.EditTextLayout(3, 3, StringTable5.GetResourceId(62785), _histogram.AxisBottom.Ref.Label, _digitLimit)
 
-			Case GetButtonNC62().Name
+			Case ButtonNC62.Name
 				_intField3 = 117
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62844), _histogram.Legend.Label, _digitLimit)
 
-			Case GetButtonNC72().Name
+			Case ButtonNC72.Name
 				_intField3 = 118
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62887), _histogram.Legend.Label2, _digitLimit)
 
@@ -107,7 +107,7 @@ Partial Public Class HistogramFrm
 				' cast requires it to be a ButtonNC.
 				Btn = Button4
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop1, StringTable5.GetResourceId(62930), _digitLimit) 'Title
-				SetButton44(CType(Btn, ButtonNC))
+				Button44 = CType(Btn, ButtonNC)
 
 			Case Button8.Name
 				_intField3 = 2
@@ -115,11 +115,11 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop2, StringTable5.GetResourceId(62997), _digitLimit) 'Title
 				Button8 = CType(Btn, ButtonNC)
 
-			Case GetButton10().Name
+			Case Button10.Name
 				_intField3 = 3
-				Btn = GetButton10()
+				Btn = Button10
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom1, StringTable5.GetResourceId(63064), _digitLimit) 'Title
-				SetButton10(CType(Btn, ButtonNC))
+				Button10 = CType(Btn, ButtonNC)
 
 			Case Button6.Name
 				_intField3 = 4
@@ -127,59 +127,59 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom2, StringTable5.GetResourceId(63137), _digitLimit) 'Title
 				Button6 = CType(Btn, ButtonNC)
 
-			Case GetNcButton6().Name
+			Case NcButton6.Name
 				_intField3 = 5
-				Btn = GetNcButton6()
+				Btn = NcButton6
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleLeft1, StringTable5.GetResourceId(63210), _digitLimit) 'Title
-				SetNcButton6(CType(Btn, ButtonNC))
+				NcButton6 = CType(Btn, ButtonNC)
 
-			Case GetButton24().Name
+			Case Button24.Name
 				_intField3 = 6
-				Btn = GetButton24()
+				Btn = Button24
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleLeft2, StringTable5.GetResourceId(63279), _digitLimit) 'Title
-				SetButton23(CType(Btn, ButtonNC))
+				Button23 = CType(Btn, ButtonNC)
 
-			Case GetNcButton4().Name
+			Case NcButton4.Name
 				_intField3 = 7
-				Btn = GetNcButton4()
+				Btn = NcButton4
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleRight1, StringTable5.GetResourceId(63348), _digitLimit) 'Title
-				SetNcButton4(CType(Btn, ButtonNC))
+				NcButton4 = CType(Btn, ButtonNC)
 
-			Case GetNcButton2().Name
+			Case NcButton2.Name
 				_intField3 = 8
-				Btn = GetNcButton2()
+				Btn = NcButton2
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleRight2, StringTable5.GetResourceId(63419), _digitLimit) 'Title
-				SetNcButton2(CType(Btn, ButtonNC))
+				NcButton2 = CType(Btn, ButtonNC)
 
-			Case GetButtonNC66().Name
+			Case ButtonNC66.Name
 				_intField3 = 9
-				Btn = GetButtonNC66()
+				Btn = ButtonNC66
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.Label, StringTable5.GetResourceId(63490), _digitLimit) 'Title
-				SetButtonNC67(CType(Btn, ButtonNC))
+				ButtonNC67 = CType(Btn, ButtonNC)
 
-			Case GetButtonNC76().Name
+			Case ButtonNC76.Name
 				_intField3 = 34
-				Btn = GetButtonNC76()
+				Btn = ButtonNC76
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.Label2, StringTable5.GetResourceId(63553), _digitLimit) 'Title
-				SetButtonNC77(CType(Btn, ButtonNC))
+				ButtonNC77 = CType(Btn, ButtonNC)
 
-			Case GetButtonSix().Name
+			Case ButtonSix.Name
 				_intField3 = 10
-				Btn = GetButtonSix()
+				Btn = ButtonSix
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisLeft.Ref.Label, StringTable5.GetResourceId(63616), _digitLimit) 'Title
-				SetButtonSix(CType(Btn, ButtonNC))
+				ButtonSix = CType(Btn, ButtonNC)
 
-			Case GetButtonNine().Name
+			Case ButtonNine.Name
 				_intField3 = 11
-				Btn = GetButtonNine()
+				Btn = ButtonNine
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisRight.Ref.Label, StringTable5.GetResourceId(63691), _digitLimit) 'Title
-				SetButtonNine(CType(Btn, ButtonNC))
+				ButtonNine = CType(Btn, ButtonNC)
 
-			Case GetButton162().Name
+			Case Button162.Name
 				_intField3 = 12
-				Btn = GetButton162()
+				Btn = Button162
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisTop.Ref.Label, StringTable5.GetResourceId(63768), _digitLimit) 'Title
-				SetButton16(CType(Btn, ButtonNC))
+				Button16 = CType(Btn, ButtonNC)
 
 			Case Button3().Name
 				_intField3 = 13
@@ -211,106 +211,106 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Label, StringTable5.GetResourceId(64145), _digitLimit) 'Title
 				Button6(CType(Btn, ButtonNC))
 
-			Case GetButton26().Name
+			Case Button26.Name
 				_intField3 = 22
-				Btn = GetButton26()
+				Btn = Button26
 				' TLab(0) has its own buttons. Other entries are reached through the selected
 				' row's mapped index.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(0).TxT, StringTable5.GetResourceId(64224), _digitLimit) 'Title
-				SetButton25(CType(Btn, ButtonNC))
+				Button25 = CType(Btn, ButtonNC)
 
-			Case GetButton45().Name
+			Case Button45.Name
 				_intField3 = 23
 				' The list is zero-based and the index maps are read from position 1. With no
 				' selection SelectedIndex is -1, so map entry 0 is read. For example, row 2 reads
 				' _tLabIndexes(3).
-				I = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
-				Btn = GetButton45()
+				I = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+				Btn = Button45
 				' The caption uses the mapped bin label, not the list row.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(I).TxT, StringTable5.GetResourceId(64319) & _binLabels(I) & StringTable5.GetResourceId(64362), _digitLimit) 'Title
-				SetButton42(CType(Btn, ButtonNC))
+				Button42 = CType(Btn, ButtonNC)
 
-			Case GetButton14().Name
+			Case Button14.Name
 				_intField3 = 24
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64421), _histogram.Legend.TLab(0).TxT, _digitLimit)
 
-			Case GetButton35().Name
+			Case Button35.Name
 				_intField3 = 25
-				J = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+				J = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64319) & _binLabels(J) & StringTable5.GetResourceId(64486), _histogram.Legend.TLab(J).TxT, _digitLimit)
-			Case GetButton18().Name
+			Case Button18.Name
 				_intField3 = 26
-				Btn = GetButton18()
+				Btn = Button18
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), _digitLimit) 'Title
-				SetButton17(CType(Btn, ButtonNC))
+				Button17 = CType(Btn, ButtonNC)
 
-			Case GetButton62().Name
+			Case Button62.Name
 				_intField3 = 27
-				Num = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
-				Btn = GetButton62()
+				Num = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
+				Btn = Button62
 				' The caption shows the mapped index Num, not the row position.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(Num).TxT, StringTable5.GetResourceId(64606) & Num.ToString & StringTable5.GetResourceId(64643), _digitLimit) 'Title
-				SetButton62(CType(Btn, ButtonNC))
+				Button62 = CType(Btn, ButtonNC)
 
 			Case Button7.Name
 				_intField3 = 28
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _histogram.Legend.VLab(0).TxT, _digitLimit)
 
-			Case GetButton52().Name
+			Case Button52.Name
 				_intField3 = 29
-				Dim Vec1 = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
+				Dim Vec1 = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64606) & Vec1.ToString & StringTable5.GetResourceId(64761), _histogram.Legend.VLab(Vec1).TxT, _digitLimit)
-			Case GetButton27().Name
+			Case Button27.Name
 				_intField3 = 37
-				L = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
-				Btn = GetButton27()
+				L = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+				Btn = Button27
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(L).Title, StringTable5.GetResourceId(64788), _digitLimit) 'Title
-				SetButton22(CType(Btn, ButtonNC))
+				Button22 = CType(Btn, ButtonNC)
 
 			Case Button1.Name
 				_intField3 = 38
-				J = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+				J = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64881) & J.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.TLab(J).Title, _digitLimit)
-			Case GetButton42().Name
+			Case Button42.Name
 				_intField3 = 39
-				K = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
-				Btn = GetButton42()
+				K = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
+				Btn = Button42
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(K).Title, StringTable5.GetResourceId(64959), _digitLimit) 'Title
 				Button4 = CType(Btn, ButtonNC)
 
 			Case Button3.Name
 				_intField3 = 40
-				Num = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
+				Num = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & Num.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.VLab(Num).Title, _digitLimit)
-			Case GetButtonTen().Name
+			Case ButtonTen.Name
 				_intField3 = 201
-				Btn = GetButtonTen()
+				Btn = ButtonTen
 				Line = _histogram.AxisLeft.Line
 				' The sixth argument is 0 for the left and right axes and 1 for the top and bottom
 				' axes.
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisLeft.TickMajor, StringTable5.GetResourceId(65079), 0, _digitLimit)
-				SetButtonTen(CType(Btn, ButtonNC))
+				ButtonTen = CType(Btn, ButtonNC)
 
-			Case GetButtonThree().Name
+			Case ButtonThree.Name
 				_intField3 = 202
-				Btn = GetButtonThree()
+				Btn = ButtonThree
 				Line = _histogram.AxisLeft.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisLeft.TickMinor, StringTable5.GetResourceId(65128), 0, _digitLimit)
-				SetButtonThree(CType(Btn, ButtonNC))
+				ButtonThree = CType(Btn, ButtonNC)
 
-			Case GetButtonSeven().Name
+			Case ButtonSeven.Name
 				_intField3 = 203
-				Btn = GetButtonSeven()
+				Btn = ButtonSeven
 				Line = _histogram.AxisRight.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisRight.TickMajor, StringTable5.GetResourceId(65177), 0, _digitLimit)
-				SetButtonSeven(CType(Btn, ButtonNC))
+				ButtonSeven = CType(Btn, ButtonNC)
 
-			Case GetButtonOne().Name
+			Case ButtonOne.Name
 				_intField3 = 204
-				Btn = GetButtonOne()
+				Btn = ButtonOne
 				Line = _histogram.AxisRight.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisRight.TickMinor, StringTable5.GetResourceId(65228), 0, _digitLimit)
-				SetButtonOne(CType(Btn, ButtonNC))
+				ButtonOne = CType(Btn, ButtonNC)
 
 			Case Button1().Name
 				_intField3 = 205
@@ -319,12 +319,12 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMajor, StringTable5.GetResourceId(65279), 1, _digitLimit)
 				Button1(CType(Btn, ButtonNC))
 
-			Case GetButton13().Name
+			Case Button13.Name
 				_intField3 = 206
-				Btn = GetButton13()
+				Btn = Button13
 				Line = _histogram.AxisTop.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMinor, StringTable5.GetResourceId(65326), 1, _digitLimit)
-				SetButton13(CType(Btn, ButtonNC))
+				Button13 = CType(Btn, ButtonNC)
 
 			Case Button4().Name
 				_intField3 = 207
@@ -333,12 +333,12 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisBottom.TickMajor, StringTable5.GetResourceId(65373), 1, _digitLimit)
 				Button4(CType(Btn, ButtonNC))
 
-			Case GetButton122().Name
+			Case Button122.Name
 				_intField3 = 208
-				Btn = GetButton122()
+				Btn = Button122
 				Line = _histogram.AxisBottom.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisBottom.TickMinor, StringTable5.GetResourceId(65426), 1, _digitLimit)
-				SetButton122(CType(Btn, ButtonNC))
+				Button122 = CType(Btn, ButtonNC)
 
 			' Either button opens the same horizontal axis dialog.
 			Case Button142.Name, Button11.Name
@@ -371,10 +371,10 @@ Partial Public Class HistogramFrm
 				_intField3 = 321
 				Btn = ButtonSlot1
 				' Comments are numbered from 1, so the zero-based row is shifted by one.
-				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1), StringTable5.GetResourceId(65696), _digitLimit) 'Title
+				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1), StringTable5.GetResourceId(65696), _digitLimit) 'Title
 				ButtonSlot1 = CType(Btn, ButtonNC)
 
-			Case GetButton16().Name
+			Case Button16.Name
 				_intField3 = 620
 				' This snapshot lets the symbols be restored if the estimation dialog leaves
 				' _intField16 at 0.
@@ -392,7 +392,7 @@ Partial Public Class HistogramFrm
 						Call AxisTextDrawing.DrawSymbolByShape(3, _histogram.Symbols.Group(K1), _splitButtonArray(K1).Image)
 					Next K1
 				End If
-			Case GetButton33().Name
+			Case Button33.Name
 				' Adding a line grows the array to upper bound NumLines, and the new line becomes
 				' the last one.
 				_histogram.NumLines = _histogram.NumLines + 1
@@ -436,7 +436,7 @@ Partial Public Class HistogramFrm
 				' Both line lists are rebuilt with NumLines - 1, the new entry's zero-based row.
 				PopulateLinesList(_histogram.NumLines - 1)
 				FillLineList(_histogram.NumLines - 1)
-			Case GetButton23().Name
+			Case Button23.Name
 				Vec = CheckedList1.SelectedIndex + 1
 				' At least one line is always kept. The same position is removed from both the
 				' lines and the legend's vertical labels, so the two stay aligned.
@@ -446,7 +446,7 @@ Partial Public Class HistogramFrm
 					PopulateLinesList(_histogram.NumLines - 1)
 					FillLineList(_histogram.NumLines - 1)
 				End If
-			Case GetButton55().Name
+			Case Button55.Name
 				' A new comment copies the style of the previous last comment, then has its
 				' activity, shifts, rotation and locations reset.
 				_histogram.Labs.NumComments = _histogram.Labs.NumComments + 1
@@ -463,18 +463,18 @@ Partial Public Class HistogramFrm
 				' comment ends in "4".
 				_histogram.Labs.Comments(Vec).Text = StringTable5.GetResourceId(65749) & _histogram.Labs.NumComments.ToString
 				FillCommentList(_histogram.Labs.NumComments - 1)
-			Case GetButton43().Name
-				Vec = GetCheckedList2().SelectedIndex + 1
+			Case Button43.Name
+				Vec = CheckedList2.SelectedIndex + 1
 				' At least one comment is always kept.
 				If _histogram.Labs.NumComments > 1 And Vec >= 0 Then
 					Call AxisTextDrawing.RemoveAt(_histogram.Labs.NumComments, Vec, _histogram.Labs.Comments)
 					' The list is refilled with the removed comment's zero-based row selected.
 					FillCommentList(Vec - 1)
 				End If
-			Case GetButton22().Name
+			Case Button22.Name
 				' Rows 0 and 1 cannot move up. Exit Sub leaves before the OK check, so no redraw
 				' happens.
-				Vec = GetCheckedListBox13().SelectedIndex + 1
+				Vec = CheckedListBox13.SelectedIndex + 1
 				Select Case Vec
 					Case 0, 1 'Bottom Line can't be moved
 						OK = False 'Default = True: False to inhibit further processing
@@ -486,11 +486,11 @@ Partial Public Class HistogramFrm
 						Call SpecialFunctions.SwapIntValues(_histogram.Legend.GroupOrder(Vec), _histogram.Legend.GroupOrder(Vec - 1))
 						OnIndexChanged(Vec - 2)
 				End Select
-			Case GetButton17().Name
+			Case Button17.Name
 				' The last entry (Vec = NumSyms) cannot move down, and this case also exits
 				' without a redraw.
 				Num = _histogram.NumSyms
-				Vec = GetCheckedListBox13().SelectedIndex + 1
+				Vec = CheckedListBox13.SelectedIndex + 1
 				Select Case Vec
 					Case Num
 						OK = False 'Default = True: False to inhibit further processing
@@ -511,31 +511,31 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.ReorderListBoxItems(1, 1, _histogram.BorderOrderHort, Lst, OK)
 				ListBoxSlot1 = Lst
 
-			Case GetButton02().Name
-				Lst = GetListBox12()
+			Case Button02.Name
+				Lst = ListBox12
 				Call PlotHelpers.ReorderListBoxItems(0, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				SetListBox1(Lst)
-			Case GetButton01().Name
-				Lst = GetListBox12()
+				ListBox1 = Lst
+			Case Button01.Name
+				Lst = ListBox12
 				Call PlotHelpers.ReorderListBoxItems(1, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				SetListBox1(Lst)
+				ListBox1 = Lst
 
-			Case GetButton44().Name
-				Lst = GetListBox1()
+			Case Button44.Name
+				Lst = ListBox1
 				Call PlotHelpers.ReorderListBoxItems(0, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
-			Case GetButton34().Name
-				Lst = GetListBox1()
+				ListBox12 = Lst
+			Case Button34.Name
+				Lst = ListBox1
 				Call PlotHelpers.ReorderListBoxItems(1, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
-			Case GetButton25().Name
-				Lst = GetListBox1()
+				ListBox12 = Lst
+			Case Button25.Name
+				Lst = ListBox1
 				Call PlotHelpers.ReorderListBoxItems(2, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
-			Case GetButton19().Name
-				Lst = GetListBox1()
+				ListBox12 = Lst
+			Case Button19.Name
+				Lst = ListBox1
 				Call PlotHelpers.ReorderListBoxItems(3, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
+				ListBox12 = Lst
 			Case Button5.Name
 
 				' _intField3 keeps its previous value in this case.

@@ -17,106 +17,106 @@ Inherits System.Windows.Forms.Form
             ' Senders are matched by Name, so each radio button must have a distinct name.
             ' DirectCast throws if the sender is not a RadioButton.
             Select Case DirectCast(sender, RadioButton).Name
-                Case GetRadioButton16().Name
+                Case RadioButton16.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 0
 
-                Case GetRadioButton15().Name
+                Case RadioButton15.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 1
 
-                Case GetRadioButton14().Name
+                Case RadioButton14.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 2
 
-                Case GetRadioButton13().Name
+                Case RadioButton13.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 3
 
-                Case GetRadioButton12().Name
+                Case RadioButton12.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 4
 
-                Case GetRadioButton11().Name
+                Case RadioButton11.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 5
 
-                Case GetRadioButton07().Name
+                Case RadioButton07.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 6
 
-                Case GetRadioButton06().Name
+                Case RadioButton06.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 7
 
-                Case GetRadioButton05().Name
+                Case RadioButton05.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 8
 
-                Case GetRadioButton10().Name
+                Case RadioButton10.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 9
 
-                Case GetRadioButton09().Name
+                Case RadioButton09.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 10
 
-                Case GetRadioButton08().Name
+                Case RadioButton08.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 11
 
-                Case GetRadioButton04().Name
+                Case RadioButton04.Name
                     ' Outside placements use positions 0 to 11 and 13 to 16, with 12 skipped.
                     ' Inside placements use only 0 to 5, 7, 12 and 10. Keep each button's pair as
                     ' written rather than assuming the numbers run in order.
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 13
 
-                Case GetRadioButton03().Name
+                Case RadioButton03.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 14
 
-                Case GetRadioButton02().Name
+                Case RadioButton02.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 15
 
-                Case GetRadioButton01().Name
+                Case RadioButton01.Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 16
 
-                Case GetRadioButton25().Name
+                Case RadioButton25.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 0
 
-                Case GetRadioButton24().Name
+                Case RadioButton24.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 1
 
-                Case GetRadioButton23().Name
+                Case RadioButton23.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 2
 
-                Case GetRadioButton19().Name
+                Case RadioButton19.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 3
 
-                Case GetRadioButton18().Name
+                Case RadioButton18.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 4
 
-                Case GetRadioButton17().Name
+                Case RadioButton17.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 5
 
-                Case GetRadioButton22().Name
+                Case RadioButton22.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 7
 
-                Case GetRadioButton21().Name
+                Case RadioButton21.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 12
 
-                Case GetRadioButton20().Name
+                Case RadioButton20.Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 10
             End Select
@@ -132,15 +132,15 @@ Inherits System.Windows.Forms.Form
         End If
         If DirectCast(sender, RadioButton).Checked Then
             Select Case DirectCast(sender, RadioButton).Name
-                Case GetRadioButton1().Name
+                Case RadioButton1.Name
                     ' All three buttons apply the same bin type selection. The choice is read
                     ' there rather than from the sender.
                     ApplyBinTypeSelection()
 
-                Case GetRadioButton3().Name
+                Case RadioButton3.Name
                     ApplyBinTypeSelection()
 
-                Case GetRadioButton2().Name
+                Case RadioButton2.Name
                     ApplyBinTypeSelection()
             End Select
 
@@ -156,75 +156,75 @@ Inherits System.Windows.Forms.Form
         Dim ident, ident2 As Integer
 
         Select Case DirectCast(sender, ComboBox).Name
-            Case GetComboBox35().Name
+            Case ComboBox35.Name
                 ' Most settings store SelectedIndex directly. The order of items in each combo box
                 ' must therefore match the setting values it stands for.
-                _histogram.Legend.VLabColorSource = GetComboBox35().SelectedIndex
+                _histogram.Legend.VLabColorSource = ComboBox35.SelectedIndex
 
             Case ComboBox2.Name
                 _histogram.Legend.VLabWidthSource = ComboBox2.SelectedIndex
                 ' A width source of 0 disables the matching panel. Any other value enables it. The
                 ' same rule applies to the TLab width source below.
                 If _histogram.Legend.VLabWidthSource = 0 Then
-                    GetPanel112().Enabled = False
+                    Panel112.Enabled = False
                 Else
-                    GetPanel112().Enabled = True
+                    Panel112.Enabled = True
                 End If
 
-            Case GetComboBox().Name
-                _histogram.Legend.Order = GetComboBox().SelectedIndex
+            Case ComboBox.Name
+                _histogram.Legend.Order = ComboBox.SelectedIndex
 
-            Case GetComboBox34().Name
-                _histogram.Legend.ActiveOnlyIfMultiGroups = GetComboBox34().SelectedIndex
+            Case ComboBox34.Name
+                _histogram.Legend.ActiveOnlyIfMultiGroups = ComboBox34.SelectedIndex
 
-            Case GetComboBox16().Name
+            Case ComboBox16.Name
                 ' The list box index is offset by one into _tLabIndexes. Selecting item 2 reads
                 ' _tLabIndexes(3). With nothing selected, SelectedIndex is -1, so _tLabIndexes(0)
                 ' is read.
-                ident = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
-                _histogram.Legend.TLab(ident).ShowSymbols = GetComboBox16().SelectedIndex
+                ident = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+                _histogram.Legend.TLab(ident).ShowSymbols = ComboBox16.SelectedIndex
 
-            Case GetComboBox25().Name
-                ident2 = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
-                _histogram.Legend.TLab(ident2).LabelOrder = GetComboBox25().SelectedIndex
+            Case ComboBox25.Name
+                ident2 = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+                _histogram.Legend.TLab(ident2).LabelOrder = ComboBox25.SelectedIndex
 
-            Case GetComboBox32().Name
-                _histogram.Legend.EntryDirection = GetComboBox32().SelectedIndex
+            Case ComboBox32.Name
+                _histogram.Legend.EntryDirection = ComboBox32.SelectedIndex
 
-            Case GetComboBox26().Name
-                _histogram.Legend.NumColumns = GetComboBox26().SelectedIndex
+            Case ComboBox26.Name
+                _histogram.Legend.NumColumns = ComboBox26.SelectedIndex
 
             Case ComboBox5.Name
                 _histogram.Legend.TLabColorSource = ComboBox5.SelectedIndex
 
-            Case GetComboBox43().Name
-                _histogram.Legend.TLabWidthSource = GetComboBox43().SelectedIndex
+            Case ComboBox43.Name
+                _histogram.Legend.TLabWidthSource = ComboBox43.SelectedIndex
                 If _histogram.Legend.TLabWidthSource = 0 Then
-                    GetPanel102().Enabled = False
+                    Panel102.Enabled = False
                 Else
-                    GetPanel102().Enabled = True
+                    Panel102.Enabled = True
                 End If
 
-            Case GetComboBox42().Name
-                _histogram.Legend.GLabColorSource = GetComboBox42().SelectedIndex
+            Case ComboBox42.Name
+                _histogram.Legend.GLabColorSource = ComboBox42.SelectedIndex
 
             Case ComboBox3.Name
                 _histogram.Legend.GLabTextSource = ComboBox3.SelectedIndex
 
-            Case GetComboBox22().Name
-                _histogram.Legend.GLabUseActualSymSize = GetComboBox22().SelectedIndex
+            Case ComboBox22.Name
+                _histogram.Legend.GLabUseActualSymSize = ComboBox22.SelectedIndex
 
-            Case GetComboBox15().Name
-                _histogram.Legend.GLabDisplayAsSquares = GetComboBox15().SelectedIndex
+            Case ComboBox15.Name
+                _histogram.Legend.GLabDisplayAsSquares = ComboBox15.SelectedIndex
 
             Case ComboBox1.Name
                 _histogram.Legend.VertSpacingType = ComboBox1.SelectedIndex
 
-            Case GetComboOne().Name
-                _histogram.AxisLeft.Ref.DecimalsIn = GetComboOne().SelectedIndex
+            Case ComboOne.Name
+                _histogram.AxisLeft.Ref.DecimalsIn = ComboOne.SelectedIndex
 
-            Case GetComboTwo().Name
-                _histogram.AxisRight.Ref.DecimalsIn = GetComboTwo().SelectedIndex
+            Case ComboTwo.Name
+                _histogram.AxisRight.Ref.DecimalsIn = ComboTwo.SelectedIndex
 
             Case ComboBox1.Name
                 _histogram.AxisBottom.Ref.DecimalsIn = ComboBox1.SelectedIndex
@@ -235,13 +235,13 @@ Inherits System.Windows.Forms.Form
             Case ComboBox5.Name
                 _histogram.HP.HistoScale = ComboBox5.SelectedIndex
 
-            Case GetComboBox14().Name
-                _histogram.HP.BinUnitType = GetComboBox14().SelectedIndex
+            Case ComboBox14.Name
+                _histogram.HP.BinUnitType = ComboBox14.SelectedIndex
 
-            Case GetComboBox23().Name
+            Case ComboBox23.Name
                 ' The text is parsed instead of the selected index being used, so a value typed
                 ' into the box is taken as well as a listed one.
-                _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(GetComboBox23().Text)
+                _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(ComboBox23.Text)
         End Select
 
         ' This runs even when no case matched the sender, so an unlisted combo box still triggers

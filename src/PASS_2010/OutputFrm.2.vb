@@ -55,12 +55,12 @@ Partial Public NotInheritable Class OutputFrm
 
         ' These steps read controls that InitializeComponent creates, so they must stay after that
         ' call.
-        _fileHandler.RecentFilesMenuItem = GetMenuItem()
+        _fileHandler.RecentFilesMenuItem = MenuItem
         _pageNumber = WinNumber
-        textControl1.RulerBar = GetTextRuler()
+        textControl1.RulerBar = TextRuler
         ' The context lists take the window menu item's font so their entries match the main menu.
-        Me.RecentList.Font = GetWindowMenuItemA().Font
-        FavoritesList.Font = GetWindowMenuItemA().Font
+        Me.RecentList.Font = WindowMenuItemA.Font
+        FavoritesList.Font = WindowMenuItemA.Font
 
         _dataStore = layoutMode
         InitializeWindow()

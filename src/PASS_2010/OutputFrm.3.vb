@@ -31,12 +31,12 @@ Partial Public NotInheritable Class OutputFrm
 		ArrangeToolbarButtons()
 		AttachMenuHandlers()
 		TimeFlag = False
-		Me.GetLabel().Text = StringTable5.GetResourceId(101130) & CStr(Me.textControl1.InputPosition.Page) & StringTable5.GetResourceId(101143) & CStr(Me.textControl1.Pages)
-		Me.GetVersionLabel().Text = StringTable5.GetResourceId(80413)
+		Me.Label.Text = StringTable5.GetResourceId(101130) & CStr(Me.textControl1.InputPosition.Page) & StringTable5.GetResourceId(101143) & CStr(Me.textControl1.Pages)
+		Me.VersionLabel.Text = StringTable5.GetResourceId(80413)
 		Me.textControl1.DocumentTargetMarkers = False
-		Me.GetTextRuler().Visible = True
+		Me.TextRuler.Visible = True
 		Me.textControl1.ScrollLocation = New Point(1, 1)
-		Me.GetTextRuler().Visible = False
+		Me.TextRuler.Visible = False
 		InitializeMenus()
 		' These are the defaults when no setting is stored: preview, tree and buttons shown,
 		' status bar hidden, view mode 1. The keys match those written in OnFormClosing.
@@ -45,7 +45,7 @@ Partial Public NotInheritable Class OutputFrm
 		Me.SetButtonsVisible(CBool(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101196), CStr(True), 500)))
 		Me.SetStatusBarVisible(CBool(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101229), CStr(False), 500)))
 		Me.SetViewMode(CInt(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101254), CStr(1), 500)))
-		Me.GetComboBox().Text = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101271), StringTable5.GetResourceId(93823), 500)
+		Me.ComboBox.Text = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101271), StringTable5.GetResourceId(93823), 500)
 		Me.SetPageFitState(CType(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101288), CStr(0), 500), _PageFit), True)
 		Dim tip As ToolTip = Me.toolTip
 		ToolTipStyler.ConfigureToolTip(tip, Me)
@@ -68,28 +68,28 @@ Partial Public NotInheritable Class OutputFrm
 		' Skipped while minimized, so the controls keep their last visibility until the window is
 		' restored.
 		If Me.WindowState <> FormWindowState.Minimized Then
-			Dim cb_best As ButtonOrange = Me.GetSecondButton()
-			For Each c As Control In Me.GetPrimaryPanel().Controls
-				If (Not c Is Me.GetEighthButton()) And (Not c Is Me.GetNinthButton()) And (Not c Is Me.GetSidePanel()) Then
+			Dim cb_best As ButtonOrange = Me.SecondButton
+			For Each c As Control In Me.PrimaryPanel.Controls
+				If (Not c Is Me.EighthButton) And (Not c Is Me.NinthButton) And (Not c Is Me.SidePanel) Then
 					Select Case c.Name
-						Case Me.GetFirstButton().Name, Me.GetSecondButton2().Name, Me.GetSixthButton().Name, Me.GetThirdButton().Name, Me.GetSecondButton().Name, Me.GetContentPanel().Name
+						Case Me.FirstButton.Name, Me.SecondButton2.Name, Me.SixthButton.Name, Me.ThirdButton.Name, Me.SecondButton.Name, Me.ContentPanel.Name
 							' A control is shown only if it ends at least ScaleX(10) left of the
 							' eighth button. If ScaleX(10) is 10 and that button's Left is 400, a
 							' Right of 390 shows and 391 hides.
-							If Me.GetEighthButton().Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
+							If Me.EighthButton.Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
 								c.Visible = True
 							Else
 								c.Visible = False
 							End If
 
 						' In Custom mode the checkbox stays hidden even when there is room.
-						Case Me.GetCheckBox().Name
+						Case Me.CheckBox.Name
 
 							Select Case _dataStore
 								Case ScreenLayoutHelper.DpiMode.Custom
 									c.Visible = False
 								Case Else
-									If Me.GetEighthButton().Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
+									If Me.EighthButton.Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
 										c.Visible = True
 									Else
 										c.Visible = False
@@ -97,7 +97,7 @@ Partial Public NotInheritable Class OutputFrm
 							End Select
 
 						Case Else
-							If Me.GetEighthButton().Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
+							If Me.EighthButton.Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
 								' Other controls must also start ScaleX(10) right of the second
 								' button, since they sit between the two buttons.
 								If cb_best.Right <= c.Left - ScreenLayoutHelper.ScaleX(10) Then
@@ -114,20 +114,20 @@ Partial Public NotInheritable Class OutputFrm
 			' These mode rules run after the loop, so they override the space check.
 			Select Case _dataStore
 				Case ScreenLayoutHelper.DpiMode.Standard
-					Me.GetThirdButton2().Visible = False
+					Me.ThirdButton2.Visible = False
 				Case ScreenLayoutHelper.DpiMode.Scaled
 					Me.OutputButton.Visible = False
 			End Select
 
-			Dim primaryPanel As Panel = Me.GetPrimaryPanel()
+			Dim primaryPanel As Panel = Me.PrimaryPanel
 			ScreenLayoutHelper.ApplyPanelBackground(primaryPanel)
-			Me.SetPrimaryPanel(DirectCast(primaryPanel, PanelNC))
-			Me.GetPrimaryPanel().Refresh()
-			For Each c As Control In Me.GetSecondaryPanel().Controls
-				If Not (c Is Me.GetLabel()) Then
-					If (Me.GetLabel().Right <= c.Left - ScreenLayoutHelper.ScaleX(10)) Then
+			PrimaryPanel = DirectCast(primaryPanel, PanelNC)
+			Me.PrimaryPanel.Refresh()
+			For Each c As Control In Me.SecondaryPanel.Controls
+				If Not (c Is Me.Label) Then
+					If (Me.Label.Right <= c.Left - ScreenLayoutHelper.ScaleX(10)) Then
 						' In continuous view this panel stays hidden even when it fits.
-						If ((c Is Me.GetPanelNcB()) And (Me.ViewMode = _PageView.Continuous)) Then
+						If ((c Is Me.PanelNcB) And (Me.ViewMode = _PageView.Continuous)) Then
 							c.Visible = False
 						Else
 							c.Visible = True
@@ -137,7 +137,7 @@ Partial Public NotInheritable Class OutputFrm
 					End If
 				End If
 			Next
-			Me.GetSecondaryPanel().Refresh()
+			Me.SecondaryPanel.Refresh()
 		End If
 	End Sub
 
@@ -169,7 +169,7 @@ Partial Public NotInheritable Class OutputFrm
 		ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101229), CStr(_isSearching), True)
 		ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101254), CStr(ViewMode), True)
 		ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101288), CStr(PageFit), True)
-		ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101271), Me.GetComboBox().Text, True)
+		ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101271), Me.ComboBox.Text, True)
 	End Sub
 
 	Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -186,7 +186,7 @@ Partial Public NotInheritable Class OutputFrm
 	Private Sub UpdateSaveState()
 		If _dataStore <> ScreenLayoutHelper.DpiMode.Standard Then
 			Me.RecentFilesClearItem.Enabled = Me._fileHandler.DocumentDirty
-			Me.GetFirstButton().Enabled = Me.RecentFilesClearItem.Enabled
+			Me.FirstButton.Enabled = Me.RecentFilesClearItem.Enabled
 		End If
 	End Sub
 

@@ -70,7 +70,7 @@ Partial Public NotInheritable Class OutputFrm
     Private Sub InitializeMenus()
         ClickMenuItem2.Checked = AppGlobals.IsLoaded
         If _dataStore = ScreenLayoutHelper.DpiMode.PerMonitorAware Then
-            GetWindowMenuItemE().Text = "Output File"
+            WindowMenuItemE.Text = "Output File"
             ClickMenuItem2.Visible = False
             FavoritesMenuItem.Image = Nothing
         Else
@@ -79,8 +79,8 @@ Partial Public NotInheritable Class OutputFrm
             If _dataStore = ScreenLayoutHelper.DpiMode.Unaware Then
                 RecentFilesClearItem.Visible = False
                 Separator4.Visible = False
-                GetTenthMenuItem().Visible = False
-                GetMenuItem().Visible = False
+                TenthMenuItem.Visible = False
+                MenuItem.Visible = False
             Else
                 FavoritesMenuItem.Image = Nothing
             End If
@@ -111,7 +111,7 @@ Partial Public NotInheritable Class OutputFrm
     Private Sub OnRecentFilesOpening(ByVal sender As Object,
                             ByVal e As System.EventArgs)
         ' The menu item is handed over on every opening, before the recent list is rebuilt.
-        _fileHandler.RecentFilesMenuItem = GetMenuItem()
+        _fileHandler.RecentFilesMenuItem = MenuItem
         _fileHandler.InitRecentFiles()
         openMenuItem.Checked = AppGlobals.MarginRight
     End Sub
@@ -125,7 +125,7 @@ Partial Public NotInheritable Class OutputFrm
         Select Case CType(sender, ToolStripMenuItem).Name
             Case ClickMenuItem3.Name
                 Clear()
-            Case GetTenthMenuItem().Name
+            Case TenthMenuItem.Name
                 Dim fileOpenRes As Boolean = FileOpen("")
                 UpdateSaveState()
             Case ClickMenuItem6.Name
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class OutputFrm
                 PanelLayout.ResetPanels()
             Case MenuFileOpenInNewWindow.Name
                 Dim fRes As Integer = ReportWriter.OpenOutputFrame(True)
-            Case GetWindowMenuItemE().Name
+            Case WindowMenuItemE.Name
                 SaveTempCopy(_dataStore)
             Case ClickMenuItem2.Name
                 ' Clicks are ignored until the form is initialized.
@@ -150,7 +150,7 @@ Partial Public NotInheritable Class OutputFrm
                 Print()
             Case CurrentsClearItem.Name
                 PrintPreview()
-            Case GetSaveMenuItem().Name
+            Case SaveMenuItem.Name
                 textControl1.SectionFormatDialog(0)
             Case openMenuItem.Name
                 ' Flips 0 and 1 (0 gives 1, 1 gives 0). Any other value moves toward them, e.g. 2
@@ -232,7 +232,7 @@ Partial Public NotInheritable Class OutputFrm
             textControl1.ResetContents()
             textControl1.AllowUndo = True
             ' The tree is rebuilt only when it has nodes.
-            If GetNavigationTree().Nodes.Count > 0 Then Call TreeView_Init()
+            If NavigationTree.Nodes.Count > 0 Then Call TreeView_Init()
             ' Marked clean after the reset, so a later prompt does not ask about the emptied
             ' document.
             _fileHandler.DocumentDirty = False
@@ -342,9 +342,9 @@ Partial Public NotInheritable Class OutputFrm
         MenuViewPageLayout.Checked = textControl1.ViewMode = 256
         ' A view item is checked when its toolbar button is disabled. The disabled button marks
         ' the active choice.
-        PrintMenuItem.Checked = Not GetButtonOrange().Enabled
-        GetSaveMenuItem2().Checked = Not GetFourteenthButton().Enabled
-        GetExitMenuItem().Checked = Not GetFifthButton().Enabled
+        PrintMenuItem.Checked = Not ButtonOrange.Enabled
+        SaveMenuItem2.Checked = Not FourteenthButton.Enabled
+        ExitMenuItem.Checked = Not FifthButton.Enabled
     End Sub
 
 End Class

@@ -18,11 +18,11 @@ Partial Public NotInheritable Class OutputFrm
         Dim count As Integer
 
         Select Case command
-            Case GetFileMenuItem().Name
+            Case FileMenuItem.Name
                 SetLayoutSuspended()
             Case MenuViewStatusBar.Name
                 ToggleButtons()
-            Case GetThirdMenuItem().Name
+            Case ThirdMenuItem.Name
                 ToggleTreeView()
             Case MenuViewHorizontalRuler.Name
                 ToggleStatusBar()
@@ -33,14 +33,14 @@ Partial Public NotInheritable Class OutputFrm
                 SetViewMode(0)
             Case PrintMenuItem.Name
                 SetPageFitState(_PageFit.Normal, True)
-            Case GetSaveMenuItem2().Name
+            Case SaveMenuItem2.Name
                 SetPageFitState(_PageFit.FitToWidth, True)
-            Case GetExitMenuItem().Name
+            Case ExitMenuItem.Name
                 SetPageFitState(_PageFit.FitToWindow, True)
 
             ' The page number is held at 1 or above, so on the first page this moves the caret to
             ' the top of that same page.
-            Case GetMenuItem2().Name
+            Case MenuItem2.Name
                 textControl1.Focus()
                 count = textControl1.InputPosition.Page
                 If count > 1 Then
@@ -57,7 +57,7 @@ Partial Public NotInheritable Class OutputFrm
 
             ' The page number is capped at the page count, so on the last page this moves the
             ' caret to the top of that page.
-            Case GetSecondMenuItem().Name
+            Case SecondMenuItem.Name
                 textControl1.Focus()
                 count = textControl1.InputPosition.Page
                 If count < textControl1.Pages Then
@@ -69,10 +69,10 @@ Partial Public NotInheritable Class OutputFrm
                 Application.DoEvents()
 
 
-            Case GetWindowMenuItemC().Name
-                GetNavigationTree().ExpandAll()
-            Case GetWindowMenuItemD().Name
-                GetNavigationTree().CollapseAll()
+            Case WindowMenuItemC.Name
+                NavigationTree.ExpandAll()
+            Case WindowMenuItemD.Name
+                NavigationTree.CollapseAll()
 
         End Select
     End Sub
@@ -102,7 +102,7 @@ Partial Public NotInheritable Class OutputFrm
 
         textControl1.ZoomFactor = CInt(command)
         ' Keeps the zoom combo box showing the factor the control actually holds.
-        GetComboBox().Text = CStr(textControl1.ZoomFactor)
+        ComboBox.Text = CStr(textControl1.ZoomFactor)
 
 
     End Sub
@@ -147,10 +147,10 @@ Partial Public NotInheritable Class OutputFrm
         ClickMenuItem9.Text = StringTable5.GetResourceId(101729) & textControl1.RedoActionName
 
         If textControl1.Images.GetItem() IsNot Nothing Then
-            GetHelpMenuItem().Visible = True
+            HelpMenuItem.Visible = True
             Separator8.Visible = True
         Else
-            GetHelpMenuItem().Visible = False
+            HelpMenuItem.Visible = False
             Separator8.Visible = False
         End If
 
@@ -170,7 +170,7 @@ Partial Public NotInheritable Class OutputFrm
                 Undo()
             Case FavoritesRemoveItem.Name, ClickMenuItem9.Name
                 Redo()
-            Case ClickMenuItem7.Name, GetHelpMenuItem().Name
+            Case ClickMenuItem7.Name, HelpMenuItem.Name
                 ExportPageImage()
             Case ExportMenuItem.Name, ContextMenuEditCut.Name
                 Cut()
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class OutputFrm
                 textControl1.Clear()
             Case PrintPreviewItem.Name, ClickMenuItem12.Name
                 textControl1.SelectAll()
-            Case GetFourthMenuItem().Name, ClickMenuItem13.Name
+            Case FourthMenuItem.Name, ClickMenuItem13.Name
                 WritePageBreak()
             Case ViewMenuItem.Name, ClickMenuItem14.Name
                 Find()

@@ -34,81 +34,81 @@ Partial Public NotInheritable Class OutputFrm
             RecentButton.Image = ScreenLayoutHelper.ResizeImage(RecentButton.Image, 1.0#, True)
             FavoritesButton.Image = ScreenLayoutHelper.ResizeImage(FavoritesButton.Image, 1.0#, True)
             CurrentButton.Image = ScreenLayoutHelper.ResizeImage(CurrentButton.Image, 1.0#, True)
-            GetButton().Image = ScreenLayoutHelper.ResizeImage(GetButton().Image, 1.0#, True)
-            GetFirstButton().Image = ScreenLayoutHelper.ResizeImage(GetFirstButton().Image, 1.0#, True)
-            GetSecondButton2().Image = ScreenLayoutHelper.ResizeImage(GetSecondButton2().Image, 1.0#, True)
-            GetSixthButton().Image = ScreenLayoutHelper.ResizeImage(GetSixthButton().Image, 1.0#, True)
-            GetFifthButton2().Image = ScreenLayoutHelper.ResizeImage(GetFifthButton2().Image, 1.0#, True)
-            GetFourthButton().Image = ScreenLayoutHelper.ResizeImage(GetFourthButton().Image, 1.0#, True)
-            GetThirdButton().Image = ScreenLayoutHelper.ResizeImage(GetThirdButton().Image, 1.0#, True)
-            GetSeventhButton().Image = ScreenLayoutHelper.ResizeImage(GetSeventhButton().Image, 1.0#, True)
-            GetNinthButton().Image = ScreenLayoutHelper.ResizeImage(GetNinthButton().Image, 1.0#, True)
-            GetBackButton().Image = ScreenLayoutHelper.ResizeImage(GetBackButton().Image, 1.0#, True)
-            GetEighthButton().Image = ScreenLayoutHelper.ResizeImage(GetEighthButton().Image, 1.0#, True)
-            GetHomeButton().Image = ScreenLayoutHelper.ResizeImage(GetHomeButton().Image, 1.0#, True)
-            GetThirteenthButton().Image = ScreenLayoutHelper.ResizeImage(GetThirteenthButton().Image, 1.0#, True)
-            GetTenthButton().Image = ScreenLayoutHelper.ResizeImage(GetTenthButton().Image, 1.0#, True)
-            GetFourteenthButton().Image = ScreenLayoutHelper.ResizeImage(GetFourteenthButton().Image, 1.0#, True)
-            GetButtonOrange().Image = ScreenLayoutHelper.ResizeImage(GetButtonOrange().Image, 1.0#, True)
-            GetFifthButton().Image = ScreenLayoutHelper.ResizeImage(GetFifthButton().Image, 1.0#, True)
-            GetSecondButton().Image = ScreenLayoutHelper.ResizeImage(GetSecondButton().Image, 1.0#, True)
-            GetThirdButton2().Image = ScreenLayoutHelper.ResizeImage(GetThirdButton2().Image, 1.0#, True)
+            Button.Image = ScreenLayoutHelper.ResizeImage(Button.Image, 1.0#, True)
+            FirstButton.Image = ScreenLayoutHelper.ResizeImage(FirstButton.Image, 1.0#, True)
+            SecondButton2.Image = ScreenLayoutHelper.ResizeImage(SecondButton2.Image, 1.0#, True)
+            SixthButton.Image = ScreenLayoutHelper.ResizeImage(SixthButton.Image, 1.0#, True)
+            FifthButton2.Image = ScreenLayoutHelper.ResizeImage(FifthButton2.Image, 1.0#, True)
+            FourthButton.Image = ScreenLayoutHelper.ResizeImage(FourthButton.Image, 1.0#, True)
+            ThirdButton.Image = ScreenLayoutHelper.ResizeImage(ThirdButton.Image, 1.0#, True)
+            SeventhButton.Image = ScreenLayoutHelper.ResizeImage(SeventhButton.Image, 1.0#, True)
+            NinthButton.Image = ScreenLayoutHelper.ResizeImage(NinthButton.Image, 1.0#, True)
+            BackButton.Image = ScreenLayoutHelper.ResizeImage(BackButton.Image, 1.0#, True)
+            EighthButton.Image = ScreenLayoutHelper.ResizeImage(EighthButton.Image, 1.0#, True)
+            HomeButton.Image = ScreenLayoutHelper.ResizeImage(HomeButton.Image, 1.0#, True)
+            ThirteenthButton.Image = ScreenLayoutHelper.ResizeImage(ThirteenthButton.Image, 1.0#, True)
+            TenthButton.Image = ScreenLayoutHelper.ResizeImage(TenthButton.Image, 1.0#, True)
+            FourteenthButton.Image = ScreenLayoutHelper.ResizeImage(FourteenthButton.Image, 1.0#, True)
+            ButtonOrange.Image = ScreenLayoutHelper.ResizeImage(ButtonOrange.Image, 1.0#, True)
+            FifthButton.Image = ScreenLayoutHelper.ResizeImage(FifthButton.Image, 1.0#, True)
+            SecondButton.Image = ScreenLayoutHelper.ResizeImage(SecondButton.Image, 1.0#, True)
+            ThirdButton2.Image = ScreenLayoutHelper.ResizeImage(ThirdButton2.Image, 1.0#, True)
             OutputButton.Image = ScreenLayoutHelper.ResizeImage(OutputButton.Image, 1.0#, True)
-            GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(GetCloseButton().Image, 1.0#, True)
-            GetMinimizeButton().Image = ScreenLayoutHelper.ResizeImage(GetMinimizeButton().Image, 1.0#, True)
+            CloseButton.Image = ScreenLayoutHelper.ResizeImage(CloseButton.Image, 1.0#, True)
+            MinimizeButton.Image = ScreenLayoutHelper.ResizeImage(MinimizeButton.Image, 1.0#, True)
             ' These controls carry their picture in BackgroundImage, not Image.
-            GetSecondNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(GetSecondNcButton().BackgroundImage, 1.0#, True)
-            GetFirstNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(GetFirstNcButton().BackgroundImage, 1.0#, True)
-            GetLogoPictureBox().BackgroundImage = ScreenLayoutHelper.ResizeImage(GetLogoPictureBox().BackgroundImage, 1.0#, True)
+            SecondNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(SecondNcButton.BackgroundImage, 1.0#, True)
+            FirstNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(FirstNcButton.BackgroundImage, 1.0#, True)
+            LogoPictureBox.BackgroundImage = ScreenLayoutHelper.ResizeImage(LogoPictureBox.BackgroundImage, 1.0#, True)
             ' This runs after the first button's image is rescaled, so the panel fits the button
             ' height plus 3 pixels.
-            GetPrimaryPanel().Height = GetFirstButton().Height + 3
+            PrimaryPanel.Height = FirstButton.Height + 3
         End If
 
         ' In Large mode the checkbox is hidden, so only the other modes copy IsLoaded into it.
         If _dataStore = ScreenLayoutHelper.DpiMode.Large Then
-            GetCheckBox().Visible = False
-            GetSecondButton().Text = StringTable5.GetResourceId(101903)
-            GetSecondButton().Height = GetThirdButton().Height
-            GetSecondButton().Width += ScreenLayoutHelper.ScaleX(20)
-            GetThirdButton2().Visible = True
+            CheckBox.Visible = False
+            SecondButton.Text = StringTable5.GetResourceId(101903)
+            SecondButton.Height = ThirdButton.Height
+            SecondButton.Width += ScreenLayoutHelper.ScaleX(20)
+            ThirdButton2.Visible = True
             OutputButton.Visible = True
             ' Each control in the group moves left by half the output button's width. For example,
             ' a width of 80 shifts each one 40 pixels. The output button moves last, so every
             ' shift uses the same width.
-            GetSeventhButton().Left = CInt(GetSeventhButton().Left - 0.5 * OutputButton.Width)
+            SeventhButton.Left = CInt(SeventhButton.Left - 0.5 * OutputButton.Width)
             FavoritesButton.Left = CInt(FavoritesButton.Left - 0.5 * OutputButton.Width)
             RecentButton.Left = CInt(RecentButton.Left - 0.5 * OutputButton.Width)
             CurrentButton.Left = CInt(CurrentButton.Left - 0.5 * OutputButton.Width)
-            GetThirdButton2().Left = CInt(GetThirdButton2().Left - 0.5 * OutputButton.Width)
+            ThirdButton2.Left = CInt(ThirdButton2.Left - 0.5 * OutputButton.Width)
             OutputButton.Left = CInt(OutputButton.Left - 0.5 * OutputButton.Width)
         Else
             If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
-                GetFirstButton().Text = StringTable5.GetResourceId(101954)
+                FirstButton.Text = StringTable5.GetResourceId(101954)
                 ' The first button grows by ScaleX(14), so every control to its right moves by the
                 ' same amount to keep the spacing.
-                GetFirstButton().Width += ScreenLayoutHelper.ScaleX(14)
-                GetSecondButton2().Left += ScreenLayoutHelper.ScaleX(14)
-                GetSixthButton().Left += ScreenLayoutHelper.ScaleX(14)
-                GetThirdButton().Left += ScreenLayoutHelper.ScaleX(14)
-                GetContentPanel().Left += ScreenLayoutHelper.ScaleX(14)
-                GetSecondButton().Left += ScreenLayoutHelper.ScaleX(14)
-                GetCheckBox().Left += ScreenLayoutHelper.ScaleX(14)
-                GetThirdButton2().Visible = False
+                FirstButton.Width += ScreenLayoutHelper.ScaleX(14)
+                SecondButton2.Left += ScreenLayoutHelper.ScaleX(14)
+                SixthButton.Left += ScreenLayoutHelper.ScaleX(14)
+                ThirdButton.Left += ScreenLayoutHelper.ScaleX(14)
+                ContentPanel.Left += ScreenLayoutHelper.ScaleX(14)
+                SecondButton.Left += ScreenLayoutHelper.ScaleX(14)
+                CheckBox.Left += ScreenLayoutHelper.ScaleX(14)
+                ThirdButton2.Visible = False
                 ' The output button takes the place of the hidden third button.
-                OutputButton.Location = GetThirdButton2().Location
+                OutputButton.Location = ThirdButton2.Location
             Else
                 ' Modes other than Large and Standard show no output button.
                 OutputButton.Visible = False
             End If
-            GetCheckBox().Checked = AppGlobals.IsLoaded
+            CheckBox.Checked = AppGlobals.IsLoaded
         End If
 
         ' The panel is read, given its background and stored back. The CType to PanelNC throws an
         ' InvalidCastException if the panel is not a PanelNC.
-        Dim panel As Panel = GetPrimaryPanel()
+        Dim panel As Panel = PrimaryPanel
         ScreenLayoutHelper.ApplyPanelBackground(panel)
-        SetPrimaryPanel(CType(panel, PanelNC))
+        PrimaryPanel = CType(panel, PanelNC)
 
     End Sub
       
@@ -123,72 +123,72 @@ Partial Public NotInheritable Class OutputFrm
 
             ' The first button's command depends on the mode. In Standard mode it also shows
             ' different text.
-            Case (GetFirstButton().Name)
+            Case (FirstButton.Name)
                 If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
                     FavoritesMenuItem.PerformClick()
                 Else
                     RecentFilesClearItem.PerformClick()
                 End If
 
-            Case (GetSecondButton2().Name)
+            Case (SecondButton2.Name)
                 CurrentsSaveItem.PerformClick()
 
-            Case (GetSixthButton().Name)
+            Case (SixthButton.Name)
                 ' Focus moves to the text control before the export command runs.
                 textControl1.Focus()
                 ExportCsvItem.PerformClick()
 
-            Case (GetFifthButton2().Name)
-                GetMenuItem2().PerformClick()
+            Case (FifthButton2.Name)
+                MenuItem2.PerformClick()
 
-            Case (GetFourthButton().Name)
-                GetSecondMenuItem().PerformClick()
+            Case (FourthButton.Name)
+                SecondMenuItem.PerformClick()
 
-            Case (GetThirdButton().Name)
+            Case (ThirdButton.Name)
                 ViewMenuItem.PerformClick()
 
-            Case (GetSeventhButton().Name)
+            Case (SeventhButton.Name)
                 Menu_Window_PASSHome.PerformClick()
 
             ' Some commands are reachable from two buttons, and both names route to the same menu
             ' item.
-            Case (GetNinthButton().Name), (GetBackButton().Name)
+            Case (NinthButton.Name), (BackButton.Name)
                 Menu_Help_OutputHelp.PerformClick()
 
-            Case (GetEighthButton().Name), (GetHomeButton().Name)
+            Case (EighthButton.Name), (HomeButton.Name)
                 Menu_Help_ViewPDF_Output.PerformClick()
 
-            Case (GetThirteenthButton().Name), (GetTenthButton().Name)
-                GetThirdMenuItem().PerformClick()
+            Case (ThirteenthButton.Name), (TenthButton.Name)
+                ThirdMenuItem.PerformClick()
 
-            Case (GetEleventhButton().Name)
-                GetWindowMenuItemC().PerformClick()
+            Case (EleventhButton.Name)
+                WindowMenuItemC.PerformClick()
 
-            Case (GetTwelfthButton().Name)
-                GetWindowMenuItemD().PerformClick()
+            Case (TwelfthButton.Name)
+                WindowMenuItemD.PerformClick()
 
-            Case (GetFourteenthButton().Name)
-                GetSaveMenuItem2().PerformClick()
+            Case (FourteenthButton.Name)
+                SaveMenuItem2.PerformClick()
 
-            Case (GetButtonOrange().Name)
+            Case (ButtonOrange.Name)
                 PrintMenuItem.PerformClick()
 
-            Case (GetFifthButton().Name)
-                GetExitMenuItem().PerformClick()
+            Case (FifthButton.Name)
+                ExitMenuItem.PerformClick()
 
-            Case (GetSecondButton().Name)
-                GetWindowMenuItemE().PerformClick()
+            Case (SecondButton.Name)
+                WindowMenuItemE.PerformClick()
 
-            Case (GetThirdButton2().Name)
+            Case (ThirdButton2.Name)
                 Menu_Window_Output.PerformClick()
 
             Case (OutputButton.Name)
                 Menu_Window_OutputGallery.PerformClick()
 
-            Case (GetCloseButton().Name)
+            Case (CloseButton.Name)
                 MenuViewPageLayout.PerformClick()
 
-            Case (GetMinimizeButton().Name)
+            Case (MinimizeButton.Name)
                 HelpMenu.PerformClick()
 
         End Select
@@ -200,8 +200,8 @@ Partial Public NotInheritable Class OutputFrm
     ''' </summary>
     Private Sub HandleToolbarThreeToggle(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Toggle option on/off
-        GetFileMenuItem().PerformClick()
-        GetButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0#, True)
+        FileMenuItem.PerformClick()
+        Button.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0#, True)
     End Sub
   
     ''' <summary>
@@ -209,17 +209,17 @@ Partial Public NotInheritable Class OutputFrm
     ''' </summary>
     Private Sub SetToolbarThreeIcon(ByVal sender As Object, ByVal e As System.EventArgs) 
         'Change button icon only
-        GetButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0#, True)   
+        Button.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1.0#, True)   
     End Sub  
  
     Private Sub SetToolbarOneIcon(ByVal sender As Object, ByVal e As System.EventArgs)
         'Change button icon only
-        GetButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1.0#, True)
+        Button.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1.0#, True)
     End Sub
   
     Private Sub SetToolbarTwoIcon(ByVal sender As Object, ByVal e As System.EventArgs)
         'Change button icon only
-        GetButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar2, 1.0#, True)
+        Button.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar2, 1.0#, True)
     End Sub
 
     Private Sub OnPrimaryButtonClick(sender As Object, e As EventArgs)
@@ -239,9 +239,9 @@ Partial Public NotInheritable Class OutputFrm
             AppGlobals.IsLoaded = Not AppGlobals.IsLoaded
             ' Both OutputForm and ActiveOutputForm get the same checkbox and menu check state, so
             ' the two windows always show IsLoaded the same way.
-            AppGlobals.OutputForm.GetCheckBox().Checked = AppGlobals.IsLoaded
+            AppGlobals.OutputForm.CheckBox.Checked = AppGlobals.IsLoaded
             AppGlobals.OutputForm.ClickMenuItem2.Checked = AppGlobals.IsLoaded
-            AppGlobals.ActiveOutputForm.GetCheckBox().Checked = AppGlobals.IsLoaded
+            AppGlobals.ActiveOutputForm.CheckBox.Checked = AppGlobals.IsLoaded
             AppGlobals.ActiveOutputForm.ClickMenuItem2.Checked = AppGlobals.IsLoaded
             AppGlobals.IsSaved = False
         End If

@@ -17,23 +17,23 @@ Partial Public NotInheritable Class OutputFrm
     ''' The navigation panel and the primary panel are always shown alternately.
     ''' </summary>
     Private Sub SetPreviewVisible(ByVal v As Boolean)
-        GetNavPanel().Visible = Not v
+        NavPanel.Visible = Not v
         _layoutSuspended = v
-        GetPrimaryPanel().Visible = v
+        PrimaryPanel.Visible = v
 
         If v Then
-            GetFileMenuItem().Text = StringTable5.GetResourceId(96525)
-            Dim PreviewPanel As Panel = GetPrimaryPanel()
+            FileMenuItem.Text = StringTable5.GetResourceId(96525)
+            Dim PreviewPanel As Panel = PrimaryPanel
             ScreenLayoutHelper.ApplyPanelBackground(PreviewPanel)
-            SetPrimaryPanel(CType(PreviewPanel, PanelNC))
+            PrimaryPanel = CType(PreviewPanel, PanelNC)
         Else
-            GetFileMenuItem().Text = StringTable5.GetResourceId(101971)
+            FileMenuItem.Text = StringTable5.GetResourceId(101971)
         End If
 
         Dim Tip As ToolTip = toolTip
-        Dim TipButton As Control = GetButton()
+        Dim TipButton As Control = Button
         ' The button's tooltip follows the menu text just set, with resource 101998 removed.
-        ToolTipStyler.SetTipTextSafely(Tip, TipButton, Replace(GetFileMenuItem().Text, StringTable5.GetResourceId(101998), ""))
+        ToolTipStyler.SetTipTextSafely(Tip, TipButton, Replace(FileMenuItem.Text, StringTable5.GetResourceId(101998), ""))
         BindNcButtonEvents(CType(TipButton, ButtonNC))
         toolTip = Tip
     End Sub
@@ -50,17 +50,17 @@ Partial Public NotInheritable Class OutputFrm
 
     Private Sub SetTreeViewVisible(ByVal v As Boolean)
         _isZoomChanging = v
-        GetMainSplitContainer().Panel1Collapsed = Not v
-        GetTenthButton().Visible = Not v 'leave the button visible only when NOT in this panel
-        GetLogoPictureBox().Visible = Not v
+        MainSplitContainer.Panel1Collapsed = Not v
+        TenthButton.Visible = Not v 'leave the button visible only when NOT in this panel
+        LogoPictureBox.Visible = Not v
 
         If v Then
-            GetButtonPanel().Width = ScreenLayoutHelper.ScaleX(10)
+            ButtonPanel.Width = ScreenLayoutHelper.ScaleX(10)
             TreeView_Init()
-            GetThirdMenuItem().Text = StringTable5.GetResourceId(96587)
+            ThirdMenuItem.Text = StringTable5.GetResourceId(96587)
         Else
-            GetButtonPanel().Width = ScreenLayoutHelper.ScaleX(31)
-            GetThirdMenuItem().Text = StringTable5.GetResourceId(102001)
+            ButtonPanel.Width = ScreenLayoutHelper.ScaleX(31)
+            ThirdMenuItem.Text = StringTable5.GetResourceId(102001)
         End If
 
         ' Showing or hiding the tree panel changes the layout, and the fit modes derive the zoom
@@ -78,9 +78,9 @@ Partial Public NotInheritable Class OutputFrm
     End Sub
 
     Private Sub SetButtonsVisible(ByVal v As Boolean)
-        GetTopPanel().Visible = v
-        GetBottomPanel().Visible = v
-        GetSecondaryPanel().Visible = v
+        TopPanel.Visible = v
+        BottomPanel.Visible = v
+        SecondaryPanel.Visible = v
         _buttonsShown = v
 
         If v Then
@@ -101,7 +101,7 @@ Partial Public NotInheritable Class OutputFrm
     End Sub
 
     Private Sub SetStatusBarVisible(ByVal v As Boolean)
-        GetTextRuler().Visible = v
+        TextRuler.Visible = v
         _isSearching = v
 
         If v Then
@@ -115,15 +115,15 @@ Partial Public NotInheritable Class OutputFrm
 #Region "Zoom Buttons"
 
     Private Sub ZoomPlusEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetSecondNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Gold, 1.0, True)
+        SecondNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Gold, 1.0, True)
     End Sub
 
     Private Sub ZoomPlusLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetSecondNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_White, 1.0, True)
+        SecondNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_White, 1.0, True)
     End Sub
 
     Private Sub ZoomPlusMouseUp(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetSecondNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Gold, 1.0, True)
+        SecondNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Gold, 1.0, True)
         StopWatch.Stop()
         TimeFlag = False
     End Sub
@@ -131,7 +131,7 @@ Partial Public NotInheritable Class OutputFrm
     Private Sub ZoomPlusMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
         TimeFlag = True
 
-        GetSecondNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Red, 1.0, True)
+        SecondNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Plus_Red, 1.0, True)
 
         ' The slider scale has two linear parts: 100..1000 is 10..100% at 10 ticks per percent,
         ' and 1000..1900 is 100..400% at 3 ticks per percent. Each branch adds 10%. The middle
@@ -177,22 +177,22 @@ Partial Public NotInheritable Class OutputFrm
 
 
     Private Sub ZoomMinusEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetFirstNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Gold, 1.0, True)
+        FirstNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Gold, 1.0, True)
     End Sub
 
     Private Sub ZoomMinusLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetFirstNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_White, 1.0, True)
+        FirstNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_White, 1.0, True)
     End Sub
 
     Private Sub ZoomMinusMouseUp(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetFirstNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Gold, 1.0, True)
+        FirstNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Gold, 1.0, True)
         StopWatch.Stop()
         TimeFlag = False
     End Sub
 
     Private Sub ZoomMinusMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
         TimeFlag = True
-        GetFirstNcButton().BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Red, 1.0, True)
+        FirstNcButton.BackgroundImage = ScreenLayoutHelper.ResizeImage(ImageResources.Zoom_Minus_Red, 1.0, True)
 
         ' This mirrors the plus steps: -30 ticks from 1030 up, -100 below 1000. The 1000..1029
         ' branch crosses below 100%, so 1015 (105%) becomes 950 (95%).
@@ -249,7 +249,7 @@ Partial Public NotInheritable Class OutputFrm
     Private Sub ZoomComboFocusChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
         'change the zoom to the current combobox value
-        If GetComboBox().Focused Then
+        If ComboBox.Focused Then
             SetPageFitState(_PageFit.Normal, True)
         End If
     End Sub
@@ -434,7 +434,7 @@ Partial Public NotInheritable Class OutputFrm
 
         Select Case PageFit
             Case _PageFit.Normal
-                ZoomText = GetComboBox().Text.Trim()
+                ZoomText = ComboBox.Text.Trim()
                 ' The suffix that UpdateZoomControls appends is stripped, so text parses with or
                 ' without it. Non-numeric text falls back to 100%.
                 If Strings.Right(ZoomText, 1) = StringTable5.GetResourceId(48075) Then
@@ -469,18 +469,18 @@ Partial Public NotInheritable Class OutputFrm
         ' Each mode disables exactly one of these three buttons.
         Select Case PageFit
             Case _PageFit.Normal
-                GetButtonOrange().Enabled = False
-                GetFourteenthButton().Enabled = True
-                GetFifthButton().Enabled = True
+                ButtonOrange.Enabled = False
+                FourteenthButton.Enabled = True
+                FifthButton.Enabled = True
             Case _PageFit.FitToWidth
-                GetButtonOrange().Enabled = True
-                GetFourteenthButton().Enabled = False
-                GetFifthButton().Enabled = True
+                ButtonOrange.Enabled = True
+                FourteenthButton.Enabled = False
+                FifthButton.Enabled = True
 
             Case _PageFit.FitToWindow
-                GetButtonOrange().Enabled = True
-                GetFourteenthButton().Enabled = True
-                GetFifthButton().Enabled = False
+                ButtonOrange.Enabled = True
+                FourteenthButton.Enabled = True
+                FifthButton.Enabled = False
         End Select
 
         If UpdateZoom Then
@@ -512,7 +512,7 @@ Partial Public NotInheritable Class OutputFrm
             zoomTrackBar.Value = Me.textControl1.ZoomFactor * 10
         End If
 
-        GetComboBox().Text = Me.textControl1.ZoomFactor & StringTable5.GetResourceId(48075)
+        ComboBox.Text = Me.textControl1.ZoomFactor & StringTable5.GetResourceId(48075)
     End Sub
 
 #End Region
@@ -524,32 +524,32 @@ Partial Public NotInheritable Class OutputFrm
         Select Case Me.ViewMode
             Case _PageView.PageLayout
                 Me.textControl1.ViewMode = CType(256, TXTextControl.ViewMode)
-                GetFifthButton().Visible = True
-                GetExitMenuItem().Visible = True
-                GetPanelNcB().Visible = True
-                GetMenuItem2().Visible = True
-                GetSecondMenuItem().Visible = True
+                FifthButton.Visible = True
+                ExitMenuItem.Visible = True
+                PanelNcB.Visible = True
+                MenuItem2.Visible = True
+                SecondMenuItem.Visible = True
                 MenuSeparator8.Visible = True
                 ' The divisors used by the fit modes are refreshed per view mode. SetViewMode
                 ' itself does not recompute the zoom.
                 ReportWriter.GetPageScale(Me.ViewMode, Me.WidthDivide, Me.HeightDivide)
-                GetFilterPanel().Padding = New System.Windows.Forms.Padding(0, 0, 0, 0)
-                GetMinimizeButton().Enabled = True
-                GetCloseButton().Enabled = False
+                FilterPanel.Padding = New System.Windows.Forms.Padding(0, 0, 0, 0)
+                MinimizeButton.Enabled = True
+                CloseButton.Enabled = False
 
             Case _PageView.Continuous
 
                 Me.textControl1.ViewMode = CType(512, TXTextControl.ViewMode)
-                GetFifthButton().Visible = False
-                GetExitMenuItem().Visible = False
-                GetPanelNcB().Visible = False
-                GetMenuItem2().Visible = False
-                GetSecondMenuItem().Visible = False
+                FifthButton.Visible = False
+                ExitMenuItem.Visible = False
+                PanelNcB.Visible = False
+                MenuItem2.Visible = False
+                SecondMenuItem.Visible = False
                 MenuSeparator8.Visible = False
                 ReportWriter.GetPageScale(Me.ViewMode, Me.WidthDivide, Me.HeightDivide)
-                GetFilterPanel().Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
-                GetMinimizeButton().Enabled = False
-                GetCloseButton().Enabled = True
+                FilterPanel.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
+                MinimizeButton.Enabled = False
+                CloseButton.Enabled = True
 
         End Select
         Me.textControl1.Focus()

@@ -22,11 +22,11 @@ Partial Public Class OutputFrm
         Dim n As Integer
 
         ' DoEvents lets the label repaint before the rebuild starts.
-        GetVersionLabel().Text = "Organizing Input..."
+        VersionLabel.Text = "Organizing Input..."
         Application.DoEvents()
 
-        GetNavigationTree().Visible = False
-        GetNavigationTree().Nodes.Clear()
+        NavigationTree.Visible = False
+        NavigationTree.Nodes.Clear()
         p = 0
         n = textControl1.DocumentTargets.Count
         For Each Target In textControl1.DocumentTargets
@@ -46,7 +46,7 @@ Partial Public Class OutputFrm
                     ' points at the newest top-level node.
                     ReDim Preserve nodegroup(p)
                     nodegroup(p) = Node
-                    GetNavigationTree().Nodes.Add(Node)
+                    NavigationTree.Nodes.Add(Node)
                 Case Else ' Add Children Nodes
                     ' Children attach to the most recent top-level node. A child that comes before
                     ' any input node gets a synthetic "End" parent, and later children attach to
@@ -68,7 +68,7 @@ Partial Public Class OutputFrm
                         p = p + 1
                         ReDim Preserve nodegroup(p)
                         nodegroup(p) = Node2
-                        GetNavigationTree().Nodes.Add(Node2)
+                        NavigationTree.Nodes.Add(Node2)
 
                         ChildNode = New TreeNode
                         ChildNode.Text = Target.Name
@@ -82,40 +82,40 @@ Partial Public Class OutputFrm
         Next
         Call InputPositionEvents()
         ' Only the first top-level node whose colour matches NodeBackColor is expanded.
-        For Each Node In GetNavigationTree().Nodes
+        For Each Node In NavigationTree.Nodes
             If Node.BackColor = NodeBackColor Then
                 Node.Expand()
                 Exit For
             End If
         Next
-        GetNavigationTree().Visible = True
-        GetVersionLabel().Text = ""
+        NavigationTree.Visible = True
+        VersionLabel.Text = ""
 
     End Sub
     Private Sub CloseButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetContextMenu().Close()
+        ContextMenu.Close()
     End Sub
     Private Sub TreeView_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        GetContextMenu().Close()
+        ContextMenu.Close()
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Right
-                Dim currentMouseOverNode As TreeNode = GetNavigationTree().GetNodeAt(e.X, e.Y)
-                GetNavigationTree().SelectedNode = currentMouseOverNode
+                Dim currentMouseOverNode As TreeNode = NavigationTree.GetNodeAt(e.X, e.Y)
+                NavigationTree.SelectedNode = currentMouseOverNode
                 ' Display a shortcut menu.
                 If Not (currentMouseOverNode Is Nothing) Then
                     ' This uses the same second-character rule as TreeView_Init, so menu wording
                     ' follows the node level.
                     Select Case Val(currentMouseOverNode.Name.Chars(1))
                         Case 1 'is input node
-                            GetNinthMenuItem().Text = "Cut this Input Field"
-                            GetSeventhMenuItem().Text = "Copy this Input Field"
-                            GetEighthMenuItem().Text = "Delete this Input Field"
+                            NinthMenuItem.Text = "Cut this Input Field"
+                            SeventhMenuItem.Text = "Copy this Input Field"
+                            EighthMenuItem.Text = "Delete this Input Field"
                         Case Else ' is collection node
-                            GetNinthMenuItem().Text = "Cut this Collection"
-                            GetSeventhMenuItem().Text = "Copy this Collection"
-                            GetEighthMenuItem().Text = "Delete this Collection"
+                            NinthMenuItem.Text = "Cut this Collection"
+                            SeventhMenuItem.Text = "Copy this Collection"
+                            EighthMenuItem.Text = "Delete this Collection"
                     End Select
-                    GetContextMenu().Show(sender, New Point(e.X, e.Y))
+                    ContextMenu.Show(sender, New Point(e.X, e.Y))
                 End If
         End Select
     End Sub
@@ -137,7 +137,7 @@ Partial Public Class OutputFrm
     Private Sub OnContextMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim clickedItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Select Case clickedItem.Name
-            Case GetSixthMenuItem().Name
+            Case SixthMenuItem.Name
                 Call textControl1.Focus()
                 textControl1.InputPosition = New InputPosition(CInt(GetNavigationTree().SelectedNode.Tag))
                 Application.DoEvents()
@@ -148,46 +148,46 @@ Partial Public Class OutputFrm
                 Call textControl1.Focus()
                 Application.DoEvents()
 
-            Case GetNinthMenuItem().Name
+            Case NinthMenuItem.Name
                 Call SelectNodeText()
                 textControl1.Cut()
-            Case GetSeventhMenuItem().Name
+            Case SeventhMenuItem.Name
                 Call SelectNodeText()
                 textControl1.Copy()
-            Case GetEighthMenuItem().Name
+            Case EighthMenuItem.Name
                 Call SelectNodeText()
                 textControl1.Clear()
-            Case GetZoomMenuItem().Name
-                GetNavigationTree().ExpandAll()
-            Case GetPrintMenuItem2().Name
-                GetNavigationTree().CollapseAll()
+            Case ZoomMenuItem.Name
+                NavigationTree.ExpandAll()
+            Case PrintMenuItem2.Name
+                NavigationTree.CollapseAll()
         End Select
     End Sub
     Private Sub OnSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
         ' Buttons are left alone until _initialized is set.
         If _initialized Then
-            With GetEleventhButton()
+            With EleventhButton
                 ' A button is hidden when its left edge is within 5 pixels of the status label's
                 ' right edge.
-                .Visible = If(.Left < GetStatusLabel().Right + 5, False, True)
+                .Visible = If(.Left < StatusLabel.Right + 5, False, True)
             End With
-            With GetTwelfthButton()
-                .Visible = If(.Left < GetStatusLabel().Right + 5, False, True)
+            With TwelfthButton
+                .Visible = If(.Left < StatusLabel.Right + 5, False, True)
             End With
-            With GetThirteenthButton()
-                .Visible = If(.Left < GetStatusLabel().Right + 5, False, True)
+            With ThirteenthButton
+                .Visible = If(.Left < StatusLabel.Right + 5, False, True)
             End With
         End If
     End Sub
 
     Private Sub AttachMenuHandlers()
 
-        AddHandler GetSixthMenuItem().Click, AddressOf OnContextMenuItemClick
-        AddHandler GetNinthMenuItem().Click, AddressOf OnContextMenuItemClick
-        AddHandler GetSeventhMenuItem().Click, AddressOf OnContextMenuItemClick
-        AddHandler GetEighthMenuItem().Click, AddressOf OnContextMenuItemClick
-        AddHandler GetZoomMenuItem().Click, AddressOf OnContextMenuItemClick
-        AddHandler GetPrintMenuItem2().Click, AddressOf OnContextMenuItemClick
+        AddHandler SixthMenuItem.Click, AddressOf OnContextMenuItemClick
+        AddHandler NinthMenuItem.Click, AddressOf OnContextMenuItemClick
+        AddHandler SeventhMenuItem.Click, AddressOf OnContextMenuItemClick
+        AddHandler EighthMenuItem.Click, AddressOf OnContextMenuItemClick
+        AddHandler ZoomMenuItem.Click, AddressOf OnContextMenuItemClick
+        AddHandler PrintMenuItem2.Click, AddressOf OnContextMenuItemClick
 
     End Sub
     Private Sub SelectNodeText()
@@ -199,7 +199,7 @@ Partial Public Class OutputFrm
         Start1 = 0
         Call textControl1.Focus()
         'Select section
-        PosI = CInt(GetNavigationTree().SelectedNode.Tag)
+        PosI = CInt(NavigationTree.SelectedNode.Tag)
         ' The search starts one character before the stored section start.
         textControl1.InputPosition = New InputPosition(PosI - 1)
 
@@ -217,7 +217,7 @@ Partial Public Class OutputFrm
             Start1 = 0
         End If
 
-        Select Case Val(GetNavigationTree().SelectedNode.Name.Chars(1))
+        Select Case Val(NavigationTree.SelectedNode.Name.Chars(1))
             Case 1 'If selected node is actual input field
                 ' The last top-level node runs to the end of the document. Lines is indexed from 1
                 ' to Count.
@@ -282,7 +282,7 @@ Partial Public Class OutputFrm
         Call VerticalScrollEvents()
 
         'If reportsplitcontainer is collapsed then do not check
-        If GetMainSplitContainer().Panel1Collapsed Then Exit Sub
+        If MainSplitContainer.Panel1Collapsed Then Exit Sub
 
         TargetChangedFlag = CheckTargetChanged()
 
@@ -292,9 +292,9 @@ Partial Public Class OutputFrm
             ' interval, and is not run on each change. BackTimer_Tick rebuilds and then turns the
             ' timer off.
             If textControl1.Pages > 30 Then
-                GetTimer().Dispose()
-                GetTimer().Enabled = True
-                GetTimer().Interval = 2000
+                Timer.Dispose()
+                Timer.Enabled = True
+                Timer.Interval = 2000
                 Exit Sub
             End If
             Call TreeView_Init()
@@ -307,9 +307,9 @@ Partial Public Class OutputFrm
     ''' once and stops it.
     ''' </summary>
     Private Sub OnInputPositionTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles textControl1.InputPositionChanged
-        GetThirdTimer().Dispose()
-        GetThirdTimer().Enabled = True
-        GetThirdTimer().Interval = 100
+        ThirdTimer.Dispose()
+        ThirdTimer.Enabled = True
+        ThirdTimer.Interval = 100
     End Sub
     Private Sub OnPageFormatChanged(ByVal sender As Object, ByVal e As EventArgs) Handles textControl1.PageFormatChanged
         ' Changes raised before _initialized is set are not recorded.
@@ -350,25 +350,25 @@ Partial Public Class OutputFrm
     ''' </summary>
     Private Sub OnVerticalScrollTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles textControl1.VScroll
 
-        GetSecondTimer().Dispose()
-        GetSecondTimer().Enabled = True
-        GetSecondTimer().Interval = 100
+        SecondTimer.Dispose()
+        SecondTimer.Enabled = True
+        SecondTimer.Interval = 100
     End Sub
     Private Sub BackTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)
         TreeView_Init()
-        GetTimer().Enabled = False
+        Timer.Enabled = False
 
     End Sub
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
         VerticalScrollEvents()
 
-        GetSecondTimer().Enabled = False
+        SecondTimer.Enabled = False
     End Sub
     Private Sub TimerScrollBar_Tick(ByVal sender As Object, ByVal e As EventArgs)
 
         Call InputPositionEvents()
 
-        GetThirdTimer().Enabled = False
+        ThirdTimer.Enabled = False
     End Sub
 
 End Class

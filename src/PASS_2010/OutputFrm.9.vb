@@ -11,7 +11,7 @@ Partial Public NotInheritable Class OutputFrm
     Public Sub InputPositionEvents()
 		' Navigation highlighting runs only while ProcNotRunning is True.
 		If ProcNotRunning = False Then Exit Sub
-        If (GetNavigationTree().Nodes.Count <= 0) Then Exit Sub
+        If (NavigationTree.Nodes.Count <= 0) Then Exit Sub
         Dim cursorPosition As Integer = textControl1.InputPosition.TextPosition
 		Dim strText2, strText1 As String
         Dim TempPosition As Integer
@@ -57,7 +57,7 @@ Partial Public NotInheritable Class OutputFrm
         If foundTarget Is Nothing Then Exit Sub
 
         '@@## Code added here to highlight the current target ##@@
-        Dim ar1() As TreeNode = GetNavigationTree().Nodes.Find(foundTarget.TargetName, True)
+        Dim ar1() As TreeNode = NavigationTree.Nodes.Find(foundTarget.TargetName, True)
         ' Chars(1) is the second character, so target names must be at least two characters long.
         ' When it is not 2 and no node has the exact name, the first character is swapped between
         ' two prefixes and the search repeated.
@@ -71,7 +71,7 @@ Partial Public NotInheritable Class OutputFrm
                 xt1 = StringTable5.GetResourceId(20285)
             End If
             xt = xt1 & xt2
-            ar1 = GetNavigationTree().Nodes.Find(xt, True)
+            ar1 = NavigationTree.Nodes.Find(xt, True)
         End If
 
         If ar1.Length = 0 Then Exit Sub
@@ -156,9 +156,9 @@ Partial Public NotInheritable Class OutputFrm
         ' window is closed and the slot stays free.
         If AllReadyExtracted = True Then
             Dim sm3 As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(6979) & offset & StringTable5.GetResourceId(7041), FileMode.Open)
-            midForm.GetPreviewPicture().BackgroundImage = System.Drawing.Image.FromStream(sm3)
+            midForm.PreviewPicture.BackgroundImage = System.Drawing.Image.FromStream(sm3)
             sm3.Close()
-            midForm.GetPreviewPicture().Tag = offset
+            midForm.PreviewPicture.Tag = offset
             midForm.HeightandWidth()
             AppGlobals.FlagTable(offset) = True
             currentImage.SaveMode = ImageSaveMode.SaveAsData

@@ -47,16 +47,16 @@ Partial Public NotInheritable Class PanelFrm
 
     Private Sub HideOverlappingControls()
         Dim ctrl As Control
-        For Each ctrl In GetMainPanel().Controls
+        For Each ctrl In MainPanel.Controls
             ' Reset, Help and this panel are skipped, so their visibility is never changed here.
-            If ctrl IsNot GetResetButton() And ctrl IsNot GetHelpButton() And ctrl IsNot GetMeansTwoIndGroupSeqSimNIPanelSecond() Then
-                If ctrl IsNot GetNextButton() And ctrl IsNot GetOrangeButtonOne() And ctrl IsNot GetBackButton() Then
+            If ctrl IsNot ResetButton And ctrl IsNot HelpButton And ctrl IsNot MeansTwoIndGroupSeqSimNIPanelSecond Then
+                If ctrl IsNot NextButton And ctrl IsNot OrangeButtonOne And ctrl IsNot BackButton Then
                     ' Hides a control whose right edge comes within 10 scaled pixels of the reset
                     ' button. For example, with Reset.Left = 500 and ctrl.Right = 495, 500 < 505
                     ' hides it.
-                    If GetResetButton().Left < ctrl.Right + ScreenLayoutHelper.ScaleX(10) Then
+                    If ResetButton.Left < ctrl.Right + ScreenLayoutHelper.ScaleX(10) Then
                         ctrl.Visible = False
-                    ElseIf GetNextButton().Right > ctrl.Left - ScreenLayoutHelper.ScaleX(10) Then
+                    ElseIf NextButton.Right > ctrl.Left - ScreenLayoutHelper.ScaleX(10) Then
                         ctrl.Visible = False
                     Else
                         ctrl.Visible = True
@@ -64,7 +64,7 @@ Partial Public NotInheritable Class PanelFrm
                 Else
                     ' The navigation buttons are checked only against the reset button, never
                     ' against the Next button.
-                    If GetResetButton().Left < ctrl.Right + ScreenLayoutHelper.ScaleX(10) Then
+                    If ResetButton.Left < ctrl.Right + ScreenLayoutHelper.ScaleX(10) Then
                         ctrl.Visible = False
                     Else
                         ctrl.Visible = True
@@ -73,25 +73,25 @@ Partial Public NotInheritable Class PanelFrm
             End If
 
         Next
-        Dim mainPanel As Panel = GetMainPanel()
+        Dim mainPanel As Panel = MainPanel
         ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
-        SetMainPanel(CType(mainPanel, Global.Controls.PanelNC))
-        GetMainPanel().Refresh()
+        MainPanel = CType(mainPanel, Global.Controls.PanelNC)
+        MainPanel.Refresh()
 
     End Sub
 
     Private Sub ShowControlsInBounds()
         Dim ctrl As Control
-        For Each ctrl In GetPanelCurvedNCSix().Controls
+        For Each ctrl In PanelCurvedNCSix.Controls
             ' Any child within 5 scaled pixels of either side edge is hidden. All other children
             ' are shown again.
-            If ctrl.Right > GetPanelCurvedNCSix().Right - ScreenLayoutHelper.ScaleX(5) Or ctrl.Left < GetPanelCurvedNCSix().Left + ScreenLayoutHelper.ScaleX(5) Then
+            If ctrl.Right > PanelCurvedNCSix.Right - ScreenLayoutHelper.ScaleX(5) Or ctrl.Left < PanelCurvedNCSix.Left + ScreenLayoutHelper.ScaleX(5) Then
                 ctrl.Visible = False
             Else
                 ctrl.Visible = True
             End If
         Next
-        GetPanelCurvedNCSix().Refresh()
+        PanelCurvedNCSix.Refresh()
     End Sub
 
     Private Sub LoadFieldData()
@@ -116,8 +116,8 @@ Partial Public NotInheritable Class PanelFrm
                 ' the 1-based tab arrays.
                 NumTabs = TextUtilities.SplitByAnyChar(ITabCaption, StringTable5.GetResourceId(78962), TabCaptions)
                 System.Windows.Forms.Application.DoEvents()
-                GetThirdLabel().Text = StringTable5.GetResourceId(135927) & CStr(ProcIdNum)
-                GetFourthLabel().Text = StringTable5.GetResourceId(135950) & AppGlobals.RegionRecords(ProcIdNum).Title
+                ThirdLabel.Text = StringTable5.GetResourceId(135927) & CStr(ProcIdNum)
+                FourthLabel.Text = StringTable5.GetResourceId(135950) & AppGlobals.RegionRecords(ProcIdNum).Title
             End If
         End If
 
@@ -137,7 +137,7 @@ Partial Public NotInheritable Class PanelFrm
                 .BackColor = System.Drawing.Color.Transparent
                 .AutoScroll = True
                 .Dock = System.Windows.Forms.DockStyle.Fill
-                GetPanelNCEleven().Controls.Add(Me.LayoutPanel1(I))
+                PanelNCEleven.Controls.Add(Me.LayoutPanel1(I))
                 AddHandler .Click, AddressOf OnPanelEnter
             End With
 
@@ -145,17 +145,17 @@ Partial Public NotInheritable Class PanelFrm
             Me.TabButtonPanel1(I) = New Global.Controls.PanelCurvedNC
             With Me.TabButtonPanel1(I)
                 .Visible = True
-                .BackColor = GetPanelCurvedNCTwo().BackColor
-                .BackColor2 = GetPanelCurvedNCTwo().BackColor2
+                .BackColor = PanelCurvedNCTwo.BackColor
+                .BackColor2 = PanelCurvedNCTwo.BackColor2
                 ' Tab buttons stack down from the template with a 2 pixel gap. With a height of
                 ' 30, tab 3 sits 64 pixels below the template's top.
-                .Top = GetPanelCurvedNCTwo().Top + ((GetPanelCurvedNCTwo().Height + 2) * (I - 1))
-                .Left = GetPanelCurvedNCTwo().Left
-                .Height = GetPanelCurvedNCTwo().Height
-                .Width = GetPanelCurvedNCTwo().Width
-                .Curvature = GetPanelCurvedNCTwo().Curvature
-                .CurveMode = GetPanelCurvedNCTwo().CurveMode
-                .BorderColor = GetPanelCurvedNCTwo().BorderColor
+                .Top = PanelCurvedNCTwo.Top + ((PanelCurvedNCTwo.Height + 2) * (I - 1))
+                .Left = PanelCurvedNCTwo.Left
+                .Height = PanelCurvedNCTwo.Height
+                .Width = PanelCurvedNCTwo.Width
+                .Curvature = PanelCurvedNCTwo.Curvature
+                .CurveMode = PanelCurvedNCTwo.CurveMode
+                .BorderColor = PanelCurvedNCTwo.BorderColor
                 .BorderStyle = BorderStyle.None
             End With
 
@@ -167,16 +167,16 @@ Partial Public NotInheritable Class PanelFrm
                 ' TabStop is off so the Tab key skips the tab buttons, and the arrow keys move
                 ' between them instead.
                 .TabStop = False
-                .Dock = GetButtonNCTwo().Dock
-                .Font = GetButtonNCTwo().Font
-                .TextAlign = GetButtonNCTwo().TextAlign
-                .AutoSize = GetButtonNCTwo().AutoSize
-                .BackColor = GetButtonNCTwo().BackColor
-                .FlatStyle = GetButtonNCTwo().FlatStyle
-                .FlatAppearance.BorderSize = GetButtonNCTwo().FlatAppearance.BorderSize
-                .FlatAppearance.BorderColor = GetButtonNCTwo().FlatAppearance.BorderColor
-                .FlatAppearance.MouseDownBackColor = GetButtonNCTwo().FlatAppearance.MouseDownBackColor
-                .FlatAppearance.MouseOverBackColor = GetButtonNCTwo().FlatAppearance.MouseOverBackColor
+                .Dock = ButtonNCTwo.Dock
+                .Font = ButtonNCTwo.Font
+                .TextAlign = ButtonNCTwo.TextAlign
+                .AutoSize = ButtonNCTwo.AutoSize
+                .BackColor = ButtonNCTwo.BackColor
+                .FlatStyle = ButtonNCTwo.FlatStyle
+                .FlatAppearance.BorderSize = ButtonNCTwo.FlatAppearance.BorderSize
+                .FlatAppearance.BorderColor = ButtonNCTwo.FlatAppearance.BorderColor
+                .FlatAppearance.MouseDownBackColor = ButtonNCTwo.FlatAppearance.MouseDownBackColor
+                .FlatAppearance.MouseOverBackColor = ButtonNCTwo.FlatAppearance.MouseOverBackColor
                 Me.TabButtonPanel1(I).Controls.Add(Me.TabButton1(I))
                 AddHandler .MouseDown, AddressOf TabButton_MouseDown
                 AddHandler .MouseEnter, AddressOf OnTabButtonEnter
@@ -186,13 +186,13 @@ Partial Public NotInheritable Class PanelFrm
             End With
 
 
-            GetPanelNCOne().Controls.Add(Me.TabButtonPanel1(I))
+            PanelNCOne.Controls.Add(Me.TabButtonPanel1(I))
             Me.TabSpacerSilverInside1(I) = New Global.Controls.PanelNC
             With Me.TabSpacerSilverInside1(I)
                 .Visible = True
-                .BackColor = GetPanelCurvedNCFour().BackColor
+                .BackColor = PanelCurvedNCFour.BackColor
                 .Dock = System.Windows.Forms.DockStyle.Fill
-                GetPanelCurvedNCFour().Controls.Add(Me.TabSpacerSilver1(I))
+                PanelCurvedNCFour.Controls.Add(Me.TabSpacerSilver1(I))
             End With
 
 
@@ -205,10 +205,10 @@ Partial Public NotInheritable Class PanelFrm
                 .Width = ScreenLayoutHelper.ScaleX(25)
                 ' The spacer lines up with its tab button, pushed down by the heading panel height
                 ' and the container's top padding.
-                .Top = Me.TabButtonPanel1(I).Top + GetPanelNCThirteen().Height + GetPanelCurvedNCThree().Padding.Top
+                .Top = Me.TabButtonPanel1(I).Top + PanelNCThirteen.Height + PanelCurvedNCThree.Padding.Top
                 .Left = ScreenLayoutHelper.ScaleX(-2)
                 .Controls.Add(Me.TabSpacerSilverInside1(I))
-                GetPanelCurvedNCFour().Controls.Add(Me.TabSpacerSilver1(I))
+                PanelCurvedNCFour.Controls.Add(Me.TabSpacerSilver1(I))
             End With
 
 
@@ -218,18 +218,18 @@ Partial Public NotInheritable Class PanelFrm
                 .BackColor = Color.White
                 .Height = Me.TabButtonPanel1(I).Height - ScreenLayoutHelper.ScaleY(2)
                 .Width = ScreenLayoutHelper.ScaleX(10)
-                .Top = Me.TabButtonPanel1(I).Top + GetPanelNCThirteen().Height + ScreenLayoutHelper.ScaleY(1)
+                .Top = Me.TabButtonPanel1(I).Top + PanelNCThirteen.Height + ScreenLayoutHelper.ScaleY(1)
                 .Left = ScreenLayoutHelper.ScaleX(-3)
-                GetSplitContainer().Panel1.Controls.Add(Me.TabSpacerWhite1(I))
+                SplitContainer.Panel1.Controls.Add(Me.TabSpacerWhite1(I))
                 Me.TabSpacerWhite1(I).BringToFront()
             End With
 
         Next I
         ' The tab container grows to the last tab button's bottom plus twice its bottom padding.
-        GetPanelCurvedNCThree().Height = Me.TabButtonPanel1(NumTabs).Bottom + (2 * GetPanelCurvedNCThree().Padding.Bottom)
-        GetPanelNCNine().Height = GetPanelCurvedNCThree().Height - 2
-        GetPanelNCNine().Top = GetPanelCurvedNCThree().Top + GetPanelNCThirteen().Height + 1
-        GetPanelNCNine().SendToBack()
+        PanelCurvedNCThree.Height = Me.TabButtonPanel1(NumTabs).Bottom + (2 * PanelCurvedNCThree.Padding.Bottom)
+        PanelNCNine.Height = PanelCurvedNCThree.Height - 2
+        PanelNCNine.Top = PanelCurvedNCThree.Top + PanelNCThirteen.Height + 1
+        PanelNCNine.SendToBack()
 
         ReDim Textbox1(NumFields)
         ReDim Checkbox1(NumFields)
@@ -269,9 +269,9 @@ Partial Public NotInheritable Class PanelFrm
 
         Call RichTextFormatter.AttachTipHandlers(Me)
 
-        Dim tip As ToolTip = GetToolTipMain()
+        Dim tip As ToolTip = ToolTipMain
         ToolTipStyler.ConfigureToolTip(tip, Me)
-        SetToolTipMain(tip)
+        ToolTipMain = tip
         PanelModule.ShowWaitCursor()
 
     End Sub
@@ -289,7 +289,7 @@ Partial Public NotInheritable Class PanelFrm
         'Create Label1
         Label1(I) = New Global.Controls.LabelNC
         With Me.Label1(I)
-            .Font = GetLabelNCOne().Font
+            .Font = LabelNCOne.Font
             .Top = VertLoc
             .Left = HorzLoc
             ' This fixed height applies only until AutoSize is set below.

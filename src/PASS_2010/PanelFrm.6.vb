@@ -53,7 +53,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Multiline = True
                     ' The font is copied from the control returned by the matching Get helper, so
                     ' every new control of a kind shares one font.
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     ' Text boxes and combos sit 3 pixels above TheTop. Check boxes, plain labels
                     ' and swatch rows use TheTop as given.
                     .Top = TheTop - DynamicControlVerticalBuffer
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class PanelFrm
                 'can remove the variable selection button ...
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     ' The 26-pixel button starts one pixel above its text box. For example, TheTop
                     ' 100 puts the box at 97 and the button at 96.
                     .Top = TheTop - DynamicControlVerticalBuffer - 1
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     ' Only types 1, 40 and 42 use a fixed drop-down list. Types 4, 41, 43, 44 and
                     ' 45 keep the default editable style and also listen to TextChanged.
                     .DropDownStyle = ComboBoxStyle.DropDownList
@@ -152,7 +152,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -216,7 +216,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add an combobox
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -249,7 +249,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -276,7 +276,7 @@ Partial Public NotInheritable Class PanelFrm
                 'can remove the variable selection button ...
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop - DynamicControlVerticalBuffer - 1
                     Select Case TheAddLeft
                         Case Is = 0
@@ -309,7 +309,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button2(PanelNum) = New ButtonNC
 
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 29
 
@@ -332,7 +332,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 6
                 Label1(PanelNum) = New LabelNC
                 With Label1(PanelNum)
-                    .Font = GetLabelNCOne().Font
+                    .Font = LabelNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 17
@@ -391,7 +391,7 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -422,7 +422,7 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
@@ -442,7 +442,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 4
                     .Width = 21
@@ -465,7 +465,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 16
@@ -494,7 +494,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -512,7 +512,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The button starts 4 pixels past the right edge of the 36-pixel swatch.
                     .Left = TheLeft + 40
@@ -537,7 +537,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
@@ -558,7 +558,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button2(PanelNum) = New ButtonNC
 
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 4
 
@@ -583,7 +583,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = Records(PanelNum).ControlPar_Name
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -600,7 +600,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The swatch here is 31 pixels wide, so the button starts 5 pixels past it.
                     .Left = TheLeft + 36
@@ -622,7 +622,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 17
                 Button2(PanelNum) = New ButtonNC
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 29
@@ -649,7 +649,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = Records(PanelNum).ControlPar_Name
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -666,7 +666,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The swatch is 42 pixels wide, so the button starts 4 pixels past it.
                     .Left = TheLeft + 46
@@ -690,7 +690,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -707,7 +707,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 46
                     .Width = 21
@@ -731,7 +731,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -748,7 +748,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 46
                     .Width = 21
@@ -774,7 +774,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     ' An empty parameter name falls back to the fixed Tag 777, the same one the
                     ' unnamed swatches use.
                     If Records(PanelNum).ControlPar_Name = "" Then
@@ -797,7 +797,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 40
                     .Width = 21
@@ -818,7 +818,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 24, 48
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
@@ -852,9 +852,9 @@ Partial Public NotInheritable Class PanelFrm
                     ' The form's main tooltip is fetched, given the graph type as this button's
                     ' text, and handed back through SetToolTipMain. Keep the three steps together.
                     ' The same graph type also picks the image above.
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
+                    Dim ToolTipName As ToolTip = ToolTipMain
                     ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
+                    ToolTipMain = ToolTipName
 
                     If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
@@ -872,7 +872,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a textbox and a SpINSTEXTbUTTON 1
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = TheHeight
@@ -896,7 +896,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop - 1
                     .Left = TheLeft + TheWidth - 21
 
@@ -927,7 +927,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
@@ -950,7 +950,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     If Records(PanelNum).ControlPar_Name = "" Then
                         .Tag = 777
                     Else
@@ -973,7 +973,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = Records(PanelNum).ControlPar_Name
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -1043,7 +1043,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     ' AutoSize is switched on below, so the 16 by 16 size holds only until the
                     ' check box sizes itself to its text.
@@ -1073,7 +1073,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 18
                     .Left = TheLeft
@@ -1092,7 +1092,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     ' The button sits below the swatch. The swatch top is 18 and its height is 29,
                     ' which ends at 47 below TheTop; a 5-pixel gap gives 52.
                     .Top = TheTop + 52
@@ -1142,7 +1142,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + TheWidth - 22
                     .Width = 21
@@ -1169,7 +1169,7 @@ Partial Public NotInheritable Class PanelFrm
 
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -1230,7 +1230,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add an optioncombo
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -1274,7 +1274,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 46, 47, 50
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
@@ -1298,9 +1298,9 @@ Partial Public NotInheritable Class PanelFrm
 
                     End Select
 
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
+                    Dim ToolTipName As ToolTip = ToolTipMain
                     ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
+                    ToolTipMain = ToolTipName
 
                     If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
@@ -1311,7 +1311,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 60
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
@@ -1325,9 +1325,9 @@ Partial Public NotInheritable Class PanelFrm
                     ' Type 60 uses the same histogram image as type 47.
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.PlotSetup_Histogram, 1.0, True)
 
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
+                    Dim ToolTipName As ToolTip = ToolTipMain
                     ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
+                    ToolTipMain = ToolTipName
                     If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click

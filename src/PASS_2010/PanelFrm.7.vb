@@ -23,13 +23,13 @@ Partial Public NotInheritable Class PanelFrm
             _macroState.ErrorCode = 0
             _macroState.HighlightColor = Nothing
             _macroState.CurrentIndex = 0
-            GetGreenButton().ForeColor = Color.White
-            GetPrintMenuItem().BackColor = NewColor
-            GetExportMenuItem().BackColor = NewColor
-            GetCloseButton().Text = StringTable5.GetResourceId(103957)
-            GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1.0, True)
-            GetApplyButton().Enabled = False
-            GetCancelButton().Enabled = False
+            GreenButton.ForeColor = Color.White
+            PrintMenuItem.BackColor = NewColor
+            ExportMenuItem.BackColor = NewColor
+            CloseButton.Text = StringTable5.GetResourceId(103957)
+            CloseButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1.0, True)
+            ApplyButton.Enabled = False
+            CancelButton.Enabled = False
             ' The output forms are marked as busy before the page settings are applied to the
             ' active one.
             AppGlobals.ActiveOutputForm.ProcNotRunning = False
@@ -44,10 +44,10 @@ Partial Public NotInheritable Class PanelFrm
                 ' The green and red buttons and the two menu items are swapped for the duration of
                 ' the run. The lines after the run restore them on every path through this branch.
                 StopFlag = True
-                GetGreenButton().Visible = False
-                GetRedButton().Visible = True
-                GetPrintMenuItem().Visible = False
-                GetFirstMenuItem().Visible = True
+                GreenButton.Visible = False
+                RedButton.Visible = True
+                PrintMenuItem.Visible = False
+                FirstMenuItem.Visible = True
                 ' This repaints the swapped buttons before the long calculation starts. The wait
                 ' cursor is set only afterwards.
                 System.Windows.Forms.Application.DoEvents()
@@ -274,10 +274,10 @@ Partial Public NotInheritable Class PanelFrm
 
             ' These lines run on both the normal and the re-entrant path and always leave StopFlag
             ' cleared.
-            GetGreenButton().Visible = True
-            GetRedButton().Visible = False
-            GetPrintMenuItem().Visible = True
-            GetFirstMenuItem().Visible = False
+            GreenButton.Visible = True
+            RedButton.Visible = False
+            PrintMenuItem.Visible = True
+            FirstMenuItem.Visible = False
             StopFlag = False
         Else
             ' Statuses not listed here show no message, but the registration dialog still opens.

@@ -45,16 +45,16 @@ Partial Public Class PanelFrm
     End Sub
     Private Sub InitializeMenuHandlers()
         'sets proc specific menus:
-        AddHandler GetHelpMenuItem2().Click, AddressOf HandleFileMenuClick
-        AddHandler GetFileMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetSecondMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetEditMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetViewMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetToolsMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetWindowMenuItem().Click, AddressOf HandleFileMenuClick
-        AddHandler GetPrintMenuItem().Click, AddressOf OnRunProcedureClick
-        AddHandler GetFirstMenuItem().Click, AddressOf OnRunProcedureClick
-        GetFirstMenuItem().Visible = False
+        AddHandler HelpMenuItem2.Click, AddressOf HandleFileMenuClick
+        AddHandler FileMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler SecondMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler EditMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler ViewMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler ToolsMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler WindowMenuItem.Click, AddressOf HandleFileMenuClick
+        AddHandler PrintMenuItem.Click, AddressOf OnRunProcedureClick
+        AddHandler FirstMenuItem.Click, AddressOf OnRunProcedureClick
+        FirstMenuItem.Visible = False
         ' The array is reallocated on each call, so earlier entries are lost.
         ReDim MnuWindow(16)
         MenuCommands.InitializeMainMenu(Me)
@@ -76,11 +76,11 @@ Partial Public Class PanelFrm
         ' The spreadsheet item and its separator are shown or hidden together.
         If SpreadsheetEnabled = True Then
             Menu_Tools_Spreadsheet.Visible = True
-            GetSecondSeparator().Visible = True
+            SecondSeparator.Visible = True
             MenuIcons.SetIcon(Menu_Tools_Spreadsheet, ImageResources.Spreadsheet, 0.67)
         Else
             Menu_Tools_Spreadsheet.Visible = False
-            GetSecondSeparator().Visible = False
+            SecondSeparator.Visible = False
         End If
 
         ' When not purchased, the item keeps its existing visibility.
@@ -93,13 +93,13 @@ Partial Public Class PanelFrm
         ' the first matching Case wins. A sender that is not a ToolStripMenuItem raises
         ' InvalidCastException.
         Select Case CType(sender, ToolStripMenuItem).Name
-            Case GetHelpMenuItem2().Name
+            Case HelpMenuItem2.Name
                 ' Fields are reset only while no errors are counted.
                 If AppGlobals.ErrorCount = 0 Then
                     ScriptRunner.InitializeRecords(Records, NumFields, Spreadsheet)
                     ScriptRunner.DisplayFields(Records, NumFields, Me)
                 End If
-            Case GetFileMenuItem().Name
+            Case FileMenuItem.Name
                 Dim OpenFileDialog1 As New OpenFileDialog()
                 With OpenFileDialog1
                     .Filter = StringTable5.GetResourceId(136888) & ProcIdNum & StringTable5.GetResourceId(136933) & ProcIdNum
@@ -129,16 +129,16 @@ Partial Public Class PanelFrm
                         End If
                     End If
                 End With
-            Case GetEditMenuItem().Name
+            Case EditMenuItem.Name
                 Close()
 
-            Case GetToolsMenuItem().Name
+            Case ToolsMenuItem.Name
                 System.Windows.Forms.Application.DoEvents()
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, OptionsFrm)
                 Dim dresults As DialogResult = OptionsFrm.ShowDialog()
                 OptionsFrm.Dispose()
 
-            Case GetViewMenuItem().Name
+            Case ViewMenuItem.Name
                 Dim SaveFileDialog1 As New SaveFileDialog()
                 With SaveFileDialog1
                     .Filter = StringTable5.GetResourceId(136888) & ProcIdNum & StringTable5.GetResourceId(136933) & ProcIdNum
@@ -176,7 +176,7 @@ Partial Public Class PanelFrm
                     End If
                 End With
 
-            Case GetSecondMenuItem().Name
+            Case SecondMenuItem.Name
                 Dim ExampleFrm As New ExampleTemplatesFrm(ProcIdNum)
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, ExampleFrm)
                 If ExampleFrm.ShowDialog() = 1 Then
@@ -188,7 +188,7 @@ Partial Public Class PanelFrm
                 ' been read.
                 ExampleFrm.Dispose()
 
-            Case GetWindowMenuItem().Name
+            Case WindowMenuItem.Name
                 LicenseChecker.CloseAllWindows()
         End Select
     End Sub
@@ -206,7 +206,7 @@ Partial Public Class PanelFrm
             Case Menu_Help_LoadExample.Name
                 ' Loading an example from Help reuses the File menu item's click path, so both
                 ' behave the same.
-                GetSecondMenuItem().PerformClick()
+                SecondMenuItem.PerformClick()
             Case Menu_Help_ThisProc.Name
                 LabelFormatter.ApplyIndexedLabel(ProcIdNum, 0)
 
@@ -253,11 +253,11 @@ Partial Public Class PanelFrm
     ''' </summary>
     Private Sub UpdateViewModeMenu()
         If AppGlobals.StatusCode = 1 Then
-            CType(GetSidePanel(), Control).Visible = True
-            GetSixthMenuItem().Text = StringTable5.GetResourceId(137385)
+            CType(SidePanel, Control).Visible = True
+            SixthMenuItem.Text = StringTable5.GetResourceId(137385)
         Else
-            CType(GetSidePanel(), Control).Visible = False
-            GetSixthMenuItem().Text = StringTable5.GetResourceId(137426)
+            CType(SidePanel, Control).Visible = False
+            SixthMenuItem.Text = StringTable5.GetResourceId(137426)
         End If
     End Sub
 

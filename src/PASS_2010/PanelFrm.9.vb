@@ -11,7 +11,7 @@ Partial Public Class PanelFrm
 
     Private Sub InitializeTabButtons()
         ' Must change mouse events on all containers so that the menubar responds like normal
-        For Each Btn As Control In GetMainPanel().Controls
+        For Each Btn As Control In MainPanel.Controls
             If TypeOf Btn Is Button Then
                 AddHandler Btn.Click, AddressOf Me.OnToolbarButtonClick
 
@@ -31,31 +31,31 @@ Partial Public Class PanelFrm
         CurrentButton.Image = ScreenLayoutHelper.ResizeImage(CurrentButton.Image, 1, True)
 
         'resize image on toggle toolbar button
-        GetContentButton().Image = ScreenLayoutHelper.ResizeImage(GetContentButton().Image, 1, True)
+        ContentButton.Image = ScreenLayoutHelper.ResizeImage(ContentButton.Image, 1, True)
 
         'resize images on help buttons
-        GetOrangeButton().Image = ScreenLayoutHelper.ResizeImage(GetOrangeButton().Image, 1, True)
-        GetSecondOrangeButton().Image = ScreenLayoutHelper.ResizeImage(GetSecondOrangeButton().Image, 1, True)
-        GetOrangeButtonTwo().Image = ScreenLayoutHelper.ResizeImage(GetOrangeButtonTwo().Image, 1, True)
-        GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(GetCloseButton().Image, 1, True)
-        GetApplyButton().Image = ScreenLayoutHelper.ResizeImage(GetApplyButton().Image, 1, True)
-        GetCancelButton().Image = ScreenLayoutHelper.ResizeImage(GetCancelButton().Image, 1, True)
+        OrangeButton.Image = ScreenLayoutHelper.ResizeImage(OrangeButton.Image, 1, True)
+        SecondOrangeButton.Image = ScreenLayoutHelper.ResizeImage(SecondOrangeButton.Image, 1, True)
+        OrangeButtonTwo.Image = ScreenLayoutHelper.ResizeImage(OrangeButtonTwo.Image, 1, True)
+        CloseButton.Image = ScreenLayoutHelper.ResizeImage(CloseButton.Image, 1, True)
+        ApplyButton.Image = ScreenLayoutHelper.ResizeImage(ApplyButton.Image, 1, True)
+        CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)
 
         'add the buttons to the click event handler
-        AddHandler GetOrangeButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetSecondOrangeButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetGreenButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetRedButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetOrangeButtonTwo().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetCloseButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetApplyButton().Click, AddressOf Me.OnToolbarButtonClick
-        AddHandler GetCancelButton().Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler OrangeButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler SecondOrangeButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler GreenButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler RedButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler OrangeButtonTwo.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler CloseButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler ApplyButton.Click, AddressOf Me.OnToolbarButtonClick
+        AddHandler CancelButton.Click, AddressOf Me.OnToolbarButtonClick
 
-        Dim mainPanel As Panel = GetMainPanel()
+        Dim mainPanel As Panel = MainPanel
         ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
         ' The panel is written back after its background is applied, as SwitchPanelMode does when
         ' the panel is shown again.
-        SetMainPanel(CType(mainPanel, PanelNC))
+        MainPanel = CType(mainPanel, PanelNC)
     End Sub
 
     Private Sub OnToolbarButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -65,48 +65,48 @@ Partial Public Class PanelFrm
             ' Buttons are matched by Name, so names must be distinct. The first matching Case
             ' wins, and an unlisted name does nothing.
             Select Case CType(sender, Button).Name
-                Case GetGreenButton().Name
-                    GetPrintMenuItem().PerformClick()
+                Case GreenButton.Name
+                    PrintMenuItem.PerformClick()
 
-                Case GetRedButton().Name
-                    GetFirstMenuItem().PerformClick()
+                Case RedButton.Name
+                    FirstMenuItem.PerformClick()
 
-                Case GetBackButton().Name
-                    GetHelpMenuItem2().PerformClick()
+                Case BackButton.Name
+                    HelpMenuItem2.PerformClick()
 
-                Case GetNextButton().Name
-                    GetViewMenuItem().PerformClick()
+                Case NextButton.Name
+                    ViewMenuItem.PerformClick()
 
                 Case RunButton.Name
                     Menu_Window_PASSHome.PerformClick()
 
-                Case GetStopButton().Name
+                Case StopButton.Name
                     Menu_Window_Output.PerformClick()
 
                 ' Two buttons share each of these targets, so either one opens the same help item.
-                Case GetHelpButton().Name, GetSecondOrangeButton().Name
+                Case HelpButton.Name, SecondOrangeButton.Name
                     Menu_Help_ThisProc.PerformClick()
 
-                Case GetResetButton().Name, GetOrangeButton().Name
+                Case ResetButton.Name, OrangeButton.Name
                     Menu_Help_ThisProcPDF.PerformClick()
 
-                Case GetCloseButton().Name
+                Case CloseButton.Name
                     Menu_Help_GuideMe_Start.PerformClick()
 
-                Case GetApplyButton().Name
+                Case ApplyButton.Name
                     Menu_Help_GuideMe_Forward.PerformClick()
 
-                Case GetCancelButton().Name
+                Case CancelButton.Name
                     Menu_Help_GuideMe_Backward.PerformClick()
 
-                Case GetCalculatorButton().Name
+                Case CalculatorButton.Name
                     Menu_Window_OutputGallery.PerformClick()
 
-                Case GetOrangeButtonOne().Name
-                    GetFileMenuItem().PerformClick()
+                Case OrangeButtonOne.Name
+                    FileMenuItem.PerformClick()
 
                 ' This button registers the proc directly instead of going through a menu item.
-                Case GetOrangeButtonTwo().Name
+                Case OrangeButtonTwo.Name
                     RegisterCurrentProc()
             End Select
 
@@ -116,21 +116,21 @@ Partial Public Class PanelFrm
     Private Sub OnToggleButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Clicking the menu item does the actual toggling. The button image is then set to the
         ' third toolbar picture.
-        GetFifthMenuItem().PerformClick()
-        GetContentButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1, True)
+        FifthMenuItem.PerformClick()
+        ContentButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1, True)
 
     End Sub
 
     Private Sub OnToolbar3ImageClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetContentButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1, True)
+        ContentButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar3, 1, True)
     End Sub
 
     Private Sub OnToolbar1ImageClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetContentButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1, True)
+        ContentButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar1, 1, True)
     End Sub
 
     Private Sub OnToolbar2ImageClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetContentButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar2, 1, True)
+        ContentButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.ToggleToolbar2, 1, True)
     End Sub
     Private Sub ToggleEditPanel()
         ' _isClosing is True while the main panel is shown, so this call always flips to the other
@@ -143,33 +143,33 @@ Partial Public Class PanelFrm
     End Sub
     Private Sub SwitchPanelMode(ByVal state As Boolean)
         If state = True Then
-            GetBottomPanel().Visible = False
-            GetMainPanel().Visible = True
+            BottomPanel.Visible = False
+            MainPanel.Visible = True
             _isClosing = True
 
 
             ' The menu text is the single source for the pin state. The tooltip below is copied
             ' from it.
-            GetFifthMenuItem().Text = StringTable5.GetResourceId(93049) 'make pin show the correct state
-            Dim mainPanel As Panel = GetMainPanel()
+            FifthMenuItem.Text = StringTable5.GetResourceId(93049) 'make pin show the correct state
+            Dim mainPanel As Panel = MainPanel
             ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
-            SetMainPanel(CType(mainPanel, PanelNC))
+            MainPanel = CType(mainPanel, PanelNC)
         Else
-            GetMainPanel().Visible = False
-            GetBottomPanel().Visible = True
+            MainPanel.Visible = False
+            BottomPanel.Visible = True
             _isClosing = False
 
 
-            GetFifthMenuItem().Text = StringTable5.GetResourceId(137467) 'make pin show the correct state
+            FifthMenuItem.Text = StringTable5.GetResourceId(137467) 'make pin show the correct state
         End If
 
         ' The tooltip is rebuilt after the text change so the toggle button's tip matches the menu
         ' item.
-        Dim mainToolTip As ToolTip = GetToolTipMain()
-        Dim contentButton As Control = GetContentButton()
-        ToolTipStyler.SetTipTextSafely(mainToolTip, contentButton, GetFifthMenuItem().Text)
-        SetContentButton(CType(contentButton, ButtonNC))
-        SetToolTipMain(mainToolTip)
+        Dim mainToolTip As ToolTip = ToolTipMain
+        Dim contentButton As Control = ContentButton
+        ToolTipStyler.SetTipTextSafely(mainToolTip, contentButton, FifthMenuItem.Text)
+        ContentButton = CType(contentButton, ButtonNC)
+        ToolTipMain = mainToolTip
 
     End Sub
 
@@ -186,11 +186,11 @@ Partial Public Class PanelFrm
                 If ActiveTabIndex > 0 Then 'minimize the old active tab
 
                     TabButton1(ActiveTabIndex).TabStop = TabStopDefault
-                    TabButton1(ActiveTabIndex).Font = New Font(GetPanelCurvedNCTwo().Font, FontStyle.Regular)
+                    TabButton1(ActiveTabIndex).Font = New Font(PanelCurvedNCTwo.Font, FontStyle.Regular)
                     TabButtonPanel1(ActiveTabIndex).BackColor = Color.Transparent
                     TabButtonPanel1(ActiveTabIndex).BackColor2 = Color.Transparent
                     TabButtonPanel1(ActiveTabIndex).BorderStyle = BorderStyle.None
-                    TabSpacerSilverInside1(ActiveTabIndex).BackColor = GetPanelCurvedNCFour().BackColor
+                    TabSpacerSilverInside1(ActiveTabIndex).BackColor = PanelCurvedNCFour.BackColor
                     TabSpacerSilverInside1(ActiveTabIndex).Refresh()
                     TabSpacerWhite1(ActiveTabIndex).Refresh()
                     TabSpacerSilver1(ActiveTabIndex).Visible = False
@@ -198,7 +198,7 @@ Partial Public Class PanelFrm
                     TabButtonPanel1(ActiveTabIndex).Refresh()
                 End If
                 TabButton1(i).TabStop = True
-                TabButton1(i).Font = New Font(GetPanelCurvedNCTwo().Font, FontStyle.Bold)
+                TabButton1(i).Font = New Font(PanelCurvedNCTwo.Font, FontStyle.Bold)
                 TabButtonPanel1(i).BackColor = Color.White
                 TabButtonPanel1(i).BackColor2 = Color.White
                 TabButtonPanel1(i).BorderStyle = BorderStyle.FixedSingle
@@ -215,7 +215,7 @@ Partial Public Class PanelFrm
                 LayoutPanel1(i).Enabled = True
                 LayoutPanel1(i).BringToFront()
                 LayoutPanel1(i).Focus()
-                GetLabelNCTwo().Text = TabButton1(i).Text 'show the group names
+                LabelNCTwo.Text = TabButton1(i).Text 'show the group names
 
                 ' Every other layout panel is disabled, so only the panel of the selected tab
                 ' takes input.

@@ -91,7 +91,7 @@ Partial Public Class PassFrm
             End If
         End If
         ' Shown even when IndexC is empty, which leaves strMsg unchanged.
-        DirectCast(GetButtonNine(), Control).Visible = True
+        DirectCast(ButtonNine, Control).Visible = True
     End Sub
 
     Private Sub BuildTitleText(ByRef strMsg As String)

@@ -43,7 +43,7 @@ Partial Public NotInheritable Class PassFrm
     Private Sub WireMenuClicks()
         AddHandler ViewMenu.Click, AddressOf OnMenuItemClick
         AddHandler ExportMenu.Click, AddressOf OnMenuItemClick
-        AddHandler GetDoeGroup().Click, AddressOf OnMenuItemClick
+        AddHandler DoeGroup.Click, AddressOf OnMenuItemClick
     End Sub
 
     ''' <summary>
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class PassFrm
         Select Case CType(sender, System.Windows.Forms.ToolStripMenuItem).Name
             Case ViewMenu.Name : SelectProcedure(CStr(_currentProcName))
             Case ExportMenu.Name : UpdateRecentList(CStr(_currentProcName))
-            Case GetDoeGroup().Name : OpenProcedure(CStr(_currentProcName))
+            Case DoeGroup.Name : OpenProcedure(CStr(_currentProcName))
         End Select
 
     End Sub
@@ -107,15 +107,15 @@ Partial Public NotInheritable Class PassFrm
             .Visible = True
             .Text = bt
             .Tag = ipos
-            .Font = GetSelectedButton().Font
-            .FlatStyle = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatStyle
-            .BackColor = CType(GetSelectedButton(), System.Windows.Forms.Button).BackColor
-            .BackgroundImageLayout = CType(GetSelectedButton(), System.Windows.Forms.Button).BackgroundImageLayout
-            .FlatAppearance.BorderSize = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatAppearance.BorderSize
-            .FlatAppearance.BorderColor = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatAppearance.BorderColor
+            .Font = SelectedButton.Font
+            .FlatStyle = CType(SelectedButton, System.Windows.Forms.Button).FlatStyle
+            .BackColor = CType(SelectedButton, System.Windows.Forms.Button).BackColor
+            .BackgroundImageLayout = CType(SelectedButton, System.Windows.Forms.Button).BackgroundImageLayout
+            .FlatAppearance.BorderSize = CType(SelectedButton, System.Windows.Forms.Button).FlatAppearance.BorderSize
+            .FlatAppearance.BorderColor = CType(SelectedButton, System.Windows.Forms.Button).FlatAppearance.BorderColor
             ' Every added button shares this one menu, which is why the caption is recorded on
             ' MouseDown.
-            .ContextMenuStrip = CType(GetSelectedButton(), System.Windows.Forms.Button).ContextMenuStrip
+            .ContextMenuStrip = CType(SelectedButton, System.Windows.Forms.Button).ContextMenuStrip
 
             'added with 7.1.0.1
             ApplyButtonStyle(lbtn, _buttonBinder)
@@ -143,7 +143,7 @@ Partial Public NotInheritable Class PassFrm
         With ContentPanel.Controls
             .Clear()
         End With
-        GetButtonNine().Visible = False
+        ButtonNine.Visible = False
     End Sub
 
     Private Sub SelectProcedure(ByVal sSearchText As String)

@@ -397,7 +397,7 @@ Partial Public NotInheritable Class PassFrm
                 ' comes only from the comparison above. GetComboBox is called again on every add,
                 ' and CType throws an InvalidCastException if it returns anything that is not a
                 ' ComboBox.
-                CType(GetComboBox(), ComboBox).Items.Add(allValues(rowIndex))
+                CType(ComboBox, ComboBox).Items.Add(allValues(rowIndex))
             End If
         Next rowIndex
 
@@ -405,13 +405,13 @@ Partial Public NotInheritable Class PassFrm
         ' harmless if a string never made it into the list. Each call removes only the first
         ' matching item. That is enough here, because the list already holds at most one copy of
         ' each string.
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265925))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265932))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265937))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265944))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265949))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265954))
-        CType(GetComboBox(), ComboBox).Items.Remove(StringTable5.GetResourceId(265965))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265925))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265932))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265937))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265944))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265949))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265954))
+        CType(ComboBox, ComboBox).Items.Remove(StringTable5.GetResourceId(265965))
 
     End Sub
 #End Region

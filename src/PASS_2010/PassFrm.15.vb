@@ -62,7 +62,7 @@ Partial Public NotInheritable Class PassFrm
 
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        CType(GetComboBox(), Control).Focus()
+        CType(ComboBox, Control).Focus()
         Call Me.ApplyFilter()
 
     End Sub
@@ -84,7 +84,7 @@ Partial Public NotInheritable Class PassFrm
         ReDim ButtonCats(0)
 
         ' Blank search text matches nothing, so the title gets the no-match wording.
-        If Trim(CType(GetComboBox(), ComboBox).Text) <> "" Then
+        If Trim(CType(ComboBox, ComboBox).Text) <> "" Then
 
             Dim rowIndex As Integer
             Dim itemIndex As Integer
@@ -102,7 +102,7 @@ Partial Public NotInheritable Class PassFrm
                     ' Look for the whole search text first
                     For itemIndex = 1 To _pageRows(rowIndex).ClassificationArray.Length - 1
 
-                        If UCase(_pageRows(rowIndex).ClassificationArray(itemIndex)) = UCase(Trim(CType(GetComboBox(), ComboBox).Text)) Then
+                        If UCase(_pageRows(rowIndex).ClassificationArray(itemIndex)) = UCase(Trim(CType(ComboBox, ComboBox).Text)) Then
 
                             matched = 1
                             matchCount += 1
@@ -118,7 +118,7 @@ Partial Public NotInheritable Class PassFrm
                     If matched = 0 Then
 
                         ' Otherwise every word of the search text has to be found
-                        termCount = TextUtilities.NormalizeAndSplit(Trim(CType(GetComboBox(), ComboBox).Text), terms)
+                        termCount = TextUtilities.NormalizeAndSplit(Trim(CType(ComboBox, ComboBox).Text), terms)
 
                         For termIndex = 1 To termCount
 
@@ -154,9 +154,9 @@ Partial Public NotInheritable Class PassFrm
         End If
 
         If matchCount > 0 Then
-            _firstNodeTitle = StringTable5.GetResourceId(265977) & Trim(CType(GetComboBox(), ComboBox).Text) & StringTable5.GetResourceId(266018)
+            _firstNodeTitle = StringTable5.GetResourceId(265977) & Trim(CType(ComboBox, ComboBox).Text) & StringTable5.GetResourceId(266018)
         Else
-            _firstNodeTitle = StringTable5.GetResourceId(266021) & Trim(CType(GetComboBox(), ComboBox).Text) & StringTable5.GetResourceId(266018)
+            _firstNodeTitle = StringTable5.GetResourceId(266021) & Trim(CType(ComboBox, ComboBox).Text) & StringTable5.GetResourceId(266018)
         End If
 
         Tree.SelectedNode = Nothing

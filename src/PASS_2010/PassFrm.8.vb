@@ -16,13 +16,13 @@ Partial Public NotInheritable Class PassFrm
 
         Select Case manualSize
             Case ButtonState.Basic
-                btn = Me.GetButtonOrange1()
+                btn = Me.ButtonOrange1
                 tb.Image = AppGlobals.RegionRecords(CInt(tb.Tag)).Image
             Case ButtonState.Standard
                 btn = Me.OkButton
                 tb.Image = ScreenLayoutHelper.ResizeImage(AppGlobals.RegionRecords(CInt(tb.Tag)).ImageLarge, 0.5, True)
             Case ButtonState.Advanced
-                btn = Me.GetSelectedButton()
+                btn = Me.SelectedButton
                 tb.Image = ScreenLayoutHelper.ResizeImage(AppGlobals.RegionRecords(CInt(tb.Tag)).ImageLarge, 1, True)
         End Select
 
@@ -105,7 +105,7 @@ Partial Public NotInheritable Class PassFrm
 
         'Disable some menu options so they are not visible
         Menu_Window_PASSHome.Visible = False
-        Me.GetSeparatorFive().Visible = False
+        Me.SeparatorFive.Visible = False
 
         'Add A Click Handler for all the help items
         AddHandler Menu_Help_PASSHomeHelp.Click, AddressOf OnHelpMenuClick
@@ -206,9 +206,9 @@ Partial Public NotInheritable Class PassFrm
 
     Private Sub ClearCheckedItems()
         'This procedure unchecks the submenus
-        Me.GetFirstMenuItem().Checked = False
-        Me.GetSecondMenuItem().Checked = False
-        Me.GetThirdMenuItem().Checked = False
+        Me.FirstMenuItem.Checked = False
+        Me.SecondMenuItem.Checked = False
+        Me.ThirdMenuItem.Checked = False
     End Sub
 
     Private Sub WireButtonEvents()
@@ -230,21 +230,21 @@ Partial Public NotInheritable Class PassFrm
             End If
         Next
         ' These buttons are wired one by one because the HeaderPanel loop does not reach them.
-        AddHandler Me.GetButtonThree().Click, AddressOf OnNavButtonClick
-        AddHandler Me.GetButtonFour().Click, AddressOf OnNavButtonClick
-        AddHandler Me.GetButtonFive().Click, AddressOf OnNavButtonClick
-        AddHandler Me.GetButtonTwo().Click, AddressOf OnNavButtonClick
-        AddHandler Me.GetButtonOne().Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonThree.Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonFour.Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonFive.Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonTwo.Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonOne.Click, AddressOf OnNavButtonClick
 
-        Me.GetButtonThree().Image = ScreenLayoutHelper.ResizeImage(Me.GetButtonThree().Image, 1.0F, True)
-        Me.GetButtonFour().Image = ScreenLayoutHelper.ResizeImage(Me.GetButtonFour().Image, 1.0F, True)
-        Me.GetButtonFive().Image = ScreenLayoutHelper.ResizeImage(Me.GetButtonFive().Image, 1.0F, True)
+        Me.ButtonThree.Image = ScreenLayoutHelper.ResizeImage(Me.ButtonThree.Image, 1.0F, True)
+        Me.ButtonFour.Image = ScreenLayoutHelper.ResizeImage(Me.ButtonFour.Image, 1.0F, True)
+        Me.ButtonFive.Image = ScreenLayoutHelper.ResizeImage(Me.ButtonFive.Image, 1.0F, True)
 
-        AddHandler Me.GetButtonOrange5().Click, AddressOf OnNavButtonClick
-        AddHandler Me.GetButtonOrange4().Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonOrange5.Click, AddressOf OnNavButtonClick
+        AddHandler Me.ButtonOrange4.Click, AddressOf OnNavButtonClick
 
-        Me.GetButtonOrange5().Image = ScreenLayoutHelper.ResizeImage(Me.GetButtonOrange5().Image, 1.0F, True)
-        Me.GetButtonOrange4().Image = ScreenLayoutHelper.ResizeImage(Me.GetButtonOrange4().Image, 1.0F, True)
+        Me.ButtonOrange5.Image = ScreenLayoutHelper.ResizeImage(Me.ButtonOrange5.Image, 1.0F, True)
+        Me.ButtonOrange4.Image = ScreenLayoutHelper.ResizeImage(Me.ButtonOrange4.Image, 1.0F, True)
 
         Me.RecentButton.Image = ScreenLayoutHelper.ResizeImage(Me.RecentButton.Image, 1.0F, True)
         Me.FavoritesButton.Image = ScreenLayoutHelper.ResizeImage(Me.FavoritesButton.Image, 1.0F, True)
@@ -265,34 +265,34 @@ Partial Public NotInheritable Class PassFrm
         Select Case strCntlName
             Case Me.OkButton.Name
                 Me.Menu_Window_Output.PerformClick()
-            Case Me.CancelButton.Name, Me.GetButtonOrange5().Name
+            Case Me.CancelButton.Name, Me.ButtonOrange5.Name
                 Me.Menu_Help_PASSHomeHelp.PerformClick()
-            Case Me.SaveButton.Name, Me.GetButtonOrange4().Name
+            Case Me.SaveButton.Name, Me.ButtonOrange4.Name
                 Me.Menu_Help_ViewPDF_PASSHome.PerformClick()
             Case Me.PrintButton.Name
                 Me.Menu_Help_PurchaseInfo.PerformClick()
             Case Me.CloseButton.Name
                 Me.Menu_Window_OutputGallery.PerformClick()
-            Case Me.GetButtonThree().Name
+            Case Me.ButtonThree.Name
                 ' Buttons three to five move focus to the panel before the click. Buttons one and
                 ' two click first and then focus their panel.
-                Me.GetPanelNC6().Focus()
-                Me.GetFirstMenuItem().PerformClick()
-            Case Me.GetButtonFour().Name
-                Me.GetPanelNC6().Focus()
-                Me.GetSecondMenuItem().PerformClick()
-            Case Me.GetButtonFive().Name
-                Me.GetPanelNC6().Focus()
-                Me.GetThirdMenuItem().PerformClick()
-            Case Me.GetButtonTwo().Name
-                Me.GetMenuItemTwo().PerformClick()
-                Me.GetPanelTwo().Focus()
-            Case Me.GetButtonOne().Name
-                Me.GetMenuItemThree().PerformClick()
-                Me.GetPanelTwo().Focus()
-            Case Me.GetButtonOrange3().Name
+                Me.PanelNC6.Focus()
+                Me.FirstMenuItem.PerformClick()
+            Case Me.ButtonFour.Name
+                Me.PanelNC6.Focus()
+                Me.SecondMenuItem.PerformClick()
+            Case Me.ButtonFive.Name
+                Me.PanelNC6.Focus()
+                Me.ThirdMenuItem.PerformClick()
+            Case Me.ButtonTwo.Name
+                Me.MenuItemTwo.PerformClick()
+                Me.PanelTwo.Focus()
+            Case Me.ButtonOne.Name
+                Me.MenuItemThree.PerformClick()
+                Me.PanelTwo.Focus()
+            Case Me.ButtonOrange3.Name
                 Me.ToolStripMenuItem3.PerformClick()
-            Case Me.GetButtonOrange2().Name
+            Case Me.ButtonOrange2.Name
                 Me.Menu_Help_Support.PerformClick()
         End Select
         ' The cursor is reset after every branch, including when no name matched.

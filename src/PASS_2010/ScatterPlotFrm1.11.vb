@@ -59,17 +59,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 11
 
-                    Case GetRadioButton4().Name
+                    Case RadioButton4.Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 13
-                    Case GetRadioButton3().Name
+                    Case RadioButton3.Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 14
 
-                    Case GetRadioButton2().Name
+                    Case RadioButton2.Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 15
-                    Case GetRadioButton1().Name
+                    Case RadioButton1.Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 16
 

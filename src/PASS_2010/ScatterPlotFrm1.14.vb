@@ -73,12 +73,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' it to fill the panel. The mode is saved to the settings file before the preview is
         ' redrawn.
         If AutoFit Then
-            If GetResetCheckBox().Checked Then
+            If ResetCheckBox.Checked Then
                 AppGlobals.PictureSizeMode = PictureBoxSizeMode.Normal
-                GetPreviewBox().Dock = DockStyle.None
+                PreviewBox.Dock = DockStyle.None
             Else
                 AppGlobals.PictureSizeMode = PictureBoxSizeMode.Zoom
-                GetPreviewBox().Dock = DockStyle.Fill
+                PreviewBox.Dock = DockStyle.Fill
             End If
             ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(67117), CStr(AppGlobals.PictureSizeMode), True)
             PicBox_Display()
@@ -186,19 +186,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub LoadMetaFilePreview()
 
-        GetPreviewBox().SizeMode = AppGlobals.PictureSizeMode
+        PreviewBox.SizeMode = AppGlobals.PictureSizeMode
 
         Dim fs1 As New System.IO.FileStream(_plotInput.SPL.MetaFileName, System.IO.FileMode.Open)
 
-        GetPreviewBox().Image = System.Drawing.Image.FromStream(fs1)
+        PreviewBox.Image = System.Drawing.Image.FromStream(fs1)
 
         fs1.Close()
 
         ' The box is the image size plus the panel's right and bottom padding. For example, a
         ' 400x300 image with 10 px padding gives a 410x310 box placed at (10, 10).
-        GetPreviewBox().Size = New System.Drawing.Size(GetPreviewBox().Image.Width + FooterPanel.Padding.Right, GetPreviewBox().Image.Height + FooterPanel.Padding.Bottom)
+        PreviewBox.Size = New System.Drawing.Size(PreviewBox.Image.Width + FooterPanel.Padding.Right, PreviewBox.Image.Height + FooterPanel.Padding.Bottom)
 
-        GetPreviewBox().Location = New System.Drawing.Point(FooterPanel.Padding.Left, FooterPanel.Padding.Top)
+        PreviewBox.Location = New System.Drawing.Point(FooterPanel.Padding.Left, FooterPanel.Padding.Top)
 
 
         ' With no series, the splash form is closed instead of showing the display.

@@ -22,7 +22,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
       ' the count recorded before that close.
       Charting.AppGlobals.SeriesCount = saveSeriesCount
 
-      Charting.ScreenLayoutHelper.SaveWindowState(Me, CStr(GetMainSplitContainer().SplitterDistance))   '  Save
+      Charting.ScreenLayoutHelper.SaveWindowState(Me, CStr(MainSplitContainer.SplitterDistance))   '  Save
 
       Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(67169), CStr(Charting.AppGlobals.SeriesCount), True)
 
@@ -44,11 +44,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
       ' Reapplies the stored splitter distance, not the current one.
       Dim splitterDistance As Integer = _lastSplitterDistance
-      Dim splitter As SplitContainer = GetMainSplitter()
+      Dim splitter As SplitContainer = MainSplitter
 
       Charting.AppHelpers.SetSplitPanelCollapsed(splitterDistance, splitter)
 
-      SetMainSplitter(splitter)
+      MainSplitter = splitter
 
       PicBox_Display()
 

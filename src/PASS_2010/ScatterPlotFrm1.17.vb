@@ -178,10 +178,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             AddHandler RadioOption9.CheckedChanged, AddressOf OnLegendPositionChanged
             AddHandler RadioOption8.CheckedChanged, AddressOf OnLegendPositionChanged
             AddHandler RadioOption7.CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler GetRadioButton4().CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler GetRadioButton3().CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler GetRadioButton2().CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler GetRadioButton1().CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler RadioButton4.CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler RadioButton3.CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler RadioButton2.CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler RadioButton1.CheckedChanged, AddressOf OnLegendPositionChanged
         End If
         ' Inside 0 has radios for positions 0 to 11 and 13 to 16. Position 12 has none, so the
         ' current selection stays as it is.
@@ -355,12 +355,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
             Case False
                 _plot.Line(LineNum).Active = 0
-                GetPanelNcSlot3().Enabled = False
+                PanelNcSlot3.Enabled = False
 
 
             Case True
                 _plot.Line(LineNum).Active = 1
-                GetPanelNcSlot3().Enabled = True
+                PanelNcSlot3.Enabled = True
 
         End Select
         TextBoxNcSlot17.Text = _plot.Line(LineNum).X1
@@ -372,7 +372,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         LineButton = SplitButtonSlot19
         ' The style is drawn onto the button first and then stored through SetSplitButtonSlot20.
         Charting.PlotHelpers.DrawLineStyleButton(0, LineButton, _plot.Line(LineNum).Line)
-        SetSplitButtonSlot20(LineButton)
+        SplitButtonSlot20 = LineButton
     End Sub
 
     Private Sub OnCommentSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)

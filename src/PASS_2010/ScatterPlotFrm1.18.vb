@@ -164,7 +164,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         b = lp
 
         With _plot.ExtraSymbols
-            If .Ref(b).Active = 0 Then GetPanelNcSlot63().Enabled = False Else GetPanelNcSlot63().Enabled = True
+            If .Ref(b).Active = 0 Then PanelNcSlot63.Enabled = False Else PanelNcSlot63.Enabled = True
 
             TextBoxNcSlot73.Text = .Ref(b).LocationX
             TextBoxNcSlot69.Text = .Ref(b).LocationY

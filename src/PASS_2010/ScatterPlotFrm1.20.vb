@@ -49,7 +49,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         _labelTexts(15) = StringTable5.GetResourceId(70220)
         _labelTexts(16) = StringTable5.GetResourceId(69820)
 
-        For Each ctl In GetNcPanel().Controls
+        For Each ctl In NcPanel.Controls
             Dim btn As System.Windows.Forms.Button = TryCast(ctl, System.Windows.Forms.Button)
             If btn Is Nothing Then Continue For
             ' The number read from the button's name selects its caption, so a button named with 5
@@ -58,7 +58,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             ctl.Text = _buttonTexts(i)
         Next ctl
         Dim tp As TabPage
-        For Each tp In GetMainTabControl().TabPages
+        For Each tp In MainTabControl.TabPages
             For Each ctl In tp.Controls
                 Dim pl As PanelLabelTop = TryCast(ctl, PanelLabelTop)
                 If pl Is Nothing Then Continue For
@@ -200,7 +200,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     ''' gives three rows. i must fall within the rebuilt list.
     ''' </summary>
     Private Sub RefreshDataList(ByVal i As Integer)
-        GetListBox50().Items.Clear()
+        ListBox50.Items.Clear()
         Dim str() As String
         AxisTextDrawing.FillStringTable(str)
         Dim nCol As Int32
@@ -208,14 +208,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         AxisTextDrawing.SelectIndexes(nCol, orderIdx)
         Dim i1 As Integer
         For i1 = 0 To nCol
-            GetListBox50().Items.Add(str(orderIdx(_plot.Order(i1))))
+            ListBox50.Items.Add(str(orderIdx(_plot.Order(i1))))
         Next i1
-        GetListBox50().SelectedIndex = i
+        ListBox50.SelectedIndex = i
 
     End Sub
 
     Private Sub RefreshLegendOrderList(ByVal i As Integer)
-        GetListBox36().Items.Clear()
+        ListBox36.Items.Clear()
         Dim Temp(3) As String
         Temp(0) = StringTable5.GetResourceId(47319)
         ' If ModeSwitch is neither On nor Off, Temp(1) stays Nothing.
@@ -230,28 +230,28 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Temp(3) = StringTable5.GetResourceId(271841)
         ' EntryOrder(0..3) maps each list position to one of the four names in Temp.
         For lK As Integer = 0 To 3
-            GetListBox36().Items.Add(Temp(_plot.Legend.EntryOrder(lK)))
+            ListBox36.Items.Add(Temp(_plot.Legend.EntryOrder(lK)))
         Next lK
-        GetListBox36().SelectedIndex = i
+        ListBox36.SelectedIndex = i
     End Sub
 
     ''' <summary>
     ''' Both border lists show four entries, ordered by the plot's border order arrays.
     ''' </summary>
     Private Sub RefreshHorizontalBorders(ByVal i As Integer)
-        GetListBox2().Items.Clear()
+        ListBox2.Items.Clear()
         For lK As Integer = 0 To 3
-            GetListBox2().Items.Add(_borderNames(_plot.BorderOrderHort(lK)))
+            ListBox2.Items.Add(_borderNames(_plot.BorderOrderHort(lK)))
         Next lK
-        GetListBox2().SelectedIndex = i
+        ListBox2.SelectedIndex = i
     End Sub
 
     Private Sub RefreshVerticalBorders(ByVal i As Integer)
-        GetListBox1().Items.Clear()
+        ListBox1.Items.Clear()
         For lK As Integer = 0 To 3
-            GetListBox1().Items.Add(_borderNames(_plot.BorderOrderVert(lK)))
+            ListBox1.Items.Add(_borderNames(_plot.BorderOrderVert(lK)))
         Next lK
-        GetListBox1().SelectedIndex = i
+        ListBox1.SelectedIndex = i
     End Sub
 #End Region
 

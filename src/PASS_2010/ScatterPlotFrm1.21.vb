@@ -208,14 +208,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub WireButtonEvents()
         Dim Ctl As Control
-        For Each TPage As TabPage In GetMainTabControl().TabPages
+        For Each TPage As TabPage In MainTabControl.TabPages
             For Each Ctl In TPage.Controls
                 ' The tab pages' controls become the option panels that the side buttons switch
                 ' between.
-                GetAltBlueBorderPanel().Controls.Add(Ctl)
+                AltBlueBorderPanel.Controls.Add(Ctl)
             Next Ctl
         Next TPage
-        For Each Ctl In GetNcPanel().Controls
+        For Each Ctl In NcPanel.Controls
             If TypeOf Ctl Is ButtonOrange Then
                 _buttonCount = _buttonCount + 1
                 AddHandler Ctl.MouseDown, AddressOf OnButtonMouseDown
@@ -223,7 +223,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Next Ctl
         ' A left click on the tenth button is simulated so that one panel is active from the
         ' start.
-        OnButtonMouseDown(GetTenthOrangeButton(), New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
+        OnButtonMouseDown(TenthOrangeButton, New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
     Private Sub OnButtonMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -238,7 +238,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             _orangeButton = NewButton
             ' A button and its panel are paired by the integer read from their Name values.
             Dim Ind As Integer = Charting.TextUtilities.ReadIntegerField(_orangeButton.Name)
-            For Each Ctl As Control In GetAltBlueBorderPanel().Controls
+            For Each Ctl As Control In AltBlueBorderPanel.Controls
                 Dim Ind2 As Integer = Charting.TextUtilities.ReadIntegerField(Ctl.Name)
                 ' Only the first matching control is shown and brought to front. The next loop
                 ' disables every control whose number differs.
@@ -248,7 +248,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     Exit For
                 End If
             Next
-            For Each Ctl As Control In GetAltBlueBorderPanel().Controls
+            For Each Ctl As Control In AltBlueBorderPanel.Controls
                 Dim Ind2 As Integer = Charting.TextUtilities.ReadIntegerField(Ctl.Name)
                 If Not Ind = Ind2 Then Ctl.Enabled = False
             Next

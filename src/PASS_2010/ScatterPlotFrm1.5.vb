@@ -20,11 +20,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' own size with the reset box checked.
         Select Case AppGlobals.PictureSizeMode
             Case PictureBoxSizeMode.Zoom
-                GetResetCheckBox().Checked = False
-                GetPreviewBox().Dock = DockStyle.Fill
+                ResetCheckBox.Checked = False
+                PreviewBox.Dock = DockStyle.Fill
             Case Else
-                GetResetCheckBox().Checked = True
-                GetPreviewBox().Dock = DockStyle.None
+                ResetCheckBox.Checked = True
+                PreviewBox.Dock = DockStyle.None
         End Select
 
         ' Type 0 builds from defaults, and types 1 and 2 restore from InString. Type 2 skips
@@ -119,14 +119,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Select Case AppGlobals.ModeSwitch
             Case AppGlobals.SwitchState.Off
             Case AppGlobals.SwitchState.On
-                GetSeventhOrangeButton().Visible = False
-                GetButtonOrange12().Visible = False
-                GetFourthNcPanel().Visible = False
-                GetPanel142().Visible = False
-                GetPanel184().Visible = False
-                GetPanel22().Top = 68 - 24
-                GetFifthOrangeButton().Text = StringTable5.GetResourceId(278644)
-                GetFourthTopLabelPanel().LabelText = StringTable5.GetResourceId(278613)
+                SeventhOrangeButton.Visible = False
+                ButtonOrange12.Visible = False
+                FourthNcPanel.Visible = False
+                Panel142.Visible = False
+                Panel184.Visible = False
+                Panel22.Top = 68 - 24
+                FifthOrangeButton.Text = StringTable5.GetResourceId(278644)
+                FourthTopLabelPanel.LabelText = StringTable5.GetResourceId(278613)
                 ChartTab.Text = StringTable5.GetResourceId(278644)
                 HeadingUnderline4.LabelText = StringTable5.GetResourceId(278659)
                 headingUnderline52.LabelText = StringTable5.GetResourceId(278702)
@@ -141,17 +141,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         InitializeForm()
 
         Me.BackColor = AppGlobals.GridSettings.BackgroundColor
-        ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 790, 618, 790, GetMainSplitContainer().SplitterDistance, ScreenLayoutHelper.ScaleX(404))
+        ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 790, 618, 790, MainSplitContainer.SplitterDistance, ScreenLayoutHelper.ScaleX(404))
         ' AutoFit is False only until the end of this method sets it. The scaling below works from
         ' the controls' current sizes, so running it a second time would scale them twice.
         If Not AutoFit Then
             _defaultSplitterDistance = ScreenLayoutHelper.ScaleX(605)
             _lastSplitterDistance = _defaultSplitterDistance
-            GetMainSplitter().SplitterDistance = _defaultSplitterDistance
-            GetSecondarySplitter().SplitterDistance = ScreenLayoutHelper.ScaleX(117)
-            GetMainSplitter().IsSplitterFixed = False
-            GetSecondarySplitter().IsSplitterFixed = True
-            GetMainSplitContainer().IsSplitterFixed = False
+            MainSplitter.SplitterDistance = _defaultSplitterDistance
+            SecondarySplitter.SplitterDistance = ScreenLayoutHelper.ScaleX(117)
+            MainSplitter.IsSplitterFixed = False
+            SecondarySplitter.IsSplitterFixed = True
+            MainSplitContainer.IsSplitterFixed = False
             If AppGlobals.AnalysisData.UseScaling Then
                 PreviewShape.Location = New Point(ScreenLayoutHelper.ScaleX(PreviewShape.Left), ScreenLayoutHelper.ScaleY(PreviewShape.Top) + 1)
                 PreviewShape.Size = New Size(ScreenLayoutHelper.ScaleX(PreviewShape.Width), ScreenLayoutHelper.ScaleY(PreviewShape.Height))
@@ -164,7 +164,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ResetButton.Image = ScreenLayoutHelper.ResizeImage(ResetButton.Image, 1, True)
                 CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)
 
-                ScreenLayoutHelper.ResizeNamedButtons(GetSecondarySplitter().Panel2, StringTable5.GetResourceId(2779), CurrPicButHeight, CurrPicButHeight)
+                ScreenLayoutHelper.ResizeNamedButtons(SecondarySplitter.Panel2, StringTable5.GetResourceId(2779), CurrPicButHeight, CurrPicButHeight)
             End If
         End If
 

@@ -142,7 +142,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
                 Case CheckBox8.Name
                     cb = CheckBox8
-                    pan = GetFooterBarPanel()
+                    pan = FooterBarPanel
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Ref.Active)
                     ScatterPanel = CType(pan, PanelNC)
                     CheckBox8 = CType(cb, CheckBoxNC)
@@ -164,7 +164,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBox22
                     pan = Panel132
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMajor.Active)
-                    SetPanel133(CType(pan, PanelNC))
+                    Panel133 = CType(pan, PanelNC)
                     CheckBox25 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
@@ -180,7 +180,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBox10
                     pan = Panel21
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMajor.Active)
-                    SetPanel213(CType(pan, PanelNC))
+                    Panel213 = CType(pan, PanelNC)
                     CheckBox10 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
@@ -196,7 +196,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = checkBox2
                     pan = Panel123
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMinor.Active)
-                    SetPanel124(CType(pan, PanelNC))
+                    Panel124 = CType(pan, PanelNC)
                     checkBox2 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
@@ -238,7 +238,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot8
                     pan = Panel194
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxHort.Active)
-                    SetPanel111(CType(pan, PanelNC))
+                    Panel111 = CType(pan, PanelNC)
                     CheckBoxSlot8 = CType(cb, CheckBoxNC)
 
                 Case CheckBoxSlot26.Name
@@ -324,14 +324,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot18
                     pan = Panel12
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarLeft.Active)
-                    SetPanel122(CType(pan, PanelNC))
+                    Panel122 = CType(pan, PanelNC)
                     CheckBoxSlot18 = CType(cb, CheckBoxNC)
 
                 Case CheckBoxSlot19.Name
                     cb = CheckBoxSlot19
                     pan = Panel13
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarRight.Active)
-                    SetPanel134(CType(pan, PanelNC))
+                    Panel134 = CType(pan, PanelNC)
                     CheckBoxSlot19 = CType(cb, CheckBoxNC)
 
                 Case CheckBoxSlot20.Name
@@ -390,7 +390,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot11
                     pan = Panel222
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMinor.Active)
-                    SetPanel22(CType(pan, PanelNC))
+                    Panel22 = CType(pan, PanelNC)
                     CheckBoxSlot11 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
@@ -406,7 +406,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot16
                     pan = Panel14
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMinor.Active)
-                    SetPanel143(CType(pan, PanelNC))
+                    Panel143 = CType(pan, PanelNC)
                     CheckBoxSlot16 = CType(cb, CheckBoxNC)
                     UpdateAxisControlStates()
 
@@ -434,7 +434,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot12
                     pan = Panel252
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line1Hort.Active)
-                    SetPanel25(CType(pan, PanelNC))
+                    Panel25 = CType(pan, PanelNC)
                     CheckBoxSlot12 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
@@ -442,7 +442,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBoxSlot17
                     pan = Panel28
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line2Hort.Active)
-                    SetPanel282(CType(pan, PanelNC))
+                    Panel282 = CType(pan, PanelNC)
                     CheckBoxSlot17 = CType(cb, CheckBoxNC)
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
@@ -458,7 +458,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     ' panel only. They do not rebuild the legend lists.
                     pan = Panel052
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label.Active)
-                    SetPanel053(CType(pan, PanelNC))
+                    Panel053 = CType(pan, PanelNC)
                     CheckBox1 = CType(cb, CheckBoxNC)
 
                 Case CheckBox07.Name
@@ -537,7 +537,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = checkBox4
                     pan = panel35
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowVertSpace)
-                    SetPanel34(CType(pan, PanelNC))
+                    Panel34 = CType(pan, PanelNC)
                     CheckBox45 = CType(cb, CheckBoxNC)
 
                 Case checkBox5.Name
@@ -553,7 +553,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBox62
                     pan = Panel53
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).ShowVertSpace)
-                    SetPanel55(CType(pan, PanelNC))
+                    Panel55 = CType(pan, PanelNC)
                     CheckBox62 = CType(cb, CheckBoxNC)
 
                 Case CheckBox7.Name
@@ -595,7 +595,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = Panel02
                     PanelBorder2 = Panel74
                     PlotHelpers.DeriveIndexFromCheckBoxAndPanels(cb, pan, PanelBorder2, _plot.Legend.ShowGroups)
-                    SetPanel72(CType(PanelBorder2, PanelNC))
+                    Panel72 = CType(PanelBorder2, PanelNC)
                     Panel022 = CType(pan, PanelNC)
                     CheckBox04 = CType(cb, CheckBoxNC)
 
@@ -614,7 +614,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBox15
                     pan = Panel54
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLabel)
-                    SetPanel56(CType(pan, PanelNC))
+                    Panel56 = CType(pan, PanelNC)
                     CheckBox17 = CType(cb, CheckBoxNC)
 
                 Case CheckBox32.Name
@@ -670,7 +670,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = CheckBox6
                     pan = Panel62
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLength)
-                    SetPanel64(CType(pan, PanelNC))
+                    Panel64 = CType(pan, PanelNC)
                     CheckBox6 = CType(cb, CheckBoxNC)
 
                 Case CheckBox42.Name
@@ -679,7 +679,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = Panel192
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomFont)
                     Panel192 = CType(pan, PanelNC)
-                    SetCheckBox44(CType(cb, CheckBoxNC))
+                    CheckBox44 = CType(cb, CheckBoxNC)
 
                 Case checkBox3.Name
                     ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
@@ -694,7 +694,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = checkBox2
                     pan = panel17
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomWidth)
-                    SetPanel174(CType(pan, PanelNC))
+                    Panel174 = CType(pan, PanelNC)
                     CheckBox22 = CType(cb, CheckBoxNC)
 
                 Case CheckBox13.Name
@@ -719,7 +719,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = panel33
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomLayout)
                     Panel32 = CType(pan, PanelNC)
-                    SetCheckBox18(CType(cb, CheckBoxNC))
+                    CheckBox18 = CType(cb, CheckBoxNC)
 
                 Case CheckBox05.Name
                     LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)

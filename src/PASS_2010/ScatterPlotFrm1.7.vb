@@ -386,7 +386,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 214
                 buttonTemp = Button12
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarRight, StringTable5.GetResourceId(279430), SymbolColor)
-                SetButton122(CType(buttonTemp, ButtonNC))
+                Button122 = CType(buttonTemp, ButtonNC)
             Case button10.Name
                 SelectedSymbolKind = 215
                 buttonTemp = button10
@@ -437,7 +437,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 321
                 buttonTemp = ButtonNcSlot43
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1), StringTable5.GetResourceId(279725), SymbolColor)
-                SetButtonNcSlot44(CType(buttonTemp, ButtonNC))
+                ButtonNcSlot44 = CType(buttonTemp, ButtonNC)
             Case Button72.Name
                 SelectedSymbolKind = 322
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279784), _plot.DataLineTop.Line, _plot.DataLineTop.LineAddEnds, _plot.Symbols, SymbolColor)
@@ -691,48 +691,48 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         FillGroupLabelList(downPos)
                 End Select
             Case Button62.Name
-                listTemp = GetListBox2()
+                listTemp = ListBox2
                 ' The list box is fetched, reordered and stored back. The first argument picks the
                 ' move: border and legend-entry orders use 0 and 1 over 3 items, and the plot
                 ' order uses 0 to 3 over NumOrder items.
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderHort, listTemp, redraw)
-                SetListBox2(listTemp)
+                ListBox2 = listTemp
             Case Button54.Name
-                listTemp = GetListBox2()
+                listTemp = ListBox2
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderHort, listTemp, redraw)
-                SetListBox2(listTemp)
+                ListBox2 = listTemp
             Case Button4.Name
-                listTemp = GetListBox1()
+                listTemp = ListBox1
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderVert, listTemp, redraw)
-                SetListBox1(listTemp)
+                ListBox1 = listTemp
             Case Button3.Name
-                listTemp = GetListBox1()
+                listTemp = ListBox1
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderVert, listTemp, redraw)
-                SetListBox1(listTemp)
+                ListBox1 = listTemp
             Case Button34.Name
-                listTemp = GetListBox36()
+                listTemp = ListBox36
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.Legend.EntryOrder, listTemp, redraw)
-                SetListBox37(listTemp)
+                ListBox37 = listTemp
             Case Button322.Name
-                listTemp = GetListBox36()
+                listTemp = ListBox36
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.Legend.EntryOrder, listTemp, redraw)
-                SetListBox37(listTemp)
+                ListBox37 = listTemp
             Case Button48.Name
-                listTemp = GetListBox50()
+                listTemp = ListBox50
                 PlotHelpers.ReorderListBoxItems(0, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                SetListBox51(listTemp)
+                ListBox51 = listTemp
             Case Button46.Name
-                listTemp = GetListBox50()
+                listTemp = ListBox50
                 PlotHelpers.ReorderListBoxItems(1, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                SetListBox51(listTemp)
+                ListBox51 = listTemp
             Case Button60.Name
-                listTemp = GetListBox50()
+                listTemp = ListBox50
                 PlotHelpers.ReorderListBoxItems(2, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                SetListBox51(listTemp)
+                ListBox51 = listTemp
             Case Button58.Name
-                listTemp = GetListBox50()
+                listTemp = ListBox50
                 PlotHelpers.ReorderListBoxItems(3, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                SetListBox51(listTemp)
+                ListBox51 = listTemp
             Case CloseButton.Name
                 ' Only the active tab changes here, but redraw is still True, so the plot is
                 ' redrawn.

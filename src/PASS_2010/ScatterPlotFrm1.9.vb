@@ -143,13 +143,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Line(TempIndex).Active = 0
 
-						Me.GetPanelNcSlot3().Enabled = False
+						Me.PanelNcSlot3.Enabled = False
 
 					Case Else
 
 						_plot.Line(TempIndex).Active = 1
 
-						Me.GetPanelNcSlot3().Enabled = True
+						Me.PanelNcSlot3.Enabled = True
 
 				End Select
 
@@ -168,13 +168,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.ExtraSymbols.Ref(TempIndex).Active = 0
 
-						Me.GetPanelNcSlot63().Enabled = False
+						Me.PanelNcSlot63.Enabled = False
 
 					Case Else
 
 						_plot.ExtraSymbols.Ref(TempIndex).Active = 1
 
-						Me.GetPanelNcSlot63().Enabled = True
+						Me.PanelNcSlot63.Enabled = True
 
 				End Select
 
@@ -192,13 +192,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Labs.Comments(TempIndex).Active = 0
 
-						Me.GetPanelNcSlot41().Enabled = False
+						Me.PanelNcSlot41.Enabled = False
 
 					Case Else
 
 						_plot.Labs.Comments(TempIndex).Active = 1
 
-						Me.GetPanelNcSlot41().Enabled = True
+						Me.PanelNcSlot41.Enabled = True
 
 				End Select
 

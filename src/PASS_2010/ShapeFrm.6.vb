@@ -23,7 +23,7 @@ Partial Public NotInheritable Class ShapeFrm
             Case 0
                 TitlePanel.LabelText = StringTable5.GetResourceId(289941)
                 InputsPanel.Visible = False
-                GetSymbolsPanel().Visible = True
+                SymbolsPanel.Visible = True
                 SectionUnderline.LabelText = StringTable5.GetResourceId(282959)
                 CaptionLabel.Visible = False
                 ReadPanel().Visible = True
@@ -47,7 +47,7 @@ Partial Public NotInheritable Class ShapeFrm
                 InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(289975)
                 SectionUnderline.LabelText = StringTable5.GetResourceId(290020)
-                GetSymbolsPanel().Visible = True
+                SymbolsPanel.Visible = True
                 UnitComboBox.Visible = False
                 With CaptionLabel
                     .Left = ScreenLayoutHelper.ScaleX(5)
@@ -97,7 +97,7 @@ Partial Public NotInheritable Class ShapeFrm
                 TitlePanel.LabelText = StringTable5.GetResourceId(290057)
                 InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(290076)
-                GetSymbolsPanel().Visible = True
+                SymbolsPanel.Visible = True
                 SectionUnderline.LabelText = StringTable5.GetResourceId(290020)
                 With UnitComboBox
                     .Left = ScreenLayoutHelper.ScaleX(107)
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class ShapeFrm
                 TitlePanel.LabelText = StringTable5.GetResourceId(278100)
                 InputsPanel.Visible = True
                 TitleUnderline.LabelText = StringTable5.GetResourceId(290143)
-                GetSymbolsPanel().Visible = False
+                SymbolsPanel.Visible = False
                 ShapeComboBox.Visible = False
                 With ColorComboBox
                     .Left = tempint

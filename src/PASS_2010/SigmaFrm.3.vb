@@ -23,35 +23,35 @@ Partial Public NotInheritable Class SigmaFrm
         If DataSpread.EditMode = True Then
             ' In edit mode the redo item, export item and second separator are hidden and the
             ' print item reads "Undo". Exit Sub leaves the print item's Enabled state as it was.
-            GetExportMenuItem().Visible = False
+            ExportMenuItem.Visible = False
 
-            GetPrintMenuItem().Text = "Undo"
-            GetRedoMenuItem().Visible = False
-            GetSecondSeparator().Visible = False
+            PrintMenuItem.Text = "Undo"
+            RedoMenuItem.Visible = False
+            SecondSeparator.Visible = False
             Exit Sub
         Else
-            GetRedoMenuItem().Visible = True
-            GetExportMenuItem().Visible = True
-            GetSecondSeparator().Visible = True
+            RedoMenuItem.Visible = True
+            ExportMenuItem.Visible = True
+            SecondSeparator.Visible = True
 
             ' This caption differs from the edit-mode one only by a trailing space.
-            GetPrintMenuItem().Text = "Undo "
+            PrintMenuItem.Text = "Undo "
 
             '----Checking to see if there is anything in the undo buffer -----
             If DataSpread.UndoManager.CanUndo Then
 
                 ' The print item is enabled only when CanUndo reports something to undo.
-                GetPrintMenuItem().Enabled = True
+                PrintMenuItem.Enabled = True
             Else
-                GetPrintMenuItem().Enabled = False
+                PrintMenuItem.Enabled = False
             End If
 
             '----Checking to see if there is anything in the redo buffer -----
             If DataSpread.UndoManager.CanRedo Then
                 ' The export item follows CanRedo in the same way.
-                GetExportMenuItem().Enabled = True
+                ExportMenuItem.Enabled = True
             Else
-                GetExportMenuItem().Enabled = False
+                ExportMenuItem.Enabled = False
             End If
         End If
     End Sub
@@ -138,7 +138,7 @@ Partial Public NotInheritable Class SigmaFrm
 
                     CaptionLabel.Text = "Changed Value"
 
-                Case GetSecondaryRadio().Name
+                Case SecondaryRadio.Name
 
                     CaptionLabel.Text = "Re-entry Value"
             End Select
@@ -170,18 +170,18 @@ Partial Public NotInheritable Class SigmaFrm
                     labelNC1.Text = StringTable5.GetResourceId(296160)
                     ' Nc1 shows _outputText and _helpText, while Nc2 shows _inputText and
                     ' _notesText.
-                    GetTextBoxNc3().Text = _outputText
-                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291944)
-                    GetTextBoxNc2().Text = _helpText
-                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296223)
-                Case GetRadioButtonNc2().Name
+                    TextBoxNc3.Text = _outputText
+                    TextBoxNc3.Tag = StringTable5.GetResourceId(291944)
+                    TextBoxNc2.Text = _helpText
+                    TextBoxNc2.Tag = StringTable5.GetResourceId(296223)
+                Case RadioButtonNc2.Name
                     labelNC3.Text = "Level 12 Value"
                     labelNC2.Text = StringTable5.GetResourceId(291860)
                     labelNC1.Text = StringTable5.GetResourceId(290289)
-                    GetTextBoxNc3().Text = _inputText
-                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291980)
-                    GetTextBoxNc2().Text = _notesText
-                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296267)
+                    TextBoxNc3.Text = _inputText
+                    TextBoxNc3.Tag = StringTable5.GetResourceId(291980)
+                    TextBoxNc2.Text = _notesText
+                    TextBoxNc2.Tag = StringTable5.GetResourceId(296267)
             End Select
             _isBusy = False
             Call RunCalculation(CalcMode.Levels)

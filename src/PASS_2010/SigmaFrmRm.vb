@@ -70,8 +70,8 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
 
             Case CalcMode.eRange
-                rangeStr = GetTextBoxNc3().Text
-                nStr = GetTextBoxNc2().Text
+                rangeStr = TextBoxNc3.Text
+                nStr = TextBoxNc2.Text
                 TextBoxNc1.Text = ""
                 sd = -1.7E+308
                 ' Whichever option is selected, the typed range and count are stored before any
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class SigmaFrm
                 If IsNumeric(nStr) Then divisor = CDbl(nStr) Else divisor = 0
                 If divisor <= 0 Then Exit Sub
                 If IsNumeric(rangeStr) Then rangeVal = Math.Abs(CDbl(rangeStr)) Else rangeVal = 0
-                If GetRadioButtonNc2().Checked Then
+                If RadioButtonNc2.Checked Then
                     ' The count is capped at 10000 before CInt, and fewer than 2 leaves the output
                     ' blank.
                     If divisor < 10000 Then k = CInt(divisor) Else k = 10000
@@ -144,15 +144,15 @@ Partial Public NotInheritable Class SigmaFrm
 
             Case CalcMode.eRatio
                 TextBox5.Text = "" : TextBox8.Text = ""
-                GetLabel6().Text = ""
-                GetLabel10().Text = ""
+                Label6.Text = ""
+                Label10.Text = ""
                 If IsNumeric(SearchTextBox.Text) Then
                     p = SearchTextBox.Text
                     If p < 1 And p > 0 Then
                         ' p is the two-sided alpha, and the labels show the confidence level; p =
                         ' 0.05 shows 95.
-                        GetLabel6().Text = "" & Format(100 * (1 - p), "") & ""
-                        GetLabel10().Text = "" & Format(100 * (1 - p), "") & ""
+                        Label6.Text = "" & Format(100 * (1 - p), "") & ""
+                        Label10.Text = "" & Format(100 * (1 - p), "") & ""
                         If IsNumeric(TextBox6.Text) Then
                             n = TextBox6.Text
                             If n > 1 Then
@@ -234,7 +234,7 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
 
     Private Sub HandleEditorNotify(ByVal sender As Object, ByVal e As EditorNotifyEventArgs)
-        GetPrintMenuItem().Enabled = True
+        PrintMenuItem.Enabled = True
     End Sub
     Private Sub HandleSheetViewChanged(ByVal sender As Object, ByVal e As SheetViewEventArgs)
         ' Recalculates the grid estimate only while _isSilent is set and _isBusy is not.
@@ -242,9 +242,9 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
     Private Sub HandleEditModeStarted(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The cell editor gets the grid's menu so these edit commands also work while typing.
-        DataSpread.EditingControl.ContextMenuStrip = GetGridContextMenu()
-        GetPrintMenuItem().Enabled = False
-        GetExportMenuItem().Visible = False
+        DataSpread.EditingControl.ContextMenuStrip = GridContextMenu
+        PrintMenuItem.Enabled = False
+        ExportMenuItem.Visible = False
     End Sub
 
     Private Sub HandleEditMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -256,17 +256,17 @@ Partial Public NotInheritable Class SigmaFrm
             Dim g As GeneralEditor = CType(DataSpread.EditingControl, GeneralEditor)
             With g
                 Select Case CType(sender, ToolStripMenuItem).Name
-                    Case GetCloseMenuItem().Name
+                    Case CloseMenuItem.Name
                         .Cut()
-                    Case GetHelpMenuItem().Name
+                    Case HelpMenuItem.Name
                         .Copy()
-                    Case GetUndoMenuItem().Name
+                    Case UndoMenuItem.Name
                         .Paste()
-                    Case GetPrintMenuItem().Name
+                    Case PrintMenuItem.Name
                         .Undo()
                         ' The item is disabled after one editor undo and re-enabled by the next
                         ' editor notification.
-                        GetPrintMenuItem().Enabled = False
+                        PrintMenuItem.Enabled = False
                 End Select
             End With
         Else
@@ -274,22 +274,22 @@ Partial Public NotInheritable Class SigmaFrm
             Dim pasteAction As ClipboardPasteUndoAction
             Dim clearAction As ClearRangeUndoAction
             Select Case CType(sender, ToolStripMenuItem).Name
-                Case GetCloseMenuItem().Name
+                Case CloseMenuItem.Name
                     cutAction = New ClipboardCutUndoAction
                     DataSpread.UndoManager.PerformUndoAction(cutAction)
-                Case GetHelpMenuItem().Name
+                Case HelpMenuItem.Name
                     DataSheet.ClipboardCopy()
-                Case GetUndoMenuItem().Name
+                Case UndoMenuItem.Name
                     pasteAction = New ClipboardPasteUndoAction
                     DataSpread.UndoManager.PerformUndoAction(pasteAction)
-                Case GetRedoMenuItem().Name
+                Case RedoMenuItem.Name
                     clearAction = New ClearRangeUndoAction
                     DataSpread.UndoManager.PerformUndoAction(clearAction)
-                Case GetPrintMenuItem().Name
+                Case PrintMenuItem.Name
                     DataSpread.UndoManager.Undo()
-                Case GetExportMenuItem().Name
+                Case ExportMenuItem.Name
                     DataSpread.UndoManager.Redo()
-                Case GetPasteMenuItem().Name
+                Case PasteMenuItem.Name
                     ' Runs the SaveButton's Click handler.
                     SaveButton.PerformClick()
             End Select

@@ -137,7 +137,7 @@ Partial Public NotInheritable Class SurviveFrm
         _textBoxes(2) = ValueTextBox
         _textBoxes(3) = NameTextBox
         _textBoxes(4) = SearchInputBox
-        _textBoxes(5) = GetExtraTextBox()
+        _textBoxes(5) = ExtraTextBox
         _textBoxes(6) = NoteTextBox
         _textBoxes(7) = EmailTextBox
         _textBoxes(8) = SearchTextBox

@@ -25,7 +25,7 @@ Partial Public Class PanelFrm
             Case "SHOW"
                 ' The close button's caption is the running/stopped flag here. If it reads
                 ' cancel_wizard, this press stops the walkthrough; otherwise it starts it.
-                If GetCloseButton().Text = Language.cancel_wizard Then
+                If CloseButton.Text = Language.cancel_wizard Then
                     JJ = 0
                     TheAnalysis.MacroHold = 0
                     If TheAnalysis.MacroSize = 1 Then
@@ -37,14 +37,14 @@ Partial Public Class PanelFrm
                     TheAnalysis.MacroColor = Nothing
                     TheAnalysis.MacroIndex = 0
 
-                    GetCloseButton().Text = GuideMe
-                    GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
-                    GetGreenButton().BackColor = Color.Transparent
-                    GetGreenButton().ForeColor = Color.White
-                    GetPrintMenuItem().BackColor = backOFF
-                    GetExportMenuItem().BackColor = backOFF
-                    GetApplyButton().Enabled = False
-                    GetCancelButton().Enabled = False
+                    CloseButton.Text = GuideMe
+                    CloseButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
+                    GreenButton.BackColor = Color.Transparent
+                    GreenButton.ForeColor = Color.White
+                    PrintMenuItem.BackColor = backOFF
+                    ExportMenuItem.BackColor = backOFF
+                    ApplyButton.Enabled = False
+                    CancelButton.Enabled = False
 
                     Menu_Help_GuideMe_Start.Text = Language.guide_me_menu
                     Menu_Help_GuideMe_Start.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
@@ -55,9 +55,9 @@ Partial Public Class PanelFrm
                     ' JJ selects the direction for NavigateFields: 0 when stopping, 1 to go
                     ' forward, 2 to go back.
                     JJ = 1
-                    GetApplyButton().Enabled = True
-                    GetCloseButton().Text = Language.cancel_wizard
-                    GetCloseButton().Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
+                    ApplyButton.Enabled = True
+                    CloseButton.Text = Language.cancel_wizard
+                    CloseButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
                     Menu_Help_GuideMe_Forward.Enabled = True
                     Menu_Help_GuideMe_Start.Text = Language.guide_me_stop_menu
                     Menu_Help_GuideMe_Start.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
@@ -100,20 +100,20 @@ Partial Public Class PanelFrm
         ' MacroHold 1 pauses at the current field. Apply and Forward are disabled and focus moves
         ' to the green button until the hold is cleared.
         If TheAnalysis.MacroHold = 1 Then
-            GetApplyButton().Enabled = False
-            GetGreenButton().ForeColor = Color.Yellow
-            GetPrintMenuItem().BackColor = TheAnalysis.MacroTextBackColor
-            GetExportMenuItem().BackColor = TheAnalysis.MacroTextBackColor
+            ApplyButton.Enabled = False
+            GreenButton.ForeColor = Color.Yellow
+            PrintMenuItem.BackColor = TheAnalysis.MacroTextBackColor
+            ExportMenuItem.BackColor = TheAnalysis.MacroTextBackColor
             Menu_Help_GuideMe_Forward.Enabled = False
-            GetGreenButton().Focus()
+            GreenButton.Focus()
             If TheAnalysis.MacroSize = 1 Then
                 Evaluator.SetGrid(TheAnalysis.MacroVariable(TheAnalysis.MacroIndex).MacroVariableIndex, TheAnalysis.MacroColor, oldColor, SPREAD, Me)
             End If
         Else
-            GetGreenButton().ForeColor = Color.White
-            GetPrintMenuItem().BackColor = backOFF
-            GetExportMenuItem().BackColor = backOFF
-            GetApplyButton().Enabled = True
+            GreenButton.ForeColor = Color.White
+            PrintMenuItem.BackColor = backOFF
+            ExportMenuItem.BackColor = backOFF
+            ApplyButton.Enabled = True
             Menu_Help_GuideMe_Forward.Enabled = True
         End If
     End Sub
