@@ -115,5 +115,12 @@ Public NotInheritable Class BigPicFrm
     End Sub
 
 
+    ''' <summary>Saves the picture file a under fileName as PNG, the save dialog's first choice (a bitmap is copied as is).</summary>
+    Private Sub SaveImage(ByVal a As String, ByVal fileName As String, ByVal filterIndex As Integer)
+        Using picture As Image = Image.FromFile(a)
+            picture.Save(fileName, System.Drawing.Imaging.ImageFormat.Png)
+        End Using
+    End Sub
+
 End Class
 End Namespace

@@ -156,9 +156,9 @@ Partial Public NotInheritable Class OutputFrm
         ' window is closed and the slot stays free.
         If AllReadyExtracted = True Then
             Dim sm3 As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(6979) & offset & StringTable5.GetResourceId(7041), FileMode.Open)
-            midForm.PreviewPicture.BackgroundImage = System.Drawing.Image.FromStream(sm3)
+            midForm.PictureBox1.BackgroundImage = System.Drawing.Image.FromStream(sm3)
             sm3.Close()
-            midForm.PreviewPicture.Tag = offset
+            midForm.PictureBox1.Tag = offset
             midForm.HeightandWidth()
             AppGlobals.FlagTable(offset) = True
             currentImage.SaveMode = ImageSaveMode.SaveAsData
