@@ -77,8 +77,8 @@ Partial Public NotInheritable Class OutputFrm
         ' is False and those objects may already be finalized.
         If disposing Then
             ' This is Nothing when the form holds no designer-owned components.
-            If Not (_components Is Nothing) Then
-                _components.Dispose()
+            If Not (components Is Nothing) Then
+                components.Dispose()
             End If
         End If
         ' The base form is disposed on both paths.

@@ -140,7 +140,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         StartBackgroundWork()
     End Sub
     Private Sub ForwardClick(ByVal d As Object, ByVal e As System.EventArgs)
-        OrangeButton.PerformClick()
+        _orangeButton.PerformClick()
     End Sub
 
     Private Sub HandlePaint(ByVal d As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
