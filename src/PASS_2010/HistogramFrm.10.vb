@@ -18,56 +18,56 @@ Partial Public NotInheritable Class HistogramFrm
                 .Modified = False
                 Dim i As Int32
                 Select Case .Name
-                    Case TextBox15.Name
-                        _histogram.HP.BinNumMinStr = TextBox15.Text
+                    Case GetTextBox15().Name
+                        _histogram.HP.BinNumMinStr = GetTextBox15().Text
 
-                    Case TextBox32.Name
-                        _histogram.HP.BinIntMinStr = TextBox32.Text
+                    Case GetTextBox32().Name
+                        _histogram.HP.BinIntMinStr = GetTextBox32().Text
 
-                    Case TextBox23.Name
-                        _histogram.HP.BinNumMaxStr = TextBox23.Text
+                    Case GetTextBox23().Name
+                        _histogram.HP.BinNumMaxStr = GetTextBox23().Text
 
-                    Case TextBox4.Name
+                    Case GetTextBox4().Name
                         ' List positions start at 0 while Line is indexed from 1, hence the +1;
                         ' with nothing selected, index 0 is used.
-                        _histogram.Line(CheckedList1.SelectedIndex + 1).X1 = TextBox4.Text
+                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).X1 = GetTextBox4().Text
 
-                    Case TextBox3.Name
-                        _histogram.Line(CheckedList1.SelectedIndex + 1).X2 = TextBox3.Text
+                    Case GetTextBox3().Name
+                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).X2 = GetTextBox3().Text
 
-                    Case TextBox22.Name
-                        _histogram.Line(CheckedList1.SelectedIndex + 1).Y1 = TextBox22.Text
+                    Case GetTextBox22().Name
+                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).Y1 = GetTextBox22().Text
 
-                    Case TextBox14.Name
-                        _histogram.Line(CheckedList1.SelectedIndex + 1).Y2 = TextBox14.Text
+                    Case GetTextBox14().Name
+                        _histogram.Line(GetCheckedList1().SelectedIndex + 1).Y2 = GetTextBox14().Text
 
-                    Case TextBoxSlot2.Name
-                        _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).Text = TextBoxSlot2.Text
+                    Case get_TextBoxSlot2().Name
+                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Text = get_TextBoxSlot2().Text
                         ' Keeps the list caption in step with the comment text.
-                        CheckedList2.Items(CheckedList2.SelectedIndex) = TextBoxSlot2.Text
+                        GetCheckedList2().Items(GetCheckedList2().SelectedIndex) = get_TextBoxSlot2().Text
 
-                    Case TextBox5.Name
-                        _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).LocationV = TextBox5.Text
+                    Case GetTextBox5().Name
+                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationV = GetTextBox5().Text
 
-                    Case TextBoxSlot1.Name
-                        _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).LocationH = TextBoxSlot1.Text
+                    Case get_TextBoxSlot1().Name
+                        _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationH = get_TextBoxSlot1().Text
 
-                    Case TextBox13.Name
+                    Case GetTextBox13().Name
                         ' _tLabIndexes maps the 1-based list position to the TLab entry, so list
                         ' order need not match legend order.
-                        _histogram.Legend.TLab(_tLabIndexes(CheckedListBox1.SelectedIndex + 1)).CombiningText = TextBox13.Text
+                        _histogram.Legend.TLab(_tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)).CombiningText = GetTextBox13().Text
 
-                    Case TextBox25.Name
-                        _histogram.Legend.VLab(_verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)).TxT.Text = TextBox25.Text
+                    Case GetTextBox25().Name
+                        _histogram.Legend.VLab(_verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)).TxT.Text = GetTextBox25().Text
 
-                    Case TextBox2.Name
-                        _histogram.Legend.TLab(_tLabIndexes(CheckedListBox1.SelectedIndex + 1)).Title.Text = TextBox2.Text
+                    Case GetTextBox2().Name
+                        _histogram.Legend.TLab(_tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)).Title.Text = GetTextBox2().Text
 
-                    Case TextBox1.Name
-                        _histogram.Legend.VLab(_verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)).Title.Text = TextBox1.Text
+                    Case GetTextBox1().Name
+                        _histogram.Legend.VLab(_verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)).Title.Text = GetTextBox1().Text
 
                     Case Else
-                        i = _histogram.Legend.GroupOrder(CheckedListBox13.SelectedIndex + 1)
+                        i = _histogram.Legend.GroupOrder(GetCheckedListBox13().SelectedIndex + 1)
                         OnIndexChanged(i)
 
                 End Select

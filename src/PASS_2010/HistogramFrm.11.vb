@@ -26,175 +26,175 @@ Partial Public NotInheritable Class HistogramFrm
 
             ' Comments are addressed one past the list position. With no selection, SelectedIndex
             ' is -1, so Comments(0) is written.
-            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).Rotation = SpinBoxSlot2.Value
+            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Rotation = SpinBoxSlot2.Value
 
-         Case SpinBox13.Name
+         Case GetSpinBox13().Name
 
-            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).ShiftV = SpinBox13.Value
+            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).ShiftV = GetSpinBox13().Value
 
          Case SpinBoxSlot1.Name
 
-            _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1).ShiftH = SpinBoxSlot1.Value
+            _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).ShiftH = SpinBoxSlot1.Value
 
-         Case SpinBox2.Name
+         Case GetSpinBox2().Name
 
-            _histogram.PD.DataWidth = SpinBox2.Value
+            _histogram.PD.DataWidth = GetSpinBox2().Value
 
-         Case SpinBox16.Name
+         Case GetSpinBox16().Name
 
-            _histogram.PD.DataHeight = SpinBox16.Value
+            _histogram.PD.DataHeight = GetSpinBox16().Value
 
-         Case SpinBox8.Name
+         Case GetSpinBox8().Name
 
-            _histogram.Legend.MarginInsideLeft = SpinBox8.Value
+            _histogram.Legend.MarginInsideLeft = GetSpinBox8().Value
 
-         Case SpinBox44.Name
+         Case GetSpinBox44().Name
 
-            _histogram.Legend.MarginInsideRight = SpinBox44.Value
+            _histogram.Legend.MarginInsideRight = GetSpinBox44().Value
 
-         Case SpinBox52.Name
+         Case GetSpinBox52().Name
 
-            _histogram.Legend.MarginInsideTop = SpinBox52.Value
+            _histogram.Legend.MarginInsideTop = GetSpinBox52().Value
 
-         Case SpinBox34.Name
+         Case GetSpinBox34().Name
 
-            _histogram.Legend.MarginInsideBottom = SpinBox34.Value
+            _histogram.Legend.MarginInsideBottom = GetSpinBox34().Value
 
-         Case SpinBox9.Name
+         Case GetSpinBox9().Name
 
-            _histogram.Legend.MarginInsideBetweenColumns = SpinBox9.Value
+            _histogram.Legend.MarginInsideBetweenColumns = GetSpinBox9().Value
 
-         Case SpinBox6.Name
+         Case GetSpinBox6().Name
 
-            _histogram.Legend.MarginBetweenRowSections = SpinBox6.Value
+            _histogram.Legend.MarginBetweenRowSections = GetSpinBox6().Value
 
-         Case SpinBox7.Name
+         Case GetSpinBox7().Name
 
-            _histogram.Legend.MarginInsideBetweenSymText = SpinBox7.Value
+            _histogram.Legend.MarginInsideBetweenSymText = GetSpinBox7().Value
 
-         Case SpinBox04.Name
+         Case GetSpinBox04().Name
 
-            _histogram.Legend.MarginLeft = SpinBox04.Value
+            _histogram.Legend.MarginLeft = GetSpinBox04().Value
 
-         Case SpinBox03.Name
+         Case GetSpinBox03().Name
 
-            _histogram.Legend.MarginRight = SpinBox03.Value
+            _histogram.Legend.MarginRight = GetSpinBox03().Value
 
-         Case SpinBox02.Name
+         Case GetSpinBox02().Name
 
-            _histogram.Legend.MarginTop = SpinBox02.Value
+            _histogram.Legend.MarginTop = GetSpinBox02().Value
 
-         Case SpinBox05.Name
+         Case GetSpinBox05().Name
 
-            _histogram.Legend.MarginBottom = SpinBox05.Value
+            _histogram.Legend.MarginBottom = GetSpinBox05().Value
 
-         Case SpinBox15.Name
+         Case GetSpinBox15().Name
 
-            _histogram.Legend.SpacingAfter = SpinBox15.Value
+            _histogram.Legend.SpacingAfter = GetSpinBox15().Value
 
-         Case SpinBox22.Name
+         Case GetSpinBox22().Name
 
-            _histogram.Legend.SpacingBefore = SpinBox22.Value
+            _histogram.Legend.SpacingBefore = GetSpinBox22().Value
 
-         Case SpinBox01.Name
+         Case GetSpinBox01().Name
 
-            _histogram.Legend.ShiftV = SpinBox01.Value
+            _histogram.Legend.ShiftV = GetSpinBox01().Value
 
-         Case SpinBoxNC86.Name
+         Case GetSpinBoxNC86().Name
 
-            _histogram.Legend.ShiftH = SpinBoxNC86.Value
+            _histogram.Legend.ShiftH = GetSpinBoxNC86().Value
 
-         Case SpinBox14.Name
+         Case GetSpinBox14().Name
 
             ' The selected list position goes through _tLabIndexes, so the list order need not
             ' match TLab order.
-            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).VerticalSpace = SpinBox14.Value
+            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).VerticalSpace = GetSpinBox14().Value
 
-         Case SpinBox1.Name
+         Case GetSpinBox1().Name
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).VerticalSpace = SpinBox1.Value
+            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).VerticalSpace = GetSpinBox1().Value
 
-         Case SpinBox42.Name
+         Case GetSpinBox42().Name
 
-            _histogram.Legend.TLab(0).Width = SpinBox42.Value
+            _histogram.Legend.TLab(0).Width = GetSpinBox42().Value
 
-         Case SpinBox33.Name
+         Case GetSpinBox33().Name
 
-            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).Width = SpinBox33.Value
-
-
-         Case SpinBox5.Name
-
-            _histogram.Legend.TLab(0).Length = SpinBox5.Value
-
-         Case SpinBox27.Name
-
-            _histogram.Legend.TLab(_tLabIndexes((CheckedListBox1.SelectedIndex) + 1)).Length = SpinBox27.Value
+            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).Width = GetSpinBox33().Value
 
 
-         Case SpinBox4.Name
+         Case GetSpinBox5().Name
 
-            _histogram.Legend.VLab(0).Width = SpinBox4.Value
+            _histogram.Legend.TLab(0).Length = GetSpinBox5().Value
 
-         Case SpinBox32.Name
+         Case GetSpinBox27().Name
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).Width = SpinBox32.Value
+            _histogram.Legend.TLab(_tLabIndexes((GetCheckedListBox1().SelectedIndex) + 1)).Length = GetSpinBox27().Value
 
-         Case SpinBox55.Name
 
-            _histogram.Legend.VLab(0).Length = SpinBox55.Value
+         Case GetSpinBox4().Name
 
-         Case SpinBox24.Name
+            _histogram.Legend.VLab(0).Width = GetSpinBox4().Value
 
-            _histogram.Legend.VLab(_verticalLabelIndexes((CheckedListBox12.SelectedIndex) + 1)).Length = SpinBox24.Value
+         Case GetSpinBox32().Name
 
-         Case SpinBox63.Name
+            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).Width = GetSpinBox32().Value
 
-            _histogram.PD.BorderTop = SpinBox63.Value
+         Case GetSpinBox55().Name
 
-         Case SpinBox54.Name
+            _histogram.Legend.VLab(0).Length = GetSpinBox55().Value
 
-            _histogram.PD.BorderBottom = SpinBox54.Value
+         Case GetSpinBox24().Name
 
-         Case SpinBox43.Name
+            _histogram.Legend.VLab(_verticalLabelIndexes((GetCheckedListBox12().SelectedIndex) + 1)).Length = GetSpinBox24().Value
 
-            _histogram.PD.BorderLeft = SpinBox43.Value
+         Case GetSpinBox63().Name
 
-         Case SpinBox36.Name
+            _histogram.PD.BorderTop = GetSpinBox63().Value
 
-            _histogram.PD.BorderRight = SpinBox36.Value
+         Case GetSpinBox54().Name
+
+            _histogram.PD.BorderBottom = GetSpinBox54().Value
+
+         Case GetSpinBox43().Name
+
+            _histogram.PD.BorderLeft = GetSpinBox43().Value
+
+         Case GetSpinBox36().Name
+
+            _histogram.PD.BorderRight = GetSpinBox36().Value
 
          Case SpinBox2.Name
 
             _histogram.DTraceLine.FillTransparency = SpinBox2.Value
 
-         Case SpinBox3.Name
+         Case GetSpinBox3().Name
 
-            _histogram.DTraceLine.NumCalcs = SpinBox3.Value
+            _histogram.DTraceLine.NumCalcs = GetSpinBox3().Value
 
-         Case SpinBox45.Name
+         Case GetSpinBox45().Name
 
-            _histogram.DTraceLine.iOption2 = SpinBox45.Value
+            _histogram.DTraceLine.iOption2 = GetSpinBox45().Value
 
-         Case SpinBox53.Name
+         Case GetSpinBox53().Name
 
-            _histogram.HP.MaxUniques = SpinBox53.Value
+            _histogram.HP.MaxUniques = GetSpinBox53().Value
 
-         Case SpinBox62.Name
+         Case GetSpinBox62().Name
 
-            _histogram.HP.BinCountIn = SpinBox62.Value
+            _histogram.HP.BinCountIn = GetSpinBox62().Value
 
-         Case SpinBox12.Name
+         Case GetSpinBox12().Name
 
-            _histogram.FreqPoly.FillTransparency = SpinBox12.Value
+            _histogram.FreqPoly.FillTransparency = GetSpinBox12().Value
 
          Case SpinBox3.Name
 
             _histogram.Normal.FillTransparency = SpinBox3.Value
 
-         Case SpinBox23.Name
+         Case GetSpinBox23().Name
 
-            _histogram.Normal.NumCalcs = SpinBox23.Value
+            _histogram.Normal.NumCalcs = GetSpinBox23().Value
 
          Case SpinBoxSlot3.Name
 
@@ -204,22 +204,22 @@ Partial Public NotInheritable Class HistogramFrm
 
             _histogram.PD.BackgroundTransparency = SpinBoxSlot4.Value
 
-         Case SpinBoxNC46.Name
+         Case GetSpinBoxNC46().Name
 
-            _histogram.Legend.Transparency = SpinBoxNC46.Value
+            _histogram.Legend.Transparency = GetSpinBoxNC46().Value
 
-         Case SpinBox28.Name
+         Case GetSpinBox28().Name
 
             ' Marks that the expression settings changed before the group count is stored.
             ExpressionChanged = 1
 
-            _histogram.Ex.NumGroups = SpinBox28.Value
+            _histogram.Ex.NumGroups = GetSpinBox28().Value
 
-         Case SpinBox26.Name
+         Case GetSpinBox26().Name
 
             ExpressionChanged = 1
 
-            _histogram.Ex.NumPointsPerGroup = SpinBox26.Value
+            _histogram.Ex.NumPointsPerGroup = GetSpinBox26().Value
 
       End Select
 

@@ -11,7 +11,7 @@ Partial Public NotInheritable Class HistogramFrm
     '*******************************************************************
     Private Sub FillLineList(ByVal d As Integer)
 
-        CheckedListBox12.Items.Clear()
+        GetCheckedListBox12().Items.Clear()
         Dim Show As Boolean
 
         Dim j, k As Integer
@@ -30,7 +30,7 @@ Partial Public NotInheritable Class HistogramFrm
                     Show = False
                 Else : Show = True
                 End If
-                CheckedListBox12.Items.Add(StringTable5.GetResourceId(67146) + j.ToString(), Show)
+                GetCheckedListBox12().Items.Add(StringTable5.GetResourceId(67146) + j.ToString(), Show)
             End If
 
         Next j
@@ -44,20 +44,20 @@ Partial Public NotInheritable Class HistogramFrm
                 Show = False
             Else : Show = True
             End If
-            CheckedListBox12.Items.Add(_histogram.Legend.VLab(j).RefLineLabel, Show)
+            GetCheckedListBox12().Items.Add(_histogram.Legend.VLab(j).RefLineLabel, Show)
 
         Next j
 
         ' Setting SelectedIndex on an empty list would throw.
         If k > 0 Then
-            CheckedListBox12.SelectedIndex = 0
+            GetCheckedListBox12().SelectedIndex = 0
         End If
 
 
     End Sub
     Private Sub FillCommentList(ByVal d As Integer)
 
-        CheckedList2.Items.Clear()
+        GetCheckedList2().Items.Clear()
 
         Dim Active As Boolean
 
@@ -67,14 +67,14 @@ Partial Public NotInheritable Class HistogramFrm
         For j = 1 To _histogram.Labs.NumComments
 
             If _histogram.Labs.Comments(j).Active = 0 Then Active = False Else Active = True
-            CheckedList2.Items.Add(_histogram.Labs.Comments(j).Text, Active)
+            GetCheckedList2().Items.Add(_histogram.Labs.Comments(j).Text, Active)
 
         Next
 
         d = SpecialFunctions.Minimum(d, _histogram.Labs.NumComments - 1)
         ' SelectedIndex throws if d is past the last item, so d must stay at or below NumComments
         ' - 1.
-        CheckedList2.SelectedIndex = d
+        GetCheckedList2().SelectedIndex = d
 
     End Sub
     Private Sub OnIndexChanged(ByVal d As Integer)
@@ -94,10 +94,10 @@ Partial Public NotInheritable Class HistogramFrm
         ' the one written to the settings file below.
         AppGlobals.SeriesCount = SaveSeriesCount
 
-        ScreenLayoutHelper.SaveWindowState(Me, CStr(SplitContainer42.SplitterDistance))
+        ScreenLayoutHelper.SaveWindowState(Me, CStr(GetSplitContainer42().SplitterDistance))
         ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(67169), CStr(AppGlobals.SeriesCount), True)
         IsMetaFileExport = True
-        If WorkerState = 1 Then Worker.CancelAsync()
+        If WorkerState = 1 Then GetWorker().CancelAsync()
         If FileUtilities.FileExists(ChartData.SPL.MetaFileName) <> 0 Then
             ' The file is deleted only when WorkerState is 0. When the worker is running (1),
             ' cancellation is only requested and the file stays.
@@ -113,9 +113,9 @@ Partial Public NotInheritable Class HistogramFrm
 
     Private Sub HandleSplitterMoved(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
-        Dim splitter As SplitContainer = MainSplitter
+        Dim splitter As SplitContainer = GetMainSplitter()
         AppHelpers.SetSplitPanelCollapsed(_lastSplitterDistance, splitter)
-        MainSplitter = splitter
+        SetMainSplitter(splitter)
         PicBox_Display()
     End Sub
 

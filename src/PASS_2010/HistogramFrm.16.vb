@@ -37,18 +37,18 @@ Partial Public NotInheritable Class HistogramFrm
             ' SelectedIndex + 1 turns the list position into an index of _tLabIndexes, so list row
             ' 0 reads _tLabIndexes(1). With no row selected SelectedIndex is -1, and entry 0 of
             ' _tLabIndexes is used.
-            Case 23, 25 : _histogram.Legend.TLab(_tLabIndexes(CType(CheckedListBox1, ListBox).SelectedIndex + 1)).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
+            Case 23, 25 : _histogram.Legend.TLab(_tLabIndexes(CType(GetCheckedListBox1(), ListBox).SelectedIndex + 1)).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 26, 28 : _histogram.Legend.VLab(0).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
             ' Same mapping as the TLab case, but through GetCheckedListBox12 and
             ' _verticalLabelIndexes.
-            Case 27, 29 : _histogram.Legend.VLab(_verticalLabelIndexes(CType(CheckedListBox12, ListBox).SelectedIndex + 1)).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
+            Case 27, 29 : _histogram.Legend.VLab(_verticalLabelIndexes(CType(GetCheckedListBox12(), ListBox).SelectedIndex + 1)).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 30, 32 : _histogram.Legend.SLab(0).TxT = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 31, 33
             Case 34 : _histogram.Legend.Label2 = Charting.AppHelpers.DeepClone(_textLineStructure)
             ' Writes the entry's Title, not its TxT. Cases 23 and 25 use the same TLab index but
             ' write TxT.
-            Case 37, 38 : _histogram.Legend.TLab(_tLabIndexes(CType(CheckedListBox1, ListBox).SelectedIndex + 1)).Title = Charting.AppHelpers.DeepClone(_textLineStructure)
-            Case 39, 40 : _histogram.Legend.VLab(_verticalLabelIndexes(CType(CheckedListBox12, ListBox).SelectedIndex + 1)).Title = Charting.AppHelpers.DeepClone(_textLineStructure)
+            Case 37, 38 : _histogram.Legend.TLab(_tLabIndexes(CType(GetCheckedListBox1(), ListBox).SelectedIndex + 1)).Title = Charting.AppHelpers.DeepClone(_textLineStructure)
+            Case 39, 40 : _histogram.Legend.VLab(_verticalLabelIndexes(CType(GetCheckedListBox12(), ListBox).SelectedIndex + 1)).Title = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 41, 42
             Case 43 : _histogram.Legend.Fill = Charting.AppHelpers.DeepClone(_fillStructure)
             Case 44 : _histogram.PD.BackgroundFill = Charting.AppHelpers.DeepClone(_fillStructure)
@@ -204,9 +204,9 @@ Partial Public NotInheritable Class HistogramFrm
             Case 319 : _histogram.Legend.Frame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
             ' The chart's Line collection is read with SelectedIndex + 1, so list row 0 maps to
             ' Line(1).
-            Case 320 : _histogram.Line(CType(CheckedList1, ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 320 : _histogram.Line(CType(GetCheckedList1(), ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
             ' Comments are indexed the same way: list row 0 maps to Comments(1).
-            Case 321 : _histogram.Labs.Comments(CType(CheckedList2, ListBox).SelectedIndex + 1) = Charting.AppHelpers.DeepClone(_textLineStructure)
+            Case 321 : _histogram.Labs.Comments(CType(GetCheckedList2(), ListBox).SelectedIndex + 1) = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 322 To 328
             Case 329 : _histogram.PD.BackgroundFrame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
             Case 330

@@ -247,31 +247,31 @@ Partial Public Class HistogramFrm
 
     Private Sub InitLegendRadios()
         If Not _isReady Then
-            AddHandler Me.RadioButton16.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton15.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton14.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton07.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton25.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton24.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton23.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton10.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton06.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton22.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton21.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton20.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton09.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton05.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton19.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton18.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton17.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton08.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton13.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton12.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton11.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton04.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton03.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton02.CheckedChanged, AddressOf LegendPositionChanged
-            AddHandler Me.RadioButton01.CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton16().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton15().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton14().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton07().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton25().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton24().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton23().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton10().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton06().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton22().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton21().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton20().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton09().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton05().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton19().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton18().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton17().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton08().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton13().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton12().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton11().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton04().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton03().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton02().CheckedChanged, AddressOf LegendPositionChanged
+            AddHandler Me.GetRadioButton01().CheckedChanged, AddressOf LegendPositionChanged
         End If
 
         ' Legend.Inside 0 selects the outside grid and 1 selects the inside grid. Any other Inside
@@ -388,44 +388,44 @@ Partial Public Class HistogramFrm
     ''' </summary>
     Private Sub OnLineSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim isChecked As Boolean
-        Dim index As Integer = CheckedList1.SelectedIndex
-        isChecked = CheckedList1.GetItemChecked(index)
+        Dim index As Integer = GetCheckedList1().SelectedIndex
+        isChecked = GetCheckedList1().GetItemChecked(index)
         Dim lineIndex As Integer = index + 1
         If isChecked Then
             _histogram.Line(lineIndex).Active = 1
-            Panel48.Enabled = True
+            GetPanel48().Enabled = True
         Else
             _histogram.Line(lineIndex).Active = 0
-            Panel48.Enabled = False
+            GetPanel48().Enabled = False
         End If
         ' Option Strict Off allows the line coordinates to convert to text implicitly.
-        TextBox4.Text = _histogram.Line(lineIndex).X1
-        TextBox3.Text = _histogram.Line(lineIndex).X2
-        TextBox22.Text = _histogram.Line(lineIndex).Y1
-        TextBox14.Text = _histogram.Line(lineIndex).Y2
-        Dim lineButton As Global.Controls.SplitButton = SplitButton19
+        GetTextBox4().Text = _histogram.Line(lineIndex).X1
+        GetTextBox3().Text = _histogram.Line(lineIndex).X2
+        GetTextBox22().Text = _histogram.Line(lineIndex).Y1
+        GetTextBox14().Text = _histogram.Line(lineIndex).Y2
+        Dim lineButton As Global.Controls.SplitButton = GetSplitButton19()
         Call Charting.PlotHelpers.DrawLineStyleButton(0, lineButton, _histogram.Line(lineIndex).Line)
         ' The button is redrawn through a local copy and then stored back through SetSplitButton1.
-        SplitButton1 = lineButton
+        SetSplitButton1(lineButton)
     End Sub
 
     Private Sub OnCommentSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Same offset as the line list: comment row 0 is Comments(1).
-        Dim index As Integer = CheckedList2.SelectedIndex + 1
+        Dim index As Integer = GetCheckedList2().SelectedIndex + 1
         ' Only 0 counts as inactive; any other stored value enables the comment panel.
         If _histogram.Labs.Comments(index).Active = 0 Then
-            Panel6.Enabled = False
+            GetPanel6().Enabled = False
         Else
-            Panel6.Enabled = True
+            GetPanel6().Enabled = True
         End If
-        TextBoxSlot2.Text = _histogram.Labs.Comments(index).Text
-        TextBox5.Text = _histogram.Labs.Comments(index).LocationV
-        TextBoxSlot1.Text = _histogram.Labs.Comments(index).LocationH
+        get_TextBoxSlot2().Text = _histogram.Labs.Comments(index).Text
+        GetTextBox5().Text = _histogram.Labs.Comments(index).LocationV
+        get_TextBoxSlot1().Text = _histogram.Labs.Comments(index).LocationH
         ' NumericUpDown.Value is Decimal. Unlike ClampSpinValue, these assignments do not clamp,
         ' so a stored value outside the box's range throws here.
-        SpinBoxSlot2.Value = CDec(_histogram.Labs.Comments(index).Rotation)
-        SpinBox13.Value = CDec(_histogram.Labs.Comments(index).ShiftV)
-        SpinBoxSlot1.Value = CDec(_histogram.Labs.Comments(index).ShiftH)
+        get_SpinBoxSlot2().Value = CDec(_histogram.Labs.Comments(index).Rotation)
+        GetSpinBox13().Value = CDec(_histogram.Labs.Comments(index).ShiftV)
+        get_SpinBoxSlot1().Value = CDec(_histogram.Labs.Comments(index).ShiftH)
         StartBackgroundWork()
     End Sub
 End Class

@@ -19,20 +19,20 @@ Partial Public NotInheritable Class HistogramFrm
             ' CheckedListItemChanged serves all five checked lists, and OnSettingsButtonClick
             ' serves four buttons. Behaviour that differs per control has to come from the sender
             ' argument, not from the handler itself.
-            AddHandler CheckedList2.SelectedIndexChanged, AddressOf OnCommentSelected
-            AddHandler CheckedList1.SelectedIndexChanged, AddressOf OnLineSelected
-            AddHandler CheckedListBox12.SelectedIndexChanged, AddressOf LoadVerticalLabelSettings
-            AddHandler CheckedListBox1.SelectedIndexChanged, AddressOf LoadHorizontalLabelSettings
-            AddHandler CheckedListBox13.SelectedIndexChanged, AddressOf OnEmptyEvent
-            AddHandler CheckedListBox12.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler CheckedListBox1.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler CheckedListBox13.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler CheckedList1.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler CheckedList2.ItemCheck, AddressOf CheckedListItemChanged
-            AddHandler Button33.Click, AddressOf OnSettingsButtonClick
-            AddHandler Button23.Click, AddressOf OnSettingsButtonClick
-            AddHandler Button55.Click, AddressOf OnSettingsButtonClick
-            AddHandler Button43.Click, AddressOf OnSettingsButtonClick
+            AddHandler GetCheckedList2.SelectedIndexChanged, AddressOf OnCommentSelected
+            AddHandler GetCheckedList1.SelectedIndexChanged, AddressOf OnLineSelected
+            AddHandler GetCheckedListBox12.SelectedIndexChanged, AddressOf LoadVerticalLabelSettings
+            AddHandler GetCheckedListBox1.SelectedIndexChanged, AddressOf LoadHorizontalLabelSettings
+            AddHandler GetCheckedListBox13.SelectedIndexChanged, AddressOf OnEmptyEvent
+            AddHandler GetCheckedListBox12.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler GetCheckedListBox1.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler GetCheckedListBox13.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler GetCheckedList1.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler GetCheckedList2.ItemCheck, AddressOf CheckedListItemChanged
+            AddHandler GetButton33.Click, AddressOf OnSettingsButtonClick
+            AddHandler GetButton23.Click, AddressOf OnSettingsButtonClick
+            AddHandler GetButton55.Click, AddressOf OnSettingsButtonClick
+            AddHandler GetButton43.Click, AddressOf OnSettingsButtonClick
         End If
 
         ' Only indices 1 to 4 are filled here, so index 0 of _binLabels is left as it was. The
@@ -66,15 +66,15 @@ Partial Public NotInheritable Class HistogramFrm
         '===================================================================================
         '                           Group - Bin Parameters
         '===================================================================================
-        SyncEnabledWithCheck(CheckBox53, _histogram.HP.CumulativeScale)
-        BindRadioGroup(RadioButton1, RadioButton3, RadioButton2, _histogram.HP.BinType)
-        ClampSpinValue(SpinBox62, _histogram.HP.BinCountIn)
-        ClampSpinValue(SpinBox53, _histogram.HP.MaxUniques)
+        SyncEnabledWithCheck(GetCheckBox53, _histogram.HP.CumulativeScale)
+        BindRadioGroup(GetRadioButton1, GetRadioButton3, GetRadioButton2, _histogram.HP.BinType)
+        ClampSpinValue(GetSpinBox62, _histogram.HP.BinCountIn)
+        ClampSpinValue(GetSpinBox53, _histogram.HP.MaxUniques)
         BindFillButton(SplitButton2, _histogram.HP.Histo.Fill)
         BindLineGroupsButton(SplitButton1, _histogram.HP.Histo.Line)
-        BindTextBox(0, TextBox32, _histogram.HP.BinIntMinStr)
-        BindTextBox(0, TextBox15, _histogram.HP.BinNumMinStr)
-        BindTextBox(0, TextBox23, _histogram.HP.BinNumMaxStr)
+        BindTextBox(0, GetTextBox32, _histogram.HP.BinIntMinStr)
+        BindTextBox(0, GetTextBox15, _histogram.HP.BinNumMinStr)
+        BindTextBox(0, GetTextBox23, _histogram.HP.BinNumMaxStr)
 
         ' This is a second once-only guard on the same _isReady flag as the block at the top. A
         ' handler added outside these guards is attached again on each call.
@@ -84,53 +84,53 @@ Partial Public NotInheritable Class HistogramFrm
 
         SyncEnabledWithCheck(OptionCheckBox1, Panel2, _histogram.HP.Histo.ActiveFill)
         SyncEnabledWithCheck(OptionCheckBox2, Panel1, _histogram.HP.Histo.ActiveLine)
-        SyncEnabledWithCheck(CheckBox4, _histogram.HP.InteriorLines)
-        SyncEnabledWithCheck(CheckBoxNC28, _histogram.Symbols.ShowSymbols)
+        SyncEnabledWithCheck(GetCheckBox4, _histogram.HP.InteriorLines)
+        SyncEnabledWithCheck(GetCheckBoxNC28, _histogram.Symbols.ShowSymbols)
 #End Region
 
 #Region " Group - Titles "
         '===================================================================================
         '                           Group - Titles
         '===================================================================================
-        SyncEnabledWithCheck(CheckBox46, Panel26, _histogram.Labs.TitleTop1.Active)
+        SyncEnabledWithCheck(GetCheckBox46, GetPanel26, _histogram.Labs.TitleTop1.Active)
         ' Three caption lists are shared across the title combos. Top 1 and Left 1 use the first
         ' list, Top 2 and Left 2 use the second, and both bottom and both right titles use the
         ' third.
         Dim captionItems1 As String = StringTable5.GetResourceId(67297)
         Dim captionItems2 As String = StringTable5.GetResourceId(67507)
         Dim captionItems3 As String = StringTable5.GetResourceId(67671)
-        SetComboValue(ComboBox24, captionItems1, _histogram.Labs.TitleTop1.Text)
-        SyncEnabledWithCheck(CheckBox16, Panel410, _histogram.Labs.TitleTop2.Active)
-        SetComboValue(ComboBox4, captionItems2, _histogram.Labs.TitleTop2.Text)
-        SyncEnabledWithCheck(CheckBox22, Panel5, _histogram.Labs.TitleBottom1.Active)
-        SetComboValue(ComboBox52, captionItems3, _histogram.Labs.TitleBottom1.Text)
-        SyncEnabledWithCheck(CheckBox33, Panel35, _histogram.Labs.TitleBottom2.Active)
-        SetComboValue(ComboBox33, captionItems3, _histogram.Labs.TitleBottom2.Text)
-        SyncEnabledWithCheck(NcCheckBox2, NcPanel5, _histogram.Labs.TitleLeft1.Active)
-        SetComboValue(NcComboBox3, captionItems1, _histogram.Labs.TitleLeft1.Text)
-        SyncEnabledWithCheck(NcCheckBox3, NcPanel6, _histogram.Labs.TitleLeft2.Active)
-        SetComboValue(ComboBox12, captionItems2, _histogram.Labs.TitleLeft2.Text)
-        SyncEnabledWithCheck(NcCheckBox1, NcPanel4, _histogram.Labs.TitleRight1.Active)
-        SetComboValue(NcComboBox2, captionItems3, _histogram.Labs.TitleRight1.Text)
-        SyncEnabledWithCheck(NcCheckBox4, NcPanel3, _histogram.Labs.TitleRight2.Active)
-        SetComboValue(NcComboBox1, captionItems3, _histogram.Labs.TitleRight2.Text)
+        SetComboValue(GetComboBox24, captionItems1, _histogram.Labs.TitleTop1.Text)
+        SyncEnabledWithCheck(GetCheckBox16, GetPanel410, _histogram.Labs.TitleTop2.Active)
+        SetComboValue(GetComboBox4, captionItems2, _histogram.Labs.TitleTop2.Text)
+        SyncEnabledWithCheck(GetCheckBox22, GetPanel5, _histogram.Labs.TitleBottom1.Active)
+        SetComboValue(GetComboBox52, captionItems3, _histogram.Labs.TitleBottom1.Text)
+        SyncEnabledWithCheck(GetCheckBox33, GetPanel35, _histogram.Labs.TitleBottom2.Active)
+        SetComboValue(GetComboBox33, captionItems3, _histogram.Labs.TitleBottom2.Text)
+        SyncEnabledWithCheck(GetNcCheckBox2, GetNcPanel5, _histogram.Labs.TitleLeft1.Active)
+        SetComboValue(GetNcComboBox3, captionItems1, _histogram.Labs.TitleLeft1.Text)
+        SyncEnabledWithCheck(GetNcCheckBox3, GetNcPanel6, _histogram.Labs.TitleLeft2.Active)
+        SetComboValue(GetComboBox12, captionItems2, _histogram.Labs.TitleLeft2.Text)
+        SyncEnabledWithCheck(GetNcCheckBox1, GetNcPanel4, _histogram.Labs.TitleRight1.Active)
+        SetComboValue(GetNcComboBox2, captionItems3, _histogram.Labs.TitleRight1.Text)
+        SyncEnabledWithCheck(GetNcCheckBox4, GetNcPanel3, _histogram.Labs.TitleRight2.Active)
+        SetComboValue(GetNcComboBox1, captionItems3, _histogram.Labs.TitleRight2.Text)
 
-        BindButtonClick(Button4)
-        BindButtonClick(Button8)
-        BindButtonClick(Button10)
-        BindButtonClick(Button6)
-        BindButtonClick(Button32)
-        BindButtonClick(Button73)
-        BindButtonClick(Button9)
-        BindButtonClick(Button54)
-        BindButtonClick(NcButton6)
-        BindButtonClick(Button24)
-        BindButtonClick(NcButton4)
-        BindButtonClick(NcButton2)
-        BindButtonClick(NcButton5)
-        BindButtonClick(Button110)
-        BindButtonClick(NcButton3)
-        BindButtonClick(NcButton1)
+        BindButtonClick(GetButton4)
+        BindButtonClick(GetButton8)
+        BindButtonClick(GetButton10)
+        BindButtonClick(GetButton6)
+        BindButtonClick(GetButton32)
+        BindButtonClick(GetButton73)
+        BindButtonClick(GetButton9)
+        BindButtonClick(GetButton54)
+        BindButtonClick(GetNcButton6)
+        BindButtonClick(GetButton24)
+        BindButtonClick(GetNcButton4)
+        BindButtonClick(GetNcButton2)
+        BindButtonClick(GetNcButton5)
+        BindButtonClick(GetButton110)
+        BindButtonClick(GetNcButton3)
+        BindButtonClick(GetNcButton1)
 #End Region
 
 #Region " Group - Axis Labels "
@@ -152,13 +152,13 @@ Partial Public NotInheritable Class HistogramFrm
 
         BindButtonClick(Button4)
         BindButtonClick(Button3)
-        BindButtonClick(ButtonFive)
+        BindButtonClick(GetButtonFive)
         BindButtonClick(Button2)
         BindButtonClick(Button1)
-        BindButtonClick(ButtonEight)
+        BindButtonClick(GetButtonEight)
         BindButtonClick(Button8)
         BindButtonClick(Button7)
-        BindButtonClick(Button152)
+        BindButtonClick(GetButton152)
         BindButtonClick(Button6)
         BindButtonClick(Button5A)
         BindButtonClick(Button2A)
@@ -174,10 +174,10 @@ Partial Public NotInheritable Class HistogramFrm
         ' changing the index moves all six controls together.
         Dim commentIndex As Integer = 1
         BindTextBox(0, TextBoxSlot2, _histogram.Labs.Comments(commentIndex).Text)
-        BindTextBox(0, TextBox5, _histogram.Labs.Comments(commentIndex).LocationV)
+        BindTextBox(0, GetTextBox5, _histogram.Labs.Comments(commentIndex).LocationV)
         BindTextBox(0, TextBoxSlot1, _histogram.Labs.Comments(commentIndex).LocationH)
         ClampSpinValue(SpinBoxSlot2, _histogram.Labs.Comments(commentIndex).Rotation)
-        ClampSpinValue(SpinBox13, _histogram.Labs.Comments(commentIndex).ShiftV)
+        ClampSpinValue(GetSpinBox13, _histogram.Labs.Comments(commentIndex).ShiftV)
         ClampSpinValue(SpinBoxSlot1, _histogram.Labs.Comments(commentIndex).ShiftH)
 #End Region
 
@@ -186,11 +186,11 @@ Partial Public NotInheritable Class HistogramFrm
         '                           Group - Bin Units and Scale
         '===================================================================================
         Dim binUnitTypeItems As String = StringTable5.GetResourceId(67884)
-        BindComboIndex(ComboBox14, binUnitTypeItems, _histogram.HP.BinUnitType)
+        BindComboIndex(GetComboBox14, binUnitTypeItems, _histogram.HP.BinUnitType)
         Dim histoScaleItems As String = StringTable5.GetResourceId(68005)
         BindComboIndex(ComboBox5, histoScaleItems, _histogram.HP.HistoScale)
         Dim binUnitItems As String = StringTable5.GetResourceId(68062)
-        SetComboText(ComboBox23, binUnitItems, _histogram.HP.BinUnitIn)
+        SetComboText(GetComboBox23, binUnitItems, _histogram.HP.BinUnitIn)
 #End Region
 
 #Region " Group - Reference Limits "
@@ -207,10 +207,10 @@ Partial Public NotInheritable Class HistogramFrm
         ' the line-string lists instead.
         refMinItems = StringTable5.GetResourceId(68346)
         SetComboValue(ComboBox3A, refMinItems, _histogram.AxisBottom.Ref.MinLineStr)
-        SetComboValue(ComboFour, refMinItems, _histogram.AxisLeft.Ref.MinLineStr)
+        SetComboValue(GetComboFour, refMinItems, _histogram.AxisLeft.Ref.MinLineStr)
         refMaxItems = StringTable5.GetResourceId(68431)
         SetComboValue(ComboBox2A, refMaxItems, _histogram.AxisBottom.Ref.MaxLineStr)
-        SetComboValue(ComboThree, refMaxItems, _histogram.AxisLeft.Ref.MaxLineStr)
+        SetComboValue(GetComboThree, refMaxItems, _histogram.AxisLeft.Ref.MaxLineStr)
 #End Region
 
 #Region " Group - Crosses Axis "
@@ -229,8 +229,8 @@ Partial Public NotInheritable Class HistogramFrm
         '                           Group - Line1 & Line2
         '===================================================================================
         Dim lineTextItems As String = StringTable5.GetResourceId(68573)
-        SetComboValue(ComboBox27, lineTextItems, _histogram.Line1Hort.Txt)
-        SetComboValue(ComboBox13, lineTextItems, _histogram.Line2Hort.Txt)
+        SetComboValue(GetComboBox27, lineTextItems, _histogram.Line1Hort.Txt)
+        SetComboValue(GetComboBox13, lineTextItems, _histogram.Line2Hort.Txt)
         SetComboValue(ComboBox8, lineTextItems, _histogram.Line1Vert.Txt)
         SetComboValue(ComboBox7, lineTextItems, _histogram.Line2Vert.Txt)
         AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert)
@@ -241,7 +241,7 @@ Partial Public NotInheritable Class HistogramFrm
         '----------------------------------------------------------------------------------
         '                              Axis Lines
         '----------------------------------------------------------------------------------
-        SyncEnabledWithCheck(CheckBoxSeven, PanelTen, _histogram.AxisLeft.Line.Active)
+        SyncEnabledWithCheck(GetCheckBoxSeven, GetPanelTen, _histogram.AxisLeft.Line.Active)
         SyncEnabledWithCheck(CheckBox1, Panel12, _histogram.AxisRight.Line.Active)
         SyncEnabledWithCheck(CheckBox4A, Panel5, _histogram.AxisTop.Line.Active)
         SyncEnabledWithCheck(CheckBox3A, Panel6, _histogram.AxisBottom.Line.Active)
@@ -257,19 +257,19 @@ Partial Public NotInheritable Class HistogramFrm
         '----------------------------------------------------------------------------------
         '                                 Ref
         '----------------------------------------------------------------------------------
-        SyncEnabledWithCheck(CheckBoxFour, PanelFive, _histogram.AxisLeft.Ref.Active)
-        SyncEnabledWithCheck(CheckBoxSix, PanelSeven, _histogram.AxisRight.Ref.Active)
-        SyncEnabledWithCheck(CheckBox2A, Panel104, _histogram.AxisTop.Ref.Active)
-        SyncEnabledWithCheck(CheckBox7, Panel2A, _histogram.AxisBottom.Ref.Active)
-        BindButtonClick(ButtonSix)
-        BindButtonClick(ButtonNine)
-        BindButtonClick(Button162)
+        SyncEnabledWithCheck(GetCheckBoxFour, GetPanelFive, _histogram.AxisLeft.Ref.Active)
+        SyncEnabledWithCheck(GetCheckBoxSix, GetPanelSeven, _histogram.AxisRight.Ref.Active)
+        SyncEnabledWithCheck(CheckBox2A, GetPanel104, _histogram.AxisTop.Ref.Active)
+        SyncEnabledWithCheck(GetCheckBox7, Panel2A, _histogram.AxisBottom.Ref.Active)
+        BindButtonClick(GetButtonSix)
+        BindButtonClick(GetButtonNine)
+        BindButtonClick(GetButton162)
         BindButtonClick(Button3A)
         ' One decimals list is shared by the reference-line combos of all four axes.
         Dim decimalsItems As String = StringTable5.GetResourceId(68666)
-        BindComboIndex(ComboOne, decimalsItems, _histogram.AxisLeft.Ref.DecimalsIn)
-        BindComboIndex(ComboTwo, decimalsItems, _histogram.AxisRight.Ref.DecimalsIn)
-        BindComboIndex(ComboBox6, decimalsItems, _histogram.AxisTop.Ref.DecimalsIn)
+        BindComboIndex(GetComboOne, decimalsItems, _histogram.AxisLeft.Ref.DecimalsIn)
+        BindComboIndex(GetComboTwo, decimalsItems, _histogram.AxisRight.Ref.DecimalsIn)
+        BindComboIndex(GetComboBox6, decimalsItems, _histogram.AxisTop.Ref.DecimalsIn)
         BindComboIndex(ComboBox1A, decimalsItems, _histogram.AxisBottom.Ref.DecimalsIn)
 #End Region
 
@@ -277,26 +277,26 @@ Partial Public NotInheritable Class HistogramFrm
         '----------------------------------------------------------------------------------
         '                              Major / Minor Ticks
         '----------------------------------------------------------------------------------
-        SyncEnabledWithCheck(CheckBoxFive, PanelEight, _histogram.AxisLeft.TickMajor.Active)
-        SyncEnabledWithCheck(CheckBoxThree, PanelSix, _histogram.AxisRight.TickMajor.Active)
-        SyncEnabledWithCheck(CheckBoxTwo, PanelThree, _histogram.AxisLeft.TickMinor.Active)
-        SyncEnabledWithCheck(CheckBoxOne, PanelTwo, _histogram.AxisRight.TickMinor.Active)
-        SyncEnabledWithCheck(CheckBox82, Panel1A, _histogram.AxisTop.TickMajor.Active)
+        SyncEnabledWithCheck(GetCheckBoxFive, GetPanelEight, _histogram.AxisLeft.TickMajor.Active)
+        SyncEnabledWithCheck(GetCheckBoxThree, GetPanelSix, _histogram.AxisRight.TickMajor.Active)
+        SyncEnabledWithCheck(GetCheckBoxTwo, GetPanelThree, _histogram.AxisLeft.TickMinor.Active)
+        SyncEnabledWithCheck(GetCheckBoxOne, GetPanelTwo, _histogram.AxisRight.TickMinor.Active)
+        SyncEnabledWithCheck(GetCheckBox82, Panel1A, _histogram.AxisTop.TickMajor.Active)
         SyncEnabledWithCheck(CheckBox1A, Panel3A, _histogram.AxisBottom.TickMajor.Active)
-        SyncEnabledWithCheck(CheckBox64, Panel8, _histogram.AxisTop.TickMinor.Active)
-        SyncEnabledWithCheck(CheckBox55, panel7, _histogram.AxisBottom.TickMinor.Active)
-        BindButtonClick(ButtonTen)
-        BindButtonClick(ButtonThree)
-        BindButtonClick(ButtonSeven)
-        BindButtonClick(ButtonOne)
+        SyncEnabledWithCheck(GetCheckBox64, GetPanel8, _histogram.AxisTop.TickMinor.Active)
+        SyncEnabledWithCheck(GetCheckBox55, GetPanel7, _histogram.AxisBottom.TickMinor.Active)
+        BindButtonClick(GetButtonTen)
+        BindButtonClick(GetButtonThree)
+        BindButtonClick(GetButtonSeven)
+        BindButtonClick(GetButtonOne)
         BindButtonClick(Button1A)
-        BindButtonClick(Button13)
+        BindButtonClick(GetButton13)
         BindButtonClick(Button4A)
-        BindButtonClick(Button122)
-        BindButtonClick(Button142)
-        BindButtonClick(ButtonFour)
-        BindButtonClick(Button11)
-        BindButtonClick(ButtonTwo)
+        BindButtonClick(GetButton122)
+        BindButtonClick(GetButton142)
+        BindButtonClick(GetButtonFour)
+        BindButtonClick(GetButton11)
+        BindButtonClick(GetButtonTwo)
 #End Region
 
 #Region " Symbols "
@@ -314,16 +314,16 @@ Partial Public NotInheritable Class HistogramFrm
                 Next
         End Select
 
-        BindButtonClick(Button22)
-        BindButtonClick(Button17)
+        BindButtonClick(GetButton22)
+        BindButtonClick(GetButton17)
         BindButtonClick(ButtonSlot5)
         BindButtonClick(ButtonSlot4)
-        BindButtonClick(Button02)
-        BindButtonClick(Button01)
-        BindButtonClick(Button44)
-        BindButtonClick(Button34)
-        BindButtonClick(Button25)
-        BindButtonClick(Button19)
+        BindButtonClick(GetButton02)
+        BindButtonClick(GetButton01)
+        BindButtonClick(GetButton44)
+        BindButtonClick(GetButton34)
+        BindButtonClick(GetButton25)
+        BindButtonClick(GetButton19)
         FillBorderListBox(0)
         FillLegendListBox(0)
         FillOrderListBox(0)
@@ -336,51 +336,51 @@ Partial Public NotInheritable Class HistogramFrm
         SyncEnabledWithCheck(CheckBoxSlot2, PanelSlot3, _histogram.BorderBoxHort.Active)
         SyncEnabledWithCheck(CheckBoxSlot1, PanelSlot2, _histogram.BorderDotHort.Active)
         BindFillButton(SplitButton32, _histogram.DTraceLine.Fill)
-        BindFillButton(SplitButton1, _histogram.FreqPoly.Fill)
+        BindFillButton(GetSplitButton1, _histogram.FreqPoly.Fill)
         BindFillButton(SplitButton5, _histogram.Normal.Fill)
-        ClampSpinValue(SpinBox45, _histogram.DTraceLine.iOption2)
+        ClampSpinValue(GetSpinBox45, _histogram.DTraceLine.iOption2)
         ClampSpinValue(SpinBox2, _histogram.DTraceLine.FillTransparency)
-        ClampSpinValue(SpinBox3, _histogram.DTraceLine.NumCalcs)
-        ClampSpinValue(SpinBox12, _histogram.FreqPoly.FillTransparency)
+        ClampSpinValue(GetSpinBox3, _histogram.DTraceLine.NumCalcs)
+        ClampSpinValue(GetSpinBox12, _histogram.FreqPoly.FillTransparency)
         ClampSpinValue(SpinBox3, _histogram.Normal.FillTransparency)
-        ClampSpinValue(SpinBox23, _histogram.Normal.NumCalcs)
+        ClampSpinValue(GetSpinBox23, _histogram.Normal.NumCalcs)
         SyncEnabledWithCheck(OptionCheckBox6, Panel7, _histogram.DTraceLine.ActiveLine)
         SyncEnabledWithCheck(OptionCheckBox5, Panel52, _histogram.DTraceLine.ActiveFill)
-        SyncEnabledWithCheck(CheckBox27, Panel3, _histogram.FreqPoly.ActiveLine)
-        SyncEnabledWithCheck(CheckBox13, Panel17, _histogram.FreqPoly.ActiveFill)
+        SyncEnabledWithCheck(GetCheckBox27, GetPanel3, _histogram.FreqPoly.ActiveLine)
+        SyncEnabledWithCheck(GetCheckBox13, GetPanel17, _histogram.FreqPoly.ActiveFill)
         SyncEnabledWithCheck(OptionCheckBox8, Panel11, _histogram.Normal.ActiveLine)
         SyncEnabledWithCheck(OptionCheckBox7, Panel9, _histogram.Normal.ActiveFill)
-        SyncEnabledWithCheck(CheckBox3, Panel49, _histogram.MeanLineHort.ActiveLine)
-        SyncEnabledWithCheck(CheckBox23, Panel16, _histogram.PD.ShowBackgroundFrame)
-        SyncEnabledWithCheck(CheckBox14, PanelSlot7, _histogram.PD.ShowBackgroundFill)
+        SyncEnabledWithCheck(GetCheckBox3, GetPanel49, _histogram.MeanLineHort.ActiveLine)
+        SyncEnabledWithCheck(GetCheckBox23, GetPanel16, _histogram.PD.ShowBackgroundFrame)
+        SyncEnabledWithCheck(GetCheckBox14, PanelSlot7, _histogram.PD.ShowBackgroundFill)
         SyncEnabledWithCheck(CheckBoxSlot3, PanelSlot5, _histogram.PD.ShowInteriorFill)
-        BindLineGroupsButton(SplitButton22, _histogram.PD.BackgroundFrame)
-        BindFillButton(SplitButton13, _histogram.PD.BackgroundFill)
+        BindLineGroupsButton(GetSplitButton22, _histogram.PD.BackgroundFrame)
+        BindFillButton(GetSplitButton13, _histogram.PD.BackgroundFill)
         BindFillButton(SplitButtonSlot1, _histogram.PD.InteriorFill)
         ClampSpinValue(SpinBoxSlot4, _histogram.PD.BackgroundTransparency)
         ClampSpinValue(SpinBoxSlot3, _histogram.PD.InteriorTransparency)
-        ClampSpinValue(SpinBox63, _histogram.PD.BorderTop)
-        ClampSpinValue(SpinBox54, _histogram.PD.BorderBottom)
-        ClampSpinValue(SpinBox43, _histogram.PD.BorderLeft)
-        ClampSpinValue(SpinBox36, _histogram.PD.BorderRight)
-        ClampSpinValue(SpinBox16, _histogram.PD.DataHeight)
-        ClampSpinValue(SpinBox2, _histogram.PD.DataWidth)
+        ClampSpinValue(GetSpinBox63, _histogram.PD.BorderTop)
+        ClampSpinValue(GetSpinBox54, _histogram.PD.BorderBottom)
+        ClampSpinValue(GetSpinBox43, _histogram.PD.BorderLeft)
+        ClampSpinValue(GetSpinBox36, _histogram.PD.BorderRight)
+        ClampSpinValue(GetSpinBox16, _histogram.PD.DataHeight)
+        ClampSpinValue(GetSpinBox2, _histogram.PD.DataWidth)
         ' These four panels are always disabled at load, whatever the stored settings hold.
-        Panel33.Enabled = False
-        Panel22.Enabled = False
-        Panel75.Enabled = False
-        panel11.Enabled = False
+        GetPanel33.Enabled = False
+        GetPanel22.Enabled = False
+        GetPanel75.Enabled = False
+        GetPanel11.Enabled = False
         OnIndexChanged(0)
         FillLineList(0)
         ' Setting SelectedIndex on an empty list throws ArgumentOutOfRangeException, so the first
         ' item is selected only when one exists. Any first call has already attached
         ' LoadHorizontalLabelSettings to this list above, so this selection can raise that handler
         ' while the dialog is still loading.
-        If CheckedListBox1.Items.Count > 0 Then
-            CheckedListBox1.SelectedIndex = 0
+        If GetCheckedListBox1.Items.Count > 0 Then
+            GetCheckedListBox1.SelectedIndex = 0
         End If
-        BindButtonClick(ButtonNC62)
-        BindButtonClick(ButtonNC72)
+        BindButtonClick(GetButtonNC62)
+        BindButtonClick(GetButtonNC72)
 #End Region
 
 #Region " Group - Legend "
@@ -388,56 +388,56 @@ Partial Public NotInheritable Class HistogramFrm
         '                           Group - Legend
         '===================================================================================
         InitLegendRadios()
-        SyncEnabledWithCheck(CheckBoxNC78, PanelNC60, _histogram.Legend.Label.Active)
-        SyncEnabledWithCheck(CheckBoxNC68, PanelNC70, _histogram.Legend.Label2.Active)
-        SyncEnabledWithCheck(CheckBoxNC88, _histogram.Legend.Active)
-        SyncEnabledWithCheck(CheckBoxNC56, panelNc52, _histogram.Legend.ShowFrame)
-        SyncEnabledWithCheck(CheckBoxNC50, panelNc40, _histogram.Legend.ShowFill)
-        SyncEnabledWithCheck(CheckBox8, Panel55, Panel83, _histogram.Legend.ShowGroups)
-        SyncEnabledWithCheck(CheckBox44, _histogram.Legend.TLab(1).NewColumn)
-        SyncEnabledWithCheck(CheckBox35, _histogram.Legend.VLab(1).NewColumn)
-        SyncEnabledWithCheck(CheckBox32, Panel47, _histogram.Legend.TLab(1).ShowVertSpace)
-        SyncEnabledWithCheck(CheckBox26, Panel54, _histogram.Legend.VLab(1).ShowVertSpace)
-        SyncEnabledWithCheck(CheckBox2, Panel39, _histogram.Legend.TLab(1).CustomTitle)
-        SyncEnabledWithCheck(CheckBox1, Panel42, _histogram.Legend.VLab(1).CustomTitle)
+        SyncEnabledWithCheck(GetCheckBoxNC78, GetPanelNC60, _histogram.Legend.Label.Active)
+        SyncEnabledWithCheck(GetCheckBoxNC68, GetPanelNC70, _histogram.Legend.Label2.Active)
+        SyncEnabledWithCheck(GetCheckBoxNC88, _histogram.Legend.Active)
+        SyncEnabledWithCheck(GetCheckBoxNC56, GetPanelNC52, _histogram.Legend.ShowFrame)
+        SyncEnabledWithCheck(GetCheckBoxNC50, GetPanelNC40, _histogram.Legend.ShowFill)
+        SyncEnabledWithCheck(GetCheckBox8, GetPanel55, GetPanel83, _histogram.Legend.ShowGroups)
+        SyncEnabledWithCheck(GetCheckBox44, _histogram.Legend.TLab(1).NewColumn)
+        SyncEnabledWithCheck(GetCheckBox35, _histogram.Legend.VLab(1).NewColumn)
+        SyncEnabledWithCheck(GetCheckBox32, GetPanel47, _histogram.Legend.TLab(1).ShowVertSpace)
+        SyncEnabledWithCheck(GetCheckBox26, GetPanel54, _histogram.Legend.VLab(1).ShowVertSpace)
+        SyncEnabledWithCheck(GetCheckBox2, GetPanel39, _histogram.Legend.TLab(1).CustomTitle)
+        SyncEnabledWithCheck(GetCheckBox1, GetPanel42, _histogram.Legend.VLab(1).CustomTitle)
         Dim legendLabelItems As String = StringTable5.GetResourceId(68721)
-        SetComboValue(ComboBoxNC64, legendLabelItems, _histogram.Legend.Label.Text)
-        SetComboValue(ComboBoxNC74, legendLabelItems, _histogram.Legend.Label2.Text)
-        BindFillButton(SplitButton42, _histogram.Legend.Fill)
-        BindLineGroupsButton(SplitButton54, _histogram.Legend.Frame)
-        BindButtonClick(ButtonNC66)
-        BindButtonClick(ButtonNC76)
-        BindButtonClick(Button53)
-        BindButtonClick(Button36)
-        BindButtonClick(Button46)
-        BindButtonClick(Button2)
-        BindButtonClick(Button26)
-        BindButtonClick(Button45)
-        BindButtonClick(Button14)
-        BindButtonClick(Button35)
-        BindButtonClick(Button18)
-        BindButtonClick(Button62)
-        BindButtonClick(Button7)
-        BindButtonClick(Button52)
+        SetComboValue(GetComboBoxNC64, legendLabelItems, _histogram.Legend.Label.Text)
+        SetComboValue(GetComboBoxNC74, legendLabelItems, _histogram.Legend.Label2.Text)
+        BindFillButton(GetSplitButton42, _histogram.Legend.Fill)
+        BindLineGroupsButton(GetSplitButton54, _histogram.Legend.Frame)
+        BindButtonClick(GetButtonNC66)
+        BindButtonClick(GetButtonNC76)
+        BindButtonClick(GetButton53)
+        BindButtonClick(GetButton36)
+        BindButtonClick(GetButton46)
+        BindButtonClick(GetButton2)
+        BindButtonClick(GetButton26)
+        BindButtonClick(GetButton45)
+        BindButtonClick(GetButton14)
+        BindButtonClick(GetButton35)
+        BindButtonClick(GetButton18)
+        BindButtonClick(GetButton62)
+        BindButtonClick(GetButton7)
+        BindButtonClick(GetButton52)
 
         'Example data
-        ClampSpinValue(SpinBox28, _histogram.Ex.NumGroups)
-        ClampSpinValue(SpinBox26, _histogram.Ex.NumPointsPerGroup)
+        ClampSpinValue(GetSpinBox28, _histogram.Ex.NumGroups)
+        ClampSpinValue(GetSpinBox26, _histogram.Ex.NumPointsPerGroup)
         Dim exampleRangeItems As String = StringTable5.GetResourceId(68774)
         ' The numeric limits are turned into text with CStr, which formats with the current
         ' culture. A value such as 2.5 therefore shows as 2,5 where the comma is the decimal
         ' separator.
-        SetComboValue(ComboBox18, exampleRangeItems, CStr(_histogram.Ex.XMin))
-        SetComboValue(ComboBox162, exampleRangeItems, CStr(_histogram.Ex.XMax))
-        SyncEnabledWithCheck(CheckBox37, _histogram.Ex.XIntsOnly)
-        BindButtonClick(Button5)
-        BindButtonClick(Button15)
-        BindButtonClick(Button37)
-        BindButtonClick(Button27)
-        BindButtonClick(Button1)
-        BindButtonClick(Button42)
-        BindButtonClick(Button3)
-        ClampSpinValue(SpinBoxNC46, _histogram.Legend.Transparency)
+        SetComboValue(GetComboBox18, exampleRangeItems, CStr(_histogram.Ex.XMin))
+        SetComboValue(GetComboBox162, exampleRangeItems, CStr(_histogram.Ex.XMax))
+        SyncEnabledWithCheck(GetCheckBox37, _histogram.Ex.XIntsOnly)
+        BindButtonClick(GetButton5)
+        BindButtonClick(GetButton15)
+        BindButtonClick(GetButton37)
+        BindButtonClick(GetButton27)
+        BindButtonClick(GetButton1)
+        BindButtonClick(GetButton42)
+        BindButtonClick(GetButton3)
+        ClampSpinValue(GetSpinBoxNC46, _histogram.Legend.Transparency)
 
         ' The label color-source and width-source lists are each loaded once and shared by the
         ' TLab and VLab combos.
@@ -453,117 +453,117 @@ Partial Public NotInheritable Class HistogramFrm
         Dim labelOrderItems As String = StringTable5.GetResourceId(69479)
         Dim entryDirectionItems As String = StringTable5.GetResourceId(69574)
         Dim numColumnsItems As String = StringTable5.GetResourceId(69607)
-        BindComboIndex(ComboBox15, displayAsSquaresItems, _histogram.Legend.GLabDisplayAsSquares)
-        BindComboIndex(ComboBox22, symSizeItems, _histogram.Legend.GLabUseActualSymSize)
-        BindComboIndex(ComboBox25, labelOrderItems, _histogram.Legend.TLab(1).LabelOrder)
-        BindTextBox(1, TextBox13, _histogram.Legend.TLab(1).CombiningText)
-        BindComboIndex(ComboBox26, numColumnsItems, _histogram.Legend.NumColumns)
-        BindComboIndex(ComboBox32, entryDirectionItems, _histogram.Legend.EntryDirection)
-        BindComboIndex(ComboBox1, vertSpacingItems, _histogram.Legend.VertSpacingType)
-        BindComboIndex(ComboBox3, glabTextSourceItems, _histogram.Legend.GLabTextSource)
-        BindComboIndex(ComboBox5, labColorSourceItems, _histogram.Legend.TLabColorSource)
-        BindComboIndex(ComboBox43, labWidthSourceItems, _histogram.Legend.TLabWidthSource)
-        BindComboIndex(ComboBox42, glabColorSourceItems, _histogram.Legend.GLabColorSource)
-        BindComboIndex(ComboBox16, showSymbolsItems, _histogram.Legend.TLab(1).ShowSymbols)
-        BindComboIndex(ComboBox35, labColorSourceItems, _histogram.Legend.VLabColorSource)
-        BindComboIndex(ComboBox2, labWidthSourceItems, _histogram.Legend.VLabWidthSource)
-        BindComboIndex(ComboBox, legendOrderItems, _histogram.Legend.Order)
+        BindComboIndex(GetComboBox15, displayAsSquaresItems, _histogram.Legend.GLabDisplayAsSquares)
+        BindComboIndex(GetComboBox22, symSizeItems, _histogram.Legend.GLabUseActualSymSize)
+        BindComboIndex(GetComboBox25, labelOrderItems, _histogram.Legend.TLab(1).LabelOrder)
+        BindTextBox(1, GetTextBox13, _histogram.Legend.TLab(1).CombiningText)
+        BindComboIndex(GetComboBox26, numColumnsItems, _histogram.Legend.NumColumns)
+        BindComboIndex(GetComboBox32, entryDirectionItems, _histogram.Legend.EntryDirection)
+        BindComboIndex(GetComboBox1, vertSpacingItems, _histogram.Legend.VertSpacingType)
+        BindComboIndex(GetComboBox3, glabTextSourceItems, _histogram.Legend.GLabTextSource)
+        BindComboIndex(GetComboBox5, labColorSourceItems, _histogram.Legend.TLabColorSource)
+        BindComboIndex(GetComboBox43, labWidthSourceItems, _histogram.Legend.TLabWidthSource)
+        BindComboIndex(GetComboBox42, glabColorSourceItems, _histogram.Legend.GLabColorSource)
+        BindComboIndex(GetComboBox16, showSymbolsItems, _histogram.Legend.TLab(1).ShowSymbols)
+        BindComboIndex(GetComboBox35, labColorSourceItems, _histogram.Legend.VLabColorSource)
+        BindComboIndex(GetComboBox2, labWidthSourceItems, _histogram.Legend.VLabWidthSource)
+        BindComboIndex(GetComboBox, legendOrderItems, _histogram.Legend.Order)
         Dim activeIfGroupsItems As String = StringTable5.GetResourceId(69718)
-        BindComboIndex(ComboBox34, activeIfGroupsItems, _histogram.Legend.ActiveOnlyIfMultiGroups)
+        BindComboIndex(GetComboBox34, activeIfGroupsItems, _histogram.Legend.ActiveOnlyIfMultiGroups)
 
         ' A width source of 0 disables the matching width panel. Any other value, negative
         ' included, enables it. The same rule applies to VLabWidthSource below.
         If _histogram.Legend.TLabWidthSource = 0 Then
-            Panel102.Enabled = False
+            GetPanel102.Enabled = False
         Else
-            Panel102.Enabled = True
+            GetPanel102.Enabled = True
         End If
 
         If _histogram.Legend.VLabWidthSource = 0 Then
-            Panel112.Enabled = False
+            GetPanel112.Enabled = False
         Else
-            Panel112.Enabled = True
+            GetPanel112.Enabled = True
         End If
 
         ' TLab(0) and VLab(0) supply only the width and length spin boxes in this dialog. Every
         ' other legend label control binds entry 1.
-        ClampSpinValue(SpinBox14, _histogram.Legend.TLab(1).VerticalSpace)
-        ClampSpinValue(SpinBox1, _histogram.Legend.VLab(1).VerticalSpace)
-        ClampSpinValue(SpinBox42, _histogram.Legend.TLab(0).Width)
-        ClampSpinValue(SpinBox33, _histogram.Legend.TLab(1).Width)
-        ClampSpinValue(SpinBox5, _histogram.Legend.TLab(0).Length)
-        ClampSpinValue(SpinBox27, _histogram.Legend.TLab(1).Length)
-        ClampSpinValue(SpinBox4, _histogram.Legend.VLab(0).Width)
-        ClampSpinValue(SpinBox55, _histogram.Legend.VLab(0).Length)
-        ClampSpinValue(SpinBox32, _histogram.Legend.VLab(1).Width)
-        ClampSpinValue(SpinBox24, _histogram.Legend.VLab(1).Length)
-        BindTextBox(1, TextBox2, _histogram.Legend.TLab(1).Title.Text)
-        BindTextBox(1, TextBox1, _histogram.Legend.VLab(1).Title.Text)
+        ClampSpinValue(GetSpinBox14, _histogram.Legend.TLab(1).VerticalSpace)
+        ClampSpinValue(GetSpinBox1, _histogram.Legend.VLab(1).VerticalSpace)
+        ClampSpinValue(GetSpinBox42, _histogram.Legend.TLab(0).Width)
+        ClampSpinValue(GetSpinBox33, _histogram.Legend.TLab(1).Width)
+        ClampSpinValue(GetSpinBox5, _histogram.Legend.TLab(0).Length)
+        ClampSpinValue(GetSpinBox27, _histogram.Legend.TLab(1).Length)
+        ClampSpinValue(GetSpinBox4, _histogram.Legend.VLab(0).Width)
+        ClampSpinValue(GetSpinBox55, _histogram.Legend.VLab(0).Length)
+        ClampSpinValue(GetSpinBox32, _histogram.Legend.VLab(1).Width)
+        ClampSpinValue(GetSpinBox24, _histogram.Legend.VLab(1).Length)
+        BindTextBox(1, GetTextBox2, _histogram.Legend.TLab(1).Title.Text)
+        BindTextBox(1, GetTextBox1, _histogram.Legend.VLab(1).Title.Text)
         Dim titleTextItems As String = StringTable5.GetResourceId(67223)
-        SetComboValue(ComboBox36, titleTextItems, _histogram.Legend.TLab(1).TxT.Text)
-        BindTextBox(1, TextBox25, _histogram.Legend.VLab(1).TxT.Text)
-        SyncEnabledWithCheck(CheckBox15, Panel14, _histogram.Legend.TLab(1).ShowByGroups)
-        SyncEnabledWithCheck(CheckBox83, Panel84, _histogram.Legend.TLab(1).CustomFont)
-        SyncEnabledWithCheck(CheckBox73, Panel77, _histogram.Legend.TLab(1).CustomLayout)
-        SyncEnabledWithCheck(CheckBox63, Panel66, _histogram.Legend.TLab(1).CustomWidth)
-        SyncEnabledWithCheck(CheckBox52, Panel53, _histogram.Legend.TLab(1).CustomLength)
-        SyncEnabledWithCheck(CheckBox72, Panel92, _histogram.Legend.VLab(1).CustomFont)
-        SyncEnabledWithCheck(CheckBox6, Panel82, _histogram.Legend.VLab(1).CustomLayout)
-        SyncEnabledWithCheck(CheckBox5, Panel73, _histogram.Legend.VLab(1).CustomWidth)
-        SyncEnabledWithCheck(CheckBox45, Panel67, _histogram.Legend.VLab(1).CustomLength)
-        ClampSpinValue(SpinBox8, _histogram.Legend.MarginInsideLeft)
-        ClampSpinValue(SpinBox44, _histogram.Legend.MarginInsideRight)
-        ClampSpinValue(SpinBox52, _histogram.Legend.MarginInsideTop)
-        ClampSpinValue(SpinBox34, _histogram.Legend.MarginInsideBottom)
-        ClampSpinValue(SpinBox9, _histogram.Legend.MarginInsideBetweenColumns)
-        ClampSpinValue(SpinBox7, _histogram.Legend.MarginInsideBetweenSymText)
-        ClampSpinValue(SpinBox6, _histogram.Legend.MarginBetweenRowSections)
-        ClampSpinValue(SpinBox04, _histogram.Legend.MarginLeft)
-        ClampSpinValue(SpinBox03, _histogram.Legend.MarginRight)
-        ClampSpinValue(SpinBox02, _histogram.Legend.MarginTop)
-        ClampSpinValue(SpinBox05, _histogram.Legend.MarginBottom)
-        ClampSpinValue(SpinBox15, _histogram.Legend.SpacingAfter)
-        ClampSpinValue(SpinBox22, _histogram.Legend.SpacingBefore)
-        ClampSpinValue(SpinBox01, _histogram.Legend.ShiftV)
-        ClampSpinValue(SpinBoxNC86, _histogram.Legend.ShiftH)
+        SetComboValue(GetComboBox36, titleTextItems, _histogram.Legend.TLab(1).TxT.Text)
+        BindTextBox(1, GetTextBox25, _histogram.Legend.VLab(1).TxT.Text)
+        SyncEnabledWithCheck(GetCheckBox15, GetPanel14, _histogram.Legend.TLab(1).ShowByGroups)
+        SyncEnabledWithCheck(GetCheckBox83, GetPanel84, _histogram.Legend.TLab(1).CustomFont)
+        SyncEnabledWithCheck(GetCheckBox73, GetPanel77, _histogram.Legend.TLab(1).CustomLayout)
+        SyncEnabledWithCheck(GetCheckBox63, GetPanel66, _histogram.Legend.TLab(1).CustomWidth)
+        SyncEnabledWithCheck(GetCheckBox52, GetPanel53, _histogram.Legend.TLab(1).CustomLength)
+        SyncEnabledWithCheck(GetCheckBox72, GetPanel92, _histogram.Legend.VLab(1).CustomFont)
+        SyncEnabledWithCheck(GetCheckBox6, GetPanel82, _histogram.Legend.VLab(1).CustomLayout)
+        SyncEnabledWithCheck(GetCheckBox5, GetPanel73, _histogram.Legend.VLab(1).CustomWidth)
+        SyncEnabledWithCheck(GetCheckBox45, GetPanel67, _histogram.Legend.VLab(1).CustomLength)
+        ClampSpinValue(GetSpinBox8, _histogram.Legend.MarginInsideLeft)
+        ClampSpinValue(GetSpinBox44, _histogram.Legend.MarginInsideRight)
+        ClampSpinValue(GetSpinBox52, _histogram.Legend.MarginInsideTop)
+        ClampSpinValue(GetSpinBox34, _histogram.Legend.MarginInsideBottom)
+        ClampSpinValue(GetSpinBox9, _histogram.Legend.MarginInsideBetweenColumns)
+        ClampSpinValue(GetSpinBox7, _histogram.Legend.MarginInsideBetweenSymText)
+        ClampSpinValue(GetSpinBox6, _histogram.Legend.MarginBetweenRowSections)
+        ClampSpinValue(GetSpinBox04, _histogram.Legend.MarginLeft)
+        ClampSpinValue(GetSpinBox03, _histogram.Legend.MarginRight)
+        ClampSpinValue(GetSpinBox02, _histogram.Legend.MarginTop)
+        ClampSpinValue(GetSpinBox05, _histogram.Legend.MarginBottom)
+        ClampSpinValue(GetSpinBox15, _histogram.Legend.SpacingAfter)
+        ClampSpinValue(GetSpinBox22, _histogram.Legend.SpacingBefore)
+        ClampSpinValue(GetSpinBox01, _histogram.Legend.ShiftV)
+        ClampSpinValue(GetSpinBoxNC86, _histogram.Legend.ShiftH)
         RebuildSeriesList()
         BindButtonClick(ButtonSlot3)
         BindButtonClick(ButtonSlot2)
         ' These four text boxes are set to empty on every load rather than taken from the stored
         ' settings.
-        BindTextBox(0, TextBox4, "")
-        BindTextBox(0, TextBox3, "")
-        BindTextBox(0, TextBox22, "")
-        BindTextBox(0, TextBox14, "")
+        BindTextBox(0, GetTextBox4, "")
+        BindTextBox(0, GetTextBox3, "")
+        BindTextBox(0, GetTextBox22, "")
+        BindTextBox(0, GetTextBox14, "")
         PopulateLinesList(0)
         ' The line button shows the settings of Line(1), the first entry.
-        BindLineGroupsButton(SplitButton19, _histogram.Line(1).Line)
+        BindLineGroupsButton(GetSplitButton19, _histogram.Line(1).Line)
 #End Region
 
 #Region " Group - Grids and Lines "
         '===================================================================================
         '                           Group - Grids and Lines
         '===================================================================================
-        SyncEnabledWithCheck(CheckBox5, Panel12, _histogram.AxisLeft.GridMajor.Active)
+        SyncEnabledWithCheck(CheckBox5, GetPanel12, _histogram.AxisLeft.GridMajor.Active)
         SyncEnabledWithCheck(CheckBox4, Panel10, _histogram.AxisLeft.GridMinor.Active)
         SyncEnabledWithCheck(CheckBox6, Panel92, _histogram.Line1Vert.Active)
-        SyncEnabledWithCheck(CheckBox17, Panel8, _histogram.Line2Vert.Active)
-        SyncEnabledWithCheck(CheckBox42, Panel62, _histogram.AxisBottom.GridMajor.Active)
-        SyncEnabledWithCheck(CheckBox25, Panel43, _histogram.AxisBottom.GridMinor.Active)
-        SyncEnabledWithCheck(CheckBox34, Panel59, _histogram.Line1Hort.Active)
-        SyncEnabledWithCheck(CheckBox54, Panel38, _histogram.Line2Hort.Active)
-        BindLineGroupsButton(SplitButton2, _histogram.AxisLeft.GridMajor.Line)
-        BindLineGroupsButton(SplitButton15, _histogram.AxisLeft.GridMinor.Line)
+        SyncEnabledWithCheck(GetCheckBox17, Panel8, _histogram.Line2Vert.Active)
+        SyncEnabledWithCheck(GetCheckBox42, GetPanel62, _histogram.AxisBottom.GridMajor.Active)
+        SyncEnabledWithCheck(GetCheckBox25, GetPanel43, _histogram.AxisBottom.GridMinor.Active)
+        SyncEnabledWithCheck(GetCheckBox34, GetPanel59, _histogram.Line1Hort.Active)
+        SyncEnabledWithCheck(GetCheckBox54, GetPanel38, _histogram.Line2Hort.Active)
+        BindLineGroupsButton(GetSplitButton2, _histogram.AxisLeft.GridMajor.Line)
+        BindLineGroupsButton(GetSplitButton15, _histogram.AxisLeft.GridMinor.Line)
         BindLineGroupsButton(SplitButton42, _histogram.Line1Vert.Line)
         BindLineGroupsButton(SplitButton3, _histogram.Line2Vert.Line)
-        BindLineGroupsButton(SplitButton6, _histogram.AxisBottom.GridMajor.Line)
-        BindLineGroupsButton(SplitButton4, _histogram.AxisBottom.GridMinor.Line)
-        BindLineGroupsButton(SplitButton5, _histogram.Line1Hort.Line)
-        BindLineGroupsButton(SplitButton3, _histogram.Line2Hort.Line)
+        BindLineGroupsButton(GetSplitButton6, _histogram.AxisBottom.GridMajor.Line)
+        BindLineGroupsButton(GetSplitButton4, _histogram.AxisBottom.GridMinor.Line)
+        BindLineGroupsButton(GetSplitButton5, _histogram.Line1Hort.Line)
+        BindLineGroupsButton(GetSplitButton3, _histogram.Line2Hort.Line)
         BindLineGroupsButton(SplitButton4, _histogram.DTraceLine.Line)
-        BindLineGroupsButton(SplitButton24, _histogram.FreqPoly.Line)
+        BindLineGroupsButton(GetSplitButton24, _histogram.FreqPoly.Line)
         BindLineGroupsButton(SplitButton6, _histogram.Normal.Line)
-        BindLineGroupsButton(SplitButton32, _histogram.MeanLineHort.Line)
+        BindLineGroupsButton(GetSplitButton32, _histogram.MeanLineHort.Line)
         ApplyBinTypeSelection()
 #End Region
 
@@ -571,10 +571,10 @@ Partial Public NotInheritable Class HistogramFrm
         Select Case AppGlobals.PointCount
             Case 0
                 SetPanelCollapsed(False)
-                Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Dark, 1.0, True)
+                GetButton68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Dark, 1.0, True)
             Case Else
                 SetPanelCollapsed(True)
-                Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1.0, True)
+                GetButton68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1.0, True)
         End Select
 
         ' This runs last, after every axis check box, panel and combo above has been loaded.

@@ -49,7 +49,7 @@ Partial Public NotInheritable Class HistogramFrm
         LabelTexts(16) = StringTable5.GetResourceId(69820)
 
         ' Attach Text to basic command buttons
-        For Each C As Control In NcPanel1.Controls
+        For Each C As Control In GetNcPanel1().Controls
             Dim CastControl = TryCast(C, Button)
             If CastControl Is Nothing Then
                 Continue For
@@ -62,7 +62,7 @@ Partial Public NotInheritable Class HistogramFrm
         Next
 
         ' Assign text to panel labels
-        For Each Tp As TabPage In MainTabControl.TabPages
+        For Each Tp As TabPage In GetMainTabControl().TabPages
             ' Only labels placed directly on a tab page are captioned; nested ones are skipped.
             For Each C As Control In Tp.Controls
                 Dim CastControl = TryCast(C, PanelLabelTop)
@@ -84,9 +84,9 @@ Partial Public NotInheritable Class HistogramFrm
         Hist = CType(e.Argument(0), HistogramLayout.HistogramType)
         Plot = CType(e.Argument(1), Charting2.ScatterPlotInType)
 
-        Dim Worker As BackgroundWorker = Worker
+        Dim Worker As BackgroundWorker = GetWorker()
         HistogramLayout.RenderHistogram(Plot, Hist, Worker)
-        Worker = Worker
+        SetWorker(Worker)
     End Sub
 
     Private Sub OnBackgroundWorkCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
@@ -143,34 +143,34 @@ Partial Public NotInheritable Class HistogramFrm
 
     Private Sub ApplyBinTypeSelection()
         'Determine User Choice
-        If RadioButton1.Checked = True Then
+        If GetRadioButton1().Checked = True Then
             _histogram.HP.BinType = 0
 
-            Panel56.Enabled = False
-            Panel72.Enabled = False
+            GetPanel56().Enabled = False
+            GetPanel72().Enabled = False
 
-            Label52.Enabled = True
-            SpinBox53.Enabled = True
-        ElseIf RadioButton3.Checked = True Then
+            GetLabel52().Enabled = True
+            GetSpinBox53().Enabled = True
+        ElseIf GetRadioButton3().Checked = True Then
             _histogram.HP.BinType = 1
 
-            Panel56.Enabled = True
-            Panel72.Enabled = False
+            GetPanel56().Enabled = True
+            GetPanel72().Enabled = False
 
             ' The bin count is taken from the spin box only once the form is ready, so loading
             ' does not overwrite the stored value. Math.Abs keeps it non-negative.
-            If _isReady = True Then _histogram.HP.BinCountIn = Math.Abs(CInt(SpinBox62.Value))
+            If _isReady = True Then _histogram.HP.BinCountIn = Math.Abs(CInt(GetSpinBox62().Value))
 
-            Label52.Enabled = False
-            SpinBox53.Enabled = False
-        ElseIf RadioButton2.Checked = True Then
+            GetLabel52().Enabled = False
+            GetSpinBox53().Enabled = False
+        ElseIf GetRadioButton2().Checked = True Then
             _histogram.HP.BinType = 2
 
-            Panel56.Enabled = False
-            Panel72.Enabled = True
+            GetPanel56().Enabled = False
+            GetPanel72().Enabled = True
 
-            Label52.Enabled = False
-            SpinBox53.Enabled = False
+            GetLabel52().Enabled = False
+            GetSpinBox53().Enabled = False
         End If
     End Sub
 
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class HistogramFrm
         Dim I As Integer
 
         'First reset list box to new ordering
-        ListBox1.Items.Clear()
+        GetListBox1().Items.Clear()
         J = _histogram.NumOrder
         ' The array holds NumOrder + 1 slots but 19 captions are written, so NumOrder must be at
         ' least 18. Each Order value must fall in 0 to 18.
@@ -223,43 +223,43 @@ Partial Public NotInheritable Class HistogramFrm
         NoHort(18) = StringTable5.GetResourceId(43051)
 
         For I = 0 To J
-            ListBox1.Items.Add(NoHort(_histogram.Order(I)))
+            GetListBox1().Items.Add(NoHort(_histogram.Order(I)))
         Next I
 
-        ListBox1.SelectedIndex = index
+        GetListBox1().SelectedIndex = index
     End Sub
 
     Private Sub FillLegendListBox(ByVal I As Integer)
 
         'First reset list box to new ordering
-        ListBox12.Items.Clear()
+        GetListBox12().Items.Clear()
         Dim NoHort6 As String() = {StringTable5.GetResourceId(12035), StringTable5.GetResourceId(11367), StringTable5.GetResourceId(45457), StringTable5.GetResourceId(45492), StringTable5.GetResourceId(70503), StringTable5.GetResourceId(45505)}
         Dim J As Integer = 0
         ' Exactly six legend entries; each EntryOrder value must be 0 to 5.
         While J <= 5
 
-            ListBox12.Items.Add(NoHort6(_histogram.Legend.EntryOrder(J)))
+            GetListBox12().Items.Add(NoHort6(_histogram.Legend.EntryOrder(J)))
             J = J + 1
         End While
 
-        ListBox12.SelectedIndex = I
+        GetListBox12().SelectedIndex = I
     End Sub
 
     Private Sub FillBorderListBox(ByVal I As Integer)
         Dim J As Integer
 
         'First reset list box to new ordering
-        ListBoxSlot1.Items.Clear()
+        get_ListBoxSlot1().Items.Clear()
         J = 0
         ' Exactly two border entries; each BorderOrderHort value must index BorderLabels.
         While J <= 1
-            ListBoxSlot1.Items.Add(BorderLabels(_histogram.BorderOrderHort(J)))
+            get_ListBoxSlot1().Items.Add(BorderLabels(_histogram.BorderOrderHort(J)))
 
             J = J + 1
         End While
 
         'Intialize list box selection
-        ListBoxSlot1.SelectedIndex = I
+        get_ListBoxSlot1().SelectedIndex = I
     End Sub
 
     Private Sub RebuildSeriesList()
@@ -271,14 +271,14 @@ Partial Public NotInheritable Class HistogramFrm
 
         ' The previous selection is read before Clear, which resets SelectedIndex. With no
         ' selection, slot 0 is read, which never matches a rebuilt entry.
-        Selected = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+        Selected = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
 
         'Reload line list
-        CheckedListBox1.Items.Clear()
+        GetCheckedListBox1().Items.Clear()
 
         J = 0
-        Panel22.Enabled = False
-        panel11.Enabled = False
+        GetPanel22().Enabled = False
+        GetPanel11().Enabled = False
 
         ' _tLabIndexes maps each 1-based list position to its TLab entry (1 to 5), so list index =
         ' position - 1. Entries past J are left stale and are not read.
@@ -290,7 +290,7 @@ Partial Public NotInheritable Class HistogramFrm
             Else
                 Shown = True
             End If
-            CheckedListBox1.Items.Add(StringTable5.GetResourceId(12035), Shown)
+            GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(12035), Shown)
         End If
 
         If _histogram.DTraceLine.ActiveLine <> 0 Then
@@ -301,7 +301,7 @@ Partial Public NotInheritable Class HistogramFrm
             Else
                 Shown = True
             End If
-            CheckedListBox1.Items.Add(StringTable5.GetResourceId(11367), Shown)
+            GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(11367), Shown)
         End If
 
         If _histogram.FreqPoly.ActiveLine <> 0 Then
@@ -312,7 +312,7 @@ Partial Public NotInheritable Class HistogramFrm
             Else
                 Shown = True
             End If
-            CheckedListBox1.Items.Add(StringTable5.GetResourceId(45457), Shown)
+            GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(45457), Shown)
         End If
 
         If _histogram.Normal.ActiveLine <> 0 Then
@@ -323,7 +323,7 @@ Partial Public NotInheritable Class HistogramFrm
             Else
                 Shown = True
             End If
-            CheckedListBox1.Items.Add(StringTable5.GetResourceId(45492), Shown)
+            GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(45492), Shown)
         End If
 
         If _histogram.MeanLineHort.ActiveLine <> 0 Then
@@ -334,7 +334,7 @@ Partial Public NotInheritable Class HistogramFrm
             Else
                 Shown = True
             End If
-            CheckedListBox1.Items.Add(StringTable5.GetResourceId(70503), Shown)
+            GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(70503), Shown)
         End If
 
         ' With no active lines, the list stays empty and no redraw starts.
@@ -342,7 +342,7 @@ Partial Public NotInheritable Class HistogramFrm
             Found = 0
             For I = 1 To J
                 If _tLabIndexes(I) = Selected Then
-                    CheckedListBox1.SelectedIndex = I - 1
+                    GetCheckedListBox1().SelectedIndex = I - 1
                     Found = 1
                     Exit For
                 End If
@@ -350,7 +350,7 @@ Partial Public NotInheritable Class HistogramFrm
 
             ' If the previous line is no longer listed, the first line is selected.
             If Found = 0 Then
-                CheckedListBox1.SelectedIndex = 0
+                GetCheckedListBox1().SelectedIndex = 0
             End If
 
             StartBackgroundWork()
@@ -358,7 +358,7 @@ Partial Public NotInheritable Class HistogramFrm
     End Sub
 
     Private Sub DisableOutputPanel()
-        Panel33.Enabled = False
+        GetPanel33().Enabled = False
     End Sub
 
     ''' <summary>
@@ -386,7 +386,7 @@ Partial Public NotInheritable Class HistogramFrm
             ' Clearing the queue flag before starting means only requests arriving during this
             ' render cause another one.
             RunPhase = 0
-            Dim Worker As BackgroundWorker = Worker
+            Dim Worker As BackgroundWorker = GetWorker()
             ' The argument order matters: OnBackgroundDoWork reads the histogram from slot 0 and
             ' the chart data from slot 1.
             Worker.RunWorkerAsync(New Object() {_histogram, ChartData})

@@ -85,21 +85,21 @@ Partial Public NotInheritable Class HistogramFrm
     Private Sub WireUpButtons()
         Dim tp As TabPage
         Dim c As Control
-        For Each tp In Me.MainTabControl.TabPages
+        For Each tp In Me.GetMainTabControl().TabPages
             For Each c In tp.Controls
-                Me.BlueBorderPanel2.Controls.Add(c)
+                Me.GetBlueBorderPanel2().Controls.Add(c)
             Next
         Next
 
         Dim ctl1 As Control
-        For Each ctl1 In Me.NcPanel1.Controls
+        For Each ctl1 In Me.GetNcPanel1().Controls
             If TypeOf ctl1 Is ButtonOrange Then
                 Me._buttonCount += 1
                 AddHandler ctl1.MouseDown, AddressOf SelectButton
             End If
         Next
         'Set Initial Button
-        SelectButton(Me.OrangeButton5, New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
+        SelectButton(Me.GetOrangeButton5(), New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
     Private Sub SelectButton(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -128,7 +128,7 @@ Partial Public NotInheritable Class HistogramFrm
 
                 'Make the panel with the same number as the button active
                 Dim c1 As Control
-                For Each c1 In Me.BlueBorderPanel2.Controls
+                For Each c1 In Me.GetBlueBorderPanel2().Controls
                     Dim controlIndex As Integer
                     controlIndex = TextUtilities.ReadIntegerField(c1.Name)
                     ' Only the first panel with a matching number is shown. The loop below
@@ -142,7 +142,7 @@ Partial Public NotInheritable Class HistogramFrm
 
                 'Disable all other panels
                 Dim c As Control
-                For Each c In Me.BlueBorderPanel2.Controls
+                For Each c In Me.GetBlueBorderPanel2().Controls
                     Dim controlIndex As Integer
                     controlIndex = TextUtilities.ReadIntegerField(c.Name)
                     If buttonIndex <> controlIndex Then
@@ -168,7 +168,7 @@ Partial Public NotInheritable Class HistogramFrm
                 Select Case keyData
                     Case Keys.Up
                         Dim cTIU As Control
-                        For Each cTIU In Me.NcPanel1.Controls
+                        For Each cTIU In Me.GetNcPanel1().Controls
                             ' A neighbour is found by exact edge adjacency, so buttons must be
                             ' stacked with no gap. Hidden buttons are skipped.
                             If Not cTIU Is Me._btnOrange1 And cTIU.Visible = True Then
@@ -186,7 +186,7 @@ Partial Public NotInheritable Class HistogramFrm
 
                     Case Keys.Down
                         Dim cTID As Control
-                        For Each cTID In Me.NcPanel1.Controls
+                        For Each cTID In Me.GetNcPanel1().Controls
                             If Not cTID Is Me._btnOrange1 And cTID.Visible = True Then
                                 If TypeOf cTID Is ButtonOrange Then
                                     If cTID.Top = Me._btnOrange1.Bottom Then
@@ -206,11 +206,11 @@ Partial Public NotInheritable Class HistogramFrm
                 ' put at either end.
                 HandledCommand = True
             End If
-        ElseIf (keyData = Keys.Tab) And Me.Button68.Focused Then
+        ElseIf (keyData = Keys.Tab) And Me.GetButton68().Focused Then
             ' PointCount 0 means the template area is collapsed. In that case Tab goes straight
             ' from the header button to the fifth button.
             If AppGlobals.PointCount = 0 Then
-                Me.FifthButton.Focus()
+                Me.GetFifthButton().Focus()
                 HandledCommand = True
             End If
 
@@ -226,22 +226,22 @@ Partial Public NotInheritable Class HistogramFrm
 
 
     Private Sub OnHeaderMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.Button68.ForeColor = System.Drawing.Color.FromArgb(CType(82, Byte), CType(129, Byte), CType(188, Byte))
+        Me.GetButton68().ForeColor = System.Drawing.Color.FromArgb(CType(82, Byte), CType(129, Byte), CType(188, Byte))
         ' The hover icon shows the action a click will do: collapse when expanded, expand when
         ' collapsed.
         If AppGlobals.PointCount <> 0 Then
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Light, 1.0, True)
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Light, 1.0, True)
         Else
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Light, 1.0, True)
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Light, 1.0, True)
         End If
     End Sub
 
     Private Sub OnHeaderMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.Button68.ForeColor = System.Drawing.Color.FromArgb(CType(48, Byte), CType(82, Byte), CType(124, Byte))
+        Me.GetButton68().ForeColor = System.Drawing.Color.FromArgb(CType(48, Byte), CType(82, Byte), CType(124, Byte))
         If AppGlobals.PointCount <> 0 Then
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1.0, True)
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1.0, True)
         Else
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Dark, 1.0, True)
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Dark, 1.0, True)
         End If
     End Sub
 
@@ -261,19 +261,19 @@ Partial Public NotInheritable Class HistogramFrm
         If ShowTemplate Then
             AppGlobals.PointCount = 1
             'Expand the Template if the button is clicked
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Light, 1.0, True)
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Light, 1.0, True)
             ' Expanded, the header is 32 px and the inner panel is 6 less, 26 px. Collapsed, they
             ' are 27 px and 32 px. All values are scaled.
-            Me.PanelCurved62.Height = ScreenLayoutHelper.ScaleY(32)
-            Me.Panel60.Height = Me.PanelCurved62.Height - ScreenLayoutHelper.ScaleY(6)
-            Me.SplitContainer42.Panel1Collapsed = False
+            Me.GetPanelCurved62().Height = ScreenLayoutHelper.ScaleY(32)
+            Me.GetPanel60().Height = Me.GetPanelCurved62().Height - ScreenLayoutHelper.ScaleY(6)
+            Me.GetSplitContainer42().Panel1Collapsed = False
 
         Else
             AppGlobals.PointCount = 0
-            Me.Button68.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Light, 1.0, True)
-            Me.PanelCurved62.Height = ScreenLayoutHelper.ScaleY(27)
-            Me.Panel60.Height = Me.PanelCurved62.Height + ScreenLayoutHelper.ScaleY(5)
-            Me.SplitContainer42.Panel1Collapsed = True
+            Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Light, 1.0, True)
+            Me.GetPanelCurved62().Height = ScreenLayoutHelper.ScaleY(27)
+            Me.GetPanel60().Height = Me.GetPanelCurved62().Height + ScreenLayoutHelper.ScaleY(5)
+            Me.GetSplitContainer42().Panel1Collapsed = True
         End If
 
         ' The state is written to the settings file on every toggle, so it persists between runs.
@@ -295,7 +295,7 @@ Partial Public NotInheritable Class HistogramFrm
     End Sub
 
     Private Sub ClickButton(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.ButtonOrange66.PerformClick()
+        Me.GetButtonOrange66().PerformClick()
     End Sub
 
     Private Sub OnSpaceOrEnterKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -317,14 +317,14 @@ Partial Public NotInheritable Class HistogramFrm
         If _isReady Then
             ' The splitter may only move below its default distance. Anything larger is pulled
             ' back to the default before it is saved.
-            If MainSplitter.SplitterDistance > _defaultSplitterDistance Then
-                MainSplitter.SplitterDistance = _defaultSplitterDistance
+            If GetMainSplitter().SplitterDistance > _defaultSplitterDistance Then
+                GetMainSplitter().SplitterDistance = _defaultSplitterDistance
             End If
-            _lastSplitterDistance = MainSplitter.SplitterDistance
+            _lastSplitterDistance = GetMainSplitter().SplitterDistance
 
-            Dim splitter As SplitContainer = MainSplitter
+            Dim splitter As SplitContainer = GetMainSplitter()
             AppHelpers.SetSplitPanelCollapsed(Me._lastSplitterDistance, splitter)
-            MainSplitter = splitter
+            SetMainSplitter(splitter)
         End If
 
     End Sub

@@ -19,42 +19,42 @@ Partial Public NotInheritable Class HistogramFrm
         ' Disposing the page also takes it out of TabPages, so every later page moves down one
         ' index. Any code that reaches tab pages by index after this line sees the shifted
         ' positions.
-        TabControlNC34.TabPages.Item(2).Dispose()
+        GetTabControlNC34().TabPages.Item(2).Dispose()
 
         Dim ctl, ctlx, ctly, ctlz, ctlw As Control
         ' Values other than 1 and 100 leave these controls as the designer set them.
         Select Case HistogramId
             Case 1
-                OrangeButton13.Visible = False
-                CheckBox8.Text = "Continue"
-                Heading32.LabelText = Charting.StringTable5.GetResourceId(61993)
-                Panel65.Visible = False
-                CheckBox47.Visible = False
-                Panel2.Visible = False
-                Label15.Visible = False
-                ComboBox.Visible = False
+                GetOrangeButton13().Visible = False
+                GetCheckBox8().Text = "Continue"
+                GetHeading32().LabelText = Charting.StringTable5.GetResourceId(61993)
+                GetPanel65().Visible = False
+                GetCheckBox47().Visible = False
+                GetPanel2().Visible = False
+                GetLabel15().Visible = False
+                GetComboBox().Visible = False
                 Panel42.Top = 103
-                Button22.Visible = False
-                Button17.Visible = False
-                label72.Visible = False
-                ComboBox42.Visible = False
-                label63.Visible = False
-                ComboBox3.Visible = False
-                panel11.Visible = False
-                tabPage13.Text = "Summary and Reports"
+                GetButton22().Visible = False
+                GetButton17().Visible = False
+                GetLabel72().Visible = False
+                GetComboBox42().Visible = False
+                GetLabel63().Visible = False
+                GetComboBox3().Visible = False
+                GetPanel11().Visible = False
+                GetTabPage13().Text = "Summary and Reports"
             Case 100
-                OrangeButton13.Visible = True
+                GetOrangeButton13().Visible = True
         End Select
 
         ' The check box is checked for every size mode except Zoom. The picture fills its panel
         ' only in Zoom.
         Select Case Charting.AppGlobals.PictureSizeMode
             Case PictureBoxSizeMode.Zoom
-                CheckBox562.Checked = False
-                PictureBox52.Dock = DockStyle.Fill
+                GetCheckBox562().Checked = False
+                GetPictureBox52().Dock = DockStyle.Fill
             Case Else
-                CheckBox562.Checked = True
-                PictureBox52.Dock = DockStyle.None
+                GetCheckBox562().Checked = True
+                GetPictureBox52().Dock = DockStyle.None
         End Select
 
         ' Mode 0 uses defaults only and ignores InString. Modes 1 and 2 read InString, but only
@@ -110,7 +110,7 @@ Partial Public NotInheritable Class HistogramFrm
             ' The array is filled only in mode 100; in other modes every slot stays Nothing. Five
             ' containers are scanned in turn. A button whose trailing number matches one seen in
             ' an earlier container replaces it in that slot.
-            For Each ctl In Panel78.Controls
+            For Each ctl In GetPanel78().Controls
                 Dim X As SplitButton = TryCast(ctl, SplitButton)
                 If X Is Nothing Then
                 Else
@@ -130,7 +130,7 @@ Partial Public NotInheritable Class HistogramFrm
                     _splitButtonArray(QQ) = CType(ctlx, SplitButton)
                 End If
             Next
-            For Each ctly In Panel21.Controls
+            For Each ctly In GetPanel21().Controls
                 Dim X As SplitButton = TryCast(ctly, SplitButton)
                 If X Is Nothing Then
                 Else
@@ -140,7 +140,7 @@ Partial Public NotInheritable Class HistogramFrm
                     _splitButtonArray(QQ) = CType(ctly, SplitButton)
                 End If
             Next
-            For Each ctlz In ChartPanel.Controls
+            For Each ctlz In GetChartPanel().Controls
                 Dim X As SplitButton = TryCast(ctlz, SplitButton)
                 If X Is Nothing Then
                 Else
@@ -150,7 +150,7 @@ Partial Public NotInheritable Class HistogramFrm
                     _splitButtonArray(QQ) = CType(ctlz, SplitButton)
                 End If
             Next
-            For Each ctlw In PanelSlot01.Controls
+            For Each ctlw In GetPanelSlot01().Controls
                 Dim X As SplitButton = TryCast(ctlw, SplitButton)
                 If X Is Nothing Then
                 Else
@@ -165,7 +165,7 @@ Partial Public NotInheritable Class HistogramFrm
         Charting.ScreenLayoutHelper.ScaleForm(Me)
         SetUpHistogramControls()
         Me.BackColor = Charting.AppGlobals.ColorPalette.FormBackColor
-        Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 770, 618, 770, SplitContainer42.SplitterDistance, CStr(Charting.ScreenLayoutHelper.ScaleX(404)))
+        Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 770, 618, 770, GetSplitContainer42().SplitterDistance, CStr(Charting.ScreenLayoutHelper.ScaleX(404)))
         ' This block runs only on the first load, since _isReady is set afterwards. On a second
         ' load, ScaleX and ScaleY would be applied again to values already scaled, and the
         ' rectangle and images would grow each time.
@@ -173,24 +173,24 @@ Partial Public NotInheritable Class HistogramFrm
             _defaultSplitterDistance = Charting.ScreenLayoutHelper.ScaleX(605)
             ' Both distances start equal, so the default is the first remembered position.
             _lastSplitterDistance = _defaultSplitterDistance
-            MainSplitter.SplitterDistance = _defaultSplitterDistance
+            GetMainSplitter().SplitterDistance = _defaultSplitterDistance
 
-            SideSplitter.SplitterDistance = Charting.ScreenLayoutHelper.ScaleX(117)
+            GetSideSplitter().SplitterDistance = Charting.ScreenLayoutHelper.ScaleX(117)
 
-            MainSplitter.IsSplitterFixed = False
-            SideSplitter.IsSplitterFixed = True
-            SplitContainer42.IsSplitterFixed = False
+            GetMainSplitter().IsSplitterFixed = False
+            GetSideSplitter().IsSplitterFixed = True
+            GetSplitContainer42().IsSplitterFixed = False
 
             If Charting.AppGlobals.PositionBounds.CoverColors = True Then
-                RectangleShape.Location = New Point(Charting.ScreenLayoutHelper.ScaleX(RectangleShape.Left), Charting.ScreenLayoutHelper.ScaleY(RectangleShape.Top) + 1)
-                RectangleShape.Size = New Size(Charting.ScreenLayoutHelper.ScaleX(RectangleShape.Width), Charting.ScreenLayoutHelper.ScaleY(RectangleShape.Height))
+                GetRectangleShape().Location = New Point(Charting.ScreenLayoutHelper.ScaleX(GetRectangleShape().Left), Charting.ScreenLayoutHelper.ScaleY(GetRectangleShape().Top) + 1)
+                GetRectangleShape().Size = New Size(Charting.ScreenLayoutHelper.ScaleX(GetRectangleShape().Width), Charting.ScreenLayoutHelper.ScaleY(GetRectangleShape().Height))
                 ' The same height is passed as both width and height, so the named buttons come
                 ' out square.
-                Dim tabcontrolHeight As Integer = Button32.Height
+                Dim tabcontrolHeight As Integer = GetButton32().Height
                 ButtonHelp.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonHelp.Image, 1, True)
                 ButtonPdf.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonPdf.Image, 1, True)
-                SpinBox53.Left = Label52.Right + 2
-                Charting.ScreenLayoutHelper.ResizeNamedButtons(SideSplitter.Panel2, Charting.StringTable5.GetResourceId(2779), tabcontrolHeight, tabcontrolHeight)
+                GetSpinBox53().Left = GetLabel52().Right + 2
+                Charting.ScreenLayoutHelper.ResizeNamedButtons(GetSideSplitter().Panel2, Charting.StringTable5.GetResourceId(2779), tabcontrolHeight, tabcontrolHeight)
             End If
         End If
 

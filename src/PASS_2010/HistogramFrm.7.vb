@@ -29,43 +29,43 @@ Partial Public Class HistogramFrm
 		' Cases are tested in order, so if two buttons share a Name, the first matching case wins.
 		' A sender that is not a Button throws InvalidCastException here.
 		Select Case CType(d, System.Windows.Forms.Button).Name
-			Case Button32.Name
+			Case GetButton32().Name
 				_intField3 = 101
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62116), _histogram.Labs.TitleTop1, _digitLimit)
 
-			Case Button73.Name
+			Case GetButton73().Name
 				_intField3 = 102
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62153), _histogram.Labs.TitleTop2, _digitLimit)
 
-			Case Button9.Name
+			Case GetButton9().Name
 				_intField3 = 103
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62190), _histogram.Labs.TitleBottom1, _digitLimit)
 
-			Case Button54.Name
+			Case GetButton54().Name
 				_intField3 = 104
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62233), _histogram.Labs.TitleBottom2, _digitLimit)
 
-			Case NcButton5.Name
+			Case GetNcButton5().Name
 				_intField3 = 105
 				Call PlotHelpers.EditTextLayout(0, 1, StringTable5.GetResourceId(62276), _histogram.Labs.TitleLeft1, _digitLimit)
 
-			Case Button110.Name
+			Case GetButton110().Name
 				_intField3 = 106
 				Call PlotHelpers.EditTextLayout(0, 1, StringTable5.GetResourceId(62315), _histogram.Labs.TitleLeft2, _digitLimit)
 
-			Case NcButton3.Name
+			Case GetNcButton3().Name
 				_intField3 = 107
 				Call PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62354), _histogram.Labs.TitleRight1, _digitLimit)
 
-			Case NcButton1.Name
+			Case GetNcButton1().Name
 				_intField3 = 108
 				Call PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62395), _histogram.Labs.TitleRight2, _digitLimit)
 
-			Case Button3.Name
+			Case get_Button3().Name
 				_intField3 = 109
 				Call PlotHelpers.EditTextLayout(0, 2, StringTable5.GetResourceId(62436), _histogram.AxisLeft.Label, _digitLimit)
 
-			Case Button1.Name
+			Case get_Button1().Name
 				_intField3 = 110
 				Call PlotHelpers.EditTextLayout(1, 2, StringTable5.GetResourceId(62481), _histogram.AxisRight.Label, _digitLimit)
 
@@ -77,15 +77,15 @@ Partial Public Class HistogramFrm
 				_intField3 = 112
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62571), _histogram.AxisBottom.Label, _digitLimit)
 
-			Case ButtonFive.Name
+			Case GetButtonFive().Name
 				_intField3 = 113
 				Call PlotHelpers.EditTextLayout(0, 3, StringTable5.GetResourceId(62620), _histogram.AxisLeft.Ref.Label, _digitLimit)
 
-			Case ButtonEight.Name
+			Case GetButtonEight().Name
 				_intField3 = 114
 				Call PlotHelpers.EditTextLayout(1, 3, StringTable5.GetResourceId(62675), _histogram.AxisRight.Ref.Label, _digitLimit)
 
-			Case Button152.Name
+			Case GetButton152().Name
 				_intField3 = 115
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62732), _histogram.AxisTop.Ref.Label, _digitLimit)
 
@@ -93,93 +93,93 @@ Partial Public Class HistogramFrm
 				_intField3 = 116
 				Call PlotHelpers.EditTextLayout(3, 3, StringTable5.GetResourceId(62785), _histogram.AxisBottom.Ref.Label, _digitLimit)
 
-			Case ButtonNC62.Name
+			Case GetButtonNC62().Name
 				_intField3 = 117
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62844), _histogram.Legend.Label, _digitLimit)
 
-			Case ButtonNC72.Name
+			Case GetButtonNC72().Name
 				_intField3 = 118
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62887), _histogram.Legend.Label2, _digitLimit)
 
-			Case Button4.Name
+			Case GetButton4().Name
 				_intField3 = 1
 				' The button goes to the editor and is then written back through its setter. The
 				' cast requires it to be a ButtonNC.
-				Btn = Button4
+				Btn = GetButton4()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop1, StringTable5.GetResourceId(62930), _digitLimit) 'Title
-				Button44 = CType(Btn, ButtonNC)
+				SetButton44(CType(Btn, ButtonNC))
 
-			Case Button8.Name
+			Case GetButton8().Name
 				_intField3 = 2
-				Btn = Button8
+				Btn = GetButton8()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop2, StringTable5.GetResourceId(62997), _digitLimit) 'Title
-				Button8 = CType(Btn, ButtonNC)
+				SetButton8(CType(Btn, ButtonNC))
 
-			Case Button10.Name
+			Case GetButton10().Name
 				_intField3 = 3
-				Btn = Button10
+				Btn = GetButton10()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom1, StringTable5.GetResourceId(63064), _digitLimit) 'Title
-				Button10 = CType(Btn, ButtonNC)
+				SetButton10(CType(Btn, ButtonNC))
 
-			Case Button6.Name
+			Case GetButton6().Name
 				_intField3 = 4
-				Btn = Button6
+				Btn = GetButton6()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleBottom2, StringTable5.GetResourceId(63137), _digitLimit) 'Title
-				Button6 = CType(Btn, ButtonNC)
+				SetButton6(CType(Btn, ButtonNC))
 
-			Case NcButton6.Name
+			Case GetNcButton6().Name
 				_intField3 = 5
-				Btn = NcButton6
+				Btn = GetNcButton6()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleLeft1, StringTable5.GetResourceId(63210), _digitLimit) 'Title
-				NcButton6 = CType(Btn, ButtonNC)
+				SetNcButton6(CType(Btn, ButtonNC))
 
-			Case Button24.Name
+			Case GetButton24().Name
 				_intField3 = 6
-				Btn = Button24
+				Btn = GetButton24()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleLeft2, StringTable5.GetResourceId(63279), _digitLimit) 'Title
-				Button23 = CType(Btn, ButtonNC)
+				SetButton23(CType(Btn, ButtonNC))
 
-			Case NcButton4.Name
+			Case GetNcButton4().Name
 				_intField3 = 7
-				Btn = NcButton4
+				Btn = GetNcButton4()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleRight1, StringTable5.GetResourceId(63348), _digitLimit) 'Title
-				NcButton4 = CType(Btn, ButtonNC)
+				SetNcButton4(CType(Btn, ButtonNC))
 
-			Case NcButton2.Name
+			Case GetNcButton2().Name
 				_intField3 = 8
-				Btn = NcButton2
+				Btn = GetNcButton2()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleRight2, StringTable5.GetResourceId(63419), _digitLimit) 'Title
-				NcButton2 = CType(Btn, ButtonNC)
+				SetNcButton2(CType(Btn, ButtonNC))
 
-			Case ButtonNC66.Name
+			Case GetButtonNC66().Name
 				_intField3 = 9
-				Btn = ButtonNC66
+				Btn = GetButtonNC66()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.Label, StringTable5.GetResourceId(63490), _digitLimit) 'Title
-				ButtonNC67 = CType(Btn, ButtonNC)
+				SetButtonNC67(CType(Btn, ButtonNC))
 
-			Case ButtonNC76.Name
+			Case GetButtonNC76().Name
 				_intField3 = 34
-				Btn = ButtonNC76
+				Btn = GetButtonNC76()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.Label2, StringTable5.GetResourceId(63553), _digitLimit) 'Title
-				ButtonNC77 = CType(Btn, ButtonNC)
+				SetButtonNC77(CType(Btn, ButtonNC))
 
-			Case ButtonSix.Name
+			Case GetButtonSix().Name
 				_intField3 = 10
-				Btn = ButtonSix
+				Btn = GetButtonSix()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisLeft.Ref.Label, StringTable5.GetResourceId(63616), _digitLimit) 'Title
-				ButtonSix = CType(Btn, ButtonNC)
+				SetButtonSix(CType(Btn, ButtonNC))
 
-			Case ButtonNine.Name
+			Case GetButtonNine().Name
 				_intField3 = 11
-				Btn = ButtonNine
+				Btn = GetButtonNine()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisRight.Ref.Label, StringTable5.GetResourceId(63691), _digitLimit) 'Title
-				ButtonNine = CType(Btn, ButtonNC)
+				SetButtonNine(CType(Btn, ButtonNC))
 
-			Case Button162.Name
+			Case GetButton162().Name
 				_intField3 = 12
-				Btn = Button162
+				Btn = GetButton162()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisTop.Ref.Label, StringTable5.GetResourceId(63768), _digitLimit) 'Title
-				Button16 = CType(Btn, ButtonNC)
+				SetButton16(CType(Btn, ButtonNC))
 
 			Case Button3().Name
 				_intField3 = 13
@@ -187,17 +187,17 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Ref.Label, StringTable5.GetResourceId(63841), _digitLimit) 'Title
 				Button3(CType(Btn, ButtonNC))
 
-			Case Button4.Name
+			Case get_Button4().Name
 				_intField3 = 14
-				Btn = Button4
+				Btn = get_Button4()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisLeft.Label, StringTable5.GetResourceId(63920), _digitLimit) 'Title
-				Button4 = CType(Btn, ButtonNC)
+				set_Button4(CType(Btn, ButtonNC))
 
-			Case Button2.Name
+			Case get_Button2().Name
 				_intField3 = 15
-				Btn = Button2
+				Btn = get_Button2()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisRight.Label, StringTable5.GetResourceId(63995), _digitLimit) 'Title
-				Button2 = CType(Btn, ButtonNC)
+				set_Button2(CType(Btn, ButtonNC))
 
 			Case Button8().Name
 				_intField3 = 16
@@ -211,106 +211,106 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Label, StringTable5.GetResourceId(64145), _digitLimit) 'Title
 				Button6(CType(Btn, ButtonNC))
 
-			Case Button26.Name
+			Case GetButton26().Name
 				_intField3 = 22
-				Btn = Button26
+				Btn = GetButton26()
 				' TLab(0) has its own buttons. Other entries are reached through the selected
 				' row's mapped index.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(0).TxT, StringTable5.GetResourceId(64224), _digitLimit) 'Title
-				Button25 = CType(Btn, ButtonNC)
+				SetButton25(CType(Btn, ButtonNC))
 
-			Case Button45.Name
+			Case GetButton45().Name
 				_intField3 = 23
 				' The list is zero-based and the index maps are read from position 1. With no
 				' selection SelectedIndex is -1, so map entry 0 is read. For example, row 2 reads
 				' _tLabIndexes(3).
-				I = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
-				Btn = Button45
+				I = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+				Btn = GetButton45()
 				' The caption uses the mapped bin label, not the list row.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(I).TxT, StringTable5.GetResourceId(64319) & _binLabels(I) & StringTable5.GetResourceId(64362), _digitLimit) 'Title
-				Button42 = CType(Btn, ButtonNC)
+				SetButton42(CType(Btn, ButtonNC))
 
-			Case Button14.Name
+			Case GetButton14().Name
 				_intField3 = 24
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64421), _histogram.Legend.TLab(0).TxT, _digitLimit)
 
-			Case Button35.Name
+			Case GetButton35().Name
 				_intField3 = 25
-				J = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+				J = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64319) & _binLabels(J) & StringTable5.GetResourceId(64486), _histogram.Legend.TLab(J).TxT, _digitLimit)
-			Case Button18.Name
+			Case GetButton18().Name
 				_intField3 = 26
-				Btn = Button18
+				Btn = GetButton18()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), _digitLimit) 'Title
-				Button17 = CType(Btn, ButtonNC)
+				SetButton17(CType(Btn, ButtonNC))
 
-			Case Button62.Name
+			Case GetButton62().Name
 				_intField3 = 27
-				Num = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
-				Btn = Button62
+				Num = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
+				Btn = GetButton62()
 				' The caption shows the mapped index Num, not the row position.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(Num).TxT, StringTable5.GetResourceId(64606) & Num.ToString & StringTable5.GetResourceId(64643), _digitLimit) 'Title
-				Button62 = CType(Btn, ButtonNC)
+				SetButton62(CType(Btn, ButtonNC))
 
-			Case Button7.Name
+			Case GetButton7().Name
 				_intField3 = 28
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _histogram.Legend.VLab(0).TxT, _digitLimit)
 
-			Case Button52.Name
+			Case GetButton52().Name
 				_intField3 = 29
-				Dim Vec1 = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
+				Dim Vec1 = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64606) & Vec1.ToString & StringTable5.GetResourceId(64761), _histogram.Legend.VLab(Vec1).TxT, _digitLimit)
-			Case Button27.Name
+			Case GetButton27().Name
 				_intField3 = 37
-				L = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
-				Btn = Button27
+				L = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+				Btn = GetButton27()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(L).Title, StringTable5.GetResourceId(64788), _digitLimit) 'Title
-				Button22 = CType(Btn, ButtonNC)
+				SetButton22(CType(Btn, ButtonNC))
 
-			Case Button1.Name
+			Case GetButton1().Name
 				_intField3 = 38
-				J = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
+				J = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64881) & J.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.TLab(J).Title, _digitLimit)
-			Case Button42.Name
+			Case GetButton42().Name
 				_intField3 = 39
-				K = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
-				Btn = Button42
+				K = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
+				Btn = GetButton42()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(K).Title, StringTable5.GetResourceId(64959), _digitLimit) 'Title
-				Button4 = CType(Btn, ButtonNC)
+				SetButton4(CType(Btn, ButtonNC))
 
-			Case Button3.Name
+			Case GetButton3().Name
 				_intField3 = 40
-				Num = _verticalLabelIndexes(CheckedListBox12.SelectedIndex + 1)
+				Num = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & Num.ToString & StringTable5.GetResourceId(64932), _histogram.Legend.VLab(Num).Title, _digitLimit)
-			Case ButtonTen.Name
+			Case GetButtonTen().Name
 				_intField3 = 201
-				Btn = ButtonTen
+				Btn = GetButtonTen()
 				Line = _histogram.AxisLeft.Line
 				' The sixth argument is 0 for the left and right axes and 1 for the top and bottom
 				' axes.
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisLeft.TickMajor, StringTable5.GetResourceId(65079), 0, _digitLimit)
-				ButtonTen = CType(Btn, ButtonNC)
+				SetButtonTen(CType(Btn, ButtonNC))
 
-			Case ButtonThree.Name
+			Case GetButtonThree().Name
 				_intField3 = 202
-				Btn = ButtonThree
+				Btn = GetButtonThree()
 				Line = _histogram.AxisLeft.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisLeft.TickMinor, StringTable5.GetResourceId(65128), 0, _digitLimit)
-				ButtonThree = CType(Btn, ButtonNC)
+				SetButtonThree(CType(Btn, ButtonNC))
 
-			Case ButtonSeven.Name
+			Case GetButtonSeven().Name
 				_intField3 = 203
-				Btn = ButtonSeven
+				Btn = GetButtonSeven()
 				Line = _histogram.AxisRight.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisRight.TickMajor, StringTable5.GetResourceId(65177), 0, _digitLimit)
-				ButtonSeven = CType(Btn, ButtonNC)
+				SetButtonSeven(CType(Btn, ButtonNC))
 
-			Case ButtonOne.Name
+			Case GetButtonOne().Name
 				_intField3 = 204
-				Btn = ButtonOne
+				Btn = GetButtonOne()
 				Line = _histogram.AxisRight.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisRight.TickMinor, StringTable5.GetResourceId(65228), 0, _digitLimit)
-				ButtonOne = CType(Btn, ButtonNC)
+				SetButtonOne(CType(Btn, ButtonNC))
 
 			Case Button1().Name
 				_intField3 = 205
@@ -319,12 +319,12 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMajor, StringTable5.GetResourceId(65279), 1, _digitLimit)
 				Button1(CType(Btn, ButtonNC))
 
-			Case Button13.Name
+			Case GetButton13().Name
 				_intField3 = 206
-				Btn = Button13
+				Btn = GetButton13()
 				Line = _histogram.AxisTop.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMinor, StringTable5.GetResourceId(65326), 1, _digitLimit)
-				Button13 = CType(Btn, ButtonNC)
+				SetButton13(CType(Btn, ButtonNC))
 
 			Case Button4().Name
 				_intField3 = 207
@@ -333,20 +333,20 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisBottom.TickMajor, StringTable5.GetResourceId(65373), 1, _digitLimit)
 				Button4(CType(Btn, ButtonNC))
 
-			Case Button122.Name
+			Case GetButton122().Name
 				_intField3 = 208
-				Btn = Button122
+				Btn = GetButton122()
 				Line = _histogram.AxisBottom.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisBottom.TickMinor, StringTable5.GetResourceId(65426), 1, _digitLimit)
-				Button122 = CType(Btn, ButtonNC)
+				SetButton122(CType(Btn, ButtonNC))
 
 			' Either button opens the same horizontal axis dialog.
-			Case Button142.Name, Button11.Name
+			Case GetButton142().Name, GetButton11().Name
 				_intField3 = 217
 				Call HistogramLayout.ShowHistogramDialog(_histogram.AxisTop, _histogram.AxisBottom, _histogram.HP, _intField17, _intField19, StringTable5.GetResourceId(65479), _digitLimit)
 
 			' Either button opens the same vertical axis scale editor.
-			Case ButtonFour.Name, ButtonTwo.Name
+			Case GetButtonFour().Name, GetButtonTwo().Name
 				_intField3 = 218
 				Call PlotHelpers.EditAxisScale(_histogram.AxisLeft, _histogram.AxisRight, _intField18, _intField20, StringTable5.GetResourceId(65544), _digitLimit)
 
@@ -355,26 +355,26 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditAxisExtension(_histogram.Meta, StringTable5.GetResourceId(65609), _digitLimit)
 
 			' This opens the same editor and caption as Button9 but records a different code.
-			Case Button5.Name
+			Case get_Button5().Name
 				_intField3 = 220
 				Call PlotHelpers.EditAxisExtension(_histogram.Meta, StringTable5.GetResourceId(65609), _digitLimit)
 
-			Case ButtonSlot3.Name
+			Case get_ButtonSlot3().Name
 				_intField3 = 314
-				Call PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), ButtonSlot3, _histogram.BorderBoxHort, _digitLimit)
+				Call PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), get_ButtonSlot3(), _histogram.BorderBoxHort, _digitLimit)
 
-			Case ButtonSlot2.Name
+			Case get_ButtonSlot2().Name
 				_intField3 = 316
-				Call PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), ButtonSlot2, _histogram.BorderDotHort, _digitLimit)
+				Call PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), get_ButtonSlot2(), _histogram.BorderDotHort, _digitLimit)
 
-			Case ButtonSlot1.Name
+			Case get_ButtonSlot1().Name
 				_intField3 = 321
-				Btn = ButtonSlot1
+				Btn = get_ButtonSlot1()
 				' Comments are numbered from 1, so the zero-based row is shifted by one.
-				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.Comments(CheckedList2.SelectedIndex + 1), StringTable5.GetResourceId(65696), _digitLimit) 'Title
-				ButtonSlot1 = CType(Btn, ButtonNC)
+				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1), StringTable5.GetResourceId(65696), _digitLimit) 'Title
+				set_ButtonSlot1(CType(Btn, ButtonNC))
 
-			Case Button16.Name
+			Case GetButton16().Name
 				_intField3 = 620
 				' This snapshot lets the symbols be restored if the estimation dialog leaves
 				' _intField16 at 0.
@@ -392,7 +392,7 @@ Partial Public Class HistogramFrm
 						Call AxisTextDrawing.DrawSymbolByShape(3, _histogram.Symbols.Group(K1), _splitButtonArray(K1).Image)
 					Next K1
 				End If
-			Case Button33.Name
+			Case GetButton33().Name
 				' Adding a line grows the array to upper bound NumLines, and the new line becomes
 				' the last one.
 				_histogram.NumLines = _histogram.NumLines + 1
@@ -436,8 +436,8 @@ Partial Public Class HistogramFrm
 				' Both line lists are rebuilt with NumLines - 1, the new entry's zero-based row.
 				PopulateLinesList(_histogram.NumLines - 1)
 				FillLineList(_histogram.NumLines - 1)
-			Case Button23.Name
-				Vec = CheckedList1.SelectedIndex + 1
+			Case GetButton23().Name
+				Vec = GetCheckedList1().SelectedIndex + 1
 				' At least one line is always kept. The same position is removed from both the
 				' lines and the legend's vertical labels, so the two stay aligned.
 				If _histogram.NumLines > 1 And Vec >= 0 Then
@@ -446,7 +446,7 @@ Partial Public Class HistogramFrm
 					PopulateLinesList(_histogram.NumLines - 1)
 					FillLineList(_histogram.NumLines - 1)
 				End If
-			Case Button55.Name
+			Case GetButton55().Name
 				' A new comment copies the style of the previous last comment, then has its
 				' activity, shifts, rotation and locations reset.
 				_histogram.Labs.NumComments = _histogram.Labs.NumComments + 1
@@ -463,18 +463,18 @@ Partial Public Class HistogramFrm
 				' comment ends in "4".
 				_histogram.Labs.Comments(Vec).Text = StringTable5.GetResourceId(65749) & _histogram.Labs.NumComments.ToString
 				FillCommentList(_histogram.Labs.NumComments - 1)
-			Case Button43.Name
-				Vec = CheckedList2.SelectedIndex + 1
+			Case GetButton43().Name
+				Vec = GetCheckedList2().SelectedIndex + 1
 				' At least one comment is always kept.
 				If _histogram.Labs.NumComments > 1 And Vec >= 0 Then
 					Call AxisTextDrawing.RemoveAt(_histogram.Labs.NumComments, Vec, _histogram.Labs.Comments)
 					' The list is refilled with the removed comment's zero-based row selected.
 					FillCommentList(Vec - 1)
 				End If
-			Case Button22.Name
+			Case GetButton22().Name
 				' Rows 0 and 1 cannot move up. Exit Sub leaves before the OK check, so no redraw
 				' happens.
-				Vec = CheckedListBox13.SelectedIndex + 1
+				Vec = GetCheckedListBox13().SelectedIndex + 1
 				Select Case Vec
 					Case 0, 1 'Bottom Line can't be moved
 						OK = False 'Default = True: False to inhibit further processing
@@ -486,11 +486,11 @@ Partial Public Class HistogramFrm
 						Call SpecialFunctions.SwapIntValues(_histogram.Legend.GroupOrder(Vec), _histogram.Legend.GroupOrder(Vec - 1))
 						OnIndexChanged(Vec - 2)
 				End Select
-			Case Button17.Name
+			Case GetButton17().Name
 				' The last entry (Vec = NumSyms) cannot move down, and this case also exits
 				' without a redraw.
 				Num = _histogram.NumSyms
-				Vec = CheckedListBox13.SelectedIndex + 1
+				Vec = GetCheckedListBox13().SelectedIndex + 1
 				Select Case Vec
 					Case Num
 						OK = False 'Default = True: False to inhibit further processing
@@ -501,42 +501,42 @@ Partial Public Class HistogramFrm
 						Call SpecialFunctions.SwapIntValues(_histogram.Legend.GroupOrder(Vec), _histogram.Legend.GroupOrder(Vec + 1))
 						OnIndexChanged(Vec)
 				End Select
-			Case ButtonSlot5.Name
-				Lst = ListBoxSlot1
+			Case get_ButtonSlot5().Name
+				Lst = get_ListBoxSlot1()
 				' OK is checked after the Select, so if this helper clears it there is no redraw.
 				Call PlotHelpers.ReorderListBoxItems(0, 1, _histogram.BorderOrderHort, Lst, OK)
-				ListBoxSlot1 = Lst
-			Case ButtonSlot4.Name
-				Lst = ListBoxSlot1
+				set_ListBoxSlot1(Lst)
+			Case get_ButtonSlot4().Name
+				Lst = get_ListBoxSlot1()
 				Call PlotHelpers.ReorderListBoxItems(1, 1, _histogram.BorderOrderHort, Lst, OK)
-				ListBoxSlot1 = Lst
+				set_ListBoxSlot1(Lst)
 
-			Case Button02.Name
-				Lst = ListBox12
+			Case GetButton02().Name
+				Lst = GetListBox12()
 				Call PlotHelpers.ReorderListBoxItems(0, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				ListBox1 = Lst
-			Case Button01.Name
-				Lst = ListBox12
+				SetListBox1(Lst)
+			Case GetButton01().Name
+				Lst = GetListBox12()
 				Call PlotHelpers.ReorderListBoxItems(1, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				ListBox1 = Lst
+				SetListBox1(Lst)
 
-			Case Button44.Name
-				Lst = ListBox1
+			Case GetButton44().Name
+				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(0, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				ListBox12 = Lst
-			Case Button34.Name
-				Lst = ListBox1
+				SetListBox12(Lst)
+			Case GetButton34().Name
+				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(1, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				ListBox12 = Lst
-			Case Button25.Name
-				Lst = ListBox1
+				SetListBox12(Lst)
+			Case GetButton25().Name
+				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(2, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				ListBox12 = Lst
-			Case Button19.Name
-				Lst = ListBox1
+				SetListBox12(Lst)
+			Case GetButton19().Name
+				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(3, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				ListBox12 = Lst
-			Case Button5.Name
+				SetListBox12(Lst)
+			Case GetButton5().Name
 
 				' _intField3 keeps its previous value in this case.
 				ExpressionChanged = 1

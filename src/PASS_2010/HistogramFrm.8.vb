@@ -17,25 +17,25 @@ Partial Public NotInheritable Class HistogramFrm
         Select Case CType(s, ComboBox).Name
             ' This edits the label of the item currently selected in the checked list, not the one
             ' most recently checked.
-            Case ComboBox36.Name : _histogram.Legend.TLab(_tLabIndexes(CheckedListBox1.SelectedIndex + 1)).TxT.Text = ComboBox36.Text
-            Case ComboBox4.Name : _histogram.AxisLeft.Label.Text = ComboBox4.Text
-            Case ComboBox3.Name : _histogram.AxisRight.Label.Text = ComboBox3.Text
+            Case GetComboBox36().Name : _histogram.Legend.TLab(_tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)).TxT.Text = GetComboBox36().Text
+            Case get_ComboBox4().Name : _histogram.AxisLeft.Label.Text = get_ComboBox4().Text
+            Case get_ComboBox3().Name : _histogram.AxisRight.Label.Text = get_ComboBox3().Text
             Case ComboBox7().Name : _histogram.AxisTop.Label.Text = ComboBox7().Text
             Case ComboBox6().Name : _histogram.AxisBottom.Label.Text = ComboBox6().Text
-            Case ComboBox24.Name : _histogram.Labs.TitleTop1.Text = ComboBox24.Text
-            Case ComboBox4.Name : _histogram.Labs.TitleTop2.Text = ComboBox4.Text
-            Case ComboBox52.Name : _histogram.Labs.TitleBottom1.Text = ComboBox52.Text
-            Case ComboBox33.Name : _histogram.Labs.TitleBottom2.Text = ComboBox33.Text
-            Case NcComboBox3.Name : _histogram.Labs.TitleLeft1.Text = NcComboBox3.Text
-            Case ComboBox12.Name : _histogram.Labs.TitleLeft2.Text = ComboBox12.Text
-            Case NcComboBox2.Name : _histogram.Labs.TitleRight1.Text = NcComboBox2.Text
-            Case NcComboBox1.Name : _histogram.Labs.TitleRight2.Text = NcComboBox1.Text
-            Case ComboBoxNC64.Name : _histogram.Legend.Label.Text = ComboBoxNC64.Text
-            Case ComboBoxNC74.Name : _histogram.Legend.Label2.Text = ComboBoxNC74.Text
-            Case ComboBox6.Name
+            Case GetComboBox24().Name : _histogram.Labs.TitleTop1.Text = GetComboBox24().Text
+            Case GetComboBox4().Name : _histogram.Labs.TitleTop2.Text = GetComboBox4().Text
+            Case GetComboBox52().Name : _histogram.Labs.TitleBottom1.Text = GetComboBox52().Text
+            Case GetComboBox33().Name : _histogram.Labs.TitleBottom2.Text = GetComboBox33().Text
+            Case GetNcComboBox3().Name : _histogram.Labs.TitleLeft1.Text = GetNcComboBox3().Text
+            Case GetComboBox12().Name : _histogram.Labs.TitleLeft2.Text = GetComboBox12().Text
+            Case GetNcComboBox2().Name : _histogram.Labs.TitleRight1.Text = GetNcComboBox2().Text
+            Case GetNcComboBox1().Name : _histogram.Labs.TitleRight2.Text = GetNcComboBox1().Text
+            Case GetComboBoxNC64().Name : _histogram.Legend.Label.Text = GetComboBoxNC64().Text
+            Case GetComboBoxNC74().Name : _histogram.Legend.Label2.Text = GetComboBoxNC74().Text
+            Case get_ComboBox6().Name
                 ' Left and right share one reference maximum; the right axis copies the left after
                 ' assignment so the two stay equal.
-                _histogram.AxisLeft.Ref.MaxHold = ComboBox6.Text
+                _histogram.AxisLeft.Ref.MaxHold = get_ComboBox6().Text
                 _histogram.AxisRight.Ref.MaxHold = _histogram.AxisLeft.Ref.MaxHold
             Case ComboBox8().Name
                 ' Bottom and top are kept in step the same way for their limits and reference
@@ -45,11 +45,11 @@ Partial Public NotInheritable Class HistogramFrm
             Case ComboBox9().Name
                 _histogram.AxisBottom.Ref.MinHold = ComboBox9().Text
                 _histogram.AxisTop.Ref.MinHold = _histogram.AxisBottom.Ref.MinHold
-            Case ComboThree.Name
-                _histogram.AxisLeft.Ref.MaxLineStr = ComboThree.Text
+            Case GetComboThree().Name
+                _histogram.AxisLeft.Ref.MaxLineStr = GetComboThree().Text
                 _histogram.AxisRight.Ref.MaxLineStr = _histogram.AxisLeft.Ref.MaxLineStr
-            Case ComboFour.Name
-                _histogram.AxisLeft.Ref.MinLineStr = ComboFour.Text
+            Case GetComboFour().Name
+                _histogram.AxisLeft.Ref.MinLineStr = GetComboFour().Text
                 _histogram.AxisRight.Ref.MinLineStr = _histogram.AxisLeft.Ref.MinLineStr
             Case ComboBox2().Name
                 _histogram.AxisBottom.Ref.MaxLineStr = ComboBox2().Text
@@ -59,22 +59,22 @@ Partial Public NotInheritable Class HistogramFrm
                 _histogram.AxisTop.Ref.MinLineStr = _histogram.AxisBottom.Ref.MinLineStr
             Case ComboBox5().Name : _histogram.AxisBottom.CrossesAxis = ComboBox5().Text
             Case ComboBox4().Name : _histogram.AxisTop.CrossesAxis = ComboBox4().Text
-            Case ComboBox1.Name : _histogram.AxisLeft.CrossesAxis = ComboBox1.Text
-            Case ComboBox2.Name : _histogram.AxisRight.CrossesAxis = ComboBox2.Text
-            Case ComboBox18.Name
+            Case get_ComboBox1().Name : _histogram.AxisLeft.CrossesAxis = get_ComboBox1().Text
+            Case get_ComboBox2().Name : _histogram.AxisRight.CrossesAxis = get_ComboBox2().Text
+            Case GetComboBox18().Name
                 ' The flag is set before the conversion, and CType throws InvalidCastException
                 ' when the text is empty or not a number.
                 ExpressionChanged = 1
-                _histogram.Ex.XMin = CType(ComboBox18.Text, Double)
-            Case ComboBox162.Name
+                _histogram.Ex.XMin = CType(GetComboBox18().Text, Double)
+            Case GetComboBox162().Name
                 ExpressionChanged = 1
-                _histogram.Ex.XMax = CType(ComboBox162.Text, Double)
+                _histogram.Ex.XMax = CType(GetComboBox162().Text, Double)
             ' All four reference lines are passed each time, so the extra lines are rebuilt in
             ' full; the legend labels are rebuilt afterward.
-            Case ComboBox27.Name : _histogram.Line1Hort.Txt = ComboBox27.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
-            Case ComboBox13.Name : _histogram.Line2Hort.Txt = ComboBox13.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
-            Case ComboBox8.Name : _histogram.Line1Vert.Txt = ComboBox8.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
-            Case ComboBox7.Name : _histogram.Line2Vert.Txt = ComboBox7.Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case GetComboBox27().Name : _histogram.Line1Hort.Txt = GetComboBox27().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case GetComboBox13().Name : _histogram.Line2Hort.Txt = GetComboBox13().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case get_ComboBox8().Name : _histogram.Line1Vert.Txt = get_ComboBox8().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
+            Case get_ComboBox7().Name : _histogram.Line2Vert.Txt = get_ComboBox7().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()
         End Select
         ' This redraws after every box handled here, including boxes that match no case.
         StartBackgroundWork()
@@ -87,7 +87,7 @@ Partial Public NotInheritable Class HistogramFrm
     Private Sub CheckedListItemChanged(ByVal s As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
         Dim SomeVar, SomeVar1 As Integer
         Select Case CType(s, CheckedListBox).Name
-            Case CheckedListBox1.Name
+            Case GetCheckedListBox1().Name
                 SomeVar = _tLabIndexes(e.Index + 1)
                 ' Only mapped numbers from 1 to NumTLab are applied; anything else changes nothing
                 ' and skips the redraw.
@@ -96,48 +96,48 @@ Partial Public NotInheritable Class HistogramFrm
                         Case CheckState.Unchecked
                             _histogram.Legend.TLab(SomeVar).Show = 0
                             ' These panels are enabled or disabled to match the item just toggled.
-                            Panel22.Enabled = False : panel11.Enabled = False
+                            GetPanel22().Enabled = False : GetPanel11().Enabled = False
                         Case Else
                             _histogram.Legend.TLab(SomeVar).Show = 1
-                            Panel22.Enabled = True : panel11.Enabled = True
+                            GetPanel22().Enabled = True : GetPanel11().Enabled = True
                     End Select
                     StartBackgroundWork()
                 End If
-            Case CheckedListBox12.Name
+            Case GetCheckedListBox12().Name
                 SomeVar1 = _verticalLabelIndexes(e.Index + 1)
                 If SomeVar1 <= _histogram.Legend.NumVLab And SomeVar1 > 0 Then
                     Select Case e.NewValue
                         Case CheckState.Unchecked
                             _histogram.Legend.VLab(SomeVar1).Show = 0
-                            Panel33.Enabled = False
+                            GetPanel33().Enabled = False
                         Case Else
                             _histogram.Legend.VLab(SomeVar1).Show = 1
-                            Panel33.Enabled = True
+                            GetPanel33().Enabled = True
                     End Select
                     StartBackgroundWork()
                 End If
-            Case CheckedList1.Name
+            Case GetCheckedList1().Name
                 Select Case e.NewValue
                     Case CheckState.Unchecked
                         ' Lines are numbered from 1, so list index 2 toggles Line(3).
                         _histogram.Line(e.Index + 1).Active = 0
-                        Panel48.Enabled = False
+                        GetPanel48().Enabled = False
                     Case Else
                         _histogram.Line(e.Index + 1).Active = 1
-                        Panel48.Enabled = True
+                        GetPanel48().Enabled = True
                 End Select
                 ' The line list is refilled after the change, before the redraw.
                 FillLineList(_histogram.NumLines - 1)
                 StartBackgroundWork()
-            Case CheckedList2.Name
+            Case GetCheckedList2().Name
                 SomeVar = e.Index + 1
                 Select Case e.NewValue
                     Case CheckState.Unchecked
                         _histogram.Labs.Comments(SomeVar).Active = 0
-                        Panel6.Enabled = False
+                        GetPanel6().Enabled = False
                     Case Else
                         _histogram.Labs.Comments(SomeVar).Active = 1
-                        Panel6.Enabled = True
+                        GetPanel6().Enabled = True
                 End Select
                 StartBackgroundWork()
         End Select
@@ -148,7 +148,7 @@ Partial Public NotInheritable Class HistogramFrm
         Select Case CType(s, ComboBox).Name
             ' Only the bin unit box is handled, but the redraw below runs for any box wired to
             ' this handler.
-            Case ComboBox23.Name : _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(ComboBox23.Text)
+            Case GetComboBox23().Name : _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(GetComboBox23().Text)
         End Select
         StartBackgroundWork()
     End Sub

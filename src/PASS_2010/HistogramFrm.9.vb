@@ -17,106 +17,106 @@ Inherits System.Windows.Forms.Form
             ' Senders are matched by Name, so each radio button must have a distinct name.
             ' DirectCast throws if the sender is not a RadioButton.
             Select Case DirectCast(sender, RadioButton).Name
-                Case RadioButton16.Name
+                Case GetRadioButton16().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 0
 
-                Case RadioButton15.Name
+                Case GetRadioButton15().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 1
 
-                Case RadioButton14.Name
+                Case GetRadioButton14().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 2
 
-                Case RadioButton13.Name
+                Case GetRadioButton13().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 3
 
-                Case RadioButton12.Name
+                Case GetRadioButton12().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 4
 
-                Case RadioButton11.Name
+                Case GetRadioButton11().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 5
 
-                Case RadioButton07.Name
+                Case GetRadioButton07().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 6
 
-                Case RadioButton06.Name
+                Case GetRadioButton06().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 7
 
-                Case RadioButton05.Name
+                Case GetRadioButton05().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 8
 
-                Case RadioButton10.Name
+                Case GetRadioButton10().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 9
 
-                Case RadioButton09.Name
+                Case GetRadioButton09().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 10
 
-                Case RadioButton08.Name
+                Case GetRadioButton08().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 11
 
-                Case RadioButton04.Name
+                Case GetRadioButton04().Name
                     ' Outside placements use positions 0 to 11 and 13 to 16, with 12 skipped.
                     ' Inside placements use only 0 to 5, 7, 12 and 10. Keep each button's pair as
                     ' written rather than assuming the numbers run in order.
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 13
 
-                Case RadioButton03.Name
+                Case GetRadioButton03().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 14
 
-                Case RadioButton02.Name
+                Case GetRadioButton02().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 15
 
-                Case RadioButton01.Name
+                Case GetRadioButton01().Name
                     _histogram.Legend.Inside = 0
                     _histogram.Legend.Position = 16
 
-                Case RadioButton25.Name
+                Case GetRadioButton25().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 0
 
-                Case RadioButton24.Name
+                Case GetRadioButton24().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 1
 
-                Case RadioButton23.Name
+                Case GetRadioButton23().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 2
 
-                Case RadioButton19.Name
+                Case GetRadioButton19().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 3
 
-                Case RadioButton18.Name
+                Case GetRadioButton18().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 4
 
-                Case RadioButton17.Name
+                Case GetRadioButton17().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 5
 
-                Case RadioButton22.Name
+                Case GetRadioButton22().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 7
 
-                Case RadioButton21.Name
+                Case GetRadioButton21().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 12
 
-                Case RadioButton20.Name
+                Case GetRadioButton20().Name
                     _histogram.Legend.Inside = 1
                     _histogram.Legend.Position = 10
             End Select
@@ -132,15 +132,15 @@ Inherits System.Windows.Forms.Form
         End If
         If DirectCast(sender, RadioButton).Checked Then
             Select Case DirectCast(sender, RadioButton).Name
-                Case RadioButton1.Name
+                Case GetRadioButton1().Name
                     ' All three buttons apply the same bin type selection. The choice is read
                     ' there rather than from the sender.
                     ApplyBinTypeSelection()
 
-                Case RadioButton3.Name
+                Case GetRadioButton3().Name
                     ApplyBinTypeSelection()
 
-                Case RadioButton2.Name
+                Case GetRadioButton2().Name
                     ApplyBinTypeSelection()
             End Select
 
@@ -156,92 +156,92 @@ Inherits System.Windows.Forms.Form
         Dim ident, ident2 As Integer
 
         Select Case DirectCast(sender, ComboBox).Name
-            Case ComboBox35.Name
+            Case GetComboBox35().Name
                 ' Most settings store SelectedIndex directly. The order of items in each combo box
                 ' must therefore match the setting values it stands for.
-                _histogram.Legend.VLabColorSource = ComboBox35.SelectedIndex
+                _histogram.Legend.VLabColorSource = GetComboBox35().SelectedIndex
 
-            Case ComboBox2.Name
-                _histogram.Legend.VLabWidthSource = ComboBox2.SelectedIndex
+            Case GetComboBox2().Name
+                _histogram.Legend.VLabWidthSource = GetComboBox2().SelectedIndex
                 ' A width source of 0 disables the matching panel. Any other value enables it. The
                 ' same rule applies to the TLab width source below.
                 If _histogram.Legend.VLabWidthSource = 0 Then
-                    Panel112.Enabled = False
+                    GetPanel112().Enabled = False
                 Else
-                    Panel112.Enabled = True
+                    GetPanel112().Enabled = True
                 End If
 
-            Case ComboBox.Name
-                _histogram.Legend.Order = ComboBox.SelectedIndex
+            Case GetComboBox().Name
+                _histogram.Legend.Order = GetComboBox().SelectedIndex
 
-            Case ComboBox34.Name
-                _histogram.Legend.ActiveOnlyIfMultiGroups = ComboBox34.SelectedIndex
+            Case GetComboBox34().Name
+                _histogram.Legend.ActiveOnlyIfMultiGroups = GetComboBox34().SelectedIndex
 
-            Case ComboBox16.Name
+            Case GetComboBox16().Name
                 ' The list box index is offset by one into _tLabIndexes. Selecting item 2 reads
                 ' _tLabIndexes(3). With nothing selected, SelectedIndex is -1, so _tLabIndexes(0)
                 ' is read.
-                ident = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
-                _histogram.Legend.TLab(ident).ShowSymbols = ComboBox16.SelectedIndex
+                ident = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+                _histogram.Legend.TLab(ident).ShowSymbols = GetComboBox16().SelectedIndex
 
-            Case ComboBox25.Name
-                ident2 = _tLabIndexes(CheckedListBox1.SelectedIndex + 1)
-                _histogram.Legend.TLab(ident2).LabelOrder = ComboBox25.SelectedIndex
+            Case GetComboBox25().Name
+                ident2 = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
+                _histogram.Legend.TLab(ident2).LabelOrder = GetComboBox25().SelectedIndex
 
-            Case ComboBox32.Name
-                _histogram.Legend.EntryDirection = ComboBox32.SelectedIndex
+            Case GetComboBox32().Name
+                _histogram.Legend.EntryDirection = GetComboBox32().SelectedIndex
 
-            Case ComboBox26.Name
-                _histogram.Legend.NumColumns = ComboBox26.SelectedIndex
+            Case GetComboBox26().Name
+                _histogram.Legend.NumColumns = GetComboBox26().SelectedIndex
 
-            Case ComboBox5.Name
-                _histogram.Legend.TLabColorSource = ComboBox5.SelectedIndex
+            Case GetComboBox5().Name
+                _histogram.Legend.TLabColorSource = GetComboBox5().SelectedIndex
 
-            Case ComboBox43.Name
-                _histogram.Legend.TLabWidthSource = ComboBox43.SelectedIndex
+            Case GetComboBox43().Name
+                _histogram.Legend.TLabWidthSource = GetComboBox43().SelectedIndex
                 If _histogram.Legend.TLabWidthSource = 0 Then
-                    Panel102.Enabled = False
+                    GetPanel102().Enabled = False
                 Else
-                    Panel102.Enabled = True
+                    GetPanel102().Enabled = True
                 End If
 
-            Case ComboBox42.Name
-                _histogram.Legend.GLabColorSource = ComboBox42.SelectedIndex
+            Case GetComboBox42().Name
+                _histogram.Legend.GLabColorSource = GetComboBox42().SelectedIndex
 
-            Case ComboBox3.Name
-                _histogram.Legend.GLabTextSource = ComboBox3.SelectedIndex
+            Case GetComboBox3().Name
+                _histogram.Legend.GLabTextSource = GetComboBox3().SelectedIndex
 
-            Case ComboBox22.Name
-                _histogram.Legend.GLabUseActualSymSize = ComboBox22.SelectedIndex
+            Case GetComboBox22().Name
+                _histogram.Legend.GLabUseActualSymSize = GetComboBox22().SelectedIndex
 
-            Case ComboBox15.Name
-                _histogram.Legend.GLabDisplayAsSquares = ComboBox15.SelectedIndex
+            Case GetComboBox15().Name
+                _histogram.Legend.GLabDisplayAsSquares = GetComboBox15().SelectedIndex
 
-            Case ComboBox1.Name
-                _histogram.Legend.VertSpacingType = ComboBox1.SelectedIndex
+            Case GetComboBox1().Name
+                _histogram.Legend.VertSpacingType = GetComboBox1().SelectedIndex
 
-            Case ComboOne.Name
-                _histogram.AxisLeft.Ref.DecimalsIn = ComboOne.SelectedIndex
+            Case GetComboOne().Name
+                _histogram.AxisLeft.Ref.DecimalsIn = GetComboOne().SelectedIndex
 
-            Case ComboTwo.Name
-                _histogram.AxisRight.Ref.DecimalsIn = ComboTwo.SelectedIndex
+            Case GetComboTwo().Name
+                _histogram.AxisRight.Ref.DecimalsIn = GetComboTwo().SelectedIndex
 
             Case ComboBox1.Name
                 _histogram.AxisBottom.Ref.DecimalsIn = ComboBox1.SelectedIndex
 
-            Case ComboBox6.Name
-                _histogram.AxisTop.Ref.DecimalsIn = ComboBox6.SelectedIndex
+            Case GetComboBox6().Name
+                _histogram.AxisTop.Ref.DecimalsIn = GetComboBox6().SelectedIndex
 
             Case ComboBox5.Name
                 _histogram.HP.HistoScale = ComboBox5.SelectedIndex
 
-            Case ComboBox14.Name
-                _histogram.HP.BinUnitType = ComboBox14.SelectedIndex
+            Case GetComboBox14().Name
+                _histogram.HP.BinUnitType = GetComboBox14().SelectedIndex
 
-            Case ComboBox23.Name
+            Case GetComboBox23().Name
                 ' The text is parsed instead of the selected index being used, so a value typed
                 ' into the box is taken as well as a listed one.
-                _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(ComboBox23.Text)
+                _histogram.HP.BinUnitIn = Charting.PlotHelpers.ParseAbsoluteDouble(GetComboBox23().Text)
         End Select
 
         ' This runs even when no case matched the sender, so an unlisted combo box still triggers

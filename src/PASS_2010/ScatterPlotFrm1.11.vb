@@ -59,17 +59,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 11
 
-                    Case RadioButton4.Name
+                    Case GetRadioButton4().Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 13
-                    Case RadioButton3.Name
+                    Case GetRadioButton3().Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 14
 
-                    Case RadioButton2.Name
+                    Case GetRadioButton2().Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 15
-                    Case RadioButton1.Name
+                    Case GetRadioButton1().Name
                         _plot.Legend.Inside = 0
                         _plot.Legend.Position = 16
 
@@ -114,94 +114,94 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             ' list is the stored code and reordering them changes what is saved.
             Select Case CType(sender, System.Windows.Forms.ComboBox).Name
 
-                Case ComboBox22.Name
-                    _plot.Legend.VLabColorSource = ComboBox22.SelectedIndex
+                Case GetComboBox22().Name
+                    _plot.Legend.VLabColorSource = GetComboBox22().SelectedIndex
 
-                Case ComboBox1.Name
-                    _plot.Legend.VLabWidthSource = ComboBox1.SelectedIndex
+                Case GetComboBox1().Name
+                    _plot.Legend.VLabWidthSource = GetComboBox1().SelectedIndex
                     ' A width source of 0 disables GetPanel212, leaving its controls unavailable.
                     If _plot.Legend.VLabWidthSource = 0 Then
-                        Panel212.Enabled = False
+                        GetPanel212().Enabled = False
                     Else
-                        Panel212.Enabled = True
+                        GetPanel212().Enabled = True
                     End If
 
-                Case ComboBox3.Name
-                    _plot.Legend.SLabColorSource = ComboBox3.SelectedIndex
-                Case ComboBox23.Name
-                    _plot.Legend.Order = ComboBox23.SelectedIndex
+                Case GetComboBox3().Name
+                    _plot.Legend.SLabColorSource = GetComboBox3().SelectedIndex
+                Case GetComboBox23().Name
+                    _plot.Legend.Order = GetComboBox23().SelectedIndex
                 Case Me.ComboBox.Name
                     _plot.Legend.ActiveOnlyIfMultiGroups = Me.ComboBox.SelectedIndex
-                Case ComboBox06.Name
+                Case GetComboBox06().Name
                     Dim Ncount As Integer
                     ' The list row is shifted by one before lookup, for example row 2 reads
                     ' _indexesA(3); with no row selected, SelectedIndex is -1 and _indexesA(0) is
                     ' read.
-                    Ncount = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    _plot.Legend.TLab(Ncount).ShowSymbols = ComboBox06.SelectedIndex
+                    Ncount = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    _plot.Legend.TLab(Ncount).ShowSymbols = GetComboBox06().SelectedIndex
 
-                Case ComboBox07.Name
+                Case GetComboBox07().Name
                     Dim Ncount As Integer
-                    Ncount = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    _plot.Legend.TLab(Ncount).LabelOrder = ComboBox07.SelectedIndex
-                Case ComboBox09.Name
-                    _plot.Legend.EntryDirection = ComboBox09.SelectedIndex
-                Case ComboBox08.Name
-                    _plot.Legend.NumColumns = ComboBox08.SelectedIndex
+                    Ncount = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    _plot.Legend.TLab(Ncount).LabelOrder = GetComboBox07().SelectedIndex
+                Case GetComboBox09().Name
+                    _plot.Legend.EntryDirection = GetComboBox09().SelectedIndex
+                Case GetComboBox08().Name
+                    _plot.Legend.NumColumns = GetComboBox08().SelectedIndex
 
-                Case comboBox4.Name
-                    _plot.Legend.TLabColorSource = comboBox4.SelectedIndex
+                Case GetComboBox4().Name
+                    _plot.Legend.TLabColorSource = GetComboBox4().SelectedIndex
 
-                Case ComboBox32.Name
-                    _plot.Legend.TLabWidthSource = ComboBox32.SelectedIndex
+                Case GetComboBox32().Name
+                    _plot.Legend.TLabWidthSource = GetComboBox32().SelectedIndex
                     ' A width source of 0 disables GetPanel75, as with the VLab width above.
                     If _plot.Legend.TLabWidthSource = 0 Then
-                        Panel75.Enabled = False
+                        GetPanel75().Enabled = False
                     Else
-                        Panel75.Enabled = True
+                        GetPanel75().Enabled = True
                     End If
-                Case ComboBox13.Name
-                    _plot.Legend.GLabColorSource = ComboBox13.SelectedIndex
-                Case ComboBox2.Name
-                    _plot.Legend.GLabTextSource = ComboBox2.SelectedIndex
-                Case ComboBox02.Name
-                    _plot.Legend.GLabUseActualSymSize = ComboBox02.SelectedIndex
-                Case ComboBox03.Name
-                    _plot.Legend.GLabDisplayAsSquares = ComboBox03.SelectedIndex
-                Case ComboBox05.Name
-                    _plot.Legend.SLabUseActualSymSize = ComboBox05.SelectedIndex
-                Case ComboBox04.Name
-                    _plot.Legend.SLabDisplayAsSquares = ComboBox04.SelectedIndex
-                Case ComboBox01.Name
-                    _plot.Legend.VertSpacingType = ComboBox01.SelectedIndex
-                Case ComboBoxNC3.Name
-                    _plot.AxisLeft.Ref.DecimalsIn = ComboBoxNC3.SelectedIndex
-                Case UnitComboBox.Name
-                    _plot.AxisRight.Ref.DecimalsIn = UnitComboBox.SelectedIndex
-                Case ComboBoxNC4.Name
-                    _plot.AxisBottom.Ref.DecimalsIn = ComboBoxNC4.SelectedIndex
+                Case GetComboBox13().Name
+                    _plot.Legend.GLabColorSource = GetComboBox13().SelectedIndex
+                Case GetComboBox2().Name
+                    _plot.Legend.GLabTextSource = GetComboBox2().SelectedIndex
+                Case GetComboBox02().Name
+                    _plot.Legend.GLabUseActualSymSize = GetComboBox02().SelectedIndex
+                Case GetComboBox03().Name
+                    _plot.Legend.GLabDisplayAsSquares = GetComboBox03().SelectedIndex
+                Case GetComboBox05().Name
+                    _plot.Legend.SLabUseActualSymSize = GetComboBox05().SelectedIndex
+                Case GetComboBox04().Name
+                    _plot.Legend.SLabDisplayAsSquares = GetComboBox04().SelectedIndex
+                Case GetComboBox01().Name
+                    _plot.Legend.VertSpacingType = GetComboBox01().SelectedIndex
+                Case GetComboBoxNC3().Name
+                    _plot.AxisLeft.Ref.DecimalsIn = GetComboBoxNC3().SelectedIndex
+                Case GetUnitComboBox().Name
+                    _plot.AxisRight.Ref.DecimalsIn = GetUnitComboBox().SelectedIndex
+                Case GetComboBoxNC4().Name
+                    _plot.AxisBottom.Ref.DecimalsIn = GetComboBoxNC4().SelectedIndex
                 Case ChartTypeBox.Name
                     _plot.AxisTop.Ref.DecimalsIn = ChartTypeBox.SelectedIndex
-                Case ComboBox58.Name
+                Case ReadComboBox58().Name
                     ' Top and bottom axes always share one log base; the bottom axis copies the
                     ' top.
-                    _plot.AxisTop.LogBaseId = ComboBox58.SelectedIndex
+                    _plot.AxisTop.LogBaseId = ReadComboBox58().SelectedIndex
                     _plot.AxisBottom.LogBaseId = _plot.AxisTop.LogBaseId
-                Case ComboBox60.Name
+                Case ReadComboBox60().Name
                     ' Top and bottom also share the log format.
-                    _plot.AxisTop.LogFormat = ComboBox60.SelectedIndex
+                    _plot.AxisTop.LogFormat = ReadComboBox60().SelectedIndex
                     _plot.AxisBottom.LogFormat = _plot.AxisTop.LogFormat
-                Case ComboBox52.Name
+                Case ReadComboBox52().Name
                     ApplyAxisScale(0)
-                Case ComboBox82.Name
+                Case ReadComboBox82().Name
                     ' Left and right axes always share one log base; the right axis copies the
                     ' left.
-                    _plot.AxisLeft.LogBaseId = ComboBox82.SelectedIndex
+                    _plot.AxisLeft.LogBaseId = ReadComboBox82().SelectedIndex
                     _plot.AxisRight.LogBaseId = _plot.AxisLeft.LogBaseId
-                Case ComboBox84.Name
-                    _plot.AxisLeft.LogFormat = ComboBox84.SelectedIndex
+                Case ReadComboBox84().Name
+                    _plot.AxisLeft.LogFormat = ReadComboBox84().SelectedIndex
                     _plot.AxisRight.LogFormat = _plot.AxisLeft.LogFormat
-                Case ComboBox76.Name
+                Case ReadComboBox76().Name
                     ApplyAxisScale(1)
             End Select
             ' Runs for every combo box, even one that matches no case.

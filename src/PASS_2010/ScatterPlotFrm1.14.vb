@@ -12,12 +12,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim k As Integer
         Dim ButtonName As String
         ButtonName = TempButton.Name
-        If ButtonName = SplitButtonSlot81.Name Then
-            k = CheckedListBox6.SelectedIndex + 1
+        If ButtonName = GetSplitButtonSlot81().Name Then
+            k = GetCheckedListBox6().SelectedIndex + 1
             ' The row in CheckedListBox6 is 0-based and symbol groups are 1-based, so row 0 edits
             ' group 1.
             PlotHelpers.ApplySymbolStyle(i, _plot.ExtraSymbols.Group(k))
-            Call AxisTextDrawing.DrawSymbolByShape(3, _plot.ExtraSymbols.Group(k), SplitButtonSlot81.Image)
+            Call AxisTextDrawing.DrawSymbolByShape(3, _plot.ExtraSymbols.Group(k), GetSplitButtonSlot81().Image)
         Else 'Ref line
             Dim RN As String
             Dim RI As Integer
@@ -38,14 +38,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim Id As Integer
         Dim ButtonName As String
         ButtonName = TempButton.Name
-        If ButtonName = SplitButtonSlot81.Name Then
-            i = CheckedListBox6.SelectedIndex + 1
+        If ButtonName = GetSplitButtonSlot81().Name Then
+            i = GetCheckedListBox6().SelectedIndex + 1
             ' The kind value differs between the two branches so later code can tell whether an
             ' extra-symbol group or a symbol group was edited.
             SelectedSymbolKind = 46
             SelectedSymbolIndex = i
             AxisTextDrawing.EditSymbol(_plot.ExtraSymbols.Group(i), "Symbol" + i.ToString(), SymbolColor)
-            Call AxisTextDrawing.DrawSymbolByShape(3, _plot.ExtraSymbols.Group(i), SplitButtonSlot81.Image)
+            Call AxisTextDrawing.DrawSymbolByShape(3, _plot.ExtraSymbols.Group(i), GetSplitButtonSlot81().Image)
         Else 'Ref line
             TextUtilities.SplitTrailingNumber(TempButton.Name, n, Id)
             ' A name with no trailing number gives Id 0, which is the default button and is edited
@@ -73,12 +73,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' it to fill the panel. The mode is saved to the settings file before the preview is
         ' redrawn.
         If AutoFit Then
-            If ResetCheckBox.Checked Then
+            If GetResetCheckBox().Checked Then
                 AppGlobals.PictureSizeMode = PictureBoxSizeMode.Normal
-                PreviewBox.Dock = DockStyle.None
+                GetPreviewBox().Dock = DockStyle.None
             Else
                 AppGlobals.PictureSizeMode = PictureBoxSizeMode.Zoom
-                PreviewBox.Dock = DockStyle.Fill
+                GetPreviewBox().Dock = DockStyle.Fill
             End If
             ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(67117), CStr(AppGlobals.PictureSizeMode), True)
             PicBox_Display()
@@ -139,27 +139,27 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         End Select
 
         If TopAxisMarksEnabled = 0 Then
-            Button22.Enabled = False
+            ReadButton22().Enabled = False
         Else
-            Button22.Enabled = True
+            ReadButton22().Enabled = True
         End If
 
         If LeftAxisMarksEnabled = 0 Then
-            Button24.Enabled = False
+            ReadButton24().Enabled = False
         Else
-            Button24.Enabled = True
+            ReadButton24().Enabled = True
         End If
 
         If HorizontalMinorTicks = 0 Then
-            Button50.Enabled = False
+            ReadButton50().Enabled = False
         Else
-            Button50.Enabled = True
+            ReadButton50().Enabled = True
         End If
 
         If VerticalMinorTicks = 0 Then
-            Button06.Enabled = False
+            GetButton06().Enabled = False
         Else
-            Button06.Enabled = True
+            GetButton06().Enabled = True
         End If
 
     End Sub
@@ -186,19 +186,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub LoadMetaFilePreview()
 
-        PreviewBox.SizeMode = AppGlobals.PictureSizeMode
+        GetPreviewBox().SizeMode = AppGlobals.PictureSizeMode
 
         Dim fs1 As New System.IO.FileStream(_plotInput.SPL.MetaFileName, System.IO.FileMode.Open)
 
-        PreviewBox.Image = System.Drawing.Image.FromStream(fs1)
+        GetPreviewBox().Image = System.Drawing.Image.FromStream(fs1)
 
         fs1.Close()
 
         ' The box is the image size plus the panel's right and bottom padding. For example, a
         ' 400x300 image with 10 px padding gives a 410x310 box placed at (10, 10).
-        PreviewBox.Size = New System.Drawing.Size(PreviewBox.Image.Width + FooterPanel.Padding.Right, PreviewBox.Image.Height + FooterPanel.Padding.Bottom)
+        GetPreviewBox().Size = New System.Drawing.Size(GetPreviewBox().Image.Width + GetFooterPanel().Padding.Right, GetPreviewBox().Image.Height + GetFooterPanel().Padding.Bottom)
 
-        PreviewBox.Location = New System.Drawing.Point(FooterPanel.Padding.Left, FooterPanel.Padding.Top)
+        GetPreviewBox().Location = New System.Drawing.Point(GetFooterPanel().Padding.Left, GetFooterPanel().Padding.Top)
 
 
         ' With no series, the splash form is closed instead of showing the display.
@@ -216,7 +216,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim i As Integer
         Dim Flag As Boolean
 
-        CheckedListBox5.Items.Clear()
+        GetCheckedListBox5().Items.Clear()
 
         For i = 1 To _plot.NumLines
             If _plot.Line(i).Active = 0 Then
@@ -224,14 +224,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Else
                 Flag = True
             End If
-            CheckedListBox5.Items.Add("Symbol" + i.ToString(), Flag)
+            GetCheckedListBox5().Items.Add("Symbol" + i.ToString(), Flag)
         Next i
 
         ' The flag is raised only around the programmatic selection, so a handler can tell it
         ' apart from a user's click.
         IsUpdatingLineList = True
 
-        CheckedListBox5.SelectedIndex = SelectIndex
+        GetCheckedListBox5().SelectedIndex = SelectIndex
 
         IsUpdatingLineList = False
 
@@ -244,7 +244,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 
         Id = 0
-        CheckedListBox3.Items.Clear()
+        GetCheckedListBox3().Items.Clear()
 
         ' Entry 0 is unused, and SymbolIndexMap(row + 1) gives the VLab index shown in that
         ' 0-based row.
@@ -259,7 +259,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Else
                 Flag = True
             End If
-            CheckedListBox3.Items.Add("Symbol" + i.ToString(), Flag)
+            GetCheckedListBox3().Items.Add("Symbol" + i.ToString(), Flag)
         Next i
 
         For j = _plot.NumLines + 1 To _plot.Legend.NumVLab
@@ -270,14 +270,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Else
                 Flag = True
             End If
-            CheckedListBox3.Items.Add(_plot.Legend.VLab(j).RefLineLabel, Flag)
+            GetCheckedListBox3().Items.Add(_plot.Legend.VLab(j).RefLineLabel, Flag)
         Next j
 
         ' Setting SelectedIndex on an empty list would throw, so an empty list is left with no
         ' selection.
         If Id = 0 Then Exit Sub
 
-        CheckedListBox3.SelectedIndex = 0
+        GetCheckedListBox3().SelectedIndex = 0
 
     End Sub
 
@@ -286,7 +286,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim NewSelectindex As Integer
         Dim Flag As Boolean
 
-        CheckedListBox7.Items.Clear()
+        GetCheckedListBox7().Items.Clear()
 
         For i = 1 To _plot.Labs.NumComments
             If _plot.Labs.Comments(i).Active = 0 Then
@@ -294,13 +294,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Else
                 Flag = True
             End If
-            CheckedListBox7.Items.Add(_plot.Labs.Comments(i).Text, Flag)
+            GetCheckedListBox7().Items.Add(_plot.Labs.Comments(i).Text, Flag)
         Next i
 
         ' The result is used as a 0-based row, so it must lie between -1 and NumComments - 1.
         NewSelectindex = SpecialFunctions.Minimum(SelectIndex, _plot.Labs.NumComments - 1)
 
-        CheckedListBox7.SelectedIndex = NewSelectindex
+        GetCheckedListBox7().SelectedIndex = NewSelectindex
 
     End Sub
 
@@ -309,7 +309,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim Flag As Boolean
         Dim Temp As String
 
-        CheckedListBox4.Items.Clear()
+        GetCheckedListBox4().Items.Clear()
 
         For i = 1 To _plot.Legend.NumGLab
             ' Rows follow GroupOrder, so visibility is read from the group number in that row, not
@@ -317,10 +317,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Temp = "Symbol" + _plot.Legend.GroupOrder(i).ToString()
             Flag = True
             If _plot.Legend.GLab(_plot.Legend.GroupOrder(i)).Show = 0 Then Flag = False
-            CheckedListBox4.Items.Add(Temp, Flag)
+            GetCheckedListBox4().Items.Add(Temp, Flag)
         Next i
 
-        CheckedListBox4.SelectedIndex = SelectIndex
+        GetCheckedListBox4().SelectedIndex = SelectIndex
 
     End Sub
 
@@ -328,19 +328,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim NewSelectIndex As Integer
         Dim i As Integer
         Dim Flag As Boolean
-        CheckedListBox6.Items.Clear()
+        GetCheckedListBox6().Items.Clear()
 
         For i = 1 To _plot.ExtraSymbols.NumGroups
             Flag = False
             If _plot.ExtraSymbols.Ref(i).Active <> 0 Then Flag = True
-            CheckedListBox6.Items.Add("Symbol" + i.ToString(), Flag)
+            GetCheckedListBox6().Items.Add("Symbol" + i.ToString(), Flag)
         Next i
 
         ' SelectIndex is 1-based and is converted to a 0-based row, never below 0. This needs at
         ' least one group, or setting SelectedIndex throws.
         NewSelectIndex = SpecialFunctions.Maximum(SelectIndex - 1, 0)
 
-        CheckedListBox6.SelectedIndex = NewSelectIndex
+        GetCheckedListBox6().SelectedIndex = NewSelectIndex
     End Sub
 
     Private Sub FillSymbolRefList(ByVal SelectIndex As Integer)
@@ -350,7 +350,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         Dim Temp As Integer = 0
 
-        CheckedListBox2.Items.Clear()
+        GetCheckedListBox2().Items.Clear()
 
         ' ExtraSymbolIndexMap(row + 1) gives the Ref index for a 0-based row. Inactive refs get no
         ' row.
@@ -365,7 +365,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Else
                 Flag = True
             End If
-            CheckedListBox2.Items.Add("Symbol" + i.ToString(), Flag)
+            GetCheckedListBox2().Items.Add("Symbol" + i.ToString(), Flag)
         Next i
 
         If Temp = 0 Then Exit Sub
@@ -380,7 +380,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
             If ExtraSymbolIndexMap(i) = SelectIndex Then
 
-                CheckedListBox2.SelectedIndex = i - 1
+                GetCheckedListBox2().SelectedIndex = i - 1
 
                 Found = 1
 
@@ -390,7 +390,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         Next
 
-        If Found = 0 Then CheckedListBox2.SelectedIndex = 0
+        If Found = 0 Then GetCheckedListBox2().SelectedIndex = 0
 
         IsUpdatingRefList = False
 

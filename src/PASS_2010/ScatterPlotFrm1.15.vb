@@ -22,14 +22,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
       ' the count recorded before that close.
       Charting.AppGlobals.SeriesCount = saveSeriesCount
 
-      Charting.ScreenLayoutHelper.SaveWindowState(Me, CStr(MainSplitContainer.SplitterDistance))   '  Save
+      Charting.ScreenLayoutHelper.SaveWindowState(Me, CStr(GetMainSplitContainer().SplitterDistance))   '  Save
 
       Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(67169), CStr(Charting.AppGlobals.SeriesCount), True)
 
       _isClosing = True
 
       If _busyState = 1 Then
-         Worker.CancelAsync()    '  Cancel work
+         get_Worker().CancelAsync()    '  Cancel work
       End If
 
       ' The picture file is deleted only when _busyState is 0, so it stays while background
@@ -44,11 +44,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
       ' Reapplies the stored splitter distance, not the current one.
       Dim splitterDistance As Integer = _lastSplitterDistance
-      Dim splitter As SplitContainer = MainSplitter
+      Dim splitter As SplitContainer = GetMainSplitter()
 
       Charting.AppHelpers.SetSplitPanelCollapsed(splitterDistance, splitter)
 
-      MainSplitter = splitter
+      SetMainSplitter(splitter)
 
       PicBox_Display()
 

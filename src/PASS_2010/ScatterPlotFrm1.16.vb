@@ -58,39 +58,39 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' SelectedIndex is zero-based and GroupOrder is read from slot 1. Example: the
                 ' third list row (index 2) reads GroupOrder(3). With no selection the index is -1,
                 ' so slot 0 is read.
-                K1 = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                K1 = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 _plot.Legend.GLab(K1).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 22, 24
                 _plot.Legend.TLab(0).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 23, 25
                 ' _indexesA maps the list row to a TLab slot, so a row's position need not equal
                 ' its slot. Cases 37 to 38 use the same map for Title.
-                _plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 26, 28
                 _plot.Legend.VLab(0).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 27, 29
                 ' SymbolIndexMap turns the list row into a VLab slot. Cases 39 to 40 use the same
                 ' map for Title.
-                _plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 30, 32
                 _plot.Legend.SLab(0).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 31, 33
                 ' ExtraSymbolIndexMap turns the list row into an SLab slot. Cases 41 to 42 use the
                 ' same map for Title.
-                _plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).TxT = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 34
                 _plot.Legend.Label2 = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 35, 36
                 ' Uses the same GroupOrder lookup as 20 to 21, but this case writes the group's
                 ' Title, not TxT.
-                i1 = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                i1 = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 _plot.Legend.GLab(i1).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 37, 38
-                _plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 39, 40
-                _plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 41, 42
-                _plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).Title = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 43
                 _plot.Legend.Fill = CType(AppHelpers.DeepClone(_fillData), Charting2.FillStructure)
             Case 44
@@ -316,9 +316,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case 320
                 ' No map is used here: list row n (zero-based) writes Line(n + 1) directly. Case
                 ' 321 indexes Comments the same way.
-                _plot.Line(CheckedListBox5.SelectedIndex + 1).Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                _plot.Line(GetCheckedListBox5().SelectedIndex + 1).Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
             Case 321
-                _plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1) = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
+                _plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1) = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 322 'DLine
                 Select Case _borderWidth
                     Case 0 'line

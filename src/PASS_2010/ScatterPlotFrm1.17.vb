@@ -178,10 +178,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             AddHandler RadioOption9.CheckedChanged, AddressOf OnLegendPositionChanged
             AddHandler RadioOption8.CheckedChanged, AddressOf OnLegendPositionChanged
             AddHandler RadioOption7.CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler RadioButton4.CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler RadioButton3.CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler RadioButton2.CheckedChanged, AddressOf OnLegendPositionChanged
-            AddHandler RadioButton1.CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler GetRadioButton4().CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler GetRadioButton3().CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler GetRadioButton2().CheckedChanged, AddressOf OnLegendPositionChanged
+            AddHandler GetRadioButton1().CheckedChanged, AddressOf OnLegendPositionChanged
         End If
         ' Inside 0 has radios for positions 0 to 11 and 13 to 16. Position 12 has none, so the
         ' current selection stays as it is.
@@ -265,19 +265,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim Group As Integer
         ' GroupOrder is 1-based and maps the list position to a group number. For example, list
         ' index 0 reads GroupOrder(1).
-        Group = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-        CheckBoxYN = CheckedListBox4.GetItemChecked(CheckedListBox4.SelectedIndex)
+        Group = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+        CheckBoxYN = GetCheckedListBox4().GetItemChecked(GetCheckedListBox4().SelectedIndex)
         With _plot.Legend.GLab(Group)
 
             ' Selecting a group also writes its check state back into Show as 0 or 1, so this
             ' handler changes the plot as well as the controls.
             If CheckBoxYN = False Then
                 .Show = 0
-                Panel112.Enabled = False
+                GetPanel112().Enabled = False
 
             Else
                 .Show = 1
-                Panel112.Enabled = True
+                GetPanel112().Enabled = True
             End If
             ' These flags are tested as zero or nonzero, so any nonzero value shows as checked.
             Select Case .CustomFont
@@ -330,10 +330,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     GetCheckBox35().Checked = True
 
             End Select
-            TextBoxNcSlot89.Text = .TxT.Text
-            TextBox12.Text = .Title.Text
+            GetTextBoxNcSlot89().Text = .TxT.Text
+            GetTextBox12().Text = .Title.Text
             IntervalSpinBox.Value = .SymbolSize
-            SpinBox13.Value = .VerticalSpace
+            GetSpinBox13().Value = .VerticalSpace
 
         End With
     End Sub
@@ -344,8 +344,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim LineNum As Integer
         Dim LineButton As SplitButton
 
-        Item = CheckedListBox5.SelectedIndex
-        YesNoBool = CheckedListBox5.GetItemChecked(Item)
+        Item = GetCheckedListBox5().SelectedIndex
+        YesNoBool = GetCheckedListBox5().GetItemChecked(Item)
         ' Lines are 1-based while the list index is 0-based, so list item 0 edits Line(1).
         LineNum = Item + 1
 
@@ -355,31 +355,31 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
             Case False
                 _plot.Line(LineNum).Active = 0
-                PanelNcSlot3.Enabled = False
+                GetPanelNcSlot3().Enabled = False
 
 
             Case True
                 _plot.Line(LineNum).Active = 1
-                PanelNcSlot3.Enabled = True
+                GetPanelNcSlot3().Enabled = True
 
         End Select
-        TextBoxNcSlot17.Text = _plot.Line(LineNum).X1
-        TextBoxNcSlot9.Text = _plot.Line(LineNum).X2
-        TextBoxNcSlot13.Text = _plot.Line(LineNum).Y1
-        TextBoxNcSlot5.Text = _plot.Line(LineNum).Y2
+        GetTextBoxNcSlot17().Text = _plot.Line(LineNum).X1
+        GetTextBoxNcSlot9().Text = _plot.Line(LineNum).X2
+        GetTextBoxNcSlot13().Text = _plot.Line(LineNum).Y1
+        GetTextBoxNcSlot5().Text = _plot.Line(LineNum).Y2
 
 
-        LineButton = SplitButtonSlot19
+        LineButton = GetSplitButtonSlot19()
         ' The style is drawn onto the button first and then stored through SetSplitButtonSlot20.
         Charting.PlotHelpers.DrawLineStyleButton(0, LineButton, _plot.Line(LineNum).Line)
-        SplitButtonSlot20 = LineButton
+        SetSplitButtonSlot20(LineButton)
     End Sub
 
     Private Sub OnCommentSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Item As Integer
 
         ' Comments are 1-based. For example, list index 2 shows Comments(3).
-        Item = CheckedListBox7.SelectedIndex + 1
+        Item = GetCheckedListBox7().SelectedIndex + 1
         ' Unlike lines and legend groups, a selected comment only reads Active and never writes it
         ' back.
         Select Case _plot.Labs.Comments(Item).Active
@@ -388,12 +388,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case Else
                 GetPanelNcSlot41().Enabled = True
         End Select
-        TextBoxNcSlot45.Text = _plot.Labs.Comments(Item).Text
-        TextBoxNcSlot49.Text = _plot.Labs.Comments(Item).LocationV
-        TextBoxNcSlot47.Text = _plot.Labs.Comments(Item).LocationH
-        SpinBoxNcSlot51.Value = _plot.Labs.Comments(Item).Rotation
-        SpinBoxNcSlot55.Value = _plot.Labs.Comments(Item).ShiftV
-        SpinBoxNcSlot57.Value = _plot.Labs.Comments(Item).ShiftH
+        GetTextBoxNcSlot45().Text = _plot.Labs.Comments(Item).Text
+        GetTextBoxNcSlot49().Text = _plot.Labs.Comments(Item).LocationV
+        GetTextBoxNcSlot47().Text = _plot.Labs.Comments(Item).LocationH
+        GetSpinBoxNcSlot51().Value = _plot.Labs.Comments(Item).Rotation
+        GetSpinBoxNcSlot55().Value = _plot.Labs.Comments(Item).ShiftV
+        GetSpinBoxNcSlot57().Value = _plot.Labs.Comments(Item).ShiftH
 
         ' This is called only after every comment field has been filled from the selected item.
         StartBackgroundWork()

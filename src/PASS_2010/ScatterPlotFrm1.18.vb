@@ -28,52 +28,52 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         ' The list position is shifted by one because the index maps are 1-based; the map turns
         ' the row into a text-label number, and zero or less means the row has no label.
-        lp = _indexesA(CheckedListBox1.SelectedIndex + 1)
-        g = CheckedListBox1.GetItemChecked(CheckedListBox1.SelectedIndex)
+        lp = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+        g = GetCheckedListBox1().GetItemChecked(GetCheckedListBox1().SelectedIndex)
 
         ' This exits before any control or label setting is touched.
         If lp <= 0 Then Exit Sub
 
-        Dim cb As ComboBox = comboBox5
+        Dim cb As ComboBox = GetComboBox5()
         ' s holds keys for label numbers 1 to 11, so label lp uses s(lp - 1). The key for label 1
         ' depends on ModeSwitch and stays Nothing for any other state.
         AppHelpers.LoadComboFromKey(cb, s(lp - 1))
-        ComboBox13 = CType(cb, ComboBoxNC)
+        SetComboBox13(CType(cb, ComboBoxNC))
 
         With _plot.Legend
             ' The list checkbox is written back to the label's Show flag, so selecting a row also
             ' saves its checked state.
             If g = True Then
                 .TLab(lp).Show = 1
-                Panel103.Enabled = True
-                Panel6.Enabled = True
+                GetPanel103().Enabled = True
+                GetPanel6().Enabled = True
             Else
                 .TLab(lp).Show = 0
-                Panel103.Enabled = False
-                Panel6.Enabled = False
+                GetPanel103().Enabled = False
+                GetPanel6().Enabled = False
             End If
             ' Flags are stored as integers, and any nonzero value counts as checked.
-            If .TLab(lp).ShowByGroups = 0 Then CheckBox34.Checked = False Else CheckBox34.Checked = True
+            If .TLab(lp).ShowByGroups = 0 Then GetCheckBox34().Checked = False Else GetCheckBox34().Checked = True
 
-            If .TLab(lp).CustomFont = 0 Then CheckBox52.Checked = False Else CheckBox52.Checked = True
-            If .TLab(lp).CustomLayout = 0 Then CheckBox43.Checked = False Else CheckBox43.Checked = True
-            If .TLab(lp).CustomTitle = 0 Then CheckBox8.Checked = False Else CheckBox8.Checked = True
-            If .TLab(lp).CustomWidth = 0 Then CheckBox72.Checked = False Else CheckBox72.Checked = True
-            If .TLab(lp).CustomLength = 0 Then CheckBox6.Checked = False Else CheckBox6.Checked = True
+            If .TLab(lp).CustomFont = 0 Then GetCheckBox52().Checked = False Else GetCheckBox52().Checked = True
+            If .TLab(lp).CustomLayout = 0 Then GetCheckBox43().Checked = False Else GetCheckBox43().Checked = True
+            If .TLab(lp).CustomTitle = 0 Then GetCheckBox8().Checked = False Else GetCheckBox8().Checked = True
+            If .TLab(lp).CustomWidth = 0 Then GetCheckBox72().Checked = False Else GetCheckBox72().Checked = True
+            If .TLab(lp).CustomLength = 0 Then GetCheckBox6().Checked = False Else GetCheckBox6().Checked = True
 
             ' The stored values are used directly as combo indexes, so they must lie within each
             ' combo's item range.
-            ComboBox06.SelectedIndex = .TLab(lp).ShowSymbols
-            ComboBox07.SelectedIndex = .TLab(lp).LabelOrder
-            TextBox01.Text = .TLab(lp).CombiningText
+            GetComboBox06().SelectedIndex = .TLab(lp).ShowSymbols
+            GetComboBox07().SelectedIndex = .TLab(lp).LabelOrder
+            GetTextBox01().Text = .TLab(lp).CombiningText
 
-            If .TLab(lp).NewColumn = 0 Then CheckBox25.Checked = False Else CheckBox25.Checked = True
-            If .TLab(lp).ShowVertSpace = 0 Then checkBox4.Checked = False Else checkBox4.Checked = True
-            TextBox2.Text = .TLab(lp).Title.Text
-            comboBox5.Text = .TLab(lp).TxT.Text
-            SpinBox23.Value = .TLab(lp).Width
-            SpinBox35.Value = .TLab(lp).Length
-            SpinBox24.Value = .TLab(lp).VerticalSpace
+            If .TLab(lp).NewColumn = 0 Then GetCheckBox25().Checked = False Else GetCheckBox25().Checked = True
+            If .TLab(lp).ShowVertSpace = 0 Then GetCheckBox4().Checked = False Else GetCheckBox4().Checked = True
+            GetTextBox2().Text = .TLab(lp).Title.Text
+            GetComboBox5().Text = .TLab(lp).TxT.Text
+            GetSpinBox23().Value = .TLab(lp).Width
+            GetSpinBox35().Value = .TLab(lp).Length
+            GetSpinBox24().Value = .TLab(lp).VerticalSpace
 
             StartBackgroundWork()
         End With
@@ -82,8 +82,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Private Sub LoadVertLabel(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim lp As Integer, g As Boolean
 
-        lp = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-        g = CheckedListBox3.GetItemChecked(CheckedListBox3.SelectedIndex)
+        lp = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+        g = GetCheckedListBox3().GetItemChecked(GetCheckedListBox3().SelectedIndex)
 
         ' This bounds check keeps VLab from being indexed outside 1..NumVLab.
         If lp > _plot.Legend.NumVLab Or lp <= 0 Then Exit Sub
@@ -91,61 +91,61 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         With _plot.Legend
             ' Unlike text labels, the panel follows the stored Show flag, and the list checkbox is
             ' not written back.
-            If .VLab(lp).Show = 0 Then panel15.Enabled = False Else panel15.Enabled = True
+            If .VLab(lp).Show = 0 Then GetPanel15().Enabled = False Else GetPanel15().Enabled = True
 
-            If .VLab(lp).CustomFont = 0 Then CheckBox42.Checked = False Else CheckBox42.Checked = True
-            If .VLab(lp).CustomLayout = 0 Then checkBox3.Checked = False Else checkBox3.Checked = True
-            If .VLab(lp).CustomTitle = 0 Then CheckBox9.Checked = False Else CheckBox9.Checked = True
-            If .VLab(lp).CustomWidth = 0 Then checkBox2.Checked = False Else checkBox2.Checked = True
-            If .VLab(lp).CustomLength = 0 Then CheckBox13.Checked = False Else CheckBox13.Checked = True
+            If .VLab(lp).CustomFont = 0 Then GetCheckBox42().Checked = False Else GetCheckBox42().Checked = True
+            If .VLab(lp).CustomLayout = 0 Then GetCheckBox3().Checked = False Else GetCheckBox3().Checked = True
+            If .VLab(lp).CustomTitle = 0 Then GetCheckBox9().Checked = False Else GetCheckBox9().Checked = True
+            If .VLab(lp).CustomWidth = 0 Then GetCheckBox2().Checked = False Else GetCheckBox2().Checked = True
+            If .VLab(lp).CustomLength = 0 Then GetCheckBox13().Checked = False Else GetCheckBox13().Checked = True
 
-            If .VLab(lp).NewColumn = 0 Then CheckBox02.Checked = False Else CheckBox02.Checked = True
-            If .VLab(lp).ShowVertSpace = 0 Then checkBox5.Checked = False Else checkBox5.Checked = True
-            TextBox13.Text = .VLab(lp).TxT.Text
-            TextBox3.Text = .VLab(lp).Title.Text
+            If .VLab(lp).NewColumn = 0 Then GetCheckBox02().Checked = False Else GetCheckBox02().Checked = True
+            If .VLab(lp).ShowVertSpace = 0 Then GetCheckBox5().Checked = False Else GetCheckBox5().Checked = True
+            GetTextBox13().Text = .VLab(lp).TxT.Text
+            GetTextBox3().Text = .VLab(lp).Title.Text
 
-            SpinBox22.Value = .VLab(lp).Width
-            SpinBox1.Value = .VLab(lp).Length
-            SpinBox32.Value = .VLab(lp).VerticalSpace
+            GetSpinBox22().Value = .VLab(lp).Width
+            GetSpinBox1().Value = .VLab(lp).Length
+            GetSpinBox32().Value = .VLab(lp).VerticalSpace
         End With
     End Sub
 
     Private Sub LoadSymbolLabel(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim lp As Integer, g As Boolean
 
-        lp = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-        g = CheckedListBox2.GetItemChecked(CheckedListBox2.SelectedIndex)
+        lp = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+        g = GetCheckedListBox2().GetItemChecked(GetCheckedListBox2().SelectedIndex)
 
         If lp > _plot.Legend.NumSLab Or lp <= 0 Then Exit Sub
         If g = True Then
             _plot.Legend.SLab(lp).Show = 1
-            Panel23.Enabled = True
+            GetPanel23().Enabled = True
         Else
             _plot.Legend.SLab(lp).Show = 0
-            Panel23.Enabled = False
+            GetPanel23().Enabled = False
         End If
 
         With _plot.Legend
-            If .SLab(lp).CustomFont = 0 Then CheckBox27.Checked = False Else CheckBox27.Checked = True
-            If .SLab(lp).CustomLayout = 0 Then CheckBox14.Checked = False Else CheckBox14.Checked = True
-            If .SLab(lp).CustomTitle = 0 Then CheckBox24.Checked = False Else CheckBox24.Checked = True
-            If .SLab(lp).CustomSize = 0 Then CheckBox05.Checked = False Else CheckBox05.Checked = True
+            If .SLab(lp).CustomFont = 0 Then GetCheckBox27().Checked = False Else GetCheckBox27().Checked = True
+            If .SLab(lp).CustomLayout = 0 Then GetCheckBox14().Checked = False Else GetCheckBox14().Checked = True
+            If .SLab(lp).CustomTitle = 0 Then GetCheckBox24().Checked = False Else GetCheckBox24().Checked = True
+            If .SLab(lp).CustomSize = 0 Then GetCheckBox05().Checked = False Else GetCheckBox05().Checked = True
 
-            TextBox22.Text = .SLab(lp).TxT.Text
-            TextBox1.Text = .SLab(lp).Title.Text
+            GetTextBox22().Text = .SLab(lp).TxT.Text
+            GetTextBox1().Text = .SLab(lp).Title.Text
 
             ' A size of zero or less is replaced by 100 and saved to the label, so the default
             ' remains after selection.
             If .SLab(lp).SymbolSize > 0 Then
-                SpinBox06.Value = .SLab(lp).SymbolSize
+                GetSpinBox06().Value = .SLab(lp).SymbolSize
             Else
                 .SLab(lp).SymbolSize = 100
-                SpinBox06.Value = .SLab(lp).SymbolSize
+                GetSpinBox06().Value = .SLab(lp).SymbolSize
             End If
 
-            If .SLab(lp).NewColumn = 0 Then CheckBox03.Checked = False Else CheckBox03.Checked = True
-            If .SLab(lp).ShowVertSpace = 0 Then CheckBox62.Checked = False Else CheckBox62.Checked = True
-            SpinBox42.Value = .SLab(lp).VerticalSpace
+            If .SLab(lp).NewColumn = 0 Then GetCheckBox03().Checked = False Else GetCheckBox03().Checked = True
+            If .SLab(lp).ShowVertSpace = 0 Then GetCheckBox62().Checked = False Else GetCheckBox62().Checked = True
+            GetSpinBox42().Value = .SLab(lp).VerticalSpace
         End With
 
         ' This is skipped while the list is being rebuilt, so a refill does not apply a selection.
@@ -160,16 +160,16 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim b As Integer
 
         ' The row maps straight to the 1-based Ref and Group index, with no index map in between.
-        lp = CheckedListBox6.SelectedIndex + 1
+        lp = GetCheckedListBox6().SelectedIndex + 1
         b = lp
 
         With _plot.ExtraSymbols
-            If .Ref(b).Active = 0 Then PanelNcSlot63.Enabled = False Else PanelNcSlot63.Enabled = True
+            If .Ref(b).Active = 0 Then GetPanelNcSlot63().Enabled = False Else GetPanelNcSlot63().Enabled = True
 
-            TextBoxNcSlot73.Text = .Ref(b).LocationX
-            TextBoxNcSlot69.Text = .Ref(b).LocationY
+            GetTextBoxNcSlot73().Text = .Ref(b).LocationX
+            GetTextBoxNcSlot69().Text = .Ref(b).LocationY
 
-            AxisTextDrawing.DrawSymbolByShape(3, .Group(lp), SplitButtonSlot81.Image)
+            AxisTextDrawing.DrawSymbolByShape(3, .Group(lp), GetSplitButtonSlot81().Image)
         End With
     End Sub
 

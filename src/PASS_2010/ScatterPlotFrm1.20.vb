@@ -49,7 +49,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         _labelTexts(15) = StringTable5.GetResourceId(70220)
         _labelTexts(16) = StringTable5.GetResourceId(69820)
 
-        For Each ctl In NcPanel.Controls
+        For Each ctl In GetNcPanel().Controls
             Dim btn As System.Windows.Forms.Button = TryCast(ctl, System.Windows.Forms.Button)
             If btn Is Nothing Then Continue For
             ' The number read from the button's name selects its caption, so a button named with 5
@@ -58,7 +58,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             ctl.Text = _buttonTexts(i)
         Next ctl
         Dim tp As TabPage
-        For Each tp In MainTabControl.TabPages
+        For Each tp In GetMainTabControl().TabPages
             For Each ctl In tp.Controls
                 Dim pl As PanelLabelTop = TryCast(ctl, PanelLabelTop)
                 If pl Is Nothing Then Continue For
@@ -155,8 +155,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Private Sub ApplyAxisScale(ByVal i As Integer)
         Select Case (i)
             Case 0
-                _plot.AxisBottom.Scale = ComboBox52.SelectedIndex + 1
-                _plot.AxisTop.Scale = ComboBox52.SelectedIndex + 1
+                _plot.AxisBottom.Scale = ReadComboBox52().SelectedIndex + 1
+                _plot.AxisTop.Scale = ReadComboBox52().SelectedIndex + 1
                 Select Case (_plot.AxisTop.Scale)
                     Case (1)
                         ReadPanel54().Enabled = False
@@ -173,8 +173,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     Case Else
                 End Select
             Case (1)
-                _plot.AxisLeft.Scale = ComboBox76.SelectedIndex + 1
-                _plot.AxisRight.Scale = ComboBox76.SelectedIndex + 1
+                _plot.AxisLeft.Scale = ReadComboBox76().SelectedIndex + 1
+                _plot.AxisRight.Scale = ReadComboBox76().SelectedIndex + 1
                 Select Case (_plot.AxisRight.Scale)
                     Case (1)
                         ReadPanel78().Enabled = False
@@ -200,7 +200,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     ''' gives three rows. i must fall within the rebuilt list.
     ''' </summary>
     Private Sub RefreshDataList(ByVal i As Integer)
-        ListBox50.Items.Clear()
+        GetListBox50().Items.Clear()
         Dim str() As String
         AxisTextDrawing.FillStringTable(str)
         Dim nCol As Int32
@@ -208,14 +208,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         AxisTextDrawing.SelectIndexes(nCol, orderIdx)
         Dim i1 As Integer
         For i1 = 0 To nCol
-            ListBox50.Items.Add(str(orderIdx(_plot.Order(i1))))
+            GetListBox50().Items.Add(str(orderIdx(_plot.Order(i1))))
         Next i1
-        ListBox50.SelectedIndex = i
+        GetListBox50().SelectedIndex = i
 
     End Sub
 
     Private Sub RefreshLegendOrderList(ByVal i As Integer)
-        ListBox36.Items.Clear()
+        GetListBox36().Items.Clear()
         Dim Temp(3) As String
         Temp(0) = StringTable5.GetResourceId(47319)
         ' If ModeSwitch is neither On nor Off, Temp(1) stays Nothing.
@@ -230,28 +230,28 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Temp(3) = StringTable5.GetResourceId(271841)
         ' EntryOrder(0..3) maps each list position to one of the four names in Temp.
         For lK As Integer = 0 To 3
-            ListBox36.Items.Add(Temp(_plot.Legend.EntryOrder(lK)))
+            GetListBox36().Items.Add(Temp(_plot.Legend.EntryOrder(lK)))
         Next lK
-        ListBox36.SelectedIndex = i
+        GetListBox36().SelectedIndex = i
     End Sub
 
     ''' <summary>
     ''' Both border lists show four entries, ordered by the plot's border order arrays.
     ''' </summary>
     Private Sub RefreshHorizontalBorders(ByVal i As Integer)
-        ListBox2.Items.Clear()
+        GetListBox2().Items.Clear()
         For lK As Integer = 0 To 3
-            ListBox2.Items.Add(_borderNames(_plot.BorderOrderHort(lK)))
+            GetListBox2().Items.Add(_borderNames(_plot.BorderOrderHort(lK)))
         Next lK
-        ListBox2.SelectedIndex = i
+        GetListBox2().SelectedIndex = i
     End Sub
 
     Private Sub RefreshVerticalBorders(ByVal i As Integer)
-        ListBox1.Items.Clear()
+        GetListBox1().Items.Clear()
         For lK As Integer = 0 To 3
-            ListBox1.Items.Add(_borderNames(_plot.BorderOrderVert(lK)))
+            GetListBox1().Items.Add(_borderNames(_plot.BorderOrderVert(lK)))
         Next lK
-        ListBox1.SelectedIndex = i
+        GetListBox1().SelectedIndex = i
     End Sub
 #End Region
 

@@ -19,11 +19,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Dim IsChecked As Boolean
         ' Read the previous selection before Clear. _indexesA is 1-based, so list position + 1
         ' gives the line code. With nothing selected this reads _indexesA(0).
-        AlreadySelectedLine = _indexesA(CheckedListBox1.SelectedIndex + 1)
-        CheckedListBox1.Items.Clear()
+        AlreadySelectedLine = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+        GetCheckedListBox1().Items.Clear()
         I = 0
-        Panel103.Enabled = False
-        Panel6.Enabled = False
+        GetPanel103().Enabled = False
+        GetPanel6().Enabled = False
         'Regression line:
         If Not _plot.RegLine.Active = 0 Then
             I = I + 1
@@ -32,77 +32,77 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             _indexesA(I) = 1
             ' Show = 0 leaves the item unchecked. Any other value checks it.
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50493), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50493), IsChecked)
         End If
         'Residual Line:
         If Not _plot.ResidLine.Active = 0 Then
             I = I + 1
             _indexesA(I) = 2
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50528), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50528), IsChecked)
         End If
         'Confidence Lines:
         If Not _plot.CLInd.Active = 0 Then
             I = I + 1
             _indexesA(I) = 3
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282842), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282842), IsChecked)
         End If
         'Confidence for mean of Y:
         If Not _plot.CLMean.Active = 0 Then
             I = I + 1
             _indexesA(I) = 4
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50582), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50582), IsChecked)
         End If
         'Polygon:
         If Not _plot.Poly.Active = 0 Then
             I = I + 1
             _indexesA(I) = 5
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50617), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50617), IsChecked)
         End If
         'Lowess:
         If Not _plot.Lowess.Active = 0 Then
             I = I + 1
             _indexesA(I) = 6
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50638), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50638), IsChecked)
         End If
         'Median Smooth:
         If Not _plot.MedSmooth.Active = 0 Then
             I = I + 1
             _indexesA(I) = 7
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50663), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50663), IsChecked)
         End If
         'Cubic Spline:
         If Not _plot.Spline.Active = 0 Then
             I = I + 1
             _indexesA(I) = 8
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50690), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50690), IsChecked)
         End If
         'Connecting lines:
         If Not _plot.ConnLine.Active = 0 Then
             I = I + 1
             _indexesA(I) = 9
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(50717), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(50717), IsChecked)
         End If
         'Mean Line Vertical:
         If Not _plot.MeanLineVert.Active = 0 Then
             I = I + 1
             _indexesA(I) = 10
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282875), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282875), IsChecked)
         End If
         'Mean Line Horizontal:
         If Not _plot.MeanLineHort.Active = 0 Then
             I = I + 1
             _indexesA(I) = 11
             If _plot.Legend.TLab(_indexesA(I)).Show = 0 Then IsChecked = False Else IsChecked = True
-            CheckedListBox1.Items.Add(Charting.StringTable5.GetResourceId(282888), IsChecked)
+            GetCheckedListBox1().Items.Add(Charting.StringTable5.GetResourceId(282888), IsChecked)
         End If
         ' Background rendering starts only when at least one line is listed.
         If I > 0 Then
@@ -111,27 +111,27 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' Reselect the same line type if it is still active. Otherwise fall back to the
                 ' first item.
                 If _indexesA(Z) = AlreadySelectedLine Then
-                    CheckedListBox1.SelectedIndex = Z - 1
+                    GetCheckedListBox1().SelectedIndex = Z - 1
                     J = 1
                     Exit For
                 End If
             Next Z
-            If J = 0 Then CheckedListBox1.SelectedIndex = 0
+            If J = 0 Then GetCheckedListBox1().SelectedIndex = 0
             Call StartBackgroundWork()
         End If
     End Sub
 
     Private Sub DisableOptionTab()
-        panel15.Enabled = False
+        GetPanel15().Enabled = False
     End Sub
 
     Private Sub ApplyLegendSelection()
         Dim AlreadySelectedRef As Integer
-        AlreadySelectedRef = CheckedListBox2.SelectedIndex + 1
+        AlreadySelectedRef = GetCheckedListBox2().SelectedIndex + 1
         ' A list position of 0 means nothing was selected and is passed on as 0. Otherwise
         ' ExtraSymbolIndexMap turns the 1-based position into the reference index.
         If AlreadySelectedRef > 0 Then AlreadySelectedRef = ExtraSymbolIndexMap(AlreadySelectedRef)
-        Panel23.Enabled = False
+        GetPanel23().Enabled = False
         ' The symbol label count follows the reference count. ReDim Preserve keeps the existing
         ' labels and gives indexes 0 to NumRefs.
         _plot.Legend.NumSLab = _plot.ExtraSymbols.NumRefs
@@ -208,14 +208,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub WireButtonEvents()
         Dim Ctl As Control
-        For Each TPage As TabPage In MainTabControl.TabPages
+        For Each TPage As TabPage In GetMainTabControl().TabPages
             For Each Ctl In TPage.Controls
                 ' The tab pages' controls become the option panels that the side buttons switch
                 ' between.
-                AltBlueBorderPanel.Controls.Add(Ctl)
+                GetAltBlueBorderPanel().Controls.Add(Ctl)
             Next Ctl
         Next TPage
-        For Each Ctl In NcPanel.Controls
+        For Each Ctl In GetNcPanel().Controls
             If TypeOf Ctl Is ButtonOrange Then
                 _buttonCount = _buttonCount + 1
                 AddHandler Ctl.MouseDown, AddressOf OnButtonMouseDown
@@ -223,7 +223,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Next Ctl
         ' A left click on the tenth button is simulated so that one panel is active from the
         ' start.
-        OnButtonMouseDown(TenthOrangeButton, New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
+        OnButtonMouseDown(GetTenthOrangeButton(), New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
     Private Sub OnButtonMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -238,7 +238,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             _orangeButton = NewButton
             ' A button and its panel are paired by the integer read from their Name values.
             Dim Ind As Integer = Charting.TextUtilities.ReadIntegerField(_orangeButton.Name)
-            For Each Ctl As Control In AltBlueBorderPanel.Controls
+            For Each Ctl As Control In GetAltBlueBorderPanel().Controls
                 Dim Ind2 As Integer = Charting.TextUtilities.ReadIntegerField(Ctl.Name)
                 ' Only the first matching control is shown and brought to front. The next loop
                 ' disables every control whose number differs.
@@ -248,7 +248,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     Exit For
                 End If
             Next
-            For Each Ctl As Control In AltBlueBorderPanel.Controls
+            For Each Ctl As Control In GetAltBlueBorderPanel().Controls
                 Dim Ind2 As Integer = Charting.TextUtilities.ReadIntegerField(Ctl.Name)
                 If Not Ind = Ind2 Then Ctl.Enabled = False
             Next

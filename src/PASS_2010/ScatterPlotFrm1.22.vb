@@ -15,7 +15,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             If (_orangeButton.Focused) Then
 
                 If (keyData = Keys.Up) Then
-                    For Each ctlCheck As Control In NcPanel.Controls
+                    For Each ctlCheck As Control In GetNcPanel().Controls
                         ' A neighbour must be visible and of type ButtonOrange, so hidden buttons
                         ' are skipped and a gap in the stack ends navigation.
                         If (Not (ctlCheck Is _orangeButton) And ctlCheck.Visible) Then
@@ -35,7 +35,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         End If
                     Next
                 ElseIf (keyData = Keys.Down) Then
-                    For Each ctlCheck As Control In NcPanel.Controls
+                    For Each ctlCheck As Control In GetNcPanel().Controls
                         If (Not (ctlCheck Is _orangeButton) And ctlCheck.Visible) Then
                             If (TypeOf (ctlCheck) Is ButtonOrange) Then
                                 If (ctlCheck.Top = _orangeButton.Bottom) Then
@@ -114,13 +114,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             NavButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Light, 1, True)
             CurvedPanel.Height = ScreenLayoutHelper.ScaleY(32)
             ContentPanel2.Height = CurvedPanel.Height - ScreenLayoutHelper.ScaleY(6)
-            Me.MainSplitContainer.Panel1Collapsed = False
+            Me.GetMainSplitContainer().Panel1Collapsed = False
         Else
             AppGlobals.PointCount = 0
             NavButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Expand_Light, 1, True)
             CurvedPanel.Height = ScreenLayoutHelper.ScaleY(27)
             ContentPanel2.Height = CurvedPanel.Height + ScreenLayoutHelper.ScaleY(5)
-            Me.MainSplitContainer.Panel1Collapsed = True
+            Me.GetMainSplitContainer().Panel1Collapsed = True
         End If
 
         ' The stored value is "0" or "1", written as text.
@@ -158,11 +158,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         If AutoFit Then
             ' With AutoFit on, the splitter can't pass the default: a default of 250 dragged to
             ' 300 goes back to 250.
-            If MainSplitter.SplitterDistance > _defaultSplitterDistance Then MainSplitter.SplitterDistance = _defaultSplitterDistance
-            _lastSplitterDistance = MainSplitter.SplitterDistance
-            Dim splitter As SplitContainer = MainSplitter
+            If GetMainSplitter().SplitterDistance > _defaultSplitterDistance Then GetMainSplitter().SplitterDistance = _defaultSplitterDistance
+            _lastSplitterDistance = GetMainSplitter().SplitterDistance
+            Dim splitter As SplitContainer = GetMainSplitter()
             AppHelpers.SetSplitPanelCollapsed(_lastSplitterDistance, splitter)
-            MainSplitter = splitter
+            SetMainSplitter(splitter)
         End If
     End Sub
 

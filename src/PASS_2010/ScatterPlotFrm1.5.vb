@@ -20,11 +20,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' own size with the reset box checked.
         Select Case AppGlobals.PictureSizeMode
             Case PictureBoxSizeMode.Zoom
-                ResetCheckBox.Checked = False
-                PreviewBox.Dock = DockStyle.Fill
+                GetResetCheckBox().Checked = False
+                GetPreviewBox().Dock = DockStyle.Fill
             Case Else
-                ResetCheckBox.Checked = True
-                PreviewBox.Dock = DockStyle.None
+                GetResetCheckBox().Checked = True
+                GetPreviewBox().Dock = DockStyle.None
         End Select
 
         ' Type 0 builds from defaults, and types 1 and 2 restore from InString. Type 2 skips
@@ -119,21 +119,21 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         Select Case AppGlobals.ModeSwitch
             Case AppGlobals.SwitchState.Off
             Case AppGlobals.SwitchState.On
-                SeventhOrangeButton.Visible = False
-                ButtonOrange12.Visible = False
-                FourthNcPanel.Visible = False
-                Panel142.Visible = False
-                Panel184.Visible = False
-                Panel22.Top = 68 - 24
-                FifthOrangeButton.Text = StringTable5.GetResourceId(278644)
-                FourthTopLabelPanel.LabelText = StringTable5.GetResourceId(278613)
+                GetSeventhOrangeButton().Visible = False
+                GetButtonOrange12().Visible = False
+                GetFourthNcPanel().Visible = False
+                GetPanel142().Visible = False
+                GetPanel184().Visible = False
+                GetPanel22().Top = 68 - 24
+                GetFifthOrangeButton().Text = StringTable5.GetResourceId(278644)
+                GetFourthTopLabelPanel().LabelText = StringTable5.GetResourceId(278613)
                 ChartTab.Text = StringTable5.GetResourceId(278644)
-                HeadingUnderline4.LabelText = StringTable5.GetResourceId(278659)
-                headingUnderline52.LabelText = StringTable5.GetResourceId(278702)
-                Label46.Visible = False
-                ComboBox2.Visible = False
-                Panel74.Height = 47
-                panel19.Height = 104
+                GetHeadingUnderline4().LabelText = StringTable5.GetResourceId(278659)
+                GetHeadingUnderline52().LabelText = StringTable5.GetResourceId(278702)
+                GetLabel46().Visible = False
+                GetComboBox2().Visible = False
+                GetPanel74().Height = 47
+                GetPanel19().Height = 104
             Case Else
         End Select
 
@@ -141,17 +141,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         InitializeForm()
 
         Me.BackColor = AppGlobals.GridSettings.BackgroundColor
-        ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 790, 618, 790, MainSplitContainer.SplitterDistance, ScreenLayoutHelper.ScaleX(404))
+        ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 790, 618, 790, GetMainSplitContainer().SplitterDistance, ScreenLayoutHelper.ScaleX(404))
         ' AutoFit is False only until the end of this method sets it. The scaling below works from
         ' the controls' current sizes, so running it a second time would scale them twice.
         If Not AutoFit Then
             _defaultSplitterDistance = ScreenLayoutHelper.ScaleX(605)
             _lastSplitterDistance = _defaultSplitterDistance
-            MainSplitter.SplitterDistance = _defaultSplitterDistance
-            SecondarySplitter.SplitterDistance = ScreenLayoutHelper.ScaleX(117)
-            MainSplitter.IsSplitterFixed = False
-            SecondarySplitter.IsSplitterFixed = True
-            MainSplitContainer.IsSplitterFixed = False
+            GetMainSplitter().SplitterDistance = _defaultSplitterDistance
+            GetSecondarySplitter().SplitterDistance = ScreenLayoutHelper.ScaleX(117)
+            GetMainSplitter().IsSplitterFixed = False
+            GetSecondarySplitter().IsSplitterFixed = True
+            GetMainSplitContainer().IsSplitterFixed = False
             If AppGlobals.AnalysisData.UseScaling Then
                 PreviewShape.Location = New Point(ScreenLayoutHelper.ScaleX(PreviewShape.Left), ScreenLayoutHelper.ScaleY(PreviewShape.Top) + 1)
                 PreviewShape.Size = New Size(ScreenLayoutHelper.ScaleX(PreviewShape.Width), ScreenLayoutHelper.ScaleY(PreviewShape.Height))
@@ -159,12 +159,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Dim CurrPicButHeight As Integer
                 ' The print button's height is read before any resizing. It is passed as both
                 ' width and height, so the named buttons come out square and match it.
-                CurrPicButHeight = PrintButton.Height
+                CurrPicButHeight = GetPrintButton().Height
 
                 ResetButton.Image = ScreenLayoutHelper.ResizeImage(ResetButton.Image, 1, True)
                 CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)
 
-                ScreenLayoutHelper.ResizeNamedButtons(SecondarySplitter.Panel2, StringTable5.GetResourceId(2779), CurrPicButHeight, CurrPicButHeight)
+                ScreenLayoutHelper.ResizeNamedButtons(GetSecondarySplitter().Panel2, StringTable5.GetResourceId(2779), CurrPicButHeight, CurrPicButHeight)
             End If
         End If
 

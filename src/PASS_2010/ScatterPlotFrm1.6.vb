@@ -37,450 +37,450 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' the setters. Keep the setters after the helper call so the stored references are
                 ' whatever the locals hold once the helper returns. The CType to PanelNC and
                 ' CheckBoxNC throws InvalidCastException if the control is not of that type.
-                Case GridCheckBox.Name
-                    cb = GridCheckBox
-                    pan = LegendPanel
+                Case GetGridCheckBox().Name
+                    cb = GetGridCheckBox()
+                    pan = GetLegendPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowBackgroundFrame)
-                    LegendPanel2 = CType(pan, PanelNC)
-                    GridCheckBox = CType(cb, CheckBoxNC)
+                    SetLegendPanel2(CType(pan, PanelNC))
+                    SetGridCheckBox(CType(cb, CheckBoxNC))
 
-                Case AutoScaleCheckBox.Name
-                    cb = AutoScaleCheckBox
-                    pan = ButtonsPanel
+                Case GetAutoScaleCheckBox().Name
+                    cb = GetAutoScaleCheckBox()
+                    pan = GetButtonsPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowBackgroundFill)
-                    ButtonsPanel = CType(pan, PanelNC)
-                    AutoScaleCheckBox = CType(cb, CheckBoxNC)
+                    SetButtonsPanel(CType(pan, PanelNC))
+                    SetAutoScaleCheckBox(CType(cb, CheckBoxNC))
 
-                Case EnableCheckBox.Name
-                    cb = EnableCheckBox
-                    pan = DetailsPanel
+                Case GetEnableCheckBox().Name
+                    cb = GetEnableCheckBox()
+                    pan = GetDetailsPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowInteriorFill)
-                    DetailsPanel = CType(pan, PanelNC)
-                    EnableCheckBox = CType(cb, CheckBoxNC)
+                    SetDetailsPanel(CType(pan, PanelNC))
+                    SetEnableCheckBox(CType(cb, CheckBoxNC))
 
                 ' Axis label and axis line branches only toggle their own panel. They do not call
                 ' UpdateAxisControlStates, unlike the reference, tick and grid branches.
-                Case CheckBoxNC5.Name
-                    cb = CheckBoxNC5
-                    pan = panelNc12
+                Case GetCheckBoxNC5().Name
+                    cb = GetCheckBoxNC5()
+                    pan = GetPanelNC12()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Label.Active)
-                    panelNc12 = CType(pan, PanelNC)
-                    CheckBoxNC5 = CType(cb, CheckBoxNC)
+                    SetPanelNC12(CType(pan, PanelNC))
+                    SetCheckBoxNC5(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC4.Name
-                    cb = CheckBoxNC4
-                    pan = PreviewPanel
+                Case GetCheckBoxNC4().Name
+                    cb = GetCheckBoxNC4()
+                    pan = GetPreviewPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Label.Active)
-                    PreviewPanel = CType(pan, PanelNC)
-                    CheckBoxNC4 = CType(cb, CheckBoxNC)
+                    SetPreviewPanel(CType(pan, PanelNC))
+                    SetCheckBoxNC4(CType(cb, CheckBoxNC))
 
-                Case CheckBox13.Name
-                    cb = CheckBox13
-                    pan = FooterPanel2
+                Case get_CheckBox13().Name
+                    cb = get_CheckBox13()
+                    pan = GetFooterPanel2()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Label.Active)
-                    FooterPanel = CType(pan, PanelNC)
-                    CheckBox13 = CType(cb, CheckBoxNC)
+                    SetFooterPanel(CType(pan, PanelNC))
+                    set_CheckBox13(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC3.Name
-                    cb = CheckBoxNC3
-                    pan = DetailPanel
+                Case GetCheckBoxNC3().Name
+                    cb = GetCheckBoxNC3()
+                    pan = GetDetailPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Label.Active)
-                    DetailPanel = CType(pan, PanelNC)
-                    CheckBoxNC3 = CType(cb, CheckBoxNC)
+                    SetDetailPanel(CType(pan, PanelNC))
+                    SetCheckBoxNC3(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC7.Name
-                    cb = CheckBoxNC7
-                    pan = panelNc13
+                Case GetCheckBoxNC7().Name
+                    cb = GetCheckBoxNC7()
+                    pan = GetPanelNC13()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Line.Active)
-                    panelNc13 = CType(pan, PanelNC)
-                    CheckBoxNC7 = CType(cb, CheckBoxNC)
+                    SetPanelNC13(CType(pan, PanelNC))
+                    SetCheckBoxNC7(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC6.Name
-                    cb = CheckBoxNC6
-                    pan = FilterPanel
+                Case GetCheckBoxNC6().Name
+                    cb = GetCheckBoxNC6()
+                    pan = GetFilterPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Line.Active)
-                    FilterPanel = CType(pan, PanelNC)
-                    CheckBoxNC6 = CType(cb, CheckBoxNC)
+                    SetFilterPanel(CType(pan, PanelNC))
+                    SetCheckBoxNC6(CType(cb, CheckBoxNC))
 
-                Case CheckBox6.Name
-                    cb = CheckBox6
-                    pan = Panel172
+                Case get_CheckBox6().Name
+                    cb = get_CheckBox6()
+                    pan = GetPanel172()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Line.Active)
-                    Panel172 = CType(pan, PanelNC)
-                    CheckBox6 = CType(cb, CheckBoxNC)
+                    SetPanel172(CType(pan, PanelNC))
+                    set_CheckBox6(CType(cb, CheckBoxNC))
 
-                Case checkBox5.Name
-                    cb = checkBox5
-                    pan = Panel16
+                Case get_CheckBox5().Name
+                    cb = get_CheckBox5()
+                    pan = GetPanel16()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Line.Active)
-                    Panel162 = CType(pan, PanelNC)
-                    checkBox5 = CType(cb, CheckBoxNC)
+                    SetPanel162(CType(pan, PanelNC))
+                    set_CheckBox5(CType(cb, CheckBoxNC))
 
                 ' Reference-line branch. The label's Active is copied from the line's Active only
                 ' after the helper has run, so it mirrors the value just taken from the checkbox.
                 ' Moved above the helper, it would copy the previous state. Turning a reference
                 ' line off therefore always turns its label off as well.
-                Case checkBox4.Name
-                    cb = checkBox4
-                    pan = Panel1
+                Case get_CheckBox4().Name
+                    cb = get_CheckBox4()
+                    pan = get_Panel1()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.Ref.Active)
-                    Panel1 = CType(pan, PanelNC)
-                    checkBox4 = CType(cb, CheckBoxNC)
+                    set_Panel1(CType(pan, PanelNC))
+                    set_CheckBox4(CType(cb, CheckBoxNC))
                     _plot.AxisLeft.Ref.Label.Active = _plot.AxisLeft.Ref.Active
                     ' Runs after the label flag is set, so the axis controls are refreshed against
                     ' both the line and label state.
                     UpdateAxisControlStates()
 
-                Case checkBox3.Name
-                    cb = checkBox3
-                    pan = OptionsPanel2
+                Case get_CheckBox3().Name
+                    cb = get_CheckBox3()
+                    pan = GetOptionsPanel2()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Ref.Active)
-                    OptionsPanel = CType(pan, PanelNC)
-                    checkBox3 = CType(cb, CheckBoxNC)
+                    SetOptionsPanel(CType(pan, PanelNC))
+                    set_CheckBox3(CType(cb, CheckBoxNC))
                     _plot.AxisRight.Ref.Label.Active = _plot.AxisRight.Ref.Active
                     UpdateAxisControlStates()
 
-                Case CheckBox8.Name
-                    cb = CheckBox8
-                    pan = FooterBarPanel
+                Case get_CheckBox8().Name
+                    cb = get_CheckBox8()
+                    pan = GetFooterBarPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Ref.Active)
-                    ScatterPanel = CType(pan, PanelNC)
-                    CheckBox8 = CType(cb, CheckBoxNC)
+                    set_ScatterPanel(CType(pan, PanelNC))
+                    set_CheckBox8(CType(cb, CheckBoxNC))
                     _plot.AxisTop.Ref.Label.Active = _plot.AxisTop.Ref.Active
                     UpdateAxisControlStates()
 
-                Case CheckBox7.Name
-                    cb = CheckBox7
-                    pan = HeaderPanel
+                Case get_CheckBox7().Name
+                    cb = get_CheckBox7()
+                    pan = GetHeaderPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Ref.Active)
-                    HeaderPanel = CType(pan, PanelNC)
-                    CheckBox7 = CType(cb, CheckBoxNC)
+                    SetHeaderPanel(CType(pan, PanelNC))
+                    set_CheckBox7(CType(cb, CheckBoxNC))
                     _plot.AxisBottom.Ref.Label.Active = _plot.AxisBottom.Ref.Active
                     UpdateAxisControlStates()
 
                 ' Major and minor tick branches also call UpdateAxisControlStates after the
                 ' helper, so the refresh sees the new Active value.
-                Case CheckBox22.Name
-                    cb = CheckBox22
-                    pan = Panel132
+                Case GetCheckBox22().Name
+                    cb = GetCheckBox22()
+                    pan = GetPanel132()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMajor.Active)
-                    Panel133 = CType(pan, PanelNC)
-                    CheckBox25 = CType(cb, CheckBoxNC)
+                    SetPanel133(CType(pan, PanelNC))
+                    SetCheckBox25(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox16.Name
-                    cb = CheckBox16
-                    pan = Panel113
+                Case GetCheckBox16().Name
+                    cb = GetCheckBox16()
+                    pan = GetPanel113()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMajor.Active)
-                    Panel11 = CType(pan, PanelNC)
-                    CheckBox15 = CType(cb, CheckBoxNC)
+                    SetPanel11(CType(pan, PanelNC))
+                    SetCheckBox15(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox10.Name
-                    cb = CheckBox10
-                    pan = Panel21
+                Case get_CheckBox10().Name
+                    cb = get_CheckBox10()
+                    pan = GetPanel21()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMajor.Active)
-                    Panel213 = CType(pan, PanelNC)
-                    CheckBox10 = CType(cb, CheckBoxNC)
+                    SetPanel213(CType(pan, PanelNC))
+                    set_CheckBox10(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox9.Name
-                    cb = CheckBox9
-                    pan = Panel193
+                Case get_CheckBox9().Name
+                    cb = get_CheckBox9()
+                    pan = GetPanel193()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.TickMajor.Active)
-                    Panel193 = CType(pan, PanelNC)
-                    CheckBox9 = CType(cb, CheckBoxNC)
+                    SetPanel193(CType(pan, PanelNC))
+                    set_CheckBox9(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case checkBox2.Name
-                    cb = checkBox2
-                    pan = Panel123
+                Case get_CheckBox2().Name
+                    cb = get_CheckBox2()
+                    pan = GetPanel123()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMinor.Active)
-                    Panel124 = CType(pan, PanelNC)
-                    checkBox2 = CType(cb, CheckBoxNC)
+                    SetPanel124(CType(pan, PanelNC))
+                    set_CheckBox2(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox1.Name
-                    cb = CheckBox1
-                    pan = Panel102
+                Case get_CheckBox1().Name
+                    cb = get_CheckBox1()
+                    pan = GetPanel102()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMinor.Active)
-                    Panel104 = CType(pan, PanelNC)
-                    CheckBox1 = CType(cb, CheckBoxNC)
+                    SetPanel104(CType(pan, PanelNC))
+                    set_CheckBox1(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox12.Name
-                    cb = CheckBox12
-                    pan = Panel202
+                Case get_CheckBox12().Name
+                    cb = get_CheckBox12()
+                    pan = GetPanel202()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.TickMinor.Active)
-                    panel20 = CType(pan, PanelNC)
-                    CheckBox12 = CType(cb, CheckBoxNC)
+                    SetPanel20(CType(pan, PanelNC))
+                    set_CheckBox12(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBox11.Name
-                    cb = CheckBox11
-                    pan = panel18
+                Case get_CheckBox11().Name
+                    cb = get_CheckBox11()
+                    pan = GetPanel18()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.TickMinor.Active)
-                    panel18 = CType(pan, PanelNC)
-                    CheckBox11 = CType(cb, CheckBoxNC)
+                    SetPanel18(CType(pan, PanelNC))
+                    set_CheckBox11(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
                 ' The border branches use SetPanelEnabledOnCheck instead of SetPanelEnabled. A new
                 ' border option added here should use the same helper so it behaves like its
                 ' neighbours. None of these branches refreshes axis controls or legend choices.
-                Case CheckBoxSlot9.Name
-                    cb = CheckBoxSlot9
-                    pan = Panel24
+                Case GetCheckBoxSlot9().Name
+                    cb = GetCheckBoxSlot9()
+                    pan = GetPanel24()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxVert.Active)
-                    Panel212 = CType(pan, PanelNC)
-                    CheckBoxSlot9 = CType(cb, CheckBoxNC)
+                    SetPanel212(CType(pan, PanelNC))
+                    SetCheckBoxSlot9(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot8.Name
-                    cb = CheckBoxSlot8
-                    pan = Panel194
+                Case GetCheckBoxSlot8().Name
+                    cb = GetCheckBoxSlot8()
+                    pan = GetPanel194()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxHort.Active)
-                    Panel111 = CType(pan, PanelNC)
-                    CheckBoxSlot8 = CType(cb, CheckBoxNC)
+                    SetPanel111(CType(pan, PanelNC))
+                    SetCheckBoxSlot8(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot26.Name
-                    cb = CheckBoxSlot26
-                    pan = Panel183
+                Case GetCheckBoxSlot26().Name
+                    cb = GetCheckBoxSlot26()
+                    pan = GetPanel183()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDotVert.Active)
-                    Panel183 = CType(pan, PanelNC)
-                    CheckBoxSlot26 = CType(cb, CheckBoxNC)
+                    SetPanel183(CType(pan, PanelNC))
+                    SetCheckBoxSlot26(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot25.Name
-                    cb = CheckBoxSlot25
-                    pan = Panel173
+                Case GetCheckBoxSlot25().Name
+                    cb = GetCheckBoxSlot25()
+                    pan = GetPanel173()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDotHort.Active)
-                    Panel173 = CType(pan, PanelNC)
-                    CheckBoxSlot25 = CType(cb, CheckBoxNC)
+                    SetPanel173(CType(pan, PanelNC))
+                    SetCheckBoxSlot25(CType(cb, CheckBoxNC))
 
-                Case CheckBox12.Name
-                    cb = CheckBox12
-                    pan = panel44
+                Case GetCheckBox12().Name
+                    cb = GetCheckBox12()
+                    pan = GetPanel44()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceVert.Active)
-                    panel46 = CType(pan, PanelNC)
-                    CheckBox13 = CType(cb, CheckBoxNC)
+                    SetPanel46(CType(pan, PanelNC))
+                    SetCheckBox13(CType(cb, CheckBoxNC))
 
-                Case CheckBox23.Name
-                    cb = CheckBox23
-                    pan = Panel36
+                Case GetCheckBox23().Name
+                    cb = GetCheckBox23()
+                    pan = GetPanel36()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceHort.Active)
-                    panel35 = CType(pan, PanelNC)
-                    checkBox2 = CType(cb, CheckBoxNC)
+                    SetPanel35(CType(pan, PanelNC))
+                    SetCheckBox2(CType(cb, CheckBoxNC))
 
-                Case CheckBox36.Name
-                    cb = CheckBox36
-                    pan = Panel163
+                Case GetCheckBox36().Name
+                    cb = GetCheckBox36()
+                    pan = GetPanel163()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoVert.Active)
-                    Panel163 = CType(pan, PanelNC)
-                    CheckBox34 = CType(cb, CheckBoxNC)
+                    SetPanel163(CType(pan, PanelNC))
+                    SetCheckBox34(CType(cb, CheckBoxNC))
 
-                Case CheckBox45.Name
-                    cb = CheckBox45
-                    pan = Panel153
+                Case GetCheckBox45().Name
+                    cb = GetCheckBox45()
+                    pan = GetPanel153()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoHort.Active)
-                    panel15 = CType(pan, PanelNC)
-                    checkBox4 = CType(cb, CheckBoxNC)
+                    SetPanel15(CType(pan, PanelNC))
+                    SetCheckBox4(CType(cb, CheckBoxNC))
 
                 ' From here to the grid branches, each option only toggles its panel and needs no
                 ' further refresh.
-                Case CheckBoxNc01.Name
-                    cb = CheckBoxNc01
-                    pan = FifthNcPanel
+                Case GetCheckBoxNc01().Name
+                    cb = GetCheckBoxNc01()
+                    pan = GetFifthNcPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Sun.Active)
-                    FifthNcPanel = CType(pan, PanelNC)
-                    CheckBoxNc01 = CType(cb, CheckBoxNC)
+                    SetFifthNcPanel(CType(pan, PanelNC))
+                    SetCheckBoxNc01(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot23.Name
-                    cb = CheckBoxSlot23
-                    pan = panel4
+                Case GetCheckBoxSlot23().Name
+                    cb = GetCheckBoxSlot23()
+                    pan = GetPanel4()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineLeft.Active)
-                    panel42 = CType(pan, PanelNC)
-                    CheckBoxSlot23 = CType(cb, CheckBoxNC)
+                    SetPanel42(CType(pan, PanelNC))
+                    SetCheckBoxSlot23(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC12.Name
-                    cb = CheckBoxNC12
-                    pan = Panel52
+                Case GetCheckBoxNC12().Name
+                    cb = GetCheckBoxNC12()
+                    pan = GetPanel52()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineRight.Active)
-                    Panel54 = CType(pan, PanelNC)
-                    CheckBoxNC1 = CType(cb, CheckBoxNC)
+                    SetPanel54(CType(pan, PanelNC))
+                    SetCheckBoxNC1(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot24.Name
-                    cb = CheckBoxSlot24
-                    pan = Panel32
+                Case GetCheckBoxSlot24().Name
+                    cb = GetCheckBoxSlot24()
+                    pan = GetPanel32()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineTop.Active)
-                    panel33 = CType(pan, PanelNC)
-                    CheckBoxSlot24 = CType(cb, CheckBoxNC)
+                    SetPanel33(CType(pan, PanelNC))
+                    SetCheckBoxSlot24(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC22.Name
-                    cb = CheckBoxNC22
-                    pan = Panel29
+                Case GetCheckBoxNC22().Name
+                    cb = GetCheckBoxNC22()
+                    pan = GetPanel29()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineBottom.Active)
-                    Panel210 = CType(pan, PanelNC)
-                    CheckBoxNC2 = CType(cb, CheckBoxNC)
+                    SetPanel210(CType(pan, PanelNC))
+                    SetCheckBoxNC2(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot18.Name
-                    cb = CheckBoxSlot18
-                    pan = Panel12
+                Case GetCheckBoxSlot18().Name
+                    cb = GetCheckBoxSlot18()
+                    pan = GetPanel12()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarLeft.Active)
-                    Panel122 = CType(pan, PanelNC)
-                    CheckBoxSlot18 = CType(cb, CheckBoxNC)
+                    SetPanel122(CType(pan, PanelNC))
+                    SetCheckBoxSlot18(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot19.Name
-                    cb = CheckBoxSlot19
-                    pan = Panel13
+                Case GetCheckBoxSlot19().Name
+                    cb = GetCheckBoxSlot19()
+                    pan = GetPanel13()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarRight.Active)
-                    Panel134 = CType(pan, PanelNC)
-                    CheckBoxSlot19 = CType(cb, CheckBoxNC)
+                    SetPanel134(CType(pan, PanelNC))
+                    SetCheckBoxSlot19(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot20.Name
-                    cb = CheckBoxSlot20
-                    pan = Panel11
+                Case GetCheckBoxSlot20().Name
+                    cb = GetCheckBoxSlot20()
+                    pan = GetPanel11()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarTop.Active)
-                    Panel112 = CType(pan, PanelNC)
-                    CheckBoxSlot20 = CType(cb, CheckBoxNC)
+                    SetPanel112(CType(pan, PanelNC))
+                    SetCheckBoxSlot20(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot21.Name
-                    cb = CheckBoxSlot21
-                    pan = Panel104
+                Case GetCheckBoxSlot21().Name
+                    cb = GetCheckBoxSlot21()
+                    pan = GetPanel104()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarBottom.Active)
-                    panel10 = CType(pan, PanelNC)
-                    CheckBoxSlot21 = CType(cb, CheckBoxNC)
+                    SetPanel10(CType(pan, PanelNC))
+                    SetCheckBoxSlot21(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot22.Name
-                    cb = CheckBoxSlot22
-                    pan = Panel65
+                Case GetCheckBoxSlot22().Name
+                    cb = GetCheckBoxSlot22()
+                    pan = GetPanel65()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickLeft.Active)
-                    Panel65 = CType(pan, PanelNC)
-                    CheckBoxSlot22 = CType(cb, CheckBoxNC)
+                    SetPanel65(CType(pan, PanelNC))
+                    SetCheckBoxSlot22(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC9.Name
-                    cb = CheckBoxNC9
-                    pan = Panel93
+                Case GetCheckBoxNC9().Name
+                    cb = GetCheckBoxNC9()
+                    pan = GetPanel93()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickRight.Active)
-                    Panel92 = CType(pan, PanelNC)
-                    CheckBoxNC9 = CType(cb, CheckBoxNC)
+                    SetPanel92(CType(pan, PanelNC))
+                    SetCheckBoxNC9(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC8.Name
-                    cb = CheckBoxNC8
-                    pan = Panel85
+                Case GetCheckBoxNC8().Name
+                    cb = GetCheckBoxNC8()
+                    pan = GetPanel85()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickTop.Active)
-                    Panel85 = CType(pan, PanelNC)
-                    CheckBoxNC8 = CType(cb, CheckBoxNC)
+                    SetPanel85(CType(pan, PanelNC))
+                    SetCheckBoxNC8(CType(cb, CheckBoxNC))
 
-                Case CheckBox1.Name
-                    cb = CheckBox1
-                    pan = Panel73
+                Case GetCheckBox1().Name
+                    cb = GetCheckBox1()
+                    pan = GetPanel73()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickBottom.Active)
-                    Panel76 = CType(pan, PanelNC)
-                    CheckBox16 = CType(cb, CheckBoxNC)
+                    SetPanel76(CType(pan, PanelNC))
+                    SetCheckBox16(CType(cb, CheckBoxNC))
 
                 ' Grid options exist here only for the bottom and left axes. Like the tick
                 ' branches, they refresh the axis control states after the helper has run.
-                Case CheckBoxSlot10.Name
-                    cb = CheckBoxSlot10
-                    pan = Panel232
+                Case GetCheckBoxSlot10().Name
+                    cb = GetCheckBoxSlot10()
+                    pan = GetPanel232()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMajor.Active)
-                    Panel23 = CType(pan, PanelNC)
-                    CheckBoxSlot10 = CType(cb, CheckBoxNC)
+                    SetPanel23(CType(pan, PanelNC))
+                    SetCheckBoxSlot10(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBoxSlot11.Name
-                    cb = CheckBoxSlot11
-                    pan = Panel222
+                Case GetCheckBoxSlot11().Name
+                    cb = GetCheckBoxSlot11()
+                    pan = GetPanel222()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMinor.Active)
-                    Panel22 = CType(pan, PanelNC)
-                    CheckBoxSlot11 = CType(cb, CheckBoxNC)
+                    SetPanel22(CType(pan, PanelNC))
+                    SetCheckBoxSlot11(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBoxSlot14.Name
-                    cb = CheckBoxSlot14
-                    pan = Panel152
+                Case GetCheckBoxSlot14().Name
+                    cb = GetCheckBoxSlot14()
+                    pan = GetPanel152()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMajor.Active)
-                    Panel153 = CType(pan, PanelNC)
-                    CheckBoxSlot14 = CType(cb, CheckBoxNC)
+                    SetPanel153(CType(pan, PanelNC))
+                    SetCheckBoxSlot14(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
-                Case CheckBoxSlot16.Name
-                    cb = CheckBoxSlot16
-                    pan = Panel14
+                Case GetCheckBoxSlot16().Name
+                    cb = GetCheckBoxSlot16()
+                    pan = GetPanel14()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMinor.Active)
-                    Panel143 = CType(pan, PanelNC)
-                    CheckBoxSlot16 = CType(cb, CheckBoxNC)
+                    SetPanel143(CType(pan, PanelNC))
+                    SetCheckBoxSlot16(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
                 ' After any of the four extra lines is toggled, the extra-line data is rebuilt
                 ' from all four line settings, not only the one that changed. This keeps
                 ' NumExtraLines and ExtraLines consistent with every Active flag. The rebuild must
                 ' come after the helper so it reads the new Active value.
-                Case CheckBoxSlot15.Name
-                    cb = CheckBoxSlot15
-                    pan = Panel27
+                Case GetCheckBoxSlot15().Name
+                    cb = GetCheckBoxSlot15()
+                    pan = GetPanel27()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line1Vert.Active)
-                    Panel27 = CType(pan, PanelNC)
-                    CheckBoxSlot15 = CType(cb, CheckBoxNC)
+                    SetPanel27(CType(pan, PanelNC))
+                    SetCheckBoxSlot15(CType(cb, CheckBoxNC))
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case CheckBoxSlot13.Name
-                    cb = CheckBoxSlot13
-                    pan = Panel26
+                Case GetCheckBoxSlot13().Name
+                    cb = GetCheckBoxSlot13()
+                    pan = GetPanel26()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line2Vert.Active)
-                    Panel26 = CType(pan, PanelNC)
-                    CheckBoxSlot13 = CType(cb, CheckBoxNC)
+                    SetPanel26(CType(pan, PanelNC))
+                    SetCheckBoxSlot13(CType(cb, CheckBoxNC))
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case CheckBoxSlot12.Name
-                    cb = CheckBoxSlot12
-                    pan = Panel252
+                Case GetCheckBoxSlot12().Name
+                    cb = GetCheckBoxSlot12()
+                    pan = GetPanel252()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line1Hort.Active)
-                    Panel25 = CType(pan, PanelNC)
-                    CheckBoxSlot12 = CType(cb, CheckBoxNC)
+                    SetPanel25(CType(pan, PanelNC))
+                    SetCheckBoxSlot12(CType(cb, CheckBoxNC))
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
-                Case CheckBoxSlot17.Name
-                    cb = CheckBoxSlot17
-                    pan = Panel28
+                Case GetCheckBoxSlot17().Name
+                    cb = GetCheckBoxSlot17()
+                    pan = GetPanel28()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Line2Hort.Active)
-                    Panel282 = CType(pan, PanelNC)
-                    CheckBoxSlot17 = CType(cb, CheckBoxNC)
+                    SetPanel282(CType(pan, PanelNC))
+                    SetCheckBoxSlot17(CType(cb, CheckBoxNC))
                     AxisTextDrawing.BuildExtraLines(_plot.NumExtraLines, _plot.ExtraLines, _plot.ExtraLineAddEnds, _plot.Line1Hort, _plot.Line2Hort, _plot.Line1Vert, _plot.Line2Vert)
 
                 ' Legend.Active has no dependent panel, so only the value is copied.
-                Case CheckBoxNc15.Name
-                    cb = CheckBoxNc15
+                Case GetCheckBoxNc15().Name
+                    cb = GetCheckBoxNc15()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.Active)
-                    CheckBoxNc15 = CType(cb, CheckBoxNC)
+                    SetCheckBoxNc15(CType(cb, CheckBoxNC))
 
-                Case CheckBox17.Name
-                    cb = CheckBox17
+                Case GetCheckBox17().Name
+                    cb = GetCheckBox17()
                     ' The legend label, second label, frame and fill branches toggle their own
                     ' panel only. They do not rebuild the legend lists.
-                    pan = Panel052
+                    pan = GetPanel052()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label.Active)
-                    Panel053 = CType(pan, PanelNC)
-                    CheckBox1 = CType(cb, CheckBoxNC)
+                    SetPanel053(CType(pan, PanelNC))
+                    SetCheckBox1(CType(cb, CheckBoxNC))
 
-                Case CheckBox07.Name
-                    cb = CheckBox07
-                    pan = Panel062
+                Case GetCheckBox07().Name
+                    cb = GetCheckBox07()
+                    pan = GetPanel062()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label2.Active)
-                    Panel12 = CType(pan, PanelNC)
-                    CheckBox07 = CType(cb, CheckBoxNC)
+                    SetPanel12(CType(pan, PanelNC))
+                    SetCheckBox07(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC1.Name
-                    cb = CheckBoxNC1
-                    pan = PanelNC72
+                Case GetCheckBoxNC1().Name
+                    cb = GetCheckBoxNC1()
+                    pan = GetPanelNC72()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFrame)
-                    PanelNC72 = CType(pan, PanelNC)
-                    CheckBoxNC12 = CType(cb, CheckBoxNC)
+                    SetPanelNC72(CType(pan, PanelNC))
+                    SetCheckBoxNC12(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNC2.Name
-                    cb = CheckBoxNC2
-                    pan = PanelNC8
+                Case GetCheckBoxNC2().Name
+                    cb = GetCheckBoxNC2()
+                    pan = GetPanelNC8()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFill)
-                    PanelNC8 = CType(pan, PanelNC)
-                    CheckBoxNC22 = CType(cb, CheckBoxNC)
+                    SetPanelNC8(CType(pan, PanelNC))
+                    SetCheckBoxNC22(CType(cb, CheckBoxNC))
 
                 ' Per-entry legend options act on the entry selected in the matching
                 ' CheckedListBox at the moment this handler runs. SelectedIndex is zero-based and
@@ -488,417 +488,417 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' (SelectedIndex 2) reads element 3 of GroupOrder, and that value is the group
                 ' number used in GLab. With no row selected, SelectedIndex is -1 and the lookup
                 ' reads element 0.
-                Case CheckBox06.Name
+                Case GetCheckBox06().Name
                     ' Group entries always pair CheckedListBox4 with GroupOrder and GLab. Pairing
                     ' a list with another map would edit the wrong entry.
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox06
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox06()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.GLab(GroupNum).NewColumn)
-                    CheckBox06 = CType(cb, CheckBoxNC)
+                    SetCheckBox06(CType(cb, CheckBoxNC))
 
-                Case CheckBox25.Name
+                Case GetCheckBox25().Name
                     ' Trend entries always pair CheckedListBox1 with _indexesA, and the result
                     ' indexes TLab.
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox25
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox25()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.TLab(CurveNum).NewColumn)
-                    CheckBox24 = CType(cb, CheckBoxNC)
+                    SetCheckBox24(CType(cb, CheckBoxNC))
 
-                Case CheckBox02.Name
+                Case GetCheckBox02().Name
                     ' These entries always pair CheckedListBox3 with SymbolIndexMap, and the
                     ' result indexes VLab.
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = CheckBox02
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox02()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.VLab(ParmNum).NewColumn)
-                    CheckBox02 = CType(cb, CheckBoxNC)
+                    SetCheckBox02(CType(cb, CheckBoxNC))
 
-                Case CheckBox03.Name
+                Case GetCheckBox03().Name
                     ' These entries always pair CheckedListBox2 with ExtraSymbolIndexMap, and the
                     ' result indexes SLab.
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox03
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox03()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.SLab(LegNum).NewColumn)
-                    CheckBox03 = CType(cb, CheckBoxNC)
+                    SetCheckBox03(CType(cb, CheckBoxNC))
 
                 ' The ShowVertSpace, CustomTitle, CustomFont, CustomLabel, CustomLayout,
                 ' CustomSize, CustomWidth, CustomLength and ShowByGroups branches follow the same
                 ' lookup. They also toggle a panel for the selected entry, so the panel state
                 ' reflects only that entry until another row is chosen.
-                Case CheckBox35.Name
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox35
-                    pan = Panel210
+                Case GetCheckBox35().Name
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox35()
+                    pan = GetPanel210()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).ShowVertSpace)
-                    panel2 = CType(pan, PanelNC)
-                    checkBox3 = CType(cb, CheckBoxNC)
+                    SetPanel2(CType(pan, PanelNC))
+                    SetCheckBox3(CType(cb, CheckBoxNC))
 
-                Case checkBox4.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = checkBox4
-                    pan = panel35
+                Case GetCheckBox4().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox4()
+                    pan = GetPanel35()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowVertSpace)
-                    Panel34 = CType(pan, PanelNC)
-                    CheckBox45 = CType(cb, CheckBoxNC)
+                    SetPanel34(CType(pan, PanelNC))
+                    SetCheckBox45(CType(cb, CheckBoxNC))
 
-                Case checkBox5.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = checkBox5
-                    pan = panel43
+                Case GetCheckBox5().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox5()
+                    pan = GetPanel43()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).ShowVertSpace)
-                    panel4 = CType(pan, PanelNC)
-                    CheckBox52 = CType(cb, CheckBoxNC)
+                    SetPanel4(CType(pan, PanelNC))
+                    SetCheckBox52(CType(cb, CheckBoxNC))
 
-                Case CheckBox62.Name
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox62
-                    pan = Panel53
+                Case GetCheckBox62().Name
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox62()
+                    pan = GetPanel53()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).ShowVertSpace)
-                    Panel55 = CType(pan, PanelNC)
-                    CheckBox62 = CType(cb, CheckBoxNC)
+                    SetPanel55(CType(pan, PanelNC))
+                    SetCheckBox62(CType(cb, CheckBoxNC))
 
-                Case CheckBox7.Name
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox7
-                    pan = Panel83
+                Case GetCheckBox7().Name
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox7()
+                    pan = GetPanel83()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomTitle)
-                    Panel83 = CType(pan, PanelNC)
-                    CheckBox72 = CType(cb, CheckBoxNC)
+                    SetPanel83(CType(pan, PanelNC))
+                    SetCheckBox72(CType(cb, CheckBoxNC))
 
-                Case CheckBox8.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox8
-                    pan = Panel92
+                Case GetCheckBox8().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox8()
+                    pan = GetPanel92()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomTitle)
-                    Panel93 = CType(pan, PanelNC)
-                    CheckBox8 = CType(cb, CheckBoxNC)
+                    SetPanel93(CType(pan, PanelNC))
+                    SetCheckBox8(CType(cb, CheckBoxNC))
 
-                Case CheckBox9.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = CheckBox9
-                    pan = panel10
+                Case GetCheckBox9().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox9()
+                    pan = GetPanel10()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomTitle)
-                    Panel102 = CType(pan, PanelNC)
-                    CheckBox14 = CType(cb, CheckBoxNC)
+                    SetPanel102(CType(pan, PanelNC))
+                    SetCheckBox14(CType(cb, CheckBoxNC))
 
-                Case CheckBox24.Name
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox24
-                    pan = Panel110
+                Case GetCheckBox24().Name
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox24()
+                    pan = GetPanel110()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomTitle)
-                    Panel110 = CType(pan, PanelNC)
-                    CheckBox23 = CType(cb, CheckBoxNC)
+                    SetPanel110(CType(pan, PanelNC))
+                    SetCheckBox23(CType(cb, CheckBoxNC))
 
                 ' ShowGroups drives two panels at once, so both are passed to the helper and both
                 ' are stored back afterwards.
-                Case CheckBox04.Name
-                    cb = CheckBox04
-                    pan = Panel02
-                    PanelBorder2 = Panel74
+                Case GetCheckBox04().Name
+                    cb = GetCheckBox04()
+                    pan = GetPanel02()
+                    PanelBorder2 = GetPanel74()
                     PlotHelpers.DeriveIndexFromCheckBoxAndPanels(cb, pan, PanelBorder2, _plot.Legend.ShowGroups)
-                    Panel72 = CType(PanelBorder2, PanelNC)
-                    Panel022 = CType(pan, PanelNC)
-                    CheckBox04 = CType(cb, CheckBoxNC)
+                    SetPanel72(CType(PanelBorder2, PanelNC))
+                    SetPanel022(CType(pan, PanelNC))
+                    SetCheckBox04(CType(cb, CheckBoxNC))
 
-                Case CheckBox26.Name
+                Case GetCheckBox26().Name
                     ' The index is looked up inside each branch, not shared, so it always reflects
                     ' the list selection at the time of this Leave.
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox26
-                    pan = panel45
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox26()
+                    pan = GetPanel45()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomFont)
-                    panel47 = CType(pan, PanelNC)
-                    CheckBox27 = CType(cb, CheckBoxNC)
+                    SetPanel47(CType(pan, PanelNC))
+                    SetCheckBox27(CType(cb, CheckBoxNC))
 
-                Case CheckBox15.Name
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox15
-                    pan = Panel54
+                Case GetCheckBox15().Name
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox15()
+                    pan = GetPanel54()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLabel)
-                    Panel56 = CType(pan, PanelNC)
-                    CheckBox17 = CType(cb, CheckBoxNC)
+                    SetPanel56(CType(pan, PanelNC))
+                    SetCheckBox17(CType(cb, CheckBoxNC))
 
-                Case CheckBox32.Name
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox32
-                    pan = panel3
+                Case GetCheckBox32().Name
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox32()
+                    pan = GetPanel3()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLayout)
-                    panel3 = CType(pan, PanelNC)
-                    CheckBox36 = CType(cb, CheckBoxNC)
+                    SetPanel3(CType(pan, PanelNC))
+                    SetCheckBox36(CType(cb, CheckBoxNC))
 
-                Case CheckBox01.Name
-                    GroupNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                    cb = CheckBox01
-                    pan = Panel01
+                Case GetCheckBox01().Name
+                    GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                    cb = GetCheckBox01()
+                    pan = GetPanel01()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomSize)
-                    Panel01 = CType(pan, PanelNC)
-                    CheckBox01 = CType(cb, CheckBoxNC)
+                    SetPanel01(CType(pan, PanelNC))
+                    SetCheckBox01(CType(cb, CheckBoxNC))
 
-                Case CheckBox52.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox52
-                    pan = panel9
+                Case GetCheckBox52().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox52()
+                    pan = GetPanel9()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomFont)
-                    panel9 = CType(pan, PanelNC)
-                    checkBox5 = CType(cb, CheckBoxNC)
+                    SetPanel9(CType(pan, PanelNC))
+                    SetCheckBox5(CType(cb, CheckBoxNC))
 
-                Case CheckBox34.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox34
-                    pan = Panel04
+                Case GetCheckBox34().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox34()
+                    pan = GetPanel04()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowByGroups)
-                    Panel042 = CType(pan, PanelNC)
-                    CheckBox32 = CType(cb, CheckBoxNC)
+                    SetPanel042(CType(pan, PanelNC))
+                    SetCheckBox32(CType(cb, CheckBoxNC))
 
-                Case CheckBox43.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox43
-                    pan = Panel8
+                Case GetCheckBox43().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox43()
+                    pan = GetPanel8()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLayout)
-                    Panel8 = CType(pan, PanelNC)
-                    CheckBox43 = CType(cb, CheckBoxNC)
+                    SetPanel8(CType(pan, PanelNC))
+                    SetCheckBox43(CType(cb, CheckBoxNC))
 
-                Case CheckBox72.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox72
-                    pan = Panel76
+                Case GetCheckBox72().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox72()
+                    pan = GetPanel76()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomWidth)
-                    Panel7 = CType(pan, PanelNC)
-                    CheckBox7 = CType(cb, CheckBoxNC)
+                    SetPanel7(CType(pan, PanelNC))
+                    SetCheckBox7(CType(cb, CheckBoxNC))
 
-                Case CheckBox6.Name
-                    CurveNum = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                    cb = CheckBox6
-                    pan = Panel62
+                Case GetCheckBox6().Name
+                    CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                    cb = GetCheckBox6()
+                    pan = GetPanel62()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomLength)
-                    Panel64 = CType(pan, PanelNC)
-                    CheckBox6 = CType(cb, CheckBoxNC)
+                    SetPanel64(CType(pan, PanelNC))
+                    SetCheckBox6(CType(cb, CheckBoxNC))
 
-                Case CheckBox42.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = CheckBox42
-                    pan = Panel192
+                Case GetCheckBox42().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox42()
+                    pan = GetPanel192()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomFont)
-                    Panel192 = CType(pan, PanelNC)
-                    CheckBox44 = CType(cb, CheckBoxNC)
+                    SetPanel192(CType(pan, PanelNC))
+                    SetCheckBox44(CType(cb, CheckBoxNC))
 
-                Case checkBox3.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = checkBox3
-                    pan = Panel182
+                Case GetCheckBox3().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox3()
+                    pan = GetPanel182()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLayout)
-                    Panel182 = CType(pan, PanelNC)
-                    CheckBox35 = CType(cb, CheckBoxNC)
+                    SetPanel182(CType(pan, PanelNC))
+                    SetCheckBox35(CType(cb, CheckBoxNC))
 
-                Case checkBox2.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = checkBox2
-                    pan = panel17
+                Case GetCheckBox2().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox2()
+                    pan = GetPanel17()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomWidth)
-                    Panel174 = CType(pan, PanelNC)
-                    CheckBox22 = CType(cb, CheckBoxNC)
+                    SetPanel174(CType(pan, PanelNC))
+                    SetCheckBox22(CType(cb, CheckBoxNC))
 
-                Case CheckBox13.Name
-                    ParmNum = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                    cb = CheckBox13
-                    pan = Panel162
+                Case GetCheckBox13().Name
+                    ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                    cb = GetCheckBox13()
+                    pan = GetPanel162()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLength)
-                    Panel16 = CType(pan, PanelNC)
-                    CheckBox12 = CType(cb, CheckBoxNC)
+                    SetPanel16(CType(pan, PanelNC))
+                    SetCheckBox12(CType(cb, CheckBoxNC))
 
-                Case CheckBox27.Name
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox27
-                    pan = panel42
+                Case GetCheckBox27().Name
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox27()
+                    pan = GetPanel42()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomFont)
-                    panel43 = CType(pan, PanelNC)
-                    CheckBox26 = CType(cb, CheckBoxNC)
+                    SetPanel43(CType(pan, PanelNC))
+                    SetCheckBox26(CType(cb, CheckBoxNC))
 
-                Case CheckBox14.Name
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox14
-                    pan = panel33
+                Case GetCheckBox14().Name
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox14()
+                    pan = GetPanel33()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomLayout)
-                    Panel32 = CType(pan, PanelNC)
-                    CheckBox18 = CType(cb, CheckBoxNC)
+                    SetPanel32(CType(pan, PanelNC))
+                    SetCheckBox18(CType(cb, CheckBoxNC))
 
-                Case CheckBox05.Name
-                    LegNum = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                    cb = CheckBox05
-                    pan = Panel032
+                Case GetCheckBox05().Name
+                    LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                    cb = GetCheckBox05()
+                    pan = GetPanel032()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomSize)
-                    Panel03 = CType(pan, PanelNC)
-                    CheckBox05 = CType(cb, CheckBoxNC)
+                    SetPanel03(CType(pan, PanelNC))
+                    SetCheckBox05(CType(cb, CheckBoxNC))
 
                 ' The title branches toggle their own panel only. Each title slot has its own
                 ' Active flag and panel.
-                Case CheckBoxNc16.Name
-                    cb = CheckBoxNc16
-                    pan = Panel07
+                Case GetCheckBoxNc16().Name
+                    cb = GetCheckBoxNc16()
+                    pan = GetPanel07()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleTop1.Active)
-                    Panel07 = CType(pan, PanelNC)
-                    CheckBoxNc16 = CType(cb, CheckBoxNC)
+                    SetPanel07(CType(pan, PanelNC))
+                    SetCheckBoxNc16(CType(cb, CheckBoxNC))
 
-                Case CheckBoxNc17.Name
-                    cb = CheckBoxNc17
-                    pan = Panel06
+                Case GetCheckBoxNc17().Name
+                    cb = GetCheckBoxNc17()
+                    pan = GetPanel06()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleTop2.Active)
-                    Panel06 = CType(pan, PanelNC)
-                    CheckBoxNc17 = CType(cb, CheckBoxNC)
+                    SetPanel06(CType(pan, PanelNC))
+                    SetCheckBoxNc17(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot3.Name
-                    cb = CheckBoxSlot3
-                    pan = Panel05
+                Case GetCheckBoxSlot3().Name
+                    cb = GetCheckBoxSlot3()
+                    pan = GetPanel05()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom1.Active)
-                    Panel052 = CType(pan, PanelNC)
-                    CheckBoxSlot3 = CType(cb, CheckBoxNC)
+                    SetPanel052(CType(pan, PanelNC))
+                    SetCheckBoxSlot3(CType(cb, CheckBoxNC))
 
-                Case CheckBoxSlot2.Name
-                    cb = CheckBoxSlot2
-                    pan = Panel042
+                Case GetCheckBoxSlot2().Name
+                    cb = GetCheckBoxSlot2()
+                    pan = GetPanel042()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom2.Active)
-                    Panel04 = CType(pan, PanelNC)
-                    CheckBoxSlot2 = CType(cb, CheckBoxNC)
+                    SetPanel04(CType(pan, PanelNC))
+                    SetCheckBoxSlot2(CType(cb, CheckBoxNC))
 
-                Case TrendCheckBox.Name
-                    cb = TrendCheckBox
-                    pan = Panel03
+                Case get_TrendCheckBox().Name
+                    cb = get_TrendCheckBox()
+                    pan = GetPanel03()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft1.Active)
-                    Panel032 = CType(pan, PanelNC)
-                    TrendCheckBox = CType(cb, CheckBoxNC)
+                    SetPanel032(CType(pan, PanelNC))
+                    set_TrendCheckBox(CType(cb, CheckBoxNC))
 
-                Case LabelCheckBox.Name
-                    cb = LabelCheckBox
-                    pan = Panel022
+                Case get_LabelCheckBox().Name
+                    cb = get_LabelCheckBox()
+                    pan = GetPanel022()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft2.Active)
-                    Panel02 = CType(pan, PanelNC)
-                    LabelCheckBox = CType(cb, CheckBoxNC)
+                    SetPanel02(CType(pan, PanelNC))
+                    set_LabelCheckBox(CType(cb, CheckBoxNC))
 
-                Case GridCheckBox.Name
-                    cb = GridCheckBox
-                    pan = Panel09
+                Case get_GridCheckBox().Name
+                    cb = get_GridCheckBox()
+                    pan = GetPanel09()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight1.Active)
-                    Panel09 = CType(pan, PanelNC)
-                    GridCheckBox = CType(cb, CheckBoxNC)
+                    SetPanel09(CType(pan, PanelNC))
+                    set_GridCheckBox(CType(cb, CheckBoxNC))
 
-                Case LegendCheckBox.Name
-                    cb = LegendCheckBox
-                    pan = Panel08
+                Case get_LegendCheckBox().Name
+                    cb = get_LegendCheckBox()
+                    pan = GetPanel08()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleRight2.Active)
-                    Panel08 = CType(pan, PanelNC)
-                    LegendCheckBox = CType(cb, CheckBoxNC)
+                    SetPanel08(CType(pan, PanelNC))
+                    set_LegendCheckBox(CType(cb, CheckBoxNC))
 
                 ' These branches refill the legend combo after the toggle so its choices follow
                 ' the new Active flag. The refill must come after the helper, which sets that
                 ' flag.
-                Case CheckBoxNc02.Name
-                    cb = CheckBoxNc02
-                    pan = panelNc11
+                Case GetCheckBoxNc02().Name
+                    cb = GetCheckBoxNc02()
+                    pan = GetPanelNC11()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.RegLine.Active)
-                    panelNc11 = CType(pan, PanelNC)
-                    CheckBoxNc02 = CType(cb, CheckBoxNC)
+                    SetPanelNC11(CType(pan, PanelNC))
+                    SetCheckBoxNc02(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc10.Name
-                    cb = CheckBoxNc10
-                    pan = PanelNC10
+                Case GetCheckBoxNc10().Name
+                    cb = GetCheckBoxNc10()
+                    pan = GetPanelNC10()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ResidLine.Active)
-                    PanelNC10 = CType(pan, PanelNC)
-                    CheckBoxNc10 = CType(cb, CheckBoxNC)
+                    SetPanelNC10(CType(pan, PanelNC))
+                    SetCheckBoxNc10(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc09.Name
-                    cb = CheckBoxNc09
-                    pan = panelNc9
+                Case GetCheckBoxNc09().Name
+                    cb = GetCheckBoxNc09()
+                    pan = GetPanelNC9()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLInd.Active)
-                    panelNc9 = CType(pan, PanelNC)
-                    CheckBoxNc09 = CType(cb, CheckBoxNC)
+                    SetPanelNC9(CType(pan, PanelNC))
+                    SetCheckBoxNc09(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc08.Name
-                    cb = CheckBoxNc08
-                    pan = PanelNC82
+                Case GetCheckBoxNc08().Name
+                    cb = GetCheckBoxNc08()
+                    pan = GetPanelNC82()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.CLMean.Active)
-                    PanelNC82 = CType(pan, PanelNC)
-                    CheckBoxNc08 = CType(cb, CheckBoxNC)
+                    SetPanelNC82(CType(pan, PanelNC))
+                    SetCheckBoxNc08(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc07.Name
-                    cb = CheckBoxNc07
-                    pan = panelNc7
+                Case GetCheckBoxNc07().Name
+                    cb = GetCheckBoxNc07()
+                    pan = GetPanelNC7()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Poly.Active)
-                    panelNc7 = CType(pan, PanelNC)
-                    CheckBoxNc07 = CType(cb, CheckBoxNC)
+                    SetPanelNC7(CType(pan, PanelNC))
+                    SetCheckBoxNc07(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc06.Name
-                    cb = CheckBoxNc06
-                    pan = panelNc6
+                Case GetCheckBoxNc06().Name
+                    cb = GetCheckBoxNc06()
+                    pan = GetPanelNC6()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Lowess.Active)
-                    panelNc6 = CType(pan, PanelNC)
-                    CheckBoxNc06 = CType(cb, CheckBoxNC)
+                    SetPanelNC6(CType(pan, PanelNC))
+                    SetCheckBoxNc06(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc05.Name
-                    cb = CheckBoxNc05
-                    pan = PanelNC52
+                Case GetCheckBoxNc05().Name
+                    cb = GetCheckBoxNc05()
+                    pan = GetPanelNC52()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MedSmooth.Active)
-                    PanelNC52 = CType(pan, PanelNC)
-                    CheckBoxNc05 = CType(cb, CheckBoxNC)
+                    SetPanelNC52(CType(pan, PanelNC))
+                    SetCheckBoxNc05(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc04.Name
-                    cb = CheckBoxNc04
-                    pan = PanelNC4
+                Case GetCheckBoxNc04().Name
+                    cb = GetCheckBoxNc04()
+                    pan = GetPanelNC4()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Spline.Active)
-                    PanelNC4 = CType(pan, PanelNC)
-                    CheckBoxNc04 = CType(cb, CheckBoxNC)
+                    SetPanelNC4(CType(pan, PanelNC))
+                    SetCheckBoxNc04(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxNc03.Name
-                    cb = CheckBoxNc03
-                    pan = PanelNC3
+                Case GetCheckBoxNc03().Name
+                    cb = GetCheckBoxNc03()
+                    pan = GetPanelNC3()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ConnLine.Active)
-                    PanelNC32 = CType(pan, PanelNC)
-                    CheckBoxNc03 = CType(cb, CheckBoxNC)
+                    SetPanelNC32(CType(pan, PanelNC))
+                    SetCheckBoxNc03(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 ' The mean-line branches also refill the legend combo, in the same order as the
                 ' branches above.
-                Case CheckBoxSlot28.Name
-                    cb = CheckBoxSlot28
-                    pan = PanelNC22
+                Case GetCheckBoxSlot28().Name
+                    cb = GetCheckBoxSlot28()
+                    pan = GetPanelNC22()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineVert.Active)
-                    PanelNC22 = CType(pan, PanelNC)
-                    CheckBoxSlot28 = CType(cb, CheckBoxNC)
+                    SetPanelNC22(CType(pan, PanelNC))
+                    SetCheckBoxSlot28(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
-                Case CheckBoxSlot27.Name
-                    cb = CheckBoxSlot27
-                    pan = PanelNC1
+                Case GetCheckBoxSlot27().Name
+                    cb = GetCheckBoxSlot27()
+                    pan = GetPanelNC1()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineHort.Active)
-                    PanelNC14 = CType(pan, PanelNC)
-                    CheckBoxSlot27 = CType(cb, CheckBoxNC)
+                    SetPanelNC14(CType(pan, PanelNC))
+                    SetCheckBoxSlot27(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
                 ' ShowSymbols has no dependent panel, so only the value is copied.
-                Case CheckBox33.Name
-                    cb = CheckBox33
+                Case GetCheckBox33().Name
+                    cb = GetCheckBox33()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Symbols.ShowSymbols)
-                    CheckBox33 = CType(cb, CheckBoxNC)
+                    SetCheckBox33(CType(cb, CheckBoxNC))
 
                 ' These two branches set _activeTab to 1 before copying XIntsOnly or YIntsOnly.
                 ' The value is in place before StartBackgroundWork runs below.
-                Case ShowGridCheckBox.Name
+                Case GetShowGridCheckBox().Name
                     _activeTab = 1
-                    cb = ShowGridCheckBox
+                    cb = GetShowGridCheckBox()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Ex.XIntsOnly)
-                    ShowGridCheckBox = CType(cb, CheckBoxNC)
+                    SetShowGridCheckBox(CType(cb, CheckBoxNC))
 
-                Case ShowLegendCheckBox.Name
+                Case GetShowLegendCheckBox().Name
                     _activeTab = 1
-                    cb = ShowLegendCheckBox
+                    cb = GetShowLegendCheckBox()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Ex.YIntsOnly)
-                    ShowLegendCheckBox = CType(cb, CheckBoxNC)
+                    SetShowLegendCheckBox(CType(cb, CheckBoxNC))
 
             End Select
             ' Runs once per Leave after whichever branch ran. It also runs when no case matched or

@@ -31,7 +31,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' Name. The first case whose Name equals buttonName runs, so a later case with the same
         ' name never runs.
         Select Case buttonName
-            Case PrintButton.Name
+            Case GetPrintButton().Name
                 ' SelectedSymbolKind records which element the last editor targeted. The ranges
                 ' are 101–118 for text layout, 1–42 for single text lines, 201–220 for ticks, bars
                 ' and axis scale, 313–327 for borders and side lines, and 601–620 for fitted lines
@@ -40,14 +40,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' In the shown calls the first EditTextLayout argument follows the side: left 0,
                 ' right 1, top 2, bottom 3. Legend entries also use 2.
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62116), _plot.Labs.TitleTop1, SymbolColor)
-            Case CancelButton.Name
+            Case GetCancelButton().Name
                 SelectedSymbolKind = 102
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62153), _plot.Labs.TitleTop2, SymbolColor)
 
-            Case RefreshButton.Name
+            Case GetRefreshButton().Name
                 SelectedSymbolKind = 103
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62190), _plot.Labs.TitleBottom1, SymbolColor)
-            Case ExportButton.Name
+            Case GetExportButton().Name
                 SelectedSymbolKind = 104
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62233), _plot.Labs.TitleBottom2, SymbolColor)
 
@@ -65,65 +65,65 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 108
                 PlotHelpers.EditTextLayout(1, 1, StringTable5.GetResourceId(62395), _plot.Labs.TitleRight2, SymbolColor)
 
-            Case ResetButton.Name
+            Case GetResetButton().Name
                 SelectedSymbolKind = 109
                 PlotHelpers.EditTextLayout(0, 2, StringTable5.GetResourceId(62436), _plot.AxisLeft.Label, SymbolColor)
-            Case UndoButton.Name
+            Case GetUndoButton().Name
                 SelectedSymbolKind = 110
                 PlotHelpers.EditTextLayout(1, 2, StringTable5.GetResourceId(62481), _plot.AxisRight.Label, SymbolColor)
 
-            Case ApplyButton.Name
+            Case GetApplyButton().Name
                 SelectedSymbolKind = 111
                 PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62528), _plot.AxisTop.Label, SymbolColor)
-            Case SaveButton.Name
+            Case GetSaveButton().Name
                 SelectedSymbolKind = 112
                 PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62571), _plot.AxisBottom.Label, SymbolColor)
 
-            Case HelpButton.Name
+            Case GetHelpButton().Name
                 SelectedSymbolKind = 113
                 PlotHelpers.EditTextLayout(0, 3, StringTable5.GetResourceId(62620), _plot.AxisLeft.Ref.Label, SymbolColor)
-            Case DefaultButton.Name
+            Case GetDefaultButton().Name
                 SelectedSymbolKind = 114
                 PlotHelpers.EditTextLayout(1, 3, StringTable5.GetResourceId(62675), _plot.AxisRight.Ref.Label, SymbolColor)
 
             Case PrimaryButton.Name
                 SelectedSymbolKind = 115
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62732), _plot.AxisTop.Ref.Label, SymbolColor)
-            Case CloseButton2.Name
+            Case GetCloseButton2().Name
                 SelectedSymbolKind = 116
                 PlotHelpers.EditTextLayout(3, 3, StringTable5.GetResourceId(62785), _plot.AxisBottom.Ref.Label, SymbolColor)
 
-            Case BrowseButton.Name
+            Case GetBrowseButton().Name
                 SelectedSymbolKind = 117
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62844), _plot.Legend.Label, SymbolColor)
-            Case Button112.Name
+            Case GetButton112().Name
                 SelectedSymbolKind = 118
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62887), _plot.Legend.Label2, SymbolColor)
 
-            Case ButtonNc04.Name
+            Case GetButtonNc04().Name
                 SelectedSymbolKind = 1
                 ' The button goes through a local so the editor can take it as an argument. The
                 ' setter then stores it back, and that CType throws if the local does not hold a
                 ' ButtonNC.
-                buttonTemp = ButtonNc04
+                buttonTemp = GetButtonNc04()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleTop1, StringTable5.GetResourceId(62930), SymbolColor)
-                ButtonNc04 = CType(buttonTemp, ButtonNC)
-            Case ButtonNc06.Name
+                SetButtonNc04(CType(buttonTemp, ButtonNC))
+            Case GetButtonNc06().Name
                 SelectedSymbolKind = 2
-                buttonTemp = ButtonNc06
+                buttonTemp = GetButtonNc06()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleTop2, StringTable5.GetResourceId(62997), SymbolColor)
-                ButtonNc06 = CType(buttonTemp, ButtonNC)
+                SetButtonNc06(CType(buttonTemp, ButtonNC))
 
-            Case ButtonSlot5.Name
+            Case GetButtonSlot5().Name
                 SelectedSymbolKind = 3
-                buttonTemp = ButtonSlot5
+                buttonTemp = GetButtonSlot5()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleBottom1, StringTable5.GetResourceId(63064), SymbolColor)
-                ButtonSlot5 = CType(buttonTemp, ButtonNC)
-            Case ButtonNc05.Name
+                SetButtonSlot5(CType(buttonTemp, ButtonNC))
+            Case GetButtonNc05().Name
                 SelectedSymbolKind = 4
-                buttonTemp = ButtonNc05
+                buttonTemp = GetButtonNc05()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.TitleBottom2, StringTable5.GetResourceId(63137), SymbolColor)
-                ButtonNc05 = CType(buttonTemp, ButtonNC)
+                SetButtonNc05(CType(buttonTemp, ButtonNC))
 
             Case NextButton.Name
                 SelectedSymbolKind = 5
@@ -139,323 +139,323 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 8
                 PlotHelpers.EditTextLine(ClearButton, _plot.Labs.TitleRight2, StringTable5.GetResourceId(63419), SymbolColor)
 
-            Case ButtonNc03.Name
+            Case GetButtonNc03().Name
                 SelectedSymbolKind = 9
-                buttonTemp = ButtonNc03
+                buttonTemp = GetButtonNc03()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label, StringTable5.GetResourceId(63490), SymbolColor)
-                ButtonNc03 = CType(buttonTemp, ButtonNC)
-            Case Button2.Name
+                SetButtonNc03(CType(buttonTemp, ButtonNC))
+            Case GetButton2().Name
                 SelectedSymbolKind = 34
-                buttonTemp = Button2
+                buttonTemp = GetButton2()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.Label2, StringTable5.GetResourceId(63553), SymbolColor)
-                Button2 = CType(buttonTemp, ButtonNC)
+                SetButton2(CType(buttonTemp, ButtonNC))
 
-            Case ButtonNC7.Name
+            Case GetButtonNC7().Name
                 SelectedSymbolKind = 10
-                buttonTemp = ButtonNC7
+                buttonTemp = GetButtonNC7()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisLeft.Ref.Label, StringTable5.GetResourceId(63616), SymbolColor)
-                ButtonNC7 = CType(buttonTemp, ButtonNC)
-            Case DismissButton.Name
+                SetButtonNC7(CType(buttonTemp, ButtonNC))
+            Case GetDismissButton().Name
                 SelectedSymbolKind = 11
-                buttonTemp = DismissButton
+                buttonTemp = GetDismissButton()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisRight.Ref.Label, StringTable5.GetResourceId(63691), SymbolColor)
-                DismissButton = CType(buttonTemp, ButtonNC)
+                SetDismissButton(CType(buttonTemp, ButtonNC))
 
             Case SaveButton.Name
                 SelectedSymbolKind = 12
                 PlotHelpers.EditTextLine(SaveButton, _plot.AxisTop.Ref.Label, StringTable5.GetResourceId(63768), SymbolColor)
-            Case ButtonNC8.Name
+            Case GetButtonNC8().Name
                 SelectedSymbolKind = 13
-                buttonTemp = ButtonNC8
+                buttonTemp = GetButtonNC8()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisBottom.Ref.Label, StringTable5.GetResourceId(63841), SymbolColor)
-                ButtonNC8 = CType(buttonTemp, ButtonNC)
+                SetButtonNC8(CType(buttonTemp, ButtonNC))
 
-            Case ButtonNC1.Name
+            Case GetButtonNC1().Name
                 SelectedSymbolKind = 14
-                buttonTemp = ButtonNC1
+                buttonTemp = GetButtonNC1()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisLeft.Label, StringTable5.GetResourceId(63920), SymbolColor)
-                ButtonNC1 = CType(buttonTemp, ButtonNC)
-            Case RedoButton.Name
+                SetButtonNC1(CType(buttonTemp, ButtonNC))
+            Case GetRedoButton().Name
                 SelectedSymbolKind = 15
-                buttonTemp = RedoButton
+                buttonTemp = GetRedoButton()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisRight.Label, StringTable5.GetResourceId(63995), SymbolColor)
-                RedoButton = CType(buttonTemp, ButtonNC)
+                SetRedoButton(CType(buttonTemp, ButtonNC))
 
-            Case ButtonNC2.Name
+            Case GetButtonNC2().Name
                 SelectedSymbolKind = 16
-                buttonTemp = ButtonNC2
+                buttonTemp = GetButtonNC2()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisTop.Label, StringTable5.GetResourceId(64072), SymbolColor)
-                ButtonNC2 = CType(buttonTemp, ButtonNC)
-            Case ZoomButton.Name
+                SetButtonNC2(CType(buttonTemp, ButtonNC))
+            Case GetZoomButton().Name
                 SelectedSymbolKind = 17
-                buttonTemp = ZoomButton
+                buttonTemp = GetZoomButton()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.AxisBottom.Label, StringTable5.GetResourceId(64145), SymbolColor)
-                ZoomButton = CType(buttonTemp, ButtonNC)
+                SetZoomButton(CType(buttonTemp, ButtonNC))
 
-            Case Button14.Name
+            Case GetButton14().Name
                 SelectedSymbolKind = 18
-                buttonTemp = Button14
+                buttonTemp = GetButton14()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(0).TxT, StringTable5.GetResourceId(278743), SymbolColor)
-                Button12 = CType(buttonTemp, ButtonNC)
+                SetButton12(CType(buttonTemp, ButtonNC))
 
-            Case Button35.Name
+            Case GetButton35().Name
                 SelectedSymbolKind = 19
                 ' Index 0 of GLab, TLab, VLab and SLab has its own buttons. Per-item entries start
                 ' at 1, which is why every list SelectedIndex below has 1 added.
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278824), _plot.Legend.GLab(0).TxT, SymbolColor)
-            Case Button23.Name
+            Case GetButton23().Name
                 SelectedSymbolKind = 20
                 ' GroupOrder maps a display position to a group number, so moving rows changes the
                 ' order without moving GLab data. For example, selected row 2 gives GroupOrder(3).
                 ' With no selection SelectedIndex is -1, so position 0 is read.
-                gLabTxtValNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                gLabTxtValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278875) & gLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.GLab(gLabTxtValNo).TxT, SymbolColor)
             Case ApplyButton2.Name
                 SelectedSymbolKind = 21
-                gLabTxtNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                gLabTxtNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 PlotHelpers.EditTextLine(ApplyButton2, _plot.Legend.GLab(gLabTxtNo).TxT, StringTable5.GetResourceId(278875) & gLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
 
-            Case Button53.Name
+            Case GetButton53().Name
                 SelectedSymbolKind = 22
-                buttonTemp = Button53
+                buttonTemp = GetButton53()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(0).TxT, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(64643), SymbolColor)
-                Button53 = CType(buttonTemp, ButtonNC)
+                SetButton53(CType(buttonTemp, ButtonNC))
 
-            Case Button73.Name
+            Case GetButton73().Name
                 SelectedSymbolKind = 23
                 ' _indexesA turns the 1-based list row into a TLab index. The same index also
                 ' selects the name from _labels.
-                tLabTxtNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                buttonTemp = Button73
+                tLabTxtNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                buttonTemp = GetButton73()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTxtNo).TxT, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(147461) & _labels(tLabTxtNo) & StringTable5.GetResourceId(64362), SymbolColor)
-                Button72 = CType(buttonTemp, ButtonNC)
+                SetButton72(CType(buttonTemp, ButtonNC))
 
-            Case Button43.Name
+            Case GetButton43().Name
                 SelectedSymbolKind = 24
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(64761), _plot.Legend.TLab(0).TxT, SymbolColor)
-            Case Button64.Name
+            Case GetButton64().Name
                 SelectedSymbolKind = 25
-                tLabTxtValNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                tLabTxtValNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(147461) & _labels(tLabTxtValNo) & StringTable5.GetResourceId(64486), _plot.Legend.TLab(tLabTxtValNo).TxT, SymbolColor)
 
-            Case Button24.Name
+            Case GetButton24().Name
                 SelectedSymbolKind = 26
-                buttonTemp = Button24
+                buttonTemp = GetButton24()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), SymbolColor)
-                Button23 = CType(buttonTemp, ButtonNC)
-            Case Button63.Name
+                SetButton23(CType(buttonTemp, ButtonNC))
+            Case GetButton63().Name
                 SelectedSymbolKind = 27
                 ' SymbolIndexMap turns the 1-based row of the third checked list into a VLab
                 ' index.
-                vLabTxtNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                buttonTemp = Button63
+                vLabTxtNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                buttonTemp = GetButton63()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTxtNo).TxT, StringTable5.GetResourceId(64606) & vLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
-                Button63 = CType(buttonTemp, ButtonNC)
+                SetButton63(CType(buttonTemp, ButtonNC))
 
-            Case button1.Name
+            Case GetButton1().Name
                 SelectedSymbolKind = 28
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64700), _plot.Legend.VLab(0).TxT, SymbolColor)
-            Case Button52.Name
+            Case GetButton52().Name
                 SelectedSymbolKind = 29
-                vLabTxtValNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
+                vLabTxtValNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(64606) & vLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.VLab(vLabTxtValNo).TxT, SymbolColor)
-            Case Button42.Name
+            Case GetButton42().Name
                 SelectedSymbolKind = 30
-                buttonTemp = Button42
+                buttonTemp = GetButton42()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(0).TxT, StringTable5.GetResourceId(278917), SymbolColor)
-                Button42 = CType(buttonTemp, ButtonNC)
-            Case Button25.Name
+                SetButton42(CType(buttonTemp, ButtonNC))
+            Case GetButton25().Name
                 SelectedSymbolKind = 31
                 ' ExtraSymbolIndexMap turns the 1-based row of the second checked list into an
                 ' SLab index.
-                sLabTxtNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                buttonTemp = Button25
+                sLabTxtNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                buttonTemp = GetButton25()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTxtNo).TxT, StringTable5.GetResourceId(279012) & sLabTxtNo.ToString() & StringTable5.GetResourceId(64643), SymbolColor)
-                Button25 = CType(buttonTemp, ButtonNC)
-            Case Button32.Name
+                SetButton25(CType(buttonTemp, ButtonNC))
+            Case GetButton32().Name
                 SelectedSymbolKind = 32
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279053), _plot.Legend.SLab(0).TxT, SymbolColor)
-            Case Button111.Name
+            Case GetButton111().Name
                 SelectedSymbolKind = 33
-                sLabTxtValNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                sLabTxtValNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279012) & sLabTxtValNo.ToString() & StringTable5.GetResourceId(64761), _plot.Legend.SLab(sLabTxtValNo).TxT, SymbolColor)
 
-            Case Button44.Name
+            Case GetButton44().Name
                 SelectedSymbolKind = 35
-                gLabTitleNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
-                buttonTemp = Button44
+                gLabTitleNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
+                buttonTemp = GetButton44()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(gLabTitleNo).Title, StringTable5.GetResourceId(279118), SymbolColor)
-                Button4 = CType(buttonTemp, ButtonNC)
-            Case Button36.Name
+                SetButton4(CType(buttonTemp, ButtonNC))
+            Case GetButton36().Name
                 SelectedSymbolKind = 36
-                gLabTitleValNo = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+                gLabTitleValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278875) & gLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.GLab(gLabTitleValNo).Title, SymbolColor)
-            Case Button65.Name
+            Case GetButton65().Name
                 SelectedSymbolKind = 37
-                tLabTitleNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
-                buttonTemp = Button65
+                tLabTitleNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
+                buttonTemp = GetButton65()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTitleNo).Title, StringTable5.GetResourceId(64788), SymbolColor)
-                Button6 = CType(buttonTemp, ButtonNC)
+                SetButton6(CType(buttonTemp, ButtonNC))
 
-            Case Button5.Name
+            Case GetButton5().Name
                 SelectedSymbolKind = 38
-                tLabTitleValNo = _indexesA(CheckedListBox1.SelectedIndex + 1)
+                tLabTitleValNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(80413) & tLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.TLab(tLabTitleValNo).Title, SymbolColor)
-            Case Button8.Name
+            Case GetButton8().Name
                 SelectedSymbolKind = 39
-                vLabTitleNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
-                buttonTemp = Button8
+                vLabTitleNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
+                buttonTemp = GetButton8()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(vLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
-                Button8 = CType(buttonTemp, ButtonNC)
-            Case Button7.Name
+                SetButton8(CType(buttonTemp, ButtonNC))
+            Case GetButton7().Name
                 SelectedSymbolKind = 40
-                vLabTitleValNo = SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)
+                vLabTitleValNo = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(65052) & vLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.VLab(vLabTitleValNo).Title, SymbolColor)
-            Case Button27.Name
+            Case GetButton27().Name
                 SelectedSymbolKind = 41
-                sLabTitleNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
-                buttonTemp = Button8
+                sLabTitleNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
+                buttonTemp = GetButton8()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
-                Button8 = CType(buttonTemp, ButtonNC)
-            Case Button110.Name
+                SetButton8(CType(buttonTemp, ButtonNC))
+            Case GetButton110().Name
                 SelectedSymbolKind = 42
-                sLabTitleValNo = ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)
+                sLabTitleValNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                 PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(279012) & sLabTitleValNo.ToString() & StringTable5.GetResourceId(64932), _plot.Legend.SLab(sLabTitleValNo).Title, SymbolColor)
 
-            Case ButtonNC5.Name
+            Case GetButtonNC5().Name
                 SelectedSymbolKind = 201
-                buttonTemp = ButtonNC5
+                buttonTemp = GetButtonNC5()
                 ' The first EditTickmarks argument is 0 for axis ticks and 1 for data ticks. The
                 ' argument before SymbolColor is 0 for the left and right axes and 1 for top and
                 ' bottom.
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisLeft.Line, _plot.AxisLeft.TickMajor, StringTable5.GetResourceId(65079), 0, SymbolColor)
-                ButtonNC5 = CType(buttonTemp, ButtonNC)
-            Case ButtonNC6.Name
+                SetButtonNC5(CType(buttonTemp, ButtonNC))
+            Case GetButtonNC6().Name
                 SelectedSymbolKind = 202
-                buttonTemp = ButtonNC6
+                buttonTemp = GetButtonNC6()
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisLeft.Line, _plot.AxisLeft.TickMinor, StringTable5.GetResourceId(65128), 0, SymbolColor)
-                ButtonNC6 = CType(buttonTemp, ButtonNC)
+                SetButtonNC6(CType(buttonTemp, ButtonNC))
             Case ResetButton2.Name
                 SelectedSymbolKind = 203
                 PlotHelpers.EditTickmarks(0, ResetButton2, _plot.AxisRight.Line, _plot.AxisRight.TickMajor, StringTable5.GetResourceId(65177), 0, SymbolColor)
             Case ExportButton.Name
                 SelectedSymbolKind = 204
                 PlotHelpers.EditTickmarks(0, ExportButton, _plot.AxisRight.Line, _plot.AxisRight.TickMinor, StringTable5.GetResourceId(65228), 0, SymbolColor)
-            Case ButtonNC4.Name
+            Case GetButtonNC4().Name
                 SelectedSymbolKind = 205
-                buttonTemp = ButtonNC4
+                buttonTemp = GetButtonNC4()
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisTop.Line, _plot.AxisTop.TickMajor, StringTable5.GetResourceId(65279), 1, SymbolColor)
-                ButtonNC4 = CType(buttonTemp, ButtonNC)
-            Case ButtonNC3.Name
+                SetButtonNC4(CType(buttonTemp, ButtonNC))
+            Case GetButtonNC3().Name
                 SelectedSymbolKind = 206
-                buttonTemp = ButtonNC3
+                buttonTemp = GetButtonNC3()
                 PlotHelpers.EditTickmarks(0, buttonTemp, _plot.AxisTop.Line, _plot.AxisTop.TickMinor, StringTable5.GetResourceId(65326), 1, SymbolColor)
-                ButtonNC3 = CType(buttonTemp, ButtonNC)
+                SetButtonNC3(CType(buttonTemp, ButtonNC))
             Case CloseButton.Name
                 SelectedSymbolKind = 207
                 PlotHelpers.EditTickmarks(0, CloseButton, _plot.AxisBottom.Line, _plot.AxisBottom.TickMajor, StringTable5.GetResourceId(65373), 1, SymbolColor)
             Case ApplyButton.Name
                 SelectedSymbolKind = 208
                 PlotHelpers.EditTickmarks(0, ApplyButton, _plot.AxisBottom.Line, _plot.AxisBottom.TickMinor, StringTable5.GetResourceId(65426), 1, SymbolColor)
-            Case ButtonNC10.Name
+            Case GetButtonNC10().Name
                 SelectedSymbolKind = 209
-                buttonTemp = ButtonNC10
+                buttonTemp = GetButtonNC10()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisLeft.Line, _plot.DataTickLeft, StringTable5.GetResourceId(279199), 0, SymbolColor)
-                ButtonNC10 = CType(buttonTemp, ButtonNC)
-            Case Button45.Name
+                SetButtonNC10(CType(buttonTemp, ButtonNC))
+            Case GetButton45().Name
                 SelectedSymbolKind = 210
-                buttonTemp = Button45
+                buttonTemp = GetButton45()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisRight.Line, _plot.DataTickRight, StringTable5.GetResourceId(279246), 0, SymbolColor)
-                Button44 = CType(buttonTemp, ButtonNC)
-            Case ButtonNC9.Name
+                SetButton44(CType(buttonTemp, ButtonNC))
+            Case GetButtonNC9().Name
                 SelectedSymbolKind = 211
-                buttonTemp = ButtonNC9
+                buttonTemp = GetButtonNC9()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisTop.Line, _plot.DataTickTop, StringTable5.GetResourceId(279295), 1, SymbolColor)
-                ButtonNC9 = CType(buttonTemp, ButtonNC)
-            Case Button33.Name
+                SetButtonNC9(CType(buttonTemp, ButtonNC))
+            Case GetButton33().Name
                 SelectedSymbolKind = 212
-                buttonTemp = Button33
+                buttonTemp = GetButton33()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisBottom.Line, _plot.DataTickBottom, StringTable5.GetResourceId(279340), 1, SymbolColor)
-                Button34 = CType(buttonTemp, ButtonNC)
-            Case Button11.Name
+                SetButton34(CType(buttonTemp, ButtonNC))
+            Case GetButton11().Name
                 SelectedSymbolKind = 213
-                buttonTemp = Button11
+                buttonTemp = GetButton11()
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarLeft, StringTable5.GetResourceId(279391), SymbolColor)
-                Button11 = CType(buttonTemp, ButtonNC)
-            Case Button12.Name
+                SetButton11(CType(buttonTemp, ButtonNC))
+            Case GetButton12().Name
                 SelectedSymbolKind = 214
-                buttonTemp = Button12
+                buttonTemp = GetButton12()
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarRight, StringTable5.GetResourceId(279430), SymbolColor)
-                Button122 = CType(buttonTemp, ButtonNC)
-            Case button10.Name
+                SetButton122(CType(buttonTemp, ButtonNC))
+            Case GetButton10().Name
                 SelectedSymbolKind = 215
-                buttonTemp = button10
+                buttonTemp = GetButton10()
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarTop, StringTable5.GetResourceId(279471), SymbolColor)
-                button10 = CType(buttonTemp, ButtonNC)
-            Case Button9.Name
+                SetButton10(CType(buttonTemp, ButtonNC))
+            Case GetButton9().Name
                 SelectedSymbolKind = 216
-                buttonTemp = Button9
+                buttonTemp = GetButton9()
                 PlotHelpers.EditBar(0, buttonTemp, _plot.DataBarBottom, StringTable5.GetResourceId(279508), SymbolColor)
-                Button9 = CType(buttonTemp, ButtonNC)
-            Case Button22.Name, Button50.Name
+                SetButton9(CType(buttonTemp, ButtonNC))
+            Case ReadButton22().Name, ReadButton50().Name
                 SelectedSymbolKind = 217
                 ' Either of two buttons opens one scale editor that covers the top and bottom axes
                 ' together.
                 PlotHelpers.EditAxisScale(_plot.AxisTop, _plot.AxisBottom, TopAxisMarksEnabled, HorizontalMinorTicks, StringTable5.GetResourceId(65479), SymbolColor)
-            Case Button24.Name, Button06.Name
+            Case ReadButton24().Name, GetButton06().Name
                 SelectedSymbolKind = 218
                 PlotHelpers.EditAxisScale(_plot.AxisLeft, _plot.AxisRight, LeftAxisMarksEnabled, VerticalMinorTicks, StringTable5.GetResourceId(65544), SymbolColor)
-            Case Button30.Name
+            Case ReadButton30().Name
                 SelectedSymbolKind = 219
                 ' This button and the next open the same editor on _plot.Meta with the same title,
                 ' and differ only in the kind code they record.
                 PlotHelpers.EditAxisExtension(_plot.Meta, StringTable5.GetResourceId(65609), SymbolColor)
-            Case Button28.Name
+            Case ReadButton28().Name
                 SelectedSymbolKind = 220
                 PlotHelpers.EditAxisExtension(_plot.Meta, StringTable5.GetResourceId(65609), SymbolColor)
-            Case Button142.Name
+            Case GetButton142().Name
                 SelectedSymbolKind = 313
                 ' The border editors take the button straight from its getter, with no local and
                 ' no write-back.
-                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(279551), Button142, _plot.BorderBoxVert, SymbolColor)
-            Case Button15.Name
+                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(279551), GetButton142(), _plot.BorderBoxVert, SymbolColor)
+            Case GetButton15().Name
                 SelectedSymbolKind = 314
-                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), Button15, _plot.BorderBoxHort, SymbolColor)
-            Case Button17.Name
+                PlotHelpers.EditBorderBoxPlot(StringTable5.GetResourceId(65634), GetButton15(), _plot.BorderBoxHort, SymbolColor)
+            Case GetButton17().Name
                 SelectedSymbolKind = 315
-                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(279582), Button17, _plot.BorderDotVert, SymbolColor)
-            Case Button16.Name
+                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(279582), GetButton17(), _plot.BorderDotVert, SymbolColor)
+            Case GetButton16().Name
                 SelectedSymbolKind = 316
-                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), Button16, _plot.BorderDotHort, SymbolColor)
-            Case Button82.Name
+                PlotHelpers.EditBorderDotPlot(StringTable5.GetResourceId(65665), GetButton16(), _plot.BorderDotHort, SymbolColor)
+            Case GetButton82().Name
                 SelectedSymbolKind = 317
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279613), _plot.DataLineLeft.Line, _plot.DataLineLeft.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case Button6.Name
+            Case GetButton6().Name
                 SelectedSymbolKind = 318
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279668), _plot.DataLineRight.Line, _plot.DataLineRight.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case ButtonNcSlot43.Name
+            Case GetButtonNcSlot43().Name
                 SelectedSymbolKind = 321
-                buttonTemp = ButtonNcSlot43
-                PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1), StringTable5.GetResourceId(279725), SymbolColor)
-                ButtonNcSlot44 = CType(buttonTemp, ButtonNC)
-            Case Button72.Name
+                buttonTemp = GetButtonNcSlot43()
+                PlotHelpers.EditTextLine(buttonTemp, _plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1), StringTable5.GetResourceId(279725), SymbolColor)
+                SetButtonNcSlot44(CType(buttonTemp, ButtonNC))
+            Case GetButton72().Name
                 SelectedSymbolKind = 322
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279784), _plot.DataLineTop.Line, _plot.DataLineTop.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case Button55.Name
+            Case GetButton55().Name
                 SelectedSymbolKind = 323
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(279837), _plot.DataLineBottom.Line, _plot.DataLineBottom.LineAddEnds, _plot.Symbols, SymbolColor)
-            Case Button19.Name
+            Case GetButton19().Name
                 SelectedSymbolKind = 324
-                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279896), Button19, _plot.BorderHistoVert, SymbolColor)
-            Case Button18.Name
+                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279896), GetButton19(), _plot.BorderHistoVert, SymbolColor)
+            Case GetButton18().Name
                 SelectedSymbolKind = 325
-                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279929), Button18, _plot.BorderHistoHort, SymbolColor)
-            Case Button22.Name
+                PlotHelpers.EditBorderHisto(StringTable5.GetResourceId(279929), GetButton18(), _plot.BorderHistoHort, SymbolColor)
+            Case GetButton22().Name
                 SelectedSymbolKind = 326
-                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(279962), Button22, _plot.BorderDTraceVert, SymbolColor)
-            Case Button13.Name
+                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(279962), GetButton22(), _plot.BorderDTraceVert, SymbolColor)
+            Case GetButton13().Name
                 SelectedSymbolKind = 327
-                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(280003), Button13, _plot.BorderDTraceHort, SymbolColor)
+                PlotHelpers.EditBorderDTrace(StringTable5.GetResourceId(280003), GetButton13(), _plot.BorderDTraceHort, SymbolColor)
             Case Button2.Name
                 SelectedSymbolKind = 601
                 PlotHelpers.EditLineFormat(StringTable5.GetResourceId(280044), _plot.RegLine.Line, _plot.RegLine.LineAddEnds, _plot.Symbols, SymbolColor)
@@ -515,7 +515,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case Button5.Name
                 SelectedSymbolKind = 619
                 PlotHelpers.EditEstimation(8, _plot.ConnLine.Option1, 0, 0, 0, 0.0, SymbolColor)
-            Case Button132.Name
+            Case GetButton132().Name
                 SelectedSymbolKind = 620
                 ' The symbol groups are kept aside before the editor runs, because the editor is
                 ' given _maxValue, _step, _selectedIndex and _currentPage and may change the
@@ -536,7 +536,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         AxisTextDrawing.DrawSymbolByShape(3, _plot.Symbols.Group(symbolNo), SymbolButtons(symbolNo).Image)
                     Next symbolNo
                 End If
-            Case ButtonNcSlot21.Name
+            Case GetButtonNcSlot21().Name
                 ' Lines are 1-based with slot 0 kept. ReDim Preserve to the new count adds exactly
                 ' one slot at the end.
                 _plot.NumLines = _plot.NumLines + 1
@@ -584,8 +584,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' NumLines - 1 is the new line in the list's 0-based rows.
                 FillLineList(_plot.NumLines - 1)
                 FillVerticalLabelList(_plot.NumLines - 1)
-            Case Button38.Name
-                lineIndex = CheckedListBox5.SelectedIndex + 1
+            Case GetButton38().Name
+                lineIndex = GetCheckedListBox5().SelectedIndex + 1
                 ' Removal needs more than one line, so at least one line always remains. The
                 ' line's vertical legend entry is removed at the same index so the two stay
                 ' aligned.
@@ -595,7 +595,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     FillLineList(_plot.NumLines - 1)
                     FillVerticalLabelList(_plot.NumLines - 1)
                 End If
-            Case ButtonNcSlot39.Name
+            Case GetButtonNcSlot39().Name
                 ' Comments are 1-based. The new comment copies its formatting from the last one,
                 ' then has its offsets, rotation and location cleared.
                 _plot.Labs.NumComments = _plot.Labs.NumComments + 1
@@ -612,15 +612,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' prefix followed by "3".
                 _plot.Labs.Comments(newCommentNo).Text = StringTable5.GetResourceId(65749) & _plot.Labs.NumComments.ToString()
                 FillCommentList(_plot.Labs.NumComments - 1)
-            Case Button422.Name
-                commentIndex = CheckedListBox7.SelectedIndex + 1
+            Case GetButton422().Name
+                commentIndex = GetCheckedListBox7().SelectedIndex + 1
                 ' At least one comment always remains.
                 If (_plot.Labs.NumComments > 1) And (commentIndex >= 0) Then
                     AxisTextDrawing.RemoveAt(_plot.Labs.NumComments, commentIndex, _plot.Labs.Comments)
                     FillCommentList(commentIndex - 1)
                 End If
-            Case ButtonNcSlot61.Name
-                addIndex = CheckedListBox6.SelectedIndex + 1
+            Case GetButtonNcSlot61().Name
+                addIndex = GetCheckedListBox6().SelectedIndex + 1
                 ' Groups and refs each grow by one. Group and Value are sized by NumGroups, Ref by
                 ' NumRefs.
                 _plot.ExtraSymbols.NumGroups = _plot.ExtraSymbols.NumGroups + 1
@@ -642,8 +642,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 PlotHelpers.ConfigureLegendGroup(4, _plot.ExtraSymbols.NumRefs, _plot.Legend.SLab(_plot.ExtraSymbols.NumRefs))
                 FillExtraSymbolList(addIndex)
                 FillSymbolRefList(_plot.ExtraSymbols.NumRefs)
-            Case Button40.Name
-                removeIndex = CheckedListBox6.SelectedIndex + 1
+            Case GetButton40().Name
+                removeIndex = GetCheckedListBox6().SelectedIndex + 1
                 numGroups = _plot.ExtraSymbols.NumGroups
                 newSelection = removeIndex
                 ' The selection is clamped to numGroups - 1 because the list shrinks by one. For
@@ -663,8 +663,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     FillExtraSymbolList(newSelection)
                     FillSymbolRefList(newSelection)
                 End If
-            Case Button28.Name
-                upPos = CheckedListBox4.SelectedIndex + 1
+            Case GetButton28().Name
+                upPos = GetCheckedListBox4().SelectedIndex + 1
                 ' Position 0 (no selection) or 1 (already first) cannot move up, so nothing is
                 ' swapped and the plot is not redrawn.
                 Select Case upPos
@@ -678,9 +678,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         SpecialFunctions.SwapIntValues(_plot.Legend.GroupOrder(upPos), _plot.Legend.GroupOrder(upPos - 1))
                         FillGroupLabelList(upPos - 2)
                 End Select
-            Case Button26.Name
+            Case GetButton26().Name
                 numSyms = _plot.NumSyms
-                downPos = CheckedListBox4.SelectedIndex + 1
+                downPos = GetCheckedListBox4().SelectedIndex + 1
                 Select Case downPos
                     ' The last position, NumSyms, cannot move down and clears redraw.
                     Case numSyms
@@ -690,50 +690,50 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         ' downPos in 0-based terms is the row the moved group now occupies.
                         FillGroupLabelList(downPos)
                 End Select
-            Case Button62.Name
-                listTemp = ListBox2
+            Case GetButton62().Name
+                listTemp = GetListBox2()
                 ' The list box is fetched, reordered and stored back. The first argument picks the
                 ' move: border and legend-entry orders use 0 and 1 over 3 items, and the plot
                 ' order uses 0 to 3 over NumOrder items.
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderHort, listTemp, redraw)
-                ListBox2 = listTemp
-            Case Button54.Name
-                listTemp = ListBox2
+                SetListBox2(listTemp)
+            Case GetButton54().Name
+                listTemp = GetListBox2()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderHort, listTemp, redraw)
-                ListBox2 = listTemp
-            Case Button4.Name
-                listTemp = ListBox1
+                SetListBox2(listTemp)
+            Case GetButton4().Name
+                listTemp = GetListBox1()
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.BorderOrderVert, listTemp, redraw)
-                ListBox1 = listTemp
-            Case Button3.Name
-                listTemp = ListBox1
+                SetListBox1(listTemp)
+            Case GetButton3().Name
+                listTemp = GetListBox1()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.BorderOrderVert, listTemp, redraw)
-                ListBox1 = listTemp
-            Case Button34.Name
-                listTemp = ListBox36
+                SetListBox1(listTemp)
+            Case GetButton34().Name
+                listTemp = GetListBox36()
                 PlotHelpers.ReorderListBoxItems(0, 3, _plot.Legend.EntryOrder, listTemp, redraw)
-                ListBox37 = listTemp
-            Case Button322.Name
-                listTemp = ListBox36
+                SetListBox37(listTemp)
+            Case GetButton322().Name
+                listTemp = GetListBox36()
                 PlotHelpers.ReorderListBoxItems(1, 3, _plot.Legend.EntryOrder, listTemp, redraw)
-                ListBox37 = listTemp
-            Case Button48.Name
-                listTemp = ListBox50
+                SetListBox37(listTemp)
+            Case GetButton48().Name
+                listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(0, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                ListBox51 = listTemp
-            Case Button46.Name
-                listTemp = ListBox50
+                SetListBox51(listTemp)
+            Case GetButton46().Name
+                listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(1, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                ListBox51 = listTemp
-            Case Button60.Name
-                listTemp = ListBox50
+                SetListBox51(listTemp)
+            Case GetButton60().Name
+                listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(2, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                ListBox51 = listTemp
-            Case Button58.Name
-                listTemp = ListBox50
+                SetListBox51(listTemp)
+            Case GetButton58().Name
+                listTemp = GetListBox50()
                 PlotHelpers.ReorderListBoxItems(3, _plot.NumOrder, _plot.Order, listTemp, redraw)
-                ListBox51 = listTemp
-            Case CloseButton.Name
+                SetListBox51(listTemp)
+            Case GetCloseButton().Name
                 ' Only the active tab changes here, but redraw is still True, so the plot is
                 ' redrawn.
                 _activeTab = 1

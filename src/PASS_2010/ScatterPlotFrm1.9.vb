@@ -17,7 +17,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 		' Name.
 		Select Case TempName
 
-			Case CheckedListBox4.Name
+			Case GetCheckedListBox4().Name
 
 				' CheckedListBox rows are zero-based while the plot's label and line arrays are
 				' indexed from 1, so every list index gets +1. GroupOrder then maps the row
@@ -32,19 +32,19 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Legend.GLab(_plot.Legend.GroupOrder(TempIndex)).Show = 0
 
-						Me.Panel112.Enabled = False
+						Me.GetPanel112().Enabled = False
 
 					Case Else
 
 						_plot.Legend.GLab(_plot.Legend.GroupOrder(TempIndex)).Show = 1
 
-						Me.Panel112.Enabled = True
+						Me.GetPanel112().Enabled = True
 
 				End Select
 
 				Call StartBackgroundWork()
 
-			Case CheckedListBox1.Name
+			Case GetCheckedListBox1().Name
 
 				Dim TempSIndex As Integer
 
@@ -60,17 +60,17 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.TLab(TempSIndex).Show = 0
 
-							Me.Panel103.Enabled = False
+							Me.GetPanel103().Enabled = False
 
-							Me.Panel6.Enabled = False
+							Me.GetPanel6().Enabled = False
 
 						Case Else
 
 							_plot.Legend.TLab(TempSIndex).Show = 1
 
-							Me.Panel103.Enabled = True
+							Me.GetPanel103().Enabled = True
 
-							Me.Panel6.Enabled = True
+							Me.GetPanel6().Enabled = True
 
 					End Select
 
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				End If
 
-			Case CheckedListBox3.Name
+			Case GetCheckedListBox3().Name
 
 				Dim TempS1Index As Integer
 
@@ -92,20 +92,20 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.VLab(TempS1Index).Show = 0
 
-							Me.panel15.Enabled = False
+							Me.GetPanel15().Enabled = False
 
 						Case Else
 
 							_plot.Legend.VLab(TempS1Index).Show = 1
 
-							Me.panel15.Enabled = True
+							Me.GetPanel15().Enabled = True
 					End Select
 
 					Call StartBackgroundWork()
 
 				End If
 
-			Case CheckedListBox2.Name
+			Case GetCheckedListBox2().Name
 
 				Dim TempLIndex As Integer
 
@@ -119,13 +119,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 							_plot.Legend.SLab(TempLIndex).Show = 0
 
-							Me.Panel23.Enabled = False
+							Me.GetPanel23().Enabled = False
 
 						Case Else
 
 							_plot.Legend.SLab(TempLIndex).Show = 1
 
-							Me.Panel23.Enabled = True
+							Me.GetPanel23().Enabled = True
 
 					End Select
 
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				End If
 
-			Case CheckedListBox5.Name
+			Case GetCheckedListBox5().Name
 
 				TempIndex = e.Index + 1
 
@@ -143,13 +143,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Line(TempIndex).Active = 0
 
-						Me.PanelNcSlot3.Enabled = False
+						Me.GetPanelNcSlot3().Enabled = False
 
 					Case Else
 
 						_plot.Line(TempIndex).Active = 1
 
-						Me.PanelNcSlot3.Enabled = True
+						Me.GetPanelNcSlot3().Enabled = True
 
 				End Select
 
@@ -158,7 +158,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				Call StartBackgroundWork()
 
-			Case CheckedListBox6.Name
+			Case GetCheckedListBox6().Name
 
 				TempIndex = e.Index + 1
 
@@ -168,13 +168,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.ExtraSymbols.Ref(TempIndex).Active = 0
 
-						Me.PanelNcSlot63.Enabled = False
+						Me.GetPanelNcSlot63().Enabled = False
 
 					Case Else
 
 						_plot.ExtraSymbols.Ref(TempIndex).Active = 1
 
-						Me.PanelNcSlot63.Enabled = True
+						Me.GetPanelNcSlot63().Enabled = True
 
 				End Select
 
@@ -182,7 +182,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 				Call StartBackgroundWork()
 
-			Case CheckedListBox7.Name
+			Case GetCheckedListBox7().Name
 
 				TempIndex = e.Index + 1
 
@@ -192,13 +192,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 						_plot.Labs.Comments(TempIndex).Active = 0
 
-						Me.PanelNcSlot41.Enabled = False
+						Me.GetPanelNcSlot41().Enabled = False
 
 					Case Else
 
 						_plot.Labs.Comments(TempIndex).Active = 1
 
-						Me.PanelNcSlot41.Enabled = True
+						Me.GetPanelNcSlot41().Enabled = True
 
 				End Select
 
@@ -234,90 +234,90 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 			Select Case TempName
 
-				Case TextBoxNcSlot17.Name
+				Case GetTextBoxNcSlot17().Name
 
-					_plot.Line(CheckedListBox5.SelectedIndex + 1).X1 = TextBoxNcSlot17.Text
+					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).X1 = GetTextBoxNcSlot17().Text
 
-				Case TextBoxNcSlot9.Name
+				Case GetTextBoxNcSlot9().Name
 
-					_plot.Line(CheckedListBox5.SelectedIndex + 1).X2 = TextBoxNcSlot9.Text
+					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).X2 = GetTextBoxNcSlot9().Text
 
-				Case TextBoxNcSlot13.Name
+				Case GetTextBoxNcSlot13().Name
 
-					_plot.Line(CheckedListBox5.SelectedIndex + 1).Y1 = TextBoxNcSlot13.Text
+					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).Y1 = GetTextBoxNcSlot13().Text
 
-				Case TextBoxNcSlot5.Name
+				Case GetTextBoxNcSlot5().Name
 
-					_plot.Line(CheckedListBox5.SelectedIndex + 1).Y2 = TextBoxNcSlot5.Text
+					_plot.Line(GetCheckedListBox5().SelectedIndex + 1).Y2 = GetTextBoxNcSlot5().Text
 
 					' --- S Y M B O L S ---
 
-				Case TextBoxNcSlot45.Name
+				Case GetTextBoxNcSlot45().Name
 
-					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).Text = TextBoxNcSlot45.Text
+					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).Text = GetTextBoxNcSlot45().Text
 
 					' Keeps the list caption in step with the comment text just stored.
-					CheckedListBox7.Items.Item(CheckedListBox7.SelectedIndex) = TextBoxNcSlot45.Text
+					GetCheckedListBox7().Items.Item(GetCheckedListBox7().SelectedIndex) = GetTextBoxNcSlot45().Text
 
-				Case TextBoxNcSlot49.Name
+				Case GetTextBoxNcSlot49().Name
 
-					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).LocationV = TextBoxNcSlot49.Text
+					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).LocationV = GetTextBoxNcSlot49().Text
 
-				Case TextBoxNcSlot47.Name
+				Case GetTextBoxNcSlot47().Name
 
-					_plot.Labs.Comments(CheckedListBox7.SelectedIndex + 1).LocationH = TextBoxNcSlot47.Text
+					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).LocationH = GetTextBoxNcSlot47().Text
 
-				Case TextBoxNcSlot73.Name
+				Case GetTextBoxNcSlot73().Name
 
-					TempIndexI = CheckedListBox6.SelectedIndex + 1
+					TempIndexI = GetCheckedListBox6().SelectedIndex + 1
 
-					_plot.ExtraSymbols.Ref(TempIndexI).LocationX = TextBoxNcSlot73.Text
+					_plot.ExtraSymbols.Ref(TempIndexI).LocationX = GetTextBoxNcSlot73().Text
 
-				Case TextBoxNcSlot69.Name
+				Case GetTextBoxNcSlot69().Name
 
-					TempIndexJ = CheckedListBox6.SelectedIndex + 1
+					TempIndexJ = GetCheckedListBox6().SelectedIndex + 1
 
-					_plot.ExtraSymbols.Ref(TempIndexJ).LocationY = TextBoxNcSlot69.Text
+					_plot.ExtraSymbols.Ref(TempIndexJ).LocationY = GetTextBoxNcSlot69().Text
 
 					' --- L E G E N D ---
 
-				Case TextBoxNcSlot89.Name
+				Case GetTextBoxNcSlot89().Name
 
-					Dim Texti As Integer = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+					Dim Texti As Integer = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
 
-					_plot.Legend.GLab(Texti).TxT.Text = TextBoxNcSlot89.Text
+					_plot.Legend.GLab(Texti).TxT.Text = GetTextBoxNcSlot89().Text
 
-				Case TextBox01.Name
+				Case GetTextBox01().Name
 
-					_plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).CombiningText = TextBox01.Text
+					_plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).CombiningText = GetTextBox01().Text
 
-				Case TextBox13.Name
+				Case GetTextBox13().Name
 
-					_plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).TxT.Text = TextBox13.Text
+					_plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).TxT.Text = GetTextBox13().Text
 
-				Case TextBox22.Name
+				Case GetTextBox22().Name
 
-					_plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).TxT.Text = TextBox22.Text
+					_plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).TxT.Text = GetTextBox22().Text
 
-				Case TextBox12.Name
+				Case GetTextBox12().Name
 
 					Dim Titlei As Integer
 
-					Titlei = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+					Titlei = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
 
-					_plot.Legend.GLab(Titlei).Title.Text = TextBox12.Text
+					_plot.Legend.GLab(Titlei).Title.Text = GetTextBox12().Text
 
-				Case TextBox2.Name
+				Case GetTextBox2().Name
 
-					_plot.Legend.TLab(_indexesA(CheckedListBox1.SelectedIndex + 1)).Title.Text = TextBox2.Text
+					_plot.Legend.TLab(_indexesA(GetCheckedListBox1().SelectedIndex + 1)).Title.Text = GetTextBox2().Text
 
-				Case TextBox3.Name
+				Case GetTextBox3().Name
 
-					_plot.Legend.VLab(SymbolIndexMap(CheckedListBox3.SelectedIndex + 1)).Title.Text = TextBox3.Text
+					_plot.Legend.VLab(SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)).Title.Text = GetTextBox3().Text
 
-				Case TextBox1.Name
+				Case GetTextBox1().Name
 
-					_plot.Legend.SLab(ExtraSymbolIndexMap(CheckedListBox2.SelectedIndex + 1)).Title.Text = TextBox1.Text
+					_plot.Legend.SLab(ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)).Title.Text = GetTextBox1().Text
 
 				' Any other text box refills the group label list for the selected group, then
 				' still triggers a redraw.
@@ -325,7 +325,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
 					Dim GNum As Integer
 
-					GNum = _plot.Legend.GroupOrder(CheckedListBox4.SelectedIndex + 1)
+					GNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
 
 					Call FillGroupLabelList(GNum)
 

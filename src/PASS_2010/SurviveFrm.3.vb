@@ -137,7 +137,7 @@ Partial Public NotInheritable Class SurviveFrm
         _textBoxes(2) = ValueTextBox
         _textBoxes(3) = NameTextBox
         _textBoxes(4) = SearchInputBox
-        _textBoxes(5) = ExtraTextBox
+        _textBoxes(5) = TitleTextBox
         _textBoxes(6) = NoteTextBox
         _textBoxes(7) = EmailTextBox
         _textBoxes(8) = SearchTextBox
@@ -146,8 +146,8 @@ Partial Public NotInheritable Class SurviveFrm
         _textBoxes(11) = UserTextBox
         _textBoxes(12) = PasswordTextBox
         _textBoxes(13) = TotalTextBox
-        _textBoxes(14) = CodeTextBox
-        _textBoxes(15) = NameTextBox
+        _textBoxes(14) = CodeTextBox2
+        _textBoxes(15) = NameTextBox2
         _textBoxes(16) = DateTextBox
         _textBoxes(17) = AmountTextBox
 
