@@ -23,6 +23,7 @@ Public Class SpreadVarNameFrm
         Dim column As Integer = _sheet.FpSpread1_Sheet1.ActiveColumnIndex
         _sheet.FpSpread1_Sheet1.Columns(column).Label = _nameBox.Text
         _sheet._sheetData.ColumnNames(column + 1) = _nameBox.Text
+        _sheet._sheetData.UpperColumnNames(column + 1) = UCase(_nameBox.Text)
         Me.DialogResult = DialogResult.OK
     End Sub
 End Class
