@@ -23,8 +23,8 @@ Partial Public NotInheritable Class ChiSquareFrm
 		ReDim Cntngncy(0, 0)
 		Select Case T0
 			Case ChiSquareFrm.CalculationMode.Independence
-				MaxRow = get_ActiveSheet().NonEmptyRowCount
-				MaxCol = get_ActiveSheet().NonEmptyColumnCount
+				MaxRow = ActiveSheet.NonEmptyRowCount
+				MaxCol = ActiveSheet.NonEmptyColumnCount
 				' Row 0 and column 0 hold the totals and (0,0) the grand total, so data cells run
 				' from 1.
 				ReDim Cntngncy(MaxRow, MaxCol)
@@ -32,7 +32,7 @@ Partial Public NotInheritable Class ChiSquareFrm
 				MaxECol = 0
 				For Col = 1 To MaxCol
 					For Row = 1 To MaxRow
-						V = Charting.StatTransferBridge.GetCellValue(get_ActiveSheet(), Row, Col)
+						V = Charting.StatTransferBridge.GetCellValue(ActiveSheet, Row, Col)
 						Cntngncy(Row, Col) = 0
 						If Not Len(V) <= 0 Then
 							If IsNumeric(V) Then
@@ -62,14 +62,14 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Next Col
 
 				'All input entered. The rest is automatic calculation.
-				get_TotalTextBox().Text = ""
-				get_ExpectedTextBox().Text = ""
-				get_ResultTextBox().Text = ""
-				get_SampleTextBox().Text = ""
+				TotalTextBox.Text = ""
+				ExpectedTextBox.Text = ""
+				ResultTextBox.Text = ""
+				SampleTextBox.Text = ""
 
-				get_NameTextBox().Text = CStr(Cntngncy(0, 0))
-				get_DegreesTextBox().Text = CStr(MaxERow)
-				get_ValueTextBox().Text = CStr(MaxECol)
+				NameTextBox.Text = CStr(Cntngncy(0, 0))
+				DegreesTextBox.Text = CStr(MaxERow)
+				ValueTextBox.Text = CStr(MaxECol)
 
 				ChiSq = 0.0
 				' A table smaller than 2x2, or with no counts, leaves the result boxes blank.
@@ -89,15 +89,15 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Next Row
 				DF = CDbl(MaxERow - 1) * CDbl(MaxECol - 1)
 				If (DF < 1) Then DF = 0
-				get_ExpectedTextBox().Text = CStr(DF)
-				get_TotalTextBox().Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
+				ExpectedTextBox.Text = CStr(DF)
+				TotalTextBox.Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
 
 				If (DF > 0) Then
 					' For example, a statistic of 4 with 100 counts gives sqrt(0.04) = 0.2.
 					Temp = Math.Sqrt(Math.Abs(ChiSq / Cntngncy(0, 0)))
-					get_ResultTextBox().Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
+					ResultTextBox.Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
 					Prob = 1 - Charting.SpecialFunctions2.ChiSquareCdf(ChiSq, DF)
-					get_SampleTextBox().Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
+					SampleTextBox.Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
 				End If
 			Case ChiSquareFrm.CalculationMode.GoodnessOfFit
 				'Goodness of Fit
@@ -105,18 +105,18 @@ Partial Public NotInheritable Class ChiSquareFrm
 				Dim FSum, FDF, ActualValue, A1, Pvalue As Double
 				Dim Expected() As Double
 				Dim Actual() As Double
-				MaxRow = GetSheetView().NonEmptyRowCount
+				MaxRow = SheetView.NonEmptyRowCount
 				ReDim Actual(MaxRow)
 				ReDim Expected(MaxRow)
 				FTotalFreq = 0
 				FSum = 0.0
 				A1 = 0.0
 				For I = 1 To MaxRow
-					V = Charting.StatTransferBridge.GetCellValue(GetSheetView(), I, 1)
+					V = Charting.StatTransferBridge.GetCellValue(SheetView, I, 1)
 					If Not Len(V) <= 0 Then
 						If IsNumeric(V) Then
 							ActualValue = Math.Abs(CDbl(V))
-							V = Charting.StatTransferBridge.GetCellValue(GetSheetView(), I, 2)
+							V = Charting.StatTransferBridge.GetCellValue(SheetView, I, 2)
 							If Not Len(V) <= 0 Then
 								If IsNumeric(V) Then
 									ExpectedValue = Math.Abs(CDbl(V))
@@ -135,17 +135,17 @@ Partial Public NotInheritable Class ChiSquareFrm
 					End If
 				Next I
 				'All Frequencies Entered. Begin the calculation.
-				V = GetSpinBox().Value
+				V = SpinBox.Value
 				Pvalue = 0.0
 				Pvalue = Math.Abs(CDbl(V))
 				' For example, 5 kept rows with a spin value of 1 give 3.
 				FDF = FTotalFreq - 1.0 - Pvalue
-				GetTextBoxOne().Text = CStr(FTotalFreq)
-				GetTextBoxFive().Text = CStr(FDF)
-				GetTextBoxSix().Text = ""
-				GetTextBoxThree().Text = ""
-				GetTextBoxFour().Text = ""
-				GetTextBoxTwo().Text = CStr(A1)
+				TextBoxOne.Text = CStr(FTotalFreq)
+				TextBoxFive.Text = CStr(FDF)
+				TextBoxSix.Text = ""
+				TextBoxThree.Text = ""
+				TextBoxFour.Text = ""
+				TextBoxTwo.Text = CStr(A1)
 				If Not (FSum > 0) Then Exit Sub
 				For J = 1 To FTotalFreq
 					' This turns the weights into proportions; for example, weights 1, 1 and 2
@@ -160,12 +160,12 @@ Partial Public NotInheritable Class ChiSquareFrm
 					ExpectedValue = A1 * Expected(J)
 					ChiSq = ChiSq + (Math.Pow(ExpectedValue - Actual(J), 2)) / ExpectedValue
 				Next J
-				GetTextBoxSix().Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
+				TextBoxSix.Text = Charting.FormattingHelpers.FormatNumeric(ChiSq, Charting.AppGlobals.LabelsA(6))
 				Temp = Math.Sqrt(Math.Abs(ChiSq / A1))
-				GetTextBoxFour().Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
+				TextBoxFour.Text = Format((Temp), Charting.AppGlobals.LabelsA(6))
 				If (FDF > 0) Then
 					Prob = 1 - Charting.SpecialFunctions2.ChiSquareCdf(ChiSq, FDF)
-					GetTextBoxThree().Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
+					TextBoxThree.Text = Format((Prob), Charting.AppGlobals.LabelsA(6))
 				End If
 		End Select
 	End Sub
