@@ -347,7 +347,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' boxes are bound.
         RefreshHorizontalBorders(0)
         RefreshVerticalBorders(0)
-        RefreshBorderLabels(0)
+        RefreshLegendOrderList(0)
         RefreshDataList(0)
 
         BindCheckToPanel(Me.CheckBoxSlot9, Me.Panel24, _plot.BorderBoxVert.Active)

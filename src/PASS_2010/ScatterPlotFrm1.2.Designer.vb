@@ -28,13 +28,13 @@ Partial NotInheritable Class ScatterPlotFrm1
     Friend WithEvents comboBox5 As Controls.ComboBoxNC
     Friend WithEvents label5 As Controls.LabelNC
     Friend WithEvents panel33 As Controls.PanelNC
-    Friend WithEvents checkBox2 As Controls.CheckBoxNC
-    Friend WithEvents checkBox3 As Controls.CheckBoxNC
+    Friend checkBox2 As Controls.CheckBoxNC
+    Friend checkBox3 As Controls.CheckBoxNC
     Friend WithEvents comboBox6 As Controls.ComboBoxNC
     Friend WithEvents button1 As Controls.ButtonNC
     Friend WithEvents panel35 As Controls.PanelNC
-    Friend WithEvents checkBox4 As Controls.CheckBoxNC
-    Friend WithEvents checkBox5 As Controls.CheckBoxNC
+    Friend checkBox4 As Controls.CheckBoxNC
+    Friend checkBox5 As Controls.CheckBoxNC
     Friend WithEvents comboBox7 As Controls.ComboBoxNC
     Friend WithEvents button10 As Controls.ButtonNC
     Friend WithEvents comboLegend As Controls.ComboBoxNC

@@ -1,16 +1,16 @@
 Namespace PASS_2010
 Partial NotInheritable Class ScatterPlotFrm1
 	Inherits System.Windows.Forms.Form
-    Friend WithEvents CheckBox1 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox6 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox7 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox8 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox9 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox10 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox11 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox12 As Controls.CheckBoxNC
-    Friend WithEvents CheckBox13 As Controls.CheckBoxNC
-    Friend WithEvents Panel1 As Controls.PanelNC
+    Friend CheckBox1 As Controls.CheckBoxNC
+    Friend CheckBox6 As Controls.CheckBoxNC
+    Friend CheckBox7 As Controls.CheckBoxNC
+    Friend CheckBox8 As Controls.CheckBoxNC
+    Friend CheckBox9 As Controls.CheckBoxNC
+    Friend CheckBox10 As Controls.CheckBoxNC
+    Friend CheckBox11 As Controls.CheckBoxNC
+    Friend CheckBox12 As Controls.CheckBoxNC
+    Friend CheckBox13 As Controls.CheckBoxNC
+    Friend Panel1 As Controls.PanelNC
     Friend WithEvents SplitButton1 As Controls.SplitButton
     Friend WithEvents SplitButton2 As Controls.SplitButton
     Friend WithEvents SplitButton3 As Controls.SplitButton

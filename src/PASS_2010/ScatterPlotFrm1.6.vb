@@ -13,7 +13,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     ''' InvalidCastException for any other control type, so this handler should only be attached to
     ''' checkboxes.
     ''' </summary>
-    Private Sub CheckForChanges_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub this_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim cb As CheckBox
         Dim pan, PanelBorder2 As Panel

@@ -33,7 +33,7 @@ Partial NotInheritable Class ScatterPlotFrm1
 	Friend WithEvents RadioOption20 As Controls.RadioButtonNC
 	Friend WithEvents PreviewShape As Microsoft.VisualBasic.PowerPacks.RectangleShape
 	Friend WithEvents ChartPanel As Controls.PanelNC
-	Friend WithEvents IntervalSpinBox As Controls.SpinBoxNC
+	Friend IntervalSpinBox As Controls.SpinBoxNC
 	Friend WithEvents ApplyButton2 As Controls.ButtonNC
 	Friend WithEvents LegendPanel2 As Controls.PanelNC
 	Friend WithEvents ViewTabs As Controls.TabControlNC

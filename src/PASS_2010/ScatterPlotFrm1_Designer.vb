@@ -14,7 +14,7 @@ Partial NotInheritable Class ScatterPlotFrm1
     ''' ProgressChanged and RunWorkerCompleted come back on the UI thread when the worker is started
     ''' from it.
     ''' </summary>
-    Friend WithEvents Worker As System.ComponentModel.BackgroundWorker
+    Friend Worker As System.ComponentModel.BackgroundWorker
     Friend WithEvents SecondNavButton As Controls.ButtonNC
     Friend WithEvents StatusLabel As Controls.LabelNC
     Friend WithEvents ComboBox As Controls.ComboBoxNC
