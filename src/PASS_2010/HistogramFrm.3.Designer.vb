@@ -4,22 +4,22 @@ Partial Class HistogramFrm
 
     Friend WithEvents Label1 As Global.Controls.LabelNC
     Friend WithEvents SplitButton12 As Global.Controls.SplitButton
-    Friend WithEvents ComboBox1 As Global.Controls.ComboBoxNC
+    Friend ComboBox1 As Global.Controls.ComboBoxNC
     Friend WithEvents Panel12 As Global.Controls.PanelNC
-    Friend WithEvents ComboBox2 As Global.Controls.ComboBoxNC
+    Friend ComboBox2 As Global.Controls.ComboBoxNC
     Friend WithEvents SplitButton22 As Global.Controls.SplitButton
     Friend WithEvents Label2 As Global.Controls.LabelNC
     Friend WithEvents CheckBox1 As Global.Controls.CheckBoxNC
     Friend WithEvents Panel22 As Global.Controls.PanelNC
     Friend WithEvents Panel3 As Global.Controls.PanelNC
-    Friend WithEvents Button1 As Global.Controls.ButtonNC
-    Friend WithEvents ComboBox3 As Global.Controls.ComboBoxNC
-    Friend WithEvents Button2 As Global.Controls.ButtonNC
+    Friend Button1 As Global.Controls.ButtonNC
+    Friend ComboBox3 As Global.Controls.ComboBoxNC
+    Friend Button2 As Global.Controls.ButtonNC
     Friend WithEvents HeadingUnderline1 As Global.Controls.HeadingUnderline
     Friend WithEvents Panel4 As Global.Controls.PanelNC
-    Friend WithEvents Button3 As Global.Controls.ButtonNC
-    Friend WithEvents ComboBox4 As Global.Controls.ComboBoxNC
-    Friend WithEvents Button4 As Global.Controls.ButtonNC
+    Friend Button3 As Global.Controls.ButtonNC
+    Friend ComboBox4 As Global.Controls.ComboBoxNC
+    Friend Button4 As Global.Controls.ButtonNC
     Friend WithEvents CheckBox2 As Global.Controls.CheckBoxNC
     Friend WithEvents CheckBox3 As Global.Controls.CheckBoxNC
     Friend WithEvents Panel5 As Global.Controls.PanelNC
@@ -27,9 +27,9 @@ Partial Class HistogramFrm
     Friend WithEvents Label3 As Global.Controls.LabelNC
     Friend WithEvents HeadingUnderline2 As Global.Controls.HeadingUnderline
     Friend WithEvents Panel6 As Global.Controls.PanelNC
-    Friend WithEvents ComboBox6 As Global.Controls.ComboBoxNC
+    Friend ComboBox6 As Global.Controls.ComboBoxNC
     Friend WithEvents Label4 As Global.Controls.LabelNC
-    Friend WithEvents Button5 As Global.Controls.ButtonNC
+    Friend Button5 As Global.Controls.ButtonNC
     Friend WithEvents HeadingUnderline3 As Global.Controls.HeadingUnderline
     Friend WithEvents Label5 As Global.Controls.LabelNC
     Friend WithEvents Label6 As Global.Controls.LabelNC
@@ -38,12 +38,12 @@ Partial Class HistogramFrm
     Friend WithEvents Panel72 As Global.Controls.PanelNC
     Friend WithEvents Panel8 As Global.Controls.PanelNC
     Friend WithEvents SplitButton3 As Global.Controls.SplitButton
-    Friend WithEvents ComboBox7 As Global.Controls.ComboBoxNC
+    Friend ComboBox7 As Global.Controls.ComboBoxNC
     Friend WithEvents HeadingUnderline4 As Global.Controls.HeadingUnderline
     Friend WithEvents CheckBox4 As Global.Controls.CheckBoxNC
     Friend WithEvents Panel92 As Global.Controls.PanelNC
     Friend WithEvents SplitButton42 As Global.Controls.SplitButton
-    Friend WithEvents ComboBox8 As Global.Controls.ComboBoxNC
+    Friend ComboBox8 As Global.Controls.ComboBoxNC
     Friend WithEvents CheckBox5 As Global.Controls.CheckBoxNC
     Friend WithEvents CheckBox6 As Global.Controls.CheckBoxNC
     Friend WithEvents Panel10 As Global.Controls.PanelNC

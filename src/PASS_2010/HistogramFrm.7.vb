@@ -73,7 +73,7 @@ Partial Public Class HistogramFrm
 				_intField3 = 111
 				Call PlotHelpers.EditTextLayout(2, 0, StringTable5.GetResourceId(62528), _histogram.AxisTop.Label, _digitLimit)
 
-			Case Button5().Name
+			Case Button5A.Name
 				_intField3 = 112
 				Call PlotHelpers.EditTextLayout(3, 0, StringTable5.GetResourceId(62571), _histogram.AxisBottom.Label, _digitLimit)
 
@@ -89,7 +89,7 @@ Partial Public Class HistogramFrm
 				_intField3 = 115
 				Call PlotHelpers.EditTextLayout(2, 3, StringTable5.GetResourceId(62732), _histogram.AxisTop.Ref.Label, _digitLimit)
 
-			Case Button2().Name
+			Case Button2A.Name
 				_intField3 = 116
 				Call PlotHelpers.EditTextLayout(3, 3, StringTable5.GetResourceId(62785), _histogram.AxisBottom.Ref.Label, _digitLimit)
 
@@ -181,11 +181,11 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisTop.Ref.Label, StringTable5.GetResourceId(63768), _digitLimit) 'Title
 				SetButton16(CType(Btn, ButtonNC))
 
-			Case Button3().Name
+			Case Button3A.Name
 				_intField3 = 13
-				Btn = Button3()
+				Btn = Button3A
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Ref.Label, StringTable5.GetResourceId(63841), _digitLimit) 'Title
-				Button3(CType(Btn, ButtonNC))
+				Button3A = CType(Btn, ButtonNC)
 
 			Case get_Button4().Name
 				_intField3 = 14
@@ -203,13 +203,13 @@ Partial Public Class HistogramFrm
 				_intField3 = 16
 				Btn = Button8()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisTop.Label, StringTable5.GetResourceId(64072), _digitLimit) 'Title
-				Button8(CType(Btn, ButtonNC))
+				Button8 = CType(Btn, ButtonNC)
 
 			Case Button6().Name
 				_intField3 = 17
 				Btn = Button6()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.AxisBottom.Label, StringTable5.GetResourceId(64145), _digitLimit) 'Title
-				Button6(CType(Btn, ButtonNC))
+				Button6 = CType(Btn, ButtonNC)
 
 			Case GetButton26().Name
 				_intField3 = 22
@@ -312,12 +312,12 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisRight.TickMinor, StringTable5.GetResourceId(65228), 0, _digitLimit)
 				SetButtonOne(CType(Btn, ButtonNC))
 
-			Case Button1().Name
+			Case Button1A.Name
 				_intField3 = 205
-				Btn = Button1()
+				Btn = Button1A
 				Line = _histogram.AxisTop.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMajor, StringTable5.GetResourceId(65279), 1, _digitLimit)
-				Button1(CType(Btn, ButtonNC))
+				Button1A = CType(Btn, ButtonNC)
 
 			Case GetButton13().Name
 				_intField3 = 206
@@ -326,12 +326,12 @@ Partial Public Class HistogramFrm
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisTop.TickMinor, StringTable5.GetResourceId(65326), 1, _digitLimit)
 				SetButton13(CType(Btn, ButtonNC))
 
-			Case Button4().Name
+			Case Button4A.Name
 				_intField3 = 207
-				Btn = Button4()
+				Btn = Button4A
 				Line = _histogram.AxisBottom.Line
 				Call PlotHelpers.EditTickmarks(0, Btn, Line, _histogram.AxisBottom.TickMajor, StringTable5.GetResourceId(65373), 1, _digitLimit)
-				Button4(CType(Btn, ButtonNC))
+				Button4A = CType(Btn, ButtonNC)
 
 			Case GetButton122().Name
 				_intField3 = 208

@@ -20,8 +20,8 @@ Partial Public NotInheritable Class HistogramFrm
             Case GetComboBox36().Name : _histogram.Legend.TLab(_tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)).TxT.Text = GetComboBox36().Text
             Case get_ComboBox4().Name : _histogram.AxisLeft.Label.Text = get_ComboBox4().Text
             Case get_ComboBox3().Name : _histogram.AxisRight.Label.Text = get_ComboBox3().Text
-            Case ComboBox7().Name : _histogram.AxisTop.Label.Text = ComboBox7().Text
-            Case ComboBox6().Name : _histogram.AxisBottom.Label.Text = ComboBox6().Text
+            Case ComboBox7A.Name : _histogram.AxisTop.Label.Text = ComboBox7A.Text
+            Case ComboBox6A.Name : _histogram.AxisBottom.Label.Text = ComboBox6A.Text
             Case GetComboBox24().Name : _histogram.Labs.TitleTop1.Text = GetComboBox24().Text
             Case GetComboBox4().Name : _histogram.Labs.TitleTop2.Text = GetComboBox4().Text
             Case GetComboBox52().Name : _histogram.Labs.TitleBottom1.Text = GetComboBox52().Text
@@ -37,10 +37,10 @@ Partial Public NotInheritable Class HistogramFrm
                 ' assignment so the two stay equal.
                 _histogram.AxisLeft.Ref.MaxHold = get_ComboBox6().Text
                 _histogram.AxisRight.Ref.MaxHold = _histogram.AxisLeft.Ref.MaxHold
-            Case ComboBox8().Name
+            Case ComboBox8A.Name
                 ' Bottom and top are kept in step the same way for their limits and reference
                 ' lines.
-                _histogram.AxisBottom.Ref.MaxHold = ComboBox8().Text
+                _histogram.AxisBottom.Ref.MaxHold = ComboBox8A.Text
                 _histogram.AxisTop.Ref.MaxHold = _histogram.AxisBottom.Ref.MaxHold
             Case ComboBox9().Name
                 _histogram.AxisBottom.Ref.MinHold = ComboBox9().Text
@@ -51,14 +51,14 @@ Partial Public NotInheritable Class HistogramFrm
             Case GetComboFour().Name
                 _histogram.AxisLeft.Ref.MinLineStr = GetComboFour().Text
                 _histogram.AxisRight.Ref.MinLineStr = _histogram.AxisLeft.Ref.MinLineStr
-            Case ComboBox2().Name
-                _histogram.AxisBottom.Ref.MaxLineStr = ComboBox2().Text
+            Case ComboBox2A.Name
+                _histogram.AxisBottom.Ref.MaxLineStr = ComboBox2A.Text
                 _histogram.AxisTop.Ref.MaxLineStr = _histogram.AxisBottom.Ref.MaxLineStr
-            Case ComboBox3().Name
-                _histogram.AxisBottom.Ref.MinLineStr = ComboBox3().Text
+            Case ComboBox3A.Name
+                _histogram.AxisBottom.Ref.MinLineStr = ComboBox3A.Text
                 _histogram.AxisTop.Ref.MinLineStr = _histogram.AxisBottom.Ref.MinLineStr
-            Case ComboBox5().Name : _histogram.AxisBottom.CrossesAxis = ComboBox5().Text
-            Case ComboBox4().Name : _histogram.AxisTop.CrossesAxis = ComboBox4().Text
+            Case ComboBox5A.Name : _histogram.AxisBottom.CrossesAxis = ComboBox5A.Text
+            Case ComboBox4A.Name : _histogram.AxisTop.CrossesAxis = ComboBox4A.Text
             Case get_ComboBox1().Name : _histogram.AxisLeft.CrossesAxis = get_ComboBox1().Text
             Case get_ComboBox2().Name : _histogram.AxisRight.CrossesAxis = get_ComboBox2().Text
             Case GetComboBox18().Name
