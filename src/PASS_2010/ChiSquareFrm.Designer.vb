@@ -60,37 +60,37 @@ Partial Public NotInheritable Class ChiSquareFrm
     Friend WithEvents _chiSquareMenuRedo As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _chiSquareMenuSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _chiSquareMenuCut As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _chiSquareMenuCopy As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _chiSquareMenuPaste As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _chiSquareMenuSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents _chiSquareMenuDelete As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _chiSquareMenuReset As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _btn2WayTableCopyW As Controls.ButtonNC
-    Friend WithEvents _panelMultStuff As Controls.PanelHeadingUnderlineTop
-    Friend WithEvents _panelBlueBorder4 As Controls.PanelBlueBorder
-    Friend WithEvents _fpSpread2 As FarPoint.Win.Spread.FpSpread
-    Friend WithEvents _fpSpread2Sheet1 As FarPoint.Win.Spread.SheetView
-    Friend WithEvents _btnMultResetTable As Controls.ButtonNC
-    Friend WithEvents _labelNC13 As Controls.LabelNC
-    Friend WithEvents _panelNC7 As Controls.PanelNC
-    Friend WithEvents _panelNC8 As Controls.PanelNC
-    Friend WithEvents _spinboxEstParms As Controls.SpinBoxNC
-    Friend WithEvents _btnMultTableCopyW As Controls.ButtonNC
-    Friend WithEvents _tbMultTableRows As Controls.TextBoxNC
-    Friend WithEvents _labelNC11 As Controls.LabelNC
-    Friend WithEvents _tbMultTableN As Controls.TextBoxNC
-    Friend WithEvents _tbMultTableProbLevel As Controls.TextBoxNC
-    Friend WithEvents _tbMultTableEffectSize As Controls.TextBoxNC
-    Friend WithEvents _tbMultTableDf As Controls.TextBoxNC
-    Friend WithEvents _labelNC12 As Controls.LabelNC
-    Friend WithEvents _labelNC14 As Controls.LabelNC
-    Friend WithEvents _labelNC15 As Controls.LabelNC
-    Friend WithEvents _labelNC16 As Controls.LabelNC
-    Friend WithEvents _tbMultTableChiSquare As Controls.TextBoxNC
-    Friend WithEvents _labelNC17 As Controls.LabelNC
-    Friend WithEvents _contextEditMult As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _multMenuUndo As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _multMenuRedo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemTwo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemThree As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorOne As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuItemFour As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemFive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonOne As Controls.ButtonNC
+    Friend WithEvents GridHeadingPanel As Controls.PanelHeadingUnderlineTop
+    Friend WithEvents GridBorderPanel As Controls.PanelBlueBorder
+    Friend WithEvents SpreadSheet As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents SheetView As FarPoint.Win.Spread.SheetView
+    Friend WithEvents ButtonTwo As Controls.ButtonNC
+    Friend WithEvents LabelOne As Controls.LabelNC
+    Friend WithEvents PanelOne As Controls.PanelNC
+    Friend WithEvents PanelTwo As Controls.PanelNC
+    Friend WithEvents SpinBox As Controls.SpinBoxNC
+    Friend WithEvents ButtonThree As Controls.ButtonNC
+    Friend WithEvents TextBoxOne As Controls.TextBoxNC
+    Friend WithEvents LabelTwo As Controls.LabelNC
+    Friend WithEvents TextBoxTwo As Controls.TextBoxNC
+    Friend WithEvents TextBoxThree As Controls.TextBoxNC
+    Friend WithEvents TextBoxFour As Controls.TextBoxNC
+    Friend WithEvents TextBoxFive As Controls.TextBoxNC
+    Friend WithEvents LabelThree As Controls.LabelNC
+    Friend WithEvents LabelFour As Controls.LabelNC
+    Friend WithEvents LabelFive As Controls.LabelNC
+    Friend WithEvents LabelSix As Controls.LabelNC
+    Friend WithEvents TextBoxSix As Controls.TextBoxNC
+    Friend WithEvents LabelSeven As Controls.LabelNC
+    Friend WithEvents SheetContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItemSix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemSeven As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _multMenuSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _multMenuCut As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _multMenuCopy As System.Windows.Forms.ToolStripMenuItem
