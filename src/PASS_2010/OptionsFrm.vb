@@ -4,7 +4,7 @@ Partial Public NotInheritable Class OptionsFrm
     Inherits System.Windows.Forms.Form
 
     'Required by the Windows Form Designer
-    Private _components As System.ComponentModel.IContainer
+    Private components As System.ComponentModel.IContainer
 
     Friend WithEvents Context_Edit_ChiSquare As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ChiSquare_Menu_Undo As System.Windows.Forms.ToolStripMenuItem
@@ -115,8 +115,8 @@ Partial Public NotInheritable Class OptionsFrm
             ' When disposing is False the call comes from the finalizer, where other managed
             ' objects may already be finalized, so the component container is released only on an
             ' explicit Dispose. The Nothing check covers a container that was never created.
-            If disposing AndAlso _components IsNot Nothing Then
-                _components.Dispose()
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
