@@ -2,35 +2,35 @@ Namespace PASS_2010
 Partial Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents centerXSpinBox As Controls.SpinBoxNC
-    Friend WithEvents centerYSpinBox As Controls.SpinBoxNC
-    Friend WithEvents centerLabel As Controls.LabelNC
-    Friend WithEvents directionPicture As Controls.PictureBoxNC
-    Friend WithEvents panelThree As Controls.PanelNC
-    Friend WithEvents centerYLabel As Controls.LabelNC
-    Friend WithEvents centerXLabel As Controls.LabelNC
-    Friend WithEvents stopColorSplitButton As Controls.SplitButton
-    Friend WithEvents presetStopsDropDown As Controls.DropDownButton
-    Friend WithEvents saveStopsButton As Controls.ButtonNC
-    Friend WithEvents saveFillButton As Controls.ButtonNC
-    Friend WithEvents presetFillsDropDown As Controls.DropDownButton
-    Friend WithEvents label10 As Controls.LabelNC
-    Friend WithEvents newPicture As Controls.PictureBoxNC
-    Friend WithEvents currentPicture As Controls.PictureBoxNC
-    Friend WithEvents label12 As Controls.LabelNC
-    Friend WithEvents centerResetButton As Controls.ButtonNC
-    Friend WithEvents blueBorderPanel As Controls.PanelBlueBorder
-    Friend WithEvents formBackPanel As Controls.PanelFormBack
-    Friend WithEvents panelNc1 As Controls.PanelNC
-    Friend WithEvents panelNc2 As Controls.PanelNC
-    Friend WithEvents solidColorSplitButton As Controls.SplitButton
+    Friend WithEvents SecondSpinBox2 As Controls.SpinBoxNC
+    Friend WithEvents ValueSpinBox As Controls.SpinBoxNC
+    Friend WithEvents InfoLabel As Controls.LabelNC
+    Friend WithEvents ColorPreviewBox As Controls.PictureBoxNC
+    Friend WithEvents ColorPanel As Controls.PanelNC
+    Friend WithEvents StatusLabel As Controls.LabelNC
+    Friend WithEvents CaptionLabel As Controls.LabelNC
+    Friend WithEvents ApplySplitButton As Controls.SplitButton
+    Friend WithEvents ColorDropDownButton As Controls.DropDownButton
+    Friend WithEvents OkButton As Controls.ButtonNC
+    Friend WithEvents CancelButton As Controls.ButtonNC
+    Friend WithEvents StyleDropDownButton As Controls.DropDownButton
+    Friend WithEvents ThirdLabel2 As Controls.LabelNC
+    Friend WithEvents SwatchBox As Controls.PictureBoxNC
+    Friend WithEvents PreviewBox As Controls.PictureBoxNC
+    Friend WithEvents HintLabel As Controls.LabelNC
+    Friend WithEvents ResetButton As Controls.ButtonNC
+    Friend WithEvents BorderPanel As Controls.PanelBlueBorder
+    Friend WithEvents BackPanel As Controls.PanelFormBack
+    Friend WithEvents ContentPanel As Controls.PanelNC
+    Friend WithEvents HeaderPanel As Controls.PanelNC
+    Friend WithEvents ConfirmSplitButton As Controls.SplitButton
     Friend WithEvents label15 As Controls.LabelNC
-    Friend WithEvents panelNc3 As Controls.PanelNC
-    Friend WithEvents panelNc5 As Controls.PanelNC
-    Friend WithEvents equalMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents reverseMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents leftMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents rightMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SidePanel As Controls.PanelNC
+    Friend WithEvents FooterPanel As Controls.PanelNC
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 End Class
 End Namespace

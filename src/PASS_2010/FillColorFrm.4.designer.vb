@@ -2,29 +2,29 @@ Namespace PASS_2010
 Partial Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents tmsi350MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tmsi3100MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tmsi3Minus100MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents contextMenuRotation As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents tms4Minus100MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4Minus50MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4Minus40MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4Minus30MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4Minus20MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4Minus10MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms40MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms410MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms420MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms430MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms440MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms450MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms4100MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents contextMenuSpokes As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents tms50MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms530MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms545MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms560MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tms590MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem16 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem18 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuB As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItem19 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem20 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuA As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuItem13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem15 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tms5120MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents colorMenuItemOne As System.Windows.Forms.ToolStripMenuItem
 

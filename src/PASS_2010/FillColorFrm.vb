@@ -4,7 +4,7 @@ Partial Public NotInheritable Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
     'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
+    Private _components As System.ComponentModel.IContainer
 
     ''' <summary>
     ''' Every control field is WithEvents, so assigning a new instance to one detaches its
@@ -120,15 +120,15 @@ Partial Public NotInheritable Class FillColorFrm
     Friend WithEvents TMS5_330 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PanelNC6 As Controls.PanelNC
-    Friend WithEvents LabelNC1 As Controls.LabelNC
+    Friend WithEvents SecondLabel2 As Controls.LabelNC
     Friend WithEvents PanelNC7 As Controls.PanelNC
     Friend WithEvents LabelNC2 As Controls.LabelNC
     Friend WithEvents Panel_Type As Controls.PanelNC
     Friend WithEvents HeadingLine1 As Controls.HeadingUnderline
-    Friend WithEvents LabelNC3 As Controls.LabelNC
+    Friend WithEvents TitleLabel As Controls.LabelNC
     Friend WithEvents Panel_Gradient As Controls.PanelHeadingUnderlineTop
     Friend WithEvents Panel_SolidFill As Controls.PanelNC
-    Friend WithEvents LabelNC4 As Controls.LabelNC
+    Friend WithEvents ValueLabel As Controls.LabelNC
 
     ''' <summary>
     ''' This starts True, so any path that closes the form without assigning it reports the dialog
@@ -206,8 +206,8 @@ Partial Public NotInheritable Class FillColorFrm
             ' components stays Nothing when the designer adds nothing that needs it, which the
             ' check allows for. When disposing is False the call comes from the finalizer, so
             ' other managed objects are left alone.
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
