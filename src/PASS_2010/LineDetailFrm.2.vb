@@ -147,13 +147,13 @@ Partial Public NotInheritable Class LineDetailFrm
 
                 Case TransparencyTypes.Custom
 
-                    _radioTransparencyCustom.Checked = True
+                    TransparencyCustomRadio.Checked = True
 
                     GetSpinBox3.Enabled = True
 
                 Case TransparencyTypes.Line_Default
 
-                    _radioTransparencyLineDefault.Checked = True
+                    TransparencyLineDefaultRadio.Checked = True
 
                     GetSpinBox3.Enabled = False
 
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler GetRadioButton8.CheckedChanged, AddressOf OnOptionCheckedChanged
             AddHandler GetRadioButton12.CheckedChanged, AddressOf OnOptionCheckedChanged
             AddHandler GetRadioButton14.CheckedChanged, AddressOf OnOptionCheckedChanged
-            AddHandler _radioTransparencyCustom.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler TransparencyCustomRadio.CheckedChanged, AddressOf OnOptionCheckedChanged
 
             ' Handle the ValueChanged event for the two spin controls.
             GetSpinBox2.Value = CType(_lineGroups.Group(_lineGroups.Grp).Style.Width, Decimal)

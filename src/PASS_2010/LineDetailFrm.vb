@@ -37,9 +37,9 @@ Partial Public NotInheritable Class LineDetailFrm
     ''' These are WithEvents fields, so assigning a different control to one moves any
     ''' Handles-clause handlers onto the new control and detaches them from the old one.
     ''' </summary>
-    Friend WithEvents _radioTransparencyLineDefault As Global.Controls.RadioButtonNC
-    Friend WithEvents _radioTransparencyCustom As Global.Controls.RadioButtonNC
-    Friend WithEvents _labelNc2 As Global.Controls.LabelNC
+    Friend WithEvents TransparencyLineDefaultRadio As Global.Controls.RadioButtonNC
+    Friend WithEvents TransparencyCustomRadio As Global.Controls.RadioButtonNC
+    Friend WithEvents TransparencyHintLabel As Global.Controls.LabelNC
     Friend WithEvents StartCapsButton As Global.Controls.DropDownButton
     Friend WithEvents EndCapsButton As Global.Controls.DropDownButton
     Friend WithEvents PatternLabel As Global.Controls.LabelNC
