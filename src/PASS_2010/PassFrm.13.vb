@@ -41,9 +41,9 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub WireMenuClicks()
-        AddHandler get_ViewMenu().Click, AddressOf OnMenuItemClick
-        AddHandler get_ExportMenu().Click, AddressOf OnMenuItemClick
-        AddHandler GetDoeGroup().Click, AddressOf OnMenuItemClick
+        AddHandler ViewMenu.Click, AddressOf OnMenuItemClick
+        AddHandler ExportMenu.Click, AddressOf OnMenuItemClick
+        AddHandler DoeGroup.Click, AddressOf OnMenuItemClick
     End Sub
 
     ''' <summary>
@@ -61,29 +61,29 @@ Partial Public NotInheritable Class PassFrm
         'Rev 6.0.9.50; Closeing event will be called on outer menu, but apparently not on
         'inner so that needs to go back here
         If Not _focusSuppressed Then Exit Sub
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
         _focusSuppressed = False
     End Sub
 
     Private Sub OnMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Matches on Name, so the three menu items need distinct names.
         Select Case CType(sender, System.Windows.Forms.ToolStripMenuItem).Name
-            Case get_ViewMenu().Name : SelectProcedure(CStr(_currentProcName))
-            Case get_ExportMenu().Name : UpdateRecentList(CStr(_currentProcName))
-            Case GetDoeGroup().Name : OpenProcedure(CStr(_currentProcName))
+            Case ViewMenu.Name : SelectProcedure(CStr(_currentProcName))
+            Case ExportMenu.Name : UpdateRecentList(CStr(_currentProcName))
+            Case DoeGroup.Name : OpenProcedure(CStr(_currentProcName))
         End Select
 
     End Sub
 
     Private Sub FocusPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
     End Sub
 
     Private Sub OnProcButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Ignores a click that arrives while an earlier one is still being handled.
         If _clickInProgress Then Exit Sub
         _clickInProgress = True
-        Dim bRetVal As Boolean = GetContentPanel().Focus
+        Dim bRetVal As Boolean = ContentPanel.Focus
 
         _currentProcName = CType(sender, System.Windows.Forms.Button).Text
         CType(Me, PassFrm).SelectProcedure(CType(sender, System.Windows.Forms.Button).Text)
@@ -107,30 +107,30 @@ Partial Public NotInheritable Class PassFrm
             .Visible = True
             .Text = bt
             .Tag = ipos
-            .Font = GetSelectedButton().Font
-            .FlatStyle = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatStyle
-            .BackColor = CType(GetSelectedButton(), System.Windows.Forms.Button).BackColor
-            .BackgroundImageLayout = CType(GetSelectedButton(), System.Windows.Forms.Button).BackgroundImageLayout
-            .FlatAppearance.BorderSize = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatAppearance.BorderSize
-            .FlatAppearance.BorderColor = CType(GetSelectedButton(), System.Windows.Forms.Button).FlatAppearance.BorderColor
+            .Font = SelectedButton.Font
+            .FlatStyle = CType(SelectedButton, System.Windows.Forms.Button).FlatStyle
+            .BackColor = CType(SelectedButton, System.Windows.Forms.Button).BackColor
+            .BackgroundImageLayout = CType(SelectedButton, System.Windows.Forms.Button).BackgroundImageLayout
+            .FlatAppearance.BorderSize = CType(SelectedButton, System.Windows.Forms.Button).FlatAppearance.BorderSize
+            .FlatAppearance.BorderColor = CType(SelectedButton, System.Windows.Forms.Button).FlatAppearance.BorderColor
             ' Every added button shares this one menu, which is why the caption is recorded on
             ' MouseDown.
-            .ContextMenuStrip = CType(GetSelectedButton(), System.Windows.Forms.Button).ContextMenuStrip
+            .ContextMenuStrip = CType(SelectedButton, System.Windows.Forms.Button).ContextMenuStrip
 
             'added with 7.1.0.1
             ApplyButtonStyle(lbtn, _buttonBinder)
 
-            GetContentPanel().Controls.Add(lbtn)
+            ContentPanel.Controls.Add(lbtn)
             AddHandler .Click, AddressOf OnProcButtonClick
             AddHandler .MouseDown, AddressOf OnProcButtonMouseDown
         End With
 
-        If InStr(GetLabel19().Text, Charting.StringTable5.GetResourceId(143090)) <> 0 Then
-            Charting.ToolTipStyler.SetTipTextSafely(GetToolTipNC(), lbtn, Charting.StringTable5.GetResourceId(161756)) 'added with 7.2.0.4
-            SetToolTipNC(GetToolTipNC())
+        If InStr(Label19.Text, Charting.StringTable5.GetResourceId(143090)) <> 0 Then
+            Charting.ToolTipStyler.SetTipTextSafely(ToolTipNC, lbtn, Charting.StringTable5.GetResourceId(161756)) 'added with 7.2.0.4
+            ToolTipNC = ToolTipNC
         Else
-            Charting.ToolTipStyler.SetTipTextSafely(GetToolTipNC(), lbtn, Charting.StringTable5.GetResourceId(161946)) 'added with 7.2.0.4
-            SetToolTipNC(GetToolTipNC())
+            Charting.ToolTipStyler.SetTipTextSafely(ToolTipNC, lbtn, Charting.StringTable5.GetResourceId(161946)) 'added with 7.2.0.4
+            ToolTipNC = ToolTipNC
         End If
 
         'added with 6.0.5.0 to store the cat list
@@ -140,10 +140,10 @@ Partial Public NotInheritable Class PassFrm
 
     Private Sub ClearProcButtons()
         ' added 12/13/05
-        With GetContentPanel().Controls
+        With ContentPanel.Controls
             .Clear()
         End With
-        GetButtonNine().Visible = False
+        ButtonNine.Visible = False
     End Sub
 
     Private Sub SelectProcedure(ByVal sSearchText As String)
