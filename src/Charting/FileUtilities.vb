@@ -145,6 +145,22 @@ Partial Module FileUtilities
 
   End Sub
 
+  Public Sub ListFiles(ByVal mode As Integer, ByVal pattern As String, ByVal extension As String, ByRef count As Integer, ByRef names() As String)
+    ' lists the files that pattern (a folder and a file mask) matches into names(1 To count), sorted;
+    ' mode 0 gives the names without the folder and without extension, any other mode with extension
+    Dim folder As String = IO.Path.GetDirectoryName(pattern)
+    Dim files() As String = New String() {}
+
+    If FileUtilities.DirectoryExists(folder) Then files = IO.Directory.GetFiles(folder, IO.Path.GetFileName(pattern))
+    Array.Sort(files, StringComparer.OrdinalIgnoreCase)
+    count = files.Length
+    ReDim names(count)
+    For k As Integer = 1 To count
+      names(k) = IO.Path.GetFileName(files(k - 1))
+      If mode = 0 AndAlso UCase(Right(names(k), Len(extension))) = UCase(extension) Then names(k) = Left(names(k), Len(names(k)) - Len(extension))
+    Next
+  End Sub
+
   Public Function FileExists(ByRef filePath As String) As Integer
     ' returns 1 if the file specified in filePath exists, else 0
     If IO.File.Exists(filePath) Then Return 1 Else Return 0

@@ -13,10 +13,10 @@ Partial Module LicenseChecker
         Dim segCount As Integer
         Dim segText As String
         Dim segments() As String
-        ' Only ItemName below is reached through this With block. Every other assignment names
+        ' Only Macro_MenuAnnotation below is reached through this With block. Every other assignment names
         ' AppGlobals or another module explicitly.
         With AppGlobals.ColorSettings
-            .ItemName = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(78891), "", 500)
+            .Macro_MenuAnnotation = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(78891), "", 500)
             AppGlobals.LeftMargin = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(326148), StringTable5.GetResourceId(1949), 500))
             AppGlobals.TopMargin = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(326173), StringTable5.GetResourceId(1949), 500))
             AppGlobals.FontName = Trim(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(88332), "", 500))

@@ -117,7 +117,7 @@ Namespace Charting
                             Err.Description = StringTable5.GetResourceId(324127) & AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Value
                             Err.Raise(33000)
                         End If
-                        AppGlobals.ColorSettings.LogHeader = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2))
+                        AppGlobals.ColorSettings.ProjectName = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2))
                         If AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount >= 3 Then
                             AppGlobals.ColorSettings.LogStatus = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3))
                         End If
@@ -125,7 +125,7 @@ Namespace Charting
                         ' an earlier step. It is rebuilt from the header, the current date and the
                         ' current time only when it is empty.
                         If Len(AppGlobals.ColorSettings.LogStatus) = 0 Then
-                            AppGlobals.ColorSettings.LogStatus = AppGlobals.ColorSettings.LogHeader & StringTable5.GetResourceId(324162) & DateString & StringTable5.GetResourceId(80413) & TimeString
+                            AppGlobals.ColorSettings.LogStatus = AppGlobals.ColorSettings.ProjectName & StringTable5.GetResourceId(324162) & DateString & StringTable5.GetResourceId(80413) & TimeString
                         End If
                         If AppGlobals.ColorSettings.SelectedProcId > 0 Then
                             AppGlobals.PanelForms(procId).MacroSaveTemplate()
@@ -145,16 +145,16 @@ Namespace Charting
                             ' In that case the labels and the panel update are skipped.
                             If procId >= 1 And procId <= AppGlobals.MaxRecords Then
                                 gap = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2)))
-                                AppGlobals.ColorSettings.GapSize = gap
-                                ' Labels is sized 0 to ArgCount, and arguments 3 onward fill it
-                                ' from index 1. For example, with 5 arguments, Labels(1) to
-                                ' Labels(3) are filled and LeftMargin ends at 3, the label count.
-                                ReDim AppGlobals.ColorSettings.Labels(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount)
-                                AppGlobals.ColorSettings.LeftMargin = 0
+                                AppGlobals.ColorSettings.CurrentField = gap
+                                ' OptionButton is sized 0 to ArgCount, and arguments 3 onward fill it
+                                ' from index 1. For example, with 5 arguments, OptionButton(1) to
+                                ' OptionButton(3) are filled and NumOptions ends at 3, the option count.
+                                ReDim AppGlobals.ColorSettings.OptionButton(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount)
+                                AppGlobals.ColorSettings.NumOptions = 0
                                 For k = 3 To AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount
-                                    AppGlobals.ColorSettings.LeftMargin = AppGlobals.ColorSettings.LeftMargin + 1
+                                    AppGlobals.ColorSettings.NumOptions = AppGlobals.ColorSettings.NumOptions + 1
                                     textValue = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(k))
-                                    AppGlobals.ColorSettings.Labels(AppGlobals.ColorSettings.LeftMargin) = textValue
+                                    AppGlobals.ColorSettings.OptionButton(AppGlobals.ColorSettings.NumOptions) = textValue
                                 Next
                                 Application.DoEvents()
                                 AppGlobals.PanelForms(procId).MacroOptionUpdate()
@@ -888,9 +888,9 @@ Namespace Charting
         Public Function FindSheetIndex(ByVal varName As String, ByRef sheet As PASS_2010.SpreadsheetFrm) As Object
             Dim result As Object = 0
 
-            ' If VarCount is 0 the loop does not run and the result stays 0.
-            For k As Integer = 1 To sheet._sheetData.VarCount
-                If varName = sheet._sheetData.VarNames(k) Then
+            ' If LastIndex is 0 the loop does not run and the result stays 0.
+            For k As Integer = 1 To sheet._sheetData.LastIndex
+                If varName = sheet._sheetData.ColumnNames(k) Then
                     result = k
                     Exit For
                 End If

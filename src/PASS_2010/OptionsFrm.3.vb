@@ -242,7 +242,7 @@ Partial Public NotInheritable Class OptionsFrm
 				RadioButton2.Checked = False
 		End Select
 		
-		SetLabelText(UserDataDirectoryLabel, Charting.AppGlobals.ColorSettings.UserDataPath, BackupPath)
+		SetLabelText(UserDataDirectoryLabel, Charting.AppGlobals.ColorSettings.MacroFolder, BackupPath)
 		SetLabelText(TempDirectoryLabel, Charting.AppGlobals.OutputPath, ExportPath)
 		SetLabelText(InstallDirectoryLabel, Charting.AppGlobals.CodePrefix, "")
 		

@@ -69,7 +69,7 @@ Partial Public Class OptionsFrm
         Dim d As System.Windows.Forms.DialogResult
         Dim e As String
         ' Case-insensitive compare. An empty BackupPath means no change, so there is no prompt.
-        If UCase(Charting.AppGlobals.ColorSettings.DataFolder) <> UCase(BackupPath) And BackupPath <> "" Then
+        If UCase(Charting.AppGlobals.ColorSettings.MacroFolder) <> UCase(BackupPath) And BackupPath <> "" Then
             e = Charting.StringTable5.GetResourceId(88606)
             e += Charting.StringTable5.GetResourceId(88703)
             e += Charting.StringTable5.GetResourceId(88833)

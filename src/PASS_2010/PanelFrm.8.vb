@@ -120,7 +120,7 @@ Partial Public Class PanelFrm
                         ' settings.
                         TempID = ""
                         Cursor.Current = System.Windows.Forms.Cursors.Default
-                        If AppGlobals.ColorSettings.UsingTempFile Then
+                        If AppGlobals.ColorSettings.Macro_Mode = 1 Then
                             AppGlobals.ColorSettings.TempFilename = tfilename
                             ' Opening logs ProcIdNum + 8000 and saving logs ProcIdNum + 7000; for
                             ' ProcIdNum 42 that is 8042 and 7042. The two ranges stay apart only
@@ -164,7 +164,7 @@ Partial Public Class PanelFrm
                         ' shows the failure note.
                         If FW = 1 Then
                             RichTextFormatter.SetFormattedText(RichTextBox_Notes, StringTable5.GetResourceId(137063))
-                            If AppGlobals.ColorSettings.UsingTempFile Then
+                            If AppGlobals.ColorSettings.Macro_Mode = 1 Then
                                 AppGlobals.ColorSettings.TempFilename = tfilename
                                 AppGlobals.ColorSettings.TempID = TempID
                                 MacroRunner.WriteLogEntry(ProcIdNum + 7000)
