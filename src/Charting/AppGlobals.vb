@@ -27,7 +27,7 @@ Module AppGlobals
     Public WidthTable() As Integer
     Public HeightTable() As Integer
     Public OffsetTable() As Integer
-    Public DataSettings As PassStructures.BoundsPair
+    Public DataSettings As FitLine
     Public RowCount As Integer
     Public ColumnCount As Integer
     Public ScaleFactor As Double
@@ -36,7 +36,7 @@ Module AppGlobals
     Public Const Value42 As Double = 42
     Public Const Value39 As Short = 39
     Public Const Value330 As Short = 330
-    Public LineSettings As PassStructures.DesignArrays
+    Public LineSettings As ColorTable
     Public Const Ratio012 As Double = 0.12
     Public Const Ratio050 As Double = 0.5
     Public Const UnitValue As Double = 1
@@ -205,14 +205,14 @@ Module AppGlobals
     Public Const TreeCode As String = "TREE3131"
     Public WindowIndex As Integer
     Public WindowPlacement As PassStructures.WindowPlacementType
-    Public SummaryData As PassStructures.TableEntry
+    Public SummaryData As SystemInfo
     Public IsActive As Boolean
     Public StatusCode As Integer
     Public StatusText As String
     Public SourceName As String
     Public TargetName As String
     Public FilterText As String
-    Public AnalysisData As PassStructures.PlotRange
+    Public AnalysisData As ScreenScaling
     Public SampleCount As Integer
     Public GroupCount As Integer
     Public ItemCount As Integer
@@ -266,7 +266,7 @@ Module AppGlobals
     Public BatchSize As Integer
     Public ImportSettings As ReportWriter.PageSizeKind
     Public ExportFormatSettings As ReportWriter.Orientation2
-    Public ProcessData As PassStructures.SummaryStats
+    Public ProcessData As ReportPosition
     Public OutputForms() As PASS_2010.OutputFrm
     Public OutputForm As PASS_2010.OutputFrm
     Public ActiveOutputForm As PASS_2010.OutputFrm

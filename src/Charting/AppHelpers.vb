@@ -636,34 +636,34 @@ Module AppHelpers
     '*******************************************************
     Function ToPrimaryUnits(ByVal value As Double) As Integer
         ' Assigning to Integer rounds to nearest, halves to even.
-        ToPrimaryUnits = value * AppGlobals.AnalysisData.PrimaryScale
+        ToPrimaryUnits = value * AppGlobals.AnalysisData.DpiX
     End Function
     Function ToSecondaryUnits(ByVal value As Double) As Integer
-        ToSecondaryUnits = value * AppGlobals.AnalysisData.SecondaryScale
+        ToSecondaryUnits = value * AppGlobals.AnalysisData.DpiY
     End Function
 
     Function FromPrimaryUnits(ByVal value As Integer) As Double
-        FromPrimaryUnits = value / AppGlobals.AnalysisData.PrimaryScale
+        FromPrimaryUnits = value / AppGlobals.AnalysisData.DpiX
     End Function
     Function FromSecondaryUnits(ByVal value As Integer) As Double
-        FromSecondaryUnits = value / AppGlobals.AnalysisData.SecondaryScale
+        FromSecondaryUnits = value / AppGlobals.AnalysisData.DpiY
     End Function
     Function MinutesToSecondaryUnits(ByVal value As Integer) As Integer
         ' 1440 minutes make one day, so the scale is read as units per day. With a scale of 96, 60
         ' minutes give 60 * 96 / 1440 = 4.
-        MinutesToSecondaryUnits = value * AppGlobals.AnalysisData.SecondaryScale / 1440
+        MinutesToSecondaryUnits = value * AppGlobals.AnalysisData.DpiY / 1440
     End Function
     Function MinutesToPrimaryUnits(ByVal value As Integer) As Integer
-        MinutesToPrimaryUnits = value * AppGlobals.AnalysisData.PrimaryScale / 1440
+        MinutesToPrimaryUnits = value * AppGlobals.AnalysisData.DpiX / 1440
     End Function
 
     Function SecondaryUnitsToMinutes(ByVal value As Integer) As Integer
         ' value * 1440 is Integer arithmetic and overflows for values beyond 1491308. A scale of 0
         ' makes the quotient infinite, and the Integer conversion then throws OverflowException.
-        SecondaryUnitsToMinutes = value * 1440 / AppGlobals.AnalysisData.SecondaryScale
+        SecondaryUnitsToMinutes = value * 1440 / AppGlobals.AnalysisData.DpiY
     End Function
     Function PrimaryUnitsToMinutes(ByVal value As Integer) As Integer
-        PrimaryUnitsToMinutes = value * 1440 / AppGlobals.AnalysisData.PrimaryScale
+        PrimaryUnitsToMinutes = value * 1440 / AppGlobals.AnalysisData.DpiX
     End Function
 
     '**********************************************************

@@ -122,18 +122,18 @@ Partial Module LicenseChecker
             ' Trim$ removes it so the text is "16777215".
             tem1 = Trim$(Str(RGB(255, 255, 255)))
             ' Keys are a fixed prefix plus a 1-based number, trimmed for the same leading-space
-            ' reason. ValueTable slots are addressed through PrimaryIndexes, so only the slots
+            ' reason. ValueTable slots are addressed through RainbowColorList, so only the slots
             ' listed there are written. LineSettings counts and index arrays must be filled before
             ' this method runs.
-            For i = 1 To AppGlobals.LineSettings.PrimaryCount
+            For i = 1 To AppGlobals.LineSettings.RainbowCount
                 m5 = StringTable5.GetResourceId(92433) & Trim$(Str(i))
-                AppGlobals.ValueTable(AppGlobals.LineSettings.PrimaryIndexes(i)) = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), m5, tem1, 500))
+                AppGlobals.ValueTable(AppGlobals.LineSettings.RainbowColorList(i)) = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), m5, tem1, 500))
             Next i
             ' Same section as the loop above, but with its own key prefix. The targets are the
-            ' slots listed in SecondaryIndexes.
-            For i = 1 To AppGlobals.LineSettings.SecondaryCount
+            ' slots listed in ShadeColorList.
+            For i = 1 To AppGlobals.LineSettings.ShadeCount
                 m5 = StringTable5.GetResourceId(20417) & Trim$(Str(i))
-                AppGlobals.ValueTable(AppGlobals.LineSettings.SecondaryIndexes(i)) = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), m5, tem1, 500))
+                AppGlobals.ValueTable(AppGlobals.LineSettings.ShadeColorList(i)) = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), m5, tem1, 500))
             Next i
             ' These two values are fixed here and are not read from the settings file.
             AppGlobals.FileCount = 8

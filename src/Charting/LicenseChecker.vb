@@ -9,11 +9,11 @@ Partial Module LicenseChecker
         AppGlobals.AnalysisData.DpiY = My.Forms.PanelFrm.CreateGraphics.DpiY
         ' Scale factors are the screen DPI over the 120 reference, times 1.03. At 96 DPI this is
         ' 1.03 * 96 / 120 = 0.824, and at 120 DPI it is 1.03.
-        AppGlobals.AnalysisData.HiddenScale_X = 1.03 * AppGlobals.AnalysisData.DpiX / AppGlobals.AnalysisData.Width
-        AppGlobals.AnalysisData.HiddenScale_Y = 1.03 * AppGlobals.AnalysisData.DpiY / AppGlobals.AnalysisData.Height
-        ' The reset flag is set when either axis differs from the 120 reference, so it stays off
+        AppGlobals.AnalysisData.ScaleFactorX = 1.03 * AppGlobals.AnalysisData.DpiX / AppGlobals.AnalysisData.Width
+        AppGlobals.AnalysisData.ScaleFactorY = 1.03 * AppGlobals.AnalysisData.DpiY / AppGlobals.AnalysisData.Height
+        ' The scaling flag is set when either axis differs from the 120 reference, so it stays off
         ' only on a 120 x 120 DPI screen.
-        If AppGlobals.AnalysisData.DpiX <> AppGlobals.AnalysisData.Width Or AppGlobals.AnalysisData.DpiY <> AppGlobals.AnalysisData.Height Then AppGlobals.AnalysisData.HiddenScaleReset = True
+        If AppGlobals.AnalysisData.DpiX <> AppGlobals.AnalysisData.Width Or AppGlobals.AnalysisData.DpiY <> AppGlobals.AnalysisData.Height Then AppGlobals.AnalysisData.ScalingActive = True
 
         AppGlobals.ModeSwitch = AppGlobals.SwitchState.On
 

@@ -629,7 +629,7 @@ Module PanelColorizer
 		ReDim AppGlobals.LineSettings.FamilyLookup(AppGlobals.LineSettings.FamilyCount, AppGlobals.LineSettings.FamilySize)
 		ReDim AppGlobals.LineSettings.FamilyMemberCounts(AppGlobals.LineSettings.FamilyCount)
 		ReDim AppGlobals.LineSettings.ColorEntries(AppGlobals.LineSettings.MaxColorIndex)
-		AppGlobals.LineSettings.ColorEntryCount = 330
+		AppGlobals.LineSettings.EntryCount = 330
 		For colorIndex = 0 To AppGlobals.LineSettings.MaxColorIndex
 			' The first matching case wins, and the ranges do not overlap. Indices 0–181, 225–237
 			' and 255–257 fall through to Category 0, even though 255–257 still get families

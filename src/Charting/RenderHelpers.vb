@@ -883,13 +883,13 @@ Namespace Charting
             ' routine writes last.
             If colorValue = AppGlobals.ValueTable(182) Then Return
             Dim position As Integer = 0
-            ' Holds at most 30 kept entries, at indexes 1..30. More than 30 entries with KeepState
+            ' Holds at most 30 kept entries, at indexes 1..30. More than 30 entries with Category
             ' 2 raise IndexOutOfRangeException.
             Dim keptColors(30) As Integer
             Dim keptCount As Integer = 0
             Dim index, firstSlot As Integer
             For index = 1 To AppGlobals.LineSettings.EntryCount
-                If AppGlobals.LineSettings.Items(index).KeepState = 2 Then
+                If AppGlobals.LineSettings.ColorEntries(index).Category = 2 Then
                     keptCount = keptCount + 1
                     keptColors(keptCount) = AppGlobals.ValueTable(index)
                     If colorValue = AppGlobals.ValueTable(index) Then
@@ -906,7 +906,7 @@ Namespace Charting
 
             firstSlot = 0
             For index = 1 To AppGlobals.LineSettings.EntryCount
-                If AppGlobals.LineSettings.Items(index).KeepState = 2 Then
+                If AppGlobals.LineSettings.ColorEntries(index).Category = 2 Then
                     keptCount = keptCount + 1
                     If firstSlot = 0 Then firstSlot = index
                     If keptCount > position Then Exit For
@@ -957,7 +957,7 @@ Namespace Charting
         End Sub
 
         ''' <summary>
-        ''' Entries with KeepState 2 and those with KeepState 1 go to two separate numbered key
+        ''' Entries with Category 2 and those with Category 1 go to two separate numbered key
         ''' series. Each counter advances only on matching entries, so the keys run 1, 2, 3 without
         ''' gaps.
         ''' </summary>
@@ -966,7 +966,7 @@ Namespace Charting
             Dim counter As Integer
             counter = 0
             For index As Integer = 1 To AppGlobals.LineSettings.EntryCount
-                If AppGlobals.LineSettings.Items(index).KeepState = 2 Then
+                If AppGlobals.LineSettings.ColorEntries(index).Category = 2 Then
                     counter = counter + 1
                     key = StringTable5.GetResourceId(92433) & Trim(Str(counter))
                     ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), key, Trim(Str(AppGlobals.ValueTable(index))), True)
@@ -974,7 +974,7 @@ Namespace Charting
             Next index
             counter = 0
             For index As Integer = 1 To AppGlobals.LineSettings.EntryCount
-                If AppGlobals.LineSettings.Items(index).KeepState = 1 Then
+                If AppGlobals.LineSettings.ColorEntries(index).Category = 1 Then
                     counter = counter + 1
                     key = StringTable5.GetResourceId(20417) & Trim(Str(counter))
                     ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), key, Trim(Str(AppGlobals.ValueTable(index))), True)

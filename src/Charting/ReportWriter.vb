@@ -83,29 +83,29 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.097 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.097 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.12 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.12 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.1 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             Else
@@ -114,25 +114,25 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.14 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.14 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.083 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.083 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.117 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.117 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.11 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.11 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             End If

@@ -15,7 +15,7 @@ Partial Public NotInheritable Class ChiSquareFrm
 
         If _isLoaded = False Then
 
-            If AppGlobals.AnalysisData.ScaleIcons Then
+            If AppGlobals.AnalysisData.ScalingActive Then
                 ScreenLayoutHelper.ScaleForm(Me)
                 Me.Btn_Help.Image = ScreenLayoutHelper.ResizeImage(Me.Btn_Help.Image, 1.0, True)
                 Me.Btn_PDF.Image = ScreenLayoutHelper.ResizeImage(Me.Btn_PDF.Image, 1.0, True)

@@ -67,8 +67,8 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
 
     Private Sub LayoutButtons()
-        ' Scaling is applied only when IsVista is True.
-        If AppGlobals.AnalysisData.IsVista = False Then Exit Sub
+        ' Scaling is applied only when ScalingActive is True.
+        If AppGlobals.AnalysisData.ScalingActive = False Then Exit Sub
 
         Dim MyHeight As Integer
         ' Height before scaling, so the panel and form can shrink or grow by however much the

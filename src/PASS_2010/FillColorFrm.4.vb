@@ -21,7 +21,7 @@ Partial Public NotInheritable Class FillColorFrm
         Dim NewLeft As Integer
 
         ' When resizing is turned off, the designer layout is left unchanged.
-        If Not AppGlobals.AnalysisData.DoResize Then Exit Sub
+        If Not AppGlobals.AnalysisData.ScalingActive Then Exit Sub
 
         'set positions
         k = ThirdButton.Height

@@ -10,7 +10,7 @@ Partial Public NotInheritable Class Means2SmFrm
         ' sheet setup are never applied twice.
         If _isLoaded Then Modified = True : Exit Sub
 
-        If AppGlobals.AnalysisData.MdiChildMaximize = True Then
+        If AppGlobals.AnalysisData.ScalingActive = True Then
             Call ScreenLayoutHelper.ScaleForm(Me)
             OrangeButtonTwo.Image = ScreenLayoutHelper.ResizeImage(OrangeButtonTwo.Image, 1.0, True)
             OrangeButtonOne.Image = ScreenLayoutHelper.ResizeImage(OrangeButtonOne.Image, 1.0, True)

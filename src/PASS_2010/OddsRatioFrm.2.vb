@@ -15,7 +15,7 @@ Partial Public Class OddsRatioFrm
             Charting.ToolTipStyler.ConfigureToolTip(ToolTipControl, Me)
             ' Scaling of the form and the Help and PDF images happens only when this flag is set.
             ' The favourites image is always resized, to 0.9.
-            If Charting.AppGlobals.AnalysisData.Statusbar Then
+            If Charting.AppGlobals.AnalysisData.ScalingActive Then
                 Charting.ScreenLayoutHelper.ScaleForm(Me)
                 HelpButton.Image = Charting.ScreenLayoutHelper.ResizeImage(HelpButton.Image, 1.0, True)
                 PdfButton.Image = Charting.ScreenLayoutHelper.ResizeImage(PdfButton.Image, 1.0, True)

@@ -29,7 +29,7 @@ Partial Public NotInheritable Class OutputFrm
     ''' Rescales the toolbar images and arranges the toolbar buttons for the current mode
     '''</summary>
     Private Sub ArrangeToolbarButtons() 
-        If AppGlobals.AnalysisData.UseScaledImages Then
+        If AppGlobals.AnalysisData.ScalingActive Then
             'Rescale toolbar images
             RecentButton.Image = ScreenLayoutHelper.ResizeImage(RecentButton.Image, 1.0#, True)
             FavoritesButton.Image = ScreenLayoutHelper.ResizeImage(FavoritesButton.Image, 1.0#, True)

@@ -82,7 +82,7 @@ Partial Public NotInheritable Class PassFrm
             .ImageList.TransparentColor = Color.WhiteSmoke
             ' At 96 DPI the icons keep their 16x16 size; at other densities they are scaled from
             ' 22.
-            If AppGlobals.AnalysisData.ScreenPixelsPerInch = 96 Then
+            If AppGlobals.AnalysisData.DpiX = 96 Then
                 .ImageList.ImageSize = New Size(16, 16)
             Else
                 .ImageList.ImageSize = New Size(ScreenLayoutHelper.ScaleX(22), ScreenLayoutHelper.ScaleY(22))

@@ -39,7 +39,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
             InitializeComponent2()
 
-            If Charting.AppGlobals.AnalysisData.UseScaling Then
+            If Charting.AppGlobals.AnalysisData.ScalingActive Then
                 Charting.ScreenLayoutHelper.ScaleForm(Me)
                 _btnHelp.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnHelp.Image, 1, True)
                 _btnPdf.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnPdf.Image, 1, True)

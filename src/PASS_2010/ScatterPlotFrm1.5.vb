@@ -152,7 +152,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             GetMainSplitter().IsSplitterFixed = False
             GetSecondarySplitter().IsSplitterFixed = True
             GetMainSplitContainer().IsSplitterFixed = False
-            If AppGlobals.AnalysisData.UseScaling Then
+            If AppGlobals.AnalysisData.ScalingActive Then
                 PreviewShape.Location = New Point(ScreenLayoutHelper.ScaleX(PreviewShape.Left), ScreenLayoutHelper.ScaleY(PreviewShape.Top) + 1)
                 PreviewShape.Size = New Size(ScreenLayoutHelper.ScaleX(PreviewShape.Width), ScreenLayoutHelper.ScaleY(PreviewShape.Height))
 

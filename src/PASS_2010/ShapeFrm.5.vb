@@ -79,7 +79,7 @@ Partial Public NotInheritable Class ShapeFrm
             ' This fixed size is set before ScaleForm, so doubling scales from 521 by 624.
             Me.Width = 521
             Me.Height = 624
-            If AppGlobals.AnalysisData.DoubleSized = True Then
+            If AppGlobals.AnalysisData.ScalingActive = True Then
                 ScreenLayoutHelper.ScaleForm(Me)
                 Dim Y_Point, X_Point As Integer
                 Dim Shift As Boolean

@@ -20,7 +20,7 @@ Partial Public NotInheritable Class SigmaFrm
         ' The setup runs once per form instance: the flag is set at the end of this block, so a
         ' later Load skips it, and OnSplitterMoved ignores moves until then.
         If Not _isSilent Then
-            If AppGlobals.AnalysisData.ScaleEnabled Then
+            If AppGlobals.AnalysisData.ScalingActive Then
                 ScreenLayoutHelper.ScaleForm(Me)
                 TertiaryButton.Image = ScreenLayoutHelper.ResizeImage(TertiaryButton.Image, 1.0#, True)
                 SecondaryButton.Image = ScreenLayoutHelper.ResizeImage(SecondaryButton.Image, 1.0#, True)

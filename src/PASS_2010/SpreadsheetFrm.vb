@@ -69,7 +69,7 @@ Partial Public Class SpreadsheetFrm
         ' Scaling, grid setup and loading run only once. Placement and visibility below run on
         ' every Load.
         If Not Me.InitializeDone Then
-            If AppGlobals.AnalysisData.ScaleToDpi Then
+            If AppGlobals.AnalysisData.ScalingActive Then
                 Call ScreenLayoutHelper.ScaleForm(Me)
                 Btn_Help.Image = ScreenLayoutHelper.ResizeImage(Btn_Help.Image, 1.0, True)
                 Btn_PDF.Image = ScreenLayoutHelper.ResizeImage(Btn_PDF.Image, 1.0, True)

@@ -49,7 +49,7 @@ Partial Public NotInheritable Class SurviveFrm
         ' Setup runs only on the first Load, because _isRefreshing is set True at the end and
         ' never cleared here; _isCalculated is still set on every Load.
         If Not _isRefreshing Then
-            If AppGlobals.AnalysisData.ScaleToScreen Then
+            If AppGlobals.AnalysisData.ScalingActive Then
                 ScreenLayoutHelper.ScaleForm(Me)
                 PrintButton.Image = ScreenLayoutHelper.ResizeImage(PrintButton.Image, 1, True)
                 CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)
