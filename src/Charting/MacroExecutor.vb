@@ -440,7 +440,7 @@ Namespace Charting
                     ' CInt on non-numeric text throws a conversion exception rather than raising
                     ' error 33000. Text such as "120.5" rounds to 120.
                     index = CInt(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    My.Forms.PassForm.Left = index
+                    My.Forms.PassFrm.Left = index
                     AppGlobals.ActiveOutputForm.Left = index
                     AppGlobals.OutputForm.Left = index
                     For formNo As Integer = 1 To AppGlobals.MaxRecords
@@ -450,17 +450,17 @@ Namespace Charting
                         If AppGlobals.RegionRecords(formNo).Entered = 1 Then
                             Select Case formNo
                                 Case 72
-                                    My.Forms.ProbCalcForm.Left = index
+                                    My.Forms.ProbCalcFrm.Left = index
                                 Case 137
-                                    My.Forms.SigmaForm.Left = index
+                                    My.Forms.SigmaFrm.Left = index
                                 Case 138
-                                    My.Forms.ChiSquareForm.Left = index
+                                    My.Forms.ChiSquareFrm.Left = index
                                 Case 144
-                                    My.Forms.OddsRatioForm.Left = index
+                                    My.Forms.OddsRatioFrm.Left = index
                                 Case 305
-                                    My.Forms.SurviveForm.Left = index
+                                    My.Forms.SurviveFrm.Left = index
                                 Case 75
-                                    My.Forms.Means2SmForm.Left = index
+                                    My.Forms.Means2SmFrm.Left = index
                                 Case Else
                                     AppGlobals.PanelForms(formNo).Left = index
                             End Select
@@ -471,24 +471,24 @@ Namespace Charting
                     ' The same screen coordinate is applied as Top to every open window. It must
                     ' match the form list in command 16.
                     index = CInt(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    My.Forms.PassForm.Top = index
+                    My.Forms.PassFrm.Top = index
                     AppGlobals.ActiveOutputForm.Top = index
                     AppGlobals.OutputForm.Top = index
                     For formIndex As Integer = 1 To AppGlobals.MaxRecords
                         If AppGlobals.RegionRecords(formIndex).Entered = 1 Then
                             Select Case formIndex
                                 Case 72
-                                    My.Forms.ProbCalcForm.Top = index
+                                    My.Forms.ProbCalcFrm.Top = index
                                 Case 137
-                                    My.Forms.SigmaForm.Top = index
+                                    My.Forms.SigmaFrm.Top = index
                                 Case 138
-                                    My.Forms.ChiSquareForm.Top = index
+                                    My.Forms.ChiSquareFrm.Top = index
                                 Case 144
-                                    My.Forms.OddsRatioForm.Top = index
+                                    My.Forms.OddsRatioFrm.Top = index
                                 Case 305
-                                    My.Forms.SurviveForm.Top = index
+                                    My.Forms.SurviveFrm.Top = index
                                 Case 75
-                                    My.Forms.Means2SmForm.Top = index
+                                    My.Forms.Means2SmFrm.Top = index
                                 Case Else
                                     AppGlobals.PanelForms(formIndex).Top = index
                             End Select
@@ -524,8 +524,8 @@ Namespace Charting
                         ' The document is loaded and panels reset only when a file name was given.
                         ' An empty name still leaves the frame open.
                         If AppGlobals.ColorSettings.TemplateFooter IsNot Nothing AndAlso AppGlobals.ColorSettings.TemplateFooter <> "" Then
-                            AppGlobals.OutputForms(frameIndex).FileHandler.DocumentFileName = AppGlobals.ColorSettings.TemplateFooter
-                            AppGlobals.OutputForms(frameIndex).FileHandler.FileOpen()
+                            AppGlobals.OutputForms(frameIndex)._fileHandler.DocumentFileName = AppGlobals.ColorSettings.TemplateFooter
+                            AppGlobals.OutputForms(frameIndex)._fileHandler.FileOpen()
                             AppGlobals.OutputForms(frameIndex).UpdateWindowTitle()
                             ' Panels are reset after the new document is shown, so their layout
                             ' fits the added window.
@@ -622,7 +622,7 @@ Namespace Charting
                             StatTransferBridge.WriteCellValue(cellText, row, varNo, My.Forms.SpreadsheetFrm)
                         Next
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             firstRow = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3)))
                             lastRow = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(4)))
@@ -660,7 +660,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             lastRow = StatTransferBridge.FindLastNonEmptyRow(AppGlobals.PanelForms(procId).Spreadsheet, varNo)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3).Name)
@@ -695,7 +695,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             firstRow = StatTransferBridge.GetNonEmptyRowCount(AppGlobals.PanelForms(procId).Spreadsheet)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2).Name)
                             If index > 0 Then
@@ -744,7 +744,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             firstRow = StatTransferBridge.GetNonEmptyColumnCount(AppGlobals.PanelForms(procId).Spreadsheet)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2).Name)
                             If index > 0 Then
@@ -767,7 +767,7 @@ Namespace Charting
                     End If
                     ' Surrounding spaces are trimmed from the procedure name before loading.
                     part = Trim(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    ProcedureLoader.LoadProcedure(part, True)
+                    My.Forms.PassFrm.SelectProcedure(part)
                     Application.DoEvents()
 
                 Case 49
@@ -815,7 +815,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varValue.VarNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             varValue.Row = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3)))
                             If varValue.Row = 0 Then

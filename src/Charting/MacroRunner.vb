@@ -354,14 +354,19 @@ Friend Module MacroRunner
     End Sub
 
     ''' <summary>
-    ''' Opens the window of the procedure (or brings it forward); a step that names no procedure is an error.
+    ''' Opens the window of the procedure (or brings it forward) as the main window's procedure list does: 73 is
+    ''' the spreadsheet, 62 the procedure window. A step that names no procedure is an error.
     ''' </summary>
     Public Sub SelectProcess(ByVal procId As Integer)
         If procId < 1 Or procId > AppGlobals.MaxRecords Then
             Err.Description = StringTable5.GetResourceId(324127) & AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Value
             Err.Raise(33000)
         End If
-        PanelModule.OpenSelectedForm(procId)
+        Select Case procId
+            Case 62 : My.Forms.ProcedureWindow.ShowWindow()
+            Case 73 : StatTransferBridge.ShowMainForm()
+            Case Else : PanelModule.OpenSelectedForm(procId)
+        End Select
     End Sub
 
     ''' <summary>

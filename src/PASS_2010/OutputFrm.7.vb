@@ -517,7 +517,7 @@ Partial Public NotInheritable Class OutputFrm
 
 #End Region
 
-    Private Sub SetViewMode(ByVal d As Integer)
+    Friend Sub SetViewMode(ByVal d As Integer)
 
         Me.ViewMode = CType(d, _PageView)
 

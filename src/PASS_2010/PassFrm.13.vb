@@ -146,7 +146,7 @@ Partial Public NotInheritable Class PassFrm
         GetButtonNine().Visible = False
     End Sub
 
-    Private Sub SelectProcedure(ByVal sSearchText As String)
+    Friend Sub SelectProcedure(ByVal sSearchText As String)
         Dim ipos As Integer
 
         ' The first record whose name matches wins. With no match ipos stays 0 and nothing opens.
