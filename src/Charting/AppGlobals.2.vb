@@ -1,9 +1,15 @@
 Namespace Charting
 ''' <summary>
 ''' The records behind the module's shared settings that no other structure holds: screen scaling, the colour
-''' table, the report's writing position, the system version and the fitted line reused between plots.
+''' table, the report's writing position, the system version and the fitted line reused between plots; and
+''' the last picture folder.
 ''' </summary>
 Partial Module AppGlobals
+
+    ''' <summary>
+    ''' The folder a picture was last saved to, offered first the next time.
+    ''' </summary>
+    Public LastDirectory As String
 
     ''' <summary>
     ''' Screen scaling (AnalysisData), set at start from the screen's DPI against the 120 DPI reference.

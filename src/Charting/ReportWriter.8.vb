@@ -331,8 +331,8 @@ Partial Module ReportWriter
     End Enum
 
     Public Enum Orientation2
-        First = 0
-        Second = 1
+        Portrait = 0
+        Landscape = 1
     End Enum
 
     Public Structure ColumnFormat

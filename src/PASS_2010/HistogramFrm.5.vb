@@ -181,7 +181,7 @@ Partial Public NotInheritable Class HistogramFrm
             GetSideSplitter().IsSplitterFixed = True
             GetSplitContainer42().IsSplitterFixed = False
 
-            If Charting.AppGlobals.PositionBounds.CoverColors = True Then
+            If Charting.AppGlobals.AnalysisData.ScalingActive = True Then
                 GetRectangleShape().Location = New Point(Charting.ScreenLayoutHelper.ScaleX(GetRectangleShape().Left), Charting.ScreenLayoutHelper.ScaleY(GetRectangleShape().Top) + 1)
                 GetRectangleShape().Size = New Size(Charting.ScreenLayoutHelper.ScaleX(GetRectangleShape().Width), Charting.ScreenLayoutHelper.ScaleY(GetRectangleShape().Height))
                 ' The same height is passed as both width and height, so the named buttons come

@@ -136,15 +136,15 @@ Partial Public NotInheritable Class OptionsFrm
                 Select Case CType(sender, RadioButton).Name
                     Case RadioButton3.Name
                         If RadioButton3.Checked Then
-                            ColorChoice = Charting.ReportWriter.Orientation2.First
+                            ColorChoice = Charting.ReportWriter.Orientation2.Portrait
                         Else
-                            ColorChoice = Charting.ReportWriter.Orientation2.Second
+                            ColorChoice = Charting.ReportWriter.Orientation2.Landscape
                         End If
                     Case RadioButton2.Name
                         If RadioButton2.Checked Then
-                            ColorChoice = Charting.ReportWriter.Orientation2.Second
+                            ColorChoice = Charting.ReportWriter.Orientation2.Landscape
                         Else
-                            ColorChoice = Charting.ReportWriter.Orientation2.First
+                            ColorChoice = Charting.ReportWriter.Orientation2.Portrait
                         End If
                 End Select
             End If

@@ -15,7 +15,7 @@ Public NotInheritable Class PrintingFrm
     Private Sub PrintingPreviewFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Charting.ScreenLayoutHelper.ScaleForm(Me)
         Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 687, 829, 394, 521, "")
-        If Charting.AppGlobals.PositionBounds.isRTL Then
+        If Charting.AppGlobals.AnalysisData.ScalingActive Then
             PrintButton.Height = ToolBarPanel.Height - 3
             PreviewButton.Height = ToolBarPanel.Height - 3
             PageSetupButton.Height = ToolBarPanel.Height - 3
