@@ -30,14 +30,14 @@ Partial Public NotInheritable Class LineFormatFrm
         ' line panel and the form, so no empty strip is left.
         If LineAddEnds.Active = 0 Then
             BottomPanel.Visible = False
-            GetLinePanel8().Height -= BottomPanel.Height
+            LinePanel8.Height -= BottomPanel.Height
             Me.Height -= BottomPanel.Height
         Else
             BottomPanel.Visible = True
         End If
 
-        GetTickTimer().Interval = 10
-        GetTickTimer().Enabled = True
+        TickTimer.Interval = 10
+        TickTimer.Enabled = True
         ' On the first Load these values are set before the handlers below are attached, so they
         ' do not raise OnAddSpinValueChanged. On later loads the handlers are already attached and
         ' will fire.
@@ -72,117 +72,117 @@ Partial Public NotInheritable Class LineFormatFrm
         ' Adding a button means raising the bound as well, or the assignment throws
         ' IndexOutOfRangeException.
         _groupButtons = New SplitButton(100) {}
-        _groupButtons(0) = GetSplitButton06()
-        _groupButtons(1) = GetSplitButton08()
-        _groupButtons(2) = GetSplitButton29()
-        _groupButtons(3) = GetSplitButton8()
-        _groupButtons(4) = GetSplitButton6()
-        _groupButtons(5) = GetSplitButton27()
-        _groupButtons(6) = GetSplitButton11()
-        _groupButtons(7) = GetSplitButton21()
-        _groupButtons(8) = GetSplitButton392()
-        _groupButtons(9) = GetSplitButton14()
+        _groupButtons(0) = SplitButton06
+        _groupButtons(1) = SplitButton08
+        _groupButtons(2) = SplitButton29
+        _groupButtons(3) = SplitButton8
+        _groupButtons(4) = SplitButton6
+        _groupButtons(5) = SplitButton27
+        _groupButtons(6) = SplitButton11
+        _groupButtons(7) = SplitButton21
+        _groupButtons(8) = SplitButton392
+        _groupButtons(9) = SplitButton14
 
-        _groupButtons(10) = GetSplitButton37()
-        _groupButtons(11) = GetSplitButton19()
-        _groupButtons(12) = GetSplitButton133()
-        _groupButtons(13) = GetSplitButton31()
-        _groupButtons(14) = GetSplitButton102()
-        _groupButtons(15) = GetSplitButton2()
-        _groupButtons(16) = GetSplitButton25()
-        _groupButtons(17) = GetSplitButton09()
-        _groupButtons(18) = GetSplitButton23()
-        _groupButtons(19) = GetSplitButton412()
+        _groupButtons(10) = SplitButton37
+        _groupButtons(11) = SplitButton19
+        _groupButtons(12) = SplitButton133
+        _groupButtons(13) = SplitButton31
+        _groupButtons(14) = SplitButton102
+        _groupButtons(15) = SplitButton2
+        _groupButtons(16) = SplitButton25
+        _groupButtons(17) = SplitButton09
+        _groupButtons(18) = SplitButton23
+        _groupButtons(19) = SplitButton412
 
-        _groupButtons(20) = GetSplitButton4()
-        _groupButtons(21) = GetSplitButton07()
-        _groupButtons(22) = GetSplitButton15()
-        _groupButtons(23) = GetSplitButton112()
-        _groupButtons(24) = GetSplitButton05()
-        _groupButtons(25) = GetSplitButton462()
-        _groupButtons(26) = GetSplitButton03()
-        _groupButtons(27) = GetSplitButton092()
-        _groupButtons(28) = GetSplitButton13()
-        _groupButtons(29) = GetSplitButton41()
+        _groupButtons(20) = SplitButton4
+        _groupButtons(21) = SplitButton07
+        _groupButtons(22) = SplitButton15
+        _groupButtons(23) = SplitButton112
+        _groupButtons(24) = SplitButton05
+        _groupButtons(25) = SplitButton462
+        _groupButtons(26) = SplitButton03
+        _groupButtons(27) = SplitButton092
+        _groupButtons(28) = SplitButton13
+        _groupButtons(29) = SplitButton41
 
-        _groupButtons(30) = GetActionButton01()
-        _groupButtons(31) = GetSplitButton452()
-        _groupButtons(32) = GetSplitButton40()
-        _groupButtons(33) = GetSplitButton372()
-        _groupButtons(34) = GetSplitButton38()
-        _groupButtons(35) = GetSplitButton43()
-        _groupButtons(36) = GetSplitButton46()
-        _groupButtons(37) = GetActionButton03()
-        _groupButtons(38) = GetActionButton17()
-        _groupButtons(39) = GetActionButton13()
+        _groupButtons(30) = ActionButton01
+        _groupButtons(31) = SplitButton452
+        _groupButtons(32) = SplitButton40
+        _groupButtons(33) = SplitButton372
+        _groupButtons(34) = SplitButton38
+        _groupButtons(35) = SplitButton43
+        _groupButtons(36) = SplitButton46
+        _groupButtons(37) = ActionButton03
+        _groupButtons(38) = ActionButton17
+        _groupButtons(39) = ActionButton13
 
-        _groupButtons(40) = GetActionButton09()
-        _groupButtons(41) = GetActionButton05()
-        _groupButtons(42) = GetActionButton07()
-        _groupButtons(43) = GetActionButton11()
-        _groupButtons(44) = GetActionButton15()
-        _groupButtons(45) = GetFormatSplitButton8()
-        _groupButtons(46) = GetFormatSplitButton16()
-        _groupButtons(47) = GetFormatSplitButton12()
-        _groupButtons(48) = GetFormatSplitButton6()
-        _groupButtons(49) = GetFormatSplitButton2()
+        _groupButtons(40) = ActionButton09
+        _groupButtons(41) = ActionButton05
+        _groupButtons(42) = ActionButton07
+        _groupButtons(43) = ActionButton11
+        _groupButtons(44) = ActionButton15
+        _groupButtons(45) = FormatSplitButton8
+        _groupButtons(46) = FormatSplitButton16
+        _groupButtons(47) = FormatSplitButton12
+        _groupButtons(48) = FormatSplitButton6
+        _groupButtons(49) = FormatSplitButton2
 
-        _groupButtons(50) = GetFormatSplitButton4()
-        _groupButtons(51) = GetFormatSplitButton10()
-        _groupButtons(52) = GetFormatSplitButton14()
-        _groupButtons(53) = GetFormatSplitButton9()
-        _groupButtons(54) = GetFormatSplitButton1()
-        _groupButtons(55) = GetFormatSplitButton5()
-        _groupButtons(56) = GetFormatSplitButton11()
-        _groupButtons(57) = GetFormatSplitButton15()
-        _groupButtons(58) = GetFormatSplitButton13()
-        _groupButtons(59) = GetFormatSplitButton7()
+        _groupButtons(50) = FormatSplitButton4
+        _groupButtons(51) = FormatSplitButton10
+        _groupButtons(52) = FormatSplitButton14
+        _groupButtons(53) = FormatSplitButton9
+        _groupButtons(54) = FormatSplitButton1
+        _groupButtons(55) = FormatSplitButton5
+        _groupButtons(56) = FormatSplitButton11
+        _groupButtons(57) = FormatSplitButton15
+        _groupButtons(58) = FormatSplitButton13
+        _groupButtons(59) = FormatSplitButton7
 
-        _groupButtons(60) = GetFormatSplitButton3()
-        _groupButtons(61) = GetActionButton10()
-        _groupButtons(62) = GetActionButton02()
-        _groupButtons(63) = GetActionButton06()
-        _groupButtons(64) = GetActionButton12()
-        _groupButtons(65) = GetActionButton16()
-        _groupButtons(66) = GetActionButton14()
-        _groupButtons(67) = GetActionButton08()
-        _groupButtons(68) = GetActionButton04()
-        _groupButtons(69) = GetSplitButton42()
+        _groupButtons(60) = FormatSplitButton3
+        _groupButtons(61) = ActionButton10
+        _groupButtons(62) = ActionButton02
+        _groupButtons(63) = ActionButton06
+        _groupButtons(64) = ActionButton12
+        _groupButtons(65) = ActionButton16
+        _groupButtons(66) = ActionButton14
+        _groupButtons(67) = ActionButton08
+        _groupButtons(68) = ActionButton04
+        _groupButtons(69) = SplitButton42
 
-        _groupButtons(70) = GetSplitButton36()
-        _groupButtons(71) = GetSplitButton39()
-        _groupButtons(72) = GetSplitButton44()
-        _groupButtons(73) = GetSplitButton30()
-        _groupButtons(74) = GetSplitButton28()
-        _groupButtons(75) = GetSplitButton26()
-        _groupButtons(76) = GetSplitButton24()
-        _groupButtons(77) = GetSplitButton082()
-        _groupButtons(78) = GetSplitButton45()
-        _groupButtons(79) = GetSplitButton04()
+        _groupButtons(70) = SplitButton36
+        _groupButtons(71) = SplitButton39
+        _groupButtons(72) = SplitButton44
+        _groupButtons(73) = SplitButton30
+        _groupButtons(74) = SplitButton28
+        _groupButtons(75) = SplitButton26
+        _groupButtons(76) = SplitButton24
+        _groupButtons(77) = SplitButton082
+        _groupButtons(78) = SplitButton45
+        _groupButtons(79) = SplitButton04
 
-        _groupButtons(80) = GetSplitButton10()
-        _groupButtons(81) = GetSplitButton142()
-        _groupButtons(82) = GetSplitButton12()
-        _groupButtons(83) = GetSplitButton062()
-        _groupButtons(84) = GetSplitButton02()
-        _groupButtons(85) = GetSplitButton292()
-        _groupButtons(86) = GetSplitButton262()
-        _groupButtons(87) = GetSplitButton252()
-        _groupButtons(88) = GetSplitButton232()
-        _groupButtons(89) = GetSplitButton7()
+        _groupButtons(80) = SplitButton10
+        _groupButtons(81) = SplitButton142
+        _groupButtons(82) = SplitButton12
+        _groupButtons(83) = SplitButton062
+        _groupButtons(84) = SplitButton02
+        _groupButtons(85) = SplitButton292
+        _groupButtons(86) = SplitButton262
+        _groupButtons(87) = SplitButton252
+        _groupButtons(88) = SplitButton232
+        _groupButtons(89) = SplitButton7
 
-        _groupButtons(90) = GetSplitButton422()
-        _groupButtons(91) = GetSplitButton3()
-        _groupButtons(92) = GetSplitButton9()
-        _groupButtons(93) = GetSplitButton132()
-        _groupButtons(94) = GetSplitButton113()
-        _groupButtons(95) = GetSplitButton5()
-        _groupButtons(96) = GetSplitButton442()
-        _groupButtons(97) = GetSplitButton242()
-        _groupButtons(98) = GetSplitButton22()
-        _groupButtons(99) = GetSplitButton20()
+        _groupButtons(90) = SplitButton422
+        _groupButtons(91) = SplitButton3
+        _groupButtons(92) = SplitButton9
+        _groupButtons(93) = SplitButton132
+        _groupButtons(94) = SplitButton113
+        _groupButtons(95) = SplitButton5
+        _groupButtons(96) = SplitButton442
+        _groupButtons(97) = SplitButton242
+        _groupButtons(98) = SplitButton22
+        _groupButtons(99) = SplitButton20
 
-        _groupButtons(100) = GetSplitButton18()
+        _groupButtons(100) = SplitButton18
 
     End Sub
 
