@@ -528,11 +528,11 @@ Namespace Charting
 #Region "RulerType"
     <Serializable()> Public Structure RulerType
         ''' <summary>
-        ''' Nothing here ties NumItems to the lengths of TabPositions and Style. Each array is
+        ''' Nothing here ties NumItems to the lengths of TB and Style. Each array is
         ''' allocated separately and stays Nothing until it is set.
         ''' </summary>
         Dim NumItems As Int32
-        Dim TabPositions() As Single
+        Dim TB() As Single
         Dim Style() As Int32
     End Structure
 #End Region
