@@ -71,7 +71,7 @@ Partial Friend Module MenuCommands
         Dim h As String = CType(d, ToolStripMenuItem).Name
         Dim m() As String
 
-        g = TextUtilities.SplitByAnyChar(h, "Menu_Window_ProcsRecent_", m)
+        g = TextUtilities.SplitByAnyChar(h, "_", m)
         ' The form number is the third piece of the split item name. A name with fewer pieces
         ' throws IndexOutOfRangeException, and a non-numeric piece throws InvalidCastException.
         Dim i As Integer = CType(m(2), Integer)

@@ -1,0 +1,659 @@
+Namespace PASS_2010
+Partial Public NotInheritable Class PassFrm
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        InitializeControls()
+    End Sub
+
+    ' Creates the controls of the main window and puts them in place. Their texts are hidden strings, so each
+    ' control shows its own name until the code sets its text. The category catalogue is built at Load by
+    ' InitializeComponent (PassFrm.12).
+    Private Sub InitializeControls()
+        Me.MainMenu = New System.Windows.Forms.MenuStrip()
+        Me.HeaderPanel = New Global.Controls.PanelNC()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.ToolTipNC1 = New Global.Controls.ToolTipNC()
+        Me.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+
+        ' The menu bar: File, Edit, View, Procedures, Tools, Window and Help.
+        Me.FileMenu = NewMenuItem("FileMenu")
+        Me.EditMenu = NewMenuItem("EditMenu")
+        Me.Menu_View = NewMenuItem("Menu_View")
+        Me.Menu_Tools = NewMenuItem("Menu_Tools")
+        Me.WindowMenu = NewMenuItem("WindowMenu")
+        Me.HelpMenu = NewMenuItem("HelpMenu")
+        Me.MainMenu.Name = "MainMenu"
+        Me.MainMenu.Dock = DockStyle.Top
+        Me.MainMenu.Items.AddRange(New ToolStripItem() {Me.FileMenu, Me.EditMenu, Me.Menu_View, Me.Menu_Procedures, Me.Menu_Tools, Me.WindowMenu, Me.HelpMenu})
+
+        Me.menuHomeOptions = NewMenuItem("menuHomeOptions")
+        Me.FileSeparator = New ToolStripSeparator()
+        Me.menuHomeExit = NewMenuItem("menuHomeExit")
+        Me.FileMenu.DropDownItems.AddRange(New ToolStripItem() {Me.menuHomeOptions, Me.FileSeparator, Me.menuHomeExit})
+        AddHandler Me.menuHomeOptions.Click, AddressOf ShowOptionsDialog
+        AddHandler Me.menuHomeExit.Click, AddressOf OnSessionEnded
+
+        Me.MenuViewShowHideToolBar = NewMenuItem("MenuViewShowHideToolBar")
+        Me.ToolStripSeparator57 = New ToolStripSeparator()
+        Me.MenuViewList = NewMenuItem("MenuViewList")
+        Me.MenuViewTiles = NewMenuItem("MenuViewTiles")
+        Me.MenuViewIcons = NewMenuItem("MenuViewIcons")
+        Me.ToolStripSeparator66 = New ToolStripSeparator()
+        Me.Menu_View_Expand = NewMenuItem("Menu_View_Expand")
+        Me.Menu_View_Collapse = NewMenuItem("Menu_View_Collapse")
+        Me.Menu_View.DropDownItems.AddRange(New ToolStripItem() {Me.MenuViewShowHideToolBar, Me.ToolStripSeparator57, Me.MenuViewList, Me.MenuViewTiles, Me.MenuViewIcons, Me.ToolStripSeparator66, Me.Menu_View_Expand, Me.Menu_View_Collapse})
+        AddHandler Me.MenuViewShowHideToolBar.Click, AddressOf OnToolbarToggleClick
+        AddHandler Me.MenuViewShowHideToolBar.CheckedChanged, AddressOf OnToolbarCheckedChanged
+        AddHandler Me.MenuViewList.Click, AddressOf OnActiveClick
+        AddHandler Me.MenuViewTiles.Click, AddressOf OnInactiveClick
+        AddHandler Me.MenuViewIcons.Click, AddressOf OnDisabledClick
+        AddHandler Me.Menu_View_Expand.Click, AddressOf OnExpandAllClick
+        AddHandler Me.Menu_View_Collapse.Click, AddressOf OnCollapseAllClick
+
+        ' The Tools, Window and Help items are joined to their handlers by InitializeMenus at Load.
+        Me.Menu_Tools_Simulator = NewMenuItem("Menu_Tools_Simulator")
+        Me.Menu_Tools_ChiSquare = NewMenuItem("Menu_Tools_ChiSquare")
+        Me.Menu_Tools_ORProp = NewMenuItem("Menu_Tools_ORProp")
+        Me.Menu_Tools_Means2Sm = NewMenuItem("Menu_Tools_Means2Sm")
+        Me.Menu_Tools_SDEstimator = NewMenuItem("Menu_Tools_SDEstimator")
+        Me.Menu_Tools_SurvivalConversion = NewMenuItem("Menu_Tools_SurvivalConversion")
+        Me.Menu_Tools_ProbCalculator = NewMenuItem("Menu_Tools_ProbCalculator")
+        Me.ToolsSeparator = New ToolStripSeparator()
+        Me.Menu_Tools_Macros = NewMenuItem("Menu_Tools_Macros")
+        Me.Menu_Tools_Macros_Home = NewMenuItem("Menu_Tools_Macros_Home")
+        Me.Menu_Tools_Macros_Play = NewMenuItem("Menu_Tools_Macros_Play")
+        Me.Menu_Tools_Macros.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Tools_Macros_Home, Me.Menu_Tools_Macros_Play})
+        Me.Menu_Tools.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Tools_Simulator, Me.Menu_Tools_ChiSquare, Me.Menu_Tools_ORProp, Me.Menu_Tools_Means2Sm, Me.Menu_Tools_SDEstimator, Me.Menu_Tools_SurvivalConversion, Me.Menu_Tools_ProbCalculator, Me.ToolsSeparator, Me.Menu_Tools_Macros})
+
+        Me.Menu_Window_PASSHome = NewMenuItem("Menu_Window_PASSHome")
+        Me.Menu_Window_Output = NewMenuItem("Menu_Window_Output")
+        Me.Menu_Window_OutputGallery = NewMenuItem("Menu_Window_OutputGallery")
+        Me.Menu_Window_OutputSpreadsheet = NewMenuItem("Menu_Window_OutputSpreadsheet")
+        Me.Menu_Window_Separator = New ToolStripSeparator()
+        Me.Menu_Window_Recent = NewMenuItem("Menu_Window_Recent")
+        Me.Menu_Window_Favorites = NewMenuItem("Menu_Window_Favorites")
+        Me.Menu_Window_Separator2 = New ToolStripSeparator()
+        Me.Menu_Window_OutputSaved1 = NewMenuItem("Menu_Window_OutputSaved1")
+        Me.Menu_Window_OutputSaved2 = NewMenuItem("Menu_Window_OutputSaved2")
+        Me.Menu_Window_OutputSaved3 = NewMenuItem("Menu_Window_OutputSaved3")
+        Me.Menu_Window_OutputSaved4 = NewMenuItem("Menu_Window_OutputSaved4")
+        Me.Menu_Window_OutputSaved5 = NewMenuItem("Menu_Window_OutputSaved5")
+        Me.WindowSeparator = New ToolStripSeparator()
+        Me.Menu_Window_Last1 = NewMenuItem("Menu_Window_Last1")
+        Me.Menu_Window_Last2 = NewMenuItem("Menu_Window_Last2")
+        Me.Menu_Window_Last3 = NewMenuItem("Menu_Window_Last3")
+        Me.Menu_Window_Last4 = NewMenuItem("Menu_Window_Last4")
+        Me.Menu_Window_Last5 = NewMenuItem("Menu_Window_Last5")
+        Me.Menu_Window_Last6 = NewMenuItem("Menu_Window_Last6")
+        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.WindowSeparator, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
+
+        Me.Menu_Help_PASSHomeHelp = NewMenuItem("Menu_Help_PASSHomeHelp")
+        Me.Menu_Help_ViewPDF = NewMenuItem("Menu_Help_ViewPDF")
+        Me.Menu_Help_ViewPDF_PASSHome = NewMenuItem("Menu_Help_ViewPDF_PASSHome")
+        Me.Menu_Help_ViewPDF_QuickStart = NewMenuItem("Menu_Help_ViewPDF_QuickStart")
+        Me.Menu_Help_ViewPDF_References = NewMenuItem("Menu_Help_ViewPDF_References")
+        Me.Menu_Help_MoreHelp = NewMenuItem("Menu_Help_MoreHelp")
+        Me.Menu_Help_MoreHelp_QuickStart = NewMenuItem("Menu_Help_MoreHelp_QuickStart")
+        Me.Menu_Help_MoreHelp_References = NewMenuItem("Menu_Help_MoreHelp_References")
+        Me.HelpSeparator = New ToolStripSeparator()
+        Me.Menu_Help_Support = NewMenuItem("Menu_Help_Support")
+        Me.Menu_Help_Updates = NewMenuItem("Menu_Help_Updates")
+        Me.Menu_Help_Citation = NewMenuItem("Menu_Help_Citation")
+        Me.Menu_Help_ContactUs = NewMenuItem("Menu_Help_ContactUs")
+        Me.Menu_Help_PurchaseInfo = NewMenuItem("Menu_Help_PurchaseInfo")
+        Me.Menu_Help_SerialNumber = NewMenuItem("Menu_Help_SerialNumber")
+        Me.Menu_Help_About = NewMenuItem("Menu_Help_About")
+        Me.Menu_Help_ViewPDF.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_ViewPDF_PASSHome, Me.Menu_Help_ViewPDF_QuickStart, Me.Menu_Help_ViewPDF_References})
+        Me.Menu_Help_MoreHelp.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_MoreHelp_QuickStart, Me.Menu_Help_MoreHelp_References})
+        Me.HelpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_PASSHomeHelp, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.HelpSeparator, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_Citation, Me.Menu_Help_ContactUs, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.Menu_Help_About})
+
+        ' The procedure menus under Procedures: each P_nnn_ item opens procedure nnn through
+        ' MenuCommands.NamedMenuItemClicked, which reads the number from the item's name.
+        Me.Menu_Procedures = NewMenuItem("Menu_Procedures")
+        Me.MenuMeans = NewMenuItem("MenuMeans")
+        Me.MenuProportions = NewMenuItem("MenuProportions")
+        Me.Menu_Correlation = NewMenuItem("Menu_Correlation")
+        Me.Menu_Regression = NewMenuItem("Menu_Regression")
+        Me.Menu_Survival = NewMenuItem("Menu_Survival")
+        Me.Menu_ROC = NewMenuItem("Menu_ROC")
+        Me.MenuVariances = NewMenuItem("MenuVariances")
+        Me.MenuDoe = NewMenuItem("MenuDoe")
+        Me.Menu_QC = NewMenuItem("Menu_QC")
+        Me.MenuMeansOneMean = NewMenuItem("MenuMeansOneMean")
+        Me.MenuMeansTwoMeans = NewMenuItem("MenuMeansTwoMeans")
+        Me.Menu_Means_ManyMeans = NewMenuItem("Menu_Means_ManyMeans")
+        Me.Menu_Means_Microarray = NewMenuItem("Menu_Means_Microarray")
+        Me.Menu_Means_Multivariate = NewMenuItem("Menu_Means_Multivariate")
+        Me.MenuMeansSimulation = NewMenuItem("MenuMeansSimulation")
+        Me.MenuMeansTwoMeansIndependent = NewMenuItem("MenuMeansTwoMeansIndependent")
+        Me.Menu_Means_TwoMeans_Correlated = NewMenuItem("Menu_Means_TwoMeans_Correlated")
+        Me.Menu_Means_TwoMeans_2x2CrossOver = NewMenuItem("Menu_Means_TwoMeans_2x2CrossOver")
+        Me.Menu_Means_TwoMeans_CrossHigherOrder = NewMenuItem("Menu_Means_TwoMeans_CrossHigherOrder")
+        Me.Menu_Proportions_OneProportion = NewMenuItem("Menu_Proportions_OneProportion")
+        Me.Menu_Proportions_OnePropMultipleLooks = NewMenuItem("Menu_Proportions_OnePropMultipleLooks")
+        Me.MenuProportionsTwoIndependent = NewMenuItem("MenuProportionsTwoIndependent")
+        Me.Menu_Proportions_TwoCorrelated = NewMenuItem("Menu_Proportions_TwoCorrelated")
+        Me.Menu_Proportions_TwoCRDesign = NewMenuItem("Menu_Proportions_TwoCRDesign")
+        Me.Menu_Proportions_Multiple = NewMenuItem("Menu_Proportions_Multiple")
+        Me.Menu_Variances_OneSD = NewMenuItem("Menu_Variances_OneSD")
+        Me.MenuVariancesOneVariance = NewMenuItem("MenuVariancesOneVariance")
+        Me.MenuVariancesTwoVariances = NewMenuItem("MenuVariancesTwoVariances")
+        Me.P_109_MeansOneIneqDiffs = NewProcedureItem("P_109_MeansOneIneqDiffs")
+        Me.P_198_MeansOneIneqSim = NewProcedureItem("P_198_MeansOneIneqSim")
+        Me.P_164_MeansOneIneqExp = NewProcedureItem("P_164_MeansOneIneqExp")
+        Me.P_292_MeansOneIneqMicro = NewProcedureItem("P_292_MeansOneIneqMicro")
+        Me.P_204_MeansOneNI = NewProcedureItem("P_204_MeansOneNI")
+        Me.P_148_MeansOneNonZeroNullDiffs = NewProcedureItem("P_148_MeansOneNonZeroNullDiffs")
+        Me.P_007_MeansOneCI = NewProcedureItem("P_007_MeansOneCI")
+        Me.P_006_MeansOneCITol = NewProcedureItem("P_006_MeansOneCITol")
+        Me.P_187_MeansOnePoisson = NewProcedureItem("P_187_MeansOnePoisson")
+        Me.P_110_MeansTwoIndIneqDiffs = NewProcedureItem("P_110_MeansTwoIndIneqDiffs")
+        Me.P_202_MeansTwoIndIneqDiffsSim = NewProcedureItem("P_202_MeansTwoIndIneqDiffsSim")
+        Me.P_251_MeansTwoIndIneqRatios = NewProcedureItem("P_251_MeansTwoIndIneqRatios")
+        Me.P_165_MeansTwoIndIneqExp = NewProcedureItem("P_165_MeansTwoIndIneqExp")
+        Me.P_293_MeansTwoIndIneqMicro = NewProcedureItem("P_293_MeansTwoIndIneqMicro")
+        Me.P_291_MeansTwoIndIneqRM = NewProcedureItem("P_291_MeansTwoIndIneqRM")
+        Me.P_205_MeansTwoIndNIDiffs = NewProcedureItem("P_205_MeansTwoIndNIDiffs")
+        Me.P_250_MeansTwoIndNIRatios = NewProcedureItem("P_250_MeansTwoIndNIRatios")
+        Me.P_149_MeansTwoIndNonZeroNullDiffs = NewProcedureItem("P_149_MeansTwoIndNonZeroNullDiffs")
+        Me.P_150_MeansTwoIndNonZeroNullRatios = NewProcedureItem("P_150_MeansTwoIndNonZeroNullRatios")
+        Me.P_245_MeansTwoIndEquivDiffs = NewProcedureItem("P_245_MeansTwoIndEquivDiffs")
+        Me.P_203_MeansTwoIndEquivDiffsSim = NewProcedureItem("P_203_MeansTwoIndEquivDiffsSim")
+        Me.P_249_MeansTwoIndEquivRatios = NewProcedureItem("P_249_MeansTwoIndEquivRatios")
+        Me.P_011_MeansTwoIndCI = NewProcedureItem("P_011_MeansTwoIndCI")
+        Me.P_010_MeansTwoIndCITol = NewProcedureItem("P_010_MeansTwoIndCITol")
+        Me.P_129_MeansTwoIndCRD = NewProcedureItem("P_129_MeansTwoIndCRD")
+        Me.P_139_MeansTwoIndGroupSeq = NewProcedureItem("P_139_MeansTwoIndGroupSeq")
+        Me.P_043_MeansTwoIndGroupSeqSim = NewProcedureItem("P_043_MeansTwoIndGroupSeqSim")
+        Me.P_045_MeansTwoIndGroupSeqSimNorm = NewProcedureItem("P_045_MeansTwoIndGroupSeqSimNorm")
+        Me.P_044_MeansTwoIndGroupSeqSimNI = NewProcedureItem("P_044_MeansTwoIndGroupSeqSimNI")
+        Me.P_185_MeansTwoPoissonDiff = NewProcedureItem("P_185_MeansTwoPoissonDiff")
+        Me.P_186_MeansTwoPoissonRatio = NewProcedureItem("P_186_MeansTwoPoissonRatio")
+        Me.P_186_MeansTwoPoisson = NewProcedureItem("P_186_MeansTwoPoisson")
+        Me.P_155_MeansTwoPairedIneqDiffs = NewProcedureItem("P_155_MeansTwoPairedIneqDiffs")
+        Me.P_200_MeansTwoPairedIneqDiffsSim = NewProcedureItem("P_200_MeansTwoPairedIneqDiffsSim")
+        Me.P_292_MeansTwoPairedIneqMicro = NewProcedureItem("P_292_MeansTwoPairedIneqMicro")
+        Me.P_204_MeansTwoPairedNI = NewProcedureItem("P_204_MeansTwoPairedNI")
+        Me.P_201_MeansTwoPairedEquivSim = NewProcedureItem("P_201_MeansTwoPairedEquivSim")
+        Me.P_009_MeansTwoPairedCI = NewProcedureItem("P_009_MeansTwoPairedCI")
+        Me.P_008_MeansTwoPairedCITol = NewProcedureItem("P_008_MeansTwoPairedCITol")
+        Me.P_206_MeansTwo2x2CrossIneqDiffs = NewProcedureItem("P_206_MeansTwo2x2CrossIneqDiffs")
+        Me.P_252_MeansTwo2x2CrossIneqRatios = NewProcedureItem("P_252_MeansTwo2x2CrossIneqRatios")
+        Me.P_207_MeansTwo2x2CrossNIDiffs = NewProcedureItem("P_207_MeansTwo2x2CrossNIDiffs")
+        Me.P_248_MeansTwo2x2CrossNIRatios = NewProcedureItem("P_248_MeansTwo2x2CrossNIRatios")
+        Me.P_151_MeansTwo2x2CrossNonZeroNullDiffs = NewProcedureItem("P_151_MeansTwo2x2CrossNonZeroNullDiffs")
+        Me.P_152_MeansTwo2x2CrossNonZeroNullRatios = NewProcedureItem("P_152_MeansTwo2x2CrossNonZeroNullRatios")
+        Me.P_246_MeansTwo2x2CrossEquivDiffs = NewProcedureItem("P_246_MeansTwo2x2CrossEquivDiffs")
+        Me.P_247_MeansTwo2x2CrossEquivRatios = NewProcedureItem("P_247_MeansTwo2x2CrossEquivRatios")
+        Me.P_258_MeansTwoHigherCrossNiDiffs = NewProcedureItem("P_258_MeansTwoHigherCrossNiDiffs")
+        Me.P_259_MeansTwoHigherCrossNIRatios = NewProcedureItem("P_259_MeansTwoHigherCrossNIRatios")
+        Me.P_153_MeansTwoHigherCrossNonzeroNullDiffs = NewProcedureItem("P_153_MeansTwoHigherCrossNonzeroNullDiffs")
+        Me.P_154_MeansTwoHigherCrossNonzeroNullRatios = NewProcedureItem("P_154_MeansTwoHigherCrossNonzeroNullRatios")
+        Me.P_256_MeansTwoHigherCrossEquivDiffs = NewProcedureItem("P_256_MeansTwoHigherCrossEquivDiffs")
+        Me.P_257_MeansTwoHigherCrossEquivRatios = NewProcedureItem("P_257_MeansTwoHigherCrossEquivRatios")
+        Me.P_117_MeansManyOneWayANOVA = NewProcedureItem("P_117_MeansManyOneWayANOVA")
+        Me.P_241_MeansManyOneWayANOVASim = NewProcedureItem("P_241_MeansManyOneWayANOVASim")
+        Me.P_124_MeansManyFEANOVA = NewProcedureItem("P_124_MeansManyFEANOVA")
+        Me.P_125_MeansManyRBANOVA = NewProcedureItem("P_125_MeansManyRBANOVA")
+        Me.P_166_MeansManyRMANOVA = NewProcedureItem("P_166_MeansManyRMANOVA")
+        Me.P_157_MeansManyMCs = NewProcedureItem("P_157_MeansManyMCs")
+        Me.P_242_MeansManyPairwiseSim = NewProcedureItem("P_242_MeansManyPairwiseSim")
+        Me.P_243_MeansManyVsCntrlSim = NewProcedureItem("P_243_MeansManyVsCntrlSim")
+        Me.P_244_MeansManyMultContrastsSim = NewProcedureItem("P_244_MeansManyMultContrastsSim")
+        Me.P_288_MixedModels = NewProcedureItem("P_288_MixedModels")
+        Me.P_107_MeansManyANCOVA = NewProcedureItem("P_107_MeansManyANCOVA")
+        Me.P_185_WilliamsTest = NewProcedureItem("P_185_WilliamsTest")
+        Me.P_292_MicroOneSamplePaired = NewProcedureItem("P_292_MicroOneSamplePaired")
+        Me.P_293_MicroTwoSample = NewProcedureItem("P_293_MicroTwoSample")
+        Me.P_169_MultiHotelT2 = NewProcedureItem("P_169_MultiHotelT2")
+        Me.P_167_MultiMANOVA = NewProcedureItem("P_167_MultiMANOVA")
+        Me.P_199_SimDataSimulator = NewProcedureItem("P_199_SimDataSimulator")
+        Me.P_198_SimMeansOneIneqDiffs = NewProcedureItem("P_198_SimMeansOneIneqDiffs")
+        Me.P_202_SimMeansTwoIneqDiffs = NewProcedureItem("P_202_SimMeansTwoIneqDiffs")
+        Me.P_200_SimMeansPairedIneq = NewProcedureItem("P_200_SimMeansPairedIneq")
+        Me.P_203_SimMeansTwoEquivDiffs = NewProcedureItem("P_203_SimMeansTwoEquivDiffs")
+        Me.P_201_SimMeansPairedEquiv = NewProcedureItem("P_201_SimMeansPairedEquiv")
+        Me.P_241_SimOneWayANOVA = NewProcedureItem("P_241_SimOneWayANOVA")
+        Me.P_242_SimPairwiseMCs = NewProcedureItem("P_242_SimPairwiseMCs")
+        Me.P_243_SimMCsVsCntrl = NewProcedureItem("P_243_SimMCsVsCntrl")
+        Me.P_244_SimMultContrasts = NewProcedureItem("P_244_SimMultContrasts")
+        Me.P_289_SimNormality = NewProcedureItem("P_289_SimNormality")
+        Me.P_289_NormalitySim = NewProcedureItem("P_289_NormalitySim")
+        Me.P_188_PropsOneIneqProps = NewProcedureItem("P_188_PropsOneIneqProps")
+        Me.P_208_PropsOneIneqDiffs = NewProcedureItem("P_208_PropsOneIneqDiffs")
+        Me.P_209_PropsOneIneqRatios = NewProcedureItem("P_209_PropsOneIneqRatios")
+        Me.P_210_PropsOneIneqORs = NewProcedureItem("P_210_PropsOneIneqORs")
+        Me.P_036_PropsOneIneqNZNullProps = NewProcedureItem("P_036_PropsOneIneqNZNullProps")
+        Me.P_037_PropsOneIneqNZNullDiffs = NewProcedureItem("P_037_PropsOneIneqNZNullDiffs")
+        Me.P_038_PropsOneIneqNZNullRatios = NewProcedureItem("P_038_PropsOneIneqNZNullRatios")
+        Me.P_039_PropsOneIneqNZNullOR = NewProcedureItem("P_039_PropsOneIneqNZNullOR")
+        Me.P_189_PropsOneNIProps = NewProcedureItem("P_189_PropsOneNIProps")
+        Me.P_211_PropsOneNIDiffs = NewProcedureItem("P_211_PropsOneNIDiffs")
+        Me.P_212_PropsOneNIRatios = NewProcedureItem("P_212_PropsOneNIRatios")
+        Me.P_213_PropsOneNIORs = NewProcedureItem("P_213_PropsOneNIORs")
+        Me.P_190_PropsOneEquivProps = NewProcedureItem("P_190_PropsOneEquivProps")
+        Me.P_214_PropsOneEquivDiffs = NewProcedureItem("P_214_PropsOneEquivDiffs")
+        Me.P_215_PropsOneEquivRatios = NewProcedureItem("P_215_PropsOneEquivRatios")
+        Me.P_216_PropsOneEquivORs = NewProcedureItem("P_216_PropsOneEquivORs")
+        Me.P_016_PropsOneCI = NewProcedureItem("P_016_PropsOneCI")
+        Me.P_132_PropsOnePMS = NewProcedureItem("P_132_PropsOnePMS")
+        Me.P_160_PropsOneMultLooksSingle = NewProcedureItem("P_160_PropsOneMultLooksSingle")
+        Me.P_134_PropsOneMultLooksTwo = NewProcedureItem("P_134_PropsOneMultLooksTwo")
+        Me.P_162_PropsOneMultLooksThree = NewProcedureItem("P_162_PropsOneMultLooksThree")
+        Me.P_192_PropsTwoIneqProps = NewProcedureItem("P_192_PropsTwoIneqProps")
+        Me.P_217_PropsTwoIneqDiffs = NewProcedureItem("P_217_PropsTwoIneqDiffs")
+        Me.P_218_PropsTwoIneqRatios = NewProcedureItem("P_218_PropsTwoIneqRatios")
+        Me.P_219_PropsTwoIneqORs = NewProcedureItem("P_219_PropsTwoIneqORs")
+        Me.P_140_PropsTwoGST = NewProcedureItem("P_140_PropsTwoGST")
+        Me.P_253_PropsTwoIneqStrat = NewProcedureItem("P_253_PropsTwoIneqStrat")
+        Me.P_191_PropsTwoIneqPropsOffset = NewProcedureItem("P_191_PropsTwoIneqPropsOffset")
+        Me.P_220_PropsTwoIneqDiffsOffset = NewProcedureItem("P_220_PropsTwoIneqDiffsOffset")
+        Me.P_221_PropsTwoIneqRatiosOffset = NewProcedureItem("P_221_PropsTwoIneqRatiosOffset")
+        Me.P_222_PropsTwoIneqORsOffset = NewProcedureItem("P_222_PropsTwoIneqORsOffset")
+        Me.P_296_PropsTwoIneqPropsRM = NewProcedureItem("P_296_PropsTwoIneqPropsRM")
+        Me.P_295_PropsTwoIneqORsRM = NewProcedureItem("P_295_PropsTwoIneqORsRM")
+        Me.P_193_PropsTwoNIProps = NewProcedureItem("P_193_PropsTwoNIProps")
+        Me.P_223_PropsTwoNIDiffs = NewProcedureItem("P_223_PropsTwoNIDiffs")
+        Me.P_224_PropsTwoNIRatios = NewProcedureItem("P_224_PropsTwoNIRatios")
+        Me.P_225_PropsTwoNIORs = NewProcedureItem("P_225_PropsTwoNIORs")
+        Me.P_194_PropsTwoEquivProps = NewProcedureItem("P_194_PropsTwoEquivProps")
+        Me.P_226_PropsTwoEquivDiffs = NewProcedureItem("P_226_PropsTwoEquivDiffs")
+        Me.P_227_PropsTwoEquivRatios = NewProcedureItem("P_227_PropsTwoEquivRatios")
+        Me.P_228_PropsTwoEquivORs = NewProcedureItem("P_228_PropsTwoEquivORs")
+        Me.P_017_PropsTwoCIProps = NewProcedureItem("P_017_PropsTwoCIProps")
+        Me.P_022_PropsTwoCIDiffs = NewProcedureItem("P_022_PropsTwoCIDiffs")
+        Me.P_023_PropsTwoCIRatios = NewProcedureItem("P_023_PropsTwoCIRatios")
+        Me.P_024_PropsTwoCIORs = NewProcedureItem("P_024_PropsTwoCIORs")
+        Me.P_046_PropsTwoGSTSim = NewProcedureItem("P_046_PropsTwoGSTSim")
+        Me.P_047_PropsTwoGSTSimDiffs = NewProcedureItem("P_047_PropsTwoGSTSimDiffs")
+        Me.P_048_PropsTwoGSTSimRatios = NewProcedureItem("P_048_PropsTwoGSTSimRatios")
+        Me.P_049_PropsTwoGSTSimORs = NewProcedureItem("P_049_PropsTwoGSTSimORs")
+        Me.P_050_PropsTwoGSTNISim = NewProcedureItem("P_050_PropsTwoGSTNISim")
+        Me.P_051_PropsTwoGSTNISimDiffs = NewProcedureItem("P_051_PropsTwoGSTNISimDiffs")
+        Me.P_052_PropsTwoGSTNISimRatios = NewProcedureItem("P_052_PropsTwoGSTNISimRatios")
+        Me.P_053_PropsTwoGSTNISimORs = NewProcedureItem("P_053_PropsTwoGSTNISimORs")
+        Me.P_054_PropsTwoGSTNonZeroSim = NewProcedureItem("P_054_PropsTwoGSTNonZeroSim")
+        Me.P_055_PropsTwoGSTNonZeroSimDiffs = NewProcedureItem("P_055_PropsTwoGSTNonZeroSimDiffs")
+        Me.P_056_PropsTwoGSTNonZeroSimRatios = NewProcedureItem("P_056_PropsTwoGSTNonZeroSimRatios")
+        Me.P_057_PropsTwoGSTNonZeroSimORs = NewProcedureItem("P_057_PropsTwoGSTNonZeroSimORs")
+        Me.P_239_PropsTwoCorrIneqDiffs = NewProcedureItem("P_239_PropsTwoCorrIneqDiffs")
+        Me.P_240_PropsTwoCorrIneqORs = NewProcedureItem("P_240_PropsTwoCorrIneqORs")
+        Me.P_115_PropsTwoCorrIneqMatchedCC = NewProcedureItem("P_115_PropsTwoCorrIneqMatchedCC")
+        Me.P_235_PropsTwoCorrNIDiffs = NewProcedureItem("P_235_PropsTwoCorrNIDiffs")
+        Me.P_236_PropsTwoCorrNIRatios = NewProcedureItem("P_236_PropsTwoCorrNIRatios")
+        Me.P_237_PropsTwoCorrEquivDiffs = NewProcedureItem("P_237_PropsTwoCorrEquivDiffs")
+        Me.P_238_PropsTwoCorrEquivRatios = NewProcedureItem("P_238_PropsTwoCorrEquivRatios")
+        Me.P_195_PropsTwoCRDIneqProps = NewProcedureItem("P_195_PropsTwoCRDIneqProps")
+        Me.P_229_PropsTwoCRDIneqDiffs = NewProcedureItem("P_229_PropsTwoCRDIneqDiffs")
+        Me.P_230_PropsTwoCRDIneqRatios = NewProcedureItem("P_230_PropsTwoCRDIneqRatios")
+        Me.P_145_PropsTwoCRDNonzeroNullProps = NewProcedureItem("P_145_PropsTwoCRDNonzeroNullProps")
+        Me.P_146_PropsTwoCRDNonzeroNullDiffs = NewProcedureItem("P_146_PropsTwoCRDNonzeroNullDiffs")
+        Me.P_147_PropsTwoCRDNonzeroNullRatios = NewProcedureItem("P_147_PropsTwoCRDNonzeroNullRatios")
+        Me.P_196_PropsTwoCRDNIProps = NewProcedureItem("P_196_PropsTwoCRDNIProps")
+        Me.P_231_PropsTwoCRDNIDiffs = NewProcedureItem("P_231_PropsTwoCRDNIDiffs")
+        Me.P_232_PropsTwoCRDNIRatios = NewProcedureItem("P_232_PropsTwoCRDNIRatios")
+        Me.P_197_PropsTwoCRDEquivProps = NewProcedureItem("P_197_PropsTwoCRDEquivProps")
+        Me.P_233_PropsTwoCRDEquivDiffs = NewProcedureItem("P_233_PropsTwoCRDEquivDiffs")
+        Me.P_234_PropsTwoCRDEquivRatios = NewProcedureItem("P_234_PropsTwoCRDEquivRatios")
+        Me.P_114_PropsMultChiSquare = NewProcedureItem("P_114_PropsMultChiSquare")
+        Me.P_040_PropsMultCATTrend = NewProcedureItem("P_040_PropsMultCATTrend")
+        Me.P_041_PropsMultKappa = NewProcedureItem("P_041_PropsMultKappa")
+        Me.P_184_OrderedCategorical = NewProcedureItem("P_184_OrderedCategorical")
+        Me.P_120_CorrOne = NewProcedureItem("P_120_CorrOne")
+        Me.P_121_CorrTwo = NewProcedureItem("P_121_CorrTwo")
+        Me.P_128_CorrIntraclass = NewProcedureItem("P_128_CorrIntraclass")
+        Me.P_041_CorrKappa = NewProcedureItem("P_041_CorrKappa")
+        Me.P_254_CorrCoefAlphaOne = NewProcedureItem("P_254_CorrCoefAlphaOne")
+        Me.P_255_CorrCoefAlphaTwo = NewProcedureItem("P_255_CorrCoefAlphaTwo")
+        Me.P_026_CorrOneCI = NewProcedureItem("P_026_CorrOneCI")
+        Me.P_161_RegCox = NewProcedureItem("P_161_RegCox")
+        Me.P_133_RegLinear = NewProcedureItem("P_133_RegLinear")
+        Me.P_123_RegLogistic = NewProcedureItem("P_123_RegLogistic")
+        Me.P_122_RegMultiple = NewProcedureItem("P_122_RegMultiple")
+        Me.P_163_RegPoisson = NewProcedureItem("P_163_RegPoisson")
+        Me.P_025_RegLinearCI = NewProcedureItem("P_025_RegLinearCI")
+        Me.P_001_SurvLogrankLakHR = NewProcedureItem("P_001_SurvLogrankLakHR")
+        Me.P_002_SurvLogrankLakMedianST = NewProcedureItem("P_002_SurvLogrankLakMedianST")
+        Me.P_003_SurvLogrankLakPropSurv = NewProcedureItem("P_003_SurvLogrankLakPropSurv")
+        Me.P_004_SurvLogrankLakMortality = NewProcedureItem("P_004_SurvLogrankLakMortality")
+        Me.P_135_SurvLogrankFreedman = NewProcedureItem("P_135_SurvLogrankFreedman")
+        Me.P_119_SurvLogrankLachinFoulkes = NewProcedureItem("P_119_SurvLogrankLachinFoulkes")
+        Me.P_005_SurvLogrankNI = NewProcedureItem("P_005_SurvLogrankNI")
+        Me.P_141_SurvLogrankGroupSeq = NewProcedureItem("P_141_SurvLogrankGroupSeq")
+        Me.P_058_SurvLogrankGroupSeqSimHR = NewProcedureItem("P_058_SurvLogrankGroupSeqSimHR")
+        Me.P_059_SurvLogrankGroupSeqSimMedian = NewProcedureItem("P_059_SurvLogrankGroupSeqSimMedian")
+        Me.P_060_SurvLogrankGroupSeqSimProp = NewProcedureItem("P_060_SurvLogrankGroupSeqSimProp")
+        Me.P_061_SurvLogrankGroupSeqSimMortality = NewProcedureItem("P_061_SurvLogrankGroupSeqSimMortality")
+        Me.P_161_SurvCoxReg = NewProcedureItem("P_161_SurvCoxReg")
+        Me.P_164_SurvExpMeansOne = NewProcedureItem("P_164_SurvExpMeansOne")
+        Me.P_165_SurvExpMeansTwo = NewProcedureItem("P_165_SurvExpMeansTwo")
+        Me.P_158_ROCOne = NewProcedureItem("P_158_ROCOne")
+        Me.P_159_ROCTwo = NewProcedureItem("P_159_ROCTwo")
+        Me.P_182_Sens1 = NewProcedureItem("P_182_Sens1")
+        Me.P_183_Sens2 = NewProcedureItem("P_183_Sens2")
+        Me.P_181_Sens2P = NewProcedureItem("P_181_Sens2P")
+        Me.P_012_VarSDOneCISD = NewProcedureItem("P_012_VarSDOneCISD")
+        Me.P_013_VarSDOneCIRE = NewProcedureItem("P_013_VarSDOneCIRE")
+        Me.P_018_VarSDOneCITol = NewProcedureItem("P_018_VarSDOneCITol")
+        Me.P_142_VarsOneIneq = NewProcedureItem("P_142_VarsOneIneq")
+        Me.P_019_VarsOneCIVar = NewProcedureItem("P_019_VarsOneCIVar")
+        Me.P_020_VarsOneCIRE = NewProcedureItem("P_020_VarsOneCIRE")
+        Me.P_021_VarsOneCITol = NewProcedureItem("P_021_VarsOneCITol")
+        Me.P_143_VarsTwoIneq = NewProcedureItem("P_143_VarsTwoIneq")
+        Me.P_014_VarsTwoCIRatioVars = NewProcedureItem("P_014_VarsTwoCIRatioVars")
+        Me.P_015_VarsTwoCIRatioRE = NewProcedureItem("P_015_VarsTwoCIRatioRE")
+        Me.P_042_DOERandLists = NewProcedureItem("P_042_DOERandLists")
+        Me.P_034_DOEDOpt = NewProcedureItem("P_034_DOEDOpt")
+        Me.P_035_DOEDesGen = NewProcedureItem("P_035_DOEDesGen")
+        Me.P_028_DOEFF = NewProcedureItem("P_028_DOEFF")
+        Me.P_030_DOELatSq = NewProcedureItem("P_030_DOELatSq")
+        Me.P_031_DOERespSurf = NewProcedureItem("P_031_DOERespSurf")
+        Me.P_032_DOEScreen = NewProcedureItem("P_032_DOEScreen")
+        Me.P_033_DOETaguchi = NewProcedureItem("P_033_DOETaguchi")
+        Me.P_027_DOETwoLevel = NewProcedureItem("P_027_DOETwoLevel")
+        Me.P_063_QCMeans = NewProcedureItem("P_063_QCMeans")
+        Me.P_064_QCVar = NewProcedureItem("P_064_QCVar")
+        Me.Menu_Procedures.DropDownItems.AddRange(New ToolStripItem() {Me.MenuMeans, Me.MenuProportions, Me.Menu_Correlation, Me.Menu_Regression, Me.Menu_Survival, Me.Menu_ROC, Me.MenuVariances, Me.MenuDoe, Me.Menu_QC})
+        Me.MenuMeans.DropDownItems.AddRange(New ToolStripItem() {Me.MenuMeansOneMean, Me.MenuMeansTwoMeans, Me.Menu_Means_ManyMeans, Me.Menu_Means_Microarray, Me.Menu_Means_Multivariate, Me.MenuMeansSimulation})
+        Me.MenuMeansTwoMeans.DropDownItems.AddRange(New ToolStripItem() {Me.MenuMeansTwoMeansIndependent, Me.Menu_Means_TwoMeans_Correlated, Me.Menu_Means_TwoMeans_2x2CrossOver, Me.Menu_Means_TwoMeans_CrossHigherOrder})
+        Me.MenuProportions.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Proportions_OneProportion, Me.Menu_Proportions_OnePropMultipleLooks, Me.MenuProportionsTwoIndependent, Me.Menu_Proportions_TwoCorrelated, Me.Menu_Proportions_TwoCRDesign, Me.Menu_Proportions_Multiple})
+        Me.MenuVariances.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Variances_OneSD, Me.MenuVariancesOneVariance, Me.MenuVariancesTwoVariances})
+        Me.MenuMeansOneMean.DropDownItems.AddRange(New ToolStripItem() {Me.P_109_MeansOneIneqDiffs, _
+            Me.P_198_MeansOneIneqSim, Me.P_164_MeansOneIneqExp, Me.P_292_MeansOneIneqMicro, Me.P_204_MeansOneNI, _
+            Me.P_148_MeansOneNonZeroNullDiffs, Me.P_007_MeansOneCI, Me.P_006_MeansOneCITol, Me.P_187_MeansOnePoisson})
+        Me.MenuMeansTwoMeansIndependent.DropDownItems.AddRange(New ToolStripItem() {Me.P_110_MeansTwoIndIneqDiffs, _
+            Me.P_202_MeansTwoIndIneqDiffsSim, Me.P_251_MeansTwoIndIneqRatios, Me.P_165_MeansTwoIndIneqExp, _
+            Me.P_293_MeansTwoIndIneqMicro, Me.P_291_MeansTwoIndIneqRM, Me.P_205_MeansTwoIndNIDiffs, _
+            Me.P_250_MeansTwoIndNIRatios, Me.P_149_MeansTwoIndNonZeroNullDiffs, _
+            Me.P_150_MeansTwoIndNonZeroNullRatios, Me.P_245_MeansTwoIndEquivDiffs, Me.P_203_MeansTwoIndEquivDiffsSim, _
+            Me.P_249_MeansTwoIndEquivRatios, Me.P_011_MeansTwoIndCI, Me.P_010_MeansTwoIndCITol, _
+            Me.P_129_MeansTwoIndCRD, Me.P_139_MeansTwoIndGroupSeq, Me.P_043_MeansTwoIndGroupSeqSim, _
+            Me.P_045_MeansTwoIndGroupSeqSimNorm, Me.P_044_MeansTwoIndGroupSeqSimNI, Me.P_185_MeansTwoPoissonDiff, _
+            Me.P_186_MeansTwoPoissonRatio, Me.P_186_MeansTwoPoisson})
+        Me.Menu_Means_TwoMeans_Correlated.DropDownItems.AddRange(New ToolStripItem() { _
+            Me.P_155_MeansTwoPairedIneqDiffs, Me.P_200_MeansTwoPairedIneqDiffsSim, Me.P_292_MeansTwoPairedIneqMicro, _
+            Me.P_204_MeansTwoPairedNI, Me.P_201_MeansTwoPairedEquivSim, Me.P_009_MeansTwoPairedCI, _
+            Me.P_008_MeansTwoPairedCITol})
+        Me.Menu_Means_TwoMeans_2x2CrossOver.DropDownItems.AddRange(New ToolStripItem() { _
+            Me.P_206_MeansTwo2x2CrossIneqDiffs, Me.P_252_MeansTwo2x2CrossIneqRatios, _
+            Me.P_207_MeansTwo2x2CrossNIDiffs, Me.P_248_MeansTwo2x2CrossNIRatios, _
+            Me.P_151_MeansTwo2x2CrossNonZeroNullDiffs, Me.P_152_MeansTwo2x2CrossNonZeroNullRatios, _
+            Me.P_246_MeansTwo2x2CrossEquivDiffs, Me.P_247_MeansTwo2x2CrossEquivRatios})
+        Me.Menu_Means_TwoMeans_CrossHigherOrder.DropDownItems.AddRange(New ToolStripItem() { _
+            Me.P_258_MeansTwoHigherCrossNiDiffs, Me.P_259_MeansTwoHigherCrossNIRatios, _
+            Me.P_153_MeansTwoHigherCrossNonzeroNullDiffs, Me.P_154_MeansTwoHigherCrossNonzeroNullRatios, _
+            Me.P_256_MeansTwoHigherCrossEquivDiffs, Me.P_257_MeansTwoHigherCrossEquivRatios})
+        Me.Menu_Means_ManyMeans.DropDownItems.AddRange(New ToolStripItem() {Me.P_117_MeansManyOneWayANOVA, _
+            Me.P_241_MeansManyOneWayANOVASim, Me.P_124_MeansManyFEANOVA, Me.P_125_MeansManyRBANOVA, _
+            Me.P_166_MeansManyRMANOVA, Me.P_157_MeansManyMCs, Me.P_242_MeansManyPairwiseSim, _
+            Me.P_243_MeansManyVsCntrlSim, Me.P_244_MeansManyMultContrastsSim, Me.P_288_MixedModels, _
+            Me.P_107_MeansManyANCOVA, Me.P_185_WilliamsTest})
+        Me.Menu_Means_Microarray.DropDownItems.AddRange(New ToolStripItem() {Me.P_292_MicroOneSamplePaired, _
+            Me.P_293_MicroTwoSample})
+        Me.Menu_Means_Multivariate.DropDownItems.AddRange(New ToolStripItem() {Me.P_169_MultiHotelT2, _
+            Me.P_167_MultiMANOVA})
+        Me.MenuMeansSimulation.DropDownItems.AddRange(New ToolStripItem() {Me.P_199_SimDataSimulator, _
+            Me.P_198_SimMeansOneIneqDiffs, Me.P_202_SimMeansTwoIneqDiffs, Me.P_200_SimMeansPairedIneq, _
+            Me.P_203_SimMeansTwoEquivDiffs, Me.P_201_SimMeansPairedEquiv, Me.P_241_SimOneWayANOVA, _
+            Me.P_242_SimPairwiseMCs, Me.P_243_SimMCsVsCntrl, Me.P_244_SimMultContrasts, Me.P_289_SimNormality, _
+            Me.P_289_NormalitySim})
+        Me.Menu_Proportions_OneProportion.DropDownItems.AddRange(New ToolStripItem() {Me.P_188_PropsOneIneqProps, _
+            Me.P_208_PropsOneIneqDiffs, Me.P_209_PropsOneIneqRatios, Me.P_210_PropsOneIneqORs, _
+            Me.P_036_PropsOneIneqNZNullProps, Me.P_037_PropsOneIneqNZNullDiffs, Me.P_038_PropsOneIneqNZNullRatios, _
+            Me.P_039_PropsOneIneqNZNullOR, Me.P_189_PropsOneNIProps, Me.P_211_PropsOneNIDiffs, _
+            Me.P_212_PropsOneNIRatios, Me.P_213_PropsOneNIORs, Me.P_190_PropsOneEquivProps, _
+            Me.P_214_PropsOneEquivDiffs, Me.P_215_PropsOneEquivRatios, Me.P_216_PropsOneEquivORs, _
+            Me.P_016_PropsOneCI, Me.P_132_PropsOnePMS})
+        Me.Menu_Proportions_OnePropMultipleLooks.DropDownItems.AddRange(New ToolStripItem() { _
+            Me.P_160_PropsOneMultLooksSingle, Me.P_134_PropsOneMultLooksTwo, Me.P_162_PropsOneMultLooksThree})
+        Me.MenuProportionsTwoIndependent.DropDownItems.AddRange(New ToolStripItem() {Me.P_192_PropsTwoIneqProps, _
+            Me.P_217_PropsTwoIneqDiffs, Me.P_218_PropsTwoIneqRatios, Me.P_219_PropsTwoIneqORs, Me.P_140_PropsTwoGST, _
+            Me.P_253_PropsTwoIneqStrat, Me.P_191_PropsTwoIneqPropsOffset, Me.P_220_PropsTwoIneqDiffsOffset, _
+            Me.P_221_PropsTwoIneqRatiosOffset, Me.P_222_PropsTwoIneqORsOffset, Me.P_296_PropsTwoIneqPropsRM, _
+            Me.P_295_PropsTwoIneqORsRM, Me.P_193_PropsTwoNIProps, Me.P_223_PropsTwoNIDiffs, _
+            Me.P_224_PropsTwoNIRatios, Me.P_225_PropsTwoNIORs, Me.P_194_PropsTwoEquivProps, _
+            Me.P_226_PropsTwoEquivDiffs, Me.P_227_PropsTwoEquivRatios, Me.P_228_PropsTwoEquivORs, _
+            Me.P_017_PropsTwoCIProps, Me.P_022_PropsTwoCIDiffs, Me.P_023_PropsTwoCIRatios, Me.P_024_PropsTwoCIORs, _
+            Me.P_046_PropsTwoGSTSim, Me.P_047_PropsTwoGSTSimDiffs, Me.P_048_PropsTwoGSTSimRatios, _
+            Me.P_049_PropsTwoGSTSimORs, Me.P_050_PropsTwoGSTNISim, Me.P_051_PropsTwoGSTNISimDiffs, _
+            Me.P_052_PropsTwoGSTNISimRatios, Me.P_053_PropsTwoGSTNISimORs, Me.P_054_PropsTwoGSTNonZeroSim, _
+            Me.P_055_PropsTwoGSTNonZeroSimDiffs, Me.P_056_PropsTwoGSTNonZeroSimRatios, _
+            Me.P_057_PropsTwoGSTNonZeroSimORs})
+        Me.Menu_Proportions_TwoCorrelated.DropDownItems.AddRange(New ToolStripItem() {Me.P_239_PropsTwoCorrIneqDiffs, _
+            Me.P_240_PropsTwoCorrIneqORs, Me.P_115_PropsTwoCorrIneqMatchedCC, Me.P_235_PropsTwoCorrNIDiffs, _
+            Me.P_236_PropsTwoCorrNIRatios, Me.P_237_PropsTwoCorrEquivDiffs, Me.P_238_PropsTwoCorrEquivRatios})
+        Me.Menu_Proportions_TwoCRDesign.DropDownItems.AddRange(New ToolStripItem() {Me.P_195_PropsTwoCRDIneqProps, _
+            Me.P_229_PropsTwoCRDIneqDiffs, Me.P_230_PropsTwoCRDIneqRatios, Me.P_145_PropsTwoCRDNonzeroNullProps, _
+            Me.P_146_PropsTwoCRDNonzeroNullDiffs, Me.P_147_PropsTwoCRDNonzeroNullRatios, Me.P_196_PropsTwoCRDNIProps, _
+            Me.P_231_PropsTwoCRDNIDiffs, Me.P_232_PropsTwoCRDNIRatios, Me.P_197_PropsTwoCRDEquivProps, _
+            Me.P_233_PropsTwoCRDEquivDiffs, Me.P_234_PropsTwoCRDEquivRatios})
+        Me.Menu_Proportions_Multiple.DropDownItems.AddRange(New ToolStripItem() {Me.P_114_PropsMultChiSquare, _
+            Me.P_040_PropsMultCATTrend, Me.P_041_PropsMultKappa, Me.P_184_OrderedCategorical})
+        Me.Menu_Correlation.DropDownItems.AddRange(New ToolStripItem() {Me.P_120_CorrOne, Me.P_121_CorrTwo, _
+            Me.P_128_CorrIntraclass, Me.P_041_CorrKappa, Me.P_254_CorrCoefAlphaOne, Me.P_255_CorrCoefAlphaTwo, _
+            Me.P_026_CorrOneCI})
+        Me.Menu_Regression.DropDownItems.AddRange(New ToolStripItem() {Me.P_161_RegCox, Me.P_133_RegLinear, _
+            Me.P_123_RegLogistic, Me.P_122_RegMultiple, Me.P_163_RegPoisson, Me.P_025_RegLinearCI})
+        Me.Menu_Survival.DropDownItems.AddRange(New ToolStripItem() {Me.P_001_SurvLogrankLakHR, _
+            Me.P_002_SurvLogrankLakMedianST, Me.P_003_SurvLogrankLakPropSurv, Me.P_004_SurvLogrankLakMortality, _
+            Me.P_135_SurvLogrankFreedman, Me.P_119_SurvLogrankLachinFoulkes, Me.P_005_SurvLogrankNI, _
+            Me.P_141_SurvLogrankGroupSeq, Me.P_058_SurvLogrankGroupSeqSimHR, Me.P_059_SurvLogrankGroupSeqSimMedian, _
+            Me.P_060_SurvLogrankGroupSeqSimProp, Me.P_061_SurvLogrankGroupSeqSimMortality, Me.P_161_SurvCoxReg, _
+            Me.P_164_SurvExpMeansOne, Me.P_165_SurvExpMeansTwo})
+        Me.Menu_ROC.DropDownItems.AddRange(New ToolStripItem() {Me.P_158_ROCOne, Me.P_159_ROCTwo, Me.P_182_Sens1, _
+            Me.P_183_Sens2, Me.P_181_Sens2P})
+        Me.Menu_Variances_OneSD.DropDownItems.AddRange(New ToolStripItem() {Me.P_012_VarSDOneCISD, _
+            Me.P_013_VarSDOneCIRE, Me.P_018_VarSDOneCITol})
+        Me.MenuVariancesOneVariance.DropDownItems.AddRange(New ToolStripItem() {Me.P_142_VarsOneIneq, _
+            Me.P_019_VarsOneCIVar, Me.P_020_VarsOneCIRE, Me.P_021_VarsOneCITol})
+        Me.MenuVariancesTwoVariances.DropDownItems.AddRange(New ToolStripItem() {Me.P_143_VarsTwoIneq, _
+            Me.P_014_VarsTwoCIRatioVars, Me.P_015_VarsTwoCIRatioRE})
+        Me.MenuDoe.DropDownItems.AddRange(New ToolStripItem() {Me.P_042_DOERandLists, Me.P_034_DOEDOpt, _
+            Me.P_035_DOEDesGen, Me.P_028_DOEFF, Me.P_030_DOELatSq, Me.P_031_DOERespSurf, Me.P_032_DOEScreen, _
+            Me.P_033_DOETaguchi, Me.P_027_DOETwoLevel})
+        Me.Menu_QC.DropDownItems.AddRange(New ToolStripItem() {Me.P_063_QCMeans, Me.P_064_QCVar})
+
+        ' The tool bar under the menu. OnFormResize hides what comes near SaveButton, the right-most pair,
+        ' or near PrintButton, the left-most.
+        Me.PrintButton = NewButton("PrintButton", 4, Nothing)
+        Me.OkButton = NewButton("OkButton", 104, Charting.ImageResources.Window_Output)
+        Me.CloseButton = NewButton("CloseButton", 204, Charting.ImageResources.Window_Gallery)
+        Me.RecentButton = New Global.Controls.DropDownButtonOrange()
+        Me.FavoritesButton = New Global.Controls.DropDownButtonOrange()
+        Me.CurrentButton = New Global.Controls.DropDownButtonOrange()
+        PlaceButton(Me.RecentButton, "RecentButton", 304, Charting.ImageResources.Procs_Recent)
+        PlaceButton(Me.FavoritesButton, "FavoritesButton", 404, Charting.ImageResources.Procs_Favorites)
+        PlaceButton(Me.CurrentButton, "CurrentButton", 504, Charting.ImageResources.Window_Home)
+        AddHandler Me.RecentButton.ButtonClicked, AddressOf Charting.MenuCommands.RecentListSelected
+        AddHandler Me.FavoritesButton.ButtonClicked, AddressOf Charting.MenuCommands.FavoritesListSelected
+        AddHandler Me.CurrentButton.ButtonClicked, AddressOf Charting.MenuCommands.CurrentsListSelected
+        Me.HideToolbarButton = New Global.Controls.ButtonNC()
+        PlaceButton(Me.HideToolbarButton, "HideToolbarButton", 604, Charting.ImageResources.ToggleToolbar3)
+        Me.HideToolbarButton.Width = 40
+        AddHandler Me.HideToolbarButton.Click, AddressOf OnToggleToolbarClick
+        AddHandler Me.HideToolbarButton.MouseEnter, AddressOf OnToolbarToolOneClick
+        AddHandler Me.HideToolbarButton.MouseLeave, AddressOf OnToolbarMouseLeave
+        Me.SaveButton = NewButton("SaveButton", 846, Charting.ImageResources.HelpPDF_Small)
+        Me.CancelButton = NewButton("CancelButton", 946, Charting.ImageResources.Help_Small)
+        Me.SaveButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.CancelButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.HeaderPanel.Name = "HeaderPanel"
+        Me.HeaderPanel.Dock = DockStyle.Top
+        Me.HeaderPanel.Size = New Size(1050, 44)
+        Me.HeaderPanel.Controls.AddRange(New Control() {Me.PrintButton, Me.OkButton, Me.CloseButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.HideToolbarButton, Me.SaveButton, Me.CancelButton})
+
+        ' Left of the splitter: the search box, the All/Recent/Favorites buttons, expand and collapse, and
+        ' the category tree.
+        Me.Panel26 = New Global.Controls.PanelNC()
+        Me.ComboBoxSearch = New Global.Controls.ComboBoxNC()
+        Me.SubmitSearchButton = New Global.Controls.ButtonOrange()
+        Me.ComboBoxSearch.Name = "ComboBoxSearch"
+        Me.ComboBoxSearch.SetBounds(4, 6, 210, 24)
+        Me.ComboBoxSearch.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+        PlaceButton(Me.SubmitSearchButton, "SubmitSearchButton", 220, Nothing)
+        Me.SubmitSearchButton.SetBounds(220, 5, 76, 26)
+        Me.SubmitSearchButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        AddHandler Me.SubmitSearchButton.Click, AddressOf HandleFormLoad
+        Me.Panel26.Name = "Panel26"
+        Me.Panel26.Dock = DockStyle.Top
+        Me.Panel26.Height = 36
+        Me.Panel26.Controls.AddRange(New Control() {Me.ComboBoxSearch, Me.SubmitSearchButton})
+
+        Me.PanelNC2 = New Global.Controls.PanelNC()
+        Me.CatAll = NewButton("CatAll", 4, Nothing)
+        Me.CatRecent = NewButton("CatRecent", 78, Charting.ImageResources.Procs_Recent)
+        Me.CatFavorites = NewButton("CatFavorites", 152, Charting.ImageResources.Procs_Favorites)
+        Me.CustomizeFavorites = NewButton("CustomizeFavorites", 226, Charting.ImageResources.Procs_Favorites_Add)
+        For Each b As Control In New Control() {Me.CatAll, Me.CatRecent, Me.CatFavorites, Me.CustomizeFavorites}
+            b.Width = 70
+        Next
+        AddHandler Me.CatAll.Click, AddressOf OnSearchAllClick
+        AddHandler Me.CatRecent.Click, AddressOf OnSearchRecentClick
+        AddHandler Me.CatFavorites.Click, AddressOf OnSearchFavoritesClick
+        AddHandler Me.CustomizeFavorites.Click, AddressOf OnRefreshClick
+        Me.PanelNC2.Name = "PanelNC2"
+        Me.PanelNC2.Dock = DockStyle.Top
+        Me.PanelNC2.Height = 44
+        Me.PanelNC2.Controls.AddRange(New Control() {Me.CatAll, Me.CatRecent, Me.CatFavorites, Me.CustomizeFavorites})
+
+        Me.Panel28 = New Global.Controls.PanelNC()
+        Me.ExpandButton = NewButton("ExpandButton", 4, Charting.ImageResources.Panel_Expand_Light)
+        Me.CollapseButton = NewButton("CollapseButton", 112, Charting.ImageResources.Panel_Collapse_Light)
+        Me.Panel28.Name = "Panel28"
+        Me.Panel28.Dock = DockStyle.Top
+        Me.Panel28.Height = 44
+        Me.Panel28.Controls.AddRange(New Control() {Me.ExpandButton, Me.CollapseButton})
+
+        Me.TreeView2 = New System.Windows.Forms.TreeView()
+        Me.TreeView2.Name = "TreeView2"
+        Me.TreeView2.Dock = DockStyle.Fill
+        Me.TreeView2.HideSelection = False
+        AddHandler Me.TreeView2.AfterSelect, AddressOf OnTreeNodeSelected
+
+        ' Right of the splitter: the title and view buttons over the procedure buttons. AddProcButton puts
+        ' the buttons in ContentPanel and takes their look from the three hidden base buttons.
+        Me.PanelTitle = New Global.Controls.PanelCurvedNC()
+        Me.LabelNC2 = New Global.Controls.LabelNC()
+        Me.ListButton = NewButton("ListButton", 0, Nothing)
+        Me.TilesButton = NewButton("TilesButton", 0, Nothing)
+        Me.IconsButton = NewButton("IconsButton", 0, Nothing)
+        Me.LabelNC2.Name = "LabelNC2"
+        Me.LabelNC2.Text = "LabelNC2"
+        Me.LabelNC2.Dock = DockStyle.Fill
+        Me.LabelNC2.TextAlign = ContentAlignment.MiddleLeft
+        For Each b As Control In New Control() {Me.IconsButton, Me.TilesButton, Me.ListButton}
+            b.Dock = DockStyle.Right
+            b.Width = 80
+        Next
+        Me.PanelTitle.Name = "PanelTitle"
+        Me.PanelTitle.Dock = DockStyle.Top
+        Me.PanelTitle.Height = 44
+        Me.PanelTitle.Controls.AddRange(New Control() {Me.LabelNC2, Me.ListButton, Me.TilesButton, Me.IconsButton})
+
+        Me.ContentPanel = New Global.Controls.PanelNC()
+        Me.ContentPanel.Name = "ContentPanel"
+        Me.ContentPanel.Dock = DockStyle.Fill
+        Me.ContentPanel.AutoScroll = True
+        Me.ContentPanel.BackColor = Color.White
+        AddHandler Me.ContentPanel.ControlAdded, AddressOf PlaceProcButton
+        AddHandler Me.ContentPanel.Click, AddressOf FocusPanel
+
+        Me.ViewMenu = NewMenuItem("ViewMenu")
+        Me.ExportMenu = NewMenuItem("ExportMenu")
+        Me.ProcedureDescriptionMenuItem = NewMenuItem("ProcedureDescriptionMenuItem")
+        Me.RowContextMenu = New System.Windows.Forms.ContextMenuStrip()
+        Me.RowContextMenu.Name = "RowContextMenu"
+        Me.RowContextMenu.Items.AddRange(New ToolStripItem() {Me.ViewMenu, Me.ExportMenu, Me.ProcedureDescriptionMenuItem})
+        AddHandler Me.RowContextMenu.Closing, AddressOf OnButtonValidating
+        AddHandler Me.RowContextMenu.Closed, AddressOf OnMenuDropDownClosed
+
+        Me.ProcButtonListBase = NewButton("ProcButtonListBase", 0, Nothing)
+        Me.ProcButtonListBase.Size = New Size(300, 28)
+        Me.ProcButtonListBase.TextImageRelation = TextImageRelation.ImageBeforeText
+        Me.ProcButtonListBase.TextAlign = ContentAlignment.MiddleLeft
+        Me.ProcButtonMediumBase = NewButton("ProcButtonMediumBase", 0, Nothing)
+        Me.ProcButtonMediumBase.Size = New Size(220, 64)
+        Me.ProcButtonMediumBase.TextImageRelation = TextImageRelation.ImageBeforeText
+        Me.ProcButtonMediumBase.TextAlign = ContentAlignment.MiddleLeft
+        Me.ProcButtonLargeBase = NewButton("ProcButtonLargeBase", 0, Nothing)
+        Me.ProcButtonLargeBase.Size = New Size(140, 120)
+        Me.ProcButtonLargeBase.TextImageRelation = TextImageRelation.ImageAboveText
+        Me.ProcButtonLargeBase.TextAlign = ContentAlignment.BottomCenter
+        For Each b As Button In New Button() {Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase}
+            b.Visible = False
+            b.ImageAlign = ContentAlignment.MiddleLeft
+            b.ContextMenuStrip = Me.RowContextMenu
+        Next
+
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Dock = DockStyle.Fill
+        Me.SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.TreeView2, Me.Panel28, Me.PanelNC2, Me.Panel26})
+        Me.SplitContainer1.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase})
+
+        ' The drop-down lists behind the Recent, Favorites and Current buttons; the program fills them.
+        Me.RecentList = New System.Windows.Forms.ContextMenuStrip()
+        Me.FavoritesList = New System.Windows.Forms.ContextMenuStrip()
+        Me.CurrentsList = New System.Windows.Forms.ContextMenuStrip()
+        Me.RecentList.Name = "RecentList"
+        Me.FavoritesList.Name = "FavoritesList"
+        Me.CurrentsList.Name = "CurrentsList"
+
+
+        Me.Name = "PassFrm"
+        Me.Text = "PassFrm"
+        Me.ClientSize = New Size(1050, 760)
+        Me.MainMenuStrip = Me.MainMenu
+        Me.Controls.AddRange(New Control() {Me.SplitContainer1, Me.HeaderPanel, Me.MainMenu})
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+    Private Function NewMenuItem(ByVal name As String) As ToolStripMenuItem
+        Dim item As New ToolStripMenuItem()
+        item.Name = name
+        item.Text = name
+        Return item
+    End Function
+
+    Private Function NewProcedureItem(ByVal name As String) As ToolStripMenuItem
+        Dim item As ToolStripMenuItem = NewMenuItem(name)
+        AddHandler item.Click, AddressOf Charting.MenuCommands.NamedMenuItemClicked
+        Return item
+    End Function
+
+    Private Function NewButton(ByVal name As String, ByVal left As Integer, ByVal image As Image) As Global.Controls.ButtonOrange
+        Dim button As New Global.Controls.ButtonOrange()
+        PlaceButton(button, name, left, image)
+        Return button
+    End Function
+
+    Private Sub PlaceButton(ByVal button As Button, ByVal name As String, ByVal left As Integer, ByVal image As Image)
+        button.Name = name
+        button.Text = name
+        button.Image = image
+        button.TextImageRelation = TextImageRelation.ImageBeforeText
+        button.SetBounds(left, 5, 96, 34)
+    End Sub
+
+    ' AddProcButton gives the procedure buttons no position: each goes after the one before it, in rows.
+    Private Sub PlaceProcButton(ByVal sender As Object, ByVal e As ControlEventArgs)
+        Dim count As Integer = ContentPanel.Controls.Count
+        Dim x As Integer = 4
+        Dim y As Integer = ContentPanel.AutoScrollPosition.Y + 4
+        If count > 1 Then
+            Dim previous As Control = ContentPanel.Controls(count - 2)
+            x = previous.Right + 4
+            y = previous.Top
+            If x + e.Control.Width > ContentPanel.ClientSize.Width Then
+                x = 4
+                y = previous.Bottom + 4
+            End If
+        End If
+        e.Control.Location = New Point(x, y)
+    End Sub
+
+End Class
+End Namespace
