@@ -26,7 +26,6 @@ Partial Public NotInheritable Class PassFrm
         Me.HelpMenu = NewMenuItem("HelpMenu")
         Me.MainMenu.Name = "MainMenu"
         Me.MainMenu.Dock = DockStyle.Top
-        Me.MainMenu.Items.AddRange(New ToolStripItem() {Me.FileMenu, Me.EditMenu, Me.Menu_View, Me.Menu_Procedures, Me.Menu_Tools, Me.WindowMenu, Me.HelpMenu})
 
         Me.menuHomeOptions = NewMenuItem("menuHomeOptions")
         Me.FileSeparator = New ToolStripSeparator()
@@ -498,7 +497,7 @@ Partial Public NotInheritable Class PassFrm
         AddHandler Me.SubmitSearchButton.Click, AddressOf HandleFormLoad
         Me.Panel26.Name = "Panel26"
         Me.Panel26.Dock = DockStyle.Top
-        Me.Panel26.Height = 36
+        Me.Panel26.Size = New Size(300, 36)
         Me.Panel26.Controls.AddRange(New Control() {Me.ComboBoxSearch, Me.SubmitSearchButton})
 
         Me.PanelNC2 = New Global.Controls.PanelNC()
@@ -589,6 +588,8 @@ Partial Public NotInheritable Class PassFrm
 
         Me.SplitContainer1.Name = "SplitContainer1"
         Me.SplitContainer1.Dock = DockStyle.Fill
+        Me.SplitContainer1.Size = New Size(1050, 692)
+        Me.SplitContainer1.SplitterDistance = 300
         Me.SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.TreeView2, Me.Panel28, Me.PanelNC2, Me.Panel26})
         Me.SplitContainer1.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase})
 
@@ -604,6 +605,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Name = "PassFrm"
         Me.Text = "PassFrm"
         Me.ClientSize = New Size(1050, 760)
+        Me.MainMenu.Items.AddRange(New ToolStripItem() {Me.FileMenu, Me.EditMenu, Me.Menu_View, Me.Menu_Procedures, Me.Menu_Tools, Me.WindowMenu, Me.HelpMenu})
         Me.MainMenuStrip = Me.MainMenu
         Me.Controls.AddRange(New Control() {Me.SplitContainer1, Me.HeaderPanel, Me.MainMenu})
         Me.SplitContainer1.ResumeLayout(False)
