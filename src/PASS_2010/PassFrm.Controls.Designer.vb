@@ -51,7 +51,8 @@ Partial Public NotInheritable Class PassFrm
         AddHandler Me.Menu_View_Expand.Click, AddressOf OnExpandAllClick
         AddHandler Me.Menu_View_Collapse.Click, AddressOf OnCollapseAllClick
 
-        ' The Tools, Window and Help items are joined to their handlers by InitializeMenus at Load.
+        ' The Tools, Window and Help items are left to InitializeMenus and MenuCommands.InitializeMainMenu,
+        ' which join them to their handlers at Load.
         Me.Menu_Tools_Simulator = NewMenuItem("Menu_Tools_Simulator")
         Me.Menu_Tools_ChiSquare = NewMenuItem("Menu_Tools_ChiSquare")
         Me.Menu_Tools_ORProp = NewMenuItem("Menu_Tools_ORProp")
