@@ -28,9 +28,9 @@ Partial Public NotInheritable Class PassFrm
         Me.MainMenu.Dock = DockStyle.Top
 
         Me.menuHomeOptions = NewMenuItem("menuHomeOptions")
-        Me.FileSeparator = New ToolStripSeparator()
+        Me.ToolStripMenuItem1 = New ToolStripSeparator()
         Me.menuHomeExit = NewMenuItem("menuHomeExit")
-        Me.FileMenu.DropDownItems.AddRange(New ToolStripItem() {Me.menuHomeOptions, Me.FileSeparator, Me.menuHomeExit})
+        Me.FileMenu.DropDownItems.AddRange(New ToolStripItem() {Me.menuHomeOptions, Me.ToolStripMenuItem1, Me.menuHomeExit})
         AddHandler Me.menuHomeOptions.Click, AddressOf ShowOptionsDialog
         AddHandler Me.menuHomeExit.Click, AddressOf OnSessionEnded
 
@@ -81,13 +81,14 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Window_OutputSaved4 = NewMenuItem("Menu_Window_OutputSaved4")
         Me.Menu_Window_OutputSaved5 = NewMenuItem("Menu_Window_OutputSaved5")
         Me.WindowSeparator = New ToolStripSeparator()
+        Me.ToolStripSeparator51 = New ToolStripSeparator()
         Me.Menu_Window_Last1 = NewMenuItem("Menu_Window_Last1")
         Me.Menu_Window_Last2 = NewMenuItem("Menu_Window_Last2")
         Me.Menu_Window_Last3 = NewMenuItem("Menu_Window_Last3")
         Me.Menu_Window_Last4 = NewMenuItem("Menu_Window_Last4")
         Me.Menu_Window_Last5 = NewMenuItem("Menu_Window_Last5")
         Me.Menu_Window_Last6 = NewMenuItem("Menu_Window_Last6")
-        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.WindowSeparator, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
+        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Separator, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.WindowSeparator, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.ToolStripSeparator51, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
 
         Me.Menu_Help_PASSHomeHelp = NewMenuItem("Menu_Help_PASSHomeHelp")
         Me.Menu_Help_ViewPDF = NewMenuItem("Menu_Help_ViewPDF")
@@ -97,7 +98,8 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Help_MoreHelp = NewMenuItem("Menu_Help_MoreHelp")
         Me.Menu_Help_MoreHelp_QuickStart = NewMenuItem("Menu_Help_MoreHelp_QuickStart")
         Me.Menu_Help_MoreHelp_References = NewMenuItem("Menu_Help_MoreHelp_References")
-        Me.HelpSeparator = New ToolStripSeparator()
+        Me.ToolStripMenuItem2 = New ToolStripSeparator()
+        Me.ToolStripMenuItem3 = New ToolStripSeparator()
         Me.Menu_Help_Support = NewMenuItem("Menu_Help_Support")
         Me.Menu_Help_Updates = NewMenuItem("Menu_Help_Updates")
         Me.Menu_Help_Citation = NewMenuItem("Menu_Help_Citation")
@@ -107,7 +109,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Help_About = NewMenuItem("Menu_Help_About")
         Me.Menu_Help_ViewPDF.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_ViewPDF_PASSHome, Me.Menu_Help_ViewPDF_QuickStart, Me.Menu_Help_ViewPDF_References})
         Me.Menu_Help_MoreHelp.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_MoreHelp_QuickStart, Me.Menu_Help_MoreHelp_References})
-        Me.HelpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_PASSHomeHelp, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.HelpSeparator, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_Citation, Me.Menu_Help_ContactUs, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.Menu_Help_About})
+        Me.HelpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_PASSHomeHelp, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem2, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_Citation, Me.ToolStripMenuItem3, Me.Menu_Help_ContactUs, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.Menu_Help_About})
 
         ' The procedure menus under Procedures: each P_nnn_ item opens procedure nnn through
         ' MenuCommands.NamedMenuItemClicked, which reads the number from the item's name.
