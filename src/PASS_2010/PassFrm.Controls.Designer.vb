@@ -486,8 +486,8 @@ Partial Public NotInheritable Class PassFrm
         Me.HeaderPanel.Size = New Size(1050, 44)
         Me.HeaderPanel.Controls.AddRange(New Control() {Me.PrintButton, Me.OkButton, Me.CloseButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.HideToolbarButton, Me.SaveButton, Me.CancelButton})
 
-        ' Left of the splitter: the search box, the All/Recent/Favorites buttons, expand and collapse, and
-        ' the category tree.
+        ' Left of the splitter: the search box, the All/Recent/Favorites buttons, expand and collapse, the
+        ' category tree, and the help and PDF buttons under it.
         Me.Panel26 = New Global.Controls.PanelNC()
         Me.ComboBoxSearch = New Global.Controls.ComboBoxNC()
         Me.SubmitSearchButton = New Global.Controls.ButtonOrange()
@@ -527,6 +527,14 @@ Partial Public NotInheritable Class PassFrm
         Me.Panel28.Dock = DockStyle.Top
         Me.Panel28.Height = 44
         Me.Panel28.Controls.AddRange(New Control() {Me.ExpandButton, Me.CollapseButton})
+
+        Me.panelHelp = New Global.Controls.PanelNC()
+        Me.btnHelp = NewButton("btnHelp", 4, Charting.ImageResources.Help_Small)
+        Me.btnPdf = NewButton("btnPdf", 104, Charting.ImageResources.HelpPDF_Small)
+        Me.panelHelp.Name = "panelHelp"
+        Me.panelHelp.Dock = DockStyle.Bottom
+        Me.panelHelp.Height = 44
+        Me.panelHelp.Controls.AddRange(New Control() {Me.btnHelp, Me.btnPdf})
 
         Me.TreeView2 = New System.Windows.Forms.TreeView()
         Me.TreeView2.Name = "TreeView2"
@@ -593,7 +601,7 @@ Partial Public NotInheritable Class PassFrm
         Me.SplitContainer1.Dock = DockStyle.Fill
         Me.SplitContainer1.Size = New Size(1050, 692)
         Me.SplitContainer1.SplitterDistance = 300
-        Me.SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.TreeView2, Me.Panel28, Me.PanelNC2, Me.Panel26})
+        Me.SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.TreeView2, Me.panelHelp, Me.Panel28, Me.PanelNC2, Me.Panel26})
         Me.SplitContainer1.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase})
 
         ' The drop-down lists behind the Recent, Favorites and Current buttons; the program fills them.
