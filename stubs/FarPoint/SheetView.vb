@@ -37,7 +37,7 @@ Namespace FarPoint.Win.Spread
         Public Property SelectionPolicy As SelectionPolicy
         Public Property AutoCalculation As Boolean
         Public Property AutoUpdateNotes As Boolean
-        Public Property ColumnFooter As New ColumnFooter
+        Public ReadOnly Property ColumnFooter As New ColumnFooter
 
         Public Sub New()
             _models = New SheetViewModels(Me)
@@ -59,6 +59,7 @@ Namespace FarPoint.Win.Spread
             _grayAreaBackColor = SystemColors.ControlDark
             _operationMode = OperationMode.Normal
             RowHeaderAutoText = HeaderAutoText.Numbers
+            _models.Selection.ClearSelection()
             Changed(True)
         End Sub
 
@@ -69,6 +70,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(ByVal value As Integer)
                 _rowCount = Math.Max(0, value)
+                _cells.Truncate(_rowCount, _columnCount)
                 Changed(True)
             End Set
         End Property
@@ -79,6 +81,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(ByVal value As Integer)
                 _columnCount = Math.Max(0, value)
+                _cells.Truncate(_rowCount, _columnCount)
                 Changed(True)
             End Set
         End Property
@@ -251,12 +254,14 @@ Namespace FarPoint.Win.Spread
             End Get
         End Property
 
-        ''' <summary>Makes a cell the active one; the selection becomes that cell.</summary>
+        ''' <summary>Makes a cell the active one; with clearSelection True nothing else stays selected.</summary>
         Public Sub SetActiveCell(ByVal row As Integer, ByVal column As Integer, Optional ByVal clearSelection As Boolean = False)
             _activeRow = row
             _activeColumn = column
+            If clearSelection Then _models.Selection.ClearSelection()
             If View IsNot Nothing AndAlso row >= 0 AndAlso column >= 0 AndAlso row < View.RowCount AndAlso column < View.ColumnCount Then
                 View.CurrentCell = View(column, row)
+                View.CurrentCell.Selected = True
             End If
         End Sub
 
@@ -413,6 +418,15 @@ Namespace FarPoint.Win.Spread
 
         Friend Function KeysIn(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer) As List(Of Long)
             Dim keys As New List(Of Long)
+            If CLng(rowCount) * columnCount <= _items.Count Then
+                ' A small range is looked up cell by cell rather than by going through every cell.
+                For r As Integer = row To row + rowCount - 1
+                    For c As Integer = column To column + columnCount - 1
+                        If _items.ContainsKey(KeyOf(r, c)) Then keys.Add(KeyOf(r, c))
+                    Next
+                Next
+                Return keys
+            End If
             For Each pair In _items
                 Dim c As Cell = pair.Value
                 If c.Row >= row AndAlso c.Row < row + rowCount AndAlso c.Column >= column AndAlso c.Column < column + columnCount Then keys.Add(pair.Key)
@@ -428,6 +442,17 @@ Namespace FarPoint.Win.Spread
             Next
             Return last
         End Function
+
+        ''' <summary>Drops the cells outside the given number of rows and columns.</summary>
+        Friend Sub Truncate(ByVal rowCount As Integer, ByVal columnCount As Integer)
+            Dim outside As New List(Of Long)
+            For Each pair In _items
+                If pair.Value.Row >= rowCount OrElse pair.Value.Column >= columnCount Then outside.Add(pair.Key)
+            Next
+            For Each key In outside
+                _items.Remove(key)
+            Next
+        End Sub
 
         ''' <summary>Moves the cells from index on by count rows (or columns).</summary>
         Friend Sub Shift(ByVal byRow As Boolean, ByVal index As Integer, ByVal count As Integer)
@@ -541,7 +566,7 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly _sheet As SheetView
         Private ReadOnly _owner As Columns
         Private _width As Single = -1
-        Private _resizable As Boolean = True
+        Private _resizable As Boolean?
         Friend Index As Integer
 
         Friend Sub New(ByVal sheet As SheetView, ByVal owner As Columns, ByVal index As Integer)
@@ -564,8 +589,8 @@ Namespace FarPoint.Win.Spread
 
         Public Property Resizable As Boolean
             Get
-                If Index >= 0 AndAlso _owner.Find(Index) Is Nothing Then Return _owner.Default.Resizable
-                Return _resizable
+                If _resizable.HasValue Then Return _resizable.Value
+                Return Index < 0 OrElse _owner.Default.Resizable
             End Get
             Set(ByVal value As Boolean)
                 _resizable = value
