@@ -52,14 +52,14 @@ Partial Class PassFrm
     Public WithEvents P_032_DOEScreen As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents P_033_DOETaguchi As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents P_027_DOETwoLevel As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ProcedureDescriptionMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DoeGroup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PanelMenuStrip As Global.Controls.PanelNC
     Friend WithEvents ContextMenuStripLeftButtons As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents Label7 As Global.Controls.LabelNC
-    Friend WithEvents ComboBoxSearch As Global.Controls.ComboBoxNC
+    Friend WithEvents ComboBox As Global.Controls.ComboBoxNC
 
 
-    Friend WithEvents SubmitSearchButton As Global.Controls.ButtonOrange
+    Friend WithEvents SearchButton As Global.Controls.ButtonOrange
 
 End Class
 End Namespace

@@ -10,7 +10,7 @@ Partial Public NotInheritable Class PassFrm
 
 #Region " Local Variables "
 
-    Friend WithEvents MenuViewShowHideToolBar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem01 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuMeans As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuMeansOneMean As System.Windows.Forms.ToolStripMenuItem
 

@@ -43,9 +43,9 @@ Partial Public NotInheritable Class PassFrm
     ''' A ToolStripMenuItem does not uncheck its siblings by itself, so if only one view mode should
     ''' show as checked, the handlers of these three items must do that.
     ''' </summary>
-    Friend WithEvents MenuViewList As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuViewTiles As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuViewIcons As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FirstMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SecondMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThirdMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 End Class
 End Namespace

@@ -25,13 +25,13 @@ Partial Public Class PassFrm
 
     Public WithEvents P_185_MeansTwoPoissonDiff As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents panelHelp As Controls.PanelNC
-    Friend WithEvents btnPdf As Controls.ButtonOrange
-    Friend WithEvents btnHelp As Controls.ButtonOrange
+    Friend WithEvents ButtonOrange4 As Controls.ButtonOrange
+    Friend WithEvents ButtonOrange5 As Controls.ButtonOrange
 
 
     Public WithEvents P_184_OrderedCategorical As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents menuTest As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents Menu_Window_Separator As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents SeparatorFive As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents menuHome As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents menuHomeOptions As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents menuHomeExit As System.Windows.Forms.ToolStripMenuItem

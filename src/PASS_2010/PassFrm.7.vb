@@ -39,7 +39,7 @@ Partial Public NotInheritable Class PassFrm
 
         SuspendLayout()
 
-        ToolTipStyler.ConfigureToolTip(ToolTip1, Me)
+        ToolTipStyler.ConfigureToolTip(ToolTipNC, Me)
 
         ReDim ButtonCats(0)
         WireMenuClicks()
@@ -58,7 +58,7 @@ Partial Public NotInheritable Class PassFrm
         ScreenLayoutHelper.ScaleForm(Me)
 
         MainSplitContainer.SplitterDistance = ScreenLayoutHelper.ScaleX(300)
-        SearchButton.Height = ComboBox1.Height
+        SearchButton.Height = ComboBox.Height
         Call ScreenLayoutHelper.PlaceFormOnScreen(Me, 1050, 800, 710, 520, "")
 
         Dim s_setting As String = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Fallback,
@@ -75,7 +75,7 @@ Partial Public NotInheritable Class PassFrm
         _configPath = CStr(31) 'It is the begining of a family of numbers
         Call SetDisplayMode(StartUPCategoryTool)
 
-        With TreeView1
+        With Tree
             .ItemHeight = ScreenLayoutHelper.ScaleY(24)
             .ImageList = New ImageList
             .ImageList.ColorDepth = Windows.Forms.ColorDepth.Depth32Bit
@@ -213,17 +213,17 @@ Partial Public NotInheritable Class PassFrm
         'Processed = false means that the keystring was not processed by this function
 
         Dim Processed As Boolean = False
-        If ComboBox1.Focused Then
+        If ComboBox.Focused Then
             Select Case keyData
                 Case System.Windows.Forms.Keys.Return
                     ApplyFilter()
                     Processed = True
             End Select
-        ElseIf TreeView1.Focused Then
+        ElseIf Tree.Focused Then
             Select Case keyData
                 Case System.Windows.Forms.Keys.Return, System.Windows.Forms.Keys.Space
                     ' SelectedNode is passed as it is, so it is Nothing when no node is selected.
-                    Call Me.OnTreeNodeSelected(TreeView1, New TreeViewEventArgs(TreeView1.SelectedNode, TreeViewAction.ByMouse))
+                    Call Me.OnTreeNodeSelected(Tree, New TreeViewEventArgs(Tree.SelectedNode, TreeViewAction.ByMouse))
                     Processed = True
                 Case Else
                     'Do Nothing
@@ -249,21 +249,21 @@ Partial Public NotInheritable Class PassFrm
         ' All three tool buttons are re-enabled first, so only the button for the new mode stays
         ' disabled. A mode outside the three cases leaves all of them enabled and no menu item
         ' checked.
-        Me.Tools_Single_Button.Enabled = True
-        Me.Tools_Single_Prop_Button.Enabled = True
-        Me.Tools_Poisson_Two_Groups_Button.Enabled = True
+        Me.ButtonThree.Enabled = True
+        Me.ButtonFour.Enabled = True
+        Me.ButtonFive.Enabled = True
         Me.ClearCheckedItems()
 
         Select Case i_VenusTool
             Case ButtonState.Basic
-                Me.Tools_Single_Button.Enabled = False
-                Me.Menu_Tools_PoissonSingleMean.Checked = True
+                Me.ButtonThree.Enabled = False
+                Me.FirstMenuItem.Checked = True
             Case ButtonState.Standard
-                Me.Tools_Single_Prop_Button.Enabled = False
-                Me.Menu_Tools_SinglePropMean.Checked = True
+                Me.ButtonFour.Enabled = False
+                Me.SecondMenuItem.Checked = True
             Case ButtonState.Advanced
-                Me.Tools_Poisson_Two_Groups_Button.Enabled = False
-                Me.Menu_Tools_PoissonTwoMeans.Checked = True
+                Me.ButtonFive.Enabled = False
+                Me.ThirdMenuItem.Checked = True
         End Select
 
         Call HandleNodeSelection(_configPath)

@@ -2,6 +2,15 @@ Namespace PASS_2010
 Partial Public NotInheritable Class PassFrm
     Inherits System.Windows.Forms.Form
 
+    ' Controls the code uses under names no other piece declares.
+    Friend WithEvents PanelTwo As Global.Controls.PanelNC
+    Friend WithEvents PanelNC6 As Global.Controls.PanelNC
+    Friend WithEvents PanelNC7 As Global.Controls.PanelNC
+    Friend WithEvents NavigationPanel As Global.Controls.PanelNC
+    Friend WithEvents ButtonNine As Global.Controls.ButtonOrange
+    Friend WithEvents Open_Results_Button As Global.Controls.ButtonOrange
+    Friend WithEvents Search_Documents_Button As Global.Controls.ButtonOrange
+
     Public Sub New()
         InitializeControls()
     End Sub
@@ -12,10 +21,10 @@ Partial Public NotInheritable Class PassFrm
     Private Sub InitializeControls()
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
         Me.HeaderPanel = New Global.Controls.PanelNC()
-        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
-        Me.ToolTipNC1 = New Global.Controls.ToolTipNC()
+        Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
+        Me.ToolTipNC = New Global.Controls.ToolTipNC()
         Me.SuspendLayout()
-        Me.SplitContainer1.SuspendLayout()
+        Me.MainSplitContainer.SuspendLayout()
 
         ' The menu bar: File, Edit, View, Procedures, Tools, Window and Help.
         Me.FileMenu = NewMenuItem("FileMenu")
@@ -34,22 +43,22 @@ Partial Public NotInheritable Class PassFrm
         AddHandler Me.menuHomeOptions.Click, AddressOf ShowOptionsDialog
         AddHandler Me.menuHomeExit.Click, AddressOf OnSessionEnded
 
-        Me.MenuViewShowHideToolBar = NewMenuItem("MenuViewShowHideToolBar")
+        Me.MenuItem01 = NewMenuItem("MenuItem01")
         Me.ToolStripSeparator57 = New ToolStripSeparator()
-        Me.MenuViewList = NewMenuItem("MenuViewList")
-        Me.MenuViewTiles = NewMenuItem("MenuViewTiles")
-        Me.MenuViewIcons = NewMenuItem("MenuViewIcons")
+        Me.FirstMenuItem = NewMenuItem("FirstMenuItem")
+        Me.SecondMenuItem = NewMenuItem("SecondMenuItem")
+        Me.ThirdMenuItem = NewMenuItem("ThirdMenuItem")
         Me.ToolStripSeparator66 = New ToolStripSeparator()
-        Me.Menu_View_Expand = NewMenuItem("Menu_View_Expand")
-        Me.Menu_View_Collapse = NewMenuItem("Menu_View_Collapse")
-        Me.Menu_View.DropDownItems.AddRange(New ToolStripItem() {Me.MenuViewShowHideToolBar, Me.ToolStripSeparator57, Me.MenuViewList, Me.MenuViewTiles, Me.MenuViewIcons, Me.ToolStripSeparator66, Me.Menu_View_Expand, Me.Menu_View_Collapse})
-        AddHandler Me.MenuViewShowHideToolBar.Click, AddressOf OnToolbarToggleClick
-        AddHandler Me.MenuViewShowHideToolBar.CheckedChanged, AddressOf OnToolbarCheckedChanged
-        AddHandler Me.MenuViewList.Click, AddressOf OnActiveClick
-        AddHandler Me.MenuViewTiles.Click, AddressOf OnInactiveClick
-        AddHandler Me.MenuViewIcons.Click, AddressOf OnDisabledClick
-        AddHandler Me.Menu_View_Expand.Click, AddressOf OnExpandAllClick
-        AddHandler Me.Menu_View_Collapse.Click, AddressOf OnCollapseAllClick
+        Me.MenuItemTwo = NewMenuItem("MenuItemTwo")
+        Me.MenuItemThree = NewMenuItem("MenuItemThree")
+        Me.Menu_View.DropDownItems.AddRange(New ToolStripItem() {Me.MenuItem01, Me.ToolStripSeparator57, Me.FirstMenuItem, Me.SecondMenuItem, Me.ThirdMenuItem, Me.ToolStripSeparator66, Me.MenuItemTwo, Me.MenuItemThree})
+        AddHandler Me.MenuItem01.Click, AddressOf OnToolbarToggleClick
+        AddHandler Me.MenuItem01.CheckedChanged, AddressOf OnToolbarCheckedChanged
+        AddHandler Me.FirstMenuItem.Click, AddressOf OnActiveClick
+        AddHandler Me.SecondMenuItem.Click, AddressOf OnInactiveClick
+        AddHandler Me.ThirdMenuItem.Click, AddressOf OnDisabledClick
+        AddHandler Me.MenuItemTwo.Click, AddressOf OnExpandAllClick
+        AddHandler Me.MenuItemThree.Click, AddressOf OnCollapseAllClick
 
         ' The Tools, Window and Help items are left to InitializeMenus and MenuCommands.InitializeMainMenu,
         ' which join them to their handlers at Load.
@@ -71,7 +80,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Window_Output = NewMenuItem("Menu_Window_Output")
         Me.Menu_Window_OutputGallery = NewMenuItem("Menu_Window_OutputGallery")
         Me.Menu_Window_OutputSpreadsheet = NewMenuItem("Menu_Window_OutputSpreadsheet")
-        Me.Menu_Window_Separator = New ToolStripSeparator()
+        Me.SeparatorFive = New ToolStripSeparator()
         Me.Menu_Window_Recent = NewMenuItem("Menu_Window_Recent")
         Me.Menu_Window_Favorites = NewMenuItem("Menu_Window_Favorites")
         Me.Menu_Window_Separator2 = New ToolStripSeparator()
@@ -88,7 +97,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Window_Last4 = NewMenuItem("Menu_Window_Last4")
         Me.Menu_Window_Last5 = NewMenuItem("Menu_Window_Last5")
         Me.Menu_Window_Last6 = NewMenuItem("Menu_Window_Last6")
-        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Separator, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.WindowSeparator, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.ToolStripSeparator51, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
+        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.SeparatorFive, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.WindowSeparator, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.ToolStripSeparator51, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
 
         Me.Menu_Help_PASSHomeHelp = NewMenuItem("Menu_Help_PASSHomeHelp")
         Me.Menu_Help_ViewPDF = NewMenuItem("Menu_Help_ViewPDF")
@@ -103,13 +112,13 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Help_Support = NewMenuItem("Menu_Help_Support")
         Me.Menu_Help_Updates = NewMenuItem("Menu_Help_Updates")
         Me.Menu_Help_Citation = NewMenuItem("Menu_Help_Citation")
-        Me.Menu_Help_ContactUs = NewMenuItem("Menu_Help_ContactUs")
+        Me.ContactUsMenuItem = NewMenuItem("ContactUsMenuItem")
         Me.Menu_Help_PurchaseInfo = NewMenuItem("Menu_Help_PurchaseInfo")
         Me.Menu_Help_SerialNumber = NewMenuItem("Menu_Help_SerialNumber")
         Me.Menu_Help_About = NewMenuItem("Menu_Help_About")
         Me.Menu_Help_ViewPDF.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_ViewPDF_PASSHome, Me.Menu_Help_ViewPDF_QuickStart, Me.Menu_Help_ViewPDF_References})
         Me.Menu_Help_MoreHelp.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_MoreHelp_QuickStart, Me.Menu_Help_MoreHelp_References})
-        Me.HelpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_PASSHomeHelp, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem2, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_Citation, Me.ToolStripMenuItem3, Me.Menu_Help_ContactUs, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.Menu_Help_About})
+        Me.HelpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Help_PASSHomeHelp, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem2, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_Citation, Me.ToolStripMenuItem3, Me.ContactUsMenuItem, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.Menu_Help_About})
 
         ' The procedure menus under Procedures: each P_nnn_ item opens procedure nnn through
         ' MenuCommands.NamedMenuItemClicked, which reads the number from the item's name.
@@ -458,50 +467,66 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_QC.DropDownItems.AddRange(New ToolStripItem() {Me.P_063_QCMeans, Me.P_064_QCVar})
 
         ' The tool bar under the menu. OnFormResize hides what comes near SaveButton, the right-most pair,
-        ' or near PrintButton, the left-most.
+        ' or near PrintButton, the left-most; NavigationPanel is a strip along its foot. PanelNC7 stands in
+        ' its place while the tool bar is hidden.
         Me.PrintButton = NewButton("PrintButton", 4, Nothing)
-        Me.OkButton = NewButton("OkButton", 104, Charting.ImageResources.Window_Output)
-        Me.CloseButton = NewButton("CloseButton", 204, Charting.ImageResources.Window_Gallery)
+        Me.Button01 = New Global.Controls.ButtonNC()
+        PlaceButton(Me.Button01, "Button01", 88, Charting.ImageResources.ToggleToolbar3)
+        Me.Button01.Width = 40
+        AddHandler Me.Button01.Click, AddressOf OnToggleToolbarClick
+        AddHandler Me.Button01.MouseEnter, AddressOf OnToolbarToolOneClick
+        AddHandler Me.Button01.MouseLeave, AddressOf OnToolbarMouseLeave
+        Me.OkButton = NewButton("OkButton", 132, Charting.ImageResources.Window_Output)
+        Me.CloseButton = NewButton("CloseButton", 216, Charting.ImageResources.Window_Gallery)
         Me.RecentButton = New Global.Controls.DropDownButtonOrange()
         Me.FavoritesButton = New Global.Controls.DropDownButtonOrange()
         Me.CurrentButton = New Global.Controls.DropDownButtonOrange()
-        PlaceButton(Me.RecentButton, "RecentButton", 304, Charting.ImageResources.Procs_Recent)
-        PlaceButton(Me.FavoritesButton, "FavoritesButton", 404, Charting.ImageResources.Procs_Favorites)
-        PlaceButton(Me.CurrentButton, "CurrentButton", 504, Charting.ImageResources.Window_Home)
+        PlaceButton(Me.RecentButton, "RecentButton", 300, Charting.ImageResources.Procs_Recent)
+        PlaceButton(Me.FavoritesButton, "FavoritesButton", 384, Charting.ImageResources.Procs_Favorites)
+        PlaceButton(Me.CurrentButton, "CurrentButton", 468, Charting.ImageResources.Window_Home)
         AddHandler Me.RecentButton.ButtonClicked, AddressOf Charting.MenuCommands.RecentListSelected
         AddHandler Me.FavoritesButton.ButtonClicked, AddressOf Charting.MenuCommands.FavoritesListSelected
         AddHandler Me.CurrentButton.ButtonClicked, AddressOf Charting.MenuCommands.CurrentsListSelected
-        Me.HideToolbarButton = New Global.Controls.ButtonNC()
-        PlaceButton(Me.HideToolbarButton, "HideToolbarButton", 604, Charting.ImageResources.ToggleToolbar3)
-        Me.HideToolbarButton.Width = 40
-        AddHandler Me.HideToolbarButton.Click, AddressOf OnToggleToolbarClick
-        AddHandler Me.HideToolbarButton.MouseEnter, AddressOf OnToolbarToolOneClick
-        AddHandler Me.HideToolbarButton.MouseLeave, AddressOf OnToolbarMouseLeave
-        Me.SaveButton = NewButton("SaveButton", 846, Charting.ImageResources.HelpPDF_Small)
-        Me.CancelButton = NewButton("CancelButton", 946, Charting.ImageResources.Help_Small)
+        Me.ButtonOrange2 = NewButton("ButtonOrange2", 552, Nothing)
+        Me.ButtonOrange3 = NewButton("ButtonOrange3", 636, Nothing)
+        Me.Open_Results_Button = NewButton("Open_Results_Button", 720, Nothing)
+        Me.Search_Documents_Button = NewButton("Search_Documents_Button", 804, Nothing)
+        Me.SaveButton = NewButton("SaveButton", 882, Charting.ImageResources.HelpPDF_Small)
+        Me.CancelButton = NewButton("CancelButton", 966, Charting.ImageResources.Help_Small)
         Me.SaveButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.CancelButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.NavigationPanel = New Global.Controls.PanelNC()
+        Me.NavigationPanel.Name = "NavigationPanel"
+        Me.NavigationPanel.Dock = DockStyle.Bottom
+        Me.NavigationPanel.Height = 2
         Me.HeaderPanel.Name = "HeaderPanel"
         Me.HeaderPanel.Dock = DockStyle.Top
-        Me.HeaderPanel.Size = New Size(1050, 44)
-        Me.HeaderPanel.Controls.AddRange(New Control() {Me.PrintButton, Me.OkButton, Me.CloseButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.HideToolbarButton, Me.SaveButton, Me.CancelButton})
+        Me.HeaderPanel.Size = New Size(1050, 46)
+        Me.HeaderPanel.Controls.AddRange(New Control() {Me.PrintButton, Me.Button01, Me.OkButton, Me.CloseButton, Me.RecentButton, _
+            Me.FavoritesButton, Me.CurrentButton, Me.ButtonOrange2, Me.ButtonOrange3, Me.Open_Results_Button, _
+            Me.Search_Documents_Button, Me.SaveButton, Me.CancelButton, Me.NavigationPanel})
+        Me.PanelNC7 = New Global.Controls.PanelNC()
+        Me.PanelNC7.Name = "PanelNC7"
+        Me.PanelNC7.Dock = DockStyle.Top
+        Me.PanelNC7.Height = 6
+        Me.PanelNC7.Visible = False
 
         ' Left of the splitter: the search box, the All/Recent/Favorites buttons, expand and collapse, the
         ' category tree, and the help and PDF buttons under it.
         Me.Panel26 = New Global.Controls.PanelNC()
-        Me.ComboBoxSearch = New Global.Controls.ComboBoxNC()
-        Me.SubmitSearchButton = New Global.Controls.ButtonOrange()
-        Me.ComboBoxSearch.Name = "ComboBoxSearch"
-        Me.ComboBoxSearch.SetBounds(4, 6, 210, 24)
-        Me.ComboBoxSearch.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-        PlaceButton(Me.SubmitSearchButton, "SubmitSearchButton", 220, Nothing)
-        Me.SubmitSearchButton.SetBounds(220, 5, 76, 26)
-        Me.SubmitSearchButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        AddHandler Me.SubmitSearchButton.Click, AddressOf HandleFormLoad
+        Me.ComboBox = New Global.Controls.ComboBoxNC()
+        Me.SearchButton = New Global.Controls.ButtonOrange()
+        Me.ComboBox.Name = "ComboBox"
+        Me.ComboBox.SetBounds(4, 6, 210, 24)
+        Me.ComboBox.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+        PlaceButton(Me.SearchButton, "SearchButton", 220, Nothing)
+        Me.SearchButton.SetBounds(220, 5, 76, 26)
+        Me.SearchButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        AddHandler Me.SearchButton.Click, AddressOf HandleFormLoad
         Me.Panel26.Name = "Panel26"
         Me.Panel26.Dock = DockStyle.Top
         Me.Panel26.Size = New Size(300, 36)
-        Me.Panel26.Controls.AddRange(New Control() {Me.ComboBoxSearch, Me.SubmitSearchButton})
+        Me.Panel26.Controls.AddRange(New Control() {Me.ComboBox, Me.SearchButton})
 
         Me.PanelNC2 = New Global.Controls.PanelNC()
         Me.CatAll = NewButton("CatAll", 4, Nothing)
@@ -520,47 +545,54 @@ Partial Public NotInheritable Class PassFrm
         Me.PanelNC2.Height = 44
         Me.PanelNC2.Controls.AddRange(New Control() {Me.CatAll, Me.CatRecent, Me.CatFavorites, Me.CustomizeFavorites})
 
-        Me.Panel28 = New Global.Controls.PanelNC()
-        Me.ExpandButton = NewButton("ExpandButton", 4, Charting.ImageResources.Panel_Expand_Light)
-        Me.CollapseButton = NewButton("CollapseButton", 112, Charting.ImageResources.Panel_Collapse_Light)
-        Me.Panel28.Name = "Panel28"
-        Me.Panel28.Dock = DockStyle.Top
-        Me.Panel28.Height = 44
-        Me.Panel28.Controls.AddRange(New Control() {Me.ExpandButton, Me.CollapseButton})
+        Me.PanelTwo = New Global.Controls.PanelNC()
+        Me.ButtonTwo = NewButton("ButtonTwo", 4, Charting.ImageResources.Panel_Expand_Light)
+        Me.ButtonOne = NewButton("ButtonOne", 88, Charting.ImageResources.Panel_Collapse_Light)
+        Me.PanelTwo.Name = "PanelTwo"
+        Me.PanelTwo.Dock = DockStyle.Top
+        Me.PanelTwo.Height = 44
+        Me.PanelTwo.Controls.AddRange(New Control() {Me.ButtonTwo, Me.ButtonOne})
 
         Me.panelHelp = New Global.Controls.PanelNC()
-        Me.btnHelp = NewButton("btnHelp", 4, Charting.ImageResources.Help_Small)
-        Me.btnPdf = NewButton("btnPdf", 104, Charting.ImageResources.HelpPDF_Small)
+        Me.ButtonOrange5 = NewButton("ButtonOrange5", 4, Charting.ImageResources.Help_Small)
+        Me.ButtonOrange4 = NewButton("ButtonOrange4", 104, Charting.ImageResources.HelpPDF_Small)
         Me.panelHelp.Name = "panelHelp"
         Me.panelHelp.Dock = DockStyle.Bottom
         Me.panelHelp.Height = 44
-        Me.panelHelp.Controls.AddRange(New Control() {Me.btnHelp, Me.btnPdf})
+        Me.panelHelp.Controls.AddRange(New Control() {Me.ButtonOrange5, Me.ButtonOrange4})
 
-        Me.TreeView2 = New System.Windows.Forms.TreeView()
-        Me.TreeView2.Name = "TreeView2"
-        Me.TreeView2.Dock = DockStyle.Fill
-        Me.TreeView2.HideSelection = False
-        AddHandler Me.TreeView2.AfterSelect, AddressOf OnTreeNodeSelected
+        Me.Tree = New System.Windows.Forms.TreeView()
+        Me.Tree.Name = "Tree"
+        Me.Tree.Dock = DockStyle.Fill
+        Me.Tree.HideSelection = False
+        AddHandler Me.Tree.AfterSelect, AddressOf OnTreeNodeSelected
 
-        ' Right of the splitter: the title and view buttons over the procedure buttons. AddProcButton puts
-        ' the buttons in ContentPanel and takes their look from the three hidden base buttons.
+        ' Right of the splitter: the title, the view buttons and ButtonNine (shown with the recent list) over
+        ' the procedure buttons. AddProcButton puts the buttons in ContentPanel and takes their look from the
+        ' hidden base buttons.
         Me.PanelTitle = New Global.Controls.PanelCurvedNC()
-        Me.LabelNC2 = New Global.Controls.LabelNC()
-        Me.ListButton = NewButton("ListButton", 0, Nothing)
-        Me.TilesButton = NewButton("TilesButton", 0, Nothing)
-        Me.IconsButton = NewButton("IconsButton", 0, Nothing)
-        Me.LabelNC2.Name = "LabelNC2"
-        Me.LabelNC2.Text = "LabelNC2"
-        Me.LabelNC2.Dock = DockStyle.Fill
-        Me.LabelNC2.TextAlign = ContentAlignment.MiddleLeft
-        For Each b As Control In New Control() {Me.IconsButton, Me.TilesButton, Me.ListButton}
+        Me.Label19 = New Global.Controls.LabelNC()
+        Me.PanelNC6 = New Global.Controls.PanelNC()
+        Me.ButtonNine = NewButton("ButtonNine", 0, Nothing)
+        Me.ButtonThree = NewButton("ButtonThree", 0, Nothing)
+        Me.ButtonFour = NewButton("ButtonFour", 0, Nothing)
+        Me.ButtonFive = NewButton("ButtonFive", 0, Nothing)
+        Me.ButtonNine.Visible = False
+        Me.Label19.Name = "Label19"
+        Me.Label19.Text = "Label19"
+        Me.Label19.Dock = DockStyle.Fill
+        Me.Label19.TextAlign = ContentAlignment.MiddleLeft
+        For Each b As Control In New Control() {Me.ButtonNine, Me.ButtonThree, Me.ButtonFour, Me.ButtonFive}
             b.Dock = DockStyle.Right
-            b.Width = 80
         Next
+        Me.PanelNC6.Name = "PanelNC6"
+        Me.PanelNC6.Dock = DockStyle.Right
+        Me.PanelNC6.Width = 320
+        Me.PanelNC6.Controls.AddRange(New Control() {Me.ButtonNine, Me.ButtonThree, Me.ButtonFour, Me.ButtonFive})
         Me.PanelTitle.Name = "PanelTitle"
         Me.PanelTitle.Dock = DockStyle.Top
         Me.PanelTitle.Height = 44
-        Me.PanelTitle.Controls.AddRange(New Control() {Me.LabelNC2, Me.ListButton, Me.TilesButton, Me.IconsButton})
+        Me.PanelTitle.Controls.AddRange(New Control() {Me.Label19, Me.PanelNC6})
 
         Me.ContentPanel = New Global.Controls.PanelNC()
         Me.ContentPanel.Name = "ContentPanel"
@@ -572,37 +604,37 @@ Partial Public NotInheritable Class PassFrm
 
         Me.ViewMenu = NewMenuItem("ViewMenu")
         Me.ExportMenu = NewMenuItem("ExportMenu")
-        Me.ProcedureDescriptionMenuItem = NewMenuItem("ProcedureDescriptionMenuItem")
+        Me.DoeGroup = NewMenuItem("DoeGroup")
         Me.RowContextMenu = New System.Windows.Forms.ContextMenuStrip()
         Me.RowContextMenu.Name = "RowContextMenu"
-        Me.RowContextMenu.Items.AddRange(New ToolStripItem() {Me.ViewMenu, Me.ExportMenu, Me.ProcedureDescriptionMenuItem})
+        Me.RowContextMenu.Items.AddRange(New ToolStripItem() {Me.ViewMenu, Me.ExportMenu, Me.DoeGroup})
         AddHandler Me.RowContextMenu.Closing, AddressOf OnButtonValidating
         AddHandler Me.RowContextMenu.Closed, AddressOf OnMenuDropDownClosed
 
-        Me.ProcButtonListBase = NewButton("ProcButtonListBase", 0, Nothing)
-        Me.ProcButtonListBase.Size = New Size(300, 28)
-        Me.ProcButtonListBase.TextImageRelation = TextImageRelation.ImageBeforeText
-        Me.ProcButtonListBase.TextAlign = ContentAlignment.MiddleLeft
+        Me.ButtonOrange1 = NewButton("ButtonOrange1", 0, Nothing)
+        Me.ButtonOrange1.Size = New Size(300, 28)
+        Me.ButtonOrange1.TextImageRelation = TextImageRelation.ImageBeforeText
+        Me.ButtonOrange1.TextAlign = ContentAlignment.MiddleLeft
         Me.ProcButtonMediumBase = NewButton("ProcButtonMediumBase", 0, Nothing)
         Me.ProcButtonMediumBase.Size = New Size(220, 64)
         Me.ProcButtonMediumBase.TextImageRelation = TextImageRelation.ImageBeforeText
         Me.ProcButtonMediumBase.TextAlign = ContentAlignment.MiddleLeft
-        Me.ProcButtonLargeBase = NewButton("ProcButtonLargeBase", 0, Nothing)
-        Me.ProcButtonLargeBase.Size = New Size(140, 120)
-        Me.ProcButtonLargeBase.TextImageRelation = TextImageRelation.ImageAboveText
-        Me.ProcButtonLargeBase.TextAlign = ContentAlignment.BottomCenter
-        For Each b As Button In New Button() {Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase}
+        Me.SelectedButton = NewButton("SelectedButton", 0, Nothing)
+        Me.SelectedButton.Size = New Size(140, 120)
+        Me.SelectedButton.TextImageRelation = TextImageRelation.ImageAboveText
+        Me.SelectedButton.TextAlign = ContentAlignment.BottomCenter
+        For Each b As Button In New Button() {Me.ButtonOrange1, Me.ProcButtonMediumBase, Me.SelectedButton}
             b.Visible = False
             b.ImageAlign = ContentAlignment.MiddleLeft
             b.ContextMenuStrip = Me.RowContextMenu
         Next
 
-        Me.SplitContainer1.Name = "SplitContainer1"
-        Me.SplitContainer1.Dock = DockStyle.Fill
-        Me.SplitContainer1.Size = New Size(1050, 692)
-        Me.SplitContainer1.SplitterDistance = 300
-        Me.SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.TreeView2, Me.panelHelp, Me.Panel28, Me.PanelNC2, Me.Panel26})
-        Me.SplitContainer1.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ProcButtonListBase, Me.ProcButtonMediumBase, Me.ProcButtonLargeBase})
+        Me.MainSplitContainer.Name = "MainSplitContainer"
+        Me.MainSplitContainer.Dock = DockStyle.Fill
+        Me.MainSplitContainer.Size = New Size(1050, 692)
+        Me.MainSplitContainer.SplitterDistance = 300
+        Me.MainSplitContainer.Panel1.Controls.AddRange(New Control() {Me.Tree, Me.panelHelp, Me.PanelTwo, Me.PanelNC2, Me.Panel26})
+        Me.MainSplitContainer.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ButtonOrange1, Me.ProcButtonMediumBase, Me.SelectedButton})
 
         ' The drop-down lists behind the Recent, Favorites and Current buttons; the program fills them.
         Me.RecentList = New System.Windows.Forms.ContextMenuStrip()
@@ -618,8 +650,8 @@ Partial Public NotInheritable Class PassFrm
         Me.ClientSize = New Size(1050, 760)
         Me.MainMenu.Items.AddRange(New ToolStripItem() {Me.FileMenu, Me.EditMenu, Me.Menu_View, Me.Menu_Procedures, Me.Menu_Tools, Me.WindowMenu, Me.HelpMenu})
         Me.MainMenuStrip = Me.MainMenu
-        Me.Controls.AddRange(New Control() {Me.SplitContainer1, Me.HeaderPanel, Me.MainMenu})
-        Me.SplitContainer1.ResumeLayout(False)
+        Me.Controls.AddRange(New Control() {Me.MainSplitContainer, Me.PanelNC7, Me.HeaderPanel, Me.MainMenu})
+        Me.MainSplitContainer.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub
@@ -648,7 +680,7 @@ Partial Public NotInheritable Class PassFrm
         button.Text = name
         button.Image = image
         button.TextImageRelation = TextImageRelation.ImageBeforeText
-        button.SetBounds(left, 5, 96, 34)
+        button.SetBounds(left, 5, 80, 34)
     End Sub
 
     ' AddProcButton gives the procedure buttons no position: each goes after the one before it, in rows.

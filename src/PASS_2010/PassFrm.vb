@@ -64,7 +64,7 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents LabelPath As Global.Controls.LabelNC
     Friend WithEvents Menu_View_ShowHideToolBar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator50 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents HideToolbarButton As Global.Controls.ButtonNC
+    Friend WithEvents Button01 As Global.Controls.ButtonNC
     Friend WithEvents Panel4 As Global.Controls.PanelNC
     Friend WithEvents Menu_Means As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Means_OneMean As System.Windows.Forms.ToolStripMenuItem
@@ -153,7 +153,7 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents Menu_DOE As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProcedureDescriptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents ProcButtonLargeBase As Global.Controls.ButtonOrange
+    Friend WithEvents SelectedButton As Global.Controls.ButtonOrange
     Friend WithEvents Panel14 As Global.Controls.PanelNC
     Friend WithEvents PanelGrayBack As Global.Controls.PanelNC
     Friend WithEvents PanelTitle As Global.Controls.PanelCurvedNC
@@ -197,29 +197,29 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents Menu_QC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents P_063_QCMeans As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents P_064_QCVar As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents TreeView2 As System.Windows.Forms.TreeView
+    Friend WithEvents MainSplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents Tree As System.Windows.Forms.TreeView
     Friend WithEvents Panel26 As Global.Controls.PanelNC
-    Friend WithEvents CollapseButton As Global.Controls.ButtonOrange
-    Friend WithEvents ExpandButton As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonOne As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonTwo As Global.Controls.ButtonOrange
     Friend WithEvents ToolStripSeparator66 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents Menu_View_Expand As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_View_Collapse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemTwo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemThree As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Panel28 As Global.Controls.PanelNC
     Friend WithEvents LabelNC1 As Global.Controls.LabelNC
     Friend WithEvents Menu_Procedures As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator67 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents P_107_MeansManyANCOVA As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ListButton As Global.Controls.ButtonOrange
-    Friend WithEvents TilesButton As Global.Controls.ButtonOrange
-    Friend WithEvents IconsButton As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonThree As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonFour As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonFive As Global.Controls.ButtonOrange
     Friend WithEvents CatFavorites As Global.Controls.ButtonOrange
     Friend WithEvents PanelNC2 As Global.Controls.PanelNC
     Friend WithEvents CatAll As Global.Controls.ButtonOrange
     Friend WithEvents CatRecent As Global.Controls.ButtonOrange
     Friend WithEvents CustomizeFavorites As Global.Controls.ButtonOrange
     Friend WithEvents PanelNC3 As Global.Controls.PanelNC
-    Friend WithEvents LabelNC2 As Global.Controls.LabelNC
+    Friend WithEvents Label19 As Global.Controls.LabelNC
     Friend WithEvents Panel29 As Global.Controls.PanelNC
     Friend WithEvents PanelCurvedNC1 As Global.Controls.PanelCurvedNC
     Friend WithEvents Panel5 As Global.Controls.PanelNC
@@ -227,10 +227,10 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents PanelCurvedNC2 As Global.Controls.PanelCurvedNC
     Friend WithEvents Panel8 As Global.Controls.PanelNC
     Friend WithEvents Panel9 As Global.Controls.PanelNC
-    Friend WithEvents ToolTipNC1 As Global.Controls.ToolTipNC
-    Friend WithEvents ProcButtonListBase As Global.Controls.ButtonOrange
-    Friend WithEvents WebButton As Global.Controls.ButtonOrange
-    Friend WithEvents OptionsButton As Global.Controls.ButtonOrange
+    Friend WithEvents ToolTipNC As Global.Controls.ToolTipNC
+    Friend WithEvents ButtonOrange1 As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonOrange2 As Global.Controls.ButtonOrange
+    Friend WithEvents ButtonOrange3 As Global.Controls.ButtonOrange
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents PanelNC1 As Global.Controls.PanelNC
     Friend WithEvents Panel_Help As Global.Controls.PanelNC
@@ -249,7 +249,7 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents Menu_Help_ContactUs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContactUsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
     ''' <summary>
