@@ -72,7 +72,7 @@ Partial Friend Module MenuCommands
         Dim m() As String
 
         g = TextUtilities.SplitByAnyChar(h, "_", m)
-        ' The form number is the third piece of the split item name. A name with fewer pieces
+        ' The form number is the second piece of the item name split at "_". A name with fewer pieces
         ' throws IndexOutOfRangeException, and a non-numeric piece throws InvalidCastException.
         Dim i As Integer = CType(m(2), Integer)
         PanelModule.OpenSelectedForm(i)
