@@ -1341,16 +1341,16 @@ Partial Module ExactOddsMath
         Dim X As Double
 
         If n = 1 Then
-            pFunc = EvaluateIntegrand((pParams.LowerLimit + pParams.UpperLimit) / 2, pParams)
-            s = (pParams.UpperLimit - pParams.LowerLimit) * pFunc
+            pFunc = EvaluateIntegrand((pParams.Low + pParams.High) / 2, pParams)
+            s = (pParams.High - pParams.Low) * pFunc
         Else
             it = CInt(3 ^ (n - 2))
             tnm = it
-            del = (pParams.UpperLimit - pParams.LowerLimit) / (3 * tnm)
+            del = (pParams.High - pParams.Low) / (3 * tnm)
             ddel = del + del
             ' The new points sit at del/2 and del/2 + 2·del within each group of three. At n = 2
             ' these are a + (b−a)/6 and a + 5(b−a)/6.
-            X = pParams.LowerLimit + del / 2
+            X = pParams.Low + del / 2
             pSum = 0
             For j = 1 To it
                 pFunc = EvaluateIntegrand(X, pParams)
@@ -1360,7 +1360,7 @@ Partial Module ExactOddsMath
                 pSum = pSum + pFunc
                 X = X + del
             Next j
-            s = (s + (pParams.UpperLimit - pParams.LowerLimit) * pSum / tnm) / 3
+            s = (s + (pParams.High - pParams.Low) * pSum / tnm) / 3
         End If
     End Sub
 End Module

@@ -796,6 +796,8 @@ Module LinearModelTypes
         Public SubjectBic As Double
         Public SubjectMse As Double
         Public SubjectSigma As Double
+        Public Lowest As Double
+        Public Highest As Double
     End Structure
 
     ''' <summary>

@@ -71,11 +71,11 @@ Namespace Charting
                 ' With NumInd = 1 this gives Pool(1) as the population, Pool(2) as the candidate
                 ' slot and Pool(3) as Deriv.Ind.
                 ns = 2
-                model.Deriv.Ind = 3
+                model.Deriv.Index = 3
                 ' ReDim Preserve keeps Pool(0) as InitializePool left it; every new slot still
                 ' needs its Subject array.
-                ReDim Preserve model.Pool(model.Deriv.Ind)
-                For k = 0 To model.Deriv.Ind
+                ReDim Preserve model.Pool(model.Deriv.Index)
+                For k = 0 To model.Deriv.Index
                     ReDim Preserve model.Pool(k).Subject(3)
                 Next k
                 ModelSetup.LoadSolutionVector(0, 0, model, panel)
@@ -97,9 +97,9 @@ Namespace Charting
                 ' The candidate slot sits just past the population. With NumInd = 10, ns = 11,
                 ' Deriv.Ind = 12 and the pool runs 0..12.
                 ns = model.DE.NumInd + 1
-                model.Deriv.Ind = ns + 1
-                ReDim Preserve model.Pool(model.Deriv.Ind)
-                For k = 0 To model.Deriv.Ind
+                model.Deriv.Index = ns + 1
+                ReDim Preserve model.Pool(model.Deriv.Index)
+                For k = 0 To model.Deriv.Index
                     ReDim Preserve model.Pool(k).Subject(3)
                 Next k
                 'the setting of no of pools for differential evolution
@@ -136,7 +136,7 @@ Namespace Charting
                             tIndex = tIndexSave
                             ReDim ug(model.GR(iEffect).NumGUDiag, model.GR(iEffect).NumGUDiag)
                             For iTerm = 1 To model.GR(iEffect).NumGU
-                                If model.GR(iEffect).GU(iTerm).NumTrms = 1 Then
+                                If model.GR(iEffect).Guids(iTerm).NumTrms = 1 Then
                                     If model.InFlag = 0 Then
                                         ' The variance is drawn uniformly in [0, S2). ParmG keeps
                                         ' the value from TransformParameter(2, 1), and ug keeps it
@@ -148,18 +148,18 @@ Namespace Charting
                                         trial = model.Pool(ns).TmU2(tIndex)
                                     End If
                                     trial = TermTestBuilder.TransformParameter(2, 1, trial)
-                                    y1 = model.GR(iEffect).GU(iTerm).Trm(1).GUid
-                                    model.Pool(ns).GR(iEffect).Grp(iLevel).ParmG(y1) = trial
+                                    y1 = model.GR(iEffect).Guids(iTerm).Terms2(1).GUid
+                                    model.Pool(ns).GR(iEffect).Groups(iLevel).ParmG(y1) = trial
                                     ug(y1, y1) = TermTestBuilder.TransformParameter(2, 0, trial)
                                 End If
                             Next iTerm
                             If model.GR(iEffect).OffDiag = 1 Then
                                 For iTerm = 1 To model.GR(iEffect).NumGU
-                                    If model.GR(iEffect).GU(iTerm).NumTrms = 2 Then
-                                        y1 = model.GR(iEffect).GU(iTerm).Trm(1).GUid
-                                        y2 = model.GR(iEffect).GU(iTerm).Trm(2).GUid
-                                        Var1 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ns).GR(iEffect).Grp(iLevel).ParmG(y1))
-                                        Var2 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ns).GR(iEffect).Grp(iLevel).ParmG(y2))
+                                    If model.GR(iEffect).Guids(iTerm).NumTrms = 2 Then
+                                        y1 = model.GR(iEffect).Guids(iTerm).Terms2(1).GUid
+                                        y2 = model.GR(iEffect).Guids(iTerm).Terms2(2).GUid
+                                        Var1 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ns).GR(iEffect).Groups(iLevel).ParmG(y1))
+                                        Var2 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ns).GR(iEffect).Groups(iLevel).ParmG(y2))
                                         ' The covariance bound is the square root of the variance
                                         ' product. Var1 = 4 and Var2 = 9 give 6, so draws fall in
                                         ' [0, 1.5) when CorrPositive is set and in (-1.5, 1.5)
@@ -172,7 +172,7 @@ Namespace Charting
                                                 tIndex = tIndex + 1
                                                 trial = model.Pool(ns).TmU2(tIndex)
                                             End If
-                                            model.Pool(ns).GR(iEffect).Grp(iLevel).ParmG(iTerm) = TermTestBuilder.TransformParameter(4, 1, trial)
+                                            model.Pool(ns).GR(iEffect).Groups(iLevel).ParmG(iTerm) = TermTestBuilder.TransformParameter(4, 1, trial)
                                         Else
                                             If model.InFlag = 0 Then
                                                 trial = (MersenneRandom.NextDouble() - 0.5) * 2
@@ -181,7 +181,7 @@ Namespace Charting
                                                 tIndex = tIndex + 1
                                                 trial = model.Pool(ns).TmU2(tIndex)
                                             End If
-                                            model.Pool(ns).GR(iEffect).Grp(iLevel).ParmG(iTerm) = TermTestBuilder.TransformParameter(3, 1, trial)
+                                            model.Pool(ns).GR(iEffect).Groups(iLevel).ParmG(iTerm) = TermTestBuilder.TransformParameter(3, 1, trial)
                                         End If
                                         ' ug takes the untransformed covariance draw.
                                         ug(y1, y2) = trial
@@ -189,23 +189,23 @@ Namespace Charting
                                     End If
                                 Next iTerm
                             End If
-                            model.Pool(ns).GR(iEffect).Grp(iLevel).GOkay = 1
+                            model.Pool(ns).GR(iEffect).Groups(iLevel).GOkay = 1
                             If model.GR(iEffect).OffDiag = 1 Then
                                 ' A negative u1 from the inversion rejects this draw. The whole
                                 ' candidate is marked bad, and the next try may redraw.
                                 MatrixOps.InvertWithRankCheck(0, ug, qq, model.GR(iEffect).NumGUDiag, u1, v1, model.Azero)
                                 If u1 < 0 Then
-                                    model.Pool(ns).GR(iEffect).Grp(iLevel).GOkay = 0
+                                    model.Pool(ns).GR(iEffect).Groups(iLevel).GOkay = 0
                                     model.Pool(ns).GOkay = 0
                                 End If
                             End If
-                            If model.Pool(ns).GR(iEffect).Grp(iLevel).GOkay = 1 Then
+                            If model.Pool(ns).GR(iEffect).Groups(iLevel).GOkay = 1 Then
                                 Exit For
                             End If
                         Next iTry
                         ' The candidate is not dropped once tries run out; it is still evaluated
                         ' with GOkay = 0.
-                        If model.Pool(ns).GR(iEffect).Grp(iLevel).GOkay = 0 Then
+                        If model.Pool(ns).GR(iEffect).Groups(iLevel).GOkay = 0 Then
                             model.Pool(ns).GOkay = 0
                         End If
                     Next iLevel
@@ -214,19 +214,19 @@ Namespace Charting
                 ' FactorPoolMatrices reports ROKay = 1.
                 For iTry = 1 To model.NumGReTries
                     For iEffect = 1 To model.NumRepeated
-                        For ma1 = 1 To model.Pool(ns).ParmR(iEffect).NGrps
-                            model.Pool(ns).ParmR(iEffect).Grp(ma1).RDimension = model.NTmU
-                            For iComp = 1 To model.Pool(ns).ParmR(iEffect).Grp(ma1).NDiag
+                        For ma1 = 1 To model.Pool(ns).ParmR(iEffect).NumGroups
+                            model.Pool(ns).ParmR(iEffect).Groups(ma1).RDimension = model.NTmU
+                            For iComp = 1 To model.Pool(ns).ParmR(iEffect).Groups(ma1).NDiag
                                 If model.InFlag = 0 Then
                                     trial = MersenneRandom.NextDouble() * model.S2
                                 Else
                                     tIndex = tIndex + 1
                                     trial = model.Pool(ns).TmU2(tIndex)
                                 End If
-                                model.Pool(ns).ParmR(iEffect).Grp(ma1).Diag(iComp) = TermTestBuilder.TransformParameter(2, 1, trial)
+                                model.Pool(ns).ParmR(iEffect).Groups(ma1).Diag(iComp) = TermTestBuilder.TransformParameter(2, 1, trial)
                             Next iComp
                             If model.CorrPositive <> 0 Then
-                                For iComp = 1 To model.Pool(ns).ParmR(iEffect).Grp(ma1).NCorr
+                                For iComp = 1 To model.Pool(ns).ParmR(iEffect).Groups(ma1).NCorr
                                     If model.InFlag = 0 Then
                                         ' Correlations are drawn in [0, 1) when CorrPositive is
                                         ' set and in [-1, 1) otherwise, with transform codes 1 and
@@ -236,20 +236,20 @@ Namespace Charting
                                         tIndex = tIndex + 1
                                         trial = model.Pool(ns).TmU2(tIndex)
                                     End If
-                                    model.Pool(ns).ParmR(iEffect).Grp(ma1).Corr(iComp) = TermTestBuilder.TransformParameter(1, 1, trial)
+                                    model.Pool(ns).ParmR(iEffect).Groups(ma1).Corr(iComp) = TermTestBuilder.TransformParameter(1, 1, trial)
                                 Next iComp
                             Else
-                                For iComp = 1 To model.Pool(ns).ParmR(iEffect).Grp(ma1).NCorr
+                                For iComp = 1 To model.Pool(ns).ParmR(iEffect).Groups(ma1).NCorr
                                     If model.InFlag = 0 Then
                                         trial = (MersenneRandom.NextDouble() - 0.5) * 2
                                     Else
                                         tIndex = tIndex + 1
                                         trial = model.Pool(ns).TmU2(tIndex)
                                     End If
-                                    model.Pool(ns).ParmR(iEffect).Grp(ma1).Corr(iComp) = TermTestBuilder.TransformParameter(0, 1, trial)
+                                    model.Pool(ns).ParmR(iEffect).Groups(ma1).Corr(iComp) = TermTestBuilder.TransformParameter(0, 1, trial)
                                 Next iComp
                             End If
-                            ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(ns).ParmR(iEffect).Grp(ma1), model.NTmU, model.TmU)
+                            ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(ns).ParmR(iEffect).Groups(ma1), model.NTmU, model.TmU)
                         Next ma1
                     Next iEffect
                     TermTestBuilder.FactorPoolMatrices(model.Pool(ns))
@@ -328,42 +328,42 @@ Namespace Charting
                                 count = swav
                                 ReDim ug(model.GR(iEffect).NumGUDiag, model.GR(iEffect).NumGUDiag)
                                 For iTerm = 1 To model.GR(iEffect).NumGU
-                                    If model.GR(iEffect).GU(iTerm).NumTrms = 1 Then
+                                    If model.GR(iEffect).Guids(iTerm).NumTrms = 1 Then
                                         count = count + 1
                                         If MersenneRandom.NextDouble() < model.DE.Mutate Or count = ParmOne Then
-                                            Var1 = model.Pool(ipRan1).GR(iEffect).Grp(iLevel).ParmG(iTerm)
-                                            Var2 = model.Pool(ipRan2).GR(iEffect).Grp(iLevel).ParmG(iTerm)
-                                            Var3 = model.Pool(ipRan3).GR(iEffect).Grp(iLevel).ParmG(iTerm)
+                                            Var1 = model.Pool(ipRan1).GR(iEffect).Groups(iLevel).ParmG(iTerm)
+                                            Var2 = model.Pool(ipRan2).GR(iEffect).Groups(iLevel).ParmG(iTerm)
+                                            Var3 = model.Pool(ipRan3).GR(iEffect).Groups(iLevel).ParmG(iTerm)
                                             ' Trial = base + Inheritance * (difference). For
                                             ' example, 0.5 + 0.8 * (0.9 - 0.4) = 0.9.
                                             trial = Var1 + rate * (Var2 - Var3)
                                         Else
-                                            trial = model.Pool(ip).GR(iEffect).Grp(iLevel).ParmG(iTerm)
+                                            trial = model.Pool(ip).GR(iEffect).Groups(iLevel).ParmG(iTerm)
                                         End If
-                                        model.Pool(0).GR(iEffect).Grp(iLevel).ParmG(iTerm) = trial
-                                        y1 = model.GR(iEffect).GU(iTerm).Trm(1).GUid
+                                        model.Pool(0).GR(iEffect).Groups(iLevel).ParmG(iTerm) = trial
+                                        y1 = model.GR(iEffect).Guids(iTerm).Terms2(1).GUid
                                         ug(y1, y1) = TermTestBuilder.TransformParameter(2, 0, trial)
                                     End If
                                 Next iTerm
                                 If model.GR(iEffect).OffDiag = 1 Then
                                     For iTerm = 1 To model.GR(iEffect).NumGU
-                                        If model.GR(iEffect).GU(iTerm).NumTrms = 2 Then
-                                            y1 = model.GR(iEffect).GU(iTerm).Trm(1).GUid
-                                            y2 = model.GR(iEffect).GU(iTerm).Trm(2).GUid
-                                            Var1 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ip).GR(iEffect).Grp(iLevel).ParmG(y1))
-                                            Var2 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ip).GR(iEffect).Grp(iLevel).ParmG(y2))
+                                        If model.GR(iEffect).Guids(iTerm).NumTrms = 2 Then
+                                            y1 = model.GR(iEffect).Guids(iTerm).Terms2(1).GUid
+                                            y2 = model.GR(iEffect).Guids(iTerm).Terms2(2).GUid
+                                            Var1 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ip).GR(iEffect).Groups(iLevel).ParmG(y1))
+                                            Var2 = TermTestBuilder.TransformParameter(2, 0, model.Pool(ip).GR(iEffect).Groups(iLevel).ParmG(y2))
                                             Cov = System.Math.Sqrt(System.Math.Abs(Var1 * Var2))
                                             ' When either variance is zero the covariance is
                                             ' forced to 0 and count does not advance.
                                             If Cov > 0 Then
                                                 count = count + 1
                                                 If MersenneRandom.NextDouble() < model.DE.Mutate Or count = ParmOne Then
-                                                    Var1 = model.Pool(ipRan1).GR(iEffect).Grp(iLevel).ParmG(iTerm)
-                                                    Var2 = model.Pool(ipRan2).GR(iEffect).Grp(iLevel).ParmG(iTerm)
-                                                    Var3 = model.Pool(ipRan3).GR(iEffect).Grp(iLevel).ParmG(iTerm)
+                                                    Var1 = model.Pool(ipRan1).GR(iEffect).Groups(iLevel).ParmG(iTerm)
+                                                    Var2 = model.Pool(ipRan2).GR(iEffect).Groups(iLevel).ParmG(iTerm)
+                                                    Var3 = model.Pool(ipRan3).GR(iEffect).Groups(iLevel).ParmG(iTerm)
                                                     trial = Var1 + rate * (Var2 - Var3)
                                                 Else
-                                                    trial = model.Pool(0).GR(iEffect).Grp(iLevel).ParmG(iTerm)
+                                                    trial = model.Pool(0).GR(iEffect).Groups(iLevel).ParmG(iTerm)
                                                 End If
                                             Else
                                                 trial = 0
@@ -374,25 +374,25 @@ Namespace Charting
                                             If System.Math.Abs(trial) > Cov Then
                                                 trial = System.Math.Sign(trial) * Cov * MersenneRandom.NextDouble()
                                             End If
-                                            model.Pool(0).GR(iEffect).Grp(iLevel).ParmG(iTerm) = trial
+                                            model.Pool(0).GR(iEffect).Groups(iLevel).ParmG(iTerm) = trial
                                             ug(y1, y2) = trial
                                             ug(y2, y1) = ug(y1, y2)
                                         End If
                                     Next iTerm
                                 End If
-                                model.Pool(0).GR(iEffect).Grp(iLevel).GOkay = 1
+                                model.Pool(0).GR(iEffect).Groups(iLevel).GOkay = 1
                                 If model.GR(iEffect).OffDiag = 1 Then
                                     MatrixOps.InvertWithRankCheck(0, ug, qq, model.GR(iEffect).NumGUDiag, u1, v1, model.Azero)
                                     If u1 < 0 Then
-                                        model.Pool(0).GR(iEffect).Grp(iLevel).GOkay = 0
+                                        model.Pool(0).GR(iEffect).Groups(iLevel).GOkay = 0
                                         model.Pool(0).GOkay = 0
                                     End If
                                 End If
-                                If model.Pool(0).GR(iEffect).Grp(iLevel).GOkay = 1 Then
+                                If model.Pool(0).GR(iEffect).Groups(iLevel).GOkay = 1 Then
                                     Exit For
                                 End If
                             Next iTry
-                            If model.Pool(0).GR(iEffect).Grp(iLevel).GOkay = 0 Then
+                            If model.Pool(0).GR(iEffect).Groups(iLevel).GOkay = 0 Then
                                 model.Pool(0).GOkay = 0
                             End If
                         Next iLevel
@@ -404,33 +404,33 @@ Namespace Charting
                     For iTry = 1 To model.NumGReTries
                         count = swav
                         For iEffect = 1 To model.NumRepeated
-                            For ma1 = 1 To model.Pool(ip).ParmR(iEffect).NGrps
-                                model.Pool(ip).ParmR(iEffect).Grp(ma1).RDimension = model.NTmU
-                                For iComp = 1 To model.Pool(ip).ParmR(iEffect).Grp(ma1).NDiag
+                            For ma1 = 1 To model.Pool(ip).ParmR(iEffect).NumGroups
+                                model.Pool(ip).ParmR(iEffect).Groups(ma1).RDimension = model.NTmU
+                                For iComp = 1 To model.Pool(ip).ParmR(iEffect).Groups(ma1).NDiag
                                     count = count + 1
                                     If MersenneRandom.NextDouble() < model.DE.Mutate Or count = ParmOne Then
-                                        Var1 = model.Pool(ipRan1).ParmR(iEffect).Grp(ma1).Diag(iComp)
-                                        Var2 = model.Pool(ipRan2).ParmR(iEffect).Grp(ma1).Diag(iComp)
-                                        Var3 = model.Pool(ipRan3).ParmR(iEffect).Grp(ma1).Diag(iComp)
+                                        Var1 = model.Pool(ipRan1).ParmR(iEffect).Groups(ma1).Diag(iComp)
+                                        Var2 = model.Pool(ipRan2).ParmR(iEffect).Groups(ma1).Diag(iComp)
+                                        Var3 = model.Pool(ipRan3).ParmR(iEffect).Groups(ma1).Diag(iComp)
                                         trial = Var1 + rate * (Var2 - Var3)
                                     Else
-                                        trial = model.Pool(ip).ParmR(iEffect).Grp(ma1).Diag(iComp)
+                                        trial = model.Pool(ip).ParmR(iEffect).Groups(ma1).Diag(iComp)
                                     End If
-                                    model.Pool(0).ParmR(iEffect).Grp(ma1).Diag(iComp) = trial
+                                    model.Pool(0).ParmR(iEffect).Groups(ma1).Diag(iComp) = trial
                                 Next iComp
-                                For iComp = 1 To model.Pool(ip).ParmR(iEffect).Grp(ma1).NCorr
+                                For iComp = 1 To model.Pool(ip).ParmR(iEffect).Groups(ma1).NCorr
                                     count = count + 1
                                     If MersenneRandom.NextDouble() < model.DE.Mutate Or count = ParmOne Then
-                                        Var1 = model.Pool(ipRan1).ParmR(iEffect).Grp(ma1).Corr(iComp)
-                                        Var2 = model.Pool(ipRan2).ParmR(iEffect).Grp(ma1).Corr(iComp)
-                                        Var3 = model.Pool(ipRan3).ParmR(iEffect).Grp(ma1).Corr(iComp)
+                                        Var1 = model.Pool(ipRan1).ParmR(iEffect).Groups(ma1).Corr(iComp)
+                                        Var2 = model.Pool(ipRan2).ParmR(iEffect).Groups(ma1).Corr(iComp)
+                                        Var3 = model.Pool(ipRan3).ParmR(iEffect).Groups(ma1).Corr(iComp)
                                         trial = Var1 + rate * (Var2 - Var3)
                                     Else
-                                        trial = model.Pool(ip).ParmR(iEffect).Grp(ma1).Corr(iComp)
+                                        trial = model.Pool(ip).ParmR(iEffect).Groups(ma1).Corr(iComp)
                                     End If
-                                    model.Pool(0).ParmR(iEffect).Grp(ma1).Corr(iComp) = trial
+                                    model.Pool(0).ParmR(iEffect).Groups(ma1).Corr(iComp) = trial
                                 Next iComp
-                                ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(0).ParmR(iEffect).Grp(ma1), model.NTmU, model.TmU)
+                                ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(0).ParmR(iEffect).Groups(ma1), model.NTmU, model.TmU)
                             Next ma1
                         Next iEffect
                         TermTestBuilder.FactorPoolMatrices(model.Pool(0))

@@ -54,12 +54,12 @@ Namespace Charting
                         Next row
                     Case Else
                         For row = 1 To numObs
-                            tmiRow = model.Subject(subjectIndex).Tmi(row)
+                            tmiRow = model.Subject(subjectIndex).TimeIndices(row)
                             permRow = model.Subject(subjectIndex).Perm(row)
                             ' Only the upper triangle is built; the mirror step below fills the
                             ' lower one.
                             For col = row To numObs
-                                tmiCol = model.Subject(subjectIndex).Tmi(col)
+                                tmiCol = model.Subject(subjectIndex).TimeIndices(col)
                                 permCol = model.Subject(subjectIndex).Perm(col)
                                 ' Observations in different Perm blocks keep a zero entry, so dMat
                                 ' is block diagonal by Perm.
@@ -70,14 +70,14 @@ Namespace Charting
                                     ' parameter held by several slots gets each share.
                                     For rep = 1 To model.NumRepeated
                                         grpIndex = model.Pool(poolIndex).Perm(permRow).Group(rep)
-                                        If iParm = model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).Parm(1).PListId Then
-                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).D(0, 1)
+                                        If iParm = model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).Parm(1).PListId Then
+                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).DMatrix(0, 1)
                                         End If
-                                        If iParm = model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).Parm(2).PListId Then
-                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).D(0, 2)
+                                        If iParm = model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).Parm(2).PListId Then
+                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).DMatrix(0, 2)
                                         End If
-                                        If iParm = model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).Parm(3).PListId Then
-                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).D(0, 3)
+                                        If iParm = model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).Parm(3).PListId Then
+                                            dMat(row, col) = dMat(row, col) + model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).DMatrix(0, 3)
                                         End If
                                     Next rep
                                 End If
@@ -105,7 +105,7 @@ Namespace Charting
                     notSame = 0
                     If model.PList(iParm).CType_Renamed = model.PList(jParm).CType_Renamed Then
                         If model.PList(iParm).Component = model.PList(jParm).Component Then
-                            If model.PList(iParm).grp = model.PList(jParm).grp Then
+                            If model.PList(iParm).Group = model.PList(jParm).Group Then
                             Else
                                 notSame = 1
                             End If
@@ -122,10 +122,10 @@ Namespace Charting
                         If model.PList(iParm).CType_Renamed = 0 Then
                         Else
                             For row = 1 To numObs
-                                tmiRow = model.Subject(subjectIndex).Tmi(row)
+                                tmiRow = model.Subject(subjectIndex).TimeIndices(row)
                                 permRow = model.Subject(subjectIndex).Perm(row)
                                 For col = row To numObs
-                                    tmiCol = model.Subject(subjectIndex).Tmi(col)
+                                    tmiCol = model.Subject(subjectIndex).TimeIndices(col)
                                     permCol = model.Subject(subjectIndex).Perm(col)
                                     If permRow <> permCol Then
                                     Else
@@ -134,10 +134,10 @@ Namespace Charting
                                             ' All slot pairs (k1, k2) that match (iParm, jParm)
                                             ' are summed from D(k1, k2).
                                             For k1 = 1 To 3
-                                                If iParm = model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).Parm(k1).PListId Then
+                                                If iParm = model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).Parm(k1).PListId Then
                                                     For k2 = 1 To 3
-                                                        If jParm = model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).Parm(k2).PListId Then
-                                                            d2Mat(row, col) = d2Mat(row, col) + model.Pool(poolIndex).ParmR(rep).Grp(grpIndex).ViiDetails(row, col).D(k1, k2)
+                                                        If jParm = model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).Parm(k2).PListId Then
+                                                            d2Mat(row, col) = d2Mat(row, col) + model.Pool(poolIndex).ParmR(rep).Groups(grpIndex).ViiDetails(row, col).DMatrix(k1, k2)
                                                         End If
                                                     Next k2
                                                 End If

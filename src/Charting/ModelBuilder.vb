@@ -165,7 +165,7 @@ Module ModelBuilder
              sub1 = sub1 + 1
              d.Mdl.Combo(combo).Subject(sub1).Col = col
              If fromSheet = 0 Then
-                Call ApplyCovarianceAdjustment(d.Mdl.NumRows, m, d.Mdl.grp(i).VcLower, d.Mdl.Combo(combo).Subject(sub1).Y)
+                Call ApplyCovarianceAdjustment(d.Mdl.NumRows, m, d.Mdl.Groups(i).VcLower, d.Mdl.Combo(combo).Subject(sub1).Y)
              Else
                 ReDim d.Mdl.Combo(d.Combo).Subject(sub1).Y(d.Mdl.NumRows)
                 For j = 1 To d.Mdl.NumRows
@@ -309,9 +309,9 @@ Module ModelBuilder
        End Select
 
        'Defines the variance components for each group.
-       ReDim d.Mdl.grp(d.Mdl.NumVCGrps)
+       ReDim d.Mdl.Groups(d.Mdl.NumVCGrps)
        For g = 1 To d.Mdl.NumVCGrps
-          ReDim d.Mdl.grp(g).Vc(d.Mdl.NumRows, d.Mdl.NumRows)
+          ReDim d.Mdl.Groups(g).VarianceCovariance(d.Mdl.NumRows, d.Mdl.NumRows)
        Next g
        ' Values of 0 or 1 build the matrix from panel entries; larger values read a full matrix
        ' from the sheet.
@@ -333,7 +333,7 @@ Module ModelBuilder
                    ind = i
                 End If
                 For row = 1 To d.Mdl.NumRows
-                   d.Mdl.grp(g).Vc(row, row) = var(ind)
+                   d.Mdl.Groups(g).VarianceCovariance(row, row) = var(ind)
                 Next row
              Next g
           Case 1
@@ -361,22 +361,22 @@ Module ModelBuilder
                 For row = 1 To d.Mdl.NumRows
                    Select Case row
                    Case Is = 1
-                      d.Mdl.grp(g).Vc(row, row) = var(ind)
+                      d.Mdl.Groups(g).VarianceCovariance(row, row) = var(ind)
                    Case Is = d.Mdl.NumRows
-                      d.Mdl.grp(g).Vc(row, row) = s2(ind2)
+                      d.Mdl.Groups(g).VarianceCovariance(row, row) = s2(ind2)
                    Case Else
-                      delta = d.Mdl.Tm(1) - d.Mdl.Tm(d.Mdl.NumRows)
+                      delta = d.Mdl.TimeValues(1) - d.Mdl.TimeValues(d.Mdl.NumRows)
                       ' When the first and last times coincide no line can be drawn, and interior
                       ' rows take the first variance.
                       If delta <> 0 Then
                          ' Interior variances lie on a straight line in time through the first and
                          ' last variances. With times 0, 1, 2, 4, first variance 4 and last 8:
                          ' slope 1, intercept 4, so times 1 and 2 get 5 and 6.
-                         Dim slope As Double = (var(ind) - s2(ind2)) / (d.Mdl.Tm(1) - d.Mdl.Tm(d.Mdl.NumRows))
-                         Dim Int1 As Double = var(ind) - slope * d.Mdl.Tm(1)
-                         d.Mdl.grp(g).Vc(row, row) = Int1 + slope * d.Mdl.Tm(row)
+                         Dim slope As Double = (var(ind) - s2(ind2)) / (d.Mdl.TimeValues(1) - d.Mdl.TimeValues(d.Mdl.NumRows))
+                         Dim Int1 As Double = var(ind) - slope * d.Mdl.TimeValues(1)
+                         d.Mdl.Groups(g).VarianceCovariance(row, row) = Int1 + slope * d.Mdl.TimeValues(row)
                       Else
-                         d.Mdl.grp(g).Vc(row, row) = var(ind)
+                         d.Mdl.Groups(g).VarianceCovariance(row, row) = var(ind)
                       End If
                    End Select
                 Next row
@@ -399,7 +399,7 @@ Module ModelBuilder
                    Else
                       ind = col
                    End If
-                   d.Mdl.grp(g).Vc(row, row) = var(ind)
+                   d.Mdl.Groups(g).VarianceCovariance(row, row) = var(ind)
                 Next row
              Next g
           End Select
@@ -430,12 +430,12 @@ Module ModelBuilder
                       For col = row + 1 To d.Mdl.NumRows
                          ' Pairs whose times both fall at or before the cutoff t get the first
                          ' correlation; any pair reaching past it gets the second.
-                         If d.Mdl.Tm(row) <= t And d.Mdl.Tm(col) <= t Then
-                            d.Mdl.grp(g).Vc(row, col) = s3
-                            d.Mdl.grp(g).Vc(col, row) = s3
+                         If d.Mdl.TimeValues(row) <= t And d.Mdl.TimeValues(col) <= t Then
+                            d.Mdl.Groups(g).VarianceCovariance(row, col) = s3
+                            d.Mdl.Groups(g).VarianceCovariance(col, row) = s3
                          Else
-                            d.Mdl.grp(g).Vc(row, col) = s4
-                            d.Mdl.grp(g).Vc(col, row) = s4
+                            d.Mdl.Groups(g).VarianceCovariance(row, col) = s4
+                            d.Mdl.Groups(g).VarianceCovariance(col, row) = s4
                          End If
                       Next col
                    Next row
@@ -460,21 +460,21 @@ Module ModelBuilder
                    End If
                    For row = 1 To d.Mdl.NumRows
                       For col = row + 1 To d.Mdl.NumRows
-                         If d.Mdl.Tm(row) <= t And d.Mdl.Tm(col) <= t Then
+                         If d.Mdl.TimeValues(row) <= t And d.Mdl.TimeValues(col) <= t Then
                             ' Inside the cutoff the correlation decays with the time gap, e.g. 0.5
                             ' at times 1 and 3 gives 0.5 ^ 2 = 0.25. A zero gap keeps the plain
                             ' value rather than 0.5 ^ 0 = 1.
-                            dist = Math.Abs(d.Mdl.Tm(row) - d.Mdl.Tm(col))
+                            dist = Math.Abs(d.Mdl.TimeValues(row) - d.Mdl.TimeValues(col))
                             If dist = 0 Then
-                               d.Mdl.grp(g).Vc(row, col) = s3
-                               d.Mdl.grp(g).Vc(col, row) = s3
+                               d.Mdl.Groups(g).VarianceCovariance(row, col) = s3
+                               d.Mdl.Groups(g).VarianceCovariance(col, row) = s3
                             Else
-                               d.Mdl.grp(g).Vc(row, col) = s3 ^ dist
-                               d.Mdl.grp(g).Vc(col, row) = s3 ^ dist
+                               d.Mdl.Groups(g).VarianceCovariance(row, col) = s3 ^ dist
+                               d.Mdl.Groups(g).VarianceCovariance(col, row) = s3 ^ dist
                             End If
                          Else
-                            d.Mdl.grp(g).Vc(row, col) = s4
-                            d.Mdl.grp(g).Vc(col, row) = s4
+                            d.Mdl.Groups(g).VarianceCovariance(row, col) = s4
+                            d.Mdl.Groups(g).VarianceCovariance(col, row) = s4
                          End If
                       Next col
                    Next row
@@ -495,8 +495,8 @@ Module ModelBuilder
                          Else
                             s3 = var(k)
                          End If
-                         d.Mdl.grp(g).Vc(row, col) = s3
-                         d.Mdl.grp(g).Vc(col, row) = s3
+                         d.Mdl.Groups(g).VarianceCovariance(row, col) = s3
+                         d.Mdl.Groups(g).VarianceCovariance(col, row) = s3
                       Next col
                    Next row
                 Next g
@@ -507,13 +507,13 @@ Module ModelBuilder
              ' correlations, never for the sheet-read matrix.
              For g = 1 To d.Mdl.NumVCGrps
                 For row = 1 To d.Mdl.NumRows
-                   s3 = Math.Sqrt(Math.Abs(d.Mdl.grp(g).Vc(row, row)))
+                   s3 = Math.Sqrt(Math.Abs(d.Mdl.Groups(g).VarianceCovariance(row, row)))
                    ' A zero variance leaves that row's correlations unscaled.
                    If s3 > 0 Then
                       For col = row + 1 To d.Mdl.NumRows
-                         s4 = Math.Sqrt(Math.Abs(d.Mdl.grp(g).Vc(col, col)))
-                         d.Mdl.grp(g).Vc(row, col) = d.Mdl.grp(g).Vc(row, col) * s3 * s4
-                         d.Mdl.grp(g).Vc(col, row) = d.Mdl.grp(g).Vc(row, col)
+                         s4 = Math.Sqrt(Math.Abs(d.Mdl.Groups(g).VarianceCovariance(col, col)))
+                         d.Mdl.Groups(g).VarianceCovariance(row, col) = d.Mdl.Groups(g).VarianceCovariance(row, col) * s3 * s4
+                         d.Mdl.Groups(g).VarianceCovariance(col, row) = d.Mdl.Groups(g).VarianceCovariance(row, col)
                       Next col
                    End If
                 Next row
@@ -548,8 +548,8 @@ Module ModelBuilder
                          Exit Sub
                       End If
                    End If
-                   d.Mdl.grp(g).Vc(ind, rd) = val1
-                   d.Mdl.grp(g).Vc(rd, ind) = val1
+                   d.Mdl.Groups(g).VarianceCovariance(ind, rd) = val1
+                   d.Mdl.Groups(g).VarianceCovariance(rd, ind) = val1
                 Next ind
              Next rd
           Next g
@@ -573,8 +573,8 @@ Module ModelBuilder
                 For col = row To d.Mdl.NumRows
                    ' A shared random-intercept variance is added to every element, diagonal
                    ' included, e.g. 2 added to variances 4 and covariance 1 gives 6 and 3.
-                   d.Mdl.grp(g).Vc(row, col) = d.Mdl.grp(g).Vc(row, col) + var(ind)
-                   d.Mdl.grp(g).Vc(col, row) = d.Mdl.grp(g).Vc(row, col)
+                   d.Mdl.Groups(g).VarianceCovariance(row, col) = d.Mdl.Groups(g).VarianceCovariance(row, col) + var(ind)
+                   d.Mdl.Groups(g).VarianceCovariance(col, row) = d.Mdl.Groups(g).VarianceCovariance(row, col)
                 Next col
              Next row
           Next g
@@ -582,11 +582,11 @@ Module ModelBuilder
        For g = 1 To d.Mdl.NumVCGrps
           ' VcLower produced here is what BuildSubjectData passes to ApplyCovarianceAdjustment, so
           ' this must run before subjects are generated.
-          Call MatrixMath.ComputeInverse(d.Mdl.NumRows, d.Mdl.grp(g).Vc, _
-                          d.Mdl.grp(g).VcLower, d.Azero, d.Mdl.grp(g).SignDet, _
-                          d.Mdl.grp(g).LogDet, d.Mdl.grp(g).CantCompute)
+          Call MatrixMath.ComputeInverse(d.Mdl.NumRows, d.Mdl.Groups(g).VarianceCovariance, _
+                          d.Mdl.Groups(g).VcLower, d.Azero, d.Mdl.Groups(g).SignDet, _
+                          d.Mdl.Groups(g).LogDet, d.Mdl.Groups(g).CantCompute)
           ' Any group failing stops setup so no simulation draws from an unusable matrix.
-          If d.Mdl.grp(g).CantCompute Then
+          If d.Mdl.Groups(g).CantCompute Then
              d.FormError = "Elements of the Variance-Covariance can not form a positive definite matrix."
              Exit Sub
           End If

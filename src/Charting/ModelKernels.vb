@@ -22,21 +22,21 @@ Module ModelKernels
             Case 1 'Just Testing means
                 'just test the mean
                 '    B_hat = f(jg1)*beta = l.beta
-                Type_Model.Terms(TermId).Test(J, Gk_grp).L.Nrows = 1
-                Type_Model.Terms(TermId).Test(J, Gk_grp).L.NCols = Type_Model.NumXs
+                Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.Nrows = 1
+                Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.NCols = Type_Model.NumXs
                 'Let L be an Nhyp X Numxs matrix
                 'j indexes rows and  df indexes columns
-                ReDim Type_Model.Terms(TermId).Test(J, Gk_grp).L.X(Type_Model.Terms(TermId).Test(J, Gk_grp).L.Nrows, Type_Model.Terms(TermId).Test(J, Gk_grp).L.NCols)
+                ReDim Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.XMatrix(Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.Nrows, Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.NCols)
                 For I = 1 To Numdf
                     ipr1 = Type_Model.Terms(TermId).DegreesOfFreedom(I)
                     GL_Offset = 1 'Note GL_Coeff is a single point
-                    TermTestBuilder.AddScaledRow(GL_Point(I), 1, GL_Offset, Type_Model.Terms(TermId).Test(J, Gk_grp).L, Type_Model.DegreesOfFreedom(ipr1).LSMean(Gk_grp).L)
+                    TermTestBuilder.AddScaledRow(GL_Point(I), 1, GL_Offset, Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail, Type_Model.DegreesOfFreedom(ipr1).LSMean(Gk_grp).LinearDetail)
                 Next I
 
             Case 2 'Testing the contrast between two means
                 'Testing the difference between two factor level means
-                iI1 = Type_Model.Terms(TermId).TestInfo.V1
-                iI2 = Type_Model.Terms(TermId).TestInfo.V2
+                iI1 = Type_Model.Terms(TermId).TestInfo.Variable1
+                iI2 = Type_Model.Terms(TermId).TestInfo.Variable2
                 Level2 = Type_Model.Terms(TermId).TestInfo.Level2
                 IV1 = Type_Model.Terms(TermId).VarId(iI1)
                 NumLevels1 = Type_Model.Terms(TermId).VarInfo.NumLevels
@@ -61,12 +61,12 @@ Module ModelKernels
                         GL_Point(I1) = GL_Temp(Type_Model.DegreesOfFreedom(Type_Model.Terms(TermId).DegreesOfFreedom(I1)).Lvl(iI1))
                     End If
                 Next I1
-                Type_Model.Terms(TermId).Test(J, Gk_grp).L.Nrows = 1
-                Type_Model.Terms(TermId).Test(J, Gk_grp).L.NCols = Type_Model.NumXs
-                ReDim Type_Model.Terms(TermId).Test(J, Gk_grp).L.X(Type_Model.Terms(TermId).Test(J, Gk_grp).L.Nrows, Type_Model.Terms(TermId).Test(J, Gk_grp).L.NCols)
+                Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.Nrows = 1
+                Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.NCols = Type_Model.NumXs
+                ReDim Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.XMatrix(Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.Nrows, Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail.NCols)
                 For I = 1 To Numdf
                     GL_Offset = 1 'Note GL_Coeff is a single point
-                    TermTestBuilder.AddScaledRow(GL_Point(I), 1, GL_Offset, Type_Model.Terms(TermId).Test(J, Gk_grp).L, Type_Model.DegreesOfFreedom(Type_Model.Terms(TermId).DegreesOfFreedom(I)).LSMean(Gk_grp).L)
+                    TermTestBuilder.AddScaledRow(GL_Point(I), 1, GL_Offset, Type_Model.Terms(TermId).Test(J, Gk_grp).LinearDetail, Type_Model.DegreesOfFreedom(Type_Model.Terms(TermId).DegreesOfFreedom(I)).LSMean(Gk_grp).LinearDetail)
                 Next I
         End Select 'taking the linear transformation of the LSMean -- L_s
 
@@ -109,8 +109,8 @@ Module ModelKernels
         Dim Diag, DiagRow, DiagCol, Corr_value, VMult, VPower, RHolder As Double
 
         For i_var = 1 To V_Dim.NumRepeated
-            For grp_Randm = 1 To V_Dim.Pool(IRep).ParmR(i_var).NGrps
-                With V_Dim.Pool(IRep).ParmR(i_var).Grp(grp_Randm)
+            For grp_Randm = 1 To V_Dim.Pool(IRep).ParmR(i_var).NumGroups
+                With V_Dim.Pool(IRep).ParmR(i_var).Groups(grp_Randm)
                     ' The dimension is always the number of distinct times NTmU, whatever the
                     ' group, so the cells are sized for the full time grid.
                     .RDimension = V_Dim.NTmU
@@ -838,7 +838,7 @@ Module ModelKernels
             For iLevel = 1 To Model.GR(iRand).NumGrpLevels
                 For iGu = 1 To Model.GR(iRand).NumGU
                     If Model.GR(iRand).Guids(iGu).NumTrms = 1 Then
-                        Guid = Model.GR(iRand).Guids(iGu).Trm(1).GUid
+                        Guid = Model.GR(iRand).Guids(iGu).Terms2(1).GUid
                         NumParms = NumParms + 1
                         If NumParms > Capacity Then
                             Capacity = NumParms + Chunk
@@ -882,8 +882,8 @@ Module ModelKernels
                                 .Parm = iGu
                                 .DiagType = 0
                                 .FormR = 0
-                                .Guid1 = Model.GR(iRand).Guids(iGu).Trm(1).GUid
-                                .Guid2 = Model.GR(iRand).Guids(iGu).Trm(2).GUid
+                                .Guid1 = Model.GR(iRand).Guids(iGu).Terms2(1).GUid
+                                .Guid2 = Model.GR(iRand).Guids(iGu).Terms2(2).GUid
                                 .Name = StringTable5.GetResourceId(1056154) & CStr(iRand) & StringTable5.GetResourceId(55867) & CStr(iGu)
                                 If Model.GR(iRand).NumGrpLevels > 1 Then
                                     .Name = .Name & StringTable5.GetResourceId(55867) & CStr(iLevel) & StringTable5.GetResourceId(55617)
@@ -897,15 +897,15 @@ Module ModelKernels
             Next iLevel
         Next iRand
         For iRep = 1 To Model.NumRepeated
-            For iGrp = 1 To Model.Pool(0).ParmR(iRep).NGrps
-                Pattern = Model.Pool(0).ParmR(iRep).Grp(iGrp).Pattern
-                Hetero = Model.Pool(0).ParmR(iRep).Grp(iGrp).Hetero
-                For o = 1 To Model.Pool(0).ParmR(iRep).Grp(iGrp).NDiag
+            For iGrp = 1 To Model.Pool(0).ParmR(iRep).NumGroups
+                Pattern = Model.Pool(0).ParmR(iRep).Groups(iGrp).Pattern
+                Hetero = Model.Pool(0).ParmR(iRep).Groups(iGrp).Hetero
+                For o = 1 To Model.Pool(0).ParmR(iRep).Groups(iGrp).NDiag
                     NumParms = NumParms + 1
                     ' These numbers are what BuildRandomCovariance stores as PListId. Here only
                     ' Pool(0) receives them, and PListDiag and PListCorr must already be sized to
                     ' at least NDiag and NCorr.
-                    Model.Pool(0).ParmR(iRep).Grp(iGrp).PListDiag(o) = NumParms
+                    Model.Pool(0).ParmR(iRep).Groups(iGrp).PListDiag(o) = NumParms
                     If NumParms > Capacity Then
                         Capacity = NumParms + Chunk
                         ReDim Preserve Model.PList(Capacity)
@@ -920,16 +920,16 @@ Module ModelKernels
                         .Pattern = Pattern
                         .Hetero = Hetero
                         .Name = StringTable5.GetResourceId(1179586) & CStr(iRep) & StringTable5.GetResourceId(55867) & CStr(o)
-                        If Model.Pool(0).ParmR(iRep).NGrps > 1 Then
+                        If Model.Pool(0).ParmR(iRep).NumGroups > 1 Then
                             .Name = .Name & StringTable5.GetResourceId(55867) & CStr(iGrp) & StringTable5.GetResourceId(55617)
                         Else
                             .Name = .Name & StringTable5.GetResourceId(55617)
                         End If
                     End With
                 Next o
-                For o = 1 To Model.Pool(0).ParmR(iRep).Grp(iGrp).NCorr
+                For o = 1 To Model.Pool(0).ParmR(iRep).Groups(iGrp).NCorr
                     NumParms = NumParms + 1
-                    Model.Pool(0).ParmR(iRep).Grp(iGrp).PListCorr(o) = NumParms
+                    Model.Pool(0).ParmR(iRep).Groups(iGrp).PListCorr(o) = NumParms
                     If NumParms > Capacity Then
                         Capacity = NumParms + Chunk
                         ReDim Preserve Model.PList(Capacity)
@@ -944,7 +944,7 @@ Module ModelKernels
                         .Pattern = Pattern
                         .Hetero = Hetero
                         .Name = StringTable5.GetResourceId(1179586) & CStr(iRep) & StringTable5.GetResourceId(55867) & CStr(o)
-                        If Model.Pool(0).ParmR(iRep).NGrps > 1 Then
+                        If Model.Pool(0).ParmR(iRep).NumGroups > 1 Then
                             .Name = .Name & StringTable5.GetResourceId(55867) & CStr(iGrp) & StringTable5.GetResourceId(55617)
                         Else
                             .Name = .Name & StringTable5.GetResourceId(55617)
@@ -1272,7 +1272,7 @@ Module ModelKernels
         Model.NTmU = Model.Mdl.NumRows
         ReDim Model.TmU(Model.NTmU)
         For iTime = 1 To Model.NTmU
-            Model.TmU(iTime) = Model.Mdl.Tm(iTime)
+            Model.TmU(iTime) = Model.Mdl.TimeValues(iTime)
         Next iTime
         For iVar = 1 To Model.MR.NumVars
             VarNo = Model.MR.BaseModel.Vars(iVar).Var.VarNo
@@ -1339,7 +1339,7 @@ Module ModelKernels
                         Count = Count + 1
                         Sum = Sum + .Values(0)
                         SumSq = SumSq + .Values(0) * .Values(0)
-                        .Time3 = Model.Mdl.Tm(iTime)
+                        .Time3 = Model.Mdl.TimeValues(iTime)
                         For iVar = 1 To Model.MR.NumVars
                             Select Case Model.MR.DataVars(iVar).Var.VarNo
                                 Case 1
@@ -1690,8 +1690,8 @@ Module ModelKernels
             Found = 0
             For ByasVar1 = 1 To Model.GR(IRep).NumGU
                 If Model.GR(IRep).Guids(ByasVar1).NumTrms = 2 Then
-                    GuidA = Model.GR(IRep).Guids(ByasVar1).Trm(1).GUid
-                    GuidB = Model.GR(IRep).Guids(ByasVar1).Trm(2).GUid
+                    GuidA = Model.GR(IRep).Guids(ByasVar1).Terms2(1).GUid
+                    GuidB = Model.GR(IRep).Guids(ByasVar1).Terms2(2).GUid
                     Matched = 0
                     If GuidA = Guid1 And GuidB = Guid2 Then Matched = 1
                     If GuidA = Guid2 And GuidB = Guid1 Then Matched = 1

@@ -105,7 +105,7 @@ Dim varMatches As Integer, levelMatches As Integer, divisor As Integer, k As Int
 ' must be in the same order.
 For k = 1 To numClassVars
     targetLevels(k) = model.DegreesOfFreedom(dfIndex).ClassVarInfo.ClassLvl(k)
-    targetVarIds(k) = model.Terms(termIndex).V.ClassVarId(k)
+    targetVarIds(k) = model.Terms(termIndex).VarInfo.ClassVarId(k)
     numLevels(k) = model.Vars(targetVarIds(k)).NumLevels
 Next k
 .LinearDetail.Nrows = 1
@@ -295,15 +295,15 @@ Dim guIndex As Integer, numGU As Integer, row As Integer, col As Integer, nzInde
 ' diagonal. Earlier GD contents are discarded.
 For randomIndex = 1 To model.NumRandom
     numGU = model.GR(randomIndex).NumGU : numX = model.MdlR(randomIndex).NumXs
-    ReDim model.GR(randomIndex).GD(numGU)
+    ReDim model.GR(randomIndex).GDMatrices(numGU)
     For guIndex = 1 To numGU
-        ReDim model.GR(randomIndex).GD(guIndex).Values(numX, numX)
+        ReDim model.GR(randomIndex).GDMatrices(guIndex).Values(numX, numX)
         With model.GR(randomIndex)
-        For nzIndex = 1 To .Gnz.NumNonZero
-            If (guIndex = .Gnz.NonZero(nzIndex).GUid) Then
-                row = .Gnz.NonZero(nzIndex).GRow : col = .Gnz.NonZero(nzIndex).GCol
-                model.GR(randomIndex).GD(guIndex).Values(row, col) = 1
-                If (row = col) Then : Else : model.GR(randomIndex).GD(guIndex).Values(col, row) = 1 : End If
+        For nzIndex = 1 To .NonZero2.NumNonZero
+            If (guIndex = .NonZero2.NonZero(nzIndex).GUid) Then
+                row = .NonZero2.NonZero(nzIndex).GRow : col = .NonZero2.NonZero(nzIndex).GCol
+                model.GR(randomIndex).GDMatrices(guIndex).Values(row, col) = 1
+                If (row = col) Then : Else : model.GR(randomIndex).GDMatrices(guIndex).Values(col, row) = 1 : End If
             End If
         Next nzIndex
         End With
@@ -327,81 +327,81 @@ For randomIndex = 1 To model.NumRandom
             For guIndex = 1 To model.GR(randomIndex).NumGU
                 ' Single-term units are variances on the diagonal. Two-term units below are
                 ' covariances placed at both mirrored positions of the pair.
-                If (model.GR(randomIndex).GU(guIndex).NumTrms = 1) Then
+                If (model.GR(randomIndex).Guids(guIndex).NumTrms = 1) Then
                     If (model.InFlag = 0) Then : paramValue = 1
                     Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                     End If
                     paramValue = TermTestBuilder.TransformParameter(2, 1, paramValue)
-                    guRow = model.GR(randomIndex).GU(guIndex).Trm(1).GUid
-                    model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).ParmG(guRow) = paramValue : gMatrix(guRow, guRow) = TermTestBuilder.TransformParameter(2, 0, paramValue)
+                    guRow = model.GR(randomIndex).Guids(guIndex).Terms2(1).GUid
+                    model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).ParmG(guRow) = paramValue : gMatrix(guRow, guRow) = TermTestBuilder.TransformParameter(2, 0, paramValue)
                 End If
             Next guIndex
             If (model.GR(randomIndex).OffDiag = 1) Then
                 For guIndex = 1 To model.GR(randomIndex).NumGU
-                    If (model.GR(randomIndex).GU(guIndex).NumTrms = 2) Then
-                        guRow = model.GR(randomIndex).GU(guIndex).Trm(1).GUid : guCol = model.GR(randomIndex).GU(guIndex).Trm(2).GUid
+                    If (model.GR(randomIndex).Guids(guIndex).NumTrms = 2) Then
+                        guRow = model.GR(randomIndex).Guids(guIndex).Terms2(1).GUid : guCol = model.GR(randomIndex).Guids(guIndex).Terms2(2).GUid
                         ' CorrPositive selects transform 4 instead of 3 for the stored value;
                         ' gMatrix receives the untransformed value.
                         If (model.CorrPositive = 0) Then
                             If (model.InFlag = 0) Then : paramValue = model.StartingValues(model.StartingValueTry)
                             Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                             End If
-                            model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).ParmG(guIndex) = TermTestBuilder.TransformParameter(3, 1, paramValue)
+                            model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).ParmG(guIndex) = TermTestBuilder.TransformParameter(3, 1, paramValue)
                         Else
                             If (model.InFlag = 0) Then : paramValue = model.StartingValues(model.StartingValueTry)
                             Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                             End If
-                            model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).ParmG(guIndex) = TermTestBuilder.TransformParameter(4, 1, paramValue)
+                            model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).ParmG(guIndex) = TermTestBuilder.TransformParameter(4, 1, paramValue)
                         End If
                         gMatrix(guRow, guCol) = paramValue : gMatrix(guCol, guRow) = gMatrix(guRow, guCol)
                     End If
                 Next guIndex
             End If
-            model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).GOkay = 1
+            model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).GOkay = 1
             ' Only G matrices with off-diagonal terms are checked. A negative determinant rejects
             ' the attempt; a zero determinant is accepted.
             If (model.GR(randomIndex).OffDiag = 1) Then
                 Call MatrixOps.InvertWithRankCheck(0, gMatrix, gInverse, model.GR(randomIndex).NumGUDiag, det, rank, model.Azero)
                 ' A failed attempt clears the pool flag even if a later retry for this level
                 ' succeeds.
-                If (det < 0.0#) Then : model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).GOkay = 0 : model.Pool(poolIndex).GOkay = 0 : End If
+                If (det < 0.0#) Then : model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).GOkay = 0 : model.Pool(poolIndex).GOkay = 0 : End If
             End If
-            If (model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).GOkay = 1) Then : Exit For
+            If (model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).GOkay = 1) Then : Exit For
             End If
         Next retry
-        If (model.Pool(poolIndex).GR(randomIndex).Grp(levelIndex).GOkay = 0) Then : model.Pool(poolIndex).GOkay = 0 : End If
+        If (model.Pool(poolIndex).GR(randomIndex).Groups(levelIndex).GOkay = 0) Then : model.Pool(poolIndex).GOkay = 0 : End If
     Next levelIndex
 Next randomIndex
 ' Repeated-measures parameters are rebuilt until FactorPoolMatrices sets ROKay to 1 or the retries
 ' run out.
 For retry = 1 To model.NumGReTries
     For repeatedIndex = 1 To model.NumRepeated
-        For groupIndex = 1 To model.Pool(poolIndex).ParmR(repeatedIndex).NGrps
+        For groupIndex = 1 To model.Pool(poolIndex).ParmR(repeatedIndex).NumGroups
             With model.Pool(poolIndex).ParmR(repeatedIndex)
-            .Grp(groupIndex).RDim = model.NTmU
-            For itemIndex = 1 To .Grp(groupIndex).NDiag
+            .Groups(groupIndex).RDimension = model.NTmU
+            For itemIndex = 1 To .Groups(groupIndex).NDiag
                 If (model.InFlag = 0) Then : paramValue = 1
                 Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                 End If
-                .Grp(groupIndex).Diag(itemIndex) = TermTestBuilder.TransformParameter(2, 1, paramValue)
+                .Groups(groupIndex).Diag(itemIndex) = TermTestBuilder.TransformParameter(2, 1, paramValue)
             Next itemIndex
             If (model.CorrPositive = 0) Then
-                For itemIndex = 1 To .Grp(groupIndex).NCorr
+                For itemIndex = 1 To .Groups(groupIndex).NCorr
                     If (model.InFlag = 0) Then : paramValue = model.StartingValues(model.StartingValueTry)
                     Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                     End If
-                    .Grp(groupIndex).Corr(itemIndex) = TermTestBuilder.TransformParameter(0, 1, paramValue)
+                    .Groups(groupIndex).Corr(itemIndex) = TermTestBuilder.TransformParameter(0, 1, paramValue)
                 Next itemIndex
             Else
-                For itemIndex = 1 To .Grp(groupIndex).NCorr
+                For itemIndex = 1 To .Groups(groupIndex).NCorr
                     If (model.InFlag = 0) Then : paramValue = model.StartingValues(model.StartingValueTry)
                     Else : paramCounter = paramCounter + 1 : paramValue = model.Pool(poolIndex).TmU2(paramCounter)
                     End If
-                    .Grp(groupIndex).Corr(itemIndex) = TermTestBuilder.TransformParameter(1, 1, paramValue)
+                    .Groups(groupIndex).Corr(itemIndex) = TermTestBuilder.TransformParameter(1, 1, paramValue)
                 Next itemIndex
             End If
             End With
-            ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(poolIndex).ParmR(repeatedIndex).Grp(groupIndex), model.NTmU, model.TmU)
+            ModelKernels.BuildRepeatedMatrix(model.CorrPositive, model.Pool(poolIndex).ParmR(repeatedIndex).Groups(groupIndex), model.NTmU, model.TmU)
         Next groupIndex
     Next repeatedIndex
     Call TermTestBuilder.FactorPoolMatrices(model.Pool(poolIndex))

@@ -476,7 +476,7 @@ Namespace Charting
                                 Mx.FormError = "Time is needed as a variable if used for R matrix structure."
                                 Exit Sub
                             End If
-                            Mx.Random(1).GroupVar.Id = 1
+                            Mx.Random(1).GroupVar.VarId = 1
                             Mx.Random(1).GroupVar.Var.Var.VarNo = 1
 
                         Case 2
@@ -485,7 +485,7 @@ Namespace Charting
                                 Exit Sub
                             End If
 
-                            Mx.Random(1).GroupVar.Id = 2
+                            Mx.Random(1).GroupVar.VarId = 2
                             Mx.Random(1).GroupVar.Var.Var.VarNo = 2
 
                     End Select
@@ -555,14 +555,14 @@ Namespace Charting
                         Mx.FormError = "Time is needed as a variable if used for Within Subject Structure."
                         Exit Sub
                     End If
-                    Mx.Repeated(1).GroupVar.Id = 1
+                    Mx.Repeated(1).GroupVar.VarId = 1
                     Mx.Repeated(1).GroupVar.Var.Var.VarNo = 1
                 Case 2
                     If Mx.Mdl.Term(2).Active = 0 Then
                         Mx.FormError = "Pd is needed as a variable if used for Within Subject Structure."
                         Exit Sub
                     End If
-                    Mx.Repeated(1).GroupVar.Id = 2
+                    Mx.Repeated(1).GroupVar.VarId = 2
                     Mx.Repeated(1).GroupVar.Var.Var.VarNo = 2
             End Select
 
@@ -596,7 +596,7 @@ Namespace Charting
                 OldParms(o) = Mx.PList(o).Value
                 NewParms(o) = OldParms(o)
             Next o
-            MatrixOps.MultiplySparseVector(0, NumParms, NumParms, Mx.Pool(PoolIndex).SubjectData2.Vc, Mx.Pool(PoolIndex).SubjectData2.Gradient, Direction)
+            MatrixOps.MultiplySparseVector(0, NumParms, NumParms, Mx.Pool(PoolIndex).SubjectData2.VarCov, Mx.Pool(PoolIndex).SubjectData2.Gradient, Direction)
             ReDim Mx.Pool(PoolIndex).TmU2(NumParms)
             Factor = 2
             ' StepSize starts at twice Lambda because it is halved at the top of each try. With
@@ -659,7 +659,7 @@ Namespace Charting
                         ' With a singular Hessian, the squared gradient length replaces the
                         ' quadratic form through Vc.
                         If .SubjectData2.HessianSing = 0 Then
-                            MatrixOps.QuadraticFormSparse(NumParms, .SubjectData2.Gradient, .SubjectData2.Vc, .SubjectData2.GHG)
+                            MatrixOps.QuadraticFormSparse(NumParms, .SubjectData2.Gradient, .SubjectData2.VarCov, .SubjectData2.GHG)
                         Else
                             MatrixOps.DotProduct(NumParms, .SubjectData2.Gradient, .SubjectData2.Gradient, .SubjectData2.GHG)
                         End If
@@ -714,18 +714,18 @@ Namespace Charting
                     ' symmetric.
                     For Row = Col To N
                         Sum = 0
-                        For k = 1 To SubjData.Zr(Col).H(Comp).N
-                            Idx = SubjData.Zr(Col).H(Comp).i(k)
-                            ZVal = SubjData.Zr(Col).H(Comp).Z(k)
+                        For k = 1 To SubjData.Zr(Col).Rows(Comp).N
+                            Idx = SubjData.Zr(Col).Rows(Comp).RowIndices(k)
+                            ZVal = SubjData.Zr(Col).Rows(Comp).ZValues(k)
                             ' Zero Z and G values contribute nothing and are skipped.
                             If ZVal <> 0 Then
-                                For kk = 1 To SubjData.Zr(Row).H(Comp).N
+                                For kk = 1 To SubjData.Zr(Row).Rows(Comp).N
                                     ' The G block is chosen by the row observation's group for
                                     ' this component.
-                                    GrpNo = SubjData.Zi(Row).grp(Comp)
-                                    GVal = Gr(Comp).Groups(GrpNo).G(Idx, SubjData.Zr(Row).H(Comp).i(kk))
+                                    GrpNo = SubjData.Zi(Row).GroupIds(Comp)
+                                    GVal = Gr(Comp).Groups(GrpNo).GMatrix(Idx, SubjData.Zr(Row).Rows(Comp).RowIndices(kk))
                                     If GVal <> 0 Then
-                                        Sum = Sum + SubjData.Zr(Row).H(Comp).Z(kk) * ZVal * GVal
+                                        Sum = Sum + SubjData.Zr(Row).Rows(Comp).ZValues(kk) * ZVal * GVal
                                     End If
                                 Next kk
                             End If
@@ -803,8 +803,8 @@ Namespace Charting
                     ' Only the first three subjects' V matrices are kept for display.
                     If o <= 3 AndAlso Mx.ShowVi = 1 Then
                         .NumSubjectVis = o
-                        .Subject(o).Ni = NumObs
-                        ModelMath.CopySymmetricMatrix(NumObs, V, .Subject(o).VI)
+                        .Subject(o).ObsCount = NumObs
+                        ModelMath.CopySymmetricMatrix(NumObs, V, .Subject(o).ViMatrix)
                     End If
                     MatrixOps.InvertWithRankCheck(0, V, VInv, NumObs, Det, Rank, Azero)
                     ' A negative determinant flips Sign and sets Trouble but not LikeTrouble, so
@@ -923,13 +923,13 @@ Namespace Charting
                 ReDim RVal(NumSq)
                 NumR = 0
                 For a = 1 To N
-                    Time1 = .Tmi(a)
+                    Time1 = .TimeIndices(a)
                     Perm1 = .Perm(a)
                     For b = a To N
-                        Time2 = .Tmi(b)
+                        Time2 = .TimeIndices(b)
                         Perm2 = .Perm(b)
                         If Perm1 = Perm2 Then
-                            RV = Mx.Pool(PoolIndex).Perm(Perm1).RMat(Time1, Time2)
+                            RV = Mx.Pool(PoolIndex).Perm(Perm1).RMatrix(Time1, Time2)
                             If RV <> 0 Then
                                 NumR = NumR + 1
                                 RowIdx(NumR) = a
@@ -991,7 +991,7 @@ Namespace Charting
                         For p = 1 To Mx.NumPlist
                             With Mx.PList(p)
                                 Component = .Component
-                                Grp = .grp
+                                Grp = .Group
                                 Parm = .Parm
                                 CType1 = .CType_Renamed
                                 DiagType = .DiagType
@@ -1008,10 +1008,10 @@ Namespace Charting
                                 End If
                             Else
                                 If DiagType = 1 Then
-                                    Value = Mx.Pool(PoolIndex).ParmR(Component).Grp(Grp).Diag(Parm)
+                                    Value = Mx.Pool(PoolIndex).ParmR(Component).Groups(Grp).Diag(Parm)
                                     Value = TermTestBuilder.TransformParameter(2, 0, Value)
                                 Else
-                                    Value = Mx.Pool(PoolIndex).ParmR(Component).Grp(Grp).Corr(Parm)
+                                    Value = Mx.Pool(PoolIndex).ParmR(Component).Groups(Grp).Corr(Parm)
                                     Value = TermTestBuilder.TransformParameter(Mx.CorrPositive, 0, Value)
                                 End If
                             End If
@@ -1023,7 +1023,7 @@ Namespace Charting
                     For p = 1 To Mx.NumPlist
                         With Mx.PList(p)
                             Component = .Component
-                            Grp = .grp
+                            Grp = .Group
                             Parm = .Parm
                             CType1 = .CType_Renamed
                             DiagType = .DiagType
@@ -1036,10 +1036,10 @@ Namespace Charting
                             End If
                         Else
                             If DiagType = 1 Then
-                                Value = Mx.Pool(PoolIndex).ParmR(Component).Grp(Grp).Diag(Parm)
+                                Value = Mx.Pool(PoolIndex).ParmR(Component).Groups(Grp).Diag(Parm)
                                 Value = TermTestBuilder.TransformParameter(2, 0, Value)
                             Else
-                                Value = Mx.Pool(PoolIndex).ParmR(Component).Grp(Grp).Corr(Parm)
+                                Value = Mx.Pool(PoolIndex).ParmR(Component).Groups(Grp).Corr(Parm)
                                 Value = TermTestBuilder.TransformParameter(Mx.CorrPositive, 0, Value)
                             End If
                         End If

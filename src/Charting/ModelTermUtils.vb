@@ -14,28 +14,28 @@ Friend Module ModelTermUtils
         Dim varId As Integer
         Dim t As Integer = termIndex
 
-        model.Terms(t).V.NumClassVars = 0
-        model.Terms(t).V.NumContinuousVars = 0
-        If model.Terms(t).NumVars > 0 Then model.Terms(t).V.NumLevels = 1
+        model.Terms(t).VarInfo.NumClassVars = 0
+        model.Terms(t).VarInfo.NumContinuousVars = 0
+        If model.Terms(t).NumVars > 0 Then model.Terms(t).VarInfo.NumLevels = 1
         ' Sized for the worst case where every variable lands in one group, then trimmed at the
         ' end.
-        ReDim model.Terms(termIndex).V.ClassVarId(model.Terms(t).NumVars)
-        ReDim model.Terms(termIndex).V.ContinuousVarId(model.Terms(t).NumVars)
+        ReDim model.Terms(termIndex).VarInfo.ClassVarId(model.Terms(t).NumVars)
+        ReDim model.Terms(termIndex).VarInfo.ContinuousVarId(model.Terms(t).NumVars)
 
         For k = 1 To model.Terms(termIndex).NumVars
             varId = model.Terms(termIndex).VarId(k)
             If model.Vars(varId).NumLevels > 1 Then
-                model.Terms(t).V.NumClassVars = model.Terms(t).V.NumClassVars + 1
-                model.Terms(t).V.ClassVarId(model.Terms(t).V.NumClassVars) = varId
-                model.Terms(t).V.NumLevels = model.Terms(t).V.NumLevels * model.Vars(varId).NumLevels
+                model.Terms(t).VarInfo.NumClassVars = model.Terms(t).VarInfo.NumClassVars + 1
+                model.Terms(t).VarInfo.ClassVarId(model.Terms(t).VarInfo.NumClassVars) = varId
+                model.Terms(t).VarInfo.NumLevels = model.Terms(t).VarInfo.NumLevels * model.Vars(varId).NumLevels
             Else
-                model.Terms(t).V.NumContinuousVars = model.Terms(t).V.NumContinuousVars + 1
-                model.Terms(t).V.ContinuousVarId(model.Terms(t).V.NumContinuousVars) = varId
+                model.Terms(t).VarInfo.NumContinuousVars = model.Terms(t).VarInfo.NumContinuousVars + 1
+                model.Terms(t).VarInfo.ContinuousVarId(model.Terms(t).VarInfo.NumContinuousVars) = varId
             End If
         Next k
 
-        ReDim Preserve model.Terms(termIndex).V.ClassVarId(model.Terms(t).V.NumClassVars)
-        ReDim Preserve model.Terms(termIndex).V.ContinuousVarId(model.Terms(t).V.NumContinuousVars)
+        ReDim Preserve model.Terms(termIndex).VarInfo.ClassVarId(model.Terms(t).VarInfo.NumClassVars)
+        ReDim Preserve model.Terms(termIndex).VarInfo.ContinuousVarId(model.Terms(t).VarInfo.NumContinuousVars)
 
     End Sub
 
@@ -85,12 +85,12 @@ Friend Module ModelTermUtils
         Dim matches As Integer
 
         If varKind = 0 Then
-            nc1 = model.DegreesOfFreedom(dfIndex).V.NumContinuousVars
+            nc1 = model.DegreesOfFreedom(dfIndex).ClassVarInfo.NumContinuousVars
             nr = 0
-            nc2 = model.Terms(termIndex).V.NumContinuousVars
+            nc2 = model.Terms(termIndex).VarInfo.NumContinuousVars
             Do Until nc1 <> nc2
                 excludeId = 0
-                matches = CountMatchingVariables(excludeId, model.DegreesOfFreedom(dfIndex).V.ContinuousVarId, model.Terms(termIndex).V.ContinuousVarId)
+                matches = CountMatchingVariables(excludeId, model.DegreesOfFreedom(dfIndex).ClassVarInfo.ContinuousVarId, model.Terms(termIndex).VarInfo.ContinuousVarId)
                 If (matches = nc1) Then
                     nr = 1
                     Exit Do
@@ -98,12 +98,12 @@ Friend Module ModelTermUtils
                 Exit Do
             Loop
         Else
-            nc1 = model.DegreesOfFreedom(dfIndex).V.NumClassVars
+            nc1 = model.DegreesOfFreedom(dfIndex).ClassVarInfo.NumClassVars
             nr = 0
-            nc2 = model.Terms(termIndex).V.NumClassVars
+            nc2 = model.Terms(termIndex).VarInfo.NumClassVars
             Do Until nc1 <> nc2
                 excludeId = 0
-                matches = CountMatchingVariables(excludeId, model.DegreesOfFreedom(dfIndex).V.ClassVarId, model.Terms(termIndex).V.ClassVarId)
+                matches = CountMatchingVariables(excludeId, model.DegreesOfFreedom(dfIndex).ClassVarInfo.ClassVarId, model.Terms(termIndex).VarInfo.ClassVarId)
                 If matches <> nc1 Then Exit Do
                 nr = 1
                 Exit Do

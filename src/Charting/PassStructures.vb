@@ -528,11 +528,11 @@ Namespace Charting
 #Region "RulerType"
     <Serializable()> Public Structure RulerType
         ''' <summary>
-        ''' Nothing here ties NumItems to the lengths of TabPositions and Style. Each array is
+        ''' Nothing here ties NumItems to the lengths of TB and Style. Each array is
         ''' allocated separately and stays Nothing until it is set.
         ''' </summary>
         Dim NumItems As Int32
-        Dim TabPositions() As Single
+        Dim TB() As Single
         Dim Style() As Int32
     End Structure
 #End Region
@@ -809,6 +809,18 @@ Namespace Charting
             Public High As Double
             Public Low As Double
             Public Ratio As Double
+            ''' <summary>
+            ''' Integration settings (SpecialFunctions3, ExactOddsMath): bounds Low…High, tolerances,
+            ''' iteration and level limits, and the density's location, slope and mode.
+            ''' </summary>
+            Public Tolerance As Double
+            Public RelTolerance As Double
+            Public MaxIterations As Int32
+            Public MaxLevels As Int32
+            Public DensityType As Int32
+            Public Location As Double
+            Public Slope As Double
+            Public Mode As Int32
         End Structure
 
         ''' <summary>
@@ -945,6 +957,25 @@ Namespace Charting
             Public ShowHeader As Int32
             Public Chart As PassChartType
             Public Plot As PassPlotType
+            ''' <summary>
+            ''' Test settings read by the power routines: population size (0 = unlimited), the
+            ''' alternative and sides, normal or t statistics, variances, and the null slope.
+            ''' </summary>
+            Public PopulationSize As Double
+            Public RatioParm As Double
+            Public Alternative As Int32
+            Public AltHypothesis As Int32
+            Public TestSides As Int32
+            Public Maximum As Int32
+            Public UseNormal As Int32
+            Public EqualVariances As Int32
+            Public N2FromRatio As Int32
+            Public CountInput As Int32
+            Public DistType As Int32
+            Public EffectSizeType As Int32
+            Public NullSlope As Double
+            Public Reset As Int32
+            Public ScaleByCount As Int32
         End Structure
 
         Public Structure CounterSet
@@ -1403,7 +1434,7 @@ Namespace Charting
             Public LayoutKind As Int32
             ''' <summary>
             ''' Ruler and PageTitle are structures held by value. Copying a PlotLayout copies their
-            ''' numbers and strings but shares Ruler's TabPositions and Style arrays.
+            ''' numbers and strings but shares Ruler's TB and Style arrays.
             ''' </summary>
             Public Ruler As RulerType
             Public NumTitles As Int32

@@ -153,7 +153,7 @@ Module PowerPlotHelpers
         For i = 1 To MxM.Mdl.NumNArrays
             For j = 1 To 3
                 p = p + 1
-                PlotArray(1, p) = MxM.Power(i, MxM.Combo, MxM.jTrm + 1, MxM.jAlpha).N
+                PlotArray(1, p) = MxM.Power(i, MxM.Combo, MxM.jTrm + 1, MxM.jAlpha).SampleSize
                 PlotArray(2, p) = -1
                 SimAlphaBoxWk = MxM.SimAlpha
                 ' The limits are computed only when j is 1 and are reused for j = 2 and j = 3. The
@@ -308,7 +308,7 @@ Module PowerPlotHelpers
                 jI1 = jI1 + 1
                 ' The third index of Power is the term number plus one, which matches the jTrm + 1
                 ' used by the other plots.
-                PlotArray(1, jI1) = MxM.Power(i, MxM.Combo, j + 1, MxM.jAlpha).N
+                PlotArray(1, jI1) = MxM.Power(i, MxM.Combo, j + 1, MxM.jAlpha).SampleSize
                 PlotArray(2, jI1) = j 'Grouping
                 PlotArray(3, jI1) = MxM.Power(i, MxM.Combo, j + 1, MxM.jAlpha).Power
                 PlotArray(4, jI1) = MxM.Power(i, MxM.Combo, j + 1, MxM.jAlpha).Alpha
@@ -443,7 +443,7 @@ Module PowerPlotHelpers
                 jI1 = jI1 + 1
                 ' The second index of Power is the combination, which here runs over all
                 ' NumDDiffCombos.
-                PlotArray(1, jI1) = MxM.Power(i, j, MxM.jTrm + 1, MxM.jAlpha).N
+                PlotArray(1, jI1) = MxM.Power(i, j, MxM.jTrm + 1, MxM.jAlpha).SampleSize
                 PlotArray(2, jI1) = -1
                 PlotArray(3, jI1) = MxM.Power(i, j, MxM.jTrm + 1, MxM.jAlpha).Power
                 PlotArray(4, jI1) = MxM.Power(i, j, MxM.jTrm + 1, MxM.jAlpha).Alpha
@@ -658,7 +658,7 @@ Module PowerPlotHelpers
         Dim SeriesVals() As Double
         ' Tm is reallocated to zeros first. On an early exit with FormError set, the axis stays
         ' all zero.
-        ReDim MxM.Mdl.Tm(MxM.Mdl.NumRows)
+        ReDim MxM.Mdl.TimeValues(MxM.Mdl.NumRows)
         Dim TEnd As Double
         Dim i, j, NChars, NVals As Integer
         Dim LVals(1) As String
@@ -701,9 +701,9 @@ Module PowerPlotHelpers
             j = 0
             For i = 1 To MxM.Mdl.NumRows
                 If i = 1 Then
-                    MxM.Mdl.Tm(i) = T1
+                    MxM.Mdl.TimeValues(i) = T1
                 Else
-                    MxM.Mdl.Tm(i) = MxM.Mdl.Tm(i - 1) + DDiff
+                    MxM.Mdl.TimeValues(i) = MxM.Mdl.TimeValues(i - 1) + DDiff
                 End If
                 j = j + 1
             Next
@@ -767,9 +767,9 @@ Module PowerPlotHelpers
             ' size 3 give 0, 1, 2, 8, 9, 10, 16.
             For i = 1 To MxM.Mdl.NumRows
                 If i = 1 Then
-                    MxM.Mdl.Tm(i) = T1
+                    MxM.Mdl.TimeValues(i) = T1
                 Else
-                    MxM.Mdl.Tm(i) = MxM.Mdl.Tm(i - 1) + DDiff
+                    MxM.Mdl.TimeValues(i) = MxM.Mdl.TimeValues(i - 1) + DDiff
                 End If
                 j = j + 1
                 ' With a group size of 0, every row starts a group, so the offset is added to
@@ -777,7 +777,7 @@ Module PowerPlotHelpers
                 ' the offset.
                 If j > GroupSize Then
                     j = 1
-                    MxM.Mdl.Tm(i) = MxM.Mdl.Tm(i) + Offset
+                    MxM.Mdl.TimeValues(i) = MxM.Mdl.TimeValues(i) + Offset
                 End If
             Next
         Else
@@ -789,14 +789,14 @@ Module PowerPlotHelpers
                     ' When the list is shorter than NumRows, its last value is repeated for the
                     ' remaining rows.
                     If j > NVals Then j = NVals
-                    MxM.Mdl.Tm(i) = SeriesVals(j)
+                    MxM.Mdl.TimeValues(i) = SeriesVals(j)
                 Next
                 ' The axis is sorted after filling, so list order in the text does not matter.
-                SortRoutines.SortDoubles(MxM.Mdl.NumRows, MxM.Mdl.Tm)
+                SortRoutines.SortDoubles(MxM.Mdl.NumRows, MxM.Mdl.TimeValues)
             Else
                 ' When no usable values are given, the axis falls back to 0, 1, 2, and so on.
                 For i = 1 To MxM.Mdl.NumRows
-                    MxM.Mdl.Tm(i) = i - 1
+                    MxM.Mdl.TimeValues(i) = i - 1
                 Next
             End If
             ' --------------------------------------------------------------------

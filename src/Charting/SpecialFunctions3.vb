@@ -20,25 +20,25 @@ Module SpecialFunctions3
         j.Mode = 2
         ' Probabilities of 0 or 1 have no finite quantile, so they are clamped to -7 or 7.
         If g <= 0 Then
-            j.LowerLimit = -7
+            j.Low = -7
         ElseIf g >= 1 Then
-            j.LowerLimit = 7
+            j.Low = 7
         Else
-            j.LowerLimit = SpecialFunctions2.NormalQuantileIterative(g)
+            j.Low = SpecialFunctions2.NormalQuantileIterative(g)
         End If
         If i <= 0 Then
-            j.UpperLimit = -7
+            j.High = -7
         ElseIf i >= 1 Then
-            j.UpperLimit = 7
+            j.High = 7
         Else
-            j.UpperLimit = SpecialFunctions2.NormalQuantileIterative(i)
+            j.High = SpecialFunctions2.NormalQuantileIterative(i)
         End If
         ' Reversed limits are swapped so the integration always runs from lower to upper.
-        If j.UpperLimit < j.LowerLimit Then
-            SpecialFunctions.SwapDoubleRefs(j.LowerLimit, j.UpperLimit)
+        If j.High < j.Low Then
+            SpecialFunctions.SwapDoubleRefs(j.Low, j.High)
         End If
 
-        If j.LowerLimit = j.UpperLimit Then
+        If j.Low = j.High Then
             o = 0.0#
         Else
             o = ExactOddsMath.IntegrateDensity(j)

@@ -13,7 +13,7 @@ Module TermTestBuilder
 		NumXBetas = Std.MdlF.Covariates.NumCombos
 
 		For i = 1 To Std.MdlF.NumTerms
-			If (Std.MdlF.Terms(i).NumVars > 0) And (Std.MdlF.Terms(i).V.NumContinuousVars = 0) Then 'only classification variables
+			If (Std.MdlF.Terms(i).NumVars > 0) And (Std.MdlF.Terms(i).VarInfo.NumContinuousVars = 0) Then 'only classification variables
 
 				AppHelpers.ShowErrorInReport()
 				TestSetupRoutines.SetTestInfo(i, Std)
@@ -50,7 +50,7 @@ Module TermTestBuilder
 					Select Case Std.MdlF.Terms(i).TestInfo.NumVars
 						Case 1
 
-							Std.MdlF.Terms(i).TestInfo.V1 = 1
+							Std.MdlF.Terms(i).TestInfo.Variable1 = 1
 							TestSetupRoutines.AddSingleVarTests(LineNo, i2, i, Std, p)
 							Std.MdlF.Terms(i).TestInfo.NumTests = LineNo
 
@@ -60,13 +60,13 @@ Module TermTestBuilder
 							' line where the first pass ends divides the tests with V1 = 2, V2 = 1
 							' from those with the roles swapped.
 							LineNo = 0
-							Std.MdlF.Terms(i).TestInfo.V1 = 2
-							Std.MdlF.Terms(i).TestInfo.V2 = 1
+							Std.MdlF.Terms(i).TestInfo.Variable1 = 2
+							Std.MdlF.Terms(i).TestInfo.Variable2 = 1
 							TestSetupRoutines.AddTwoVarTests(LineNo, i2, i, Std, p)
 							Std.MdlF.Terms(i).Test(LineNo, i2).SkipLine = 1
 
-							Std.MdlF.Terms(i).TestInfo.V1 = 1
-							Std.MdlF.Terms(i).TestInfo.V2 = 2
+							Std.MdlF.Terms(i).TestInfo.Variable1 = 1
+							Std.MdlF.Terms(i).TestInfo.Variable2 = 2
 							TestSetupRoutines.AddTwoVarTests(LineNo, i2, i, Std, p)
 
 							Std.MdlF.Terms(i).TestInfo.NumTests = LineNo
@@ -281,10 +281,10 @@ Module TermTestBuilder
 					' Calculate VVr=Vj*Sj*Vj
 					' For the GR structure
 					For x = 1 To NumSubRows
-						TiJlen = Std.Subject(j).Tmi(x)
+						TiJlen = Std.Subject(j).TimeIndices(x)
 						Ni = Std.Subject(j).Perm(x)
 						For y = x To NumSubRows
-							TmiY = Std.Subject(j).Tmi(y)
+							TmiY = Std.Subject(j).TimeIndices(y)
 							Perm = Std.Subject(j).Perm(y)
 
 							' Only rows that fall in the same repeated permutation share R
@@ -295,13 +295,13 @@ Module TermTestBuilder
 								For K = 1 To Std.NumRepeated
 									Perm1 = Std.Pool(i).Perm(Ni).Group(K)
 									If (PListR = Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).Parm(1).PListId) Then
-										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).D(0, 1)
+										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).DMatrix(0, 1)
 									End If
 									If (PListR = Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).Parm(2).PListId) Then
-										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).D(0, 2)
+										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).DMatrix(0, 2)
 									End If
 									If (PListR = Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).Parm(3).PListId) Then
-										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).D(0, 3)
+										VVr(x, y) = VVr(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).DMatrix(0, 3)
 									End If
 								Next K
 							End If
@@ -347,7 +347,7 @@ Module TermTestBuilder
 
 					If Std.PList(PListR).Component <> Std.PList(kk).Component Then
 						TiDiff = 1
-					ElseIf Std.PList(PListR).grp <> Std.PList(kk).grp Then
+					ElseIf Std.PList(PListR).Group <> Std.PList(kk).Group Then
 						TiDiff = 1
 					End If
 				Else
@@ -359,10 +359,10 @@ Module TermTestBuilder
 				' stays the zero matrix from the ReDim above.
 				If (TiDiff = 0) AndAlso (Std.PList(PListR).CType_Renamed <> 0) Then
 					For x = 1 To NumSubRows
-						TiJlen = Std.Subject(j).Tmi(x)
+						TiJlen = Std.Subject(j).TimeIndices(x)
 						Ni = Std.Subject(j).Perm(x)
 						For y = x To NumSubRows
-							TmiY = Std.Subject(j).Tmi(y)
+							TmiY = Std.Subject(j).TimeIndices(y)
 							Perm = Std.Subject(j).Perm(y)
 
 							If Ni = Perm Then
@@ -372,7 +372,7 @@ Module TermTestBuilder
 										If (PListR = Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).Parm(r1).PListId) Then
 											For s1 = 1 To 3
 												If (kk = Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).Parm(s1).PListId) Then
-													VVrVVs(x, y) = VVrVVs(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).D(r1, s1)
+													VVrVVs(x, y) = VVrVVs(x, y) + Std.Pool(i).ParmR(K).Groups(Perm1).ViiDetails(x, y).DMatrix(r1, s1)
 												End If
 											Next s1
 										End If
@@ -500,20 +500,20 @@ Module TermTestBuilder
 		Std.Terms(iLinear).Test0.Name = Std.Terms(iLinear).NameCase
 
 		' For every class variable in the term construct the term contrast.
-		For k = 1 To Std.Terms(iLinear).V.NumClassVars
+		For k = 1 To Std.Terms(iLinear).VarInfo.NumClassVars
 			Dim V As Integer
-			V = Std.Terms(iLinear).V.ClassVarId(k)
+			V = Std.Terms(iLinear).VarInfo.ClassVarId(k)
 			kContr = ModelKernels.FindPosition(Std.Hypothesis.NumMuCols, V, Std.Hypothesis.VarId)
 
-			Std.Terms(iLinear).Test0.Contrasts.V(kContr).Nrows = Std.Vars(V).NumMixedContrasts
-			Std.Terms(iLinear).Test0.Contrasts.V(kContr).NCols = Std.Vars(V).NumLevels
+			Std.Terms(iLinear).Test0.Contrasts.Vectors(kContr).Nrows = Std.Vars(V).NumMixedContrasts
+			Std.Terms(iLinear).Test0.Contrasts.Vectors(kContr).NCols = Std.Vars(V).NumLevels
 
-			ModelMath.CopyMatrixSubset(Std.Terms(iLinear).Test0.Contrasts.V(kContr).Nrows, Std.Terms(iLinear).Test0.Contrasts.V(kContr).NCols, Std.Vars(V).MixedContrast, Std.Terms(iLinear).Test0.LinearDetail.Nrows, Std.Terms(iLinear).Test0.LinearDetail.NCols, Std.Terms(iLinear).Test0.Contrasts.V(kContr).XMatrix)
+			ModelMath.CopyMatrixSubset(Std.Terms(iLinear).Test0.Contrasts.Vectors(kContr).Nrows, Std.Terms(iLinear).Test0.Contrasts.Vectors(kContr).NCols, Std.Vars(V).MixedContrast, Std.Terms(iLinear).Test0.LinearDetail.Nrows, Std.Terms(iLinear).Test0.LinearDetail.NCols, Std.Terms(iLinear).Test0.Contrasts.Vectors(kContr).XMatrix)
 		Next k
 
 		Dim Cmat(,) As Double
 
-		If Std.Terms(iLinear).V.NumClassVars > 0 Then
+		If Std.Terms(iLinear).VarInfo.NumClassVars > 0 Then
 			ModelMath.BuildContrastMatrix(Std.NoInt, Std.Terms(iLinear).Test0.Contrasts, Std.Terms(iLinear).Test0.LinearDetail.Nrows, Std.Terms(iLinear).Test0.LinearDetail.NCols, Cmat)
 
 
@@ -524,7 +524,7 @@ Module TermTestBuilder
 			Std.Terms(iLinear).Test0.LinearDetail.NCols = Std.Hypothesis.NumDfs
 
 			Dim l As Integer
-			If Std.Terms(iLinear).V.NumContinuousVars > 0 Then
+			If Std.Terms(iLinear).VarInfo.NumContinuousVars > 0 Then
 				'   Zero out all continuous var columns not in term.
 				For l = 1 To Std.NumXs
 					' i is passed by reference and may be changed, so it is reset for every
@@ -540,7 +540,7 @@ Module TermTestBuilder
 				' Only a classification variable effect.
 				' Zero out all continuous var columns.
 				For l = 1 To Std.NumXs
-					If Std.DegreesOfFreedom(l).V.NumContinuousVars > 0 Then
+					If Std.DegreesOfFreedom(l).ClassVarInfo.NumContinuousVars > 0 Then
 						For k = 1 To Std.Terms(iLinear).Test0.LinearDetail.Nrows
 							Std.Terms(iLinear).Test0.LinearDetail.XMatrix(k, l) = 0
 						Next k
@@ -558,21 +558,21 @@ Module TermTestBuilder
 			Std.Terms(iLinear).Test0.LinearDetail.NCols = Std.Hypothesis.NumDfs
 			ReDim Std.Terms(iLinear).Test0.LinearDetail.XMatrix(Std.Terms(iLinear).Test0.LinearDetail.Nrows, Std.Terms(iLinear).Test0.LinearDetail.NCols)
 
-			Num = Std.Terms(iLinear).V.NumContinuousVars
+			Num = Std.Terms(iLinear).VarInfo.NumContinuousVars
 			For k = 1 To Std.NumXs
-				If Std.DegreesOfFreedom(k).V.NumContinuousVars = Num Then
-					If Num = ModelTermUtils.CountMatchingVariables(0, Std.DegreesOfFreedom(k).V.ContinuousVarId, Std.Terms(iLinear).V.ContinuousVarId) Then
+				If Std.DegreesOfFreedom(k).ClassVarInfo.NumContinuousVars = Num Then
+					If Num = ModelTermUtils.CountMatchingVariables(0, Std.DegreesOfFreedom(k).ClassVarInfo.ContinuousVarId, Std.Terms(iLinear).VarInfo.ContinuousVarId) Then
 						Dim x As Double
 						' Each df with exactly the term's continuous variables gets 1 / NumLevels,
 						' averaging over its levels; 4 levels give 0.25 each. The term's own first
 						' df column is then forced to 1.
-						x = 1 / Std.DegreesOfFreedom(k).V.NumLevels
+						x = 1 / Std.DegreesOfFreedom(k).ClassVarInfo.NumLevels
 						Std.Terms(iLinear).Test0.LinearDetail.XMatrix(1, k) = x
 					End If
 				End If
 			Next k
 
-			Std.Terms(iLinear).Test0.LinearDetail.XMatrix(1, Std.Terms(iLinear).df(1)) = 1
+			Std.Terms(iLinear).Test0.LinearDetail.XMatrix(1, Std.Terms(iLinear).DegreesOfFreedom(1)) = 1
 
 		End If
 		' Scale each row so that the max element = 1.  This is done to keep from
@@ -931,23 +931,23 @@ Module TermTestBuilder
 							For iv = 1 To Std.MdlF.DegreesOfFreedom(k).NumVars
 								iVar = Std.MdlF.DegreesOfFreedom(k).VarId(iv)
 								If Std.MdlF.Vars(iVar).NumLevels > 1 Then
-									Level = Std.MdlF.Vars(iVar).Contrast(Std.MdlF.DegreesOfFreedom(k).Lvl(iv), Std.Raw(iRow).i(iVar - Std.MR.RawOffset))
+									Level = Std.MdlF.Vars(iVar).Contrast(Std.MdlF.DegreesOfFreedom(k).Lvl(iv), Std.Raw(iRow).Indices(iVar - Std.MR.RawOffset))
 									If iv = 1 Then
 										Value = Level
 									Else
 										Value = Value * Level
 									End If
 								ElseIf iv = 1 Then
-									Value = Std.Raw(iRow).X(iVar)
+									Value = Std.Raw(iRow).Values(iVar)
 								Else
-									Value = Value * Std.Raw(iRow).X(iVar)
+									Value = Value * Std.Raw(iRow).Values(iVar)
 								End If
 							Next iv
 							Xrow(iCol) = Value
 						End If
 					End If
 				Next k
-				Xrow(Std.MdlF.NumXs + 1) = Std.Raw(iRow).X(0)
+				Xrow(Std.MdlF.NumXs + 1) = Std.Raw(iRow).Values(0)
 
 			Case 1
 				' Random effects row
@@ -973,16 +973,16 @@ Module TermTestBuilder
 								For iv = 1 To Std.MdlR(iRandom).DegreesOfFreedom(k).NumVars
 									iVar = Std.MdlR(iRandom).DegreesOfFreedom(k).VarId(iv)
 									If Std.MdlR(iRandom).Vars(iVar).NumLevels > 1 Then
-										Level = Std.MdlR(iRandom).Vars(iVar).Contrast(Std.MdlR(iRandom).DegreesOfFreedom(k).Lvl(iv), Std.Raw(iRow).i(iVar - Std.MR.RawOffset))
+										Level = Std.MdlR(iRandom).Vars(iVar).Contrast(Std.MdlR(iRandom).DegreesOfFreedom(k).Lvl(iv), Std.Raw(iRow).Indices(iVar - Std.MR.RawOffset))
 										If iv = 1 Then
 											Value = Level
 										Else
 											Value = Value * Level
 										End If
 									ElseIf iv = 1 Then
-										Value = Std.Raw(iRow).X(iVar)
+										Value = Std.Raw(iRow).Values(iVar)
 									Else
-										Value = Value * Std.Raw(iRow).X(iVar)
+										Value = Value * Std.Raw(iRow).Values(iVar)
 									End If
 								Next iv
 								If Value <> 0 Then
@@ -1164,7 +1164,7 @@ Module TermTestBuilder
 				For k = 1 To Std.NumRepeated
 
 					' Save group id for each repeated statement
-					GrpId(k) = Std.Raw(Xij).i(Std.Repeated(k).GroupVar.IRawPos)
+					GrpId(k) = Std.Raw(Xij).Indices(Std.Repeated(k).GroupVar.IRawPos)
 
 				Next k
 

@@ -212,15 +212,15 @@ Module TestSetupRoutines
                     .LinearDetail.NCols = mdl.NumXs
                     ' X is sized from Nrows and NCols, so both must be set first. The ReDim starts
                     ' every entry of X at zero.
-                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.X(.LinearDetail.Nrows, .LinearDetail.NCols)
+                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.XMatrix(.LinearDetail.Nrows, .LinearDetail.NCols)
                     For levelIndex = 2 To numLevels1
                         rowNo = levelIndex - 1
                         dfIndex = 1
-                        dfNo = mdl.Terms(termNo).df(dfIndex)
+                        dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                         one = 1
                         TermTestBuilder.AddScaledRow(plusOne, rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                         dfIndex = levelIndex
-                        dfNo = mdl.Terms(termNo).df(dfIndex)
+                        dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                         one = 1
                         TermTestBuilder.AddScaledRow(minusOne, rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                     Next levelIndex
@@ -249,7 +249,7 @@ Module TestSetupRoutines
                 With mdl.Terms(termNo).Test(testNo, comboNo)
                     .LinearDetail.Nrows = numRows
                     .LinearDetail.NCols = mdl.NumXs
-                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.X(.LinearDetail.Nrows, .LinearDetail.NCols)
+                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.XMatrix(.LinearDetail.Nrows, .LinearDetail.NCols)
                     '
                     '  Load C' into the linear detail of the test
                     '
@@ -258,7 +258,7 @@ Module TestSetupRoutines
                         ' dfIndex-th degree of freedom. So df must list the cells in that same
                         ' order, and numDF must equal numCols.
                         For dfIndex = 1 To numDF
-                            dfNo = mdl.Terms(termNo).df(dfIndex)
+                            dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                             one = 1
                             TermTestBuilder.AddScaledRow(contrast(rowNo, dfIndex), rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                         Next dfIndex
@@ -639,9 +639,9 @@ Module TestSetupRoutines
             .TestInfo.VarId(2) = 0
             .TestInfo.NumLevels(1) = 0
             .TestInfo.NumLevels(2) = 0
-            If .V.NumContinuousVars = 0 Then
+            If .VarInfo.NumContinuousVars = 0 Then
                 If .NumVars = 1 Then
-                    .TestInfo.VarId(1) = .V.ClassVarId(1)
+                    .TestInfo.VarId(1) = .VarInfo.ClassVarId(1)
                     .TestInfo.NumLevels(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).NumLevels
                     .NumTestVar1 = .TestInfo.NumLevels(1)
                     .TestInfo.BaseId(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).MxM.Class_Item.BaseId
@@ -660,8 +660,8 @@ Module TestSetupRoutines
                          , numCustom1 _
                          , 0)
                 ElseIf .NumVars = 2 Then
-                    .TestInfo.VarId(1) = .V.ClassVarId(1)
-                    .TestInfo.VarId(2) = .V.ClassVarId(2)
+                    .TestInfo.VarId(1) = .VarInfo.ClassVarId(1)
+                    .TestInfo.VarId(2) = .VarInfo.ClassVarId(2)
                     .TestInfo.NumLevels(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).NumLevels
                     .TestInfo.NumLevels(2) = mxm.MdlF.Vars(.TestInfo.VarId(2)).NumLevels
                     .TestInfo.BaseId(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).MxM.Class_Item.BaseId
@@ -1192,7 +1192,7 @@ Module TestSetupRoutines
                 End If
             Next varIndex
             For termIndex = 1 To d.MdlF.NumTerms
-                If d.MdlF.Terms(termIndex).V.NumContinuousVars = 0 Then
+                If d.MdlF.Terms(termIndex).VarInfo.NumContinuousVars = 0 Then
                     note = StringTable5.GetResourceId(1177947) & d.MdlF.Terms(termIndex).NameCase
                     With panel
                         RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
@@ -1203,7 +1203,7 @@ Module TestSetupRoutines
                         With panel
                             RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                         End With
-                        dfNo = d.MdlF.Terms(termIndex).df(itemIndex)
+                        dfNo = d.MdlF.Terms(termIndex).DegreesOfFreedom(itemIndex)
                         ModelMath.BuildLsMeanTest(termIndex, dfNo, d.Alpha, d.MdlF)
                         If d.MdlF.Covariates.NumCombos > 0 Then
                             ' Preserve keeps entry 0, which each covariate combo below copies.
@@ -1224,8 +1224,8 @@ Module TestSetupRoutines
                                 ' Each continuous variable in column xIndex multiplies that column
                                 ' by its covariate value. A column for x*z with x = 2 and z = 3 is
                                 ' therefore scaled by 6.
-                                For contVar = 1 To d.MdlF.DegreesOfFreedom(xIndex).V.NumContinuousVars
-                                    covId = d.MdlF.DegreesOfFreedom(xIndex).V.ContinuousVarId(contVar)
+                                For contVar = 1 To d.MdlF.DegreesOfFreedom(xIndex).ClassVarInfo.NumContinuousVars
+                                    covId = d.MdlF.DegreesOfFreedom(xIndex).ClassVarInfo.ContinuousVarId(contVar)
                                     For covIndex = 1 To d.MdlF.Covariates.NumCovVars
                                         ' Maps the variable id to its position in the covariate
                                         ' list, which is the column used in Covariates.Value.
@@ -1235,7 +1235,7 @@ Module TestSetupRoutines
                                         End If
                                     Next covIndex
                                     covValue = d.MdlF.Covariates.Value(comboIndex, covId)
-                                    d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.X(1, xIndex) = d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.X(1, xIndex) * covValue
+                                    d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.XMatrix(1, xIndex) = d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.XMatrix(1, xIndex) * covValue
                                 Next contVar
                             Next xIndex
                             one = 1
@@ -1286,7 +1286,7 @@ Module TestSetupRoutines
                             ' run, so it is current after any simulation.
                             .Power = .NumRejects / .NumSimulations
                             .Alpha = d.Alphas(alphaIndex)
-                            .N = d.Mdl.NumSubjects(d.NArray)
+                            .SampleSize = d.Mdl.NumSubjects(d.NArray)
                         End With
                     Next alphaIndex
                 End If
