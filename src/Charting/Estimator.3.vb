@@ -77,7 +77,7 @@ Partial Module Estimator
             Next k
         Next h
 
-        InitializeResult(model.Stages(stageIndex).Result)
+        ResetResults(model.Stages(stageIndex).Result)
         model.Stages(stageIndex).Result.HypothesisSS = 0
         model.Stages(stageIndex).Result.ErrorSS = 0
         For h = 1 To columns

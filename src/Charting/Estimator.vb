@@ -74,5 +74,26 @@ A040:
         cell.Values8 = New Double(upperBound) {}
         cell.Values9 = New Double(upperBound) {}
     End Sub
+    ''' <summary>
+    ''' Gives a result cell fresh per-test arrays for tests 0 to 4 (degrees of freedom, statistics,
+    ''' noncentralities, critical values and power), zero-filled; the counts and degrees of freedom
+    ''' the caller has already set are kept.
+    ''' </summary>
+    Public Sub ResetResults(ByRef results As Model2.ValueCell)
+        Const lastTest As Integer = 4
+        ReDim results.NumeratorDf(lastTest)
+        ReDim results.DenominatorDf(lastTest)
+        ReDim results.TestStatistic(lastTest)
+        ReDim results.RawStatistic(lastTest)
+        ReDim results.FValue(lastTest)
+        ReDim results.EffectF(lastTest)
+        ReDim results.CriticalF(lastTest)
+        ReDim results.CriticalValue(lastTest)
+        ReDim results.Lambda(lastTest)
+        ReDim results.Noncentrality(lastTest)
+        ReDim results.Beta(lastTest)
+        ReDim results.BetaError(lastTest)
+        ReDim results.Power(lastTest)
+    End Sub
 End Module
 End Namespace

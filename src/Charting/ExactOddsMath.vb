@@ -1254,9 +1254,9 @@ Partial Module ExactOddsMath
                 ' Dividing by StdDev1 turns the density at the standardised argument into one in
                 ' X's own units. The second factor is the normal upper-tail mass beyond X.
                 ' DensityType values other than 1, 2 and 3 give 0.
-                pDensity = SpecialFunctions2.NormalDensityScaled((pParams.Mean1 - X) / pParams.StdDev1, 0, 1)
+                pDensity = SpecialFunctions2.NormalDensityScaled((pParams.Mean - X) / pParams.StdDev, 0, 1)
                 pCdf = SpecialFunctions2.NormalCdf((pParams.Mean2 - X) / pParams.StdDev2)
-                pValue = pDensity * pCdf / pParams.StdDev1
+                pValue = pDensity * pCdf / pParams.StdDev
         End Select
 
         EvaluateIntegrand = pValue

@@ -388,7 +388,7 @@ Partial Module FileUtilities
     Dim emptyRecord As Charting2.PlotArrayType
     ' Boxing into a ValueType variable lets FileGet fill the structure from the given record
     ' number.
-    Dim record As ValueType = plot
+    Dim record As System.ValueType = plot
     FileGet(fileNumber, record, recordNumber)
 
     If record Is Nothing Then

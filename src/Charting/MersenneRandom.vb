@@ -112,7 +112,7 @@ Module MersenneRandom
     '// so the series won't be repeated.
     '//
     Public Function GetTimeSeed() As Double
-        GetTimeSeed = Now().ToOADate * 1000 + Timer() * 100
+        GetTimeSeed = Now().ToOADate * 1000 + DateAndTime.Timer() * 100
     End Function
     '
     Public Function NextUInt32() As Double
@@ -329,7 +329,7 @@ Module MersenneRandom
     Public Sub SeedSingleFromTimer(ByRef l0 As Single)
         '// Alternative routine of "Randomize value"
 
-        If l0 = 0! Then l0 = CSng(Timer())
+        If l0 = 0! Then l0 = CSng(DateAndTime.Timer())
         SeedState(l0)
 
     End Sub
@@ -375,7 +375,7 @@ Module MersenneRandom
             l0 = -Math.Abs(CInt(l1))
         Else
             ' Timer seconds are brought down to at most 32000: 70000 becomes 6000.
-            l0 = CInt(Timer())
+            l0 = CInt(DateAndTime.Timer())
             While l0 > 32000
                 l0 -= 32000
             End While

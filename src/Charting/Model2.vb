@@ -241,6 +241,7 @@ Module Model2
         Dim PatternOption As Integer
         Dim PatternText As String
         Dim BaseCorrelation As Double
+        Dim ParamA As Double
         Dim FarCorrelation As Double
         Dim MaxDistance As Double
         Dim Value As Double

@@ -1797,14 +1797,14 @@ Module ModelKernels
         ReDim PoolInit(0).Subject(3)
         Model.Pool(0) = CType(PoolInit(0).Clone(), MixedModelData.MxM_PoolType)
         Model.Pool(1) = CType(PoolInit(0).Clone(), MixedModelData.MxM_PoolType)
-        Dim StartTime As Object = Timer
+        Dim StartTime As Object = DateAndTime.Timer
         Select Case Model.SolutionType
             Case 0, 4
                 MixedModelRoutines.RunDifferentialEvolution(Model, Panel)
             Case Else
                 MixedModelRoutines.RunStartingValueSearch(Model, Panel)
         End Select
-        Dim EndTime As Object = Timer
+        Dim EndTime As Object = DateAndTime.Timer
         Model.DE.Time = CDbl(EndTime - StartTime)
     End Sub
 

@@ -792,7 +792,7 @@ Namespace Charting
             Public MinValue As Int32
             Public MaxValue As Int32
             Public Increment As Int32
-            Public Decimals As Int32
+            Public Decimals() As Int32
             Public IsEnabled As Int32
             Public IsLocked As Int32
         End Structure
@@ -821,6 +821,8 @@ Namespace Charting
             Public Location As Double
             Public Slope As Double
             Public Mode As Int32
+            Public Mean2 As Double
+            Public StdDev2 As Double
         End Structure
 
         ''' <summary>
@@ -906,7 +908,7 @@ Namespace Charting
         End Structure
 
         Public Structure ReportSettings
-            Public Position As IndexPair
+            Public Position As Int32
             Public ReportType As Int32
             Public Title As String
             Public SubTitle As String

@@ -531,5 +531,27 @@ Partial Module ReportWriter
 
     End Sub
 
+    ''' <summary>
+    ''' The thirteen-column form of SetRulerTabsTen: LeftInch and Tab1Inch…Tab11Inch fill TB(0…11)
+    ''' and SSSTyleNum…SSSTyleNum11 fill Style(0…11); entries 12 and 13 stay 0 and style 1.
+    ''' </summary>
+    Public Sub SetRulerTabs(ByRef RulerString As PassStructures.RulerType, numitems As Long, PosInch As Double, LeftInch As Double, Tab1Inch As Double, Tab2Inch As Double, Tab3Inch As Double, Tab4Inch As Double, Tab5Inch As Double, Tab6Inch As Double, Tab7Inch As Double, Tab8Inch As Double, Tab9Inch As Double, Tab10Inch As Double, Tab11Inch As Double, PosStyleNum As Integer, SSSTyleNum As Integer, SSSTyleNum1 As Integer, SSSTyleNum2 As Integer, SSSTyleNum3 As Integer, SSSTyleNum4 As Integer, SSSTyleNum5 As Integer, SSSTyleNum6 As Integer, SSSTyleNum7 As Integer, SSSTyleNum8 As Integer, SSSTyleNum9 As Integer, SSSTyleNum10 As Integer, SSSTyleNum11 As Integer)
+        Dim inches() As Double = {LeftInch, Tab1Inch, Tab2Inch, Tab3Inch, Tab4Inch, Tab5Inch, Tab6Inch, Tab7Inch, Tab8Inch, Tab9Inch, Tab10Inch, Tab11Inch}
+        Dim styles() As Integer = {SSSTyleNum, SSSTyleNum1, SSSTyleNum2, SSSTyleNum3, SSSTyleNum4, SSSTyleNum5, SSSTyleNum6, SSSTyleNum7, SSSTyleNum8, SSSTyleNum9, SSSTyleNum10, SSSTyleNum11}
+        Dim i As Integer
+        numitems = 13
+        RulerString.NumItems = numitems
+        ReDim RulerString.TB(numitems)
+        RulerString.Style = New Integer(numitems) {}
+        For i = 0 To 13
+            RulerString.Style(i) = 1
+        Next
+        For i = 0 To 11
+            If inches(i) > 0.5 Then inches(i) = inches(i) - 0.5
+            RulerString.TB(i) = CInt(inches(i) * 1450)
+            RulerString.Style(i) = styles(i) + 1
+        Next
+    End Sub
+
 End Module
 End Namespace
