@@ -1,0 +1,55 @@
+Imports Charting
+
+' Reference values were worked out apart from the program: the binomial sums exactly with rational
+' arithmetic (Python fractions), Owen's T by numerical quadrature of its defining integral (mpmath,
+' 30 digits), and the signed-rank count by listing all 2^10 subsets of the ranks 1…10.
+Public Class ComputeTests
+
+    Public Sub New()
+        ' The precision setting the start reads into MaxValue; the series stop at MaxValue / 100.
+        AppGlobals.MaxValue = 0.000000000001
+    End Sub
+
+    ' One-proportion exact test, upper alternative (AltHypo 1), n = 20, p0 = 0.5, alpha = 0.05:
+    ' P(X ≤ 13) = 0.94234 < 0.95 ≤ P(X ≤ 14) = 0.97931, so the critical count is 14 and the actual
+    ' alpha is P(X ≥ 15) = 5425 / 262144 = 0.0206947.
+    <Fact>
+    Public Sub ExactProportionTestGivesCriticalCountAndActualAlpha()
+        Dim settings As New SampleSizeTypes.PassProp1Type
+        settings.AltHypo = 1
+        settings.PopN = 0
+        Dim alpha As Double = 0.05, actualAlpha As Double, n As Double = 20, p0 As Double = 0.5
+        Dim bound As Double, lowerBound As Double, upperBound As Double
+        ProportionMath2.ComputeExactBounds(alpha, actualAlpha, n, p0, bound, lowerBound, upperBound, settings)
+        Assert.Equal(14.0, bound)
+        Assert.Equal(5425.0 / 262144.0, actualAlpha, 9)
+    End Sub
+
+    ' Sign-test tables of RankTests: with p = 0.3 and n = 10, P(X ≤ 3) = 0.6496107184 and
+    ' P(X = 3) = 0.2668279320; the first look-up builds the tables.
+    <Fact>
+    Public Sub RankTestTablesHoldBinomialCumulativeAndPointProbabilities()
+        AppGlobals.SampleIndex = 0
+        AppGlobals.MeanValue = 0.3
+        AppGlobals.DeviationValue = 0.5
+        Assert.Equal(0.6496107184, RankTests.LookupExactProbability(3, 10, 1), 9)
+        Assert.Equal(0.266827932, RankTests.LookupApproxProbability(3, 10, 1), 9)
+    End Sub
+
+    ' Signed-rank upper tail for 10 ranks: 119 of the 1024 subsets have a rank sum of at least 40
+    ' (by symmetry, at most 15), so P(W ≥ 40) = 0.1162109375 (kept in single precision there).
+    <Fact>
+    Public Sub SignedRankUpperTailCountsRankSums()
+        Assert.Equal(0.1162109375, SpecialFunctions2.WilcoxonSignedRankProbability(1, 10, 40.0), 6)
+    End Sub
+
+    ' Owen's T: T(0.5, 0.5) = 0.0644886028475 by the series, T(1, 2) = 0.0784681869931 through the
+    ' reciprocal identity, and T is odd in a and even in h.
+    <Fact>
+    Public Sub OwenTMatchesItsIntegral()
+        Assert.Equal(0.0644886028475038, SpecialFunctions2.OwenT(0.5, 0.5), 12)
+        Assert.Equal(0.0784681869930841, SpecialFunctions2.OwenT(1.0, 2.0), 12)
+        Assert.Equal(-0.0784681869930841, SpecialFunctions2.OwenT(-1.0, -2.0), 12)
+    End Sub
+
+End Class
