@@ -14,20 +14,20 @@ Partial Module BlendCalculator
         results.Range = (1.0# - p1) * n1
         results.Dispersion = p2 * n2
         results.Deviation = (1.0# - p2) * n2
-        results.Counts.Mode = results.Mode
-        results.Counts.Range = results.Range
-        results.Counts.Dispersion = results.Dispersion
-        results.Counts.Deviation = results.Deviation
-        results.Size1 = n1
-        results.Size2 = n2
+        results.guardianangel.Param1 = results.Mode
+        results.guardianangel.Param2 = results.Range
+        results.guardianangel.Param3 = results.Dispersion
+        results.guardianangel.Param4 = results.Deviation
+        results.ColumnOneTotal = n1
+        results.ColumnTwoTotal = n2
         results.TotalEvents = results.Mode + results.Dispersion
         results.TotalNonEvents = results.Range + results.Deviation
-        results.Epsilon = results.Size1 + results.Size2
+        results.Epsilon = results.ColumnOneTotal + results.ColumnTwoTotal
         results.Maximum = p1
         results.Median = p2
         ' Pooled proportion. For example, 50 and 40 events over sizes of 100 each give 0.45. If
         ' both sizes are zero, the Double division yields NaN rather than throwing.
-        results.Variance = (results.Mode + results.Dispersion) / (results.Size1 + results.Size2)
+        results.Variance = (results.Mode + results.Dispersion) / (results.ColumnOneTotal + results.ColumnTwoTotal)
 
         Dim difference As Double
 
@@ -46,33 +46,33 @@ Partial Module BlendCalculator
                     Case 0
                         ' Bias must already hold the quantile, because it is passed in as the
                         ' multiplier.
-                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits3)
-                        upperLimit = results.Limits3.Upper
-                        lowerLimit = results.Limits3.Lower
+                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case3Result)
+                        upperLimit = results.Case3Result.Upper
+                        lowerLimit = results.Case3Result.Lower
                     Case 1
-                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits103)
-                        upperLimit = results.Limits103.Upper
-                        lowerLimit = results.Limits103.Lower
+                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case103Result)
+                        upperLimit = results.Case103Result.Upper
+                        lowerLimit = results.Case103Result.Lower
                     Case 2
-                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits203)
-                        upperLimit = results.Limits203.Upper
-                        lowerLimit = results.Limits203.Lower
+                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case203Result)
+                        upperLimit = results.Case203Result.Upper
+                        lowerLimit = results.Case203Result.Lower
                     Case 3
-                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits2)
-                        upperLimit = results.Limits2.Upper
-                        lowerLimit = results.Limits2.Lower
+                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case2Result)
+                        upperLimit = results.Case2Result.Upper
+                        lowerLimit = results.Case2Result.Lower
                     Case 4
-                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits9)
-                        upperLimit = results.Limits9.Upper
-                        lowerLimit = results.Limits9.Lower
+                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case9Result)
+                        upperLimit = results.Case9Result.Upper
+                        lowerLimit = results.Case9Result.Lower
                     Case 5
-                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits1)
-                        upperLimit = results.Limits1.Upper
-                        lowerLimit = results.Limits1.Lower
+                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case1Result)
+                        upperLimit = results.Case1Result.Upper
+                        lowerLimit = results.Case1Result.Lower
                     Case 6
-                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits0)
-                        upperLimit = results.Limits0.Upper
-                        lowerLimit = results.Limits0.Lower
+                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case0Result)
+                        upperLimit = results.Case0Result.Upper
+                        lowerLimit = results.Case0Result.Lower
                 End Select
                 ' Full width of the interval. For example, limits of 0.02 and 0.18 give 0.16.
                 distanceToLimit = upperLimit - lowerLimit
@@ -84,33 +84,33 @@ Partial Module BlendCalculator
                 results.Bias = Math.Abs(SpecialFunctions2.NormalQuantileIterative(probability))
                 Select Case settings.Position
                     Case 0
-                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits3)
-                        upperLimit = results.Limits3.Upper
-                        lowerLimit = results.Limits3.Lower
+                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case3Result)
+                        upperLimit = results.Case3Result.Upper
+                        lowerLimit = results.Case3Result.Lower
                     Case 1
-                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits103)
-                        upperLimit = results.Limits103.Upper
-                        lowerLimit = results.Limits103.Lower
+                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case103Result)
+                        upperLimit = results.Case103Result.Upper
+                        lowerLimit = results.Case103Result.Lower
                     Case 2
-                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits203)
-                        upperLimit = results.Limits203.Upper
-                        lowerLimit = results.Limits203.Lower
+                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case203Result)
+                        upperLimit = results.Case203Result.Upper
+                        lowerLimit = results.Case203Result.Lower
                     Case 3
-                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits2)
-                        upperLimit = results.Limits2.Upper
-                        lowerLimit = results.Limits2.Lower
+                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case2Result)
+                        upperLimit = results.Case2Result.Upper
+                        lowerLimit = results.Case2Result.Lower
                     Case 4
-                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits9)
-                        upperLimit = results.Limits9.Upper
-                        lowerLimit = results.Limits9.Lower
+                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case9Result)
+                        upperLimit = results.Case9Result.Upper
+                        lowerLimit = results.Case9Result.Lower
                     Case 5
-                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits1)
-                        upperLimit = results.Limits1.Upper
-                        lowerLimit = results.Limits1.Lower
+                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case1Result)
+                        upperLimit = results.Case1Result.Upper
+                        lowerLimit = results.Case1Result.Lower
                     Case 6
-                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits0)
-                        upperLimit = results.Limits0.Upper
-                        lowerLimit = results.Limits0.Lower
+                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case0Result)
+                        upperLimit = results.Case0Result.Upper
+                        lowerLimit = results.Case0Result.Lower
                 End Select
                 ' Upper one-sided case: the distance runs from the observed difference p1 - p2 up
                 ' to the upper limit. For example, p1 0.5 and p2 0.4 give 0.1, and an upper limit
@@ -123,33 +123,33 @@ Partial Module BlendCalculator
                 results.Bias = Math.Abs(SpecialFunctions2.NormalQuantileIterative(probability))
                 Select Case settings.Position
                     Case 0
-                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits3)
-                        upperLimit = results.Limits3.Upper
-                        lowerLimit = results.Limits3.Lower
+                        ComputeDifferenceInterval(3, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case3Result)
+                        upperLimit = results.Case3Result.Upper
+                        lowerLimit = results.Case3Result.Lower
                     Case 1
-                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits103)
-                        upperLimit = results.Limits103.Upper
-                        lowerLimit = results.Limits103.Lower
+                        ComputeDifferenceInterval(103, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case103Result)
+                        upperLimit = results.Case103Result.Upper
+                        lowerLimit = results.Case103Result.Lower
                     Case 2
-                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits203)
-                        upperLimit = results.Limits203.Upper
-                        lowerLimit = results.Limits203.Lower
+                        ComputeDifferenceInterval(203, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case203Result)
+                        upperLimit = results.Case203Result.Upper
+                        lowerLimit = results.Case203Result.Lower
                     Case 3
-                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits2)
-                        upperLimit = results.Limits2.Upper
-                        lowerLimit = results.Limits2.Lower
+                        ComputeDifferenceInterval(2, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case2Result)
+                        upperLimit = results.Case2Result.Upper
+                        lowerLimit = results.Case2Result.Lower
                     Case 4
-                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits9)
-                        upperLimit = results.Limits9.Upper
-                        lowerLimit = results.Limits9.Lower
+                        ComputeDifferenceInterval(9, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case9Result)
+                        upperLimit = results.Case9Result.Upper
+                        lowerLimit = results.Case9Result.Lower
                     Case 5
-                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits1)
-                        upperLimit = results.Limits1.Upper
-                        lowerLimit = results.Limits1.Lower
+                        ComputeDifferenceInterval(1, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case1Result)
+                        upperLimit = results.Case1Result.Upper
+                        lowerLimit = results.Case1Result.Lower
                     Case 6
-                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Limits0)
-                        upperLimit = results.Limits0.Upper
-                        lowerLimit = results.Limits0.Lower
+                        ComputeDifferenceInterval(0, results.Mode, results.Range, results.Dispersion, results.Deviation, results.Bias, results.Case0Result)
+                        upperLimit = results.Case0Result.Upper
+                        lowerLimit = results.Case0Result.Lower
                 End Select
                 difference = results.Maximum - results.Median
                 ' Every value of Maximum other than 0 and 1 is treated as lower one-sided. The

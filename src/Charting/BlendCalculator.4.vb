@@ -17,21 +17,21 @@ Partial Module BlendCalculator
         output.Dispersion = p2 * n2
         output.Deviation = (1 - p2) * n2
 
-        output.Counts.Mode = output.Mode
-        output.Counts.Range = output.Range
-        output.Counts.Dispersion = output.Dispersion
-        output.Counts.Deviation = output.Deviation
+        output.guardianangel.Param1 = output.Mode
+        output.guardianangel.Param2 = output.Range
+        output.guardianangel.Param3 = output.Dispersion
+        output.guardianangel.Param4 = output.Deviation
 
-        output.GroupSize1 = n1
-        output.GroupSize2 = n2
-        output.Successes = output.Mode + output.Dispersion
-        output.Failures = output.Range + output.Deviation
-        output.Epsilon = output.GroupSize1 + output.GroupSize2
+        output.ColumnOneTotal = n1
+        output.ColumnTwoTotal = n2
+        output.TotalEvents = output.Mode + output.Dispersion
+        output.TotalNonEvents = output.Range + output.Deviation
+        output.Epsilon = output.ColumnOneTotal + output.ColumnTwoTotal
         output.Maximum = difference + p2
         output.Median = p2
         ' This is the pooled success proportion: (40 + 30) / 200 = 0.35 in the example above. It
         ' divides by zero when both group sizes are zero.
-        output.Variance = (output.Mode + output.Dispersion) / (output.GroupSize1 + output.GroupSize2)
+        output.Variance = (output.Mode + output.Dispersion) / (output.ColumnOneTotal + output.ColumnTwoTotal)
 
         Dim diff As Double
 
@@ -51,26 +51,26 @@ Partial Module BlendCalculator
                 ' own Interval slot, so results from other methods stay in output.
                 Select Case options.Position
                     Case SolverOptions.SubMode.Method0
-                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval0)
-                        upperLimit = output.Interval0.Upper : lowerLimit = output.Interval0.Lower
+                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case3Result)
+                        upperLimit = output.Case3Result.Upper : lowerLimit = output.Case3Result.Lower
                     Case SolverOptions.SubMode.Method1
-                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval1)
-                        upperLimit = output.Interval1.Upper : lowerLimit = output.Interval1.Lower
+                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case103Result)
+                        upperLimit = output.Case103Result.Upper : lowerLimit = output.Case103Result.Lower
                     Case SolverOptions.SubMode.Method2
-                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval2)
-                        upperLimit = output.Interval2.Upper : lowerLimit = output.Interval2.Lower
+                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case203Result)
+                        upperLimit = output.Case203Result.Upper : lowerLimit = output.Case203Result.Lower
                     Case SolverOptions.SubMode.Method3
-                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval3)
-                        upperLimit = output.Interval3.Upper : lowerLimit = output.Interval3.Lower
+                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case2Result)
+                        upperLimit = output.Case2Result.Upper : lowerLimit = output.Case2Result.Lower
                     Case SolverOptions.SubMode.Method4
-                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval4)
-                        upperLimit = output.Interval4.Upper : lowerLimit = output.Interval4.Lower
+                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case9Result)
+                        upperLimit = output.Case9Result.Upper : lowerLimit = output.Case9Result.Lower
                     Case SolverOptions.SubMode.Method5
-                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval5)
-                        upperLimit = output.Interval5.Upper : lowerLimit = output.Interval5.Lower
+                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case1Result)
+                        upperLimit = output.Case1Result.Upper : lowerLimit = output.Case1Result.Lower
                     Case SolverOptions.SubMode.Method6
-                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval6)
-                        upperLimit = output.Interval6.Upper : lowerLimit = output.Interval6.Lower
+                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case0Result)
+                        upperLimit = output.Case0Result.Upper : lowerLimit = output.Case0Result.Lower
                 End Select
 
                 ' This is the full two-sided width, upper minus lower.
@@ -86,26 +86,26 @@ Partial Module BlendCalculator
 
                 Select Case options.Position
                     Case SolverOptions.SubMode.Method0
-                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval0)
-                        upperLimit = output.Interval0.Upper : lowerLimit = output.Interval0.Lower
+                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case3Result)
+                        upperLimit = output.Case3Result.Upper : lowerLimit = output.Case3Result.Lower
                     Case SolverOptions.SubMode.Method1
-                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval1)
-                        upperLimit = output.Interval1.Upper : lowerLimit = output.Interval1.Lower
+                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case103Result)
+                        upperLimit = output.Case103Result.Upper : lowerLimit = output.Case103Result.Lower
                     Case SolverOptions.SubMode.Method2
-                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval2)
-                        upperLimit = output.Interval2.Upper : lowerLimit = output.Interval2.Lower
+                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case203Result)
+                        upperLimit = output.Case203Result.Upper : lowerLimit = output.Case203Result.Lower
                     Case SolverOptions.SubMode.Method3
-                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval3)
-                        upperLimit = output.Interval3.Upper : lowerLimit = output.Interval3.Lower
+                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case2Result)
+                        upperLimit = output.Case2Result.Upper : lowerLimit = output.Case2Result.Lower
                     Case SolverOptions.SubMode.Method4
-                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval4)
-                        upperLimit = output.Interval4.Upper : lowerLimit = output.Interval4.Lower
+                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case9Result)
+                        upperLimit = output.Case9Result.Upper : lowerLimit = output.Case9Result.Lower
                     Case SolverOptions.SubMode.Method5
-                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval5)
-                        upperLimit = output.Interval5.Upper : lowerLimit = output.Interval5.Lower
+                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case1Result)
+                        upperLimit = output.Case1Result.Upper : lowerLimit = output.Case1Result.Lower
                     Case SolverOptions.SubMode.Method6
-                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval6)
-                        upperLimit = output.Interval6.Upper : lowerLimit = output.Interval6.Lower
+                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case0Result)
+                        upperLimit = output.Case0Result.Upper : lowerLimit = output.Case0Result.Lower
                 End Select
 
                 ' diff equals the input difference up to rounding, since Maximum is difference +
@@ -125,26 +125,26 @@ Partial Module BlendCalculator
 
                 Select Case options.Position
                     Case SolverOptions.SubMode.Method0
-                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval0)
-                        upperLimit = output.Interval0.Upper : lowerLimit = output.Interval0.Lower
+                        ComputeDifferenceInterval(3, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case3Result)
+                        upperLimit = output.Case3Result.Upper : lowerLimit = output.Case3Result.Lower
                     Case SolverOptions.SubMode.Method1
-                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval1)
-                        upperLimit = output.Interval1.Upper : lowerLimit = output.Interval1.Lower
+                        ComputeDifferenceInterval(103, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case103Result)
+                        upperLimit = output.Case103Result.Upper : lowerLimit = output.Case103Result.Lower
                     Case SolverOptions.SubMode.Method2
-                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval2)
-                        upperLimit = output.Interval2.Upper : lowerLimit = output.Interval2.Lower
+                        ComputeDifferenceInterval(203, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case203Result)
+                        upperLimit = output.Case203Result.Upper : lowerLimit = output.Case203Result.Lower
                     Case SolverOptions.SubMode.Method3
-                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval3)
-                        upperLimit = output.Interval3.Upper : lowerLimit = output.Interval3.Lower
+                        ComputeDifferenceInterval(2, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case2Result)
+                        upperLimit = output.Case2Result.Upper : lowerLimit = output.Case2Result.Lower
                     Case SolverOptions.SubMode.Method4
-                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval4)
-                        upperLimit = output.Interval4.Upper : lowerLimit = output.Interval4.Lower
+                        ComputeDifferenceInterval(9, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case9Result)
+                        upperLimit = output.Case9Result.Upper : lowerLimit = output.Case9Result.Lower
                     Case SolverOptions.SubMode.Method5
-                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval5)
-                        upperLimit = output.Interval5.Upper : lowerLimit = output.Interval5.Lower
+                        ComputeDifferenceInterval(1, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case1Result)
+                        upperLimit = output.Case1Result.Upper : lowerLimit = output.Case1Result.Lower
                     Case SolverOptions.SubMode.Method6
-                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Interval6)
-                        upperLimit = output.Interval6.Upper : lowerLimit = output.Interval6.Lower
+                        ComputeDifferenceInterval(0, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.Case0Result)
+                        upperLimit = output.Case0Result.Upper : lowerLimit = output.Case0Result.Lower
                 End Select
 
                 diff = output.Maximum - output.Median

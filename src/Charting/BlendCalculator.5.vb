@@ -14,20 +14,20 @@ Partial Module BlendCalculator
         output.Deviation = (1.0 - p2) * n2
         ' Method3 reads its counts from output.Estimates rather than from the output cells, so
         ' these copies must be made before the Select below.
-        output.Estimates.Mode = output.Mode
-        output.Estimates.Range = output.Range
-        output.Estimates.Dispersion = output.Dispersion
-        output.Estimates.Deviation = output.Deviation
-        output.Count1 = n1
-        output.Count2 = n2
+        output.guardianangel.Param1 = output.Mode
+        output.guardianangel.Param2 = output.Range
+        output.guardianangel.Param3 = output.Dispersion
+        output.guardianangel.Param4 = output.Deviation
+        output.ColumnOneTotal = n1
+        output.ColumnTwoTotal = n2
         ' In the example the column totals are 50 and 150, and Epsilon is the grand total of 200.
-        output.Total1 = output.Mode + output.Dispersion
-        output.Total2 = output.Range + output.Deviation
-        output.Epsilon = output.Count1 + output.Count2
+        output.TotalEvents = output.Mode + output.Dispersion
+        output.TotalNonEvents = output.Range + output.Deviation
+        output.Epsilon = output.ColumnOneTotal + output.ColumnTwoTotal
         output.Maximum = ratio * p2
         output.Median = p2
         ' Pooled success proportion over both groups. In the example this is 50 / 200 = 0.25.
-        output.Variance = (output.Mode + output.Dispersion) / (output.Count1 + output.Count2)
+        output.Variance = (output.Mode + output.Dispersion) / (output.ColumnOneTotal + output.ColumnTwoTotal)
         Dim ratioEstimate As Double
         Dim methodCode As Integer
         ' Only TwoSided and UpperOneSided are matched by name. Every other value takes the lower
@@ -40,7 +40,7 @@ Partial Module BlendCalculator
                 output.Bias = Math.Abs(Charting.SpecialFunctions2.NormalQuantileIterative(probability))
                 ' Estimates.Alpha must be set here, before ComputeEstimates runs in the Method3
                 ' case.
-                output.Estimates.Alpha = 1.0 - confidenceLevel
+                output.guardianangel.Param5 = 1.0 - confidenceLevel
                 ' If Position matches no case, upperLimit and lowerLimit keep whatever values the
                 ' caller passed in, and width is built from them.
                 Select Case solver.Position
@@ -84,9 +84,9 @@ Partial Module BlendCalculator
                         Exit Select
                     Case BlendCalculator.SolverOptions.SubMode.Method3
                         methodCode = 3
-                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.Estimates)
-                        upperLimit = output.Estimates.UpperLimit
-                        lowerLimit = output.Estimates.LowerLimit
+                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.guardianangel)
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
 
                 End Select
                 ' Two-sided width is the full span of the interval.
@@ -100,7 +100,7 @@ Partial Module BlendCalculator
                 output.Bias = System.Math.Abs(SpecialFunctions2.NormalQuantileIterative(probability))
                 ' Alpha is doubled, so Method3 builds a two-sided interval whose single bound
                 ' matches the one-sided level. A confidence level of 0.95 gives Alpha = 0.10.
-                output.Estimates.Alpha = 2.0 * (1.0 - confidenceLevel)
+                output.guardianangel.Param5 = 2.0 * (1.0 - confidenceLevel)
                 Select Case solver.Position
                     Case BlendCalculator.SolverOptions.SubMode.Method19
                         methodCode = 19
@@ -139,9 +139,9 @@ Partial Module BlendCalculator
                         Exit Select
                     Case BlendCalculator.SolverOptions.SubMode.Method3
                         methodCode = 3
-                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.Estimates)
-                        upperLimit = output.Estimates.UpperLimit
-                        lowerLimit = output.Estimates.LowerLimit
+                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.guardianangel)
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
 
                 End Select
                 ' Maximum / Median is ratio * p2 / p2, which gives back the planned ratio (1.5 in
@@ -156,7 +156,7 @@ Partial Module BlendCalculator
             Case Else
                 probability = confidenceLevel
                 output.Bias = Math.Abs(Charting.SpecialFunctions2.NormalQuantileIterative(probability))
-                output.Estimates.Alpha = 2.0 * (1.0 - confidenceLevel)
+                output.guardianangel.Param5 = 2.0 * (1.0 - confidenceLevel)
                 Select Case solver.Position
                     Case BlendCalculator.SolverOptions.SubMode.Method19
                         methodCode = 19
@@ -195,9 +195,9 @@ Partial Module BlendCalculator
                         Exit Select
                     Case BlendCalculator.SolverOptions.SubMode.Method3
                         methodCode = 3
-                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.Estimates)
-                        upperLimit = output.Estimates.UpperLimit
-                        lowerLimit = output.Estimates.LowerLimit
+                        Charting.BlendCalculator.ComputeEstimates(methodCode, output.guardianangel)
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
 
                 End Select
                 ratioEstimate = output.Maximum / output.Median

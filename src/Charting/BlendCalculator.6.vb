@@ -23,20 +23,20 @@ Partial Module BlendCalculator
         output.Deviation = (1 - proportion2) * n2
         ' The ComputeEstimates branches read only this nested object, so the counts must be copied
         ' here before any of those calls.
-        output.guardianangel.Mode = output.Mode
-        output.guardianangel.Range = output.Range
-        output.guardianangel.Dispersion = output.Dispersion
-        output.guardianangel.Deviation = output.Deviation
-        output.dear = n1
-        output.maid = n2
-        output.frankgnome = output.Mode + output.Dispersion
-        output.nonmagicgnome = output.Range + output.Deviation
-        output.Epsilon = output.dear + output.maid
+        output.guardianangel.Param1 = output.Mode
+        output.guardianangel.Param2 = output.Range
+        output.guardianangel.Param3 = output.Dispersion
+        output.guardianangel.Param4 = output.Deviation
+        output.ColumnOneTotal = n1
+        output.ColumnTwoTotal = n2
+        output.TotalEvents = output.Mode + output.Dispersion
+        output.TotalNonEvents = output.Range + output.Deviation
+        output.Epsilon = output.ColumnOneTotal + output.ColumnTwoTotal
         output.Maximum = proportion1
         output.Median = proportion2
         ' Pooled success proportion across both groups. Example: (33.33 + 20) / (100 + 100) =
         ' 0.267 with n2 = 100 and proportion2 = 0.2.
-        output.Variance = (output.Mode + output.Dispersion) / (output.dear + output.maid)
+        output.Variance = (output.Mode + output.Dispersion) / (output.ColumnOneTotal + output.ColumnTwoTotal)
         Select Case options.Maximum
             Case 0
                 ' Two-sided: alpha is split between both tails, so 0.95 gives 0.975 and z of about
@@ -46,15 +46,15 @@ Partial Module BlendCalculator
                 ' ComputeEstimates reads its level from this object as alpha, so 0.95 gives 0.05.
                 ' The one-sided branches store twice alpha, so one side of the two-sided interval
                 ' holds the full one-sided level.
-                output.guardianangel.mouth = 1 - confidenceLevel
+                output.guardianangel.Param5 = 1 - confidenceLevel
                 ' Position picks the interval method. A value outside 0 to 7 runs no branch, so
                 ' the limits keep whatever the caller passed in.
                 Select Case options.Position
                     Case 0
                         Dim estimateType As Integer = 5
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eggs.Upper
-                        lowerLimit = output.guardianangel.eggs.Lower
+                        upperLimit = output.guardianangel.LimitType4.Upper
+                        lowerLimit = output.guardianangel.LimitType4.Lower
                     Case 1
                         Dim estimateType As Integer = 20
                         ' This routine takes the four counts and z directly instead of the shared
@@ -72,41 +72,41 @@ Partial Module BlendCalculator
                         ComputeEstimates(estimateType, output.guardianangel)
                         ' This method reports its bounds as two separate fields instead of an
                         ' Upper/Lower pair.
-                        upperLimit = output.guardianangel.brain
-                        lowerLimit = output.guardianangel.ear
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
                     Case 4
                         Dim estimateType As Integer = 2
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.armsandhands.Upper
-                        lowerLimit = output.guardianangel.armsandhands.Lower
+                        upperLimit = output.guardianangel.LimitType3.Upper
+                        lowerLimit = output.guardianangel.LimitType3.Lower
                     Case 5
                         Dim estimateType As Integer = 6
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eyes.Upper
-                        lowerLimit = output.guardianangel.eyes.Lower
+                        upperLimit = output.guardianangel.LimitType5.Upper
+                        lowerLimit = output.guardianangel.LimitType5.Lower
                     Case 6
                         Dim estimateType As Integer = 0
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.thing.Upper
-                        lowerLimit = output.guardianangel.thing.Lower
+                        upperLimit = output.guardianangel.LimitType1.Upper
+                        lowerLimit = output.guardianangel.LimitType1.Lower
                     Case 7
                         Dim estimateType As Integer = 1
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.nose.Upper
-                        lowerLimit = output.guardianangel.nose.Lower
+                        upperLimit = output.guardianangel.LimitType2.Upper
+                        lowerLimit = output.guardianangel.LimitType2.Lower
                 End Select
                 width = upperLimit - lowerLimit
             Case 1
                 ' One-sided: the whole alpha sits in one tail, so 0.95 gives z of about 1.645.
                 probability = confidenceLevel
                 output.Bias = Math.Abs(SpecialFunctions2.NormalQuantileIterative(probability))
-                output.guardianangel.mouth = 2 * (1 - confidenceLevel)
+                output.guardianangel.Param5 = 2 * (1 - confidenceLevel)
                 Select Case options.Position
                     Case 0
                         Dim estimateType As Integer = 5
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eggs.Upper
-                        lowerLimit = output.guardianangel.eggs.Lower
+                        upperLimit = output.guardianangel.LimitType4.Upper
+                        lowerLimit = output.guardianangel.LimitType4.Lower
                     Case 1
                         Dim estimateType As Integer = 20
                         ComputeDifferenceInterval(estimateType, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.minds)
@@ -120,28 +120,28 @@ Partial Module BlendCalculator
                     Case 3
                         Dim estimateType As Integer = 3
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.brain
-                        lowerLimit = output.guardianangel.ear
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
                     Case 4
                         Dim estimateType As Integer = 2
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.armsandhands.Upper
-                        lowerLimit = output.guardianangel.armsandhands.Lower
+                        upperLimit = output.guardianangel.LimitType3.Upper
+                        lowerLimit = output.guardianangel.LimitType3.Lower
                     Case 5
                         Dim estimateType As Integer = 6
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eyes.Upper
-                        lowerLimit = output.guardianangel.eyes.Lower
+                        upperLimit = output.guardianangel.LimitType5.Upper
+                        lowerLimit = output.guardianangel.LimitType5.Lower
                     Case 6
                         Dim estimateType As Integer = 0
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.thing.Upper
-                        lowerLimit = output.guardianangel.thing.Lower
+                        upperLimit = output.guardianangel.LimitType1.Upper
+                        lowerLimit = output.guardianangel.LimitType1.Lower
                     Case 7
                         Dim estimateType As Integer = 1
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.nose.Upper
-                        lowerLimit = output.guardianangel.nose.Lower
+                        upperLimit = output.guardianangel.LimitType2.Upper
+                        lowerLimit = output.guardianangel.LimitType2.Lower
                 End Select
                 ' Upper one-sided case: the distance from the odds ratio up to the upper limit.
                 ' This assumes the limits are on the odds-ratio scale.
@@ -152,13 +152,13 @@ Partial Module BlendCalculator
             Case Else
                 probability = confidenceLevel
                 output.Bias = Math.Abs(SpecialFunctions2.NormalQuantileIterative(probability))
-                output.guardianangel.mouth = 2 * (1 - confidenceLevel)
+                output.guardianangel.Param5 = 2 * (1 - confidenceLevel)
                 Select Case options.Position
                     Case 0
                         Dim estimateType As Integer = 5
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eggs.Upper
-                        lowerLimit = output.guardianangel.eggs.Lower
+                        upperLimit = output.guardianangel.LimitType4.Upper
+                        lowerLimit = output.guardianangel.LimitType4.Lower
                     Case 1
                         Dim estimateType As Integer = 20
                         ComputeDifferenceInterval(estimateType, output.Mode, output.Range, output.Dispersion, output.Deviation, output.Bias, output.minds)
@@ -172,28 +172,28 @@ Partial Module BlendCalculator
                     Case 3
                         Dim estimateType As Integer = 3
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.brain
-                        lowerLimit = output.guardianangel.ear
+                        upperLimit = output.guardianangel.Param28
+                        lowerLimit = output.guardianangel.Param29
                     Case 4
                         Dim estimateType As Integer = 2
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.armsandhands.Upper
-                        lowerLimit = output.guardianangel.armsandhands.Lower
+                        upperLimit = output.guardianangel.LimitType3.Upper
+                        lowerLimit = output.guardianangel.LimitType3.Lower
                     Case 5
                         Dim estimateType As Integer = 6
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.eyes.Upper
-                        lowerLimit = output.guardianangel.eyes.Lower
+                        upperLimit = output.guardianangel.LimitType5.Upper
+                        lowerLimit = output.guardianangel.LimitType5.Lower
                     Case 6
                         Dim estimateType As Integer = 0
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.thing.Upper
-                        lowerLimit = output.guardianangel.thing.Lower
+                        upperLimit = output.guardianangel.LimitType1.Upper
+                        lowerLimit = output.guardianangel.LimitType1.Lower
                     Case 7
                         Dim estimateType As Integer = 1
                         ComputeEstimates(estimateType, output.guardianangel)
-                        upperLimit = output.guardianangel.nose.Upper
-                        lowerLimit = output.guardianangel.nose.Lower
+                        upperLimit = output.guardianangel.LimitType2.Upper
+                        lowerLimit = output.guardianangel.LimitType2.Lower
                 End Select
                 referenceValue = oddsRatio
                 ' Lower one-sided case: the distance from the lower limit up to the odds ratio.

@@ -231,24 +231,24 @@ Partial Module BlendCalculator
                 e.Limits.CellB = e.Param2
                 e.Limits.CellC = e.Param3
                 e.Limits.CellD = e.Param4
-                e.Limits.Tables.CellA = e.Param1
-                e.Limits.Tables.CellB = e.Param2
-                e.Limits.Tables.CellC = e.Param3
-                e.Limits.Tables.CellD = e.Param4
+                e.Limits.Baseline.Alpha = e.Param1
+                e.Limits.Baseline.Beta = e.Param2
+                e.Limits.Baseline.Gamma = e.Param3
+                e.Limits.Baseline.Delta = e.Param4
                 e.Limits.Alpha = e.Param5
-                ConfidenceLimits.ComputeMarginals(e.Limits.Tables)
+                ConfidenceLimits.ComputeMarginals(e.Limits.Baseline)
 
-                e.Limits.Hypothesis1.HypoValue = e.Limits.PValue.Ratio
-                e.Limits.Hypothesis2.HypoValue = e.Limits.PValue.Ratio
-                ConfidenceLimits.ComputeHypothesisPair(e.Limits.TestKind, e.Limits.Tables, e.Limits.Hypothesis1, e.Limits.Hypothesis2)
+                e.Limits.PrimaryHypothesis.HypoValue = e.Limits.ComponentDist1.Skew
+                e.Limits.AltHypothesis.HypoValue = e.Limits.ComponentDist1.Skew
+                ConfidenceLimits.ComputeHypothesisPair(e.Limits.Priority, e.Limits.Baseline, e.Limits.PrimaryHypothesis, e.Limits.AltHypothesis)
                 cpssing = 0
                 ' Only the discordant cells are used here: B successes out of B+C trials.
-                ProportionIntervals.ComputeBinomialLimits(cpssing, e.Limits.Tables.CellB, e.Limits.Tables.CellB + e.Limits.Tables.CellC, e.Limits.Alpha, idum, e.Limits.BinomialLimits)
+                ProportionIntervals.ComputeBinomialLimits(cpssing, e.Limits.Baseline.Beta, e.Limits.Baseline.Beta + e.Limits.Baseline.Gamma, e.Limits.Alpha, idum, e.Limits.LimitType1)
                 cpssing = 0
-                ' cpssing 0 goes with LowerLimits and 1 with UpperLimits.
-                ConfidenceLimits.ComputeLogOddsInterval(cpssing, e.Limits.Tables.CellB, e.Limits.Tables.CellC, e.Limits.Alpha, e.Limits.LowerLimits)
+                ' cpssing 0 goes with LimitType2 and 1 with LimitType11.
+                ConfidenceLimits.ComputeLogOddsInterval(cpssing, e.Limits.Baseline.Beta, e.Limits.Baseline.Gamma, e.Limits.Alpha, e.Limits.LimitType2)
                 cpssing = 1
-                ConfidenceLimits.ComputeLogOddsInterval(cpssing, e.Limits.Tables.CellB, e.Limits.Tables.CellC, e.Limits.Alpha, e.Limits.UpperLimits)
+                ConfidenceLimits.ComputeLogOddsInterval(cpssing, e.Limits.Baseline.Beta, e.Limits.Baseline.Gamma, e.Limits.Alpha, e.Limits.LimitType11)
 
             Case 5
                 ExactOddsMath.ComputeOddsRatioLimits(e.Param5, e.Param1, e.Param2, e.Param3, e.Param4, e.LimitType4.Lower, e.LimitType4.Upper)

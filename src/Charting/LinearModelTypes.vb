@@ -866,7 +866,7 @@ Module LinearModelTypes
         Public Note As String
         Public Description As String
         Public Threshold As Double
-        Public Regions As ModelData.ParameterSet
+        Public guardianangel As ModelData.ParameterSet
         Public Ratio As Double
         Public Scale As Double
         Public Spread As Double
@@ -936,6 +936,19 @@ Module LinearModelTypes
         Public Bias As Double
         Public Flag As Integer
         Public Gain As Double
+        ''' <summary>
+        ''' Interval slots of the ratio and odds-ratio routines, named by their method codes, and
+        ''' the event and non-event totals of the two groups.
+        ''' </summary>
+        Public Interval5 As ConfidenceTypes.ConLimType
+        Public Interval6 As ConfidenceTypes.ConLimType
+        Public Interval19 As ConfidenceTypes.ConLimType
+        Public Interval119 As ConfidenceTypes.ConLimType
+        Public Interval219 As ConfidenceTypes.ConLimType
+        Public minds As ConfidenceTypes.ConLimType
+        Public bipolar As ConfidenceTypes.ConLimType
+        Public TotalEvents As Double
+        Public TotalNonEvents As Double
     End Structure
 
     ''' <summary>

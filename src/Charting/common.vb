@@ -214,6 +214,13 @@ Friend Module ModelData
         Dim Path As String
         Dim Shape As Double
         Dim Stretch As Double
+        ''' <summary>
+        ''' The four cells of the paired table as the odds-ratio routine received them.
+        ''' </summary>
+        Dim CellA As Double
+        Dim CellB As Double
+        Dim CellC As Double
+        Dim CellD As Double
     End Structure
 
     Structure ParameterSet
