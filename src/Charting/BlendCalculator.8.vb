@@ -12,11 +12,11 @@ Namespace Charting
             Dim ITREF1 As Integer = 500
             Dim TL, TU As Double
 
-            ExactOddsMath.UpdateCellTotals(EI.LISTVAR)
-            UL(1) = EI.LISTVAR.RO0
-            UL(2) = EI.LISTVAR.T0
-            UL(3) = EI.LISTVAR.P0
-            UL(4) = EI.LISTVAR.X0
+            ExactOddsMath.UpdateCellTotals(EI.Parameters)
+            UL(1) = EI.Parameters.Kappa
+            UL(2) = EI.Parameters.Lambda
+            UL(3) = EI.Parameters.Nu
+            UL(4) = EI.Parameters.Xi
             UL(5) = EI.Flag
             UL(6) = EI.Gain
             UL(7) = EI.Sigma1
@@ -25,45 +25,45 @@ Namespace Charting
                 TL = -0.9999999999
                 ' The 1e-10 offsets keep each bracket strictly on one side of the point estimate
                 ' and inside (-1, 1).
-                TU = EI.CPC.Value - 0.0000000001
-                EI.CPC.Lower = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
-                TL = EI.CPC.Value + 0.0000000001
+                TU = EI.Limits.Value - 0.0000000001
+                EI.Limits.Lower = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
+                TL = EI.Limits.Value + 0.0000000001
                 TU = 0.9999999999
-                EI.CPC.Upper = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
+                EI.Limits.Upper = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
 
-            ElseIf EI.LISTVAR.RO0 = 0 Then
-                If EI.LISTVAR.T0 = 0 Then
-                    EI.CPC.Lower = 0
-                    EI.CPC.Upper = 9.876E+300
-                    EI.CPC.Value = 9.8888E+300
+            ElseIf EI.Parameters.Kappa = 0 Then
+                If EI.Parameters.Lambda = 0 Then
+                    EI.Limits.Lower = 0
+                    EI.Limits.Upper = 9.876E+300
+                    EI.Limits.Value = 9.8888E+300
                 Else
                     ' Value is set to 0 before TL is formed, so the upper search starts just above
                     ' zero. The incoming Upper is used as the bracket end.
-                    EI.CPC.Lower = 0
-                    EI.CPC.Value = 0
-                    TL = EI.CPC.Value + 0.0000000001
-                    TU = EI.CPC.Upper
-                    EI.CPC.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
+                    EI.Limits.Lower = 0
+                    EI.Limits.Value = 0
+                    TL = EI.Limits.Value + 0.0000000001
+                    TU = EI.Limits.Upper
+                    EI.Limits.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
                 End If
 
-            ElseIf EI.LISTVAR.T0 = 0 Then
+            ElseIf EI.Parameters.Lambda = 0 Then
                 ' The incoming Lower serves as the bracket start, so the caller must set it before
                 ' calling.
-                TL = EI.CPC.Lower
-                TU = EI.CPC.Value - 0.0000000001
-                EI.CPC.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
+                TL = EI.Limits.Lower
+                TU = EI.Limits.Value - 0.0000000001
+                EI.Limits.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
 
-                EI.CPC.Value = 9.876E+300
-                EI.CPC.Upper = 9.876E+300
+                EI.Limits.Value = 9.876E+300
+                EI.Limits.Upper = 9.876E+300
 
             Else
-                TL = EI.CPC.Lower
-                TU = EI.CPC.Value - 0.0000000001
-                EI.CPC.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
+                TL = EI.Limits.Lower
+                TU = EI.Limits.Value - 0.0000000001
+                EI.Limits.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
 
-                TL = EI.CPC.Value + 0.0000000001
-                TU = EI.CPC.Upper
-                EI.CPC.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
+                TL = EI.Limits.Value + 0.0000000001
+                TU = EI.Limits.Upper
+                EI.Limits.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
             End If
 
         End Sub
@@ -81,33 +81,33 @@ Namespace Charting
             Dim Found As Integer
             Dim MaxPoints As Integer = (EI.NumCells + 4) * EI.NumLevels2
 
-            EI.LISTVAR.Correction = 0
+            EI.Parameters.Count = 0
             EI.Segment = 0
             EI.Count = 0
-            ExactOddsMath.UpdateCellTotals(EI.LISTVAR)
+            ExactOddsMath.UpdateCellTotals(EI.Parameters)
 
             Dim Best2, Best1, UpperLim, LowerLim, LowArg, HighArg As Double
             Dim Values() As Double
             Dim Side As Integer = 0
 
             RangeB = -0.9999999999
-            RangeA = EI.LISTVAR.Maximum - EI.LISTVAR.Median
-            EI.CPC.Value = RangeA
+            RangeA = EI.Parameters.Epsilon - EI.Parameters.Zeta
+            EI.Limits.Value = RangeA
             Pass = 1
             ' Pass 1 scans for the lower limit and Pass 2 for the upper one. The GoTo labels route
             ' each finished scan back to store its result.
             GoTo SCAN
 
 LOWER_FOUND:
-            EI.CPC.Lower = Result
-            RangeB = EI.LISTVAR.Maximum - EI.LISTVAR.Median
+            EI.Limits.Lower = Result
+            RangeB = EI.Parameters.Epsilon - EI.Parameters.Zeta
             RangeA = 0.9999999999
             Side = 1
             Pass = 2
             GoTo SCAN
 
 UPPER_FOUND:
-            EI.CPC.Upper = Result
+            EI.Limits.Upper = Result
             Return
 
 SCAN:

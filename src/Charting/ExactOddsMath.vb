@@ -829,10 +829,10 @@ Partial Module ExactOddsMath
 
             Case 17
 
-                pTerms.Cells.Kappa = XA(1)
-                pTerms.Cells.Nu = XA(2)
-                pTerms.Cells.Lambda = XA(3)
-                pTerms.Cells.Xi = XA(4)
+                pTerms.Parameters.Kappa = XA(1)
+                pTerms.Parameters.Nu = XA(2)
+                pTerms.Parameters.Lambda = XA(3)
+                pTerms.Parameters.Xi = XA(4)
                 pTerms.Flag = CInt(XA(5))
                 pTerms.Gain = XA(6)
                 pTerms.Threshold = X
@@ -841,10 +841,10 @@ Partial Module ExactOddsMath
 
             Case 18
 
-                pTerms.Cells.Kappa = XA(1)
-                pTerms.Cells.Nu = XA(2)
-                pTerms.Cells.Lambda = XA(3)
-                pTerms.Cells.Xi = XA(4)
+                pTerms.Parameters.Kappa = XA(1)
+                pTerms.Parameters.Nu = XA(2)
+                pTerms.Parameters.Lambda = XA(3)
+                pTerms.Parameters.Xi = XA(4)
                 pTerms.Flag = CInt(XA(5))
                 pTerms.Gain = XA(6)
                 pTerms.UpperLimit = X

@@ -1521,10 +1521,10 @@ Module PowerCalculations
 
         If pPC.T(5).Active Then
             Stats.Count = 0
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             ' Stats.Count values 0, 1 and 2 select the variant used for tests 5, 6 and 7.
             Select Case pP2.ParmType
                 Case 0, 1
@@ -1542,10 +1542,10 @@ Module PowerCalculations
 
         If pPC.T(6).Active Then
             Stats.Count = 1
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case pP2.ParmType
                 Case 0, 1
                     Stats.Threshold = pP2.P1H0.Difference
@@ -1562,10 +1562,10 @@ Module PowerCalculations
 
         If pPC.T(7).Active Then
             Stats.Count = 2
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case pP2.ParmType
                 Case 0, 1
                     Stats.Threshold = pP2.P1H0.Difference

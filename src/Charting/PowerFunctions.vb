@@ -670,10 +670,10 @@ Module PowerFunctions
             ' Stats.Count (0, 1 or 2) is what separates tests 5, 6 and 7 in the interval calls.
             ' The parameter type picks which bound field is filled and which routine runs.
             Stats.Count = 0
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0U.Difference
@@ -688,10 +688,10 @@ Module PowerFunctions
             Passed.T(5).ZCalcU = -Stats.Tau 'Adjust the Directionality of the one sided alpha
             ' The cells are copied in again so the lower-bound call starts from the original
             ' table, whatever the upper-bound call left in Stats.
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0L.Difference
@@ -707,10 +707,10 @@ Module PowerFunctions
         End If
         If Passed.T(6).Active Then
             Stats.Count = 1
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0U.Difference
@@ -723,10 +723,10 @@ Module PowerFunctions
                     ProportionIntervals.ComputeBetaNode(Stats)
             End Select
             Passed.T(6).ZCalcU = -Stats.Tau 'Adjust the Directionality of the one sided alpha
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0L.Difference
@@ -742,10 +742,10 @@ Module PowerFunctions
         End If
         If Passed.T(7).Active Then
             Stats.Count = 2
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0U.Difference
@@ -760,10 +760,10 @@ Module PowerFunctions
                     Stats.Psi = P2.P1H0U.OddsRatio
                     Passed.T(7).ZCalcU = (-1.7E+308)
             End Select
-            Stats.Table.Kappa = Cells.Kappa
-            Stats.Table.Lambda = Cells.Lambda
-            Stats.Table.Nu = Cells.Nu
-            Stats.Table.Xi = Cells.Xi
+            Stats.Parameters.Kappa = Cells.Kappa
+            Stats.Parameters.Lambda = Cells.Lambda
+            Stats.Parameters.Nu = Cells.Nu
+            Stats.Parameters.Xi = Cells.Xi
             Select Case P2.ParmType
                 Case 0, 1 'Two Props or a diff, Use a Delta input Value
                     Stats.Threshold = P2.P1H0L.Difference

@@ -387,10 +387,10 @@ Module ProportionIntervals
         Dim qa, a As Double
         Dim b, qb, c, d, skew As Double
 
-        a = stats.Table.CellA
-        b = stats.Table.CellB
-        c = stats.Table.CellC
-        d = stats.Table.CellD
+        a = stats.Parameters.Kappa
+        b = stats.Parameters.Lambda
+        c = stats.Parameters.Nu
+        d = stats.Parameters.Xi
         Dim events As Double = a + b
         Dim total As Double
         Dim n1 As Double = a + c
@@ -478,10 +478,10 @@ Module ProportionIntervals
         Dim qa, a As Double
         Dim b, qb, c, d As Double
 
-        a = stats.Table.CellA
-        b = stats.Table.CellB
-        c = stats.Table.CellC
-        d = stats.Table.CellD
+        a = stats.Parameters.Kappa
+        b = stats.Parameters.Lambda
+        c = stats.Parameters.Nu
+        d = stats.Parameters.Xi
         Dim events As Double = a + b
         Dim total As Double
         Dim n1 As Double = a + c
@@ -561,10 +561,10 @@ Module ProportionIntervals
         Dim z1, z2 As Double
         Dim a, b, c, d, skew As Double
 
-        a = stats.Table.CellA
-        b = stats.Table.CellB
-        c = stats.Table.CellC
-        d = stats.Table.CellD
+        a = stats.Parameters.Kappa
+        b = stats.Parameters.Lambda
+        c = stats.Parameters.Nu
+        d = stats.Parameters.Xi
         Dim coefL0, coefL1, coefL2, nn, threeN As Double
         Dim events As Double = a + b
         Dim total As Double
@@ -576,7 +576,7 @@ Module ProportionIntervals
         Dim p2Restricted As Double
         Dim p2 As Double = b / n2
 
-        If stats.Table.Computed = 0 Then ExactOddsMath.UpdateCellTotals(stats.Table)
+        If stats.Parameters.Count = 0 Then ExactOddsMath.UpdateCellTotals(stats.Parameters)
 
         If Not (total > 1) Then
             stats.Tau = 0
@@ -676,8 +676,8 @@ Module ProportionIntervals
     Sub ComputeTailTable(ByRef method As Integer, ByRef p As Double, ByRef stats As LinearModelTypes.TermStatistics)
         Dim j As Object
 
-        stats.Table.Computed = 0
-        ExactOddsMath.UpdateCellTotals(stats.Table)
+        stats.Parameters.Count = 0
+        ExactOddsMath.UpdateCellTotals(stats.Parameters)
 
         If method = 0 Then
             ComputeCubicBound(stats)
@@ -740,8 +740,8 @@ Module ProportionIntervals
         End If
 
         Dim i As Integer
-        Dim n1 As Integer = CInt(stats.Table.Total1)
-        Dim n2 As Integer = CInt(stats.Table.Total2)
+        Dim n1 As Integer = CInt(stats.Parameters.High)
+        Dim n2 As Integer = CInt(stats.Parameters.Sigma3)
         stats.SkewValue = 0
         Dim work As LinearModelTypes.TermStatistics
         ' Visits all (Total1 + 1) * (Total2 + 1) tables with the observed group sizes, and
@@ -750,12 +750,12 @@ Module ProportionIntervals
         For i = 0 To n1
             For j = 0 To n2
                 work = stats
-                work.Table.CellA = i
-                work.Table.CellB = j
-                work.Table.CellC = n1 - i
-                work.Table.CellD = n2 - j
-                work.Table.Computed = 0
-                ExactOddsMath.UpdateCellTotals(work.Table)
+                work.Parameters.Kappa = i
+                work.Parameters.Lambda = j
+                work.Parameters.Nu = n1 - i
+                work.Parameters.Xi = n2 - j
+                work.Parameters.Count = 0
+                ExactOddsMath.UpdateCellTotals(work.Parameters)
                 If method = 0 Then
                     ComputeCubicBound(work)
                 Else
@@ -779,12 +779,12 @@ Module ProportionIntervals
 
     Sub AccumulateLogIntegral(ByRef stats As LinearModelTypes.TermStatistics)
         Dim logTotal, logP1, logP2 As Double
-        Dim v1 As Double = Int(stats.Table.Total1)
-        Dim v2 As Double = Int(stats.Table.CellA)
+        Dim v1 As Double = Int(stats.Parameters.High)
+        Dim v2 As Double = Int(stats.Parameters.Kappa)
 
         logP1 = ComputeBetaIntegral(v1, stats.KurtosisValue, stats.StdDev, stats.Correlation, v2)
-        v2 = Int(stats.Table.Total2)
-        v1 = Int(stats.Table.CellB)
+        v2 = Int(stats.Parameters.Sigma3)
+        v1 = Int(stats.Parameters.Lambda)
         logP2 = ComputeBetaIntegral(v2, stats.ModeValue, stats.Covariance, stats.Regression, v1)
         ' The table's probability is the product of the two binomial terms, so the log terms add.
         ' A non-negative log sum is capped at probability 1.
@@ -858,10 +858,10 @@ Module ProportionIntervals
             Case 3, 103, 203
                 ' The local stats starts from default field values, so only the cells, the
                 ' threshold and Count are set here.
-                stats.Table.CellA = events1
-                stats.Table.CellC = nonEvents1
-                stats.Table.CellB = events2
-                stats.Table.CellD = nonEvents2
+                stats.Parameters.Kappa = events1
+                stats.Parameters.Nu = nonEvents1
+                stats.Parameters.Lambda = events2
+                stats.Parameters.Xi = nonEvents2
                 stats.Threshold = delta
                 Select Case method
                     Case 3
@@ -958,10 +958,10 @@ Module ProportionIntervals
                 End If
 
             Case 19, 119, 219
-                stats.Table.CellA = events1
-                stats.Table.CellC = nonEvents1
-                stats.Table.CellB = events2
-                stats.Table.CellD = nonEvents2
+                stats.Parameters.Kappa = events1
+                stats.Parameters.Nu = nonEvents1
+                stats.Parameters.Lambda = events2
+                stats.Parameters.Xi = nonEvents2
                 stats.UpperLimit = delta
                 Select Case method
                     Case 19
@@ -975,10 +975,10 @@ Module ProportionIntervals
                 stat = stats.Tau
 
             Case 20, 120
-                stats.Table.CellA = events1
-                stats.Table.CellC = nonEvents1
-                stats.Table.CellB = events2
-                stats.Table.CellD = nonEvents2
+                stats.Parameters.Kappa = events1
+                stats.Parameters.Nu = nonEvents1
+                stats.Parameters.Lambda = events2
+                stats.Parameters.Xi = nonEvents2
                 stats.Psi = delta
                 Select Case method
                     Case 20

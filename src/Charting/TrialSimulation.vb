@@ -959,10 +959,10 @@ Namespace Charting
 			Dim X0, NTotal, N1Tot, N2Tot, PMin As Double
 			Dim q1, q2, Ratio, root, sqVar, Var1, Var2, Zeta As Double
 
-			N1 = Stats.Table.Param1
-			N3 = Stats.Table.Param3
-			N2 = Stats.Table.Param2
-			N4 = Stats.Table.Param4
+			N1 = Stats.Parameters.Kappa
+			N3 = Stats.Parameters.Nu
+			N2 = Stats.Parameters.Lambda
+			N4 = Stats.Parameters.Xi
 			X0 = N1 + N3
 			N1Tot = N1 + N2
 			N2Tot = N3 + N4
@@ -1159,10 +1159,10 @@ Namespace Charting
 			Dim X0, NTotal, N1Tot, N2Tot, p1 As Double
 			Dim q1, q2, SE1, v1, v2 As Double
 
-			N1 = Stats.Table.Param1
-			N3 = Stats.Table.Param3
-			N2 = Stats.Table.Param2
-			N4 = Stats.Table.Param4
+			N1 = Stats.Parameters.Kappa
+			N3 = Stats.Parameters.Nu
+			N2 = Stats.Parameters.Lambda
+			N4 = Stats.Parameters.Xi
 			X0 = N1 + N3
 			N1Tot = N1 + N2
 			N2Tot = N3 + N4
@@ -1237,18 +1237,18 @@ Namespace Charting
 			Dim Sigma, Sigma3 As Double
 			Dim SqrtVar, Var1, Var2, Diff As Double
 
-			N1 = Stats.Table.Param1
-			N3 = Stats.Table.Param3
-			N2 = Stats.Table.Param2
-			N4 = Stats.Table.Param4
+			N1 = Stats.Parameters.Kappa
+			N3 = Stats.Parameters.Nu
+			N2 = Stats.Parameters.Lambda
+			N4 = Stats.Parameters.Xi
 			X0 = N1 + N3
 			N1Tot = N1 + N2
 			N2Tot = N3 + N4
 			NTotal = N1Tot + N2Tot
 			Pi1Hat = N1 / N1Tot
 			Pi2Hat = N3 / N2Tot
-			If Stats.Table.TotalsFlag = 0 Then
-				Call ExactOddsMath.UpdateCellTotals(Stats.Table)
+			If Stats.Parameters.Count = 0 Then
+				Call ExactOddsMath.UpdateCellTotals(Stats.Parameters)
 			End If
 			If NTotal > 1 Then
 				TotalN = NTotal
