@@ -180,6 +180,33 @@ Module DesignTypes
         Public Slot As Integer
         Public Grid() As PassStructures.FactorType
         Public Checksum As Integer
+        ''' <summary>
+        ''' The model-run fields the mixed-model routines read: variable counts and offsets, the base
+        ''' model and the design, the data variables and the parameter block layout.
+        ''' </summary>
+        Public BaseModel As LinearModelTypes.MdlModelType
+        Public Design As LinearModelTypes.MdlModelType
+        Public DataVars() As PassStructures.FactorType
+        Public NumVars As Integer
+        Public NumXs As Integer
+        Public NumParms As Integer
+        Public NumNotConstVars As Integer
+        Public NumNotConstVarsP As Integer
+        Public FirstNonConstVar As Integer
+        Public LastNonConstVar As Integer
+        Public NumExcludeVars As Integer
+        Public NumTermVars As Integer
+        Public VarOffset As Integer
+        Public LevelOffset As Integer
+        Public RawOffset As Integer
+        Public RVIDOFF As Integer
+        Public DStart As Integer
+        Public DEnd As Integer
+        Public Dij() As Integer
+        Public BlockIndex(,) As Integer
+        Public BlockPosition(,) As Integer
+        Public Cd As Integer
+        Public CurD As Integer
     End Structure
 
     ''' <summary>

@@ -10,17 +10,17 @@ Partial Module ModelHelpers
         Dim returnValue As String
 
         ' With no covariates the result is an empty string, not the prefix alone.
-        If model.MdlF.COV.NumCovVars = 0 Then
+        If model.MdlF.Covariates.NumCovVars = 0 Then
             returnValue = ""
             GoTo Exit_Function
         End If
 
         description = StringTable5.GetResourceId(1171604)
-        For i = 1 To model.MdlF.COV.NumCovVars
-            varId = model.MdlF.COV.CovVarId(i)
+        For i = 1 To model.MdlF.Covariates.NumCovVars
+            varId = model.MdlF.Covariates.CovVarId(i)
             ' The value is looked up by row and by covariate position i, not by variable id. varId
             ' only supplies the name.
-            item = model.MdlF.Vars(varId).VarName & StringTable5.GetResourceId(76574) & FormattingHelpers.FormatNumeric(model.MdlF.COV.Value(rowIndex, i), model.DFmtCv) 'displays covariate name and covariate value
+            item = model.MdlF.Vars(varId).VarName & StringTable5.GetResourceId(76574) & FormattingHelpers.FormatNumeric(model.MdlF.Covariates.Value(rowIndex, i), model.DFmtCv) 'displays covariate name and covariate value
             ' The separator goes only between items, never before the first.
             If i = 1 Then
                 description = description & item

@@ -1265,9 +1265,9 @@ Module ModelKernels
     Public Sub PrepareRawData(ByRef Model As MixedModelData.MxM_Type, ByRef Panel As PASS_2010.PanelFrm)
         Dim NumLevels, iTime, iVar, VarNo, r, y, iCol, NSub, [iS], iSubj, iRow As Integer
         Dim Count, Sum, SumSq As Double
-        Model.MR.Rows.Used = Model.MR.Rows.Total
+        Model.MR.CountKind.Used = Model.MR.CountKind.Total
         ReDim Model.MR.BaseModel.Categories(Model.MR.NumVars)
-        Model.MR.NumRows = Model.MR.Rows.Total
+        Model.MR.Rows = Model.MR.CountKind.Total
         ' The time grid is taken from Mdl's rows: NTmU equals Mdl.NumRows and TmU copies Mdl.Tm.
         Model.NTmU = Model.Mdl.NumRows
         ReDim Model.TmU(Model.NTmU)
@@ -1314,7 +1314,7 @@ Module ModelKernels
         Next iVar
         ' Rows.Used must equal the sum of the group sizes N(iCol) times Mdl.NumRows, since the
         ' loops below write exactly that many rows.
-        ReDim Model.Raw(Model.MR.Rows.Used)
+        ReDim Model.Raw(Model.MR.CountKind.Used)
         iSubj = 0
         iRow = 0
         Sum = 0
@@ -1379,7 +1379,7 @@ Module ModelKernels
         End If
         Model.NumSubjects = Model.MR.BaseModel.Categories(Model.SubjectPos).NumC
         ReDim Model.Subject(Model.NumSubjects)
-        For iRow = 1 To Model.MR.Rows.Used
+        For iRow = 1 To Model.MR.CountKind.Used
             ' Subject numbers come from the raw index at SubjectPos and must run from 1 to
             ' NumSubjects.
             iSubj = Model.Raw(iRow).Indices(Model.SubjectPos)

@@ -392,18 +392,18 @@ Namespace Charting
             t = 5
             Call ParseFormulaFactors(MdlList.Values(0), s, t, NumFactors, Factors, Frm)
 
-            ReDim Mx.MR.cVar(6)
+            ReDim Mx.MR.Factors(6)
             ' Factors(k) is taken as the k-th active term, which relies on the list above being
             ' built in this same loop order. cVar has room for four factors plus the subject.
             For ColI = 1 To 4
                 If Mx.Mdl.Term(ColI).Active = 1 Then
                     Mx.MR.NumNotConstVars = Mx.MR.NumNotConstVars + 1
                     Mx.MR.Design.VLab(Mx.MR.NumNotConstVars) = Mx.Mdl.Term(ColI).Label
-                    Mx.MR.cVar(Mx.MR.NumNotConstVars) = Factors(Mx.MR.NumNotConstVars).Clone
-                    Mx.MR.cVar(Mx.MR.NumNotConstVars).Var.VarNo = ColI
-                    Mx.MR.cVar(Mx.MR.NumNotConstVars).VarName = Mx.Mdl.Term(ColI).Label
-                    Mx.MR.cVar(Mx.MR.NumNotConstVars).MxM.Class_Item.C_Type = 5
-                    Mx.MR.cVar(Mx.MR.NumNotConstVars).Var.InternalType = 2
+                    Mx.MR.Factors(Mx.MR.NumNotConstVars) = Factors(Mx.MR.NumNotConstVars).Clone
+                    Mx.MR.Factors(Mx.MR.NumNotConstVars).Var.VarNo = ColI
+                    Mx.MR.Factors(Mx.MR.NumNotConstVars).VarName = Mx.Mdl.Term(ColI).Label
+                    Mx.MR.Factors(Mx.MR.NumNotConstVars).MxM.Class_Item.C_Type = 5
+                    Mx.MR.Factors(Mx.MR.NumNotConstVars).Var.InternalType = 2
 
                 End If
             Next ColI
@@ -416,22 +416,22 @@ Namespace Charting
             Call ParseFormulaFactors(MdlList.Values(0), s, t, NumSubjectFactors, SubjectFactors, Frm)
             Mx.MR.NumNotConstVars = Mx.MR.NumNotConstVars + 1
             Mx.MR.Design.VLab(Mx.MR.NumNotConstVars) = "Subj"
-            Mx.MR.cVar(Mx.MR.NumNotConstVars) = SubjectFactors(1).Clone
+            Mx.MR.Factors(Mx.MR.NumNotConstVars) = SubjectFactors(1).Clone
 
-            Mx.MR.cVar(Mx.MR.NumNotConstVars).VarName = Mx.MR.Design.VLab(Mx.MR.NumNotConstVars)
-            Mx.MR.cVar(Mx.MR.NumNotConstVars).Var.VarNo = 5
-            Mx.MR.cVar(Mx.MR.NumNotConstVars).MxM.Class_Item.C_Type = 5
-            Mx.MR.cVar(Mx.MR.NumNotConstVars).Var.InternalType = 2
+            Mx.MR.Factors(Mx.MR.NumNotConstVars).VarName = Mx.MR.Design.VLab(Mx.MR.NumNotConstVars)
+            Mx.MR.Factors(Mx.MR.NumNotConstVars).Var.VarNo = 5
+            Mx.MR.Factors(Mx.MR.NumNotConstVars).MxM.Class_Item.C_Type = 5
+            Mx.MR.Factors(Mx.MR.NumNotConstVars).Var.InternalType = 2
 
             Mx.SubjectPos = Mx.MR.NumNotConstVars
-            Mx.MR.cVar(Mx.MR.NumNotConstVars).SubjectType = 1
+            Mx.MR.Factors(Mx.MR.NumNotConstVars).SubjectType = 1
 
             ' NumNotConstVarsP is one more than the non-constant count, and VLab(0) holds the
             ' constant.
             Mx.MR.NumNotConstVarsP = Mx.MR.NumNotConstVars + 1
             ReDim Mx.MR.Design.Vars(Mx.MR.NumNotConstVarsP)
             For j = 1 To Mx.MR.NumNotConstVars
-                Mx.MR.Design.Vars(j) = Mx.MR.cVar(j).Clone
+                Mx.MR.Design.Vars(j) = Mx.MR.Factors(j).Clone
             Next j
 
             Mx.MR.Design.NumXVars = Mx.MR.NumNotConstVarsP

@@ -1393,10 +1393,10 @@ Module TermTestBuilder
 
 		' NumXs is one more than the model's when NoInt is nonzero. NoInt = 1 with 5 model columns
 		' gives 6, so DStart = DEnd = 5 and NumParms = 6.
-		If Std.MR.Model.NoInt = 0 Then
-			Std.MR.NumXs = Std.MR.Model.NumXs
+		If Std.MR.ModelKind.NoInt = 0 Then
+			Std.MR.NumXs = Std.MR.ModelKind.NumXs
 		Else
-			Std.MR.NumXs = Std.MR.Model.NumXs + 1
+			Std.MR.NumXs = Std.MR.ModelKind.NumXs + 1
 		End If
 		'
 		Std.MR.DStart = Std.MR.NumXs - 1

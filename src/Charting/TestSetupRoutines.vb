@@ -344,10 +344,10 @@ Module TestSetupRoutines
                                 RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                             End With
                             capFlag = 0
-                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(baseId)))
+                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(baseId)))
 
                             capFlag = 0
-                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
 
                             mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                             ' The ReDim zeroes every weight, so only the base (+1) and the
@@ -371,7 +371,7 @@ Module TestSetupRoutines
                         testNo = testNo + 1
                         firstName = "base"
                         capFlag = 0
-                        secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                        secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
                         mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                         ReDim contrast(mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar))
                         For levelIndex = 1 To mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar)
@@ -392,10 +392,10 @@ Module TestSetupRoutines
                         For level2 = level1 + 1 To mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar)
                             testNo = testNo + 1
                             capFlag = 0
-                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
 
                             capFlag = 0
-                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level2)))
+                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level2)))
 
                             mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                             ReDim contrast(mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar))
@@ -483,7 +483,7 @@ Module TestSetupRoutines
                 testVar2 = .TestInfo.Variable2
                 varId1 = .TestInfo.VarId(testVar1)
                 varId2 = .TestInfo.VarId(testVar2)
-                varName1 = mxm.MR.Model.Vars(varId1).VarName
+                varName1 = mxm.MR.ModelKind.Vars(varId1).VarName
                 numLevels2 = .TestInfo.NumLevels(testVar2)
 
                 ' The first variable's tests are repeated for every level of the second, so every
@@ -492,8 +492,8 @@ Module TestSetupRoutines
                 ' variable's levels.
                 For level2 = 1 To .TestInfo.NumLevels(testVar2)
                     .TestInfo.Level2 = level2
-                    whereText = mxm.MR.Model.Vars(varId2).VarName _
-                        & " = " & mxm.MR.Model.Vars(varId2).MxM.Class_Item.Cat(level2)
+                    whereText = mxm.MR.ModelKind.Vars(varId2).VarName _
+                        & " = " & mxm.MR.ModelKind.Vars(varId2).MxM.Class_Item.Cat(level2)
                     Select Case .TestInfo.CType_Renamed(testVar1)
                         Case 0, 1, 2, 3, 4
                             '
@@ -514,7 +514,7 @@ Module TestSetupRoutines
                                     firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MdlF.Vars(varId1).MxM.Class_Item.Cat(.TestInfo.BaseId(testVar1))))
 
                                     capFlag = 0
-                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
 
                                     mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                     ReDim contrast(.TestInfo.NumLevels(testVar1))
@@ -537,7 +537,7 @@ Module TestSetupRoutines
                                 End With
                                 firstName = "base"
                                 capFlag = 0
-                                secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
                                 mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                 ReDim contrast(.TestInfo.NumLevels(testVar1))
                                 For levelIndex = 1 To .TestInfo.NumLevels(testVar1)
@@ -567,10 +567,10 @@ Module TestSetupRoutines
                                         RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                                     End With
                                     capFlag = 0
-                                    firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                    firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
 
                                     capFlag = 0
-                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(otherLevel)))
+                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(otherLevel)))
 
                                     mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                     ReDim contrast(.TestInfo.NumLevels(testVar1))
