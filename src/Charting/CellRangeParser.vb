@@ -134,7 +134,7 @@ Module CellRangeParser
                 Else
                     ' A column name is looked up among the sheet's column names. Adding one gives
                     ' the same 1-based numbering as a typed column number.
-                    intIntColumn = Frm.Spreadsheet._sheetData.ColumnCount
+                    intIntColumn = Frm.Spreadsheet._sheetData.LastIndex
                     TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntColumn, UCase(StringChopArray(1)))
                     intIntColumn += 1
                 End If
@@ -148,7 +148,7 @@ Module CellRangeParser
                 If IsNumeric(StringChopArray(1)) Then
                     intIntColumn = CInt(SpecialFunctions.NormalizeNumericString(StringChopArray(1)))
                 Else
-                    intIntColumn = Frm.Spreadsheet._sheetData.ColumnCount
+                    intIntColumn = Frm.Spreadsheet._sheetData.LastIndex
                     TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntColumn, UCase(StringChopArray(1)))
                     intIntColumn += 1
                 End If
@@ -156,7 +156,7 @@ Module CellRangeParser
                 If IsNumeric(StringChopArray(2)) Then
                     intIntRow = CInt(SpecialFunctions.NormalizeNumericString(StringChopArray(2)))
                 Else
-                    intIntRow = Frm.Spreadsheet._sheetData.ColumnCount
+                    intIntRow = Frm.Spreadsheet._sheetData.LastIndex
                     TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntRow, UCase(StringChopArray(2)))
                     intIntRow += 1
                 End If
@@ -320,7 +320,7 @@ Get_ColNumerValue_Out:
                             If IsNumeric(aryTempValues2(1)) Then
                                 intBeginningValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(1)))
                             Else
-                                intBeginningValue = Frm._sheetData.ColumnCount
+                                intBeginningValue = Frm._sheetData.LastIndex
                                 TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
                                 ' A negative lookup result means the name was not found. Error
                                 ' 33000 is raised with the name at the start of the message.
@@ -338,7 +338,7 @@ Get_ColNumerValue_Out:
                             If IsNumeric(aryTempValues2(1)) Then
                                 intBeginningValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(1)))
                             Else
-                                intBeginningValue = Frm._sheetData.ColumnCount
+                                intBeginningValue = Frm._sheetData.LastIndex
                                 TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
                                 If intBeginningValue < 0 Then
                                     Err.Description = aryTempValues2(1) & StringTable5.GetResourceId(328616)
@@ -350,7 +350,7 @@ Get_ColNumerValue_Out:
                             If IsNumeric(aryTempValues2(2)) Then
                                 intEndingValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(2)))
                             Else
-                                intEndingValue = Frm._sheetData.ColumnCount
+                                intEndingValue = Frm._sheetData.LastIndex
                                 TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intEndingValue, UCase(aryTempValues2(2)))
                                 If intEndingValue < 0 Then
                                     Err.Description = aryTempValues2(2) & StringTable5.GetResourceId(328616)
@@ -376,8 +376,8 @@ Get_ColNumerValue_Out:
                     ' Entries with more than two parts reach this check as 0 and 0, so they raise
                     ' as well.
                     If (intBeginningValue > 0) And
-                        (intEndingValue <= Frm._sheetData.ColumnCount) And
-                        (intBeginningValue <= Frm._sheetData.ColumnCount) And
+                        (intEndingValue <= Frm._sheetData.LastIndex) And
+                        (intBeginningValue <= Frm._sheetData.LastIndex) And
                             (intEndingValue > 0) Then
 
                         ' Duplicates are kept, so overlapping entries add the same column more

@@ -889,8 +889,8 @@ Namespace Charting
             Dim result As Object = 0
 
             ' If VarCount is 0 the loop does not run and the result stays 0.
-            For k As Integer = 1 To sheet._sheetData.VarCount
-                If varName = sheet._sheetData.VarNames(k) Then
+            For k As Integer = 1 To sheet._sheetData.LastIndex
+                If varName = sheet._sheetData.ColumnNames(k) Then
                     result = k
                     Exit For
                 End If

@@ -1107,7 +1107,7 @@ Namespace Charting
                     End If
 
                     ' Ranges reaching outside 1 to NumColumns are dropped silently.
-                    If 0 < Pos And w <= Frm.Spreadsheet._sheetData.NumColumns And Pos <= Frm.Spreadsheet._sheetData.NumColumns And w > 0 Then
+                    If 0 < Pos And w <= Frm.Spreadsheet._sheetData.LastIndex And Pos <= Frm.Spreadsheet._sheetData.LastIndex And w > 0 Then
                         For i = Pos To w
                             NumFactors = NumFactors + 1
                             ' The buffers grow 100 entries at a time with their contents kept.
