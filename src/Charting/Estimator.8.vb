@@ -144,5 +144,63 @@ Namespace Charting
             ReDim grid.Factors(6)
         End Sub
 
+        ''' <summary>
+        ''' Builds the contrasts of one model term from its factor mask, as BuildHypothesisMatrices
+        ''' does for a hypothesis: a factor in the term contributes its contrast, an active factor
+        ''' outside it the averaging row 1/Sqrt(levels), an inactive one its 1 x 1 unit. Factors 1-3
+        ''' give BetweenContrast (RowCount x groups) and factors 4-6 WithinContrast (measures x
+        ''' ColCount, stored transposed), with factor 1 and factor 4 changing fastest.
+        ''' </summary>
+        Public Sub ProcessTerm(ByRef termIndex As Integer, ByRef grid As Model2.Grid)
+            Dim factorMatrices(6) As MatrixOps.MatrixType
+            Dim products(2) As MatrixOps.MatrixType
+            Dim factor, row, col As Integer
+            For factor = 1 To 6
+                With grid.Factors(factor)
+                    If .Active <> 0 And grid.Terms(termIndex).FactorMask(factor) = 0 Then
+                        factorMatrices(factor).RowCount = 1
+                        factorMatrices(factor).ColumnCount = .Levels
+                        ReDim factorMatrices(factor).Values(1, .Levels)
+                        For col = 1 To .Levels
+                            factorMatrices(factor).Values(1, col) = 1 / Math.Sqrt(.Levels)
+                        Next col
+                    Else
+                        factorMatrices(factor).RowCount = .Rows
+                        factorMatrices(factor).ColumnCount = .Columns
+                        ReDim factorMatrices(factor).Values(.Rows, .Columns)
+                        For row = 1 To .Rows
+                            For col = 1 To .Columns
+                                factorMatrices(factor).Values(row, col) = .Contrast(row, col)
+                            Next col
+                        Next row
+                    End If
+                End With
+            Next factor
+
+            MatrixOps.KroneckerProduct(factorMatrices(3).RowCount, factorMatrices(3).ColumnCount, factorMatrices(3).Values, factorMatrices(2).RowCount, factorMatrices(2).ColumnCount, factorMatrices(2).Values, products(1).RowCount, products(1).ColumnCount, products(1).Values)
+            MatrixOps.KroneckerProduct(products(1).RowCount, products(1).ColumnCount, products(1).Values, factorMatrices(1).RowCount, factorMatrices(1).ColumnCount, factorMatrices(1).Values, products(2).RowCount, products(2).ColumnCount, products(2).Values)
+            With grid.Terms(termIndex)
+                .RowCount = products(2).RowCount
+                ReDim .BetweenContrast(products(2).RowCount, products(2).ColumnCount)
+                For row = 1 To products(2).RowCount
+                    For col = 1 To products(2).ColumnCount
+                        .BetweenContrast(row, col) = products(2).Values(row, col)
+                    Next col
+                Next row
+            End With
+
+            ReDim products(2)
+            MatrixOps.KroneckerProduct(factorMatrices(6).RowCount, factorMatrices(6).ColumnCount, factorMatrices(6).Values, factorMatrices(5).RowCount, factorMatrices(5).ColumnCount, factorMatrices(5).Values, products(1).RowCount, products(1).ColumnCount, products(1).Values)
+            MatrixOps.KroneckerProduct(products(1).RowCount, products(1).ColumnCount, products(1).Values, factorMatrices(4).RowCount, factorMatrices(4).ColumnCount, factorMatrices(4).Values, products(2).RowCount, products(2).ColumnCount, products(2).Values)
+            With grid.Terms(termIndex)
+                .ColCount = products(2).RowCount
+                ReDim .WithinContrast(products(2).ColumnCount, products(2).RowCount)
+                For row = 1 To products(2).ColumnCount
+                    For col = 1 To products(2).RowCount
+                        .WithinContrast(row, col) = products(2).Values(col, row)
+                    Next col
+                Next row
+            End With
+        End Sub
     End Module
 End Namespace
