@@ -105,7 +105,7 @@ Exit_Function:
                                             ' Indices are never negative here, so this counts how
                                             ' many factors sit at a real level rather than at the
                                             ' margin 0.
-                                            activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                            activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                             ' Only cells where at least one other factor also sits
                                             ' at a real level are adjusted. The term's own cell
                                             ' has exactly one nonzero index, so it is never
@@ -172,7 +172,7 @@ Exit_Function:
                                         For idx4 = 0 To max4
                                             loopIndex(4) = idx4
                                             If cellIndex(factor1) = loopIndex(factor1) And cellIndex(factor2) = loopIndex(factor2) Then
-                                                activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                                activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                                 ' The threshold of 2 skips the pair cell that
                                                 ' cellIndex points to. That cell is read unchanged,
                                                 ' while the three- and four-way cells containing the
@@ -240,7 +240,7 @@ Exit_Function:
                                             For idx4 = 0 To max4
                                                 loopIndex(4) = idx4
                                                 If cellIndex(factor1) = loopIndex(factor1) And cellIndex(factor2) = loopIndex(factor2) And cellIndex(factor3) = loopIndex(factor3) Then
-                                                    activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                                    activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                                     ' Only a cell with all four indices nonzero passes
                                                     ' this test, so only four-way cells are reduced by
                                                     ' the matching three-way cell.
