@@ -83,29 +83,29 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.097 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.097 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.12 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.12 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.1 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             Else
@@ -114,25 +114,25 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.14 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.14 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.083 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.083 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.117 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.117 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.11 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.11 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             End If
@@ -249,8 +249,8 @@ Namespace Charting
             ' Undo is off during bulk output so the update is not recorded;
             ' RestoreFramesAfterUpdate turns it back on.
             AppGlobals.ActiveOutputForm.textControl1.AllowUndo = False
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = False
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = False
+            AppGlobals.ActiveOutputForm.Label.Visible = False
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = False
             ' ViewState 0 clears the output on every update; other states clear it only on the
             ' first update after a view change.
             Select Case AppGlobals.ColorSettings.ViewState
@@ -283,8 +283,8 @@ Namespace Charting
         Public Sub RestoreFramesAfterUpdate()
             AppGlobals.ActiveOutputForm.Enabled = True
             AppGlobals.OutputForm.Enabled = True
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = True
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = True
+            AppGlobals.ActiveOutputForm.Label.Visible = True
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = True
 
             AppGlobals.ActiveOutputForm.ProcNotRunning = True
             AppGlobals.OutputForm.ProcNotRunning = True
@@ -300,7 +300,7 @@ Namespace Charting
                     ' done before the update.
                     AppGlobals.ActiveOutputForm.textControl1.InputPosition = New InputPosition(0)
             End Select
-            AppGlobals.ActiveOutputForm.GetLabel().Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
+            AppGlobals.ActiveOutputForm.Label.Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
             ' Pending messages are handled so the resumed layout settles before the temporary copy
             ' is saved.
             Application.DoEvents()
