@@ -147,13 +147,13 @@ Partial Public NotInheritable Class LineDetailFrm
 
                 Case TransparencyTypes.Custom
 
-                    _radioTransparencyCustom.Checked = True
+                    TransparencyCustomRadio.Checked = True
 
                     TransparencySpin.Enabled = True
 
                 Case TransparencyTypes.Line_Default
 
-                    _radioTransparencyLineDefault.Checked = True
+                    TransparencyLineDefaultRadio.Checked = True
 
                     TransparencySpin.Enabled = False
 
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class LineDetailFrm
             AddHandler radioButton8.CheckedChanged, AddressOf OnOptionCheckedChanged
             AddHandler radioButton12.CheckedChanged, AddressOf OnOptionCheckedChanged
             AddHandler radioButton14.CheckedChanged, AddressOf OnOptionCheckedChanged
-            AddHandler _radioTransparencyCustom.CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler TransparencyCustomRadio.CheckedChanged, AddressOf OnOptionCheckedChanged
 
             ' Handle the ValueChanged event for the two spin controls.
             SpinBox2.Value = CType(_lineGroups.Group(_lineGroups.Grp).Style.Width, Decimal)
