@@ -1290,6 +1290,10 @@ Public Module Charting2
         Dim YMax As Integer
     End Structure
 
+    Public Structure AXSubsType
+        Dim Fmt As String
+    End Structure
+
     Public Structure PointApiType
         Dim X As Integer
         Dim Y As Integer

@@ -17,10 +17,10 @@ Friend Module CodeTables
         Line_Default = 1
     End Enum
     Public Enum Axis
-        TOP = 0
-        BOTTOM = 1
-        LEFT = 2
-        RIGHT = 3
+        LEFT = 0
+        RIGHT = 1
+        TOP = 2
+        BOTTOM = 3
     End Enum
     Public Enum CodeSet04
         Value0 = 0
@@ -569,15 +569,15 @@ Friend Module CodeTables
         Value2 = 2
         Value3 = 3
     End Enum
-    Public Enum FT
-        Axis_Line = 0
-        Axis_Major_Tick_Marks = 1
-        Axis_Grid_Lines = 2
-        Axis_Numeric_Labelel = 3
-        Axis_Left_Line = 4
-        Axis_Left_Numeric_Labelel = 5
-        Axis_Left_Major_Tick_Marks = 6
-        Axis_Left_Major_Grid_Lines = 7
+    Public Enum CodeSet68
+        Value0 = 0
+        Value1 = 1
+        Value2 = 2
+        Value3 = 3
+        Value4 = 4
+        Value5 = 5
+        Value6 = 6
+        Value7 = 7
     End Enum
     Public Enum CodeSet69
         ''' <summary>

@@ -425,21 +425,21 @@ Partial Module HistogramLayout
 			axis.Ref.Type = 0
 		End If
 		
-		axis.Ref.MaxPlot = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MaxHold)
+		axis.Ref.MaxPlot = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxHold)
 		axis.Ref.MaxLine = PlotHelpers2.ParseNumberOrInfinity(axis.Ref.MaxLineStr)
 		' *** SAVE THE TEXT FROM THE MIN PLOT DIALOGUE BOX ***
-		axis.Ref.MinPlot = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MinHold)
+		axis.Ref.MinPlot = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinHold)
 		axis.Ref.MinLine = PlotHelpers2.ParseNumberOrInfinity(axis.Ref.MinLineStr)
 		' *** CONVERT THE DTA REFERENCE POINT, STRING FORM FOR ENTRY ***
 		' *** IN A FILE, TO A NUMERIC FORM, e_maxrefpt, FOR USE ***
 		' *** IN CALCULATION IN A DOUBLE NUMBER FORM. ***
 		Select Case axis.Ref.MajorType
 			Case Charting2.eLABELPOS.mSPECIFIC, Charting2.eLABELPOS.mDATUMSPECIFIC
-				axis.Ref.MaxRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MaxRefPtStr)
-				axis.Ref.MinRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MinRefPtStr)
+				axis.Ref.MaxRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxRefPtStr)
+				axis.Ref.MinRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinRefPtStr)
 			Case Charting2.eLABELPOS.mENDS, Charting2.eLABELPOS.mSHORT
-				axis.Ref.MaxRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MaxRefPtStr)
-				axis.Ref.MinRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MinRefPtStr)
+				axis.Ref.MaxRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxRefPtStr)
+				axis.Ref.MinRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinRefPtStr)
 			Case Else
 				axis.Ref.MaxRefPt = -1.7E+308
 				axis.Ref.MinRefPt = -1.7E+308

@@ -467,7 +467,7 @@ XLeft, XRight, YTop, YBottom, g1)
 									PlotLayoutHelpers.ComputeLinearFit(hist.Meta.XMin, hist.Meta.XMax, hist.Meta.AxisLeft, hist.Meta.AxisRight, hist.Meta.InterceptX, hist.Meta.SlopeX)
 
 									' Top and bottom axes share the X mapping, and left and right
-									' share the Y mapping. These must be set before SetupMetaAxes
+									' share the Y mapping. These must be set before DrawAxisPart
 									' and the drawing items below use them.
 									hist.AxisBottom.Intercept = hist.Meta.InterceptX
 
@@ -490,18 +490,18 @@ XLeft, XRight, YTop, YBottom, g1)
 									Else
 
 										' Code -1 prepares all four axes before the ordered items.
-										' Each item then calls SetupMetaAxes again with its own
+										' Each item then calls DrawAxisPart again with its own
 										' code.
-										PlotHelpers.SetupMetaAxes(-1,
+										PlotHelpers.DrawAxisPart(-1,
 hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
-										PlotHelpers.SetupMetaAxes(-1,
+										PlotHelpers.DrawAxisPart(-1,
 hist.AxisRight, hist.Symbols, hist.Meta, g1)
 
-										PlotHelpers.SetupMetaAxes(-1,
+										PlotHelpers.DrawAxisPart(-1,
 hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
-										PlotHelpers.SetupMetaAxes(-1,
+										PlotHelpers.DrawAxisPart(-1,
 hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 										Dim ItemNum As Integer
@@ -567,7 +567,7 @@ g1)
 
 													If hist.AxisTop.Line.Active = 1 Then
 
-														PlotHelpers.SetupMetaAxes(4,
+														PlotHelpers.DrawAxisPart(4,
 hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -575,7 +575,7 @@ hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
 													If hist.AxisBottom.Line.Active = 1 Then
 
-														PlotHelpers.SetupMetaAxes(4,
+														PlotHelpers.DrawAxisPart(4,
 hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -598,7 +598,7 @@ hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 													If xSpinesH Then
 
-														PlotHelpers.SetupMetaAxes(6,
+														PlotHelpers.DrawAxisPart(6,
 hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -617,7 +617,7 @@ hist.AxisTop, hist.Symbols, hist.Meta, g1)
 														xSpinesH = True
 													End If
 
-													PlotHelpers.SetupMetaAxes(6,
+													PlotHelpers.DrawAxisPart(6,
 hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 												Case 2
@@ -638,7 +638,7 @@ hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 													If gggg Then
 
-														PlotHelpers.SetupMetaAxes(2,
+														PlotHelpers.DrawAxisPart(2,
 hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -660,7 +660,7 @@ hist.AxisTop, hist.Symbols, hist.Meta, g1)
 
 													If gggg Then
 
-														PlotHelpers.SetupMetaAxes(2,
+														PlotHelpers.DrawAxisPart(2,
 hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -687,7 +687,7 @@ g1)
 
 													If hist.AxisLeft.Line.Active = 1 Then
 
-														PlotHelpers.SetupMetaAxes(7,
+														PlotHelpers.DrawAxisPart(7,
 hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -695,7 +695,7 @@ hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
 													If hist.AxisRight.Line.Active = 1 Then
 
-														PlotHelpers.SetupMetaAxes(7,
+														PlotHelpers.DrawAxisPart(7,
 hist.AxisRight, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -718,7 +718,7 @@ hist.AxisRight, hist.Symbols, hist.Meta, g1)
 
 													If VertSpinesLeft Then
 
-														PlotHelpers.SetupMetaAxes(9,
+														PlotHelpers.DrawAxisPart(9,
 hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -740,7 +740,7 @@ hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
 													If VertSpinesLeft Then
 
-														PlotHelpers.SetupMetaAxes(9,
+														PlotHelpers.DrawAxisPart(9,
 hist.AxisRight, hist.Symbols, hist.Meta, g1)
 
 													End If
@@ -760,7 +760,7 @@ hist.AxisRight, hist.Symbols, hist.Meta, g1)
 														ggg = True
 													End If
 
-													PlotHelpers.SetupMetaAxes(3,
+													PlotHelpers.DrawAxisPart(3,
 hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 
 													ggg = False
@@ -777,7 +777,7 @@ hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 														ggg = True
 													End If
 
-													PlotHelpers.SetupMetaAxes(3,
+													PlotHelpers.DrawAxisPart(3,
 hist.AxisRight, hist.Symbols, hist.Meta, g1)
 
 													AxisTextDrawing.DrawExtraLines(5, hist.Meta,

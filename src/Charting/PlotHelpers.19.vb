@@ -337,7 +337,7 @@ Partial Module PlotHelpers
     Public Sub DrawGradientPreview(ByRef Color As System.Drawing.Color, ByRef Index As Integer, ByRef Pbx As PictureBox, ByRef Grad As GradientStructure)
         Dim FS As FillStructure
         Dim Dash As Integer
-        FS = RenderHelpers.CreateFillFromGradient(Grad)
+        FS = RenderHelpers.ToFillStructure(Grad)
         RenderGradientPreview(Dash, Color, Index, Pbx, FS, 0)
     End Sub
 

@@ -151,7 +151,7 @@ Partial Friend Module PlotHelpers
                 GraphicsHelpers.ComputeArrowBounds(linePoints.X1, linePoints.Y1, linePoints.X2, linePoints.Y2, lineFormat.Style.Width, beginCap, endCap, boundsLeft, boundsRight, boundsTop, boundsBottom)
                 ' Gradient fills use the exact extents. Other fills get the half-pixel margin on
                 ' every side, as in the straight cases.
-                If fill.BrushType = 2 And fill.GradientType <> GraphicsHelpers.GradientStyles.None Then
+                If fill.BrushType = 2 And fill.GradientType <> PassLinearGradientModeConstants.pLinearGradientModeVertical Then
                     fill.Bounds.Y = boundsTop
                     fill.Bounds.Height = Math.Abs(boundsTop - boundsBottom)
                     fill.Bounds.X = boundsLeft

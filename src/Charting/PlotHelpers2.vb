@@ -1907,7 +1907,7 @@ Module PlotHelpers2
         ' Converts strings holding numbers to real numbers
         '   For 'FixedMin' & 'FixedMax'
         If IsNumeric((text)) Then
-            ParseNumberOrInfinity = AxisTextDrawing.ParseDoubleOrMin(text)
+            ParseNumberOrInfinity = PlotHelpers.ParseDoubleOrSentinel(text)
         ElseIf Trim(UCase(text)) = StringTable5.GetResourceId(321850) Then
             ParseNumberOrInfinity = AppGlobals.LargeConstant
         Else
@@ -1941,11 +1941,11 @@ Module PlotHelpers2
 
         ' Set FixedMin & FixedMax (Minimum & Maximum plotting values)
         '  and the Max/Min line values
-        axis.Ref.MaxPlot = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MaxHold)
+        axis.Ref.MaxPlot = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxHold)
         ' A line value may also come back as LargeConstant, which SetupLinearAxis ignores like an
         ' unset value.
         axis.Ref.MaxLine = ParseNumberOrInfinity(axis.Ref.MaxLineStr)
-        axis.Ref.MinPlot = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MinHold)
+        axis.Ref.MinPlot = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinHold)
         axis.Ref.MinLine = ParseNumberOrInfinity(axis.Ref.MinLineStr)
 
         ' set up reference point
@@ -1953,8 +1953,8 @@ Module PlotHelpers2
             ' Reference points are read only for MajorType 1 and 2. Other types get the unset
             ' marker, so the setups fall back to Minimum and Maximum.
             Case 1, 2
-                axis.Ref.MaxRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MaxRefPtStr)
-                axis.Ref.MinRefPt = AxisTextDrawing.ParseDoubleOrMin(axis.Ref.MinRefPtStr)
+                axis.Ref.MaxRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxRefPtStr)
+                axis.Ref.MinRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinRefPtStr)
             Case Else
                 ' set reference values to false values
                 axis.Ref.MaxRefPt = -1.7E+308

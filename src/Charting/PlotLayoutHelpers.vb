@@ -81,8 +81,7 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' Lays out a scatter plot with the histogram layout, which places the titles, axes, legend
-    ''' and horizontal border plots the two share, then records beside each axis where its
-    ''' reference labels go (Level1, read by DrawAxisLabels).
+    ''' and horizontal border plots the two share.
     ''' </summary>
     Public Sub LayoutPlotArea(ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Graphics)
         Dim layout As HistogramLayout.HistogramType
@@ -96,20 +95,12 @@ Module PlotLayoutHelpers
         sp.AxisLeft = layout.AxisLeft : sp.AxisRight = layout.AxisRight
         sp.BorderBoxHort = layout.BorderBoxHort : sp.BorderDotHort = layout.BorderDotHort
         sp.Labs = layout.Labs : sp.Legend = layout.Legend : sp.Meta = layout.Meta : sp.PD = layout.PD
-        sp.AxisTop.Level1 = sp.Meta.AxisLineTop - TickDepth(sp.AxisTop)
-        sp.AxisBottom.Level1 = sp.Meta.AxisLineBottom + TickDepth(sp.AxisBottom)
-        sp.AxisLeft.Level1 = sp.Meta.AxisLineLeft - TickDepth(sp.AxisLeft)
-        sp.AxisRight.Level1 = sp.Meta.AxisLineRight + TickDepth(sp.AxisRight)
     End Sub
-
-    Private Function TickDepth(ByVal axis As ChartStructures.AxisParmsType) As Integer
-        Return Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2
-    End Function
 
     ''' <summary>
     ''' Draws the reference labels RefLab(1..MajorCount) at their values RefValue along the axis
-    ''' (pixel = value * Slope + Intercept), beside the axis at Level1: above a top axis, below a
-    ''' bottom one, left of a left one and right of a right one.
+    ''' (pixel = value * Slope + Intercept), beside the axis at Level2 (PlotHelpers.DrawAxisPart
+    ''' sets it): above a top axis, below a bottom one, left of a left one and right of a right one.
     ''' </summary>
     Public Sub DrawAxisLabels(ByVal axis As ChartStructures.AxisParmsType, ByRef gr As Graphics)
         Dim width, height As Single, along As Integer
@@ -119,10 +110,10 @@ Module PlotLayoutHelpers
             MeasureTextLine(label, width, height, gr)
             along = CInt(axis.Ref.RefValue(i) * axis.Slope + axis.Intercept)
             Select Case axis.WhichAxis
-                Case CodeTables.Axis.TOP : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 2, gr)
-                Case CodeTables.Axis.BOTTOM : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 3, gr)
-                Case CodeTables.Axis.LEFT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 0, gr)
-                Case CodeTables.Axis.RIGHT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 1, gr)
+                Case CodeTables.Axis.TOP : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level2, 2, gr)
+                Case CodeTables.Axis.BOTTOM : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level2, 3, gr)
+                Case CodeTables.Axis.LEFT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level2, along, 0, gr)
+                Case CodeTables.Axis.RIGHT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level2, along, 1, gr)
             End Select
         Next
     End Sub

@@ -1,0 +1,43 @@
+Namespace Charting
+Partial Module AxisTextDrawing
+    ''' <summary>
+    ''' Axis parts drawn by PlotHelpers.DrawAxisPart, and the directions of the extra lines drawn
+    ''' by DrawExtraLines (3 vertical, 5 horizontal).
+    ''' </summary>
+    Public Enum FT
+        Axis_Grid_Lines = 2
+        Axis_Left_Major_Grid_Lines = 3
+        Axis_Numeric_Labelel = 3
+        Axis_Line = 4
+        Axis_Left_Numeric_Labelel = 5
+        Axis_Major_Tick_Marks = 6
+        Axis_Left_Line = 7
+        Axis_Left_Major_Tick_Marks = 9
+    End Enum
+
+    ''' <summary>
+    ''' Titles of the drawing steps, one a TotalFunctions value (FillStringTable), and the prefix
+    ''' of generated group names. Their texts are not in the sources, so they stay unset.
+    ''' </summary>
+    Public gs_ChartTitle_0, gs_ScatterPlotTitle_1, gs_SortOrder_2, gs_SortOrder_3, gs_SortOrder_4, gs_SortOrder_5, gs_SortOrder_6,
+        gs_SortOrder_7, gs_SortOrder_8, gs_SortOrder_9, gs_SortOrder_10, gs_DotSizeRowTitle_1, gs_DotSizeRowTitle_2, gs_DotSizeRowTitle_3,
+        gs_DotSizeRowTitle_4, gs_DotSizeTitle_1, gs_DotSizeTitle_2, gs_DotSizeTitle_3, gs_DotSizeTitle_4, gs_GraphTitle_0,
+        gs_DotSizeRowTitle_5, gs_DotSizeRowTitle_6, gs_DotSizeRowTitle_7, gs_DotSizeTitle_5, gs_DotSizeTitle_6, gs_DotSizeTitle_7,
+        gs_DotSizeTitle_8, gs_DotSizeTitle_9, gs_DotSizeTitle_10, gs_ChartTitle_2, gs_AgglomerativeClustering_1, gs_VarGroup As String
+
+    ''' <summary>
+    ''' Alpha (255 opaque to 0 clear) of a transparency percentage (0 to 100), as
+    ''' PlotHelpers.CreateFillBrushWithOpacity maps it: 40 gives 153.
+    ''' </summary>
+    Public Function TransparencyToAlpha(ByVal transparency As Double) As Integer
+        Return CInt(255 - transparency * 2.55)
+    End Function
+
+    ''' <summary>
+    ''' True when value lies between the two bounds, given in either order, ends included.
+    ''' </summary>
+    Public Function IsWithinBounds(ByVal value As Double, ByVal bound1 As Double, ByVal bound2 As Double) As Boolean
+        Return value >= Math.Min(bound1, bound2) And value <= Math.Max(bound1, bound2)
+    End Function
+End Module
+End Namespace

@@ -1,0 +1,230 @@
+Namespace Charting
+Partial Module PlotHelpers
+    ''' <summary>
+    ''' Prefix of the tick mark dialog's title. Its text is not in the sources, so it stays unset.
+    ''' </summary>
+    Public HIDDEN_LABEL As String
+
+    ''' <summary>
+    ''' Corners of a regular polygon of radius around (centerX, centerY), the first at startAngle
+    ''' degrees (counterclockwise from the right, Y pointing down), in coords(0 To corners - 1).
+    ''' </summary>
+    Public Sub ComputePolygonPoints(ByVal corners As Integer, ByVal startAngle As Single, ByVal radius As Single, ByVal centerX As Single, ByVal centerY As Single, ByRef coords() As Drawing.PointF)
+        ReDim coords(corners - 1)
+        For k As Integer = 0 To corners - 1
+            Dim angle As Double = startAngle + k * 360.0# / corners
+            coords(k) = New Drawing.PointF(CSng(centerX + radius * GraphicsHelpers.CosDegrees(angle)), CSng(centerY - radius * GraphicsHelpers.SinDegrees(angle)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Joins the points (xValues(k), yValues(k)), k = 0 To count, given in axis units, with the
+    ''' line format of group. Segments with an end outside the axis box are left out.
+    ''' </summary>
+    Public Sub DrawConfidenceLine(ByVal symbolCode As Integer, ByVal count As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal meta As ChartStructures.MetaType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByRef graphics As Drawing.Graphics)
+        Dim x1, y1, x2, y2 As Integer
+        lines.Grp = group
+        For k As Integer = 1 To count
+            x1 = CInt(xValues(k - 1) * meta.SlopeX + meta.InterceptX) : y1 = CInt(yValues(k - 1) * meta.SlopeY + meta.InterceptY)
+            x2 = CInt(xValues(k) * meta.SlopeX + meta.InterceptX) : y2 = CInt(yValues(k) * meta.SlopeY + meta.InterceptY)
+            If AxisTextDrawing.IsWithinBounds(y1, meta.AxisTop, meta.AxisBottom) And AxisTextDrawing.IsWithinBounds(y2, meta.AxisTop, meta.AxisBottom) Then
+                PlotHelpers2.DrawLineSegment(If(symbolCode = 0, 2, symbolCode), x1, y1, x2, y2, lines, symbols, graphics)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Draws one part of an axis (AxisTextDrawing.FT: 4/7 the line, 6/9 the major and minor tick
+    ''' marks, 2/3 the major and minor grid lines). Part -1 draws nothing: it records from meta
+    ''' where the axis lies, Begin to EndPt along it and Level1 across, and Level2, where its
+    ''' reference labels go (PlotLayoutHelpers.DrawAxisLabels), past the outside tick marks.
+    ''' </summary>
+    Public Sub DrawAxisPart(ByVal part As Integer, ByRef axis As ChartStructures.AxisParmsType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
+        Dim horizontal As Boolean = axis.WhichAxis = CodeTables.Axis.TOP Or axis.WhichAxis = CodeTables.Axis.BOTTOM
+        Dim outward As Integer = If(axis.WhichAxis = CodeTables.Axis.TOP Or axis.WhichAxis = CodeTables.Axis.LEFT, -1, 1)
+        Select Case part
+            Case -1
+                Select Case axis.WhichAxis
+                    Case CodeTables.Axis.TOP : axis.Level1 = meta.AxisExactTop
+                    Case CodeTables.Axis.BOTTOM : axis.Level1 = meta.AxisExactBottom
+                    Case CodeTables.Axis.LEFT : axis.Level1 = meta.AxisExactLeft
+                    Case CodeTables.Axis.RIGHT : axis.Level1 = meta.AxisExactRight
+                End Select
+                If horizontal Then
+                    axis.Begin = meta.AxisLineLeft : axis.EndPt = meta.AxisLineRight
+                Else
+                    axis.Begin = meta.AxisLineTop : axis.EndPt = meta.AxisLineBottom
+                End If
+                axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2)
+            Case AxisTextDrawing.FT.Axis_Line, AxisTextDrawing.FT.Axis_Left_Line
+                If horizontal Then
+                    PlotHelpers2.DrawLineSegment(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, symbols, gr)
+                Else
+                    PlotHelpers2.DrawLineSegment(2, axis.Level1, axis.Begin, axis.Level1, axis.EndPt, axis.Line, symbols, gr)
+                End If
+            Case AxisTextDrawing.FT.Axis_Major_Tick_Marks, AxisTextDrawing.FT.Axis_Left_Major_Tick_Marks
+                For k As Integer = 1 To axis.Ref.MajorCount
+                    DrawTick(axis, axis.TickMajor, axis.Ref.RefValue(k), horizontal, outward, gr)
+                Next
+                For k As Integer = 1 To axis.Ref.NumMinorValues
+                    DrawTick(axis, axis.TickMinor, axis.Ref.MinorValue(k), horizontal, outward, gr)
+                Next
+            Case AxisTextDrawing.FT.Axis_Grid_Lines, AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines
+                If axis.GridMajor.Active <> 0 Then
+                    For k As Integer = 1 To axis.Ref.MajorCount
+                        DrawGridLine(axis, axis.GridMajor.Line, axis.Ref.RefValue(k), horizontal, symbols, meta, gr)
+                    Next
+                End If
+                If axis.GridMinor.Active <> 0 Then
+                    For k As Integer = 1 To axis.Ref.NumMinorValues
+                        DrawGridLine(axis, axis.GridMinor.Line, axis.Ref.MinorValue(k), horizontal, symbols, meta, gr)
+                    Next
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' One tick mark at value: Length long, Width wide; Position 0 outside the axis line, 1 inside,
+    ''' 2 across it. The axis line's fill is used when AxisFill is set.
+    ''' </summary>
+    Private Sub DrawTick(ByVal axis As ChartStructures.AxisParmsType, ByVal tick As ChartStructures.TickmarkStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal outward As Integer, ByRef gr As Drawing.Graphics)
+        If tick.Active = 0 Then Exit Sub
+        Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
+        If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
+        Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length))
+        Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length))
+        Dim fill As ChartStructures.FillStructure = tick.TickFill
+        If tick.AxisFill <> 0 Then fill = axis.Line.Group(0).Fill
+        Dim halfWidth As Integer = Math.Max(tick.Width, 1) \ 2
+        Dim across1 As Integer = axis.Level1 + outward * outside, across2 As Integer = axis.Level1 - outward * inside
+        If horizontal Then
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), fill, along - halfWidth, along - halfWidth + Math.Max(tick.Width, 1), across1, across2, gr)
+        Else
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), fill, across1, across2, along - halfWidth, along - halfWidth + Math.Max(tick.Width, 1), gr)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A grid line at value across the data box, perpendicular to the axis.
+    ''' </summary>
+    Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal lines As ChartStructures.LineGroupsStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
+        Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
+        If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
+        If horizontal Then
+            PlotHelpers2.DrawLineSegment(2, along, meta.AxisTop, along, meta.AxisBottom, lines, symbols, gr)
+        Else
+            PlotHelpers2.DrawLineSegment(2, meta.AxisLeft, along, meta.AxisRight, along, lines, symbols, gr)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws one step of the scatter plot (a TotalFunctions value) for the points plot(1 To
+    ''' UBound), whose X and Y are in axis units and whose Group runs from 1 to PD.NumGroups:
+    ''' the symbols, the lines joining each group's points in x order, the per-group least-squares
+    ''' line with its residuals and confidence limits, the group mean lines, the polynomial,
+    ''' LOWESS and running-median curves, and the data tick marks along the axes.
+    ''' </summary>
+    Public Sub Render(ByVal stepCode As Integer, ByVal plot() As ChartStructures.PlotArrayType, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics, ByVal worker As System.ComponentModel.BackgroundWorker)
+        Dim numGroups As Integer = Math.Max(sp.PD.NumGroups, 1)
+        For group As Integer = 1 To numGroups
+            If worker IsNot Nothing AndAlso worker.CancellationPending Then Exit Sub
+            Dim n As Integer, xs(UBound(plot)) As Double, ys(UBound(plot)) As Double
+            For k As Integer = 1 To UBound(plot)
+                If Math.Max(CInt(plot(k).Group), 1) = group Then
+                    n += 1 : xs(n) = CDbl(plot(k).X) : ys(n) = CDbl(plot(k).Y)
+                End If
+            Next
+            If n = 0 Then Continue For
+            ReDim Preserve xs(n) : ReDim Preserve ys(n)
+            Dim stats As ChartStructures.GroupStatistics, dataSet As ChartStructures.PlotDataSet
+            stats.LineType = ChartStructures.Def.Lines.Normal
+            For k As Integer = 1 To n
+                stats.Count += 1 : stats.SumX += xs(k) : stats.SumY += ys(k)
+                stats.SumXX += xs(k) * xs(k) : stats.SumXY += xs(k) * ys(k) : stats.SumYY += ys(k) * ys(k)
+            Next
+            UpdateRegressionStatistics(stats, dataSet)
+            Dim xOut() As Double = Nothing, yOut() As Double = Nothing, count As Integer, errorCode As Integer
+            Select Case stepCode
+                Case TotalFunctions.Poly_Data_Point
+                    For k As Integer = 1 To n
+                        DrawSymbol(sp.Symbols.Group(group), CSng(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), CSng(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), gr)
+                    Next
+                Case TotalFunctions.Connect_Points
+                    SortByX(n, xs, ys)
+                    DrawDataLine(n, xs, ys, sp.ConnLine.Line, group, sp, gr)
+                Case TotalFunctions.Regression_Line
+                    DrawRegressionLine(group, gr, stats, sp)
+                Case TotalFunctions.Residual_Line
+                    sp.ResidLine.Line.Grp = group
+                    For k As Integer = 1 To n
+                        Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX)
+                        PlotHelpers2.DrawLineSegment(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt((stats.Intercept + stats.Slope * xs(k)) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.Symbols, gr)
+                    Next
+                Case TotalFunctions.Class_Mean
+                    DrawConfidenceBands(0, group, stats, gr, sp)
+                Case TotalFunctions.Class_Individual
+                    DrawConfidenceBands(1, group, stats, gr, sp)
+                Case TotalFunctions.Mean_Line_Vertical
+                    sp.MeanLineVert.Line.Grp = group
+                    Dim px As Integer = CInt(stats.SumX / stats.Count * sp.Meta.SlopeX + sp.Meta.InterceptX)
+                    PlotHelpers2.DrawLineSegment(2, px, sp.Meta.AxisTop, px, sp.Meta.AxisBottom, sp.MeanLineVert.Line, sp.Symbols, gr)
+                Case TotalFunctions.Mean_Line_Horiz
+                    sp.MeanLineHort.Line.Grp = group
+                    Dim py As Integer = CInt(stats.SumY / stats.Count * sp.Meta.SlopeY + sp.Meta.InterceptY)
+                    PlotHelpers2.DrawLineSegment(2, sp.Meta.AxisLeft, py, sp.Meta.AxisRight, py, sp.MeanLineHort.Line, sp.Symbols, gr)
+                Case TotalFunctions.Polygon
+                    PlotMath.ComputeRegressionCurve(n, sp.Poly, sp.AxisTop.Ref.Minimum, sp.AxisTop.Ref.Maximum, xs, ys, xOut, yOut, errorCode)
+                    If errorCode = 0 Then DrawDataLine(CInt(sp.Poly.NumCalcs), xOut, yOut, sp.Poly.Line, group, sp, gr)
+                Case TotalFunctions.LOWESS
+                    If n < 3 Then Continue For
+                    Dim fit As ChartHelpers.FitContext
+                    fit.NumPoints = n : fit.Degree = CInt(sp.Lowess.Option1) : fit.SpanFraction = sp.Lowess.Option2 / 100
+                    fit.RobustIterations = CInt(sp.Lowess.Option3) : fit.NumOutput = CInt(sp.Lowess.NumCalcs)
+                    fit.XMin = xs.Skip(1).Min() : fit.XMax = xs.Skip(1).Max()
+                    PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, count)
+                    DrawDataLine(Math.Max(CInt(sp.Lowess.NumCalcs), 2), xOut, yOut, sp.Lowess.Line, group, sp, gr)
+                Case TotalFunctions.Med_Smooth
+                    PlotMath.SmoothSeries(n, CInt(sp.MedSmooth.Option1), xs, ys, xOut, yOut, errorCode)
+                    If errorCode = 0 Then DrawDataLine(n, xOut, yOut, sp.MedSmooth.Line, group, sp, gr)
+                Case TotalFunctions.Data_Tick
+                    For k As Integer = 1 To n
+                        DrawDataTick(sp.DataTickBottom, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisBottom, 1, True, gr)
+                        DrawDataTick(sp.DataTickTop, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisTop, -1, True, gr)
+                        DrawDataTick(sp.DataTickLeft, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisLeft, -1, False, gr)
+                        DrawDataTick(sp.DataTickRight, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisRight, 1, False, gr)
+                    Next
+            End Select
+        Next
+    End Sub
+
+    Private Sub SortByX(ByVal n As Integer, ByRef xs() As Double, ByRef ys() As Double)
+        Dim keys(n - 1) As Double, values(n - 1) As Double
+        Array.Copy(xs, 1, keys, 0, n) : Array.Copy(ys, 1, values, 0, n)
+        Array.Sort(keys, values)
+        Array.Copy(keys, 0, xs, 1, n) : Array.Copy(values, 0, ys, 1, n)
+    End Sub
+
+    ''' <summary>
+    ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group.
+    ''' </summary>
+    Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByVal sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+        Dim x(n - 1) As Double, y(n - 1) As Double
+        Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
+        DrawConfidenceLine(2, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
+    End Sub
+
+    ''' <summary>
+    ''' A data tick mark at pixel position along one axis, reaching Length from the axis edge
+    ''' into the plot (outward -1 for the top and left edges).
+    ''' </summary>
+    Private Sub DrawDataTick(ByVal tick As ChartStructures.TickmarkStructure, ByVal along As Double, ByVal edge As Integer, ByVal outward As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
+        If tick.Active = 0 Then Exit Sub
+        Dim width As Integer = Math.Max(tick.Width, 1), start As Integer = CInt(along) - width \ 2
+        If horizontal Then
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, start, start + width, edge, edge - outward * CInt(tick.Length), gr)
+        Else
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, edge, edge - outward * CInt(tick.Length), start, start + width, gr)
+        End If
+    End Sub
+End Module
+End Namespace
