@@ -40,6 +40,7 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.SymbolStructure
         Dim SecondaryFormats() As Charting2.SymbolStructure
         Dim TertiaryFormats() As Charting2.SymbolStructure
+        Dim arrSaveSymbol() As Charting2.SymbolStructure
     End Structure
     Public Structure PrintOptions
         Dim PrimaryCount As Integer
@@ -48,6 +49,7 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.GradientStructure
         Dim SecondaryFormats() As Charting2.GradientStructure
         Dim TertiaryFormats() As Charting2.GradientStructure
+        Dim CustomCDC() As Charting2.GradientStructure
     End Structure
     ''' <summary>
     ''' Unlike the other option groups, the three color arrays here hold plain Integers, and two

@@ -719,14 +719,14 @@ Public Module Charting2
     End Structure
 
     <Serializable()> Public Structure LinePointsStructure
-        Dim BX1 As Double
-        Dim BX2 As Double
-        Dim BY1 As Double
-        Dim BY2 As Double
-        Dim X1 As Double
-        Dim X2 As Double
+        Dim BX1 As Single
+        Dim BX2 As Single
+        Dim BY1 As Single
+        Dim BY2 As Single
+        Dim X1 As Single
+        Dim X2 As Single
         Dim Y1 As Single
-        Dim Y2 As Double
+        Dim Y2 As Single
     End Structure
 
     <Serializable()> Public Structure LineStyleStructure

@@ -26,10 +26,10 @@ Module PanelColorizer
 		' resolve only when this line runs. ColorValue is an RGB()-style integer with red in the
 		' low byte, the layout FromOle expects. For example, RGB(255, 0, 0) is 255 and RGB(0, 0,
 		' 255) is 16711680.
-		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(321356)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(entry.ColorValue))
+		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(321356)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(entry.Color))
 		' A value of 205 or below gives QBColor(15), white, and anything above 205 gives
 		' QBColor(8), grey.
-		If entry.Subgroups(0).Values(2) <= 205 Then
+		If entry.Channels(0).Values(2) <= 205 Then
 			CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(QBColor(15)))
 		Else
 			CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(QBColor(8)))
@@ -42,7 +42,7 @@ Module PanelColorizer
 		Else
 			formatText = StringTable5.GetResourceId(1949)
 		End If
-		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321824), CallType.Let, ColorTranslator.FromOle(entry.ColorValue))
+		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321824), CallType.Let, ColorTranslator.FromOle(entry.Color))
 	End Sub
 
 	Public Sub DetachPanelHandler(ByRef options As PassStructures.ProjectOptions, ByRef frm As PASS_2010.PanelFrm)

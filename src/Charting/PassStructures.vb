@@ -588,9 +588,9 @@ Namespace Charting
         ''' apart.
         ''' </summary>
         Public Structure GroupEntry
-            Public Count As Int32
-            Public Items() As IndexArray
-            Public Id As Int32
+            Public Color As Int32
+            Public Channels() As IndexArray
+            Public Space As Int32
         End Structure
 
         Public Structure ContrastInfo

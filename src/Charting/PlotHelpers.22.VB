@@ -20,7 +20,7 @@ Partial Module PlotHelpers
         pbPen.DashStyle = Drawing2D.DashStyle.Custom
 
         'dash line
-        pbPen.DashPattern = DeepClone(ExportSettings.DashPatterns(iDash).Pattern)
+        pbPen.DashPattern = DeepClone(ExportSettings.DashPatterns(iDash).X)
 
 	End Sub
 

@@ -150,14 +150,14 @@ Partial Public NotInheritable Class FillColorFrm
             For J As Integer = 1 To _fill.Gradient.N : RemoveStop() : Next
             Select Case Column
               Case 1 To 30
-                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.GradientBuffers.FirstSet(Column)), GradientStructure)
+                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(Column)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
               Case 31 To 50
                 ' Columns 31 to 50 map to entries 1 to 20 of the second set.
-                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.GradientBuffers.SecondSet(Column - 30)), GradientStructure)
+                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats(Column - 30)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
               Case 51 To 70
-                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.GradientBuffers.ThirdSet(Column - 50)), GradientStructure)
+                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats(Column - 50)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
             End Select
             LoadFromStructure()

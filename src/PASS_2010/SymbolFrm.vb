@@ -227,13 +227,13 @@ Public Class SymbolFrm
                     ' If StandardCount is 60, id 61 reads CustomSymbols(1). An id outside 1 to 100
                     ' leaves _symbol as it was, but the controls are still reloaded.
                     If id >= 1 AndAlso id <= 60 Then
-                        _symbol = AppHelpers.DeepClone(AppGlobals.SymbolCatalog.StandardSymbols(id))
+                        _symbol = AppHelpers.DeepClone(AppGlobals.ReportSettings.PrimaryFormats(id))
                         RenderHelpers.SortSymbols(_symbol)
                     ElseIf id >= 61 AndAlso id <= 80 Then
-                        _symbol = AppHelpers.DeepClone(AppGlobals.SymbolCatalog.CustomSymbols(id - AppGlobals.SymbolCatalog.StandardCount))
+                        _symbol = AppHelpers.DeepClone(AppGlobals.ReportSettings.TertiaryFormats(id - AppGlobals.ReportSettings.PrimaryCount))
                         RenderHelpers.SortSymbols(_symbol)
                     ElseIf id >= 81 AndAlso id <= 100 Then
-                        _symbol = AppHelpers.DeepClone(AppGlobals.SymbolCatalog.UserSymbols(id - AppGlobals.SymbolCatalog.StandardCount - AppGlobals.SymbolCatalog.CustomCount))
+                        _symbol = AppHelpers.DeepClone(AppGlobals.ReportSettings.SecondaryFormats(id - AppGlobals.ReportSettings.PrimaryCount - AppGlobals.ReportSettings.TertiaryCount))
                         RenderHelpers.SortSymbols(_symbol)
                     End If
                     ' SymbolFormLoaded is True at this point, so each spin assignment in

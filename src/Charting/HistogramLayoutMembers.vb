@@ -1,0 +1,81 @@
+Namespace Charting
+Partial Module HistogramLayout
+    ''' <summary>
+    ''' Draws each group's density trace (ComputeDensityTrace, in bar units) over the bars.
+    ''' </summary>
+    Public Sub DrawDensityTrace(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByVal trace As Charting2.DensityTraceType, ByRef gr As Graphics)
+        If trace.TraceDone = 0 Then Exit Sub
+        For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
+            Dim xs(trace.NumDensities) As Double, ys(trace.NumDensities) As Double
+            For pt As Integer = 1 To trace.NumDensities
+                xs(pt) = trace.XY(group, pt).Values : ys(pt) = trace.XY(group, pt).Partner
+            Next
+            DrawCurve(lineFill, meta, trace.NumDensities, xs, ys, gr)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Joins each group's bin midpoints at the heights of their counts.
+    ''' </summary>
+    Public Sub DrawFreqPolygon(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByRef gr As Graphics)
+        If histo.N < 1 Or histo.NumBins < 1 Then Exit Sub
+        For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
+            Dim xs(histo.NumBins) As Double, ys(histo.NumBins) As Double
+            For bin As Integer = 1 To histo.NumBins
+                xs(bin) = histo.Bins(group, bin).Midpoint : ys(bin) = histo.Bins(group, bin).Count
+            Next
+            DrawCurve(lineFill, meta, histo.NumBins, xs, ys, gr)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Draws for each group the normal curve of its mean and standard deviation, scaled to its
+    ''' count times the bin width so that it matches the bars, at NumCalcs points across the axis.
+    ''' </summary>
+    Public Sub DrawNormalCurve(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByRef gr As Graphics)
+        If histo.N < 1 Or histo.NumBins < 1 Then Exit Sub
+        Dim points As Integer = Math.Max(lineFill.NumCalcs, 2)
+        For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
+            Dim sd As Double = histo.StdDevs(group), count As Double
+            If sd <= 0 Or histo.Means(group) = -1.7E+308 Then Continue For
+            For bin As Integer = 1 To histo.NumBins
+                count += histo.Bins(group, bin).Count
+            Next
+            Dim xs(points) As Double, ys(points) As Double
+            For pt As Integer = 1 To points
+                xs(pt) = meta.XMin + (meta.XMax - meta.XMin) * (pt - 1) / (points - 1)
+                Dim z As Double = (xs(pt) - histo.Means(group)) / sd
+                ys(pt) = count * histo.BinWidth * Math.Exp(-z * z / 2) / (sd * Math.Sqrt(2 * Math.PI))
+            Next
+            DrawCurve(lineFill, meta, points, xs, ys, gr)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The curve through (xs(k), ys(k)), k = 1 To count, in axis units: the area down to the x
+    ''' axis in the fill when ActiveFill is set, and the line when ActiveLine is set.
+    ''' </summary>
+    Private Sub DrawCurve(ByVal lineFill As LineFillType, ByVal meta As Charting2.MetaType, ByVal count As Integer, ByVal xs() As Double, ByVal ys() As Double, ByRef gr As Graphics)
+        If count < 2 Then Exit Sub
+        Dim xScale As Double = Math.Abs(meta.AxisRight - meta.AxisLeft) / If(meta.XMax = meta.XMin, 1, meta.XMax - meta.XMin)
+        Dim yScale As Double = Math.Abs(meta.AxisBottom - meta.AxisTop) / If(meta.YMax = meta.YMin, 1, meta.YMax - meta.YMin)
+        Dim points(count + 1) As Point
+        For k As Integer = 1 To count
+            points(k) = New Point(CInt(meta.AxisLeft + (xs(k) - meta.XMin) * xScale), CInt(meta.AxisBottom - (Math.Max(ys(k), meta.YMin) - meta.YMin) * yScale))
+        Next
+        If lineFill.ActiveFill <> 0 Then
+            points(0) = New Point(points(1).X, meta.AxisBottom) : points(count + 1) = New Point(points(count).X, meta.AxisBottom)
+            Dim fill As Charting2.FillStructure = lineFill.Fill, fillBrush As Brush = Nothing
+            fill.Bounds = New RectangleF(Math.Min(points(1).X, points(count).X), meta.AxisTop, Math.Abs(points(count).X - points(1).X) + 1, Math.Abs(meta.AxisBottom - meta.AxisTop) + 1)
+            PlotHelpers.CreateFillBrushWithOpacity(1, fill, lineFill.FillTransparency, fillBrush)
+            gr.FillPolygon(fillBrush, points)
+            fillBrush.Dispose()
+        End If
+        If lineFill.ActiveLine <> 0 Then
+            For k As Integer = 2 To count
+                DrawLineSegment(points(k - 1).X, points(k - 1).Y, points(k).X, points(k).Y, lineFill.Line, gr)
+            Next
+        End If
+    End Sub
+End Module
+End Namespace
