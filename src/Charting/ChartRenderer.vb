@@ -10,7 +10,9 @@ Partial Friend Module ChartRenderer
     ''' each mark lines up with its scatter point. All work arrays are 1-based; element 0 is
     ''' allocated but never filled.
     ''' </summary>
-    Public Sub DrawScatterPlot(ByVal Scatter As ScatterPlotType, ByVal PArray() As PlotArrayType, ByRef g As Graphics)
+    Public Sub DrawScatterPlot(ByRef scatterIn As ScatterPlotType, ByVal PArray() As PlotArrayType, ByRef g As Graphics)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim Scatter As ScatterPlotType = scatterIn
 
         Dim XSort() As Integer
         Dim XX() As Double

@@ -1272,8 +1272,8 @@ Public Module Charting2
 
     <Serializable()> Public Structure SymbolRefStructure
         Dim Active As Integer
-        Dim LocationX As Double
-        Dim LocationY As Double
+        Dim LocationX As String
+        Dim LocationY As String
         Dim Valid As Integer
     End Structure
 

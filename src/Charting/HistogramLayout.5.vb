@@ -1,7 +1,9 @@
 Namespace Charting
 Partial Module HistogramLayout
 
-    Public Sub DrawHistogramBorders(ByVal histogram As HistogramType, ByVal points As Charting2.PlotArrayType(), ByRef canvas As Graphics)
+    Public Sub DrawHistogramBorders(ByRef histogramIn As HistogramType, ByVal points As Charting2.PlotArrayType(), ByRef canvas As Graphics)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim histogram As HistogramType = histogramIn
         Dim sortIndex As Integer()
         Dim scaledValues As Double()
         Dim groupIds As Integer()

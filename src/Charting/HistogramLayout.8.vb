@@ -126,7 +126,9 @@ Partial Module HistogramLayout
         P.BinWidth = BinUnitOld
     End Sub
 
-    Sub DrawLegend(ByVal H As HistogramType, ByRef g As Graphics)
+    Sub DrawLegend(ByRef hIn As HistogramType, ByRef g As Graphics)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim H As HistogramType = hIn
         Dim x1 As Integer, x2 As Integer
         Dim y2 As Integer
 

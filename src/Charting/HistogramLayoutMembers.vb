@@ -36,7 +36,7 @@ Partial Module HistogramLayout
         If histo.N < 1 Or histo.NumBins < 1 Then Exit Sub
         Dim points As Integer = Math.Max(lineFill.NumCalcs, 2)
         For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
-            Dim sd As Double = histo.StdDevs(group), count As Double
+            Dim sd As Double = histo.StdDevs(group), count As Double = 0
             If sd <= 0 Or histo.Means(group) = -1.7E+308 Then Continue For
             For bin As Integer = 1 To histo.NumBins
                 count += histo.Bins(group, bin).Count

@@ -94,7 +94,9 @@ Namespace Charting
         ''' Draws in pass 3 only: fill, frame, titles and entries. Positions come from the Entry
         ''' fields set by the layout passes and LayoutLegend, which are not rerun here.
         ''' </summary>
-        Public Sub DrawLegend(ByVal plot As Charting2.ScatterPlotType, ByRef gr As System.Drawing.Graphics)
+        Public Sub DrawLegend(ByRef plotIn As Charting2.ScatterPlotType, ByRef gr As System.Drawing.Graphics)
+            ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+            Dim plot As Charting2.ScatterPlotType = plotIn
             'Draws legend box/frame and its entries
 
             Dim boxLeft As Integer = plot.Legend.Left

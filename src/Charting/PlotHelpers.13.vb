@@ -134,7 +134,7 @@ Partial Module PlotHelpers
     End Sub
 
     Public Sub DrawScatterSymbol(ByRef G As Graphics, ByVal X As Integer,
-                                 ByVal Y As Integer, ByVal ScatterPlotType As Charting2.ScatterPlotType)
+                                 ByVal Y As Integer, ByRef ScatterPlotType As Charting2.ScatterPlotType)
         Dim P As New Point(X, Y)
         DrawSymbolAt(P, Nothing, G)
     End Sub

@@ -95,7 +95,9 @@ Partial Module PlotHelpers
     End Sub
 
 
-    Public Sub DrawConfidenceBands(ByVal limitKind As Integer, ByVal group As Integer, ByRef stats As ChartStructures.GroupStatistics, ByRef graphics As Global.System.Drawing.Graphics, ByVal plot As ChartStructures.ScatterPlotType)
+    Public Sub DrawConfidenceBands(ByVal limitKind As Integer, ByVal group As Integer, ByRef stats As ChartStructures.GroupStatistics, ByRef graphics As Global.System.Drawing.Graphics, ByRef plotIn As ChartStructures.ScatterPlotType)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim plot As ChartStructures.ScatterPlotType = plotIn
 
         Dim alpha As Double
         Dim numCalcs As Integer
@@ -416,7 +418,9 @@ Partial Module PlotHelpers
     ''' changes the caller's arrays. A segment is drawn only when the current point needed no
     ''' clamping.
     ''' </summary>
-    Public Sub PlotRegressionPoints(ByVal pointCount As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lineGroup As ChartStructures.LineGroupsStructure, ByRef graphics As Global.System.Drawing.Graphics, ByVal plot As ChartStructures.ScatterPlotType)
+    Public Sub PlotRegressionPoints(ByVal pointCount As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lineGroup As ChartStructures.LineGroupsStructure, ByRef graphics As Global.System.Drawing.Graphics, ByRef plotIn As ChartStructures.ScatterPlotType)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim plot As ChartStructures.ScatterPlotType = plotIn
 
         'Sub to plot a polyline based on passed coordinates
         Dim currentX As Integer
@@ -475,7 +479,9 @@ Partial Module PlotHelpers
     ''' Clips y = a + bx to the axis box. For example, intercept 0, slope 2, x from 0 to 10 and yMax
     ''' 10 give endY 20, which becomes 10 with endX 5.
     ''' </summary>
-    Public Sub DrawRegressionLine(ByVal group As Integer, ByRef graphics As Global.System.Drawing.Graphics, ByVal stats As ChartStructures.GroupStatistics, ByVal plot As ChartStructures.ScatterPlotType)
+    Public Sub DrawRegressionLine(ByVal group As Integer, ByRef graphics As Global.System.Drawing.Graphics, ByVal stats As ChartStructures.GroupStatistics, ByRef plotIn As ChartStructures.ScatterPlotType)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim plot As ChartStructures.ScatterPlotType = plotIn
 
         'Sub to calculate and draw a line onto this metafile based on Eq = A+Bx calculated by the regression method
 

@@ -37,7 +37,9 @@ Partial Module PlotHelpers
 
     End Sub
 
-    Public Sub DrawExtraSymbols(ByVal plot As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+    Public Sub DrawExtraSymbols(ByRef plotIn As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+        ' Mono cannot pass a record this large by value, so it comes by reference and is copied.
+        Dim plot As ChartStructures.ScatterPlotType = plotIn
 
         Dim n As Integer
         Dim xValue As Double, yValue As Double

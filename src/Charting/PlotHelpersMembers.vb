@@ -128,7 +128,7 @@ Partial Module PlotHelpers
         Dim numGroups As Integer = Math.Max(sp.PD.NumGroups, 1)
         For group As Integer = 1 To numGroups
             If worker IsNot Nothing AndAlso worker.CancellationPending Then Exit Sub
-            Dim n As Integer, xs(UBound(plot)) As Double, ys(UBound(plot)) As Double
+            Dim n As Integer = 0, xs(UBound(plot)) As Double, ys(UBound(plot)) As Double
             For k As Integer = 1 To UBound(plot)
                 If Math.Max(CInt(plot(k).Group), 1) = group Then
                     n += 1 : xs(n) = CDbl(plot(k).X) : ys(n) = CDbl(plot(k).Y)
@@ -136,14 +136,14 @@ Partial Module PlotHelpers
             Next
             If n = 0 Then Continue For
             ReDim Preserve xs(n) : ReDim Preserve ys(n)
-            Dim stats As ChartStructures.GroupStatistics, dataSet As ChartStructures.PlotDataSet
+            Dim stats As ChartStructures.GroupStatistics = Nothing, dataSet As ChartStructures.PlotDataSet = Nothing
             stats.LineType = ChartStructures.Def.Lines.Normal
             For k As Integer = 1 To n
                 stats.Count += 1 : stats.SumX += xs(k) : stats.SumY += ys(k)
                 stats.SumXX += xs(k) * xs(k) : stats.SumXY += xs(k) * ys(k) : stats.SumYY += ys(k) * ys(k)
             Next
             UpdateRegressionStatistics(stats, dataSet)
-            Dim xOut() As Double = Nothing, yOut() As Double = Nothing, count As Integer, errorCode As Integer
+            Dim xOut() As Double = Nothing, yOut() As Double = Nothing, count As Integer = 0, errorCode As Integer = 0
             Select Case stepCode
                 Case TotalFunctions.Poly_Data_Point
                     For k As Integer = 1 To n
@@ -177,7 +177,7 @@ Partial Module PlotHelpers
                     If errorCode = 0 Then DrawDataLine(CInt(sp.Poly.NumCalcs), xOut, yOut, sp.Poly.Line, group, sp, gr)
                 Case TotalFunctions.LOWESS
                     If n < 3 Then Continue For
-                    Dim fit As ChartHelpers.FitContext
+                    Dim fit As ChartHelpers.FitContext = Nothing
                     fit.NumPoints = n : fit.Degree = CInt(sp.Lowess.Option1) : fit.SpanFraction = sp.Lowess.Option2 / 100
                     fit.RobustIterations = CInt(sp.Lowess.Option3) : fit.NumOutput = CInt(sp.Lowess.NumCalcs)
                     fit.XMin = xs.Skip(1).Min() : fit.XMax = xs.Skip(1).Max()
@@ -207,7 +207,7 @@ Partial Module PlotHelpers
     ''' <summary>
     ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group.
     ''' </summary>
-    Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByVal sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+    Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
         Dim x(n - 1) As Double, y(n - 1) As Double
         Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
         DrawConfidenceLine(2, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)

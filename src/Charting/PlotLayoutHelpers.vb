@@ -172,18 +172,46 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' Splits the legend's entries, counted per section in sectionCount(1..numSections), into
-    ''' numColumns columns of consecutive entries whose lengths differ by at most one; the first
-    ''' columns take the extra entries. rowsThisColumn(1..numColumns) receives the lengths.
+    ''' numColumns columns of consecutive entries; rowsThisColumn(1..numColumns) receives the
+    ''' lengths. Each section (a label set with NewColumn) starts a column of its own, and the
+    ''' spare columns go one at a time to the section with the longest columns, whose entries are
+    ''' then spread evenly, the first columns taking the extra ones. With fewer columns than
+    ''' sections the entries are spread evenly over the columns regardless of sections.
     ''' </summary>
     Public Sub PartitionIntegerGroups(ByVal numColumns As Integer, ByVal numSections As Integer, ByVal sectionCount() As Integer, ByRef rowsThisColumn() As Integer)
+        ReDim rowsThisColumn(Math.Max(numColumns, 0))
+        If numColumns < 1 Then Exit Sub
         Dim total As Integer
         For section As Integer = 1 To numSections
             total = total + sectionCount(section)
         Next
-        ReDim rowsThisColumn(Math.Max(numColumns, 0))
-        For column As Integer = 1 To numColumns
-            rowsThisColumn(column) = total \ numColumns
-            If column <= total Mod numColumns Then rowsThisColumn(column) = rowsThisColumn(column) + 1
+        If numColumns < numSections Or numSections < 1 Then
+            SpreadEvenly(total, numColumns, 1, rowsThisColumn)
+            Exit Sub
+        End If
+        Dim columns(numSections) As Integer
+        For section As Integer = 1 To numSections
+            columns(section) = 1
+        Next
+        For spare As Integer = numSections + 1 To numColumns
+            Dim widest As Integer = 0
+            For section As Integer = 1 To numSections
+                If sectionCount(section) > columns(section) AndAlso (widest = 0 OrElse -Int(-sectionCount(section) / columns(section)) > -Int(-sectionCount(widest) / columns(widest))) Then widest = section
+            Next
+            If widest = 0 Then Exit For
+            columns(widest) = columns(widest) + 1
+        Next
+        Dim first As Integer = 1
+        For section As Integer = 1 To numSections
+            SpreadEvenly(sectionCount(section), columns(section), first, rowsThisColumn)
+            first = first + columns(section)
+        Next
+    End Sub
+
+    Private Sub SpreadEvenly(ByVal count As Integer, ByVal columns As Integer, ByVal first As Integer, ByRef rowsThisColumn() As Integer)
+        For column As Integer = 0 To columns - 1
+            rowsThisColumn(first + column) = count \ columns
+            If column < count Mod columns Then rowsThisColumn(first + column) = rowsThisColumn(first + column) + 1
         Next
     End Sub
 
