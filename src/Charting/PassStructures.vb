@@ -795,6 +795,7 @@ Namespace Charting
             Public Decimals As Int32
             Public IsEnabled As Int32
             Public IsLocked As Int32
+            Public ColorValues() As Int32
         End Structure
 
         Public Structure SampleParams
@@ -832,6 +833,17 @@ Namespace Charting
             Public Seed As Int32
             Public Design(,) As Int32
             Public Blocks() As Int32
+            ''' <summary>
+            ''' The colour palette's entries (KeepState 1 or 2 marks a kept colour) and group counts.
+            ''' </summary>
+            Public EntryCount As Int32
+            Public Items() As PaletteEntry
+            Public GroupCount As Int32
+            Public UsedGroupCount As Int32
+        End Structure
+
+        Public Structure PaletteEntry
+            Public KeepState As Int32
         End Structure
 
         Public Structure CovariateSet
@@ -1316,10 +1328,12 @@ Namespace Charting
             Public NumGroups As Int32
             Public Total As Int32
             ''' <summary>
-            ''' Copying a SubgroupData shares both Values and Groups, and through Groups the nested
+            ''' Copying a SubgroupData shares both Values and Entries, and through Entries the nested
             ''' IndexArray arrays as well.
             ''' </summary>
-            Public Groups() As GroupEntry
+            Public Entries() As GroupEntry
+            Public Title As String
+            Public Style As Int32
         End Structure
 
         Public Structure ProjectOptions
@@ -1342,7 +1356,7 @@ Namespace Charting
             Public DataFile As String
             Public FirstRow As Int32
             Public LastRow As Int32
-            Public Indexes() As IndexArray
+            Public Levels() As IndexArray
             Public NumIndexes As Int32
             Public SolveFor As Int32
             Public TestType As Int32
@@ -1384,6 +1398,24 @@ Namespace Charting
             ''' ProjectOptions is copied. The Groups and Indexes arrays are shared the same way.
             ''' </summary>
             Public Contrasts As ContrastInfo
+            ''' <summary>
+            ''' The colour page of a panel: the group being edited, a flag set while the page
+            ''' rewrites its own boxes, the level range and the page's caption, selection, default
+            ''' colour, display mode and refresh switch.
+            ''' </summary>
+            Public CurrentGroup As Int32
+            Public Updating As Int32
+            Public Range As LevelRange
+            Public Caption As String
+            Public Selection As Int32
+            Public DefaultColor As Int32
+            Public DisplayMode As Int32
+            Public AutoRefresh As Int32
+        End Structure
+
+        Public Structure LevelRange
+            Public Levels As Int32
+            Public StartIndex As Int32
         End Structure
 
         Public Structure PlotLayout

@@ -216,6 +216,14 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
+    ''' The device-handle form of PlotHelpers.DrawSymbol, called by the handle-based heat map code
+    ''' (Charting.vb). No Graphics stands behind such a handle, so, like the other handle forms
+    ''' (PlotHelpers2.DrawPlot, FillMarker, ResetFillValues), it draws nothing.
+    ''' </summary>
+    Public Sub DrawSymbol(ByVal handle As Integer, ByVal x As Integer, ByVal y As Integer, ByVal symbol As ChartStructures.SymType, ByVal size As Integer)
+    End Sub
+
+    ''' <summary>
     ''' Puts a brush record back to its defaults, those of an empty brush record.
     ''' </summary>
     Public Sub ResetBrush(ByRef brush As ChartStructures.BrushType)

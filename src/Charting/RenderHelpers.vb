@@ -541,11 +541,11 @@ Namespace Charting
             ' DoEvents lets the black swatch paint before the busy wait, which blocks the UI
             ' thread.
             System.Windows.Forms.Application.DoEvents()
-            startTime = Timer
+            startTime = DateAndTime.Timer
             ' Timer counts seconds since midnight. The loop also stops after 1,000,000 reads, so
             ' the wait can end before delay has passed.
             For counter = 1 To 1000000
-                currentTime = Timer
+                currentTime = DateAndTime.Timer
                 If System.Math.Abs(currentTime - startTime) > delay Then Exit For
             Next counter
             Select Case colorKey
@@ -554,9 +554,9 @@ Namespace Charting
                 Case StringTable5.GetResourceId(321442)
                     CObj(panel.Controls(StringTable5.GetResourceId(321412)))(index).BackColor = ColorTranslator.FromOle(AppGlobals.ValueTable(15))
                     System.Windows.Forms.Application.DoEvents()
-                    startTime = Timer
+                    startTime = DateAndTime.Timer
                     For counter = 1 To 1000000
-                        currentTime = Timer
+                        currentTime = DateAndTime.Timer
                         If System.Math.Abs(currentTime - startTime) > delay Then Exit For
                     Next counter
             End Select
