@@ -122,7 +122,8 @@ Partial Module PlotHelpers
     ''' UBound), whose X and Y are in axis units and whose Group runs from 1 to PD.NumGroups:
     ''' the symbols, the lines joining each group's points in x order, the per-group least-squares
     ''' line with its residuals and confidence limits, the group mean lines, the polynomial,
-    ''' LOWESS and running-median curves, and the data tick marks along the axes.
+    ''' LOWESS, running-median and spline curves, the data lines, bars and tick marks along the
+    ''' axes, and the sunflower cells.
     ''' </summary>
     Public Sub Render(ByVal stepCode As Integer, ByVal plot() As ChartStructures.PlotArrayType, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics, ByVal worker As System.ComponentModel.BackgroundWorker)
         Dim numGroups As Integer = Math.Max(sp.PD.NumGroups, 1)
@@ -186,6 +187,27 @@ Partial Module PlotHelpers
                 Case TotalFunctions.Med_Smooth
                     PlotMath.SmoothSeries(n, CInt(sp.MedSmooth.Option1), xs, ys, xOut, yOut, errorCode)
                     If errorCode = 0 Then DrawDataLine(n, xOut, yOut, sp.MedSmooth.Line, group, sp, gr)
+                Case TotalFunctions.SPLINE
+                    PlotMath.GroupPointsByX(n, CInt(sp.Spline.NumCalcs), CInt(sp.Spline.Option1), xs, ys, xOut, yOut, errorCode)
+                    If errorCode = 0 Then DrawDataLine(CInt(sp.Spline.NumCalcs), xOut, yOut, sp.Spline.Line, group, sp, gr)
+                Case TotalFunctions.Data_Line
+                    For k As Integer = 1 To n
+                        Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), py As Integer = CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY)
+                        DrawDropLine(sp.DataLineBottom, group, px, py, px, sp.Meta.AxisBottom, sp, gr)
+                        DrawDropLine(sp.DataLineTop, group, px, py, px, sp.Meta.AxisTop, sp, gr)
+                        DrawDropLine(sp.DataLineLeft, group, px, py, sp.Meta.AxisLeft, py, sp, gr)
+                        DrawDropLine(sp.DataLineRight, group, px, py, sp.Meta.AxisRight, py, sp, gr)
+                    Next
+                Case TotalFunctions.Data_Bars
+                    For k As Integer = 1 To n
+                        Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), py As Integer = CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY)
+                        DrawDataBar(sp.DataBarBottom, px, py, sp.Meta.AxisBottom, True, gr)
+                        DrawDataBar(sp.DataBarTop, px, py, sp.Meta.AxisTop, True, gr)
+                        DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, gr)
+                        DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, gr)
+                    Next
+                Case TotalFunctions.SUN_GRAPH
+                    If group = 1 Then DrawSunflowers(plot, sp, gr)
                 Case TotalFunctions.Data_Tick
                     For k As Integer = 1 To n
                         DrawDataTick(sp.DataTickBottom, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisBottom, 1, True, gr)
@@ -211,6 +233,62 @@ Partial Module PlotHelpers
         Dim x(n - 1) As Double, y(n - 1) As Double
         Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
         DrawConfidenceLine(2, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
+    End Sub
+
+    ''' <summary>
+    ''' A line from a point to an axis edge, in the line format of group, when the line is active.
+    ''' </summary>
+    Private Sub DrawDropLine(ByVal line As ChartStructures.LineType, ByVal group As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+        If line.Active = 0 Then Exit Sub
+        line.Line.Grp = group
+        PlotHelpers2.DrawLineSegment(2, x1, y1, x2, y2, line.Line, sp.Symbols, gr)
+    End Sub
+
+    ''' <summary>
+    ''' A bar Width wide from an axis edge to a point: across is the bar's centre along the axis,
+    ''' reach the point's pixel across it. FillType 1 leaves the bar unfilled; BorderType 0 leaves
+    ''' it without a border.
+    ''' </summary>
+    Private Sub DrawDataBar(ByVal bar As ChartStructures.BarType, ByVal across As Integer, ByVal reach As Integer, ByVal edge As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
+        If bar.Active = 0 Then Exit Sub
+        Dim half As Integer = Math.Max(bar.Width, 1) \ 2
+        Dim left As Integer = If(horizontal, across - half, Math.Min(edge, reach)), right As Integer = If(horizontal, across - half + Math.Max(bar.Width, 1), Math.Max(edge, reach))
+        Dim top As Integer = If(horizontal, Math.Min(edge, reach), across - half), bottom As Integer = If(horizontal, Math.Max(edge, reach), across - half + Math.Max(bar.Width, 1))
+        If bar.FillType <> 1 Then PlotLayoutHelpers.FillPlotArea(bar.FillTransparency, bar.Fill, left, right, top, bottom, gr)
+        If bar.BorderType <> 0 And bar.BorderWidth > 0 Then
+            Using borderPen As New Drawing.Pen(Drawing.Color.FromArgb(AxisTextDrawing.TransparencyToAlpha(bar.BorderColorTransparency), Drawing.Color.FromArgb(bar.BorderColor)), bar.BorderWidth)
+                gr.DrawRectangle(borderPen, left, top, right - left, bottom - top)
+            End Using
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sunflower plot: the axis box is cut into NumXBins by NumYBins cells; a cell holding points
+    ''' gets a dot at its centre and, for more than one point, one petal per point (at most
+    ''' MaxPetals) spread evenly around it, in the sunflower line format.
+    ''' </summary>
+    Private Sub DrawSunflowers(ByVal plot() As ChartStructures.PlotArrayType, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+        Dim cols As Integer = Math.Max(sp.Sun.NumXBins, 1), rows As Integer = Math.Max(sp.Sun.NumYBins, 1)
+        Dim counts(cols, rows) As Integer
+        Dim cellWidth As Double = (sp.Meta.AxisRight - sp.Meta.AxisLeft) / cols, cellHeight As Double = (sp.Meta.AxisBottom - sp.Meta.AxisTop) / rows
+        For k As Integer = 1 To UBound(plot)
+            Dim col As Integer = CInt(Math.Floor((CDbl(plot(k).X) * sp.Meta.SlopeX + sp.Meta.InterceptX - sp.Meta.AxisLeft) / cellWidth))
+            Dim row As Integer = CInt(Math.Floor((CDbl(plot(k).Y) * sp.Meta.SlopeY + sp.Meta.InterceptY - sp.Meta.AxisTop) / cellHeight))
+            counts(Math.Min(Math.Max(col, 0), cols - 1), Math.Min(Math.Max(row, 0), rows - 1)) += 1
+        Next
+        Dim petal As Double = 0.4 * Math.Min(cellWidth, cellHeight)
+        For col As Integer = 0 To cols - 1
+            For row As Integer = 0 To rows - 1
+                If counts(col, row) = 0 Then Continue For
+                Dim cx As Integer = CInt(sp.Meta.AxisLeft + (col + 0.5) * cellWidth), cy As Integer = CInt(sp.Meta.AxisTop + (row + 0.5) * cellHeight)
+                Dim petals As Integer = If(counts(col, row) = 1, 0, Math.Min(counts(col, row), Math.Max(sp.Sun.MaxPetals, 1)))
+                PlotHelpers2.DrawLineSegment(2, cx - 1, cy, cx + 1, cy, sp.Sun.Line, sp.Symbols, gr)
+                For p As Integer = 0 To petals - 1
+                    Dim angle As Double = 90 + p * 360.0# / petals
+                    PlotHelpers2.DrawLineSegment(2, cx, cy, CInt(cx + petal * GraphicsHelpers.CosDegrees(angle)), CInt(cy - petal * GraphicsHelpers.SinDegrees(angle)), sp.Sun.Line, sp.Symbols, gr)
+                Next
+            Next
+        Next
     End Sub
 
     ''' <summary>
