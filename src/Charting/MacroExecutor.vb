@@ -117,7 +117,7 @@ Namespace Charting
                             Err.Description = StringTable5.GetResourceId(324127) & AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Value
                             Err.Raise(33000)
                         End If
-                        AppGlobals.ColorSettings.LogHeader = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2))
+                        AppGlobals.ColorSettings.ProjectName = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2))
                         If AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount >= 3 Then
                             AppGlobals.ColorSettings.LogStatus = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3))
                         End If
@@ -125,7 +125,7 @@ Namespace Charting
                         ' an earlier step. It is rebuilt from the header, the current date and the
                         ' current time only when it is empty.
                         If Len(AppGlobals.ColorSettings.LogStatus) = 0 Then
-                            AppGlobals.ColorSettings.LogStatus = AppGlobals.ColorSettings.LogHeader & StringTable5.GetResourceId(324162) & DateString & StringTable5.GetResourceId(80413) & TimeString
+                            AppGlobals.ColorSettings.LogStatus = AppGlobals.ColorSettings.ProjectName & StringTable5.GetResourceId(324162) & DateString & StringTable5.GetResourceId(80413) & TimeString
                         End If
                         If AppGlobals.ColorSettings.SelectedProcId > 0 Then
                             AppGlobals.PanelForms(procId).MacroSaveTemplate()
@@ -145,16 +145,16 @@ Namespace Charting
                             ' In that case the labels and the panel update are skipped.
                             If procId >= 1 And procId <= AppGlobals.MaxRecords Then
                                 gap = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2)))
-                                AppGlobals.ColorSettings.GapSize = gap
-                                ' Labels is sized 0 to ArgCount, and arguments 3 onward fill it
-                                ' from index 1. For example, with 5 arguments, Labels(1) to
-                                ' Labels(3) are filled and LeftMargin ends at 3, the label count.
-                                ReDim AppGlobals.ColorSettings.Labels(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount)
-                                AppGlobals.ColorSettings.LeftMargin = 0
+                                AppGlobals.ColorSettings.CurrentField = gap
+                                ' OptionButton is sized 0 to ArgCount, and arguments 3 onward fill it
+                                ' from index 1. For example, with 5 arguments, OptionButton(1) to
+                                ' OptionButton(3) are filled and NumOptions ends at 3, the option count.
+                                ReDim AppGlobals.ColorSettings.OptionButton(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount)
+                                AppGlobals.ColorSettings.NumOptions = 0
                                 For k = 3 To AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).ArgCount
-                                    AppGlobals.ColorSettings.LeftMargin = AppGlobals.ColorSettings.LeftMargin + 1
+                                    AppGlobals.ColorSettings.NumOptions = AppGlobals.ColorSettings.NumOptions + 1
                                     textValue = MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(k))
-                                    AppGlobals.ColorSettings.Labels(AppGlobals.ColorSettings.LeftMargin) = textValue
+                                    AppGlobals.ColorSettings.OptionButton(AppGlobals.ColorSettings.NumOptions) = textValue
                                 Next
                                 Application.DoEvents()
                                 AppGlobals.PanelForms(procId).MacroOptionUpdate()
@@ -524,8 +524,8 @@ Namespace Charting
                         ' The document is loaded and panels reset only when a file name was given.
                         ' An empty name still leaves the frame open.
                         If AppGlobals.ColorSettings.TemplateFooter IsNot Nothing AndAlso AppGlobals.ColorSettings.TemplateFooter <> "" Then
-                            AppGlobals.OutputForms(frameIndex).FileHandler.DocumentFileName = AppGlobals.ColorSettings.TemplateFooter
-                            AppGlobals.OutputForms(frameIndex).FileHandler.FileOpen()
+                            AppGlobals.OutputForms(frameIndex)._fileHandler.DocumentFileName = AppGlobals.ColorSettings.TemplateFooter
+                            AppGlobals.OutputForms(frameIndex)._fileHandler.FileOpen()
                             AppGlobals.OutputForms(frameIndex).UpdateWindowTitle()
                             ' Panels are reset after the new document is shown, so their layout
                             ' fits the added window.
@@ -622,7 +622,7 @@ Namespace Charting
                             StatTransferBridge.WriteCellValue(cellText, row, varNo, My.Forms.SpreadsheetFrm)
                         Next
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             firstRow = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3)))
                             lastRow = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(4)))
@@ -660,7 +660,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             lastRow = StatTransferBridge.FindLastNonEmptyRow(AppGlobals.PanelForms(procId).Spreadsheet, varNo)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3).Name)
@@ -695,7 +695,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             firstRow = StatTransferBridge.GetNonEmptyRowCount(AppGlobals.PanelForms(procId).Spreadsheet)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2).Name)
                             If index > 0 Then
@@ -744,7 +744,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             firstRow = StatTransferBridge.GetNonEmptyColumnCount(AppGlobals.PanelForms(procId).Spreadsheet)
                             index = MacroRunner.FindActionIndex(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(2).Name)
                             If index > 0 Then
@@ -767,7 +767,7 @@ Namespace Charting
                     End If
                     ' Surrounding spaces are trimmed from the procedure name before loading.
                     part = Trim(MacroRunner.GetTokenText(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1)))
-                    ProcedureLoader.LoadProcedure(part, True)
+                    My.Forms.PassFrm.SelectProcedure(part)
                     Application.DoEvents()
 
                 Case 49
@@ -815,7 +815,7 @@ Namespace Charting
                             End Select
                         End If
                     Else
-                        If AppGlobals.PanelForms(procId).HasSpreadsheet Then
+                        If AppGlobals.PanelForms(procId).SpreadsheetEnabled Then
                             varValue.VarNo = ResolveSheetIndex(AppGlobals.PanelForms(procId).Spreadsheet)
                             varValue.Row = CInt(MacroRunner.GetTokenNumber(AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(3)))
                             If varValue.Row = 0 Then
@@ -888,9 +888,9 @@ Namespace Charting
         Public Function FindSheetIndex(ByVal varName As String, ByRef sheet As PASS_2010.SpreadsheetFrm) As Object
             Dim result As Object = 0
 
-            ' If VarCount is 0 the loop does not run and the result stays 0.
-            For k As Integer = 1 To sheet._sheetData.VarCount
-                If varName = sheet._sheetData.VarNames(k) Then
+            ' If LastIndex is 0 the loop does not run and the result stays 0.
+            For k As Integer = 1 To sheet._sheetData.LastIndex
+                If varName = sheet._sheetData.ColumnNames(k) Then
                     result = k
                     Exit For
                 End If
