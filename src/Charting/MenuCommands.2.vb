@@ -71,9 +71,10 @@ Partial Friend Module MenuCommands
         Dim h As String = CType(d, ToolStripMenuItem).Name
         Dim m() As String
 
-        g = TextUtilities.SplitByAnyChar(h, "Menu_Window_ProcsRecent_", m)
-        ' The form number is the third piece of the split item name. A name with fewer pieces
-        ' throws IndexOutOfRangeException, and a non-numeric piece throws InvalidCastException.
+        g = TextUtilities.SplitByAnyChar(h, "_", m)
+        ' The form number is the second piece of the item name split at "_", 109 in P_109_X. A name
+        ' with fewer pieces throws IndexOutOfRangeException, and a non-numeric piece throws
+        ' InvalidCastException.
         Dim i As Integer = CType(m(2), Integer)
         PanelModule.OpenSelectedForm(i)
     End Sub

@@ -1,0 +1,561 @@
+' Designer code of the procedure panel: creates the menu bar with the procedure menus, the tool bar,
+' the tab and field areas, the notes box and the templates the run-time code copies. The fields of each
+' procedure are built at run time by Panel_Init and AddRowControls.
+Namespace PASS_2010
+Partial Public NotInheritable Class PanelFrm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me._components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me._components)
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.SuspendLayout()
+
+        ' Menus. Each procedure item opens its procedure through the number in its name.
+        Me.Menu_File = NewMenuItem("Menu_File")
+        Me.Menu_Run = NewMenuItem("Menu_Run")
+        Me.ViewToolStripMenuItem = NewMenuItem("ViewToolStripMenuItem")
+        Me.Menu_Procedures = NewMenuItem("Menu_Procedures")
+        Me.Menu_Tools = NewMenuItem("Menu_Tools")
+        Me.menuWindow = NewMenuItem("menuWindow")
+        Me.Menu_Help = NewMenuItem("Menu_Help")
+        Me.Menu_File_New = NewMenuItem("Menu_File_New")
+        Me.Menu_File_Open = NewMenuItem("Menu_File_Open")
+        Me.Menu_File_LoadExample = NewMenuItem("Menu_File_LoadExample")
+        Me.MenuSeparator1 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "MenuSeparator1"}
+        Me.Menu_File_SaveTemplate = NewMenuItem("Menu_File_SaveTemplate")
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem2"}
+        Me.Menu_File_Options = NewMenuItem("Menu_File_Options")
+        Me.MenuSeparator2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "MenuSeparator2"}
+        Me.Menu_File_Close = NewMenuItem("Menu_File_Close")
+        Me.Menu_File_Exit = NewMenuItem("Menu_File_Exit")
+        Me.Menu_Run_RunProc = NewMenuItem("Menu_Run_RunProc")
+        Me.Menu_Run_Abort = NewMenuItem("Menu_Run_Abort")
+        Me.Menu_View_ShowHideToolBar = NewMenuItem("Menu_View_ShowHideToolBar")
+        Me.Menu_View_ShowHideProcInfo = NewMenuItem("Menu_View_ShowHideProcInfo")
+        Me.Menu_Means = NewMenuItem("Menu_Means")
+        Me.MenuProportions = NewMenuItem("MenuProportions")
+        Me.MenuCorrelation = NewMenuItem("MenuCorrelation")
+        Me.Menu_Regression = NewMenuItem("Menu_Regression")
+        Me.Menu_Survival = NewMenuItem("Menu_Survival")
+        Me.Menu_ROC = NewMenuItem("Menu_ROC")
+        Me.MenuVariances = NewMenuItem("MenuVariances")
+        Me.MenuDoe = NewMenuItem("MenuDoe")
+        Me.menuQc = NewMenuItem("menuQc")
+        Me.menuMeansSimulation = NewMenuItem("menuMeansSimulation")
+        Me.Menu_Means_OneMean = NewMenuItem("Menu_Means_OneMean")
+        Me.Menu_Means_TwoMeans = NewMenuItem("Menu_Means_TwoMeans")
+        Me.Menu_Means_ManyMeans = NewMenuItem("Menu_Means_ManyMeans")
+        Me.Menu_Means_Microarray = NewMenuItem("Menu_Means_Microarray")
+        Me.Menu_Means_Multivariate = NewMenuItem("Menu_Means_Multivariate")
+        Me.P_288_MixedModels = NewProcedureItem("P_288_MixedModels")
+        Me.P_185_WilliamsTest = NewProcedureItem("P_185_WilliamsTest")
+        Me.P_109_MeansOneIneqDiffs = NewProcedureItem("P_109_MeansOneIneqDiffs")
+        Me.P_198_MeansOneIneqSim = NewProcedureItem("P_198_MeansOneIneqSim")
+        Me.P_164_MeansOneIneqExp = NewProcedureItem("P_164_MeansOneIneqExp")
+        Me.P_292_MeansOneIneqMicro = NewProcedureItem("P_292_MeansOneIneqMicro")
+        Me.P_187_MeansOnePoisson = NewProcedureItem("P_187_MeansOnePoisson")
+        Me.P_289_NormalitySim = NewProcedureItem("P_289_NormalitySim")
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator3"}
+        Me.P_204_MeansOneNI = NewProcedureItem("P_204_MeansOneNI")
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator4"}
+        Me.P_007_MeansOneCI = NewProcedureItem("P_007_MeansOneCI")
+        Me.P_006_MeansOneCITol = NewProcedureItem("P_006_MeansOneCITol")
+        Me.ToolStripSeparator59 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator59"}
+        Me.P_148_MeansOneNonZeroNullDiffs = NewProcedureItem("P_148_MeansOneNonZeroNullDiffs")
+        Me.Menu_Means_TwoMeans_Independent = NewMenuItem("Menu_Means_TwoMeans_Independent")
+        Me.Menu_Means_TwoMeans_Correlated = NewMenuItem("Menu_Means_TwoMeans_Correlated")
+        Me.Menu_Means_TwoMeans_2x2CrossOver = NewMenuItem("Menu_Means_TwoMeans_2x2CrossOver")
+        Me.Menu_Means_TwoMeans_CrossHigherOrder = NewMenuItem("Menu_Means_TwoMeans_CrossHigherOrder")
+        Me.P_185_MeansTwoPoissonDiff = NewProcedureItem("P_185_MeansTwoPoissonDiff")
+        Me.P_186_MeansTwoPoissonRatio = NewProcedureItem("P_186_MeansTwoPoissonRatio")
+        Me.P_186_MeansTwoPoisson = NewProcedureItem("P_186_MeansTwoPoisson")
+        Me.P_110_MeansTwoIndIneqDiffs = NewProcedureItem("P_110_MeansTwoIndIneqDiffs")
+        Me.P_202_MeansTwoIndIneqDiffsSim = NewProcedureItem("P_202_MeansTwoIndIneqDiffsSim")
+        Me.P_251_MeansTwoIndIneqRatios = NewProcedureItem("P_251_MeansTwoIndIneqRatios")
+        Me.P_165_MeansTwoIndIneqExp = NewProcedureItem("P_165_MeansTwoIndIneqExp")
+        Me.P_293_MeansTwoIndIneqMicro = NewProcedureItem("P_293_MeansTwoIndIneqMicro")
+        Me.P_291_MeansTwoIndIneqRM = NewProcedureItem("P_291_MeansTwoIndIneqRM")
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator5"}
+        Me.P_205_MeansTwoIndNIDiffs = NewProcedureItem("P_205_MeansTwoIndNIDiffs")
+        Me.P_250_MeansTwoIndNIRatios = NewProcedureItem("P_250_MeansTwoIndNIRatios")
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator6"}
+        Me.P_245_MeansTwoIndEquivDiffs = NewProcedureItem("P_245_MeansTwoIndEquivDiffs")
+        Me.P_203_MeansTwoIndEquivDiffsSim = NewProcedureItem("P_203_MeansTwoIndEquivDiffsSim")
+        Me.P_249_MeansTwoIndEquivRatios = NewProcedureItem("P_249_MeansTwoIndEquivRatios")
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator7"}
+        Me.P_011_MeansTwoIndCI = NewProcedureItem("P_011_MeansTwoIndCI")
+        Me.P_010_MeansTwoIndCITol = NewProcedureItem("P_010_MeansTwoIndCITol")
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator8"}
+        Me.P_129_MeansTwoIndCRD = NewProcedureItem("P_129_MeansTwoIndCRD")
+        Me.P_139_MeansTwoIndGroupSeq = NewProcedureItem("P_139_MeansTwoIndGroupSeq")
+        Me.P_043_MeansTwoIndGroupSeqSim = NewProcedureItem("P_043_MeansTwoIndGroupSeqSim")
+        Me.P_045_MeansTwoIndGroupSeqSimNorm = NewProcedureItem("P_045_MeansTwoIndGroupSeqSimNorm")
+        Me.P_044_MeansTwoIndGroupSeqSimNI = NewProcedureItem("P_044_MeansTwoIndGroupSeqSimNI")
+        Me.ToolStripSeparator60 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator60"}
+        Me.P_149_MeansTwoIndNonZeroNullDiffs = NewProcedureItem("P_149_MeansTwoIndNonZeroNullDiffs")
+        Me.P_150_MeansTwoIndNonZeroNullRatios = NewProcedureItem("P_150_MeansTwoIndNonZeroNullRatios")
+        Me.P_155_MeansTwoPairedIneqDiffs = NewProcedureItem("P_155_MeansTwoPairedIneqDiffs")
+        Me.P_200_MeansTwoPairedIneqDiffsSim = NewProcedureItem("P_200_MeansTwoPairedIneqDiffsSim")
+        Me.P_292_MeansTwoPairedIneqMicro = NewProcedureItem("P_292_MeansTwoPairedIneqMicro")
+        Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator9"}
+        Me.P_204_MeansTwoPairedNI = NewProcedureItem("P_204_MeansTwoPairedNI")
+        Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator10"}
+        Me.P_201_MeansTwoPairedEquivSim = NewProcedureItem("P_201_MeansTwoPairedEquivSim")
+        Me.ToolStripSeparator11 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator11"}
+        Me.P_009_MeansTwoPairedCI = NewProcedureItem("P_009_MeansTwoPairedCI")
+        Me.P_008_MeansTwoPairedCITol = NewProcedureItem("P_008_MeansTwoPairedCITol")
+        Me.P_206_MeansTwo2x2CrossIneqDiffs = NewProcedureItem("P_206_MeansTwo2x2CrossIneqDiffs")
+        Me.P_252_MeansTwo2x2CrossIneqRatios = NewProcedureItem("P_252_MeansTwo2x2CrossIneqRatios")
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator12"}
+        Me.P_207_MeansTwo2x2CrossNIDiffs = NewProcedureItem("P_207_MeansTwo2x2CrossNIDiffs")
+        Me.P_248_MeansTwo2x2CrossNIRatios = NewProcedureItem("P_248_MeansTwo2x2CrossNIRatios")
+        Me.ToolStripSeparator13 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator13"}
+        Me.P_246_MeansTwo2x2CrossEquivDiffs = NewProcedureItem("P_246_MeansTwo2x2CrossEquivDiffs")
+        Me.P_247_MeansTwo2x2CrossEquivRatios = NewProcedureItem("P_247_MeansTwo2x2CrossEquivRatios")
+        Me.ToolStripSeparator61 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator61"}
+        Me.P_151_MeansTwo2x2CrossNonZeroNullDiffs = NewProcedureItem("P_151_MeansTwo2x2CrossNonZeroNullDiffs")
+        Me.P_152_MeansTwo2x2CrossNonZeroNullRatios = NewProcedureItem("P_152_MeansTwo2x2CrossNonZeroNullRatios")
+        Me.P_258_MeansTwoHigherCrossNiDiffs = NewProcedureItem("P_258_MeansTwoHigherCrossNiDiffs")
+        Me.P_259_MeansTwoHigherCrossNIRatios = NewProcedureItem("P_259_MeansTwoHigherCrossNIRatios")
+        Me.ToolStripSeparator14 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator14"}
+        Me.P_256_MeansTwoHigherCrossEquivDiffs = NewProcedureItem("P_256_MeansTwoHigherCrossEquivDiffs")
+        Me.P_257_MeansTwoHigherCrossEquivRatios = NewProcedureItem("P_257_MeansTwoHigherCrossEquivRatios")
+        Me.ToolStripSeparator62 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator62"}
+        Me.P_153_MeansTwoHigherCrossNonzeroNullDiffs = NewProcedureItem("P_153_MeansTwoHigherCrossNonzeroNullDiffs")
+        Me.P_154_MeansTwoHigherCrossNonzeroNullRatios = NewProcedureItem("P_154_MeansTwoHigherCrossNonzeroNullRatios")
+        Me.P_117_MeansManyOneWayANOVA = NewProcedureItem("P_117_MeansManyOneWayANOVA")
+        Me.P_241_MeansManyOneWayANOVASim = NewProcedureItem("P_241_MeansManyOneWayANOVASim")
+        Me.P_124_MeansManyFEANOVA = NewProcedureItem("P_124_MeansManyFEANOVA")
+        Me.P_125_MeansManyRBANOVA = NewProcedureItem("P_125_MeansManyRBANOVA")
+        Me.P_166_MeansManyRMANOVA = NewProcedureItem("P_166_MeansManyRMANOVA")
+        Me.P_107_MeansManyANCOVA = NewProcedureItem("P_107_MeansManyANCOVA")
+        Me.ToolStripSeparator15 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator15"}
+        Me.P_157_MeansManyMCs = NewProcedureItem("P_157_MeansManyMCs")
+        Me.P_242_MeansManyPairwiseSim = NewProcedureItem("P_242_MeansManyPairwiseSim")
+        Me.P_243_MeansManyVsCntrlSim = NewProcedureItem("P_243_MeansManyVsCntrlSim")
+        Me.P_244_MeansManyMultContrastsSim = NewProcedureItem("P_244_MeansManyMultContrastsSim")
+        Me.P_292_MicroOneSamplePaired = NewProcedureItem("P_292_MicroOneSamplePaired")
+        Me.P_293_MicroTwoSample = NewProcedureItem("P_293_MicroTwoSample")
+        Me.P_169_MultiHotelT2 = NewProcedureItem("P_169_MultiHotelT2")
+        Me.P_167_MultiMANOVA = NewProcedureItem("P_167_MultiMANOVA")
+        Me.Menu_Proportions_OneProportion = NewMenuItem("Menu_Proportions_OneProportion")
+        Me.Menu_Proportions_OnePropMultipleLooks = NewMenuItem("Menu_Proportions_OnePropMultipleLooks")
+        Me.MenuProportionsTwoIndependent = NewMenuItem("MenuProportionsTwoIndependent")
+        Me.Menu_Proportions_TwoCorrelated = NewMenuItem("Menu_Proportions_TwoCorrelated")
+        Me.menuProportionsTwoCrDesign = NewMenuItem("menuProportionsTwoCrDesign")
+        Me.menuProportionsMultiple = NewMenuItem("menuProportionsMultiple")
+        Me.P_188_PropsOneIneqProps = NewProcedureItem("P_188_PropsOneIneqProps")
+        Me.P_208_PropsOneIneqDiffs = NewProcedureItem("P_208_PropsOneIneqDiffs")
+        Me.P_209_PropsOneIneqRatios = NewProcedureItem("P_209_PropsOneIneqRatios")
+        Me.P_210_PropsOneIneqORs = NewProcedureItem("P_210_PropsOneIneqORs")
+        Me.ToolStripSeparator22 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator22"}
+        Me.P_189_PropsOneNIProps = NewProcedureItem("P_189_PropsOneNIProps")
+        Me.P_211_PropsOneNIDiffs = NewProcedureItem("P_211_PropsOneNIDiffs")
+        Me.P_212_PropsOneNIRatios = NewProcedureItem("P_212_PropsOneNIRatios")
+        Me.P_213_PropsOneNIORs = NewProcedureItem("P_213_PropsOneNIORs")
+        Me.ToolStripSeparator23 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator23"}
+        Me.P_190_PropsOneEquivProps = NewProcedureItem("P_190_PropsOneEquivProps")
+        Me.P_214_PropsOneEquivDiffs = NewProcedureItem("P_214_PropsOneEquivDiffs")
+        Me.P_215_PropsOneEquivRatios = NewProcedureItem("P_215_PropsOneEquivRatios")
+        Me.P_216_PropsOneEquivORs = NewProcedureItem("P_216_PropsOneEquivORs")
+        Me.ToolStripSeparator24 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator24"}
+        Me.P_016_PropsOneCI = NewProcedureItem("P_016_PropsOneCI")
+        Me.P_132_PropsOnePMS = NewProcedureItem("P_132_PropsOnePMS")
+        Me.ToolStripSeparator57b = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator57b"}
+        Me.P_036_PropsOneIneqNZNullProps = NewProcedureItem("P_036_PropsOneIneqNZNullProps")
+        Me.P_037_PropsOneIneqNZNullDiffs = NewProcedureItem("P_037_PropsOneIneqNZNullDiffs")
+        Me.P_038_PropsOneIneqNZNullRatios = NewProcedureItem("P_038_PropsOneIneqNZNullRatios")
+        Me.P_039_PropsOneIneqNZNullOR = NewProcedureItem("P_039_PropsOneIneqNZNullOR")
+        Me.P_160_PropsOneMultLooksSingle = NewProcedureItem("P_160_PropsOneMultLooksSingle")
+        Me.P_134_PropsOneMultLooksTwo = NewProcedureItem("P_134_PropsOneMultLooksTwo")
+        Me.P_162_PropsOneMultLooksThree = NewProcedureItem("P_162_PropsOneMultLooksThree")
+        Me.P_192_PropsTwoIneqProps = NewProcedureItem("P_192_PropsTwoIneqProps")
+        Me.P_217_PropsTwoIneqDiffs = NewProcedureItem("P_217_PropsTwoIneqDiffs")
+        Me.P_218_PropsTwoIneqRatios = NewProcedureItem("P_218_PropsTwoIneqRatios")
+        Me.P_219_PropsTwoIneqORs = NewProcedureItem("P_219_PropsTwoIneqORs")
+        Me.ToolStripSeparator25 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator25"}
+        Me.P_140_PropsTwoGST = NewProcedureItem("P_140_PropsTwoGST")
+        Me.P_253_PropsTwoIneqStrat = NewProcedureItem("P_253_PropsTwoIneqStrat")
+        Me.ToolStripSeparator26 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator26"}
+        Me.P_191_PropsTwoIneqPropsOffset = NewProcedureItem("P_191_PropsTwoIneqPropsOffset")
+        Me.P_220_PropsTwoIneqDiffsOffset = NewProcedureItem("P_220_PropsTwoIneqDiffsOffset")
+        Me.P_221_PropsTwoIneqRatiosOffset = NewProcedureItem("P_221_PropsTwoIneqRatiosOffset")
+        Me.P_222_PropsTwoIneqORsOffset = NewProcedureItem("P_222_PropsTwoIneqORsOffset")
+        Me.ToolStripSeparator27 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator27"}
+        Me.P_296_PropsTwoIneqPropsRM = NewProcedureItem("P_296_PropsTwoIneqPropsRM")
+        Me.P_295_PropsTwoIneqORsRM = NewProcedureItem("P_295_PropsTwoIneqORsRM")
+        Me.ToolStripSeparator28 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator28"}
+        Me.P_193_PropsTwoNIProps = NewProcedureItem("P_193_PropsTwoNIProps")
+        Me.P_223_PropsTwoNIDiffs = NewProcedureItem("P_223_PropsTwoNIDiffs")
+        Me.P_224_PropsTwoNIRatios = NewProcedureItem("P_224_PropsTwoNIRatios")
+        Me.P_225_PropsTwoNIORs = NewProcedureItem("P_225_PropsTwoNIORs")
+        Me.ToolStripSeparator29 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator29"}
+        Me.P_194_PropsTwoEquivProps = NewProcedureItem("P_194_PropsTwoEquivProps")
+        Me.P_226_PropsTwoEquivDiffs = NewProcedureItem("P_226_PropsTwoEquivDiffs")
+        Me.P_227_PropsTwoEquivRatios = NewProcedureItem("P_227_PropsTwoEquivRatios")
+        Me.P_228_PropsTwoEquivORs = NewProcedureItem("P_228_PropsTwoEquivORs")
+        Me.toolStripSeparator30 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator30"}
+        Me.P_017_PropsTwoCIProps = NewProcedureItem("P_017_PropsTwoCIProps")
+        Me.P_022_PropsTwoCIDiffs = NewProcedureItem("P_022_PropsTwoCIDiffs")
+        Me.P_023_PropsTwoCIRatios = NewProcedureItem("P_023_PropsTwoCIRatios")
+        Me.P_024_PropsTwoCIORs = NewProcedureItem("P_024_PropsTwoCIORs")
+        Me.ToolStripSeparator51 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator51"}
+        Me.P_046_PropsTwoGSTSim = NewProcedureItem("P_046_PropsTwoGSTSim")
+        Me.P_047_PropsTwoGSTSimDiffs = NewProcedureItem("P_047_PropsTwoGSTSimDiffs")
+        Me.P_048_PropsTwoGSTSimRatios = NewProcedureItem("P_048_PropsTwoGSTSimRatios")
+        Me.P_049_PropsTwoGSTSimORs = NewProcedureItem("P_049_PropsTwoGSTSimORs")
+        Me.ToolStripSeparator52 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator52"}
+        Me.P_050_PropsTwoGSTNISim = NewProcedureItem("P_050_PropsTwoGSTNISim")
+        Me.P_051_PropsTwoGSTNISimDiffs = NewProcedureItem("P_051_PropsTwoGSTNISimDiffs")
+        Me.P_052_PropsTwoGSTNISimRatios = NewProcedureItem("P_052_PropsTwoGSTNISimRatios")
+        Me.P_053_PropsTwoGSTNISimORs = NewProcedureItem("P_053_PropsTwoGSTNISimORs")
+        Me.ToolStripSeparator53b = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator53b"}
+        Me.P_054_PropsTwoGSTNonZeroSim = NewProcedureItem("P_054_PropsTwoGSTNonZeroSim")
+        Me.P_055_PropsTwoGSTNonZeroSimDiffs = NewProcedureItem("P_055_PropsTwoGSTNonZeroSimDiffs")
+        Me.P_056_PropsTwoGSTNonZeroSimRatios = NewProcedureItem("P_056_PropsTwoGSTNonZeroSimRatios")
+        Me.P_057_PropsTwoGSTNonZeroSimORs = NewProcedureItem("P_057_PropsTwoGSTNonZeroSimORs")
+        Me.P_239_PropsTwoCorrIneqDiffs = NewProcedureItem("P_239_PropsTwoCorrIneqDiffs")
+        Me.P_240_PropsTwoCorrIneqORs = NewProcedureItem("P_240_PropsTwoCorrIneqORs")
+        Me.P_115_PropsTwoCorrIneqMatchedCC = NewProcedureItem("P_115_PropsTwoCorrIneqMatchedCC")
+        Me.toolStripSeparator31 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator31"}
+        Me.P_235_PropsTwoCorrNIDiffs = NewProcedureItem("P_235_PropsTwoCorrNIDiffs")
+        Me.P_236_PropsTwoCorrNIRatios = NewProcedureItem("P_236_PropsTwoCorrNIRatios")
+        Me.toolStripSeparator32 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator32"}
+        Me.P_237_PropsTwoCorrEquivDiffs = NewProcedureItem("P_237_PropsTwoCorrEquivDiffs")
+        Me.P_238_PropsTwoCorrEquivRatios = NewProcedureItem("P_238_PropsTwoCorrEquivRatios")
+        Me.P_195_PropsTwoCRDIneqProps = NewProcedureItem("P_195_PropsTwoCRDIneqProps")
+        Me.P_229_PropsTwoCRDIneqDiffs = NewProcedureItem("P_229_PropsTwoCRDIneqDiffs")
+        Me.P_230_PropsTwoCRDIneqRatios = NewProcedureItem("P_230_PropsTwoCRDIneqRatios")
+        Me.toolStripSeparator33 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator33"}
+        Me.P_196_PropsTwoCRDNIProps = NewProcedureItem("P_196_PropsTwoCRDNIProps")
+        Me.P_231_PropsTwoCRDNIDiffs = NewProcedureItem("P_231_PropsTwoCRDNIDiffs")
+        Me.P_232_PropsTwoCRDNIRatios = NewProcedureItem("P_232_PropsTwoCRDNIRatios")
+        Me.toolStripSeparator34 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator34"}
+        Me.P_197_PropsTwoCRDEquivProps = NewProcedureItem("P_197_PropsTwoCRDEquivProps")
+        Me.P_233_PropsTwoCRDEquivDiffs = NewProcedureItem("P_233_PropsTwoCRDEquivDiffs")
+        Me.P_234_PropsTwoCRDEquivRatios = NewProcedureItem("P_234_PropsTwoCRDEquivRatios")
+        Me.ToolStripSeparator58 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator58"}
+        Me.P_145_PropsTwoCRDNonzeroNullProps = NewProcedureItem("P_145_PropsTwoCRDNonzeroNullProps")
+        Me.P_146_PropsTwoCRDNonzeroNullDiffs = NewProcedureItem("P_146_PropsTwoCRDNonzeroNullDiffs")
+        Me.P_147_PropsTwoCRDNonzeroNullRatios = NewProcedureItem("P_147_PropsTwoCRDNonzeroNullRatios")
+        Me.P_114_PropsMultChiSquare = NewProcedureItem("P_114_PropsMultChiSquare")
+        Me.P_040_PropsMultCATTrend = NewProcedureItem("P_040_PropsMultCATTrend")
+        Me.P_041_PropsMultKappa = NewProcedureItem("P_041_PropsMultKappa")
+        Me.P_184_OrderedCategorical = NewProcedureItem("P_184_OrderedCategorical")
+        Me.P_120_CorrOne = NewProcedureItem("P_120_CorrOne")
+        Me.P_121_CorrTwo = NewProcedureItem("P_121_CorrTwo")
+        Me.P_128_CorrIntraclass = NewProcedureItem("P_128_CorrIntraclass")
+        Me.P_041_CorrKappa = NewProcedureItem("P_041_CorrKappa")
+        Me.P_254_CorrCoefAlphaOne = NewProcedureItem("P_254_CorrCoefAlphaOne")
+        Me.P_255_CorrCoefAlphaTwo = NewProcedureItem("P_255_CorrCoefAlphaTwo")
+        Me.P_026_CorrOneCI = NewProcedureItem("P_026_CorrOneCI")
+        Me.P_161_RegCox = NewProcedureItem("P_161_RegCox")
+        Me.P_133_RegLinear = NewProcedureItem("P_133_RegLinear")
+        Me.P_123_RegLogistic = NewProcedureItem("P_123_RegLogistic")
+        Me.P_122_RegMultiple = NewProcedureItem("P_122_RegMultiple")
+        Me.P_163_RegPoisson = NewProcedureItem("P_163_RegPoisson")
+        Me.P_025_RegLinearCI = NewProcedureItem("P_025_RegLinearCI")
+        Me.P_001_SurvLogrankLakHR = NewProcedureItem("P_001_SurvLogrankLakHR")
+        Me.P_002_SurvLogrankLakMedianST = NewProcedureItem("P_002_SurvLogrankLakMedianST")
+        Me.P_003_SurvLogrankLakPropSurv = NewProcedureItem("P_003_SurvLogrankLakPropSurv")
+        Me.P_004_SurvLogrankLakMortality = NewProcedureItem("P_004_SurvLogrankLakMortality")
+        Me.P_135_SurvLogrankFreedman = NewProcedureItem("P_135_SurvLogrankFreedman")
+        Me.P_119_SurvLogrankLachinFoulkes = NewProcedureItem("P_119_SurvLogrankLachinFoulkes")
+        Me.P_005_SurvLogrankNI = NewProcedureItem("P_005_SurvLogrankNI")
+        Me.P_141_SurvLogrankGroupSeq = NewProcedureItem("P_141_SurvLogrankGroupSeq")
+        Me.P_058_SurvLogrankGroupSeqSimHR = NewProcedureItem("P_058_SurvLogrankGroupSeqSimHR")
+        Me.P_059_SurvLogrankGroupSeqSimMedian = NewProcedureItem("P_059_SurvLogrankGroupSeqSimMedian")
+        Me.P_060_SurvLogrankGroupSeqSimProp = NewProcedureItem("P_060_SurvLogrankGroupSeqSimProp")
+        Me.P_061_SurvLogrankGroupSeqSimMortality = NewProcedureItem("P_061_SurvLogrankGroupSeqSimMortality")
+        Me.P_161_SurvCoxReg = NewProcedureItem("P_161_SurvCoxReg")
+        Me.P_164_SurvExpMeansOne = NewProcedureItem("P_164_SurvExpMeansOne")
+        Me.P_165_SurvExpMeansTwo = NewProcedureItem("P_165_SurvExpMeansTwo")
+        Me.P_158_ROCOne = NewProcedureItem("P_158_ROCOne")
+        Me.P_159_ROCTwo = NewProcedureItem("P_159_ROCTwo")
+        Me.P_182_Sens1 = NewProcedureItem("P_182_Sens1")
+        Me.P_183_Sens2 = NewProcedureItem("P_183_Sens2")
+        Me.P_181_Sens2P = NewProcedureItem("P_181_Sens2P")
+        Me.Menu_Variances_OneSD = NewMenuItem("Menu_Variances_OneSD")
+        Me.MenuVariancesOneVariance = NewMenuItem("MenuVariancesOneVariance")
+        Me.MenuVariancesTwoVariances = NewMenuItem("MenuVariancesTwoVariances")
+        Me.P_012_VarSDOneCISD = NewProcedureItem("P_012_VarSDOneCISD")
+        Me.P_013_VarSDOneCIRE = NewProcedureItem("P_013_VarSDOneCIRE")
+        Me.P_018_VarSDOneCITol = NewProcedureItem("P_018_VarSDOneCITol")
+        Me.P_142_VarsOneIneq = NewProcedureItem("P_142_VarsOneIneq")
+        Me.P_019_VarsOneCIVar = NewProcedureItem("P_019_VarsOneCIVar")
+        Me.P_020_VarsOneCIRE = NewProcedureItem("P_020_VarsOneCIRE")
+        Me.P_021_VarsOneCITol = NewProcedureItem("P_021_VarsOneCITol")
+        Me.P_143_VarsTwoIneq = NewProcedureItem("P_143_VarsTwoIneq")
+        Me.ToolStripSeparator45 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator45"}
+        Me.P_014_VarsTwoCIRatioVars = NewProcedureItem("P_014_VarsTwoCIRatioVars")
+        Me.P_015_VarsTwoCIRatioRE = NewProcedureItem("P_015_VarsTwoCIRatioRE")
+        Me.P_042_DOERandLists = NewProcedureItem("P_042_DOERandLists")
+        Me.ToolStripSeparator46 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator46"}
+        Me.P_029_DOEBIBD = NewProcedureItem("P_029_DOEBIBD")
+        Me.P_034_DOEDOpt = NewProcedureItem("P_034_DOEDOpt")
+        Me.P_035_DOEDesGen = NewProcedureItem("P_035_DOEDesGen")
+        Me.P_028_DOEFF = NewProcedureItem("P_028_DOEFF")
+        Me.P_030_DOELatSq = NewProcedureItem("P_030_DOELatSq")
+        Me.P_031_DOERespSurf = NewProcedureItem("P_031_DOERespSurf")
+        Me.P_032_DOEScreen = NewProcedureItem("P_032_DOEScreen")
+        Me.P_033_DOETaguchi = NewProcedureItem("P_033_DOETaguchi")
+        Me.P_027_DOETwoLevel = NewProcedureItem("P_027_DOETwoLevel")
+        Me.P_063_QCMeans = NewProcedureItem("P_063_QCMeans")
+        Me.P_064_QCVar = NewProcedureItem("P_064_QCVar")
+        Me.P_199_SimDataSimulator = NewProcedureItem("P_199_SimDataSimulator")
+        Me.toolStripSeparator16 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator16"}
+        Me.P_198_SimMeansOneIneqDiffs = NewProcedureItem("P_198_SimMeansOneIneqDiffs")
+        Me.toolStripSeparator17 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator17"}
+        Me.P_202_SimMeansTwoIneqDiffs = NewProcedureItem("P_202_SimMeansTwoIneqDiffs")
+        Me.P_200_SimMeansPairedIneq = NewProcedureItem("P_200_SimMeansPairedIneq")
+        Me.toolStripSeparator18 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator18"}
+        Me.P_203_SimMeansTwoEquivDiffs = NewProcedureItem("P_203_SimMeansTwoEquivDiffs")
+        Me.P_201_SimMeansPairedEquiv = NewProcedureItem("P_201_SimMeansPairedEquiv")
+        Me.toolStripSeparator19 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator19"}
+        Me.P_241_SimOneWayANOVA = NewProcedureItem("P_241_SimOneWayANOVA")
+        Me.toolStripSeparator20 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "toolStripSeparator20"}
+        Me.P_242_SimPairwiseMCs = NewProcedureItem("P_242_SimPairwiseMCs")
+        Me.P_243_SimMCsVsCntrl = NewProcedureItem("P_243_SimMCsVsCntrl")
+        Me.P_244_SimMultContrasts = NewProcedureItem("P_244_SimMultContrasts")
+        Me.P_289_SimNormality = NewProcedureItem("P_289_SimNormality")
+        Me.Menu_Tools_Spreadsheet = NewMenuItem("Menu_Tools_Spreadsheet")
+        Me.ToolStripSeparator47 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator47"}
+        Me.Menu_Tools_Simulator = NewMenuItem("Menu_Tools_Simulator")
+        Me.Menu_Tools_ChiSquare = NewMenuItem("Menu_Tools_ChiSquare")
+        Me.Menu_Tools_Means2Sm = NewMenuItem("Menu_Tools_Means2Sm")
+        Me.Menu_Tools_ORProp = NewMenuItem("Menu_Tools_ORProp")
+        Me.Menu_Tools_SDEstimator = NewMenuItem("Menu_Tools_SDEstimator")
+        Me.Menu_Tools_SurvivalConversion = NewMenuItem("Menu_Tools_SurvivalConversion")
+        Me.Menu_Tools_ProbCalculator = NewMenuItem("Menu_Tools_ProbCalculator")
+        Me.ToolStripSeparator48 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator48"}
+        Me.Menu_Tools_Macros = NewMenuItem("Menu_Tools_Macros")
+        Me.Menu_Tools_Macros_Home = NewMenuItem("Menu_Tools_Macros_Home")
+        Me.Menu_Tools_Macros_Play = NewMenuItem("Menu_Tools_Macros_Play")
+        Me.Menu_Window_PASSHome = NewMenuItem("Menu_Window_PASSHome")
+        Me.Menu_Window_Output = NewMenuItem("Menu_Window_Output")
+        Me.Menu_Window_OutputGallery = NewMenuItem("Menu_Window_OutputGallery")
+        Me.Menu_Window_OutputSpreadsheet = NewMenuItem("Menu_Window_OutputSpreadsheet")
+        Me.Menu_Window_Separator2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "Menu_Window_Separator2"}
+        Me.Menu_Window_OutputSaved1 = NewMenuItem("Menu_Window_OutputSaved1")
+        Me.Menu_Window_OutputSaved2 = NewMenuItem("Menu_Window_OutputSaved2")
+        Me.Menu_Window_OutputSaved3 = NewMenuItem("Menu_Window_OutputSaved3")
+        Me.Menu_Window_OutputSaved4 = NewMenuItem("Menu_Window_OutputSaved4")
+        Me.Menu_Window_OutputSaved5 = NewMenuItem("Menu_Window_OutputSaved5")
+        Me.Menu_Window_Favorites = NewMenuItem("Menu_Window_Favorites")
+        Me.Menu_Window_Recent = NewMenuItem("Menu_Window_Recent")
+        Me.Menu_Window_Separator = New System.Windows.Forms.ToolStripSeparator() With {.Name = "Menu_Window_Separator"}
+        Me.Menu_Window_Last1 = NewMenuItem("Menu_Window_Last1")
+        Me.Menu_Window_Last2 = NewMenuItem("Menu_Window_Last2")
+        Me.Menu_Window_Last3 = NewMenuItem("Menu_Window_Last3")
+        Me.Menu_Window_Last4 = NewMenuItem("Menu_Window_Last4")
+        Me.Menu_Window_Last5 = NewMenuItem("Menu_Window_Last5")
+        Me.Menu_Window_Last6 = NewMenuItem("Menu_Window_Last6")
+        Me.Menu_Help_ThisProc = NewMenuItem("Menu_Help_ThisProc")
+        Me.Menu_Help_ThisProcPDF = NewMenuItem("Menu_Help_ThisProcPDF")
+        Me.Menu_Help_ProcWindow = NewMenuItem("Menu_Help_ProcWindow")
+        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem1"}
+        Me.Menu_Help_GuideMe = NewMenuItem("Menu_Help_GuideMe")
+        Me.Menu_Help_LoadExample = NewMenuItem("Menu_Help_LoadExample")
+        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem3"}
+        Me.Menu_Help_ViewPDF = NewMenuItem("Menu_Help_ViewPDF")
+        Me.Menu_Help_MoreHelp = NewMenuItem("Menu_Help_MoreHelp")
+        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem4"}
+        Me.Menu_Help_Support = NewMenuItem("Menu_Help_Support")
+        Me.Menu_Help_Updates = NewMenuItem("Menu_Help_Updates")
+        Me.Menu_Help_ContactUs = NewMenuItem("Menu_Help_ContactUs")
+        Me.Menu_Help_Citation = NewMenuItem("Menu_Help_Citation")
+        Me.Menu_Help_PurchaseInfo = NewMenuItem("Menu_Help_PurchaseInfo")
+        Me.Menu_Help_SerialNumber = NewMenuItem("Menu_Help_SerialNumber")
+        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem5"}
+        Me.Menu_Help_About = NewMenuItem("Menu_Help_About")
+        Me.Menu_Help_GuideMe_Start = NewMenuItem("Menu_Help_GuideMe_Start")
+        Me.Menu_Help_GuideMe_Forward = NewMenuItem("Menu_Help_GuideMe_Forward")
+        Me.Menu_Help_GuideMe_Backward = NewMenuItem("Menu_Help_GuideMe_Backward")
+        Me.Menu_Help_ViewPDF_QuickStart = NewMenuItem("Menu_Help_ViewPDF_QuickStart")
+        Me.Menu_Help_ViewPDF_Referencess = NewMenuItem("Menu_Help_ViewPDF_Referencess")
+        Me.Menu_Help_MoreHelp_QuickStart = NewMenuItem("Menu_Help_MoreHelp_QuickStart")
+        Me.Menu_Help_MoreHelp_References = NewMenuItem("Menu_Help_MoreHelp_References")
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File, Me.Menu_Run, Me.ViewToolStripMenuItem, Me.Menu_Procedures, Me.Menu_Tools, Me.menuWindow, Me.Menu_Help})
+        Me.Menu_File.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File_New, Me.Menu_File_Open, Me.Menu_File_LoadExample, Me.MenuSeparator1, Me.Menu_File_SaveTemplate, Me.ToolStripMenuItem2, Me.Menu_File_Options, Me.MenuSeparator2, Me.Menu_File_Close, Me.Menu_File_Exit})
+        Me.Menu_Run.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Run_RunProc, Me.Menu_Run_Abort})
+        Me.ViewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_View_ShowHideToolBar, Me.Menu_View_ShowHideProcInfo})
+        Me.Menu_Procedures.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Means, Me.MenuProportions, Me.MenuCorrelation, Me.Menu_Regression, Me.Menu_Survival, Me.Menu_ROC, Me.MenuVariances, Me.MenuDoe, Me.menuQc, Me.menuMeansSimulation})
+        Me.Menu_Means.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Means_OneMean, Me.Menu_Means_TwoMeans, Me.Menu_Means_ManyMeans, Me.Menu_Means_Microarray, Me.Menu_Means_Multivariate, Me.P_288_MixedModels, Me.P_185_WilliamsTest})
+        Me.Menu_Means_OneMean.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_109_MeansOneIneqDiffs, Me.P_198_MeansOneIneqSim, Me.P_164_MeansOneIneqExp, Me.P_292_MeansOneIneqMicro, Me.P_187_MeansOnePoisson, Me.P_289_NormalitySim, Me.ToolStripSeparator3, Me.P_204_MeansOneNI, Me.ToolStripSeparator4, Me.P_007_MeansOneCI, Me.P_006_MeansOneCITol, Me.ToolStripSeparator59, Me.P_148_MeansOneNonZeroNullDiffs})
+        Me.Menu_Means_TwoMeans.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Means_TwoMeans_Independent, Me.Menu_Means_TwoMeans_Correlated, Me.Menu_Means_TwoMeans_2x2CrossOver, Me.Menu_Means_TwoMeans_CrossHigherOrder, Me.P_185_MeansTwoPoissonDiff, Me.P_186_MeansTwoPoissonRatio, Me.P_186_MeansTwoPoisson})
+        Me.Menu_Means_TwoMeans_Independent.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_110_MeansTwoIndIneqDiffs, Me.P_202_MeansTwoIndIneqDiffsSim, Me.P_251_MeansTwoIndIneqRatios, Me.P_165_MeansTwoIndIneqExp, Me.P_293_MeansTwoIndIneqMicro, Me.P_291_MeansTwoIndIneqRM, Me.ToolStripSeparator5, Me.P_205_MeansTwoIndNIDiffs, Me.P_250_MeansTwoIndNIRatios, Me.ToolStripSeparator6, Me.P_245_MeansTwoIndEquivDiffs, Me.P_203_MeansTwoIndEquivDiffsSim, Me.P_249_MeansTwoIndEquivRatios, Me.ToolStripSeparator7, Me.P_011_MeansTwoIndCI, Me.P_010_MeansTwoIndCITol, Me.ToolStripSeparator8, Me.P_129_MeansTwoIndCRD, Me.P_139_MeansTwoIndGroupSeq, Me.P_043_MeansTwoIndGroupSeqSim, Me.P_045_MeansTwoIndGroupSeqSimNorm, Me.P_044_MeansTwoIndGroupSeqSimNI, Me.ToolStripSeparator60, Me.P_149_MeansTwoIndNonZeroNullDiffs, Me.P_150_MeansTwoIndNonZeroNullRatios})
+        Me.Menu_Means_TwoMeans_Correlated.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_155_MeansTwoPairedIneqDiffs, Me.P_200_MeansTwoPairedIneqDiffsSim, Me.P_292_MeansTwoPairedIneqMicro, Me.ToolStripSeparator9, Me.P_204_MeansTwoPairedNI, Me.ToolStripSeparator10, Me.P_201_MeansTwoPairedEquivSim, Me.ToolStripSeparator11, Me.P_009_MeansTwoPairedCI, Me.P_008_MeansTwoPairedCITol})
+        Me.Menu_Means_TwoMeans_2x2CrossOver.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_206_MeansTwo2x2CrossIneqDiffs, Me.P_252_MeansTwo2x2CrossIneqRatios, Me.ToolStripSeparator12, Me.P_207_MeansTwo2x2CrossNIDiffs, Me.P_248_MeansTwo2x2CrossNIRatios, Me.ToolStripSeparator13, Me.P_246_MeansTwo2x2CrossEquivDiffs, Me.P_247_MeansTwo2x2CrossEquivRatios, Me.ToolStripSeparator61, Me.P_151_MeansTwo2x2CrossNonZeroNullDiffs, Me.P_152_MeansTwo2x2CrossNonZeroNullRatios})
+        Me.Menu_Means_TwoMeans_CrossHigherOrder.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_258_MeansTwoHigherCrossNiDiffs, Me.P_259_MeansTwoHigherCrossNIRatios, Me.ToolStripSeparator14, Me.P_256_MeansTwoHigherCrossEquivDiffs, Me.P_257_MeansTwoHigherCrossEquivRatios, Me.ToolStripSeparator62, Me.P_153_MeansTwoHigherCrossNonzeroNullDiffs, Me.P_154_MeansTwoHigherCrossNonzeroNullRatios})
+        Me.Menu_Means_ManyMeans.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_117_MeansManyOneWayANOVA, Me.P_241_MeansManyOneWayANOVASim, Me.P_124_MeansManyFEANOVA, Me.P_125_MeansManyRBANOVA, Me.P_166_MeansManyRMANOVA, Me.P_107_MeansManyANCOVA, Me.ToolStripSeparator15, Me.P_157_MeansManyMCs, Me.P_242_MeansManyPairwiseSim, Me.P_243_MeansManyVsCntrlSim, Me.P_244_MeansManyMultContrastsSim})
+        Me.Menu_Means_Microarray.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_292_MicroOneSamplePaired, Me.P_293_MicroTwoSample})
+        Me.Menu_Means_Multivariate.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_169_MultiHotelT2, Me.P_167_MultiMANOVA})
+        Me.MenuProportions.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Proportions_OneProportion, Me.Menu_Proportions_OnePropMultipleLooks, Me.MenuProportionsTwoIndependent, Me.Menu_Proportions_TwoCorrelated, Me.menuProportionsTwoCrDesign, Me.menuProportionsMultiple})
+        Me.Menu_Proportions_OneProportion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_188_PropsOneIneqProps, Me.P_208_PropsOneIneqDiffs, Me.P_209_PropsOneIneqRatios, Me.P_210_PropsOneIneqORs, Me.ToolStripSeparator22, Me.P_189_PropsOneNIProps, Me.P_211_PropsOneNIDiffs, Me.P_212_PropsOneNIRatios, Me.P_213_PropsOneNIORs, Me.ToolStripSeparator23, Me.P_190_PropsOneEquivProps, Me.P_214_PropsOneEquivDiffs, Me.P_215_PropsOneEquivRatios, Me.P_216_PropsOneEquivORs, Me.ToolStripSeparator24, Me.P_016_PropsOneCI, Me.P_132_PropsOnePMS, Me.ToolStripSeparator57b, Me.P_036_PropsOneIneqNZNullProps, Me.P_037_PropsOneIneqNZNullDiffs, Me.P_038_PropsOneIneqNZNullRatios, Me.P_039_PropsOneIneqNZNullOR})
+        Me.Menu_Proportions_OnePropMultipleLooks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_160_PropsOneMultLooksSingle, Me.P_134_PropsOneMultLooksTwo, Me.P_162_PropsOneMultLooksThree})
+        Me.MenuProportionsTwoIndependent.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_192_PropsTwoIneqProps, Me.P_217_PropsTwoIneqDiffs, Me.P_218_PropsTwoIneqRatios, Me.P_219_PropsTwoIneqORs, Me.ToolStripSeparator25, Me.P_140_PropsTwoGST, Me.P_253_PropsTwoIneqStrat, Me.ToolStripSeparator26, Me.P_191_PropsTwoIneqPropsOffset, Me.P_220_PropsTwoIneqDiffsOffset, Me.P_221_PropsTwoIneqRatiosOffset, Me.P_222_PropsTwoIneqORsOffset, Me.ToolStripSeparator27, Me.P_296_PropsTwoIneqPropsRM, Me.P_295_PropsTwoIneqORsRM, Me.ToolStripSeparator28, Me.P_193_PropsTwoNIProps, Me.P_223_PropsTwoNIDiffs, Me.P_224_PropsTwoNIRatios, Me.P_225_PropsTwoNIORs, Me.ToolStripSeparator29, Me.P_194_PropsTwoEquivProps, Me.P_226_PropsTwoEquivDiffs, Me.P_227_PropsTwoEquivRatios, Me.P_228_PropsTwoEquivORs, Me.toolStripSeparator30, Me.P_017_PropsTwoCIProps, Me.P_022_PropsTwoCIDiffs, Me.P_023_PropsTwoCIRatios, Me.P_024_PropsTwoCIORs, Me.ToolStripSeparator51, Me.P_046_PropsTwoGSTSim, Me.P_047_PropsTwoGSTSimDiffs, Me.P_048_PropsTwoGSTSimRatios, Me.P_049_PropsTwoGSTSimORs, Me.ToolStripSeparator52, Me.P_050_PropsTwoGSTNISim, Me.P_051_PropsTwoGSTNISimDiffs, Me.P_052_PropsTwoGSTNISimRatios, Me.P_053_PropsTwoGSTNISimORs, Me.ToolStripSeparator53b, Me.P_054_PropsTwoGSTNonZeroSim, Me.P_055_PropsTwoGSTNonZeroSimDiffs, Me.P_056_PropsTwoGSTNonZeroSimRatios, Me.P_057_PropsTwoGSTNonZeroSimORs})
+        Me.Menu_Proportions_TwoCorrelated.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_239_PropsTwoCorrIneqDiffs, Me.P_240_PropsTwoCorrIneqORs, Me.P_115_PropsTwoCorrIneqMatchedCC, Me.toolStripSeparator31, Me.P_235_PropsTwoCorrNIDiffs, Me.P_236_PropsTwoCorrNIRatios, Me.toolStripSeparator32, Me.P_237_PropsTwoCorrEquivDiffs, Me.P_238_PropsTwoCorrEquivRatios})
+        Me.menuProportionsTwoCrDesign.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_195_PropsTwoCRDIneqProps, Me.P_229_PropsTwoCRDIneqDiffs, Me.P_230_PropsTwoCRDIneqRatios, Me.toolStripSeparator33, Me.P_196_PropsTwoCRDNIProps, Me.P_231_PropsTwoCRDNIDiffs, Me.P_232_PropsTwoCRDNIRatios, Me.toolStripSeparator34, Me.P_197_PropsTwoCRDEquivProps, Me.P_233_PropsTwoCRDEquivDiffs, Me.P_234_PropsTwoCRDEquivRatios, Me.ToolStripSeparator58, Me.P_145_PropsTwoCRDNonzeroNullProps, Me.P_146_PropsTwoCRDNonzeroNullDiffs, Me.P_147_PropsTwoCRDNonzeroNullRatios})
+        Me.menuProportionsMultiple.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_114_PropsMultChiSquare, Me.P_040_PropsMultCATTrend, Me.P_041_PropsMultKappa, Me.P_184_OrderedCategorical})
+        Me.MenuCorrelation.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_120_CorrOne, Me.P_121_CorrTwo, Me.P_128_CorrIntraclass, Me.P_041_CorrKappa, Me.P_254_CorrCoefAlphaOne, Me.P_255_CorrCoefAlphaTwo, Me.P_026_CorrOneCI})
+        Me.Menu_Regression.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_161_RegCox, Me.P_133_RegLinear, Me.P_123_RegLogistic, Me.P_122_RegMultiple, Me.P_163_RegPoisson, Me.P_025_RegLinearCI})
+        Me.Menu_Survival.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_001_SurvLogrankLakHR, Me.P_002_SurvLogrankLakMedianST, Me.P_003_SurvLogrankLakPropSurv, Me.P_004_SurvLogrankLakMortality, Me.P_135_SurvLogrankFreedman, Me.P_119_SurvLogrankLachinFoulkes, Me.P_005_SurvLogrankNI, Me.P_141_SurvLogrankGroupSeq, Me.P_058_SurvLogrankGroupSeqSimHR, Me.P_059_SurvLogrankGroupSeqSimMedian, Me.P_060_SurvLogrankGroupSeqSimProp, Me.P_061_SurvLogrankGroupSeqSimMortality, Me.P_161_SurvCoxReg, Me.P_164_SurvExpMeansOne, Me.P_165_SurvExpMeansTwo})
+        Me.Menu_ROC.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_158_ROCOne, Me.P_159_ROCTwo, Me.P_182_Sens1, Me.P_183_Sens2, Me.P_181_Sens2P})
+        Me.MenuVariances.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Variances_OneSD, Me.MenuVariancesOneVariance, Me.MenuVariancesTwoVariances})
+        Me.Menu_Variances_OneSD.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_012_VarSDOneCISD, Me.P_013_VarSDOneCIRE, Me.P_018_VarSDOneCITol})
+        Me.MenuVariancesOneVariance.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_142_VarsOneIneq, Me.P_019_VarsOneCIVar, Me.P_020_VarsOneCIRE, Me.P_021_VarsOneCITol})
+        Me.MenuVariancesTwoVariances.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_143_VarsTwoIneq, Me.ToolStripSeparator45, Me.P_014_VarsTwoCIRatioVars, Me.P_015_VarsTwoCIRatioRE})
+        Me.MenuDoe.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_042_DOERandLists, Me.ToolStripSeparator46, Me.P_029_DOEBIBD, Me.P_034_DOEDOpt, Me.P_035_DOEDesGen, Me.P_028_DOEFF, Me.P_030_DOELatSq, Me.P_031_DOERespSurf, Me.P_032_DOEScreen, Me.P_033_DOETaguchi, Me.P_027_DOETwoLevel})
+        Me.menuQc.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_063_QCMeans, Me.P_064_QCVar})
+        Me.menuMeansSimulation.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_199_SimDataSimulator, Me.toolStripSeparator16, Me.P_198_SimMeansOneIneqDiffs, Me.toolStripSeparator17, Me.P_202_SimMeansTwoIneqDiffs, Me.P_200_SimMeansPairedIneq, Me.toolStripSeparator18, Me.P_203_SimMeansTwoEquivDiffs, Me.P_201_SimMeansPairedEquiv, Me.toolStripSeparator19, Me.P_241_SimOneWayANOVA, Me.toolStripSeparator20, Me.P_242_SimPairwiseMCs, Me.P_243_SimMCsVsCntrl, Me.P_244_SimMultContrasts, Me.P_289_SimNormality})
+        Me.Menu_Tools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Tools_Spreadsheet, Me.ToolStripSeparator47, Me.Menu_Tools_Simulator, Me.Menu_Tools_ChiSquare, Me.Menu_Tools_Means2Sm, Me.Menu_Tools_ORProp, Me.Menu_Tools_SDEstimator, Me.Menu_Tools_SurvivalConversion, Me.Menu_Tools_ProbCalculator, Me.ToolStripSeparator48, Me.Menu_Tools_Macros})
+        Me.Menu_Tools_Macros.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Tools_Macros_Home, Me.Menu_Tools_Macros_Play})
+        Me.menuWindow.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.Menu_Window_Favorites, Me.Menu_Window_Recent, Me.Menu_Window_Separator, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
+        Me.Menu_Help.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_ThisProc, Me.Menu_Help_ThisProcPDF, Me.Menu_Help_ProcWindow, Me.ToolStripMenuItem1, Me.Menu_Help_GuideMe, Me.Menu_Help_LoadExample, Me.ToolStripMenuItem3, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem4, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_ContactUs, Me.Menu_Help_Citation, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.ToolStripMenuItem5, Me.Menu_Help_About})
+        Me.Menu_Help_GuideMe.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_GuideMe_Start, Me.Menu_Help_GuideMe_Forward, Me.Menu_Help_GuideMe_Backward})
+        Me.Menu_Help_ViewPDF.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_ViewPDF_QuickStart, Me.Menu_Help_ViewPDF_Referencess})
+        Me.Menu_Help_MoreHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_MoreHelp_QuickStart, Me.Menu_Help_MoreHelp_References})
+
+        AddHandler Me.Menu_View_ShowHideToolBar.Click, AddressOf Me.OnViewToggleClick
+        AddHandler Me.Menu_View_ShowHideProcInfo.Click, AddressOf Me.OnViewModeClick
+
+        ' Controls. Bars first: the status strip, the menu strip with the tool-bar toggle, the tool
+        ' bar, and the split area that fills the rest.
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip() With {.Name = "StatusStrip1"}
+        Me.PanelMenuStrip = New Global.Controls.PanelNC() With {.Name = "PanelMenuStrip", .Dock = DockStyle.Top, .Height = 26}
+        Me.HideToolbarButton = New Global.Controls.ButtonNC() With {.Name = "HideToolbarButton", .Dock = DockStyle.Right, .Width = 30, .FlatStyle = FlatStyle.Flat, .Image = Global.Charting.ImageResources.ToggleToolbar1}
+        Me.HideToolbarButton.FlatAppearance.BorderSize = 0
+        AddHandler Me.HideToolbarButton.Click, AddressOf Me.OnToggleButtonClick
+        AddHandler Me.HideToolbarButton.MouseEnter, AddressOf Me.OnToolbar3ImageClick
+        AddHandler Me.HideToolbarButton.MouseLeave, AddressOf Me.OnToolbar1ImageClick
+        AddHandler Me.HideToolbarButton.MouseDown, AddressOf Me.OnToolbar2ImageClick
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Dock = DockStyle.Fill
+        Me.PanelMenuStrip.Controls.Add(Me.MenuStrip1)
+        Me.PanelMenuStrip.Controls.Add(Me.HideToolbarButton)
+
+        ' The tool bar and the bar shown in its place while it is hidden.
+        Me.ToolbarPanel = New Global.Controls.PanelNC() With {.Name = "ToolbarPanel", .Dock = DockStyle.Top, .Height = 44}
+        Me.Panel5 = New Global.Controls.PanelNC() With {.Name = "Panel5", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
+        Me.SpacerTop = New Global.Controls.PanelNC() With {.Name = "SpacerTop", .Dock = DockStyle.Top, .Height = 4}
+        Me.Btn_NewTemplate = NewToolbarButton("Btn_NewTemplate", 4, Global.Charting.ImageResources.File_Reset)
+        Me.Btn_OpenTemplate = NewToolbarButton("Btn_OpenTemplate", 44, Nothing)
+        Me.Btn_SaveTemplate = NewToolbarButton("Btn_SaveTemplate", 84, Nothing)
+        Me.Btn_AddtoFavorites = NewToolbarButton("Btn_AddtoFavorites", 124, Global.Charting.ImageResources.Procs_Favorites_Add)
+        Me.RecentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "RecentButton", .Location = New Point(164, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Recent}
+        Me.FavoritesButton = New Global.Controls.DropDownButtonOrange() With {.Name = "FavoritesButton", .Location = New Point(216, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites}
+        Me.CurrentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "CurrentButton", .Location = New Point(268, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Window_Home}
+        Me.Btn_PASSHome = NewToolbarButton("Btn_PASSHome", 324, Global.Charting.ImageResources.Window_Home)
+        Me.Btn_OutputWindow = NewToolbarButton("Btn_OutputWindow", 364, Global.Charting.ImageResources.Window_Output)
+        Me.Btn_OutputCollection = NewToolbarButton("Btn_OutputCollection", 404, Global.Charting.ImageResources.Window_Gallery)
+        Me.Btn_GuideMeBackward = NewToolbarButton("Btn_GuideMeBackward", 452, Nothing)
+        Me.Btn_GuideMe = NewToolbarButton("Btn_GuideMe", 492, Global.Charting.ImageResources.GuideMe)
+        Me.Btn_GuideMeForward = NewToolbarButton("Btn_GuideMeForward", 532, Nothing)
+        Me.Label_GuideMe = New Global.Controls.LabelNC() With {.Name = "Label_GuideMe", .Location = New Point(576, 4), .Size = New Size(260, 36), .TextAlign = ContentAlignment.MiddleLeft}
+        Me.Btn_Help = NewToolbarButton("Btn_Help", 844, Global.Charting.ImageResources.Help_Small)
+        Me.Btn_PDF = NewToolbarButton("Btn_PDF", 884, Global.Charting.ImageResources.HelpPDF_Small)
+        Me.ToolbarPanel.Controls.AddRange(New Control() {Me.Btn_NewTemplate, Me.Btn_OpenTemplate, Me.Btn_SaveTemplate, Me.Btn_AddtoFavorites, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.Btn_PASSHome, Me.Btn_OutputWindow, Me.Btn_OutputCollection, Me.Btn_GuideMeBackward, Me.Btn_GuideMe, Me.Btn_GuideMeForward, Me.Label_GuideMe, Me.Btn_Help, Me.Btn_PDF})
+
+        ' The split area: the procedure's tabs and fields on the left, its notes on the right.
+        Me.panel_SplitContainer1 = New System.Windows.Forms.SplitContainer() With {.Name = "panel_SplitContainer1", .Dock = DockStyle.Fill}
+        Me.panel_SplitContainer1.SuspendLayout()
+        AddHandler Me.panel_SplitContainer1.SplitterMoved, AddressOf Me.OnSplitterMoved
+
+        ' Procedure name, number and option above the tabs, with the help buttons at the right.
+        Me.Panel_ProcInfo = New Global.Controls.PanelNC() With {.Name = "Panel_ProcInfo", .Dock = DockStyle.Top, .Height = 48}
+        Me.Label_ProcName = New Global.Controls.LabelNC() With {.Name = "Label_ProcName", .Location = New Point(6, 4), .AutoSize = True, .Font = New Font(Control.DefaultFont.FontFamily, 11, FontStyle.Bold)}
+        Me.Label_ProcNum = New Global.Controls.LabelNC() With {.Name = "Label_ProcNum", .Location = New Point(6, 28), .AutoSize = True}
+        Me.Label_OptNum = New Global.Controls.LabelNC() With {.Name = "Label_OptNum", .Location = New Point(160, 28), .AutoSize = True}
+        Me.PanelCurved45 = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurved45", .Dock = DockStyle.Right, .Width = 84}
+        Me.Panel_Help = New Global.Controls.PanelNC() With {.Name = "Panel_Help", .Dock = DockStyle.Fill, .BackColor = Color.Transparent}
+        Me.Btn_Help2 = NewToolbarButton("Btn_Help2", 4, Global.Charting.ImageResources.Help_Small)
+        Me.Btn_PDF2 = NewToolbarButton("Btn_PDF2", 44, Global.Charting.ImageResources.HelpPDF_Small)
+        Me.Panel_Help.Controls.AddRange(New Control() {Me.Btn_Help2, Me.Btn_PDF2})
+        Me.PanelCurved45.Controls.Add(Me.Panel_Help)
+        Me.Panel_ProcInfo.Controls.AddRange(New Control() {Me.Label_ProcName, Me.Label_ProcNum, Me.Label_OptNum, Me.PanelCurved45})
+
+        ' The tab column: Panel_ProcTabs takes one curved panel per tab, laid out from the hidden
+        ' template tabButtonBackBase with its button tabButtonBase.
+        Me.Panel_TabSectionBack = New Global.Controls.PanelNC() With {.Name = "Panel_TabSectionBack", .Dock = DockStyle.Left, .Width = 180}
+        Me.Panel_WingLineCover = New Global.Controls.PanelNC() With {.Name = "Panel_WingLineCover", .Dock = DockStyle.Top, .Height = 6}
+        Me.PanelCurved_TabsLightGrayBack = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurved_TabsLightGrayBack", .Dock = DockStyle.Top, .Height = 200, .Padding = New Padding(4), .BackColor = Color.Gainsboro, .BackColor2 = Color.Gainsboro}
+        Me.Panel_ProcTabs = New Global.Controls.PanelNC() With {.Name = "Panel_ProcTabs", .Dock = DockStyle.Fill, .BackColor = Color.Transparent}
+        Me.tabButtonBackBase = New Global.Controls.PanelCurvedNC() With {.Name = "tabButtonBackBase", .Location = New Point(0, 0), .Size = New Size(168, 30), .BackColor = Color.Transparent, .BackColor2 = Color.Transparent, .Visible = False}
+        Me.tabButtonBase = New Global.Controls.ButtonNC() With {.Name = "tabButtonBase", .Dock = DockStyle.Fill, .FlatStyle = FlatStyle.Flat, .TextAlign = ContentAlignment.MiddleLeft, .BackColor = Color.Transparent}
+        Me.tabButtonBase.FlatAppearance.BorderSize = 0
+        Me.tabButtonBackBase.Controls.Add(Me.tabButtonBase)
+        Me.Panel_ProcTabs.Controls.Add(Me.tabButtonBackBase)
+        Me.PanelCurved_TabsLightGrayBack.Controls.Add(Me.Panel_ProcTabs)
+        Me.Panel_TabSpacerSilverBase = New Global.Controls.PanelNC() With {.Name = "Panel_TabSpacerSilverBase", .Location = New Point(176, 6), .Size = New Size(4, 200), .BackColor = Color.Silver}
+        Me.Panel_LeftBottom = New Global.Controls.PanelNC() With {.Name = "Panel_LeftBottom", .Dock = DockStyle.Fill}
+        Me.Panel_TabSectionBack.Controls.AddRange(New Control() {Me.Panel_TabSpacerSilverBase, Me.Panel_LeftBottom, Me.PanelCurved_TabsLightGrayBack, Me.Panel_WingLineCover})
+
+        ' The field area: the group heading, procPanelBack that takes one layout panel per tab,
+        ' and the run buttons below. The hidden *Base controls are the templates whose fonts the
+        ' run-time fields copy.
+        Me.Panel_TabControlBack = New Global.Controls.PanelNC() With {.Name = "Panel_TabControlBack", .Dock = DockStyle.Fill}
+        Me.Panel_SpacerWhiteBase = New Global.Controls.PanelNC() With {.Name = "Panel_SpacerWhiteBase", .Dock = DockStyle.Left, .Width = 4, .BackColor = Color.White}
+        Me.PanelNC3 = New Global.Controls.PanelNC() With {.Name = "PanelNC3", .Dock = DockStyle.Top, .Height = 24}
+        Me.LabelNC6 = New Global.Controls.LabelNC() With {.Name = "LabelNC6", .Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft, .Font = New Font(Control.DefaultFont, FontStyle.Bold)}
+        Me.PanelNC3.Controls.Add(Me.LabelNC6)
+        Me.procPanelBack = New Global.Controls.PanelNC() With {.Name = "procPanelBack", .Dock = DockStyle.Fill, .BackColor = Color.White}
+        Me.labelBase = New Global.Controls.LabelNC() With {.Name = "labelBase", .Visible = False}
+        Me.textBoxBase = New Global.Controls.TextBoxNC() With {.Name = "textBoxBase", .Visible = False}
+        Me.comboBoxBase = New Global.Controls.ComboBoxNC() With {.Name = "comboBoxBase", .Visible = False}
+        Me.buttonBase = New Global.Controls.ButtonNC() With {.Name = "buttonBase", .Visible = False}
+        Me.listBoxBase = New Global.Controls.ListBoxNC() With {.Name = "listBoxBase", .Visible = False}
+        Me.checkBoxBase = New Global.Controls.CheckBoxNC() With {.Name = "checkBoxBase", .Visible = False}
+        Me.pictureBoxBase = New Global.Controls.PictureBoxNC() With {.Name = "pictureBoxBase", .Visible = False}
+        Me.procPanelBack.Controls.AddRange(New Control() {Me.labelBase, Me.textBoxBase, Me.comboBoxBase, Me.buttonBase, Me.listBoxBase, Me.checkBoxBase, Me.pictureBoxBase})
+        Me.Panel_RunButton = New Global.Controls.PanelNC() With {.Name = "Panel_RunButton", .Dock = DockStyle.Bottom, .Height = 44}
+        Me.Btn_Run = New Global.Controls.ButtonGreen() With {.Name = "Btn_Run", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.ForestGreen, .ForeColor = Color.White}
+        Me.Btn_Abort = New Global.Controls.ButtonRed() With {.Name = "Btn_Abort", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.Firebrick, .ForeColor = Color.White, .Visible = False}
+        Me.Panel_RunButton.Controls.AddRange(New Control() {Me.Btn_Run, Me.Btn_Abort})
+        Me.Panel_TabControlBack.Controls.AddRange(New Control() {Me.procPanelBack, Me.PanelNC3, Me.Panel_RunButton, Me.Panel_SpacerWhiteBase})
+        Me.panel_SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.Panel_TabControlBack, Me.Panel_TabSectionBack, Me.Panel_ProcInfo})
+
+        ' The notes of the procedure.
+        Me.Panel_NotesBack = New Global.Controls.PanelCurvedNC() With {.Name = "Panel_NotesBack", .Dock = DockStyle.Fill, .Padding = New Padding(6)}
+        Me.RichTextBox_Notes = New System.Windows.Forms.RichTextBox() With {.Name = "RichTextBox_Notes", .Dock = DockStyle.Fill, .ReadOnly = True, .BorderStyle = BorderStyle.None, .BackColor = Color.White}
+        Me.Panel_NotesBack.Controls.Add(Me.RichTextBox_Notes)
+        Me.panel_SplitContainer1.Panel2.Controls.Add(Me.Panel_NotesBack)
+
+        ' The form.
+        Me.AutoScaleMode = AutoScaleMode.None
+        Me.ClientSize = New Size(1090, 820)
+        Me.Controls.Add(Me.panel_SplitContainer1)
+        Me.Controls.Add(Me.Panel5)
+        Me.Controls.Add(Me.ToolbarPanel)
+        Me.Controls.Add(Me.SpacerTop)
+        Me.Controls.Add(Me.PanelMenuStrip)
+        Me.Controls.Add(Me.StatusStrip1)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "PanelFrm"
+        Me.panel_SplitContainer1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+    ''' <summary>A menu item whose name is its field's name; the name stands as its text until the
+    ''' program sets one.</summary>
+    Private Shared Function NewMenuItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
+        Return New System.Windows.Forms.ToolStripMenuItem(name) With {.Name = name}
+    End Function
+
+    ''' <summary>A procedure item: NamedMenuItemClicked opens the procedure whose number stands in
+    ''' the item's name, as in P_109_MeansOneIneqDiffs.</summary>
+    Private Shared Function NewProcedureItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
+        Dim item As System.Windows.Forms.ToolStripMenuItem = NewMenuItem(name)
+        AddHandler item.Click, AddressOf Global.Charting.MenuCommands.NamedMenuItemClicked
+        Return item
+    End Function
+
+    ''' <summary>A square orange tool-bar button at the given left edge.</summary>
+    Private Shared Function NewToolbarButton(ByVal name As String, ByVal left As Integer, ByVal image As System.Drawing.Image) As Global.Controls.ButtonOrange
+        Return New Global.Controls.ButtonOrange() With {.Name = name, .Location = New Point(left, 4), .Size = New Size(36, 36), .Image = image}
+    End Function
+
+End Class
+End Namespace
