@@ -1,39 +1,97 @@
 ' Designer code of the procedure panel: creates the menu bar with the procedure menus, the tool bar,
-' the tab and field areas, the notes box and the templates the run-time code copies. The fields of each
-' procedure are built at run time by Panel_Init and AddRowControls.
+' the procedure's heading, the tab column, the field area with its run buttons, the notes and the
+' hidden templates whose look the run-time fields copy. The fields of each procedure are built at run
+' time by Panel_Init and AddRowControls.
 Namespace PASS_2010
 Partial Public NotInheritable Class PanelFrm
     Inherits System.Windows.Forms.Form
 
+    ' Controls the code reaches under these names and no other piece declares.
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SecondMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WindowMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FirstMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FifthMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SixthMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SecondSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolTipMain As System.Windows.Forms.ToolTip
+    Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents MainPanel As Global.Controls.PanelNC
+    Friend WithEvents BottomPanel As Global.Controls.PanelNC
+    Friend WithEvents MeansTwoIndGroupSeqSimNIPanelSecond As Global.Controls.PanelNC
+    Friend WithEvents SidePanel As Global.Controls.PanelNC
+    Friend WithEvents PanelNCThirteen As Global.Controls.PanelNC
+    Friend WithEvents PanelNCOne As Global.Controls.PanelNC
+    Friend WithEvents PanelNCNine As Global.Controls.PanelNC
+    Friend WithEvents PanelNCEleven As Global.Controls.PanelNC
+    Friend WithEvents PanelCurvedNCSix As Global.Controls.PanelCurvedNC
+    Friend WithEvents PanelCurvedNCThree As Global.Controls.PanelCurvedNC
+    Friend WithEvents PanelCurvedNCTwo As Global.Controls.PanelCurvedNC
+    Friend WithEvents PanelCurvedNCFour As Global.Controls.PanelCurvedNC
+    Friend WithEvents ContentButton As Global.Controls.ButtonNC
+    Friend WithEvents ButtonNCTwo As Global.Controls.ButtonNC
+    Friend WithEvents ButtonNCOne As Global.Controls.ButtonNC
+    Friend WithEvents BackButton As Global.Controls.ButtonOrange
+    Friend WithEvents NextButton As Global.Controls.ButtonOrange
+    Friend WithEvents OrangeButtonOne As Global.Controls.ButtonOrange
+    Friend WithEvents StopButton As Global.Controls.ButtonOrange
+    Friend WithEvents CalculatorButton As Global.Controls.ButtonOrange
+    Friend WithEvents ResetButton As Global.Controls.ButtonOrange
+    Friend WithEvents CloseButton As Global.Controls.ButtonOrange
+    Friend WithEvents ApplyButton As Global.Controls.ButtonOrange
+    Friend WithEvents OrangeButton As Global.Controls.ButtonOrange
+    Friend WithEvents SecondOrangeButton As Global.Controls.ButtonOrange
+    Friend WithEvents OrangeButtonTwo As Global.Controls.ButtonOrange
+    Friend WithEvents GreenButton As Global.Controls.ButtonGreen
+    Friend WithEvents RedButton As Global.Controls.ButtonRed
+    Friend WithEvents ThirdLabel As Global.Controls.LabelNC
+    Friend WithEvents FourthLabel As Global.Controls.LabelNC
+    Friend WithEvents LabelNCTwo As Global.Controls.LabelNC
+    Friend WithEvents LabelNCOne As Global.Controls.LabelNC
+    Friend WithEvents TextBoxNC As Global.Controls.TextBoxNC
+    Friend WithEvents ComboBoxNC As Global.Controls.ComboBoxNC
+    Friend WithEvents CheckBoxNC As Global.Controls.CheckBoxNC
+    Friend WithEvents PictureBoxNC As Global.Controls.PictureBoxNC
+    ' These two hide the form's own HelpButton and CancelButton properties, which the code does not use.
+    Friend Shadows WithEvents HelpButton As Global.Controls.ButtonOrange
+    Friend Shadows WithEvents CancelButton As Global.Controls.ButtonOrange
+
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me._components)
+        Me.ToolTipMain = New System.Windows.Forms.ToolTip(Me._components)
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.SuspendLayout()
 
         ' Menus. Each procedure item opens its procedure through the number in its name.
         Me.Menu_File = NewMenuItem("Menu_File")
-        Me.Menu_Run = NewMenuItem("Menu_Run")
+        Me.ExportMenuItem = NewMenuItem("ExportMenuItem")
         Me.ViewToolStripMenuItem = NewMenuItem("ViewToolStripMenuItem")
         Me.Menu_Procedures = NewMenuItem("Menu_Procedures")
         Me.Menu_Tools = NewMenuItem("Menu_Tools")
         Me.menuWindow = NewMenuItem("menuWindow")
-        Me.Menu_Help = NewMenuItem("Menu_Help")
-        Me.Menu_File_New = NewMenuItem("Menu_File_New")
-        Me.Menu_File_Open = NewMenuItem("Menu_File_Open")
-        Me.Menu_File_LoadExample = NewMenuItem("Menu_File_LoadExample")
+        Me.HelpMenuItem = NewMenuItem("HelpMenuItem")
+        Me.HelpMenuItem2 = NewMenuItem("HelpMenuItem2")
+        Me.FileMenuItem = NewMenuItem("FileMenuItem")
+        Me.SecondMenuItem = NewMenuItem("SecondMenuItem")
         Me.MenuSeparator1 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "MenuSeparator1"}
-        Me.Menu_File_SaveTemplate = NewMenuItem("Menu_File_SaveTemplate")
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem2"}
-        Me.Menu_File_Options = NewMenuItem("Menu_File_Options")
+        Me.ViewMenuItem = NewMenuItem("ViewMenuItem")
         Me.MenuSeparator2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "MenuSeparator2"}
-        Me.Menu_File_Close = NewMenuItem("Menu_File_Close")
-        Me.Menu_File_Exit = NewMenuItem("Menu_File_Exit")
-        Me.Menu_Run_RunProc = NewMenuItem("Menu_Run_RunProc")
-        Me.Menu_Run_Abort = NewMenuItem("Menu_Run_Abort")
-        Me.Menu_View_ShowHideToolBar = NewMenuItem("Menu_View_ShowHideToolBar")
-        Me.Menu_View_ShowHideProcInfo = NewMenuItem("Menu_View_ShowHideProcInfo")
+        Me.ToolsMenuItem = NewMenuItem("ToolsMenuItem")
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripMenuItem2"}
+        Me.EditMenuItem = NewMenuItem("EditMenuItem")
+        Me.WindowMenuItem = NewMenuItem("WindowMenuItem")
+        Me.PrintMenuItem = NewMenuItem("PrintMenuItem")
+        Me.FirstMenuItem = NewMenuItem("FirstMenuItem")
+        Me.FifthMenuItem = NewMenuItem("FifthMenuItem")
+        Me.SixthMenuItem = NewMenuItem("SixthMenuItem")
         Me.Menu_Means = NewMenuItem("Menu_Means")
         Me.MenuProportions = NewMenuItem("MenuProportions")
         Me.MenuCorrelation = NewMenuItem("MenuCorrelation")
@@ -321,7 +379,7 @@ Partial Public NotInheritable Class PanelFrm
         Me.P_244_SimMultContrasts = NewProcedureItem("P_244_SimMultContrasts")
         Me.P_289_SimNormality = NewProcedureItem("P_289_SimNormality")
         Me.Menu_Tools_Spreadsheet = NewMenuItem("Menu_Tools_Spreadsheet")
-        Me.ToolStripSeparator47 = New System.Windows.Forms.ToolStripSeparator() With {.Name = "ToolStripSeparator47"}
+        Me.SecondSeparator = New System.Windows.Forms.ToolStripSeparator() With {.Name = "SecondSeparator"}
         Me.Menu_Tools_Simulator = NewMenuItem("Menu_Tools_Simulator")
         Me.Menu_Tools_ChiSquare = NewMenuItem("Menu_Tools_ChiSquare")
         Me.Menu_Tools_Means2Sm = NewMenuItem("Menu_Tools_Means2Sm")
@@ -377,10 +435,10 @@ Partial Public NotInheritable Class PanelFrm
         Me.Menu_Help_ViewPDF_Referencess = NewMenuItem("Menu_Help_ViewPDF_Referencess")
         Me.Menu_Help_MoreHelp_QuickStart = NewMenuItem("Menu_Help_MoreHelp_QuickStart")
         Me.Menu_Help_MoreHelp_References = NewMenuItem("Menu_Help_MoreHelp_References")
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File, Me.Menu_Run, Me.ViewToolStripMenuItem, Me.Menu_Procedures, Me.Menu_Tools, Me.menuWindow, Me.Menu_Help})
-        Me.Menu_File.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File_New, Me.Menu_File_Open, Me.Menu_File_LoadExample, Me.MenuSeparator1, Me.Menu_File_SaveTemplate, Me.ToolStripMenuItem2, Me.Menu_File_Options, Me.MenuSeparator2, Me.Menu_File_Close, Me.Menu_File_Exit})
-        Me.Menu_Run.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Run_RunProc, Me.Menu_Run_Abort})
-        Me.ViewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_View_ShowHideToolBar, Me.Menu_View_ShowHideProcInfo})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File, Me.ExportMenuItem, Me.ViewToolStripMenuItem, Me.Menu_Procedures, Me.Menu_Tools, Me.menuWindow, Me.HelpMenuItem})
+        Me.Menu_File.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpMenuItem2, Me.FileMenuItem, Me.SecondMenuItem, Me.MenuSeparator1, Me.ViewMenuItem, Me.MenuSeparator2, Me.ToolsMenuItem, Me.ToolStripMenuItem2, Me.EditMenuItem, Me.WindowMenuItem})
+        Me.ExportMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PrintMenuItem, Me.FirstMenuItem})
+        Me.ViewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FifthMenuItem, Me.SixthMenuItem})
         Me.Menu_Procedures.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Means, Me.MenuProportions, Me.MenuCorrelation, Me.Menu_Regression, Me.Menu_Survival, Me.Menu_ROC, Me.MenuVariances, Me.MenuDoe, Me.menuQc, Me.menuMeansSimulation})
         Me.Menu_Means.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Means_OneMean, Me.Menu_Means_TwoMeans, Me.Menu_Means_ManyMeans, Me.Menu_Means_Microarray, Me.Menu_Means_Multivariate, Me.P_288_MixedModels, Me.P_185_WilliamsTest})
         Me.Menu_Means_OneMean.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_109_MeansOneIneqDiffs, Me.P_198_MeansOneIneqSim, Me.P_164_MeansOneIneqExp, Me.P_292_MeansOneIneqMicro, Me.P_187_MeansOnePoisson, Me.P_289_NormalitySim, Me.ToolStripSeparator3, Me.P_204_MeansOneNI, Me.ToolStripSeparator4, Me.P_007_MeansOneCI, Me.P_006_MeansOneCITol, Me.ToolStripSeparator59, Me.P_148_MeansOneNonZeroNullDiffs})
@@ -410,125 +468,123 @@ Partial Public NotInheritable Class PanelFrm
         Me.MenuDoe.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_042_DOERandLists, Me.ToolStripSeparator46, Me.P_029_DOEBIBD, Me.P_034_DOEDOpt, Me.P_035_DOEDesGen, Me.P_028_DOEFF, Me.P_030_DOELatSq, Me.P_031_DOERespSurf, Me.P_032_DOEScreen, Me.P_033_DOETaguchi, Me.P_027_DOETwoLevel})
         Me.menuQc.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_063_QCMeans, Me.P_064_QCVar})
         Me.menuMeansSimulation.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.P_199_SimDataSimulator, Me.toolStripSeparator16, Me.P_198_SimMeansOneIneqDiffs, Me.toolStripSeparator17, Me.P_202_SimMeansTwoIneqDiffs, Me.P_200_SimMeansPairedIneq, Me.toolStripSeparator18, Me.P_203_SimMeansTwoEquivDiffs, Me.P_201_SimMeansPairedEquiv, Me.toolStripSeparator19, Me.P_241_SimOneWayANOVA, Me.toolStripSeparator20, Me.P_242_SimPairwiseMCs, Me.P_243_SimMCsVsCntrl, Me.P_244_SimMultContrasts, Me.P_289_SimNormality})
-        Me.Menu_Tools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Tools_Spreadsheet, Me.ToolStripSeparator47, Me.Menu_Tools_Simulator, Me.Menu_Tools_ChiSquare, Me.Menu_Tools_Means2Sm, Me.Menu_Tools_ORProp, Me.Menu_Tools_SDEstimator, Me.Menu_Tools_SurvivalConversion, Me.Menu_Tools_ProbCalculator, Me.ToolStripSeparator48, Me.Menu_Tools_Macros})
+        Me.Menu_Tools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Tools_Spreadsheet, Me.SecondSeparator, Me.Menu_Tools_Simulator, Me.Menu_Tools_ChiSquare, Me.Menu_Tools_Means2Sm, Me.Menu_Tools_ORProp, Me.Menu_Tools_SDEstimator, Me.Menu_Tools_SurvivalConversion, Me.Menu_Tools_ProbCalculator, Me.ToolStripSeparator48, Me.Menu_Tools_Macros})
         Me.Menu_Tools_Macros.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Tools_Macros_Home, Me.Menu_Tools_Macros_Play})
         Me.menuWindow.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.Menu_Window_Favorites, Me.Menu_Window_Recent, Me.Menu_Window_Separator, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
-        Me.Menu_Help.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_ThisProc, Me.Menu_Help_ThisProcPDF, Me.Menu_Help_ProcWindow, Me.ToolStripMenuItem1, Me.Menu_Help_GuideMe, Me.Menu_Help_LoadExample, Me.ToolStripMenuItem3, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem4, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_ContactUs, Me.Menu_Help_Citation, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.ToolStripMenuItem5, Me.Menu_Help_About})
+        Me.HelpMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_ThisProc, Me.Menu_Help_ThisProcPDF, Me.Menu_Help_ProcWindow, Me.ToolStripMenuItem1, Me.Menu_Help_GuideMe, Me.Menu_Help_LoadExample, Me.ToolStripMenuItem3, Me.Menu_Help_ViewPDF, Me.Menu_Help_MoreHelp, Me.ToolStripMenuItem4, Me.Menu_Help_Support, Me.Menu_Help_Updates, Me.Menu_Help_ContactUs, Me.Menu_Help_Citation, Me.Menu_Help_PurchaseInfo, Me.Menu_Help_SerialNumber, Me.ToolStripMenuItem5, Me.Menu_Help_About})
         Me.Menu_Help_GuideMe.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_GuideMe_Start, Me.Menu_Help_GuideMe_Forward, Me.Menu_Help_GuideMe_Backward})
         Me.Menu_Help_ViewPDF.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_ViewPDF_QuickStart, Me.Menu_Help_ViewPDF_Referencess})
         Me.Menu_Help_MoreHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Help_MoreHelp_QuickStart, Me.Menu_Help_MoreHelp_References})
+        AddHandler Me.FifthMenuItem.Click, AddressOf Me.OnViewToggleClick
+        AddHandler Me.SixthMenuItem.Click, AddressOf Me.OnViewModeClick
 
-        AddHandler Me.Menu_View_ShowHideToolBar.Click, AddressOf Me.OnViewToggleClick
-        AddHandler Me.Menu_View_ShowHideProcInfo.Click, AddressOf Me.OnViewModeClick
-
-        ' Controls. Bars first: the status strip, the menu strip with the tool-bar toggle, the tool
-        ' bar, and the split area that fills the rest.
+        ' The menu bar, with the button that shows and hides the tool bar at its right.
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip() With {.Name = "StatusStrip1"}
         Me.PanelMenuStrip = New Global.Controls.PanelNC() With {.Name = "PanelMenuStrip", .Dock = DockStyle.Top, .Height = 26}
-        Me.HideToolbarButton = New Global.Controls.ButtonNC() With {.Name = "HideToolbarButton", .Dock = DockStyle.Right, .Width = 30, .FlatStyle = FlatStyle.Flat, .Image = Global.Charting.ImageResources.ToggleToolbar1}
-        Me.HideToolbarButton.FlatAppearance.BorderSize = 0
-        AddHandler Me.HideToolbarButton.Click, AddressOf Me.OnToggleButtonClick
-        AddHandler Me.HideToolbarButton.MouseEnter, AddressOf Me.OnToolbar3ImageClick
-        AddHandler Me.HideToolbarButton.MouseLeave, AddressOf Me.OnToolbar1ImageClick
-        AddHandler Me.HideToolbarButton.MouseDown, AddressOf Me.OnToolbar2ImageClick
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Dock = DockStyle.Fill
+        Me.ContentButton = New Global.Controls.ButtonNC() With {.Name = "ContentButton", .Dock = DockStyle.Right, .Width = 30, .FlatStyle = FlatStyle.Flat, .Image = Global.Charting.ImageResources.ToggleToolbar1}
+        Me.ContentButton.FlatAppearance.BorderSize = 0
+        AddHandler Me.ContentButton.Click, AddressOf Me.OnToggleButtonClick
+        AddHandler Me.ContentButton.MouseEnter, AddressOf Me.OnToolbar3ImageClick
+        AddHandler Me.ContentButton.MouseLeave, AddressOf Me.OnToolbar1ImageClick
+        AddHandler Me.ContentButton.MouseDown, AddressOf Me.OnToolbar2ImageClick
         Me.PanelMenuStrip.Controls.Add(Me.MenuStrip1)
-        Me.PanelMenuStrip.Controls.Add(Me.HideToolbarButton)
+        Me.PanelMenuStrip.Controls.Add(Me.ContentButton)
 
-        ' The tool bar and the bar shown in its place while it is hidden.
-        Me.ToolbarPanel = New Global.Controls.PanelNC() With {.Name = "ToolbarPanel", .Dock = DockStyle.Top, .Height = 44}
-        Me.Panel5 = New Global.Controls.PanelNC() With {.Name = "Panel5", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
-        Me.SpacerTop = New Global.Controls.PanelNC() With {.Name = "SpacerTop", .Dock = DockStyle.Top, .Height = 4}
-        Me.Btn_NewTemplate = NewToolbarButton("Btn_NewTemplate", 4, Global.Charting.ImageResources.File_Reset)
-        Me.Btn_OpenTemplate = NewToolbarButton("Btn_OpenTemplate", 44, Nothing)
-        Me.Btn_SaveTemplate = NewToolbarButton("Btn_SaveTemplate", 84, Nothing)
-        Me.Btn_AddtoFavorites = NewToolbarButton("Btn_AddtoFavorites", 124, Global.Charting.ImageResources.Procs_Favorites_Add)
-        Me.RecentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "RecentButton", .Location = New Point(164, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Recent}
-        Me.FavoritesButton = New Global.Controls.DropDownButtonOrange() With {.Name = "FavoritesButton", .Location = New Point(216, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites}
-        Me.CurrentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "CurrentButton", .Location = New Point(268, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Window_Home}
-        Me.Btn_PASSHome = NewToolbarButton("Btn_PASSHome", 324, Global.Charting.ImageResources.Window_Home)
-        Me.Btn_OutputWindow = NewToolbarButton("Btn_OutputWindow", 364, Global.Charting.ImageResources.Window_Output)
-        Me.Btn_OutputCollection = NewToolbarButton("Btn_OutputCollection", 404, Global.Charting.ImageResources.Window_Gallery)
-        Me.Btn_GuideMeBackward = NewToolbarButton("Btn_GuideMeBackward", 452, Nothing)
-        Me.Btn_GuideMe = NewToolbarButton("Btn_GuideMe", 492, Global.Charting.ImageResources.GuideMe)
-        Me.Btn_GuideMeForward = NewToolbarButton("Btn_GuideMeForward", 532, Nothing)
-        Me.Label_GuideMe = New Global.Controls.LabelNC() With {.Name = "Label_GuideMe", .Location = New Point(576, 4), .Size = New Size(260, 36), .TextAlign = ContentAlignment.MiddleLeft}
-        Me.Btn_Help = NewToolbarButton("Btn_Help", 844, Global.Charting.ImageResources.Help_Small)
-        Me.Btn_PDF = NewToolbarButton("Btn_PDF", 884, Global.Charting.ImageResources.HelpPDF_Small)
-        Me.ToolbarPanel.Controls.AddRange(New Control() {Me.Btn_NewTemplate, Me.Btn_OpenTemplate, Me.Btn_SaveTemplate, Me.Btn_AddtoFavorites, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.Btn_PASSHome, Me.Btn_OutputWindow, Me.Btn_OutputCollection, Me.Btn_GuideMeBackward, Me.Btn_GuideMe, Me.Btn_GuideMeForward, Me.Label_GuideMe, Me.Btn_Help, Me.Btn_PDF})
+        ' The tool bar: template buttons at the left, window buttons and the recent, favourite and
+        ' current lists in the middle, help at the right. BottomPanel stands in its place while it
+        ' is hidden.
+        Me.MainPanel = New Global.Controls.PanelNC() With {.Name = "MainPanel", .Dock = DockStyle.Top, .Height = 44}
+        Me.BottomPanel = New Global.Controls.PanelNC() With {.Name = "BottomPanel", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
+        Me.BackButton = NewToolbarButton("BackButton", 4, Global.Charting.ImageResources.File_Reset)
+        Me.OrangeButtonOne = NewToolbarButton("OrangeButtonOne", 44, Nothing)
+        Me.NextButton = NewToolbarButton("NextButton", 84, Nothing)
+        Me.MeansTwoIndGroupSeqSimNIPanelSecond = New Global.Controls.PanelNC() With {.Name = "MeansTwoIndGroupSeqSimNIPanelSecond", .Location = New Point(132, 0), .Size = New Size(160, 44)}
+        Me.RecentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "RecentButton", .Location = New Point(0, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Recent}
+        Me.FavoritesButton = New Global.Controls.DropDownButtonOrange() With {.Name = "FavoritesButton", .Location = New Point(52, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites}
+        Me.CurrentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "CurrentButton", .Location = New Point(104, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites_SendtoFavorites}
+        Me.MeansTwoIndGroupSeqSimNIPanelSecond.Controls.AddRange(New Control() {Me.RecentButton, Me.FavoritesButton, Me.CurrentButton})
+        Me.RunButton = New Global.Controls.ButtonGreen() With {.Name = "RunButton", .Location = New Point(300, 4), .Size = New Size(36, 36), .Image = Global.Charting.ImageResources.Window_Home}
+        Me.StopButton = NewToolbarButton("StopButton", 340, Global.Charting.ImageResources.Window_Output)
+        Me.CalculatorButton = NewToolbarButton("CalculatorButton", 380, Global.Charting.ImageResources.Window_Gallery)
+        Me.HelpButton = NewToolbarButton("HelpButton", 1004, Global.Charting.ImageResources.Help_Small)
+        Me.ResetButton = NewToolbarButton("ResetButton", 1044, Global.Charting.ImageResources.HelpPDF_Small)
+        Me.HelpButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.ResetButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        Me.MainPanel.Controls.AddRange(New Control() {Me.BackButton, Me.OrangeButtonOne, Me.NextButton, Me.MeansTwoIndGroupSeqSimNIPanelSecond, Me.RunButton, Me.StopButton, Me.CalculatorButton, Me.HelpButton, Me.ResetButton})
 
-        ' The split area: the procedure's tabs and fields on the left, its notes on the right.
+        ' The procedure's heading: its title and number, the guide-me buttons, and the help and
+        ' favourite buttons in PanelCurvedNCSix at the right.
+        Me.SidePanel = New Global.Controls.PanelNC() With {.Name = "SidePanel", .Dock = DockStyle.Top, .Height = 48}
+        Me.FourthLabel = New Global.Controls.LabelNC() With {.Name = "FourthLabel", .Location = New Point(6, 4), .AutoSize = True, .Font = New Font(Control.DefaultFont.FontFamily, 11, FontStyle.Bold)}
+        Me.ThirdLabel = New Global.Controls.LabelNC() With {.Name = "ThirdLabel", .Location = New Point(6, 28), .AutoSize = True}
+        Me.CancelButton = NewToolbarButton("CancelButton", 480, Global.Charting.ImageResources.Panel_Collapse_Light)
+        Me.CloseButton = NewToolbarButton("CloseButton", 520, Global.Charting.ImageResources.GuideMe)
+        Me.ApplyButton = NewToolbarButton("ApplyButton", 560, Global.Charting.ImageResources.Panel_Expand_Light)
+        Me.CloseButton.Width = 120
+        Me.ApplyButton.Left = 644
+        Me.PanelCurvedNCSix = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCSix", .Dock = DockStyle.Right, .Width = 140}
+        Me.OrangeButtonTwo = NewToolbarButton("OrangeButtonTwo", 10, Global.Charting.ImageResources.Procs_Favorites_Add)
+        Me.SecondOrangeButton = NewToolbarButton("SecondOrangeButton", 50, Global.Charting.ImageResources.Help_Small)
+        Me.OrangeButton = NewToolbarButton("OrangeButton", 90, Global.Charting.ImageResources.HelpPDF_Small)
+        Me.PanelCurvedNCSix.Controls.AddRange(New Control() {Me.OrangeButtonTwo, Me.SecondOrangeButton, Me.OrangeButton})
+        Me.SidePanel.Controls.AddRange(New Control() {Me.FourthLabel, Me.ThirdLabel, Me.CancelButton, Me.CloseButton, Me.ApplyButton, Me.PanelCurvedNCSix})
+
+        ' The tab column. PanelNCOne takes one curved panel per tab, laid out from the hidden
+        ' template PanelCurvedNCTwo and its button ButtonNCTwo; PanelNCNine is the silver strip
+        ' behind them.
+        Me.Panel_TabSectionBack = New Global.Controls.PanelNC() With {.Name = "Panel_TabSectionBack", .Dock = DockStyle.Left, .Width = 180}
+        Me.PanelNCThirteen = New Global.Controls.PanelNC() With {.Name = "PanelNCThirteen", .Dock = DockStyle.Top, .Height = 24}
+        Me.PanelCurvedNCThree = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCThree", .Location = New Point(0, 24), .Size = New Size(178, 200), .Padding = New Padding(4), .BackColor = Color.Gainsboro, .BackColor2 = Color.Gainsboro}
+        Me.PanelNCOne = New Global.Controls.PanelNC() With {.Name = "PanelNCOne", .Dock = DockStyle.Fill, .BackColor = Color.Transparent}
+        Me.PanelCurvedNCTwo = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCTwo", .Location = New Point(0, 0), .Size = New Size(170, 30), .BackColor = Color.Transparent, .BackColor2 = Color.Transparent, .Visible = False}
+        Me.ButtonNCTwo = New Global.Controls.ButtonNC() With {.Name = "ButtonNCTwo", .Dock = DockStyle.Fill, .FlatStyle = FlatStyle.Flat, .TextAlign = ContentAlignment.MiddleLeft, .BackColor = Color.Transparent}
+        Me.ButtonNCTwo.FlatAppearance.BorderSize = 0
+        Me.PanelCurvedNCTwo.Controls.Add(Me.ButtonNCTwo)
+        Me.PanelNCOne.Controls.Add(Me.PanelCurvedNCTwo)
+        Me.PanelCurvedNCThree.Controls.Add(Me.PanelNCOne)
+        Me.PanelNCNine = New Global.Controls.PanelNC() With {.Name = "PanelNCNine", .Location = New Point(176, 25), .Size = New Size(4, 198), .BackColor = Color.Silver}
+        Me.Panel_TabSectionBack.Controls.AddRange(New Control() {Me.PanelCurvedNCThree, Me.PanelNCNine, Me.PanelNCThirteen})
+
+        ' The split area: the fields of the chosen tab on the left, the notes on the right.
+        ' PanelNCEleven takes one layout panel per tab; the hidden templates above it give the
+        ' fonts of the fields built at run time.
         Me.panel_SplitContainer1 = New System.Windows.Forms.SplitContainer() With {.Name = "panel_SplitContainer1", .Dock = DockStyle.Fill}
+        Me.SplitContainer = Me.panel_SplitContainer1
         Me.panel_SplitContainer1.SuspendLayout()
         AddHandler Me.panel_SplitContainer1.SplitterMoved, AddressOf Me.OnSplitterMoved
-
-        ' Procedure name, number and option above the tabs, with the help buttons at the right.
-        Me.Panel_ProcInfo = New Global.Controls.PanelNC() With {.Name = "Panel_ProcInfo", .Dock = DockStyle.Top, .Height = 48}
-        Me.Label_ProcName = New Global.Controls.LabelNC() With {.Name = "Label_ProcName", .Location = New Point(6, 4), .AutoSize = True, .Font = New Font(Control.DefaultFont.FontFamily, 11, FontStyle.Bold)}
-        Me.Label_ProcNum = New Global.Controls.LabelNC() With {.Name = "Label_ProcNum", .Location = New Point(6, 28), .AutoSize = True}
-        Me.Label_OptNum = New Global.Controls.LabelNC() With {.Name = "Label_OptNum", .Location = New Point(160, 28), .AutoSize = True}
-        Me.PanelCurved45 = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurved45", .Dock = DockStyle.Right, .Width = 84}
-        Me.Panel_Help = New Global.Controls.PanelNC() With {.Name = "Panel_Help", .Dock = DockStyle.Fill, .BackColor = Color.Transparent}
-        Me.Btn_Help2 = NewToolbarButton("Btn_Help2", 4, Global.Charting.ImageResources.Help_Small)
-        Me.Btn_PDF2 = NewToolbarButton("Btn_PDF2", 44, Global.Charting.ImageResources.HelpPDF_Small)
-        Me.Panel_Help.Controls.AddRange(New Control() {Me.Btn_Help2, Me.Btn_PDF2})
-        Me.PanelCurved45.Controls.Add(Me.Panel_Help)
-        Me.Panel_ProcInfo.Controls.AddRange(New Control() {Me.Label_ProcName, Me.Label_ProcNum, Me.Label_OptNum, Me.PanelCurved45})
-
-        ' The tab column: Panel_ProcTabs takes one curved panel per tab, laid out from the hidden
-        ' template tabButtonBackBase with its button tabButtonBase.
-        Me.Panel_TabSectionBack = New Global.Controls.PanelNC() With {.Name = "Panel_TabSectionBack", .Dock = DockStyle.Left, .Width = 180}
-        Me.Panel_WingLineCover = New Global.Controls.PanelNC() With {.Name = "Panel_WingLineCover", .Dock = DockStyle.Top, .Height = 6}
-        Me.PanelCurved_TabsLightGrayBack = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurved_TabsLightGrayBack", .Dock = DockStyle.Top, .Height = 200, .Padding = New Padding(4), .BackColor = Color.Gainsboro, .BackColor2 = Color.Gainsboro}
-        Me.Panel_ProcTabs = New Global.Controls.PanelNC() With {.Name = "Panel_ProcTabs", .Dock = DockStyle.Fill, .BackColor = Color.Transparent}
-        Me.tabButtonBackBase = New Global.Controls.PanelCurvedNC() With {.Name = "tabButtonBackBase", .Location = New Point(0, 0), .Size = New Size(168, 30), .BackColor = Color.Transparent, .BackColor2 = Color.Transparent, .Visible = False}
-        Me.tabButtonBase = New Global.Controls.ButtonNC() With {.Name = "tabButtonBase", .Dock = DockStyle.Fill, .FlatStyle = FlatStyle.Flat, .TextAlign = ContentAlignment.MiddleLeft, .BackColor = Color.Transparent}
-        Me.tabButtonBase.FlatAppearance.BorderSize = 0
-        Me.tabButtonBackBase.Controls.Add(Me.tabButtonBase)
-        Me.Panel_ProcTabs.Controls.Add(Me.tabButtonBackBase)
-        Me.PanelCurved_TabsLightGrayBack.Controls.Add(Me.Panel_ProcTabs)
-        Me.Panel_TabSpacerSilverBase = New Global.Controls.PanelNC() With {.Name = "Panel_TabSpacerSilverBase", .Location = New Point(176, 6), .Size = New Size(4, 200), .BackColor = Color.Silver}
-        Me.Panel_LeftBottom = New Global.Controls.PanelNC() With {.Name = "Panel_LeftBottom", .Dock = DockStyle.Fill}
-        Me.Panel_TabSectionBack.Controls.AddRange(New Control() {Me.Panel_TabSpacerSilverBase, Me.Panel_LeftBottom, Me.PanelCurved_TabsLightGrayBack, Me.Panel_WingLineCover})
-
-        ' The field area: the group heading, procPanelBack that takes one layout panel per tab,
-        ' and the run buttons below. The hidden *Base controls are the templates whose fonts the
-        ' run-time fields copy.
-        Me.Panel_TabControlBack = New Global.Controls.PanelNC() With {.Name = "Panel_TabControlBack", .Dock = DockStyle.Fill}
-        Me.Panel_SpacerWhiteBase = New Global.Controls.PanelNC() With {.Name = "Panel_SpacerWhiteBase", .Dock = DockStyle.Left, .Width = 4, .BackColor = Color.White}
+        Me.PanelCurvedNCFour = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCFour", .Dock = DockStyle.Fill, .BackColor = Color.Gainsboro, .BackColor2 = Color.Gainsboro}
         Me.PanelNC3 = New Global.Controls.PanelNC() With {.Name = "PanelNC3", .Dock = DockStyle.Top, .Height = 24}
-        Me.LabelNC6 = New Global.Controls.LabelNC() With {.Name = "LabelNC6", .Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft, .Font = New Font(Control.DefaultFont, FontStyle.Bold)}
-        Me.PanelNC3.Controls.Add(Me.LabelNC6)
-        Me.procPanelBack = New Global.Controls.PanelNC() With {.Name = "procPanelBack", .Dock = DockStyle.Fill, .BackColor = Color.White}
-        Me.labelBase = New Global.Controls.LabelNC() With {.Name = "labelBase", .Visible = False}
-        Me.textBoxBase = New Global.Controls.TextBoxNC() With {.Name = "textBoxBase", .Visible = False}
-        Me.comboBoxBase = New Global.Controls.ComboBoxNC() With {.Name = "comboBoxBase", .Visible = False}
-        Me.buttonBase = New Global.Controls.ButtonNC() With {.Name = "buttonBase", .Visible = False}
-        Me.listBoxBase = New Global.Controls.ListBoxNC() With {.Name = "listBoxBase", .Visible = False}
-        Me.checkBoxBase = New Global.Controls.CheckBoxNC() With {.Name = "checkBoxBase", .Visible = False}
-        Me.pictureBoxBase = New Global.Controls.PictureBoxNC() With {.Name = "pictureBoxBase", .Visible = False}
-        Me.procPanelBack.Controls.AddRange(New Control() {Me.labelBase, Me.textBoxBase, Me.comboBoxBase, Me.buttonBase, Me.listBoxBase, Me.checkBoxBase, Me.pictureBoxBase})
+        Me.LabelNCTwo = New Global.Controls.LabelNC() With {.Name = "LabelNCTwo", .Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft, .Font = New Font(Control.DefaultFont, FontStyle.Bold)}
+        Me.PanelNC3.Controls.Add(Me.LabelNCTwo)
+        Me.PanelNCEleven = New Global.Controls.PanelNC() With {.Name = "PanelNCEleven", .Dock = DockStyle.Fill, .BackColor = Color.White}
+        Me.LabelNCOne = New Global.Controls.LabelNC() With {.Name = "LabelNCOne", .Visible = False}
+        Me.TextBoxNC = New Global.Controls.TextBoxNC() With {.Name = "TextBoxNC", .Visible = False}
+        Me.ComboBoxNC = New Global.Controls.ComboBoxNC() With {.Name = "ComboBoxNC", .Visible = False}
+        Me.ButtonNCOne = New Global.Controls.ButtonNC() With {.Name = "ButtonNCOne", .Visible = False}
+        Me.CheckBoxNC = New Global.Controls.CheckBoxNC() With {.Name = "CheckBoxNC", .Visible = False}
+        Me.PictureBoxNC = New Global.Controls.PictureBoxNC() With {.Name = "PictureBoxNC", .Visible = False}
+        Me.PanelNCEleven.Controls.AddRange(New Control() {Me.LabelNCOne, Me.TextBoxNC, Me.ComboBoxNC, Me.ButtonNCOne, Me.CheckBoxNC, Me.PictureBoxNC})
         Me.Panel_RunButton = New Global.Controls.PanelNC() With {.Name = "Panel_RunButton", .Dock = DockStyle.Bottom, .Height = 44}
-        Me.Btn_Run = New Global.Controls.ButtonGreen() With {.Name = "Btn_Run", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.ForestGreen, .ForeColor = Color.White}
-        Me.Btn_Abort = New Global.Controls.ButtonRed() With {.Name = "Btn_Abort", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.Firebrick, .ForeColor = Color.White, .Visible = False}
-        Me.Panel_RunButton.Controls.AddRange(New Control() {Me.Btn_Run, Me.Btn_Abort})
-        Me.Panel_TabControlBack.Controls.AddRange(New Control() {Me.procPanelBack, Me.PanelNC3, Me.Panel_RunButton, Me.Panel_SpacerWhiteBase})
-        Me.panel_SplitContainer1.Panel1.Controls.AddRange(New Control() {Me.Panel_TabControlBack, Me.Panel_TabSectionBack, Me.Panel_ProcInfo})
-
-        ' The notes of the procedure.
+        Me.GreenButton = New Global.Controls.ButtonGreen() With {.Name = "GreenButton", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.ForestGreen, .ForeColor = Color.White}
+        Me.RedButton = New Global.Controls.ButtonRed() With {.Name = "RedButton", .Location = New Point(8, 6), .Size = New Size(120, 32), .BackColor = Color.Firebrick, .ForeColor = Color.White, .Visible = False}
+        Me.Panel_RunButton.Controls.AddRange(New Control() {Me.GreenButton, Me.RedButton})
+        Me.PanelCurvedNCFour.Controls.AddRange(New Control() {Me.PanelNCEleven, Me.PanelNC3, Me.Panel_RunButton})
+        Me.panel_SplitContainer1.Panel1.Controls.Add(Me.PanelCurvedNCFour)
         Me.Panel_NotesBack = New Global.Controls.PanelCurvedNC() With {.Name = "Panel_NotesBack", .Dock = DockStyle.Fill, .Padding = New Padding(6)}
         Me.RichTextBox_Notes = New System.Windows.Forms.RichTextBox() With {.Name = "RichTextBox_Notes", .Dock = DockStyle.Fill, .ReadOnly = True, .BorderStyle = BorderStyle.None, .BackColor = Color.White}
         Me.Panel_NotesBack.Controls.Add(Me.RichTextBox_Notes)
         Me.panel_SplitContainer1.Panel2.Controls.Add(Me.Panel_NotesBack)
 
-        ' The form.
+        ' The form. Controls docked later sit nearer the edge.
         Me.AutoScaleMode = AutoScaleMode.None
         Me.ClientSize = New Size(1090, 820)
         Me.Controls.Add(Me.panel_SplitContainer1)
-        Me.Controls.Add(Me.Panel5)
-        Me.Controls.Add(Me.ToolbarPanel)
-        Me.Controls.Add(Me.SpacerTop)
+        Me.Controls.Add(Me.Panel_TabSectionBack)
+        Me.Controls.Add(Me.SidePanel)
+        Me.Controls.Add(Me.BottomPanel)
+        Me.Controls.Add(Me.MainPanel)
         Me.Controls.Add(Me.PanelMenuStrip)
         Me.Controls.Add(Me.StatusStrip1)
         Me.MainMenuStrip = Me.MenuStrip1
@@ -538,8 +594,8 @@ Partial Public NotInheritable Class PanelFrm
         Me.PerformLayout()
     End Sub
 
-    ''' <summary>A menu item whose name is its field's name; the name stands as its text until the
-    ''' program sets one.</summary>
+    ''' <summary>A menu item named as its field; the name stands as its text until the program sets
+    ''' one.</summary>
     Private Shared Function NewMenuItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
         Return New System.Windows.Forms.ToolStripMenuItem(name) With {.Name = name}
     End Function
@@ -552,9 +608,12 @@ Partial Public NotInheritable Class PanelFrm
         Return item
     End Function
 
-    ''' <summary>A square orange tool-bar button at the given left edge.</summary>
+    ''' <summary>A square orange button at the given left edge, showing the image, or its name while
+    ''' it has none.</summary>
     Private Shared Function NewToolbarButton(ByVal name As String, ByVal left As Integer, ByVal image As System.Drawing.Image) As Global.Controls.ButtonOrange
-        Return New Global.Controls.ButtonOrange() With {.Name = name, .Location = New Point(left, 4), .Size = New Size(36, 36), .Image = image}
+        Dim button As New Global.Controls.ButtonOrange() With {.Name = name, .Location = New Point(left, 4), .Size = New Size(36, 36), .Image = image}
+        If image Is Nothing Then button.Text = name
+        Return button
     End Function
 
 End Class
