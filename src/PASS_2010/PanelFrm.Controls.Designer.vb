@@ -504,6 +504,9 @@ Partial Public NotInheritable Class PanelFrm
         Me.RecentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "RecentButton", .Location = New Point(0, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Recent}
         Me.FavoritesButton = New Global.Controls.DropDownButtonOrange() With {.Name = "FavoritesButton", .Location = New Point(52, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites}
         Me.CurrentButton = New Global.Controls.DropDownButtonOrange() With {.Name = "CurrentButton", .Location = New Point(104, 4), .Size = New Size(48, 36), .Image = Global.Charting.ImageResources.Procs_Favorites_SendtoFavorites}
+        AddHandler Me.RecentButton.ButtonClicked, AddressOf Global.Charting.MenuCommands.RecentListSelected
+        AddHandler Me.FavoritesButton.ButtonClicked, AddressOf Global.Charting.MenuCommands.FavoritesListSelected
+        AddHandler Me.CurrentButton.ButtonClicked, AddressOf Global.Charting.MenuCommands.CurrentsListSelected
         Me.MeansTwoIndGroupSeqSimNIPanelSecond.Controls.AddRange(New Control() {Me.RecentButton, Me.FavoritesButton, Me.CurrentButton})
         Me.RunButton = New Global.Controls.ButtonGreen() With {.Name = "RunButton", .Location = New Point(300, 4), .Size = New Size(36, 36), .Image = Global.Charting.ImageResources.Window_Home}
         Me.StopButton = NewToolbarButton("StopButton", 340, Global.Charting.ImageResources.Window_Output)
