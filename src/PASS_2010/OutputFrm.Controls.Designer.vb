@@ -255,7 +255,7 @@ Partial Public NotInheritable Class OutputFrm
 
         ' The tool bar. ArrangeControls hides what comes too near the help buttons at its right;
         ' NavPanel stands in its place while it is hidden.
-        Me.PrimaryPanel = New Global.Controls.PanelNC() With {.Name = "PrimaryPanel", .Dock = DockStyle.Top, .Height = 44}
+        Me.PrimaryPanel = New Global.Controls.PanelNC() With {.Name = "PrimaryPanel", .Dock = DockStyle.Top, .Size = New Size(1000, 44)}
         Me.NavPanel = New Global.Controls.PanelNC() With {.Name = "NavPanel", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
         Me.FirstButton = NewToolbarButton("FirstButton", 4, Global.Charting.ImageResources.OutputIcon.ToBitmap())
         Me.SecondButton2 = NewToolbarButton("SecondButton2", 44, Global.Charting.ImageResources.File_Print)
@@ -321,7 +321,7 @@ Partial Public NotInheritable Class OutputFrm
         ' The navigation tree on the left, under its heading with the tree buttons; the ruler and
         ' the text control on the right, beside ButtonPanel, the strip that shows the tree button
         ' and the logo while the tree is hidden.
-        Me.MainSplitContainer = New System.Windows.Forms.SplitContainer() With {.Name = "MainSplitContainer", .Dock = DockStyle.Fill, .SplitterDistance = 220}
+        Me.MainSplitContainer = New System.Windows.Forms.SplitContainer() With {.Name = "MainSplitContainer", .Dock = DockStyle.Fill, .Size = New Size(1000, 600), .FixedPanel = FixedPanel.Panel1, .SplitterDistance = 220}
         Me.MainSplitContainer.SuspendLayout()
         AddHandler Me.MainSplitContainer.SplitterMoved, AddressOf Me.OnSplitterMoved
         Me.PanelNavPane = New Global.Controls.PanelNC() With {.Name = "PanelNavPane", .Dock = DockStyle.Top, .Height = 34}

@@ -495,7 +495,7 @@ Partial Public NotInheritable Class PanelFrm
         ' The tool bar: template buttons at the left, window buttons and the recent, favourite and
         ' current lists in the middle, help at the right. BottomPanel stands in its place while it
         ' is hidden.
-        Me.MainPanel = New Global.Controls.PanelNC() With {.Name = "MainPanel", .Dock = DockStyle.Top, .Height = 44}
+        Me.MainPanel = New Global.Controls.PanelNC() With {.Name = "MainPanel", .Dock = DockStyle.Top, .Size = New Size(1090, 44)}
         Me.BottomPanel = New Global.Controls.PanelNC() With {.Name = "BottomPanel", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
         Me.BackButton = NewToolbarButton("BackButton", 4, Global.Charting.ImageResources.File_Reset)
         Me.OrangeButtonOne = NewToolbarButton("OrangeButtonOne", 44, Nothing)
