@@ -45,7 +45,7 @@ Partial Public Class PassFrm
         ReDim ButtonCats(0)
 
         'Display the User Message type
-        DirectCast(GetLabel19(), Label).Text = ThisCategory.Caption & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
+        DirectCast(Label19, Label).Text = ThisCategory.Caption & " - " & (ThisCategory.ShortPrompts.Length - 1) & " questions"
 
         Dim i As Integer
 
@@ -91,7 +91,7 @@ Partial Public Class PassFrm
             End If
         End If
         ' Shown even when IndexC is empty, which leaves strMsg unchanged.
-        DirectCast(GetButtonNine(), Control).Visible = True
+        DirectCast(ButtonNine, Control).Visible = True
     End Sub
 
     Private Sub BuildTitleText(ByRef strMsg As String)

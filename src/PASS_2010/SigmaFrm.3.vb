@@ -20,38 +20,38 @@ Partial Public NotInheritable Class SigmaFrm
     Private Sub frmPass11_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
         '----Testing Edit Mode - Toolbar showing or not
-        If GetDataSpread().EditMode = True Then
+        If DataSpread.EditMode = True Then
             ' In edit mode the redo item, export item and second separator are hidden and the
             ' print item reads "Undo". Exit Sub leaves the print item's Enabled state as it was.
-            GetExportMenuItem().Visible = False
+            ExportMenuItem.Visible = False
 
-            GetPrintMenuItem().Text = "Undo"
-            GetRedoMenuItem().Visible = False
-            GetSecondSeparator().Visible = False
+            PrintMenuItem.Text = "Undo"
+            RedoMenuItem.Visible = False
+            SecondSeparator.Visible = False
             Exit Sub
         Else
-            GetRedoMenuItem().Visible = True
-            GetExportMenuItem().Visible = True
-            GetSecondSeparator().Visible = True
+            RedoMenuItem.Visible = True
+            ExportMenuItem.Visible = True
+            SecondSeparator.Visible = True
 
             ' This caption differs from the edit-mode one only by a trailing space.
-            GetPrintMenuItem().Text = "Undo "
+            PrintMenuItem.Text = "Undo "
 
             '----Checking to see if there is anything in the undo buffer -----
-            If GetDataSpread().UndoManager.CanUndo Then
+            If DataSpread.UndoManager.CanUndo Then
 
                 ' The print item is enabled only when CanUndo reports something to undo.
-                GetPrintMenuItem().Enabled = True
+                PrintMenuItem.Enabled = True
             Else
-                GetPrintMenuItem().Enabled = False
+                PrintMenuItem.Enabled = False
             End If
 
             '----Checking to see if there is anything in the redo buffer -----
-            If GetDataSpread().UndoManager.CanRedo Then
+            If DataSpread.UndoManager.CanRedo Then
                 ' The export item follows CanRedo in the same way.
-                GetExportMenuItem().Enabled = True
+                ExportMenuItem.Enabled = True
             Else
-                GetExportMenuItem().Enabled = False
+                ExportMenuItem.Enabled = False
             End If
         End If
     End Sub
@@ -64,18 +64,18 @@ Partial Public NotInheritable Class SigmaFrm
         ' recalculation.
         _isBusy = True 'This flag is telling us to ignore changes made by the program
 
-        Call GetDataSheet().Reset() ' clear screen
+        Call DataSheet.Reset() ' clear screen
 
         '-- format grid
-        Dim spread As FarPoint.Win.Spread.FpSpread = GetDataSpread()
+        Dim spread As FarPoint.Win.Spread.FpSpread = DataSpread
         ' Order matters: the grid is cleared of undo and redo history, formatted and written back
         ' before _isBusy is released.
         Call SpreadHelpers.ClearUndoRedo(spread)
-        Call SetDataSpread(spread)
-        Dim sheet As FarPoint.Win.Spread.SheetView = GetDataSheet()
+        DataSpread = spread
+        Dim sheet As FarPoint.Win.Spread.SheetView = DataSheet
         Call Init_xfpGrid1(sheet)
-        Call SetDataSheet(sheet)
-        Call GetDataSpread().Focus()
+        DataSheet = sheet
+        Call DataSpread.Focus()
 
         ' _isBusy must be False again here, or optLevCombo2 ignores every later user change.
         _isBusy = False 'Set this back to false so program will accept user changes
@@ -134,13 +134,13 @@ Partial Public NotInheritable Class SigmaFrm
         ' per switch.
         If opt.Checked Then
             Select Case opt.Name
-                Case GetPrimaryRadio().Name
+                Case PrimaryRadio.Name
 
-                    GetCaptionLabel().Text = "Changed Value"
+                    CaptionLabel.Text = "Changed Value"
 
-                Case GetSecondaryRadio().Name
+                Case SecondaryRadio.Name
 
-                    GetCaptionLabel().Text = "Re-entry Value"
+                    CaptionLabel.Text = "Re-entry Value"
             End Select
             ' The calculation runs even when the name matches neither case.
             Call RunCalculation(CalcMode.Full)
@@ -164,24 +164,24 @@ Partial Public NotInheritable Class SigmaFrm
             ' calculation runs.
             _isBusy = True
             Select Case opt.Name
-                Case GetRadioButtonNc1().Name
-                    GetLabelNc3().Text = "Level 11 Value"
-                    GetLabelNc2().Text = StringTable5.GetResourceId(296121)
-                    GetLabelNc1().Text = StringTable5.GetResourceId(296160)
+                Case RadioButtonNc1.Name
+                    labelNC3.Text = "Level 11 Value"
+                    labelNC2.Text = StringTable5.GetResourceId(296121)
+                    labelNC1.Text = StringTable5.GetResourceId(296160)
                     ' Nc1 shows _outputText and _helpText, while Nc2 shows _inputText and
                     ' _notesText.
-                    GetTextBoxNc3().Text = _outputText
-                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291944)
-                    GetTextBoxNc2().Text = _helpText
-                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296223)
-                Case GetRadioButtonNc2().Name
-                    GetLabelNc3().Text = "Level 12 Value"
-                    GetLabelNc2().Text = StringTable5.GetResourceId(291860)
-                    GetLabelNc1().Text = StringTable5.GetResourceId(290289)
-                    GetTextBoxNc3().Text = _inputText
-                    GetTextBoxNc3().Tag = StringTable5.GetResourceId(291980)
-                    GetTextBoxNc2().Text = _notesText
-                    GetTextBoxNc2().Tag = StringTable5.GetResourceId(296267)
+                    TextBoxNc3.Text = _outputText
+                    TextBoxNc3.Tag = StringTable5.GetResourceId(291944)
+                    TextBoxNc2.Text = _helpText
+                    TextBoxNc2.Tag = StringTable5.GetResourceId(296223)
+                Case RadioButtonNc2.Name
+                    labelNC3.Text = "Level 12 Value"
+                    labelNC2.Text = StringTable5.GetResourceId(291860)
+                    labelNC1.Text = StringTable5.GetResourceId(290289)
+                    TextBoxNc3.Text = _inputText
+                    TextBoxNc3.Tag = StringTable5.GetResourceId(291980)
+                    TextBoxNc2.Text = _notesText
+                    TextBoxNc2.Tag = StringTable5.GetResourceId(296267)
             End Select
             _isBusy = False
             Call RunCalculation(CalcMode.Levels)
