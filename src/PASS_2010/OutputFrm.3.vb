@@ -121,7 +121,7 @@ Partial Public NotInheritable Class OutputFrm
 
 			Dim primaryPanel As Panel = Me.PrimaryPanel
 			ScreenLayoutHelper.ApplyPanelBackground(primaryPanel)
-			PrimaryPanel = DirectCast(primaryPanel, PanelNC)
+			Me.PrimaryPanel = DirectCast(primaryPanel, PanelNC)
 			Me.PrimaryPanel.Refresh()
 			For Each c As Control In Me.SecondaryPanel.Controls
 				If Not (c Is Me.Label) Then

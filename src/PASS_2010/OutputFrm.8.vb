@@ -139,7 +139,7 @@ Partial Public Class OutputFrm
         Select Case clickedItem.Name
             Case SixthMenuItem.Name
                 Call textControl1.Focus()
-                textControl1.InputPosition = New InputPosition(CInt(GetNavigationTree().SelectedNode.Tag))
+                textControl1.InputPosition = New InputPosition(CInt(NavigationTree.SelectedNode.Tag))
                 Application.DoEvents()
                 If textControl1.Pages > 1 Then
                     textControl1.ScrollLocation = New Point(-700, textControl1.InputPosition.Location.Y - 800 \ 2)
@@ -221,13 +221,13 @@ Partial Public Class OutputFrm
             Case 1 'If selected node is actual input field
                 ' The last top-level node runs to the end of the document. Lines is indexed from 1
                 ' to Count.
-                If GetNavigationTree().Nodes.Count - 1 = GetNavigationTree().SelectedNode.Index Then
+                If NavigationTree.Nodes.Count - 1 = NavigationTree.SelectedNode.Index Then
                     j = textControl1.Lines(textControl1.Lines.Count).Start + textControl1.Lines(textControl1.Lines.Count).Length
                 Else
 
                     ' The selection ends at the start of the line holding the next top-level node,
                     ' so that line is excluded.
-                    textControl1.InputPosition = New InputPosition(CInt(GetNavigationTree().Nodes(GetNavigationTree().SelectedNode.Index + 1).Tag) - 1)
+                    textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
                     Do While textControl1.InputPosition.Line = ii
@@ -241,11 +241,11 @@ Partial Public Class OutputFrm
                 ' The last child of a parent ends where the next top-level node begins, or at the
                 ' document end if the parent is the last top-level node. Other children end at
                 ' their next sibling.
-                If GetNavigationTree().SelectedNode.Parent.Nodes.Count - 1 = GetNavigationTree().SelectedNode.Index Then
-                    If GetNavigationTree().Nodes.Count - 1 = GetNavigationTree().SelectedNode.Parent.Index Then
+                If NavigationTree.SelectedNode.Parent.Nodes.Count - 1 = NavigationTree.SelectedNode.Index Then
+                    If NavigationTree.Nodes.Count - 1 = NavigationTree.SelectedNode.Parent.Index Then
                         j = textControl1.Lines(textControl1.Lines.Count).Start + textControl1.Lines(textControl1.Lines.Count).Length
                     Else
-                        textControl1.InputPosition = New InputPosition(CInt(GetNavigationTree().Nodes(GetNavigationTree().SelectedNode.Parent.Index + 1).Tag) - 1)
+                        textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Parent.Index + 1).Tag) - 1)
                         ii = textControl1.InputPosition.Line
                         'Loop through the contents of the input field, until find the end of the line above the start of next field
                         Do While textControl1.InputPosition.Line = ii
@@ -255,7 +255,7 @@ Partial Public Class OutputFrm
                         j = textControl1.InputPosition.TextPosition + 1
                     End If
                 Else
-                    textControl1.InputPosition = New InputPosition(CInt(GetNavigationTree().SelectedNode.Parent.Nodes(GetNavigationTree().SelectedNode.Index + 1).Tag) - 1)
+                    textControl1.InputPosition = New InputPosition(CInt(NavigationTree.SelectedNode.Parent.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
                     Do While textControl1.InputPosition.Line = ii

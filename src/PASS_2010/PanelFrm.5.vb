@@ -47,7 +47,7 @@ Partial Public NotInheritable Class PanelFrm
 
     Private Sub HideOverlappingControls()
         Dim ctrl As Control
-        For Each ctrl In MainPanel.Controls
+        For Each ctrl In Me.MainPanel.Controls
             ' Reset, Help and this panel are skipped, so their visibility is never changed here.
             If ctrl IsNot ResetButton And ctrl IsNot HelpButton And ctrl IsNot MeansTwoIndGroupSeqSimNIPanelSecond Then
                 If ctrl IsNot NextButton And ctrl IsNot OrangeButtonOne And ctrl IsNot BackButton Then
@@ -73,10 +73,10 @@ Partial Public NotInheritable Class PanelFrm
             End If
 
         Next
-        Dim mainPanel As Panel = MainPanel
+        Dim mainPanel As Panel = Me.MainPanel
         ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
-        MainPanel = CType(mainPanel, Global.Controls.PanelNC)
-        MainPanel.Refresh()
+        Me.MainPanel = CType(mainPanel, Global.Controls.PanelNC)
+        Me.MainPanel.Refresh()
 
     End Sub
 

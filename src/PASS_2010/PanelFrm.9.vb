@@ -11,7 +11,7 @@ Partial Public Class PanelFrm
 
     Private Sub InitializeTabButtons()
         ' Must change mouse events on all containers so that the menubar responds like normal
-        For Each Btn As Control In MainPanel.Controls
+        For Each Btn As Control In Me.MainPanel.Controls
             If TypeOf Btn Is Button Then
                 AddHandler Btn.Click, AddressOf Me.OnToolbarButtonClick
 
@@ -51,11 +51,11 @@ Partial Public Class PanelFrm
         AddHandler ApplyButton.Click, AddressOf Me.OnToolbarButtonClick
         AddHandler CancelButton.Click, AddressOf Me.OnToolbarButtonClick
 
-        Dim mainPanel As Panel = MainPanel
+        Dim mainPanel As Panel = Me.MainPanel
         ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
         ' The panel is written back after its background is applied, as SwitchPanelMode does when
         ' the panel is shown again.
-        MainPanel = CType(mainPanel, PanelNC)
+        Me.MainPanel = CType(mainPanel, PanelNC)
     End Sub
 
     Private Sub OnToolbarButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -144,16 +144,16 @@ Partial Public Class PanelFrm
     Private Sub SwitchPanelMode(ByVal state As Boolean)
         If state = True Then
             BottomPanel.Visible = False
-            MainPanel.Visible = True
+            Me.MainPanel.Visible = True
             _isClosing = True
 
 
             ' The menu text is the single source for the pin state. The tooltip below is copied
             ' from it.
             FifthMenuItem.Text = StringTable5.GetResourceId(93049) 'make pin show the correct state
-            Dim mainPanel As Panel = MainPanel
+            Dim mainPanel As Panel = Me.MainPanel
             ScreenLayoutHelper.ApplyPanelBackground(mainPanel)
-            MainPanel = CType(mainPanel, PanelNC)
+            Me.MainPanel = CType(mainPanel, PanelNC)
         Else
             MainPanel.Visible = False
             BottomPanel.Visible = True
@@ -166,9 +166,9 @@ Partial Public Class PanelFrm
         ' The tooltip is rebuilt after the text change so the toggle button's tip matches the menu
         ' item.
         Dim mainToolTip As ToolTip = ToolTipMain
-        Dim contentButton As Control = ContentButton
+        Dim contentButton As Control = Me.ContentButton
         ToolTipStyler.SetTipTextSafely(mainToolTip, contentButton, FifthMenuItem.Text)
-        ContentButton = CType(contentButton, ButtonNC)
+        Me.ContentButton = CType(contentButton, ButtonNC)
         ToolTipMain = mainToolTip
 
     End Sub
