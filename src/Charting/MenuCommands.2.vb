@@ -72,9 +72,8 @@ Partial Friend Module MenuCommands
         Dim m() As String
 
         g = TextUtilities.SplitByAnyChar(h, "_", m)
-        ' The form number is the second piece of the item name split at "_", 109 in P_109_X. A name
-        ' with fewer pieces throws IndexOutOfRangeException, and a non-numeric piece throws
-        ' InvalidCastException.
+        ' The form number is the second piece of the item name split at "_". A name with fewer pieces
+        ' throws IndexOutOfRangeException, and a non-numeric piece throws InvalidCastException.
         Dim i As Integer = CType(m(2), Integer)
         PanelModule.OpenSelectedForm(i)
     End Sub
