@@ -829,10 +829,10 @@ Partial Module ExactOddsMath
 
             Case 17
 
-                pTerms.Cells.Kappa = XA(1)
-                pTerms.Cells.Nu = XA(2)
-                pTerms.Cells.Lambda = XA(3)
-                pTerms.Cells.Xi = XA(4)
+                pTerms.Parameters.Kappa = XA(1)
+                pTerms.Parameters.Nu = XA(2)
+                pTerms.Parameters.Lambda = XA(3)
+                pTerms.Parameters.Xi = XA(4)
                 pTerms.Flag = CInt(XA(5))
                 pTerms.Gain = XA(6)
                 pTerms.Threshold = X
@@ -841,10 +841,10 @@ Partial Module ExactOddsMath
 
             Case 18
 
-                pTerms.Cells.Kappa = XA(1)
-                pTerms.Cells.Nu = XA(2)
-                pTerms.Cells.Lambda = XA(3)
-                pTerms.Cells.Xi = XA(4)
+                pTerms.Parameters.Kappa = XA(1)
+                pTerms.Parameters.Nu = XA(2)
+                pTerms.Parameters.Lambda = XA(3)
+                pTerms.Parameters.Xi = XA(4)
                 pTerms.Flag = CInt(XA(5))
                 pTerms.Gain = XA(6)
                 pTerms.UpperLimit = X
@@ -1254,9 +1254,9 @@ Partial Module ExactOddsMath
                 ' Dividing by StdDev1 turns the density at the standardised argument into one in
                 ' X's own units. The second factor is the normal upper-tail mass beyond X.
                 ' DensityType values other than 1, 2 and 3 give 0.
-                pDensity = SpecialFunctions2.NormalDensityScaled((pParams.Mean1 - X) / pParams.StdDev1, 0, 1)
+                pDensity = SpecialFunctions2.NormalDensityScaled((pParams.Mean - X) / pParams.StdDev, 0, 1)
                 pCdf = SpecialFunctions2.NormalCdf((pParams.Mean2 - X) / pParams.StdDev2)
-                pValue = pDensity * pCdf / pParams.StdDev1
+                pValue = pDensity * pCdf / pParams.StdDev
         End Select
 
         EvaluateIntegrand = pValue
@@ -1341,16 +1341,16 @@ Partial Module ExactOddsMath
         Dim X As Double
 
         If n = 1 Then
-            pFunc = EvaluateIntegrand((pParams.LowerLimit + pParams.UpperLimit) / 2, pParams)
-            s = (pParams.UpperLimit - pParams.LowerLimit) * pFunc
+            pFunc = EvaluateIntegrand((pParams.Low + pParams.High) / 2, pParams)
+            s = (pParams.High - pParams.Low) * pFunc
         Else
             it = CInt(3 ^ (n - 2))
             tnm = it
-            del = (pParams.UpperLimit - pParams.LowerLimit) / (3 * tnm)
+            del = (pParams.High - pParams.Low) / (3 * tnm)
             ddel = del + del
             ' The new points sit at del/2 and del/2 + 2·del within each group of three. At n = 2
             ' these are a + (b−a)/6 and a + 5(b−a)/6.
-            X = pParams.LowerLimit + del / 2
+            X = pParams.Low + del / 2
             pSum = 0
             For j = 1 To it
                 pFunc = EvaluateIntegrand(X, pParams)
@@ -1360,7 +1360,7 @@ Partial Module ExactOddsMath
                 pSum = pSum + pFunc
                 X = X + del
             Next j
-            s = (s + (pParams.UpperLimit - pParams.LowerLimit) * pSum / tnm) / 3
+            s = (s + (pParams.High - pParams.Low) * pSum / tnm) / 3
         End If
     End Sub
 End Module

@@ -212,15 +212,15 @@ Module TestSetupRoutines
                     .LinearDetail.NCols = mdl.NumXs
                     ' X is sized from Nrows and NCols, so both must be set first. The ReDim starts
                     ' every entry of X at zero.
-                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.X(.LinearDetail.Nrows, .LinearDetail.NCols)
+                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.XMatrix(.LinearDetail.Nrows, .LinearDetail.NCols)
                     For levelIndex = 2 To numLevels1
                         rowNo = levelIndex - 1
                         dfIndex = 1
-                        dfNo = mdl.Terms(termNo).df(dfIndex)
+                        dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                         one = 1
                         TermTestBuilder.AddScaledRow(plusOne, rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                         dfIndex = levelIndex
-                        dfNo = mdl.Terms(termNo).df(dfIndex)
+                        dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                         one = 1
                         TermTestBuilder.AddScaledRow(minusOne, rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                     Next levelIndex
@@ -249,7 +249,7 @@ Module TestSetupRoutines
                 With mdl.Terms(termNo).Test(testNo, comboNo)
                     .LinearDetail.Nrows = numRows
                     .LinearDetail.NCols = mdl.NumXs
-                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.X(.LinearDetail.Nrows, .LinearDetail.NCols)
+                    ReDim mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail.XMatrix(.LinearDetail.Nrows, .LinearDetail.NCols)
                     '
                     '  Load C' into the linear detail of the test
                     '
@@ -258,7 +258,7 @@ Module TestSetupRoutines
                         ' dfIndex-th degree of freedom. So df must list the cells in that same
                         ' order, and numDF must equal numCols.
                         For dfIndex = 1 To numDF
-                            dfNo = mdl.Terms(termNo).df(dfIndex)
+                            dfNo = mdl.Terms(termNo).DegreesOfFreedom(dfIndex)
                             one = 1
                             TermTestBuilder.AddScaledRow(contrast(rowNo, dfIndex), rowNo, one, mdl.Terms(termNo).Test(testNo, comboNo).LinearDetail, mdl.DegreesOfFreedom(dfNo).LSMean(comboNo).LinearDetail)
                         Next dfIndex
@@ -344,10 +344,10 @@ Module TestSetupRoutines
                                 RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                             End With
                             capFlag = 0
-                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(baseId)))
+                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(baseId)))
 
                             capFlag = 0
-                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
 
                             mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                             ' The ReDim zeroes every weight, so only the base (+1) and the
@@ -371,7 +371,7 @@ Module TestSetupRoutines
                         testNo = testNo + 1
                         firstName = "base"
                         capFlag = 0
-                        secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                        secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
                         mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                         ReDim contrast(mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar))
                         For levelIndex = 1 To mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar)
@@ -392,10 +392,10 @@ Module TestSetupRoutines
                         For level2 = level1 + 1 To mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar)
                             testNo = testNo + 1
                             capFlag = 0
-                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level1)))
+                            firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level1)))
 
                             capFlag = 0
-                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId).MxM.Class_Item.Cat(level2)))
+                            secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId).MxM.Class_Item.Cat(level2)))
 
                             mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = caseName & ", " & firstName & " - " & secondName
                             ReDim contrast(mxm.MdlF.Terms(termNo).TestInfo.NumLevels(testVar))
@@ -483,7 +483,7 @@ Module TestSetupRoutines
                 testVar2 = .TestInfo.Variable2
                 varId1 = .TestInfo.VarId(testVar1)
                 varId2 = .TestInfo.VarId(testVar2)
-                varName1 = mxm.MR.Model.Vars(varId1).VarName
+                varName1 = mxm.MR.ModelKind.Vars(varId1).VarName
                 numLevels2 = .TestInfo.NumLevels(testVar2)
 
                 ' The first variable's tests are repeated for every level of the second, so every
@@ -492,8 +492,8 @@ Module TestSetupRoutines
                 ' variable's levels.
                 For level2 = 1 To .TestInfo.NumLevels(testVar2)
                     .TestInfo.Level2 = level2
-                    whereText = mxm.MR.Model.Vars(varId2).VarName _
-                        & " = " & mxm.MR.Model.Vars(varId2).MxM.Class_Item.Cat(level2)
+                    whereText = mxm.MR.ModelKind.Vars(varId2).VarName _
+                        & " = " & mxm.MR.ModelKind.Vars(varId2).MxM.Class_Item.Cat(level2)
                     Select Case .TestInfo.CType_Renamed(testVar1)
                         Case 0, 1, 2, 3, 4
                             '
@@ -514,7 +514,7 @@ Module TestSetupRoutines
                                     firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MdlF.Vars(varId1).MxM.Class_Item.Cat(.TestInfo.BaseId(testVar1))))
 
                                     capFlag = 0
-                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
 
                                     mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                     ReDim contrast(.TestInfo.NumLevels(testVar1))
@@ -537,7 +537,7 @@ Module TestSetupRoutines
                                 End With
                                 firstName = "base"
                                 capFlag = 0
-                                secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
                                 mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                 ReDim contrast(.TestInfo.NumLevels(testVar1))
                                 For levelIndex = 1 To .TestInfo.NumLevels(testVar1)
@@ -567,10 +567,10 @@ Module TestSetupRoutines
                                         RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                                     End With
                                     capFlag = 0
-                                    firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(level1)))
+                                    firstName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(level1)))
 
                                     capFlag = 0
-                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.Model.Vars(varId1).MxM.Class_Item.Cat(otherLevel)))
+                                    secondName = CStr(FormattingHelpers.CapitalizeFirst(capFlag, mxm.MR.ModelKind.Vars(varId1).MxM.Class_Item.Cat(otherLevel)))
 
                                     mxm.MdlF.Terms(termNo).Test(testNo, comboNo).Name = whereText & StringTable5.GetResourceId(318269) & varName1 & ", " & firstName & " - " & secondName
                                     ReDim contrast(.TestInfo.NumLevels(testVar1))
@@ -639,9 +639,9 @@ Module TestSetupRoutines
             .TestInfo.VarId(2) = 0
             .TestInfo.NumLevels(1) = 0
             .TestInfo.NumLevels(2) = 0
-            If .V.NumContinuousVars = 0 Then
+            If .VarInfo.NumContinuousVars = 0 Then
                 If .NumVars = 1 Then
-                    .TestInfo.VarId(1) = .V.ClassVarId(1)
+                    .TestInfo.VarId(1) = .VarInfo.ClassVarId(1)
                     .TestInfo.NumLevels(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).NumLevels
                     .NumTestVar1 = .TestInfo.NumLevels(1)
                     .TestInfo.BaseId(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).MxM.Class_Item.BaseId
@@ -660,8 +660,8 @@ Module TestSetupRoutines
                          , numCustom1 _
                          , 0)
                 ElseIf .NumVars = 2 Then
-                    .TestInfo.VarId(1) = .V.ClassVarId(1)
-                    .TestInfo.VarId(2) = .V.ClassVarId(2)
+                    .TestInfo.VarId(1) = .VarInfo.ClassVarId(1)
+                    .TestInfo.VarId(2) = .VarInfo.ClassVarId(2)
                     .TestInfo.NumLevels(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).NumLevels
                     .TestInfo.NumLevels(2) = mxm.MdlF.Vars(.TestInfo.VarId(2)).NumLevels
                     .TestInfo.BaseId(1) = mxm.MdlF.Vars(.TestInfo.VarId(1)).MxM.Class_Item.BaseId
@@ -728,7 +728,7 @@ Module TestSetupRoutines
                 ' the means matrix; otherwise it is the code read from the row after the term's.
                 ' Only codes other than -100 and 0 read a value list from three rows down.
                 If .Mdl.MeansMatrix = 0 Then
-                    .Mdl.Term(termNo).Input_Renamed = CInt(sheetData(row + 1).Cells(0))
+                    .Mdl.Term(termNo).Input_Renamed = CInt(sheetData(row + 1).Values(0))
                 Else
                     .Mdl.Term(termNo).Input_Renamed = -100
                 End If
@@ -736,7 +736,7 @@ Module TestSetupRoutines
                 Select Case .Mdl.Term(termNo).Input_Renamed
                     Case -100, 0
                     Case Else
-                        .Mdl.Term(termNo).List = CStr(sheetData(row + 3).Cells(0))
+                        .Mdl.Term(termNo).List = CStr(sheetData(row + 3).Values(0))
                         .Mdl.Term(termNo).NumItems = TextUtilities.NormalizeAndSplit(.Mdl.Term(termNo).List, items)
                         ReDim .Mdl.Term(termNo).Item(.Mdl.Term(termNo).NumItems)
                         For levelIndex = 1 To .Mdl.Term(termNo).NumItems
@@ -764,7 +764,7 @@ Module TestSetupRoutines
                         '
                         '  Custom DDiffPattern
                         '
-                        .Mdl.Term(termNo).List = CStr(sheetData(row + 4).Cells(0))
+                        .Mdl.Term(termNo).List = CStr(sheetData(row + 4).Values(0))
                         ' Code 0 reads its own list from four rows down. A list containing ":"
                         ' names spreadsheet columns, one DDiff per column; any other list gives
                         ' values for the levels.
@@ -1049,7 +1049,7 @@ Module TestSetupRoutines
                 ' Without a means matrix, each value in the list at listRow becomes one DDiff.
                 ' With a means matrix, the term gets a single Item and DDiff of 1.
                 If .Mdl.MeansMatrix = 0 Then
-                    .Mdl.Term(termNo).List = CStr(sheetData(listRow).Cells(0))
+                    .Mdl.Term(termNo).List = CStr(sheetData(listRow).Values(0))
                     '
                     .Mdl.Term(termNo).NumItems = TextUtilities.NormalizeAndSplit(.Mdl.Term(termNo).List, items)
                     ReDim .Mdl.Term(termNo).Item(.Mdl.Term(termNo).NumItems)
@@ -1192,7 +1192,7 @@ Module TestSetupRoutines
                 End If
             Next varIndex
             For termIndex = 1 To d.MdlF.NumTerms
-                If d.MdlF.Terms(termIndex).V.NumContinuousVars = 0 Then
+                If d.MdlF.Terms(termIndex).VarInfo.NumContinuousVars = 0 Then
                     note = StringTable5.GetResourceId(1177947) & d.MdlF.Terms(termIndex).NameCase
                     With panel
                         RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
@@ -1203,7 +1203,7 @@ Module TestSetupRoutines
                         With panel
                             RichTextFormatter.SetFormattedText(.RichTextBox_Notes, note)
                         End With
-                        dfNo = d.MdlF.Terms(termIndex).df(itemIndex)
+                        dfNo = d.MdlF.Terms(termIndex).DegreesOfFreedom(itemIndex)
                         ModelMath.BuildLsMeanTest(termIndex, dfNo, d.Alpha, d.MdlF)
                         If d.MdlF.Covariates.NumCombos > 0 Then
                             ' Preserve keeps entry 0, which each covariate combo below copies.
@@ -1224,8 +1224,8 @@ Module TestSetupRoutines
                                 ' Each continuous variable in column xIndex multiplies that column
                                 ' by its covariate value. A column for x*z with x = 2 and z = 3 is
                                 ' therefore scaled by 6.
-                                For contVar = 1 To d.MdlF.DegreesOfFreedom(xIndex).V.NumContinuousVars
-                                    covId = d.MdlF.DegreesOfFreedom(xIndex).V.ContinuousVarId(contVar)
+                                For contVar = 1 To d.MdlF.DegreesOfFreedom(xIndex).ClassVarInfo.NumContinuousVars
+                                    covId = d.MdlF.DegreesOfFreedom(xIndex).ClassVarInfo.ContinuousVarId(contVar)
                                     For covIndex = 1 To d.MdlF.Covariates.NumCovVars
                                         ' Maps the variable id to its position in the covariate
                                         ' list, which is the column used in Covariates.Value.
@@ -1235,7 +1235,7 @@ Module TestSetupRoutines
                                         End If
                                     Next covIndex
                                     covValue = d.MdlF.Covariates.Value(comboIndex, covId)
-                                    d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.X(1, xIndex) = d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.X(1, xIndex) * covValue
+                                    d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.XMatrix(1, xIndex) = d.MdlF.DegreesOfFreedom(dfNo).LSMean(comboIndex).LinearDetail.XMatrix(1, xIndex) * covValue
                                 Next contVar
                             Next xIndex
                             one = 1
@@ -1286,7 +1286,7 @@ Module TestSetupRoutines
                             ' run, so it is current after any simulation.
                             .Power = .NumRejects / .NumSimulations
                             .Alpha = d.Alphas(alphaIndex)
-                            .N = d.Mdl.NumSubjects(d.NArray)
+                            .SampleSize = d.Mdl.NumSubjects(d.NArray)
                         End With
                     Next alphaIndex
                 End If
@@ -1442,7 +1442,7 @@ Module TestSetupRoutines
                 termIndex = termNo
                 ' The level count is the absolute value rounded by CInt, which rounds halves to
                 ' even, so -3 gives 3 and 2.5 gives 2. A result of 0 becomes 1.
-                mxm.Mdl.Term(termIndex).NumLevels = CInt(Math.Abs(SpecialFunctions.ToDoubleSafe(sheetData(row).Cells(0))))
+                mxm.Mdl.Term(termIndex).NumLevels = CInt(Math.Abs(SpecialFunctions.ToDoubleSafe(sheetData(row).Values(0))))
                 If mxm.Mdl.Term(termIndex).NumLevels = 0 Then mxm.Mdl.Term(termIndex).NumLevels = 1
                 ' Only a main effect with two or more levels is made active here.
                 If mxm.Mdl.Term(termIndex).NumLevels > 1 Then mxm.Mdl.Term(termNo).Active = 1
@@ -1458,7 +1458,7 @@ Module TestSetupRoutines
                 termIndex = termNo
                 ' Interactions read Active from the sheet. NumLevels starts at 1 and stays 1 when
                 ' the term is inactive, which is what the three- and four-way checks test.
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 '
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
@@ -1484,7 +1484,7 @@ Module TestSetupRoutines
                 '  Interaction Term (3 way)
                 '
                 termIndex = termNo
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
                     mxm.Mdl.Term(termIndex).NumFactors = numFactors
@@ -1518,7 +1518,7 @@ Module TestSetupRoutines
                 '  Interaction Term (4 way)
                 '
                 termIndex = termNo
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
                     mxm.Mdl.Term(termIndex).NumFactors = numFactors
