@@ -111,7 +111,7 @@ Partial Module PlotHelpers
             If InStr(C.Text, StringTable5.GetResourceId(321902)) > 0 Then C.Text = FormattingHelpers.ReplaceAll(C.Text, StringTable5.GetResourceId(321902), AppGlobals.TitleText)
             If InStr(C.Text, StringTable5.GetResourceId(321909)) > 0 Then C.Text = FormattingHelpers.ReplaceAll(C.Text, StringTable5.GetResourceId(321909), AppGlobals.TitleText)
 
-            AxisTextDrawing.DrawTextLine(C, X, Y, W, H, G)
+            AxisTextDrawing.DrawTextLine(G, C, X, Y, X + W, Y + H, 0, 0)
         End If 'Len(C.Text)
     End Sub
 
@@ -134,7 +134,7 @@ Partial Module PlotHelpers
     End Sub
 
     Public Sub DrawScatterSymbol(ByRef G As Graphics, ByVal X As Integer,
-                                 ByVal Y As Integer, ByVal ScatterPlotType As Charting2.ScatterPlotType)
+                                 ByVal Y As Integer, ByRef ScatterPlotType As Charting2.ScatterPlotType)
         Dim P As New Point(X, Y)
         DrawSymbolAt(P, Nothing, G)
     End Sub
