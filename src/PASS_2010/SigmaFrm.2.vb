@@ -30,7 +30,7 @@ Partial Public NotInheritable Class SigmaFrm
             PrimaryButton.Image = ScreenLayoutHelper.ResizeImage(PrimaryButton.Image, 0.9#, True)
             ScreenLayoutHelper.PlaceFormOnScreen(Me, 848, 677, 619, 677, MainTabControl.SelectedIndex, CStr(0))
             StatTransferBridge.FormatSpread(DataSpread, False)
-            Me.InitializeSheet(DataSheet)
+            Me.Init_xfpGrid1(DataSheet)
             ConfigureControls()
             WireEvents()
             ToolTipStyler.ConfigureToolTip(InfoToolTip, Me)
@@ -168,7 +168,7 @@ Partial Public NotInheritable Class SigmaFrm
         EntryTextBox.Text = 4
         AppHelpers.SetTextBoxMode(SearchTextBox2, AppHelpers.TextBoxMode.Locked)
 
-        RunCalculation(CalcMode.Section1)
+        RunCalculation(CalcMode.Input)
 
         _inputText = 1
         _outputText = 1
@@ -184,13 +184,13 @@ Partial Public NotInheritable Class SigmaFrm
         TextBoxNc6.Text = 1.645
         AppHelpers.SetTextBoxMode(TextBox1, AppHelpers.TextBoxMode.Locked)
 
-        RunCalculation(CalcMode.Section2)
+        RunCalculation(CalcMode.Help)
 
         TextBox4.Text = 2
         TextBox3.Text = 10
         AppHelpers.SetTextBoxMode(TextBox2, AppHelpers.TextBoxMode.Locked)
 
-        RunCalculation(CalcMode.Section3)
+        RunCalculation(CalcMode.Notes)
 
         TextBox7.Text = 1
         TextBox6.Text = 5
@@ -198,7 +198,7 @@ Partial Public NotInheritable Class SigmaFrm
         AppHelpers.SetTextBoxMode(TextBox5, AppHelpers.TextBoxMode.Locked)
         AppHelpers.SetTextBoxMode(TextBox8, AppHelpers.TextBoxMode.Locked)
 
-        RunCalculation(CalcMode.Section4)
+        RunCalculation(CalcMode.Output)
 
         PathTextBox.Text = 2
         ReferenceTextBox.Text = 1

@@ -246,6 +246,8 @@ Partial Class SigmaFrm
         AddHandler Me.SecondaryRadio.CheckedChanged, AddressOf Combo1_CheckedChanged
         AddHandler Me.RadioButtonNc1.CheckedChanged, AddressOf cmb2_CheckedChanged
         AddHandler Me.RadioButtonNc2.CheckedChanged, AddressOf cmb2_CheckedChanged
+        AddHandler Me.OptionRadioButton.CheckedChanged, AddressOf optExpiry_CheckedChanged
+        AddHandler Me.AltOptionRadioButton.CheckedChanged, AddressOf optExpiry_CheckedChanged
         Me.ClientSize = New System.Drawing.Size(848, 677)
         Me.Name = "SigmaFrm"
         Me.ResumeLayout(False)

@@ -18,7 +18,7 @@ Partial Public NotInheritable Class SigmaFrm
         Dim values(0), Wght(0) As Double, xCell, wCell As Object, rangeStr, nStr As String
 
         Select Case mode
-            Case CalcMode.eSM
+            Case CalcMode.Full
                 ' The arrays are used from index 1, and index 0 stays unused. n1 counts only rows
                 ' whose first cell is numeric, so blank or text rows are skipped.
                 rowCount = DataSheet.NonEmptyRowCount : ReDim values(rowCount), Wght(rowCount)
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class SigmaFrm
                     CodeTextBox.Text = n : NameTextBox2.Text = AV : If n > 1 Then NameTextBox.Text = sd
                 End If
 
-            Case CalcMode.eMeanS
+            Case CalcMode.Input
                 SearchTextBox.Text = ""
                 If IsNumeric(EntryTextBox.Text) Then
                     n = EntryTextBox.Text
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class SigmaFrm
                     End If
                 End If
 
-            Case CalcMode.eRange
+            Case CalcMode.Levels
                 rangeStr = TextBoxNc3.Text
                 nStr = TextBoxNc2.Text
                 TextBoxNc1.Text = ""
@@ -100,7 +100,7 @@ Partial Public NotInheritable Class SigmaFrm
                     TextBoxNc1.Text = sd
                 End If
 
-            Case CalcMode.eProb
+            Case CalcMode.Help
                 TextBox1.Text = ""
                 If IsNumeric(TextBoxNc5.Text) Then
                     pa = Math.Abs(CDbl(TextBoxNc5.Text))
@@ -126,7 +126,7 @@ Partial Public NotInheritable Class SigmaFrm
                     End If
                 End If
 
-            Case CalcMode.eCV
+            Case CalcMode.Notes
                 TextBox2.Text = ""
                 If IsNumeric(TextBox4.Text) Then
                     cv1 = Math.Abs(CDbl(TextBox4.Text))
@@ -142,7 +142,7 @@ Partial Public NotInheritable Class SigmaFrm
                     End If
                 End If
 
-            Case CalcMode.eRatio
+            Case CalcMode.Output
                 TextBox5.Text = "" : TextBox8.Text = ""
                 Label6.Text = ""
                 Label10.Text = ""
@@ -176,7 +176,7 @@ Partial Public NotInheritable Class SigmaFrm
                     End If
                 End If
 
-            Case CalcMode.eHoll
+            Case CalcMode.Report
                 NoteTextBox.Text = "" : InputTextBox.Text = ""
                 If IsNumeric(PathTextBox.Text) Then
                     msBetween = PathTextBox.Text
@@ -238,7 +238,7 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
     Private Sub HandleSheetViewChanged(ByVal sender As Object, ByVal e As SheetViewEventArgs)
         ' Recalculates the grid estimate only while _isSilent is set and _isBusy is not.
-        If _isSilent And Not _isBusy Then RunCalculation(CalcMode.eSM)
+        If _isSilent And Not _isBusy Then RunCalculation(CalcMode.Full)
     End Sub
     Private Sub HandleEditModeStarted(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The cell editor gets the grid's menu so these edit commands also work while typing.
