@@ -2497,6 +2497,7 @@ Partial Class HistogramFrm
         Me.SuspendLayout()
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
+        Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
         Me.NcPanel1.Name = "NcPanel1"

@@ -315,6 +315,7 @@ Partial Class LineFormatFrm
         Me.MainSplitter.Panel1.Controls.Add(Me.BottomPanel)
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
+        Me.MainSplitter.Size = New System.Drawing.Size(760, 560)
         Me.MainSplitter.SplitterDistance = 620
         Me.Controls.Add(Me.MainSplitter)
         AddHandler Me.TickTimer.Tick, AddressOf OnFormLoad

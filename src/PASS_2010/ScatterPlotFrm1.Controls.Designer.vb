@@ -3393,6 +3393,7 @@ Partial Class ScatterPlotFrm1
         AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnPlotCompleted
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
+        Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
         Me.NcPanel.Name = "NcPanel"

@@ -272,6 +272,7 @@ Partial Class ShapeFrm
         Me.SymbolsPanel.Controls.Add(Me.ReadPanel)
         Me.MainSplitContainer.Name = "MainSplitContainer"
         Me.MainSplitContainer.Dock = DockStyle.Fill
+        Me.MainSplitContainer.Size = New System.Drawing.Size(640, 620)
         Me.MainSplitContainer.SplitterDistance = 110
         Me.Controls.Add(Me.MainSplitContainer)
         Me.SymbolsPanel.Name = "SymbolsPanel"

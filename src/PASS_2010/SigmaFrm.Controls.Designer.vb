@@ -131,6 +131,7 @@ Partial Class SigmaFrm
         Me.SuspendLayout()
         Me.splitContainer1.Name = "splitContainer1"
         Me.splitContainer1.Dock = DockStyle.Fill
+        Me.splitContainer1.Size = New System.Drawing.Size(848, 677)
         Me.splitContainer1.SplitterDistance = 150
         Me.Controls.Add(Me.splitContainer1)
         Me.tabControlNC1.Name = "tabControlNC1"
