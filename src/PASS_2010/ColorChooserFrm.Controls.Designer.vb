@@ -309,6 +309,13 @@ Partial Class ColorChooserFrm
         Me.Panel2 = New PanelNC()
         Me.ListBoxNamedColors = New ListBoxColors()
         Me.SuspendLayout()
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.Dock = DockStyle.Fill
+        Me.Controls.Add(Me.TabControl1)
+        Me.ListBoxNamedColors.Name = "ListBoxNamedColors"
+        Me.ListBoxNamedColors.Location = New System.Drawing.Point(6, 6)
+        Me.ListBoxNamedColors.Size = New System.Drawing.Size(300, 400)
+        Me.TabPage3.Controls.Add(Me.ListBoxNamedColors)
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.AutoScroll = True
         Me.TabControl1.TabPages.Add(Me.TabPage1)
@@ -318,13 +325,6 @@ Partial Class ColorChooserFrm
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.AutoScroll = True
         Me.TabControl1.TabPages.Add(Me.TabPage3)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.Dock = DockStyle.Fill
-        Me.Controls.Add(Me.TabControl1)
-        Me.ListBoxNamedColors.Name = "ListBoxNamedColors"
-        Me.ListBoxNamedColors.Location = New System.Drawing.Point(6, 6)
-        Me.ListBoxNamedColors.Size = New System.Drawing.Size(300, 400)
-        Me.TabPage3.Controls.Add(Me.ListBoxNamedColors)
         PlaceControl(Me.GradientBox, "GradientBox", Me.TabPage1, 6, 24, 22, 22)
         PlaceControl(Me.RedSliderBox, "RedSliderBox", Me.TabPage1, 34, 24, 22, 22)
         PlaceControl(Me.BlueSliderBox, "BlueSliderBox", Me.TabPage1, 62, 24, 22, 22)

@@ -2500,6 +2500,9 @@ Partial Class HistogramFrm
         Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        Me.BlueBorderPanel2.Name = "BlueBorderPanel2"
+        Me.BlueBorderPanel2.Dock = DockStyle.Fill
+        Me.MainSplitter.Panel1.Controls.Add(Me.BlueBorderPanel2)
         Me.NcPanel1.Name = "NcPanel1"
         Me.NcPanel1.Dock = DockStyle.Left
         Me.NcPanel1.Width = 150
@@ -2507,14 +2510,6 @@ Partial Class HistogramFrm
         Me.MainTabControl.Name = "MainTabControl"
         Me.MainTabControl.Visible = False
         Me.Controls.Add(Me.MainTabControl)
-        Me.BlueBorderPanel2.Name = "BlueBorderPanel2"
-        Me.BlueBorderPanel2.Dock = DockStyle.Fill
-        Me.MainSplitter.Panel1.Controls.Add(Me.BlueBorderPanel2)
-        Me.PictureBox52.Name = "PictureBox52"
-        Me.Panel50.Controls.Add(Me.PictureBox52)
-        Me.Worker.WorkerSupportsCancellation = True
-        AddHandler Me.Worker.DoWork, AddressOf OnBackgroundDoWork
-        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnBackgroundWorkCompleted
         Me.TabPage_1.Name = "TabPage_1"
         Me.MainTabControl.TabPages.Add(Me.TabPage_1)
         Me.TabPanel_1.Name = "TabPanel_1"
@@ -2527,12 +2522,6 @@ Partial Class HistogramFrm
         Me.TabPanel_2.Dock = DockStyle.Fill
         Me.TabPanel_2.AutoScroll = True
         Me.TabPage_2.Controls.Add(Me.TabPanel_2)
-        Me.TabPage_13.Name = "TabPage_13"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_13)
-        Me.TabPanel_13.Name = "TabPanel_13"
-        Me.TabPanel_13.Dock = DockStyle.Fill
-        Me.TabPanel_13.AutoScroll = True
-        Me.TabPage_13.Controls.Add(Me.TabPanel_13)
         Me.TabPage_3.Name = "TabPage_3"
         Me.MainTabControl.TabPages.Add(Me.TabPage_3)
         Me.TabPanel_3.Name = "TabPanel_3"
@@ -2593,40 +2582,115 @@ Partial Class HistogramFrm
         Me.TabPanel_12.Dock = DockStyle.Fill
         Me.TabPanel_12.AutoScroll = True
         Me.TabPage_12.Controls.Add(Me.TabPanel_12)
-        Me.TabPage_15.Name = "TabPage_15"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_15)
-        Me.TabPanel_15.Name = "TabPanel_15"
-        Me.TabPanel_15.Dock = DockStyle.Fill
-        Me.TabPanel_15.AutoScroll = True
-        Me.TabPage_15.Controls.Add(Me.TabPanel_15)
+        Me.TabPage_13.Name = "TabPage_13"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_13)
+        Me.TabPanel_13.Name = "TabPanel_13"
+        Me.TabPanel_13.Dock = DockStyle.Fill
+        Me.TabPanel_13.AutoScroll = True
+        Me.TabPage_13.Controls.Add(Me.TabPanel_13)
         Me.TabPage_14.Name = "TabPage_14"
         Me.MainTabControl.TabPages.Add(Me.TabPage_14)
         Me.TabPanel_14.Name = "TabPanel_14"
         Me.TabPanel_14.Dock = DockStyle.Fill
         Me.TabPanel_14.AutoScroll = True
         Me.TabPage_14.Controls.Add(Me.TabPanel_14)
+        Me.TabPage_15.Name = "TabPage_15"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_15)
+        Me.TabPanel_15.Name = "TabPanel_15"
+        Me.TabPanel_15.Dock = DockStyle.Fill
+        Me.TabPanel_15.AutoScroll = True
+        Me.TabPage_15.Controls.Add(Me.TabPanel_15)
         Me.TabPage_16.Name = "TabPage_16"
         Me.MainTabControl.TabPages.Add(Me.TabPage_16)
         Me.TabPanel_16.Name = "TabPanel_16"
         Me.TabPanel_16.Dock = DockStyle.Fill
         Me.TabPanel_16.AutoScroll = True
         Me.TabPage_16.Controls.Add(Me.TabPanel_16)
-        PlaceControl(Me.TabButton_1, "TabButton_1", Me.NcPanel1, 6, 24, 140, 28)
-        PlaceControl(Me.TabButton_2, "TabButton_2", Me.NcPanel1, 152, 24, 140, 28)
-        PlaceControl(Me.TabButton_3, "TabButton_3", Me.NcPanel1, 298, 24, 140, 28)
-        PlaceControl(Me.TabButton_4, "TabButton_4", Me.NcPanel1, 6, 58, 140, 28)
-        PlaceControl(Me.TabButton_5, "TabButton_5", Me.NcPanel1, 152, 58, 140, 28)
-        PlaceControl(Me.TabButton_6, "TabButton_6", Me.NcPanel1, 298, 58, 140, 28)
-        PlaceControl(Me.TabButton_7, "TabButton_7", Me.NcPanel1, 6, 92, 140, 28)
-        PlaceControl(Me.TabButton_8, "TabButton_8", Me.NcPanel1, 152, 92, 140, 28)
-        PlaceControl(Me.TabButton_9, "TabButton_9", Me.NcPanel1, 298, 92, 140, 28)
-        PlaceControl(Me.TabButton_10, "TabButton_10", Me.NcPanel1, 6, 126, 140, 28)
-        PlaceControl(Me.TabButton_11, "TabButton_11", Me.NcPanel1, 152, 126, 140, 28)
-        PlaceControl(Me.TabButton_12, "TabButton_12", Me.NcPanel1, 298, 126, 140, 28)
-        PlaceControl(Me.TabButton_13, "TabButton_13", Me.NcPanel1, 6, 160, 140, 28)
-        PlaceControl(Me.TabButton_14, "TabButton_14", Me.NcPanel1, 152, 160, 140, 28)
-        PlaceControl(Me.TabButton_15, "TabButton_15", Me.NcPanel1, 298, 160, 140, 28)
-        PlaceControl(Me.TabButton_16, "TabButton_16", Me.NcPanel1, 6, 194, 140, 28)
+        Me.PictureBox52.Name = "PictureBox52"
+        Me.Panel50.Controls.Add(Me.PictureBox52)
+        Me.Worker.WorkerSupportsCancellation = True
+        AddHandler Me.Worker.DoWork, AddressOf OnBackgroundDoWork
+        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnBackgroundWorkCompleted
+        Me.TabButton_16.Name = "TabButton_16"
+        Me.TabButton_16.Text = "TabButton_16"
+        Me.TabButton_16.Dock = DockStyle.Top
+        Me.TabButton_16.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_16)
+        Me.TabButton_15.Name = "TabButton_15"
+        Me.TabButton_15.Text = "TabButton_15"
+        Me.TabButton_15.Dock = DockStyle.Top
+        Me.TabButton_15.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_15)
+        Me.TabButton_14.Name = "TabButton_14"
+        Me.TabButton_14.Text = "TabButton_14"
+        Me.TabButton_14.Dock = DockStyle.Top
+        Me.TabButton_14.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_14)
+        Me.TabButton_13.Name = "TabButton_13"
+        Me.TabButton_13.Text = "TabButton_13"
+        Me.TabButton_13.Dock = DockStyle.Top
+        Me.TabButton_13.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_13)
+        Me.TabButton_12.Name = "TabButton_12"
+        Me.TabButton_12.Text = "TabButton_12"
+        Me.TabButton_12.Dock = DockStyle.Top
+        Me.TabButton_12.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_12)
+        Me.TabButton_11.Name = "TabButton_11"
+        Me.TabButton_11.Text = "TabButton_11"
+        Me.TabButton_11.Dock = DockStyle.Top
+        Me.TabButton_11.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_11)
+        Me.TabButton_10.Name = "TabButton_10"
+        Me.TabButton_10.Text = "TabButton_10"
+        Me.TabButton_10.Dock = DockStyle.Top
+        Me.TabButton_10.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_10)
+        Me.TabButton_9.Name = "TabButton_9"
+        Me.TabButton_9.Text = "TabButton_9"
+        Me.TabButton_9.Dock = DockStyle.Top
+        Me.TabButton_9.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_9)
+        Me.TabButton_8.Name = "TabButton_8"
+        Me.TabButton_8.Text = "TabButton_8"
+        Me.TabButton_8.Dock = DockStyle.Top
+        Me.TabButton_8.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_8)
+        Me.TabButton_7.Name = "TabButton_7"
+        Me.TabButton_7.Text = "TabButton_7"
+        Me.TabButton_7.Dock = DockStyle.Top
+        Me.TabButton_7.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_7)
+        Me.TabButton_6.Name = "TabButton_6"
+        Me.TabButton_6.Text = "TabButton_6"
+        Me.TabButton_6.Dock = DockStyle.Top
+        Me.TabButton_6.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_6)
+        Me.TabButton_5.Name = "TabButton_5"
+        Me.TabButton_5.Text = "TabButton_5"
+        Me.TabButton_5.Dock = DockStyle.Top
+        Me.TabButton_5.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_5)
+        Me.TabButton_4.Name = "TabButton_4"
+        Me.TabButton_4.Text = "TabButton_4"
+        Me.TabButton_4.Dock = DockStyle.Top
+        Me.TabButton_4.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_4)
+        Me.TabButton_3.Name = "TabButton_3"
+        Me.TabButton_3.Text = "TabButton_3"
+        Me.TabButton_3.Dock = DockStyle.Top
+        Me.TabButton_3.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_3)
+        Me.TabButton_2.Name = "TabButton_2"
+        Me.TabButton_2.Text = "TabButton_2"
+        Me.TabButton_2.Dock = DockStyle.Top
+        Me.TabButton_2.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_2)
+        Me.TabButton_1.Name = "TabButton_1"
+        Me.TabButton_1.Text = "TabButton_1"
+        Me.TabButton_1.Dock = DockStyle.Top
+        Me.TabButton_1.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_1)
         PlaceControl(Me.SelectionComboBox, "SelectionComboBox", Me.TabPanel_1, 6, 24, 170, 24)
         PlaceControl(Me.OptionCheckBox4, "OptionCheckBox4", Me.TabPanel_1, 182, 24, 170, 22)
         PlaceControl(Me.Panel32, "Panel32", Me.TabPanel_1, 358, 24, 170, 24)

@@ -305,34 +305,34 @@ Partial Class LineFormatFrm
         Me.SplitButton20 = Me.Btn_Sym99
         Me.SplitButton18 = Me.Btn_Sym100
         Me.SuspendLayout()
-        Me.ModeDropDown.Name = "ModeDropDown"
-        Me.ModeDropDown.Location = New System.Drawing.Point(6, 6)
-        Me.ModeDropDown.Size = New System.Drawing.Size(120, 26)
-        Me.MainSplitter.Panel2.Controls.Add(Me.ModeDropDown)
-        Me.BottomPanel.Name = "BottomPanel"
-        Me.BottomPanel.Dock = DockStyle.Bottom
-        Me.BottomPanel.Height = 40
-        Me.MainSplitter.Panel1.Controls.Add(Me.BottomPanel)
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
         Me.MainSplitter.Size = New System.Drawing.Size(760, 560)
         Me.MainSplitter.SplitterDistance = 620
         Me.Controls.Add(Me.MainSplitter)
-        AddHandler Me.TickTimer.Tick, AddressOf OnFormLoad
         Me.LinePanel8.Name = "LinePanel8"
         Me.LinePanel8.Dock = DockStyle.Fill
         Me.LinePanel8.AutoScroll = True
         Me.MainSplitter.Panel1.Controls.Add(Me.LinePanel8)
-        Me.Btn_Cancel.Name = "Btn_Cancel"
-        Me.Btn_Cancel.Text = "Btn_Cancel"
-        Me.Btn_Cancel.Location = New System.Drawing.Point(6, 70)
-        AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClicked
-        Me.MainSplitter.Panel2.Controls.Add(Me.Btn_Cancel)
+        Me.BottomPanel.Name = "BottomPanel"
+        Me.BottomPanel.Dock = DockStyle.Bottom
+        Me.BottomPanel.Height = 40
+        Me.MainSplitter.Panel1.Controls.Add(Me.BottomPanel)
+        AddHandler Me.TickTimer.Tick, AddressOf OnFormLoad
         Me.Btn_OK.Name = "Btn_OK"
         Me.Btn_OK.Text = "Btn_OK"
         Me.Btn_OK.Location = New System.Drawing.Point(6, 40)
         AddHandler Me.Btn_OK.Click, AddressOf OnOkClicked
         Me.MainSplitter.Panel2.Controls.Add(Me.Btn_OK)
+        Me.Btn_Cancel.Name = "Btn_Cancel"
+        Me.Btn_Cancel.Text = "Btn_Cancel"
+        Me.Btn_Cancel.Location = New System.Drawing.Point(6, 70)
+        AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClicked
+        Me.MainSplitter.Panel2.Controls.Add(Me.Btn_Cancel)
+        Me.ModeDropDown.Name = "ModeDropDown"
+        Me.ModeDropDown.Location = New System.Drawing.Point(6, 6)
+        Me.ModeDropDown.Size = New System.Drawing.Size(120, 26)
+        Me.MainSplitter.Panel2.Controls.Add(Me.ModeDropDown)
         PlaceControl(Me.Btn_Sym0, "Btn_Sym0", Me.LinePanel8, 6, 24, 100, 26)
         PlaceControl(Me.Btn_Sym1, "Btn_Sym1", Me.LinePanel8, 112, 24, 100, 26)
         PlaceControl(Me.Btn_Sym2, "Btn_Sym2", Me.LinePanel8, 218, 24, 100, 26)

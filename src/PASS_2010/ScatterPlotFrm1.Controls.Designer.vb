@@ -3382,20 +3382,14 @@ Partial Class ScatterPlotFrm1
         Me.ContentPanel2 = New Controls.PanelNC()
         Me.ComboBox = New Controls.ComboBoxNC()
         Me.SuspendLayout()
-        Me.PreviewBox.Name = "PreviewBox"
-        Me.FooterPanel.Controls.Add(Me.PreviewBox)
-        Me.FooterPanel.Name = "FooterPanel"
-        Me.FooterPanel.Dock = DockStyle.Fill
-        Me.FooterPanel.AutoScroll = True
-        Me.MainSplitter.Panel2.Controls.Add(Me.FooterPanel)
-        Me.Worker.WorkerSupportsCancellation = True
-        AddHandler Me.Worker.DoWork, AddressOf OnPlotDoWork
-        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnPlotCompleted
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
         Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        Me.AltBlueBorderPanel.Name = "AltBlueBorderPanel"
+        Me.AltBlueBorderPanel.Dock = DockStyle.Fill
+        Me.MainSplitter.Panel1.Controls.Add(Me.AltBlueBorderPanel)
         Me.NcPanel.Name = "NcPanel"
         Me.NcPanel.Dock = DockStyle.Left
         Me.NcPanel.Width = 150
@@ -3403,11 +3397,6 @@ Partial Class ScatterPlotFrm1
         Me.MainTabControl.Name = "MainTabControl"
         Me.MainTabControl.Visible = False
         Me.Controls.Add(Me.MainTabControl)
-        Me.AltBlueBorderPanel.Name = "AltBlueBorderPanel"
-        Me.AltBlueBorderPanel.Dock = DockStyle.Fill
-        Me.MainSplitter.Panel1.Controls.Add(Me.AltBlueBorderPanel)
-        Me.ChartTab.Name = "ChartTab"
-        Me.PreviewShape.Name = "PreviewShape"
         Me.TabPage_1.Name = "TabPage_1"
         Me.MainTabControl.TabPages.Add(Me.TabPage_1)
         Me.TabPanel_1.Name = "TabPanel_1"
@@ -3420,12 +3409,24 @@ Partial Class ScatterPlotFrm1
         Me.TabPanel_2.Dock = DockStyle.Fill
         Me.TabPanel_2.AutoScroll = True
         Me.TabPage_2.Controls.Add(Me.TabPanel_2)
+        Me.TabPage_3.Name = "TabPage_3"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_3)
+        Me.TabPanel_3.Name = "TabPanel_3"
+        Me.TabPanel_3.Dock = DockStyle.Fill
+        Me.TabPanel_3.AutoScroll = True
+        Me.TabPage_3.Controls.Add(Me.TabPanel_3)
         Me.TabPage_4.Name = "TabPage_4"
         Me.MainTabControl.TabPages.Add(Me.TabPage_4)
         Me.TabPanel_4.Name = "TabPanel_4"
         Me.TabPanel_4.Dock = DockStyle.Fill
         Me.TabPanel_4.AutoScroll = True
         Me.TabPage_4.Controls.Add(Me.TabPanel_4)
+        Me.TabPage_5.Name = "TabPage_5"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_5)
+        Me.TabPanel_5.Name = "TabPanel_5"
+        Me.TabPanel_5.Dock = DockStyle.Fill
+        Me.TabPanel_5.AutoScroll = True
+        Me.TabPage_5.Controls.Add(Me.TabPanel_5)
         Me.TabPage_6.Name = "TabPage_6"
         Me.MainTabControl.TabPages.Add(Me.TabPage_6)
         Me.TabPanel_6.Name = "TabPanel_6"
@@ -3462,29 +3463,72 @@ Partial Class ScatterPlotFrm1
         Me.TabPanel_11.Dock = DockStyle.Fill
         Me.TabPanel_11.AutoScroll = True
         Me.TabPage_11.Controls.Add(Me.TabPanel_11)
-        Me.TabPage_5.Name = "TabPage_5"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_5)
-        Me.TabPanel_5.Name = "TabPanel_5"
-        Me.TabPanel_5.Dock = DockStyle.Fill
-        Me.TabPanel_5.AutoScroll = True
-        Me.TabPage_5.Controls.Add(Me.TabPanel_5)
-        Me.TabPage_3.Name = "TabPage_3"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_3)
-        Me.TabPanel_3.Name = "TabPanel_3"
-        Me.TabPanel_3.Dock = DockStyle.Fill
-        Me.TabPanel_3.AutoScroll = True
-        Me.TabPage_3.Controls.Add(Me.TabPanel_3)
-        PlaceControl(Me.TabButton_1, "TabButton_1", Me.NcPanel, 6, 24, 140, 28)
-        PlaceControl(Me.TabButton_2, "TabButton_2", Me.NcPanel, 152, 24, 140, 28)
-        PlaceControl(Me.TabButton_3, "TabButton_3", Me.NcPanel, 298, 24, 140, 28)
-        PlaceControl(Me.TabButton_4, "TabButton_4", Me.NcPanel, 6, 58, 140, 28)
-        PlaceControl(Me.TabButton_5, "TabButton_5", Me.NcPanel, 152, 58, 140, 28)
-        PlaceControl(Me.TabButton_6, "TabButton_6", Me.NcPanel, 298, 58, 140, 28)
-        PlaceControl(Me.TabButton_7, "TabButton_7", Me.NcPanel, 6, 92, 140, 28)
-        PlaceControl(Me.TabButton_8, "TabButton_8", Me.NcPanel, 152, 92, 140, 28)
-        PlaceControl(Me.TabButton_9, "TabButton_9", Me.NcPanel, 298, 92, 140, 28)
-        PlaceControl(Me.TabButton_10, "TabButton_10", Me.NcPanel, 6, 126, 140, 28)
-        PlaceControl(Me.ButtonOrange12, "ButtonOrange12", Me.NcPanel, 152, 126, 140, 28)
+        Me.FooterPanel.Name = "FooterPanel"
+        Me.FooterPanel.Dock = DockStyle.Fill
+        Me.FooterPanel.AutoScroll = True
+        Me.MainSplitter.Panel2.Controls.Add(Me.FooterPanel)
+        Me.PreviewBox.Name = "PreviewBox"
+        Me.FooterPanel.Controls.Add(Me.PreviewBox)
+        Me.Worker.WorkerSupportsCancellation = True
+        AddHandler Me.Worker.DoWork, AddressOf OnPlotDoWork
+        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnPlotCompleted
+        Me.ChartTab.Name = "ChartTab"
+        Me.PreviewShape.Name = "PreviewShape"
+        Me.ButtonOrange12.Name = "ButtonOrange12"
+        Me.ButtonOrange12.Text = "ButtonOrange12"
+        Me.ButtonOrange12.Dock = DockStyle.Top
+        Me.ButtonOrange12.Height = 28
+        Me.NcPanel.Controls.Add(Me.ButtonOrange12)
+        Me.TabButton_10.Name = "TabButton_10"
+        Me.TabButton_10.Text = "TabButton_10"
+        Me.TabButton_10.Dock = DockStyle.Top
+        Me.TabButton_10.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_10)
+        Me.TabButton_9.Name = "TabButton_9"
+        Me.TabButton_9.Text = "TabButton_9"
+        Me.TabButton_9.Dock = DockStyle.Top
+        Me.TabButton_9.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_9)
+        Me.TabButton_8.Name = "TabButton_8"
+        Me.TabButton_8.Text = "TabButton_8"
+        Me.TabButton_8.Dock = DockStyle.Top
+        Me.TabButton_8.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_8)
+        Me.TabButton_7.Name = "TabButton_7"
+        Me.TabButton_7.Text = "TabButton_7"
+        Me.TabButton_7.Dock = DockStyle.Top
+        Me.TabButton_7.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_7)
+        Me.TabButton_6.Name = "TabButton_6"
+        Me.TabButton_6.Text = "TabButton_6"
+        Me.TabButton_6.Dock = DockStyle.Top
+        Me.TabButton_6.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_6)
+        Me.TabButton_5.Name = "TabButton_5"
+        Me.TabButton_5.Text = "TabButton_5"
+        Me.TabButton_5.Dock = DockStyle.Top
+        Me.TabButton_5.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_5)
+        Me.TabButton_4.Name = "TabButton_4"
+        Me.TabButton_4.Text = "TabButton_4"
+        Me.TabButton_4.Dock = DockStyle.Top
+        Me.TabButton_4.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_4)
+        Me.TabButton_3.Name = "TabButton_3"
+        Me.TabButton_3.Text = "TabButton_3"
+        Me.TabButton_3.Dock = DockStyle.Top
+        Me.TabButton_3.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_3)
+        Me.TabButton_2.Name = "TabButton_2"
+        Me.TabButton_2.Text = "TabButton_2"
+        Me.TabButton_2.Dock = DockStyle.Top
+        Me.TabButton_2.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_2)
+        Me.TabButton_1.Name = "TabButton_1"
+        Me.TabButton_1.Text = "TabButton_1"
+        Me.TabButton_1.Dock = DockStyle.Top
+        Me.TabButton_1.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_1)
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)

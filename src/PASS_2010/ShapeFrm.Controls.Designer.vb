@@ -256,6 +256,29 @@ Partial Class ShapeFrm
         Me.ButtonNC147 = New Global.Controls.ButtonNC()
         Me._orangeButton = New Global.Controls.ButtonOrange()
         Me.SuspendLayout()
+        Me.MainSplitContainer.Name = "MainSplitContainer"
+        Me.MainSplitContainer.Dock = DockStyle.Fill
+        Me.MainSplitContainer.Size = New System.Drawing.Size(640, 620)
+        Me.MainSplitContainer.SplitterDistance = 110
+        Me.Controls.Add(Me.MainSplitContainer)
+        Me.ContentPanel.Name = "ContentPanel"
+        Me.ContentPanel.Dock = DockStyle.Fill
+        Me.MainSplitContainer.Panel1.Controls.Add(Me.ContentPanel)
+        Me.TitlePanel.Name = "TitlePanel"
+        Me.TitlePanel.Dock = DockStyle.Fill
+        Me.MainSplitContainer.Panel2.Controls.Add(Me.TitlePanel)
+        Me.InputsPanel.Name = "InputsPanel"
+        Me.InputsPanel.Location = New System.Drawing.Point(6, 24)
+        Me.InputsPanel.Size = New System.Drawing.Size(500, 110)
+        Me.TitlePanel.Controls.Add(Me.InputsPanel)
+        Me.SymbolsPanel.Name = "SymbolsPanel"
+        Me.SymbolsPanel.Location = New System.Drawing.Point(6, 140)
+        Me.SymbolsPanel.Size = New System.Drawing.Size(500, 460)
+        Me.TitlePanel.Controls.Add(Me.SymbolsPanel)
+        Me.ReadPanel.Name = "ReadPanel"
+        Me.ReadPanel.Location = New System.Drawing.Point(6, 24)
+        Me.ReadPanel.Size = New System.Drawing.Size(490, 430)
+        Me.SymbolsPanel.Controls.Add(Me.ReadPanel)
         Me.ReadSpinBox.Name = "ReadSpinBox"
         Me.ReadSpinBox.Location = New System.Drawing.Point(300, 6)
         Me.ReadSpinBox.Maximum = 65535
@@ -266,29 +289,6 @@ Partial Class ShapeFrm
         Me.StyleComboBox.Size = New System.Drawing.Size(200, 24)
         AddHandler Me.StyleComboBox.SelectedIndexChanged, AddressOf RefreshSafely
         Me.InputsPanel.Controls.Add(Me.StyleComboBox)
-        Me.ReadPanel.Name = "ReadPanel"
-        Me.ReadPanel.Location = New System.Drawing.Point(6, 24)
-        Me.ReadPanel.Size = New System.Drawing.Size(490, 430)
-        Me.SymbolsPanel.Controls.Add(Me.ReadPanel)
-        Me.MainSplitContainer.Name = "MainSplitContainer"
-        Me.MainSplitContainer.Dock = DockStyle.Fill
-        Me.MainSplitContainer.Size = New System.Drawing.Size(640, 620)
-        Me.MainSplitContainer.SplitterDistance = 110
-        Me.Controls.Add(Me.MainSplitContainer)
-        Me.SymbolsPanel.Name = "SymbolsPanel"
-        Me.SymbolsPanel.Location = New System.Drawing.Point(6, 140)
-        Me.SymbolsPanel.Size = New System.Drawing.Size(500, 460)
-        Me.TitlePanel.Controls.Add(Me.SymbolsPanel)
-        Me.InputsPanel.Name = "InputsPanel"
-        Me.InputsPanel.Location = New System.Drawing.Point(6, 24)
-        Me.InputsPanel.Size = New System.Drawing.Size(500, 110)
-        Me.TitlePanel.Controls.Add(Me.InputsPanel)
-        Me.TitlePanel.Name = "TitlePanel"
-        Me.TitlePanel.Dock = DockStyle.Fill
-        Me.MainSplitContainer.Panel2.Controls.Add(Me.TitlePanel)
-        Me.ContentPanel.Name = "ContentPanel"
-        Me.ContentPanel.Dock = DockStyle.Fill
-        Me.MainSplitContainer.Panel1.Controls.Add(Me.ContentPanel)
         PlaceControl(Me.ButtonNC0, "ButtonNC0", Me.ReadPanel, 6, 24, 26, 26)
         PlaceControl(Me.ButtonNC1, "ButtonNC1", Me.ReadPanel, 38, 24, 26, 26)
         PlaceControl(Me.ButtonNC2, "ButtonNC2", Me.ReadPanel, 70, 24, 26, 26)

@@ -134,12 +134,13 @@ Partial Class SigmaFrm
         Me.splitContainer1.Size = New System.Drawing.Size(848, 677)
         Me.splitContainer1.SplitterDistance = 150
         Me.Controls.Add(Me.splitContainer1)
+        Me.FooterPanel.Name = "FooterPanel"
+        Me.FooterPanel.Dock = DockStyle.Fill
+        Me.FooterPanel.Padding = New Padding(10, 8, 10, 8)
+        Me.splitContainer1.Panel2.Controls.Add(Me.FooterPanel)
         Me.tabControlNC1.Name = "tabControlNC1"
         Me.tabControlNC1.Dock = DockStyle.Fill
         Me.FooterPanel.Controls.Add(Me.tabControlNC1)
-        Me.tabPage1.Name = "tabPage1"
-        Me.tabPage1.AutoScroll = True
-        Me.tabControlNC1.TabPages.Add(Me.tabPage1)
         Me.contextEditData.Items.AddRange(New ToolStripItem() {Me.dataMenuUndo, Me.dataMenuRedo, Me.dataMenuSeparator1, Me.dataMenuCut, Me.dataMenuCopy, Me.dataMenuPaste, Me.dataMenuSeparator2, Me.dataMenuDelete, Me.dataMenuReset})
         AddHandler Me.contextEditData.Opening, AddressOf frmPass11_FormClosing
         Me.fpSpread1.ContextMenuStrip = Me.contextEditData
@@ -158,32 +159,19 @@ Partial Class SigmaFrm
         Me.dataMenuPaste.Name = "dataMenuPaste"
         Me.dataMenuPaste.Text = "dataMenuPaste"
         AddHandler Me.dataMenuPaste.Click, AddressOf HandleEditMenuClick
-        Me.dataMenuSeparator2.Name = "dataMenuSeparator2"
         Me.dataMenuDelete.Name = "dataMenuDelete"
         Me.dataMenuDelete.Text = "dataMenuDelete"
         AddHandler Me.dataMenuDelete.Click, AddressOf HandleEditMenuClick
         Me.dataMenuReset.Name = "dataMenuReset"
         Me.dataMenuReset.Text = "dataMenuReset"
         AddHandler Me.dataMenuReset.Click, AddressOf HandleEditMenuClick
-        Me.FooterPanel.Name = "FooterPanel"
-        Me.FooterPanel.Dock = DockStyle.Fill
-        Me.FooterPanel.Padding = New Padding(10, 8, 10, 8)
-        Me.splitContainer1.Panel2.Controls.Add(Me.FooterPanel)
-        Me.PrimaryButton.Name = "PrimaryButton"
-        Me.PrimaryButton.Text = "PrimaryButton"
-        Me.PrimaryButton.Dock = DockStyle.Top
-        Me.PrimaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
-        Me.SecondaryButton.Name = "SecondaryButton"
-        Me.SecondaryButton.Text = "SecondaryButton"
-        Me.SecondaryButton.Dock = DockStyle.Top
-        Me.SecondaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.SecondaryButton)
-        Me.TertiaryButton.Name = "TertiaryButton"
-        Me.TertiaryButton.Text = "TertiaryButton"
-        Me.TertiaryButton.Dock = DockStyle.Top
-        Me.TertiaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.TertiaryButton)
+        Me.dataMenuSeparator2.Name = "dataMenuSeparator2"
+        Me.tabPage1.Name = "tabPage1"
+        Me.tabPage1.AutoScroll = True
+        Me.tabControlNC1.TabPages.Add(Me.tabPage1)
+        Me.tabPage2.Name = "tabPage2"
+        Me.tabPage2.AutoScroll = True
+        Me.tabControlNC1.TabPages.Add(Me.tabPage2)
         Me.tabPage3.Name = "tabPage3"
         Me.tabPage3.AutoScroll = True
         Me.tabControlNC1.TabPages.Add(Me.tabPage3)
@@ -199,9 +187,21 @@ Partial Class SigmaFrm
         Me.tabPage7.Name = "tabPage7"
         Me.tabPage7.AutoScroll = True
         Me.tabControlNC1.TabPages.Add(Me.tabPage7)
-        Me.tabPage2.Name = "tabPage2"
-        Me.tabPage2.AutoScroll = True
-        Me.tabControlNC1.TabPages.Add(Me.tabPage2)
+        Me.TertiaryButton.Name = "TertiaryButton"
+        Me.TertiaryButton.Text = "TertiaryButton"
+        Me.TertiaryButton.Dock = DockStyle.Top
+        Me.TertiaryButton.Height = 28
+        Me.splitContainer1.Panel1.Controls.Add(Me.TertiaryButton)
+        Me.SecondaryButton.Name = "SecondaryButton"
+        Me.SecondaryButton.Text = "SecondaryButton"
+        Me.SecondaryButton.Dock = DockStyle.Top
+        Me.SecondaryButton.Height = 28
+        Me.splitContainer1.Panel1.Controls.Add(Me.SecondaryButton)
+        Me.PrimaryButton.Name = "PrimaryButton"
+        Me.PrimaryButton.Text = "PrimaryButton"
+        Me.PrimaryButton.Dock = DockStyle.Top
+        Me.PrimaryButton.Height = 28
+        Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
         PlaceControl(Me.CodeTextBox, "CodeTextBox", Me.tabPage2, 6, 24, 170, 24)
         PlaceControl(Me.NameTextBox2, "NameTextBox2", Me.tabPage2, 182, 24, 170, 24)
