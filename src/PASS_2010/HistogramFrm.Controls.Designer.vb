@@ -2425,6 +2425,9 @@ Partial Class HistogramFrm
         Me.TabPanel_14 = New Controls.PanelLabelTop()
         Me.TabPage_16 = New System.Windows.Forms.TabPage()
         Me.TabPanel_16 = New Controls.PanelLabelTop()
+        Me.Panel_Buttons = New Controls.PanelNC()
+        Me.Btn_Cancel = New Controls.ButtonNC()
+        Me.Btn_OK = New Controls.ButtonNC()
         Me.OptionCheckBox3 = Me.LineColorSourceCheck
         Me.OptionCheckBox1 = Me.HistoActiveCheck
         Me.Panel2 = Me.HistoActive_Fill_Panel
@@ -2504,6 +2507,7 @@ Partial Class HistogramFrm
         Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        AddHandler Me.MainSplitter.SplitterMoved, AddressOf OnSplitterMoved
         Me.BlueBorderPanel2.Name = "BlueBorderPanel2"
         Me.BlueBorderPanel2.Dock = DockStyle.Fill
         Me.MainSplitter.Panel1.Controls.Add(Me.BlueBorderPanel2)
@@ -2699,6 +2703,22 @@ Partial Class HistogramFrm
         Me.TabButton_1.Dock = DockStyle.Top
         Me.TabButton_1.Height = 28
         Me.NcPanel1.Controls.Add(Me.TabButton_1)
+        Me.Panel_Buttons.Name = "Panel_Buttons"
+        Me.Panel_Buttons.Dock = DockStyle.Bottom
+        Me.Panel_Buttons.Height = 36
+        Me.Controls.Add(Me.Panel_Buttons)
+        Me.Btn_OK.Name = "Btn_OK"
+        Me.Btn_OK.Text = "Btn_OK"
+        Me.Btn_OK.Location = New System.Drawing.Point(780, 5)
+        Me.Btn_OK.Size = New System.Drawing.Size(100, 26)
+        AddHandler Me.Btn_OK.Click, AddressOf OnAcceptClick
+        Me.Panel_Buttons.Controls.Add(Me.Btn_OK)
+        Me.Btn_Cancel.Name = "Btn_Cancel"
+        Me.Btn_Cancel.Text = "Btn_Cancel"
+        Me.Btn_Cancel.Location = New System.Drawing.Point(886, 5)
+        Me.Btn_Cancel.Size = New System.Drawing.Size(100, 26)
+        AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClick
+        Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
         PlaceControl(Me.SelectionComboBox, "SelectionComboBox", Me.TabPanel_1, 6, 24, 170, 24)
         PlaceControl(Me.OptionCheckBox4, "OptionCheckBox4", Me.TabPanel_1, 182, 24, 170, 22)
         PlaceControl(Me.Panel32, "Panel32", Me.TabPanel_1, 358, 24, 170, 24)

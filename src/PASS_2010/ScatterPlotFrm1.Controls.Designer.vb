@@ -3348,6 +3348,9 @@ Partial Class ScatterPlotFrm1
         Me.TitlePanel = New Controls.PanelNC()
         Me.SeriesPanel = New Controls.PanelNC()
         Me.MarkerPanel = New Controls.PanelNC()
+        Me.Panel_Buttons = New Global.Controls.PanelNC()
+        Me.Btn_Cancel = New Global.Controls.ButtonNC()
+        Me.Btn_OK = New Global.Controls.ButtonNC()
         Me.TabButton_7 = New Global.Controls.ButtonOrange()
         Me.TabButton_10 = New Global.Controls.ButtonOrange()
         Me.TabButton_5 = New Global.Controls.ButtonOrange()
@@ -3390,6 +3393,7 @@ Partial Class ScatterPlotFrm1
         Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        AddHandler Me.MainSplitter.SplitterMoved, AddressOf SplitterMoved
         Me.AltBlueBorderPanel.Name = "AltBlueBorderPanel"
         Me.AltBlueBorderPanel.Dock = DockStyle.Fill
         Me.MainSplitter.Panel1.Controls.Add(Me.AltBlueBorderPanel)
@@ -3532,6 +3536,22 @@ Partial Class ScatterPlotFrm1
         Me.TabButton_1.Dock = DockStyle.Top
         Me.TabButton_1.Height = 28
         Me.NcPanel.Controls.Add(Me.TabButton_1)
+        Me.Panel_Buttons.Name = "Panel_Buttons"
+        Me.Panel_Buttons.Dock = DockStyle.Bottom
+        Me.Panel_Buttons.Height = 36
+        Me.Controls.Add(Me.Panel_Buttons)
+        Me.Btn_OK.Name = "Btn_OK"
+        Me.Btn_OK.Text = "Btn_OK"
+        Me.Btn_OK.Location = New System.Drawing.Point(780, 5)
+        Me.Btn_OK.Size = New System.Drawing.Size(100, 26)
+        AddHandler Me.Btn_OK.Click, AddressOf OkClick
+        Me.Panel_Buttons.Controls.Add(Me.Btn_OK)
+        Me.Btn_Cancel.Name = "Btn_Cancel"
+        Me.Btn_Cancel.Text = "Btn_Cancel"
+        Me.Btn_Cancel.Location = New System.Drawing.Point(886, 5)
+        Me.Btn_Cancel.Size = New System.Drawing.Size(100, 26)
+        AddHandler Me.Btn_Cancel.Click, AddressOf CancelClick
+        Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)
