@@ -19,14 +19,14 @@ Module PanelColorizer
 	Public Sub UpdateLedColors(ByRef ledIndex As Integer, ByRef options As PassStructures.ProjectOptions, ByRef frm As PASS_2010.PanelFrm)
 		Dim entry As PassStructures.GroupEntry
 		Call RenderHelpers.AllocateRowCells(entry)
-		entry = options.GroupEntries(ledIndex)
+		entry = options.Groups(ledIndex)
 		Dim formatText As String
 		Call RenderHelpers.SetCounterBounds(-1, 0, entry)
 		' CallByName is late-bound, so the control and property names from the resource table
 		' resolve only when this line runs. ColorValue is an RGB()-style integer with red in the
 		' low byte, the layout FromOle expects. For example, RGB(255, 0, 0) is 255 and RGB(0, 0,
 		' 255) is 16711680.
-		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(321356)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(entry.Color))
+		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(321356)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(entry.ColorValue))
 		' A value of 205 or below gives QBColor(15), white, and anything above 205 gives
 		' QBColor(8), grey.
 		If entry.Channels(0).Values(2) <= 205 Then
@@ -42,7 +42,7 @@ Module PanelColorizer
 		Else
 			formatText = StringTable5.GetResourceId(1949)
 		End If
-		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321824), CallType.Let, ColorTranslator.FromOle(entry.Color))
+		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321824), CallType.Let, ColorTranslator.FromOle(entry.ColorValue))
 	End Sub
 
 	Public Sub DetachPanelHandler(ByRef options As PassStructures.ProjectOptions, ByRef frm As PASS_2010.PanelFrm)

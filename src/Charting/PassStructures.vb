@@ -588,7 +588,7 @@ Namespace Charting
         ''' apart.
         ''' </summary>
         Public Structure GroupEntry
-            Public Color As Int32
+            Public ColorValue As Int32
             Public Channels() As IndexArray
             Public Space As Int32
         End Structure
@@ -1358,13 +1358,13 @@ Namespace Charting
         Public Structure SubgroupData
             Public Values() As Int32
             Public NumValues As Int32
-            Public NumGroups As Int32
+            Public ColorCount As Int32
             Public Total As Int32
             ''' <summary>
-            ''' Copying a SubgroupData shares both Values and Entries, and through Entries the nested
+            ''' Copying a SubgroupData shares both Values and Colors, and through Colors the nested
             ''' IndexArray arrays as well.
             ''' </summary>
-            Public Entries() As GroupEntry
+            Public Colors() As GroupEntry
             Public Title As String
             Public Style As Int32
         End Structure
@@ -1404,7 +1404,7 @@ Namespace Charting
             Public Covariance As Int32
             Public Spacing As Int32
             Public Rounding As Int32
-            Public Decimals As Int32
+            Public DecimalPlaces As Int32
             Public MaxIterations As Int32
             Public Seed As Int32
             Public Notes As String
@@ -1444,11 +1444,21 @@ Namespace Charting
             Public DefaultColor As Int32
             Public DisplayMode As Int32
             Public AutoRefresh As Int32
+            ''' <summary>
+            ''' The palette's style (0 stripes, 1 and 2 fixed lists, 3-6 colour families, 7 a
+            ''' gradient between the first and last colour, 8 shades, 9 rainbow) and its stripe width.
+            ''' </summary>
+            Public PaletteStyle As Int32
+            Public StripeSettings As StripeOptions
         End Structure
 
         Public Structure LevelRange
             Public Levels As Int32
             Public StartIndex As Int32
+        End Structure
+
+        Public Structure StripeOptions
+            Public StripeWidth As Int32
         End Structure
 
         Public Structure PlotLayout

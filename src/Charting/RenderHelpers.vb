@@ -26,7 +26,7 @@ Namespace Charting
             options.Caption = StringTable5.GetResourceId(320582)
             options.Selection = -1
             options.Groups(options.CurrentGroup).Space = AppGlobals.PageIndex
-            options.Groups(options.CurrentGroup).Color = options.DefaultColor
+            options.Groups(options.CurrentGroup).ColorValue = options.DefaultColor
             SetCounterBounds(-1, AppGlobals.PageIndex, options.Groups(options.CurrentGroup))
         End Sub
 
@@ -75,7 +75,7 @@ Namespace Charting
             options.Updating = 1
             CObj(panel.Controls(StringTable5.GetResourceId(321345)))(channel).Text = CStr(options.Groups(options.CurrentGroup).Channels(options.Groups(options.CurrentGroup).Space).Values(channel))
             options.Updating = 0
-            CObj(panel.Controls(StringTable5.GetResourceId(321356)))(0).BackColor = ColorTranslator.FromOle(options.Groups(options.CurrentGroup).Color)
+            CObj(panel.Controls(StringTable5.GetResourceId(321356)))(0).BackColor = ColorTranslator.FromOle(options.Groups(options.CurrentGroup).ColorValue)
             PanelColorizer.DetachPanelHandler(options, panel)
             ' The palettes are rebuilt only while the list's first item is selected.
             If CObj(panel.Controls(StringTable5.GetResourceId(321382)))(0).SelectedIndex = 0 Then
@@ -178,14 +178,14 @@ Namespace Charting
                     Next index
                 Case 1
                     For index = 1 To count
-                        colors(index) = stops(1).Color
+                        colors(index) = stops(1).ColorValue
                     Next
                 Case Else
                     ' When there are no more slots than stops, the first count stops are copied
                     ' and nothing is blended.
                     If count <= stopCount Then
                         For position = 1 To count
-                            colors(position) = stops(position).Color
+                            colors(position) = stops(position).ColorValue
                         Next
                         Exit Sub
                     End If
@@ -208,7 +208,7 @@ Namespace Charting
                             ' Example: count 4 and stopCount 3 give stepCounts 1, 2, 1.
                             Case 1
                                 position = position + 1
-                                colors(position) = stops(stopIndex).Color
+                                colors(position) = stops(stopIndex).ColorValue
                             Case Else
                                 For index = 0 To 2
                                     startValue = stops(stopIndex).Channels(1).Values(index)
@@ -250,9 +250,9 @@ Namespace Charting
         ''' and Mod keep the sign. Example: 33023 gives red 255, green 128 and blue 0.
         ''' </summary>
         Public Sub SplitColorBytes(ByRef entry As PassStructures.GroupEntry)
-            entry.Channels(1).Values(2) = entry.Color \ 65536 Mod 256
-            entry.Channels(1).Values(1) = entry.Color \ 256 Mod 256
-            entry.Channels(1).Values(0) = entry.Color Mod 256
+            entry.Channels(1).Values(2) = entry.ColorValue \ 65536 Mod 256
+            entry.Channels(1).Values(1) = entry.ColorValue \ 256 Mod 256
+            entry.Channels(1).Values(0) = entry.ColorValue Mod 256
         End Sub
 
         ''' <summary>
@@ -314,9 +314,9 @@ Namespace Charting
         Public Sub UpdateLegendLabels(ByRef busy As Integer, ByRef data As PassStructures.SubgroupData, ByRef panel As PASS_2010.PanelFrm)
             busy = 1
             For index As Integer = 1 To 10
-                data.Entries(index).Space = AppGlobals.PageIndex
-                SetCounterBounds(-1, (AppGlobals.PageIndex), data.Entries(index))
-                CObj(panel.Controls(StringTable5.GetResourceId(321412)))(index).BackColor = ColorTranslator.FromOle(data.Entries(index).Color)
+                data.Colors(index).Space = AppGlobals.PageIndex
+                SetCounterBounds(-1, (AppGlobals.PageIndex), data.Colors(index))
+                CObj(panel.Controls(StringTable5.GetResourceId(321412)))(index).BackColor = ColorTranslator.FromOle(data.Colors(index).ColorValue)
                 CObj(panel.Controls(StringTable5.GetResourceId(321421)))(index).Visible = data.Values(index)
             Next
             busy = 0
@@ -324,10 +324,10 @@ Namespace Charting
 
         Public Sub AllocateLegend(ByRef data As PassStructures.SubgroupData)
             ReDim data.Values(10)
-            ReDim data.Entries(10)
-            AllocateRowCells(data.Entries(0))
+            ReDim data.Colors(10)
+            AllocateRowCells(data.Colors(0))
             For index As Integer = 1 To 10
-                data.Entries(index) = data.Entries(0)
+                data.Colors(index) = data.Colors(0)
             Next
         End Sub
 
@@ -594,8 +594,8 @@ Namespace Charting
                         target.Values(index) = CInt(SpecialFunctions.NormalizeNumericString(parts(index)))
                     Next
                     For index = 1 To 10
-                        target.Entries(index).Color = CInt(SpecialFunctions.NormalizeNumericString(parts(index + 10)))
-                        ResetCellState(target.Entries(index))
+                        target.Colors(index).ColorValue = CInt(SpecialFunctions.NormalizeNumericString(parts(index + 10)))
+                        ResetCellState(target.Colors(index))
                     Next
                     ' Title comes from source, not from the settings file.
                     target.Title = source.Title
@@ -1000,7 +1000,7 @@ Namespace Charting
             ' PanelColorizer, and other modes do nothing here.
             Select Case options.DisplayMode
                 Case 0
-                    CObj(panel.Controls(StringTable5.GetResourceId(321356)))(0).BackColor = ColorTranslator.FromOle(options.Groups(options.CurrentGroup).Color)
+                    CObj(panel.Controls(StringTable5.GetResourceId(321356)))(0).BackColor = ColorTranslator.FromOle(options.Groups(options.CurrentGroup).ColorValue)
                 Case 1, 2, 3
                 Case 4
                     PanelColorizer.RefreshPanelState(0, options, panel)
@@ -1029,7 +1029,7 @@ Namespace Charting
 
         Public Sub SetCellValue(ByRef colorValue As Integer, ByRef options As PassStructures.ProjectOptions, ByRef panel As PASS_2010.PanelFrm)
             System.Windows.Forms.Application.DoEvents()
-            options.Groups(options.CurrentGroup).Color = colorValue
+            options.Groups(options.CurrentGroup).ColorValue = colorValue
             SetCounterBounds(-1, options.Groups(options.CurrentGroup).Space, options.Groups(options.CurrentGroup))
             Dim channel As Short
             Dim level As Single
@@ -1055,7 +1055,7 @@ Namespace Charting
             For index As Integer = 1 To 2
                 groups(index) = groups(0)
             Next
-            groups(0).Color = baseColor
+            groups(0).ColorValue = baseColor
             SetCounterBounds(-1, 1, groups(0))
             For index As Integer = 1 To AppGlobals.LineSettings.UsedGroupCount
                 SetCounterBounds(-1, 1, groups(index))
@@ -1357,7 +1357,7 @@ Namespace Charting
                 value = value & data.Values(index) & StringTable5.GetResourceId(268574)
             Next
             For index As Integer = 1 To 10
-                value = value & data.Entries(index).Color & StringTable5.GetResourceId(268574)
+                value = value & data.Colors(index).ColorValue & StringTable5.GetResourceId(268574)
             Next
             value = value & data.Style
             Call ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(20705), key, value, True)
