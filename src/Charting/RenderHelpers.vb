@@ -1,7 +1,30 @@
 Namespace Charting
     Module RenderHelpers
+        ''' <summary>
+        ''' Carries the entry's colour from one colour space to another: -1 is ColorValue, 1 the
+        ''' RGB channels, 3 HSV, 4 HSI and 5 XYZ. The colour passes through the RGB channels.
+        ''' </summary>
         Public Sub SetCounterBounds(ByRef lowerBound As Integer, ByRef upperBound As Integer, ByRef entry As PassStructures.GroupEntry)
-
+            Select Case lowerBound
+                Case -1
+                    SplitColorBytes(entry)
+                Case 3
+                    ConvertHsvToRgb(entry)
+                Case 4
+                    ConvertHslToRgb(entry)
+                Case 5
+                    ConvertXyzToRgb(entry)
+            End Select
+            Select Case upperBound
+                Case -1
+                    entry.ColorValue = ClampRgb(entry.Channels(1).Values(0), entry.Channels(1).Values(1), entry.Channels(1).Values(2))
+                Case 3
+                    ConvertRgbToHsv(entry)
+                Case 4
+                    ConvertRgbToHls(entry)
+                Case 5
+                    ConvertRgbToXyz(entry)
+            End Select
         End Sub
 
         ''' <summary>
@@ -160,7 +183,7 @@ Namespace Charting
         ''' <summary>
         ''' Spreads count colours over stopCount stops and fills colors(1..count). colors(0) is left
         ''' at 0. stops is read from index 1. Blending uses each stop's Channels(1) RGB values, so
-        ''' every stop needs those filled, not only Color.
+        ''' every stop needs those filled, not only ColorValue.
         ''' </summary>
         Public Sub FillInterpolatedRow(ByRef count As Integer, ByRef stopCount As Integer, ByRef stops() As PassStructures.GroupEntry, ByRef colors() As Integer)
             Dim work As PassStructures.GroupEntry
@@ -246,7 +269,7 @@ Namespace Charting
 
         ''' <summary>
         ''' Unpacks an RGB()-style colour into Channels(1). Red is the low byte and blue is bits
-        ''' 16..23. \ binds tighter than Mod. A negative Color yields negative channels, because \
+        ''' 16..23. \ binds tighter than Mod. A negative ColorValue yields negative channels, because \
         ''' and Mod keep the sign. Example: 33023 gives red 255, green 128 and blue 0.
         ''' </summary>
         Public Sub SplitColorBytes(ByRef entry As PassStructures.GroupEntry)
@@ -1463,7 +1486,7 @@ Namespace Charting
             If red < 0 Then red = 0
             If green < 0 Then green = 0
             If blue < 0 Then blue = 0
-            Dim target As Integer = 5
+            Dim target As Integer = 1
             entry.Channels(target).Values(0) = CInt(red)
             entry.Channels(target).Values(1) = CInt(green)
             entry.Channels(target).Values(2) = CInt(blue)
