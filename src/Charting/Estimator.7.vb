@@ -237,7 +237,7 @@ Partial Module Estimator
         Dim isValid As Integer
         Dim partCount As Integer
         Dim text As String
-        text = Trim(rows(probabilityRow).Cells(0))
+        text = Trim(rows(probabilityRow).Values(0))
         Dim factor As Double
         If IsNumeric(text) Then
             state.Cell.Probability = SpecialFunctions.ToDoubleSafe(text)
@@ -252,7 +252,7 @@ Partial Module Estimator
             Exit Sub
         End If
         If confidenceCount > 0 Then
-            text = Trim(rows(confidenceRow).Cells(0))
+            text = Trim(rows(confidenceRow).Values(0))
 
             If AppGlobals.TimeStamp = 0 Then
                 ScriptRunner.InvertRatios(text)
@@ -270,7 +270,7 @@ Partial Module Estimator
             End If
         End If
         If mode = 0 Then
-            text = UCase(Trim(rows(variableRow).Cells(0)))
+            text = UCase(Trim(rows(variableRow).Values(0)))
             partCount = TextUtilities.NormalizeAndSplit(text, parts)
             isValid = 0
             If partCount = 2 Then

@@ -12,71 +12,71 @@ Partial Module Evaluator
         nav.Completed = 0
         If direction = 2 Then
             ' Lands one step before the recorded back-link, because the loop below always adds one
-            ' first. For example, PreviousStep 5 sets CurrentStep to 4 and the walk starts at 5.
-            nav.CurrentStep = nav.Steps(nav.CurrentStep).PreviousStep - 1
+            ' first. For example, PreviousStep 5 sets CurrentGroup to 4 and the walk starts at 5.
+            nav.CurrentGroup = nav.Groups(nav.CurrentGroup).PreviousStep - 1
         End If
 NextStep:
         ' Each pass moves one step; a step that sets skip makes the loop try the following one.
         Dim stepIndex, skip As Integer
         skip = 0
-        nav.CurrentStep = nav.CurrentStep + 1
-        Select Case nav.Steps(nav.CurrentStep).ItemType
+        nav.CurrentGroup = nav.CurrentGroup + 1
+        Select Case nav.Groups(nav.CurrentGroup).ItemType
             Case 1
-                If fields(nav.Steps(nav.CurrentStep).FieldIndex).IsEnabled = 1 Then
+                If fields(nav.Groups(nav.CurrentGroup).ItemValue).IsEnabled = 1 Then
                     ' Un-highlight the field of the last visited step before PreviousStep is
                     ' overwritten. emptyColor is never assigned, so it holds the default Color
                     ' value.
                     HighlightField( _
-                            nav.Steps(nav.PreviousStep).FieldIndex, nav.NormalColor, emptyColor, fields, panel)
+                            nav.Groups(nav.PreviousStep).ItemValue, nav.DefaultBackColor, emptyColor, fields, panel)
                     If direction = 1 Then
                         ' Back-links are recorded only when moving forward, so stepping back does
                         ' not rewrite the chain it follows.
-                        nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                        nav.Groups(nav.CurrentGroup).PreviousStep = nav.PreviousStep
                     End If
                     FocusField( _
-                        nav.Steps(nav.CurrentStep).FieldIndex, fields, panel)
+                        nav.Groups(nav.CurrentGroup).ItemValue, fields, panel)
                     ' The next call un-highlights this step's field, so this must stay in step
                     ' with the focus just set.
-                    nav.PreviousStep = nav.CurrentStep
+                    nav.PreviousStep = nav.CurrentGroup
                     HighlightField( _
-                            nav.Steps(nav.CurrentStep).FieldIndex, nav.HighlightColor, nav.NormalColor, fields, panel)
+                            nav.Groups(nav.CurrentGroup).ItemValue, nav.FocusBackColor, nav.DefaultBackColor, fields, panel)
                 Else
                     skip = 1
                 End If
             Case 2
                 skip = 1
             Case 3
-                ' Jumps to the kind-2 step with the same FieldIndex. The skip then resumes just
+                ' Jumps to the kind-2 step with the same ItemValue. The skip then resumes just
                 ' after that marker.
-                For stepIndex = 1 To nav.StepCount
-                    If nav.Steps(stepIndex).ItemType = 2 Then
-                        If nav.Steps(stepIndex).FieldIndex = _
-                                nav.Steps(nav.CurrentStep).FieldIndex Then
-                            nav.CurrentStep = stepIndex
+                For stepIndex = 1 To nav.GroupCount
+                    If nav.Groups(stepIndex).ItemType = 2 Then
+                        If nav.Groups(stepIndex).ItemValue = _
+                                nav.Groups(nav.CurrentGroup).ItemValue Then
+                            nav.CurrentGroup = stepIndex
                             skip = 1
                             Exit For
                         End If
                     End If
                 Next
             Case 4
-                nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                nav.Groups(nav.CurrentGroup).PreviousStep = nav.PreviousStep
                 nav.Completed = 1
             Case 11
                 ' A result of 0 passes over this step; otherwise it acts like a kind-1 field step.
                 Execute(result, fields, nav)
                 If result = 0 Then
                     skip = 1
-                ElseIf fields(nav.Steps(nav.CurrentStep).FieldIndex).IsEnabled = 1 Then
+                ElseIf fields(nav.Groups(nav.CurrentGroup).ItemValue).IsEnabled = 1 Then
                     HighlightField( _
-                            nav.Steps(nav.PreviousStep).FieldIndex, nav.NormalColor, emptyColor, fields, panel)
+                            nav.Groups(nav.PreviousStep).ItemValue, nav.DefaultBackColor, emptyColor, fields, panel)
                     If direction = 1 Then
-                        nav.Steps(nav.CurrentStep).PreviousStep = nav.PreviousStep
+                        nav.Groups(nav.CurrentGroup).PreviousStep = nav.PreviousStep
                     End If
                     FocusField( _
-                        nav.Steps(nav.CurrentStep).FieldIndex, fields, panel)
-                    nav.PreviousStep = nav.CurrentStep
+                        nav.Groups(nav.CurrentGroup).ItemValue, fields, panel)
+                    nav.PreviousStep = nav.CurrentGroup
                     HighlightField( _
-                            nav.Steps(nav.CurrentStep).FieldIndex, nav.HighlightColor, nav.NormalColor, fields, panel)
+                            nav.Groups(nav.CurrentGroup).ItemValue, nav.FocusBackColor, nav.DefaultBackColor, fields, panel)
                 Else
                     skip = 1
                 End If
@@ -86,11 +86,11 @@ NextStep:
                 If result = 0 Then
                     skip = 1
                 Else
-                    For stepIndex = 1 To nav.StepCount
-                        If nav.Steps(stepIndex).ItemType = 2 Then
-                            If nav.Steps(stepIndex).FieldIndex = _
-                                    nav.Steps(nav.CurrentStep).FieldIndex Then
-                                nav.CurrentStep = stepIndex
+                    For stepIndex = 1 To nav.GroupCount
+                        If nav.Groups(stepIndex).ItemType = 2 Then
+                            If nav.Groups(stepIndex).ItemValue = _
+                                    nav.Groups(nav.CurrentGroup).ItemValue Then
+                                nav.CurrentGroup = stepIndex
                                 skip = 1
                                 Exit For
                             End If
@@ -117,10 +117,10 @@ NextStep:
     ''' </summary>
     Public Sub FocusField(ByRef index As Integer, ByRef fields() As PassStructures.WorksheetData, ByRef panel As PASS_2010.PanelFrm)
         With panel
-            ' TabNumber counts from 0 while tab buttons count from 1. A simulated left mouse-down
+            ' PanelIndex counts from 0 while tab buttons count from 1. A simulated left mouse-down
             ' reuses the panel's own tab-switch handler.
-            If fields(index).TabNumber <> .ActiveTabIndex - 1 Then .TabButton_MouseDown(.TabButton1(fields(index).TabNumber + 1), New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
-            Select Case fields(index).ItemType
+            If fields(index).PanelIndex <> .ActiveTabIndex - 1 Then .TabButton_MouseDown(.TabButton1(fields(index).PanelIndex + 1), New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
+            Select Case fields(index).ControlKind
                 Case 0, 30
                     .Textbox1(index).Focus()
                 Case 1, 42

@@ -264,9 +264,9 @@ Module FormattingHelpers
             ' deVar3                      ' valor
             ' *****************************************************************************
             Dim deVar4 As Integer
-            ' Only the first entry of Decimals on element deVar1 is read. A value of 3 gives
+            ' Only the first entry of Values on element deVar1 is read. A value of 3 gives
             ' resource 320877 followed by "000", and a negative value gives an empty string.
-            deVar4 = CType(deVar2(deVar1).Decimals(0), Integer)
+            deVar4 = CType(deVar2(deVar1).Values(0), Integer)
             Select Case deVar4
                 Case Is > 0
                     deVar3 = StringTable5.GetResourceId(320877) & New String("0"c, deVar4)

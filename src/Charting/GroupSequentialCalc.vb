@@ -2488,17 +2488,17 @@ Namespace Charting
             Parms.MetaFileName = MetaNames(1)
             ' A nonzero first cell of the edit sheet opens the plot dialog first. Only the
             ' settings text it returns is written back, and only if the dialog was not cancelled.
-            Parms.EditInteractive = CInt(Sheets(EditIndex).Cells(0))
+            Parms.EditInteractive = CInt(Sheets(EditIndex).Values(0))
             Parms.FormType = 14
             If Parms.EditInteractive <> 0 Then
                 Dim PlotForm As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
                 PlotForm._plotInput.SPL = AppHelpers.DeepClone(Parms)
                 PlotForm._plotInput.SPL.GraphicsInitType = 2
-                PlotForm._plotInput.InString = CStr(Sheets(PlotIndex).Cells(0))
+                PlotForm._plotInput.InString = CStr(Sheets(PlotIndex).Values(0))
                 PlotForm._plotInput.XYData = AppHelpers.DeepClone(PlotData)
                 My.Forms.ScatterPlotFrm1.ShowDialog()
                 If Not My.Forms.ScatterPlotFrm1.Cancelled Then
-                    Sheets(PlotIndex).Cells(0) = PlotForm._plotInput.InString
+                    Sheets(PlotIndex).Values(0) = PlotForm._plotInput.InString
                 End If
                 ' Disposing the default instance makes My.Forms create a new form the next time it
                 ' is used.
@@ -2506,7 +2506,7 @@ Namespace Charting
             End If
             ' The chart is built from the local Parms and PlotData together with the settings text
             ' in the plot sheet.
-            AxisTextDrawing.PreparePlot(Parms, PlotData, Sheets(PlotIndex).Cells(0))
+            AxisTextDrawing.PreparePlot(Parms, PlotData, Sheets(PlotIndex).Values(0))
             RichTextFormatter.SetFormattedText(Panel.RichTextBox_Notes, Notes(6))
             Layout.CurrentLine = 1
             Layout.CurrentColumn = 1
@@ -2610,21 +2610,21 @@ Namespace Charting
             RulerIndex = 1
             MetaNames(1) = FileUtilities.GenerateUniqueName(FilePrefix, StringTable5.GetResourceId(987045))
             Parms.MetaFileName = MetaNames(1)
-            Parms.EditInteractive = CInt(Sheets(EditIndex).Cells(0))
+            Parms.EditInteractive = CInt(Sheets(EditIndex).Values(0))
             Parms.FormType = 14
             If Parms.EditInteractive <> 0 Then
                 Dim PlotForm As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
                 PlotForm._plotInput.SPL = AppHelpers.DeepClone(Parms)
                 PlotForm._plotInput.SPL.GraphicsInitType = 2
-                PlotForm._plotInput.InString = CStr(Sheets(PlotIndex).Cells(0))
+                PlotForm._plotInput.InString = CStr(Sheets(PlotIndex).Values(0))
                 PlotForm._plotInput.XYData = AppHelpers.DeepClone(PlotData)
                 My.Forms.ScatterPlotFrm1.ShowDialog()
                 If Not My.Forms.ScatterPlotFrm1.Cancelled Then
-                    Sheets(PlotIndex).Cells(0) = PlotForm._plotInput.InString
+                    Sheets(PlotIndex).Values(0) = PlotForm._plotInput.InString
                 End If
                 My.Forms.ScatterPlotFrm1.Dispose()
             End If
-            AxisTextDrawing.PreparePlot(Parms, PlotData, Sheets(PlotIndex).Cells(0))
+            AxisTextDrawing.PreparePlot(Parms, PlotData, Sheets(PlotIndex).Values(0))
             RichTextFormatter.SetFormattedText(Panel.RichTextBox_Notes, Notes(6))
             Layout.CurrentLine = 1
             Layout.CurrentColumn = 1

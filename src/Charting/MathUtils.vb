@@ -79,7 +79,7 @@ Module Calculations
 
     Public Sub ParsePercentage(ByRef row As Integer, ByRef data As PassStructures.WorksheetData(), ByRef proportion As Double, ByRef isPercent As Integer)
         Dim text As String
-        text = Trim(CStr(data(row).Cells(0)))
+        text = Trim(CStr(data(row).Values(0)))
         ' With the marker, the number is divided by 100 and clamped to 0..1, so 45 gives 0.45 and
         ' 150 gives 1.
         If InStr(text, StringTable5.GetResourceId(48075)) > 0 Then

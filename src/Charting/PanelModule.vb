@@ -266,17 +266,17 @@ Partial Module PanelModule
 
     Public Sub ParseLabelCode(ByRef Sheet As PassStructures.WorksheetData, ByRef Entry As PassStructures.NamedEntry)
         Dim CodeStr As String
-        Dim LabelStr As String = Sheet.Label
+        Dim LabelStr As String = Sheet.Caption
         Dim CodeNum As Integer
         Entry.Name = LabelStr
-        Entry.Flag = 0
-        Entry.Index = 0
+        Entry.FontStyleBoldOrNot = 0
+        Entry.ColorIndex = 0
         If Len(LabelStr) > 0 Then
             If InStr(LabelStr, StringTable5.GetResourceId(318243)) <> 0 Then
                 ' The code is the last five characters and must begin with the marker. Codes
-                ' 100-115 give Index 0-15 with Flag 0, and codes 200-215 give Index 0-15 with Flag
-                ' -1; for example, 207 gives Index 7 and Flag -1. Any other code leaves Index 0,
-                ' Flag 0 and TableValue unchanged, though the name is still shortened.
+                ' 100-115 give ColorIndex 0-15 with FontStyleBoldOrNot 0, and codes 200-215 give ColorIndex 0-15 with FontStyleBoldOrNot
+                ' -1; for example, 207 gives ColorIndex 7 and FontStyleBoldOrNot -1. Any other code leaves ColorIndex 0,
+                ' FontStyleBoldOrNot 0 and ForeColor unchanged, though the name is still shortened.
                 CodeStr = Right(LabelStr, 5)
                 If Left(CodeStr, 2) = StringTable5.GetResourceId(318243) Then
                     FormattingHelpers.RemoveFirst(CodeStr, StringTable5.GetResourceId(78956))
@@ -285,13 +285,13 @@ Partial Module PanelModule
                         CodeNum = CInt(SpecialFunctions.NormalizeNumericString(CodeStr))
                         Select Case CodeNum
                             Case 100 To 115
-                                Entry.Index = CodeNum - 100
-                                Sheet.TableValue = AppGlobals.ValueTable(Entry.Index)
-                                Entry.Flag = 0
+                                Entry.ColorIndex = CodeNum - 100
+                                Sheet.ForeColor = AppGlobals.ValueTable(Entry.ColorIndex)
+                                Entry.FontStyleBoldOrNot = 0
                             Case 200 To 215
-                                Entry.Index = CodeNum - 200
-                                Sheet.TableValue = AppGlobals.ValueTable(Entry.Index)
-                                Entry.Flag = -1
+                                Entry.ColorIndex = CodeNum - 200
+                                Sheet.ForeColor = AppGlobals.ValueTable(Entry.ColorIndex)
+                                Entry.FontStyleBoldOrNot = -1
                         End Select
                     End If
                 End If
@@ -319,7 +319,7 @@ Partial Module PanelModule
     Public Sub UpdateEntryState(ByRef Sheet As PassStructures.WorksheetData)
         ' State 0 means no data or an unknown Kind. States 1 and 2 are the two outcomes of each
         ' Kind's test.
-        If Sheet.Count > 0 Then
+        If Sheet.NumBlocks > 0 Then
             Select Case Sheet.Kind
                 Case 0
                     If UCase(Trim(CStr(Sheet.Values(0)))) = StringTable5.GetResourceId(318248) Then
@@ -367,12 +367,12 @@ Partial Module PanelModule
 
         TrimStr = Trim(DataStr)
         If Len(TrimStr) = 0 Then
-            Sheets(SheetNum).Count = 0
+            Sheets(SheetNum).NumBlocks = 0
             Exit Sub
         End If
-        Sheets(SheetNum).Count = TextUtilities.SplitByAnyChar(TrimStr, StringTable5.GetResourceId(55867), Groups)
-        ReDim Sheets(SheetNum).Blocks(Sheets(SheetNum).Count)
-        If Sheets(SheetNum).Count > 0 Then
+        Sheets(SheetNum).NumBlocks = TextUtilities.SplitByAnyChar(TrimStr, StringTable5.GetResourceId(55867), Groups)
+        ReDim Sheets(SheetNum).Blocks(Sheets(SheetNum).NumBlocks)
+        If Sheets(SheetNum).NumBlocks > 0 Then
             '  A leading marker gives the kind of the data set in the first group
             If Left(TrimStr, 1) = StringTable5.GetResourceId(310744) Then
                 FormattingHelpers.RemoveFirst(Groups(1), StringTable5.GetResourceId(310744))
@@ -380,13 +380,13 @@ Partial Module PanelModule
                 Sheets(SheetNum).Kind = CInt(Val(Groups(1)))
                 ' The kind group is dropped and the rest are shifted down by one. Blocks keeps its
                 ' earlier size, one slot larger than needed.
-                Sheets(SheetNum).Count = Sheets(SheetNum).Count - 1
-                ReDim Items(Sheets(SheetNum).Count)
-                For GrpNum = 1 To Sheets(SheetNum).Count
+                Sheets(SheetNum).NumBlocks = Sheets(SheetNum).NumBlocks - 1
+                ReDim Items(Sheets(SheetNum).NumBlocks)
+                For GrpNum = 1 To Sheets(SheetNum).NumBlocks
                     Items(GrpNum) = Groups(GrpNum + 1)
                 Next
-                ReDim Groups(Sheets(SheetNum).Count)
-                For GrpNum = 1 To Sheets(SheetNum).Count
+                ReDim Groups(Sheets(SheetNum).NumBlocks)
+                For GrpNum = 1 To Sheets(SheetNum).NumBlocks
                     Groups(GrpNum) = Items(GrpNum)
                 Next
             Else
@@ -396,11 +396,11 @@ Partial Module PanelModule
 
         '  Collect all values of all groups
         TotalCount = 0
-        For GrpNum = 1 To Sheets(SheetNum).Count
+        For GrpNum = 1 To Sheets(SheetNum).NumBlocks
             ItemCount = TextUtilities.SplitOnDelimiter(Groups(GrpNum), Items)
             For ItemNum = 1 To ItemCount
                 TotalCount += 1
-                ' Values are rounded to whole numbers here, and the Ids are later stored as Short.
+                ' Values are rounded to whole numbers here, and the entry values are later stored as Short.
                 IntVal = CInt(Val(Items(ItemNum)))
                 AllVals(TotalCount) = IntVal
             Next
@@ -409,20 +409,20 @@ Partial Module PanelModule
         AppHelpers.ExtractUniqueSeries(TotalCount, AllVals, UniqueCount, UniqueVals)
 
         '  Mark for each group the values it does not hold
-        For GrpNum = 1 To Sheets(SheetNum).Count
+        For GrpNum = 1 To Sheets(SheetNum).NumBlocks
             With Sheets(SheetNum).Blocks(GrpNum)
                 ItemCount = TextUtilities.SplitOnDelimiter(Groups(GrpNum), Items)
                 .Count = UniqueCount
                 ReDim .Entries(UniqueCount)
                 For ItemNum = 1 To UniqueCount
-                    .Entries(ItemNum).Id = CShort(UniqueVals(ItemNum))
+                    .Entries(ItemNum).Value = CShort(UniqueVals(ItemNum))
                     ' Every block lists every unique value in the data set, so all blocks share
-                    ' the same Count and Id order.
-                    .Entries(ItemNum).Selected = 1
+                    ' the same Count and Value order.
+                    .Entries(ItemNum).Group = 1
                 Next
                 For ItemNum = 1 To ItemCount
                     IntVal = SearchUtilities.FindIndexDescending(UniqueCount, UniqueVals, Val(Items(ItemNum)))
-                    .Entries(IntVal).Selected = 0
+                    .Entries(IntVal).Group = 0
                 Next
             End With
         Next
@@ -430,7 +430,7 @@ Partial Module PanelModule
         '  Link this data set to the sheets it refers to
         For GrpNum = 1 To 1
             For ItemNum = 1 To Sheets(SheetNum).Blocks(GrpNum).Count
-                LinkedSheet = Sheets(SheetNum).Blocks(GrpNum).Entries(ItemNum).Id
+                LinkedSheet = Sheets(SheetNum).Blocks(GrpNum).Entries(ItemNum).Value
                 With Sheets(LinkedSheet)
                     If .LinkCount >= .LinkCapacity Then
                         .LinkCapacity += 1
@@ -438,7 +438,7 @@ Partial Module PanelModule
                     End If
                     .LinkCount += 1
                     IntVal = .LinkCount
-                    .Links(IntVal).Id = CShort(SheetNum)
+                    .Links(IntVal).Value = CShort(SheetNum)
                 End With
             Next
         Next
@@ -446,17 +446,17 @@ Partial Module PanelModule
 
     Public Sub CopyCountsToArray(ByRef Direction As Integer, ByRef Block As PassStructures.BlockInfo, ByRef Counts() As Integer)
         Dim Idx As Integer
-        ' Direction 0 saves the Selected values into Counts and clears them. Any other Direction
+        ' Direction 0 saves the Group values into Counts and clears them. Any other Direction
         ' restores from Counts, which must then hold at least Block.Count + 1 elements.
         If Direction = 0 Then
             ReDim Counts(Block.Count)
             For Idx = 1 To Block.Count
-                Counts(Idx) = Block.Entries(Idx).Selected
-                Block.Entries(Idx).Selected = 0
+                Counts(Idx) = Block.Entries(Idx).Group
+                Block.Entries(Idx).Group = 0
             Next
         Else
             For Idx = 1 To Block.Count
-                Block.Entries(Idx).Selected = Counts(Idx)
+                Block.Entries(Idx).Group = Counts(Idx)
             Next
         End If
     End Sub
@@ -467,13 +467,13 @@ Partial Module PanelModule
                 ' State is the first value plus one, and it is applied only when it does not
                 ' exceed Count. Mode 2 applies it without that check.
                 Sheets(SheetNum).State = Sheets(SheetNum).Values(0) + 1
-                If Sheets(SheetNum).Count > 0 Then
-                    If Sheets(SheetNum).State <= Sheets(SheetNum).Count Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
+                    If Sheets(SheetNum).State <= Sheets(SheetNum).NumBlocks Then
                         ApplyPanelEntry(SheetNum, Sheets, FrontPanel)
                     End If
                 End If
             Case 1
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     ' UpdateEntryState yields 0 for an unknown Kind, and applying is then skipped.
                     UpdateEntryState(Sheets(SheetNum))
                     If Sheets(SheetNum).State > 0 Then
@@ -481,12 +481,12 @@ Partial Module PanelModule
                     End If
                 End If
             Case 2
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     Sheets(SheetNum).State = Sheets(SheetNum).Values(0) + 1
                     ApplyPanelEntry(SheetNum, Sheets, FrontPanel)
                 End If
             Case 3
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     If Len(Trim(CStr(Sheets(SheetNum).Values(0)))) > 0 Then
                         Sheets(SheetNum).State = 2
                     Else
@@ -497,7 +497,7 @@ Partial Module PanelModule
                     End If
                 End If
             Case 4
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     If Len(Trim(CStr(Sheets(SheetNum).Values(0)))) > 0 Then
                         Sheets(SheetNum).State = 2
                     Else
@@ -508,7 +508,7 @@ Partial Module PanelModule
                     End If
                 End If
             Case 5
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     If Len(Trim(CStr(Sheets(SheetNum).Values(0)))) > 0 Then
                         Sheets(SheetNum).State = 2
                     Else
@@ -519,7 +519,7 @@ Partial Module PanelModule
                     End If
                 End If
             Case 6
-                If Sheets(SheetNum).Count > 0 Then
+                If Sheets(SheetNum).NumBlocks > 0 Then
                     If Len(Trim(CStr(Sheets(SheetNum).Values(0)))) > 0 Then
                         Sheets(SheetNum).State = 2
                     Else

@@ -795,6 +795,23 @@ Namespace Charting
             Public Decimals As Int32
             Public IsEnabled As Int32
             Public IsLocked As Int32
+            Public DefaultValues() As Object
+            Public ValueCount As Int32
+            Public PanelIndex As Int32
+            Public RangeStart As Int32
+            Public RangeEnd As Int32
+            Public ItemName As String
+            Public Setting As Int32
+            Public HasPrefix As Int32
+            Public Editable As Int32
+            Public Changed As Int32
+            Public Kind As Int32
+            Public State As Int32
+            Public Links() As ShortEntry
+            Public LinkCount As Int32
+            Public LinkCapacity As Int32
+            Public PanelHasTextTypeControls As Int32
+            Public DefSize As Int32
         End Structure
 
         Public Structure SampleParams
@@ -1037,6 +1054,36 @@ Namespace Charting
             Public FillStyle As Int32
             Public Transparency As Int32
             Public Palette As Int32
+            Public Groups() As GuideStep
+            Public GroupCount As Int32
+            Public CurrentGroup As Int32
+            Public PreviousStep As Int32
+            Public Completed As Int32
+            Public Loaded As Int32
+            Public PendingAction As Int32
+            Public DefaultBackColor As Color
+            Public FocusBackColor As Color
+        End Structure
+
+        ''' <summary>
+        ''' One step of a panel's Guide Me script, as Evaluator.LoadPanelItems reads it: ItemType is
+        ''' the step kind and ItemValue the field it visits; Rows holds the conditions of kinds 11-14.
+        ''' </summary>
+        Public Structure GuideStep
+            Public ItemType As Int32
+            Public ItemValue As Int32
+            Public PreviousStep As Int32
+            Public RowCount As Int32
+            Public Rows() As GuideCondition
+        End Structure
+
+        Public Structure GuideCondition
+            Public CompareKind As Int32
+            Public Connector As Int32
+            Public ColumnIndex As Int32
+            Public IsText As Int32
+            Public NumericValue As Double
+            Public TextValue As String
         End Structure
 
         Public Structure Captions
@@ -1417,6 +1464,7 @@ Namespace Charting
             Public Id As Int32
             Public ColorIndex As Int32
             Public Name As String
+            Public FontStyleBoldOrNot As Int32
         End Structure
 
         Public Structure ModeFlags

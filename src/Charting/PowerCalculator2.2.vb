@@ -20,17 +20,17 @@ Partial Module PowerCalculator2
         StrataRowStart = firstRow - 1
         For groupIndex = 1 To 15 Step 1
             StrataRowStart += 1
-            repeats = Math.Abs(CInt(cells(StrataRowStart).CellValue(0)))
+            repeats = Math.Abs(CInt(cells(StrataRowStart).Values(0)))
             StrataRowStart += 1
-            ratioOne = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            ratioOne = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             StrataRowStart += 1
-            If IsNumeric(cells(StrataRowStart).CellValue(0)) Then
-                ratioTwo = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            If IsNumeric(cells(StrataRowStart).Values(0)) Then
+                ratioTwo = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             Else
                 ratioTwo = ratioOne
             End If
             StrataRowStart += 1
-            proportion = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            proportion = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             If repeats > 0 And ratioOne > 0 And ratioTwo > 0 And proportion > 0 Then
                 strataCount = strataCount + repeats
             End If
@@ -46,14 +46,14 @@ Partial Module PowerCalculator2
         groupNumber = 0
         For groupIndex = 1 To 15 Step 1
             StrataRowStart += 1
-            repeats = Math.Abs(CInt(cells(StrataRowStart).CellValue(0)))
+            repeats = Math.Abs(CInt(cells(StrataRowStart).Values(0)))
             StrataRowStart += 1
-            ratioOne = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            ratioOne = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             StrataRowStart += 1
-            If IsNumeric(cells(StrataRowStart).CellValue(0)) Then
-                ratioTwo = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            If IsNumeric(cells(StrataRowStart).Values(0)) Then
+                ratioTwo = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             Else
-                cellText = Trim(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable5.GetResourceId(305328), New Object() {cells(StrataRowStart).CellValue(0)}, Nothing, Nothing, Nothing))
+                cellText = Trim(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable5.GetResourceId(305328), New Object() {cells(StrataRowStart).Values(0)}, Nothing, Nothing, Nothing))
                 ' Empty text is replaced by the separator so it falls into case 1 and gets a
                 ' multiplier of 1.
                 If Len(cellText) = 0 Then cellText = separator
@@ -84,7 +84,7 @@ Partial Module PowerCalculator2
                 ratioTwo = ratioOne * ratioTwo
             End If
             StrataRowStart += 1
-            proportion = Math.Abs(CDbl(cells(StrataRowStart).CellValue(0)))
+            proportion = Math.Abs(CDbl(cells(StrataRowStart).Values(0)))
             ' A proportion of 1 or more is replaced by 0.5. It stays positive, so the first-pass
             ' count still holds.
             If proportion >= 1.0 Then proportion = 0.5
@@ -183,80 +183,80 @@ Partial Module PowerCalculator2
     Public Sub ReadInputSettings(ByRef procedureId As Integer, ByRef cells() As PassStructures.WorksheetData, ByRef config As PowerMath.PassConfig)
         Dim seriesIndex As Integer
 
-        If cells(1).CellValue(0) = 0 Then
+        If cells(1).Values(0) = 0 Then
             config.PageWidth = NoEffectSideType.Below
         Else
             config.PageWidth = NoEffectSideType.Above
         End If
         Select Case procedureId
             Case 168
-                config.MarginTop = cells(3).CellValue(0)
-                config.Priority = cells(8).CellValue(0) + 1
-                config.FileName = UCase(Trim(cells(4).CellValue(0)))
-                config.NotesText = UCase(Trim(cells(5).CellValue(0)))
-                config.Description = UCase(Trim(cells(6).CellValue(0)))
-                config.ExportFormat = UCase(Trim(cells(7).CellValue(0)))
+                config.MarginTop = cells(3).Values(0)
+                config.Priority = cells(8).Values(0) + 1
+                config.FileName = UCase(Trim(cells(4).Values(0)))
+                config.NotesText = UCase(Trim(cells(5).Values(0)))
+                config.Description = UCase(Trim(cells(6).Values(0)))
+                config.ExportFormat = UCase(Trim(cells(7).Values(0)))
             Case 235
                 config.MarginTop = 0
                 config.Priority = 1
-                config.FileName = UCase(Trim(cells(4).CellValue(0)))
-                config.NotesText = UCase(Trim(cells(5).CellValue(0)))
+                config.FileName = UCase(Trim(cells(4).Values(0)))
+                config.NotesText = UCase(Trim(cells(5).Values(0)))
             Case 236
                 config.MarginTop = 1
                 config.Priority = 1
-                config.Description = UCase(Trim(cells(6).CellValue(0)))
-                config.ExportFormat = UCase(Trim(cells(7).CellValue(0)))
+                config.Description = UCase(Trim(cells(6).Values(0)))
+                config.ExportFormat = UCase(Trim(cells(7).Values(0)))
             Case 237
                 config.MarginTop = 0
                 config.Priority = 2
-                config.FileName = UCase(Trim(cells(4).CellValue(0)))
-                config.NotesText = UCase(Trim(cells(5).CellValue(0)))
+                config.FileName = UCase(Trim(cells(4).Values(0)))
+                config.NotesText = UCase(Trim(cells(5).Values(0)))
             Case Else
                 config.MarginTop = 1
                 config.Priority = 2
-                config.Description = UCase(Trim(cells(6).CellValue(0)))
-                config.ExportFormat = UCase(Trim(cells(7).CellValue(0)))
+                config.Description = UCase(Trim(cells(6).Values(0)))
+                config.ExportFormat = UCase(Trim(cells(7).Values(0)))
         End Select
 
-        config.OutputPath = UCase(Trim(cells(2).CellValue(0)))
-        config.ChartTitle = UCase(Trim(cells(9).CellValue(0)))
-        config.XAxisTitle = UCase(Trim(cells(142).CellValue(0)))
-        config.HeaderText = UCase(Trim(cells(164).CellValue(0)))
+        config.OutputPath = UCase(Trim(cells(2).Values(0)))
+        config.ChartTitle = UCase(Trim(cells(9).Values(0)))
+        config.XAxisTitle = UCase(Trim(cells(142).Values(0)))
+        config.HeaderText = UCase(Trim(cells(164).Values(0)))
         ' Decimals must be read before the label selection below.
-        config.Decimals = cells(161).CellValue(0)
-        config.Caption = UCase(Trim(cells(162).CellValue(0)))
-        config.FontSize = cells(23).CellValue(0)
-        config.LineWidth = cells(24).CellValue(0)
-        config.TickCount = Math.Abs(cells(11).CellValue(0))
-        config.AxisMin = Math.Abs(cells(47).CellValue(0))
-        config.PlotKind.ShowPlots = Math.Abs(cells(12).CellValue(0))
-        config.Precision = cells(20).CellValue(0)
-        config.Rows = cells(22).CellValue(0)
-        config.Columns = cells(143).CellValue(0)
-        config.PlotKind.DecimalPltProbs = cells(21).CellValue(0)
-        config.MarginLeft = CInt(SpecialFunctions.AbsoluteNumericValue(cells(45).CellValue(0)))
+        config.Decimals = cells(161).Values(0)
+        config.Caption = UCase(Trim(cells(162).Values(0)))
+        config.FontSize = cells(23).Values(0)
+        config.LineWidth = cells(24).Values(0)
+        config.TickCount = Math.Abs(cells(11).Values(0))
+        config.AxisMin = Math.Abs(cells(47).Values(0))
+        config.PlotKind.ShowPlots = Math.Abs(cells(12).Values(0))
+        config.Precision = cells(20).Values(0)
+        config.Rows = cells(22).Values(0)
+        config.Columns = cells(143).Values(0)
+        config.PlotKind.DecimalPltProbs = cells(21).Values(0)
+        config.MarginLeft = CInt(SpecialFunctions.AbsoluteNumericValue(cells(45).Values(0)))
         ' MarginLeft is kept within 1 to 1,000,000, and AppGlobals.ImageIndex is used otherwise.
         If config.MarginLeft <= 0 Then config.MarginLeft = AppGlobals.ImageIndex
         If config.MarginLeft > 1000000 Then config.MarginLeft = AppGlobals.ImageIndex
 
-        config.Seed = CInt(SpecialFunctions.AbsoluteNumericValue(cells(163).CellValue(0)))
+        config.Seed = CInt(SpecialFunctions.AbsoluteNumericValue(cells(163).Values(0)))
         ' Seed becomes TrialCount, the exact-enumeration limit, so it is kept at least 1.
         If config.Seed <= 0 Then config.Seed = 1
-        config.Units = Trim(cells(13).CellValue(0))
+        config.Units = Trim(cells(13).Values(0))
 
-        If cells(46).CellValue(0) = StringTable5.GetResourceId(983137) Then
+        If cells(46).Values(0) = StringTable5.GetResourceId(983137) Then
             config.PageHeight = 5000
         Else
-            config.PageHeight = Math.Abs(CInt(cells(46).CellValue(0)))
+            config.PageHeight = Math.Abs(CInt(cells(46).Values(0)))
         End If
 
         ' This runs after the cell 46 check, so a zero in cell 28 always wins.
-        If Math.Abs(cells(28).CellValue(0)) = 0 Then config.PageHeight = 0
+        If Math.Abs(cells(28).Values(0)) = 0 Then config.PageHeight = 0
         ' The array holds indexes 0 to 11, the loop fills 0 to 10, and the lookup of NP + 1 below
         ' requires NP + 1 of 11 or less.
         config.SeriesNames = New String(11) {}
         For seriesIndex = 0 To 10 Step 1
-            config.SeriesNames(seriesIndex) = cells(150 + seriesIndex).CellValue(0)
+            config.SeriesNames(seriesIndex) = cells(150 + seriesIndex).Values(0)
         Next seriesIndex
         ' Designs with MarginTop 1 take their names 2 and 3 from entries 9 and 10.
         If config.MarginTop = 1 Then
@@ -273,7 +273,7 @@ Partial Module PowerCalculator2
         config.SampleSizes(7) = config.PlotKind.DecimalPltProbs
         config.PlotKind.PowerId = 7
 
-        If Math.Abs(cells(config.ChartKind.PowerDisplay).CellValue(0)) = 1 Then
+        If Math.Abs(cells(config.ChartKind.PowerDisplay).Values(0)) = 1 Then
             config.SeriesNames(config.PlotKind.PowerId) = config.SeriesNames(config.PlotKind.NP + 1)
         End If
         Select Case config.Decimals

@@ -635,7 +635,7 @@ Module RandomBlockCalculator
 
         Dim I, N, FormType, NumItems As Integer
         Dim Span As Double
-        Dim Original As String = UCase(Trim(CStr(Columns(ColumnIndex).ColOut(0))))
+        Dim Original As String = UCase(Trim(CStr(Columns(ColumnIndex).Values(0))))
         Dim Factor As Double
         Dim Spec As String = UCase(Trim(Original))
 

@@ -376,11 +376,11 @@ Module ReportModule
             ReDim grid.Terms(n).FactorMask(6)
         Next
         For n = 1 To 3
-            grid.Factors(n).Name = CStr(sheet(194 + n).Value(0))
+            grid.Factors(n).Name = CStr(sheet(194 + n).Values(0))
         Next
 
-        grid.SolveMode = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(128).Value(0)}, Nothing, Nothing, Nothing))
-        grid.MeansText = UCase(Trim(CStr(sheet(5).Value(0))))
+        grid.SolveMode = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(128).Values(0)}, Nothing, Nothing, Nothing))
+        grid.MeansText = UCase(Trim(CStr(sheet(5).Values(0))))
         If Len(grid.MeansText) = 0 Then
             grid.MeansText = StringTable5.GetResourceId(9076)
         End If
@@ -405,31 +405,31 @@ Module ReportModule
         End If
 
         ' Sheet option codes are shifted by 2 and floored at 2.
-        grid.ContrastOption = CInt(sheet(194).Value(0) + 2)
+        grid.ContrastOption = CInt(sheet(194).Values(0) + 2)
         If grid.ContrastOption < 2 Then
             grid.ContrastOption = 2
         End If
-        grid.PatternOption = CInt(sheet(248).Value(0) + 2)
+        grid.PatternOption = CInt(sheet(248).Values(0) + 2)
         If grid.PatternOption < 2 Then
             grid.PatternOption = 2
         End If
-        grid.Caption = CStr(sheet(174).Value(0))
-        grid.ReportOption = CInt(sheet(247).Value(0) + 2)
-        grid.TestIndex = CInt(sheet(24).Value(0) + 2)
-        grid.ShowSummary = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(181).Value(0)}, Nothing, Nothing, Nothing))
-        grid.ShowDefinitions = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(182).Value(0)}, Nothing, Nothing, Nothing))
-        grid.ShowCovariance = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(251).Value(0)}, Nothing, Nothing, Nothing))
-        grid.ShowReferences = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(183).Value(0)}, Nothing, Nothing, Nothing))
-        grid.ShowMeans = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(193).Value(0)}, Nothing, Nothing, Nothing))
-        grid.Plots(1).ShowPlots = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(184).Value(0)}, Nothing, Nothing, Nothing))
-        grid.Plots(2).ShowPlots = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(298).Value(0)}, Nothing, Nothing, Nothing))
-        grid.Plots(1).DecimalPltProbs = CInt(sheet(21).Value(0))
-        grid.Plots(2).DecimalPltProbs = CInt(sheet(21).Value(0))
-        grid.DecimalsPower = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(161).Value(0)))))
-        grid.DecimalsN = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(176).Value(0)))))
-        grid.TestSelected(2) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(219).Value(0)}, Nothing, Nothing, Nothing)
-        grid.TestSelected(3) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(220).Value(0)}, Nothing, Nothing, Nothing)
-        grid.TestSelected(4) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(221).Value(0)}, Nothing, Nothing, Nothing)
+        grid.Caption = CStr(sheet(174).Values(0))
+        grid.ReportOption = CInt(sheet(247).Values(0) + 2)
+        grid.TestIndex = CInt(sheet(24).Values(0) + 2)
+        grid.ShowSummary = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(181).Values(0)}, Nothing, Nothing, Nothing))
+        grid.ShowDefinitions = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(182).Values(0)}, Nothing, Nothing, Nothing))
+        grid.ShowCovariance = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(251).Values(0)}, Nothing, Nothing, Nothing))
+        grid.ShowReferences = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(183).Values(0)}, Nothing, Nothing, Nothing))
+        grid.ShowMeans = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(193).Values(0)}, Nothing, Nothing, Nothing))
+        grid.Plots(1).ShowPlots = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(184).Values(0)}, Nothing, Nothing, Nothing))
+        grid.Plots(2).ShowPlots = CInt(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(298).Values(0)}, Nothing, Nothing, Nothing))
+        grid.Plots(1).DecimalPltProbs = CInt(sheet(21).Values(0))
+        grid.Plots(2).DecimalPltProbs = CInt(sheet(21).Values(0))
+        grid.DecimalsPower = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(161).Values(0)))))
+        grid.DecimalsN = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(176).Values(0)))))
+        grid.TestSelected(2) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(219).Values(0)}, Nothing, Nothing, Nothing)
+        grid.TestSelected(3) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(220).Values(0)}, Nothing, Nothing, Nothing)
+        grid.TestSelected(4) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(221).Values(0)}, Nothing, Nothing, Nothing)
         grid.TestLabels(2) = StringTable5.GetResourceId(1344323)
         grid.TestLabels(3) = StringTable5.GetResourceId(1344334)
         grid.TestLabels(4) = StringTable5.GetResourceId(1344347)
@@ -450,16 +450,16 @@ Module ReportModule
         ' MaxReportRows is 5000 for the special text and the absolute value otherwise. The flag
         ' from sheet(28) being 0 forces it to 0, and FormatReportLine then writes no row numbered
         ' 1 or more.
-        If sheet(175).Value(0) = StringTable5.GetResourceId(983137) Then
+        If sheet(175).Values(0) = StringTable5.GetResourceId(983137) Then
             grid.MaxReportRows = 5000
         Else
-            grid.MaxReportRows = Math.Abs(CInt(sheet(175).Value(0)))
+            grid.MaxReportRows = Math.Abs(CInt(sheet(175).Values(0)))
         End If
-        If NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(28).Value(0)}, Nothing, Nothing, Nothing) = 0 Then
+        If NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {sheet(28).Values(0)}, Nothing, Nothing, Nothing) = 0 Then
             grid.MaxReportRows = 0
         End If
-        grid.DecimalsEffect = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(162).Value(0)))))
-        grid.MeanScaleCount = PanelModule.ParseIntervalSpec(Trim(CStr(sheet(249).Value(0))), 100000.0, 0.0, grid.MeanScales, 1, 2, errorText)
+        grid.DecimalsEffect = CInt(SpecialFunctions.ToDoubleSafe(Trim(CStr(sheet(162).Values(0)))))
+        grid.MeanScaleCount = PanelModule.ParseIntervalSpec(Trim(CStr(sheet(249).Values(0))), 100000.0, 0.0, grid.MeanScales, 1, 2, errorText)
         ' An empty or failed scale list falls back to a single scale of 1.0. Negative scales are
         ' made positive.
         If grid.MeanScaleCount <= 0 Then
@@ -470,23 +470,23 @@ Module ReportModule
         For n = 1 To grid.MeanScaleCount
             grid.MeanScales(n) = Math.Abs(grid.MeanScales(n))
         Next
-        grid.SearchOption = CInt(sheet(186).Value(0))
+        grid.SearchOption = CInt(sheet(186).Values(0))
         ' Only positive search options are shifted by 2; zero and negative values stay as read.
         If grid.SearchOption > 0 Then
             grid.SearchOption = grid.SearchOption + 2
         End If
-        grid.MaxIterations = CInt(Val(sheet(191).Value(0)))
-        grid.ResponseColumns = Trim(CStr(sheet(1).Value(0)))
+        grid.MaxIterations = CInt(Val(sheet(191).Values(0)))
+        grid.ResponseColumns = Trim(CStr(sheet(1).Values(0)))
         If Len(grid.ResponseColumns) > 0 Then
             grid.UseSpreadsheet = 1
         Else
             grid.UseSpreadsheet = 0
         End If
 
-        grid.Factors(1).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(2).Value(0)))
-        grid.Factors(2).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(201).Value(0)))
-        grid.Factors(3).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(205).Value(0)))
-        grid.Factors(4).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(9).Value(0)))
+        grid.Factors(1).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(2).Values(0)))
+        grid.Factors(2).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(201).Values(0)))
+        grid.Factors(3).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(205).Values(0)))
+        grid.Factors(4).Levels = CInt(SpecialFunctions.ToDoubleSafe(sheet(9).Values(0)))
         grid.GroupCount = 1
         grid.MeasureCount = 1
         grid.BetweenFactorCount = 0
@@ -770,12 +770,12 @@ Module ReportModule
             Next
         Next
 
-        grid.CovarianceLabel = Trim(CStr(sheet(164).Value(0)))
-        grid.CovarianceText = Trim(CStr(sheet(164).Value(0)))
-        grid.CovarianceMode = CInt(SpecialFunctions.ToDoubleSafe(sheet(166).Value(0)) + 2)
+        grid.CovarianceLabel = Trim(CStr(sheet(164).Values(0)))
+        grid.CovarianceText = Trim(CStr(sheet(164).Values(0)))
+        grid.CovarianceMode = CInt(SpecialFunctions.ToDoubleSafe(sheet(166).Values(0)) + 2)
         Select Case grid.CovarianceMode
             Case 2
-                grid.CorrelationPattern = CInt(sheet(192).Value(0))
+                grid.CorrelationPattern = CInt(sheet(192).Values(0))
                 Select Case grid.CorrelationPattern
                     Case 0
                         grid.ParamA = 0.0
@@ -784,12 +784,12 @@ Module ReportModule
                         grid.ParamA = 1.0
                         grid.Value = 1.0
                 End Select
-                grid.BaseCorrelation = SpecialFunctions.ToDoubleSafe(sheet(172).Value(0))
-                grid.PatternText = CStr(sheet(164).Value(0))
+                grid.BaseCorrelation = SpecialFunctions.ToDoubleSafe(sheet(172).Values(0))
+                grid.PatternText = CStr(sheet(164).Values(0))
                 grid.MaxDistance = 100000.0
                 grid.FarCorrelation = grid.BaseCorrelation
             Case Else
-                grid.CovarianceColumns = CStr(sheet(178).Value(0))
+                grid.CovarianceColumns = CStr(sheet(178).Values(0))
                 ' Any mode other than 2 needs covariance columns, and an empty list stops input
                 ' reading with an error.
                 If Len(grid.CovarianceColumns) = 0 Then

@@ -63,12 +63,12 @@ Module SampleSizeSearch
         Dim stepValue, endValue As Double
         Dim capacity As Integer
         ' Int(x + 0.99) rounds up any fraction above 0.01, so 2.5 becomes 3 but 2.005 stays 2.
-        Dim startValue As Double = Int(SpecialFunctions.ToDoubleSafe(rows(startRow).CellValues(0)) + 0.99)
-        endValue = Int(SpecialFunctions.ToDoubleSafe(rows(endRow).CellValues(0)) + 0.99)
+        Dim startValue As Double = Int(SpecialFunctions.ToDoubleSafe(rows(startRow).Values(0)) + 0.99)
+        endValue = Int(SpecialFunctions.ToDoubleSafe(rows(endRow).Values(0)) + 0.99)
         If stepRow = 0 Then
             stepValue = 1
         Else
-            stepValue = Int(SpecialFunctions.ToDoubleSafe(rows(stepRow).CellValues(0)) + 0.99)
+            stepValue = Int(SpecialFunctions.ToDoubleSafe(rows(stepRow).Values(0)) + 0.99)
             If stepValue < 1 Then stepValue = 1
         End If
         capacity = 100

@@ -74,7 +74,7 @@ Module ScriptRunner
                         ' built, not from the file. A file can therefore only be read back against
                         ' a table with the same entries in the same order as when it was saved,
                         ' and each branch here must mirror the matching branch in SendChunks.
-                        Select Case data(itemIndex).ItemType
+                        Select Case data(itemIndex).ControlKind
                             ' SendChunks writes type 45 through its general branch, Values(0) to
                             ' ValueCount, so the layout matches. Only Values(0) gets the trim and
                             ' the ratio flip.
@@ -130,8 +130,8 @@ Module ScriptRunner
                         ReplaceTokens(itemCount, data)
                     End If
                     For entryIndex = 1 To itemCount
-                        If data(entryIndex).Active > 0 Then
-                            Select Case data(entryIndex).ItemType
+                        If data(entryIndex).NumBlocks > 0 Then
+                            Select Case data(entryIndex).ControlKind
                                 ' Placeholder entries built from blank table lines keep their
                                 ' State untouched.
                                 Case -1
@@ -208,7 +208,7 @@ Module ScriptRunner
                     ' LoadRecords reads this count first for every item, so it is written even for
                     ' the text branches.
                     FileUtilities.WriteVariantValue(dataFile, data(itemIndex).ValueCount)
-                    Select Case data(itemIndex).ItemType
+                    Select Case data(itemIndex).ControlKind
                         Case 46, 47, 50
                             ' Long text is written in pieces of at most 10,000 characters.
                             ' Example: a wrapped text of 25,000 characters gives ratio 2.5,
@@ -389,13 +389,13 @@ Module ScriptRunner
         Dim fields() As String
         If itemCount > 0 Then
             ' ReDim without Preserve clears every entry, including data(0). Each entry gets
-            ' ShortEntries 0 to 5 and ControlTypes 0 to 3, so an entry can use at most three
+            ' Entries 0 to 5 and ItemIds 0 to 3, so an entry can use at most three
             ' control types, at indexes 1 to 3.
             ReDim data(itemCount)
             For index = 0 To itemCount
-                data(index).ShortEntryCount = 5
-                ReDim data(index).ShortEntries(data(index).ShortEntryCount)
-                ReDim data(index).ControlTypes(3)
+                data(index).NumEntries = 5
+                ReDim data(index).Entries(data(index).NumEntries)
+                ReDim data(index).ItemIds(3)
             Next index
             lineNumber = 8
             If Len(lines(0)) > 0 Then
@@ -406,7 +406,7 @@ Module ScriptRunner
         End If
 
         For itemIndex = 1 To itemCount
-            data(itemIndex).Enabled = 1
+            data(itemIndex).IsEnabled = 1
             data(itemIndex).Changed = 0
             lineNumber = lineNumber + 1
             ' Lines of zero or one character become placeholder entries of type -1 below.
@@ -429,28 +429,28 @@ Module ScriptRunner
                 ' positive number, so index 3 adds " 3".
                 fields(8) = fields(8) & StringTable5.GetResourceId(78962) & Str(itemIndex)
                 With data(itemIndex)
-                    .ItemType = CInt(SpecialFunctions.NormalizeNumericString(fields(2)))
-                    .SubType = CInt(SpecialFunctions.NormalizeNumericString(fields(3)))
-                    Select Case .ItemType
+                    .ControlKind = CInt(SpecialFunctions.NormalizeNumericString(fields(2)))
+                    .ControlGroup = CInt(SpecialFunctions.NormalizeNumericString(fields(3)))
+                    Select Case .ControlKind
                         Case 0, 30
-                            .ControlCount = 2
-                            .ControlTypes(1) = 2
-                            .ControlTypes(2) = 14
+                            .NumItems = 2
+                            .ItemIds(1) = 2
+                            .ItemIds(2) = 14
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             caption = Trim(fields(10))
                             ' A leading prefix character sets HasPrefix and is cut from the
                             ' caption. The first number of the position pair then goes to
-                            ' PositionY, and PositionX keeps its value.
+                            ' Top, and Left keeps its value.
                             If Left(caption, 1) = StringTable5.GetResourceId(311314) Then
                                 .HasPrefix = 1
                                 .Caption = Right(caption, Len(caption) - 1)
-                                PanelModule.ParseRoundedPair(fields(7), .PositionY, unusedValue)
+                                PanelModule.ParseRoundedPair(fields(7), .Top, unusedValue)
                             Else
                                 .HasPrefix = 0
                                 .Caption = caption
-                                PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                                PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             End If
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
@@ -465,13 +465,13 @@ Module ScriptRunner
                             End If
                         Case 1, 40
                             .ValueCount = 0
-                            .ControlCount = 1
-                            .ControlTypes(1) = 0
+                            .NumItems = 1
+                            .ItemIds(1) = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(10)))
@@ -482,14 +482,14 @@ Module ScriptRunner
                             End If
                         Case 2
                             .ValueCount = 0
-                            .ControlCount = 1
-                            .ControlTypes(1) = 3
+                            .NumItems = 1
+                            .ItemIds(1) = 3
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -498,12 +498,12 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(11), itemIndex, data)
                             End If
                         Case 3, 33
-                            If .ItemType = 33 Then
-                                .ControlCount = 1
-                                .ControlTypes(1) = 8
+                            If .ControlKind = 33 Then
+                                .NumItems = 1
+                                .ItemIds(1) = 8
                             Else
-                                .ControlCount = 1
-                                .ControlTypes(1) = 4
+                                .NumItems = 1
+                                .ItemIds(1) = 4
                             End If
                             .ValueCount = 0
                             ReDim .Values(.ValueCount)
@@ -511,7 +511,7 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
@@ -520,14 +520,14 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(11), itemIndex, data)
                             End If
                         Case 4, 41
-                            .ControlCount = 1
-                            .ControlTypes(1) = 1
+                            .NumItems = 1
+                            .ItemIds(1) = 1
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(10)))
@@ -537,17 +537,17 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(12), itemIndex, data)
                             End If
                         Case 5, 13, 31, 49
-                            If .ItemType = 13 Then
-                                .ControlCount = 3
-                                .ControlTypes(1) = 5
-                                .ControlTypes(2) = 14
-                                .ControlTypes(3) = 15
+                            If .ControlKind = 13 Then
+                                .NumItems = 3
+                                .ItemIds(1) = 5
+                                .ItemIds(2) = 14
+                                .ItemIds(3) = 15
                             Else
-                                .ControlCount = 2
-                                .ControlTypes(1) = 5
-                                .ControlTypes(2) = 14
+                                .NumItems = 2
+                                .ItemIds(1) = 5
+                                .ItemIds(2) = 14
                             End If
-                            If .ItemType = 5 Then
+                            If .ControlKind = 5 Then
                                 .ValueCount = 0
                             Else
                                 .ValueCount = 5
@@ -565,11 +565,11 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
-                            If .ItemType = 13 Then
+                            If .ControlKind = 13 Then
                                 .DefaultValues(1) = fields(11)
                                 .DefaultValues(2) = CStr(RenderHelpers.ToRoundedIndex(fields(12)))
                                 .DefaultValues(3) = fields(13)
@@ -584,8 +584,8 @@ Module ScriptRunner
                                 End If
                             End If
                         Case 6
-                            .ControlCount = 1
-                            .ControlTypes(1) = 6
+                            .NumItems = 1
+                            .ItemIds(1) = 6
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
@@ -594,44 +594,44 @@ Module ScriptRunner
                             If Len(Trim(fields(10))) > 0 Then
                                 .PanelIndex = CInt(fields(4))
                                 ParseRange(fields(5), .RangeStart, .RangeEnd)
-                                PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                                PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                                 .Caption = fields(10)
                             End If
                         Case 7
-                            .ControlCount = 1
-                            .ControlTypes(1) = 7
+                            .NumItems = 1
+                            .ItemIds(1) = 7
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             ' Field order here is minimum, maximum, increment. Type 37 reads
                             ' minimum, increment, maximum from fields 8 to 10.
-                            .Minimum = CInt(fields(11))
-                            .Maximum = CInt(fields(12))
+                            .MinValue = CInt(fields(11))
+                            .MaxValue = CInt(fields(12))
                             .Increment = CInt(fields(13))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
-                            ' PositionX from field 14 replaces the X value just taken from the
+                            ' Left from field 14 replaces the X value just taken from the
                             ' position pair.
-                            .PositionX = CInt(fields(14))
+                            .Left = CInt(fields(14))
                             .Caption = Trim(fields(10))
                             If fieldCount > 14 Then
                                 PanelModule.LoadDataSet(fields(15), itemIndex, data)
                             End If
                         Case 8, 9, 10, 11, 12
-                            .ControlCount = 2
-                            .ControlTypes(1) = 4
-                            .ControlTypes(2) = 14
+                            .NumItems = 2
+                            .ItemIds(1) = 4
+                            .ItemIds(2) = 14
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
@@ -640,18 +640,18 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(11), itemIndex, data)
                             End If
                         Case 14, 21, 23, 35
-                            If .ItemType = 35 Then
-                                .ControlCount = 1
-                                .ControlTypes(1) = 10
-                            ElseIf .ItemType = 23 Then
-                                .ControlCount = 1
-                                .ControlTypes(1) = 10
-                                .ControlTypes(2) = 11
+                            If .ControlKind = 35 Then
+                                .NumItems = 1
+                                .ItemIds(1) = 10
+                            ElseIf .ControlKind = 23 Then
+                                .NumItems = 1
+                                .ItemIds(1) = 10
+                                .ItemIds(2) = 11
                             Else
-                                .ControlCount = 3
-                                .ControlTypes(1) = 10
-                                .ControlTypes(2) = 11
-                                .ControlTypes(3) = 3
+                                .NumItems = 3
+                                .ItemIds(1) = 10
+                                .ItemIds(2) = 11
+                                .ItemIds(3) = 3
                             End If
                             .ValueCount = 3
                             ReDim .Values(.ValueCount)
@@ -659,9 +659,9 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            .PositionY = CInt(fields(7))
-                            ' ParseRoundedPair overwrites the PositionY set on the line above.
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            .Top = CInt(fields(7))
+                            ' ParseRoundedPair overwrites the Top set on the line above.
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -674,16 +674,16 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(14), itemIndex, data)
                             End If
                         Case 15
-                            .ControlCount = 2
-                            .ControlTypes(1) = 4
-                            .ControlTypes(2) = 15
+                            .NumItems = 2
+                            .ItemIds(1) = 4
+                            .ItemIds(2) = 15
                             .ValueCount = 5
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
@@ -697,16 +697,16 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(16), itemIndex, data)
                             End If
                         Case 16
-                            .ControlCount = 2
-                            .ControlTypes(1) = 10
-                            .ControlTypes(2) = 11
+                            .NumItems = 2
+                            .ItemIds(1) = 10
+                            .ItemIds(2) = 11
                             .ValueCount = 5
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(SpecialFunctions.NormalizeNumericString(fields(1)))
@@ -721,16 +721,16 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(16), itemIndex, data)
                             End If
                         Case 17
-                            .ControlCount = 2
-                            .ControlTypes(1) = 9
-                            .ControlTypes(2) = 15
+                            .NumItems = 2
+                            .ItemIds(1) = 9
+                            .ItemIds(2) = 15
                             .ValueCount = 7
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
@@ -746,16 +746,16 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(18), itemIndex, data)
                             End If
                         Case 18
-                            .ControlCount = 2
-                            .ControlTypes(1) = 10
-                            .ControlTypes(2) = 11
+                            .NumItems = 2
+                            .ItemIds(1) = 10
+                            .ItemIds(2) = 11
                             .ValueCount = 2
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -767,16 +767,16 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(13), itemIndex, data)
                             End If
                         Case 19
-                            .ControlCount = 2
-                            .ControlTypes(1) = 10
-                            .ControlTypes(2) = 11
+                            .NumItems = 2
+                            .ItemIds(1) = 10
+                            .ItemIds(2) = 11
                             .ValueCount = 4
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -790,13 +790,13 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(15), itemIndex, data)
                             End If
                         Case 20, 34
-                            If .ItemType = 20 Then
-                                .ControlCount = 2
-                                .ControlTypes(1) = 10
-                                .ControlTypes(2) = 11
+                            If .ControlKind = 20 Then
+                                .NumItems = 2
+                                .ItemIds(1) = 10
+                                .ItemIds(2) = 11
                             Else
-                                .ControlCount = 1
-                                .ControlTypes(1) = 10
+                                .NumItems = 1
+                                .ItemIds(1) = 10
                             End If
                             .ValueCount = 0
                             ReDim .Values(0)
@@ -804,7 +804,7 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -814,7 +814,7 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(11), itemIndex, data)
                             End If
                         Case 22
-                            .ControlCount = 0
+                            .NumItems = 0
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
@@ -825,8 +825,8 @@ Module ScriptRunner
                             .DefaultValues(0) = fields(5)
                             lineNumber = lineNumber + 1
                         Case 24
-                            .ControlCount = 1
-                            .ControlTypes(1) = 11
+                            .NumItems = 1
+                            .ItemIds(1) = 11
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
@@ -835,15 +835,15 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             ' The default is the raw text of field 5, the same text parsed as the
                             ' range above.
                             .DefaultValues(0) = fields(5)
                             lineNumber = lineNumber + 1
                         Case 48
-                            .ControlCount = 1
-                            .ControlTypes(1) = 11
+                            .NumItems = 1
+                            .ItemIds(1) = 11
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
@@ -852,21 +852,21 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .DefaultValues(0) = ""
                             lineNumber = lineNumber + 1
                         Case 32
-                            .ControlCount = 2
-                            .ControlTypes(1) = 4
-                            .ControlTypes(2) = 14
+                            .NumItems = 2
+                            .ItemIds(1) = 4
+                            .ItemIds(2) = 14
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .DefaultValues(0) = UnescapeMarker(fields(9))
@@ -876,8 +876,8 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(12), itemIndex, data)
                             End If
                         Case 36
-                            .ControlCount = 1
-                            .ControlTypes(1) = 12
+                            .NumItems = 1
+                            .ItemIds(1) = 12
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
@@ -885,13 +885,13 @@ Module ScriptRunner
                                 .PanelIndex = CInt(fields(4))
                                 ParseRange(fields(5), .RangeStart, .RangeEnd)
                                 .Width = CInt(SpecialFunctions.NormalizeNumericString(fields(6)))
-                                PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                                PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                                 .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(9)))
                                 .Caption = fields(10)
                             End If
                         Case 37
-                            .ControlCount = 1
-                            .ControlTypes(1) = 13
+                            .NumItems = 1
+                            .ItemIds(1) = 13
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
@@ -899,24 +899,24 @@ Module ScriptRunner
                                 .PanelIndex = CInt(fields(4))
                                 ParseRange(fields(5), .RangeStart, .RangeEnd)
                                 .Width = CInt(fields(6))
-                                PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
-                                .Minimum = CInt(fields(8))
+                                PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
+                                .MinValue = CInt(fields(8))
                                 .Increment = CInt(fields(9))
-                                .Maximum = CInt(fields(10))
-                                .PositionX = CInt(fields(11))
+                                .MaxValue = CInt(fields(10))
+                                .Left = CInt(fields(11))
                             End If
                         Case 38
-                            .ControlCount = 3
-                            .ControlTypes(1) = 10
-                            .ControlTypes(2) = 11
-                            .ControlTypes(3) = 3
+                            .NumItems = 3
+                            .ItemIds(1) = 10
+                            .ItemIds(2) = 11
+                            .ItemIds(3) = 3
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -927,16 +927,16 @@ Module ScriptRunner
                             End If
                             lineNumber = lineNumber + 1
                         Case 39
-                            .ControlCount = 2
-                            .ControlTypes(1) = 10
-                            .ControlTypes(2) = 11
+                            .NumItems = 2
+                            .ItemIds(1) = 10
+                            .ItemIds(2) = 11
                             .ValueCount = 21
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(9)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
@@ -951,13 +951,13 @@ Module ScriptRunner
                             End If
                         Case 42
                             .ValueCount = 0
-                            .ControlCount = 1
-                            .ControlTypes(1) = 0
+                            .NumItems = 1
+                            .ItemIds(1) = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(10)))
@@ -967,15 +967,15 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(12), itemIndex, data)
                             End If
                         Case 43, 44
-                            .ControlCount = 2
-                            .ControlTypes(1) = 1
-                            .ControlTypes(2) = 14
+                            .NumItems = 2
+                            .ItemIds(1) = 1
+                            .ItemIds(2) = 14
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(10)))
@@ -985,14 +985,14 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(12), itemIndex, data)
                             End If
                         Case 45
-                            .ControlCount = 1
-                            .ControlTypes(1) = 1
+                            .NumItems = 1
+                            .ItemIds(1) = 1
                             .ValueCount = 0
                             ReDim .Values(0)
                             ReDim .DefaultValues(0)
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .ItemName = fields(8)
                             .Id = CInt(fields(1))
                             .Setting = CInt(SpecialFunctions.NormalizeNumericString(fields(10)))
@@ -1010,7 +1010,7 @@ Module ScriptRunner
                                 PanelModule.LoadDataSet(fields(14), itemIndex, data)
                             End If
                         Case 46, 47, 50
-                            .ControlCount = 0
+                            .NumItems = 0
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
@@ -1019,12 +1019,12 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .DefaultValues(0) = fields(9)
                             lineNumber = lineNumber + 1
                         Case 60
-                            .ControlCount = 0
+                            .NumItems = 0
                             .ValueCount = 1
                             ReDim .Values(.ValueCount)
                             ReDim .DefaultValues(.ValueCount)
@@ -1033,20 +1033,20 @@ Module ScriptRunner
                             .PanelIndex = CInt(fields(4))
                             ParseRange(fields(5), .RangeStart, .RangeEnd)
                             .Width = CInt(fields(6))
-                            PanelModule.ParseRoundedPair(fields(7), .PositionX, .PositionY)
+                            PanelModule.ParseRoundedPair(fields(7), .Left, .Top)
                             .Caption = fields(10)
                             .DefaultValues(0) = fields(9)
                             lineNumber = lineNumber + 1
                         Case Else
-                            .ControlCount = 0
+                            .NumItems = 0
                     End Select
                 End With
             Else
                 ' Blank lines still get one value slot, so they are saved and loaded like a
                 ' general entry, and LoadRecords skips them when setting State.
                 With data(itemIndex)
-                    .ItemType = -1
-                    .SubType = -1
+                    .ControlKind = -1
+                    .ControlGroup = -1
                     .ValueCount = 0
                     ReDim .Values(0)
                     ReDim .DefaultValues(0)
@@ -1178,7 +1178,7 @@ Module ScriptRunner
         Dim replacement As String
         Dim itemIndex, valueIndex, digit, textIndex, textDigit, slot, slotDigit As Integer
         For itemIndex = 1 To itemCount
-            Select Case data(itemIndex).ItemType
+            Select Case data(itemIndex).ControlKind
                 ' For these text types only marker tokens change; separators inside them are left
                 ' as they are.
                 Case 46, 47, 48, 50

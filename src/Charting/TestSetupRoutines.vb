@@ -728,7 +728,7 @@ Module TestSetupRoutines
                 ' the means matrix; otherwise it is the code read from the row after the term's.
                 ' Only codes other than -100 and 0 read a value list from three rows down.
                 If .Mdl.MeansMatrix = 0 Then
-                    .Mdl.Term(termNo).Input_Renamed = CInt(sheetData(row + 1).Cells(0))
+                    .Mdl.Term(termNo).Input_Renamed = CInt(sheetData(row + 1).Values(0))
                 Else
                     .Mdl.Term(termNo).Input_Renamed = -100
                 End If
@@ -736,7 +736,7 @@ Module TestSetupRoutines
                 Select Case .Mdl.Term(termNo).Input_Renamed
                     Case -100, 0
                     Case Else
-                        .Mdl.Term(termNo).List = CStr(sheetData(row + 3).Cells(0))
+                        .Mdl.Term(termNo).List = CStr(sheetData(row + 3).Values(0))
                         .Mdl.Term(termNo).NumItems = TextUtilities.NormalizeAndSplit(.Mdl.Term(termNo).List, items)
                         ReDim .Mdl.Term(termNo).Item(.Mdl.Term(termNo).NumItems)
                         For levelIndex = 1 To .Mdl.Term(termNo).NumItems
@@ -764,7 +764,7 @@ Module TestSetupRoutines
                         '
                         '  Custom DDiffPattern
                         '
-                        .Mdl.Term(termNo).List = CStr(sheetData(row + 4).Cells(0))
+                        .Mdl.Term(termNo).List = CStr(sheetData(row + 4).Values(0))
                         ' Code 0 reads its own list from four rows down. A list containing ":"
                         ' names spreadsheet columns, one DDiff per column; any other list gives
                         ' values for the levels.
@@ -1049,7 +1049,7 @@ Module TestSetupRoutines
                 ' Without a means matrix, each value in the list at listRow becomes one DDiff.
                 ' With a means matrix, the term gets a single Item and DDiff of 1.
                 If .Mdl.MeansMatrix = 0 Then
-                    .Mdl.Term(termNo).List = CStr(sheetData(listRow).Cells(0))
+                    .Mdl.Term(termNo).List = CStr(sheetData(listRow).Values(0))
                     '
                     .Mdl.Term(termNo).NumItems = TextUtilities.NormalizeAndSplit(.Mdl.Term(termNo).List, items)
                     ReDim .Mdl.Term(termNo).Item(.Mdl.Term(termNo).NumItems)
@@ -1442,7 +1442,7 @@ Module TestSetupRoutines
                 termIndex = termNo
                 ' The level count is the absolute value rounded by CInt, which rounds halves to
                 ' even, so -3 gives 3 and 2.5 gives 2. A result of 0 becomes 1.
-                mxm.Mdl.Term(termIndex).NumLevels = CInt(Math.Abs(SpecialFunctions.ToDoubleSafe(sheetData(row).Cells(0))))
+                mxm.Mdl.Term(termIndex).NumLevels = CInt(Math.Abs(SpecialFunctions.ToDoubleSafe(sheetData(row).Values(0))))
                 If mxm.Mdl.Term(termIndex).NumLevels = 0 Then mxm.Mdl.Term(termIndex).NumLevels = 1
                 ' Only a main effect with two or more levels is made active here.
                 If mxm.Mdl.Term(termIndex).NumLevels > 1 Then mxm.Mdl.Term(termNo).Active = 1
@@ -1458,7 +1458,7 @@ Module TestSetupRoutines
                 termIndex = termNo
                 ' Interactions read Active from the sheet. NumLevels starts at 1 and stays 1 when
                 ' the term is inactive, which is what the three- and four-way checks test.
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 '
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
@@ -1484,7 +1484,7 @@ Module TestSetupRoutines
                 '  Interaction Term (3 way)
                 '
                 termIndex = termNo
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
                     mxm.Mdl.Term(termIndex).NumFactors = numFactors
@@ -1518,7 +1518,7 @@ Module TestSetupRoutines
                 '  Interaction Term (4 way)
                 '
                 termIndex = termNo
-                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Cells(0))
+                mxm.Mdl.Term(termIndex).Active = CInt(sheetData(row).Values(0))
                 mxm.Mdl.Term(termIndex).NumLevels = 1
                 If mxm.Mdl.Term(termIndex).Active = 1 Then
                     mxm.Mdl.Term(termIndex).NumFactors = numFactors

@@ -25,8 +25,8 @@ Namespace PASS_2010
             Select Case ProcIdNum
                 Case 260
                     Select Case Index
-                        Case 2 : txtVar = Records(1).Value(0)
-                        Case 4 : txtVar = Records(3).Value(0)
+                        Case 2 : txtVar = Records(1).Values(0)
+                        Case 4 : txtVar = Records(3).Values(0)
                         Case Else : txtVar = ""
                     End Select
 
@@ -34,12 +34,12 @@ Namespace PASS_2010
                     Exit Sub
             End Select
 
-            Select Case Records(Index).KeyWord
+            Select Case Records(Index).ControlKind
                 Case 43, 44
                     'These two variables have special validations: the ability to add "%".
 
                     Dim DefaultSpec As Integer
-                    If Records(Index).KeyWord = 43 Then
+                    If Records(Index).ControlKind = 43 Then
                         DefaultSpec = 1
                     Else
                         DefaultSpec = 0
@@ -81,7 +81,7 @@ Namespace PASS_2010
         Private Sub SyncTextBoxValue(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim Index As Object
             Index = Array.IndexOf(Me.Textbox1, sender)
-            Records(Index).Value(0) = Trim(Textbox1(Index).Text)
+            Records(Index).Values(0) = Trim(Textbox1(Index).Text)
         End Sub
 
         Private Sub OnButton2Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -94,7 +94,7 @@ Namespace PASS_2010
             Dim Index As Integer = Array.IndexOf(Button1, sender)
             If AppGlobals.ErrorCount <> 0 Then Exit Sub
 
-            Select Case Records(Index).KeyWord
+            Select Case Records(Index).ControlKind
                 Case 0, 30
                     StatTransferBridge.ShowPanel(Me, Records(CurrentIndex).Caption)
                     OnFieldEdit(Textbox1(Index), New System.EventArgs())
@@ -111,7 +111,7 @@ Namespace PASS_2010
                     StatTransferBridge.ShowMainForm()
                     OnTextboxClick(Textbox1(Index), New System.EventArgs())
                 Case 8 To 12
-                    Select Case Records(Index).KeyWord
+                    Select Case Records(Index).ControlKind
                         Case 10
                             FilterText = StringTable5.GetResourceId(137495)
                             AppGlobals.DefaultFileName = StringTable5.GetResourceId(137554)
@@ -148,11 +148,11 @@ Namespace PASS_2010
                 Case 46, 50
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                     My.Forms.GraphicsFrm.Settings.SPL.GraphicsInitType = 1
-                    My.Forms.GraphicsFrm.Settings.InString = Records(Index).Value(0)
+                    My.Forms.GraphicsFrm.Settings.InString = Records(Index).Values(0)
                     Try
                         My.Forms.GraphicsFrm.ShowDialog()
                         If Not My.Forms.GraphicsFrm.Cancelled Then
-                            Records(Index).Value(0) = My.Forms.GraphicsFrm.Settings.InString
+                            Records(Index).Values(0) = My.Forms.GraphicsFrm.Settings.InString
                         End If
                     Catch ex As Exception
                     End Try
@@ -161,11 +161,11 @@ Namespace PASS_2010
                 Case 47
                     My.Forms.GraphicsFrm2.InitMode = 1
                     My.Forms.GraphicsFrm2.Settings.SPL.GraphicsInitType = 1
-                    My.Forms.GraphicsFrm2.Settings.InString = Records(Index).Value(0)
+                    My.Forms.GraphicsFrm2.Settings.InString = Records(Index).Values(0)
                     Try
                         My.Forms.GraphicsFrm2.ShowDialog()
                         If Not My.Forms.GraphicsFrm2.Cancelled Then
-                            Records(Index).Value(0) = My.Forms.GraphicsFrm2.Settings.InString
+                            Records(Index).Values(0) = My.Forms.GraphicsFrm2.Settings.InString
                         End If
                     Catch ex As Exception
                     End Try
@@ -185,14 +185,14 @@ Namespace PASS_2010
 
         Private Sub OnCheckBoxChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim Index As Integer = Array.IndexOf(Checkbox1, sender)
-            Records(Index).Value(0) = Math.Abs(Checkbox1(Index).CheckState)
-            If Records(Index).Active > 0 Then If Checkbox1(Index).Enabled Then PanelModule.DispatchPanelState(2, Index, Records, Me)
+            Records(Index).Values(0) = Math.Abs(Checkbox1(Index).CheckState)
+            If Records(Index).NumBlocks > 0 Then If Checkbox1(Index).Enabled Then PanelModule.DispatchPanelState(2, Index, Records, Me)
         End Sub
 
         Private Sub OnComboBoxTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim Index As Integer = Array.IndexOf(Combobox1, sender)
-            Records(Index).Value(0) = Combobox1(Index).Text
-            If Records(Index).Active > 0 Then If Combobox1(Index).Enabled Then PanelModule.DispatchPanelState(1, Index, Records, Me)
+            Records(Index).Values(0) = Combobox1(Index).Text
+            If Records(Index).NumBlocks > 0 Then If Combobox1(Index).Enabled Then PanelModule.DispatchPanelState(1, Index, Records, Me)
         End Sub
 
         Private Sub OnComboBoxLeave(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -202,8 +202,8 @@ Namespace PASS_2010
 
         Private Sub OnComboBoxIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim Index As Integer = Array.IndexOf(Combobox1, sender)
-            Records(Index).Value(0) = Combobox1(Index).SelectedIndex
-            If Records(Index).Active > 0 Then If Combobox1(Index).Enabled Then PanelModule.DispatchPanelState(0, Index, Records, Me)
+            Records(Index).Values(0) = Combobox1(Index).SelectedIndex
+            If Records(Index).NumBlocks > 0 Then If Combobox1(Index).Enabled Then PanelModule.DispatchPanelState(0, Index, Records, Me)
         End Sub
 
         Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)

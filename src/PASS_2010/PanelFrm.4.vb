@@ -70,7 +70,7 @@ Partial Public NotInheritable Class PanelFrm
                 Spreadsheet = New SpreadsheetFrm(SpreadsheetDataType.Input)
             End If
 
-            Spreadsheet._sheetData = StatTransferBridge.ParseSheetData(CStr(Records(CurrentIndex).FileLocation(0)))
+            Spreadsheet._sheetData = StatTransferBridge.ParseSheetData(CStr(Records(CurrentIndex).Values(0)))
             Spreadsheet.Text = StringTable5.GetResourceId(135801) & AppGlobals.RegionRecords(ProcIdNum).ProcName
 
             ' Show then hide creates the sheet window without it appearing; the far-off location
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class PanelFrm
 
             ' The sheet data is read back after Close but before Dispose, so this line must stay
             ' ahead of Dispose.
-            Records(CurrentIndex).FileLocation(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
+            Records(CurrentIndex).Values(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
 
             Spreadsheet.Dispose()
         End If

@@ -245,16 +245,16 @@ Partial Public NotInheritable Class PanelFrm
         ReDim Button2(NumFields)
 
         For I = 1 To NumFields
-            ' Records with DataType -1 get no controls.
-            If Records(I).DataType <> -1 Then
-                ' TabLoc is zero-based, so adding 1 selects the 1-based layout page. Controls are
+            ' Records with ControlKind -1 get no controls.
+            If Records(I).ControlKind <> -1 Then
+                ' PanelIndex is zero-based, so adding 1 selects the 1-based layout page. Controls are
                 ' shifted 8 pixels left of the stored position.
-                Call AddRowControls(Records(I).TabLoc + 1, _
-                Records(I).DataType, _
+                Call AddRowControls(Records(I).PanelIndex + 1, _
+                Records(I).ControlKind, _
                 I, _
                 Records(I).Caption, _
-                Records(I).VertLoc, _
-                Records(I).HorzLoc - 8, _
+                Records(I).Top, _
+                Records(I).Left - 8, _
                 Records(I).Width, _
                 Records(I).Height, _
                 Records(I).DefSize)
@@ -296,15 +296,15 @@ Partial Public NotInheritable Class PanelFrm
             .Height = 17
 
             PanelModule.ParseLabelCode(Records(I), LabelEntry)
-            .Text = LabelEntry.Caption
+            .Text = LabelEntry.Name
             ' Only -1 makes the label bold. Otherwise FontStyle1 keeps its default, Regular.
-            If LabelEntry.Bold = -1 Then FontStyle1 = FontStyle.Bold
+            If LabelEntry.FontStyleBoldOrNot = -1 Then FontStyle1 = FontStyle.Bold
             .Font = New Font(.Font, FontStyle1)
             .AutoSize = True
 
             .Visible = True
             ' A disabled record greys out its label only.
-            If Records(I).Disabled = 1 Then Me.Label1(I).Enabled = False
+            If Records(I).IsLocked = 1 Then Me.Label1(I).Enabled = False
 
             Me.LayoutPanel1(TabID).Controls.Add(Me.Label1(I))
         End With

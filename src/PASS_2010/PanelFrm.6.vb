@@ -67,13 +67,13 @@ Partial Public NotInheritable Class PanelFrm
                     ' and 40 stays 40.
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     .ScrollBars = ScrollBars.Vertical
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    ' A ControlEnabled value of 1 disables the control and gives it the disabled
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    ' A IsLocked value of 1 disables the control and gives it the disabled
                     ' back colour. Any other value leaves it enabled.
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -105,8 +105,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 26
                     .Visible = True
                     .Tag = 754
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
 
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
@@ -134,10 +134,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -146,7 +146,7 @@ Partial Public NotInheritable Class PanelFrm
                 End With
                 ' The handler is attached before the list is loaded, so any selection the load
                 ' makes reaches OnComboBoxIndexChanged while the panel is still being built.
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
             Case 2
                 'add a checkbok
@@ -157,13 +157,13 @@ Partial Public NotInheritable Class PanelFrm
                     .Left = TheLeft
                     .Width = TheWidth
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
                     ' The ValueTable entry is read as a packed ARGB integer, so its top byte sets
                     ' the alpha.
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     ' The transparent back colour is replaced by the disabled colour when
-                    ' ControlEnabled is 1.
+                    ' IsLocked is 1.
                     .BackColor = Color.Transparent
                     ' Bold is applied only when FontStyleBoldOrNot is -1, which is True in Visual
                     ' Basic. Any other value, including 1, leaves the regular style.
@@ -173,8 +173,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -199,10 +199,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -226,10 +226,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -239,7 +239,7 @@ Partial Public NotInheritable Class PanelFrm
                 End With
                 ' Both handlers are already attached here, so any selection made while loading the
                 ' list reaches them during the build.
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
 
             Case 5, 13, 31, 49
@@ -259,11 +259,11 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
 
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -290,9 +290,9 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 26
                     .Visible = True
                     .Tag = 754
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -317,8 +317,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 775 ' this is the back space button
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -341,7 +341,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' string longer than five characters can never match, and a shorter one
                     ' matches only when it equals the whole graph type. With no match the label
                     ' keeps its default colour. Each colour is reached by two different endings.
-                    Select Case Strings.Right(Records(PanelNum).ControlOutputGraphType, 5)
+                    Select Case Strings.Right(Records(PanelNum).Caption, 5)
                         Case StringTable5.GetResourceId(135963)
                             .ForeColor = Color.Brown
                         Case StringTable5.GetResourceId(135974)
@@ -372,14 +372,14 @@ Partial Public NotInheritable Class PanelFrm
                             .ForeColor = Color.LightGray
                     End Select
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
+                    .Text = ParValue.Name
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         Label1(PanelNum).Enabled = False
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Label1(PanelNum))
@@ -401,10 +401,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -427,10 +427,10 @@ Partial Public NotInheritable Class PanelFrm
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -449,8 +449,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 228 ' this is the file selection button  - which is used in the Raw Data module
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -471,17 +471,17 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 16
                     .Width = TheWidth
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -502,7 +502,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 36
 
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .BackColor = Color.Firebrick
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -520,8 +520,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -542,11 +542,11 @@ Partial Public NotInheritable Class PanelFrm
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
 
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -566,8 +566,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 775 ' this is the back space button
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -584,13 +584,13 @@ Partial Public NotInheritable Class PanelFrm
                 With Picturebox1(PanelNum)
 
                     .Font = PictureBoxNC.Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 31
                     .Width = 31
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.HotPink
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -607,9 +607,9 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 21
                     .Height = 21
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -628,13 +628,13 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 29
                     .Width = TheWidth
                     .Text = par_name
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
@@ -650,13 +650,13 @@ Partial Public NotInheritable Class PanelFrm
                 With Picturebox1(PanelNum)
 
                     .Font = PictureBoxNC.Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DarkGreen
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -674,8 +674,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -697,7 +697,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DodgerBlue
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -714,8 +714,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -738,7 +738,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DodgerBlue
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -755,8 +755,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -777,17 +777,17 @@ Partial Public NotInheritable Class PanelFrm
                     .Font = PictureBoxNC.Font
                     ' An empty parameter name falls back to the fixed Tag 777, the same one the
                     ' unnamed swatches use.
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 24
                     .Width = 36
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Brown
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -804,8 +804,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -824,16 +824,16 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     'render the jpg image of the the dynamic button frame
-                    If Records(PanelNum).ControlOutputGraphType = StringTable5.GetResourceId(136117) Or InStr(Records(PanelNum).ControlOutputGraphType, StringTable5.GetResourceId(85578)) > 0 Then
+                    If Records(PanelNum).Caption = StringTable5.GetResourceId(136117) Or InStr(Records(PanelNum).Caption, StringTable5.GetResourceId(85578)) > 0 Then
                         .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Spreadsheet, 1.0, True)
                         .Width = .Width + 4
                     Else
                         ' A graph type that matches none of these cases leaves the button without
                         ' an image.
-                        Select Case Records(PanelNum).ControlOutputGraphType
+                        Select Case Records(PanelNum).Caption
                             Case StringTable5.GetResourceId(136128), StringTable5.GetResourceId(136133), StringTable5.GetResourceId(15404)
                                 .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Calculator_ChiSquare, 1.0, True)
                             Case StringTable5.GetResourceId(136182), StringTable5.GetResourceId(136187), StringTable5.GetResourceId(83512)
@@ -853,10 +853,10 @@ Partial Public NotInheritable Class PanelFrm
                     ' text, and handed back through SetToolTipMain. Keep the three steps together.
                     ' The same graph type also picks the image above.
                     Dim ToolTipName As ToolTip = ToolTipMain
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
                     ToolTipMain = ToolTipName
 
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
                     'only add this group button once, if the user puts in more then one button name in a row - only add the first one.
@@ -881,10 +881,10 @@ Partial Public NotInheritable Class PanelFrm
                     ' against the right end of the full width. For example, TheWidth 500 gives a
                     ' 200-pixel box and a button from TheLeft + 479 to TheLeft + 499.
                     .Width = TheWidth - 300
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -903,15 +903,15 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 21
                     .Height = 21
                     ' Button1(PanelNum) is created in every case. It is shown, tagged, added to
-                    ' the panel and given a click handler only when ControlCalcResultType(1) is 0.
+                    ' the panel and given a click handler only when DefaultValues(1) is 0.
                     ' Code that finds Button1(PanelNum) set must not assume the button is on the
                     ' panel.
-                    If Records(PanelNum).ControlCalcResultType(1) = 0 Then
+                    If Records(PanelNum).DefaultValues(1) = 0 Then
 
                         .Visible = True
                         .Tag = 2114
-                        .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                        If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                        .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                        If Records(PanelNum).IsLocked = 1 Then .Enabled = False
 
                         LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
 
@@ -932,11 +932,11 @@ Partial Public NotInheritable Class PanelFrm
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     .ScrollBars = ScrollBars.Vertical
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -951,17 +951,17 @@ Partial Public NotInheritable Class PanelFrm
                 With Picturebox1(PanelNum)
 
                     .Font = PictureBoxNC.Font
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 19
                     .Width = 36
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Orange
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -974,13 +974,13 @@ Partial Public NotInheritable Class PanelFrm
                 With Picturebox1(PanelNum)
 
                     .Font = PictureBoxNC.Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Lavender
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1002,7 +1002,7 @@ Partial Public NotInheritable Class PanelFrm
                         .Top = TheTop - 8
                         .Left = TheLeft + 5
                         PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                        .LabelText = ParValue.LanguageString
+                        .LabelText = ParValue.Name
                         .LabelColor = Color.FromArgb(38, 89, 158)
                         LayoutPanel1(LayPanelNum).Controls.Add(HeadingPanel1(PanelNum))
 
@@ -1024,7 +1024,7 @@ Partial Public NotInheritable Class PanelFrm
                         .Top = TheTop
                         .Left = TheLeft
                         PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                        .LabelText = ParValue.LanguageString
+                        .LabelText = ParValue.Name
                         .LineColor = Color.FromArgb(&HC7, &HD9, &HF1)
                         .LineStyle = Drawing2D.DashStyle.Dot
                         If ParValue.FontStyleBoldOrNot = -1 Then
@@ -1051,17 +1051,17 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 16
                     .Width = 16
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1081,7 +1081,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 29
 
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .BackColor = Color.Cyan
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1101,8 +1101,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1118,10 +1118,10 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -1132,7 +1132,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' 178–198, counted from TheLeft.
                     .Width = TheWidth - 25
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.PaleGreen
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1149,8 +1149,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1179,10 +1179,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth - CBoxWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1190,7 +1190,7 @@ Partial Public NotInheritable Class PanelFrm
                     AddHandler .TextChanged, AddressOf OnComboBoxTextChanged
                     AddHandler .SelectedIndexChanged, AddressOf OnComboBoxLeave
                 End With
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
                 Button1(PanelNum) = New ButtonNC
                 'can remove the variable selection button ...
@@ -1213,9 +1213,9 @@ Partial Public NotInheritable Class PanelFrm
                         Case Else
                             .Tag = 2745
                     End Select
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1246,15 +1246,15 @@ Partial Public NotInheritable Class PanelFrm
                     ' name of "4" gives a combo Tag of "5". Me.Tag is an Object, so the addition
                     ' is late-bound.
                     If AppGlobals.TimeStamp = 0 Then
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     Else
-                        Me.Tag = SpecialFunctions.ToDoubleSafe(Records(PanelNum).ControlPar_Name)
+                        Me.Tag = SpecialFunctions.ToDoubleSafe(Records(PanelNum).ItemName)
                         Me.Tag = Me.Tag + 1
                         .Tag = CStr(Me.Tag)
                     End If
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1265,7 +1265,7 @@ Partial Public NotInheritable Class PanelFrm
                 ' The list index moves up by one only when TimeStamp is exactly 1, but the Tag
                 ' above changes for any TimeStamp other than 0. _optionIndexC is a field, so it
                 ' keeps the last index loaded after this call returns.
-                _optionIndexC = Records(PanelNum).ControlParAnsNum
+                _optionIndexC = Records(PanelNum).Setting
                 If AppGlobals.TimeStamp = 1 Then
                     _optionIndexC += 1
                 End If
@@ -1280,8 +1280,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     ' Dock is cleared so the Top, Left, Width and Height above take effect.
                     .Dock = DockStyle.None
                     'render the jpg image of the the dynamic button frame
@@ -1299,10 +1299,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
 
                     Dim ToolTipName As ToolTip = ToolTipMain
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
                     ToolTipMain = ToolTipName
 
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
 
@@ -1317,8 +1317,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Dock = DockStyle.None
                     'render the jpg image of the the dynamic button frame
                     .BackColor = Color.Transparent
@@ -1326,9 +1326,9 @@ Partial Public NotInheritable Class PanelFrm
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.PlotSetup_Histogram, 1.0, True)
 
                     Dim ToolTipName As ToolTip = ToolTipMain
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
                     ToolTipMain = ToolTipName
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
 

@@ -13,16 +13,16 @@ Partial Public NotInheritable Class PanelFrm
         ' registration or when the status is Active. Every other status goes to the licence
         ' message and the registration dialog.
         If AppGlobals.PageLayoutSettings.IsRegistered Or AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Active Then
-            _macroState.Counter = 0
-            ' A pending macro action is evaluated before CurrentIndex and HighlightColor are reset
-            ' below, because Evaluate reads both. Reversing the order would evaluate entry 0 with
-            ' no highlight color.
+            _macroState.Completed = 0
+            ' A pending macro action is evaluated before PreviousStep and DefaultBackColor are reset
+            ' below, because HighlightField reads both. Reversing the order would evaluate entry 0 with
+            ' no saved colour.
             If _macroState.PendingAction = 1 Then
-                Evaluator.Evaluate(_macroState.Entries(_macroState.CurrentIndex).Value, _macroState.HighlightColor, DefColor, Records, Me)
+                Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, DefColor, Records, Me)
             End If
-            _macroState.ErrorCode = 0
-            _macroState.HighlightColor = Nothing
-            _macroState.CurrentIndex = 0
+            _macroState.CurrentGroup = 0
+            _macroState.DefaultBackColor = Nothing
+            _macroState.PreviousStep = 0
             GreenButton.ForeColor = Color.White
             PrintMenuItem.BackColor = NewColor
             ExportMenuItem.BackColor = NewColor

@@ -152,11 +152,11 @@ Partial Public Class PanelFrm
                         ' so a cancelled dialog offers the same name again.
                         AppGlobals.FlagTwo = AppGlobals.FlagTwo + 1
                         AppGlobals.WarningCount = 1
-                        ' The grid is captured into FieldsString(0) of the current record before
+                        ' The grid is captured into Values(0) of the current record before
                         ' SendChunks, so the saved file includes any unsaved spreadsheet edits.
                         If SpreadsheetEnabled = True Then
                             Spreadsheet.CaptureSheetState()
-                            Records(CurrentIndex).FieldsString(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
+                            Records(CurrentIndex).Values(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
                         End If
                         Dim FW As Integer
                         ScriptRunner.SendChunks(FW, 0, tfilename, NumFields, Records, ProcIdNum)
@@ -231,7 +231,7 @@ Partial Public Class PanelFrm
     Private Sub OpenSelectedRecord(ByVal sender As Object, ByVal e As System.EventArgs) Handles Menu_Tools_Spreadsheet.Click
         Dim x As PanelFrm
         x = Me
-        StatTransferBridge.ShowPanel(x, Records(CurrentIndex).SpreadsheetLink)
+        StatTransferBridge.ShowPanel(x, Records(CurrentIndex).Caption)
     End Sub
     ''' <summary>
     ''' The mode flips between 1 and 0; any value other than 1 becomes 1.

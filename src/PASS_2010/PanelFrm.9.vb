@@ -307,10 +307,10 @@ Partial Public Class PanelFrm
             _suspendDepth = 0
             ' The cleaned text is stored before dispatching, so the handler behind code 5 sees the
             ' new value. Validation later overwrites it with a trimmed, upper-cased copy.
-            Records(i).TextValues(0) = Textbox1(i).Text
+            Records(i).Values(0) = Textbox1(i).Text
             ' Dispatch happens only for records that have rows and for enabled boxes. Disabled
             ' boxes still store their text but trigger nothing.
-            If Records(i).NumRows > 0 AndAlso Textbox1(i).Enabled = True Then
+            If Records(i).NumBlocks > 0 AndAlso Textbox1(i).Enabled = True Then
                 Call PanelModule.DispatchPanelState(5, CShort(i), Records, Me)
             End If
         End If
@@ -332,8 +332,8 @@ Partial Public Class PanelFrm
         Dim i As Integer = Array.IndexOf(Textbox1, sender) 'which box was clicked
         ' Validation stores the normalised form, e.g. "  n1 " becomes "N1". It dispatches with
         ' code 4, whereas typing dispatches with code 5.
-        Records(i).TextValues(0) = UCase(Trim(Textbox1(i).Text))
-        If Records(i).NumRows > 0 AndAlso Textbox1(i).Enabled = True Then
+        Records(i).Values(0) = UCase(Trim(Textbox1(i).Text))
+        If Records(i).NumBlocks > 0 AndAlso Textbox1(i).Enabled = True Then
             Call PanelModule.DispatchPanelState(4, CShort(i), Records, Me)
         End If
     End Sub
@@ -357,17 +357,17 @@ Partial Public Class PanelFrm
                         ' For proc 260, even boxes 6 to 14 take their spread from record 1 and odd
                         ' boxes 7 to 15 from record 3. All other boxes pass an empty string.
                         Case 6, 8, 10, 12, 14
-                            SpreadText = CStr(Records(1).TextValues(0))
+                            SpreadText = CStr(Records(1).Values(0))
                         Case 7, 9, 11, 13, 15
-                            SpreadText = CStr(Records(3).TextValues(0))
+                            SpreadText = CStr(Records(3).Values(0))
                         Case Else
                             SpreadText = ""
                     End Select
                     Call OpenVariableSelector(CShort(textboxIndex), SpreadText)
 
                 Case Else
-                    Select Case Records(textboxIndex).NameID
-                        ' Records with NameID 49 open the selector through the provider variant.
+                    Select Case Records(textboxIndex).ControlKind
+                        ' Records with ControlKind 49 open the selector through the provider variant.
                         ' All others use the plain dialog.
                         Case 49
                             Call VarSelFrm.ShowVarSelDialogViaProvider(Textbox1(textboxIndex).Text, False, Label1(textboxIndex).Text, SpreadText, Me)

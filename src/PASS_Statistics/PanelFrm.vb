@@ -6,9 +6,7 @@ Namespace PASS_2010
 Partial Public Class PanelFrm
     Inherits System.Windows.Forms.Form
 
-    Private SPREAD() As PassStructures.WorksheetData
 
-    Private TheAnalysis As PassStructures.ColorSet
 
 
 
@@ -27,15 +25,15 @@ Partial Public Class PanelFrm
                 ' cancel_wizard, this press stops the walkthrough; otherwise it starts it.
                 If CloseButton.Text = Language.cancel_wizard Then
                     JJ = 0
-                    TheAnalysis.MacroHold = 0
-                    If TheAnalysis.MacroSize = 1 Then
-                        ' Must run before MacroIndex is zeroed below, so the highlighted grid row
+                    _macroState.Completed = 0
+                    If _macroState.PendingAction = 1 Then
+                        ' Must run before PreviousStep is zeroed below, so the highlighted grid row
                         ' is the one for the current step.
-                        Evaluator.SetGrid(TheAnalysis.MacroVariable(TheAnalysis.MacroIndex).MacroVariableIndex, TheAnalysis.MacroColor, oldColor, SPREAD, Me)
+                        Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, oldColor, Records, Me)
                     End If
-                    TheAnalysis.MacroPosition = 0
-                    TheAnalysis.MacroColor = Nothing
-                    TheAnalysis.MacroIndex = 0
+                    _macroState.CurrentGroup = 0
+                    _macroState.DefaultBackColor = Nothing
+                    _macroState.PreviousStep = 0
 
                     CloseButton.Text = GuideMe
                     CloseButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
@@ -63,8 +61,8 @@ Partial Public Class PanelFrm
                     Menu_Help_GuideMe_Start.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe_Stop, 1, True)
                 End If
             Case "NEXT"
-                Select Case TheAnalysis.MacroPosition
-                    ' Back stays disabled while MacroPosition is 0 or below.
+                Select Case _macroState.CurrentGroup
+                    ' Back stays disabled while CurrentGroup is 0 or below.
                     Case Is <= 0
                         GetCancelButton().Enabled = False
                         Menu_Help_GuideMe_Backward.Enabled = False
@@ -74,8 +72,8 @@ Partial Public Class PanelFrm
                 End Select
                 JJ = 1
             Case "PREVIOUS"
-                Select Case TheAnalysis.MacroPosition
-                    ' When stepping back, Back is disabled from MacroPosition 2 down, not 0.
+                Select Case _macroState.CurrentGroup
+                    ' When stepping back, Back is disabled from CurrentGroup 2 down, not 0.
                     Case Is <= 2
                         GetCancelButton().Enabled = False
                         Menu_Help_GuideMe_Backward.Enabled = False
@@ -87,27 +85,27 @@ Partial Public Class PanelFrm
         End Select
 
         ' Panel items are reloaded only on the first page.
-        If TheAnalysis.CurrentPage = 0 Then
-            Evaluator.LoadPanelItems(Me, TheAnalysis)
+        If _macroState.Loaded = 0 Then
+            Evaluator.LoadPanelItems(Me, _macroState)
         End If
 
         ' With no walkthrough running, the button and menu states below keep whatever was set
         ' above.
-        If TheAnalysis.MacroRunning = 0 Then Exit Sub
+        If _macroState.Loaded = 0 Then Exit Sub
 
-        Evaluator.NavigateFields(JJ, TheAnalysis, SPREAD, Me)
+        Evaluator.NavigateFields(JJ, _macroState, Records, Me)
 
-        ' MacroHold 1 pauses at the current field. Apply and Forward are disabled and focus moves
+        ' Completed 1 pauses at the current field. Apply and Forward are disabled and focus moves
         ' to the green button until the hold is cleared.
-        If TheAnalysis.MacroHold = 1 Then
+        If _macroState.Completed = 1 Then
             ApplyButton.Enabled = False
             GreenButton.ForeColor = Color.Yellow
-            PrintMenuItem.BackColor = TheAnalysis.MacroTextBackColor
-            ExportMenuItem.BackColor = TheAnalysis.MacroTextBackColor
+            PrintMenuItem.BackColor = _macroState.FocusBackColor
+            ExportMenuItem.BackColor = _macroState.FocusBackColor
             Menu_Help_GuideMe_Forward.Enabled = False
             GreenButton.Focus()
-            If TheAnalysis.MacroSize = 1 Then
-                Evaluator.SetGrid(TheAnalysis.MacroVariable(TheAnalysis.MacroIndex).MacroVariableIndex, TheAnalysis.MacroColor, oldColor, SPREAD, Me)
+            If _macroState.PendingAction = 1 Then
+                Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, oldColor, Records, Me)
             End If
         Else
             GreenButton.ForeColor = Color.White
@@ -124,7 +122,7 @@ Partial Public Class PanelFrm
         ' Saving sets WarningCount to 1, while loading clears it to 0.
         AppGlobals.WarningCount = 1
         tfilename = System.IO.Path.Combine(AppGlobals.ColorSettings.OpenPath, Trim(AppGlobals.ColorSettings.ProjectName))
-        ScriptRunner.SendChunks(tI0, 2, tfilename, NumFields, SPREAD, ProcIdNum)
+        ScriptRunner.SendChunks(tI0, 2, tfilename, NumFields, Records, ProcIdNum)
         ' Only a status of 1 counts as saved. tI0 starts at 0, so anything SendChunks does not set
         ' to 1 reports failure.
         If (tI0 = 1) Then
@@ -139,16 +137,16 @@ Partial Public Class PanelFrm
         If AppGlobals.ErrorCount <> 0 Then Exit Sub
         AppGlobals.WarningCount = 0
         tfilename = AppGlobals.ColorSettings.Full
-        ScriptRunner.LoadRecords(tfilename, NumFields, ProcIdNum, SPREAD)
-        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+        ScriptRunner.LoadRecords(tfilename, NumFields, ProcIdNum, Records)
+        Call ScriptRunner.DisplayFields(Records, NumFields, Me)
         RichTextFormatter.SetFormattedText(RichTextBox_Notes, "Opening " + tfilename + " ...")
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 
     Public Sub PanelResetStuff()
         If AppGlobals.ErrorCount <> 0 Then Exit Sub
-        Call ScriptRunner.ResetPage(SPREAD, NumFields, Spreadsheet)
-        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+        Call ScriptRunner.InitializeRecords(Records, NumFields, Spreadsheet)
+        Call ScriptRunner.DisplayFields(Records, NumFields, Me)
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 
@@ -161,10 +159,10 @@ Partial Public Class PanelFrm
         If tI < 1 Or tI > NumFields Then Exit Sub
         For tJ = 1 To AppGlobals.ColorSettings.NumOptions
             ' Source options are 1-based and target options are 0-based, so option 3 goes to
-            ' OptionButton(2). If NumOptions is 0, only the labels refresh.
-            SPREAD(tI).OptionButton(tJ - 1) = AppGlobals.ColorSettings.OptionButton(tJ)
+            ' Values(2). If NumOptions is 0, only the labels refresh.
+            Records(tI).Values(tJ - 1) = AppGlobals.ColorSettings.OptionButton(tJ)
         Next
-        Call ScriptRunner.PageFrm_Label_Update(SPREAD, NumFields, Me)
+        Call ScriptRunner.DisplayFields(Records, NumFields, Me)
     End Sub
 End Class
 End Namespace
