@@ -160,5 +160,49 @@ NextStep:
         End With
     End Sub
 
+    ''' <summary>
+    ''' Sets the back colour of the field's control to newColor and returns the colour it had in
+    ''' oldColor, so a second call with that colour undoes the first. An empty colour gives the
+    ''' control its default back colour. Fields without a control are left alone.
+    ''' </summary>
+    Public Sub HighlightField(ByVal index As Integer, ByVal newColor As Color, ByRef oldColor As Color, ByRef fields() As PassStructures.WorksheetData, ByRef panel As PASS_2010.PanelFrm)
+        Dim target As Control = Nothing
+        If index < 1 Or index > panel.NumFields Then Exit Sub
+        If panel.Textbox1(index) IsNot Nothing Then
+            target = panel.Textbox1(index)
+        ElseIf panel.Combobox1(index) IsNot Nothing Then
+            target = panel.Combobox1(index)
+        ElseIf panel.Checkbox1(index) IsNot Nothing Then
+            target = panel.Checkbox1(index)
+        ElseIf panel.Picturebox1(index) IsNot Nothing Then
+            target = panel.Picturebox1(index)
+        End If
+        If target Is Nothing Then Exit Sub
+        oldColor = target.BackColor
+        target.BackColor = newColor
+    End Sub
+
+    ''' <summary>
+    ''' The Guide Me script of a procedure, in the step lines LoadPanelItems reads: "A" and the
+    ''' field number for each field of the open panel that has an input control, in field order,
+    ''' then "B" for the end. The first step is the marker "F0": LoadPanelItems leaves CurrentGroup
+    ''' at 1, so the first walk starts after it, as every later one does.
+    ''' </summary>
+    Public Sub ReadProcedureLines(ByVal procId As Integer, ByRef lineCount As Integer, ByRef lines() As String)
+        Dim panel As PASS_2010.PanelFrm = AppGlobals.PanelForms(procId)
+        Dim index As Integer
+        lineCount = 1
+        ReDim lines(panel.NumFields + 2)
+        lines(1) = "F0"
+        For index = 1 To panel.NumFields
+            If panel.Textbox1(index) IsNot Nothing Or panel.Combobox1(index) IsNot Nothing Or panel.Checkbox1(index) IsNot Nothing Then
+                lineCount = lineCount + 1
+                lines(lineCount) = "A" & CStr(index)
+            End If
+        Next index
+        lineCount = lineCount + 1
+        lines(lineCount) = "B"
+    End Sub
+
 End Module
 End Namespace

@@ -199,5 +199,36 @@ Partial Module PanelLayout
 
     End Sub
 
+    ''' <summary>
+    ''' Refills one of a window's procedure lists: the favourites (IndexC) for Zero, the recent
+    ''' procedures (IndexD) for One and the open panels (IndexE) for Two. Each list holds its count
+    ''' in slot 0; an item opens its procedure.
+    ''' </summary>
+    Sub SetPanelState(ByVal kind As Integer, ByRef oneForm As Object, ByVal flag As Boolean)
+        Dim ids() As Integer
+        Dim menu As ContextMenuStrip
+        Dim i As Integer
+        If oneForm Is Nothing Then Exit Sub
+        Select Case kind
+            Case ValueKind.Zero
+                ids = AppGlobals.IndexC
+                menu = oneForm.FavoritesList
+            Case ValueKind.One
+                ids = AppGlobals.IndexD
+                menu = oneForm.RecentList
+            Case Else
+                ids = AppGlobals.IndexE
+                menu = oneForm.CurrentsList
+        End Select
+        If menu Is Nothing Then Exit Sub
+        menu.Items.Clear()
+        If ids Is Nothing Then Exit Sub
+        For i = 1 To Math.Min(ids(0), UBound(ids))
+            Dim item As ToolStripItem = menu.Items.Add(AppGlobals.RegionRecords(ids(i)).Name)
+            item.Tag = ids(i)
+            AddHandler item.Click, Sub(sender As Object, e As EventArgs) PanelModule.OpenSelectedForm(CInt(DirectCast(sender, ToolStripItem).Tag))
+        Next i
+    End Sub
+
 End Module
 End Namespace

@@ -533,6 +533,38 @@ Partial Module PanelModule
     End Sub
 
     ''' <summary>
+    ''' Enables the fields that the data set of Sheets(SheetNum) holds in the group of its current
+    ''' State and disables the others it lists (LoadDataSet marks those with Group 1). A field that
+    ''' several data sets list stays enabled only while none of them disables it.
+    ''' </summary>
+    Public Sub ApplyPanelEntry(ByRef SheetNum As Short, ByRef Sheets() As PassStructures.WorksheetData, ByRef FrontPanel As PanelFrm)
+        Dim ItemNum, LinkNum, EntryNum, Target, Source, IsOn As Integer
+        If Sheets(SheetNum).State < 1 Or Sheets(SheetNum).State > Sheets(SheetNum).NumBlocks Then Exit Sub
+        For ItemNum = 1 To Sheets(SheetNum).Blocks(1).Count
+            Target = Sheets(SheetNum).Blocks(1).Entries(ItemNum).Value
+            IsOn = 1
+            For LinkNum = 1 To Sheets(Target).LinkCount
+                Source = Sheets(Target).Links(LinkNum).Value
+                With Sheets(Source)
+                    If .State >= 1 And .State <= .NumBlocks Then
+                        For EntryNum = 1 To .Blocks(.State).Count
+                            If .Blocks(.State).Entries(EntryNum).Value = Target And .Blocks(.State).Entries(EntryNum).Group = 1 Then IsOn = 0
+                        Next
+                    End If
+                End With
+            Next
+            Sheets(Target).IsEnabled = IsOn
+            With FrontPanel
+                If .Textbox1(Target) IsNot Nothing Then .Textbox1(Target).Enabled = (IsOn = 1)
+                If .Combobox1(Target) IsNot Nothing Then .Combobox1(Target).Enabled = (IsOn = 1)
+                If .Checkbox1(Target) IsNot Nothing Then .Checkbox1(Target).Enabled = (IsOn = 1)
+                If .Label1(Target) IsNot Nothing Then .Label1(Target).Enabled = (IsOn = 1)
+                If .Button1(Target) IsNot Nothing Then .Button1(Target).Enabled = (IsOn = 1)
+            End With
+        Next
+    End Sub
+
+    ''' <summary>
     ''' These values are passed as ProcNum and used directly as indices into RegionRecords.
     ''' </summary>
     Public Enum FormCode

@@ -1238,6 +1238,55 @@ Module ScriptRunner
         Next itemIndex
     End Sub
 
+    ''' <summary>
+    ''' Gives every entry its table defaults: Values becomes a copy of DefaultValues. The data sheet
+    ''' of a type 48 entry goes back to its default as well when the sheet window exists.
+    ''' </summary>
+    Public Sub InitializeRecords(ByRef data() As PassStructures.WorksheetData, ByRef itemCount As Integer, ByRef sheet As PASS_2010.SpreadsheetFrm)
+        Dim itemIndex As Integer
+        For itemIndex = 1 To itemCount
+            With data(itemIndex)
+                If .DefaultValues IsNot Nothing Then
+                    .Values = CType(.DefaultValues.Clone(), Object())
+                End If
+                If .ControlKind = 48 And sheet IsNot Nothing Then
+                    sheet._sheetData = StatTransferBridge.ParseSheetData(CStr(.Values(0)))
+                End If
+            End With
+        Next itemIndex
+    End Sub
+
+    ''' <summary>
+    ''' Shows each entry's Values(0) in its control: text boxes and text combos take the text, list
+    ''' combos (types 1, 40 and 42) the 0-based index, and check boxes 0 or 1. The controls' change
+    ''' handlers then store the value back and apply the entry's data set.
+    ''' </summary>
+    Public Sub DisplayFields(ByRef data() As PassStructures.WorksheetData, ByRef itemCount As Integer, ByRef panel As PASS_2010.PanelFrm)
+        Dim itemIndex, listIndex As Integer
+        Dim value As Object
+        For itemIndex = 1 To itemCount
+            If data(itemIndex).Values Is Nothing Then Continue For
+            value = data(itemIndex).Values(0)
+            With panel
+                If .Textbox1(itemIndex) IsNot Nothing Then
+                    .Textbox1(itemIndex).Text = CStr(value)
+                End If
+                If .Combobox1(itemIndex) IsNot Nothing Then
+                    Select Case data(itemIndex).ControlKind
+                        Case 1, 40, 42
+                            listIndex = CInt(Val(CStr(value)))
+                            If listIndex < .Combobox1(itemIndex).Items.Count Then .Combobox1(itemIndex).SelectedIndex = listIndex
+                        Case Else
+                            .Combobox1(itemIndex).Text = CStr(value)
+                    End Select
+                End If
+                If .Checkbox1(itemIndex) IsNot Nothing Then
+                    .Checkbox1(itemIndex).CheckState = If(Val(CStr(value)) <> 0, CheckState.Checked, CheckState.Unchecked)
+                End If
+            End With
+        Next itemIndex
+    End Sub
+
     Public Sub InitializePanel(ByRef panelNumber As Integer, ByRef fileName As String, ByRef language As String, ByRef panel As PASS_2010.PanelFrm)
     End Sub
 

@@ -6,6 +6,9 @@ Public NotInheritable Class ExampleTemplatesFrm
     Private NumberOfTemplates As Integer
     Private TemplateNames(0) As String
 
+    ''' <summary>The separator between the templates folder and a template's file name.</summary>
+    Private ReadOnly GCT As String = IO.Path.DirectorySeparatorChar
+
     Friend _chosenTemplatePath As String
     Friend _selectedTemplate As String
 

@@ -100,11 +100,11 @@ Partial Public NotInheritable Class PanelFrm
         If AppGlobals.ErrorCount <> 0 Then Exit Sub
         AppGlobals.WarningCount = 0
         WorkString = StringTable5.GetResourceId(135842)
-        ScriptRunner.BindSpreadsheet(Records, NumFields, Spreadsheet)
+        ScriptRunner.InitializeRecords(Records, NumFields, Spreadsheet)
         Call ScriptRunner.LoadRecords(WorkString, NumFields, ProcIdNum, Records)
         RichTextFormatter.SetFormattedText(RichTextBox_Notes, StringTable5.GetResourceId(135857) & WorkString & StringTable5.GetResourceId(135876))
         TempID = ""
-        Call ScriptRunner.FillComboListBoxes(Records, NumFields, Me)
+        Call ScriptRunner.DisplayFields(Records, NumFields, Me)
     End Sub
 
     Public Sub Panel_Init()
