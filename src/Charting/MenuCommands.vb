@@ -73,9 +73,9 @@ Friend Module MenuCommands
         MenuIcons.SetIcon(d.Win_Chisquare, ImageResources.Procs_Favorites, 0.6)
         MenuIcons.SetIcon(d.Win_ORProp, ImageResources.Procs_Recent, 0.6)
 
-        PanelLayout.ApplyLayout(PanelLayout.ValueKind.Zero, d, True)
-        PanelLayout.ApplyLayout(PanelLayout.ValueKind.One, d, True)
-        PanelLayout.ApplyLayout(PanelLayout.ValueKind.Two, d, True)
+        PanelLayout.SetPanelState(PanelLayout.ValueKind.Zero, d, True)
+        PanelLayout.SetPanelState(PanelLayout.ValueKind.One, d, True)
+        PanelLayout.SetPanelState(PanelLayout.ValueKind.Two, d, True)
         PanelLayout.SetFormProperties(d)
 
     End Sub

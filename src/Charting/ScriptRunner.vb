@@ -1287,7 +1287,18 @@ Module ScriptRunner
         Next itemIndex
     End Sub
 
+    ''' <summary>
+    ''' Lets the user pick the file of a file-name entry (types 8 to 12): an open dialog with the
+    ''' entry's filter (language) and the default file name. fileName receives the chosen path
+    ''' and stays unchanged on cancel.
+    ''' </summary>
     Public Sub InitializePanel(ByRef panelNumber As Integer, ByRef fileName As String, ByRef language As String, ByRef panel As PASS_2010.PanelFrm)
+        Using dialog As New OpenFileDialog()
+            dialog.Filter = language
+            dialog.FileName = AppGlobals.DefaultFileName
+            dialog.InitialDirectory = AppGlobals.ComputerName
+            If dialog.ShowDialog(panel) = DialogResult.OK Then fileName = dialog.FileName
+        End Using
     End Sub
 
 End Module
