@@ -133,7 +133,7 @@ Namespace Charting
         ''' </summary>
         Public Function GetColorFromPalette(ByVal data As PassStructures.WorksheetData, ByVal index As Integer) As System.Drawing.Color
             GetColorFromPalette = New System.Drawing.Color
-            Dim colorValue As Integer = data.ColorValues(index)
+            Dim colorValue As Integer = data.Values(index)
             Select Case colorValue
                 Case 0
                     Return System.Drawing.Color.FromArgb(colorValue)
