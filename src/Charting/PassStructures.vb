@@ -588,9 +588,9 @@ Namespace Charting
         ''' apart.
         ''' </summary>
         Public Structure GroupEntry
-            Public Count As Int32
-            Public Items() As IndexArray
-            Public Id As Int32
+            Public Color As Int32
+            Public Channels() As IndexArray
+            Public Space As Int32
         End Structure
 
         Public Structure ContrastInfo
@@ -792,9 +792,10 @@ Namespace Charting
             Public MinValue As Int32
             Public MaxValue As Int32
             Public Increment As Int32
-            Public Decimals As Int32
+            Public Decimals() As Int32
             Public IsEnabled As Int32
             Public IsLocked As Int32
+            Public ColorValues() As Int32
             Public DefaultValues() As Object
             Public ValueCount As Int32
             Public PanelIndex As Int32
@@ -826,6 +827,20 @@ Namespace Charting
             Public High As Double
             Public Low As Double
             Public Ratio As Double
+            ''' <summary>
+            ''' Integration settings (SpecialFunctions3, ExactOddsMath): bounds Low…High, tolerances,
+            ''' iteration and level limits, and the density's location, slope and mode.
+            ''' </summary>
+            Public Tolerance As Double
+            Public RelTolerance As Double
+            Public MaxIterations As Int32
+            Public MaxLevels As Int32
+            Public DensityType As Int32
+            Public Location As Double
+            Public Slope As Double
+            Public Mode As Int32
+            Public Mean2 As Double
+            Public StdDev2 As Double
         End Structure
 
         ''' <summary>
@@ -849,6 +864,17 @@ Namespace Charting
             Public Seed As Int32
             Public Design(,) As Int32
             Public Blocks() As Int32
+            ''' <summary>
+            ''' The colour palette's entries (KeepState 1 or 2 marks a kept colour) and group counts.
+            ''' </summary>
+            Public EntryCount As Int32
+            Public Items() As PaletteEntry
+            Public GroupCount As Int32
+            Public UsedGroupCount As Int32
+        End Structure
+
+        Public Structure PaletteEntry
+            Public KeepState As Int32
         End Structure
 
         Public Structure CovariateSet
@@ -911,7 +937,7 @@ Namespace Charting
         End Structure
 
         Public Structure ReportSettings
-            Public Position As IndexPair
+            Public Position As Int32
             Public ReportType As Int32
             Public Title As String
             Public SubTitle As String
@@ -962,6 +988,25 @@ Namespace Charting
             Public ShowHeader As Int32
             Public Chart As PassChartType
             Public Plot As PassPlotType
+            ''' <summary>
+            ''' Test settings read by the power routines: population size (0 = unlimited), the
+            ''' alternative and sides, normal or t statistics, variances, and the null slope.
+            ''' </summary>
+            Public PopulationSize As Double
+            Public RatioParm As Double
+            Public Alternative As Int32
+            Public AltHypothesis As Int32
+            Public TestSides As Int32
+            Public Maximum As Int32
+            Public UseNormal As Int32
+            Public EqualVariances As Int32
+            Public N2FromRatio As Int32
+            Public CountInput As Int32
+            Public DistType As Int32
+            Public EffectSizeType As Int32
+            Public NullSlope As Double
+            Public Reset As Int32
+            Public ScaleByCount As Int32
         End Structure
 
         Public Structure CounterSet
@@ -1363,10 +1408,12 @@ Namespace Charting
             Public NumGroups As Int32
             Public Total As Int32
             ''' <summary>
-            ''' Copying a SubgroupData shares both Values and Groups, and through Groups the nested
+            ''' Copying a SubgroupData shares both Values and Entries, and through Entries the nested
             ''' IndexArray arrays as well.
             ''' </summary>
-            Public Groups() As GroupEntry
+            Public Entries() As GroupEntry
+            Public Title As String
+            Public Style As Int32
         End Structure
 
         Public Structure ProjectOptions
@@ -1389,7 +1436,7 @@ Namespace Charting
             Public DataFile As String
             Public FirstRow As Int32
             Public LastRow As Int32
-            Public Indexes() As IndexArray
+            Public Levels() As IndexArray
             Public NumIndexes As Int32
             Public SolveFor As Int32
             Public TestType As Int32
@@ -1431,6 +1478,24 @@ Namespace Charting
             ''' ProjectOptions is copied. The Groups and Indexes arrays are shared the same way.
             ''' </summary>
             Public Contrasts As ContrastInfo
+            ''' <summary>
+            ''' The colour page of a panel: the group being edited, a flag set while the page
+            ''' rewrites its own boxes, the level range and the page's caption, selection, default
+            ''' colour, display mode and refresh switch.
+            ''' </summary>
+            Public CurrentGroup As Int32
+            Public Updating As Int32
+            Public Range As LevelRange
+            Public Caption As String
+            Public Selection As Int32
+            Public DefaultColor As Int32
+            Public DisplayMode As Int32
+            Public AutoRefresh As Int32
+        End Structure
+
+        Public Structure LevelRange
+            Public Levels As Int32
+            Public StartIndex As Int32
         End Structure
 
         Public Structure PlotLayout
@@ -1450,7 +1515,7 @@ Namespace Charting
             Public LayoutKind As Int32
             ''' <summary>
             ''' Ruler and PageTitle are structures held by value. Copying a PlotLayout copies their
-            ''' numbers and strings but shares Ruler's TabPositions and Style arrays.
+            ''' numbers and strings but shares Ruler's TB and Style arrays.
             ''' </summary>
             Public Ruler As RulerType
             Public NumTitles As Int32

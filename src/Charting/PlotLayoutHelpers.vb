@@ -81,8 +81,7 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' Lays out a scatter plot with the histogram layout, which places the titles, axes, legend
-    ''' and horizontal border plots the two share, then records beside each axis where its
-    ''' reference labels go (Level1, read by DrawAxisLabels).
+    ''' and horizontal border plots the two share.
     ''' </summary>
     Public Sub LayoutPlotArea(ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Graphics)
         Dim layout As HistogramLayout.HistogramType
@@ -96,20 +95,12 @@ Module PlotLayoutHelpers
         sp.AxisLeft = layout.AxisLeft : sp.AxisRight = layout.AxisRight
         sp.BorderBoxHort = layout.BorderBoxHort : sp.BorderDotHort = layout.BorderDotHort
         sp.Labs = layout.Labs : sp.Legend = layout.Legend : sp.Meta = layout.Meta : sp.PD = layout.PD
-        sp.AxisTop.Level1 = sp.Meta.AxisLineTop - TickDepth(sp.AxisTop)
-        sp.AxisBottom.Level1 = sp.Meta.AxisLineBottom + TickDepth(sp.AxisBottom)
-        sp.AxisLeft.Level1 = sp.Meta.AxisLineLeft - TickDepth(sp.AxisLeft)
-        sp.AxisRight.Level1 = sp.Meta.AxisLineRight + TickDepth(sp.AxisRight)
     End Sub
-
-    Private Function TickDepth(ByVal axis As ChartStructures.AxisParmsType) As Integer
-        Return Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2
-    End Function
 
     ''' <summary>
     ''' Draws the reference labels RefLab(1..MajorCount) at their values RefValue along the axis
-    ''' (pixel = value * Slope + Intercept), beside the axis at Level1: above a top axis, below a
-    ''' bottom one, left of a left one and right of a right one.
+    ''' (pixel = value * Slope + Intercept), beside the axis at Level2 (PlotHelpers.DrawAxisPart
+    ''' sets it): above a top axis, below a bottom one, left of a left one and right of a right one.
     ''' </summary>
     Public Sub DrawAxisLabels(ByVal axis As ChartStructures.AxisParmsType, ByRef gr As Graphics)
         Dim width, height As Single, along As Integer
@@ -119,10 +110,10 @@ Module PlotLayoutHelpers
             MeasureTextLine(label, width, height, gr)
             along = CInt(axis.Ref.RefValue(i) * axis.Slope + axis.Intercept)
             Select Case axis.WhichAxis
-                Case CodeTables.Axis.TOP : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 2, gr)
-                Case CodeTables.Axis.BOTTOM : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level1, 3, gr)
-                Case CodeTables.Axis.LEFT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 0, gr)
-                Case CodeTables.Axis.RIGHT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level1, along, 1, gr)
+                Case CodeTables.Axis.TOP : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level2, 2, gr)
+                Case CodeTables.Axis.BOTTOM : AxisTextDrawing.DrawRotatedText(label, width, height, along, axis.Level2, 3, gr)
+                Case CodeTables.Axis.LEFT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level2, along, 0, gr)
+                Case CodeTables.Axis.RIGHT : AxisTextDrawing.DrawRotatedText(label, width, height, axis.Level2, along, 1, gr)
             End Select
         Next
     End Sub
@@ -181,19 +172,55 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' Splits the legend's entries, counted per section in sectionCount(1..numSections), into
-    ''' numColumns columns of consecutive entries whose lengths differ by at most one; the first
-    ''' columns take the extra entries. rowsThisColumn(1..numColumns) receives the lengths.
+    ''' numColumns columns of consecutive entries; rowsThisColumn(1..numColumns) receives the
+    ''' lengths. Each section (a label set with NewColumn) starts a column of its own, and the
+    ''' spare columns go one at a time to the section with the longest columns, whose entries are
+    ''' then spread evenly, the first columns taking the extra ones. With fewer columns than
+    ''' sections the entries are spread evenly over the columns regardless of sections.
     ''' </summary>
     Public Sub PartitionIntegerGroups(ByVal numColumns As Integer, ByVal numSections As Integer, ByVal sectionCount() As Integer, ByRef rowsThisColumn() As Integer)
+        ReDim rowsThisColumn(Math.Max(numColumns, 0))
+        If numColumns < 1 Then Exit Sub
         Dim total As Integer
         For section As Integer = 1 To numSections
             total = total + sectionCount(section)
         Next
-        ReDim rowsThisColumn(Math.Max(numColumns, 0))
-        For column As Integer = 1 To numColumns
-            rowsThisColumn(column) = total \ numColumns
-            If column <= total Mod numColumns Then rowsThisColumn(column) = rowsThisColumn(column) + 1
+        If numColumns < numSections Or numSections < 1 Then
+            SpreadEvenly(total, numColumns, 1, rowsThisColumn)
+            Exit Sub
+        End If
+        Dim columns(numSections) As Integer
+        For section As Integer = 1 To numSections
+            columns(section) = 1
         Next
+        For spare As Integer = numSections + 1 To numColumns
+            Dim widest As Integer = 0
+            For section As Integer = 1 To numSections
+                If sectionCount(section) > columns(section) AndAlso (widest = 0 OrElse -Int(-sectionCount(section) / columns(section)) > -Int(-sectionCount(widest) / columns(widest))) Then widest = section
+            Next
+            If widest = 0 Then Exit For
+            columns(widest) = columns(widest) + 1
+        Next
+        Dim first As Integer = 1
+        For section As Integer = 1 To numSections
+            SpreadEvenly(sectionCount(section), columns(section), first, rowsThisColumn)
+            first = first + columns(section)
+        Next
+    End Sub
+
+    Private Sub SpreadEvenly(ByVal count As Integer, ByVal columns As Integer, ByVal first As Integer, ByRef rowsThisColumn() As Integer)
+        For column As Integer = 0 To columns - 1
+            rowsThisColumn(first + column) = count \ columns
+            If column < count Mod columns Then rowsThisColumn(first + column) = rowsThisColumn(first + column) + 1
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The device-handle form of PlotHelpers.DrawSymbol, called by the handle-based heat map code
+    ''' (Charting.vb). No Graphics stands behind such a handle, so, like the other handle forms
+    ''' (PlotHelpers2.DrawPlot, FillMarker, ResetFillValues), it draws nothing.
+    ''' </summary>
+    Public Sub DrawSymbol(ByVal handle As Integer, ByVal x As Integer, ByVal y As Integer, ByVal symbol As ChartStructures.SymType, ByVal size As Integer)
     End Sub
 
     ''' <summary>

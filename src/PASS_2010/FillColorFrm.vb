@@ -120,15 +120,15 @@ Partial Public NotInheritable Class FillColorFrm
     Friend WithEvents TMS5_330 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PanelNC6 As Controls.PanelNC
-    Friend WithEvents LabelNC1 As Controls.LabelNC
+    Friend WithEvents SecondLabel2 As Controls.LabelNC
     Friend WithEvents PanelNC7 As Controls.PanelNC
     Friend WithEvents LabelNC2 As Controls.LabelNC
     Friend WithEvents Panel_Type As Controls.PanelNC
     Friend WithEvents HeadingLine1 As Controls.HeadingUnderline
-    Friend WithEvents LabelNC3 As Controls.LabelNC
+    Friend WithEvents TitleLabel As Controls.LabelNC
     Friend WithEvents Panel_Gradient As Controls.PanelHeadingUnderlineTop
     Friend WithEvents Panel_SolidFill As Controls.PanelNC
-    Friend WithEvents LabelNC4 As Controls.LabelNC
+    Friend WithEvents ValueLabel As Controls.LabelNC
 
     ''' <summary>
     ''' This starts True, so any path that closes the form without assigning it reports the dialog
