@@ -1,0 +1,72 @@
+Imports Charting
+
+Public Class TemplateTests
+
+    ' A panel's field records as DispatchRecord leaves them: record 0 is the file header, fields run
+    ' from 1. Field 1 is a text field, field 2 a check box whose data set has two groups, field 3 a
+    ' long text (type 46) that SendChunks writes in pieces of 10,000 characters.
+    Private Shared Function PanelFields() As PassStructures.WorksheetData()
+        Dim fields(3) As PassStructures.WorksheetData
+        fields(1).ControlKind = 3
+        fields(1).DefaultValues = New Object() {"10 20"}
+        fields(2).ControlKind = 2
+        fields(2).DefaultValues = New Object() {0}
+        fields(2).NumBlocks = 2
+        fields(3).ControlKind = 46
+        fields(3).ValueCount = 1
+        fields(3).DefaultValues = New Object() {"", ""}
+        Return fields
+    End Function
+
+    Private Shared Function TemplatePath() As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), "template-" & Guid.NewGuid().ToString("N"))
+    End Function
+
+    <Fact>
+    Public Sub SavedTemplateOpensWithItsValuesAfterReset()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim path As String = TemplatePath()
+        Dim saved As Integer
+        Dim longText As String = New String("x"c, 25000) & "end"
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        fields(1).Values(0) = "0.01 0.05"
+        fields(2).Values(0) = 1
+        fields(3).Values(0) = longText
+
+        ScriptRunner.SendChunks(saved, 0, path, 3, fields, 0)
+        Assert.Equal(1, saved)
+
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        Assert.Equal("10 20", fields(1).Values(0))
+        ScriptRunner.LoadRecords(path, 3, 0, fields)
+
+        Assert.Equal("0.01 0.05", fields(1).Values(0))
+        Assert.Equal(1, CInt(fields(2).Values(0)))
+        Assert.Equal(longText, fields(3).Values(0))
+        ' The header holds the version's four values; a check box with a data set gets State
+        ' Values(0) + 1.
+        Assert.Equal(4, UBound(fields(0).Values))
+        Assert.Equal(2, fields(2).State)
+    End Sub
+
+    <Fact>
+    Public Sub ResetCopiesDefaultsWithoutSharingThem()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        fields(1).Values(0) = "changed"
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        Assert.Equal("10 20", fields(1).Values(0))
+        Assert.Equal("10 20", fields(1).DefaultValues(0))
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAMissingTemplateClearsTheName()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim path As String = TemplatePath()
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        ScriptRunner.LoadRecords(path, 3, 0, fields)
+        Assert.Equal("", path)
+        Assert.Equal("10 20", fields(1).Values(0))
+    End Sub
+
+End Class
