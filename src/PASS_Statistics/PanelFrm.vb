@@ -35,7 +35,7 @@ Partial Public Class PanelFrm
                     _macroState.DefaultBackColor = Nothing
                     _macroState.PreviousStep = 0
 
-                    CloseButton.Text = GuideMe
+                    CloseButton.Text = StringTable5.GetResourceId(103957)
                     CloseButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.GuideMe, 1, True)
                     GreenButton.BackColor = Color.Transparent
                     GreenButton.ForeColor = Color.White
@@ -64,10 +64,10 @@ Partial Public Class PanelFrm
                 Select Case _macroState.CurrentGroup
                     ' Back stays disabled while CurrentGroup is 0 or below.
                     Case Is <= 0
-                        GetCancelButton().Enabled = False
+                        CancelButton.Enabled = False
                         Menu_Help_GuideMe_Backward.Enabled = False
                     Case Else
-                        GetCancelButton().Enabled = True
+                        CancelButton.Enabled = True
                         Menu_Help_GuideMe_Backward.Enabled = True
                 End Select
                 JJ = 1
@@ -75,10 +75,10 @@ Partial Public Class PanelFrm
                 Select Case _macroState.CurrentGroup
                     ' When stepping back, Back is disabled from CurrentGroup 2 down, not 0.
                     Case Is <= 2
-                        GetCancelButton().Enabled = False
+                        CancelButton.Enabled = False
                         Menu_Help_GuideMe_Backward.Enabled = False
                     Case Else
-                        GetCancelButton().Enabled = True
+                        CancelButton.Enabled = True
                         Menu_Help_GuideMe_Backward.Enabled = True
                 End Select
                 JJ = 2
