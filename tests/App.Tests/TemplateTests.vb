@@ -69,4 +69,41 @@ Public Class TemplateTests
         Assert.Equal("10 20", fields(1).Values(0))
     End Sub
 
+    ' Guide Me on a panel whose fields 1 (a text box) and 3 (a check box) have input controls and
+    ' field 2 has none: forward visits 1 then 3, highlighting only the current one, back returns
+    ' to 1, and the walk ends after the last field.
+    <Fact>
+    Public Sub GuideMeWalksTheFieldsWithInputControls()
+        Dim walk As PassStructures.ColorSet
+        Dim fields(3) As PassStructures.WorksheetData
+        Using panel As New PASS_2010.PanelFrm
+            panel.ProcIdNum = 5
+            panel.NumFields = 3
+            panel.ActiveTabIndex = 1
+            ReDim panel.Textbox1(3), panel.Combobox1(3), panel.Checkbox1(3), panel.Picturebox1(3)
+            panel.Textbox1(1) = New Global.Controls.TextBoxNC
+            panel.Checkbox1(3) = New Global.Controls.CheckBoxNC
+            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
+            AppGlobals.PanelForms(5) = panel
+            fields(1).ControlKind = 0
+            fields(3).ControlKind = 2
+            For index As Integer = 1 To 3
+                fields(index).IsEnabled = 1
+            Next
+            walk.FocusBackColor = System.Drawing.Color.Yellow
+
+            Evaluator.LoadPanelItems(panel, walk)
+            Evaluator.NavigateFields(1, walk, fields, panel)
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+            Evaluator.NavigateFields(1, walk, fields, panel)
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Checkbox1(3).BackColor)
+            Assert.NotEqual(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+            Evaluator.NavigateFields(2, walk, fields, panel)
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+            Evaluator.NavigateFields(1, walk, fields, panel)
+            Evaluator.NavigateFields(1, walk, fields, panel)
+            Assert.Equal(1, walk.Completed)
+        End Using
+    End Sub
+
 End Class
