@@ -318,9 +318,9 @@ Done:
         Dim SaveTop As Integer
         Dim i As Integer, j As Integer, Ct As Integer
 
-        ' RowActive stays 1 whenever nWords > 0. It is cleared only when there were no words at
+        ' SectionStarted stays 1 whenever nWords > 0. It is cleared only when there were no words at
         ' all.
-        Output.RowActive = 1
+        Output.SectionStarted = 1
         If nWords > 0 Then
             ' Increment gets LabelWidth plus five, so a label width of 20 gives 25.
             AppGlobals.ProcessData.Increment = LabelWidth + 5
@@ -377,7 +377,7 @@ Done:
             Next
         End If
         If nWords = 0 Then                                                                                                  ' We did not write on this line -- erase it
-            Output.RowActive = 0
+            Output.SectionStarted = 0
         End If
     End Sub
 End Module

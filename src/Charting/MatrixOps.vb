@@ -216,7 +216,7 @@ Module MatrixOps
         Ruler1.Style(1) = 2
         Ruler1.TB(2) = 5555.0!
         Ruler1.Style(2) = 1
-        layout.SectionStart = 1
+        layout.SectionStarted = 1
 
         With vMatPrint
             For RowIndex = 1 To .NumRows Step .MaxRows
@@ -228,8 +228,8 @@ Module MatrixOps
                     col2 = col1 + .MaxColumns - 1
                     If col2 > .NumColumns Then col2 = .NumColumns
 
-                    layout.LabelRuler = .LabelRuler
-                    layout.Page = .Page
+                    layout.Ruler = .LabelRuler
+                    layout.PageTitle = .Page
                     ReportWriter.WriteReport(layout)
                     ReportWriter.ApplyTabStops(.LabelRuler, layout)
                     ReportWriter.SetScrollDirections(layout, 1, 1)

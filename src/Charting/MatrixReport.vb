@@ -177,7 +177,7 @@ Namespace Charting
                     ' Notes are printed only when ShowRef is exactly 1. lineCount is the highest
                     ' index of lines, not the count.
                     If sim.ShowRef = 1 Then
-                        layout.StartNewPage = 1
+                        layout.SectionStarted = 1
                         lineCount = 5
                         ReDim lines(lineCount)
                         lines(0) = StringTable5.GetResourceId(327930)
@@ -199,7 +199,7 @@ Namespace Charting
                         sim.TimeShown = 1
                     End If
                 Case 0 'TALBES AVE PROBS
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     ' lineCount stays 14 whether or not ShowCI is on, so without ShowCI the last
                     ' two entries are passed empty.
                     lineCount = 14
@@ -241,7 +241,7 @@ Namespace Charting
                     End If
                 Case 3 'POWER OF TEST
 
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     pageStarted = 0
                     For index = 1 To sim.NumJs
@@ -249,7 +249,7 @@ Namespace Charting
                             'Set ruler
                             ReportWriter.ApplyTabStops(rulers(1), layout)
                             layout.Ruler = rulers(1)
-                            layout.Page.Line2a = sim.RptTitle
+                            layout.PageTitle.Line2a = sim.RptTitle
                             AppGlobals.ProcessData.Increment = 8 + sim.NGroups + ((sim.ShowDefs) * (12))
                             ' Margins are zeroed only around WriteReport and restored right after,
                             ' so the table rows use the caller's margins.
@@ -328,7 +328,7 @@ Namespace Charting
 
                 Case 4 'ALPHA
 
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     pageStarted = 0
                     For index = 1 To sim.NumJs
@@ -336,7 +336,7 @@ Namespace Charting
                             'Set ruler
                             ReportWriter.ApplyTabStops(rulers(1), layout)
                             layout.Ruler = rulers(1)
-                            layout.Page.Line2a = sim.RptTitle
+                            layout.PageTitle.Line2a = sim.RptTitle
                             AppGlobals.ProcessData.Increment = 8 + sim.NGroups + ((sim.ShowDefs) * (12))
                             savedLeft = AppGlobals.MarginLeft
                             savedTop = AppGlobals.MarginTop
@@ -467,7 +467,7 @@ Namespace Charting
                         descriptions(index) = FormattingHelpers.ReplaceWithCompareMode(0, descriptions(index), StringTable5.GetResourceId(1259035), "")
                     End If
                 Case 6
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     defsShown = 0
                     For index = 1 To sim.NumJs
@@ -495,7 +495,7 @@ Namespace Charting
                                         AppGlobals.ProcessData.Increment = 8 + sim.NGroups + ((sim.ShowDefs) * (12))
                                         ReportWriter.ApplyTabStops(rulers(1), layout)
                                         layout.Ruler = rulers(1)
-                                        layout.Page.Line2a = sim.RptTitle
+                                        layout.PageTitle.Line2a = sim.RptTitle
                                         savedLeft = AppGlobals.MarginLeft
                                         savedTop = AppGlobals.MarginTop
                                         AppGlobals.MarginLeft = 0
@@ -597,7 +597,7 @@ Namespace Charting
                         ' defsShown makes the definitions follow only the first scenario, not
                         ' every one.
                         If (((sim.ShowDefs)) And (defsShown = 0)) Then
-                            layout.StartNewPage = 1
+                            layout.SectionStarted = 1
                             defsShown = 1
                             lineCount = 7
                             ReDim lines(lineCount)
@@ -626,7 +626,7 @@ Namespace Charting
                         'Set ruler
                         AppGlobals.ProcessData.Increment = 12 + sim.NGroups
                         MatrixOps.CreatePrintSettings(printSettings)
-                        printSettings.Page = layout.Page
+                        printSettings.Page = layout.PageTitle
                         printSettings.SectionTitle = StringTable5.GetResourceId(1350089) & index
                         printSettings.Footer1 = StringTable5.GetResourceId(1350214)
                         printSettings.Footer2 = StringTable5.GetResourceId(1350402)
@@ -686,7 +686,7 @@ Namespace Charting
                         AppGlobals.ProcessData.Increment = 12 + sim.Con.Iterations
 
                         MatrixOps.CreatePrintSettings(printSettings)
-                        printSettings.Page = layout.Page
+                        printSettings.Page = layout.PageTitle
                         printSettings.SectionTitle = StringTable5.GetResourceId(1350616)
                         printSettings.Footer1 = StringTable5.GetResourceId(1350675)
                         printSettings.Footer2 = StringTable5.GetResourceId(1350835)
@@ -738,12 +738,12 @@ Namespace Charting
                     AppGlobals.MarginTop = savedTop
                     AppGlobals.MarginLeft = savedLeft
                 Case 9 'POWER OF TEST(B)
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     AppGlobals.ProcessData.Increment = 8 + sim.NGroups + ((sim.ShowDefs)) * 12 + (sim.NGroups * sim.ShowCI)
                     ReportWriter.ApplyTabStops(rulers(1), layout)
                     layout.Ruler = rulers(1)
-                    layout.Page.Line2a = sim.RptTitle
+                    layout.PageTitle.Line2a = sim.RptTitle
                     savedLeft = AppGlobals.MarginLeft
                     savedTop = AppGlobals.MarginTop
                     AppGlobals.MarginLeft = 0
@@ -789,7 +789,7 @@ Namespace Charting
                     ReportWriter.InvokeLateCall(StringTable5.GetResourceId(1174864), 0, StringTable5.GetResourceId(326675), 0, StringTable5.GetResourceId(1189526), 0, StringTable5.GetResourceId(320582), 0, StringTable5.GetResourceId(326675), 0, StringTable5.GetResourceId(1257744), 0, StringTable5.GetResourceId(1257755), 0, StringTable5.GetResourceId(1351191), 0, StringTable5.GetResourceId(1351191), 0, headers2(1), 0, headers2(2), 0, headers2(3), 0, headers2(4), 0, headers2(5), 0, headers2(6), 0, layout)
                     ReportWriter.SetScrollDirections(layout, 0, 0)
                 Case 10 'POWER OF TEST(B)
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     pageStarted = 0
                     For index = 1 To sim.NumJs
@@ -798,7 +798,7 @@ Namespace Charting
                             AppGlobals.ProcessData.Increment = 12 + sim.NGroups + ((sim.ShowDefs) * (12))
                             ReportWriter.ApplyTabStops(rulers(1), layout)
                             layout.Ruler = rulers(1)
-                            layout.Page.Line2a = sim.RptTitle
+                            layout.PageTitle.Line2a = sim.RptTitle
                             savedLeft = AppGlobals.MarginLeft
                             savedTop = AppGlobals.MarginTop
                             AppGlobals.MarginLeft = 0
@@ -941,7 +941,7 @@ Namespace Charting
                     WriteReportSection(-1, index, results, betaHold, descriptions, sim, simResults, dataX, dataY, groupsA, groupsB, rulers, cells, layout)
                     ReportWriter.WriteEmptyRow(layout)
                     If sim.ShowDefs Then
-                        layout.StartNewPage = 1
+                        layout.SectionStarted = 1
 
                         ' lineCount is the highest index, so 16 definition lines are written.
                         lineCount = 15
@@ -967,7 +967,7 @@ Namespace Charting
                         ReportWriter.WriteEmptyRow(layout)
                     End If
                 Case 11 'POWER OF TEST(B)
-                    layout.StartNewPage = 1
+                    layout.SectionStarted = 1
                     'rulere
                     pageStarted = 0
                     For index = 1 To sim.NumJs
@@ -976,7 +976,7 @@ Namespace Charting
                             AppGlobals.ProcessData.Increment = 12 + sim.NGroups + ((sim.ShowDefs) * (12))
                             ReportWriter.ApplyTabStops(rulers(1), layout)
                             layout.Ruler = rulers(1)
-                            layout.Page.Line2a = sim.RptTitle
+                            layout.PageTitle.Line2a = sim.RptTitle
                             savedLeft = AppGlobals.MarginLeft
                             savedTop = AppGlobals.MarginTop
                             AppGlobals.MarginLeft = 0
@@ -1056,7 +1056,7 @@ Namespace Charting
                     WriteReportSection(-1, index, results, betaHold, descriptions, sim, simResults, dataX, dataY, groupsA, groupsB, rulers, cells, layout)
                     ReportWriter.WriteEmptyRow(layout)
                     If sim.ShowDefs Then
-                        layout.StartNewPage = 1
+                        layout.SectionStarted = 1
                         ' 14 definition lines (0-13); several are shared with the power table
                         ' definitions.
                         lineCount = 13

@@ -1348,11 +1348,12 @@ Namespace Charting
         Public Structure FontStyle2
             Public Font As Charting2.FontType
             ''' <summary>
-            ''' ForeColor starts as Color.Empty, not Color.Black, until it is assigned.
+            ''' Color starts as Color.Empty, not Color.Black, until it is assigned.
             ''' </summary>
-            Public ForeColor As Color
+            Public Color As Color
             Public Alignment As Int32
             Public Rotation As Int32
+            Public FormatType As Int32
         End Structure
 
         Public Structure SubgroupData
@@ -1455,17 +1456,17 @@ Namespace Charting
             Public NumPages As Int32
             Public NumColumns As Int32
             Public Id As Int32
-            Public Row As Int32
-            Public Column As Int32
+            Public CurrentLine As Int32
+            Public CurrentColumn As Int32
             Public FileType As Int32
             Public ColorIndex As Int32
-            Public ImagePath As String
-            Public IsBorderTop As Int32
-            Public IsBorderBottom As Int32
-            Public ScaledHeight As Double
-            Public ScaledWidth As Double
-            Public Scale As Double
-            Public LayoutKind As Int32
+            Public reportline As String
+            Public Border As Int32
+            Public cutline As Int32
+            Public rptheight As Double
+            Public rptwidth As Double
+            Public metrate As Double
+            Public Rptnum As Int32
             ''' <summary>
             ''' Ruler and PageTitle are structures held by value. Copying a PlotLayout copies their
             ''' numbers and strings but shares Ruler's TB and Style arrays.
@@ -1474,8 +1475,12 @@ Namespace Charting
             Public NumTitles As Int32
             Public PageTitle As PageTitleType
             Public Alignment As Int32
-            Public Spacing As Int32
-            Public RowActive As Int32
+            Public LineSpacing As Int32
+            Public SectionStarted As Int32
+            Public BoldHeaders As Int32
+            Public UnderlineHeaders As Int32
+            Public HeaderTargetMode As Int32
+            Public FieldTargetMode As Int32
         End Structure
 
         Public Structure NamedEntry

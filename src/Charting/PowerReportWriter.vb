@@ -117,7 +117,7 @@ For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 ' This is the line amount set before the page header is written. With NGroups = 4 and ShowDefs = 1
 ' it is 8 + 4 + 12 = 24.
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
@@ -206,7 +206,7 @@ For index = 1 To CInt(settings.NumJs)
 If headerDone = 0 Then
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
@@ -352,7 +352,7 @@ If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
 AppGlobals.MarginLeft = 0
@@ -474,7 +474,7 @@ For index = 1 To CInt(settings.NumJs)
 ' The line amount is fixed per matrix page at 12 + NGroups and does not depend on ShowDefs.
 AppGlobals.ProcessData.Increment = 12 + settings.NGroups
 MatrixOps.CreatePrintSettings(printSettings)
-printSettings.Page = layout.PageHeader
+printSettings.Page = layout.PageTitle
 printSettings.SectionTitle = StringTable5.GetResourceId(1358355) & index
 printSettings.Footer1 = StringTable5.GetResourceId(1366217)
 printSettings.Footer2 = StringTable5.GetResourceId(1366409)
@@ -542,7 +542,7 @@ layout.SectionStarted = 1
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12 + settings.NGroups * settings.ShowCI
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
 AppGlobals.MarginLeft = 0
@@ -593,7 +593,7 @@ If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 12 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
 AppGlobals.MarginLeft = 0
@@ -763,7 +763,7 @@ If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 12 + settings.NGroups + settings.ShowDefs * 12
 ReportWriter.ApplyTabStops(rulers(1), layout)
 layout.Ruler = rulers(1)
-layout.PageHeader.Line2a = settings.RptTitle
+layout.PageTitle.Line2a = settings.RptTitle
 savedLeft = AppGlobals.MarginLeft
 savedTop = AppGlobals.MarginTop
 AppGlobals.MarginLeft = 0

@@ -44,7 +44,7 @@ Module ReportUtilities
         ReDim ruler.TB(20), ruler.Style(20)
         ruler.TB(1) = 3300 : ruler.Style(1) = 2
         ruler.TB(2) = 5555 : ruler.Style(2) = 1
-        layout.ca64998dbdc9fd4e435c0e1149fa1a86f = 1 'first page, print title etc.
+        layout.SectionStarted = 1 'first page, print title etc.
         ' Each block of MaxRows rows is printed against every block of MaxColumns columns, one
         ' page per pair. With 25 rows, MaxRows 10, 7 columns and MaxColumns 3 that makes 3 row
         ' blocks times 3 column blocks, so 9 pages. MaxRows and MaxColumns must be at least 1,
@@ -56,8 +56,8 @@ Module ReportUtilities
             For firstCol = 1 To printType.NumColumns Step printType.MaxColumns 'do all the columns
                 lastCol = firstCol + printType.MaxColumns - 1 'ending column number
                 If lastCol > printType.NumColumns Then lastCol = printType.NumColumns
-                layout.c29bf471987d66537b317d7e18ecd1d7a = printType.LabelRuler
-                layout.c7e34dafc32da367e2d8a8e5aa8ecf5dc = printType.Page
+                layout.Ruler = printType.LabelRuler
+                layout.PageTitle = printType.Page
                 ReportWriter.WriteReport(layout)
                 ReportWriter.ApplyTabStops(printType.LabelRuler, layout)
                 ReportWriter.SetScrollDirections(layout, 1, 1)
@@ -67,7 +67,7 @@ Module ReportUtilities
                 ReportWriter.ApplyTabStops(printType.LabelRuler, layout)
                 Select Case printType.NumHeaders 'print the headers
                     Case 1
-                        layout.c7ba772386141e59cfa5ae4ea87ab7f3a = printType.UnderlineHeaders : layout.c218b9e07edab5b4d426233ae557ef157 = printType.BoldHeaders
+                        layout.UnderlineHeaders = printType.UnderlineHeaders : layout.BoldHeaders = printType.BoldHeaders
                         ReportWriter.AppendFormattedSegment(0, printType.CornerText1, 0, layout) 'set up first row
                         If printType.FixedColumn <> 0 Then ReportWriter.AppendFormattedSegment(1, printType.FixedColumnLabel1, 0, layout) 'set up first row
                         For col = firstCol To lastCol 'each of the columsn
@@ -81,25 +81,25 @@ Module ReportUtilities
                         Next col
                         ' Both flags are cleared here, otherwise the data rows would carry the
                         ' header underline and bold.
-                        layout.c7ba772386141e59cfa5ae4ea87ab7f3a = 0 : layout.c218b9e07edab5b4d426233ae557ef157 = 0 'separate the headers
+                        layout.UnderlineHeaders = 0 : layout.BoldHeaders = 0 'separate the headers
                     Case 2
                         ' With two header rows only the second row is underlined, so the line
                         ' falls under the lower header, while bold applies to both rows.
-                        layout.c7ba772386141e59cfa5ae4ea87ab7f3a = 0 : layout.c218b9e07edab5b4d426233ae557ef157 = printType.BoldHeaders
+                        layout.UnderlineHeaders = 0 : layout.BoldHeaders = printType.BoldHeaders
                         ReportWriter.AppendFormattedSegment(0, printType.CornerText1, 0, layout) 'set up first row
                         If printType.FixedColumn <> 0 Then ReportWriter.AppendFormattedSegment(1, printType.FixedColumnLabel1, 0, layout) 'set up first row
                         For col = firstCol To lastCol 'each of the columsn
                             If col = lastCol Then segmentType = 2 Else segmentType = 1
                             ReportWriter.AppendFormattedSegment(segmentType, headers1(col), 0, layout) 'set up first row
                         Next col
-                        layout.c7ba772386141e59cfa5ae4ea87ab7f3a = printType.UnderlineHeaders
+                        layout.UnderlineHeaders = printType.UnderlineHeaders
                         ReportWriter.AppendFormattedSegment(0, printType.CornerText2, 0, layout) 'set up sencond header
                         If printType.FixedColumn <> 0 Then ReportWriter.AppendFormattedSegment(1, printType.FixedColumnLabel2, 0, layout) 'set up second row
                         For col = firstCol To lastCol 'each of the columsn
                             If col = lastCol Then segmentType = 2 Else segmentType = 1
                             ReportWriter.AppendFormattedSegment(segmentType, headers2(col), 0, layout)
                         Next col
-                        layout.c7ba772386141e59cfa5ae4ea87ab7f3a = 0 : layout.c218b9e07edab5b4d426233ae557ef157 = 0 'separate the headers
+                        layout.UnderlineHeaders = 0 : layout.BoldHeaders = 0 'separate the headers
                 End Select
                 ' The title and headers are laid out with LabelRuler; the data rows switch to
                 ' DataRuler.

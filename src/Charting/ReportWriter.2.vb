@@ -227,11 +227,11 @@ Partial Module ReportWriter
                 End If
 
                 ' Restores the layout's own ruler for the body text.
-                ApplyTabStops(layout.DefaultRuler, layout)
+                ApplyTabStops(layout.Ruler, layout)
         End Select
 
         ' Reset on every call, even when no new page was started.
-        layout.LineCount = 0
+        layout.CurrentLine = 0
 
     End Sub
     Public Sub WriteTitleLine(ByVal bold As Boolean, ByVal title As String, ByVal format As Long, ByVal layout As PassStructures.PlotLayout)
@@ -252,7 +252,7 @@ Partial Module ReportWriter
         SetRulerTabs(ruler, 7, 0.5, 3.5, 4.5, 5, 6, 7, 7.9, 0, 1, 1, 1, 1, 1, 1)
         ' The title is written under the default ruler. The seven-stop ruler built just above
         ' takes effect only for the page count line.
-        ApplyTabStops(layout.DefaultRuler, layout)
+        ApplyTabStops(layout.Ruler, layout)
 
         SetScrollDirections(layout, 1, 1)
         WriteTitleLine(True, layout.PageTitle.Title, 0, layout)

@@ -109,8 +109,8 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        ' Bold follows layout.IsVisible for every cell in the row.
-        style.Font.Bold = layout.IsVisible
+        ' Bold follows layout.BoldHeaders for every cell in the row.
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)
@@ -132,7 +132,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.Red
@@ -152,7 +152,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)
@@ -180,7 +180,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)

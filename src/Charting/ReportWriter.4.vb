@@ -17,8 +17,8 @@ Partial Module ReportWriter
                 iLine = FormatValue(v, iRow) + StringTable5.GetResourceId(317405)
         End Select
 
-        segStyle.Style.Bold = struForeColor.Bold
-        segStyle.Style.Italics = struForeColor.Italic
+        segStyle.Font.Bold = struForeColor.BoldHeaders
+        segStyle.Font.Italics = struForeColor.UnderlineHeaders
         ApplySelectionFormat(iLine, segStyle)
         ' Only columns 2 and above advance the shared cursor position.
         If iCol < 2 Then
@@ -32,12 +32,12 @@ Partial Module ReportWriter
         'This procedure inserts the text at the TextControl's selection
 
         With AppGlobals.ActiveOutputForm.textControl1.Selection
-            .Bold = struForeColor.Style.Bold
-            .ForeColor = struForeColor.colForeColor
-            .FontName = struForeColor.Style.FontName
+            .Bold = struForeColor.Font.Bold
+            .ForeColor = struForeColor.Color
+            .FontName = struForeColor.Font.FontName
             ' The TextControl selection font size is in twips, so a style size of 10 points is
             ' written as 200.
-            .FontSize = struForeColor.Style.Size * 20
+            .FontSize = struForeColor.Font.Size * 20
             .Text = strText
         End With
 

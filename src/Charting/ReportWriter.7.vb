@@ -25,9 +25,9 @@ Partial Module ReportWriter
         ' scaled height plus 4 before any line is drawn.
         AppGlobals.ProcessData.Increment = CInt(TempPrint.rptheight * AppGlobals.ProcessData.UnitFactor + 4)
         '------
-        If TempPrint.Style.Style Is Nothing Then
+        If TempPrint.Ruler.Style Is Nothing Then
             ApplyTabStops(txttoolbartext(1), TempPrint)
-            TempPrint.Style = txttoolbartext(1)
+            TempPrint.Ruler = txttoolbartext(1)
         End If
         Call WriteReport(TempPrint)
         ' After the header is written, the section's own ruler (pagejump) replaces the tabs. It is

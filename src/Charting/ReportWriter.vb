@@ -272,8 +272,8 @@ Namespace Charting
                         AppGlobals.ColorSettings.ViewChanged = 2
                     End If
             End Select
-            view.ViewLocked = 1
-            view.HeightDivide = 1
+            view.HeaderTargetMode = 1
+            view.FieldTargetMode = 1
             ' Both frames stay disabled and layout stays suspended until RestoreFramesAfterUpdate,
             ' which must always follow this call.
             AppGlobals.ActiveOutputForm.Enabled = False
@@ -315,15 +315,15 @@ Namespace Charting
             ' Values other than 0 or 1 leave the matching layout field unchanged.
             Select Case ll
                 Case 0
-                    layout.PageLower = 0
+                    layout.BoldHeaders = 0
                 Case 1
-                    layout.PageLower = -1
+                    layout.BoldHeaders = -1
             End Select
             Select Case ul
                 Case 0
-                    layout.PageUpper = 0
+                    layout.UnderlineHeaders = 0
                 Case 1
-                    layout.PageUpper = -1
+                    layout.UnderlineHeaders = -1
             End Select
 
         End Sub

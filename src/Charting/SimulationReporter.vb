@@ -94,8 +94,8 @@ Module SimulationReporter
                 For simIndex = 1 To CInt(sim.NumJs)
                     If headerDone = 0 Then
                         ReportWriter.ApplyTabStops(rulers(1), layout)
-                        layout.HeaderRuler = rulers(1)
-                        layout.PageInfo.Line2a = sim.RptTitle
+                        layout.Ruler = rulers(1)
+                        layout.PageTitle.Line2a = sim.RptTitle
                         ' Increment rises with the group count and with ShowDefs. With NGroups = 5
                         ' and ShowDefs = 0, it is 13.
                         AppGlobals.ProcessData.Increment = 8 + sim.NGroups + sim.ShowDefs * 12
@@ -201,8 +201,8 @@ Module SimulationReporter
                 For simIndex = 1 To CInt(sim.NumJs)
                     If headerDone = 0 Then
                         ReportWriter.ApplyTabStops(rulers(1), layout)
-                        layout.HeaderRuler = rulers(1)
-                        layout.PageInfo.Line2a = sim.RptTitle
+                        layout.Ruler = rulers(1)
+                        layout.PageTitle.Line2a = sim.RptTitle
                         AppGlobals.ProcessData.Increment = 8 + sim.NGroups + sim.ShowDefs * 12
 
                         savedLeft = AppGlobals.MarginLeft
@@ -368,8 +368,8 @@ Keepgoing:
                             If headerDone = 0 Then
                                 AppGlobals.ProcessData.Increment = 8 + sim.NGroups + sim.ShowDefs * 12
                                 ReportWriter.ApplyTabStops(rulers(1), layout)
-                                layout.HeaderRuler = rulers(1)
-                                layout.PageInfo.Line2a = sim.RptTitle
+                                layout.Ruler = rulers(1)
+                                layout.PageTitle.Line2a = sim.RptTitle
                                 savedLeft = AppGlobals.MarginLeft
                                 savedTop = AppGlobals.MarginTop
                                 AppGlobals.MarginLeft = 0
@@ -506,7 +506,7 @@ Keepgoing:
                     AppGlobals.ProcessData.Increment = 12 + sim.NGroups
                     ' The settings are rebuilt for every sim. The section title carries that sim's
                     ' number, and the page info is copied from layout each time.
-                    Call MatrixOps.CreatePrintSettings(printSettings) : printSettings.Page = layout.PageInfo : printSettings.SectionTitle = StringTable5.GetResourceId(1358355) + CStr(simIndex) : printSettings.Footer1 = StringTable5.GetResourceId(1358491) : printSettings.Footer2 = StringTable5.GetResourceId(1358683) : printSettings.Footer3 = StringTable5.GetResourceId(1358899) : printSettings.Dbl = doubleSpacing
+                    Call MatrixOps.CreatePrintSettings(printSettings) : printSettings.Page = layout.PageTitle : printSettings.SectionTitle = StringTable5.GetResourceId(1358355) + CStr(simIndex) : printSettings.Footer1 = StringTable5.GetResourceId(1358491) : printSettings.Footer2 = StringTable5.GetResourceId(1358683) : printSettings.Footer3 = StringTable5.GetResourceId(1358899) : printSettings.Dbl = doubleSpacing
                     For colIdx = 1 To 7 : printSettings.ColFormat(colIdx) = AppGlobals.LabelsB(sim.DecimalRptProbs) : Next colIdx
                     ' Rows and columns both equal NGroups. Printing is capped at seven data
                     ' columns across and at the page limit in rows.
@@ -553,8 +553,8 @@ Keepgoing:
                 ' and ShowCI at 0, it is 13.
                 AppGlobals.ProcessData.Increment = 8 + sim.NGroups + sim.ShowDefs * 12 + sim.NGroups * sim.ShowCI
                 ReportWriter.ApplyTabStops(rulers(1), layout)
-                layout.HeaderRuler = rulers(1)
-                layout.PageInfo.Line2a = sim.RptTitle
+                layout.Ruler = rulers(1)
+                layout.PageTitle.Line2a = sim.RptTitle
                 savedLeft = AppGlobals.MarginLeft
                 savedTop = AppGlobals.MarginTop
                 AppGlobals.MarginLeft = 0
@@ -609,8 +609,8 @@ Keepgoing:
                     If headerDone = 0 Then
                         AppGlobals.ProcessData.Increment = 12 + sim.NGroups + sim.ShowDefs * 12
                         ReportWriter.ApplyTabStops(rulers(1), layout)
-                        layout.HeaderRuler = rulers(1)
-                        layout.PageInfo.Line2a = sim.RptTitle
+                        layout.Ruler = rulers(1)
+                        layout.PageTitle.Line2a = sim.RptTitle
                         savedLeft = AppGlobals.MarginLeft
                         savedTop = AppGlobals.MarginTop
                         AppGlobals.MarginLeft = 0
@@ -763,8 +763,8 @@ x1:
                     If headerDone = 0 Then
                         AppGlobals.ProcessData.Increment = 12 + sim.NGroups + sim.ShowDefs * 12
                         ReportWriter.ApplyTabStops(rulers(1), layout)
-                        layout.HeaderRuler = rulers(1)
-                        layout.PageInfo.Line2a = sim.RptTitle
+                        layout.Ruler = rulers(1)
+                        layout.PageTitle.Line2a = sim.RptTitle
                         savedLeft = AppGlobals.MarginLeft
                         savedTop = AppGlobals.MarginTop
                         AppGlobals.MarginLeft = 0
