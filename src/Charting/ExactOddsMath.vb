@@ -133,6 +133,14 @@ Partial Module ExactOddsMath
         If A > B Then Call SpecialFunctions.SwapDoubles(A, B)
     End Sub
 
+    ''' <summary>
+    ''' The trace level of the root searches: the debug option read from the registry at start
+    ''' (LicenseChecker.RunStartup). At level 1 each iteration is written to the form's notes box.
+    ''' </summary>
+    Public Function GetTraceLevel(ByVal form As Object) As Integer
+        Return CInt(Val(AppGlobals.PageLayoutSettings.DebugOption))
+    End Function
+
     Public Function BrentRootWithLogging(ByRef pProblem As Integer, ByRef pWholeNumbers As Integer, ByRef A As Double, ByRef B As Double, ByRef tol As Double, ByRef XA() As Double, ByRef pMaxIter As Integer, ByRef pForm As Object) As Double
         Dim pa As Double
         Dim pb As Double

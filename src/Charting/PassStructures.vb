@@ -1147,6 +1147,7 @@ Namespace Charting
             Public Formula As String
             Public Notes As String
             Public Reference As String
+            Public NumPoints As Int32
         End Structure
 
         Public Structure SeriesSettings
@@ -1329,6 +1330,8 @@ Namespace Charting
             Public BackColor As Int32
             Public GridColor As Int32
             Public FontSize As Int32
+            Public Counts() As Int32
+            Public OutputIndex As Int32
         End Structure
 
         Public Structure ShortEntry

@@ -180,6 +180,14 @@ Partial Module PowerCalculator2
     ''' Cell indexes are fixed positions in the worksheet grid. procedureId selects the pair of
     ''' settings fields and the MarginTop/Priority pair.
     ''' </summary>
+    ''' <summary>
+    ''' The side of the tested value on which no effect lies: Below when the first field holds 0.
+    ''' </summary>
+    Public Enum NoEffectSideType
+        Below = 0
+        Above = 1
+    End Enum
+
     Public Sub ReadInputSettings(ByRef procedureId As Integer, ByRef cells() As PassStructures.WorksheetData, ByRef config As PowerMath.PassConfig)
         Dim seriesIndex As Integer
 

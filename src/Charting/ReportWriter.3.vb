@@ -67,7 +67,7 @@ Partial Module ReportWriter
                 ' start position in the document.
                 tmptree.Name = target.TargetName
                 tmptree.Tag = target.Start
-                Dim retindex As Integer = AppGlobals.ActiveOutputForm.TargetTree().Nodes.Add(tmptree)
+                Dim retindex As Integer = AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Add(tmptree)
 
                 If AppGlobals.ActiveOutputForm.PreviousTargets Is Nothing Then
                     ReDim AppGlobals.ActiveOutputForm.PreviousTargets(0)
@@ -290,9 +290,9 @@ Partial Module ReportWriter
                 ' Field targets are nested under the last top-level node, so at least one
                 ' top-level node must already exist. The parent is expanded so that new children
                 ' are visible.
-                Dim retindex As Integer = AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).Nodes.Add(tmptree)
-                If Not AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).IsExpanded Then
-                    AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).Expand()
+                Dim retindex As Integer = AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).Nodes.Add(tmptree)
+                If Not AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).IsExpanded Then
+                    AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).Expand()
                 End If
 
                 If AppGlobals.ActiveOutputForm.PreviousTargets Is Nothing Then

@@ -257,16 +257,16 @@ Namespace Charting
                 Case 0
                     AppGlobals.ActiveOutputForm.textControl1.SelectAll()
                     AppGlobals.ActiveOutputForm.textControl1.Clear()
-                    AppGlobals.ActiveOutputForm.GetNavigationTree().Nodes.Clear()
+                    AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Clear()
                     AppGlobals.ActiveOutputForm.textControl1.SendToBack()
-                    AppGlobals.ActiveOutputForm.GetSearchPanel().Dock = DockStyle.Fill
+                    AppGlobals.ActiveOutputForm.FilterPanel.Dock = DockStyle.Fill
                 Case Else
                     If AppGlobals.ColorSettings.ViewChanged = 1 Then
                         AppGlobals.ActiveOutputForm.textControl1.SelectAll()
                         AppGlobals.ActiveOutputForm.textControl1.Clear()
-                        AppGlobals.ActiveOutputForm.GetNavigationTree().Nodes.Clear()
+                        AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Clear()
                         AppGlobals.ActiveOutputForm.textControl1.SendToBack()
-                        AppGlobals.ActiveOutputForm.GetSearchPanel().Dock = DockStyle.Fill
+                        AppGlobals.ActiveOutputForm.FilterPanel.Dock = DockStyle.Fill
                         ' Marking the change as handled stops later updates from wiping the output
                         ' again.
                         AppGlobals.ColorSettings.ViewChanged = 2

@@ -30,6 +30,8 @@ Module RichTextFormatter
         Public Indent As Integer
         Public Bullet As Boolean
         Public BulletIndent As Integer
+        Public X As Single
+        Public Y As Single
     End Structure
     Friend Sub Reset(ByRef d As FormatBuffer)
         d.Source = ""
@@ -249,7 +251,7 @@ KeyFound:
         If g <= 0 Then Exit Sub
         ' Runs only when the tag carries a positive second field. The hosting form must be a
         ' PanelFrm.
-        CType(CType(CType(d, Control).FindForm, PanelFrm).SecondLabel, Label).Text = StringTable5.GetResourceId(314359) & CStr(g)
+        CType(CType(CType(d, Control).FindForm, PanelFrm).Label_OptNum, Label).Text = StringTable5.GetResourceId(314359) & CStr(g)
     End Sub
     Friend Sub SetFormattedText(ByRef d As Windows.Forms.RichTextBox, ByVal e As String)
         Dim g As New FormatBuffer
