@@ -30,8 +30,6 @@ Module RichTextFormatter
         Public Indent As Integer
         Public Bullet As Boolean
         Public BulletIndent As Integer
-        Public X As Single
-        Public Y As Single
     End Structure
     Friend Sub Reset(ByRef d As FormatBuffer)
         d.Source = ""

@@ -246,9 +246,6 @@ Module SpreadDefaults
         Number = 0
         Text = 1
         [Date] = 2
-        ' A variable's internal type 2 (model factors, exported columns): numbers stay numbers,
-        ' any other text is kept as it is.
-        Mixed = 2
     End Enum
     Public Structure CellFormatSettings
         Public BackColor As Color

@@ -47,7 +47,7 @@ Partial Module ToolTipStyler
 
         ' Segments are numbered from 1 through LastSegment.
         For i As Integer = 1 To currentBuffer.LastSegment
-            e.Graphics.DrawString(currentBuffer.Segments(i).Text, currentBuffer.Segments(i).TextFont, New SolidBrush(currentBuffer.Segments(i).TextColor), currentBuffer.Segments(i).X, currentBuffer.Segments(i).Y)
+            e.Graphics.DrawString(currentBuffer.Segments(i).Text, currentBuffer.Segments(i).Font, New SolidBrush(currentBuffer.Segments(i).TextColor), currentBuffer.Segments(i).X, currentBuffer.Segments(i).Y)
         Next
 
     End Sub
@@ -71,26 +71,6 @@ Partial Module ToolTipStyler
         RichTextFormatter.ParseSegments(d, False)
         MeasureSegments(d)
 
-    End Sub
-
-    ''' <summary>
-    ''' Places the segments one under another at the left margin plus their indent, as
-    ''' OnDrawToolTip draws them, and sizes the tip to hold them all within the margins.
-    ''' </summary>
-    Private Sub MeasureSegments(ByRef d As RichTextFormatter.FormatBuffer)
-        Dim margin As Integer = (maxTipWidth - textAreaWidth) \ 2
-        Dim top As Single = margin
-        Dim width As Single = 0
-        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
-            For i As Integer = 1 To d.LastSegment
-                Dim size As SizeF = g.MeasureString(d.Segments(i).Text, d.Segments(i).TextFont)
-                d.Segments(i).X = margin + d.Segments(i).Indent
-                d.Segments(i).Y = top
-                top += size.Height
-                width = Math.Max(width, d.Segments(i).X + size.Width)
-            Next
-        End Using
-        d.PageSize = New Size(CInt(Math.Ceiling(width)) + margin, CInt(Math.Ceiling(top)) + margin)
     End Sub
 
     Private Sub ApplyToChildControls(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control)
