@@ -67,7 +67,7 @@ Partial Module ReportWriter
                 ' start position in the document.
                 tmptree.Name = target.TargetName
                 tmptree.Tag = target.Start
-                Dim retindex As Integer = AppGlobals.ActiveOutputForm.TargetTree().Nodes.Add(tmptree)
+                Dim retindex As Integer = AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Add(tmptree)
 
                 If AppGlobals.ActiveOutputForm.PreviousTargets Is Nothing Then
                     ReDim AppGlobals.ActiveOutputForm.PreviousTargets(0)
@@ -109,8 +109,8 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        ' Bold follows layout.IsVisible for every cell in the row.
-        style.Font.Bold = layout.IsVisible
+        ' Bold follows layout.BoldHeaders for every cell in the row.
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)
@@ -132,7 +132,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.Red
@@ -152,7 +152,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)
@@ -180,7 +180,7 @@ Partial Module ReportWriter
 
         Dim separator As String = StringTable5.GetResourceId(311384)
 
-        style.Font.Bold = layout.IsVisible
+        style.Font.Bold = layout.BoldHeaders
         style.Font.FontName = AppGlobals.LineStructure.Font.FontName
         style.Font.Size = AppGlobals.LineStructure.Font.Size
         style.Color = Drawing.Color.FromName(AppGlobals.LabelText)
@@ -290,9 +290,9 @@ Partial Module ReportWriter
                 ' Field targets are nested under the last top-level node, so at least one
                 ' top-level node must already exist. The parent is expanded so that new children
                 ' are visible.
-                Dim retindex As Integer = AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).Nodes.Add(tmptree)
-                If Not AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).IsExpanded Then
-                    AppGlobals.ActiveOutputForm.TargetTree().Nodes(AppGlobals.ActiveOutputForm.TargetTree().Nodes.Count - 1).Expand()
+                Dim retindex As Integer = AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).Nodes.Add(tmptree)
+                If Not AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).IsExpanded Then
+                    AppGlobals.ActiveOutputForm.NavigationTree.Nodes(AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Count - 1).Expand()
                 End If
 
                 If AppGlobals.ActiveOutputForm.PreviousTargets Is Nothing Then
