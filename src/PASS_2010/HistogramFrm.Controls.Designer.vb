@@ -12,10 +12,8 @@ Partial Class HistogramFrm
     Friend WithEvents TextBox3 As Controls.TextBoxNC
     Friend WithEvents TextBox22 As Controls.TextBoxNC
     Friend WithEvents TextBox14 As Controls.TextBoxNC
-    Friend TextBoxSlot2 As Controls.TextBoxNC
     Friend WithEvents CheckedList2 As System.Windows.Forms.CheckedListBox
     Friend WithEvents TextBox5 As Controls.TextBoxNC
-    Friend TextBoxSlot1 As Controls.TextBoxNC
     Friend WithEvents TextBox13 As Controls.TextBoxNC
     Friend WithEvents CheckedListBox1 As System.Windows.Forms.CheckedListBox
     Friend WithEvents TextBox25 As Controls.TextBoxNC
@@ -95,8 +93,6 @@ Partial Class HistogramFrm
     Friend WithEvents SplitButton19 As Controls.SplitButton
     Friend WithEvents SplitButton1Get As Controls.SplitButton
     Friend WithEvents Panel6Get As Controls.PanelNC
-    Friend SpinBoxSlot2 As Controls.SpinBoxNC
-    Friend SpinBoxSlot1 As Controls.SpinBoxNC
     Friend WithEvents ComboBox36 As Controls.ComboBoxNC
     Friend WithEvents ComboBox33 As Controls.ComboBoxNC
     Friend WithEvents Panel22Get As Controls.PanelNC
@@ -305,7 +301,6 @@ Partial Class HistogramFrm
     Friend WithEvents Label52Get As Controls.LabelNC
     Friend WithEvents ListBox1 As Controls.ListBoxNC
     Friend WithEvents ListBox12 As Controls.ListBoxNC
-    Friend ListBoxSlot1 As Controls.ListBoxNC
     Friend WithEvents BlueBorderPanel2 As Controls.PanelBlueBorder
     Friend WithEvents FifthButton As Controls.ButtonNC
     Friend WithEvents PanelCurved62 As Controls.PanelNC
@@ -333,13 +328,6 @@ Partial Class HistogramFrm
     Friend WithEvents ButtonNC67 As Controls.ButtonNC
     Friend WithEvents ButtonNC77 As Controls.ButtonNC
     Friend WithEvents Button16 As Controls.ButtonNC
-    Friend ButtonSlot3 As Controls.ButtonNC
-    Friend ButtonSlot2 As Controls.ButtonNC
-    Friend ButtonSlot1 As Controls.ButtonNC
-    Friend ButtonSlot5 As Controls.ButtonNC
-    Friend ButtonSlot4 As Controls.ButtonNC
-    Friend WithEvents SpinBoxSlot3 As Controls.SpinBoxNC
-    Friend WithEvents SpinBoxSlot4 As Controls.SpinBoxNC
     Friend WithEvents LineMoreSplitBtn As Controls.SplitButton
     Friend WithEvents LineMoreTypeCombo As Controls.ComboBoxNC
     Friend WithEvents DrawLineFrameBtn As Controls.SplitButton
@@ -365,7 +353,6 @@ Partial Class HistogramFrm
     Friend WithEvents cboLine As Controls.ComboBoxNC
     Friend WithEvents SplitButton111 As Controls.SplitButton
     Friend WithEvents SplitButton13 As Controls.SplitButton
-    Friend WithEvents SplitButtonSlot1 As Controls.SplitButton
     Friend WithEvents CheckBox562 As Controls.CheckBoxNC
     Friend WithEvents PictureBox52 As Controls.PictureBoxNC
     Friend WithEvents Button142 As Controls.ButtonNC
@@ -376,18 +363,13 @@ Partial Class HistogramFrm
     Friend WithEvents Panel32 As Controls.PanelNC
     Friend WithEvents ComboBox7A As Controls.ComboBoxNC
     Friend WithEvents ComboBox6A As Controls.ComboBoxNC
-    Friend WithEvents Button8 As Controls.ButtonNC
-    Friend WithEvents Button7 As Controls.ButtonNC
-    Friend WithEvents Button6 As Controls.ButtonNC
     Friend WithEvents Button5A As Controls.ButtonNC
     Friend WithEvents Button2A As Controls.ButtonNC
-    Friend WithEvents ComboBox9 As Controls.ComboBoxNC
     Friend WithEvents ComboBox8A As Controls.ComboBoxNC
     Friend WithEvents ComboBox3A As Controls.ComboBoxNC
     Friend WithEvents ComboBox2A As Controls.ComboBoxNC
     Friend WithEvents ComboBox5A As Controls.ComboBoxNC
     Friend WithEvents ComboBox4A As Controls.ComboBoxNC
-    Friend WithEvents Button9 As Controls.ButtonNC
     Friend WithEvents Button3A As Controls.ButtonNC
     Friend WithEvents ComboBox1A As Controls.ComboBoxNC
     Friend WithEvents Button1A As Controls.ButtonNC
@@ -554,14 +536,7 @@ Partial Class HistogramFrm
     Friend WithEvents Panel1A As Controls.PanelNC
     Friend WithEvents CheckBox1A As Controls.CheckBoxNC
     Friend WithEvents Panel3A As Controls.PanelNC
-    Friend WithEvents CheckBoxSlot2 As Controls.CheckBoxNC
-    Friend WithEvents PanelSlot3 As Controls.PanelNC
-    Friend WithEvents CheckBoxSlot1 As Controls.CheckBoxNC
-    Friend WithEvents PanelSlot2 As Controls.PanelNC
     Friend WithEvents Panel52 As Controls.PanelNC
-    Friend WithEvents PanelSlot7 As Controls.PanelNC
-    Friend WithEvents CheckBoxSlot3 As Controls.CheckBoxNC
-    Friend WithEvents PanelSlot5 As Controls.PanelNC
     Friend WithEvents Line0SplitBtn As Controls.SplitButton
     Friend WithEvents Line1SplitBtn As Controls.SplitButton
     Friend WithEvents SplitButton4 As Controls.SplitButton
@@ -1740,19 +1715,19 @@ Partial Class HistogramFrm
     Private Function get_Button5() As Global.Controls.ButtonNC
         Return Button5
     End Function
-    Private Function get_ButtonSlot1() As Controls.ButtonNC
+    Private Function get_ButtonSlot1() As ButtonNC
         Return ButtonSlot1
     End Function
-    Private Function get_ButtonSlot2() As Controls.ButtonNC
+    Private Function get_ButtonSlot2() As ButtonNC
         Return ButtonSlot2
     End Function
-    Private Function get_ButtonSlot3() As Controls.ButtonNC
+    Private Function get_ButtonSlot3() As ButtonNC
         Return ButtonSlot3
     End Function
-    Private Function get_ButtonSlot4() As Controls.ButtonNC
+    Private Function get_ButtonSlot4() As ButtonNC
         Return ButtonSlot4
     End Function
-    Private Function get_ButtonSlot5() As Controls.ButtonNC
+    Private Function get_ButtonSlot5() As ButtonNC
         Return ButtonSlot5
     End Function
     Private Function get_ComboBox1() As Global.Controls.ComboBoxNC
@@ -1776,19 +1751,19 @@ Partial Class HistogramFrm
     Private Function get_ComboBox8() As Global.Controls.ComboBoxNC
         Return ComboBox8
     End Function
-    Private Function get_ListBoxSlot1() As Controls.ListBoxNC
+    Private Function get_ListBoxSlot1() As ListBoxNC
         Return ListBoxSlot1
     End Function
-    Private Function get_SpinBoxSlot1() As Controls.SpinBoxNC
+    Private Function get_SpinBoxSlot1() As SpinBoxNC
         Return SpinBoxSlot1
     End Function
-    Private Function get_SpinBoxSlot2() As Controls.SpinBoxNC
+    Private Function get_SpinBoxSlot2() As SpinBoxNC
         Return SpinBoxSlot2
     End Function
-    Private Function get_TextBoxSlot1() As Controls.TextBoxNC
+    Private Function get_TextBoxSlot1() As TextBoxNC
         Return TextBoxSlot1
     End Function
-    Private Function get_TextBoxSlot2() As Controls.TextBoxNC
+    Private Function get_TextBoxSlot2() As TextBoxNC
         Return TextBoxSlot2
     End Function
     Private Sub set_Button2(ByVal value As Global.Controls.ButtonNC)
@@ -1797,10 +1772,10 @@ Partial Class HistogramFrm
     Private Sub set_Button4(ByVal value As Global.Controls.ButtonNC)
         Button4 = value
     End Sub
-    Private Sub set_ButtonSlot1(ByVal value As Controls.ButtonNC)
+    Private Sub set_ButtonSlot1(ByVal value As ButtonNC)
         ButtonSlot1 = value
     End Sub
-    Private Sub set_ListBoxSlot1(ByVal value As Controls.ListBoxNC)
+    Private Sub set_ListBoxSlot1(ByVal value As ListBoxNC)
         ListBoxSlot1 = value
     End Sub
 
@@ -1814,10 +1789,10 @@ Partial Class HistogramFrm
         Me.TextBox3 = New Controls.TextBoxNC()
         Me.TextBox22 = New Controls.TextBoxNC()
         Me.TextBox14 = New Controls.TextBoxNC()
-        Me.TextBoxSlot2 = New Controls.TextBoxNC()
+        Me.TextBoxSlot2 = New TextBoxNC()
         Me.CheckedList2 = New System.Windows.Forms.CheckedListBox()
         Me.TextBox5 = New Controls.TextBoxNC()
-        Me.TextBoxSlot1 = New Controls.TextBoxNC()
+        Me.TextBoxSlot1 = New TextBoxNC()
         Me.TextBox13 = New Controls.TextBoxNC()
         Me.CheckedListBox1 = New System.Windows.Forms.CheckedListBox()
         Me.TextBox25 = New Controls.TextBoxNC()
@@ -1897,8 +1872,8 @@ Partial Class HistogramFrm
         Me.SplitButton19 = New Controls.SplitButton()
         Me.SplitButton1Get = New Controls.SplitButton()
         Me.Panel6Get = New Controls.PanelNC()
-        Me.SpinBoxSlot2 = New Controls.SpinBoxNC()
-        Me.SpinBoxSlot1 = New Controls.SpinBoxNC()
+        Me.SpinBoxSlot2 = New SpinBoxNC()
+        Me.SpinBoxSlot1 = New SpinBoxNC()
         Me.ComboBox36 = New Controls.ComboBoxNC()
         Me.ComboBox33 = New Controls.ComboBoxNC()
         Me.Panel22Get = New Controls.PanelNC()
@@ -2117,7 +2092,7 @@ Partial Class HistogramFrm
         Me.Label52Get = New Controls.LabelNC()
         Me.ListBox1 = New Controls.ListBoxNC()
         Me.ListBox12 = New Controls.ListBoxNC()
-        Me.ListBoxSlot1 = New Controls.ListBoxNC()
+        Me.ListBoxSlot1 = New ListBoxNC()
         Me.BlueBorderPanel2 = New Controls.PanelBlueBorder()
         Me.FifthButton = New Controls.ButtonNC()
         Me.PanelCurved62 = New Controls.PanelNC()
@@ -2145,15 +2120,13 @@ Partial Class HistogramFrm
         Me.ButtonNC67 = New Controls.ButtonNC()
         Me.ButtonNC77 = New Controls.ButtonNC()
         Me.Button16 = New Controls.ButtonNC()
-        Me.ButtonSlot3 = New Controls.ButtonNC()
-        Me.ButtonSlot2 = New Controls.ButtonNC()
-        Me.ButtonSlot1 = New Controls.ButtonNC()
-        Me.ButtonSlot5 = New Controls.ButtonNC()
-        Me.ButtonSlot4 = New Controls.ButtonNC()
+        Me.ButtonSlot3 = New ButtonNC()
+        Me.ButtonSlot2 = New ButtonNC()
+        Me.ButtonSlot1 = New ButtonNC()
+        Me.ButtonSlot5 = New ButtonNC()
+        Me.ButtonSlot4 = New ButtonNC()
         Me.ComboBox8 = New Global.Controls.ComboBoxNC()
         Me.ComboBox7 = New Global.Controls.ComboBoxNC()
-        Me.SpinBoxSlot3 = New Controls.SpinBoxNC()
-        Me.SpinBoxSlot4 = New Controls.SpinBoxNC()
         Me.LineMoreSplitBtn = New Controls.SplitButton()
         Me.LineMoreTypeCombo = New Controls.ComboBoxNC()
         Me.DrawLineFrameBtn = New Controls.SplitButton()
@@ -2179,7 +2152,6 @@ Partial Class HistogramFrm
         Me.cboLine = New Controls.ComboBoxNC()
         Me.SplitButton111 = New Controls.SplitButton()
         Me.SplitButton13 = New Controls.SplitButton()
-        Me.SplitButtonSlot1 = New Controls.SplitButton()
         Me.CheckBox562 = New Controls.CheckBoxNC()
         Me.PictureBox52 = New Controls.PictureBoxNC()
         Me.Button142 = New Controls.ButtonNC()
@@ -2190,18 +2162,13 @@ Partial Class HistogramFrm
         Me.Panel32 = New Controls.PanelNC()
         Me.ComboBox7A = New Controls.ComboBoxNC()
         Me.ComboBox6A = New Controls.ComboBoxNC()
-        Me.Button8 = New Controls.ButtonNC()
-        Me.Button7 = New Controls.ButtonNC()
-        Me.Button6 = New Controls.ButtonNC()
         Me.Button5A = New Controls.ButtonNC()
         Me.Button2A = New Controls.ButtonNC()
-        Me.ComboBox9 = New Controls.ComboBoxNC()
         Me.ComboBox8A = New Controls.ComboBoxNC()
         Me.ComboBox3A = New Controls.ComboBoxNC()
         Me.ComboBox2A = New Controls.ComboBoxNC()
         Me.ComboBox5A = New Controls.ComboBoxNC()
         Me.ComboBox4A = New Controls.ComboBoxNC()
-        Me.Button9 = New Controls.ButtonNC()
         Me.Button3A = New Controls.ButtonNC()
         Me.ComboBox1A = New Controls.ComboBoxNC()
         Me.Button1A = New Controls.ButtonNC()
@@ -2365,14 +2332,12 @@ Partial Class HistogramFrm
         Me.Panel42 = New Controls.PanelNC()
         Me.SplitButton32 = New Controls.SplitButton()
         Me.SpinBox2 = New Controls.SpinBoxNC()
-        Me.HeadingUnderline = New Controls.HeadingUnderline()
         Me.SplitButton5 = New Controls.SplitButton()
         Me.SpinBox3 = New Controls.SpinBoxNC()
         Me.ButtonPdf = New Controls.ButtonOrange()
         Me.ButtonHelp = New Controls.ButtonOrange()
         Me.panel50 = New Global.Controls.PanelNC()
         Me._btnOrange1 = New Global.Controls.ButtonOrange()
-        Me.Label2 = New Global.Controls.LabelNC()
         Me.ComboBox5 = New Global.Controls.ComboBoxNC()
         Me.panel11 = New Global.Controls.PanelNC()
         Me.panel1 = New Controls.PanelNC()
@@ -2428,6 +2393,14 @@ Partial Class HistogramFrm
         Me.Panel_Buttons = New Controls.PanelNC()
         Me.Btn_Cancel = New Controls.ButtonNC()
         Me.Btn_OK = New Controls.ButtonNC()
+        Me.SplitButtonSlot1 = New SplitButton()
+        Me.SpinBoxSlot3 = New SpinBoxNC()
+        Me.SpinBoxSlot4 = New SpinBoxNC()
+        Me.Button6 = New Controls.ButtonNC()
+        Me.Button7 = New Controls.ButtonNC()
+        Me.Button8 = New Controls.ButtonNC()
+        Me.Button9 = New Controls.ButtonNC()
+        Me.ComboBox9 = New Controls.ComboBoxNC()
         Me.OptionCheckBox3 = Me.LineColorSourceCheck
         Me.OptionCheckBox1 = Me.HistoActiveCheck
         Me.Panel2 = Me.HistoActive_Fill_Panel
@@ -2913,25 +2886,24 @@ Partial Class HistogramFrm
         PlaceControl(Me.Legend_Label_Active_Panel, "Legend_Label_Active_Panel", Me.TabPanel_11, 182, 24, 170, 24)
         PlaceControl(Me.Legend_Label_2_ActiveCheck, "Legend_Label_2_ActiveCheck", Me.TabPanel_11, 358, 24, 170, 22)
         PlaceControl(Me.Legend_Label_2_Active_Panel, "Legend_Label_2_Active_Panel", Me.TabPanel_11, 6, 54, 170, 24)
-        PlaceControl(Me.Label2, "Label2", Me.TabPanel_11, 182, 54, 170, 20)
-        PlaceControl(Me.LegendIncludeCheck, "LegendIncludeCheck", Me.TabPanel_11, 358, 54, 170, 22)
-        PlaceControl(Me.Legend_ShowFrameCheck, "Legend_ShowFrameCheck", Me.TabPanel_11, 6, 84, 170, 22)
-        PlaceControl(Me.Legend_ShowFrame_Panel, "Legend_ShowFrame_Panel", Me.TabPanel_11, 182, 84, 170, 24)
-        PlaceControl(Me.Legend_ShowFillCheck, "Legend_ShowFillCheck", Me.TabPanel_11, 358, 84, 170, 22)
-        PlaceControl(Me.Legend_ShowFill_Panel, "Legend_ShowFill_Panel", Me.TabPanel_11, 6, 114, 170, 24)
-        PlaceControl(Me.Legend_Labels_T_LabelsShowGroupsCheck, "Legend_Labels_T_LabelsShowGroupsCheck", Me.TabPanel_11, 182, 114, 170, 22)
-        PlaceControl(Me.Legend_Labels_T_LabelsShowGroups_Panel, "Legend_Labels_T_LabelsShowGroups_Panel", Me.TabPanel_11, 358, 114, 170, 24)
-        PlaceControl(Me.Legend_Labels_V_LabelsShowGroups_Panel, "Legend_Labels_V_LabelsShowGroups_Panel", Me.TabPanel_11, 6, 144, 170, 24)
-        PlaceControl(Me.Legend_Labels_T_LabelsNewColumnCheck, "Legend_Labels_T_LabelsNewColumnCheck", Me.TabPanel_11, 182, 144, 170, 22)
-        PlaceControl(Me.Legend_Labels_V_LabelsNewColumnCheck, "Legend_Labels_V_LabelsNewColumnCheck", Me.TabPanel_11, 358, 144, 170, 22)
-        PlaceControl(Me.Legend_Labels_T_LabelsShowVertSpaceCheck, "Legend_Labels_T_LabelsShowVertSpaceCheck", Me.TabPanel_11, 6, 174, 170, 22)
-        PlaceControl(Me.Legend_Labels_T_LabelsShowVertSpace_Panel, "Legend_Labels_T_LabelsShowVertSpace_Panel", Me.TabPanel_11, 182, 174, 170, 24)
-        PlaceControl(Me.Legend_Labels_V_LabelsShowVertSpaceCheck, "Legend_Labels_V_LabelsShowVertSpaceCheck", Me.TabPanel_11, 358, 174, 170, 22)
-        PlaceControl(Me.Legend_Labels_V_LabelsShowVertSpace_Panel, "Legend_Labels_V_LabelsShowVertSpace_Panel", Me.TabPanel_11, 6, 204, 170, 24)
-        PlaceControl(Me.Legend_Labels_T_LabelsCustomTitleCheck, "Legend_Labels_T_LabelsCustomTitleCheck", Me.TabPanel_11, 182, 204, 170, 22)
-        PlaceControl(Me.Legend_Labels_T_LabelsCustomTitle_Panel, "Legend_Labels_T_LabelsCustomTitle_Panel", Me.TabPanel_11, 358, 204, 170, 24)
-        PlaceControl(Me.Legend_Labels_V_LabelsCustomTitleCheck, "Legend_Labels_V_LabelsCustomTitleCheck", Me.TabPanel_11, 6, 234, 170, 22)
-        PlaceControl(Me.Legend_Labels_V_LabelsCustomTitle_Panel, "Legend_Labels_V_LabelsCustomTitle_Panel", Me.TabPanel_11, 6, 262, 548, 154)
+        PlaceControl(Me.LegendIncludeCheck, "LegendIncludeCheck", Me.TabPanel_11, 182, 54, 170, 22)
+        PlaceControl(Me.Legend_ShowFrameCheck, "Legend_ShowFrameCheck", Me.TabPanel_11, 358, 54, 170, 22)
+        PlaceControl(Me.Legend_ShowFrame_Panel, "Legend_ShowFrame_Panel", Me.TabPanel_11, 6, 84, 170, 24)
+        PlaceControl(Me.Legend_ShowFillCheck, "Legend_ShowFillCheck", Me.TabPanel_11, 182, 84, 170, 22)
+        PlaceControl(Me.Legend_ShowFill_Panel, "Legend_ShowFill_Panel", Me.TabPanel_11, 358, 84, 170, 24)
+        PlaceControl(Me.Legend_Labels_T_LabelsShowGroupsCheck, "Legend_Labels_T_LabelsShowGroupsCheck", Me.TabPanel_11, 6, 114, 170, 22)
+        PlaceControl(Me.Legend_Labels_T_LabelsShowGroups_Panel, "Legend_Labels_T_LabelsShowGroups_Panel", Me.TabPanel_11, 182, 114, 170, 24)
+        PlaceControl(Me.Legend_Labels_V_LabelsShowGroups_Panel, "Legend_Labels_V_LabelsShowGroups_Panel", Me.TabPanel_11, 358, 114, 170, 24)
+        PlaceControl(Me.Legend_Labels_T_LabelsNewColumnCheck, "Legend_Labels_T_LabelsNewColumnCheck", Me.TabPanel_11, 6, 144, 170, 22)
+        PlaceControl(Me.Legend_Labels_V_LabelsNewColumnCheck, "Legend_Labels_V_LabelsNewColumnCheck", Me.TabPanel_11, 182, 144, 170, 22)
+        PlaceControl(Me.Legend_Labels_T_LabelsShowVertSpaceCheck, "Legend_Labels_T_LabelsShowVertSpaceCheck", Me.TabPanel_11, 358, 144, 170, 22)
+        PlaceControl(Me.Legend_Labels_T_LabelsShowVertSpace_Panel, "Legend_Labels_T_LabelsShowVertSpace_Panel", Me.TabPanel_11, 6, 172, 170, 24)
+        PlaceControl(Me.Legend_Labels_V_LabelsShowVertSpaceCheck, "Legend_Labels_V_LabelsShowVertSpaceCheck", Me.TabPanel_11, 182, 172, 170, 22)
+        PlaceControl(Me.Legend_Labels_V_LabelsShowVertSpace_Panel, "Legend_Labels_V_LabelsShowVertSpace_Panel", Me.TabPanel_11, 358, 172, 170, 24)
+        PlaceControl(Me.Legend_Labels_T_LabelsCustomTitleCheck, "Legend_Labels_T_LabelsCustomTitleCheck", Me.TabPanel_11, 6, 202, 170, 22)
+        PlaceControl(Me.Legend_Labels_T_LabelsCustomTitle_Panel, "Legend_Labels_T_LabelsCustomTitle_Panel", Me.TabPanel_11, 182, 202, 170, 24)
+        PlaceControl(Me.Legend_Labels_V_LabelsCustomTitleCheck, "Legend_Labels_V_LabelsCustomTitleCheck", Me.TabPanel_11, 358, 202, 170, 22)
+        PlaceControl(Me.Legend_Labels_V_LabelsCustomTitle_Panel, "Legend_Labels_V_LabelsCustomTitle_Panel", Me.TabPanel_11, 6, 232, 548, 154)
         PlaceControl(Me.ComboBoxNC64, "ComboBoxNC64", Me.Legend_Labels_V_LabelsCustomTitle_Panel, 6, 24, 170, 24)
         PlaceControl(Me.ComboBoxNC74, "ComboBoxNC74", Me.Legend_Labels_V_LabelsCustomTitle_Panel, 182, 24, 170, 24)
         PlaceControl(Me.SplitButton42Get, "SplitButton42Get", Me.Legend_Labels_V_LabelsCustomTitle_Panel, 358, 24, 100, 26)
@@ -3277,11 +3249,10 @@ Partial Class HistogramFrm
         PlaceControl(Me.Legend_Labels_T_Selected_ComboBox, "Legend_Labels_T_Selected_ComboBox", Me.TabPanel_13, 358, 2874, 170, 24)
         PlaceControl(Me.Legend_Labels_V_Selected_ComboBox, "Legend_Labels_V_Selected_ComboBox", Me.TabPanel_13, 6, 2904, 170, 24)
         PlaceControl(Me.Panel42, "Panel42", Me.TabPanel_13, 182, 2904, 170, 24)
-        PlaceControl(Me.HeadingUnderline, "HeadingUnderline", Me.TabPanel_13, 6, 2934, 560, 8)
-        PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 6, 2948, 140, 28)
-        PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 152, 2948, 140, 28)
-        PlaceControl(Me.panel50, "panel50", Me.TabPanel_13, 298, 2948, 170, 24)
-        PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 6, 2982, 140, 28)
+        PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 358, 2904, 140, 28)
+        PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 2938, 140, 28)
+        PlaceControl(Me.panel50, "panel50", Me.TabPanel_13, 152, 2938, 170, 24)
+        PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 2938, 140, 28)
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "HistogramFrm"
         Me.ResumeLayout(False)

@@ -44,10 +44,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents SpinBox22 As Controls.SpinBoxNC
     Friend WithEvents SpinBox25 As Controls.SpinBoxNC
     Friend WithEvents SpinBox1 As Controls.SpinBoxNC
-    Friend XMinSpinBox As Controls.SpinBoxNC
-    Friend XMaxSpinBox As Controls.SpinBoxNC
-    Friend YMaxSpinBox As Controls.SpinBoxNC
-    Friend YMinSpinBox As Controls.SpinBoxNC
     Friend WithEvents SpinBoxNC2 As Controls.SpinBoxNC
     Friend WithEvents SpinBoxNC1 As Controls.SpinBoxNC
     Friend WithEvents SpinBoxNC3 As Controls.SpinBoxNC
@@ -176,7 +172,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents SecondarySplitter As System.Windows.Forms.SplitContainer
     Friend WithEvents PrintButtonAlt As Controls.ButtonNC
     Friend WithEvents GridCheckBoxAlt As Controls.CheckBoxNC
-    Friend GridCheckBox As Controls.CheckBoxNC
     Friend WithEvents AutoScaleCheckBox As Controls.CheckBoxNC
     Friend WithEvents ButtonsPanel As Controls.PanelNC
     Friend WithEvents EnableCheckBox As Controls.CheckBoxNC
@@ -184,7 +179,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents CheckBoxNC5 As Controls.CheckBoxNC
     Friend WithEvents CheckBoxNC4 As Controls.CheckBoxNC
     Friend WithEvents PreviewPanel As Controls.PanelNC
-    Friend WithEvents FooterPanel2 As Controls.PanelNC
     Friend WithEvents CheckBoxNC3 As Controls.CheckBoxNC
     Friend WithEvents DetailPanel As Controls.PanelNC
     Friend WithEvents CheckBoxNC7 As Controls.CheckBoxNC
@@ -193,8 +187,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents Panel172 As Controls.PanelNC
     Friend WithEvents Panel162 As Controls.PanelNC
     Friend WithEvents OptionsPanel2 As Controls.PanelNC
-    Friend ScatterPanel As Controls.PanelNC
-    Friend WithEvents HeaderPanel As Controls.PanelNC
     Friend WithEvents CheckBox22 As Controls.CheckBoxNC
     Friend WithEvents Panel132 As Controls.PanelNC
     Friend WithEvents Panel133 As Controls.PanelNC
@@ -304,10 +296,7 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents CheckBoxSlot3 As Controls.CheckBoxNC
     Friend WithEvents Panel05 As Controls.PanelNC
     Friend WithEvents CheckBoxSlot2 As Controls.CheckBoxNC
-    Friend TrendCheckBox As Controls.CheckBoxNC
-    Friend LabelCheckBox As Controls.CheckBoxNC
     Friend WithEvents Panel09 As Controls.PanelNC
-    Friend LegendCheckBox As Controls.CheckBoxNC
     Friend WithEvents Panel08 As Controls.PanelNC
     Friend WithEvents CheckBoxNc02 As Controls.CheckBoxNC
     Friend WithEvents CheckBoxNc10 As Controls.CheckBoxNC
@@ -426,10 +415,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents ComboBoxSlot1 As Controls.ComboBoxNC
     Friend WithEvents ComboBoxNc07 As Controls.ComboBoxNC
     Friend WithEvents ComboBoxNc06 As Controls.ComboBoxNC
-    Friend MarkerBox As Controls.ComboBoxNC
-    Friend ColorBox As Controls.ComboBoxNC
-    Friend SeriesBox As Controls.ComboBoxNC
-    Friend XAxisBox As Controls.ComboBoxNC
     Friend WithEvents ComboBoxNc05 As Controls.ComboBoxNC
     Friend WithEvents ComboBox12 As Controls.ComboBoxNC
     Friend WithEvents ComboBox68 As Controls.ComboBoxNC
@@ -449,7 +434,6 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents ComboBox88 As Controls.ComboBoxNC
     Friend WithEvents XAxisComboBox As Controls.ComboBoxNC
     Friend WithEvents ComboBox90 As Controls.ComboBoxNC
-    Friend WithEvents ChartTypeBox As Controls.ComboBoxNC
     Friend WithEvents LineSel1SplitButton As Controls.SplitButton
     Friend WithEvents SvgHorzAxis1SplitButton As Controls.SplitButton
     Friend WithEvents SvgVertAxis1SplitButton As Controls.SplitButton
@@ -475,22 +459,8 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents SplitButtonSlot7 As Controls.SplitButton
     Friend WithEvents SplitButtonSlot6 As Controls.SplitButton
     Friend WithEvents SplitButton23 As Controls.SplitButton
-    Friend WithEvents NextButton As Controls.ButtonNC
-    Friend WithEvents PrintButton As Controls.ButtonNC
-    Friend WithEvents RefreshButton As Controls.ButtonNC
-    Friend WithEvents ClearButton As Controls.ButtonNC
-    Friend WithEvents UndoButton As Controls.ButtonNC
-    Friend WithEvents ZoomButton As Controls.ButtonNC
-    Friend WithEvents YAxisBox As Controls.ButtonNC
-    Friend WithEvents PrimaryButton As Controls.ButtonNC
-    Friend WithEvents SaveButton As Controls.ButtonNC
     Friend WithEvents ResetButton2 As Controls.ButtonNC
-    Friend WithEvents ExportButton As Controls.ButtonNC
-    Friend WithEvents CloseButton As Controls.ButtonNC
-    Friend WithEvents ApplyButton As Controls.ButtonNC
     Friend WithEvents SplitButton1Alt As Controls.SplitButton
-    Friend WithEvents TitleLabel As Controls.LabelNC
-    Friend Shadows WithEvents HelpButton As Controls.ButtonNC
 
     Private Function GetAltBlueBorderPanel() As Controls.PanelBlueBorder
         Return AltBlueBorderPanel
@@ -1215,7 +1185,7 @@ Partial Class ScatterPlotFrm1
     Private Function GetGridCheckBox() As Controls.CheckBoxNC
         Return GridCheckBoxAlt
     End Function
-    Private Function GetHeaderPanel() As Controls.PanelNC
+    Private Function GetHeaderPanel() As Controls.PanelLabelTop
         Return HeaderPanel
     End Function
     Private Function GetHeadingUnderline4() As Global.Controls.HeadingUnderline
@@ -2274,7 +2244,7 @@ Partial Class ScatterPlotFrm1
     Private Sub SetGridCheckBox(ByVal value As Controls.CheckBoxNC)
         GridCheckBoxAlt = value
     End Sub
-    Private Sub SetHeaderPanel(ByVal value As Controls.PanelNC)
+    Private Sub SetHeaderPanel(ByVal value As System.Windows.Forms.Panel)
         HeaderPanel = value
     End Sub
     Private Sub SetLegendPanel2(ByVal value As Controls.PanelNC)
@@ -2948,7 +2918,7 @@ Partial Class ScatterPlotFrm1
         Me.OptionsPanel2 = New Controls.PanelNC()
         Me.OptionsPanel = New Controls.PanelNC()
         Me.ScatterPanel = New Controls.PanelNC()
-        Me.HeaderPanel = New Controls.PanelNC()
+        Me.HeaderPanel = New Controls.PanelLabelTop()
         Me.CheckBox22 = New Controls.CheckBoxNC()
         Me.Panel132 = New Controls.PanelNC()
         Me.Panel133 = New Controls.PanelNC()
@@ -3247,7 +3217,6 @@ Partial Class ScatterPlotFrm1
         Me.ComboBox88 = New Controls.ComboBoxNC()
         Me.XAxisComboBox = New Controls.ComboBoxNC()
         Me.ComboBox90 = New Controls.ComboBoxNC()
-        Me.ChartTypeBox = New Controls.ComboBoxNC()
         Me.LineSel1SplitButton = New Controls.SplitButton()
         Me.SvgHorzAxis1SplitButton = New Controls.SplitButton()
         Me.SvgVertAxis1SplitButton = New Controls.SplitButton()
@@ -3273,23 +3242,9 @@ Partial Class ScatterPlotFrm1
         Me.SplitButtonSlot7 = New Controls.SplitButton()
         Me.SplitButtonSlot6 = New Controls.SplitButton()
         Me.SplitButton23 = New Controls.SplitButton()
-        Me.NextButton = New Controls.ButtonNC()
-        Me.PrintButton = New Controls.ButtonNC()
-        Me.RefreshButton = New Controls.ButtonNC()
-        Me.ClearButton = New Controls.ButtonNC()
-        Me.UndoButton = New Controls.ButtonNC()
-        Me.ZoomButton = New Controls.ButtonNC()
-        Me.YAxisBox = New Controls.ButtonNC()
-        Me.PrimaryButton = New Controls.ButtonNC()
-        Me.SaveButton = New Controls.ButtonNC()
         Me.ResetButton2 = New Controls.ButtonNC()
-        Me.ExportButton = New Controls.ButtonNC()
-        Me.CloseButton = New Controls.ButtonNC()
-        Me.ApplyButton = New Controls.ButtonNC()
         Me.SplitButton1Alt = New Controls.SplitButton()
-        Me.TitleLabel = New Controls.LabelNC()
         Me.HelpButton = New Controls.ButtonNC()
-        Me.label2 = New Controls.LabelNC()
         Me.button1 = New Controls.ButtonNC()
         Me.button10 = New Controls.ButtonNC()
         Me.SplitButton1 = New Controls.SplitButton()
@@ -3387,6 +3342,20 @@ Partial Class ScatterPlotFrm1
         Me.NavButton = New Controls.ButtonNC()
         Me.ContentPanel2 = New Controls.PanelNC()
         Me.ComboBox = New Controls.ComboBoxNC()
+        Me.PrimaryButton = New Controls.ButtonNC()
+        Me.TitleLabel = New Controls.LabelNC()
+        Me.ChartTypeBox = New Controls.ComboBoxNC()
+        Me.SaveButton = New Controls.ButtonNC()
+        Me.ExportButton = New Controls.ButtonNC()
+        Me.ApplyButton = New Controls.ButtonNC()
+        Me.CloseButton = New Controls.ButtonNC()
+        Me.ClearButton = New Controls.ButtonNC()
+        Me.YAxisBox = New Controls.ButtonNC()
+        Me.RefreshButton = New Controls.ButtonNC()
+        Me.ZoomButton = New Controls.ButtonNC()
+        Me.PrintButton = New Controls.ButtonNC()
+        Me.UndoButton = New Controls.ButtonNC()
+        Me.NextButton = New Controls.ButtonNC()
         Me.SuspendLayout()
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
@@ -3807,34 +3776,33 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.CheckBox07, "CheckBox07", Me.TabPanel_6, 358, 24, 170, 22)
         PlaceControl(Me.Panel062, "Panel062", Me.TabPanel_6, 6, 54, 548, 54)
         PlaceControl(Me.CheckBoxNc15, "CheckBoxNc15", Me.Panel062, 6, 24, 170, 22)
-        PlaceControl(Me.label2, "label2", Me.TabPanel_6, 6, 114, 170, 20)
-        PlaceControl(Me.CheckBoxNC1, "CheckBoxNC1", Me.TabPanel_6, 182, 114, 170, 22)
-        PlaceControl(Me.PanelNC72, "PanelNC72", Me.TabPanel_6, 358, 114, 170, 24)
-        PlaceControl(Me.CheckBoxNC2, "CheckBoxNC2", Me.TabPanel_6, 6, 144, 170, 22)
-        PlaceControl(Me.PanelNC8, "PanelNC8", Me.TabPanel_6, 182, 144, 170, 24)
-        PlaceControl(Me.CheckBox04, "CheckBox04", Me.TabPanel_6, 358, 144, 170, 22)
-        PlaceControl(Me.Panel02, "Panel02", Me.TabPanel_6, 6, 174, 170, 24)
-        PlaceControl(Me.Panel74, "Panel74", Me.TabPanel_6, 6, 204, 548, 82)
+        PlaceControl(Me.CheckBoxNC1, "CheckBoxNC1", Me.TabPanel_6, 6, 114, 170, 22)
+        PlaceControl(Me.PanelNC72, "PanelNC72", Me.TabPanel_6, 182, 114, 170, 24)
+        PlaceControl(Me.CheckBoxNC2, "CheckBoxNC2", Me.TabPanel_6, 358, 114, 170, 22)
+        PlaceControl(Me.PanelNC8, "PanelNC8", Me.TabPanel_6, 6, 144, 170, 24)
+        PlaceControl(Me.CheckBox04, "CheckBox04", Me.TabPanel_6, 182, 144, 170, 22)
+        PlaceControl(Me.Panel02, "Panel02", Me.TabPanel_6, 358, 144, 170, 24)
+        PlaceControl(Me.Panel74, "Panel74", Me.TabPanel_6, 6, 174, 548, 82)
         PlaceControl(Me.CheckBox06, "CheckBox06", Me.Panel74, 6, 24, 170, 22)
         PlaceControl(Me.CheckBox25, "CheckBox25", Me.Panel74, 182, 24, 170, 22)
         PlaceControl(Me.CheckBox02, "CheckBox02", Me.Panel74, 358, 24, 170, 22)
         PlaceControl(Me.CheckBox03, "CheckBox03", Me.Panel74, 6, 52, 170, 22)
-        PlaceControl(Me.CheckBox35, "CheckBox35", Me.TabPanel_6, 6, 292, 170, 22)
-        PlaceControl(Me.Panel210, "Panel210", Me.TabPanel_6, 182, 292, 170, 24)
-        PlaceControl(Me.CheckBox4Alt, "CheckBox4Alt", Me.TabPanel_6, 358, 292, 170, 22)
-        PlaceControl(Me.Panel35, "Panel35", Me.TabPanel_6, 6, 322, 170, 24)
-        PlaceControl(Me.CheckBox5Alt, "CheckBox5Alt", Me.TabPanel_6, 182, 322, 170, 22)
-        PlaceControl(Me.Panel43, "Panel43", Me.TabPanel_6, 358, 322, 170, 24)
-        PlaceControl(Me.CheckBox62, "CheckBox62", Me.TabPanel_6, 6, 352, 170, 22)
-        PlaceControl(Me.Panel53, "Panel53", Me.TabPanel_6, 182, 352, 170, 24)
-        PlaceControl(Me.CheckBox7Alt, "CheckBox7Alt", Me.TabPanel_6, 358, 352, 170, 22)
-        PlaceControl(Me.Panel83, "Panel83", Me.TabPanel_6, 6, 382, 170, 24)
-        PlaceControl(Me.CheckBox8Alt, "CheckBox8Alt", Me.TabPanel_6, 182, 382, 170, 22)
-        PlaceControl(Me.Panel92, "Panel92", Me.TabPanel_6, 358, 382, 170, 24)
-        PlaceControl(Me.CheckBox9Alt, "CheckBox9Alt", Me.TabPanel_6, 6, 412, 170, 22)
-        PlaceControl(Me.Panel10, "Panel10", Me.TabPanel_6, 182, 412, 170, 24)
-        PlaceControl(Me.CheckBox24, "CheckBox24", Me.TabPanel_6, 358, 412, 170, 22)
-        PlaceControl(Me.Panel110, "Panel110", Me.TabPanel_6, 6, 442, 548, 186)
+        PlaceControl(Me.CheckBox35, "CheckBox35", Me.TabPanel_6, 6, 262, 170, 22)
+        PlaceControl(Me.Panel210, "Panel210", Me.TabPanel_6, 182, 262, 170, 24)
+        PlaceControl(Me.CheckBox4Alt, "CheckBox4Alt", Me.TabPanel_6, 358, 262, 170, 22)
+        PlaceControl(Me.Panel35, "Panel35", Me.TabPanel_6, 6, 292, 170, 24)
+        PlaceControl(Me.CheckBox5Alt, "CheckBox5Alt", Me.TabPanel_6, 182, 292, 170, 22)
+        PlaceControl(Me.Panel43, "Panel43", Me.TabPanel_6, 358, 292, 170, 24)
+        PlaceControl(Me.CheckBox62, "CheckBox62", Me.TabPanel_6, 6, 322, 170, 22)
+        PlaceControl(Me.Panel53, "Panel53", Me.TabPanel_6, 182, 322, 170, 24)
+        PlaceControl(Me.CheckBox7Alt, "CheckBox7Alt", Me.TabPanel_6, 358, 322, 170, 22)
+        PlaceControl(Me.Panel83, "Panel83", Me.TabPanel_6, 6, 352, 170, 24)
+        PlaceControl(Me.CheckBox8Alt, "CheckBox8Alt", Me.TabPanel_6, 182, 352, 170, 22)
+        PlaceControl(Me.Panel92, "Panel92", Me.TabPanel_6, 358, 352, 170, 24)
+        PlaceControl(Me.CheckBox9Alt, "CheckBox9Alt", Me.TabPanel_6, 6, 382, 170, 22)
+        PlaceControl(Me.Panel10, "Panel10", Me.TabPanel_6, 182, 382, 170, 24)
+        PlaceControl(Me.CheckBox24, "CheckBox24", Me.TabPanel_6, 358, 382, 170, 22)
+        PlaceControl(Me.Panel110, "Panel110", Me.TabPanel_6, 6, 412, 548, 186)
         PlaceControl(Me.ComboBoxNc05, "ComboBoxNc05", Me.Panel110, 6, 24, 170, 24)
         PlaceControl(Me.ComboBox12, "ComboBox12", Me.Panel110, 182, 24, 170, 24)
         PlaceControl(Me.SplitButton23, "SplitButton23", Me.Panel110, 358, 24, 100, 26)
@@ -4138,35 +4106,35 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Line3SelList, "Line3SelList", Me.TabPanel_10, 218, 1642, 200, 90)
         PlaceControl(Me.SunSelSplitButton, "SunSelSplitButton", Me.TabPanel_10, 424, 1642, 100, 26)
         PlaceControl(Me.LegendFrameSplitButton, "LegendFrameSplitButton", Me.TabPanel_10, 6, 1738, 100, 26)
-        PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPanel_10, 112, 1738, 170, 20)
-        PlaceControl(Me.Button20, "Button20", Me.TabPanel_10, 288, 1738, 100, 26)
-        PlaceControl(Me.LinearRadio, "LinearRadio", Me.TabPanel_10, 6, 1770, 170, 22)
-        PlaceControl(Me.LogRadio, "LogRadio", Me.TabPanel_10, 182, 1770, 170, 22)
-        PlaceControl(Me.ScaleRadioX, "ScaleRadioX", Me.TabPanel_10, 358, 1770, 170, 22)
-        PlaceControl(Me.RadioOption3, "RadioOption3", Me.TabPanel_10, 6, 1798, 170, 22)
-        PlaceControl(Me.RadioOption4, "RadioOption4", Me.TabPanel_10, 182, 1798, 170, 22)
-        PlaceControl(Me.RadioOption5, "RadioOption5", Me.TabPanel_10, 358, 1798, 170, 22)
-        PlaceControl(Me.RadioOption6, "RadioOption6", Me.TabPanel_10, 6, 1826, 170, 22)
-        PlaceControl(Me.RadioOption7, "RadioOption7", Me.TabPanel_10, 182, 1826, 170, 22)
-        PlaceControl(Me.RadioOption8, "RadioOption8", Me.TabPanel_10, 358, 1826, 170, 22)
-        PlaceControl(Me.RadioOption9, "RadioOption9", Me.TabPanel_10, 6, 1854, 170, 22)
-        PlaceControl(Me.RadioOption10, "RadioOption10", Me.TabPanel_10, 182, 1854, 170, 22)
-        PlaceControl(Me.RadioOption11, "RadioOption11", Me.TabPanel_10, 358, 1854, 170, 22)
-        PlaceControl(Me.RadioOption12, "RadioOption12", Me.TabPanel_10, 6, 1882, 170, 22)
-        PlaceControl(Me.RadioOption13, "RadioOption13", Me.TabPanel_10, 182, 1882, 170, 22)
-        PlaceControl(Me.RadioOption14, "RadioOption14", Me.TabPanel_10, 358, 1882, 170, 22)
-        PlaceControl(Me.RadioOption15, "RadioOption15", Me.TabPanel_10, 6, 1910, 170, 22)
-        PlaceControl(Me.RadioOption16, "RadioOption16", Me.TabPanel_10, 182, 1910, 170, 22)
-        PlaceControl(Me.RadioOption17, "RadioOption17", Me.TabPanel_10, 358, 1910, 170, 22)
-        PlaceControl(Me.RadioOption18, "RadioOption18", Me.TabPanel_10, 6, 1938, 170, 22)
-        PlaceControl(Me.RadioOption19, "RadioOption19", Me.TabPanel_10, 182, 1938, 170, 22)
-        PlaceControl(Me.RadioOption20, "RadioOption20", Me.TabPanel_10, 358, 1938, 170, 22)
-        PlaceControl(Me.AxisPanel, "AxisPanel", Me.TabPanel_10, 6, 1966, 170, 24)
-        PlaceControl(Me.TitlePanel, "TitlePanel", Me.TabPanel_10, 182, 1966, 170, 24)
-        PlaceControl(Me.SeriesPanel, "SeriesPanel", Me.TabPanel_10, 358, 1966, 170, 24)
-        PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 6, 1996, 170, 24)
-        PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 182, 1996, 170, 24)
-        PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 358, 1996, 170, 24)
+        PlaceControl(Me.Button20, "Button20", Me.TabPanel_10, 112, 1738, 100, 26)
+        PlaceControl(Me.LinearRadio, "LinearRadio", Me.TabPanel_10, 218, 1738, 170, 22)
+        PlaceControl(Me.LogRadio, "LogRadio", Me.TabPanel_10, 6, 1770, 170, 22)
+        PlaceControl(Me.ScaleRadioX, "ScaleRadioX", Me.TabPanel_10, 182, 1770, 170, 22)
+        PlaceControl(Me.RadioOption3, "RadioOption3", Me.TabPanel_10, 358, 1770, 170, 22)
+        PlaceControl(Me.RadioOption4, "RadioOption4", Me.TabPanel_10, 6, 1798, 170, 22)
+        PlaceControl(Me.RadioOption5, "RadioOption5", Me.TabPanel_10, 182, 1798, 170, 22)
+        PlaceControl(Me.RadioOption6, "RadioOption6", Me.TabPanel_10, 358, 1798, 170, 22)
+        PlaceControl(Me.RadioOption7, "RadioOption7", Me.TabPanel_10, 6, 1826, 170, 22)
+        PlaceControl(Me.RadioOption8, "RadioOption8", Me.TabPanel_10, 182, 1826, 170, 22)
+        PlaceControl(Me.RadioOption9, "RadioOption9", Me.TabPanel_10, 358, 1826, 170, 22)
+        PlaceControl(Me.RadioOption10, "RadioOption10", Me.TabPanel_10, 6, 1854, 170, 22)
+        PlaceControl(Me.RadioOption11, "RadioOption11", Me.TabPanel_10, 182, 1854, 170, 22)
+        PlaceControl(Me.RadioOption12, "RadioOption12", Me.TabPanel_10, 358, 1854, 170, 22)
+        PlaceControl(Me.RadioOption13, "RadioOption13", Me.TabPanel_10, 6, 1882, 170, 22)
+        PlaceControl(Me.RadioOption14, "RadioOption14", Me.TabPanel_10, 182, 1882, 170, 22)
+        PlaceControl(Me.RadioOption15, "RadioOption15", Me.TabPanel_10, 358, 1882, 170, 22)
+        PlaceControl(Me.RadioOption16, "RadioOption16", Me.TabPanel_10, 6, 1910, 170, 22)
+        PlaceControl(Me.RadioOption17, "RadioOption17", Me.TabPanel_10, 182, 1910, 170, 22)
+        PlaceControl(Me.RadioOption18, "RadioOption18", Me.TabPanel_10, 358, 1910, 170, 22)
+        PlaceControl(Me.RadioOption19, "RadioOption19", Me.TabPanel_10, 6, 1938, 170, 22)
+        PlaceControl(Me.RadioOption20, "RadioOption20", Me.TabPanel_10, 182, 1938, 170, 22)
+        PlaceControl(Me.AxisPanel, "AxisPanel", Me.TabPanel_10, 358, 1938, 170, 24)
+        PlaceControl(Me.TitlePanel, "TitlePanel", Me.TabPanel_10, 6, 1968, 170, 24)
+        PlaceControl(Me.SeriesPanel, "SeriesPanel", Me.TabPanel_10, 182, 1968, 170, 24)
+        PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 358, 1968, 170, 24)
+        PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 6, 1998, 170, 24)
+        PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 182, 1998, 170, 24)
+        PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPanel_10, 358, 1998, 170, 20)
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "ScatterPlotFrm1"
         Me.ResumeLayout(False)

@@ -4,37 +4,16 @@
 Namespace PASS_2010
 Partial Class ShapeFrm
 
-    Friend WithEvents ScaleComboBox As Controls.ComboBoxNC
     Friend WithEvents ReadSpinBox As Controls.SpinBoxNC
-    Friend WithEvents UnitComboBox As Controls.ComboBoxNC
-    Friend WithEvents ColorComboBox As Controls.ComboBoxNC
-    Friend WithEvents StyleComboBox As Controls.ComboBoxNC
-    Friend WithEvents NotesTextBox As Controls.TextBoxNC
     Friend WithEvents ReadPanel As Controls.PanelNC
-    Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents MainSplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents SymbolsPanel As Controls.PanelNC
-    Friend WithEvents SectionUnderline As Controls.HeadingUnderline
-    Friend WithEvents CaptionLabel As Controls.LabelNC
-    Friend WithEvents TitleUnderline As Controls.HeadingUnderline
-    Friend WithEvents ValueLabel As Controls.LabelNC
 
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
-        Me.ScaleComboBox = New Controls.ComboBoxNC()
         Me.ReadSpinBox = New Controls.SpinBoxNC()
-        Me.UnitComboBox = New Controls.ComboBoxNC()
-        Me.ColorComboBox = New Controls.ComboBoxNC()
-        Me.StyleComboBox = New Controls.ComboBoxNC()
-        Me.NotesTextBox = New Controls.TextBoxNC()
         Me.ReadPanel = New Controls.PanelNC()
-        Me.HelpToolTip = New System.Windows.Forms.ToolTip()
-        Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
         Me.SymbolsPanel = New Controls.PanelNC()
-        Me.SectionUnderline = New Controls.HeadingUnderline()
-        Me.CaptionLabel = New Controls.LabelNC()
-        Me.TitleUnderline = New Controls.HeadingUnderline()
         Me.ValueLabel = New Controls.LabelNC()
         Me.buttonNc228 = New Controls.ButtonNC()
         Me.buttonNc229 = New Controls.ButtonNC()
@@ -301,6 +280,16 @@ Partial Class ShapeFrm
         Me.ButtonNC146 = New Global.Controls.ButtonNC()
         Me.ButtonNC147 = New Global.Controls.ButtonNC()
         Me._orangeButton = New Global.Controls.ButtonOrange()
+        Me.UnitComboBox = New Controls.ComboBoxNC()
+        Me.ScaleComboBox = New Controls.ComboBoxNC()
+        Me.CaptionLabel = New Controls.LabelNC()
+        Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
+        Me.TitleUnderline = New Controls.HeadingUnderline()
+        Me.SectionUnderline = New Controls.HeadingUnderline()
+        Me.StyleComboBox = New Controls.ComboBoxNC()
+        Me.ColorComboBox = New Controls.ComboBoxNC()
+        Me.HelpToolTip = New System.Windows.Forms.ToolTip()
+        Me.NotesTextBox = New Controls.TextBoxNC()
         Me.SuspendLayout()
         Me.MainSplitContainer.Name = "MainSplitContainer"
         Me.MainSplitContainer.Dock = DockStyle.Fill

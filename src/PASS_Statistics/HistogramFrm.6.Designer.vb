@@ -9,13 +9,13 @@ Partial Public NotInheritable Class HistogramFrm
     Friend WithEvents LabelSlot3 As LabelNC
     Friend WithEvents LabelSlot4 As LabelNC
     Friend WithEvents LabelSlot5 As LabelNC
-    Friend WithEvents SpinBoxSlot1 As SpinBoxNC
+    Friend SpinBoxSlot1 As SpinBoxNC
     Friend WithEvents LabelSlot6 As LabelNC
-    Friend WithEvents TextBoxSlot1 As TextBoxNC
+    Friend TextBoxSlot1 As TextBoxNC
     Friend WithEvents LabelSlot7 As LabelNC
-    Friend WithEvents SpinBoxSlot2 As SpinBoxNC
-    Friend WithEvents ButtonSlot1 As ButtonNC
-    Friend WithEvents TextBoxSlot2 As TextBoxNC
+    Friend SpinBoxSlot2 As SpinBoxNC
+    Friend ButtonSlot1 As ButtonNC
+    Friend TextBoxSlot2 As TextBoxNC
     Friend WithEvents LabelSlot8 As LabelNC
     Friend WithEvents LabelSlot9 As LabelNC
     Friend WithEvents LabelSlot10 As LabelNC
@@ -28,14 +28,14 @@ Partial Public NotInheritable Class HistogramFrm
     Friend WithEvents PanelLabelSlot2 As PanelLabelTop
     Friend WithEvents PanelSlot1 As PanelNC
     Friend WithEvents PanelSlot2 As PanelNC
-    Friend WithEvents ButtonSlot2 As ButtonNC
+    Friend ButtonSlot2 As ButtonNC
     Friend WithEvents PanelSlot3 As PanelNC
-    Friend WithEvents ButtonSlot3 As ButtonNC
+    Friend ButtonSlot3 As ButtonNC
     Friend WithEvents LabelSlot14 As LabelNC
-    Friend WithEvents ButtonSlot4 As ButtonNC
+    Friend ButtonSlot4 As ButtonNC
     Friend WithEvents CheckBoxSlot1 As CheckBoxNC
-    Friend WithEvents ButtonSlot5 As ButtonNC
-    Friend WithEvents ListBoxSlot1 As ListBoxNC
+    Friend ButtonSlot5 As ButtonNC
+    Friend ListBoxSlot1 As ListBoxNC
     Friend WithEvents CheckBoxSlot2 As CheckBoxNC
     Friend WithEvents HeadingSlot1 As HeadingUnderline
     Friend WithEvents TabPageSlot3 As System.Windows.Forms.TabPage

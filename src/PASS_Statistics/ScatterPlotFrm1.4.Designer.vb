@@ -2,7 +2,7 @@ Namespace PASS_2010
 Partial Public NotInheritable Class ScatterPlotFrm1
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ScatterPanel As Controls.PanelNC
+    Friend ScatterPanel As Controls.PanelNC
     Friend WithEvents PrimaryButton As Controls.ButtonNC
     Friend WithEvents TitleLabel As Controls.LabelNC
     Friend WithEvents ChartTypeBox As Controls.ComboBoxNC
@@ -11,30 +11,30 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Friend WithEvents ApplyButton As Controls.ButtonNC
     Friend WithEvents CloseButton As Controls.ButtonNC
     Friend WithEvents HelpButton As Controls.ButtonNC
-    Friend WithEvents XAxisBox As Controls.ComboBoxNC
+    Friend XAxisBox As Controls.ComboBoxNC
     Friend WithEvents ClearButton As Controls.ButtonNC
     Friend WithEvents YAxisBox As Controls.ButtonNC
-    Friend WithEvents SeriesBox As Controls.ComboBoxNC
+    Friend SeriesBox As Controls.ComboBoxNC
     Friend WithEvents RefreshButton As Controls.ButtonNC
-    Friend WithEvents GridCheckBox As Controls.CheckBoxNC
-    Friend WithEvents LegendCheckBox As Controls.CheckBoxNC
+    Friend GridCheckBox As Controls.CheckBoxNC
+    Friend LegendCheckBox As Controls.CheckBoxNC
     Friend WithEvents ZoomButton As Controls.ButtonNC
-    Friend WithEvents ColorBox As Controls.ComboBoxNC
+    Friend ColorBox As Controls.ComboBoxNC
     Friend WithEvents PrintButton As Controls.ButtonNC
     Friend WithEvents UndoButton As Controls.ButtonNC
-    Friend WithEvents MarkerBox As Controls.ComboBoxNC
+    Friend MarkerBox As Controls.ComboBoxNC
     Friend WithEvents NextButton As Controls.ButtonNC
-    Friend WithEvents TrendCheckBox As Controls.CheckBoxNC
-    Friend WithEvents LabelCheckBox As Controls.CheckBoxNC
+    Friend TrendCheckBox As Controls.CheckBoxNC
+    Friend LabelCheckBox As Controls.CheckBoxNC
     Friend WithEvents ContentPanel As Controls.PanelNC
     Friend WithEvents TopUnderline As Controls.HeadingUnderline
     Friend WithEvents AxisLabel As Controls.LabelNC
     Friend WithEvents MinLabel As Controls.LabelNC
     Friend WithEvents MaxLabel As Controls.LabelNC
-    Friend WithEvents XMinSpinBox As Controls.SpinBoxNC
-    Friend WithEvents XMaxSpinBox As Controls.SpinBoxNC
-    Friend WithEvents YMinSpinBox As Controls.SpinBoxNC
-    Friend WithEvents YMaxSpinBox As Controls.SpinBoxNC
+    Friend XMinSpinBox As Controls.SpinBoxNC
+    Friend XMaxSpinBox As Controls.SpinBoxNC
+    Friend YMinSpinBox As Controls.SpinBoxNC
+    Friend YMaxSpinBox As Controls.SpinBoxNC
     Friend WithEvents OrangeButton2 As Controls.ButtonOrange
     Friend WithEvents PlotTab As System.Windows.Forms.TabPage
     Friend WithEvents HeaderPanel As Controls.PanelLabelTop
