@@ -40,6 +40,7 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.SymbolStructure
         Dim SecondaryFormats() As Charting2.SymbolStructure
         Dim TertiaryFormats() As Charting2.SymbolStructure
+        Dim arrSaveSymbol() As Charting2.SymbolStructure
     End Structure
     Public Structure PrintOptions
         Dim PrimaryCount As Integer
@@ -48,6 +49,7 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.GradientStructure
         Dim SecondaryFormats() As Charting2.GradientStructure
         Dim TertiaryFormats() As Charting2.GradientStructure
+        Dim CustomCDC() As Charting2.GradientStructure
     End Structure
     ''' <summary>
     ''' Unlike the other option groups, the three color arrays here hold plain Integers, and two
@@ -316,9 +318,9 @@ Done:
         Dim SaveTop As Integer
         Dim i As Integer, j As Integer, Ct As Integer
 
-        ' RowActive stays 1 whenever nWords > 0. It is cleared only when there were no words at
+        ' SectionStarted stays 1 whenever nWords > 0. It is cleared only when there were no words at
         ' all.
-        Output.RowActive = 1
+        Output.SectionStarted = 1
         If nWords > 0 Then
             ' Increment gets LabelWidth plus five, so a label width of 20 gives 25.
             AppGlobals.ProcessData.Increment = LabelWidth + 5
@@ -375,7 +377,7 @@ Done:
             Next
         End If
         If nWords = 0 Then                                                                                                  ' We did not write on this line -- erase it
-            Output.RowActive = 0
+            Output.SectionStarted = 0
         End If
     End Sub
 End Module

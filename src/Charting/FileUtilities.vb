@@ -145,6 +145,22 @@ Partial Module FileUtilities
 
   End Sub
 
+  Public Sub ListFiles(ByVal mode As Integer, ByVal pattern As String, ByVal extension As String, ByRef count As Integer, ByRef names() As String)
+    ' lists the files that pattern (a folder and a file mask) matches into names(1 To count), sorted;
+    ' mode 0 gives the names without the folder and without extension, any other mode with extension
+    Dim folder As String = IO.Path.GetDirectoryName(pattern)
+    Dim files() As String = New String() {}
+
+    If FileUtilities.DirectoryExists(folder) Then files = IO.Directory.GetFiles(folder, IO.Path.GetFileName(pattern))
+    Array.Sort(files, StringComparer.OrdinalIgnoreCase)
+    count = files.Length
+    ReDim names(count)
+    For k As Integer = 1 To count
+      names(k) = IO.Path.GetFileName(files(k - 1))
+      If mode = 0 AndAlso UCase(Right(names(k), Len(extension))) = UCase(extension) Then names(k) = Left(names(k), Len(names(k)) - Len(extension))
+    Next
+  End Sub
+
   Public Function FileExists(ByRef filePath As String) As Integer
     ' returns 1 if the file specified in filePath exists, else 0
     If IO.File.Exists(filePath) Then Return 1 Else Return 0
@@ -388,7 +404,7 @@ Partial Module FileUtilities
     Dim emptyRecord As Charting2.PlotArrayType
     ' Boxing into a ValueType variable lets FileGet fill the structure from the given record
     ' number.
-    Dim record As ValueType = plot
+    Dim record As System.ValueType = plot
     FileGet(fileNumber, record, recordNumber)
 
     If record Is Nothing Then
@@ -605,6 +621,31 @@ Partial Module FileUtilities
         CType(writer, IDisposable).Dispose()
       End If
     End Try
+  End Sub
+
+  ''' <summary>
+  ''' Reads the list of example templates of a procedure from fileName: one template a line, its
+  ''' name in the first comma-separated field (quotes and blanks trimmed); the template itself is
+  ''' the file of that name followed by suffix. names is filled from index 1 to count. result is 0
+  ''' when the list was read and 1 when the file is missing, with count 0.
+  ''' </summary>
+  Public Sub GetFauxCSVExample(ByRef result As Integer, ByVal fileName As String, ByVal suffix As String, ByRef count As Integer, ByRef names() As String)
+    Dim name As String
+    count = 0
+    ReDim names(0)
+    If Not IO.File.Exists(fileName) Then
+      result = 1
+      Exit Sub
+    End If
+    For Each line As String In IO.File.ReadAllLines(fileName)
+      name = Trim(Split(line, ",")(0)).Trim(""""c).Trim()
+      If Len(name) > 0 Then
+        count = count + 1
+        ReDim Preserve names(count)
+        names(count) = name
+      End If
+    Next
+    result = 0
   End Sub
 
   Public Enum CopyStatus As Integer

@@ -10,17 +10,17 @@ Partial Module ModelHelpers
         Dim returnValue As String
 
         ' With no covariates the result is an empty string, not the prefix alone.
-        If model.MdlF.COV.NumCovVars = 0 Then
+        If model.MdlF.Covariates.NumCovVars = 0 Then
             returnValue = ""
             GoTo Exit_Function
         End If
 
         description = StringTable5.GetResourceId(1171604)
-        For i = 1 To model.MdlF.COV.NumCovVars
-            varId = model.MdlF.COV.CovVarId(i)
+        For i = 1 To model.MdlF.Covariates.NumCovVars
+            varId = model.MdlF.Covariates.CovVarId(i)
             ' The value is looked up by row and by covariate position i, not by variable id. varId
             ' only supplies the name.
-            item = model.MdlF.Vars(varId).VarName & StringTable5.GetResourceId(76574) & FormattingHelpers.FormatNumeric(model.MdlF.COV.Value(rowIndex, i), model.DFmtCv) 'displays covariate name and covariate value
+            item = model.MdlF.Vars(varId).VarName & StringTable5.GetResourceId(76574) & FormattingHelpers.FormatNumeric(model.MdlF.Covariates.Value(rowIndex, i), model.DFmtCv) 'displays covariate name and covariate value
             ' The separator goes only between items, never before the first.
             If i = 1 Then
                 description = description & item
@@ -105,7 +105,7 @@ Exit_Function:
                                             ' Indices are never negative here, so this counts how
                                             ' many factors sit at a real level rather than at the
                                             ' margin 0.
-                                            activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                            activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                             ' Only cells where at least one other factor also sits
                                             ' at a real level are adjusted. The term's own cell
                                             ' has exactly one nonzero index, so it is never
@@ -172,7 +172,7 @@ Exit_Function:
                                         For idx4 = 0 To max4
                                             loopIndex(4) = idx4
                                             If cellIndex(factor1) = loopIndex(factor1) And cellIndex(factor2) = loopIndex(factor2) Then
-                                                activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                                activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                                 ' The threshold of 2 skips the pair cell that
                                                 ' cellIndex points to. That cell is read unchanged,
                                                 ' while the three- and four-way cells containing the
@@ -240,7 +240,7 @@ Exit_Function:
                                             For idx4 = 0 To max4
                                                 loopIndex(4) = idx4
                                                 If cellIndex(factor1) = loopIndex(factor1) And cellIndex(factor2) = loopIndex(factor2) And cellIndex(factor3) = loopIndex(factor3) Then
-                                                    activeCount = Math.Abs(Sgn(idx1) + Sgn(idx2) + Sgn(idx3) + Sgn(idx4))
+                                                    activeCount = Math.Abs(Math.Sign(idx1) + Math.Sign(idx2) + Math.Sign(idx3) + Math.Sign(idx4))
                                                     ' Only a cell with all four indices nonzero passes
                                                     ' this test, so only four-way cells are reduced by
                                                     ' the matching three-way cell.

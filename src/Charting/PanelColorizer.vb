@@ -19,7 +19,7 @@ Module PanelColorizer
 	Public Sub UpdateLedColors(ByRef ledIndex As Integer, ByRef options As PassStructures.ProjectOptions, ByRef frm As PASS_2010.PanelFrm)
 		Dim entry As PassStructures.GroupEntry
 		Call RenderHelpers.AllocateRowCells(entry)
-		entry = options.GroupEntries(ledIndex)
+		entry = options.Groups(ledIndex)
 		Dim formatText As String
 		Call RenderHelpers.SetCounterBounds(-1, 0, entry)
 		' CallByName is late-bound, so the control and property names from the resource table
@@ -29,7 +29,7 @@ Module PanelColorizer
 		CallByName(CObj(frm.Controls(StringTable5.GetResourceId(321356)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(entry.ColorValue))
 		' A value of 205 or below gives QBColor(15), white, and anything above 205 gives
 		' QBColor(8), grey.
-		If entry.Subgroups(0).Values(2) <= 205 Then
+		If entry.Channels(0).Values(2) <= 205 Then
 			CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(QBColor(15)))
 		Else
 			CallByName(CObj(frm.Controls(StringTable5.GetResourceId(6561)))(ledIndex), StringTable5.GetResourceId(321363), CallType.Let, ColorTranslator.FromOle(QBColor(8)))
@@ -629,7 +629,7 @@ Module PanelColorizer
 		ReDim AppGlobals.LineSettings.FamilyLookup(AppGlobals.LineSettings.FamilyCount, AppGlobals.LineSettings.FamilySize)
 		ReDim AppGlobals.LineSettings.FamilyMemberCounts(AppGlobals.LineSettings.FamilyCount)
 		ReDim AppGlobals.LineSettings.ColorEntries(AppGlobals.LineSettings.MaxColorIndex)
-		AppGlobals.LineSettings.ColorEntryCount = 330
+		AppGlobals.LineSettings.EntryCount = 330
 		For colorIndex = 0 To AppGlobals.LineSettings.MaxColorIndex
 			' The first matching case wins, and the ranges do not overlap. Indices 0–181, 225–237
 			' and 255–257 fall through to Category 0, even though 255–257 still get families

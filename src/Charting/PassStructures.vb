@@ -528,11 +528,11 @@ Namespace Charting
 #Region "RulerType"
     <Serializable()> Public Structure RulerType
         ''' <summary>
-        ''' Nothing here ties NumItems to the lengths of TabPositions and Style. Each array is
+        ''' Nothing here ties NumItems to the lengths of TB and Style. Each array is
         ''' allocated separately and stays Nothing until it is set.
         ''' </summary>
         Dim NumItems As Int32
-        Dim TabPositions() As Single
+        Dim TB() As Single
         Dim Style() As Int32
     End Structure
 #End Region
@@ -588,9 +588,9 @@ Namespace Charting
         ''' apart.
         ''' </summary>
         Public Structure GroupEntry
-            Public Count As Int32
-            Public Items() As IndexArray
-            Public Id As Int32
+            Public ColorValue As Int32
+            Public Channels() As IndexArray
+            Public Space As Int32
         End Structure
 
         Public Structure ContrastInfo
@@ -792,9 +792,27 @@ Namespace Charting
             Public MinValue As Int32
             Public MaxValue As Int32
             Public Increment As Int32
-            Public Decimals As Int32
+            Public Decimals() As Int32
             Public IsEnabled As Int32
             Public IsLocked As Int32
+            Public ColorValues() As Int32
+            Public DefaultValues() As Object
+            Public ValueCount As Int32
+            Public PanelIndex As Int32
+            Public RangeStart As Int32
+            Public RangeEnd As Int32
+            Public ItemName As String
+            Public Setting As Int32
+            Public HasPrefix As Int32
+            Public Editable As Int32
+            Public Changed As Int32
+            Public Kind As Int32
+            Public State As Int32
+            Public Links() As ShortEntry
+            Public LinkCount As Int32
+            Public LinkCapacity As Int32
+            Public PanelHasTextTypeControls As Int32
+            Public DefSize As Int32
         End Structure
 
         Public Structure SampleParams
@@ -809,6 +827,20 @@ Namespace Charting
             Public High As Double
             Public Low As Double
             Public Ratio As Double
+            ''' <summary>
+            ''' Integration settings (SpecialFunctions3, ExactOddsMath): bounds Low…High, tolerances,
+            ''' iteration and level limits, and the density's location, slope and mode.
+            ''' </summary>
+            Public Tolerance As Double
+            Public RelTolerance As Double
+            Public MaxIterations As Int32
+            Public MaxLevels As Int32
+            Public DensityType As Int32
+            Public Location As Double
+            Public Slope As Double
+            Public Mode As Int32
+            Public Mean2 As Double
+            Public StdDev2 As Double
         End Structure
 
         ''' <summary>
@@ -832,6 +864,17 @@ Namespace Charting
             Public Seed As Int32
             Public Design(,) As Int32
             Public Blocks() As Int32
+            ''' <summary>
+            ''' The colour palette's entries (KeepState 1 or 2 marks a kept colour) and group counts.
+            ''' </summary>
+            Public EntryCount As Int32
+            Public Items() As PaletteEntry
+            Public GroupCount As Int32
+            Public UsedGroupCount As Int32
+        End Structure
+
+        Public Structure PaletteEntry
+            Public KeepState As Int32
         End Structure
 
         Public Structure CovariateSet
@@ -894,7 +937,7 @@ Namespace Charting
         End Structure
 
         Public Structure ReportSettings
-            Public Position As IndexPair
+            Public Position As Int32
             Public ReportType As Int32
             Public Title As String
             Public SubTitle As String
@@ -945,6 +988,25 @@ Namespace Charting
             Public ShowHeader As Int32
             Public Chart As PassChartType
             Public Plot As PassPlotType
+            ''' <summary>
+            ''' Test settings read by the power routines: population size (0 = unlimited), the
+            ''' alternative and sides, normal or t statistics, variances, and the null slope.
+            ''' </summary>
+            Public PopulationSize As Double
+            Public RatioParm As Double
+            Public Alternative As Int32
+            Public AltHypothesis As Int32
+            Public TestSides As Int32
+            Public Maximum As Int32
+            Public UseNormal As Int32
+            Public EqualVariances As Int32
+            Public N2FromRatio As Int32
+            Public CountInput As Int32
+            Public DistType As Int32
+            Public EffectSizeType As Int32
+            Public NullSlope As Double
+            Public Reset As Int32
+            Public ScaleByCount As Int32
         End Structure
 
         Public Structure CounterSet
@@ -1037,6 +1099,36 @@ Namespace Charting
             Public FillStyle As Int32
             Public Transparency As Int32
             Public Palette As Int32
+            Public Groups() As GuideStep
+            Public GroupCount As Int32
+            Public CurrentGroup As Int32
+            Public PreviousStep As Int32
+            Public Completed As Int32
+            Public Loaded As Int32
+            Public PendingAction As Int32
+            Public DefaultBackColor As Color
+            Public FocusBackColor As Color
+        End Structure
+
+        ''' <summary>
+        ''' One step of a panel's Guide Me script, as Evaluator.LoadPanelItems reads it: ItemType is
+        ''' the step kind and ItemValue the field it visits; Rows holds the conditions of kinds 11-14.
+        ''' </summary>
+        Public Structure GuideStep
+            Public ItemType As Int32
+            Public ItemValue As Int32
+            Public PreviousStep As Int32
+            Public RowCount As Int32
+            Public Rows() As GuideCondition
+        End Structure
+
+        Public Structure GuideCondition
+            Public CompareKind As Int32
+            Public Connector As Int32
+            Public ColumnIndex As Int32
+            Public IsText As Int32
+            Public NumericValue As Double
+            Public TextValue As String
         End Structure
 
         Public Structure Captions
@@ -1102,6 +1194,7 @@ Namespace Charting
             Public Formula As String
             Public Notes As String
             Public Reference As String
+            Public NumPoints As Int32
         End Structure
 
         Public Structure SeriesSettings
@@ -1284,6 +1377,8 @@ Namespace Charting
             Public BackColor As Int32
             Public GridColor As Int32
             Public FontSize As Int32
+            Public Counts() As Int32
+            Public OutputIndex As Int32
         End Structure
 
         Public Structure ShortEntry
@@ -1303,23 +1398,26 @@ Namespace Charting
         Public Structure FontStyle2
             Public Font As Charting2.FontType
             ''' <summary>
-            ''' ForeColor starts as Color.Empty, not Color.Black, until it is assigned.
+            ''' Color starts as Color.Empty, not Color.Black, until it is assigned.
             ''' </summary>
-            Public ForeColor As Color
+            Public Color As Color
             Public Alignment As Int32
             Public Rotation As Int32
+            Public FormatType As Int32
         End Structure
 
         Public Structure SubgroupData
             Public Values() As Int32
             Public NumValues As Int32
-            Public NumGroups As Int32
+            Public ColorCount As Int32
             Public Total As Int32
             ''' <summary>
-            ''' Copying a SubgroupData shares both Values and Groups, and through Groups the nested
+            ''' Copying a SubgroupData shares both Values and Colors, and through Colors the nested
             ''' IndexArray arrays as well.
             ''' </summary>
-            Public Groups() As GroupEntry
+            Public Colors() As GroupEntry
+            Public Title As String
+            Public Style As Int32
         End Structure
 
         Public Structure ProjectOptions
@@ -1342,7 +1440,7 @@ Namespace Charting
             Public DataFile As String
             Public FirstRow As Int32
             Public LastRow As Int32
-            Public Indexes() As IndexArray
+            Public Levels() As IndexArray
             Public NumIndexes As Int32
             Public SolveFor As Int32
             Public TestType As Int32
@@ -1357,7 +1455,7 @@ Namespace Charting
             Public Covariance As Int32
             Public Spacing As Int32
             Public Rounding As Int32
-            Public Decimals As Int32
+            Public DecimalPlaces As Int32
             Public MaxIterations As Int32
             Public Seed As Int32
             Public Notes As String
@@ -1384,39 +1482,72 @@ Namespace Charting
             ''' ProjectOptions is copied. The Groups and Indexes arrays are shared the same way.
             ''' </summary>
             Public Contrasts As ContrastInfo
+            ''' <summary>
+            ''' The colour page of a panel: the group being edited, a flag set while the page
+            ''' rewrites its own boxes, the level range and the page's caption, selection, default
+            ''' colour, display mode and refresh switch.
+            ''' </summary>
+            Public CurrentGroup As Int32
+            Public Updating As Int32
+            Public Range As LevelRange
+            Public Caption As String
+            Public Selection As Int32
+            Public DefaultColor As Int32
+            Public DisplayMode As Int32
+            Public AutoRefresh As Int32
+            ''' <summary>
+            ''' The palette's style (0 stripes, 1 and 2 fixed lists, 3-6 colour families, 7 a
+            ''' gradient between the first and last colour, 8 shades, 9 rainbow) and its stripe width.
+            ''' </summary>
+            Public PaletteStyle As Int32
+            Public StripeSettings As StripeOptions
+        End Structure
+
+        Public Structure LevelRange
+            Public Levels As Int32
+            Public StartIndex As Int32
+        End Structure
+
+        Public Structure StripeOptions
+            Public StripeWidth As Int32
         End Structure
 
         Public Structure PlotLayout
             Public NumPages As Int32
             Public NumColumns As Int32
             Public Id As Int32
-            Public Row As Int32
-            Public Column As Int32
+            Public CurrentLine As Int32
+            Public CurrentColumn As Int32
             Public FileType As Int32
             Public ColorIndex As Int32
-            Public ImagePath As String
-            Public IsBorderTop As Int32
-            Public IsBorderBottom As Int32
-            Public ScaledHeight As Double
-            Public ScaledWidth As Double
-            Public Scale As Double
-            Public LayoutKind As Int32
+            Public reportline As String
+            Public Border As Int32
+            Public cutline As Int32
+            Public rptheight As Double
+            Public rptwidth As Double
+            Public metrate As Double
+            Public Rptnum As Int32
             ''' <summary>
             ''' Ruler and PageTitle are structures held by value. Copying a PlotLayout copies their
-            ''' numbers and strings but shares Ruler's TabPositions and Style arrays.
+            ''' numbers and strings but shares Ruler's TB and Style arrays.
             ''' </summary>
             Public Ruler As RulerType
             Public NumTitles As Int32
             Public PageTitle As PageTitleType
             Public Alignment As Int32
-            Public Spacing As Int32
-            Public RowActive As Int32
+            Public LineSpacing As Int32
+            Public SectionStarted As Int32
+            Public BoldHeaders As Int32
+            Public UnderlineHeaders As Int32
+            Public HeaderTargetMode As Int32
+            Public FieldTargetMode As Int32
         End Structure
 
         Public Structure NamedEntry
             Public Id As Int32
             Public ColorIndex As Int32
             Public Name As String
+            Public FontStyleBoldOrNot As Int32
         End Structure
 
         Public Structure ModeFlags

@@ -83,29 +83,29 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.151136 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.15644 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.09375 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.097 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.097 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.126307 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.130739 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.091544 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.12 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.1 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.12 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.ScaledPageWidth
-                                HeightDivide = 0.1 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.122917 * AppGlobals.AnalysisData.DpiX
+                                HeightDivide = 0.1 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             Else
@@ -114,25 +114,25 @@ Namespace Charting
                     Case PageSizeKind.Right
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.14 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.14 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case PageSizeKind.Left
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.083 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.083 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.117 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.117 * AppGlobals.AnalysisData.DpiX
                         End Select
                     Case Else
 
                         Select Case AppGlobals.ExportFormatSettings
                             Case Orientation2.Portrait
-                                WidthDivide = 0.086 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.086 * AppGlobals.AnalysisData.DpiX
                             Case Else
-                                WidthDivide = 0.11 * AppGlobals.AnalysisData.ScaledPageWidth
+                                WidthDivide = 0.11 * AppGlobals.AnalysisData.DpiX
                         End Select
                 End Select
             End If
@@ -249,31 +249,31 @@ Namespace Charting
             ' Undo is off during bulk output so the update is not recorded;
             ' RestoreFramesAfterUpdate turns it back on.
             AppGlobals.ActiveOutputForm.textControl1.AllowUndo = False
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = False
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = False
+            AppGlobals.ActiveOutputForm.Label.Visible = False
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = False
             ' ViewState 0 clears the output on every update; other states clear it only on the
             ' first update after a view change.
             Select Case AppGlobals.ColorSettings.ViewState
                 Case 0
                     AppGlobals.ActiveOutputForm.textControl1.SelectAll()
                     AppGlobals.ActiveOutputForm.textControl1.Clear()
-                    AppGlobals.ActiveOutputForm.GetNavigationTree().Nodes.Clear()
+                    AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Clear()
                     AppGlobals.ActiveOutputForm.textControl1.SendToBack()
-                    AppGlobals.ActiveOutputForm.GetSearchPanel().Dock = DockStyle.Fill
+                    AppGlobals.ActiveOutputForm.FilterPanel.Dock = DockStyle.Fill
                 Case Else
                     If AppGlobals.ColorSettings.ViewChanged = 1 Then
                         AppGlobals.ActiveOutputForm.textControl1.SelectAll()
                         AppGlobals.ActiveOutputForm.textControl1.Clear()
-                        AppGlobals.ActiveOutputForm.GetNavigationTree().Nodes.Clear()
+                        AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Clear()
                         AppGlobals.ActiveOutputForm.textControl1.SendToBack()
-                        AppGlobals.ActiveOutputForm.GetSearchPanel().Dock = DockStyle.Fill
+                        AppGlobals.ActiveOutputForm.FilterPanel.Dock = DockStyle.Fill
                         ' Marking the change as handled stops later updates from wiping the output
                         ' again.
                         AppGlobals.ColorSettings.ViewChanged = 2
                     End If
             End Select
-            view.ViewLocked = 1
-            view.HeightDivide = 1
+            view.HeaderTargetMode = 1
+            view.FieldTargetMode = 1
             ' Both frames stay disabled and layout stays suspended until RestoreFramesAfterUpdate,
             ' which must always follow this call.
             AppGlobals.ActiveOutputForm.Enabled = False
@@ -283,8 +283,8 @@ Namespace Charting
         Public Sub RestoreFramesAfterUpdate()
             AppGlobals.ActiveOutputForm.Enabled = True
             AppGlobals.OutputForm.Enabled = True
-            AppGlobals.ActiveOutputForm.GetLabel().Visible = True
-            AppGlobals.ActiveOutputForm.GetNavigationTree().Visible = True
+            AppGlobals.ActiveOutputForm.Label.Visible = True
+            AppGlobals.ActiveOutputForm.NavigationTree.Visible = True
 
             AppGlobals.ActiveOutputForm.ProcNotRunning = True
             AppGlobals.OutputForm.ProcNotRunning = True
@@ -300,7 +300,7 @@ Namespace Charting
                     ' done before the update.
                     AppGlobals.ActiveOutputForm.textControl1.InputPosition = New InputPosition(0)
             End Select
-            AppGlobals.ActiveOutputForm.GetLabel().Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
+            AppGlobals.ActiveOutputForm.Label.Text = "Annual Income Statement: Page " & AppGlobals.ActiveOutputForm.textControl1.InputPosition.Page & " of " & AppGlobals.ActiveOutputForm.textControl1.Pages
             ' Pending messages are handled so the resumed layout settles before the temporary copy
             ' is saved.
             Application.DoEvents()
@@ -315,15 +315,15 @@ Namespace Charting
             ' Values other than 0 or 1 leave the matching layout field unchanged.
             Select Case ll
                 Case 0
-                    layout.PageLower = 0
+                    layout.BoldHeaders = 0
                 Case 1
-                    layout.PageLower = -1
+                    layout.BoldHeaders = -1
             End Select
             Select Case ul
                 Case 0
-                    layout.PageUpper = 0
+                    layout.UnderlineHeaders = 0
                 Case 1
-                    layout.PageUpper = -1
+                    layout.UnderlineHeaders = -1
             End Select
 
         End Sub

@@ -53,7 +53,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Multiline = True
                     ' The font is copied from the control returned by the matching Get helper, so
                     ' every new control of a kind shares one font.
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     ' Text boxes and combos sit 3 pixels above TheTop. Check boxes, plain labels
                     ' and swatch rows use TheTop as given.
                     .Top = TheTop - DynamicControlVerticalBuffer
@@ -67,13 +67,13 @@ Partial Public NotInheritable Class PanelFrm
                     ' and 40 stays 40.
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     .ScrollBars = ScrollBars.Vertical
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    ' A ControlEnabled value of 1 disables the control and gives it the disabled
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    ' A IsLocked value of 1 disables the control and gives it the disabled
                     ' back colour. Any other value leaves it enabled.
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -81,7 +81,7 @@ Partial Public NotInheritable Class PanelFrm
 
                     ' Handlers are attached only after every property is set and the control is on
                     ' the panel, so building the control raises none of them.
-                    AddHandler .TextChanged, AddressOf OnTextBoxTextChanged
+                    AddHandler .TextChanged, AddressOf OnTextboxChanged
                     AddHandler .DoubleClick, AddressOf OnFieldEdit
                 End With
 
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class PanelFrm
                 'can remove the variable selection button ...
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     ' The 26-pixel button starts one pixel above its text box. For example, TheTop
                     ' 100 puts the box at 97 and the button at 96.
                     .Top = TheTop - DynamicControlVerticalBuffer - 1
@@ -105,8 +105,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 26
                     .Visible = True
                     .Tag = 754
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
 
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     ' Only types 1, 40 and 42 use a fixed drop-down list. Types 4, 41, 43, 44 and
                     ' 45 keep the default editable style and also listen to TextChanged.
                     .DropDownStyle = ComboBoxStyle.DropDownList
@@ -134,10 +134,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -146,24 +146,24 @@ Partial Public NotInheritable Class PanelFrm
                 End With
                 ' The handler is attached before the list is loaded, so any selection the load
                 ' makes reaches OnComboBoxIndexChanged while the panel is still being built.
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
             Case 2
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
                     ' The ValueTable entry is read as a packed ARGB integer, so its top byte sets
                     ' the alpha.
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     ' The transparent back colour is replaced by the disabled colour when
-                    ' ControlEnabled is 1.
+                    ' IsLocked is 1.
                     .BackColor = Color.Transparent
                     ' Bold is applied only when FontStyleBoldOrNot is -1, which is True in Visual
                     ' Basic. Any other value, including 1, leaves the regular style.
@@ -173,8 +173,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -199,10 +199,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -216,7 +216,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add an combobox
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -226,10 +226,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -239,7 +239,7 @@ Partial Public NotInheritable Class PanelFrm
                 End With
                 ' Both handlers are already attached here, so any selection made while loading the
                 ' list reaches them during the build.
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
 
             Case 5, 13, 31, 49
@@ -249,7 +249,7 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -259,11 +259,11 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
 
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -276,7 +276,7 @@ Partial Public NotInheritable Class PanelFrm
                 'can remove the variable selection button ...
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop - DynamicControlVerticalBuffer - 1
                     Select Case TheAddLeft
                         Case Is = 0
@@ -290,9 +290,9 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 26
                     .Visible = True
                     .Tag = 754
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -309,7 +309,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button2(PanelNum) = New ButtonNC
 
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 29
 
@@ -317,8 +317,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 775 ' this is the back space button
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -332,7 +332,7 @@ Partial Public NotInheritable Class PanelFrm
             Case 6
                 Label1(PanelNum) = New LabelNC
                 With Label1(PanelNum)
-                    .Font = GetLabelNCOne().Font
+                    .Font = LabelNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 17
@@ -341,7 +341,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' string longer than five characters can never match, and a shorter one
                     ' matches only when it equals the whole graph type. With no match the label
                     ' keeps its default colour. Each colour is reached by two different endings.
-                    Select Case Strings.Right(Records(PanelNum).ControlOutputGraphType, 5)
+                    Select Case Strings.Right(Records(PanelNum).Caption, 5)
                         Case StringTable5.GetResourceId(135963)
                             .ForeColor = Color.Brown
                         Case StringTable5.GetResourceId(135974)
@@ -372,14 +372,14 @@ Partial Public NotInheritable Class PanelFrm
                             .ForeColor = Color.LightGray
                     End Select
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
+                    .Text = ParValue.Name
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         Label1(PanelNum).Enabled = False
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Label1(PanelNum))
@@ -391,7 +391,7 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -401,10 +401,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -422,15 +422,15 @@ Partial Public NotInheritable Class PanelFrm
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -442,15 +442,15 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 4
                     .Width = 21
                     .Height = 21
                     .Visible = True
                     .Tag = 228 ' this is the file selection button  - which is used in the Raw Data module
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -465,23 +465,23 @@ Partial Public NotInheritable Class PanelFrm
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 16
                     .Width = TheWidth
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -494,7 +494,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -502,7 +502,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 36
 
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .BackColor = Color.Firebrick
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -512,7 +512,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The button starts 4 pixels past the right edge of the 36-pixel swatch.
                     .Left = TheLeft + 40
@@ -520,8 +520,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -537,16 +537,16 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
 
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -558,7 +558,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button2(PanelNum) = New ButtonNC
 
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft + TheWidth + 4
 
@@ -566,8 +566,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 775 ' this is the back space button
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -583,14 +583,14 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Font = PictureBoxNC.Font
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 31
                     .Width = 31
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.HotPink
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -600,16 +600,16 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The swatch here is 31 pixels wide, so the button starts 5 pixels past it.
                     .Left = TheLeft + 36
                     .Width = 21
                     .Height = 21
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -622,19 +622,19 @@ Partial Public NotInheritable Class PanelFrm
             Case 17
                 Button2(PanelNum) = New ButtonNC
                 With Button2(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = 29
                     .Width = TheWidth
                     .Text = par_name
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
@@ -649,14 +649,14 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Font = PictureBoxNC.Font
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DarkGreen
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -666,7 +666,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     ' The swatch is 42 pixels wide, so the button starts 4 pixels past it.
                     .Left = TheLeft + 46
@@ -674,8 +674,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -690,14 +690,14 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DodgerBlue
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -707,15 +707,15 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 46
                     .Width = 21
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -731,14 +731,14 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.DodgerBlue
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -748,15 +748,15 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 46
                     .Width = 21
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -774,20 +774,20 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     ' An empty parameter name falls back to the fixed Tag 777, the same one the
                     ' unnamed swatches use.
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 24
                     .Width = 36
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Brown
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -797,15 +797,15 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + 40
                     .Width = 21
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -818,22 +818,22 @@ Partial Public NotInheritable Class PanelFrm
             Case 24, 48
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     'render the jpg image of the the dynamic button frame
-                    If Records(PanelNum).ControlOutputGraphType = StringTable5.GetResourceId(136117) Or InStr(Records(PanelNum).ControlOutputGraphType, StringTable5.GetResourceId(85578)) > 0 Then
+                    If Records(PanelNum).Caption = StringTable5.GetResourceId(136117) Or InStr(Records(PanelNum).Caption, StringTable5.GetResourceId(85578)) > 0 Then
                         .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Spreadsheet, 1.0, True)
                         .Width = .Width + 4
                     Else
                         ' A graph type that matches none of these cases leaves the button without
                         ' an image.
-                        Select Case Records(PanelNum).ControlOutputGraphType
+                        Select Case Records(PanelNum).Caption
                             Case StringTable5.GetResourceId(136128), StringTable5.GetResourceId(136133), StringTable5.GetResourceId(15404)
                                 .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Calculator_ChiSquare, 1.0, True)
                             Case StringTable5.GetResourceId(136182), StringTable5.GetResourceId(136187), StringTable5.GetResourceId(83512)
@@ -852,11 +852,11 @@ Partial Public NotInheritable Class PanelFrm
                     ' The form's main tooltip is fetched, given the graph type as this button's
                     ' text, and handed back through SetToolTipMain. Keep the three steps together.
                     ' The same graph type also picks the image above.
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
+                    Dim ToolTipName As ToolTip = ToolTipMain
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
+                    ToolTipMain = ToolTipName
 
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
                     'only add this group button once, if the user puts in more then one button name in a row - only add the first one.
@@ -872,7 +872,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a textbox and a SpINSTEXTbUTTON 1
                 Textbox1(PanelNum) = New TextBoxNC
                 With Textbox1(PanelNum)
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = TheHeight
@@ -881,10 +881,10 @@ Partial Public NotInheritable Class PanelFrm
                     ' against the right end of the full width. For example, TheWidth 500 gives a
                     ' 200-pixel box and a button from TheLeft + 479 to TheLeft + 499.
                     .Width = TheWidth - 300
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -896,22 +896,22 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop - 1
                     .Left = TheLeft + TheWidth - 21
 
                     .Width = 21
                     .Height = 21
                     ' Button1(PanelNum) is created in every case. It is shown, tagged, added to
-                    ' the panel and given a click handler only when ControlCalcResultType(1) is 0.
+                    ' the panel and given a click handler only when DefaultValues(1) is 0.
                     ' Code that finds Button1(PanelNum) set must not assume the button is on the
                     ' panel.
-                    If Records(PanelNum).ControlCalcResultType(1) = 0 Then
+                    If Records(PanelNum).DefaultValues(1) = 0 Then
 
                         .Visible = True
                         .Tag = 2114
-                        .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                        If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                        .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                        If Records(PanelNum).IsLocked = 1 Then .Enabled = False
 
                         LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
 
@@ -927,16 +927,16 @@ Partial Public NotInheritable Class PanelFrm
                 Records(PanelNum).PanelHasTextTypeControls = 1
                 With Textbox1(PanelNum)
                     .Multiline = True
-                    .Font = GetTextBoxNC().Font
+                    .Font = TextBoxNC.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Height = CInt(SpecialFunctions.Maximum(CDbl(TheHeight), 24.0))
                     .Width = TheWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Tag = Records(PanelNum).ItemName
                     .Visible = True
                     .ScrollBars = ScrollBars.Vertical
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -950,18 +950,18 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    .Font = PictureBoxNC.Font
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 19
                     .Width = 36
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Orange
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -973,14 +973,14 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
-                    .Tag = Records(PanelNum).ControlPar_Name
+                    .Font = PictureBoxNC.Font
+                    .Tag = Records(PanelNum).ItemName
                     .Top = TheTop + 20
                     .Left = TheLeft
                     .Height = 25
                     .Width = 42
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.Lavender
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1002,7 +1002,7 @@ Partial Public NotInheritable Class PanelFrm
                         .Top = TheTop - 8
                         .Left = TheLeft + 5
                         PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                        .LabelText = ParValue.LanguageString
+                        .LabelText = ParValue.Name
                         .LabelColor = Color.FromArgb(38, 89, 158)
                         LayoutPanel1(LayPanelNum).Controls.Add(HeadingPanel1(PanelNum))
 
@@ -1024,7 +1024,7 @@ Partial Public NotInheritable Class PanelFrm
                         .Top = TheTop
                         .Left = TheLeft
                         PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                        .LabelText = ParValue.LanguageString
+                        .LabelText = ParValue.Name
                         .LineColor = Color.FromArgb(&HC7, &HD9, &HF1)
                         .LineStyle = Drawing2D.DashStyle.Dot
                         If ParValue.FontStyleBoldOrNot = -1 Then
@@ -1043,7 +1043,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add a checkbok
                 Checkbox1(PanelNum) = New CheckBoxNC()
                 With Checkbox1(PanelNum)
-                    .Font = GetCheckBoxNC().Font
+                    .Font = CheckBoxNC.Font
                     .Top = TheTop
                     ' AutoSize is switched on below, so the 16 by 16 size holds only until the
                     ' check box sizes itself to its text.
@@ -1051,17 +1051,17 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 16
                     .Width = 16
                     PanelModule.ParseLabelCode(Records(PanelNum), ParValue)
-                    .Text = ParValue.LanguageString
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.PassResultColor))
+                    .Text = ParValue.Name
+                    .Tag = Records(PanelNum).ItemName
+                    .ForeColor = Color.FromArgb(AppGlobals.ValueTable(ParValue.ColorIndex))
                     If ParValue.FontStyleBoldOrNot = -1 Then
                         fr = FontStyle.Bold
                     End If
                     .Font = New Font(.Font, fr)
                     .AutoSize = True
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1073,7 +1073,7 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    .Font = GetPictureBoxNC().Font
+                    .Font = PictureBoxNC.Font
                     .Tag = 777
                     .Top = TheTop + 18
                     .Left = TheLeft
@@ -1081,7 +1081,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Width = 29
 
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .BackColor = Color.Cyan
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1092,7 +1092,7 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     ' The button sits below the swatch. The swatch top is 18 and its height is 29,
                     ' which ends at 47 below TheTop; a 5-pixel gap gives 52.
                     .Top = TheTop + 52
@@ -1101,8 +1101,8 @@ Partial Public NotInheritable Class PanelFrm
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 2
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 2
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1118,10 +1118,10 @@ Partial Public NotInheritable Class PanelFrm
                 Picturebox1(PanelNum) = New PictureBoxNC
                 With Picturebox1(PanelNum)
 
-                    If Records(PanelNum).ControlPar_Name = "" Then
+                    If Records(PanelNum).ItemName = "" Then
                         .Tag = 777
                     Else
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     End If
                     .Top = TheTop + 20
                     .Left = TheLeft
@@ -1132,7 +1132,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' 178–198, counted from TheLeft.
                     .Width = TheWidth - 25
                     .Visible = True
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .BackColor = Color.PaleGreen
 
                     LayoutPanel1(LayPanelNum).Controls.Add(Picturebox1(PanelNum))
@@ -1142,15 +1142,15 @@ Partial Public NotInheritable Class PanelFrm
                 Button1(PanelNum) = New ButtonNC
 
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop + 20
                     .Left = TheLeft + TheWidth - 22
                     .Width = 21
                     .Height = 21
                     .Visible = True
                     .Tag = 778
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1169,7 +1169,7 @@ Partial Public NotInheritable Class PanelFrm
 
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -1179,10 +1179,10 @@ Partial Public NotInheritable Class PanelFrm
                     End Select
                     .Height = TheHeight
                     .Width = TheWidth - CBoxWidth
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1190,7 +1190,7 @@ Partial Public NotInheritable Class PanelFrm
                     AddHandler .TextChanged, AddressOf OnComboBoxTextChanged
                     AddHandler .SelectedIndexChanged, AddressOf OnComboBoxLeave
                 End With
-                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).ControlParAnsNum)
+                Call AppHelpers.LoadComboFromIndex(Combobox1(PanelNum), Records(PanelNum).Setting)
 
                 Button1(PanelNum) = New ButtonNC
                 'can remove the variable selection button ...
@@ -1213,9 +1213,9 @@ Partial Public NotInheritable Class PanelFrm
                         Case Else
                             .Tag = 2745
                     End Select
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop + 1
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop + 1
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.Variable_Selection_Button, 1.0, True)
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                     End If
 
@@ -1230,7 +1230,7 @@ Partial Public NotInheritable Class PanelFrm
                 'add an optioncombo
                 Combobox1(PanelNum) = New ComboBoxNC()
                 With Combobox1(PanelNum)
-                    .Font = GetComboBoxNC().Font
+                    .Font = ComboBoxNC.Font
                     .Top = TheTop - DynamicControlVerticalBuffer
                     Select Case TheAddLeft
                         Case Is = 0
@@ -1246,15 +1246,15 @@ Partial Public NotInheritable Class PanelFrm
                     ' name of "4" gives a combo Tag of "5". Me.Tag is an Object, so the addition
                     ' is late-bound.
                     If AppGlobals.TimeStamp = 0 Then
-                        .Tag = Records(PanelNum).ControlPar_Name
+                        .Tag = Records(PanelNum).ItemName
                     Else
-                        Me.Tag = SpecialFunctions.ToDoubleSafe(Records(PanelNum).ControlPar_Name)
+                        Me.Tag = SpecialFunctions.ToDoubleSafe(Records(PanelNum).ItemName)
                         Me.Tag = Me.Tag + 1
                         .Tag = CStr(Me.Tag)
                     End If
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Visible = True
-                    If Records(PanelNum).ControlEnabled = 1 Then
+                    If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
@@ -1265,7 +1265,7 @@ Partial Public NotInheritable Class PanelFrm
                 ' The list index moves up by one only when TimeStamp is exactly 1, but the Tag
                 ' above changes for any TimeStamp other than 0. _optionIndexC is a field, so it
                 ' keeps the last index loaded after this call returns.
-                _optionIndexC = Records(PanelNum).ControlParAnsNum
+                _optionIndexC = Records(PanelNum).Setting
                 If AppGlobals.TimeStamp = 1 Then
                     _optionIndexC += 1
                 End If
@@ -1274,14 +1274,14 @@ Partial Public NotInheritable Class PanelFrm
             Case 46, 47, 50
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     ' Dock is cleared so the Top, Left, Width and Height above take effect.
                     .Dock = DockStyle.None
                     'render the jpg image of the the dynamic button frame
@@ -1298,11 +1298,11 @@ Partial Public NotInheritable Class PanelFrm
 
                     End Select
 
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
+                    Dim ToolTipName As ToolTip = ToolTipMain
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
+                    ToolTipMain = ToolTipName
 
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
 
@@ -1311,24 +1311,24 @@ Partial Public NotInheritable Class PanelFrm
             Case 60
                 Button1(PanelNum) = New ButtonNC
                 With Button1(PanelNum)
-                    .Font = GetButtonNCOne().Font
+                    .Font = ButtonNCOne.Font
                     .Top = TheTop
                     .Left = TheLeft
                     .Width = TheWidth
                     .Height = TheHeight
                     .Visible = True
-                    .Tag = Records(PanelNum).ControlPar_Name
-                    .TabIndex = Records(PanelNum).ControlTabOrderWithinPanel * DynamicControlsTop
+                    .Tag = Records(PanelNum).ItemName
+                    .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     .Dock = DockStyle.None
                     'render the jpg image of the the dynamic button frame
                     .BackColor = Color.Transparent
                     ' Type 60 uses the same histogram image as type 47.
                     .Image = ScreenLayoutHelper.ResizeImage(ImageResources.PlotSetup_Histogram, 1.0, True)
 
-                    Dim ToolTipName As ToolTip = GetToolTipMain()
-                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).ControlOutputGraphType)
-                    SetToolTipMain(ToolTipName)
-                    If Records(PanelNum).ControlEnabled = 1 Then .Enabled = False
+                    Dim ToolTipName As ToolTip = ToolTipMain
+                    ToolTipStyler.SetTipTextSafely(ToolTipName, Button1(PanelNum), Records(PanelNum).Caption)
+                    ToolTipMain = ToolTipName
+                    If Records(PanelNum).IsLocked = 1 Then .Enabled = False
                     LayoutPanel1(LayPanelNum).Controls.Add(Button1(PanelNum))
                     AddHandler .Click, AddressOf OnButton1Click
 
