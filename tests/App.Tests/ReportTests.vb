@@ -1,0 +1,41 @@
+Imports Charting
+Imports PASS_2010
+
+' The report writer's job: a section title, a row of values and a chart picture written through
+' ReportWriter reach the output window's text, the title and the row as its navigation nodes.
+Public Class ReportTests
+
+    <Fact>
+    Public Sub SectionRowAndPictureReachTheOutputWindowAndItsNavigationTree()
+        AppGlobals.AnalysisData.DpiX = 96
+        AppGlobals.ColumnWidth = 1
+        AppGlobals.PageLayoutSettings.ViewMode = 1
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        Dim output As OutputFrm = AppGlobals.ActiveOutputForm
+        Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+
+        Dim layout As PassStructures.PlotLayout
+        ReportWriter.PrepareFramesForUpdate(layout)
+        layout.PageTitle.Title = "Sample Size"
+        ReportWriter.WriteReport(layout)
+        ReportWriter.InvokeLateCall("Power", 0, 0.8, 0, layout)
+        ReportWriter.AppendTextAndReset("Results", 0, layout)
+        ReportWriter.WriteImage(picture, -1, 0.5)
+        ReportWriter.RestoreFramesAfterUpdate()
+
+        Assert.Contains("Power", output.textControl1.Text)
+        Assert.Equal(1, output.NavigationTree.Nodes.Count)
+        Assert.StartsWith("Sample Size", output.NavigationTree.Nodes(0).Text)
+        Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Contains("\picscalex50", IO.File.ReadAllText(saved))
+    End Sub
+
+End Class
