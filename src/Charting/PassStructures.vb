@@ -588,7 +588,7 @@ Namespace Charting
         ''' apart.
         ''' </summary>
         Public Structure GroupEntry
-            Public Color As Int32
+            Public ColorValue As Int32
             Public Channels() As IndexArray
             Public Space As Int32
         End Structure
@@ -796,6 +796,23 @@ Namespace Charting
             Public IsEnabled As Int32
             Public IsLocked As Int32
             Public ColorValues() As Int32
+            Public DefaultValues() As Object
+            Public ValueCount As Int32
+            Public PanelIndex As Int32
+            Public RangeStart As Int32
+            Public RangeEnd As Int32
+            Public ItemName As String
+            Public Setting As Int32
+            Public HasPrefix As Int32
+            Public Editable As Int32
+            Public Changed As Int32
+            Public Kind As Int32
+            Public State As Int32
+            Public Links() As ShortEntry
+            Public LinkCount As Int32
+            Public LinkCapacity As Int32
+            Public PanelHasTextTypeControls As Int32
+            Public DefSize As Int32
         End Structure
 
         Public Structure SampleParams
@@ -1082,6 +1099,36 @@ Namespace Charting
             Public FillStyle As Int32
             Public Transparency As Int32
             Public Palette As Int32
+            Public Groups() As GuideStep
+            Public GroupCount As Int32
+            Public CurrentGroup As Int32
+            Public PreviousStep As Int32
+            Public Completed As Int32
+            Public Loaded As Int32
+            Public PendingAction As Int32
+            Public DefaultBackColor As Color
+            Public FocusBackColor As Color
+        End Structure
+
+        ''' <summary>
+        ''' One step of a panel's Guide Me script, as Evaluator.LoadPanelItems reads it: ItemType is
+        ''' the step kind and ItemValue the field it visits; Rows holds the conditions of kinds 11-14.
+        ''' </summary>
+        Public Structure GuideStep
+            Public ItemType As Int32
+            Public ItemValue As Int32
+            Public PreviousStep As Int32
+            Public RowCount As Int32
+            Public Rows() As GuideCondition
+        End Structure
+
+        Public Structure GuideCondition
+            Public CompareKind As Int32
+            Public Connector As Int32
+            Public ColumnIndex As Int32
+            Public IsText As Int32
+            Public NumericValue As Double
+            Public TextValue As String
         End Structure
 
         Public Structure Captions
@@ -1362,13 +1409,13 @@ Namespace Charting
         Public Structure SubgroupData
             Public Values() As Int32
             Public NumValues As Int32
-            Public NumGroups As Int32
+            Public ColorCount As Int32
             Public Total As Int32
             ''' <summary>
-            ''' Copying a SubgroupData shares both Values and Entries, and through Entries the nested
+            ''' Copying a SubgroupData shares both Values and Colors, and through Colors the nested
             ''' IndexArray arrays as well.
             ''' </summary>
-            Public Entries() As GroupEntry
+            Public Colors() As GroupEntry
             Public Title As String
             Public Style As Int32
         End Structure
@@ -1408,7 +1455,7 @@ Namespace Charting
             Public Covariance As Int32
             Public Spacing As Int32
             Public Rounding As Int32
-            Public Decimals As Int32
+            Public DecimalPlaces As Int32
             Public MaxIterations As Int32
             Public Seed As Int32
             Public Notes As String
@@ -1448,11 +1495,21 @@ Namespace Charting
             Public DefaultColor As Int32
             Public DisplayMode As Int32
             Public AutoRefresh As Int32
+            ''' <summary>
+            ''' The palette's style (0 stripes, 1 and 2 fixed lists, 3-6 colour families, 7 a
+            ''' gradient between the first and last colour, 8 shades, 9 rainbow) and its stripe width.
+            ''' </summary>
+            Public PaletteStyle As Int32
+            Public StripeSettings As StripeOptions
         End Structure
 
         Public Structure LevelRange
             Public Levels As Int32
             Public StartIndex As Int32
+        End Structure
+
+        Public Structure StripeOptions
+            Public StripeWidth As Int32
         End Structure
 
         Public Structure PlotLayout
@@ -1490,6 +1547,7 @@ Namespace Charting
             Public Id As Int32
             Public ColorIndex As Int32
             Public Name As String
+            Public FontStyleBoldOrNot As Int32
         End Structure
 
         Public Structure ModeFlags
