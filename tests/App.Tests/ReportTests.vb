@@ -12,9 +12,9 @@ Public Class ReportTests
         AppGlobals.PageLayoutSettings.ViewMode = 1
         AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
         AppGlobals.LineStructure.Font.Size = 10
-        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        ReportWriter.InitializeOutputFrames()
         Dim output As OutputFrm = AppGlobals.ActiveOutputForm
+        output.ShowOutputFrm()
         Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.png")
         Using bmp As New Drawing.Bitmap(40, 20)
             bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
