@@ -16,7 +16,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' whole sheet, and cut, paste and clear go through the UndoManager so Undo and Redo can
     ''' reverse them.
     ''' </summary>
-    Private Sub EditMenuClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub EditMenuClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Mult_Menu_Cut.Click, Mult_Menu_Copy.Click, Mult_Menu_Paste.Click, Mult_Menu_Delete.Click, MenuItemSix.Click, MenuItemSeven.Click, Mult_Menu_Reset.Click
         If (SpreadSheet.EditMode = True) Then
             Dim MyEditor As GeneralEditor = SpreadSheet.EditingControl
             With MyEditor
@@ -63,7 +63,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     End Sub
 
     'MASTER ROUTINE USED TO DEACTIVATED/ACTIVATE AND SET EDIT MENU ITEMS
-    Private Sub ContextMenuOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles SheetContextMenu.Opening
         'SET THE UNDO MENU ITEM BASED ON THE UNDO MANAGER
         If (SpreadSheet.EditMode = True) Then
             ' The editor offers only Undo, so Redo, Clear and their separator are hidden while a
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class ChiSquareFrm
         End If
     End Sub
 
-    Private Sub ResetSpreadSheet(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ResetSpreadSheet(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonTwo.Click
 
         ' The flag stays False while the sheet is rebuilt, so code that checks it treats the grid
         ' as not loaded.
@@ -112,7 +112,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     End Sub
 
 
-    Private Sub CopyTextToClipboard(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CopyTextToClipboard(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonThree.Click
 
         'WRITE EDIT BOX CLEARED TO CLIPBOARD IN CASE (BUT IS NOT RESTORED SO CTRL Z NOT POSSIBLE)
         If Trim(TextBoxFour.Text) = "" Then Exit Sub

@@ -89,11 +89,11 @@ Partial Public NotInheritable Class ChiSquareFrm
         Me.MainTabs.Refresh()
     End Sub
 
-    Private Sub OnExitClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnExitClick(ByVal d As Object, ByVal e As System.EventArgs) Handles RunButton.Click
         Me.Close()
     End Sub
 
-    Private Sub OnSplitterMoved(ByVal d As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub OnSplitterMoved(ByVal d As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles MainSplitter.SplitterMoved
         ' Ignores splitter moves raised during load, including the one caused by setting
         ' SplitterDistance above.
         If _isLoaded = False Then Return
@@ -137,7 +137,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' IndexC(0) holds the entry count and the entries start at index 1. ID 138 is appended only if
     ''' absent, e.g. length 3 (count 2) becomes length 4 with 138 at index 3 and a count of 3.
     ''' </summary>
-    Private Sub OnAddPageClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddPageClick(ByVal d As Object, ByVal e As System.EventArgs) Handles Btn_AddtoFav.Click
         Dim i As Integer
         Dim iVal As Integer = 0
 
@@ -155,24 +155,24 @@ Partial Public NotInheritable Class ChiSquareFrm
         PanelLayout.InitializeLayout()
     End Sub
 
-    Private Sub OnPageSettingsClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnPageSettingsClick(ByVal d As Object, ByVal e As System.EventArgs) Handles Btn_PDF.Click
         Dim iMode As Integer = 0
         ShellHelper.OpenPath(iMode, StringTable5.GetResourceId(15404))
     End Sub
 
-    Private Sub OnHelpClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnHelpClick(ByVal d As Object, ByVal e As EventArgs) Handles Btn_Help.Click
         LabelFormatter.ApplyLabelTemplate(StringTable5.GetResourceId(15469), 0)
     End Sub
 
-    Private Sub OnDefaultFocusRendererClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnDefaultFocusRendererClick(ByVal d As Object, ByVal e As EventArgs) Handles DataSheet.Enter
         DataSheet.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
 
-    Private Sub OnAlternateFocusRendererClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnAlternateFocusRendererClick(ByVal d As Object, ByVal e As EventArgs) Handles DataSheet.Leave
         DataSheet.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 
-    Private Sub OnEditorNotify(ByVal d As Object, ByVal e As EditorNotifyEventArgs)
+    Private Sub OnEditorNotify(ByVal d As Object, ByVal e As EditorNotifyEventArgs) Handles DataSheet.EditChange
         CopyMenuItem.Enabled = True
     End Sub
 
@@ -180,7 +180,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' Changes in the first grid recalculate the independence test, and the other grids use
     ''' goodness of fit.
     ''' </summary>
-    Private Sub OnSheetViewChanged(ByVal d As Object, ByVal e As SheetViewEventArgs)
+    Private Sub OnSheetViewChanged(ByVal d As Object, ByVal e As SheetViewEventArgs) Handles ActiveSheet.CellChanged
         If _isLoaded = False Then Return
         CalculateChiSquare(CalculationMode.Independence)
     End Sub
@@ -188,7 +188,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' This makes the grid's menu appear in the cell editor. Undo starts disabled until the editor
     ''' reports a change.
     ''' </summary>
-    Private Sub OnEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs) Handles DataSheet.EditModeOn
         Me.DataSheet.EditingControl.ContextMenuStrip = Me.GridContextMenu
         Me.CopyMenuItem.Enabled = False
     End Sub
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' The action depends on the sender's Name. Note that PrintMenuItem cuts, CopyMenuItem undoes
     ''' and PasteMenuItem redoes.
     ''' </summary>
-    Private Sub OnEditMenuItemClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnEditMenuItemClick(ByVal d As Object, ByVal e As System.EventArgs) Handles PrintMenuItem.Click, MenuItemTwo.Click, MenuItemThree.Click, MenuItemFour.Click, CopyMenuItem.Click, PasteMenuItem.Click, MenuItemFive.Click
         Dim GenEditor As FarPoint.Win.Spread.CellType.GeneralEditor
         Dim CCUA As FarPoint.Win.Spread.UndoRedo.ClipboardCutUndoAction
         Dim CPUA As FarPoint.Win.Spread.UndoRedo.ClipboardPasteUndoAction
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class ChiSquareFrm
     ''' While editing, redo, clear and their separator are hidden and CopyMenuItem is relabelled.
     ''' Otherwise undo and redo follow the UndoManager state.
     ''' </summary>
-    Private Sub OnEditMenuOpening(ByVal d As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub OnEditMenuOpening(ByVal d As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles GridContextMenu.Opening
         If Me.DataSheet.EditMode = True Then
             Me.PasteMenuItem.Visible = False
             Me.CopyMenuItem.Text = StringTable5.GetResourceId(15486)
@@ -276,7 +276,7 @@ Partial Public NotInheritable Class ChiSquareFrm
         End If
     End Sub
 
-    Private Sub OnResetClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnResetClick(ByVal d As Object, ByVal e As EventArgs) Handles CalculateButton.Click
         ' Clearing _isLoaded stops the reset and relayout from triggering a recalculation for each
         ' change. One calculation follows at the end.
         _isLoaded = False
@@ -289,7 +289,7 @@ Partial Public NotInheritable Class ChiSquareFrm
         CalculateChiSquare(CalculationMode.Independence)
     End Sub
 
-    Private Sub OnCopyTextClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnCopyTextClick(ByVal d As Object, ByVal e As EventArgs) Handles ButtonOne.Click
         ' Blank results are not copied, so the clipboard keeps its contents.
         If Trim(Me.ResultTextBox.Text) <> "" Then
             My.Computer.Clipboard.Clear()
@@ -297,28 +297,28 @@ Partial Public NotInheritable Class ChiSquareFrm
         End If
     End Sub
 
-    Private Sub OnSecondSpreadDefaultRendererClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnSecondSpreadDefaultRendererClick(ByVal d As Object, ByVal e As EventArgs) Handles SpreadSheet.Enter
         SpreadSheet.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
 
-    Private Sub OnSecondSpreadAlternateRendererClick(ByVal d As Object, ByVal e As EventArgs)
+    Private Sub OnSecondSpreadAlternateRendererClick(ByVal d As Object, ByVal e As EventArgs) Handles SpreadSheet.Leave
         SpreadSheet.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 
-    Private Sub OnSecondEditorNotify(ByVal d As Object, ByVal e As EditorNotifyEventArgs)
+    Private Sub OnSecondEditorNotify(ByVal d As Object, ByVal e As EditorNotifyEventArgs) Handles SpreadSheet.EditChange
         MenuItemSix.Enabled = True
     End Sub
 
-    Private Sub OnSecondSheetViewChanged(ByVal d As Object, ByVal e As SheetViewEventArgs)
+    Private Sub OnSecondSheetViewChanged(ByVal d As Object, ByVal e As SheetViewEventArgs) Handles SheetView.CellChanged
         If _isLoaded = False Then Return
         CalculateChiSquare(CalculationMode.GoodnessOfFit)
     End Sub
-    Private Sub OnSecondEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnSecondEditModeStarted(ByVal d As Object, ByVal e As System.EventArgs) Handles SpreadSheet.EditModeOn
         SpreadSheet.EditingControl.ContextMenuStrip = SheetContextMenu
         MenuItemSix.Enabled = False
     End Sub
 
-    Private Sub OnThirdSheetViewChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnThirdSheetViewChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox.ValueChanged
         If _isLoaded = False Then Return
         CalculateChiSquare(CalculationMode.GoodnessOfFit)
     End Sub

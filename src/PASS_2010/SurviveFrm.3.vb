@@ -66,11 +66,11 @@ Partial Public NotInheritable Class SurviveFrm
         End With
     End Sub
 
-    Private Sub HandleCloseClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleCloseClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ActionButton.Click
         Close()
     End Sub
 
-    Private Sub HandleAddEntry(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleAddEntry(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SubmitButton.Click
         Dim FoundFrm As Integer, I As Integer
 
         FoundFrm = 0
@@ -91,18 +91,18 @@ Partial Public NotInheritable Class SurviveFrm
         End If
     End Sub
 
-    Private Sub HandleLoadLabel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleLoadLabel(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Dim index As Integer = 0
         Dim path As String = ""
         ShellHelper.OpenPath(index, path)
     End Sub
 
-    Private Sub HandleShowText(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleShowText(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         Dim s As String = ""
         LabelFormatter.ApplyLabelTemplate(s, 0)
     End Sub
 
-    Private Sub HandleSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub HandleSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles MainSplitter.SplitterMoved
         If _isRefreshing Then
             ' The splitter distance is capped at _minSplitDistance and then stored in
             ' _activeTabIndex. Resize reuses that value.
@@ -269,12 +269,76 @@ Partial Public NotInheritable Class SurviveFrm
         End If
     End Function
 
-    Private Sub HandlePresetOneClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    ''' <summary>
+    ''' Recalculates the other boxes from the one typed into. On the survival page group 1's hazard
+    ''' is the reference: a group value gives that group's hazard (S = exp(-H * T0), M = 1 - S,
+    ''' MST = ln 2 / H), a ratio gives group 2's hazard, and every other box is rewritten from the
+    ''' two hazards. On the cost page the sub-period rate is the main rate over NumUnits and the
+    ''' proportions are converted with ComputeUnitRate. Boxes written here, or by LoadPreset while
+    ''' Recalc is set, are not read back; an entry that is not a number, or out of its range, leaves
+    ''' the other boxes as they are.
+    ''' </summary>
+    Private Sub HandleValueTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If _state.Recalc Then Exit Sub
+        Dim d As Integer = Array.IndexOf(_textBoxes, sender)
+        If d < 0 Then Exit Sub
+        Dim v As Double = ParseBoxValue(d)
+        If v <= 0.0# Then Exit Sub
+
+        With _state
+            Select Case d
+                Case 3 : .T0 = v
+                Case 0 : .H1 = v
+                Case 4 : .H2 = v
+                Case 1, 11
+                    If v >= 1.0# Then Exit Sub
+                    If d = 11 Then v = 1.0# - v
+                    .H1 = -Math.Log(v) / .T0
+                Case 6, 12
+                    If v >= 1.0# Then Exit Sub
+                    If d = 12 Then v = 1.0# - v
+                    .H2 = -Math.Log(v) / .T0
+                Case 2 : .H1 = Math.Log(2.0#) / v
+                Case 5 : .H2 = Math.Log(2.0#) / v
+                Case 7, 10 : .H2 = .H1 / v
+                Case 8, 9 : .H2 = .H1 * v
+                Case 13 : .NumUnits = v
+                Case 14 : .RateMain = v
+                Case 15 : .RateMain = v * .NumUnits
+                Case 16 : .PropMain = v
+                Case 17 : .PropMain = ComputeUnitRate(1.0# / .NumUnits, v)
+            End Select
+
+            .S1 = Math.Exp(-.H1 * .T0)
+            .S2 = Math.Exp(-.H2 * .T0)
+            .M1 = 1.0# - .S1
+            .M2 = 1.0# - .S2
+            .MST1 = Math.Log(2.0#) / .H1
+            .MST2 = Math.Log(2.0#) / .H2
+            .HR12 = .H1 / .H2
+            .HR21 = .H2 / .H1
+            .MR12 = .MST1 / .MST2
+            .MR21 = .MST2 / .MST1
+            .RateSub = .RateMain / .NumUnits
+            .PropSub = ComputeUnitRate(.NumUnits, .PropMain)
+
+            ' Same box mapping as LoadPreset; the box typed into keeps its text.
+            Dim values() As Double = {.H1, .S1, .MST1, .T0, .H2, .MST2, .S2, .HR12, .HR21, .MR12, .MR21, .M1, .M2, _
+                                      .NumUnits, .RateMain, .RateSub, .PropMain, .PropSub}
+            .Recalc = True
+            For i As Integer = 0 To 17
+                If i <> d Then _textBoxes(i).Text = CStr(values(i))
+            Next i
+            .Recalc = False
+        End With
+    End Sub
+
+    Private Sub HandlePresetOneClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BackButton.Click
         LoadPreset(1) 'Initialize all values to starting values.
 
     End Sub
 
-    Private Sub HandlePresetTwoClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandlePresetTwoClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles NextButton.Click
         LoadPreset(2) 'Initialize all values to starting values.
 
 
