@@ -61,7 +61,7 @@ Partial Public NotInheritable Class Means2SmFrm
         If DataSpread.Focus() Then : End If
     End Sub
 
-    Private Sub HandleExitClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleExitClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ConfirmButton.Click
         Close()
     End Sub
 
@@ -82,7 +82,7 @@ Partial Public NotInheritable Class Means2SmFrm
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub RecordRecentKey(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub RecordRecentKey(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OrangeButtonThree.Click
         Dim bPstnFnd As Integer = 0
         ' Element 0 holds the entry count, so the search starts at 1. For example, {1, 12} becomes
         ' {2, 12, 75}.
@@ -96,39 +96,39 @@ Partial Public NotInheritable Class Means2SmFrm
             AppGlobals.IndexC(AppGlobals.IndexC.Length - 1) = 75 : AppGlobals.IndexC(0) += 1 : PanelLayout.InitializeLayout() : End If
     End Sub
 
-    Private Sub HandleLookupItem(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleLookupItem(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OrangeButtonOne.Click
         Call ShellHelper.OpenPath(0, StringTable5.GetResourceId(80298))
     End Sub
 
-    Private Sub HandleMessageAction(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleMessageAction(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OrangeButtonTwo.Click
         LabelFormatter.ApplyLabelTemplate(StringTable5.GetResourceId(80281), 0)
     End Sub
 
-    Private Sub HandleFocusRendererOn(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleFocusRendererOn(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DataSpread.Enter
         DataSpread.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
 
-    Private Sub HandleFocusRendererOff(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleFocusRendererOff(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DataSpread.Leave
         DataSpread.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 #End Region
 #Region "MEANS2SMFRM vb"
-    Private Sub HandleEditorNotify(ByVal eventSender As System.Object, ByVal eventArgs As FarPoint.Win.Spread.EditorNotifyEventArgs)
+    Private Sub HandleEditorNotify(ByVal eventSender As System.Object, ByVal eventArgs As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles DataSpread.EditChange
         FileMenuItem.Enabled = True
     End Sub
 
-    Private Sub HandleSheetViewChanged(ByVal eventSender As System.Object, ByVal eventArgs As FarPoint.Win.Spread.SheetViewEventArgs)
+    Private Sub HandleSheetViewChanged(ByVal eventSender As System.Object, ByVal eventArgs As FarPoint.Win.Spread.SheetViewEventArgs) Handles DataSheetView.CellChanged
         ' ComputeStatistics runs only while _isLoaded is True. Load and reset keep it False while
         ' they rebuild the sheet, so sheet changes made during setup don't trigger a recompute.
         If _isLoaded Then Call ComputeStatistics()
     End Sub
 
-    Private Sub HandleEditingStarted(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleEditingStarted(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DataSpread.EditModeOn
         DataSpread.EditingControl.ContextMenuStrip = RowContextMenu
         FileMenuItem.Enabled = False
     End Sub
 
-    Private Sub HandleEditMenuClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleEditMenuClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FileMenuItem.Click, EditMenuItem.Click, ViewMenuItem.Click, PrintMenuItem.Click, ExportMenuItem.Click, HelpMenuItem.Click, ExitMenuItem.Click
         ' In edit mode the commands act on the text in the cell editor, not on grid cells. Exit
         ' Sub keeps the grid-level actions below from also running.
         If DataSpread.EditMode = True Then
@@ -163,7 +163,7 @@ Partial Public NotInheritable Class Means2SmFrm
         End Select
     End Sub
 
-    Private Sub HandleMenuOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub HandleMenuOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles RowContextMenu.Opening
         ' In edit mode only editor commands apply, so redo, clear and their separator are hidden,
         ' and the undo item takes the editor caption.
         If DataSpread.EditMode Then
@@ -188,7 +188,7 @@ Partial Public NotInheritable Class Means2SmFrm
     End Sub
 #End Region
 
-    Private Sub HandleResetClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleResetClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton.Click
         ' _isLoaded is cleared first so that Reset and ConfigureSheet below do not recompute.
         ' Statistics are computed once at the end, after _isLoaded is set again.
         _isLoaded = False : RemarkTextBox.Text = "" : NameTextBox.Text = "" : CodeTextBox.Text = ""
@@ -198,21 +198,21 @@ Partial Public NotInheritable Class Means2SmFrm
         _isLoaded = True : Call ComputeStatistics()
     End Sub
 
-    Private Sub HandleCopyFirstValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleCopyFirstValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SaveButton.Click
         ' A blank or whitespace-only box leaves the clipboard untouched. Otherwise the trimmed
         ' text replaces whatever the clipboard held.
         If Trim(NameTextBox.Text) <> "" Then My.Computer.Clipboard.Clear() : My.Computer.Clipboard.SetText(Trim(NameTextBox.Text))
     End Sub
 
-    Private Sub HandleCopySecondValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleCopySecondValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonSecond.Click
         If Trim(RemarkTextBox.Text) <> "" Then My.Computer.Clipboard.Clear() : My.Computer.Clipboard.SetText(Trim(RemarkTextBox.Text))
     End Sub
 
-    Private Sub HandleCopyThirdValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleCopyThirdValue(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonFirst.Click
         If Trim(CodeTextBox.Text) <> "" Then My.Computer.Clipboard.Clear() : My.Computer.Clipboard.SetText(Trim(CodeTextBox.Text))
     End Sub
 
-    Private Sub HandleCopySpreadClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleCopySpreadClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ClickMenuItem.Click
         If Spread.EditMode = True Then
             Dim cEdit As FarPoint.Win.Spread.CellType.GeneralEditor = Spread.EditingControl
             cEdit.Copy()

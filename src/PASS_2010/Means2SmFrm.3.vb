@@ -168,7 +168,7 @@ Partial Public Class Means2SmFrm
     ''' The grid precision is stored before the whole grid is recomputed, so every cell uses the new
     ''' setting.
     ''' </summary>
-    Private Sub OnPrecisionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPrecisionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinBoxSecond.ValueChanged
         AppGlobals.DefaultTwoAlt = Convert.ToInt32(SpinBoxSecond.Value)
         ComputeStatistics()
     End Sub
@@ -176,12 +176,12 @@ Partial Public Class Means2SmFrm
     ''' <summary>
     ''' This precision applies only to the three summary boxes.
     ''' </summary>
-    Private Sub OnDecimalsChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnDecimalsChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinBoxFirst.ValueChanged
         AppGlobals.DefaultSix = Convert.ToInt32(SpinBoxFirst.Value)
         ComputeStatistics()
     End Sub
 
-    Private Sub OnColumnWidthChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnColumnWidthChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinBoxThird.ValueChanged
         Dim colix As Integer
         Dim count As Integer
 

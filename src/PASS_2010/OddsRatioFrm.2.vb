@@ -59,7 +59,7 @@ Partial Public Class OddsRatioFrm
         Charting.PanelLayout.IndexVisiblePanels()
 
     End Sub
-    Private Sub OnCloseClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnCloseClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.Click
         Me.Close()
     End Sub
 
@@ -186,7 +186,7 @@ Partial Public Class OddsRatioFrm
     ''' _isPropMode stays True until labels and results are refreshed, so events raised during that
     ''' refresh are ignored.
     ''' </summary>
-    Private Sub OnRadioChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRadioChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles FirstRadioButton.CheckedChanged, SecondRadioButton.CheckedChanged, ThirdRadioButton.CheckedChanged
 
         If _isPropMode = False Then
             Dim button = CType(sender, RadioButton)
@@ -211,7 +211,7 @@ Partial Public Class OddsRatioFrm
 
     End Sub
 
-    Private Sub OnCheckedRefresh(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCheckedRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondTextBox.TextChanged, ValueTextBox.TextChanged
 
         ' While a radio change is being handled, skip this, because OnRadioChecked already calls
         ' Calculate2.
@@ -220,7 +220,7 @@ Partial Public Class OddsRatioFrm
         End If
 
     End Sub
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Call ApplyTextBoxes(True)
     End Sub
     Private Sub ApplyRowLabels()

@@ -117,7 +117,7 @@ Partial Public NotInheritable Class OddsRatioFrm
 #Region "Handlers"
 
     Private Sub RadioButtonChecked(ByVal sender As System.Object, _
-                                            ByVal e As System.EventArgs)
+                                            ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, RadioButton4.CheckedChanged, RadioButton5.CheckedChanged, RadioButton6.CheckedChanged, RadioButton7.CheckedChanged, RadioButton8.CheckedChanged, RadioButton9.CheckedChanged
         ' Skips events raised while this form is itself changing labels or values.
         If _isPropMode Then Exit Sub
         Dim RadioButton As RadioButton
@@ -158,11 +158,11 @@ Partial Public NotInheritable Class OddsRatioFrm
             _isPropMode = False
         End If
     End Sub
-    Private Sub OnSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged, TextBox4.TextChanged
         If _isPropMode Then Exit Sub
         Calculate()
     End Sub
-    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ApplyTextBoxes(False)
     End Sub
 

@@ -13,8 +13,8 @@ Partial Public NotInheritable Class ProbCalcFrm
 
             If Charting.AppGlobals.AnalysisData.ScalingActive Then
                 Charting.ScreenLayoutHelper.ScaleForm(Me)
-                _btnHelp.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnHelp.Image, 1, True)
-                _btnPdf.Image = Charting.ScreenLayoutHelper.ResizeImage(_btnPdf.Image, 1, True)
+                ButtonOrange_Help.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonOrange_Help.Image, 1, True)
+                ButtonOrange_HelpPDF.Image = Charting.ScreenLayoutHelper.ResizeImage(ButtonOrange_HelpPDF.Image, 1, True)
             End If
 
             ' This shrink to 90% applies whether or not scaling is on, and would compound on each
@@ -33,12 +33,12 @@ Partial Public NotInheritable Class ProbCalcFrm
             Me.MaximumSize = New Size(Me.Width, Me.Height)
             ' Undocked first, because a docked panel's size is set by its parent and the explicit
             ' size would not hold.
-            _panelResize.Dock = DockStyle.None
-            _panelResize.Size = _backPanel.Size
+            PanelNC1.Dock = DockStyle.None
+            PanelNC1.Size = _backPanel.Size
             ' Centres the footer, e.g. back 700 and footer 500 give a border width of 100.
             SecondaryBorderPanel.Width = CInt((_backPanel.Width - FooterPanel.Width) / 2)
 
-            Charting.ToolTipStyler.ConfigureToolTip(_toolTip, Me)
+            Charting.ToolTipStyler.ConfigureToolTip(ToolTipNC1, Me)
 
             _isLoaded = True
         End If
@@ -63,7 +63,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 
     End Sub
 
-    Private Sub Btn_Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Btn_Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton.Click
         Me.Close()
     End Sub
 

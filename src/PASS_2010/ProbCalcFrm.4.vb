@@ -272,7 +272,7 @@ Partial Public NotInheritable Class ProbCalcFrm
 	''' IndexC(0) holds the number of entries, and 72 marks this calculator. It is added only if not
 	''' already listed, and only then is the layout rebuilt.
 	''' </summary>
-	Private Sub OnAddEntryClick(sender As Object, e As EventArgs)
+	Private Sub OnAddEntryClick(sender As Object, e As EventArgs) Handles OrangeButton.Click
 		Dim IsIn As Integer = 0
 		For i As Integer = 1 To UBound(AppGlobals.IndexC)
 			If AppGlobals.IndexC(i) = 72 Then
@@ -288,13 +288,13 @@ Partial Public NotInheritable Class ProbCalcFrm
 		End If
 	End Sub
 
-	Private Sub OnLookupClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnLookupClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOrange_HelpPDF.Click
 		Dim i As Integer = 0
 		Dim ProbCalcTxt As String = StringTable5.GetResourceId(268341)
 		ShellHelper.OpenPath(i, ProbCalcTxt)
 	End Sub
 
-	Private Sub OnShowMessageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnShowMessageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOrange_Help.Click
 		Dim MessageTxt As String = StringTable5.GetResourceId(268512)
 		LabelFormatter.ApplyLabelTemplate(MessageTxt, 0)
 	End Sub
