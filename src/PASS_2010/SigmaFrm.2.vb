@@ -92,7 +92,7 @@ Partial Public NotInheritable Class SigmaFrm
         Me.Close()
     End Sub
 
-    Private Sub OnSplitterMoved(sender As Object, e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub OnSplitterMoved(sender As Object, e As System.Windows.Forms.SplitterEventArgs) Handles MainSplitter.SplitterMoved
         If _isSilent Then
             ' The panel may be narrowed but never widened past the distance captured at load.
             If MainSplitter.SplitterDistance > _baseSplitterDistance Then
@@ -126,7 +126,7 @@ Partial Public NotInheritable Class SigmaFrm
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub RegisterUsage(eventSender As Object, eventArgs As System.EventArgs)
+    Private Sub RegisterUsage(eventSender As Object, eventArgs As System.EventArgs) Handles PrimaryButton.Click
         Dim iIndex As Integer = 0
         Dim i As Integer
         ' Element 0 holds the count, so the search starts at 1; an id already present is never
@@ -147,11 +147,11 @@ Partial Public NotInheritable Class SigmaFrm
         End If
     End Sub
 
-    Private Sub OnShowInfo(eventSender As Object, eventArgs As System.EventArgs)
+    Private Sub OnShowInfo(eventSender As Object, eventArgs As System.EventArgs) Handles SecondaryButton.Click
         ShellHelper.OpenPath(0, StringTable5.GetResourceId(136390))
     End Sub
 
-    Private Sub OnShowHelp(eventSender As Object, eventArgs As System.EventArgs)
+    Private Sub OnShowHelp(eventSender As Object, eventArgs As System.EventArgs) Handles TertiaryButton.Click
         LabelFormatter.ApplyLabelTemplate(StringTable5.GetResourceId(295864), 0)
     End Sub
 

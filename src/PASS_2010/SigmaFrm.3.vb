@@ -58,7 +58,7 @@ Partial Public NotInheritable Class SigmaFrm
 
 
     '--------------------------------------------------------------------------------------
-    Private Sub frmpass11_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmpass11_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
         ' While _isBusy is True, handlers that check it skip their work, so grid setup raises no
         ' recalculation.
@@ -106,7 +106,7 @@ Partial Public NotInheritable Class SigmaFrm
 #Region "Other Stuff"
 
     '---------------------------------------------------------------------------------------------
-    Private Sub optLevCombo1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optLevCombo1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DetailTextBox.TextChanged, EntryTextBox.TextChanged
         ' This recalculates only while _isSilent is True.
         If _isSilent = False Then Exit Sub
 
@@ -114,7 +114,7 @@ Partial Public NotInheritable Class SigmaFrm
     End Sub
 
     '----------------------------------------------------------------------------------------------
-    Private Sub optLevCombo2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optLevCombo2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextBoxNc3.TextChanged, TextBoxNc2.TextChanged
         ' This needs _isSilent True and _isBusy False, so it does nothing during form load or the
         ' cmb2 refill.
         If Not (_isSilent And Not _isBusy) Then Exit Sub
@@ -148,7 +148,7 @@ Partial Public NotInheritable Class SigmaFrm
 
     End Sub
 
-    Private Sub Combo2_Changed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo2_Changed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextBoxNc5.TextChanged, TextBoxNc4.TextChanged, TextBoxNc7.TextChanged, TextBoxNc6.TextChanged
         If _isSilent = False Then Exit Sub
 
         Call RunCalculation(CalcMode.Help)
@@ -193,20 +193,20 @@ Partial Public NotInheritable Class SigmaFrm
 
 #Region "Sigma"
     '------------------------------------------------------------------------------
-    Private Sub xtxtUserID_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub xtxtUserID_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged, TextBox3.TextChanged
         If _isSilent = False Then Exit Sub
 
         Call RunCalculation(CalcMode.Notes)
     End Sub
 
     '-------------------------------------------
-    Private Sub xtxtPassword_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub xtxtPassword_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.TextChanged, TextBox6.TextChanged, TextBox7.TextChanged
         If _isSilent = False Then Exit Sub
 
         Call RunCalculation(CalcMode.Output)
     End Sub
 
-    Private Sub optLevSigmaCmb_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub optLevSigmaCmb_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles PathTextBox.TextChanged, ReferenceTextBox.TextChanged, ValueTextBox.TextChanged
         If _isSilent = False Then Exit Sub
 
         Call RunCalculation(CalcMode.Report)

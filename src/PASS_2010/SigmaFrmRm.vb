@@ -54,7 +54,7 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
 
             Case CalcMode.Input
-                SearchTextBox.Text = ""
+                SearchTextBox2.Text = ""
                 If IsNumeric(EntryTextBox.Text) Then
                     n = EntryTextBox.Text
                     If n > 0 Then
@@ -63,7 +63,7 @@ Partial Public NotInheritable Class SigmaFrm
                             If se >= 0 Then
                                 ' With SE = 2 and n = 25, SD = 2 × 5 = 10.
                                 sd = se * Math.Sqrt(n)
-                                SearchTextBox.Text = sd
+                                SearchTextBox2.Text = sd
                             End If
                         End If
                     End If
@@ -226,21 +226,21 @@ Partial Public NotInheritable Class SigmaFrm
 
     End Sub
 
-    Private Sub EnableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EnableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataSpread.Enter
         DataSpread.FocusRenderer = SpreadDefaults.EnhancedFocusRenderer
     End Sub
-    Private Sub DisableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DisableFocusRenderer(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataSpread.Leave
         DataSpread.FocusRenderer = SpreadDefaults.SolidFocusRenderer
     End Sub
 
-    Private Sub HandleEditorNotify(ByVal sender As Object, ByVal e As EditorNotifyEventArgs)
+    Private Sub HandleEditorNotify(ByVal sender As Object, ByVal e As EditorNotifyEventArgs) Handles DataSpread.EditChange
         PrintMenuItem.Enabled = True
     End Sub
-    Private Sub HandleSheetViewChanged(ByVal sender As Object, ByVal e As SheetViewEventArgs)
+    Private Sub HandleSheetViewChanged(ByVal sender As Object, ByVal e As SheetViewEventArgs) Handles DataSheet.CellChanged
         ' Recalculates the grid estimate only while _isSilent is set and _isBusy is not.
         If _isSilent And Not _isBusy Then RunCalculation(CalcMode.Full)
     End Sub
-    Private Sub HandleEditModeStarted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleEditModeStarted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataSpread.EditModeOn
         ' The cell editor gets the grid's menu so these edit commands also work while typing.
         DataSpread.EditingControl.ContextMenuStrip = GridContextMenu
         PrintMenuItem.Enabled = False
