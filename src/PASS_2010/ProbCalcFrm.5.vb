@@ -16,7 +16,7 @@ Partial Public Class ProbCalcFrm
         Dim tstring As String
         Dim tstuff() As String
         Dim tnum As Integer
-        Dim myAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly
+        Dim myAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim tstream As Stream = myAsm.GetManifestResourceStream("PASSNCSSManual_PASS_2008.ProbCalcParms.txt")
         ReDim tstuff(0)
         If Not tstream Is Nothing Then

@@ -1,0 +1,119 @@
+Imports Charting
+
+' The tool calculators, opened as the Tools menu opens them (shown, so their Load sets them up) and driven
+' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
+Public Class ToolTests
+
+    ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
+    <Fact>
+    Public Sub ProbabilityCalculatorGivesTheNormalCdf()
+        AppGlobals.ProbIndex = 8
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "0"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC6.Text = "1.96"
+            Assert.Equal(1.96, CDbl(f.InputTextBox.Text), 10)
+            Assert.Equal(0.9750021048517795, CDbl(f.ValueTextBox.Text), 9)
+            Assert.Equal(0.0249978951482205, CDbl(f.DescriptionTextBox.Text), 9)
+            ' A standard deviation that is not positive leaves the results blank.
+            f.TextBoxNC10.Text = "0"
+            Assert.Equal("", f.ValueTextBox.Text)
+        End Using
+    End Sub
+
+    ' Percentile method: 2.5th percentile 0 and 97.5th 3.92 give SD = 3.92 / (2 * 1.959963984540054).
+    <Fact>
+    Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.TextBoxNc5.Text = "2.5"
+            f.TextBoxNc4.Text = "0"
+            f.TextBoxNc7.Text = "97.5"
+            f.TextBoxNc6.Text = "3.92"
+            Assert.Equal(3.92 / (2 * 1.959963984540054), CDbl(f.TextBox1.Text), 6)
+            ' A percentile outside 0 to 100 leaves the estimate blank.
+            f.TextBoxNc5.Text = "150"
+            Assert.Equal("", f.TextBox1.Text)
+        End Using
+    End Sub
+
+    ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
+    ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
+    <Fact>
+    Public Sub MeansTableGivesTheSdsOfRowsColumnsAndResiduals()
+        ' The number formats are hidden texts the program sets at its start; a plain one stands in here.
+        For i As Integer = 0 To 16
+            AppGlobals.LabelsB(i) = "0.000000"
+        Next
+        Using f As New PASS_2010.Means2SmFrm
+            f.Show()
+            StatTransferBridge.SetCellValue(f.DataSheetView, 1, 1, 1)
+            StatTransferBridge.SetCellValue(f.DataSheetView, 1, 2, 3)
+            StatTransferBridge.SetCellValue(f.DataSheetView, 2, 1, 5)
+            StatTransferBridge.SetCellValue(f.DataSheetView, 2, 2, 9)
+            Assert.Equal(2.5, CDbl(f.NameTextBox.Text), 6)
+            Assert.Equal(1.5, CDbl(f.RemarkTextBox.Text), 6)
+            Assert.Equal(0.5, CDbl(f.CodeTextBox.Text), 6)
+        End Using
+    End Sub
+
+    ' Proportions 0.2 and 0.5: odds 0.25 and 1, odds ratio 4 (the box shows it in the form's hidden number
+    ' format, so the value the form computed is read from the field it shows).
+    <Fact>
+    Public Sub OddsRatioFromTwoProportions()
+        Using f As New PASS_2010.OddsRatioFrm
+            f.Show()
+            f.ThirdRadioButton.Checked = True
+            f.SecondTextBox.Text = "0.2"
+            f.ValueTextBox.Text = "0.5"
+            Assert.Equal(4.0, OddsRatioField(f, "_oddsRatio"), 10)
+            Assert.Equal(0.25, OddsRatioField(f, "_oddsOne"), 10)
+            ' A proportion of 1 or more is missing, and so is the odds ratio: its box is blank.
+            f.SecondTextBox.Text = "1.5"
+            Assert.Equal(-1.7E+308, OddsRatioField(f, "_oddsRatio"))
+            Assert.Equal("", f.InputTextBox.Text)
+        End Using
+    End Sub
+
+    Private Shared Function OddsRatioField(ByVal f As PASS_2010.OddsRatioFrm, ByVal name As String) As Double
+        Return CDbl(GetType(PASS_2010.OddsRatioFrm).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+    End Function
+
+    ' 2x2 table 10 20 / 30 40: expected 12 18 / 28 42, chi-square 0.7936508 on 1 df, p = 0.3729985,
+    ' phi = sqrt(0.7936508 / 100).
+    <Fact>
+    Public Sub ChiSquareTestOfATwoByTwoTable()
+        Using f As New PASS_2010.ChiSquareFrm
+            f.Show()
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 1, 1, 10)
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 1, 2, 20)
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 1, 30)
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 2, 40)
+            Assert.Equal("1", f.ExpectedTextBox.Text)
+            Assert.Equal(0.3729985, CDbl(f.SampleTextBox.Text), 6)
+            Assert.Equal(Math.Sqrt(0.7936507936507936 / 100), CDbl(f.ResultTextBox.Text), 9)
+            ' Counts that are not numbers leave a table of one row, which has no test: the results are blank.
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 1, "x")
+            StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 2, "x")
+            Assert.Equal("", f.SampleTextBox.Text)
+        End Using
+    End Sub
+
+    ' Survival 0.8 at T0 = 1: hazard -ln 0.8, median survival ln 2 / hazard, mortality 0.2.
+    <Fact>
+    Public Sub SurvivalConverterTurnsASurvivalProportionIntoHazardAndMedian()
+        Using f As New PASS_2010.SurviveFrm
+            f.Show()
+            f.CodeTextBox.Text = "0.8"
+            Dim hazard As Double = -Math.Log(0.8)
+            Assert.Equal(hazard, CDbl(f.FilterTextBox.Text), 12)
+            Assert.Equal(Math.Log(2) / hazard, CDbl(f.ValueTextBox.Text), 12)
+            Assert.Equal(0.2, CDbl(f.UserTextBox.Text), 12)
+            ' A value that is not a number changes nothing.
+            f.CodeTextBox.Text = "abc"
+            Assert.Equal(hazard, CDbl(f.FilterTextBox.Text), 12)
+        End Using
+    End Sub
+
+End Class
