@@ -303,12 +303,21 @@ Partial Class ColorChooserFrm
         Me.SwatchBox15 = New Controls.PictureBoxNC()
         Me.SwatchBox16 = New Controls.PictureBoxNC()
         Me.SwatchBox17 = New Controls.PictureBoxNC()
+        Me.newColor = New PictureBoxNC()
+        Me.okButton = New ButtonNC()
         Me.Label4 = New LabelNC()
         Me.TabControl1 = New TabControlNC()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip()
         Me.Panel2 = New PanelNC()
         Me.ListBoxNamedColors = New ListBoxColors()
         Me.SuspendLayout()
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.Dock = DockStyle.Fill
+        Me.Controls.Add(Me.TabControl1)
+        Me.ListBoxNamedColors.Name = "ListBoxNamedColors"
+        Me.ListBoxNamedColors.Location = New System.Drawing.Point(6, 6)
+        Me.ListBoxNamedColors.Size = New System.Drawing.Size(300, 400)
+        Me.TabPage3.Controls.Add(Me.ListBoxNamedColors)
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.AutoScroll = True
         Me.TabControl1.TabPages.Add(Me.TabPage1)
@@ -318,13 +327,6 @@ Partial Class ColorChooserFrm
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.AutoScroll = True
         Me.TabControl1.TabPages.Add(Me.TabPage3)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.Dock = DockStyle.Fill
-        Me.Controls.Add(Me.TabControl1)
-        Me.ListBoxNamedColors.Name = "ListBoxNamedColors"
-        Me.ListBoxNamedColors.Location = New System.Drawing.Point(6, 6)
-        Me.ListBoxNamedColors.Size = New System.Drawing.Size(300, 400)
-        Me.TabPage3.Controls.Add(Me.ListBoxNamedColors)
         PlaceControl(Me.GradientBox, "GradientBox", Me.TabPage1, 6, 24, 22, 22)
         PlaceControl(Me.RedSliderBox, "RedSliderBox", Me.TabPage1, 34, 24, 22, 22)
         PlaceControl(Me.BlueSliderBox, "BlueSliderBox", Me.TabPage1, 62, 24, 22, 22)
@@ -485,8 +487,10 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 6, 1070, 80, 24)
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.TabPage2, 92, 1070, 170, 20)
         PlaceControl(Me.ResetButton, "ResetButton", Me.TabPage2, 268, 1070, 100, 26)
-        PlaceControl(Me.Label4, "Label4", Me.TabPage2, 374, 1070, 170, 20)
-        PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 6, 1102, 170, 24)
+        PlaceControl(Me.newColor, "newColor", Me.TabPage2, 6, 1102, 200, 150)
+        PlaceControl(Me.okButton, "okButton", Me.TabPage2, 212, 1102, 100, 26)
+        PlaceControl(Me.Label4, "Label4", Me.TabPage2, 318, 1102, 170, 20)
+        PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 6, 1258, 170, 24)
         Me.ClientSize = New System.Drawing.Size(600, 520)
         Me.Name = "ColorChooserFrm"
         Me.ResumeLayout(False)

@@ -2370,9 +2370,13 @@ Partial Class HistogramFrm
         Me.SpinBox3 = New Controls.SpinBoxNC()
         Me.ButtonPdf = New Controls.ButtonOrange()
         Me.ButtonHelp = New Controls.ButtonOrange()
+        Me.panel50 = New Global.Controls.PanelNC()
         Me._btnOrange1 = New Global.Controls.ButtonOrange()
         Me.Label2 = New Global.Controls.LabelNC()
         Me.ComboBox5 = New Global.Controls.ComboBoxNC()
+        Me.panel11 = New Global.Controls.PanelNC()
+        Me.panel1 = New Controls.PanelNC()
+        Me.panel7 = New PanelNC()
         Me.TabButton_16 = New Controls.ButtonOrange()
         Me.TabButton_14 = New Controls.ButtonOrange()
         Me.TabButton_15 = New Controls.ButtonOrange()
@@ -2497,8 +2501,12 @@ Partial Class HistogramFrm
         Me.SuspendLayout()
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
+        Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        Me.BlueBorderPanel2.Name = "BlueBorderPanel2"
+        Me.BlueBorderPanel2.Dock = DockStyle.Fill
+        Me.MainSplitter.Panel1.Controls.Add(Me.BlueBorderPanel2)
         Me.NcPanel1.Name = "NcPanel1"
         Me.NcPanel1.Dock = DockStyle.Left
         Me.NcPanel1.Width = 150
@@ -2506,14 +2514,6 @@ Partial Class HistogramFrm
         Me.MainTabControl.Name = "MainTabControl"
         Me.MainTabControl.Visible = False
         Me.Controls.Add(Me.MainTabControl)
-        Me.BlueBorderPanel2.Name = "BlueBorderPanel2"
-        Me.BlueBorderPanel2.Dock = DockStyle.Fill
-        Me.MainSplitter.Panel1.Controls.Add(Me.BlueBorderPanel2)
-        Me.PictureBox52.Name = "PictureBox52"
-        Me.Panel50.Controls.Add(Me.PictureBox52)
-        Me.Worker.WorkerSupportsCancellation = True
-        AddHandler Me.Worker.DoWork, AddressOf OnBackgroundDoWork
-        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnBackgroundWorkCompleted
         Me.TabPage_1.Name = "TabPage_1"
         Me.MainTabControl.TabPages.Add(Me.TabPage_1)
         Me.TabPanel_1.Name = "TabPanel_1"
@@ -2526,12 +2526,6 @@ Partial Class HistogramFrm
         Me.TabPanel_2.Dock = DockStyle.Fill
         Me.TabPanel_2.AutoScroll = True
         Me.TabPage_2.Controls.Add(Me.TabPanel_2)
-        Me.TabPage_13.Name = "TabPage_13"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_13)
-        Me.TabPanel_13.Name = "TabPanel_13"
-        Me.TabPanel_13.Dock = DockStyle.Fill
-        Me.TabPanel_13.AutoScroll = True
-        Me.TabPage_13.Controls.Add(Me.TabPanel_13)
         Me.TabPage_3.Name = "TabPage_3"
         Me.MainTabControl.TabPages.Add(Me.TabPage_3)
         Me.TabPanel_3.Name = "TabPanel_3"
@@ -2592,40 +2586,119 @@ Partial Class HistogramFrm
         Me.TabPanel_12.Dock = DockStyle.Fill
         Me.TabPanel_12.AutoScroll = True
         Me.TabPage_12.Controls.Add(Me.TabPanel_12)
-        Me.TabPage_15.Name = "TabPage_15"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_15)
-        Me.TabPanel_15.Name = "TabPanel_15"
-        Me.TabPanel_15.Dock = DockStyle.Fill
-        Me.TabPanel_15.AutoScroll = True
-        Me.TabPage_15.Controls.Add(Me.TabPanel_15)
+        Me.TabPage_13.Name = "TabPage_13"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_13)
+        Me.TabPanel_13.Name = "TabPanel_13"
+        Me.TabPanel_13.Dock = DockStyle.Fill
+        Me.TabPanel_13.AutoScroll = True
+        Me.TabPage_13.Controls.Add(Me.TabPanel_13)
         Me.TabPage_14.Name = "TabPage_14"
         Me.MainTabControl.TabPages.Add(Me.TabPage_14)
         Me.TabPanel_14.Name = "TabPanel_14"
         Me.TabPanel_14.Dock = DockStyle.Fill
         Me.TabPanel_14.AutoScroll = True
         Me.TabPage_14.Controls.Add(Me.TabPanel_14)
+        Me.TabPage_15.Name = "TabPage_15"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_15)
+        Me.TabPanel_15.Name = "TabPanel_15"
+        Me.TabPanel_15.Dock = DockStyle.Fill
+        Me.TabPanel_15.AutoScroll = True
+        Me.TabPage_15.Controls.Add(Me.TabPanel_15)
         Me.TabPage_16.Name = "TabPage_16"
         Me.MainTabControl.TabPages.Add(Me.TabPage_16)
         Me.TabPanel_16.Name = "TabPanel_16"
         Me.TabPanel_16.Dock = DockStyle.Fill
         Me.TabPanel_16.AutoScroll = True
         Me.TabPage_16.Controls.Add(Me.TabPanel_16)
-        PlaceControl(Me.TabButton_1, "TabButton_1", Me.NcPanel1, 6, 24, 140, 28)
-        PlaceControl(Me.TabButton_2, "TabButton_2", Me.NcPanel1, 152, 24, 140, 28)
-        PlaceControl(Me.TabButton_3, "TabButton_3", Me.NcPanel1, 298, 24, 140, 28)
-        PlaceControl(Me.TabButton_4, "TabButton_4", Me.NcPanel1, 6, 58, 140, 28)
-        PlaceControl(Me.TabButton_5, "TabButton_5", Me.NcPanel1, 152, 58, 140, 28)
-        PlaceControl(Me.TabButton_6, "TabButton_6", Me.NcPanel1, 298, 58, 140, 28)
-        PlaceControl(Me.TabButton_7, "TabButton_7", Me.NcPanel1, 6, 92, 140, 28)
-        PlaceControl(Me.TabButton_8, "TabButton_8", Me.NcPanel1, 152, 92, 140, 28)
-        PlaceControl(Me.TabButton_9, "TabButton_9", Me.NcPanel1, 298, 92, 140, 28)
-        PlaceControl(Me.TabButton_10, "TabButton_10", Me.NcPanel1, 6, 126, 140, 28)
-        PlaceControl(Me.TabButton_11, "TabButton_11", Me.NcPanel1, 152, 126, 140, 28)
-        PlaceControl(Me.TabButton_12, "TabButton_12", Me.NcPanel1, 298, 126, 140, 28)
-        PlaceControl(Me.TabButton_13, "TabButton_13", Me.NcPanel1, 6, 160, 140, 28)
-        PlaceControl(Me.TabButton_14, "TabButton_14", Me.NcPanel1, 152, 160, 140, 28)
-        PlaceControl(Me.TabButton_15, "TabButton_15", Me.NcPanel1, 298, 160, 140, 28)
-        PlaceControl(Me.TabButton_16, "TabButton_16", Me.NcPanel1, 6, 194, 140, 28)
+        Me.Panel50.Name = "Panel50"
+        Me.Panel50.Dock = DockStyle.Fill
+        Me.Panel50.AutoScroll = True
+        Me.MainSplitter.Panel2.Controls.Add(Me.Panel50)
+        Me.PictureBox52.Name = "PictureBox52"
+        Me.Panel50.Controls.Add(Me.PictureBox52)
+        Me.Worker.WorkerSupportsCancellation = True
+        AddHandler Me.Worker.DoWork, AddressOf OnBackgroundDoWork
+        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnBackgroundWorkCompleted
+        Me.TabButton_16.Name = "TabButton_16"
+        Me.TabButton_16.Text = "TabButton_16"
+        Me.TabButton_16.Dock = DockStyle.Top
+        Me.TabButton_16.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_16)
+        Me.TabButton_15.Name = "TabButton_15"
+        Me.TabButton_15.Text = "TabButton_15"
+        Me.TabButton_15.Dock = DockStyle.Top
+        Me.TabButton_15.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_15)
+        Me.TabButton_14.Name = "TabButton_14"
+        Me.TabButton_14.Text = "TabButton_14"
+        Me.TabButton_14.Dock = DockStyle.Top
+        Me.TabButton_14.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_14)
+        Me.TabButton_13.Name = "TabButton_13"
+        Me.TabButton_13.Text = "TabButton_13"
+        Me.TabButton_13.Dock = DockStyle.Top
+        Me.TabButton_13.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_13)
+        Me.TabButton_12.Name = "TabButton_12"
+        Me.TabButton_12.Text = "TabButton_12"
+        Me.TabButton_12.Dock = DockStyle.Top
+        Me.TabButton_12.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_12)
+        Me.TabButton_11.Name = "TabButton_11"
+        Me.TabButton_11.Text = "TabButton_11"
+        Me.TabButton_11.Dock = DockStyle.Top
+        Me.TabButton_11.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_11)
+        Me.TabButton_10.Name = "TabButton_10"
+        Me.TabButton_10.Text = "TabButton_10"
+        Me.TabButton_10.Dock = DockStyle.Top
+        Me.TabButton_10.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_10)
+        Me.TabButton_9.Name = "TabButton_9"
+        Me.TabButton_9.Text = "TabButton_9"
+        Me.TabButton_9.Dock = DockStyle.Top
+        Me.TabButton_9.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_9)
+        Me.TabButton_8.Name = "TabButton_8"
+        Me.TabButton_8.Text = "TabButton_8"
+        Me.TabButton_8.Dock = DockStyle.Top
+        Me.TabButton_8.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_8)
+        Me.TabButton_7.Name = "TabButton_7"
+        Me.TabButton_7.Text = "TabButton_7"
+        Me.TabButton_7.Dock = DockStyle.Top
+        Me.TabButton_7.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_7)
+        Me.TabButton_6.Name = "TabButton_6"
+        Me.TabButton_6.Text = "TabButton_6"
+        Me.TabButton_6.Dock = DockStyle.Top
+        Me.TabButton_6.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_6)
+        Me.TabButton_5.Name = "TabButton_5"
+        Me.TabButton_5.Text = "TabButton_5"
+        Me.TabButton_5.Dock = DockStyle.Top
+        Me.TabButton_5.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_5)
+        Me.TabButton_4.Name = "TabButton_4"
+        Me.TabButton_4.Text = "TabButton_4"
+        Me.TabButton_4.Dock = DockStyle.Top
+        Me.TabButton_4.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_4)
+        Me.TabButton_3.Name = "TabButton_3"
+        Me.TabButton_3.Text = "TabButton_3"
+        Me.TabButton_3.Dock = DockStyle.Top
+        Me.TabButton_3.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_3)
+        Me.TabButton_2.Name = "TabButton_2"
+        Me.TabButton_2.Text = "TabButton_2"
+        Me.TabButton_2.Dock = DockStyle.Top
+        Me.TabButton_2.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_2)
+        Me.TabButton_1.Name = "TabButton_1"
+        Me.TabButton_1.Text = "TabButton_1"
+        Me.TabButton_1.Dock = DockStyle.Top
+        Me.TabButton_1.Height = 28
+        Me.NcPanel1.Controls.Add(Me.TabButton_1)
         PlaceControl(Me.SelectionComboBox, "SelectionComboBox", Me.TabPanel_1, 6, 24, 170, 24)
         PlaceControl(Me.OptionCheckBox4, "OptionCheckBox4", Me.TabPanel_1, 182, 24, 170, 22)
         PlaceControl(Me.Panel32, "Panel32", Me.TabPanel_1, 358, 24, 170, 24)
@@ -2641,8 +2714,9 @@ Partial Class HistogramFrm
         PlaceControl(Me.TextBox15, "TextBox15", Me.TabPanel_2, 182, 84, 170, 24)
         PlaceControl(Me.TextBox23, "TextBox23", Me.TabPanel_2, 358, 84, 170, 24)
         PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPanel_2, 6, 114, 80, 24)
-        PlaceControl(Me.InteriorLinesCheck, "InteriorLinesCheck", Me.TabPanel_2, 92, 114, 170, 22)
-        PlaceControl(Me.ShowSymbolsCheck, "ShowSymbolsCheck", Me.TabPanel_2, 268, 114, 170, 22)
+        PlaceControl(Me.panel1, "panel1", Me.TabPanel_2, 92, 114, 170, 24)
+        PlaceControl(Me.InteriorLinesCheck, "InteriorLinesCheck", Me.TabPanel_2, 268, 114, 170, 22)
+        PlaceControl(Me.ShowSymbolsCheck, "ShowSymbolsCheck", Me.TabPanel_2, 6, 144, 170, 22)
         PlaceControl(Me.TitleTop1Check, "TitleTop1Check", Me.TabPanel_3, 6, 24, 170, 22)
         PlaceControl(Me.TitleTop1_Panel, "TitleTop1_Panel", Me.TabPanel_3, 6, 52, 548, 56)
         PlaceControl(Me.ComboBox24, "ComboBox24", Me.TitleTop1_Panel, 6, 24, 170, 24)
@@ -2786,33 +2860,35 @@ Partial Class HistogramFrm
         PlaceControl(Me.SpinBox12, "SpinBox12", Me.TabPanel_10, 92, 56, 80, 24)
         PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPanel_10, 178, 56, 80, 24)
         PlaceControl(Me.SpinBox23, "SpinBox23", Me.TabPanel_10, 264, 56, 80, 24)
-        PlaceControl(Me.FreqPolyActiveLineCheck, "FreqPolyActiveLineCheck", Me.TabPanel_10, 350, 56, 170, 22)
-        PlaceControl(Me.FreqPolyActive_Line_Panel, "FreqPolyActive_Line_Panel", Me.TabPanel_10, 6, 86, 170, 24)
-        PlaceControl(Me.FreqPolyActiveFillCheck, "FreqPolyActiveFillCheck", Me.TabPanel_10, 182, 86, 170, 22)
-        PlaceControl(Me.FreqPolyActive_Fill_Panel, "FreqPolyActive_Fill_Panel", Me.TabPanel_10, 358, 86, 170, 24)
-        PlaceControl(Me.LineH_ActiveCheck, "LineH_ActiveCheck", Me.TabPanel_10, 6, 116, 170, 22)
-        PlaceControl(Me.LineH_Active_Panel, "LineH_Active_Panel", Me.TabPanel_10, 182, 116, 170, 24)
-        PlaceControl(Me.ShowBackgroundFrameCheck, "ShowBackgroundFrameCheck", Me.TabPanel_10, 358, 116, 170, 22)
-        PlaceControl(Me.ShowBackgroundFrame_Panel, "ShowBackgroundFrame_Panel", Me.TabPanel_10, 6, 146, 170, 24)
-        PlaceControl(Me.ShowBackgroundFillCheck, "ShowBackgroundFillCheck", Me.TabPanel_10, 182, 146, 170, 22)
-        PlaceControl(Me.BorderFrmBtn, "BorderFrmBtn", Me.TabPanel_10, 358, 146, 100, 26)
-        PlaceControl(Me.SplitButton13Get, "SplitButton13Get", Me.TabPanel_10, 6, 178, 100, 26)
-        PlaceControl(Me.SplitButtonSlot1, "SplitButtonSlot1", Me.TabPanel_10, 112, 178, 100, 26)
-        PlaceControl(Me.SpinBoxSlot4, "SpinBoxSlot4", Me.TabPanel_10, 218, 178, 80, 24)
-        PlaceControl(Me.SpinBoxSlot3, "SpinBoxSlot3", Me.TabPanel_10, 304, 178, 80, 24)
-        PlaceControl(Me.SpinBox63, "SpinBox63", Me.TabPanel_10, 390, 178, 80, 24)
-        PlaceControl(Me.SpinBox54, "SpinBox54", Me.TabPanel_10, 6, 210, 80, 24)
-        PlaceControl(Me.SpinBox43, "SpinBox43", Me.TabPanel_10, 92, 210, 80, 24)
-        PlaceControl(Me.SpinBox36, "SpinBox36", Me.TabPanel_10, 178, 210, 80, 24)
-        PlaceControl(Me.SpinBox16, "SpinBox16", Me.TabPanel_10, 264, 210, 80, 24)
-        PlaceControl(Me.SpinBox2Get, "SpinBox2Get", Me.TabPanel_10, 350, 210, 80, 24)
-        PlaceControl(Me.Panel33, "Panel33", Me.TabPanel_10, 6, 240, 170, 24)
-        PlaceControl(Me.Panel22Get, "Panel22Get", Me.TabPanel_10, 182, 240, 170, 24)
-        PlaceControl(Me.Panel75, "Panel75", Me.TabPanel_10, 358, 240, 170, 24)
-        PlaceControl(Me.Panel11Get, "Panel11Get", Me.TabPanel_10, 6, 270, 170, 24)
-        PlaceControl(Me.CheckedListBox1, "CheckedListBox1", Me.TabPanel_10, 182, 270, 200, 90)
-        PlaceControl(Me.ButtonNC62, "ButtonNC62", Me.TabPanel_10, 388, 270, 100, 26)
-        PlaceControl(Me.ButtonNC72, "ButtonNC72", Me.TabPanel_10, 6, 366, 100, 26)
+        PlaceControl(Me.panel7, "panel7", Me.TabPanel_10, 350, 56, 170, 24)
+        PlaceControl(Me.FreqPolyActiveLineCheck, "FreqPolyActiveLineCheck", Me.TabPanel_10, 6, 86, 170, 22)
+        PlaceControl(Me.FreqPolyActive_Line_Panel, "FreqPolyActive_Line_Panel", Me.TabPanel_10, 182, 86, 170, 24)
+        PlaceControl(Me.FreqPolyActiveFillCheck, "FreqPolyActiveFillCheck", Me.TabPanel_10, 358, 86, 170, 22)
+        PlaceControl(Me.FreqPolyActive_Fill_Panel, "FreqPolyActive_Fill_Panel", Me.TabPanel_10, 6, 116, 170, 24)
+        PlaceControl(Me.panel11, "panel11", Me.TabPanel_10, 182, 116, 170, 24)
+        PlaceControl(Me.LineH_ActiveCheck, "LineH_ActiveCheck", Me.TabPanel_10, 358, 116, 170, 22)
+        PlaceControl(Me.LineH_Active_Panel, "LineH_Active_Panel", Me.TabPanel_10, 6, 146, 170, 24)
+        PlaceControl(Me.ShowBackgroundFrameCheck, "ShowBackgroundFrameCheck", Me.TabPanel_10, 182, 146, 170, 22)
+        PlaceControl(Me.ShowBackgroundFrame_Panel, "ShowBackgroundFrame_Panel", Me.TabPanel_10, 358, 146, 170, 24)
+        PlaceControl(Me.ShowBackgroundFillCheck, "ShowBackgroundFillCheck", Me.TabPanel_10, 6, 176, 170, 22)
+        PlaceControl(Me.BorderFrmBtn, "BorderFrmBtn", Me.TabPanel_10, 182, 176, 100, 26)
+        PlaceControl(Me.SplitButton13Get, "SplitButton13Get", Me.TabPanel_10, 288, 176, 100, 26)
+        PlaceControl(Me.SplitButtonSlot1, "SplitButtonSlot1", Me.TabPanel_10, 394, 176, 100, 26)
+        PlaceControl(Me.SpinBoxSlot4, "SpinBoxSlot4", Me.TabPanel_10, 6, 208, 80, 24)
+        PlaceControl(Me.SpinBoxSlot3, "SpinBoxSlot3", Me.TabPanel_10, 92, 208, 80, 24)
+        PlaceControl(Me.SpinBox63, "SpinBox63", Me.TabPanel_10, 178, 208, 80, 24)
+        PlaceControl(Me.SpinBox54, "SpinBox54", Me.TabPanel_10, 264, 208, 80, 24)
+        PlaceControl(Me.SpinBox43, "SpinBox43", Me.TabPanel_10, 350, 208, 80, 24)
+        PlaceControl(Me.SpinBox36, "SpinBox36", Me.TabPanel_10, 436, 208, 80, 24)
+        PlaceControl(Me.SpinBox16, "SpinBox16", Me.TabPanel_10, 6, 238, 80, 24)
+        PlaceControl(Me.SpinBox2Get, "SpinBox2Get", Me.TabPanel_10, 92, 238, 80, 24)
+        PlaceControl(Me.Panel33, "Panel33", Me.TabPanel_10, 178, 238, 170, 24)
+        PlaceControl(Me.Panel22Get, "Panel22Get", Me.TabPanel_10, 354, 238, 170, 24)
+        PlaceControl(Me.Panel75, "Panel75", Me.TabPanel_10, 6, 268, 170, 24)
+        PlaceControl(Me.Panel11Get, "Panel11Get", Me.TabPanel_10, 182, 268, 170, 24)
+        PlaceControl(Me.CheckedListBox1, "CheckedListBox1", Me.TabPanel_10, 6, 298, 200, 90)
+        PlaceControl(Me.ButtonNC62, "ButtonNC62", Me.TabPanel_10, 212, 298, 100, 26)
+        PlaceControl(Me.ButtonNC72, "ButtonNC72", Me.TabPanel_10, 318, 298, 100, 26)
         PlaceControl(Me.Legend_Label_ActiveCheck, "Legend_Label_ActiveCheck", Me.TabPanel_11, 6, 24, 170, 22)
         PlaceControl(Me.Legend_Label_Active_Panel, "Legend_Label_Active_Panel", Me.TabPanel_11, 182, 24, 170, 24)
         PlaceControl(Me.Legend_Label_2_ActiveCheck, "Legend_Label_2_ActiveCheck", Me.TabPanel_11, 358, 24, 170, 22)
@@ -3184,7 +3260,8 @@ Partial Class HistogramFrm
         PlaceControl(Me.HeadingUnderline, "HeadingUnderline", Me.TabPanel_13, 6, 2934, 560, 8)
         PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 6, 2948, 140, 28)
         PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 152, 2948, 140, 28)
-        PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 298, 2948, 140, 28)
+        PlaceControl(Me.panel50, "panel50", Me.TabPanel_13, 298, 2948, 170, 24)
+        PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 6, 2982, 140, 28)
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "HistogramFrm"
         Me.ResumeLayout(False)

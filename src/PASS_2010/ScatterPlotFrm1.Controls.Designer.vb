@@ -3289,6 +3289,9 @@ Partial Class ScatterPlotFrm1
         Me.SplitButton1Alt = New Controls.SplitButton()
         Me.TitleLabel = New Controls.LabelNC()
         Me.HelpButton = New Controls.ButtonNC()
+        Me.label2 = New Controls.LabelNC()
+        Me.button1 = New Controls.ButtonNC()
+        Me.button10 = New Controls.ButtonNC()
         Me.SplitButton1 = New Controls.SplitButton()
         Me.SplitButton2 = New Controls.SplitButton()
         Me.SplitButton3 = New Controls.SplitButton()
@@ -3382,19 +3385,14 @@ Partial Class ScatterPlotFrm1
         Me.ContentPanel2 = New Controls.PanelNC()
         Me.ComboBox = New Controls.ComboBoxNC()
         Me.SuspendLayout()
-        Me.PreviewBox.Name = "PreviewBox"
-        Me.FooterPanel.Controls.Add(Me.PreviewBox)
-        Me.FooterPanel.Name = "FooterPanel"
-        Me.FooterPanel.Dock = DockStyle.Fill
-        Me.FooterPanel.AutoScroll = True
-        Me.MainSplitter.Panel2.Controls.Add(Me.FooterPanel)
-        Me.Worker.WorkerSupportsCancellation = True
-        AddHandler Me.Worker.DoWork, AddressOf OnPlotDoWork
-        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnPlotCompleted
         Me.MainSplitter.Name = "MainSplitter"
         Me.MainSplitter.Dock = DockStyle.Fill
+        Me.MainSplitter.Size = New System.Drawing.Size(1000, 700)
         Me.MainSplitter.SplitterDistance = 700
         Me.Controls.Add(Me.MainSplitter)
+        Me.AltBlueBorderPanel.Name = "AltBlueBorderPanel"
+        Me.AltBlueBorderPanel.Dock = DockStyle.Fill
+        Me.MainSplitter.Panel1.Controls.Add(Me.AltBlueBorderPanel)
         Me.NcPanel.Name = "NcPanel"
         Me.NcPanel.Dock = DockStyle.Left
         Me.NcPanel.Width = 150
@@ -3402,11 +3400,6 @@ Partial Class ScatterPlotFrm1
         Me.MainTabControl.Name = "MainTabControl"
         Me.MainTabControl.Visible = False
         Me.Controls.Add(Me.MainTabControl)
-        Me.AltBlueBorderPanel.Name = "AltBlueBorderPanel"
-        Me.AltBlueBorderPanel.Dock = DockStyle.Fill
-        Me.MainSplitter.Panel1.Controls.Add(Me.AltBlueBorderPanel)
-        Me.ChartTab.Name = "ChartTab"
-        Me.PreviewShape.Name = "PreviewShape"
         Me.TabPage_1.Name = "TabPage_1"
         Me.MainTabControl.TabPages.Add(Me.TabPage_1)
         Me.TabPanel_1.Name = "TabPanel_1"
@@ -3419,12 +3412,24 @@ Partial Class ScatterPlotFrm1
         Me.TabPanel_2.Dock = DockStyle.Fill
         Me.TabPanel_2.AutoScroll = True
         Me.TabPage_2.Controls.Add(Me.TabPanel_2)
+        Me.TabPage_3.Name = "TabPage_3"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_3)
+        Me.TabPanel_3.Name = "TabPanel_3"
+        Me.TabPanel_3.Dock = DockStyle.Fill
+        Me.TabPanel_3.AutoScroll = True
+        Me.TabPage_3.Controls.Add(Me.TabPanel_3)
         Me.TabPage_4.Name = "TabPage_4"
         Me.MainTabControl.TabPages.Add(Me.TabPage_4)
         Me.TabPanel_4.Name = "TabPanel_4"
         Me.TabPanel_4.Dock = DockStyle.Fill
         Me.TabPanel_4.AutoScroll = True
         Me.TabPage_4.Controls.Add(Me.TabPanel_4)
+        Me.TabPage_5.Name = "TabPage_5"
+        Me.MainTabControl.TabPages.Add(Me.TabPage_5)
+        Me.TabPanel_5.Name = "TabPanel_5"
+        Me.TabPanel_5.Dock = DockStyle.Fill
+        Me.TabPanel_5.AutoScroll = True
+        Me.TabPage_5.Controls.Add(Me.TabPanel_5)
         Me.TabPage_6.Name = "TabPage_6"
         Me.MainTabControl.TabPages.Add(Me.TabPage_6)
         Me.TabPanel_6.Name = "TabPanel_6"
@@ -3461,29 +3466,72 @@ Partial Class ScatterPlotFrm1
         Me.TabPanel_11.Dock = DockStyle.Fill
         Me.TabPanel_11.AutoScroll = True
         Me.TabPage_11.Controls.Add(Me.TabPanel_11)
-        Me.TabPage_5.Name = "TabPage_5"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_5)
-        Me.TabPanel_5.Name = "TabPanel_5"
-        Me.TabPanel_5.Dock = DockStyle.Fill
-        Me.TabPanel_5.AutoScroll = True
-        Me.TabPage_5.Controls.Add(Me.TabPanel_5)
-        Me.TabPage_3.Name = "TabPage_3"
-        Me.MainTabControl.TabPages.Add(Me.TabPage_3)
-        Me.TabPanel_3.Name = "TabPanel_3"
-        Me.TabPanel_3.Dock = DockStyle.Fill
-        Me.TabPanel_3.AutoScroll = True
-        Me.TabPage_3.Controls.Add(Me.TabPanel_3)
-        PlaceControl(Me.TabButton_1, "TabButton_1", Me.NcPanel, 6, 24, 140, 28)
-        PlaceControl(Me.TabButton_2, "TabButton_2", Me.NcPanel, 152, 24, 140, 28)
-        PlaceControl(Me.TabButton_3, "TabButton_3", Me.NcPanel, 298, 24, 140, 28)
-        PlaceControl(Me.TabButton_4, "TabButton_4", Me.NcPanel, 6, 58, 140, 28)
-        PlaceControl(Me.TabButton_5, "TabButton_5", Me.NcPanel, 152, 58, 140, 28)
-        PlaceControl(Me.TabButton_6, "TabButton_6", Me.NcPanel, 298, 58, 140, 28)
-        PlaceControl(Me.TabButton_7, "TabButton_7", Me.NcPanel, 6, 92, 140, 28)
-        PlaceControl(Me.TabButton_8, "TabButton_8", Me.NcPanel, 152, 92, 140, 28)
-        PlaceControl(Me.TabButton_9, "TabButton_9", Me.NcPanel, 298, 92, 140, 28)
-        PlaceControl(Me.TabButton_10, "TabButton_10", Me.NcPanel, 6, 126, 140, 28)
-        PlaceControl(Me.ButtonOrange12, "ButtonOrange12", Me.NcPanel, 152, 126, 140, 28)
+        Me.FooterPanel.Name = "FooterPanel"
+        Me.FooterPanel.Dock = DockStyle.Fill
+        Me.FooterPanel.AutoScroll = True
+        Me.MainSplitter.Panel2.Controls.Add(Me.FooterPanel)
+        Me.PreviewBox.Name = "PreviewBox"
+        Me.FooterPanel.Controls.Add(Me.PreviewBox)
+        Me.Worker.WorkerSupportsCancellation = True
+        AddHandler Me.Worker.DoWork, AddressOf OnPlotDoWork
+        AddHandler Me.Worker.RunWorkerCompleted, AddressOf OnPlotCompleted
+        Me.ChartTab.Name = "ChartTab"
+        Me.PreviewShape.Name = "PreviewShape"
+        Me.ButtonOrange12.Name = "ButtonOrange12"
+        Me.ButtonOrange12.Text = "ButtonOrange12"
+        Me.ButtonOrange12.Dock = DockStyle.Top
+        Me.ButtonOrange12.Height = 28
+        Me.NcPanel.Controls.Add(Me.ButtonOrange12)
+        Me.TabButton_10.Name = "TabButton_10"
+        Me.TabButton_10.Text = "TabButton_10"
+        Me.TabButton_10.Dock = DockStyle.Top
+        Me.TabButton_10.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_10)
+        Me.TabButton_9.Name = "TabButton_9"
+        Me.TabButton_9.Text = "TabButton_9"
+        Me.TabButton_9.Dock = DockStyle.Top
+        Me.TabButton_9.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_9)
+        Me.TabButton_8.Name = "TabButton_8"
+        Me.TabButton_8.Text = "TabButton_8"
+        Me.TabButton_8.Dock = DockStyle.Top
+        Me.TabButton_8.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_8)
+        Me.TabButton_7.Name = "TabButton_7"
+        Me.TabButton_7.Text = "TabButton_7"
+        Me.TabButton_7.Dock = DockStyle.Top
+        Me.TabButton_7.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_7)
+        Me.TabButton_6.Name = "TabButton_6"
+        Me.TabButton_6.Text = "TabButton_6"
+        Me.TabButton_6.Dock = DockStyle.Top
+        Me.TabButton_6.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_6)
+        Me.TabButton_5.Name = "TabButton_5"
+        Me.TabButton_5.Text = "TabButton_5"
+        Me.TabButton_5.Dock = DockStyle.Top
+        Me.TabButton_5.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_5)
+        Me.TabButton_4.Name = "TabButton_4"
+        Me.TabButton_4.Text = "TabButton_4"
+        Me.TabButton_4.Dock = DockStyle.Top
+        Me.TabButton_4.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_4)
+        Me.TabButton_3.Name = "TabButton_3"
+        Me.TabButton_3.Text = "TabButton_3"
+        Me.TabButton_3.Dock = DockStyle.Top
+        Me.TabButton_3.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_3)
+        Me.TabButton_2.Name = "TabButton_2"
+        Me.TabButton_2.Text = "TabButton_2"
+        Me.TabButton_2.Dock = DockStyle.Top
+        Me.TabButton_2.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_2)
+        Me.TabButton_1.Name = "TabButton_1"
+        Me.TabButton_1.Text = "TabButton_1"
+        Me.TabButton_1.Dock = DockStyle.Top
+        Me.TabButton_1.Height = 28
+        Me.NcPanel.Controls.Add(Me.TabButton_1)
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)
@@ -3739,33 +3787,34 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.CheckBox07, "CheckBox07", Me.TabPanel_6, 358, 24, 170, 22)
         PlaceControl(Me.Panel062, "Panel062", Me.TabPanel_6, 6, 54, 548, 54)
         PlaceControl(Me.CheckBoxNc15, "CheckBoxNc15", Me.Panel062, 6, 24, 170, 22)
-        PlaceControl(Me.CheckBoxNC1, "CheckBoxNC1", Me.TabPanel_6, 6, 114, 170, 22)
-        PlaceControl(Me.PanelNC72, "PanelNC72", Me.TabPanel_6, 182, 114, 170, 24)
-        PlaceControl(Me.CheckBoxNC2, "CheckBoxNC2", Me.TabPanel_6, 358, 114, 170, 22)
-        PlaceControl(Me.PanelNC8, "PanelNC8", Me.TabPanel_6, 6, 144, 170, 24)
-        PlaceControl(Me.CheckBox04, "CheckBox04", Me.TabPanel_6, 182, 144, 170, 22)
-        PlaceControl(Me.Panel02, "Panel02", Me.TabPanel_6, 358, 144, 170, 24)
-        PlaceControl(Me.Panel74, "Panel74", Me.TabPanel_6, 6, 174, 548, 82)
+        PlaceControl(Me.label2, "label2", Me.TabPanel_6, 6, 114, 170, 20)
+        PlaceControl(Me.CheckBoxNC1, "CheckBoxNC1", Me.TabPanel_6, 182, 114, 170, 22)
+        PlaceControl(Me.PanelNC72, "PanelNC72", Me.TabPanel_6, 358, 114, 170, 24)
+        PlaceControl(Me.CheckBoxNC2, "CheckBoxNC2", Me.TabPanel_6, 6, 144, 170, 22)
+        PlaceControl(Me.PanelNC8, "PanelNC8", Me.TabPanel_6, 182, 144, 170, 24)
+        PlaceControl(Me.CheckBox04, "CheckBox04", Me.TabPanel_6, 358, 144, 170, 22)
+        PlaceControl(Me.Panel02, "Panel02", Me.TabPanel_6, 6, 174, 170, 24)
+        PlaceControl(Me.Panel74, "Panel74", Me.TabPanel_6, 6, 204, 548, 82)
         PlaceControl(Me.CheckBox06, "CheckBox06", Me.Panel74, 6, 24, 170, 22)
         PlaceControl(Me.CheckBox25, "CheckBox25", Me.Panel74, 182, 24, 170, 22)
         PlaceControl(Me.CheckBox02, "CheckBox02", Me.Panel74, 358, 24, 170, 22)
         PlaceControl(Me.CheckBox03, "CheckBox03", Me.Panel74, 6, 52, 170, 22)
-        PlaceControl(Me.CheckBox35, "CheckBox35", Me.TabPanel_6, 6, 262, 170, 22)
-        PlaceControl(Me.Panel210, "Panel210", Me.TabPanel_6, 182, 262, 170, 24)
-        PlaceControl(Me.CheckBox4Alt, "CheckBox4Alt", Me.TabPanel_6, 358, 262, 170, 22)
-        PlaceControl(Me.Panel35, "Panel35", Me.TabPanel_6, 6, 292, 170, 24)
-        PlaceControl(Me.CheckBox5Alt, "CheckBox5Alt", Me.TabPanel_6, 182, 292, 170, 22)
-        PlaceControl(Me.Panel43, "Panel43", Me.TabPanel_6, 358, 292, 170, 24)
-        PlaceControl(Me.CheckBox62, "CheckBox62", Me.TabPanel_6, 6, 322, 170, 22)
-        PlaceControl(Me.Panel53, "Panel53", Me.TabPanel_6, 182, 322, 170, 24)
-        PlaceControl(Me.CheckBox7Alt, "CheckBox7Alt", Me.TabPanel_6, 358, 322, 170, 22)
-        PlaceControl(Me.Panel83, "Panel83", Me.TabPanel_6, 6, 352, 170, 24)
-        PlaceControl(Me.CheckBox8Alt, "CheckBox8Alt", Me.TabPanel_6, 182, 352, 170, 22)
-        PlaceControl(Me.Panel92, "Panel92", Me.TabPanel_6, 358, 352, 170, 24)
-        PlaceControl(Me.CheckBox9Alt, "CheckBox9Alt", Me.TabPanel_6, 6, 382, 170, 22)
-        PlaceControl(Me.Panel10, "Panel10", Me.TabPanel_6, 182, 382, 170, 24)
-        PlaceControl(Me.CheckBox24, "CheckBox24", Me.TabPanel_6, 358, 382, 170, 22)
-        PlaceControl(Me.Panel110, "Panel110", Me.TabPanel_6, 6, 412, 548, 186)
+        PlaceControl(Me.CheckBox35, "CheckBox35", Me.TabPanel_6, 6, 292, 170, 22)
+        PlaceControl(Me.Panel210, "Panel210", Me.TabPanel_6, 182, 292, 170, 24)
+        PlaceControl(Me.CheckBox4Alt, "CheckBox4Alt", Me.TabPanel_6, 358, 292, 170, 22)
+        PlaceControl(Me.Panel35, "Panel35", Me.TabPanel_6, 6, 322, 170, 24)
+        PlaceControl(Me.CheckBox5Alt, "CheckBox5Alt", Me.TabPanel_6, 182, 322, 170, 22)
+        PlaceControl(Me.Panel43, "Panel43", Me.TabPanel_6, 358, 322, 170, 24)
+        PlaceControl(Me.CheckBox62, "CheckBox62", Me.TabPanel_6, 6, 352, 170, 22)
+        PlaceControl(Me.Panel53, "Panel53", Me.TabPanel_6, 182, 352, 170, 24)
+        PlaceControl(Me.CheckBox7Alt, "CheckBox7Alt", Me.TabPanel_6, 358, 352, 170, 22)
+        PlaceControl(Me.Panel83, "Panel83", Me.TabPanel_6, 6, 382, 170, 24)
+        PlaceControl(Me.CheckBox8Alt, "CheckBox8Alt", Me.TabPanel_6, 182, 382, 170, 22)
+        PlaceControl(Me.Panel92, "Panel92", Me.TabPanel_6, 358, 382, 170, 24)
+        PlaceControl(Me.CheckBox9Alt, "CheckBox9Alt", Me.TabPanel_6, 6, 412, 170, 22)
+        PlaceControl(Me.Panel10, "Panel10", Me.TabPanel_6, 182, 412, 170, 24)
+        PlaceControl(Me.CheckBox24, "CheckBox24", Me.TabPanel_6, 358, 412, 170, 22)
+        PlaceControl(Me.Panel110, "Panel110", Me.TabPanel_6, 6, 442, 548, 186)
         PlaceControl(Me.ComboBoxNc05, "ComboBoxNc05", Me.Panel110, 6, 24, 170, 24)
         PlaceControl(Me.ComboBox12, "ComboBox12", Me.Panel110, 182, 24, 170, 24)
         PlaceControl(Me.SplitButton23, "SplitButton23", Me.Panel110, 358, 24, 100, 26)
@@ -3934,23 +3983,25 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Button18, "Button18", Me.PanelNC1, 324, 24, 100, 26)
         PlaceControl(Me.Button16, "Button16", Me.PanelNC1, 430, 24, 100, 26)
         PlaceControl(Me.Button12, "Button12", Me.PanelNC1, 6, 56, 100, 26)
-        PlaceControl(Me.Button8, "Button8", Me.PanelNC1, 112, 56, 100, 26)
-        PlaceControl(Me.Button6, "Button6", Me.PanelNC1, 218, 56, 100, 26)
-        PlaceControl(Me.Button4, "Button4", Me.PanelNC1, 324, 56, 100, 26)
-        PlaceControl(Me.Button3, "Button3", Me.PanelNC1, 430, 56, 100, 26)
-        PlaceControl(Me.Button13, "Button13", Me.PanelNC1, 6, 88, 100, 26)
-        PlaceControl(Me.Button17, "Button17", Me.PanelNC1, 112, 88, 100, 26)
-        PlaceControl(Me.Button15, "Button15", Me.PanelNC1, 218, 88, 100, 26)
-        PlaceControl(Me.Button11, "Button11", Me.PanelNC1, 324, 88, 100, 26)
-        PlaceControl(Me.Button9, "Button9", Me.PanelNC1, 430, 88, 100, 26)
-        PlaceControl(Me.Button7, "Button7", Me.PanelNC1, 6, 120, 100, 26)
-        PlaceControl(Me.Button5, "Button5", Me.PanelNC1, 112, 120, 100, 26)
-        PlaceControl(Me.Button132, "Button132", Me.PanelNC1, 218, 120, 100, 26)
-        PlaceControl(Me.TextBoxNcSlot17, "TextBoxNcSlot17", Me.PanelNC1, 324, 120, 170, 24)
-        PlaceControl(Me.TextBoxNcSlot9, "TextBoxNcSlot9", Me.PanelNC1, 6, 152, 170, 24)
-        PlaceControl(Me.TextBoxNcSlot13, "TextBoxNcSlot13", Me.PanelNC1, 182, 152, 170, 24)
-        PlaceControl(Me.TextBoxNcSlot5, "TextBoxNcSlot5", Me.PanelNC1, 358, 152, 170, 24)
-        PlaceControl(Me.SplitButtonSlot19, "SplitButtonSlot19", Me.PanelNC1, 6, 182, 100, 26)
+        PlaceControl(Me.button10, "button10", Me.PanelNC1, 112, 56, 100, 26)
+        PlaceControl(Me.Button8, "Button8", Me.PanelNC1, 218, 56, 100, 26)
+        PlaceControl(Me.Button6, "Button6", Me.PanelNC1, 324, 56, 100, 26)
+        PlaceControl(Me.Button4, "Button4", Me.PanelNC1, 430, 56, 100, 26)
+        PlaceControl(Me.Button3, "Button3", Me.PanelNC1, 6, 88, 100, 26)
+        PlaceControl(Me.button1, "button1", Me.PanelNC1, 112, 88, 100, 26)
+        PlaceControl(Me.Button13, "Button13", Me.PanelNC1, 218, 88, 100, 26)
+        PlaceControl(Me.Button17, "Button17", Me.PanelNC1, 324, 88, 100, 26)
+        PlaceControl(Me.Button15, "Button15", Me.PanelNC1, 430, 88, 100, 26)
+        PlaceControl(Me.Button11, "Button11", Me.PanelNC1, 6, 120, 100, 26)
+        PlaceControl(Me.Button9, "Button9", Me.PanelNC1, 112, 120, 100, 26)
+        PlaceControl(Me.Button7, "Button7", Me.PanelNC1, 218, 120, 100, 26)
+        PlaceControl(Me.Button5, "Button5", Me.PanelNC1, 324, 120, 100, 26)
+        PlaceControl(Me.Button132, "Button132", Me.PanelNC1, 430, 120, 100, 26)
+        PlaceControl(Me.TextBoxNcSlot17, "TextBoxNcSlot17", Me.PanelNC1, 6, 152, 170, 24)
+        PlaceControl(Me.TextBoxNcSlot9, "TextBoxNcSlot9", Me.PanelNC1, 182, 152, 170, 24)
+        PlaceControl(Me.TextBoxNcSlot13, "TextBoxNcSlot13", Me.PanelNC1, 358, 152, 170, 24)
+        PlaceControl(Me.TextBoxNcSlot5, "TextBoxNcSlot5", Me.PanelNC1, 6, 182, 170, 24)
+        PlaceControl(Me.SplitButtonSlot19, "SplitButtonSlot19", Me.PanelNC1, 182, 182, 100, 26)
         PlaceControl(Me.CheckBoxSlot14, "CheckBoxSlot14", Me.TabPanel_9, 6, 24, 170, 22)
         PlaceControl(Me.Panel152, "Panel152", Me.TabPanel_9, 182, 24, 170, 24)
         PlaceControl(Me.CheckBoxSlot16, "CheckBoxSlot16", Me.TabPanel_9, 358, 24, 170, 22)
