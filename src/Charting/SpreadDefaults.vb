@@ -246,6 +246,8 @@ Module SpreadDefaults
         Number = 0
         Text = 1
         [Date] = 2
+        ' The InternalType that the exporter and the model factors read with: numbers stay numbers.
+        Mixed = 2
     End Enum
     Public Structure CellFormatSettings
         Public BackColor As Color

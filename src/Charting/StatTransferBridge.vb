@@ -10,84 +10,136 @@ Module StatTransferBridge
     Public InitialColumnCapacity As Integer
     Public CurrentSheetData As ColumnTable
     ''' <summary>
-    ''' Declare with no character-set keyword marshals strings as ANSI.
+    ''' The functions of the file-conversion library, through its stand-in (stubs/StatTransfer).
     ''' </summary>
-    Declare Function OpenEnvironment Lib "STATRN32.dll" Alias "ST_OpenEnvironment" () As Integer
+    Function OpenEnvironment() As Integer
+        Return ST_OpenEnvironment()
+    End Function
 
     'SUBROUTINE ST_CloseEnvironment
-    Declare Sub CloseEnvironment Lib "STATRN32.dll" Alias "ST_CloseEnvironment" (ByVal p0 As Integer)
+    Sub CloseEnvironment(ByVal p0 As Integer)
+        ST_CloseEnvironment(p0)
+    End Sub
 
     'SUBROUTINE ST_DBSetParm
-    Declare Function SetDatabaseParameter Lib "STATRN32.dll" Alias "ST_DBSetParm" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As String) As Integer
+    Function SetDatabaseParameter(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As String) As Integer
+        Return ST_DBSetParm(p0, p1, p2, p3)
+    End Function
 
     'SUBROUTINE ST_AddUserVar
-    Declare Function AddUserVariable Lib "STATRN32.dll" Alias "ST_AddUserVar" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String, ByVal p3 As Integer, ByVal p4 As Integer, ByVal p5 As Integer) As Integer
+    Function AddUserVariable(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String, ByVal p3 As Integer, ByVal p4 As Integer, ByVal p5 As Integer) As Integer
+        Return ST_AddUserVar(p0, p1, p2, p3, p4, p5)
+    End Function
 
     'SUBROUTINE ST_CloseFiles
-    Declare Function CloseFiles Lib "STATRN32.dll" Alias "ST_CloseFiles" (ByVal p0 As Integer) As Integer
+    Function CloseFiles(ByVal p0 As Integer) As Integer
+        Return ST_CloseFiles(p0)
+    End Function
 
     'SUBROUTINE ST_CopyErrorMsg
-    Declare Function CopyErrorMessage Lib "STATRN32.dll" Alias "ST_CopyErrorMsg" (ByVal p0 As Integer, ByVal p1 As String) As Integer
+    Function CopyErrorMessage(ByVal p0 As Integer, ByRef p1 As String) As Integer
+        Return ST_CopyErrorMsg(p0, p1)
+    End Function
 
     'SUBROUTINE ST_CopyVarDataStr
-    Declare Function CopyVariableDataString Lib "STATRN32.dll" Alias "ST_CopyVarDataStr" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+    Function CopyVariableDataString(ByVal p0 As Integer, ByVal p1 As Integer, ByRef p2 As String) As Integer
+        Return ST_CopyVarDataStr(p0, p1, p2)
+    End Function
 
     'SUBROUTINE ST_CopyVarName
-    Declare Function CopyVariableName Lib "STATRN32.dll" Alias "ST_CopyVarName" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+    Function CopyVariableName(ByVal p0 As Integer, ByVal p1 As Integer, ByRef p2 As String) As Integer
+        Return ST_CopyVarName(p0, p1, p2)
+    End Function
 
     'SUBROUTINE ST_GetWksStartRow
-    Declare Function GetWorksheetStartRow Lib "STATRN32.dll" Alias "ST_GetWksStartRow" (ByVal p0 As Integer) As Integer
+    Function GetWorksheetStartRow(ByVal p0 As Integer) As Integer
+        Return ST_GetWksStartRow(p0)
+    End Function
 
     'SUBROUTINE ST_InitUserDict
-    Declare Function InitUserDictionary Lib "STATRN32.dll" Alias "ST_InitUserDict" (ByVal p0 As Integer, ByVal p1 As Integer) As Integer
+    Function InitUserDictionary(ByVal p0 As Integer, ByVal p1 As Integer) As Integer
+        Return ST_InitUserDict(p0, p1)
+    End Function
 
     'SUBROUTINE ST_OpenInputFile
-    Declare Function OpenInputFile Lib "STATRN32.dll" Alias "ST_OpenInputFile" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+    Function OpenInputFile(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+        Return ST_OpenInputFile(p0, p1, p2)
+    End Function
 
     'SUBROUTINE ST_OpenOutFile
-    Declare Function OpenOutputFile Lib "STATRN32.dll" Alias "ST_OpenOutFile" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+    Function OpenOutputFile(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String) As Integer
+        Return ST_OpenOutFile(p0, p1, p2)
+    End Function
 
     'SUBROUTINE ST_ReadDict
-    Declare Function ReadDictionary Lib "STATRN32.dll" Alias "ST_ReadDict" (ByVal p0 As Integer) As Integer
+    Function ReadDictionary(ByVal p0 As Integer) As Integer
+        Return ST_ReadDict(p0)
+    End Function
 
     'SUBROUTINE ST_ReadRecord
-    Declare Function ReadRecord Lib "STATRN32.dll" Alias "ST_ReadRecord" (ByVal p0 As Integer) As Integer
+    Function ReadRecord(ByVal p0 As Integer) As Integer
+        Return ST_ReadRecord(p0)
+    End Function
 
     'SUBROUTINE ST_SetVarSelect
-    Declare Function SetVariableSelect Lib "STATRN32.dll" Alias "ST_SetVarSelect" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer) As Integer
+    Function SetVariableSelect(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer) As Integer
+        Return ST_SetVarSelect(p0, p1, p2)
+    End Function
 
     'SUBROUTINE ST_SetWksPage
-    Declare Function SetWorksheetPage Lib "STATRN32.dll" Alias "ST_SetWksPage" (ByVal p0 As Integer, ByVal p1 As Integer) As Integer
+    Function SetWorksheetPage(ByVal p0 As Integer, ByVal p1 As Integer) As Integer
+        Return ST_SetWksPage(p0, p1)
+    End Function
 
     'SUBROUTINE ST_WriteRecord
-    Declare Function WriteRecord Lib "STATRN32.dll" Alias "ST_WriteRecord" (ByVal p0 As Integer) As Integer
+    Function WriteRecord(ByVal p0 As Integer) As Integer
+        Return ST_WriteRecord(p0)
+    End Function
 
     'SUBROUTINE ST_InitReadOnly
-    Declare Sub InitReadOnly Lib "STATRN32.dll" Alias "ST_InitReadOnly" (ByVal p0 As Integer)
+    Sub InitReadOnly(ByVal p0 As Integer)
+        ST_InitReadOnly(p0)
+    End Sub
 
     'SUBROUTINE ST_SetVarAnyFromStr
-    Declare Sub SetVariableAnyFromString Lib "STATRN32.dll" Alias "ST_SetVarAnyFromStr" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String)
+    Sub SetVariableAnyFromString(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As String)
+        ST_SetVarAnyFromStr(p0, p1, p2)
+    End Sub
 
     'SUBROUTINE ST_SetVarMissing
-    Declare Sub SetVariableMissing Lib "STATRN32.dll" Alias "ST_SetVarMissing" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub SetVariableMissing(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_SetVarMissing(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_SetWksMinStrWidth
-    Declare Sub SetWorksheetMinStringWidth Lib "STATRN32.dll" Alias "ST_SetWksMinStrWidth" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub SetWorksheetMinStringWidth(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_SetWksMinStrWidth(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_SetWksRetNullRows
-    Declare Sub SetWorksheetReturnNullRows Lib "STATRN32.dll" Alias "ST_SetWksRetNullRows" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub SetWorksheetReturnNullRows(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_SetWksRetNullRows(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_SetWksUseNullCol
-    Declare Sub SetWorksheetUseNullColumn Lib "STATRN32.dll" Alias "ST_SetWksUseNullCol" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub SetWorksheetUseNullColumn(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_SetWksUseNullCol(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_UseGFormat
-    Declare Sub UseGFormat Lib "STATRN32.dll" Alias "ST_UseGFormat" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub UseGFormat(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_UseGFormat(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_SetWksReadMode
-    Declare Sub SetWorksheetReadMode Lib "STATRN32.dll" Alias "ST_SetWksReadMode" (ByVal p0 As Integer, ByVal p1 As Integer)
+    Sub SetWorksheetReadMode(ByVal p0 As Integer, ByVal p1 As Integer)
+        ST_SetWksReadMode(p0, p1)
+    End Sub
 
     'SUBROUTINE ST_SetDictVarToString
-    Declare Sub SetDictionaryVariableToString Lib "STATRN32.dll" Alias "ST_SetDictVarToString" (ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer)
+    Sub SetDictionaryVariableToString(ByVal p0 As Integer, ByVal p1 As Integer, ByVal p2 As Integer)
+        ST_SetDictVarToString(p0, p1, p2)
+    End Sub
 
 
     ''' <summary>

@@ -319,7 +319,7 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.Forms.FavoritesFrm.RefreshList()
+        My.Forms.FavoritesFrm.ShowFavoritesDialog()
     End Sub
 
     Private Sub OnSearchAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -4,6 +4,10 @@ Namespace PASS_2010
 Partial Public NotInheritable Class VarSelFrm
 
     Dim Loading As Boolean
+    ' Marks an empty column's name in the list; stripped wherever names are matched.
+    Private Const CodeChar As String = "*"
+    ' Splits one entry into the two ends of a range, with the separator CellRangeParser uses.
+    Private ReadOnly keyto As String = StringTable5.GetResourceId(305339)
     'Change the following variable to False if multiple variables can NOT be
     'selected.  If it is True, multiple variable selection will be allowed.
     Public MultiVarsFlag As Boolean
