@@ -20,8 +20,8 @@ Public Class AddRowsColsFrm
     End Sub
 
     Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
-        _sheet.FpSpread1_Sheet1.RowCount += CInt(_rowsBox.Value)
-        _sheet.FpSpread1_Sheet1.ColumnCount += CInt(_columnsBox.Value)
+        If _rowsBox.Value > 0 Then Charting.StatTransferBridge.InsertRows(_sheet._sheetData.FirstIndex + 1, CInt(_rowsBox.Value), _sheet)
+        If _columnsBox.Value > 0 Then Charting.StatTransferBridge.InsertColumns(_sheet._sheetData.LastIndex + 1, CInt(_columnsBox.Value), _sheet)
         Me.DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -1,5 +1,5 @@
 Namespace PASS_2010
-''' <summary>Renames the variable of the spreadsheet's active column: its header label and its stored name.</summary>
+''' <summary>Renames the variable of the spreadsheet's active column: its header label and its stored name, made unique.</summary>
 Public Class SpreadVarNameFrm
     Inherits System.Windows.Forms.Form
 
@@ -20,10 +20,7 @@ Public Class SpreadVarNameFrm
     End Sub
 
     Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
-        Dim column As Integer = _sheet.FpSpread1_Sheet1.ActiveColumnIndex
-        _sheet.FpSpread1_Sheet1.Columns(column).Label = _nameBox.Text
-        _sheet._sheetData.ColumnNames(column + 1) = _nameBox.Text
-        _sheet._sheetData.UpperColumnNames(column + 1) = UCase(_nameBox.Text)
+        Charting.StatTransferBridge.SetColumnLabel(_sheet.FpSpread1_Sheet1.ActiveColumnIndex + 1, _sheet, _nameBox.Text)
         Me.DialogResult = DialogResult.OK
     End Sub
 End Class

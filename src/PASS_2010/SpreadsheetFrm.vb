@@ -399,9 +399,9 @@ Partial Public Class SpreadsheetFrm
         With Me._sheetData
             .SheetIndex = Me.FpSpread1_Sheet1.NonEmptyColumnCount
             For col = .SheetIndex + 1 To .LastIndex
-                ' A name other than the default "C" plus its number, such as "C7" for column 7,
-                ' counts as a rename, so the column is kept even when empty.
-                If .ColumnNames(col) <> "C" & CStr(col) Then
+                ' A name other than the default "Variable " plus its number, such as "Variable 7"
+                ' for column 7, counts as a rename, so the column is kept even when empty.
+                If .ColumnNames(col) <> "Variable " & CStr(col) Then
                     .SheetIndex = col
                 End If
             Next
