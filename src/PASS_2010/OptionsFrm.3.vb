@@ -56,13 +56,13 @@ Partial Public NotInheritable Class OptionsFrm
 		
 	End Function
 	
-	Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
 		
 		_dialogAccepted = False
 		Me.Close()
 	End Sub
 	
-	Private Sub OnOkClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub OnOkClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button2.Click
 		
 		' The flag is set before Close so the caller sees the result once the form closes. Closing
 		' the form any other way leaves the flag unchanged.
