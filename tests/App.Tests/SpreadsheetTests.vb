@@ -1,0 +1,62 @@
+Imports System.IO
+Imports System.Reflection
+Imports Charting
+
+' The data spreadsheet's File > Export and File > Import: SpreadsheetExporter writes the grid's
+' columns, under their names, to a .csv or .txt file, and SpreadsheetImporter reads such a file back
+' into a grid. The file dialogs are skipped: the tests call the file step that follows each dialog.
+Public Class SpreadsheetTests
+
+    Private Shared Function NewSheet() As PASS_2010.SpreadsheetFrm
+        StatTransferBridge.InitialRowCapacity = 20
+        StatTransferBridge.InitialColumnCapacity = 5
+        Dim sheet As New PASS_2010.SpreadsheetFrm(PASS_2010.SpreadsheetDataType.Input)
+        sheet.Show()
+        Return sheet
+    End Function
+
+    Private Shared Function RunFileStep(ByVal worker As Object, ByVal methodName As String, ByVal fileName As String) As Boolean
+        Dim args() As Object = {fileName, False}
+        worker.GetType().GetMethod(methodName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(worker, args)
+        Return CBool(args(1))
+    End Function
+
+    <Theory>
+    <InlineData(".csv")>
+    <InlineData(".txt")>
+    Public Sub ExportedColumnsComeBackOnImport(ByVal extension As String)
+        Dim fileName As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & extension)
+        Try
+            Using source As PASS_2010.SpreadsheetFrm = NewSheet()
+                StatTransferBridge.SetColumnLabel(1, source, "Dose")
+                StatTransferBridge.SetColumnLabel(2, source, "Group")
+                StatTransferBridge.WriteCellValue(1.5, 1, 1, source)
+                StatTransferBridge.WriteCellValue(2.25, 2, 1, source)
+                StatTransferBridge.WriteCellValue("a, b", 1, 2, source)
+                StatTransferBridge.WriteCellValue("c", 2, 2, source)
+                Assert.False(RunFileStep(New SpreadsheetExporter(source), "ExportFile", fileName))
+            End Using
+
+            Using target As PASS_2010.SpreadsheetFrm = NewSheet()
+                Assert.False(RunFileStep(New SpreadsheetImporter(target), "ImportFile", fileName))
+                Assert.Equal("Dose", StatTransferBridge.GetVariableName(1, target))
+                Assert.Equal("Group", StatTransferBridge.GetVariableName(2, target))
+                Assert.Equal(1.5, StatTransferBridge.GetCellValue(target.FpSpread1_Sheet1, 1, 1))
+                Assert.Equal(2.25, StatTransferBridge.GetCellValue(target.FpSpread1_Sheet1, 2, 1))
+                Assert.Equal("a, b", StatTransferBridge.GetCellValue(target.FpSpread1_Sheet1, 1, 2))
+                Assert.Equal("c", StatTransferBridge.GetCellValue(target.FpSpread1_Sheet1, 2, 2))
+                Assert.Equal(2, StatTransferBridge.GetNonEmptyRowCount(target))
+            End Using
+        Finally
+            File.Delete(fileName)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportOfAMissingFileFails()
+        Using target As PASS_2010.SpreadsheetFrm = NewSheet()
+            Assert.True(RunFileStep(New SpreadsheetImporter(target), "ImportFile", Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")))
+        End Using
+    End Sub
+
+End Class
