@@ -30,6 +30,9 @@ Module RichTextFormatter
         Public Indent As Integer
         Public Bullet As Boolean
         Public BulletIndent As Integer
+        ' Where a tool tip draws the segment (ToolTipStyler.MeasureSegments).
+        Public X As Single
+        Public Y As Single
     End Structure
     Friend Sub Reset(ByRef d As FormatBuffer)
         d.Source = ""

@@ -47,7 +47,7 @@ Partial Module ToolTipStyler
 
         ' Segments are numbered from 1 through LastSegment.
         For i As Integer = 1 To currentBuffer.LastSegment
-            e.Graphics.DrawString(currentBuffer.Segments(i).Text, currentBuffer.Segments(i).Font, New SolidBrush(currentBuffer.Segments(i).TextColor), currentBuffer.Segments(i).X, currentBuffer.Segments(i).Y)
+            e.Graphics.DrawString(currentBuffer.Segments(i).Text, currentBuffer.Segments(i).TextFont, New SolidBrush(currentBuffer.Segments(i).TextColor), currentBuffer.Segments(i).X, currentBuffer.Segments(i).Y)
         Next
 
     End Sub

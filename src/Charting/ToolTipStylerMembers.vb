@@ -1,0 +1,29 @@
+Namespace Charting
+Partial Module ToolTipStyler
+
+    ''' <summary>
+    ''' Places the tip's segments one below the other, each at its indent inside the margin that
+    ''' textAreaWidth leaves, and sets the tip's size to hold them all. OnDrawToolTip draws each
+    ''' segment at the X and Y set here.
+    ''' </summary>
+    Private Sub MeasureSegments(ByRef d As RichTextFormatter.FormatBuffer)
+        Dim margin As Integer = (maxTipWidth - textAreaWidth) \ 2
+        Dim y As Single = margin
+        Dim width As Single = 0
+        Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+            For i As Integer = 1 To d.LastSegment
+                With d.Segments(i)
+                    If .TextFont Is Nothing Then .TextFont = SystemFonts.DefaultFont
+                    Dim size As SizeF = g.MeasureString(.Text, .TextFont)
+                    .X = margin + .Indent
+                    .Y = y
+                    y += size.Height
+                    If .X + size.Width > width Then width = .X + size.Width
+                End With
+            Next
+        End Using
+        d.PageSize = New Size(CInt(Math.Min(width + margin, maxTipWidth)), CInt(y + margin))
+    End Sub
+
+End Module
+End Namespace
