@@ -135,7 +135,7 @@ Module CellRangeParser
                     ' A column name is looked up among the sheet's column names. Adding one gives
                     ' the same 1-based numbering as a typed column number.
                     intIntColumn = Frm.Spreadsheet._sheetData.LastIndex
-                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntColumn, UCase(StringChopArray(1)))
+                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.UpperColumnNames, intIntColumn, UCase(StringChopArray(1)))
                     intIntColumn += 1
                 End If
 
@@ -149,7 +149,7 @@ Module CellRangeParser
                     intIntColumn = CInt(SpecialFunctions.NormalizeNumericString(StringChopArray(1)))
                 Else
                     intIntColumn = Frm.Spreadsheet._sheetData.LastIndex
-                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntColumn, UCase(StringChopArray(1)))
+                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.UpperColumnNames, intIntColumn, UCase(StringChopArray(1)))
                     intIntColumn += 1
                 End If
 
@@ -157,7 +157,7 @@ Module CellRangeParser
                     intIntRow = CInt(SpecialFunctions.NormalizeNumericString(StringChopArray(2)))
                 Else
                     intIntRow = Frm.Spreadsheet._sheetData.LastIndex
-                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.ColumnNames, intIntRow, UCase(StringChopArray(2)))
+                    TextUtilities.FindIndexOf(Frm.Spreadsheet._sheetData.UpperColumnNames, intIntRow, UCase(StringChopArray(2)))
                     intIntRow += 1
                 End If
 
@@ -321,7 +321,7 @@ Get_ColNumerValue_Out:
                                 intBeginningValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(1)))
                             Else
                                 intBeginningValue = Frm._sheetData.LastIndex
-                                TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
+                                TextUtilities.FindIndexOf(Frm._sheetData.UpperColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
                                 ' A negative lookup result means the name was not found. Error
                                 ' 33000 is raised with the name at the start of the message.
                                 If intBeginningValue < 0 Then
@@ -339,7 +339,7 @@ Get_ColNumerValue_Out:
                                 intBeginningValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(1)))
                             Else
                                 intBeginningValue = Frm._sheetData.LastIndex
-                                TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
+                                TextUtilities.FindIndexOf(Frm._sheetData.UpperColumnNames, intBeginningValue, UCase(aryTempValues2(1)))
                                 If intBeginningValue < 0 Then
                                     Err.Description = aryTempValues2(1) & StringTable5.GetResourceId(328616)
                                     Err.Raise(33000)
@@ -351,7 +351,7 @@ Get_ColNumerValue_Out:
                                 intEndingValue = CInt(SpecialFunctions.NormalizeNumericString(aryTempValues2(2)))
                             Else
                                 intEndingValue = Frm._sheetData.LastIndex
-                                TextUtilities.FindIndexOf(Frm._sheetData.ColumnNames, intEndingValue, UCase(aryTempValues2(2)))
+                                TextUtilities.FindIndexOf(Frm._sheetData.UpperColumnNames, intEndingValue, UCase(aryTempValues2(2)))
                                 If intEndingValue < 0 Then
                                     Err.Description = aryTempValues2(2) & StringTable5.GetResourceId(328616)
                                     Err.Raise(33000)

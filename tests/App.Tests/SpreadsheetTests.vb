@@ -52,6 +52,19 @@ Public Class SpreadsheetTests
         End Try
     End Sub
 
+    ' A procedure's variable field may name a column in any letter case (VarSelFrm writes the names).
+    <Fact>
+    Public Sub ColumnNamedInAnyCaseIsFound()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
+            Dim count As Integer
+            Dim columns() As Integer = Nothing
+            CellRangeParser.CollectColumnIndexes(0, "dose", count, columns, sheet)
+            Assert.Equal(1, count)
+            Assert.Equal(2, columns(1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
