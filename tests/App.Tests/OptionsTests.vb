@@ -11,6 +11,7 @@ Public Class OptionsTests
         Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
         Try
             AppGlobals.SourceName = settingsFile
+            AppGlobals.TargetName = settingsFile
             StatTransferBridge.InitialColumnCapacity = 12
             Using options As New PASS_2010.OptionsFrm
                 options.Show()
