@@ -114,9 +114,9 @@ Partial Public NotInheritable Class PassFrm
         Select Case AppGlobals.PageLayoutSettings.UserEdition
             Case ProcessStates.ViewMode2.ENTERPRISE
                 ' This item is shown only in the Enterprise edition.
-                Me.GetToolStripMenuItem1().Visible = True
+                Me.ToolStripMenuItem1.Visible = True
             Case Else
-                Me.GetToolStripMenuItem1().Visible = False
+                Me.ToolStripMenuItem1.Visible = False
         End Select
 
         If AppGlobals.PageLayoutSettings.UserEditionExpired Then
