@@ -796,6 +796,23 @@ Namespace Charting
             Public IsEnabled As Int32
             Public IsLocked As Int32
             Public ColorValues() As Int32
+            Public DefaultValues() As Object
+            Public ValueCount As Int32
+            Public PanelIndex As Int32
+            Public RangeStart As Int32
+            Public RangeEnd As Int32
+            Public ItemName As String
+            Public Setting As Int32
+            Public HasPrefix As Int32
+            Public Editable As Int32
+            Public Changed As Int32
+            Public Kind As Int32
+            Public State As Int32
+            Public Links() As ShortEntry
+            Public LinkCount As Int32
+            Public LinkCapacity As Int32
+            Public PanelHasTextTypeControls As Int32
+            Public DefSize As Int32
         End Structure
 
         Public Structure SampleParams
@@ -1082,6 +1099,36 @@ Namespace Charting
             Public FillStyle As Int32
             Public Transparency As Int32
             Public Palette As Int32
+            Public Groups() As GuideStep
+            Public GroupCount As Int32
+            Public CurrentGroup As Int32
+            Public PreviousStep As Int32
+            Public Completed As Int32
+            Public Loaded As Int32
+            Public PendingAction As Int32
+            Public DefaultBackColor As Color
+            Public FocusBackColor As Color
+        End Structure
+
+        ''' <summary>
+        ''' One step of a panel's Guide Me script, as Evaluator.LoadPanelItems reads it: ItemType is
+        ''' the step kind and ItemValue the field it visits; Rows holds the conditions of kinds 11-14.
+        ''' </summary>
+        Public Structure GuideStep
+            Public ItemType As Int32
+            Public ItemValue As Int32
+            Public PreviousStep As Int32
+            Public RowCount As Int32
+            Public Rows() As GuideCondition
+        End Structure
+
+        Public Structure GuideCondition
+            Public CompareKind As Int32
+            Public Connector As Int32
+            Public ColumnIndex As Int32
+            Public IsText As Int32
+            Public NumericValue As Double
+            Public TextValue As String
         End Structure
 
         Public Structure Captions
@@ -1147,6 +1194,7 @@ Namespace Charting
             Public Formula As String
             Public Notes As String
             Public Reference As String
+            Public NumPoints As Int32
         End Structure
 
         Public Structure SeriesSettings
@@ -1329,6 +1377,8 @@ Namespace Charting
             Public BackColor As Int32
             Public GridColor As Int32
             Public FontSize As Int32
+            Public Counts() As Int32
+            Public OutputIndex As Int32
         End Structure
 
         Public Structure ShortEntry
@@ -1348,11 +1398,12 @@ Namespace Charting
         Public Structure FontStyle2
             Public Font As Charting2.FontType
             ''' <summary>
-            ''' ForeColor starts as Color.Empty, not Color.Black, until it is assigned.
+            ''' Color starts as Color.Empty, not Color.Black, until it is assigned.
             ''' </summary>
-            Public ForeColor As Color
+            Public Color As Color
             Public Alignment As Int32
             Public Rotation As Int32
+            Public FormatType As Int32
         End Structure
 
         Public Structure SubgroupData
@@ -1465,17 +1516,17 @@ Namespace Charting
             Public NumPages As Int32
             Public NumColumns As Int32
             Public Id As Int32
-            Public Row As Int32
-            Public Column As Int32
+            Public CurrentLine As Int32
+            Public CurrentColumn As Int32
             Public FileType As Int32
             Public ColorIndex As Int32
-            Public ImagePath As String
-            Public IsBorderTop As Int32
-            Public IsBorderBottom As Int32
-            Public ScaledHeight As Double
-            Public ScaledWidth As Double
-            Public Scale As Double
-            Public LayoutKind As Int32
+            Public reportline As String
+            Public Border As Int32
+            Public cutline As Int32
+            Public rptheight As Double
+            Public rptwidth As Double
+            Public metrate As Double
+            Public Rptnum As Int32
             ''' <summary>
             ''' Ruler and PageTitle are structures held by value. Copying a PlotLayout copies their
             ''' numbers and strings but shares Ruler's TB and Style arrays.
@@ -1484,14 +1535,19 @@ Namespace Charting
             Public NumTitles As Int32
             Public PageTitle As PageTitleType
             Public Alignment As Int32
-            Public Spacing As Int32
-            Public RowActive As Int32
+            Public LineSpacing As Int32
+            Public SectionStarted As Int32
+            Public BoldHeaders As Int32
+            Public UnderlineHeaders As Int32
+            Public HeaderTargetMode As Int32
+            Public FieldTargetMode As Int32
         End Structure
 
         Public Structure NamedEntry
             Public Id As Int32
             Public ColorIndex As Int32
             Public Name As String
+            Public FontStyleBoldOrNot As Int32
         End Structure
 
         Public Structure ModeFlags
