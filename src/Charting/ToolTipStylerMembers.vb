@@ -10,7 +10,7 @@ Partial Module ToolTipStyler
         Dim margin As Integer = (maxTipWidth - textAreaWidth) \ 2
         Dim y As Single = margin
         Dim width As Single = 0
-        Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+        Using canvas As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(canvas)
             For i As Integer = 1 To d.LastSegment
                 With d.Segments(i)
                     If .TextFont Is Nothing Then .TextFont = SystemFonts.DefaultFont
