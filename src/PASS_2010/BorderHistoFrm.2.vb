@@ -29,11 +29,11 @@ Partial Public NotInheritable Class BorderHistoFrm
         Select Case BorderHistoSettings.VertHort
             Case 0
                 PositionSTR = "Distance between bars"
-                GetLabelNc1().Text = "Width of bars"
+                LabelNc1.Text = "Width of bars"
                 CaptionLabel.Text = "Width of plotted data"
             Case 1
                 PositionSTR = "Distance between bar levels"
-                GetLabelNc1().Text = "Width of bar levels"
+                LabelNc1.Text = "Width of bar levels"
                 CaptionLabel.Text = "Width of plotted data series"
         End Select
 
@@ -165,28 +165,28 @@ Partial Public NotInheritable Class BorderHistoFrm
             Case 0
                 Select Case BorderHistoSettings.Position
                     Case 0
-                        GetSpinBoxNc2().Left = ScreenLayoutHelper.ScaleX(175)
-                        GetSpinBoxNc1().Left = ScreenLayoutHelper.ScaleX(295)
-                        GetSpinBoxNc2().TabIndex = 9
-                        GetSpinBoxNc1().TabIndex = 10
+                        SpinBoxNc2.Left = ScreenLayoutHelper.ScaleX(175)
+                        SpinBoxNc1.Left = ScreenLayoutHelper.ScaleX(295)
+                        SpinBoxNc2.TabIndex = 9
+                        SpinBoxNc1.TabIndex = 10
                     Case 1
-                        GetSpinBoxNc2().Left = ScreenLayoutHelper.ScaleX(295)
-                        GetSpinBoxNc1().Left = ScreenLayoutHelper.ScaleX(175)
-                        GetSpinBoxNc2().TabIndex = 10
-                        GetSpinBoxNc1().TabIndex = 9
+                        SpinBoxNc2.Left = ScreenLayoutHelper.ScaleX(295)
+                        SpinBoxNc1.Left = ScreenLayoutHelper.ScaleX(175)
+                        SpinBoxNc2.TabIndex = 10
+                        SpinBoxNc1.TabIndex = 9
                 End Select
             Case 1
                 Select Case BorderHistoSettings.Position
                     Case 0
-                        GetSpinBoxNc2().Left = ScreenLayoutHelper.ScaleX(187)
-                        GetSpinBoxNc1().Left = ScreenLayoutHelper.ScaleX(299)
-                        GetSpinBoxNc2().TabIndex = 9
-                        GetSpinBoxNc1().TabIndex = 10
+                        SpinBoxNc2.Left = ScreenLayoutHelper.ScaleX(187)
+                        SpinBoxNc1.Left = ScreenLayoutHelper.ScaleX(299)
+                        SpinBoxNc2.TabIndex = 9
+                        SpinBoxNc1.TabIndex = 10
                     Case 1
-                        GetSpinBoxNc2().Left = ScreenLayoutHelper.ScaleX(299)
-                        GetSpinBoxNc1().Left = ScreenLayoutHelper.ScaleX(187)
-                        GetSpinBoxNc2().TabIndex = 10
-                        GetSpinBoxNc1().TabIndex = 9
+                        SpinBoxNc2.Left = ScreenLayoutHelper.ScaleX(299)
+                        SpinBoxNc1.Left = ScreenLayoutHelper.ScaleX(187)
+                        SpinBoxNc2.TabIndex = 10
+                        SpinBoxNc1.TabIndex = 9
                 End Select
         End Select
     End Sub

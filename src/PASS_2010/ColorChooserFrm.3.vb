@@ -38,7 +38,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 			ThickPen = New System.Drawing.Pen(System.Drawing.Color.DarkGray, 1)
 			NewPictureRecent.DrawRectangle(ThickPen, 0, 0, RecentColorsPB(1).Width - 1, RecentColorsPB(1).Height - 1)
 		End Using
-		For Height1 = 1 To AppGlobals.ColorPalette.RecentColorsCount
+		For Height1 = 1 To AppGlobals.GridSettings.SecondaryCount
 			With RecentColorsPB(Height1)
 				AddHandler .Click, AddressOf OnRecentColorClick2
 				AddHandler .DoubleClick, AddressOf OnRecentColorDoubleClick
@@ -46,7 +46,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 				AddHandler .MouseLeave, AddressOf PaintRecentHighlight
 				' The stored value is a packed ARGB integer, so its alpha byte carries through to
 				' the swatch.
-				.BackColor = System.Drawing.Color.FromArgb(AppGlobals.ColorPalette.RecentColors(Height1))
+				.BackColor = System.Drawing.Color.FromArgb(AppGlobals.GridSettings.SecondaryFormats(Height1))
 				.BackgroundImage = PgraphicRecent
 			End With
 		Next
@@ -84,13 +84,13 @@ Partial Public NotInheritable Class ColorChooserFrm
 			ThickPen = New System.Drawing.Pen(System.Drawing.Color.DarkGray, 1)
 			NewPictureRecent.DrawRectangle(ThickPen, 0, 0, RecentColorsPB(1).Width - 1, RecentColorsPB(1).Height - 1)
 		End Using
-		For Height1 = 1 To AppGlobals.ColorPalette.ShadeColorsCount
+		For Height1 = 1 To AppGlobals.GridSettings.TertiaryCount
 			With PicBox(Height1)
 				AddHandler .Click, AddressOf OnShadeClick
 				AddHandler .DoubleClick, AddressOf OnShadeDoubleClick
 				AddHandler .MouseEnter, AddressOf PaintPicBoxSelected
 				AddHandler .MouseLeave, AddressOf PaintPicBoxHighlight
-				.BackColor = System.Drawing.Color.FromArgb(AppGlobals.ColorPalette.ShadeColors(Height1))
+				.BackColor = System.Drawing.Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(Height1))
 				.BackgroundImage = PgraphicRecent
 			End With
 		Next Height1

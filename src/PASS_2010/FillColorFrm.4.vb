@@ -192,7 +192,7 @@ Partial Public NotInheritable Class FillColorFrm
             SingleTemp = GetNewPosition(SingleTemp)
         Else
             'find the largest gap
-            SortRoutines.ArgSortSingles(_fill.Gradient.N, _fill.Gradient.Position, _sortedIndices)
+            SortRoutines.ArgSortDoubles(_fill.Gradient.N, _fill.Gradient.Position, _sortedIndices)
             ' N is the upper bound of the stop arrays, so 0 means one stop and 1 means two.
             Select Case _fill.Gradient.N
                 Case 0
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class FillColorFrm
         _isAddingStop = True
 
         ' The sort runs on the old N, before the new stop is appended.
-        SortRoutines.ArgSortSingles(_fill.Gradient.N, _fill.Gradient.Position, _sortedIndices)
+        SortRoutines.ArgSortDoubles(_fill.Gradient.N, _fill.Gradient.Position, _sortedIndices)
         _fill.Gradient.N += 1
         ' The newly added stop becomes the selected one.
         _selectedIndex = _fill.Gradient.N

@@ -166,13 +166,13 @@ Partial Public NotInheritable Class FillColorFrm
             For K As Integer = 1 To _fill.Gradient.N : RemoveStop() : Next
             Select Case Column
               Case 1 To 60
-                _fill = CType(AppHelpers.DeepClone(AppGlobals.ButtonFillSet.FirstSet(Column)), FillStructure)
+                _fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(Column)), FillStructure)
               Case 61 To 80
                 ' Columns 61 to 80 map to entries 1 to 20 of the second set, and 81 to 100 map to
                 ' the third set.
-                _fill = CType(AppHelpers.DeepClone(AppGlobals.ButtonFillSet.SecondSet(Column - 60)), FillStructure)
+                _fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.AltFills(Column - 60)), FillStructure)
               Case 81 To 100
-                _fill = CType(AppHelpers.DeepClone(AppGlobals.ButtonFillSet.ThirdSet(Column - 80)), FillStructure)
+                _fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.ExtraFills(Column - 80)), FillStructure)
             End Select
             LoadFromStructure()
         End Select

@@ -9,7 +9,7 @@ Partial Public NotInheritable Class LineDetailFrm
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Me.BackColor = AppGlobals.ColorPalette.KeyColor
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
 
         ' Set the Me window's text to that passed in from the calling form.
         Me.Text = _captionText
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class LineDetailFrm
         ' the handlers and control states below are set only once.
         Static _handlersAttached As Boolean
 
-        Me.BackColor = AppGlobals.ColorPalette.KeyColor
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
 
         Call LoadGroupSettings()
 
@@ -89,21 +89,21 @@ Partial Public NotInheritable Class LineDetailFrm
 
                 Case FillTypes.Solid
 
-                    GetRadioButton10.Checked = True
+                    RadioButton10.Checked = True
 
-                    GetSplitButton3.Enabled = True
+                    SplitButton3.Enabled = True
 
                 Case FillTypes.None
 
-                    GetRadioButton9.Checked = True
+                    RadioButton9.Checked = True
 
-                    GetSplitButton3.Enabled = False
+                    SplitButton3.Enabled = False
 
                 Case FillTypes.Hatch
 
-                    GetRadioButton8.Checked = True
+                    RadioButton8.Checked = True
 
-                    GetSplitButton3.Enabled = False
+                    SplitButton3.Enabled = False
 
             End Select
 
@@ -115,15 +115,15 @@ Partial Public NotInheritable Class LineDetailFrm
 
                 Case WidthTypes.Custom
 
-                    GetRadioButton12.Checked = True
+                    RadioButton12.Checked = True
 
-                    GetSpinBox2.Enabled = True
+                    SpinBox2.Enabled = True
 
                 Case WidthTypes.Line_Default
 
-                    GetRadioButton11.Checked = True
+                    RadioButton11.Checked = True
 
-                    GetSpinBox2.Enabled = False
+                    SpinBox2.Enabled = False
 
             End Select
 
@@ -131,15 +131,15 @@ Partial Public NotInheritable Class LineDetailFrm
 
                 Case StyleTypes.Custom
 
-                    GetRadioButton14.Checked = True
+                    RadioButton14.Checked = True
 
-                    GetPanelNC9.Enabled = True
+                    PanelNC9.Enabled = True
 
                 Case StyleTypes.Line_Default
 
-                    GetRadioButton13.Checked = True
+                    RadioButton13.Checked = True
 
-                    GetPanelNC9.Enabled = False
+                    PanelNC9.Enabled = False
 
             End Select
 

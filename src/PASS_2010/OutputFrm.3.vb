@@ -82,11 +82,11 @@ Partial Public NotInheritable Class OutputFrm
 								c.Visible = False
 							End If
 
-						' In Custom mode the checkbox stays hidden even when there is room.
+						' In PerMonitorAware mode the checkbox stays hidden even when there is room.
 						Case Me.CheckBox.Name
 
 							Select Case _dataStore
-								Case ScreenLayoutHelper.DpiMode.Custom
+								Case ScreenLayoutHelper.DpiMode.PerMonitorAware
 									c.Visible = False
 								Case Else
 									If Me.EighthButton.Left >= c.Right + ScreenLayoutHelper.ScaleX(10) Then
@@ -113,9 +113,9 @@ Partial Public NotInheritable Class OutputFrm
 			Next
 			' These mode rules run after the loop, so they override the space check.
 			Select Case _dataStore
-				Case ScreenLayoutHelper.DpiMode.Standard
+				Case ScreenLayoutHelper.DpiMode.Unaware
 					Me.ThirdButton2.Visible = False
-				Case ScreenLayoutHelper.DpiMode.Scaled
+				Case ScreenLayoutHelper.DpiMode.SystemAware
 					Me.OutputButton.Visible = False
 			End Select
 
@@ -142,13 +142,13 @@ Partial Public NotInheritable Class OutputFrm
 	End Sub
 
 	Private Sub OnFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-		' In Standard and Scaled mode the close is cancelled but the code below still runs. The
+		' In Unaware and SystemAware mode the close is cancelled but the code below still runs. The
 		' form is hidden and its settings are saved instead of closing.
 		Select Case _dataStore
-			Case ScreenLayoutHelper.DpiMode.Standard
+			Case ScreenLayoutHelper.DpiMode.Unaware
 				e.Cancel = True
 				ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(13354), StringTable5.GetResourceId(101303), AppGlobals.IsLoaded.ToString(), True)
-			Case ScreenLayoutHelper.DpiMode.Scaled
+			Case ScreenLayoutHelper.DpiMode.SystemAware
 				e.Cancel = True
 			Case Else
 				Select Case PromptForSave()
@@ -175,8 +175,8 @@ Partial Public NotInheritable Class OutputFrm
 	Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
 		Dispose()
-		' In Custom mode the form's slot is cleared so that it does not keep the disposed form.
-		If _dataStore = ScreenLayoutHelper.DpiMode.Custom Then
+		' In PerMonitorAware mode the form's slot is cleared so that it does not keep the disposed form.
+		If _dataStore = ScreenLayoutHelper.DpiMode.PerMonitorAware Then
 			AppGlobals.OutputForms(_pageNumber) = Nothing
 		End If
 		PanelLayout.ResetPanels()
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class OutputFrm
 	End Sub
 
 	Private Sub UpdateSaveState()
-		If _dataStore <> ScreenLayoutHelper.DpiMode.Standard Then
+		If _dataStore <> ScreenLayoutHelper.DpiMode.Unaware Then
 			Me.RecentFilesClearItem.Enabled = Me._fileHandler.DocumentDirty
 			Me.FirstButton.Enabled = Me.RecentFilesClearItem.Enabled
 		End If

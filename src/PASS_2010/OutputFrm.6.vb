@@ -65,8 +65,8 @@ Partial Public NotInheritable Class OutputFrm
             PrimaryPanel.Height = FirstButton.Height + 3
         End If
 
-        ' In Large mode the checkbox is hidden, so only the other modes copy IsLoaded into it.
-        If _dataStore = ScreenLayoutHelper.DpiMode.Large Then
+        ' In PerMonitorAware mode the checkbox is hidden, so only the other modes copy IsLoaded into it.
+        If _dataStore = ScreenLayoutHelper.DpiMode.PerMonitorAware Then
             CheckBox.Visible = False
             SecondButton.Text = StringTable5.GetResourceId(101903)
             SecondButton.Height = ThirdButton.Height
@@ -83,7 +83,7 @@ Partial Public NotInheritable Class OutputFrm
             ThirdButton2.Left = CInt(ThirdButton2.Left - 0.5 * OutputButton.Width)
             OutputButton.Left = CInt(OutputButton.Left - 0.5 * OutputButton.Width)
         Else
-            If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
+            If _dataStore = ScreenLayoutHelper.DpiMode.Unaware Then
                 FirstButton.Text = StringTable5.GetResourceId(101954)
                 ' The first button grows by ScaleX(14), so every control to its right moves by the
                 ' same amount to keep the spacing.
@@ -98,7 +98,7 @@ Partial Public NotInheritable Class OutputFrm
                 ' The output button takes the place of the hidden third button.
                 OutputButton.Location = ThirdButton2.Location
             Else
-                ' Modes other than Large and Standard show no output button.
+                ' Modes other than PerMonitorAware and Unaware show no output button.
                 OutputButton.Visible = False
             End If
             CheckBox.Checked = AppGlobals.IsLoaded
@@ -121,10 +121,10 @@ Partial Public NotInheritable Class OutputFrm
         Dim buttonName As String = CType(sender, Button).Name
         Select Case buttonName
 
-            ' The first button's command depends on the mode. In Standard mode it also shows
+            ' The first button's command depends on the mode. In Unaware mode it also shows
             ' different text.
             Case (FirstButton.Name)
-                If _dataStore = ScreenLayoutHelper.DpiMode.Standard Then
+                If _dataStore = ScreenLayoutHelper.DpiMode.Unaware Then
                     FavoritesMenuItem.PerformClick()
                 Else
                     RecentFilesClearItem.PerformClick()

@@ -34,7 +34,7 @@ Partial Public NotInheritable Class OutputFrm
         Dim TipButton As Control = Button
         ' The button's tooltip follows the menu text just set, with resource 101998 removed.
         ToolTipStyler.SetTipTextSafely(Tip, TipButton, Replace(FileMenuItem.Text, StringTable5.GetResourceId(101998), ""))
-        BindNcButtonEvents(CType(TipButton, ButtonNC))
+        Button = CType(TipButton, ButtonNC)
         toolTip = Tip
     End Sub
 

@@ -131,9 +131,9 @@ Partial Public NotInheritable Class OutputFrm
 				currentPage = CInt(dblTemp + 1)
 				If (currentPage < 1) Then currentPage = 1
                 If (currentPage > textControl1.Pages) Then currentPage = textControl1.Pages
-				GetLabel().Text = StringTable5.GetResourceId(101130) & currentPage & StringTable5.GetResourceId(101143) & textControl1.Pages
+				Label.Text = StringTable5.GetResourceId(101130) & currentPage & StringTable5.GetResourceId(101143) & textControl1.Pages
 			Case Else
-				GetLabel().Text = StringTable5.GetResourceId(102292)
+				Label.Text = StringTable5.GetResourceId(102292)
 		End Select
     End Sub
     Private Sub ExportPageImage()

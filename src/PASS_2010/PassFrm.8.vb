@@ -114,9 +114,9 @@ Partial Public NotInheritable Class PassFrm
         Select Case AppGlobals.PageLayoutSettings.UserEdition
             Case ProcessStates.ViewMode2.ENTERPRISE
                 ' This item is shown only in the Enterprise edition.
-                Me.GetToolStripMenuItem1().Visible = True
+                Me.ToolStripMenuItem1.Visible = True
             Case Else
-                Me.GetToolStripMenuItem1().Visible = False
+                Me.ToolStripMenuItem1.Visible = False
         End Select
 
         If AppGlobals.PageLayoutSettings.UserEditionExpired Then
@@ -319,7 +319,7 @@ Partial Public NotInheritable Class PassFrm
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.Forms.FavoritesFrm.RefreshList()
+        My.Forms.FavoritesFrm.ShowFavoritesDialog()
     End Sub
 
     Private Sub OnSearchAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs)

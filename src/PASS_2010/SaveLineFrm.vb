@@ -21,7 +21,7 @@ Public Class SaveLineFrm
 
     Private Sub SaveLineFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.ColorPalette.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
 
         LoadDialogControls()
 
@@ -57,10 +57,10 @@ Public Class SaveLineFrm
         _pictureBoxes(20) = PicBox20
 
         For i As Integer = 1 To 20
-            FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+            FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
         Next
         ' _selectedIndex starts at 1, so box 1 is redrawn with the selection border.
-        FillBox(ResultKind.Second, _pictureBoxes(1), AppGlobals.ChartLayout.TertiaryFormats(1))
+        FillBox(ResultKind.Second, _pictureBoxes(1), AppGlobals.ColumnSettings.TertiaryFormats(1))
 
         FillBox(ResultKind.None, ColortoSavePB, _lineFormat)
 
@@ -83,12 +83,12 @@ Public Class SaveLineFrm
             ' while a button has focus.
             If i = _selectedIndex Then
                 If CtlRowColno = 1 Then
-                    FillBox(ResultKind.Third, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.Third, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 Else
-                    FillBox(ResultKind.Fifth, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.Fifth, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 End If
             Else
-                FillBox(ResultKind.First, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                FillBox(ResultKind.First, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
             End If
             lastcntl = i
         End If
@@ -99,12 +99,12 @@ Public Class SaveLineFrm
         If i >= 1 Then
             If i = _selectedIndex Then
                 If CtlRowColno = 1 Then
-                    FillBox(ResultKind.Second, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.Second, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 Else
-                    FillBox(ResultKind.Fourth, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.Fourth, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 End If
             Else
-                FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
             End If
             ' Clearing this stops LoadCrtlsBack from drawing the hover state on the box just left.
             lastcntl = -1
@@ -131,9 +131,9 @@ Public Class SaveLineFrm
         ' A click returns keyboard focus to the grid.
         CtlRowColno = 1
         For i As Integer = 1 To 20
-            FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+            FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
         Next
-        FillBox(ResultKind.Third, _pictureBoxes(_selectedIndex), AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex))
+        FillBox(ResultKind.Third, _pictureBoxes(_selectedIndex), AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex))
 
         _pictureBoxes(_selectedIndex).Focus()
 
@@ -146,7 +146,7 @@ Public Class SaveLineFrm
     Private Sub OKBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKBtn.Click
 
         ' Arrow navigation wraps to 1..20, so _selectedIndex always names a valid slot here.
-        AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex) = CType(AppHelpers.DeepClone(_lineFormat), Charting2.LineFormatStructure)
+        AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex) = CType(AppHelpers.DeepClone(_lineFormat), Charting2.LineFormatStructure)
 
         RenderHelpers.WriteLineFormatSection(2)
 
@@ -169,11 +169,11 @@ Public Class SaveLineFrm
                 Select Case CtlRowColno
                     Case 1
                         CtlRowColno = 2
-                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex))
+                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex))
                         OKBtn.Focus()
                     Case 2
                         CtlRowColno = 3
-                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex))
+                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex))
                         CancelBtn.Focus()
                     Case Else
                         CtlRowColno = 1
@@ -185,14 +185,14 @@ Public Class SaveLineFrm
                 Select Case CtlRowColno
                     Case 1
                         CtlRowColno = 3
-                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex))
+                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex))
                         CancelBtn.Focus()
                     Case 2
                         CtlRowColno = 1
                         LoadCrtlsBack()
                     Case Else
                         CtlRowColno = 2
-                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartLayout.TertiaryFormats(_selectedIndex))
+                        FillBox(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ColumnSettings.TertiaryFormats(_selectedIndex))
                         OKBtn.Focus()
                 End Select
                 Return True
@@ -278,18 +278,18 @@ Public Class SaveLineFrm
             If i = _selectedIndex Then
                 If i = lastcntl Then
                     If CtlRowColno = 1 Then
-                        FillBox(ResultKind.Third, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                        FillBox(ResultKind.Third, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                     Else
-                        FillBox(ResultKind.Fifth, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                        FillBox(ResultKind.Fifth, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                     End If
                 Else
-                    FillBox(ResultKind.Second, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.Second, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 End If
             Else
                 If i = lastcntl Then
-                    FillBox(ResultKind.First, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.First, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 Else
-                    FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ChartLayout.TertiaryFormats(i))
+                    FillBox(ResultKind.None, _pictureBoxes(i), AppGlobals.ColumnSettings.TertiaryFormats(i))
                 End If
             End If
         Next

@@ -13,7 +13,7 @@ Public Class SaveSymbolFrm
     Private formLoaded As Boolean
     Private Sub SaveSymbolFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.ColorPalette.BtnDarkColor
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
         LoadSaveColorPB()
         ' This matches slot 1, which LoadSaveColorPB has just drawn as selected.
         _selectedIndex = 1

@@ -48,7 +48,7 @@ Public Class SymbolFrm
         End If
 
         SetFormProperties()
-        Me.BackColor = AppGlobals.ColorPalette.BackColor
+        Me.BackColor = AppGlobals.GridSettings.BackColor
 
         ' Draws the symbol as the caller supplied it. It runs before SymbolFormLoaded is set, so
         ' later edits never reach this picture.
@@ -200,8 +200,8 @@ Public Class SymbolFrm
             Dim b As Integer = (Sb.SelectedIndex + 1)
             Select Case (Sb.Name)
                 Case Btn_Shape0.Name
-                    _symbol.Shape.Value = AppGlobals.CharacterMap.Codes(b)
-                    prev_Symbol.Shape.Value = AppGlobals.CharacterMap.Codes(b)
+                    _symbol.Shape.Value = AppGlobals.LayoutSettings.Codes(b)
+                    prev_Symbol.Shape.Value = AppGlobals.LayoutSettings.Codes(b)
                     PlotHelpers.ConfigureSymbolButton(Sb, prev_Symbol)
                     ' _symbol takes the shape as ConfigureSymbolButton leaves it in prev_Symbol,
                     ' keeping both copies equal.

@@ -29,7 +29,7 @@ Public NotInheritable Class TextLayoutFrm
     ''' </summary>
     Private Sub TextLayoutFrm_Load(ByVal E_Sender As Object, ByVal E_Args As System.EventArgs) Handles MyBase.Load
 
-        Me.BackColor = AppGlobals.ColorPalette.Background_Colour
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
 
         Dim name_string As String
         Select Case _pageMode

@@ -25,7 +25,7 @@ Public NotInheritable Class TicksScaleNumberFrm
     End Sub
 
     Private Sub TicksScaleNumberFrm_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Me.BackColor = AppGlobals.ColorPalette.GraphBackColor
+        Me.BackColor = AppGlobals.GridSettings.FormBackColor
         ScreenLayoutHelper.ScaleForm(Me)
 
         InitFormText()
