@@ -171,6 +171,9 @@ Partial Public NotInheritable Class BorderHistoFrm
 		Call AppHelpers.SetSplitPanelCollapsed(_lastSplitterDistance, LayoutSplitter)
 	End Sub
 
+	''' <summary>The prefix of the sub-form help topics; no topic file names one, so it is empty, as the other border forms' topics are.</summary>
+	Private Const HelpSubFrmPrefix As String = ""
+
 	''' <summary>
 	''' Despite its name, this handles the title-bar Help button, not closing.
 	''' </summary>

@@ -44,7 +44,7 @@ Public NotInheritable Class MetaDisplayFrm
                 AppGlobals.PictureSizeModeAlt = PictureBoxSizeMode.Zoom
                 PreviewBox.Dock = DockStyle.Fill
             End If
-            ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, SCrnSettingPath2, FileDisplayMetafileActualSizeStr, CStr(AppGlobals.PictureSizeModeAlt), True)
+            ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(80481), CStr(AppGlobals.PictureSizeModeAlt), True)
             ResetDisplay()
         End If
     End Sub

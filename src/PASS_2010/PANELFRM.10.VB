@@ -147,29 +147,29 @@ Namespace PASS_2010
                     End Select
                 Case 46, 50
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-                    My.Forms.GraphicsFrm.Settings.SPL.GraphicsInitType = 1
-                    My.Forms.GraphicsFrm.Settings.InString = Records(Index).Values(0)
+                    My.Forms.ScatterPlotFrm1._plotInput.SPL.GraphicsInitType = 1
+                    My.Forms.ScatterPlotFrm1._plotInput.InString = Records(Index).Values(0)
                     Try
-                        My.Forms.GraphicsFrm.ShowDialog()
-                        If Not My.Forms.GraphicsFrm.Cancelled Then
-                            Records(Index).Values(0) = My.Forms.GraphicsFrm.Settings.InString
+                        My.Forms.ScatterPlotFrm1.ShowDialog()
+                        If Not My.Forms.ScatterPlotFrm1.Cancelled Then
+                            Records(Index).Values(0) = My.Forms.ScatterPlotFrm1._plotInput.InString
                         End If
                     Catch ex As Exception
                     End Try
-                    My.Forms.GraphicsFrm.Dispose()
+                    My.Forms.ScatterPlotFrm1.Dispose()
                 Case 60
                 Case 47
-                    My.Forms.GraphicsFrm2.InitMode = 1
-                    My.Forms.GraphicsFrm2.Settings.SPL.GraphicsInitType = 1
-                    My.Forms.GraphicsFrm2.Settings.InString = Records(Index).Values(0)
+                    My.Forms.HistogramFrm.HistogramId = 1
+                    My.Forms.HistogramFrm.ChartData.SPL.GraphicsInitType = 1
+                    My.Forms.HistogramFrm.ChartData.InString = Records(Index).Values(0)
                     Try
-                        My.Forms.GraphicsFrm2.ShowDialog()
-                        If Not My.Forms.GraphicsFrm2.Cancelled Then
-                            Records(Index).Values(0) = My.Forms.GraphicsFrm2.Settings.InString
+                        My.Forms.HistogramFrm.ShowDialog()
+                        If Not My.Forms.HistogramFrm.ApplyChanges Then
+                            Records(Index).Values(0) = My.Forms.HistogramFrm.ChartData.InString
                         End If
                     Catch ex As Exception
                     End Try
-                    My.Forms.GraphicsFrm2.Dispose()
+                    My.Forms.HistogramFrm.Dispose()
                 Case 48
                     Menu_Tools_Spreadsheet.PerformClick()
             End Select

@@ -283,7 +283,7 @@ Public Class TextFormatFrm
             AxisTextDrawing.ApplyTextLine(FormLoaded, _previewState, _textLine)
 
         Catch ex As Exception
-            _textLine.Font.FontName = Fx(11)
+            _textLine.Font.FontName = StringTable5.GetResourceId(11)
             Dim NewFontstyle As FontStyle
             NewFontstyle = PlotHelpers.ToFontStyle(_textLine.Font.Bold, _textLine.Font.Italics, _textLine.Font.Underline)
             PreviewLabel.Font = New Drawing.Font(_textLine.Font.FontName, _textLine.Font.Size, NewFontstyle)
