@@ -290,6 +290,9 @@ Partial Module PlotParameterReader
             .BackgroundColor = Color.WhiteSmoke
             .PlotAreaColor = Color.White
             .ColorCount = 30
+            ' The recent and shade colours take the palette buttons after the thirty: 30 + 20 + 20 = 70.
+            .SecondaryCount = 20
+            .TertiaryCount = 20
             .SwatchWidth = 20
             .SwatchHeight = 20
             ' An upper bound of ColorCount gives 31 slots, 0 to 30. Slot 0 is never assigned here

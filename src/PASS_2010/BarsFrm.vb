@@ -36,7 +36,7 @@ Public Class BarsFrm
     Private Sub BarsFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'set form background color
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         'scale form to the screen
         ScreenLayoutHelper.ScaleForm(Me)

@@ -9,7 +9,7 @@ Namespace PASS_2010
         Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
             ScreenLayoutHelper.ScaleForm(Me)
-            Me.BackColor = AppGlobals.GridSettings.FormBackColor
+            Me.BackColor = AppGlobals.GridSettings.BackgroundColor
             Dim strInstuction As String = ""
             ' Only 0 and 1 are handled. Any other value leaves the instruction text empty and the
             ' labels as designed.

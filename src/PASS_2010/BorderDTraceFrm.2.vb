@@ -15,7 +15,7 @@ Partial Public NotInheritable Class BorderDTraceFrm
     Private Sub OnFormLoad(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim Lab As String
         A.ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = A.AppGlobals.GridSettings.DefaultDialogBackColor
+        Me.BackColor = A.AppGlobals.GridSettings.BackgroundColor
 
         Lab = ""
         ' A VertHort other than 0 or 1 leaves Lab empty and the two labels unchanged.

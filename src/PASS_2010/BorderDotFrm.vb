@@ -38,7 +38,7 @@ Public NotInheritable Class BorderDotFrm
     Private Sub BorderDotFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ScaleForm(Me)
 
-        BackColor = GridSettings.BackColor
+        BackColor = GridSettings.BackgroundColor
         'box position
 
         Dim BoxVertSplit As String = ""

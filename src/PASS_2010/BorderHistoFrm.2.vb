@@ -22,7 +22,7 @@ Partial Public NotInheritable Class BorderHistoFrm
         ' match the scaled layout.
         ScreenLayoutHelper.ScaleForm(Me)
 
-        Me.BackColor = AppGlobals.GridSettings.PanelBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         Dim PositionSTR As String = ""
         ' Only 0 and 1 are handled; any other value leaves the captions and the position list
         ' title unchanged.

@@ -25,9 +25,9 @@ Partial Public NotInheritable Class ColorChooserFrm
 
         End If
 
-        Me.TabPage1.BackColor = AppGlobals.GridSettings.BodyBackColor
-        Me.TabPage2.BackColor = AppGlobals.GridSettings.BodyBackColor
-        Me.TabPage3.BackColor = AppGlobals.GridSettings.BodyBackColor
+        Me.TabPage1.BackColor = AppGlobals.GridSettings.BackgroundColor
+        Me.TabPage2.BackColor = AppGlobals.GridSettings.BackgroundColor
+        Me.TabPage3.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         Me.MainPictureBox.BackColor = MyColor
         Me.SecondaryPictureBox.BackColor = Me.MainPictureBox.BackColor

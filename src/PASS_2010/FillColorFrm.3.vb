@@ -34,7 +34,7 @@ Partial Public NotInheritable Class FillColorFrm
         Me.Height = 665
         Me.Width = 500
 
-        Me.BackColor = Charting.AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = Charting.AppGlobals.GridSettings.BackgroundColor
 
         ' LayoutControls and the tooltip setup run only on the first load. _hasChanges is set at
         ' the end of this handler, so a later Load on the same instance skips them.

@@ -81,7 +81,7 @@ Partial Public NotInheritable Class FillColorFrm
         Using g As Graphics = Graphics.FromImage(myImage)
             g.SmoothingMode = SmoothingMode.AntiAlias
 
-            g.Clear(AppGlobals.GridSettings.white)
+            g.Clear(AppGlobals.GridSettings.PlotAreaColor)
             Dim ClrBlack As Color = Color.Gray
             Using GradientPen As New Pen(Color.Gray, 10)
                 ' The compound array draws only the band from 85% to 99% of the 10-pixel pen

@@ -164,7 +164,7 @@ Partial Public NotInheritable Class HistogramFrm
 
         Charting.ScreenLayoutHelper.ScaleForm(Me)
         SetUpHistogramControls()
-        Me.BackColor = Charting.AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = Charting.AppGlobals.GridSettings.BackgroundColor
         Charting.ScreenLayoutHelper.PlaceFormOnScreen(Me, 957, 770, 618, 770, GetSplitContainer42().SplitterDistance, CStr(Charting.ScreenLayoutHelper.ScaleX(404)))
         ' This block runs only on the first load, since _isReady is set afterwards. On a second
         ' load, ScaleX and ScaleY would be applied again to values already scaled, and the

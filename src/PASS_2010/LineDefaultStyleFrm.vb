@@ -15,7 +15,7 @@ Public NotInheritable Class LineDefaultStyleFrm
     Dim Ptype As Charting2.LinePointsStructure
 
     Private Sub LineDefaultStyleFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        BackColor = AppGlobals.GridSettings.FormBackColor
+        BackColor = AppGlobals.GridSettings.BackgroundColor
         ScreenLayoutHelper.ScaleForm(Me)
         ' Reset fills the controls before any ValueChanged or click handler is attached, so
         ' loading the saved style does not write back into the structures.

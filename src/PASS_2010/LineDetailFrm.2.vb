@@ -9,7 +9,7 @@ Partial Public NotInheritable Class LineDetailFrm
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         ' Set the Me window's text to that passed in from the calling form.
         Me.Text = _captionText
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class LineDetailFrm
         ' the handlers and control states below are set only once.
         Static _handlersAttached As Boolean
 
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         Call LoadGroupSettings()
 

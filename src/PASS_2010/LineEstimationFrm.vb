@@ -34,7 +34,7 @@ Public NotInheritable Class LineEstimationFrm
     ''' attach handlers twice or scale an already scaled form.
     ''' </summary>
     Private Sub OptsFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         If bAllDone = False Then
             RichTextFormatter.AttachHandlers(Me, RichTextFormatter.ContentKind.Page)
         End If

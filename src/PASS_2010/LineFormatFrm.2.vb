@@ -22,7 +22,7 @@ Partial Public NotInheritable Class LineFormatFrm
     Friend WithEvents NotesBox As System.Windows.Forms.RichTextBox
 
     Private Sub OnFormLoad2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.BackColor = Charting.AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = Charting.AppGlobals.GridSettings.BackgroundColor
         Text = NotesText
         ' The height is reset on every load so that the subtraction below always starts from 622.
         Me.Height = 622

@@ -28,7 +28,7 @@ Public Class SaveColorFrm
     ''' </summary>
     Private Sub SaveColorFrm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         init_Pic_box()
         SelectedIndex = 1
         pictureSlotsInitialized = True

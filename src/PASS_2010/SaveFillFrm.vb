@@ -19,7 +19,7 @@ Public Class SaveFillFrm
    Private Sub SaveFillFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
       ScreenLayoutHelper.ScaleForm(Me)
 
-      Me.BackColor = AppGlobals.GridSettings.Dsd_Grey
+      Me.BackColor = AppGlobals.GridSettings.BackgroundColor
       SaveColor()                                        'Array with Pic boes
       _selectedIndex = 1
 

@@ -30,7 +30,7 @@ Public NotInheritable Class SaveGradientFrm
     Private Sub SaveGradientFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ScreenLayoutHelper.ScaleForm(Me)                                'scale this form
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
 
         LoadPictureBoxes()

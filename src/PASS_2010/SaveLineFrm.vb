@@ -21,7 +21,7 @@ Public Class SaveLineFrm
 
     Private Sub SaveLineFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         LoadDialogControls()
 

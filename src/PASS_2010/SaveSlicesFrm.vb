@@ -17,7 +17,7 @@ Public NotInheritable Class SaveSlicesFrm
 #Region "Form Load and Subs"
     Private Sub frmSave_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.GridSettings.ReportBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         ' _sliceCount sets how many preview boxes are filled and the length of the selected run.
         _sliceCount = CInt(frmAssemblyNCTemp.NumBoxes.Value)
         Init_Saved_Color_Pictureboxes()

@@ -13,7 +13,7 @@ Public Class SaveSymbolFrm
     Private formLoaded As Boolean
     Private Sub SaveSymbolFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ScreenLayoutHelper.ScaleForm(Me)
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         LoadSaveColorPB()
         ' This matches slot 1, which LoadSaveColorPB has just drawn as selected.
         _selectedIndex = 1

@@ -48,7 +48,7 @@ Public Class SymbolFrm
         End If
 
         SetFormProperties()
-        Me.BackColor = AppGlobals.GridSettings.BackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         ' Draws the symbol as the caller supplied it. It runs before SymbolFormLoaded is set, so
         ' later edits never reach this picture.

@@ -18,7 +18,7 @@ Public Class TextFormatFrm
     Private DefaultFontSize As Integer = 17
 
     Private Sub TextFormatFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.BackColor = AppGlobals.GridSettings.BackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         BuildForm()
         ' BuildForm runs first, so its fixed pixel offsets are in unscaled designer units and get
         ' scaled with the rest.

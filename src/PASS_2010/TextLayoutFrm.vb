@@ -29,7 +29,7 @@ Public NotInheritable Class TextLayoutFrm
     ''' </summary>
     Private Sub TextLayoutFrm_Load(ByVal E_Sender As Object, ByVal E_Args As System.EventArgs) Handles MyBase.Load
 
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
 
         Dim name_string As String
         Select Case _pageMode

@@ -14,7 +14,7 @@ Public NotInheritable Class TickmarksFrm
     Friend _pageNumber As Integer
 
     Private Sub MyForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        BackColor = AppGlobals.GridSettings.white
+        BackColor = AppGlobals.GridSettings.PlotAreaColor
         ScreenLayoutHelper.ScaleForm(Me)
         PopulateForm()
         DrawTickmarksGraphic()

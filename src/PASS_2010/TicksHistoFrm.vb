@@ -41,7 +41,7 @@ Public Class TicksHistoFrm
 
 
     Private Sub TicksHistoFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.BackColor = AppGlobals.GridSettings.BackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         ScreenLayoutHelper.ScaleForm(Me)
 
         init()

@@ -25,7 +25,7 @@ Public NotInheritable Class TicksScaleNumberFrm
     End Sub
 
     Private Sub TicksScaleNumberFrm_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Me.BackColor = AppGlobals.GridSettings.FormBackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         ScreenLayoutHelper.ScaleForm(Me)
 
         InitFormText()
