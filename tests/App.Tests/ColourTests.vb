@@ -59,4 +59,17 @@ Public Class ColourTests
         Assert.Equal({0, RGB(0, 0, 0), RGB(100, 50, 125), RGB(200, 100, 250)}, colors)
     End Sub
 
+    ' The colour chooser's recent colours (AppGlobals.GridSettings.SecondaryFormats, 20 after the
+    ' palette's defaults): a chosen colour goes first and the ones before its old place shift down.
+    <Fact>
+    Public Sub ChosenColourLeadsTheRecentColours()
+        PlotParameterReader.ApplyDefaultStyles()
+        Assert.Equal(20, AppGlobals.GridSettings.SecondaryFormats.Length - 1)
+        RenderHelpers.MoveToFront(Color.Red)
+        RenderHelpers.MoveToFront(Color.Blue)
+        RenderHelpers.MoveToFront(Color.Red)
+        Assert.Equal(Color.Red.ToArgb, AppGlobals.GridSettings.SecondaryFormats(1))
+        Assert.Equal(Color.Blue.ToArgb, AppGlobals.GridSettings.SecondaryFormats(2))
+    End Sub
+
 End Class
