@@ -298,7 +298,7 @@ KeyFound:
                     ' Headings get a 3-point spacer line below them for a small gap.
                     d.Select(i, 0)
                     d.SelectionFont = New Font(e.Segments(idx).TextFont.FontFamily, 3, FontStyle.Regular)
-                    f = Space(1) & StringTable5.GetResourceId(79075)
+                    f = Microsoft.VisualBasic.Space(1) & StringTable5.GetResourceId(79075)
                     d.SelectedText = f
                     i += f.Length
             End Select

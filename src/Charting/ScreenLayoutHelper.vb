@@ -515,7 +515,7 @@ Module ScreenLayoutHelper
         Dim length As Integer
         ' The buffer is maxLength characters, and one less is passed as nSize to leave room for
         ' the terminator.
-        Dim result As String = Space(maxLength)
+        Dim result As String = Microsoft.VisualBasic.Space(maxLength)
         Try
             Select Case file
                 Case SettingsFile.Main

@@ -180,7 +180,7 @@ Friend NotInheritable Class SpreadsheetExporter
             If StatTransferBridge.OpenOutputFile(Ply, CInt(ExportDataType), FileName) = -1 Then
                 ' The error text is read into a 255-character buffer. If it comes back blank, a
                 ' stock message is shown instead.
-                DataString = Space(255) : xId = StatTransferBridge.CopyErrorMessage(Ply, DataString) : DataString = Trim(DataString)
+                DataString = Microsoft.VisualBasic.Space(255) : xId = StatTransferBridge.CopyErrorMessage(Ply, DataString) : DataString = Trim(DataString)
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 If Len(DataString) > 0 Then
                     MsgBox(DataString, MsgBoxStyle.OkOnly, Nothing)

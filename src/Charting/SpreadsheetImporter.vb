@@ -65,7 +65,7 @@ Friend NotInheritable Class SpreadsheetImporter
 
         ' Names and values are read into a 255-character buffer, and the length returned with each
         ' says how much of it holds data.
-        WorkString = Space(255)
+        WorkString = Microsoft.VisualBasic.Space(255)
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         _spreadsheet.FpSpread1.SuspendLayout()
         Try
