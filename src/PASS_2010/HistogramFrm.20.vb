@@ -115,7 +115,7 @@ Partial Public NotInheritable Class HistogramFrm
 
         ' The metafile is deleted only during a metafile export, and only when a file name is set.
         If IsMetaFileExport = True Then
-            If FileUtilities.GetTextLength(ChartData.SPL.MetaFileName) <> 0 Then
+            If Len(ChartData.SPL.MetaFileName) <> 0 Then
                 FileUtilities.DeleteFileIfExists(ChartData.SPL.MetaFileName)
             End If
         End If
