@@ -14,7 +14,6 @@ Public Class ReportTests
         AppGlobals.LineStructure.Font.Size = 10
         ReportWriter.InitializeOutputFrames()
         Dim output As OutputFrm = AppGlobals.ActiveOutputForm
-        output.ShowOutputFrm()
         Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.png")
         Using bmp As New Drawing.Bitmap(40, 20)
             bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
