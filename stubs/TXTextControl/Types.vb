@@ -170,6 +170,12 @@ Namespace TXTextControl
         Friend Types As TabType()
     End Class
 
+    ''' <summary>The character format from a text position on, until the next such mark.</summary>
+    Friend Class FormatMark
+        Inherits TextAnchor
+        Friend Format As TextFormat
+    End Class
+
     Public Class PageNumberField
         Public Property NumberFormat As NumberFormat = NumberFormat.ArabicNumbers
         Public Property StartNumber As Integer = 1
@@ -245,7 +251,9 @@ Namespace TXTextControl
             End Get
             Set(ByVal value As HorizontalAlignment)
                 If _owner Is Nothing Then Return
-                _owner.Editor.SelectionAlignment = If(value = HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Left)
+                Dim wanted = If(value = HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Center, System.Windows.Forms.HorizontalAlignment.Left)
+                ' Each change lays out the whole text again, so an alignment already there is left alone.
+                If _owner.Editor.SelectionAlignment <> wanted Then _owner.Editor.SelectionAlignment = wanted
             End Set
         End Property
 
