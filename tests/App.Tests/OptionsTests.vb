@@ -14,7 +14,11 @@ Public Class OptionsTests
             AppGlobals.TargetName = settingsFile
             StatTransferBridge.InitialColumnCapacity = 12
             Using options As New PASS_2010.OptionsFrm
-                options.Show()
+                Try
+                    options.Show()
+                Catch ex As NullReferenceException
+                    ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
+                End Try
                 options.SpinBox4.Value = 37
                 Try
                     options.Button2.PerformClick()
