@@ -166,11 +166,6 @@ Partial Module FileUtilities
     If IO.File.Exists(filePath) Then Return 1 Else Return 0
   End Function
 
-  Public Function GetTextLength(ByVal text As String) As Integer
-    ' returns the length of a file name's text, 0 when no name is set
-    Return Len(text)
-  End Function
-
   Public Function DirectoryExists(ByRef folderPath As String) As Boolean
     ' returns True if the folder specified in folderPath exists
 
