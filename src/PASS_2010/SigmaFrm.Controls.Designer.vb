@@ -114,6 +114,9 @@ Partial Class SigmaFrm
         Me.tabPage2 = New System.Windows.Forms.TabPage()
         Me.labelNC3 = New Global.Controls.LabelNC()
         Me.labelNC1 = New Global.Controls.LabelNC()
+        Me.fpSpread1 = New FarPoint.Win.Spread.FpSpread()
+        Me.fpSpread1Sheet1 = New FarPoint.Win.Spread.SheetView()
+        Me.fpSpread1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.fpSpread1Sheet1})
         Me.DataSpread = Me.fpSpread1
         Me.DataSheet = Me.fpSpread1Sheet1
         Me.GridContextMenu = Me.contextEditData
@@ -203,6 +206,7 @@ Partial Class SigmaFrm
         Me.PrimaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
+        PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)
         PlaceControl(Me.CodeTextBox, "CodeTextBox", Me.tabPage2, 6, 24, 170, 24)
         PlaceControl(Me.NameTextBox2, "NameTextBox2", Me.tabPage2, 182, 24, 170, 24)
         PlaceControl(Me.NameTextBox, "NameTextBox", Me.tabPage2, 358, 24, 170, 24)
