@@ -34,8 +34,23 @@ Partial Public NotInheritable Class OutputFrm
         Dim TipButton As Control = Button
         ' The button's tooltip follows the menu text just set, with resource 101998 removed.
         ToolTipStyler.SetTipTextSafely(Tip, TipButton, Replace(FileMenuItem.Text, StringTable5.GetResourceId(101998), ""))
-        BindNcButtonEvents(CType(TipButton, ButtonNC))
+        Button = CType(TipButton, ButtonNC)
         toolTip = Tip
+    End Sub
+
+    ''' <summary>
+    ''' Joins the tool-bar toggle button to its click and icon handlers, each once however often it
+    ''' is called.
+    ''' </summary>
+    Private Sub BindNcButtonEvents(ByVal b As ButtonNC)
+        RemoveHandler b.Click, AddressOf HandleToolbarThreeToggle
+        RemoveHandler b.MouseEnter, AddressOf SetToolbarThreeIcon
+        RemoveHandler b.MouseLeave, AddressOf SetToolbarOneIcon
+        RemoveHandler b.MouseDown, AddressOf SetToolbarTwoIcon
+        AddHandler b.Click, AddressOf HandleToolbarThreeToggle
+        AddHandler b.MouseEnter, AddressOf SetToolbarThreeIcon
+        AddHandler b.MouseLeave, AddressOf SetToolbarOneIcon
+        AddHandler b.MouseDown, AddressOf SetToolbarTwoIcon
     End Sub
 
     Private Sub ToggleTreeView()

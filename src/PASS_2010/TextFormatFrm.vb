@@ -18,7 +18,7 @@ Public Class TextFormatFrm
     Private DefaultFontSize As Integer = 17
 
     Private Sub TextFormatFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.BackColor = AppGlobals.ColorPalette.BackColor
+        Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         BuildForm()
         ' BuildForm runs first, so its fixed pixel offsets are in unscaled designer units and get
         ' scaled with the rest.
@@ -283,7 +283,7 @@ Public Class TextFormatFrm
             AxisTextDrawing.ApplyTextLine(FormLoaded, _previewState, _textLine)
 
         Catch ex As Exception
-            _textLine.Font.FontName = Fx(11)
+            _textLine.Font.FontName = StringTable5.GetResourceId(11)
             Dim NewFontstyle As FontStyle
             NewFontstyle = PlotHelpers.ToFontStyle(_textLine.Font.Bold, _textLine.Font.Italics, _textLine.Font.Underline)
             PreviewLabel.Font = New Drawing.Font(_textLine.Font.FontName, _textLine.Font.Size, NewFontstyle)
