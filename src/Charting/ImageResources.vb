@@ -5,8 +5,12 @@ Namespace Charting
 ''' </summary>
 Friend Module ImageResources
 
+    ' A screen resolution is given, as an image read from a resource carries one: under Mono a new
+    ' bitmap has none, and the forms' image scaling copies it to the scaled bitmap.
     Private Function BlankImage() As Bitmap
-        Return New Bitmap(16, 16)
+        Dim image As New Bitmap(16, 16)
+        image.SetResolution(96, 96)
+        Return image
     End Function
 
     Friend ReadOnly Property Help_Small As Bitmap

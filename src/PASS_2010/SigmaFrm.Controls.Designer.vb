@@ -192,16 +192,19 @@ Partial Class SigmaFrm
         Me.tabControlNC1.TabPages.Add(Me.tabPage7)
         Me.TertiaryButton.Name = "TertiaryButton"
         Me.TertiaryButton.Text = "TertiaryButton"
+        Me.TertiaryButton.Image = Global.Charting.ImageResources.Help_Small
         Me.TertiaryButton.Dock = DockStyle.Top
         Me.TertiaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.TertiaryButton)
         Me.SecondaryButton.Name = "SecondaryButton"
         Me.SecondaryButton.Text = "SecondaryButton"
+        Me.SecondaryButton.Image = Global.Charting.ImageResources.HelpPDF_Small
         Me.SecondaryButton.Dock = DockStyle.Top
         Me.SecondaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.SecondaryButton)
         Me.PrimaryButton.Name = "PrimaryButton"
         Me.PrimaryButton.Text = "PrimaryButton"
+        Me.PrimaryButton.Image = Global.Charting.ImageResources.Procs_Favorites_Add
         Me.PrimaryButton.Dock = DockStyle.Top
         Me.PrimaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)

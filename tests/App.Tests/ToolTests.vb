@@ -4,6 +4,12 @@ Imports Charting
 ' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
 Public Class ToolTests
 
+    ' The scale the program's start sets on a 120 dpi screen; the forms' Load scales their images by it.
+    Public Sub New()
+        AppGlobals.AnalysisData.ScaleFactorX = 1
+        AppGlobals.AnalysisData.ScaleFactorY = 1
+    End Sub
+
     ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
     <Fact>
     Public Sub ProbabilityCalculatorGivesTheNormalCdf()
