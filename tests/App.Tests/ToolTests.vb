@@ -8,6 +8,11 @@ Public Class ToolTests
     Public Sub New()
         AppGlobals.AnalysisData.ScaleFactorX = 1
         AppGlobals.AnalysisData.ScaleFactorY = 1
+        ' The help text a page shows for the control entered, and a numeric tooltip, are looked up in
+        ' KeyList and UnitList by hidden texts; the program fills those tables nowhere, so empty ones
+        ' stand in.
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
     End Sub
 
     ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
