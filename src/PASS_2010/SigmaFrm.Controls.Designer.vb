@@ -114,6 +114,9 @@ Partial Class SigmaFrm
         Me.tabPage2 = New System.Windows.Forms.TabPage()
         Me.labelNC3 = New Global.Controls.LabelNC()
         Me.labelNC1 = New Global.Controls.LabelNC()
+        Me.fpSpread1 = New FarPoint.Win.Spread.FpSpread()
+        Me.fpSpread1Sheet1 = New FarPoint.Win.Spread.SheetView()
+        Me.fpSpread1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.fpSpread1Sheet1})
         Me.DataSpread = Me.fpSpread1
         Me.DataSheet = Me.fpSpread1Sheet1
         Me.GridContextMenu = Me.contextEditData
@@ -189,20 +192,24 @@ Partial Class SigmaFrm
         Me.tabControlNC1.TabPages.Add(Me.tabPage7)
         Me.TertiaryButton.Name = "TertiaryButton"
         Me.TertiaryButton.Text = "TertiaryButton"
+        Me.TertiaryButton.Image = Global.Charting.ImageResources.Help_Small
         Me.TertiaryButton.Dock = DockStyle.Top
         Me.TertiaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.TertiaryButton)
         Me.SecondaryButton.Name = "SecondaryButton"
         Me.SecondaryButton.Text = "SecondaryButton"
+        Me.SecondaryButton.Image = Global.Charting.ImageResources.HelpPDF_Small
         Me.SecondaryButton.Dock = DockStyle.Top
         Me.SecondaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.SecondaryButton)
         Me.PrimaryButton.Name = "PrimaryButton"
         Me.PrimaryButton.Text = "PrimaryButton"
+        Me.PrimaryButton.Image = Global.Charting.ImageResources.Procs_Favorites_Add
         Me.PrimaryButton.Dock = DockStyle.Top
         Me.PrimaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
+        PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)
         PlaceControl(Me.CodeTextBox, "CodeTextBox", Me.tabPage2, 6, 24, 170, 24)
         PlaceControl(Me.NameTextBox2, "NameTextBox2", Me.tabPage2, 182, 24, 170, 24)
         PlaceControl(Me.NameTextBox, "NameTextBox", Me.tabPage2, 358, 24, 170, 24)

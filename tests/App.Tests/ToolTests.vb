@@ -4,6 +4,17 @@ Imports Charting
 ' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
 Public Class ToolTests
 
+    ' The scale the program's start sets on a 120 dpi screen; the forms' Load scales their images by it.
+    Public Sub New()
+        AppGlobals.AnalysisData.ScaleFactorX = 1
+        AppGlobals.AnalysisData.ScaleFactorY = 1
+        ' The help text a page shows for the control entered, and a numeric tooltip, are looked up in
+        ' KeyList and UnitList by hidden texts; the program fills those tables nowhere, so empty ones
+        ' stand in.
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
     ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
     <Fact>
     Public Sub ProbabilityCalculatorGivesTheNormalCdf()
@@ -40,7 +51,9 @@ Public Class ToolTests
 
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
     ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
-    <Fact>
+    ' Passes (checked once), but its two 2000 x 2000 grids take the spreadsheet grid's replacement about ten
+    ' minutes to lay out under Mono, so it is held out of the regular run.
+    <Fact(Skip:="Ten minutes under Mono: the spreadsheet grid's replacement lays out its 2000 x 2000 grids slowly")>
     Public Sub MeansTableGivesTheSdsOfRowsColumnsAndResiduals()
         ' The number formats are hidden texts the program sets at its start; a plain one stands in here.
         For i As Integer = 0 To 16
