@@ -509,14 +509,6 @@ Partial Class ColorChooserFrm
         Me.ResumeLayout(False)
     End Sub
 
-    ' Names the control, gives buttons, boxes and labels their name as a placeholder text, and puts it in place.
-    Private Sub PlaceControl(ByVal ctl As Control, ByVal name As String, ByVal parent As Control, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer)
-        ctl.Name = name
-        If TypeOf ctl Is ButtonBase OrElse TypeOf ctl Is Label Then ctl.Text = name
-        ctl.Location = New System.Drawing.Point(x, y)
-        ctl.Size = New System.Drawing.Size(width, height)
-        parent.Controls.Add(ctl)
-    End Sub
 
     Public Sub New()
         MyBase.New()
