@@ -12,7 +12,10 @@ Public Class ReportTests
         AppGlobals.PageLayoutSettings.ViewMode = 1
         AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
         AppGlobals.LineStructure.Font.Size = 10
-        ReportWriter.InitializeOutputFrames()
+        AppGlobals.LabelText = "Black"
+        ' The windows are made but not shown: their Load stops at the window menu's hidden names.
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
         Dim output As OutputFrm = AppGlobals.ActiveOutputForm
         Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.png")
         Using bmp As New Drawing.Bitmap(40, 20)
@@ -22,11 +25,11 @@ Public Class ReportTests
         Dim layout As PassStructures.PlotLayout
         ReportWriter.PrepareFramesForUpdate(layout)
         layout.PageTitle.Title = "Sample Size"
+        ReportWriter.SetRulerTabs(layout.Ruler, 2, 0.5, 3.0, 0, 1)
         ReportWriter.WriteReport(layout)
         ReportWriter.InvokeLateCall("Power", 0, 0.8, 0, layout)
         ReportWriter.AppendTextAndReset("Results", 0, layout)
         ReportWriter.WriteImage(picture, -1, 0.5)
-        ReportWriter.RestoreFramesAfterUpdate()
 
         Assert.Contains("Power", output.textControl1.Text)
         Assert.Equal(1, output.NavigationTree.Nodes.Count)
