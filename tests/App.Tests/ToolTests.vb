@@ -8,6 +8,9 @@ Public Class ToolTests
     Public Sub New()
         AppGlobals.AnalysisData.ScaleFactorX = 1
         AppGlobals.AnalysisData.ScaleFactorY = 1
+        ' The precision the start reads into MaxValue, which the distributions' series and iterations stop at.
+        ' Another class's LoadSettings leaves the hidden default's digits (about 1949) there, which stops them at once.
+        AppGlobals.MaxValue = 0.000000000001
         ' The help text a page shows for the control entered, and a numeric tooltip, are looked up in
         ' KeyList and UnitList by hidden texts; the program fills those tables nowhere, so empty ones
         ' stand in.
