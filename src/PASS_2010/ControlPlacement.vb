@@ -1,5 +1,5 @@
 Namespace PASS_2010
-' The placement that the written designer code of the chart editors and tool forms shares.
+' What the written designer code of the forms shares: placing a control, and making menu items.
 Friend Module ControlPlacement
     ' Names the control, gives buttons, boxes and labels their name as a placeholder text, and puts it in place.
     Friend Sub PlaceControl(ByVal ctl As Control, ByVal name As String, ByVal parent As Control, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer)
@@ -9,5 +9,19 @@ Friend Module ControlPlacement
         ctl.Size = New System.Drawing.Size(width, height)
         parent.Controls.Add(ctl)
     End Sub
+
+    ''' <summary>A menu item named as its field; the name stands as its text until the program sets
+    ''' one.</summary>
+    Friend Function NewMenuItem(ByVal name As String) As ToolStripMenuItem
+        Return New ToolStripMenuItem(name) With {.Name = name}
+    End Function
+
+    ''' <summary>A procedure item: NamedMenuItemClicked opens the procedure whose number stands in
+    ''' the item's name, as in P_109_MeansOneIneqDiffs.</summary>
+    Friend Function NewProcedureItem(ByVal name As String) As ToolStripMenuItem
+        Dim item As ToolStripMenuItem = NewMenuItem(name)
+        AddHandler item.Click, AddressOf Global.Charting.MenuCommands.NamedMenuItemClicked
+        Return item
+    End Function
 End Module
 End Namespace

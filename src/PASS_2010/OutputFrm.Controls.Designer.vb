@@ -399,12 +399,6 @@ Partial Public NotInheritable Class OutputFrm
         Me.PerformLayout()
     End Sub
 
-    ''' <summary>A menu item named as its field; the name stands as its text until the program sets
-    ''' one.</summary>
-    Private Shared Function NewMenuItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
-        Return New System.Windows.Forms.ToolStripMenuItem(name) With {.Name = name}
-    End Function
-
     ''' <summary>A square orange button at the given left edge.</summary>
     Private Shared Function NewToolbarButton(ByVal name As String, ByVal left As Integer, ByVal image As System.Drawing.Image) As Global.Controls.ButtonOrange
         Return New Global.Controls.ButtonOrange() With {.Name = name, .Location = New Point(left, 4), .Size = New Size(36, 36), .Image = image}

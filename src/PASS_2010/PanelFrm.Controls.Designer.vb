@@ -597,20 +597,6 @@ Partial Public NotInheritable Class PanelFrm
         Me.PerformLayout()
     End Sub
 
-    ''' <summary>A menu item named as its field; the name stands as its text until the program sets
-    ''' one.</summary>
-    Private Shared Function NewMenuItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
-        Return New System.Windows.Forms.ToolStripMenuItem(name) With {.Name = name}
-    End Function
-
-    ''' <summary>A procedure item: NamedMenuItemClicked opens the procedure whose number stands in
-    ''' the item's name, as in P_109_MeansOneIneqDiffs.</summary>
-    Private Shared Function NewProcedureItem(ByVal name As String) As System.Windows.Forms.ToolStripMenuItem
-        Dim item As System.Windows.Forms.ToolStripMenuItem = NewMenuItem(name)
-        AddHandler item.Click, AddressOf Global.Charting.MenuCommands.NamedMenuItemClicked
-        Return item
-    End Function
-
     ''' <summary>A square orange button at the given left edge, showing the image, or its name while
     ''' it has none.</summary>
     Private Shared Function NewToolbarButton(ByVal name As String, ByVal left As Integer, ByVal image As System.Drawing.Image) As Global.Controls.ButtonOrange

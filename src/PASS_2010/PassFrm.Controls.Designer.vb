@@ -656,19 +656,6 @@ Partial Public NotInheritable Class PassFrm
         Me.PerformLayout()
     End Sub
 
-    Private Function NewMenuItem(ByVal name As String) As ToolStripMenuItem
-        Dim item As New ToolStripMenuItem()
-        item.Name = name
-        item.Text = name
-        Return item
-    End Function
-
-    Private Function NewProcedureItem(ByVal name As String) As ToolStripMenuItem
-        Dim item As ToolStripMenuItem = NewMenuItem(name)
-        AddHandler item.Click, AddressOf Charting.MenuCommands.NamedMenuItemClicked
-        Return item
-    End Function
-
     Private Function NewButton(ByVal name As String, ByVal left As Integer, ByVal image As Image) As Global.Controls.ButtonOrange
         Dim button As New Global.Controls.ButtonOrange()
         PlaceButton(button, name, left, image)
