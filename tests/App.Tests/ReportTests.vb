@@ -2,7 +2,8 @@ Imports Charting
 Imports PASS_2010
 
 ' The report writer's job: a section title, a row of values and a chart picture written through
-' ReportWriter reach the output window's text, the title and the row as its navigation nodes.
+' ReportWriter reach the output window's text, the title and the row as its navigation nodes, and
+' the window saves the report as RTF and opens it again.
 Public Class ReportTests
 
     <Fact>
@@ -13,6 +14,10 @@ Public Class ReportTests
         AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
         AppGlobals.LineStructure.Font.Size = 10
         AppGlobals.LabelText = "Black"
+        ' The settings file and recent list as the start sets them.
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.ini")
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
         ' The windows are made but not shown: their Load stops at the window menu's hidden names.
         AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
@@ -35,9 +40,16 @@ Public Class ReportTests
         Assert.Equal(1, output.NavigationTree.Nodes.Count)
         Assert.StartsWith("Sample Size", output.NavigationTree.Nodes(0).Text)
         Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
+        ' The window's file handler saves the report as RTF and opens it again with the same text.
         Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Dim written As String = output.textControl1.Text
+        output._fileHandler.TextControl = output.textControl1 ' as the window's Load hands it on
+        output._fileHandler.DocumentFileName = saved
+        Assert.Equal(Windows.Forms.DialogResult.OK, output._fileHandler.FileSave())
         Assert.Contains("\picscalex50", IO.File.ReadAllText(saved))
+        output.textControl1.Text = ""
+        Assert.True(output._fileHandler.FileOpen())
+        Assert.Equal(written, output.textControl1.Text)
     End Sub
 
 End Class
