@@ -38,6 +38,27 @@ Public Class LicenceTests
         Assert.Equal(StringTable5.GetResourceId(1949), Layout(324697, 324658))
         Assert.Equal(today, Layout(290210, 324658))
         Assert.Equal(today, Layout(290210, 326109))
+
+        ' In that state a calculation is refused: the licence message, then the registration
+        ' dialog, each closed here by a timer that runs in their modal loops.
+        AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.ActiveOutputForm.ProcNotRunning = True
+        Dim dialogs As New List(Of Windows.Forms.Form)
+        Using panel As New PASS_2010.PanelFrm, closer As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each open As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                            If open.Modal AndAlso Not dialogs.Contains(open) Then dialogs.Add(open) : open.Close()
+                                        Next
+                                    End Sub
+            Dim foreColor As Drawing.Color = panel.GreenButton.ForeColor
+            closer.Start()
+            panel.RunProcedure()
+            Assert.Equal(foreColor, panel.GreenButton.ForeColor)
+        End Using
+        Assert.True(AppGlobals.ActiveOutputForm.ProcNotRunning)
+        Assert.Equal(2, dialogs.Count)
+        Assert.Equal(AppGlobals.LastMessage & StringTable5.GetResourceId(136677), dialogs(0).Text)
+        Assert.IsType(Of PASS_2010.RegistrationFrm)(dialogs(1))
     End Sub
 
     <Fact>
