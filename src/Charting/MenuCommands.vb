@@ -2,60 +2,60 @@ Namespace Charting
 Friend Module MenuCommands
     ''' <summary>
     ''' Late-bound on purpose: d is either the main window or a panel window, and both must expose
-    ''' every Menu_ and Win_ member used here, or the call fails at run time.
+    ''' every Menu_ member used here as Public, or the call fails at run time.
     ''' </summary>
     Public Sub InitializeMainMenu(ByVal d As Object)
-        ' Recent lists and the Tools menu are wired only for a PanelFrm or the main form itself;
-        ' the File menu and window list below are wired for any form passed in.
+        ' The procedure menus and the Tools menu are wired only for a PanelFrm or the main form itself;
+        ' the Help menu and window list below are wired for any form passed in.
         If TypeOf d Is PASS_2010.PanelFrm Or d Is My.Forms.PassFrm Then
-            For Each e As ToolStripItem In CType(d.Menu_File_Recent, ToolStripMenuItem).DropDownItems
+            For Each e As ToolStripItem In CType(d.Menu_Procedures, ToolStripMenuItem).DropDownItems
                 MenuIcons.WireClickHandlers(e, MenuIcons.MenuAction.OptionThree)
             Next
 
-            For Each e As ToolStripItem In CType(d.Menu_Procs_Recent, ToolStripMenuItem).DropDownItems
+            For Each e As ToolStripItem In CType(d.Menu_Tools, ToolStripMenuItem).DropDownItems
                 MenuIcons.WireClickHandlers(e, MenuIcons.MenuAction.OptionFour)
             Next
 
             MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Simulator, ToolStripMenuItem), 199)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ChiSquare, ToolStripMenuItem), 72)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ProbCalculator, ToolStripMenuItem), 72)
             MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Means2Sm, ToolStripMenuItem), 75)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ORProp, ToolStripMenuItem), 137)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SDEstimator, ToolStripMenuItem), 138)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SurvivalConversion, ToolStripMenuItem), 144)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Macros_Play, ToolStripMenuItem), 305)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SDEstimator, ToolStripMenuItem), 137)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ChiSquare, ToolStripMenuItem), 138)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ORProp, ToolStripMenuItem), 144)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SurvivalConversion, ToolStripMenuItem), 305)
             MacroRunner.UpdateMenuItem(CType(d.Menu_Tools, ToolStripMenuItem))
 
         End If
 
         'Add shared handlers to main menu items in each form
-        For Each e As ToolStripItem In CType(d.Menu_File, ToolStripMenuItem).DropDownItems
+        For Each e As ToolStripItem In CType(d.Menu_Help, ToolStripMenuItem).DropDownItems
             MenuIcons.WireClickHandlers(e, MenuIcons.MenuAction.OptionSix)
         Next
 
         ' Fills slots 0 to 16 of an indexed property whose name comes from the string table. The
         ' loop below reads back exactly these 17 slots, so a new window item needs a slot here and
         ' a larger loop bound.
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 0, d.Win_Home)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 1, d.Win_Output)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 2, d.Win_Gallery)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 3, d.Win_SS)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 4, d.Win_Procs)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 5, d.Win_ProcsRecent)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 6, d.Win_OutputSaved)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 7, d.Win_Simulator)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 8, d.Win_SDEsimator)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 9, d.Win_Chisquare)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 10, d.Win_ORProp)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 11, d.Win_SurvivalConversion)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 12, d.Win_Means2Sm)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 13, d.Win_Macros_Home)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 14, d.Win_Macros_Play)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 15, d.Win_Help_Quickstart)
-        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 16, d.Win_Help_ViewPDF_QuickStart)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 0, d.Menu_Window_PASSHome)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 1, d.Menu_Window_Output)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 2, d.Menu_Window_OutputGallery)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 3, d.Menu_Window_OutputSpreadsheet)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 4, d.Menu_Window_OutputSaved1)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 5, d.Menu_Window_OutputSaved2)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 6, d.Menu_Window_OutputSaved3)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 7, d.Menu_Window_OutputSaved4)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 8, d.Menu_Window_OutputSaved5)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 9, d.Menu_Window_Favorites)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 10, d.Menu_Window_Recent)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 11, d.Menu_Window_Last1)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 12, d.Menu_Window_Last2)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 13, d.Menu_Window_Last3)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 14, d.Menu_Window_Last4)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 15, d.Menu_Window_Last5)
+        CallByName(d, StringTable5.GetResourceId(321304), CallType.Set, 16, d.Menu_Window_Last6)
 
         ' Both values are read from d at this point, so they must already be set when this runs.
-        CallByName(d.Win_ORProp, StringTable5.GetResourceId(327846), CallType.Set, CallByName(d, StringTable5.GetResourceId(321108), CallType.Get))
-        CallByName(d.Win_Chisquare, StringTable5.GetResourceId(327846), CallType.Set, CallByName(d, StringTable5.GetResourceId(321081), CallType.Get))
+        CallByName(d.Menu_Window_Recent, StringTable5.GetResourceId(327846), CallType.Set, CallByName(d, StringTable5.GetResourceId(321108), CallType.Get))
+        CallByName(d.Menu_Window_Favorites, StringTable5.GetResourceId(327846), CallType.Set, CallByName(d, StringTable5.GetResourceId(321081), CallType.Get))
 
         For j As Integer = 0 To 16
             ' An empty slot is skipped; AddHandler on a missing item would throw a
@@ -65,13 +65,13 @@ Friend Module MenuCommands
             End If
         Next
 
-        MenuIcons.SetIcon(d.Win_Home, ImageResources.Window_Home, 0.6)
-        MenuIcons.SetIcon(d.Win_Output, ImageResources.Window_Output, 0.6)
-        MenuIcons.SetIcon(d.Win_Gallery, ImageResources.Window_Gallery, 0.6)
+        MenuIcons.SetIcon(d.Menu_Window_PASSHome, ImageResources.Window_Home, 0.6)
+        MenuIcons.SetIcon(d.Menu_Window_Output, ImageResources.Window_Output, 0.6)
+        MenuIcons.SetIcon(d.Menu_Window_OutputGallery, ImageResources.Window_Gallery, 0.6)
         ' The spreadsheet icon is scaled to 0.67 while the other window icons use 0.6.
-        MenuIcons.SetIcon(d.Win_SS, ImageResources.Spreadsheet, 0.67)
-        MenuIcons.SetIcon(d.Win_Chisquare, ImageResources.Procs_Favorites, 0.6)
-        MenuIcons.SetIcon(d.Win_ORProp, ImageResources.Procs_Recent, 0.6)
+        MenuIcons.SetIcon(d.Menu_Window_OutputSpreadsheet, ImageResources.Spreadsheet, 0.67)
+        MenuIcons.SetIcon(d.Menu_Window_Favorites, ImageResources.Procs_Favorites, 0.6)
+        MenuIcons.SetIcon(d.Menu_Window_Recent, ImageResources.Procs_Recent, 0.6)
 
         PanelLayout.SetPanelState(PanelLayout.ValueKind.Zero, d, True)
         PanelLayout.SetPanelState(PanelLayout.ValueKind.One, d, True)

@@ -15,13 +15,5 @@ Friend Module ControlPlacement
     Friend Function NewMenuItem(ByVal name As String) As ToolStripMenuItem
         Return New ToolStripMenuItem(name) With {.Name = name}
     End Function
-
-    ''' <summary>A procedure item: NamedMenuItemClicked opens the procedure whose number stands in
-    ''' the item's name, as in P_109_MeansOneIneqDiffs.</summary>
-    Friend Function NewProcedureItem(ByVal name As String) As ToolStripMenuItem
-        Dim item As ToolStripMenuItem = NewMenuItem(name)
-        AddHandler item.Click, AddressOf Global.Charting.MenuCommands.NamedMenuItemClicked
-        Return item
-    End Function
 End Module
 End Namespace

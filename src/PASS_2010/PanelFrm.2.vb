@@ -19,8 +19,8 @@ Partial Public NotInheritable Class PanelFrm
         StartPosition = Windows.Forms.FormStartPosition.Manual
         ' The recent and favourites lists take the help menu item's font, read once when the form
         ' is built.
-        RecentList.Font = HelpMenuItem.Font
-        FavoritesList.Font = HelpMenuItem.Font
+        RecentList.Font = Menu_Help.Font
+        FavoritesList.Font = Menu_Help.Font
     End Sub
 
     'Required by the Windows Form Designer

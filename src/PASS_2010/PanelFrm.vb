@@ -62,14 +62,14 @@ Partial Public NotInheritable Class PanelFrm
     ''' </summary>
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents Menu_Help_GuideMe As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_Simulator As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_Simulator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents Menu_Tools_ChiSquare As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_ORProp As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_SDEstimator As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_SurvivalConversion As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_ChiSquare As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_ORProp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_SDEstimator As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_SurvivalConversion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents Menu_Tools_ProbCalculator As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_ProbCalculator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Btn_OutputCollection As Global.Controls.ButtonOrange
     Friend WithEvents Panel5 As Global.Controls.PanelNC
     Friend WithEvents HideToolbarButton As Global.Controls.ButtonNC
@@ -207,8 +207,8 @@ Partial Public NotInheritable Class PanelFrm
     Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_View_ShowHideToolBar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_View_ShowHideProcInfo As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Help As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Help As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_About As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_Support As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_SerialNumber As System.Windows.Forms.ToolStripMenuItem

@@ -50,9 +50,9 @@ Partial Public NotInheritable Class PassFrm
         WireButtonEvents()
 
 
-        RecentList.Font = HelpMenu.Font
-        FavoritesList.Font = HelpMenu.Font
-        CurrentsList.Font = HelpMenu.Font
+        RecentList.Font = Menu_Help.Font
+        FavoritesList.Font = Menu_Help.Font
+        CurrentsList.Font = Menu_Help.Font
 
         MyServices.Forms.TheSplashScreen.Close()
         ScreenLayoutHelper.ScaleForm(Me)

@@ -207,7 +207,7 @@ Partial Public NotInheritable Class PassFrm
     Friend WithEvents MenuItemThree As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Panel28 As Global.Controls.PanelNC
     Friend WithEvents LabelNC1 As Global.Controls.LabelNC
-    Friend WithEvents Menu_Procedures As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Procedures As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator67 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents P_107_MeansManyANCOVA As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ButtonThree As Global.Controls.ButtonOrange
