@@ -69,7 +69,7 @@ Partial Public NotInheritable Class PanelFrm
     Public WithEvents Menu_Tools_SDEstimator As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents Menu_Tools_SurvivalConversion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
-    Public WithEvents Menu_Tools_ProbCalculator As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu_Tools_ProbCalculator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Btn_OutputCollection As Global.Controls.ButtonOrange
     Friend WithEvents Panel5 As Global.Controls.PanelNC
     Friend WithEvents HideToolbarButton As Global.Controls.ButtonNC
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class PanelFrm
     Friend WithEvents P_186_MeansTwoPoissonRatio As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Tools_Macros As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Tools_Macros_Home As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_Macros_Play As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_Macros_Play As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PanelNC3 As Global.Controls.PanelNC
     Friend WithEvents Panel_Help As Global.Controls.PanelNC
     Friend WithEvents Btn_PDF2 As Global.Controls.ButtonOrange
