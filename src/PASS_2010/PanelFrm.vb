@@ -62,12 +62,12 @@ Partial Public NotInheritable Class PanelFrm
     ''' </summary>
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents Menu_Help_GuideMe As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_Simulator As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_Simulator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents Menu_Tools_ChiSquare As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_ORProp As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_SDEstimator As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_SurvivalConversion As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_ChiSquare As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_ORProp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_SDEstimator As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_SurvivalConversion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents Menu_Tools_ProbCalculator As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Btn_OutputCollection As Global.Controls.ButtonOrange
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class PanelFrm
     Friend WithEvents P_186_MeansTwoPoissonRatio As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Tools_Macros As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Tools_Macros_Home As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools_Macros_Play As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools_Macros_Play As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PanelNC3 As Global.Controls.PanelNC
     Friend WithEvents Panel_Help As Global.Controls.PanelNC
     Friend WithEvents Btn_PDF2 As Global.Controls.ButtonOrange
@@ -207,8 +207,8 @@ Partial Public NotInheritable Class PanelFrm
     Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_View_ShowHideToolBar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_View_ShowHideProcInfo As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Tools As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Menu_Help As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Tools As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Menu_Help As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_About As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_Support As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Help_SerialNumber As System.Windows.Forms.ToolStripMenuItem
