@@ -16,6 +16,9 @@ Public Class ToolTests
         ' stand in.
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        ' The results' number formats are hidden texts that another class's InitializeTables may have
+        ' set; the general format stands in, so the values can be read.
+        Array.Clear(AppGlobals.LabelsA, 0, AppGlobals.LabelsA.Length)
     End Sub
 
     ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
