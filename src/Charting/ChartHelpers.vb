@@ -77,7 +77,6 @@ Module ChartHelpers
         Dim SwatchWidth As Integer
         Dim SwatchHeight As Integer
         Dim ColorsSaved() As Integer
-        Dim ColorsIni() As Integer
         Dim ReportColors() As Integer
     End Structure
     Public Structure ValueSeries

@@ -213,7 +213,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
 #End Region
 
-    Private Sub OnSpectrumMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnSpectrumMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles SwatchPictureBox.MouseDown
         CreateSwatchImages()
         ' A selection of -1 matches no swatch in any group, so dragging clears the swatch
         ' selection border.
@@ -224,12 +224,12 @@ Partial Public NotInheritable Class ColorChooserFrm
         PaintRightArrowButton()
         UpdateFromSpectrumCursor()
     End Sub
-    Private Sub OnSpectrumMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnSpectrumMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles SwatchPictureBox.MouseMove
         If MouseIsDown Then
             UpdateFromSpectrumCursor()
         End If
     End Sub
-    Private Sub OnSpectrumMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnSpectrumMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles SwatchPictureBox.MouseUp
         MouseIsDown = False
         SwatchPictureBox.Focus()
     End Sub
@@ -284,7 +284,7 @@ Partial Public NotInheritable Class ColorChooserFrm
             ApplySelectedColor()
         End If
     End Sub
-    Private Sub OnQuadMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnQuadMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PreviewPictureBox.MouseDown
         CreateSwatchImages()
         _selectedIndex = -1
         _activeArea = 4
@@ -297,13 +297,13 @@ Partial Public NotInheritable Class ColorChooserFrm
         UpdateFromQuadCursor()
         PreviewPictureBox.Focus()
     End Sub
-    Private Sub OnQuadMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnQuadMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PreviewPictureBox.MouseMove
         If MouseIsDownQuad Then
             UpdateFromQuadCursor()
             PreviewPictureBox.Focus()
         End If
     End Sub
-    Private Sub OnQuadMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub OnQuadMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PreviewPictureBox.MouseUp
         MouseIsDownQuad = False
         PreviewPictureBox.Focus()
     End Sub

@@ -89,7 +89,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         End If
     End Sub
 
-    Private Sub OnChannelValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnChannelValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RedSpinBox.ValueChanged, GreenSpinBox.ValueChanged, BlueSpinBox.ValueChanged
         ' The counter starts at 1 on load. The first three changes only count it up (2, 3, then 4
         ' resets it to 0). Once it is 0 it never increments again, so every later change rebuilds
         ' the swatches.
@@ -146,21 +146,21 @@ Partial Public NotInheritable Class ColorChooserFrm
         End If
     End Sub
 
-    Private Sub OnModeSevenChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeSevenChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles RedSpinBox.Enter
         _activeArea = 7
 
         SetIndicatorsWhite()
         RefreshDisplay()
     End Sub
 
-    Private Sub OnModeEightChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeEightChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles GreenSpinBox.Enter
         _activeArea = 8
 
         SetIndicatorsWhite()
         RefreshDisplay()
     End Sub
 
-    Private Sub OnModeNineChecked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeNineChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles BlueSpinBox.Enter
         _activeArea = 9
 
         SetIndicatorsWhite()
@@ -171,7 +171,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' Unlike OnChannelValueChanged, this clamps every channel to 0..255 in both modes, so hue does
     ''' not wrap here.
     ''' </summary>
-    Private Sub ClampChannelInputs(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClampChannelInputs(ByVal sender As Object, ByVal e As System.EventArgs) Handles RedSpinBox.Leave, GreenSpinBox.Leave, BlueSpinBox.Leave
         ' make sure that the numeric up down is within bounds
         If RedSpinBox.Value > 255 Then RedSpinBox.Value = 255
         If GreenSpinBox.Value > 255 Then GreenSpinBox.Value = 255

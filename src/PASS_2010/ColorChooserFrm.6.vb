@@ -34,8 +34,8 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' The recent swatches are refilled after MoveToFront, so they show the list as it stands
         ' after this colour is added. The loop starts at index 1.
         Charting.RenderHelpers.MoveToFront(MainPictureBox.BackColor)
-        For ActiveCol = 1 To Charting.AppGlobals.GridSettings.ColorCount
-            RecentColorsPB(ActiveCol).BackColor = Color.FromArgb(Charting.AppGlobals.GridSettings.ColorsIni(ActiveCol))
+        For ActiveCol = 1 To Charting.AppGlobals.GridSettings.SecondaryCount
+            RecentColorsPB(ActiveCol).BackColor = Color.FromArgb(Charting.AppGlobals.GridSettings.SecondaryFormats(ActiveCol))
         Next
         Charting.RenderHelpers.WriteLineGroupSection(1)
 

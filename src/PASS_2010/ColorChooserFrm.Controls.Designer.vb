@@ -473,8 +473,8 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.Swatch38, "Swatch38", Me.TabPage1, 370, 192, 22, 22)
         PlaceControl(Me.MainPictureBox, "MainPictureBox", Me.TabPage2, 6, 24, 200, 150)
         PlaceControl(Me.SecondaryPictureBox, "SecondaryPictureBox", Me.TabPage2, 212, 24, 200, 150)
-        PlaceControl(Me.HuePictureBox, "HuePictureBox", Me.TabPage2, 6, 180, 200, 150)
-        PlaceControl(Me.SamplePictureBox, "SamplePictureBox", Me.TabPage2, 212, 180, 200, 150)
+        PlaceControl(Me.HuePictureBox, "HuePictureBox", Me.TabPage2, 6, 180, 3, 8)
+        PlaceControl(Me.SamplePictureBox, "SamplePictureBox", Me.TabPage2, 212, 180, 3, 8)
         PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 6, 336, 200, 150)
         PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPage2, 212, 336, 80, 24)
         PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPage2, 298, 336, 80, 24)
@@ -493,8 +493,11 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.TabPage2, 212, 576, 100, 26)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 318, 576, 170, 20)
         PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 732, 170, 20)
-        PlaceControl(Me.HuePickerBox, "HuePickerBox", Me.TabPage2, 182, 732, 200, 150)
-        PlaceControl(Me.SaturationPickerBox, "SaturationPickerBox", Me.TabPage2, 6, 888, 200, 150)
+        PlaceControl(Me.HuePickerBox, "HuePickerBox", Me.TabPage2, 182, 732, 8, 3)
+        PlaceControl(Me.SaturationPickerBox, "SaturationPickerBox", Me.TabPage2, 6, 888, 8, 3)
+        ' The four cross-hair ticks around the picked point sit above the colour quad.
+        Me.HuePickerBox.BringToFront()
+        Me.SaturationPickerBox.BringToFront()
         PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPage2, 212, 888, 170, 24)
         PlaceControl(Me.PreviewBox, "PreviewBox", Me.TabPage2, 6, 1044, 200, 150)
         PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 212, 1044, 80, 24)
@@ -504,6 +507,14 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.okButton, "okButton", Me.TabPage2, 318, 1200, 100, 26)
         PlaceControl(Me.Label4, "Label4", Me.TabPage2, 6, 1356, 170, 20)
         PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 182, 1356, 170, 24)
+        ' Channels run 0..255; the red/hue and wheel-hue boxes reach one step past each end, where the code wraps them.
+        For Each box As NumericUpDown In {Me.RedSpinBox, Me.GreenSpinBox, Me.BlueSpinBox, Me.SpinBox3, Me.SpinBox2, Me.SpinBox1}
+            box.Maximum = 255
+        Next
+        Me.RedSpinBox.Minimum = -1
+        Me.RedSpinBox.Maximum = 256
+        Me.SpinBox3.Minimum = -1
+        Me.SpinBox3.Maximum = 256
         Me.ClientSize = New System.Drawing.Size(600, 520)
         Me.Name = "ColorChooserFrm"
         Me.ResumeLayout(False)
