@@ -166,14 +166,14 @@ Partial Public NotInheritable Class ShapeFrm
         End Try
     End Sub
 
-    Private Sub ApplyUnlessTypeThree(sender As Object, e As EventArgs)
+    Private Sub ApplyUnlessTypeThree(sender As Object, e As EventArgs) Handles ColorComboBox.SelectedIndexChanged
         Try
             If ShapeType = 3 Then ApplyFillAndImage()
         Catch
         End Try
     End Sub
 
-    Private Sub RefreshOnEvent(sender As Object, e As System.EventArgs)
+    Private Sub RefreshOnEvent(sender As Object, e As System.EventArgs) Handles ShapeComboBox.SelectedIndexChanged
         Try
             RenderSymbolGrid()
             RefreshState = 0

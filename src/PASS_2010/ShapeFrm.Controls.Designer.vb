@@ -582,6 +582,14 @@ Partial Class ShapeFrm
         PlaceControl(Me.ButtonNC255, "ButtonNC255", Me.ReadPanel, 6, 568, 26, 26)
         PlaceControl(Me.ScaleComboBox, "ScaleComboBox", Me.InputsPanel, 6, 24, 170, 24)
         PlaceControl(Me.UnitComboBox, "UnitComboBox", Me.InputsPanel, 182, 24, 170, 24)
+        ' The character sets (0 to 10) and alphabets (0 to 5) that the symbol grid draws; their
+        ' names are not in the code, so each item stands as its number.
+        For index As Integer = 0 To 10
+            Me.ScaleComboBox.Items.Add(index)
+        Next
+        For index As Integer = 0 To 5
+            Me.UnitComboBox.Items.Add(index)
+        Next
         PlaceControl(Me.ColorComboBox, "ColorComboBox", Me.InputsPanel, 6, 54, 170, 24)
         PlaceControl(Me.ShapeComboBox, "ShapeComboBox", Me.InputsPanel, 182, 54, 170, 24)
         PlaceControl(Me.NotesTextBox, "NotesTextBox", Me.InputsPanel, 6, 84, 170, 24)

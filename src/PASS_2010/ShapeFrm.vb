@@ -294,7 +294,7 @@ Partial Public NotInheritable Class ShapeFrm
     ''' This count is kept separately from the array below, not derived from it. The two agree only
     ''' if every change updates both.
     ''' </summary>
-    Private ButtonCount As Integer
+    Private ButtonCount As Integer = 4 ' one button a shape type, 0 to 3
     ''' <summary>
     ''' Declared without bounds, so the array is Nothing until it is created or assigned. Reading
     ''' Length or indexing it before then throws NullReferenceException.
