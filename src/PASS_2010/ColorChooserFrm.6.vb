@@ -69,7 +69,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         SpinBox1.Value = tmp.Luminosity
         PaintColorWheel()
     End Sub
-    Private Sub OnComponentValueChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnComponentValueChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles AlphaSpinBox.ValueChanged
         ' Convert.ToInt32 rounds the Decimal value half to even before it is stored as the shared
         ' alpha.
         Charting.ColorConversion.DefaultAlpha = Convert.ToInt32(AlphaSpinBox.Value)

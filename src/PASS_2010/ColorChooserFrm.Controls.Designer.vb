@@ -515,6 +515,8 @@ Partial Class ColorChooserFrm
         Me.RedSpinBox.Maximum = 256
         Me.SpinBox3.Minimum = -1
         Me.SpinBox3.Maximum = 256
+        ' The wheel has at least one segment.
+        Me.AlphaSpinBox.Minimum = 1
         Me.ClientSize = New System.Drawing.Size(600, 520)
         Me.Name = "ColorChooserFrm"
         Me.ResumeLayout(False)

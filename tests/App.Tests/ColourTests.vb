@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Windows.Forms
 Imports Charting
 
 Public Class ColourTests
@@ -70,6 +71,54 @@ Public Class ColourTests
         RenderHelpers.MoveToFront(Color.Red)
         Assert.Equal(Color.Red.ToArgb, AppGlobals.GridSettings.SecondaryFormats(1))
         Assert.Equal(Color.Blue.ToArgb, AppGlobals.GridSettings.SecondaryFormats(2))
+    End Sub
+
+    ' The colour chooser, opened as PlotHelpers.ChooseColor opens it: a press on its hue and
+    ' saturation quad picks that point's colour, OK hands it back and leads the recent colours with
+    ' it; opened again, Cancel leaves the colour as it was.
+    <Fact>
+    Public Sub ChooserHandsBackThePointPickedInItsQuad()
+        PlotParameterReader.InitializeFills()
+        PlotParameterReader.ApplyDefaultStyles()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim savedSettings As String = AppGlobals.SourceName
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
+        Dim pressAt As New Point(40, 30)
+        Dim quadPress = Sub(dialog As PASS_2010.ColorChooserFrm)
+                            Dim quad As PictureBox = dialog.PreviewPictureBox
+                            dialog.TabControl1.SelectedIndex = 1
+                            Cursor.Position = quad.PointToScreen(pressAt)
+                            Dim press As New MouseEventArgs(MouseButtons.Left, 1, pressAt.X, pressAt.Y, 0)
+                            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(quad, {press})
+                            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(quad, {press})
+                            dialog.ConfirmButton.PerformClick()
+                        End Sub
+        Try
+            Dim chosen As Color = Color.FromArgb(0, 0, 200)
+            Dim lum As Integer = ColorConversion.RgbToHsl(0, 0, 200).Luminosity
+            WhenChooserShows(quadPress)
+            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            Dim expected As Color = ColorConversion.HslToColor(pressAt.X, 255 - pressAt.Y, lum)
+            Assert.Equal(expected.ToArgb, chosen.ToArgb)
+            Assert.Equal(expected.ToArgb, AppGlobals.GridSettings.SecondaryFormats(1))
+            WhenChooserShows(Sub(dialog) dialog.CancelButton.PerformClick())
+            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            Assert.Equal(expected.ToArgb, chosen.ToArgb)
+        Finally
+            AppGlobals.SourceName = savedSettings
+        End Try
+    End Sub
+
+    Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ColorChooserFrm)().FirstOrDefault()
+                                   If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
+                                   timer.Dispose()
+                                   act(dialog)
+                               End Sub
+        timer.Start()
     End Sub
 
 End Class
