@@ -211,7 +211,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' <summary>
     ''' Seeds the swatch counter used by OnChannelValueChanged.
     ''' </summary>
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         _blueValue = 1
         _activeArea = 6
 

@@ -6,17 +6,17 @@ Partial Public NotInheritable Class ColorChooserFrm
     Inherits System.Windows.Forms.Form
 
     ' Changed values are immediately redrawn.
-    Private Sub ClampChannelValues(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ClampChannelValues(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox3.ValueChanged
         ' Spin box 3 wraps at both ends, so 256 becomes 0 and -1 becomes 255. Its range must reach
         ' -1 and 256, or these values never occur.
         If CType(SpinBox3, NumericUpDown).Value = 256 Then CType(SpinBox3, NumericUpDown).Value = 0
         If CType(SpinBox3, NumericUpDown).Value = -1 Then CType(SpinBox3, NumericUpDown).Value = 255
         UpdateColorFromChannels()
     End Sub
-    Private Sub HandleColorWheelChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub HandleColorWheelChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox2.ValueChanged
         UpdateColorFromChannels()
     End Sub
-    Private Sub HandleBrightnessChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub HandleBrightnessChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox1.ValueChanged
         UpdateColorFromChannels()
     End Sub
     Private Sub UpdateColorFromChannels()
@@ -46,7 +46,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         _activeArea = 15
     End Sub
 
-    Private Sub OnTabSelectionChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnTabSelectionChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         ' SelectedIndex is zero-based, so the first tab gives 1. With no tab selected it gives 0,
         ' which falls to Case Else and keeps the previous area.
         _columnCount = CType(TabControl1, TabControl).SelectedIndex + 1
@@ -84,7 +84,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
 
 
-    Private Sub ApplySelectedColor(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ApplySelectedColor(ByVal d As Object, ByVal e As System.EventArgs) Handles ListBoxNamedColors.SelectedIndexChanged
         Dim ColorTuple As New ColorConversion.HslValue
         Dim NewColor As Color = ListBoxNamedColors.SelectedColor
 
