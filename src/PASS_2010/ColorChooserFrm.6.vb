@@ -75,7 +75,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         Charting.ColorConversion.DefaultAlpha = Convert.ToInt32(AlphaSpinBox.Value)
         PaintColorWheel()
     End Sub
-    Private Sub OnBasicModeClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnBasicModeClick(ByVal d As Object, ByVal e As System.EventArgs) Handles AlphaSpinBox.Enter
         _activeArea = 11
     End Sub
     Private Sub OnShowPaletteClick(ByVal d As Object, ByVal e As System.EventArgs)
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     Private Sub OnBasicColorClick(ByVal d As Object, ByVal e As System.EventArgs)
         AcceptSelectedColor()
     End Sub
-    Private Sub OnColorWheelMouseDown(ByVal d As Object, ByVal e As MouseEventArgs)
+    Private Sub OnColorWheelMouseDown(ByVal d As Object, ByVal e As MouseEventArgs) Handles PreviewBox.MouseDown
         'kleinster kreis auf bild: Radius zwischen mittelpunkt und mausposition
         Dim CycleRadius As Double = Math.Sqrt((e.X - PreviewBox.Width / 2) * (e.X - PreviewBox.Width / 2) + (e.Y - PreviewBox.Width / 2) * (e.Y - PreviewBox.Width / 2))
         ' The centre is half the width on both axes, so the wheel is taken as a circle inside a

@@ -36,13 +36,13 @@ Partial Public NotInheritable Class ColorChooserFrm
 
     End Sub
 
-    Private Sub SetActiveStep13(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub SetActiveStep13(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox3.Enter
         _activeArea = 13
     End Sub
-    Private Sub SetActiveStep14(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub SetActiveStep14(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox2.Enter
         _activeArea = 14
     End Sub
-    Private Sub SetActiveStep15(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub SetActiveStep15(ByVal d As Object, ByVal e As System.EventArgs) Handles SpinBox1.Enter
         _activeArea = 15
     End Sub
 
@@ -112,7 +112,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     End Sub
 
 
-    Private Sub SetActiveStep23(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub SetActiveStep23(ByVal d As Object, ByVal e As System.EventArgs) Handles ListBoxNamedColors.Enter
         _activeArea = 23
     End Sub
 

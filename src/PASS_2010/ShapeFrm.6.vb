@@ -181,7 +181,7 @@ Partial Public NotInheritable Class ShapeFrm
         End Select
     End Sub
 
-    Private Sub OnFormRefreshRequested(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnFormRefreshRequested(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ScaleComboBox.SelectedIndexChanged
         ' Refresh events that fire while the form is still being set up are ignored until
         ' IsInitialized is true.
         If IsInitialized = False Then
@@ -194,7 +194,7 @@ Partial Public NotInheritable Class ShapeFrm
         RefreshState = 0
     End Sub
 
-    Private Sub OnShapeRefreshRequested(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnShapeRefreshRequested(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UnitComboBox.SelectedIndexChanged
         If IsInitialized = False Then
             Exit Sub
         End If
@@ -204,7 +204,7 @@ Partial Public NotInheritable Class ShapeFrm
         RefreshState = 0
     End Sub
 
-    Private Sub OnOkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnOkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Btn_OK.Click
         ShapeDirty = False
         ' Only the field that belongs to the chosen type is taken from the controls. The others
         ' are zeroed, so a symbol never carries stale values from another type.
@@ -236,7 +236,7 @@ Partial Public NotInheritable Class ShapeFrm
         Me.Close()
     End Sub
 
-    Private Sub OnCancelClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnCancelClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Btn_Cancel.Click
         Me.Close()
     End Sub
 
@@ -253,7 +253,7 @@ Partial Public NotInheritable Class ShapeFrm
         AxisTextDrawing.ApplyShape(IsFillEnabled, SymbolIndex, Symbol.Shape)
     End Sub
 
-    Private Sub OnShapeTextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnShapeTextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles NotesTextBox.TextChanged
         ' Every keystroke rewrites the fill, border and font and pushes the shape to the chart.
         ' This happens before OK is pressed.
         Symbol.Shape.Text = NotesTextBox.Text

@@ -290,6 +290,8 @@ Partial Class ShapeFrm
         Me.ColorComboBox = New Controls.ComboBoxNC()
         Me.HelpToolTip = New System.Windows.Forms.ToolTip()
         Me.NotesTextBox = New Controls.TextBoxNC()
+        Me.Btn_OK = New Controls.ButtonNC()
+        Me.Btn_Cancel = New Controls.ButtonNC()
         Me.SuspendLayout()
         Me.MainSplitContainer.Name = "MainSplitContainer"
         Me.MainSplitContainer.Dock = DockStyle.Fill
@@ -602,6 +604,8 @@ Partial Class ShapeFrm
         PlaceControl(Me.TitleUnderline, "TitleUnderline", Me.InputsPanel, 6, 302, 560, 8)
         PlaceControl(Me.SectionUnderline, "SectionUnderline", Me.InputsPanel, 6, 316, 560, 8)
         PlaceControl(Me._orangeButton, "_orangeButton", Me.InputsPanel, 6, 330, 140, 28)
+        PlaceControl(Me.Btn_OK, "Btn_OK", Me.ContentPanel, 6, 520, 90, 26)
+        PlaceControl(Me.Btn_Cancel, "Btn_Cancel", Me.ContentPanel, 6, 552, 90, 26)
         Me.ClientSize = New System.Drawing.Size(640, 620)
         Me.Name = "ShapeFrm"
         Me.ResumeLayout(False)
