@@ -34,4 +34,37 @@ Public Class ShapesTests
         End Try
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol: another
+    ' character set and code page chosen, a symbol clicked, OK hands the set, page and symbol back.
+    <Fact>
+    Public Sub SymbolDialogHandsBackTheChosenSetAndSymbol()
+        LicenseChecker.InitializeTables()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.InitializeFills()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.FontName = "Arial"
+        Dim picked As String = Nothing
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ShapeFrm)().FirstOrDefault()
+                                   If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
+                                   timer.Dispose()
+                                   dialog.ScaleComboBox.SelectedIndex = 10
+                                   dialog.ReadSpinBox.Value = 3
+                                   Dim symbol As Button = dialog.ReadPanel.Controls.OfType(Of Button)().First(Function(b) b.Visible AndAlso CInt(b.Tag) > 60)
+                                   picked = CStr(symbol.Tag)
+                                   symbol.PerformClick()
+                                   dialog.Btn_OK.PerformClick()
+                                   If dialog.Visible Then dialog.Close()
+                               End Sub
+        timer.Start()
+        PlotHelpers.EditShape(New Button, shape, "", 1)
+        Assert.Equal(10, shape.CharacterSet)
+        Assert.Equal(3, shape.CodePage)
+        Assert.Equal(CInt(picked), shape.Value)
+    End Sub
+
 End Class
