@@ -123,6 +123,10 @@ Partial Public NotInheritable Class PassFrm
             ContentPanel.Controls.Add(lbtn)
             AddHandler .Click, AddressOf OnProcButtonClick
             AddHandler .MouseDown, AddressOf OnProcButtonMouseDown
+            AddHandler .MouseDown, AddressOf ButtonMouseDown
+            AddHandler .MouseMove, AddressOf ButtonMouseMove
+            AddHandler .MouseLeave, AddressOf ButtonMouseLeave
+            AddHandler .LostFocus, AddressOf ButtonFocusLost
         End With
 
         If InStr(Label19.Text, Charting.StringTable5.GetResourceId(143090)) <> 0 Then
