@@ -334,12 +334,12 @@ Partial Public Class OutputFrm
         Call ExportPageImage()
     End Sub
 
-    Private Sub OnDocumentLinkClick(ByVal sender As Object, ByVal e As TXTextControl.DocumentLinkEventArgs)
+    Private Sub OnDocumentLinkClick(ByVal sender As Object, ByVal e As TXTextControl.DocumentLinkEventArgs) Handles textControl1.DocumentLinkClicked
         e.DocumentLink.ScrollTo()
 
     End Sub
 
-    Private Sub OnHypertextLinkClick(ByVal sender As Object, ByVal e As TXTextControl.HypertextLinkEventArgs)
+    Private Sub OnHypertextLinkClick(ByVal sender As Object, ByVal e As TXTextControl.HypertextLinkEventArgs) Handles textControl1.HypertextLinkClicked
         If e.HypertextLink.Target.StartsWith("http://") Then
             Dim p1 As System.Diagnostics.Process = System.Diagnostics.Process.Start(e.HypertextLink.Target)
         End If

@@ -1,5 +1,5 @@
 ' Replacement of the outside rich-text control: reads RTF (the part the writer writes and the common
-' rest: fonts, sizes, bold, colours, alignment, tab stops, pictures, bookmarks, header, page format).
+' rest: fonts, sizes, bold, colours, alignment, tab stops, pictures, bookmarks and the links to them, header, page format).
 Imports System.Text
 
 Namespace TXTextControl
@@ -40,6 +40,7 @@ Namespace TXTextControl
             Dim paraTabs As New List(Of TabMark)
             Dim images As New List(Of Image)
             Dim targets As New List(Of DocumentTarget)
+            Dim links As New List(Of LinkMark), linkDepth As Integer = -1
             Dim headerText As New StringBuilder()
             Dim hasHeader As Boolean = False
             Dim pageW As Integer = tc.PageSize.Width * 144 \ 10, pageH As Integer = tc.PageSize.Height * 144 \ 10
@@ -129,6 +130,11 @@ Namespace TXTextControl
                     Case "}"c
                         Dim closing As State = st
                         st = If(stack.Count > 0, stack.Pop(), New State())
+                        ' The field of a link closes: its result text is the link.
+                        If stack.Count < linkDepth Then
+                            links(links.Count - 1).Length = text.Length - links(links.Count - 1).Position
+                            linkDepth = -1
+                        End If
                         If closing.Dest = Dest.Picture AndAlso st.Dest <> Dest.Picture Then
                             Dim hex As String = New String(pictHex.ToString().Where(AddressOf Uri.IsHexDigit).ToArray())
                             Dim bytes((hex.Length \ 2) - 1) As Byte
@@ -151,6 +157,9 @@ Namespace TXTextControl
                                     images(images.Count - 1).FileName = path
                                 End If
                                 st.SkipResult = True
+                            ElseIf ins.StartsWith("HYPERLINK", StringComparison.OrdinalIgnoreCase) AndAlso ins.Contains("\l") AndAlso ins.Split(""""c).Length > 2 Then
+                                links.Add(New LinkMark With {.TargetName = ins.Split(""""c)(1), .Position = text.Length})
+                                linkDepth = stack.Count
                             End If
                         ElseIf closing.Dest = Dest.Bookmark AndAlso st.Dest <> Dest.Bookmark Then
                             Dim name As String = bookmark.ToString().Trim()
@@ -343,6 +352,10 @@ Namespace TXTextControl
             For Each t In targets
                 t.Position += at
                 If Not tc.DocumentTargets.Items.Any(Function(x) x.TargetName = t.TargetName) Then tc.DocumentTargets.Items.Add(t)
+            Next
+            For Each l In links
+                l.Position += at
+                tc.LinkMarks.Add(l)
             Next
             tc.Editor.Select(at + all.Length, 0)
             If takePageFormat Then

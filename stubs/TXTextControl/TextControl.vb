@@ -18,6 +18,7 @@ Namespace TXTextControl
         Friend ReadOnly TabMarks As New List(Of TabMark)
         ''' <summary>Where the character format changes, in text order.</summary>
         Friend ReadOnly FormatMarks As New List(Of FormatMark)
+        Friend ReadOnly LinkMarks As New List(Of LinkMark)
         Private ReadOnly _selection As Selection
         Private ReadOnly _targets As DocumentTargetCollection
         Private ReadOnly _images As ImageCollection
@@ -42,6 +43,8 @@ Namespace TXTextControl
         Public Event VScroll As EventHandler
         Public Event ImageRightClicked As ImageEventHandler
         Public Event ImageDoubleClicked As EventHandler
+        Public Event HypertextLinkClicked As HypertextLinkEventHandler
+        Public Event DocumentLinkClicked As DocumentLinkEventHandler
 
         Public Sub New()
             Editor = New ImageTextBox(Me)
@@ -66,6 +69,8 @@ Namespace TXTextControl
             AddHandler Editor.MouseUp, AddressOf OnEditorMouseUp
             AddHandler Editor.DoubleClick, AddressOf OnEditorDoubleClick
             AddHandler Editor.MouseWheel, AddressOf OnEditorMouseWheel
+            ' The box marks web addresses in the text as links and reports a click on one.
+            AddHandler Editor.LinkClicked, Sub(s, e) RaiseEvent HypertextLinkClicked(Me, New HypertextLinkEventArgs(New HypertextLink With {.Target = e.LinkText}))
         End Sub
 
 #Region "Text and format"
@@ -242,6 +247,13 @@ Namespace TXTextControl
                     t.Position += delta
                 ElseIf t.Position >= start AndAlso removed > 0 Then
                     _targets.Items.Remove(t)
+                End If
+            Next
+            For Each l As LinkMark In LinkMarks.ToList()
+                If l.Position >= start + removed Then
+                    l.Position += delta
+                ElseIf l.Position >= start AndAlso removed > 0 Then
+                    LinkMarks.Remove(l)
                 End If
             Next
             For Each m As TabMark In TabMarks
@@ -517,9 +529,20 @@ Namespace TXTextControl
 
         Private Sub OnEditorMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
             Dim img As Image = ImageAt(e.Location)
-            If img Is Nothing Then Return
+            If img Is Nothing Then
+                If e.Button = MouseButtons.Left AndAlso Editor.SelectionLength = 0 Then OnLinkClick(Editor.GetCharIndexFromPosition(e.Location))
+                Return
+            End If
             Editor.Select(img.Position, 1)
             If e.Button = MouseButtons.Right Then RaiseEvent ImageRightClicked(Me, New ImageEventArgs(img))
+        End Sub
+
+        ''' <summary>A click on the text of a link to a target of this document raises DocumentLinkClicked.</summary>
+        Private Sub OnLinkClick(ByVal position As Integer)
+            Dim link As LinkMark = LinkMarks.FirstOrDefault(Function(l) position >= l.Position AndAlso position < l.Position + l.Length)
+            If link Is Nothing Then Return
+            Dim target As DocumentTarget = _targets.Items.FirstOrDefault(Function(t) t.TargetName = link.TargetName)
+            If target IsNot Nothing Then RaiseEvent DocumentLinkClicked(Me, New DocumentLinkEventArgs(New DocumentLink(Me, target)))
         End Sub
 
         Private Sub OnEditorDoubleClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -555,6 +578,7 @@ Namespace TXTextControl
             _images.Items.Clear()
             TabMarks.Clear()
             FormatMarks.Clear()
+            LinkMarks.Clear()
             _headers.Clear()
             _lastLength = 0
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)

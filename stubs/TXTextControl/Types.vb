@@ -470,6 +470,15 @@ Namespace TXTextControl
     End Class
 
     Public Delegate Sub ImageEventHandler(ByVal sender As Object, ByVal e As ImageEventArgs)
+    Public Delegate Sub HypertextLinkEventHandler(ByVal sender As Object, ByVal e As HypertextLinkEventArgs)
+    Public Delegate Sub DocumentLinkEventHandler(ByVal sender As Object, ByVal e As DocumentLinkEventArgs)
+
+    ''' <summary>Text that links to a named target in the same document: Length characters from Position.</summary>
+    Friend Class LinkMark
+        Inherits TextAnchor
+        Friend Length As Integer
+        Friend TargetName As String
+    End Class
 
     Public Class HypertextLink
         Public Property Target As String
