@@ -58,9 +58,9 @@ Public NotInheritable Class BigPicFrm
     End Sub
 
     Private Sub PrintButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
-        ' PrintImageObject takes the slot number through LineCount.
+        ' PrintingFrm takes the slot number through LineCount.
         AppGlobals.LineCount = PictureBox1.Tag
-        Dim result As DialogResult = My.Forms.PrintImageObject.ShowDialog()
+        Dim result As DialogResult = My.Forms.PrintingFrm.ShowDialog()
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseButton.Click

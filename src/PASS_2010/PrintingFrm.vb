@@ -30,7 +30,7 @@ Public NotInheritable Class PrintingFrm
         Dim img As New TXTextControl.Image()
         img.VerticalScaling = 25
         img.HorizontalScaling = 25
-        img.FileName = Charting.AppGlobals.InputPath & "Printing\" & Charting.AppGlobals.LineCount & ".bmp"
+        img.FileName = Charting.AppGlobals.InputPath & "\Temp" & Charting.AppGlobals.LineCount & ".bmp"
         Me.textControl1.Images.Add(img, -1)
 
         Me.textControl1.Focus()

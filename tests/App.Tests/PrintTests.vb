@@ -1,0 +1,47 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Windows.Forms
+Imports Charting
+
+Public Class PrintTests
+
+    ' The picture window's Print button opens the print window on the picture of its slot
+    ' (BigPicFrm.PrintButton_Click hands the slot on through LineCount; PrintingFrm loads that slot's file).
+    <Fact>
+    Public Sub PrintButtonOpensThePrintWindowOnTheSlotsPicture()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(folder)
+        Dim savedInput As String = AppGlobals.InputPath, savedMain As String = AppGlobals.SourceName, savedWindows As String = AppGlobals.TargetName
+        AppGlobals.InputPath = folder
+        ' The print window keeps its place in the settings files as it closes.
+        AppGlobals.SourceName = Path.Combine(folder, "main.ini")
+        AppGlobals.TargetName = Path.Combine(folder, "windows.ini")
+        ' The start reads the screen's resolution from the panel window.
+        If AppGlobals.AnalysisData.DpiX = 0 Then AppGlobals.AnalysisData.DpiX = 96
+        Dim picture As New PASS_2010.BigPicFrm
+        Try
+            Using bmp As New Bitmap(40, 30)
+                bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
+                picture.PictureBox1.BackgroundImage = New Bitmap(bmp)
+            End Using
+            picture.PictureBox1.Tag = 7
+            picture.Show()
+            Dim opened As Boolean
+            ' Runs inside the print window's modal loop.
+            picture.BeginInvoke(Sub()
+                                    Dim printWindow = Application.OpenForms.OfType(Of PASS_2010.PrintingFrm)().FirstOrDefault()
+                                    opened = printWindow IsNot Nothing AndAlso printWindow.Visible
+                                    If printWindow IsNot Nothing Then printWindow.Close()
+                                End Sub)
+            picture.PrintButton.PerformClick()
+            Assert.True(opened)
+        Finally
+            picture.Dispose()
+            AppGlobals.InputPath = savedInput
+            AppGlobals.SourceName = savedMain
+            AppGlobals.TargetName = savedWindows
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
