@@ -76,9 +76,7 @@ Module ChartHelpers
         Dim white As System.Drawing.Color
         Dim SwatchWidth As Integer
         Dim SwatchHeight As Integer
-        Dim ColorsSaved() As Integer
         Dim ColorsIni() As Integer
-        Dim ReportColors() As Integer
     End Structure
     Public Structure ValueSeries
         Dim CountY As Double

@@ -98,12 +98,12 @@ Friend Module MyServices
     End Class
 
     Friend NotInheritable Class DialogCollection
-        ''' <summary>The colour chooser's palette area (16): the framework's colour palette.</summary>
-        Public Function ColorDialog1() As ColorDialog
-            Return New ColorDialog
+        ''' <summary>The colour chooser's palette area (16): SaveSlicesFrm stores the wheel's slices (ColorConversion.Palette) in the custom colours.</summary>
+        Public Function ColorDialog1() As PASS_2010.SaveSlicesFrm
+            Return My.Forms.SaveSlicesFrm
         End Function
-        Public Function ColorPaletteForm() As ColorDialog
-            Return ColorDialog1()
+        Public Function ColorPaletteForm() As PASS_2010.SaveSlicesFrm
+            Return My.Forms.SaveSlicesFrm
         End Function
         ''' <summary>The colour chooser's define area (19): SaveColorFrm stores the chosen colour in a custom slot.</summary>
         Public Function ColorDialog2() As PASS_2010.SaveColorFrm

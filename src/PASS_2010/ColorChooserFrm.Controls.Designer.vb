@@ -498,10 +498,13 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPage2, 212, 888, 170, 24)
         PlaceControl(Me.PreviewBox, "PreviewBox", Me.TabPage2, 6, 1044, 200, 150)
         PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 212, 1044, 80, 24)
+        AddHandler Me.AlphaSpinBox.ValueChanged, AddressOf OnComponentValueChanged
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.TabPage2, 298, 1044, 170, 20)
         PlaceControl(Me.ResetButton, "ResetButton", Me.TabPage2, 6, 1200, 100, 26)
+        AddHandler Me.ResetButton.Click, AddressOf OnShowPaletteClick
         PlaceControl(Me.newColor, "newColor", Me.TabPage2, 112, 1200, 200, 150)
         PlaceControl(Me.okButton, "okButton", Me.TabPage2, 318, 1200, 100, 26)
+        AddHandler Me.okButton.Click, AddressOf OnDefineColorClick
         PlaceControl(Me.Label4, "Label4", Me.TabPage2, 6, 1356, 170, 20)
         PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 182, 1356, 170, 24)
         Me.ClientSize = New System.Drawing.Size(600, 520)

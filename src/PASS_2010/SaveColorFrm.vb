@@ -36,7 +36,7 @@ Public Class SaveColorFrm
     End Sub
 
     Private Sub init_Pic_box()
-        ' Sized 20 so that indexes 1 to 20 match the ColorsSaved indexes and the SavedColor names.
+        ' Sized 20 so that indexes 1 to 20 match the TertiaryFormats indexes and the SavedColor names.
         ReDim PictureSlots(20)
         PictureSlots(1) = Me.SavedColor1
         PictureSlots(2) = Me.SavedColor2
@@ -60,13 +60,13 @@ Public Class SaveColorFrm
         PictureSlots(20) = Me.SavedColor20
 
         For i = 1 To 20
-            PictureSlots(i).BackColor = Color.FromArgb(AppGlobals.GridSettings.ColorsSaved(i))
+            PictureSlots(i).BackColor = Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(i))
             SetPicBoxBorder(ResultKind.None, PictureSlots(i))
         Next
 
         ' Slot 1 starts selected, matching the SelectedIndex set after this call in Load.
         SetPicBoxBorder(ResultKind.First, PictureSlots(1))
-        ColorToSavePictureBox.BackColor = MainFrm.SelectedPB.BackColor
+        ColorToSavePictureBox.BackColor = ColorChooserFrm.MainPictureBox.BackColor
 
         SetPicBoxBorder(ResultKind.None, ColorToSavePictureBox)
 
@@ -169,10 +169,10 @@ Public Class SaveColorFrm
 
     Private Sub OKBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
-        ' The main window's box and the shared settings get the same colour, as ARGB, so they stay
+        ' The colour chooser's box and the shared settings get the same colour, as ARGB, so they stay
         ' in step.
-        MainFrm.PicBox(SelectedIndex).BackColor = Me.ColorToSavePictureBox.BackColor
-        AppGlobals.GridSettings.ColorsSaved(SelectedIndex) = Me.ColorToSavePictureBox.BackColor.ToArgb
+        ColorChooserFrm.PicBox(SelectedIndex).BackColor = Me.ColorToSavePictureBox.BackColor
+        AppGlobals.GridSettings.TertiaryFormats(SelectedIndex) = Me.ColorToSavePictureBox.BackColor.ToArgb
         RenderHelpers.WriteLineGroupSection(2)
 
         Me.Close()

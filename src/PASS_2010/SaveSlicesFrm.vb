@@ -19,7 +19,7 @@ Public NotInheritable Class SaveSlicesFrm
         ScreenLayoutHelper.ScaleForm(Me)
         Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         ' _sliceCount sets how many preview boxes are filled and the length of the selected run.
-        _sliceCount = CInt(frmAssemblyNCTemp.NumBoxes.Value)
+        _sliceCount = CInt(ColorChooserFrm.AlphaSpinBox.Value)
         Init_Saved_Color_Pictureboxes()
         Init_Pictureboxes()
         ' Set after the init calls, which rely on the declared start of 1 to number boxes 1 to
@@ -54,7 +54,7 @@ Public NotInheritable Class SaveSlicesFrm
         _sliceBoxes(20) = SavedColor20
 
         For i = 1 To 20
-            _sliceBoxes(i).BackColor = Color.FromArgb(AppGlobals.GridSettings.ReportColors(i))
+            _sliceBoxes(i).BackColor = Color.FromArgb(AppGlobals.GridSettings.TertiaryFormats(i))
             DetermineContrast(ResultKind.None, _sliceBoxes(i))
         Next
 
@@ -213,13 +213,13 @@ Public NotInheritable Class SaveSlicesFrm
         ' start 18 with 5 slices: slots 18, 19 and 20 get preview colours 1, 2 and 3.
         For i = _firstSlice To _lastSlice
             index += 1
-            frmAssemblyNCTemp.PicBox(i).BackColor = _savedColorBoxes(index).BackColor
-            AppGlobals.GridSettings.ReportColors(i) = _savedColorBoxes(index).BackColor.ToArgb
+            ColorChooserFrm.PicBox(i).BackColor = _savedColorBoxes(index).BackColor
+            AppGlobals.GridSettings.TertiaryFormats(i) = _savedColorBoxes(index).BackColor.ToArgb
 
         Next
 
         ' Runs after the loop so the settings written include the colours just stored in
-        ' ReportColors.
+        ' TertiaryFormats.
         RenderHelpers.WriteLineGroupSection(2)
         Close()
     End Sub
