@@ -112,7 +112,7 @@ Partial Public NotInheritable Class FillColorFrm
     ''' Setting FirstSpinBox.Value inside this handler raises it again, so _ignoreEvents stops the
     ''' nested call from re-running the wrap check.
     ''' </summary>
-    Private Sub OnAngleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnAngleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FirstSpinBox.ValueChanged
 
         Dim CA As Single
         Dim SA As Single
@@ -171,7 +171,7 @@ Partial Public NotInheritable Class FillColorFrm
 
     End Sub
 
-    Private Sub OnPositionTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPositionTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton.Click
 
         Dim idx As Integer
         Dim SingleTemp As Single
@@ -313,7 +313,7 @@ Partial Public NotInheritable Class FillColorFrm
 
     End Sub
 
-    Private Sub OnColorButtonClick(ByVal Sender As System.Object, ByVal E As System.EventArgs)
+    Private Sub OnColorButtonClick(ByVal Sender As System.Object, ByVal E As System.EventArgs) Handles ConfirmSplitButton.CustomButtonClicked, ApplySplitButton.CustomButtonClicked
         Select Case CType(Sender, Button).Name
             Case ConfirmSplitButton.Name
                 ' _cursorOffset is 1 only while ChooseColor is running.

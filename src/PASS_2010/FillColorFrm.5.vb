@@ -108,7 +108,7 @@ Partial Public NotInheritable Class FillColorFrm
     End If
   End Sub
 
-  Private Sub RefreshGradient(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub RefreshGradient(ByVal sender As Object, ByVal e As EventArgs) Handles SecondButton.Click
     ' This Static guard persists across calls and blocks re-entry if RemoveStop raises this
     ' handler again. Stops are only removed while more than two exist.
     Static _isClosing As Boolean
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class FillColorFrm
     End If
   End Sub
 
-  Private Sub PresetClick(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub PresetClick(ByVal sender As Object, ByVal e As EventArgs) Handles ConfirmSplitButton.ButtonClicked, ApplySplitButton.ButtonClicked, ColorDropDownButton.ButtonClicked, StyleDropDownButton.ButtonClicked
     Dim SenderSplit As SplitButton = TryCast(sender, SplitButton)
     If SenderSplit IsNot Nothing Then
       ' SelectedIndex is zero-based, so the column is one-based. A column outside every Case
@@ -208,11 +208,11 @@ Partial Public NotInheritable Class FillColorFrm
   End Sub
 #End Region
 
-  Private Sub OnCloseClick(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnCloseClick(ByVal sender As Object, ByVal e As EventArgs) Handles FourthButton.Click
     Close()
   End Sub
 
-  Private Sub CenterXChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub CenterXChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ValueSpinBox.ValueChanged
     If _centerXUpdating = 0 Then
       ' A spin value of 0 gives a center X of 50, and a value of 20 gives 70.
       Dim NewPosition As New PointF(CSng(ValueSpinBox.Value + 50), _fill.Center.Y)
@@ -223,7 +223,7 @@ Partial Public NotInheritable Class FillColorFrm
     End If
   End Sub
 
-  Private Sub CenterYChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub CenterYChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SecondSpinBox2.ValueChanged
     If _centerYUpdating = 0 Then
       ' Y is inverted, so a spin value of 20 gives a center Y of 30, and 0 gives 50.
       Dim NewPosition As New PointF(_fill.Center.X, CSng(100 - (SecondSpinBox2.Value + 50)))
@@ -234,7 +234,7 @@ Partial Public NotInheritable Class FillColorFrm
     End If
   End Sub
 
-  Private Sub ResetCenter(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub ResetCenter(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
     SecondSpinBox2.Value = 0
     ValueSpinBox.Value = 0
     _isDirty = 1

@@ -6,7 +6,7 @@ Partial Public NotInheritable Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
 #Region "Gradient Stops"
-    Private Sub OnStopPresetClick(d As Object, e As System.EventArgs)
+    Private Sub OnStopPresetClick(d As Object, e As System.EventArgs) Handles FirstMenuItem.Click, SecondMenuItem.Click, FileMenuItem.Click, EditMenuItem.Click, ViewMenuItem.Click, HelpMenuItem.Click
         Dim ItemStr As String = CType(d, System.Windows.Forms.ToolStripMenuItem).Name
 
         Select Case ItemStr
@@ -179,7 +179,7 @@ Partial Public NotInheritable Class FillColorFrm
         FirstSpinBox.Value = CInt(CType(d, System.Windows.Forms.ToolStripMenuItem).Text)
     End Sub
 
-    Private Sub OnPictureMouseDown(d As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnPictureMouseDown(d As Object, e As System.Windows.Forms.MouseEventArgs) Handles ColorPictureBox.MouseDown
 
         ' Only left clicks inside the spectrum bar (width _barWidth, top 30 pixels) add a stop.
         If e.Button = Windows.Forms.MouseButtons.Left And e.X < _barWidth And e.Y < 30 Then
@@ -211,7 +211,7 @@ Partial Public NotInheritable Class FillColorFrm
             SecondSpinBox.Value = CDec(_fill.Gradient.Position(_selectedIndex) * _positionScale)
         End If
     End Sub
-    Private Sub OnAngleMouseMove(d As Object, e As System.EventArgs)
+    Private Sub OnAngleMouseMove(d As Object, e As System.EventArgs) Handles ColorPreviewBox.MouseMove
         If _angleDragging Then
             Dim Pos As Point = ColorPreviewBox.PointToClient(MousePosition)
             Dim halfHeight As Double = ColorPreviewBox.Size.Height / 2
@@ -227,7 +227,7 @@ Partial Public NotInheritable Class FillColorFrm
 
         End If
     End Sub
-    Private Sub OnAngleMouseDown(d As Object, e As System.EventArgs)
+    Private Sub OnAngleMouseDown(d As Object, e As System.EventArgs) Handles ColorPreviewBox.MouseDown
         _angleDragging = True
         ColorPreviewBox.Cursor = Cursors.Cross
         Dim Pos As Point = ColorPreviewBox.PointToClient(MousePosition)
@@ -241,14 +241,14 @@ Partial Public NotInheritable Class FillColorFrm
         FirstSpinBox.Value = CDec(dANGLE)
     End Sub
 
-    Private Sub OnAngleMouseUp(d As Object, e As System.EventArgs)
+    Private Sub OnAngleMouseUp(d As Object, e As System.EventArgs) Handles ColorPreviewBox.MouseUp
         _angleDragging = False
         ColorPreviewBox.Cursor = Cursors.Hand
     End Sub
 
 #End Region
 
-    Private Sub OnStopButtonClick(d As Object, e As System.EventArgs)
+    Private Sub OnStopButtonClick(d As Object, e As System.EventArgs) Handles ConfirmSplitButton.GetWindowReady, ApplySplitButton.GetWindowReady, ColorDropDownButton.GetWindowReady, StyleDropDownButton.GetWindowReady
         If TypeOf d Is SplitButton Then
             Dim splitBtn As SplitButton = CType(d, SplitButton)
             Select Case splitBtn.Name
@@ -320,7 +320,7 @@ Partial Public NotInheritable Class FillColorFrm
 #End Region
 
 #Region "Combo2 Gradient Modes"
-    Private Sub OnGradientTypeChanged(d As Object, e As System.EventArgs)
+    Private Sub OnGradientTypeChanged(d As Object, e As System.EventArgs) Handles SecondComboBox.SelectedIndexChanged
         ' Ignores selection changes while _hasChanges is False.
         If Not _hasChanges Then Exit Sub
         _fill.GradientType = SecondComboBox.SelectedIndex
@@ -346,7 +346,7 @@ Partial Public NotInheritable Class FillColorFrm
 
 
 #Region "MouseEvents Ghost"
-    Private Sub OnCenterMouseDown(d As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnCenterMouseDown(d As Object, e As System.Windows.Forms.MouseEventArgs) Handles SecondPictureBox.MouseDown
         _centerDragging = True
         SecondPictureBox.Cursor = Cursors.Cross
         Dim Pos As Point = SecondPictureBox.PointToClient(MousePosition)

@@ -11,7 +11,7 @@ Partial Public NotInheritable Class FillColorFrm
 
 	'USED to varify a click in a color bar if the mouse is move in the pictureboc
 
-    Private Sub PreviewMouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub PreviewMouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SecondPictureBox.MouseMove
         If _centerDragging = False Then Exit Sub
         Dim PosOfCursor As System.Drawing.Point = SecondPictureBox.PointToClient(MousePosition)
         ' Converts the cursor to a percentage of the preview size; on a 90-pixel box, X = 45 gives
@@ -35,7 +35,7 @@ Partial Public NotInheritable Class FillColorFrm
 
     End Sub
 
-    Private Sub PreviewMouseLeave(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub PreviewMouseLeave(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles SecondPictureBox.MouseUp
         _centerDragging = False
         SecondPictureBox.Cursor = System.Windows.Forms.Cursors.Hand
     End Sub
@@ -66,7 +66,7 @@ Partial Public NotInheritable Class FillColorFrm
                 End Using
         End Select
     End Sub
-    Private Sub ConfirmButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ConfirmButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ThirdButton.Click
         _fill.Angle = CSng(FirstSpinBox.Value)
         Call RenderHelpers.SortGradients(_fill.Gradient)
         Call RenderHelpers.SortFills(_fill)
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class FillColorFrm
         _fill.Bounds.X = SAVEBounds_X
         _fill.Bounds.Y = SAVEBounds_Y
     End Sub
-    Private Sub BrushTypeChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub BrushTypeChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ThirdRadioButton.CheckedChanged, SecondRadioButton.CheckedChanged, FirstRadioButton.CheckedChanged
         ' Radio changes are ignored while _hasChanges is False.
         If _hasChanges = False Then Exit Sub
         Dim Index As String = DirectCast(eventSender, System.Windows.Forms.RadioButton).Name
@@ -338,7 +338,7 @@ Partial Public NotInheritable Class FillColorFrm
         Call UpdateStopControls()
     End Sub
 
-	Private Sub ShowAdvancedDialog(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub ShowAdvancedDialog(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OkButton.Click
         ' The preset is always saved with angle 0, brush type 2 and gradient type 0, whatever the
         ' current fill uses.
         My.Forms.SaveGradientFrm._fillStructure = AppHelpers.DeepClone(_fill)

@@ -6,7 +6,7 @@ Namespace PASS_2010
 Partial Public NotInheritable Class FillColorFrm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnSaveButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSaveButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         ' The save dialog is handed the result of DeepClone rather than _fill itself.
         MyServices.DialogFactory.GetSaveFillFrm()._fillData = CType(AppHelpers.DeepClone(_fill), Charting2.FillStructure)
         MyServices.DialogFactory.GetSaveFillFrm().ShowDialog()
@@ -79,7 +79,7 @@ Partial Public NotInheritable Class FillColorFrm
         End If
         _isDragging = False
     End Sub
-    Private Sub OnStopSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnStopSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstComboBox.SelectedIndexChanged
         If _isDragging = True Then Exit Sub
         Dim GradientNumber As Integer
         'Find the number after the text
@@ -93,12 +93,12 @@ Partial Public NotInheritable Class FillColorFrm
         'Actually change the color
         SetColorStop(False, GradientNumber, Temp, _fill.Gradient.Color(GradientNumber))
     End Sub
-    Private Sub OnEditStart(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnEditStart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondSpinBox.ValueChanged
         If _isAddingStop = True Then Exit Sub
         ' Only a value change that follows an edit start is applied to the selected stop.
         _positionState = 1
     End Sub
-    Private Sub OnPositionValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPositionValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         If _dragState2 = 1 Then _dragState2 = 0
         Dim NewPosition As Single
         If _positionState = 1 Then
@@ -135,13 +135,13 @@ Partial Public NotInheritable Class FillColorFrm
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.HelpButtonClicked
         LabelFormatter.ApplyLabelTemplate("", 0)
     End Sub
-    Private Sub SetCrossCursorOnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub SetCrossCursorOnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ColorPictureBox.MouseDown
         Select Case e.Button
             Case MouseButtons.Left
                 ColorPictureBox.Cursor = Cursors.Cross
         End Select
     End Sub
-    Private Sub SetHandCursorOnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub SetHandCursorOnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ColorPictureBox.MouseUp
         Select Case e.Button
             Case MouseButtons.Left
                 ColorPictureBox.Cursor = Cursors.Hand
