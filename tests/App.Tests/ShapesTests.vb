@@ -4,16 +4,19 @@ Imports Charting
 
 Public Class ShapesTests
 
-    ' The fill-colour dialog, opened on a gradient fill as PlotHelpers.EditFill opens it, draws its two
-    ' separator lines, and a stop that takes the focus moves the preview circle under it in the stop's
-    ' colour (FillColorFrm.SetColorStop).
-    <Fact>
-    Public Sub FillDialogCircleFollowsTheSelectedStop()
+    Public Sub New()
         LicenseChecker.InitializeTables()
         PlotParameterReader.InitializeFills()
         ' Tool tips whose text is a hidden text are looked up in UnitList, which the program fills nowhere.
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
+    ' The fill-colour dialog, opened on a gradient fill as PlotHelpers.EditFill opens it, draws its two
+    ' separator lines, and a stop that takes the focus moves the preview circle under it in the stop's
+    ' colour (FillColorFrm.SetColorStop).
+    <Fact>
+    Public Sub FillDialogCircleFollowsTheSelectedStop()
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
         Try
             dialog._fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
@@ -32,6 +35,35 @@ Public Class ShapesTests
         Finally
             dialog.Dispose()
         End Try
+    End Sub
+
+    ' The fill-colour dialog as PlotHelpers.EditFill opens it from a chart editor's fill button: a gradient
+    ' fill made solid with its radio button comes back to the caller when OK is pressed, and stays as it
+    ' was when Close is pressed.
+    <Fact>
+    Public Sub FillDialogHandsTheChangedFillBackOnOkOnly()
+        PlotParameterReader.InitializeGradients()
+        ' OK files the fill and its gradient in the recent lists, which are written to the settings file.
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-dialog-test.ini")
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
+        Assert.Equal(2, fill.BrushType)
+
+        EditFillPressing(fill, False)
+        Assert.Equal(2, fill.BrushType)
+        EditFillPressing(fill, True)
+        Assert.Equal(1, fill.BrushType)
+    End Sub
+
+    ' Opens the dialog through EditFill, picks the solid fill once it shows, then presses OK or Close; a
+    ' dialog still open after that is closed, so that an OK that does nothing fails the test, not hangs it.
+    Private Sub EditFillPressing(ByRef fill As Charting2.FillStructure, ByVal ok As Boolean)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub()
+                                     dialog.SecondRadioButton.PerformClick()
+                                     If ok Then dialog.ThirdButton.PerformClick() Else dialog.FourthButton.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
     End Sub
 
 End Class
