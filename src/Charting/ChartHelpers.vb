@@ -31,7 +31,6 @@ Module ChartHelpers
         Dim Fills() As Charting2.FillStructure
         Dim AltFills() As Charting2.FillStructure
         Dim ExtraFills() As Charting2.FillStructure
-        Dim StruColorArray() As Charting2.FillStructure
     End Structure
     Public Structure ReportOptions
         Dim PrimaryCount As Integer
@@ -49,7 +48,6 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.GradientStructure
         Dim SecondaryFormats() As Charting2.GradientStructure
         Dim TertiaryFormats() As Charting2.GradientStructure
-        Dim CustomCDC() As Charting2.GradientStructure
     End Structure
     ''' <summary>
     ''' Unlike the other option groups, the three color arrays here hold plain Integers, and two

@@ -54,10 +54,10 @@ Public Class SaveFillFrm
 
       'Code that allows user to save a fill pattern-----------------------------------------------
       For I As Integer = 1 To 20
-         Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+         Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
       Next
       ' Square 1 starts as the chosen one, matching _selectedIndex = 1 set in Load.
-      Call DisplayColor(ResultKind.First, _pictureBoxes(1), AppGlobals.ChartSettings.StruColorArray(1))
+      Call DisplayColor(ResultKind.First, _pictureBoxes(1), AppGlobals.ChartSettings.ExtraFills(1))
       ' _fillData must be set before the form loads; it is shown here and stored on OK.
       Call DisplayColor(ResultKind.None, ColortoSavePB, _fillData)
 
@@ -82,12 +82,12 @@ Public Class SaveFillFrm
       If IndexofPic < 1 Then Exit Sub
       If IndexofPic = _selectedIndex Then
          If LTD_SC = 1 Then
-            Call DisplayColor(ResultKind.Third, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+            Call DisplayColor(ResultKind.Third, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
          Else
-            Call DisplayColor(ResultKind.Fifth, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+            Call DisplayColor(ResultKind.Fifth, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
          End If
       Else
-         Call DisplayColor(ResultKind.Second, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+         Call DisplayColor(ResultKind.Second, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
       End If
 
       ' Remembered so TabFocus can keep the hover border when the keyboard moves the selection.
@@ -99,12 +99,12 @@ Public Class SaveFillFrm
       If IndexofPic < 1 Then Exit Sub
       If IndexofPic = _selectedIndex Then
          If LTD_SC = 1 Then
-            Call DisplayColor(ResultKind.First, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+            Call DisplayColor(ResultKind.First, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
          Else
-            Call DisplayColor(ResultKind.Fourth, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+            Call DisplayColor(ResultKind.Fourth, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
          End If
       Else
-         Call DisplayColor(ResultKind.None, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.StruColorArray(IndexofPic))
+         Call DisplayColor(ResultKind.None, _pictureBoxes(IndexofPic), AppGlobals.ChartSettings.ExtraFills(IndexofPic))
       End If
       TempInt1 = -1
    End Sub
@@ -134,10 +134,10 @@ Public Class SaveFillFrm
 
       For I As Integer = 1 To 20
 
-         Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+         Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
       Next
 
-      Call DisplayColor(ResultKind.Third, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.StruColorArray(_selectedIndex))
+      Call DisplayColor(ResultKind.Third, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.ExtraFills(_selectedIndex))
 
       _pictureBoxes(_selectedIndex).Focus()         'Set color to save Focus
    End Sub
@@ -147,7 +147,7 @@ Public Class SaveFillFrm
    Private Sub OKBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKBtn.Click
 
       ' The fill goes into slot _selectedIndex (1 to 20), replacing what was there.
-      AppGlobals.ChartSettings.StruColorArray(_selectedIndex) = CType(AppHelpers.DeepClone(_fillData), FillStructure)     'Saves a copy of the struc in the Array (At the aproperiate location) for later recall
+      AppGlobals.ChartSettings.ExtraFills(_selectedIndex) = CType(AppHelpers.DeepClone(_fillData), FillStructure)     'Saves a copy of the struc in the Array (At the aproperiate location) for later recall
       RenderHelpers.WriteFillSection(2)
 
       Me.Close()
@@ -170,12 +170,12 @@ Public Class SaveFillFrm
                   LTD_SC = 2
 
                   ' Fourth keeps the chosen square marked while the keyboard sits on the buttons.
-                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.StruColorArray(_selectedIndex))
+                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.ExtraFills(_selectedIndex))
                   OKBtn.Focus()
                Case 2               'On OK, move to Cancel
                   LTD_SC = 3
 
-                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.StruColorArray(_selectedIndex))
+                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.ExtraFills(_selectedIndex))
                   CancelBtn.Focus()
                Case Else            'Place the mouse on the last color saved on the Color Garids   
                   LTD_SC = 1
@@ -190,7 +190,7 @@ Public Class SaveFillFrm
                Case 1               'From the color garids to Cancel
                   LTD_SC = 3
 
-                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.StruColorArray(_selectedIndex))
+                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.ExtraFills(_selectedIndex))
                   CancelBtn.Focus()
                Case 2               'From OK back to the color garids
                   LTD_SC = 1
@@ -198,7 +198,7 @@ Public Class SaveFillFrm
                Case Else            'From Cancel to OK
                   LTD_SC = 2
 
-                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.StruColorArray(_selectedIndex))
+                  Call DisplayColor(ResultKind.Fourth, _pictureBoxes(_selectedIndex), AppGlobals.ChartSettings.ExtraFills(_selectedIndex))
                   OKBtn.Focus()
             End Select
             Return True
@@ -269,18 +269,18 @@ Public Class SaveFillFrm
          If I = _selectedIndex Then
             If I = TempInt1 Then
                If LTD_SC = 1 Then
-                  Call DisplayColor(ResultKind.Third, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+                  Call DisplayColor(ResultKind.Third, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
                Else
-                  Call DisplayColor(ResultKind.Fifth, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+                  Call DisplayColor(ResultKind.Fifth, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
                End If
             Else
-               Call DisplayColor(ResultKind.First, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+               Call DisplayColor(ResultKind.First, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
             End If
          Else
             If I = TempInt1 Then
-               Call DisplayColor(ResultKind.Second, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+               Call DisplayColor(ResultKind.Second, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
             Else
-               Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.StruColorArray(I))
+               Call DisplayColor(ResultKind.None, _pictureBoxes(I), AppGlobals.ChartSettings.ExtraFills(I))
             End If
          End If
 

@@ -74,11 +74,11 @@ Public NotInheritable Class SaveGradientFrm
 
         For i = 1 To 20
 
-            SetItems(ResultKind.None, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.None, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         Next
 
-        SetItems(ResultKind.Second, _savedColorSwatches(1), AppGlobals.PrintSettings.CustomCDC(1))
+        SetItems(ResultKind.Second, _savedColorSwatches(1), AppGlobals.PrintSettings.TertiaryFormats(1))
         SetItems(ResultKind.None, ColortoSavePB, _fillStructure.Gradient)
 
         ' Handlers are attached only on the first load, so calling this again redraws without
@@ -114,15 +114,15 @@ Public NotInheritable Class SaveGradientFrm
 
         If i = _selectedIndex AndAlso OKlick = 1 Then
 
-            SetItems(ResultKind.Third, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.Third, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         ElseIf i = _selectedIndex Then
 
-            SetItems(ResultKind.Fifth, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.Fifth, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         Else
 
-            SetItems(ResultKind.First, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.First, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         End If
         GradientSelectionBefore = i
@@ -136,15 +136,15 @@ Public NotInheritable Class SaveGradientFrm
 
         If i = _selectedIndex AndAlso OKlick = 1 Then
 
-            SetItems(ResultKind.Second, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.Second, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         ElseIf i = _selectedIndex Then
 
-            SetItems(ResultKind.Fourth, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.Fourth, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         Else
 
-            SetItems(ResultKind.None, _savedColorSwatches(i), AppGlobals.PrintSettings.CustomCDC(i))
+            SetItems(ResultKind.None, _savedColorSwatches(i), AppGlobals.PrintSettings.TertiaryFormats(i))
 
         End If
 
@@ -186,11 +186,11 @@ Public NotInheritable Class SaveGradientFrm
 
         For d = 1 To 20
 
-            SetItems(ResultKind.None, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+            SetItems(ResultKind.None, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
         Next
 
-        SetItems(ResultKind.Third, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.CustomCDC(_selectedIndex))
+        SetItems(ResultKind.Third, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex))
 
         _savedColorSwatches(_selectedIndex).Focus()
 
@@ -205,7 +205,7 @@ Public NotInheritable Class SaveGradientFrm
     Private Sub OKBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKBtn.Click
 
         ' A deep copy, so later edits to _fillStructure.Gradient do not change the stored slot.
-        AppGlobals.PrintSettings.CustomCDC(_selectedIndex) = AppHelpers.DeepClone(_fillStructure.Gradient)
+        AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex) = AppHelpers.DeepClone(_fillStructure.Gradient)
 
         RenderHelpers.WriteGradientSection(2)
 
@@ -232,13 +232,13 @@ Public NotInheritable Class SaveGradientFrm
                     Case 1
 
                         OKlick = 2
-                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.CustomCDC(_selectedIndex))
+                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex))
                         OKBtn.Focus()
 
                     Case 2
 
                         OKlick = 3
-                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.CustomCDC(_selectedIndex))
+                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex))
                         CancelBtn.Focus()
 
                     Case Else
@@ -259,7 +259,7 @@ Public NotInheritable Class SaveGradientFrm
                     Case 1
 
                         OKlick = 3
-                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.CustomCDC(_selectedIndex))
+                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex))
                         CancelBtn.Focus()
 
                     Case 2
@@ -270,7 +270,7 @@ Public NotInheritable Class SaveGradientFrm
                     Case Else
 
                         OKlick = 2
-                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.CustomCDC(_selectedIndex))
+                        SetItems(ResultKind.Fourth, _savedColorSwatches(_selectedIndex), AppGlobals.PrintSettings.TertiaryFormats(_selectedIndex))
                         OKBtn.Focus()
 
                 End Select
@@ -412,27 +412,27 @@ Public NotInheritable Class SaveGradientFrm
 
                         If OKlick = 1 Then
 
-                            SetItems(ResultKind.Third, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+                            SetItems(ResultKind.Third, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
                         Else
 
-                            SetItems(ResultKind.Fifth, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+                            SetItems(ResultKind.Fifth, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
                         End If
 
                     Else
 
-                        SetItems(ResultKind.Second, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+                        SetItems(ResultKind.Second, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
                     End If
 
                 Case GradientSelectionBefore
 
-                    SetItems(ResultKind.First, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+                    SetItems(ResultKind.First, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
                 Case Else
 
-                    SetItems(ResultKind.None, _savedColorSwatches(d), AppGlobals.PrintSettings.CustomCDC(d))
+                    SetItems(ResultKind.None, _savedColorSwatches(d), AppGlobals.PrintSettings.TertiaryFormats(d))
 
             End Select
 
