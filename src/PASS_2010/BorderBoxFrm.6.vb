@@ -221,7 +221,7 @@ Partial Public NotInheritable Class BorderBoxFrm
 		' Applies the last offset the user set, so resizing the window keeps the pane layout.
 		AppHelpers.SetSplitPanelCollapsed(_offset, SplitContainer1)
 	End Sub
-	Private Sub SplitContainer1_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+	Private Sub SplitContainer1_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer1.SplitterMoved
 		' Moves made during form setup are ignored, so the stored offset is not overwritten before
 		' initialization finishes.
 		If _isInitialized Then

@@ -162,7 +162,7 @@ Partial Public NotInheritable Class BorderHistoFrm
 		Call AppHelpers.SetSplitPanelCollapsed(_lastSplitterDistance, LayoutSplitter)
 	End Sub
 
-	Private Sub OnSplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+	Private Sub OnSplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles LayoutSplitter.SplitterMoved
 		If Not _isInitializing Then Exit Sub
 		' The distance is clamped before it is stored, so _lastSplitterDistance never exceeds
 		' _maxSplitterDistance.
