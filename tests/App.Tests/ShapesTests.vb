@@ -10,6 +10,8 @@ Public Class ShapesTests
         ' Tool tips whose text is a hidden text are looked up in UnitList, which the program fills nowhere.
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        ' The dialogs' OK files fills and gradients in lists that are written to the settings file.
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-dialog-test.ini")
     End Sub
 
     ' The fill-colour dialog, opened on a gradient fill as PlotHelpers.EditFill opens it, draws its two
@@ -43,8 +45,6 @@ Public Class ShapesTests
     <Fact>
     Public Sub FillDialogHandsTheChangedFillBackOnOkOnly()
         PlotParameterReader.InitializeGradients()
-        ' OK files the fill and its gradient in the recent lists, which are written to the settings file.
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-dialog-test.ini")
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
         Assert.Equal(2, fill.BrushType)
 
@@ -52,6 +52,23 @@ Public Class ShapesTests
         Assert.Equal(2, fill.BrushType)
         EditFillPressing(fill, True)
         Assert.Equal(1, fill.BrushType)
+    End Sub
+
+    ' The fill dialog's save button opens SaveFillFrm on the dialog's fill; its OK keeps the fill in the
+    ' first saved-fill slot, in the list that the settings file writes and the fill presets offer.
+    <Fact>
+    Public Sub SavedFillGoesToTheSavedFillList()
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Try
+            dialog._fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
+            dialog.Show()
+            Dim saveDialog As PASS_2010.SaveFillFrm = MyServices.DialogFactory.GetSaveFillFrm()
+            AddHandler saveDialog.Shown, Sub() saveDialog.OKBtn.PerformClick()
+            dialog.CancelButton.PerformClick()
+            Assert.Equal(PlotParameterReader.SerializeFill(dialog._fill), PlotParameterReader.SerializeFill(AppGlobals.ChartSettings.ExtraFills(1)))
+        Finally
+            dialog.Dispose()
+        End Try
     End Sub
 
     ' Opens the dialog through EditFill, picks the solid fill once it shows, then presses OK or Close; a
