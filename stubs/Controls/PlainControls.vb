@@ -51,16 +51,24 @@ Namespace Controls
         Inherits ToolTip
     End Class
 
+    ' Fills its container unless the designer docks it otherwise (the forms set Dock only where it isn't Fill).
     Public Class PanelBlueBorder
         Inherits Panel
+        Public Sub New()
+            Dock = DockStyle.Fill
+        End Sub
     End Class
 
     Public Class PanelBlueTop
         Inherits Panel
     End Class
 
+    ' Fills its container unless the designer docks it otherwise (the forms set Dock only where it isn't Fill).
     Public Class PanelFormBack
         Inherits Panel
+        Public Sub New()
+            Dock = DockStyle.Fill
+        End Sub
     End Class
 
     Public Class ButtonGreen
