@@ -128,7 +128,7 @@ Partial Public NotInheritable Class HistogramFrm
         PlotHelpers.ConfigureColorPalette(Button)
     End Sub
 
-    Private Sub OnPictureSizeModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPictureSizeModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox562.CheckedChanged
         ' Does nothing until _isReady is set, so check box changes before then are neither saved
         ' nor redrawn.
         If Not _isReady Then Exit Sub

@@ -225,7 +225,7 @@ Partial Public NotInheritable Class HistogramFrm
     End Function
 
 
-    Private Sub OnHeaderMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnHeaderMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button68.MouseEnter
         Me.GetButton68().ForeColor = System.Drawing.Color.FromArgb(CType(82, Byte), CType(129, Byte), CType(188, Byte))
         ' The hover icon shows the action a click will do: collapse when expanded, expand when
         ' collapsed.
@@ -236,7 +236,7 @@ Partial Public NotInheritable Class HistogramFrm
         End If
     End Sub
 
-    Private Sub OnHeaderMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnHeaderMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button68.MouseLeave
         Me.GetButton68().ForeColor = System.Drawing.Color.FromArgb(CType(48, Byte), CType(82, Byte), CType(124, Byte))
         If AppGlobals.PointCount <> 0 Then
             Me.GetButton68().Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1.0, True)
@@ -245,7 +245,7 @@ Partial Public NotInheritable Class HistogramFrm
         End If
     End Sub
 
-    Private Sub OnHeaderMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnHeaderMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button68.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' A click toggles the state. ShowTemplate True means expand, despite the method name.
             If AppGlobals.PointCount = 0 Then
@@ -298,7 +298,7 @@ Partial Public NotInheritable Class HistogramFrm
         Me.GetButtonOrange66().PerformClick()
     End Sub
 
-    Private Sub OnSpaceOrEnterKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnSpaceOrEnterKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Button68.KeyDown
         If e.KeyData = Keys.Space Or e.KeyData = Keys.Enter Then
             ' Space and Enter reuse the header click path through a synthetic left click.
             OnHeaderMouseDown(sender, New System.Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))

@@ -68,7 +68,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         PlotHelpers.ConfigureColorPalette(TempButton)
     End Sub
 
-    Private Sub ZoomCheckChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ZoomCheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetCheckBox.CheckedChanged
         ' Only when AutoFit is set: checked shows the preview at its own size, and unchecked zooms
         ' it to fill the panel. The mode is saved to the settings file before the preview is
         ' redrawn.
