@@ -367,7 +367,7 @@ Partial Module HistogramLayout
     ''' changes the layout of the string. Counts are written before the lists whose length they
     ''' give.
     ''' </summary>
-    Function BuildDescription(ByVal h As HistogramType) As String
+    Function BuildDescription(ByRef h As HistogramType) As String
         Dim Flag As Integer = 0
         Dim s, Q As String
         Q = StringTable5.GetResourceId(322010)
