@@ -316,8 +316,6 @@ Partial Class HistogramFrm
     Friend WithEvents Label72Get As Controls.LabelNC
     Friend WithEvents Label63Get As Controls.LabelNC
     Friend WithEvents TabPage13Get As System.Windows.Forms.TabPage
-    Friend WithEvents CheckBox562Get As Controls.CheckBoxNC
-    Friend WithEvents PictureBox52Get As Controls.PictureBoxNC
     Friend WithEvents OrangeButton3 As Controls.ButtonOrange
     Friend WithEvents Panel78 As Controls.PanelNC
     Friend WithEvents Panel21Get As Controls.PanelNC
@@ -846,7 +844,7 @@ Partial Class HistogramFrm
         Return AxisBottom_TickMinor_ShowCheck
     End Function
     Private Function GetCheckBox562() As Controls.CheckBoxNC
-        Return CheckBox562Get
+        Return CheckBox562
     End Function
     Private Function GetCheckBox6() As Controls.CheckBoxNC
         Return Legend_Labels_V_LabelsCustomCheck
@@ -1302,7 +1300,7 @@ Partial Class HistogramFrm
         Return AxisRight_TickMinor_Active_Panel
     End Function
     Private Function GetPictureBox52() As Controls.PictureBoxNC
-        Return PictureBox52Get
+        Return PictureBox52
     End Function
     Private Function GetRadioButton01() As Controls.RadioButtonNC
         Return RadioButton01
@@ -2108,8 +2106,6 @@ Partial Class HistogramFrm
         Me.Label72Get = New Controls.LabelNC()
         Me.Label63Get = New Controls.LabelNC()
         Me.TabPage13Get = New System.Windows.Forms.TabPage()
-        Me.CheckBox562Get = New Controls.CheckBoxNC()
-        Me.PictureBox52Get = New Controls.PictureBoxNC()
         Me.OrangeButton3 = New Controls.ButtonOrange()
         Me.Panel78 = New Controls.PanelNC()
         Me.Panel21Get = New Controls.PanelNC()
@@ -3167,8 +3163,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.Label15, "Label15", Me.TabPanel_13, 6, 1850, 170, 20)
         PlaceControl(Me.Label72Get, "Label72Get", Me.TabPanel_13, 182, 1850, 170, 20)
         PlaceControl(Me.Label63Get, "Label63Get", Me.TabPanel_13, 358, 1850, 170, 20)
-        PlaceControl(Me.CheckBox562Get, "CheckBox562Get", Me.TabPanel_13, 6, 1876, 170, 22)
-        PlaceControl(Me.PictureBox52Get, "PictureBox52Get", Me.TabPanel_13, 182, 1876, 200, 150)
         PlaceControl(Me.OrangeButton3, "OrangeButton3", Me.TabPanel_13, 388, 1876, 140, 28)
         PlaceControl(Me.Panel78, "Panel78", Me.TabPanel_13, 6, 2032, 170, 24)
         PlaceControl(Me.Panel21Get, "Panel21Get", Me.TabPanel_13, 182, 2032, 170, 24)
