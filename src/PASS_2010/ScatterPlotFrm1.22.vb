@@ -76,7 +76,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     End Function
 
 
-    Private Sub ToggleButtonMouseEnter(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleButtonMouseEnter(ByVal d As Object, ByVal e As System.EventArgs) Handles NavButton.MouseEnter
         NavButton.ForeColor = System.Drawing.Color.FromArgb(CType(CType(82, Byte), Integer), CType(CType(129, Byte), Integer), CType(CType(188, Byte), Integer))
         ' A non-zero PointCount shows the collapse icon, and 0 shows the expand icon.
         If Not AppGlobals.PointCount = 0 Then
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         End If
     End Sub
 
-    Private Sub ToggleButtonMouseLeave(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleButtonMouseLeave(ByVal d As Object, ByVal e As System.EventArgs) Handles NavButton.MouseLeave
         NavButton.ForeColor = System.Drawing.Color.FromArgb(CType(CType(48, Byte), Integer), CType(CType(82, Byte), Integer), CType(CType(124, Byte), Integer))
         If Not AppGlobals.PointCount = 0 Then
             NavButton.Image = ScreenLayoutHelper.ResizeImage(ImageResources.Panel_Collapse_Dark, 1, True)
@@ -95,7 +95,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         End If
     End Sub
 
-    Private Sub ToggleButtonMouseClick(ByVal d As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ToggleButtonMouseClick(ByVal d As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NavButton.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The state flips: 0 leads to SetPanelCollapsed(True), which stores 1, and any other
             ' value stores 0.
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     End Sub
 
-    Private Sub ToggleOnKey(ByVal d As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ToggleOnKey(ByVal d As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NavButton.KeyDown
         ' Space and Return act like a left click on the toggle.
         If e.KeyData = Keys.Space Or e.KeyData = Keys.Return Then
             ToggleButtonMouseClick(d, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
