@@ -3155,6 +3155,8 @@ Partial Class HistogramFrm
         PlaceControl(Me.Panel60, "Panel60", Me.TabPanel_13, 182, 1666, 170, 24)
         PlaceControl(Me.ButtonOrange66, "ButtonOrange66", Me.TabPanel_13, 358, 1666, 140, 28)
         PlaceControl(Me.TabControlNC34, "TabControlNC34", Me.TabPanel_13, 6, 1700, 200, 100)
+        ' Load disposes the third page of this tab control.
+        Me.TabControlNC34.TabPages.AddRange({New TabPage(), New TabPage(), New TabPage()})
         PlaceControl(Me.OrangeButton13, "OrangeButton13", Me.TabPanel_13, 212, 1700, 140, 28)
         PlaceControl(Me.Heading32, "Heading32", Me.TabPanel_13, 6, 1806, 560, 8)
         PlaceControl(Me.Panel65, "Panel65", Me.TabPanel_13, 6, 1820, 170, 24)
