@@ -48,11 +48,11 @@ Partial Public NotInheritable Class HistogramFrm
         ApplyChanges = True
         Me.Close()
     End Sub
-    Private Sub ShowHelpTopic(ByVal d As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowHelpTopic(ByVal d As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim Topic As String = "Histogram"
         LabelFormatter.ApplyLabelTemplate(Topic, 0)
     End Sub
-    Private Sub ShowOptionsDialog(ByVal d As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowOptionsDialog(ByVal d As System.Object, ByVal e As System.EventArgs) Handles ButtonPdf.Click
         Dim Focus As Integer = 0
         Dim Subject As String = "Histogram"
         ShellHelper.OpenPath(Focus, Subject)
