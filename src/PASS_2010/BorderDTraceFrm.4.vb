@@ -10,7 +10,7 @@ Namespace PASS_2010
 Partial Public NotInheritable Class BorderDTraceFrm
 	Inherits System.Windows.Forms.Form
 
-    Private Sub OnSplitterMoved(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.SplitterEventArgs)
+    Private Sub OnSplitterMoved(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer1.SplitterMoved
 
         ' Moves raised before the form finishes initializing are ignored.
         If _isInitialized = True Then

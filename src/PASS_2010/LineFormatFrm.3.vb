@@ -225,7 +225,7 @@ Partial Public NotInheritable Class LineFormatFrm
         AppHelpers.SetSplitPanelCollapsed(_endValue, MainSplitter)
     End Sub
 
-    Private Sub OnSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub OnSplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles MainSplitter.SplitterMoved
         'Moving split bar. Controls should not overlap.
         If _hasChanges Then
             ' The splitter is capped at _maxSplitterDistance. The result is kept in _endValue so
