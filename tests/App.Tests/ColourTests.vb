@@ -83,6 +83,7 @@ Public Class ColourTests
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim savedSettings As String = AppGlobals.SourceName
+        Dim savedPointer As Point = Cursor.Position
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
         Dim pressAt As New Point(40, 30)
         Dim quadPress = Sub(dialog As PASS_2010.ColorChooserFrm)
@@ -107,6 +108,7 @@ Public Class ColourTests
             Assert.Equal(expected.ToArgb, chosen.ToArgb)
         Finally
             AppGlobals.SourceName = savedSettings
+            Cursor.Position = savedPointer
         End Try
     End Sub
 

@@ -66,7 +66,15 @@ Public Class ShapesTests
                                    If dialog.Visible Then dialog.Close()
                                End Sub
         timer.Start()
-        PlotHelpers.EditShape(New Button, shape, "", 1)
+        ' The pointer stays off the symbol grid: a symbol's tool tip is a hidden text followed by the
+        ' symbol's number, which the tip formatter reads as a help-table id out of range.
+        Dim savedPointer As Point = Cursor.Position
+        Cursor.Position = New Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
+        Try
+            PlotHelpers.EditShape(New Button, shape, "", 1)
+        Finally
+            Cursor.Position = savedPointer
+        End Try
         Assert.Equal(10, shape.CharacterSet)
         Assert.Equal(3, shape.CodePage)
         Assert.Equal(CInt(picked), shape.Value)
