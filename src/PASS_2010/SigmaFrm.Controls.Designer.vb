@@ -146,9 +146,6 @@ Partial Class SigmaFrm
         Me.FooterPanel.Controls.Add(Me.tabControlNC1)
         Me.contextEditData.Items.AddRange(New ToolStripItem() {Me.dataMenuUndo, Me.dataMenuRedo, Me.dataMenuSeparator1, Me.dataMenuCut, Me.dataMenuCopy, Me.dataMenuPaste, Me.dataMenuSeparator2, Me.dataMenuDelete, Me.dataMenuReset})
         AddHandler Me.contextEditData.Opening, AddressOf frmPass11_FormClosing
-        For Each item As ToolStripMenuItem In Me.contextEditData.Items.OfType(Of ToolStripMenuItem)()
-            AddHandler item.Click, AddressOf HandleEditMenuClick
-        Next
         Me.fpSpread1.ContextMenuStrip = Me.contextEditData
         Me.dataMenuUndo.Name = "dataMenuUndo"
         Me.dataMenuUndo.Text = "dataMenuUndo"
