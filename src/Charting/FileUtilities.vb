@@ -162,8 +162,8 @@ Partial Module FileUtilities
   End Sub
 
   Public Function FileExists(ByRef filePath As String) As Integer
-    ' returns 1 if the file specified in filePath exists, else 0
-    If IO.File.Exists(filePath) Then Return 1 Else Return 0
+    ' returns True (-1) if the file specified in filePath exists, else 0: callers test it with Not
+    Return CInt(IO.File.Exists(filePath))
   End Function
 
   Public Function DirectoryExists(ByRef folderPath As String) As Boolean
