@@ -156,7 +156,7 @@ Partial Public NotInheritable Class OutputFrm
                 ' Flips 0 and 1 (0 gives 1, 1 gives 0). Any other value moves toward them, e.g. 2
                 ' gives 1.
                 AppGlobals.MarginRight = Math.Abs(AppGlobals.MarginRight - 1)
-                ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), "LifeStatus", AppGlobals.MarginRight.ToString, True)
+                ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(88232), AppGlobals.MarginRight.ToString, True)
             Case CurrentsMenuItem.Name
                 Dim optionsForm As Form = MyServices.Forms.GetOptionsForm()
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, optionsForm)
