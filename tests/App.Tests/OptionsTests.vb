@@ -35,4 +35,49 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The output window's File-menu toggle of the same setting as the options dialog's LogCheckBox
+    ' (AppGlobals.MarginRight) is read back at the next start.
+    <Fact>
+    Public Sub OutputWindowToggleIsReadAtTheNextStart()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Try
+            AppGlobals.SourceName = settingsFile
+            AppGlobals.TargetName = settingsFile
+            AppGlobals.MarginRight = 0
+            Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+                output.openMenuItem.PerformClick()
+            End Using
+
+            AppGlobals.MarginRight = 0
+            LicenseChecker.LoadSettings()
+            Assert.Equal(1, AppGlobals.MarginRight)
+        Finally
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
+    ' Help > View PDF: the main window's item opens its document in the documents folder through
+    ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
+    <Fact>
+    Public Sub HelpItemOpensItsDocument()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
+        Dim mark As String = Path.Combine(folder, "opened")
+        Directory.CreateDirectory(folder)
+        Try
+            AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+            Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(327897) & StringTable5.GetResourceId(310787)
+            File.WriteAllText(document, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
+            Process.Start("chmod", "+x " & document).WaitForExit()
+
+            MenuCommands.HelpMenuClicked(MyServices.Forms.GetPassForm().Menu_Help_ViewPDF_QuickStart, EventArgs.Empty)
+            For wait As Integer = 1 To 50
+                If File.Exists(mark) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(File.Exists(mark))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
