@@ -202,7 +202,7 @@ Partial Module PanelLayout
     ''' <summary>
     ''' Refills one of a window's procedure lists: the favourites (IndexC) for Zero, the recent
     ''' procedures (IndexD) for One and the open panels (IndexE) for Two. Each list holds its count
-    ''' in slot 0; an item opens its procedure.
+    ''' in slot 0; an item carries its record number as Tag, which WindowTagMenuClicked opens.
     ''' </summary>
     Sub SetPanelState(ByVal kind As Integer, ByRef oneForm As Object, ByVal flag As Boolean)
         Dim ids() As Integer
@@ -226,7 +226,7 @@ Partial Module PanelLayout
         For i = 1 To Math.Min(ids(0), UBound(ids))
             Dim item As ToolStripItem = menu.Items.Add(AppGlobals.RegionRecords(ids(i)).Name)
             item.Tag = ids(i)
-            AddHandler item.Click, Sub(sender As Object, e As EventArgs) PanelModule.OpenSelectedForm(CInt(DirectCast(sender, ToolStripItem).Tag))
+            AddHandler item.Click, AddressOf MenuCommands.WindowTagMenuClicked
         Next i
     End Sub
 
