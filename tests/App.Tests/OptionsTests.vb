@@ -80,4 +80,52 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
+    ' Favorites drop-down and its Favorites node (30), and in the dialog's list when it opens again.
+    <Fact>
+    Public Sub FavouriteAddedShowsInTheListsAndTheNode()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Dim listed As String = ""
+        Try
+            AppGlobals.SourceName = settingsFile
+            ReDim AppGlobals.IndexC(0)
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            Using picker As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            picker.Stop()
+                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
+                                            dialog.ProcedureListBox.SelectedItem = "Proc3"
+                                            dialog.AddtoFavsBtn.PerformClick()
+                                            dialog.OKButton.PerformClick()
+                                        End Sub
+                picker.Start()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
+            End Using
+
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
+            ' A procedure button's tool tip is looked up in UnitList, which the program fills nowhere.
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            main.FillListBoxfromNode(30)
+            Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
+
+            Using reader As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler reader.Tick, Sub()
+                                            reader.Stop()
+                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
+                                            listed = String.Join(";", dialog.FavoritesListBox.Items.Cast(Of String)())
+                                            dialog.CancelButton.PerformClick()
+                                        End Sub
+                reader.Start()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
+            End Using
+            Assert.Equal("Proc3", listed)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.IndexC = favourites
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
 End Class

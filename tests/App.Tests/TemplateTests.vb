@@ -69,6 +69,42 @@ Public Class TemplateTests
         Assert.Equal("10 20", fields(1).Values(0))
     End Sub
 
+    ' Load Example: the dialog lists the templates named in ReportTitle/ExampleTemplates_<id>, one
+    ' a line with the name in its first comma-separated field; the one chosen opens like a saved
+    ' template.
+    <Fact>
+    Public Sub ChosenExampleTemplateOpens()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "examples-" & Guid.NewGuid().ToString("N"))
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim saved As Integer
+        Dim listed As String = ""
+        IO.Directory.CreateDirectory(folder)
+        Try
+            AppGlobals.ReportTitle = folder
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "ExampleTemplates_5"), {"""First"", one", "Second, two"})
+            ScriptRunner.InitializeRecords(fields, 3, Nothing)
+            fields(1).Values(0) = "5 6 7"
+            ScriptRunner.SendChunks(saved, 0, IO.Path.Combine(folder, "SecondExampleTemplates_5"), 3, fields, 5)
+            ScriptRunner.InitializeRecords(fields, 3, Nothing)
+
+            Using dialog As New PASS_2010.ExampleTemplatesFrm(5), picker As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            picker.Stop()
+                                            listed = String.Join(";", dialog.TemplatesListBox.Items.Cast(Of String)())
+                                            dialog.TemplatesListBox.SelectedIndex = 1
+                                            dialog.OkButton.PerformClick()
+                                        End Sub
+                picker.Start()
+                Assert.Equal(Windows.Forms.DialogResult.OK, dialog.ShowDialog())
+                ScriptRunner.LoadRecords(dialog._chosenTemplatePath, 3, 5, fields)
+            End Using
+            Assert.Equal("First;Second", listed)
+            Assert.Equal("5 6 7", fields(1).Values(0))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' Guide Me on a panel whose fields 1 (a text box) and 3 (a check box) have input controls and
     ' field 2 has none: forward visits 1 then 3, highlighting only the current one, back returns
     ' to 1, and the walk ends after the last field.
