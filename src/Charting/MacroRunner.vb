@@ -41,7 +41,14 @@ Friend Module MacroRunner
         Public ActionList() As MacroStep
         Public CurrentIndex As Integer
         Public MacroFolder As String
-        Public Macro_Path As String
+        ''' <summary>
+        ''' The folder MacroFrm keeps the macro files in: the user's data folder, also after the options dialog moves it.
+        ''' </summary>
+        Public ReadOnly Property Macro_Path As String
+            Get
+                Return MacroFolder
+            End Get
+        End Property
         Public Macro_Name As String
         Public Macro_MenuAnnotation As String
         Public Macro_Mode As Integer
@@ -74,11 +81,10 @@ Friend Module MacroRunner
     End Structure
 
     ''' <summary>
-    ''' Sets up the macro state at start: macros live in the macro folder, nothing is recorded yet.
+    ''' Sets up the macro state at start: nothing is recorded yet.
     ''' </summary>
     Public Sub InitializeCounters()
         With AppGlobals.ColorSettings
-            .Macro_Path = .MacroFolder
             .Macro_Mode = 0
             .Macro_Recording = 0
             .Macro_StepCount = 0

@@ -19,4 +19,39 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
+    ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
+    <Fact>
+    Public Sub RecordedStepsAreSavedInTheDataFolder()
+        Dim startFolder As String = Path.Combine(Path.GetTempPath(), "macros-" & Guid.NewGuid().ToString("N"))
+        Dim movedFolder As String = startFolder & "-moved"
+        Dim settingsFile As String = startFolder & ".ini"
+        Try
+            Directory.CreateDirectory(movedFolder)
+            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            AppGlobals.SourceName = settingsFile
+            AppGlobals.TargetName = settingsFile
+            AppGlobals.ColorSettings.MacroFolder = startFolder
+            MacroRunner.InitializeCounters()
+            ' Set as ScreenLayoutHelper.EnsureDataFolder sets it when the options dialog moves the data folder.
+            AppGlobals.ColorSettings.MacroFolder = movedFolder
+            Using macros As New PASS_2010.MacroFrm
+                macros.Show()
+                macros.TemplateNameBox.Text = "recorded"
+                macros.RecordButton.PerformClick()
+                MacroRunner.WriteLogEntry(-5)
+                MacroRunner.WriteLogEntry(5)
+                macros.SaveRecordingButton.PerformClick()
+            End Using
+
+            Dim saved As String = Path.Combine(movedFolder, "recorded" & StringTable5.GetResourceId(78242))
+            Assert.Equal({"2 5", "3 5"}, File.ReadAllLines(saved).Skip(1))
+        Finally
+            Directory.Delete(movedFolder, True)
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
 End Class
