@@ -54,4 +54,36 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
+    ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
+    <Fact>
+    Public Sub HelpButtonOpensItsTopicsDocument()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
+        Dim mark As String = Path.Combine(folder, "opened")
+        Directory.CreateDirectory(folder)
+        Try
+            AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
+            AppGlobals.TargetName = AppGlobals.SourceName
+            AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+            Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
+            File.WriteAllText(document, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
+            Process.Start("chmod", "+x " & document).WaitForExit()
+            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+
+            Using macros As New PASS_2010.MacroFrm
+                macros.Show()
+                macros.HelpButton.PerformClick()
+            End Using
+            For wait As Integer = 1 To 50
+                If File.Exists(mark) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(File.Exists(mark))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
