@@ -19,6 +19,20 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
+    ' spelled as their hidden texts' digits (312105 add, 78956 less than).
+    <Fact>
+    Public Sub ConditionalJumpLoopsUntilItFails()
+        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Try
+            File.WriteAllLines(macroFile, {"8 count, 0", "1 ""top""", "9 count, count, 312105, 1", "5 count, 78956, 3, ""top"""})
+            MacroRunner.PlayMacro(macroFile)
+            Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
+        Finally
+            File.Delete(macroFile)
+        End Try
+    End Sub
+
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
     ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
     <Fact>
