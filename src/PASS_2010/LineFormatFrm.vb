@@ -202,10 +202,11 @@ Partial Public NotInheritable Class LineFormatFrm
     ''' </summary>
     Friend ActiveTabIndex As Integer
     ''' <summary>
-    ''' _lineLength, _endValue and _maxSplitterDistance all start at 0 until assigned. Code that
-    ''' divides by them or uses them as a range bound must allow for that.
+    ''' _endValue and _maxSplitterDistance start at 0 until assigned. Code that divides by them
+    ''' or uses them as a range bound must allow for that. _lineLength is the number the line
+    ''' dialogs opened from here hand their previews back under (AxisTextDrawing.ApplyLineGroups).
     ''' </summary>
-    Private _lineLength As Integer
+    Private _lineLength As Integer = 13
     Private _hasChanges As Boolean
     ''' <summary>
     ''' Declared as Integer, not Boolean like _hasChanges. Where an Integer is used as a condition,
