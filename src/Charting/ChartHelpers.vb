@@ -39,7 +39,6 @@ Module ChartHelpers
         Dim PrimaryFormats() As Charting2.SymbolStructure
         Dim SecondaryFormats() As Charting2.SymbolStructure
         Dim TertiaryFormats() As Charting2.SymbolStructure
-        Dim arrSaveSymbol() As Charting2.SymbolStructure
     End Structure
     Public Structure PrintOptions
         Dim PrimaryCount As Integer

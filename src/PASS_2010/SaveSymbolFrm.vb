@@ -27,9 +27,9 @@ Public Class SaveSymbolFrm
         _selectedIndex = whichsymbol
         whichOptKeyorClick = 1
         For i As Integer = 1 To 20
-            SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+            SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
         Next
-        SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex))
+        SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex))
         _savedColorBoxes(_selectedIndex).Focus()
     End Sub
 
@@ -43,7 +43,7 @@ Public Class SaveSymbolFrm
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
         ' The slot gets a deep copy, so later changes to _selectedSymbol do not alter the saved
         ' symbol. The slot is filled before WriteSymbolSection runs.
-        AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex) = CType(AppHelpers.DeepClone(_selectedSymbol), Charting2.SymbolStructure)
+        AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex) = CType(AppHelpers.DeepClone(_selectedSymbol), Charting2.SymbolStructure)
         RenderHelpers.WriteSymbolSection(2)
         Me.Close()
     End Sub
@@ -77,10 +77,10 @@ Public Class SaveSymbolFrm
         _savedColorBoxes(20) = SavedColor20
 
         For i As Integer = 1 To 20
-            SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+            SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
         Next
         ' Slot 1 starts as the selection, shown without hover.
-        SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(1), AppGlobals.ReportSettings.arrSaveSymbol(1))
+        SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(1), AppGlobals.ReportSettings.TertiaryFormats(1))
         ' _selectedSymbol must be set before the form loads, because it is drawn here.
         SetPictureBorderColor(ResultKind.None, SymbolToSavePictureBox, _selectedSymbol)
 
@@ -104,12 +104,12 @@ Public Class SaveSymbolFrm
         If boxnum >= 1 Then
             If boxnum = _selectedIndex Then
                 If whichOptKeyorClick = 1 Then 'Mouse Click
-                    SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                    SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
                 Else ' keyboard click is on
-                    SetPictureBorderColor(ResultKind.Fifth, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                    SetPictureBorderColor(ResultKind.Fifth, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
                 End If
             Else
-                SetPictureBorderColor(ResultKind.First, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                SetPictureBorderColor(ResultKind.First, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
             End If
             ' Hover is remembered so that keyboard moves in FocusOnPicture keep the hover border
             ' on this slot.
@@ -122,12 +122,12 @@ Public Class SaveSymbolFrm
         If boxnum >= 1 Then
             If boxnum = _selectedIndex Then
                 If whichOptKeyorClick = 1 Then 'Mouse Click
-                    SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                    SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
                 Else ' keyboard click is on
-                    SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                    SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
                 End If
             Else
-                SetPictureBorderColor(ResultKind.None, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.arrSaveSymbol(boxnum))
+                SetPictureBorderColor(ResultKind.None, _savedColorBoxes(boxnum), AppGlobals.ReportSettings.TertiaryFormats(boxnum))
             End If
 
             ' After leaving, no slot is counted as hovered.
@@ -153,11 +153,11 @@ Public Class SaveSymbolFrm
                         whichOptKeyorClick = 2
                         ' While focus is on a button, the selected slot keeps a dark gray border
                         ' so the choice stays visible.
-                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex))
+                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex))
                         OkButton.Focus()
                     Case 2
                         whichOptKeyorClick = 3
-                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex))
+                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex))
                         CancelActionButton.Focus()
                     Case Else
                         whichOptKeyorClick = 1
@@ -168,14 +168,14 @@ Public Class SaveSymbolFrm
                 Select Case whichOptKeyorClick
                     Case 1
                         whichOptKeyorClick = 3
-                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex))
+                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex))
                         CancelActionButton.Focus()
                     Case 2
                         whichOptKeyorClick = 1
                         FocusOnPicture()
                     Case Else
                         whichOptKeyorClick = 2
-                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.arrSaveSymbol(_selectedIndex))
+                        SetPictureBorderColor(ResultKind.Fourth, _savedColorBoxes(_selectedIndex), AppGlobals.ReportSettings.TertiaryFormats(_selectedIndex))
                         OkButton.Focus()
                 End Select
                 Return True
@@ -263,18 +263,18 @@ Public Class SaveSymbolFrm
             If i = _selectedIndex Then
                 If i = prevSymbolID Then ' the selected picture is also hovered over
                     If whichOptKeyorClick = 1 Then
-                        SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+                        SetPictureBorderColor(ResultKind.Third, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
                     Else
-                        SetPictureBorderColor(ResultKind.Fifth, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+                        SetPictureBorderColor(ResultKind.Fifth, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
                     End If
                 Else
-                    SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+                    SetPictureBorderColor(ResultKind.Second, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
                 End If
             Else
                 If i = prevSymbolID Then ' equal to hover over
-                    SetPictureBorderColor(ResultKind.First, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+                    SetPictureBorderColor(ResultKind.First, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
                 Else
-                    SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.arrSaveSymbol(i))
+                    SetPictureBorderColor(ResultKind.None, _savedColorBoxes(i), AppGlobals.ReportSettings.TertiaryFormats(i))
                 End If
             End If
         Next

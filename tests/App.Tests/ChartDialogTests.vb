@@ -30,6 +30,31 @@ Public Class ChartDialogTests
         Assert.Equal(start + 1, plot.RegLine.LineAddEnds.AddToStart)
     End Sub
 
+    ' The symbol dialog's save button opens SaveSymbolFrm on the dialog's symbol; its OK keeps the
+    ' symbol in the first saved-symbol slot, the one the settings file writes and the symbol
+    ' presets offer after the built-in ones (PlotHelpers.ApplySymbolStyle 61).
+    <Fact>
+    Public Sub SavedSymbolGoesToTheSavedSymbolList()
+        PlotParameterReader.PopulateSymbolTables()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "symbol-dialog-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+        Try
+            dialog._symbol = plot.Symbols.Group(1)
+            dialog._symbol.FillTransparency = 37
+            dialog.Show()
+            Dim saveDialog As PASS_2010.SaveSymbolFrm = My.Forms.SaveSymbolFrm
+            AddHandler saveDialog.Shown, Sub() saveDialog.OkButton.PerformClick()
+            dialog.Btn_Save.PerformClick()
+            Dim saved As Charting2.SymbolStructure
+            PlotHelpers.ApplySymbolStyle(61, saved)
+            Assert.Equal(37, saved.FillTransparency)
+        Finally
+            dialog.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
