@@ -1,0 +1,70 @@
+Imports System.Windows.Forms
+Imports Charting
+
+Public Class ChartDialogTests
+
+    Public Sub New()
+        LicenseChecker.InitializeTables()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.InitializeFills()
+        PlotParameterReader.InitializeGradients()
+        PlotParameterReader.ApplyDefaultStyles()
+        AppGlobals.AnalysisData.ScaleFactorX = 1
+        AppGlobals.AnalysisData.ScaleFactorY = 1
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
+    ' The line-format dialog as the scatter-plot editor opens it (PlotHelpers.EditLineFormat): a
+    ' line extension changed in it comes back to the chart's line settings when OK is pressed,
+    ' and not when Cancel is pressed.
+    <Fact>
+    Public Sub LineFormatDialogHandsTheChangeBackOnOkOnly()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim start As Double = plot.RegLine.LineAddEnds.AddToStart
+
+        EditLineFormatPressing(plot, start + 1, False)
+        Assert.Equal(start, plot.RegLine.LineAddEnds.AddToStart)
+        EditLineFormatPressing(plot, start + 1, True)
+        Assert.Equal(start + 1, plot.RegLine.LineAddEnds.AddToStart)
+    End Sub
+
+    ' The symbol dialog's save button opens SaveSymbolFrm on the dialog's symbol; its OK keeps the
+    ' symbol in the first saved-symbol slot, the one the settings file writes and the symbol
+    ' presets offer after the built-in ones (PlotHelpers.ApplySymbolStyle 61).
+    <Fact>
+    Public Sub SavedSymbolGoesToTheSavedSymbolList()
+        PlotParameterReader.PopulateSymbolTables()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "symbol-dialog-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+        Try
+            dialog._symbol = plot.Symbols.Group(1)
+            dialog._symbol.FillTransparency = 37
+            dialog.Show()
+            Dim saveDialog As PASS_2010.SaveSymbolFrm = My.Forms.SaveSymbolFrm
+            AddHandler saveDialog.Shown, Sub() saveDialog.OkButton.PerformClick()
+            dialog.Btn_Save.PerformClick()
+            Dim saved As Charting2.SymbolStructure
+            PlotHelpers.ApplySymbolStyle(61, saved)
+            Assert.Equal(37, saved.FillTransparency)
+        Finally
+            dialog.Dispose()
+        End Try
+    End Sub
+
+    ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
+    ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
+    Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
+        Dim dialog As PASS_2010.LineFormatFrm = MyServices.Forms.GetLineFormatForm()
+        AddHandler dialog.Shown, Sub()
+                                     dialog.StartSpinBox.Value = CDec(extension)
+                                     If ok Then dialog.Btn_OK.PerformClick() Else dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditLineFormat("", plot.RegLine.Line, plot.RegLine.LineAddEnds, plot.Symbols, 14)
+    End Sub
+
+End Class
