@@ -111,7 +111,7 @@ Public NotInheritable Class BigPicFrm
             H = PictureBox1.Height
             W = PictureBox1.Width
         End If
-        Me.Label1.Text = "Width: " & H & " - Height: " & W
+        Me.Label1.Text = "Width: " & W & " - Height: " & H
     End Sub
 
 

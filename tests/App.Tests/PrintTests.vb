@@ -44,4 +44,18 @@ Public Class PrintTests
         End Try
     End Sub
 
+    ' The picture window shows the size its picture is drawn at: a wide picture in a square box
+    ' fills the width.
+    <Fact>
+    Public Sub PictureWindowShowsTheDrawnWidthThenHeight()
+        Using picture As New PASS_2010.BigPicFrm
+            picture.PictureBox1.Dock = DockStyle.None
+            picture.PictureBox1.Size = New Size(600, 600)
+            picture.PictureBox1.BackgroundImage = New Bitmap(300, 200)
+            picture.PictureBox1.Tag = 1
+            picture.HeightandWidth()
+            Assert.Equal("Width: 600 - Height: 400", picture.Label1.Text)
+        End Using
+    End Sub
+
 End Class
