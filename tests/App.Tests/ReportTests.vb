@@ -52,4 +52,18 @@ Public Class ReportTests
         Assert.Equal(written, output.textControl1.Text)
     End Sub
 
+    ' Send to Gallery (the output window's File menu) copies the output's report into the Gallery
+    ' window, after the page-break text when the Gallery already holds a report.
+    <Fact>
+    Public Sub SendToGalleryAppendsTheOutputToTheGallery()
+        AppGlobals.InputPath = IO.Path.GetTempPath()
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        AppGlobals.ActiveOutputForm.textControl1.Text = "Power 0.8"
+        AppGlobals.ActiveOutputForm.WindowMenuItemE.PerformClick()
+        Assert.Equal("Power 0.8", AppGlobals.OutputForm.textControl1.Text)
+        AppGlobals.ActiveOutputForm.WindowMenuItemE.PerformClick()
+        Assert.Equal("Power 0.8" & StringTable5.GetResourceId(101395) & "Power 0.8", AppGlobals.OutputForm.textControl1.Text)
+    End Sub
+
 End Class
