@@ -66,4 +66,17 @@ Public Class ReportTests
         Assert.Equal("Power 0.8" & StringTable5.GetResourceId(101395) & "Power 0.8", AppGlobals.OutputForm.textControl1.Text)
     End Sub
 
+    ' The output window's Edit menu offers its picture item (which opens the picture window on the
+    ' selected picture) only while a picture is selected.
+    <Fact>
+    Public Sub EditMenuOffersThePictureItemOnlyWithAPictureSelected()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.Menu_Edit.ShowDropDown()
+        Dim offered = output.Menu_Edit.DropDownItems.Cast(Of Windows.Forms.ToolStripItem)().Where(Function(i) i.Available)
+        Assert.DoesNotContain(output.ClickMenuItem7, offered)
+        Assert.DoesNotContain(output.HelpMenuItem, offered)
+        output.Menu_Edit.HideDropDown()
+    End Sub
+
 End Class
