@@ -161,11 +161,11 @@ Partial Public NotInheritable Class OutputFrm
             midForm.PictureBox1.Tag = offset
             midForm.HeightandWidth()
             AppGlobals.FlagTable(offset) = True
-            currentImage.SaveMode = ImageSaveMode.SaveAsData
         Else
             midForm.Close()
             MsgBox(StringTable5.GetResourceId(102371), MsgBoxStyle.Information)
         End If
+        currentImage.SaveMode = ImageSaveMode.SaveAsData
     End Sub
     Private Function FindFreeSlot() As Integer
 		Dim offset As Integer

@@ -79,4 +79,37 @@ Public Class ReportTests
         output.Menu_Edit.HideDropDown()
     End Sub
 
+    ' When the picture window can't be opened on the selected picture (its picture data holds no
+    ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
+    ' temporary file that the attempt wrote.
+    <Fact>
+    Public Sub PictureThatCannotBeOpenedStaysInTheSavedReport()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        AppGlobals.InputPath = folder
+        AppGlobals.SourceName = IO.Path.Combine(folder, "main.ini")
+        AppGlobals.TargetName = IO.Path.Combine(folder, "windows.ini")
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim picture As String = IO.Path.Combine(folder, "plain.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        output.WriteNewImage(picture, -1, 1)
+        output.textControl1.Select(0, 1)
+        ' The failed attempt's messages are closed as they come.
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) Not TypeOf x Is OutputFrm AndAlso Not TypeOf x Is BigPicFrm).ToList()
+                                        f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        output.ClickMenuItem7.PerformClick()
+        closer.Stop()
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Contains("\pict", IO.File.ReadAllText(saved))
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
