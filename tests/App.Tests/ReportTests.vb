@@ -52,4 +52,64 @@ Public Class ReportTests
         Assert.Equal(written, output.textControl1.Text)
     End Sub
 
+    ' Send to Gallery (the output window's File menu) copies the output's report into the Gallery
+    ' window, after the page-break text when the Gallery already holds a report.
+    <Fact>
+    Public Sub SendToGalleryAppendsTheOutputToTheGallery()
+        AppGlobals.InputPath = IO.Path.GetTempPath()
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        AppGlobals.ActiveOutputForm.textControl1.Text = "Power 0.8"
+        AppGlobals.ActiveOutputForm.WindowMenuItemE.PerformClick()
+        Assert.Equal("Power 0.8", AppGlobals.OutputForm.textControl1.Text)
+        AppGlobals.ActiveOutputForm.WindowMenuItemE.PerformClick()
+        Assert.Equal("Power 0.8" & StringTable5.GetResourceId(101395) & "Power 0.8", AppGlobals.OutputForm.textControl1.Text)
+    End Sub
+
+    ' The output window's Edit menu offers its picture item (which opens the picture window on the
+    ' selected picture) only while a picture is selected.
+    <Fact>
+    Public Sub EditMenuOffersThePictureItemOnlyWithAPictureSelected()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.Menu_Edit.ShowDropDown()
+        Dim offered = output.Menu_Edit.DropDownItems.Cast(Of Windows.Forms.ToolStripItem)().Where(Function(i) i.Available)
+        Assert.DoesNotContain(output.ClickMenuItem7, offered)
+        Assert.DoesNotContain(output.HelpMenuItem, offered)
+        output.Menu_Edit.HideDropDown()
+    End Sub
+
+    ' When the picture window can't be opened on the selected picture (its picture data holds no
+    ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
+    ' temporary file that the attempt wrote.
+    <Fact>
+    Public Sub PictureThatCannotBeOpenedStaysInTheSavedReport()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        AppGlobals.InputPath = folder
+        AppGlobals.SourceName = IO.Path.Combine(folder, "main.ini")
+        AppGlobals.TargetName = IO.Path.Combine(folder, "windows.ini")
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim picture As String = IO.Path.Combine(folder, "plain.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        output.WriteNewImage(picture, -1, 1)
+        output.textControl1.Select(0, 1)
+        ' The failed attempt's messages are closed as they come.
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) Not TypeOf x Is OutputFrm AndAlso Not TypeOf x Is BigPicFrm).ToList()
+                                        f.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        output.ClickMenuItem7.PerformClick()
+        closer.Stop()
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Contains("\pict", IO.File.ReadAllText(saved))
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
