@@ -274,9 +274,16 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
+            If e.RowIndex < 0 Then Return
             Dim args As New CellClickEventArgs(e.RowIndex < 0)
             RaiseEvent CellDoubleClick(Me, args)
             If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
+        End Sub
+
+        ''' <summary>A double click on a column header (Mono's grid tells OnCellDoubleClick of cells only).</summary>
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            If HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(True))
         End Sub
 
         ''' <summary>
