@@ -255,6 +255,11 @@ Namespace FarPoint.Win.Spread
             If EditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
 
+        ''' <summary>Cells are edited in the grid's own text box only; Mono's grid would start its own editor on a click on the current cell.</summary>
+        Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+            Return False
+        End Function
+
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             MyBase.OnKeyPress(e)
             If e.Handled OrElse Char.IsControl(e.KeyChar) Then Return
