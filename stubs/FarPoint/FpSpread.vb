@@ -355,12 +355,6 @@ Namespace FarPoint.Win.Spread
             Return MyBase.ProcessCmdKey(msg, keyData)
         End Function
 
-        ''' <summary>Mono hands the keys pressed on the grid itself here and not to ProcessCmdKey.</summary>
-        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
-            If ProcessCmdKey(New Message, e.KeyData) Then Return True
-            Return MyBase.ProcessDataGridViewKey(e)
-        End Function
-
         Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
             Const WM_CHAR As Integer = &H102
             If m.Msg = WM_CHAR AndAlso Not EditMode AndAlso PerformKey(New Keystroke(ChrW(m.WParam.ToInt32()))) Then Return True
