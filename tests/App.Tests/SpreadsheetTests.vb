@@ -65,6 +65,21 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' The Delete key runs the clear action that StatTransferBridge.ConfigureKeyMap binds to it; Undo brings the
+    ' value back.
+    <Fact>
+    Public Sub DeleteKeyClearsTheActiveCell()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.WriteCellValue(4.5, 2, 1, sheet)
+            sheet.FpSpread1_Sheet1.SetActiveCell(1, 0)
+            Dim pressKey As MethodInfo = GetType(FarPoint.Win.Spread.SpreadView).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Assert.True(CBool(pressKey.Invoke(sheet.FpSpread1, {New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete})))
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
+            sheet.FpSpread1.UndoManager.Undo()
+            Assert.Equal(4.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
