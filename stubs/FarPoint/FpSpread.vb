@@ -255,6 +255,11 @@ Namespace FarPoint.Win.Spread
             If EditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
 
+        ''' <summary>Cells are edited in the grid's own text box only; Mono's grid would start its own editor on a click on the current cell.</summary>
+        Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+            Return False
+        End Function
+
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             MyBase.OnKeyPress(e)
             If e.Handled OrElse Char.IsControl(e.KeyChar) Then Return
@@ -274,9 +279,16 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
+            If e.RowIndex < 0 Then Return
             Dim args As New CellClickEventArgs(e.RowIndex < 0)
             RaiseEvent CellDoubleClick(Me, args)
             If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
+        End Sub
+
+        ''' <summary>A double click on a column header (Mono's grid tells OnCellDoubleClick of cells only).</summary>
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            If HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(True))
         End Sub
 
         ''' <summary>
