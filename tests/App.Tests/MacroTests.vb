@@ -80,8 +80,7 @@ Public Class MacroTests
             AppGlobals.TargetName = AppGlobals.SourceName
             AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
             Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
-            File.WriteAllText(document, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
-            Process.Start("chmod", "+x " & document).WaitForExit()
+            MarkingDocument.Write(document, mark)
             ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
             If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
             If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
@@ -90,11 +89,7 @@ Public Class MacroTests
                 macros.Show()
                 macros.HelpButton.PerformClick()
             End Using
-            For wait As Integer = 1 To 50
-                If File.Exists(mark) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.True(File.Exists(mark))
+            Assert.True(MarkingDocument.WasOpened(mark))
         Finally
             Directory.Delete(folder, True)
         End Try

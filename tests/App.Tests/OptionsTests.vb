@@ -66,15 +66,10 @@ Public Class OptionsTests
         Try
             AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
             Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(327897) & StringTable5.GetResourceId(310787)
-            File.WriteAllText(document, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
-            Process.Start("chmod", "+x " & document).WaitForExit()
+            MarkingDocument.Write(document, mark)
 
             MenuCommands.HelpMenuClicked(MyServices.Forms.GetPassForm().Menu_Help_ViewPDF_QuickStart, EventArgs.Empty)
-            For wait As Integer = 1 To 50
-                If File.Exists(mark) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.True(File.Exists(mark))
+            Assert.True(MarkingDocument.WasOpened(mark))
         Finally
             Directory.Delete(folder, True)
         End Try
