@@ -279,10 +279,11 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
+            ' A header's double click is told by OnMouseDoubleClick.
             If e.RowIndex < 0 Then Return
-            Dim args As New CellClickEventArgs(e.RowIndex < 0)
+            Dim args As New CellClickEventArgs(False)
             RaiseEvent CellDoubleClick(Me, args)
-            If Not args.Cancel AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
+            If Not args.Cancel AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
         End Sub
 
         ''' <summary>A double click on a column header (Mono's grid tells OnCellDoubleClick of cells only).</summary>
