@@ -57,7 +57,7 @@ Partial Public NotInheritable Class PassFrm
         ' unchanged.
         If j <= AppGlobals.MaxRecords And j > 0 Then
 
-            If Strings.Left(Label19.Text, 19) = "Recently Accessed" Then
+            If InStr(Label19.Text, StringTable5.GetResourceId(143090)) <> 0 Then
                 'Remove this instance from the list
                 Dim l As Integer
                 ' Compacts the array in place by shifting every entry other than j down. For

@@ -123,4 +123,29 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' A procedure button's context item (PassFrm.UpdateRecentList) takes the procedure off the
+    ' favourites when the button stands in the Favorites node (30).
+    <Fact>
+    Public Sub ButtonItemInTheFavoritesNodeRemovesTheFavourite()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Try
+            AppGlobals.SourceName = settingsFile
+            AppGlobals.IndexC = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            main.FillListBoxfromNode(30)
+            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
+            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
+            GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
+            Assert.Equal(0, AppGlobals.IndexC(0))
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.IndexC = favourites
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
 End Class
