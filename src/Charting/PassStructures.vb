@@ -1105,7 +1105,6 @@ Namespace Charting
             Public PreviousStep As Int32
             Public Completed As Int32
             Public Loaded As Int32
-            Public PendingAction As Int32
             Public DefaultBackColor As Color
             Public FocusBackColor As Color
         End Structure

@@ -17,7 +17,7 @@ Partial Public NotInheritable Class PanelFrm
             ' A pending macro action is evaluated before PreviousStep and DefaultBackColor are reset
             ' below, because HighlightField reads both. Reversing the order would evaluate entry 0 with
             ' no saved colour.
-            If _macroState.PendingAction = 1 Then
+            If _macroState.Loaded = 1 Then
                 Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, DefColor, Records, Me)
             End If
             _macroState.CurrentGroup = 0

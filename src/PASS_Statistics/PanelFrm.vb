@@ -26,7 +26,7 @@ Partial Public Class PanelFrm
                 If CloseButton.Text = Language.cancel_wizard Then
                     JJ = 0
                     _macroState.Completed = 0
-                    If _macroState.PendingAction = 1 Then
+                    If _macroState.Loaded = 1 Then
                         ' Must run before PreviousStep is zeroed below, so the highlighted grid row
                         ' is the one for the current step.
                         Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, oldColor, Records, Me)
@@ -104,7 +104,7 @@ Partial Public Class PanelFrm
             ExportMenuItem.BackColor = _macroState.FocusBackColor
             Menu_Help_GuideMe_Forward.Enabled = False
             GreenButton.Focus()
-            If _macroState.PendingAction = 1 Then
+            If _macroState.Loaded = 1 Then
                 Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, oldColor, Records, Me)
             End If
         Else

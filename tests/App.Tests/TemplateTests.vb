@@ -142,4 +142,33 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' Guide Me as the panel runs it (its menu items are joined after the Load's stop, so the routine is called by
+    ' name): once the walk passes its last field, that field gets its own colour back.
+    <Fact>
+    Public Sub GuideMeEndGivesTheLastFieldItsColourBack()
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim fields(1) As PassStructures.WorksheetData
+        Dim walk As PassStructures.ColorSet
+        Using panel As New PASS_2010.PanelFrm
+            panel.ProcIdNum = 5
+            panel.NumFields = 1
+            panel.ActiveTabIndex = 1
+            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1), panel.Picturebox1(1)
+            panel.Textbox1(1) = New Global.Controls.TextBoxNC With {.BackColor = System.Drawing.Color.White}
+            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
+            AppGlobals.PanelForms(5) = panel
+            fields(1).IsEnabled = 1
+            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
+            ' The Load sets the highlight colour after the menu set-up where it stops.
+            walk.FocusBackColor = System.Drawing.Color.Yellow
+            GetType(PASS_2010.PanelFrm).GetField("_macroState", flags).SetValue(panel, walk)
+            Dim guide As Reflection.MethodInfo = GetType(PASS_2010.PanelFrm).GetMethod("UpdateGuideMeButtons", flags)
+
+            guide.Invoke(panel, {"SHOW"})
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+            guide.Invoke(panel, {"NEXT"})
+            Assert.Equal(System.Drawing.Color.White, panel.Textbox1(1).BackColor)
+        End Using
+    End Sub
+
 End Class
