@@ -14,9 +14,9 @@ Partial Public NotInheritable Class PanelFrm
         ' message and the registration dialog.
         If AppGlobals.PageLayoutSettings.IsRegistered Or AppGlobals.PageLayoutSettings.LicenseStage = ProcessStates.ViewMode2.Active Then
             _macroState.Completed = 0
-            ' A pending macro action is evaluated before PreviousStep and DefaultBackColor are reset
-            ' below, because HighlightField reads both. Reversing the order would evaluate entry 0 with
-            ' no saved colour.
+            ' Once Guide Me's steps are loaded, its last field gets its colour back before PreviousStep
+            ' and DefaultBackColor are reset below, because HighlightField reads both. Reversing the
+            ' order would evaluate entry 0 with no saved colour.
             If _macroState.Loaded = 1 Then
                 Evaluator.HighlightField(_macroState.Groups(_macroState.PreviousStep).ItemValue, _macroState.DefaultBackColor, DefColor, Records, Me)
             End If
