@@ -1185,7 +1185,7 @@ Partial Class ScatterPlotFrm1
     Private Function GetGridCheckBox() As Controls.CheckBoxNC
         Return GridCheckBoxAlt
     End Function
-    Private Function GetHeaderPanel() As Controls.PanelLabelTop
+    Private Function GetHeaderPanel() As Controls.PanelNC
         Return HeaderPanel
     End Function
     Private Function GetHeadingUnderline4() As Global.Controls.HeadingUnderline
@@ -2244,7 +2244,7 @@ Partial Class ScatterPlotFrm1
     Private Sub SetGridCheckBox(ByVal value As Controls.CheckBoxNC)
         GridCheckBoxAlt = value
     End Sub
-    Private Sub SetHeaderPanel(ByVal value As System.Windows.Forms.Panel)
+    Private Sub SetHeaderPanel(ByVal value As Controls.PanelNC)
         HeaderPanel = value
     End Sub
     Private Sub SetLegendPanel2(ByVal value As Controls.PanelNC)
@@ -2918,7 +2918,7 @@ Partial Class ScatterPlotFrm1
         Me.OptionsPanel2 = New Controls.PanelNC()
         Me.OptionsPanel = New Controls.PanelNC()
         Me.ScatterPanel = New Controls.PanelNC()
-        Me.HeaderPanel = New Controls.PanelLabelTop()
+        Me.HeaderPanel = New Controls.PanelNC()
         Me.CheckBox22 = New Controls.CheckBoxNC()
         Me.Panel132 = New Controls.PanelNC()
         Me.Panel133 = New Controls.PanelNC()

@@ -37,7 +37,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Friend YMaxSpinBox As Controls.SpinBoxNC
     Friend WithEvents OrangeButton2 As Controls.ButtonOrange
     Friend WithEvents PlotTab As System.Windows.Forms.TabPage
-    Friend WithEvents HeaderPanel As Controls.PanelLabelTop
+    Friend WithEvents HeaderPanel As Controls.PanelNC
     Friend WithEvents BorderPanel As Controls.PanelBlueBorder
     Friend WithEvents FooterPanel2 As Controls.PanelNC
     Friend WithEvents BottomUnderline As Controls.HeadingUnderline

@@ -55,6 +55,31 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
+    ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
+    ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
+    ' redraw as running (none starts) and calls the box's change handler as the wired event does.
+    <Fact>
+    Public Sub ScatterEditorReferenceLineBoxSetsItsSetting()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            editor.CheckBox7.Checked = False
+            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            Assert.False(editor.HeaderPanel.Enabled)
+            editor.CheckBox7.Checked = True
+            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            Assert.True(editor.HeaderPanel.Enabled)
+            Dim plot As Charting2.ScatterPlotType = editorType.GetField("_plot", flags).GetValue(editor)
+            Assert.Equal(1, plot.AxisBottom.Ref.Active)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
