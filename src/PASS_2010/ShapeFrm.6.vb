@@ -231,8 +231,6 @@ Partial Public NotInheritable Class ShapeFrm
                 Symbol.Shape.CharacterSet = 0
                 Symbol.Shape.Alphabet = 0
         End Select
-        ' Cancel takes no part in this, but it does not undo what OnShapeTextChanged has already
-        ' written to Symbol and passed to the chart.
         Me.Close()
     End Sub
 

@@ -301,9 +301,10 @@ Partial Public NotInheritable Class ShapeFrm
     ''' </summary>
     Private Buttons() As Global.Controls.ButtonOrange
     ''' <summary>
-    ''' Friend, so code outside the form can read or clear this flag. It starts False.
+    ''' Friend, so code outside the form can read or clear this flag. It starts True and only OK
+    ''' clears it, so Cancel or closing the dialog hands back the shape as it was.
     ''' </summary>
-    Friend ShapeDirty As Boolean
+    Friend ShapeDirty As Boolean = True
 
     Private _codePage As Integer 'Current Code Page
 

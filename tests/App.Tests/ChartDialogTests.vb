@@ -55,6 +55,27 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The shape dialog as the symbol dialog opens it (PlotHelpers.EditShape): a text typed in it
+    ' comes back to the symbol's shape when OK is pressed, and not when Cancel is pressed.
+    <Fact>
+    Public Sub ShapeDialogHandsTheChangeBackOnOkOnly()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shape As Charting2.ShapeStructure = plot.Symbols.Group(1).Shape
+        Dim start As String = shape.Text
+
+        For Each ok As Boolean In {False, True}
+            Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.NotesTextBox.Text = start & "A"
+                                         If ok Then dialog.Btn_OK.PerformClick() Else dialog.Btn_Cancel.PerformClick()
+                                         dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                     End Sub
+            PlotHelpers.EditShape(New Button, shape, "", 16)
+            Assert.Equal(If(ok, start & "A", start), shape.Text)
+        Next
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
