@@ -139,6 +139,11 @@ Namespace Charting
                     ' with the field set just before it.
                     q.GhostReset(2)
                     q = Nothing
+                Case 2
+                    Dim w As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+                    w.OutColorValue = g
+                    w.GhostReset()
+                    w = Nothing
                 Case Else
 
             End Select

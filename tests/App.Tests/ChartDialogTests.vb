@@ -76,6 +76,35 @@ Public Class ChartDialogTests
         Next
     End Sub
 
+    ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
+    ' a colour picked there shows in the dialog's settings while the chooser is open, and the
+    ' chooser's Cancel puts the colour back.
+    <Fact>
+    Public Sub BoxPlotOutlierColourShowsWhilePicked()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim start As Integer = plot.BorderBoxVert.OutColor
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        Dim picked, shown As Integer
+        AddHandler chooser.Shown, Sub()
+                                      GetType(PASS_2010.ColorChooserFrm).GetMethod("OnBasicColorClick2", flags).Invoke(chooser, {chooser.BasicColorsPB(3), EventArgs.Empty})
+                                      picked = chooser.BasicColorsPB(3).BackColor.ToArgb()
+                                      shown = dialog.PlotType.OutColor
+                                      chooser.CancelButton.PerformClick()
+                                  End Sub
+        AddHandler dialog.Shown, Sub()
+                                     GetType(PASS_2010.BorderBoxFrm).GetMethod("CustomSetPopupBoxFrame", flags).Invoke(dialog, {dialog.SplitButton5, EventArgs.Empty})
+                                     dialog.NcButton1.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderBoxPlot("", New Button, plot.BorderBoxVert, 0)
+        Assert.NotEqual(start, picked)
+        Assert.Equal(picked, shown)
+        Assert.Equal(start, plot.BorderBoxVert.OutColor)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
