@@ -55,6 +55,81 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The shape dialog as the symbol dialog opens it (PlotHelpers.EditShape): a text typed in it
+    ' comes back to the symbol's shape when OK is pressed, and not when Cancel is pressed.
+    <Fact>
+    Public Sub ShapeDialogHandsTheChangeBackOnOkOnly()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shape As Charting2.ShapeStructure = plot.Symbols.Group(1).Shape
+        Dim start As String = shape.Text
+
+        For Each ok As Boolean In {False, True}
+            Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.NotesTextBox.Text = start & "A"
+                                         If ok Then dialog.Btn_OK.PerformClick() Else dialog.Btn_Cancel.PerformClick()
+                                         dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                     End Sub
+            PlotHelpers.EditShape(New Button, shape, "", 16)
+            Assert.Equal(If(ok, start & "A", start), shape.Text)
+        Next
+    End Sub
+
+    ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
+    ' a colour picked there shows in the dialog's settings while the chooser is open, and the
+    ' chooser's Cancel puts the colour back.
+    <Fact>
+    Public Sub BoxPlotOutlierColourShowsWhilePicked()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim start As Integer = plot.BorderBoxVert.OutColor
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        Dim picked, shown As Integer
+        AddHandler chooser.Shown, Sub()
+                                      GetType(PASS_2010.ColorChooserFrm).GetMethod("OnBasicColorClick2", flags).Invoke(chooser, {chooser.BasicColorsPB(3), EventArgs.Empty})
+                                      picked = chooser.BasicColorsPB(3).BackColor.ToArgb()
+                                      shown = dialog.PlotType.OutColor
+                                      chooser.CancelButton.PerformClick()
+                                  End Sub
+        AddHandler dialog.Shown, Sub()
+                                     GetType(PASS_2010.BorderBoxFrm).GetMethod("CustomSetPopupBoxFrame", flags).Invoke(dialog, {dialog.SplitButton5, EventArgs.Empty})
+                                     dialog.NcButton1.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderBoxPlot("", New Button, plot.BorderBoxVert, 0)
+        Assert.NotEqual(start, picked)
+        Assert.Equal(picked, shown)
+        Assert.Equal(start, plot.BorderBoxVert.OutColor)
+    End Sub
+
+    ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
+    ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
+    ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
+    ' redraw as running (none starts) and calls the box's change handler as the wired event does.
+    <Fact>
+    Public Sub ScatterEditorReferenceLineBoxSetsItsSetting()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            editor.CheckBox7.Checked = False
+            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            Assert.False(editor.HeaderPanel.Enabled)
+            editor.CheckBox7.Checked = True
+            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            Assert.True(editor.HeaderPanel.Enabled)
+            Dim plot As Charting2.ScatterPlotType = editorType.GetField("_plot", flags).GetValue(editor)
+            Assert.Equal(1, plot.AxisBottom.Ref.Active)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
