@@ -1,8 +1,8 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
-' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a text file
-' without tabs is split at blanks). The first line holds the variable names; each further line is
-' one record. Other file kinds are refused.
+' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a line
+' without tabs is split at blanks, and a field in quotes may hold blanks). The first line holds the
+' variable names; each further line is one record. Other file kinds are refused.
 Imports System.IO
 Imports System.Text
 
@@ -193,7 +193,10 @@ Public Module StatTransfer
             If line.Contains(vbTab) Then
                 fields.AddRange(line.Split(ControlChars.Tab))
             Else
-                fields.AddRange(line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
+                ' A field in quotes may hold blanks; a doubled quote inside stands for one.
+                For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, """((?:[^""]|"""")*)""|[^ ]+")
+                    fields.Add(If(match.Groups(1).Success, match.Groups(1).Value.Replace("""""", """"), match.Value))
+                Next
             End If
             Return fields
         End If
@@ -231,11 +234,13 @@ Public Module StatTransfer
         Return fields
     End Function
 
-    Private Sub WriteFields(ByVal env As Environment, ByVal fields As IEnumerable(Of String))
+    Private Sub WriteFields(ByVal env As Environment, ByVal fields As IList(Of String))
         Dim parts As New List(Of String)
+        ' A text line of one field has no tab and is read back split at blanks, so a blank or a quote in it is quoted.
+        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {}))
         For Each value As String In fields
             value = If(value, "")
-            If env.Kind = CsvFile AndAlso value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            If value.IndexOfAny(quotedChars) >= 0 Then
                 value = """" & value.Replace("""", """""") & """"
             End If
             parts.Add(value)
