@@ -10,6 +10,7 @@ Public Class AddRowsColsFrm
     Public Sub New(ByVal sheet As SpreadsheetFrm)
         _sheet = sheet
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.StartPosition = FormStartPosition.Manual
         Me.ClientSize = New Size(220, 110)
         Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 75)}
         Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(110, 75), .DialogResult = DialogResult.Cancel}

@@ -9,6 +9,7 @@ Public Class SpreadVarNameFrm
     Public Sub New(ByVal sheet As SpreadsheetFrm)
         _sheet = sheet
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.StartPosition = FormStartPosition.Manual
         Me.ClientSize = New Size(220, 80)
         Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 45)}
         Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(110, 45), .DialogResult = DialogResult.Cancel}
