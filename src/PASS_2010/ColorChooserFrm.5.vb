@@ -211,7 +211,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     ''' <summary>
     ''' Seeds the swatch counter used by OnChannelValueChanged.
     ''' </summary>
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load, SolidRadioButton.CheckedChanged
         _blueValue = 1
         _activeArea = 6
 

@@ -509,7 +509,7 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.okButton, "okButton", Me.TabPage2, 318, 1200, 100, 26)
         AddHandler Me.okButton.Click, AddressOf OnDefineColorClick
         PlaceControl(Me.Label4, "Label4", Me.TabPage2, 6, 1356, 170, 20)
-        PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 182, 1356, 170, 24)
+        PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 6, 1386, 540, 24)
         ' Channels run 0..255; the red/hue and wheel-hue boxes reach one step past each end, where the code wraps them.
         For Each box As NumericUpDown In {Me.RedSpinBox, Me.GreenSpinBox, Me.BlueSpinBox, Me.SpinBox3, Me.SpinBox2, Me.SpinBox1}
             box.Maximum = 255

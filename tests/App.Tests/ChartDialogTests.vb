@@ -105,6 +105,27 @@ Public Class ChartDialogTests
         Assert.Equal(start, plot.BorderBoxVert.OutColor)
     End Sub
 
+    ' The colour chooser (PlotHelpers.ChooseColor) opens with its channel boxes in hue, saturation
+    ' and luminosity; a click on its RGB option (SolidRadioButton) shows the colour's red, green and
+    ' blue there, so a blue raised by one hands back that colour, not one read from the HSL values.
+    <Fact>
+    Public Sub ColourChooserRgbOptionEditsRedGreenAndBlue()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-mode-test.ini")
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        ' Once it shows, the custom page is opened, RGB chosen, blue raised as typed (focused box), OK.
+        AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
+            Sub()
+                chooser.TabControl1.SelectedIndex = 1
+                chooser.SolidRadioButton.PerformClick()
+                chooser.BlueSpinBox.Focus()
+                chooser.BlueSpinBox.Value += 1
+                chooser.ConfirmButton.PerformClick()
+            End Sub))
+        Dim chosen As Drawing.Color = Drawing.Color.FromArgb(255, 0, 0)
+        PlotHelpers.ChooseColor(New Button, chosen, 0)
+        Assert.Equal(Drawing.Color.FromArgb(255, 0, 1).ToArgb, chosen.ToArgb)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
