@@ -202,32 +202,44 @@ Partial Module PanelLayout
     ''' <summary>
     ''' Refills one of a window's procedure lists: the favourites (IndexC) for Zero, the recent
     ''' procedures (IndexD) for One and the open panels (IndexE) for Two. Each list holds its count
-    ''' in slot 0; an item carries its record number as Tag, which WindowTagMenuClicked opens.
+    ''' in slot 0; an item carries its record number as Tag, which WindowTagMenuClicked opens. The
+    ''' window's drop-down button of that list gets the same items in the same order, as its
+    ''' ButtonClicked handlers (MenuCommands.*ListSelected) read them.
     ''' </summary>
     Sub SetPanelState(ByVal kind As Integer, ByRef oneForm As Object, ByVal flag As Boolean)
         Dim ids() As Integer
         Dim menu As ContextMenuStrip
+        Dim button As Controls.DropDownButtonOrange
         Dim i As Integer
         If oneForm Is Nothing Then Exit Sub
         Select Case kind
             Case ValueKind.Zero
                 ids = AppGlobals.IndexC
                 menu = oneForm.FavoritesList
+                button = oneForm.FavoritesButton
             Case ValueKind.One
                 ids = AppGlobals.IndexD
                 menu = oneForm.RecentList
+                button = oneForm.RecentButton
             Case Else
                 ids = AppGlobals.IndexE
                 menu = oneForm.CurrentsList
+                button = oneForm.CurrentButton
         End Select
         If menu Is Nothing Then Exit Sub
         menu.Items.Clear()
+        button.ButtonCount = 0
         If ids Is Nothing Then Exit Sub
         For i = 1 To Math.Min(ids(0), UBound(ids))
             Dim item As ToolStripItem = menu.Items.Add(AppGlobals.RegionRecords(ids(i)).Name)
             item.Tag = ids(i)
             AddHandler item.Click, AddressOf MenuCommands.WindowTagMenuClicked
+            button.ButtonCount = i
+            button.DDWT.B(i).Image = AppGlobals.RegionRecords(ids(i)).Image
         Next i
+        button.ButtonWidth = menu.Width
+        button.DDWT.ButtonHeightInc = 7
+        button.DDWT.ButtonTextString = String.Join("~", menu.Items.Cast(Of ToolStripItem).Select(Function(m) m.Text))
     End Sub
 
 End Module

@@ -76,7 +76,8 @@ Public Class OptionsTests
     End Sub
 
     ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
-    ' Favorites drop-down and its Favorites node (30), and in the dialog's list when it opens again.
+    ' Favorites list, its tool bar's Favorites drop-down and its Favorites node (30), and in the
+    ' dialog's list when it opens again.
     <Fact>
     Public Sub FavouriteAddedShowsInTheListsAndTheNode()
         Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
@@ -100,6 +101,8 @@ Public Class OptionsTests
 
             Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
             Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
+            Assert.Equal(1, main.FavoritesButton.ButtonCount)
+            Assert.Equal("Proc3", main.FavoritesButton.DDWT.ButtonTextString)
             ' A procedure button's tool tip is looked up in UnitList, which the program fills nowhere.
             If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             main.FillListBoxfromNode(30)
