@@ -536,9 +536,10 @@ Partial Public NotInheritable Class PassFrm
         For Each b As Control In New Control() {Me.CatAll, Me.CatRecent, Me.CatFavorites, Me.CustomizeFavorites}
             b.Width = 70
         Next
-        AddHandler Me.CatAll.Click, AddressOf OnSearchAllClick
+        ' Each shows its node: All the procedures (32, as ShowAllProcs), Recent 31, Favorites 30.
+        AddHandler Me.CatAll.Click, AddressOf OnSearchFavoritesClick
         AddHandler Me.CatRecent.Click, AddressOf OnSearchRecentClick
-        AddHandler Me.CatFavorites.Click, AddressOf OnSearchFavoritesClick
+        AddHandler Me.CatFavorites.Click, AddressOf OnSearchAllClick
         AddHandler Me.CustomizeFavorites.Click, AddressOf OnRefreshClick
         Me.PanelNC2.Name = "PanelNC2"
         Me.PanelNC2.Dock = DockStyle.Top

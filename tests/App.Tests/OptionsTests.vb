@@ -105,7 +105,8 @@ Public Class OptionsTests
             Assert.Equal("Proc3", main.FavoritesButton.DDWT.ButtonTextString)
             ' A procedure button's tool tip is looked up in UnitList, which the program fills nowhere.
             If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-            main.FillListBoxfromNode(30)
+            ' The search row's Favorites button shows the node (the window is not shown, so its click is raised).
+            GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.CatFavorites, {EventArgs.Empty})
             Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
 
             Using reader As New Windows.Forms.Timer With {.Interval = 300}
