@@ -412,14 +412,14 @@ Public NotInheritable Class OutputFileHandler
             ' recently opened files
             _RecentFilesMenuItem.DropDownItems.Add(recentFileItem)
 
-            ' Keys are 1-based, so entry 0 is stored as RecentFilePath1.
-            ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, "RecentFiles", "RecentFilePath" & CStr(fileCount + 1), _recentFiles(fileCount), False)
+            ' Keys are 1-based, so entry 0 is stored under key number 1.
+            ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(13354), StringTable5.GetResourceId(92433) & CStr(fileCount + 1), _recentFiles(fileCount), False)
 
         Next fileCount
 
         ' The count is written after the paths. Keys above it left from a longer earlier list are
         ' not removed here, so readers rely on the count.
-        ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, "RecentFiles", "RecentFilesCount", CStr(_recentFiles.Count), True)
+        ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(13354), StringTable5.GetResourceId(316559), CStr(_recentFiles.Count), True)
 
         ' Checked before the separator is added, so the count covers only file items.
         If _RecentFilesMenuItem.DropDownItems.Count > 0 Then

@@ -112,4 +112,27 @@ Public Class ReportTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    ' A report saved from the output window is in its recent files list at the next start
+    ' (LicenseChecker.LoadSettings reads the list that the window's file handler writes).
+    <Fact>
+    Public Sub SavedReportIsInTheRecentFilesAtTheNextStart()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        AppGlobals.SourceName = IO.Path.Combine(folder, "main.ini")
+        AppGlobals.TargetName = IO.Path.Combine(folder, "windows.ini")
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Text = "Power"
+        output._fileHandler.TextControl = output.textControl1
+        output._fileHandler.DocumentFileName = saved
+        output._fileHandler.FileSave()
+
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        LicenseChecker.LoadSettings()
+        Assert.Equal({saved}, AppGlobals.RecentFiles.Cast(Of String)().ToArray())
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
