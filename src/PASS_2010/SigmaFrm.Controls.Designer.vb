@@ -248,7 +248,7 @@ Partial Class SigmaFrm
         PlaceControl(Me.Label6, "Label6", Me.tabPage7, 6, 24, 170, 20)
         PlaceControl(Me.Label10, "Label10", Me.tabPage7, 182, 24, 170, 20)
         PlaceControl(Me.CaptionLabel, "CaptionLabel", Me.tabPage7, 358, 24, 170, 20)
-        PlaceControl(Me.AltOptionRadioButton, "AltOptionRadioButton", Me.tabPage7, 6, 50, 170, 22)
+        PlaceControl(Me.AltOptionRadioButton, "AltOptionRadioButton", Me.tabPage6, 358, 84, 170, 22)
         PlaceControl(Me.ExpiryLabel, "ExpiryLabel", Me.tabPage7, 182, 50, 170, 20)
         AddHandler Me.PrimaryRadio.CheckedChanged, AddressOf Combo1_CheckedChanged
         AddHandler Me.SecondaryRadio.CheckedChanged, AddressOf Combo1_CheckedChanged

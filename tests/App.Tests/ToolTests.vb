@@ -55,6 +55,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Intraclass correlation from MSB 10, MSW 2 and groups of 5: the section's second option solves
+    ' 4r + 3r^2 + 2r^3 + r^4 = 40/9 (r = 0.6367820132) where the first gives the ANOVA's 4/9; choosing
+    ' it clears the first, as the two options share one group.
+    <Fact>
+    Public Sub SdEstimatorsSecondIntraclassOptionRunsItsOwnMethod()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.PathTextBox.Text = "10"
+            f.ReferenceTextBox.Text = "2"
+            f.ValueTextBox.Text = "5"
+            f.AltOptionRadioButton.Checked = True
+            Assert.False(f.OptionRadioButton.Checked)
+            Assert.Equal(0.6367820132143127, CDbl(f.InputTextBox.Text), 6)
+        End Using
+    End Sub
+
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
     ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
     ' Passes (checked once), but its two 2000 x 2000 grids take the spreadsheet grid's replacement about ten
