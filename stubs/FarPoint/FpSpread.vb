@@ -34,6 +34,8 @@ Namespace FarPoint.Win.Spread
         Private _editor As GeneralEditor
         Private _editRow As Integer
         Private _editColumn As Integer
+        Private _rowReach As Integer
+        Private _columnReach As Integer
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
@@ -74,16 +76,23 @@ Namespace FarPoint.Win.Spread
             _sheet = sheet
             Dim row As Integer = sheet.ActiveRowIndex, column As Integer = sheet.ActiveColumnIndex
             sheet.View = Me
+            _rowReach = 0
+            _columnReach = 0
             SyncLayout()
             sheet.SetActiveCell(row, column)
         End Sub
 
-        ''' <summary>Brings the grid's columns, rows, sizes and colours in line with the sheet.</summary>
+        ''' <summary>
+        ''' Brings the grid's columns, rows, sizes and colours in line with the sheet. Of a large sheet the
+        ''' grid holds only the rows and columns it shows or was taken to (see Held).
+        ''' </summary>
         Friend Sub SyncLayout()
             If _sheet Is Nothing OrElse _syncing Then Return
             _syncing = True
             Try
-                Dim columnCount As Integer = _sheet.ColumnCount
+                Dim columnCount As Integer = ColumnsHeld(), rowCount As Integer = RowsHeld()
+                ' Each column taken out is taken out of every row: the rows go first, and come back below.
+                If Columns.Count > columnCount Then MyBase.RowCount = 0
                 While Columns.Count > columnCount
                     Columns.RemoveAt(Columns.Count - 1)
                 End While
@@ -99,7 +108,7 @@ Namespace FarPoint.Win.Spread
                     RowTemplate.Height = height
                     MyBase.RowCount = 0
                 End If
-                If MyBase.RowCount <> _sheet.RowCount Then MyBase.RowCount = _sheet.RowCount
+                If MyBase.RowCount <> rowCount Then MyBase.RowCount = rowCount
                 For i As Integer = 0 To columnCount - 1
                     Dim column As Column = _sheet.Columns.Find(i)
                     Dim width As Integer = Math.Max(2, CInt(If(column, _sheet.Columns.Default).Width))
@@ -115,6 +124,50 @@ Namespace FarPoint.Win.Spread
             Finally
                 _syncing = False
             End Try
+        End Sub
+
+        ''' <summary>
+        ''' How many of the sheet's rows (or columns) the grid holds: those it was taken to, and those up to two
+        ''' screens past the part scrolled over, and when that is more than it holds, at least twice as many,
+        ''' so that a large sheet is not laid out cell by cell at once. What it held it keeps, within the sheet.
+        ''' </summary>
+        Private Shared Function Held(ByVal shown As Integer, ByRef reach As Integer, ByVal holding As Integer, ByVal total As Integer) As Integer
+            If shown > holding Then shown = Math.Max(shown, 2 * holding)
+            reach = Math.Max(reach, shown)
+            Return Math.Min(total, reach)
+        End Function
+
+        Private Function RowsHeld() As Integer
+            Dim height As Integer = Math.Max(2, CInt(_sheet.Rows.Default.Height))
+            Return Held((VerticalScrollingOffset + 2 * ClientSize.Height) \ height + 1, _rowReach, MyBase.RowCount, _sheet.RowCount)
+        End Function
+
+        Private Function ColumnsHeld() As Integer
+            ' Mono's grid keeps the scrolled-over width, not the first column shown.
+            Dim shown As Integer = 0, room As Integer = HorizontalScrollingOffset + 2 * ClientSize.Width
+            While shown < _sheet.ColumnCount AndAlso room > 0
+                room -= Math.Max(2, CInt(If(_sheet.Columns.Find(shown), _sheet.Columns.Default).Width))
+                shown += 1
+            End While
+            Return Held(shown, _columnReach, Columns.Count, _sheet.ColumnCount)
+        End Function
+
+        ''' <summary>Makes the grid hold the rows and columns up to a cell.</summary>
+        Friend Sub Reach(ByVal row As Integer, ByVal column As Integer)
+            If row < MyBase.RowCount AndAlso column < Columns.Count Then Return
+            _rowReach = Math.Max(_rowReach, row + 1)
+            _columnReach = Math.Max(_columnReach, column + 1)
+            SyncLayout()
+        End Sub
+
+        ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds.</summary>
+        Private Sub HoldMore()
+            If _sheet IsNot Nothing AndAlso (RowsHeld() <> MyBase.RowCount OrElse ColumnsHeld() <> Columns.Count) Then SyncLayout()
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            HoldMore()
         End Sub
 
         ''' <summary>A width the user drags is kept in the sheet.</summary>
@@ -275,6 +328,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
             EndCellEdit(True)
             MyBase.OnScroll(e)
+            HoldMore()
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
@@ -408,12 +462,14 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>Scrolls so that the row is the top (or bottom) visible one.</summary>
         Public Sub ShowRow(ByVal viewport As Integer, ByVal row As Integer, ByVal position As VerticalPosition)
+            Reach(row, 0)
             If row < 0 OrElse row >= MyBase.RowCount Then Return
             If position = VerticalPosition.Bottom Then row = Math.Max(0, row - Math.Max(1, DisplayedRowCount(False)) + 1)
             FirstDisplayedScrollingRowIndex = row
         End Sub
 
         Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
+            Reach(0, column)
             If column < 0 OrElse column >= MyBase.ColumnCount Then Return
             If position = HorizontalPosition.Right Then column = Math.Max(0, column - Math.Max(1, DisplayedColumnCount(False)) + 1)
             FirstDisplayedScrollingColumnIndex = column

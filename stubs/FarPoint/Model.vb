@@ -95,6 +95,7 @@ Namespace FarPoint.Win.Spread.Model
             _stored.Add(New CellRange(row, column, rowCount, columnCount))
             Dim view As SpreadView = _sheet.View
             If view Is Nothing Then Return
+            view.Reach(row + rowCount - 1, column + columnCount - 1)
             view.ClearSelection()
             For r As Integer = Math.Max(row, 0) To Math.Min(row + rowCount, view.RowCount) - 1
                 For c As Integer = Math.Max(column, 0) To Math.Min(column + columnCount, view.ColumnCount) - 1

@@ -259,6 +259,7 @@ Namespace FarPoint.Win.Spread
             _activeRow = row
             _activeColumn = column
             If clearSelection Then _models.Selection.ClearSelection()
+            If View IsNot Nothing Then View.Reach(row, column)
             If View IsNot Nothing AndAlso row >= 0 AndAlso column >= 0 AndAlso row < View.RowCount AndAlso column < View.ColumnCount Then
                 View.CurrentCell = View(column, row)
                 View.CurrentCell.Selected = True
