@@ -57,9 +57,7 @@ Public Class ToolTests
 
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
     ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
-    ' Passes (checked once), but its two 2000 x 2000 grids take the spreadsheet grid's replacement about ten
-    ' minutes to lay out under Mono, so it is held out of the regular run.
-    <Fact(Skip:="Ten minutes under Mono: the spreadsheet grid's replacement lays out its 2000 x 2000 grids slowly")>
+    <Fact>
     Public Sub MeansTableGivesTheSdsOfRowsColumnsAndResiduals()
         ' The number formats are hidden texts the program sets at its start; a plain one stands in here.
         For i As Integer = 0 To 16
