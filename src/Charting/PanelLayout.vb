@@ -230,11 +230,11 @@ Partial Module PanelLayout
         menu.Items.Clear()
         button.ButtonCount = 0
         If ids Is Nothing Then Exit Sub
-        For i = 1 To Math.Min(ids(0), UBound(ids))
+        button.ButtonCount = Math.Min(ids(0), UBound(ids))
+        For i = 1 To button.ButtonCount
             Dim item As ToolStripItem = menu.Items.Add(AppGlobals.RegionRecords(ids(i)).Name)
             item.Tag = ids(i)
             AddHandler item.Click, AddressOf MenuCommands.WindowTagMenuClicked
-            button.ButtonCount = i
             button.DDWT.B(i).Image = AppGlobals.RegionRecords(ids(i)).Image
         Next i
         button.ButtonWidth = menu.Width
