@@ -13,6 +13,8 @@ Public Class OptionsTests
             AppGlobals.SourceName = settingsFile
             AppGlobals.TargetName = settingsFile
             StatTransferBridge.InitialColumnCapacity = 12
+            ' Another test's LoadSettings may have left the stand-in's default 1949, an index ComboBox1 doesn't hold.
+            AppGlobals.TimeStamp = 0
             Using options As New PASS_2010.OptionsFrm
                 Try
                     options.Show()
