@@ -151,7 +151,7 @@ Module SpecialFunctions
                 End Select
 
                 Do While InStr(mantissa, "0") = 1
-                    mantissa = Right(mantissa, Len(mantissa) - 3)
+                    mantissa = Right(mantissa, Len(mantissa) - 1)
                 Loop
 
                 Do While InStr(mantissa, ".") = 1
