@@ -119,7 +119,8 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' Draws one step of the scatter plot (a TotalFunctions value) for the points plot(1 To
-    ''' UBound), whose X and Y are in axis units and whose Group runs from 1 to PD.NumGroups:
+    ''' UBound), whose X and Y are data values (put in axis units by the top and left axes'
+    ''' scales here) and whose Group runs from 1 to PD.NumGroups:
     ''' the symbols, the lines joining each group's points in x order, the per-group least-squares
     ''' line with its residuals and confidence limits, the group mean lines, the polynomial,
     ''' LOWESS, running-median and spline curves, the data lines, bars and tick marks along the
@@ -132,7 +133,7 @@ Partial Module PlotHelpers
             Dim n As Integer = 0, xs(UBound(plot)) As Double, ys(UBound(plot)) As Double
             For k As Integer = 1 To UBound(plot)
                 If Math.Max(CInt(plot(k).Group), 1) = group Then
-                    n += 1 : xs(n) = CDbl(plot(k).X) : ys(n) = CDbl(plot(k).Y)
+                    n += 1 : xs(n) = AxisTextDrawing.ConvertToScaledValue(plot(k).X, sp.AxisTop.Scale, sp.AxisTop.LogBaseId) : ys(n) = AxisTextDrawing.ConvertToScaledValue(plot(k).Y, sp.AxisLeft.Scale, sp.AxisLeft.LogBaseId)
                 End If
             Next
             If n = 0 Then Continue For
@@ -272,8 +273,8 @@ Partial Module PlotHelpers
         Dim counts(cols, rows) As Integer
         Dim cellWidth As Double = (sp.Meta.AxisRight - sp.Meta.AxisLeft) / cols, cellHeight As Double = (sp.Meta.AxisBottom - sp.Meta.AxisTop) / rows
         For k As Integer = 1 To UBound(plot)
-            Dim col As Integer = CInt(Math.Floor((CDbl(plot(k).X) * sp.Meta.SlopeX + sp.Meta.InterceptX - sp.Meta.AxisLeft) / cellWidth))
-            Dim row As Integer = CInt(Math.Floor((CDbl(plot(k).Y) * sp.Meta.SlopeY + sp.Meta.InterceptY - sp.Meta.AxisTop) / cellHeight))
+            Dim col As Integer = CInt(Math.Floor((AxisTextDrawing.ConvertToScaledValue(plot(k).X, sp.AxisTop.Scale, sp.AxisTop.LogBaseId) * sp.Meta.SlopeX + sp.Meta.InterceptX - sp.Meta.AxisLeft) / cellWidth))
+            Dim row As Integer = CInt(Math.Floor((AxisTextDrawing.ConvertToScaledValue(plot(k).Y, sp.AxisLeft.Scale, sp.AxisLeft.LogBaseId) * sp.Meta.SlopeY + sp.Meta.InterceptY - sp.Meta.AxisTop) / cellHeight))
             counts(Math.Min(Math.Max(col, 0), cols - 1), Math.Min(Math.Max(row, 0), rows - 1)) += 1
         Next
         Dim petal As Double = 0.4 * Math.Min(cellWidth, cellHeight)
