@@ -30,9 +30,8 @@ Module PlotHelpers2
 
         'CHECK NICENESS OF LINEAR SCALE VALUES
         For sCounter = 1 To count
-            ' A value counts as whole when its magnitude equals its CInt rounding. CInt raises
-            ' OverflowException for magnitudes above Integer.MaxValue.
-            If Math.Abs(values(sCounter)) <> CInt(Math.Abs(values(sCounter))) Then
+            ' A value counts as whole when its magnitude equals its rounding.
+            If Math.Abs(values(sCounter)) <> Math.Round(Math.Abs(values(sCounter))) Then
                 Nice = False
                 Exit For
             End If
