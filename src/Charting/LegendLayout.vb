@@ -2514,9 +2514,10 @@ Namespace Charting
         ''' </summary>
         Public Sub ApplyColumnLayout(ByVal addColumns As Integer, ByRef legend As Charting2.LegendType, ByRef temp As Charting2.LegendTempType)
 
-            ' The column count is NumColumns + addColumns, capped at NumEntries. With no entries
-            ' it is 0, and the legend is sized from the title block alone.
-            temp.NumColumns = SpecialFunctions.Minimum(legend.NumColumns + addColumns, legend.NumEntries)
+            ' The column count is NumColumns (at least one; 0 leaves the count to the fit) plus
+            ' addColumns, capped at NumEntries. With no entries it is 0, and the legend is sized
+            ' from the title block alone.
+            temp.NumColumns = SpecialFunctions.Minimum(SpecialFunctions.Maximum(legend.NumColumns, 1) + addColumns, legend.NumEntries)
             temp.NumSections = 0
             ReDim temp.SectionCount(legend.NumSections + 1)
             For sectionIndex As Integer = 0 To legend.NumSections
