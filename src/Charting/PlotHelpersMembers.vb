@@ -36,8 +36,10 @@ Partial Module PlotHelpers
     ''' <summary>
     ''' Draws one part of an axis (AxisTextDrawing.FT: 4/7 the line, 6/9 the major and minor tick
     ''' marks, 2/3 the major and minor grid lines). Part -1 draws nothing: it records from meta
-    ''' where the axis lies, Begin to EndPt along it and Level1 across, and Level2, where its
-    ''' reference labels go (PlotLayoutHelpers.DrawAxisLabels), past the outside tick marks.
+    ''' where the axis lies, Begin to EndPt along it and Level1 across (at its crossing value of
+    ''' the other axis, now that meta's slopes are set; the layout ran before them), and Level2,
+    ''' where its reference labels go (PlotLayoutHelpers.DrawAxisLabels), past the outside tick
+    ''' marks.
     ''' </summary>
     Public Sub DrawAxisPart(ByVal part As Integer, ByRef axis As ChartStructures.AxisParmsType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
         Dim horizontal As Boolean = axis.WhichAxis = CodeTables.Axis.TOP Or axis.WhichAxis = CodeTables.Axis.BOTTOM
@@ -45,10 +47,10 @@ Partial Module PlotHelpers
         Select Case part
             Case -1
                 Select Case axis.WhichAxis
-                    Case CodeTables.Axis.TOP : axis.Level1 = meta.AxisExactTop
-                    Case CodeTables.Axis.BOTTOM : axis.Level1 = meta.AxisExactBottom
-                    Case CodeTables.Axis.LEFT : axis.Level1 = meta.AxisExactLeft
-                    Case CodeTables.Axis.RIGHT : axis.Level1 = meta.AxisExactRight
+                    Case CodeTables.Axis.TOP : axis.Level1 = PlotLayoutHelpers.ComputeExactAxisPosition(axis.CrossesAxis, CInt(axis.ScaleOpposite), CInt(axis.LogBaseIdOpposite), meta.AxisLineTop, meta.AxisLineBottom, meta.InterceptY, meta.SlopeY)
+                    Case CodeTables.Axis.BOTTOM : axis.Level1 = PlotLayoutHelpers.ComputeExactAxisPosition(axis.CrossesAxis, CInt(axis.ScaleOpposite), CInt(axis.LogBaseIdOpposite), meta.AxisLineBottom, meta.AxisLineTop, meta.InterceptY, meta.SlopeY)
+                    Case CodeTables.Axis.LEFT : axis.Level1 = PlotLayoutHelpers.ComputeExactAxisPosition(axis.CrossesAxis, CInt(axis.ScaleOpposite), CInt(axis.LogBaseIdOpposite), meta.AxisLineLeft, meta.AxisLineRight, meta.InterceptX, meta.SlopeX)
+                    Case CodeTables.Axis.RIGHT : axis.Level1 = PlotLayoutHelpers.ComputeExactAxisPosition(axis.CrossesAxis, CInt(axis.ScaleOpposite), CInt(axis.LogBaseIdOpposite), meta.AxisLineRight, meta.AxisLineLeft, meta.InterceptX, meta.SlopeX)
                 End Select
                 If horizontal Then
                     axis.Begin = meta.AxisLineLeft : axis.EndPt = meta.AxisLineRight
