@@ -153,9 +153,9 @@ Partial Module PlotParameterReader
 			index = index + 1
 			target.Style.Pattern.PatternChoice = RenderHelpers.ParseDoubleOrZero(parts(index))
 			
-			' A custom pattern has eight space lengths followed by eight dash lengths, sixteen
-			' fields in all.
-			If target.Style.Pattern.PatternChoice = 0 Then
+			' A pattern other than 0 carries eight space lengths followed by eight dash lengths,
+			' sixteen fields in all, as DescribeLineFormat writes them.
+			If target.Style.Pattern.PatternChoice <> 0 Then
 				
 				index = index + 1
 				target.Style.Pattern.Space1 = RenderHelpers.ParseDoubleOrZero(parts(index))
