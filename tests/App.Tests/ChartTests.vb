@@ -59,4 +59,67 @@ Public Class ChartTests
         Assert.Equal(Color.White.ToArgb, fill.SolidColor.ToArgb)
     End Sub
 
+    ' On log axes the points are drawn at their logarithms, the units the axes are scaled in.
+    <Fact>
+    Public Sub PointsOnALogAxisAreDrawnAtTheirLogarithms()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 1
+        sp.AxisTop.Scale = 2 : sp.AxisTop.LogBaseId = 8
+        sp.AxisLeft.Scale = 2 : sp.AxisLeft.LogBaseId = 8
+        PlotLayoutHelpers.ComputeLinearFit(0, 2, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 2, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "10" : points(1).Y = "10" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Poly_Data_Point, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
+    ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
+    <Fact>
+    Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
+        Assert.Equal(-0.25, SpecialFunctions.AddExact(-0.4, 0.15), 10)
+        Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
+    End Sub
+
+    ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
+    <Fact>
+    Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
+        Dim legend As Charting2.LegendType, temp As Charting2.LegendTempType
+        legend.NumEntries = 2 : legend.SectionCount = {2}
+        ReDim legend.Entry(2)
+        legend.Entry(1).Height = 20 : legend.Entry(2).Height = 20
+        LegendLayout.ApplyColumnLayout(0, legend, temp)
+        Assert.Equal(20.0, legend.Entry(2).Vert)
+        Assert.Equal(40, legend.Height)
+    End Sub
+
+    ' An axis typed to cross at a value of the other axis is placed at that value.
+    <Fact>
+    Public Sub AnAxisCrossesAtItsValueOfTheOtherAxis()
+        Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.CrossesAxis = "15" : axis.ScaleOpposite = 1
+        meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
+        PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
+        PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
+        Assert.Equal(460, axis.Level1)
+    End Sub
+
+    ' A line format record is read in DescribeLineFormat's order: a pattern other than 0 carries
+    ' sixteen lengths, and the fill comes after them.
+    <Fact>
+    Public Sub LineFormatRecordIsReadInItsFieldOrder()
+        Dim line As Charting2.LineFormatStructure
+        PlotParameterReader.ParseLineFormat("0Line,0Line,0Line,0Line,0Line,20Line,3Line,0Line,0Line,2" & String.Concat(Enumerable.Repeat("Line,2", 16)) &
+                                            "Line,1<Fill>1<Fill>0<Fill>0<Fill>50<Fill>50<Fill>-16776961<Fill>", line)
+        Assert.Equal(2, line.Style.Pattern.PatternChoice)
+        Assert.Equal(3, line.Style.Width)
+        Assert.Equal(Color.Blue.ToArgb, line.Fill.SolidColor.ToArgb)
+    End Sub
+
 End Class
