@@ -122,4 +122,23 @@ Public Class ChartTests
         Assert.Equal(Color.Blue.ToArgb, line.Fill.SolidColor.ToArgb)
     End Sub
 
+    ' A reference line on a log axis is drawn at its value's logarithm, across the whole box.
+    <Fact>
+    Public Sub ReferenceLinesOnALogAxisSpanTheBox()
+        Dim meta As Charting2.MetaType, axis As Charting2.AxisParmsType, symbols As Charting2.SymbolGroupsStructure
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 2, 10, 110, meta.InterceptX, meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 2, 110, 10, meta.InterceptY, meta.SlopeY)
+        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 2
+        Dim lines(1) As Charting2.ExtraLineStructure, ends(1) As Charting2.LineAddEndsType
+        lines(1).Active = 1 : lines(1).LineDirection = 5 : lines(1).Value = 10
+        ReDim lines(1).Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 2, Color.Black, lines(1).Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawExtraLines(5, meta, 1, lines, ends, axis, axis, symbols, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
 End Class
