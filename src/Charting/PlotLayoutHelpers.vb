@@ -142,17 +142,18 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
-    ''' Outlines a bar on three sides, leaving open the side it stands on: openSide 0 bottom,
-    ''' 1 top, 2 right, 3 left (ChartRenderer.GetFrameSide gives it).
+    ''' Outlines a bar on three sides, leaving open the side it stands on: openSide 0 right,
+    ''' 1 left (bars along a vertical axis), 2 bottom, 3 top (bars along a horizontal axis), as
+    ''' ChartRenderer.GetFrameSide gives it.
     ''' </summary>
     Public Sub DrawSymbolShape(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal openSide As Integer, ByRef gr As Graphics)
         Dim area As RectangleF = ToRectangle(left, right, top, bottom)
         Dim x1 As Single = area.Left, x2 As Single = area.Right, y1 As Single = area.Top, y2 As Single = area.Bottom
         Using linePen As Pen = CreateOutlinePen(transparency, lines, area)
-            If openSide <> 1 Then gr.DrawLine(linePen, x1, y1, x2, y1)
-            If openSide <> 0 Then gr.DrawLine(linePen, x1, y2, x2, y2)
-            If openSide <> 3 Then gr.DrawLine(linePen, x1, y1, x1, y2)
-            If openSide <> 2 Then gr.DrawLine(linePen, x2, y1, x2, y2)
+            If openSide <> 3 Then gr.DrawLine(linePen, x1, y1, x2, y1)
+            If openSide <> 2 Then gr.DrawLine(linePen, x1, y2, x2, y2)
+            If openSide <> 1 Then gr.DrawLine(linePen, x1, y1, x1, y2)
+            If openSide <> 0 Then gr.DrawLine(linePen, x2, y1, x2, y2)
         End Using
     End Sub
 
