@@ -141,4 +141,20 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A histogram bar standing on the horizontal axis (GetFrameSide 2) is outlined on every side
+    ' but its base.
+    <Fact>
+    Public Sub HistogramBarsAreOpenOnlyOnTheirBase()
+        Dim lines As Charting2.LineGroupsStructure
+        ReDim lines.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, lines.Group(0))
+        Using bmp As New Bitmap(60, 60), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotLayoutHelpers.DrawSymbolShape(0, lines, 10, 50, 10, 50, ChartRenderer.GetFrameSide(1, 0, 1), g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(50, 30).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(30, 10).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(30, 50).ToArgb)
+        End Using
+    End Sub
+
 End Class
