@@ -1,11 +1,12 @@
 Namespace Charting
 Partial Module HistogramLayout
     ''' <summary>
-    ''' Draws each group's density trace (ComputeDensityTrace, in bar units) over the bars.
+    ''' Draws each group's density trace (ComputeDensityTrace, in bar units) over the bars: the
+    ''' rows it fills, 1 to NumGroups (0 when there are no groups), whatever the bars pool.
     ''' </summary>
     Public Sub DrawDensityTrace(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByVal trace As Charting2.DensityTraceType, ByRef gr As Graphics)
         If trace.TraceDone = 0 Then Exit Sub
-        For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
+        For group As Integer = If(histo.NumGroups = 0, 0, 1) To histo.NumGroups
             Dim xs(trace.NumDensities) As Double, ys(trace.NumDensities) As Double
             For pt As Integer = 1 To trace.NumDensities
                 xs(pt) = trace.XY(group, pt).Values : ys(pt) = trace.XY(group, pt).Partner
