@@ -157,4 +157,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' The density trace over pooled bars is drawn from the rows ComputeDensityTrace fills.
+    <Fact>
+    Public Sub DensityTraceOverPooledBarsIsDrawn()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, trace As Charting2.DensityTraceType
+        Dim curve As HistogramLayout.LineFillType
+        histo.NumGroups = 1 : histo.NumGroupsActive = 0
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 10
+        trace.TraceDone = 1 : trace.NumDensities = 2
+        ReDim trace.XY(1, 2)
+        trace.XY(1, 1).Values = 0 : trace.XY(1, 1).Partner = 5
+        trace.XY(1, 2).Values = 10 : trace.XY(1, 2).Partner = 5
+        curve.ActiveLine = 1
+        ReDim curve.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 2, Color.Black, curve.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawDensityTrace(curve, histo, meta, trace, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
 End Class
