@@ -33,6 +33,25 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names,
+    ' 49 reads a cell of a column given by number back into a variable.
+    <Fact>
+    Public Sub SheetStepsWriteAndReadTheDataSpreadsheet()
+        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Try
+            StatTransferBridge.InitialRowCapacity = 20
+            StatTransferBridge.InitialColumnCapacity = 5
+            Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
+            StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
+            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"})
+            MacroRunner.PlayMacro(macroFile)
+            Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
+            Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
+        Finally
+            File.Delete(macroFile)
+        End Try
+    End Sub
+
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
     ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
     <Fact>
