@@ -99,9 +99,10 @@ Friend NotInheritable Class SpreadsheetExporter
             With _spreadsheet._sheetData
                 ' Columns past the last filled one are still exported if they were renamed. For
                 ' example, with data in columns 1 to 3 and column 5 renamed, five columns are
-                ' exported and column 4 is empty.
+                ' exported and column 4 is empty. Columns added at the end are named "R" plus their
+                ' number (InsertColumns), which is no rename either.
                 For NameIndex As Integer = CellCount3 + 1 To .LastIndex
-                    If .ColumnNames(NameIndex) <> "Variable " & NameIndex Then
+                    If .ColumnNames(NameIndex) <> "Variable " & NameIndex And .ColumnNames(NameIndex) <> "R" & NameIndex Then
                         CellCount3 = NameIndex
                     End If
                 Next

@@ -400,8 +400,9 @@ Partial Public Class SpreadsheetFrm
             .SheetIndex = Me.FpSpread1_Sheet1.NonEmptyColumnCount
             For col = .SheetIndex + 1 To .LastIndex
                 ' A name other than the default "Variable " plus its number, such as "Variable 7"
-                ' for column 7, counts as a rename, so the column is kept even when empty.
-                If .ColumnNames(col) <> "Variable " & CStr(col) Then
+                ' for column 7, or "R7" that a column added at the end gets, counts as a rename, so
+                ' the column is kept even when empty.
+                If .ColumnNames(col) <> "Variable " & CStr(col) And .ColumnNames(col) <> "R" & CStr(col) Then
                     .SheetIndex = col
                 End If
             Next

@@ -74,6 +74,25 @@ Public Class SpreadsheetTests
         End Try
     End Sub
 
+    ' A file wider than the sheet grows it by a block of columns under default names; exported again, the file
+    ' keeps its own columns and gains none of those empty ones.
+    <Fact>
+    Public Sub WideFileExportsItsOwnColumnsOnly()
+        Dim source As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & ".csv")
+        Dim target As String = Path.ChangeExtension(source, ".txt")
+        Try
+            File.WriteAllLines(source, {"a,b,c,d,e,f,g", "1,2,3,4,5,6,7"})
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+                Assert.False(RunFileStep(New SpreadsheetImporter(sheet), "ImportFile", source))
+                Assert.False(RunFileStep(New SpreadsheetExporter(sheet), "ExportFile", target))
+            End Using
+            Assert.Equal("a" & vbTab & "b" & vbTab & "c" & vbTab & "d" & vbTab & "e" & vbTab & "f" & vbTab & "g", File.ReadAllLines(target)(0).TrimStart(ChrW(&HFEFF)))
+        Finally
+            File.Delete(source)
+            File.Delete(target)
+        End Try
+    End Sub
+
     ' A procedure's variable field may name a column in any letter case (VarSelFrm writes the names).
     <Fact>
     Public Sub ColumnNamedInAnyCaseIsFound()
