@@ -117,7 +117,7 @@ Friend NotInheritable Class SpreadsheetExporter
             Else
                 ExportDataType = SpreadDefaults.SpecialCode.Seven
                 ' The 255-column limit applies only to text output, not CSV.
-                If CellCount3 > 255 Then MsgBox("Exports only supports up 255 variables", MsgBoxStyle.OkOnly, Nothing) : Exit Sub
+                If CellCount3 > 255 Then MsgBox("Exports only supports up 255 variables", MsgBoxStyle.OkOnly, Nothing) : ExportFailed = True : Exit Sub
             End If
 
             ' Find the type and size of each variable.
