@@ -84,8 +84,13 @@ Namespace FarPoint.Win.Spread.CellType
         End Function
     End Class
 
-    ''' <summary>The text box in which a cell is edited.</summary>
+    ''' <summary>The text box in which a cell is edited; the menu the program sets as its ContextMenuStrip is the one it opens.</summary>
     Public Class GeneralEditor
         Inherits TextBox
+
+        Public Sub New()
+            ' Mono's text box brings its own menu, which would open instead of the program's.
+            ContextMenu = Nothing
+        End Sub
     End Class
 End Namespace
