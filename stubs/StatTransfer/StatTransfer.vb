@@ -1,8 +1,9 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
-' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a line
-' without tabs is split at blanks, and a field in quotes may hold blanks). The first line holds the
-' variable names; each further line is one record. Other file kinds are refused.
+' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
+' quotes is read without them; a line without tabs is split at blanks, and a field in quotes may hold
+' blanks). The first line holds the variable names; each further line is one record. Other file kinds
+' are refused.
 Imports System.IO
 Imports System.Text
 
@@ -191,7 +192,10 @@ Public Module StatTransfer
         Dim fields As New List(Of String)
         If env.Kind = DelimitedTextFile Then
             If line.Contains(vbTab) Then
-                fields.AddRange(line.Split(ControlChars.Tab))
+                For Each part As String In line.Split(ControlChars.Tab)
+                    If part.Length > 1 AndAlso part.StartsWith("""") AndAlso part.EndsWith("""") Then part = part.Substring(1, part.Length - 2).Replace("""""", """")
+                    fields.Add(part)
+                Next
             Else
                 ' A field in quotes may hold blanks; a doubled quote inside stands for one.
                 For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, """((?:[^""]|"""")*)""|[^ ]+")
@@ -236,8 +240,9 @@ Public Module StatTransfer
 
     Private Sub WriteFields(ByVal env As Environment, ByVal fields As IList(Of String))
         Dim parts As New List(Of String)
-        ' A text line of one field has no tab and is read back split at blanks, so a blank or a quote in it is quoted.
-        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {}))
+        ' A text line of one field has no tab and is read back split at blanks, so a blank or a quote in it is quoted;
+        ' in a line of tabs, a quote is.
+        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {""""c}))
         For Each value As String In fields
             value = If(value, "")
             If value.IndexOfAny(quotedChars) >= 0 Then
