@@ -41,7 +41,7 @@ Namespace FarPoint.Win.Spread.UndoRedo
         End Function
     End Class
 
-    ''' <summary>Pastes the clipboard's text at the active cell.</summary>
+    ''' <summary>Pastes the clipboard's text at the active cell, or fills the selection with it (ClipboardPasteToFill).</summary>
     Public Class ClipboardPasteUndoAction
         Inherits UndoAction
         Private _sheet As SheetView
@@ -57,6 +57,19 @@ Namespace FarPoint.Win.Spread.UndoRedo
             _range = New CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex,
                                    Math.Min(values.GetLength(0), _sheet.RowCount - _sheet.ActiveRowIndex),
                                    Math.Min(values.GetLength(1), _sheet.ColumnCount - _sheet.ActiveColumnIndex))
+            ' With ClipboardPasteToFill, a selection that is a multiple of the copied block in size is filled with it.
+            Dim target As CellRange = _sheet.CopyRange()
+            If TryCast(view, FpSpread)?.ClipboardPasteToFill AndAlso target.RowCount Mod values.GetLength(0) = 0 AndAlso target.ColumnCount Mod values.GetLength(1) = 0 AndAlso
+                    target.RowCount * target.ColumnCount > values.Length AndAlso target.Row + target.RowCount <= _sheet.RowCount AndAlso target.Column + target.ColumnCount <= _sheet.ColumnCount Then
+                _range = target
+                If Not SaveUndoState() Then Return False
+                For r As Integer = 0 To target.RowCount - 1
+                    For c As Integer = 0 To target.ColumnCount - 1
+                        _sheet.SetValue(target.Row + r, target.Column + c, values(r Mod values.GetLength(0), c Mod values.GetLength(1)))
+                    Next
+                Next
+                Return True
+            End If
             If Not SaveUndoState() Then Return False
             Dim data As New DataObject
             data.SetData(DataFormats.UnicodeText, Clipboard.GetText())
