@@ -320,9 +320,17 @@ Namespace FarPoint.Win.Spread
             e.Handled = True
         End Sub
 
+        ''' <summary>A shift click extends the selection from the active cell, which stays the active one.</summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             EndCellEdit(True)
+            Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
+            If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
+            Dim selected As New List(Of DataGridViewCell)(SelectedCells.Cast(Of DataGridViewCell)())
+            CurrentCell = anchor
+            For Each cell In selected
+                cell.Selected = True
+            Next
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
