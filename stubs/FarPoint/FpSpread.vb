@@ -414,8 +414,24 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) OrElse ProcessEditKey(keyData) Then Return True
+            If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) OrElse ProcessEditKey(keyData) OrElse ExtendByKey(keyData) Then Return True
             Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        ''' <summary>Shift and an arrow move the far corner of the selection by one cell; the active cell stays.</summary>
+        Private Function ExtendByKey(ByVal keyData As Keys) As Boolean
+            Dim rows As Integer = If(keyData = (Keys.Shift Or Keys.Down), 1, If(keyData = (Keys.Shift Or Keys.Up), -1, 0))
+            Dim columns As Integer = If(keyData = (Keys.Shift Or Keys.Right), 1, If(keyData = (Keys.Shift Or Keys.Left), -1, 0))
+            If _sheet Is Nothing OrElse EditMode OrElse (rows = 0 AndAlso columns = 0) Then Return False
+            Dim range As Model.CellRange = If(_sheet.GetSelection(0), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
+            Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1) + rows
+            Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1) + columns
+            row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
+            column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
+            _sheet.Models.Selection.ExtendSelection(row, column)
+            If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
+            If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
+            Return True
         End Function
 
         Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
