@@ -4,7 +4,7 @@ Partial Module HistogramLayout
     ''' <summary>
     ''' Draws each bin of each group as a box scaled from the meta axis limits into the plot area.
     ''' InteriorLines 0 draws overlapping bars plus one stepped outline per group; InteriorLines 1
-    ''' stacks the groups within each bin.
+    ''' outlines each bin's bar, the groups stacked within each bin for types 1 and 2.
     ''' </summary>
     Public Sub DrawHistogram(ByVal histoParms As HistoParmsType, ByVal meta As Charting2.MetaType, ByVal values() As Double, ByVal groupIds() As Integer, ByVal rowIds() As Integer, ByVal symbols As Charting2.SymbolGroupsStructure, ByRef gr As Graphics)
 

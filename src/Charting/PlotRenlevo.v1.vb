@@ -334,6 +334,8 @@ Partial Module HistogramLayout
             Case 0
                 For iBin = 1 To h.NumBins
                     For GroupID = FirstGroup To h.NumGroupsActive
+                        ' Each overlaid bar spans GroupCumBefore (0) to GroupCum in the interior-lines drawing.
+                        h.Bins(GroupID, iBin).GroupCum = h.Bins(GroupID, iBin).Count
                         If (h.MaxCount < h.Bins(GroupID, iBin).Count) Then
                             h.MaxCount = h.Bins(GroupID, iBin).Count
                             h.MaxCountX = h.Bins(GroupID, iBin).Midpoint

@@ -179,4 +179,22 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' An overlaid histogram (type 0) drawn with interior lines shows each group's bars standing
+    ' on the axis.
+    <Fact>
+    Public Sub OverlaidHistogramWithInteriorLinesIsDrawn()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.InteriorLines = 1 : histo.Faces = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 85).ToArgb)
+        End Using
+    End Sub
+
 End Class
