@@ -39,5 +39,31 @@ Partial Module AxisTextDrawing
     Public Function IsWithinBounds(ByVal value As Double, ByVal bound1 As Double, ByVal bound2 As Double) As Boolean
         Return value >= Math.Min(bound1, bound2) And value <= Math.Max(bound1, bound2)
     End Function
+
+    ''' <summary>
+    ''' Draws a title or axis label of the left (side 0) or right (side 1) of a chart in the band
+    ''' the layout keeps for it from x rightward, one text height wide (LayoutTextLine): turned to
+    ''' read upward (Rotation 0, the left titles' default) or downward (2, the right titles'),
+    ''' placed between top and bottom by HortAlign. Rotation 3 keeps an axis label flat, from x
+    ''' at the VertPosition the layout sets for it.
+    ''' </summary>
+    Public Sub DrawTextLine(ByVal line As ChartStructures.TextLineStructure, ByVal x As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal side As Integer, ByRef gr As Drawing.Graphics)
+        Dim width, height As Single
+        If line.Rotation = 3 Then
+            line.HortAlign = 0 : line.VertAlign = 0
+            DrawTextLine(gr, line, x, line.VertPosition, x, line.VertPosition, 0, 0)
+            Exit Sub
+        End If
+        PlotLayoutHelpers.MeasureTextLine(line, width, height, gr)
+        Dim state As Drawing.Drawing2D.GraphicsState = gr.Save()
+        If line.Rotation = 2 Then
+            gr.TranslateTransform(x + height, Math.Min(top, bottom)) : gr.RotateTransform(90)
+        Else
+            gr.TranslateTransform(x, Math.Max(top, bottom)) : gr.RotateTransform(-90)
+        End If
+        ' Turned, the text runs along the band from 0 and its glyphs stand from 0 across it.
+        DrawTextLine(gr, line, CInt(Math.Abs(bottom - top) * line.HortAlign / 2), CInt(height * line.VertAlign / 2), 0, 0, 0, 0)
+        gr.Restore(state)
+    End Sub
 End Module
 End Namespace

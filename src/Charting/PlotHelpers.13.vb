@@ -111,7 +111,7 @@ Partial Module PlotHelpers
             If InStr(C.Text, StringTable5.GetResourceId(321902)) > 0 Then C.Text = FormattingHelpers.ReplaceAll(C.Text, StringTable5.GetResourceId(321902), AppGlobals.TitleText)
             If InStr(C.Text, StringTable5.GetResourceId(321909)) > 0 Then C.Text = FormattingHelpers.ReplaceAll(C.Text, StringTable5.GetResourceId(321909), AppGlobals.TitleText)
 
-            AxisTextDrawing.DrawTextLine(G, C, X, Y, X + W, Y + H, 0, 0)
+            AxisTextDrawing.DrawTextLine(C, X, Y, W, H, G)
         End If 'Len(C.Text)
     End Sub
 

@@ -197,4 +197,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A left title is drawn turned to read upward in its band beside the axis box, centred
+    ' between the axis top and bottom.
+    <Fact>
+    Public Sub LeftTitleIsTurnedAlongTheAxis()
+        Dim title As Charting2.TextLineStructure = PlotHelpers.CreateTextLine(1, "Left title", 11, Color.Black, "Arial", 0, 0, 0, 0, 1, 1, 0, 0, 0)
+        Using bmp As New Bitmap(60, 200), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawTextLine(10, 0, 200, 0, title, g)
+            Dim inkMiddle, inkTop As Boolean
+            For x As Integer = 0 To 59
+                For y As Integer = 0 To 199
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then
+                        If y < 40 Then inkTop = True
+                        If y > 80 And y < 120 And x >= 10 Then inkMiddle = True
+                    End If
+                Next
+            Next
+            Assert.True(inkMiddle)
+            Assert.False(inkTop)
+        End Using
+    End Sub
+
 End Class
