@@ -3,7 +3,7 @@ Partial Friend Module ChartRenderer
     ''' <summary>
     ''' Border density trace: one trace per group (one for all data without groups) of the
     ''' values X (in the order SortNum, groups GroupId), between Bound1 and Bound2 along the axis,
-    ''' in a band Width wide beside the axis box, MarginInside away from its axis line: left of it
+    ''' in the band Width wide from LeftOrTop that the layout gives it: left of the axis box
     ''' (Position 0) or right (1) for a vertical trace (VertHort 0), above (0) or below (1) for a
     ''' horizontal one. Traces rise from the band side nearest the plot (Faces 0) or farthest (1).
     ''' </summary>
@@ -17,11 +17,7 @@ Partial Friend Module ChartRenderer
         If trace.TraceDone = 0 Then Exit Sub
 
         Dim vertical As Boolean = BorderDT.VertHort = 0, inner, outer As Integer
-        If vertical Then
-            inner = If(BorderDT.Position = 0, Meta.AxisLineLeft - BorderDT.MarginInside, Meta.AxisLineRight + BorderDT.MarginInside)
-        Else
-            inner = If(BorderDT.Position = 0, Meta.AxisLineTop - BorderDT.MarginInside, Meta.AxisLineBottom + BorderDT.MarginInside)
-        End If
+        inner = CInt(If(BorderDT.Position = 0, BorderDT.LeftOrTop + BorderDT.Width, BorderDT.LeftOrTop))
         outer = If(BorderDT.Position = 0, inner - BorderDT.Width, inner + BorderDT.Width)
         Dim baseLine As Integer = If(BorderDT.Faces = 0, inner, outer), rise As Integer = If(BorderDT.Faces = 0, outer - inner, inner - outer)
         If BorderDT.ShowPlotFill <> 0 Then

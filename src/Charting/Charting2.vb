@@ -229,6 +229,7 @@ Public Module Charting2
         Dim XMax As Double
         Dim Bound1 As Double
         Dim Bound2 As Double
+        Dim LeftOrTop As Double
     End Structure
 
     <Serializable()> Public Structure BorderDotPlotType

@@ -80,22 +80,80 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
-    ''' Lays out a scatter plot with the histogram layout, which places the titles, axes, legend
-    ''' and horizontal border plots the two share.
+    ''' Lays out a scatter plot with the histogram layout, which places the titles, axes and
+    ''' legend the two share. The border plots of each side (BorderOrderHort above and below,
+    ''' BorderOrderVert left and right) take a band between the axis labels and the legend and
+    ''' titles of that side, as the histogram's own border plots do.
     ''' </summary>
     Public Sub LayoutPlotArea(ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Graphics)
+        ' The room of each side's border plots: top, bottom, left, right.
+        Dim band(3) As Integer
+        For side As Integer = 0 To 1
+            LayoutBorderPlots(band(side), sp.BorderOrderHort, side, sp.PD.NumGroups, sp.BorderDotHort, sp.BorderDTraceHort, sp.BorderHistoHort, sp.BorderBoxHort)
+            LayoutBorderPlots(band(2 + side), sp.BorderOrderVert, side, sp.PD.NumGroups, sp.BorderDotVert, sp.BorderDTraceVert, sp.BorderHistoVert, sp.BorderBoxVert)
+        Next
         Dim layout As HistogramLayout.HistogramType
         layout.AxisTop = sp.AxisTop : layout.AxisBottom = sp.AxisBottom
         layout.AxisLeft = sp.AxisLeft : layout.AxisRight = sp.AxisRight
-        layout.BorderBoxHort = sp.BorderBoxHort : layout.BorderDotHort = sp.BorderDotHort
-        layout.BorderOrderHort = sp.BorderOrderHort
+        layout.BorderOrderHort = New Integer() {-1, -1}
         layout.Labs = sp.Labs : layout.Legend = sp.Legend : layout.Meta = sp.Meta : layout.PD = sp.PD
+        ' The bands are laid out with the borders, then what lies outside them moves back out.
+        layout.PD.BorderTop += band(0) : layout.PD.BorderBottom += band(1) : layout.PD.BorderLeft += band(2) : layout.PD.BorderRight += band(3)
         HistogramLayout.LayoutPlotArea(layout, gr)
+        ' Whether the legend lies outside the box on the top, bottom, left, right (positions as the layout reads them).
+        Dim legendOut As Boolean = layout.Legend.ShowLegend <> 0 And layout.Legend.Inside = 0, legendPos As Integer = CInt(layout.Legend.Position)
+        Dim legendOn() As Boolean = {legendOut And Array.IndexOf({0, 1, 2, 13, 14}, legendPos) >= 0, legendOut And Array.IndexOf({3, 4, 5, 15, 16}, legendPos) >= 0,
+                                     legendOut And Array.IndexOf({6, 7, 8, 13, 15}, legendPos) >= 0, legendOut And Array.IndexOf({9, 10, 11, 14, 16}, legendPos) >= 0}
+        With layout.Meta
+            .PlotTop -= band(0) : .TitleTop1 -= band(0) : .TitleTop2 -= band(0)
+            .PlotLeft -= band(2) : .TitleLeft1 -= band(2) : .TitleLeft2 -= band(2)
+            Dim topStart As Integer = .PlotTop + MeasureOuterSide(layout.Labs.TitleTop1, layout.Labs.TitleTop2, legendOn(0), layout.Legend.MarginTop, layout.Legend.Height, layout.Legend.MarginBottom, gr)
+            Dim bottomStart As Integer = .PlotBottom - MeasureOuterSide(layout.Labs.TitleBottom1, layout.Labs.TitleBottom2, legendOn(1), layout.Legend.MarginTop, layout.Legend.Height, layout.Legend.MarginBottom, gr)
+            Dim leftStart As Integer = .PlotLeft + MeasureOuterSide(layout.Labs.TitleLeft1, layout.Labs.TitleLeft2, legendOn(2), layout.Legend.MarginLeft, layout.Legend.Width, layout.Legend.MarginRight, gr)
+            Dim rightStart As Integer = .PlotRight - MeasureOuterSide(layout.Labs.TitleRight1, layout.Labs.TitleRight2, legendOn(3), layout.Legend.MarginLeft, layout.Legend.Width, layout.Legend.MarginRight, gr)
+            .PlotBottom += band(1) : .TitleBottom1 += band(1) : .TitleBottom2 += band(1)
+            .PlotRight += band(3) : .TitleRight1 += band(3) : .TitleRight2 += band(3)
+            If legendOn(0) Then layout.Legend.Top -= band(0)
+            If legendOn(1) Then layout.Legend.Top += band(1)
+            If legendOn(2) Then layout.Legend.Left -= band(2)
+            If legendOn(3) Then layout.Legend.Left += band(3)
+            LayoutBorderPlots(topStart, sp.BorderOrderHort, 0, sp.PD.NumGroups, sp.BorderDotHort, sp.BorderDTraceHort, sp.BorderHistoHort, sp.BorderBoxHort)
+            LayoutBorderPlots(bottomStart, sp.BorderOrderHort, 1, sp.PD.NumGroups, sp.BorderDotHort, sp.BorderDTraceHort, sp.BorderHistoHort, sp.BorderBoxHort)
+            LayoutBorderPlots(leftStart, sp.BorderOrderVert, 0, sp.PD.NumGroups, sp.BorderDotVert, sp.BorderDTraceVert, sp.BorderHistoVert, sp.BorderBoxVert)
+            LayoutBorderPlots(rightStart, sp.BorderOrderVert, 1, sp.PD.NumGroups, sp.BorderDotVert, sp.BorderDTraceVert, sp.BorderHistoVert, sp.BorderBoxVert)
+        End With
+        layout.PD.BorderTop = sp.PD.BorderTop : layout.PD.BorderBottom = sp.PD.BorderBottom : layout.PD.BorderLeft = sp.PD.BorderLeft : layout.PD.BorderRight = sp.PD.BorderRight
         sp.AxisTop = layout.AxisTop : sp.AxisBottom = layout.AxisBottom
         sp.AxisLeft = layout.AxisLeft : sp.AxisRight = layout.AxisRight
-        sp.BorderBoxHort = layout.BorderBoxHort : sp.BorderDotHort = layout.BorderDotHort
         sp.Labs = layout.Labs : sp.Legend = layout.Legend : sp.Meta = layout.Meta : sp.PD = layout.PD
     End Sub
+
+    ''' <summary>
+    ''' Moves cursor past the border plots of one side (0 top or left, 1 bottom or right) in the
+    ''' order the editor lists them (codes 0 dot, 1 density trace, 2 histogram, 3 box), the first
+    ''' nearest the axis box, setting where each band starts.
+    ''' </summary>
+    Private Sub LayoutBorderPlots(ByRef cursor As Integer, ByVal order() As Integer, ByVal side As Integer, ByVal numGroups As Integer, ByRef dot As ChartStructures.BorderDotPlotType, ByRef trace As ChartStructures.BorderDTraceType, ByRef histo As ChartStructures.BorderHistoType, ByRef box As ChartStructures.BorderBoxPlotType)
+        For n As Integer = 0 To UBound(order)
+            Select Case order(If(side = 0, UBound(order) - n, n))
+                Case 0 : LayoutBorderSegment(cursor, dot.Active, dot.Position, side, If(side = 0, dot.MarginOutside, dot.MarginInside), dot.LeftOrTop, dot.Width, dot.Frame.Group(0).Style.Width, If(side = 0, dot.MarginInside, dot.MarginOutside))
+                Case 1 : LayoutBorderSegment(cursor, trace.Active, trace.Position, side, If(side = 0, trace.MarginOutside, trace.MarginInside), trace.LeftOrTop, trace.Width, trace.PlotFrame.Group(0).Style.Width, If(side = 0, trace.MarginInside, trace.MarginOutside))
+                Case 2 : LayoutBorderSegment(cursor, histo.Active, histo.Position, side, If(side = 0, histo.MarginOutside, histo.MarginInside), histo.LeftOrTop, CInt(histo.Width), histo.PlotFrame.Group(0).Style.Width, If(side = 0, histo.MarginInside, histo.MarginOutside))
+                Case 3 : LayoutBorderBox(cursor, box, side, numGroups)
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Room that two titles and, when it lies on that side, the legend take (LayoutTextLine).
+    ''' </summary>
+    Private Function MeasureOuterSide(ByVal title1 As ChartStructures.TextLineStructure, ByVal title2 As ChartStructures.TextLineStructure, ByVal withLegend As Boolean, ByVal marginBefore As Integer, ByVal size As Double, ByVal marginAfter As Integer, ByRef gr As Graphics) As Integer
+        Dim cursor, textTop As Integer
+        AxisTextDrawing.LayoutTextLine(cursor, textTop, gr, title1)
+        AxisTextDrawing.LayoutTextLine(cursor, textTop, gr, title2)
+        If withLegend Then cursor = cursor + marginBefore : cursor = cursor + size + marginAfter
+        Return cursor
+    End Function
 
     ''' <summary>
     ''' Draws the reference labels RefLab(1..MajorCount) at their values RefValue along the axis

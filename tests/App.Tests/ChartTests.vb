@@ -219,4 +219,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A scatter plot's left border plots are laid out in a band between the left title and the
+    ' axis label, the box plot nearest the axis when the editor lists it first.
+    <Fact>
+    Public Sub LeftBorderPlotsLieBetweenTheTitleAndTheAxisLabel()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.Labs.TitleLeft1.Active = 1 : sp.Labs.TitleLeft1.Text = "Left title"
+        sp.BorderDotVert.Active = 1 : sp.BorderDotVert.Position = 0
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.Position = 0
+        sp.BorderOrderVert = {3, 0, 1, 2}
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotLayoutHelpers.LayoutPlotArea(sp, g)
+        End Using
+        Assert.True(sp.Meta.TitleLeft1 < sp.BorderDotVert.LeftOrTop)
+        Assert.True(sp.BorderDotVert.LeftOrTop + sp.BorderDotVert.Width < sp.BorderBoxVert.FrameLeftOrTop)
+        Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
+    End Sub
+
 End Class
