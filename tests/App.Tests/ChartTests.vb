@@ -179,4 +179,64 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' An overlaid histogram (type 0) drawn with interior lines shows each group's bars standing
+    ' on the axis.
+    <Fact>
+    Public Sub OverlaidHistogramWithInteriorLinesIsDrawn()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.InteriorLines = 1 : histo.Faces = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 85).ToArgb)
+        End Using
+    End Sub
+
+    ' A left title is drawn turned to read upward in its band beside the axis box, centred
+    ' between the axis top and bottom.
+    <Fact>
+    Public Sub LeftTitleIsTurnedAlongTheAxis()
+        Dim title As Charting2.TextLineStructure = PlotHelpers.CreateTextLine(1, "Left title", 11, Color.Black, "Arial", 0, 0, 0, 0, 1, 1, 0, 0, 0)
+        Using bmp As New Bitmap(60, 200), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawTextLine(10, 0, 200, 0, title, g)
+            Dim inkMiddle, inkTop As Boolean
+            For x As Integer = 0 To 59
+                For y As Integer = 0 To 199
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then
+                        If y < 40 Then inkTop = True
+                        If y > 80 And y < 120 And x >= 10 Then inkMiddle = True
+                    End If
+                Next
+            Next
+            Assert.True(inkMiddle)
+            Assert.False(inkTop)
+        End Using
+    End Sub
+
+    ' A scatter plot's left border plots are laid out in a band between the left title and the
+    ' axis label, the box plot nearest the axis when the editor lists it first.
+    <Fact>
+    Public Sub LeftBorderPlotsLieBetweenTheTitleAndTheAxisLabel()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.Labs.TitleLeft1.Active = 1 : sp.Labs.TitleLeft1.Text = "Left title"
+        sp.BorderDotVert.Active = 1 : sp.BorderDotVert.Position = 0
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.Position = 0
+        sp.BorderOrderVert = {3, 0, 1, 2}
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotLayoutHelpers.LayoutPlotArea(sp, g)
+        End Using
+        Assert.True(sp.Meta.TitleLeft1 < sp.BorderDotVert.LeftOrTop)
+        Assert.True(sp.BorderDotVert.LeftOrTop + sp.BorderDotVert.Width < sp.BorderBoxVert.FrameLeftOrTop)
+        Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
+    End Sub
+
 End Class
