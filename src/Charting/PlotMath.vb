@@ -376,7 +376,7 @@ Namespace Charting
                         idx = order(k)
                         w = weights(k)
                         xi = xData(idx) - meanX
-                        qi = xi * xi - meanX2
+                        qi = xData(idx) * xData(idx) - meanX2
                         yi = yData(idx) - meanY
                         sxx = sxx + w * xi * xi
                         sxq = sxq + w * xi * qi
@@ -390,8 +390,8 @@ Namespace Charting
                     ' A near-singular quadratic system falls back to a straight line, and a
                     ' near-zero spread in x to a flat line at the weighted mean.
                     If det > tolerance Then
-                        slope = (sqq * sxy + sxq * sqy) / det
-                        curvature = (sxq * sxy + sxx * sqy) / det
+                        slope = (sqq * sxy - sxq * sqy) / det
+                        curvature = (sxx * sqy - sxq * sxy) / det
                         intercept = meanY - slope * meanX - curvature * meanX2
                     ElseIf sxx > tolerance Then
                         curvature = 0.0

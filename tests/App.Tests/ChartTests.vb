@@ -239,4 +239,21 @@ Public Class ChartTests
         Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
     End Sub
 
+    ' A LOWESS curve of local degree 2 (the scatter plot's Lowess.Option1) follows points that lie
+    ' on a parabola exactly, as a weighted quadratic fit must.
+    <Fact>
+    Public Sub QuadraticLowessFollowsAParabola()
+        Dim xs(12) As Double, ys(12) As Double
+        For k As Integer = 1 To 12
+            xs(k) = k : ys(k) = k * k
+        Next
+        Dim fit As ChartHelpers.FitContext
+        fit.NumPoints = 12 : fit.Degree = 2 : fit.SpanFraction = 0.5 : fit.NumOutput = 12 : fit.XMin = 1 : fit.XMax = 12
+        Dim xOut() As Double = Nothing, yOut() As Double = Nothing
+        PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, 0)
+        For k As Integer = 1 To 12
+            Assert.Equal(xOut(k) * xOut(k), yOut(k), 6)
+        Next
+    End Sub
+
 End Class
