@@ -189,10 +189,10 @@ Partial Module HistogramLayout
             Next pt
             If trace.Wide <> -1 Then
                 If trace.DSum > 0 Then
-                    ' This makes the area under the curve equal count × Wide × ScaleFactor(0),
-                    ' matching the scale of the bars. After scaling, DSum holds the plain sum of
-                    ' the scaled heights.
-                    scale = count / trace.DSum * trace.Wide * parms.ScaleFactor(0)
+                    ' This makes the area under the curve equal count × Wide × the scale factor
+                    ' of the bars it stands over (row 0 when they are pooled), matching the scale
+                    ' of the bars. After scaling, DSum holds the plain sum of the scaled heights.
+                    scale = count / trace.DSum * trace.Wide * parms.ScaleFactor(If(parms.NumGroupsActive = 0, 0, groupIndex))
                 Else
                     scale = 0
                 End If

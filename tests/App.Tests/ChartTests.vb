@@ -256,4 +256,26 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A histogram's density trace over bars drawn per group is scaled like that group's bars: the
+    ' area under it is the group's count times the bin width.
+    <Fact>
+    Public Sub DensityTraceOverGroupBarsHasTheirArea()
+        Dim data() As Double = {0, 2.1, 3.5, 4.0, 4.2, 5.5, 1.5, 2.5, 2.7, 3.1, 4.9}
+        Dim groups() As Integer = {0, 1, 1, 1, 1, 1, 2, 2, 2, 2, 2}
+        Dim hp As HistogramLayout.HistoParmsType
+        hp.N = 10 : hp.NumGroups = 2 : hp.BinType = 1 : hp.BinCountIn = 5 : hp.XMin = 0 : hp.XMax = 10
+        Dim order() As Integer = Nothing, sortedGroups(10) As Integer
+        SortRoutines.ArgSortDoubles(10, data, order)
+        For k As Integer = 1 To 10 : sortedGroups(k) = groups(order(k)) : Next
+        HistogramLayout.ComputeHistogramBins(hp, data, order, sortedGroups)
+        Dim trace As Charting2.DensityTraceType
+        trace.NumDensities = 101 : trace.Wide = hp.BinWidth : trace.XMin = 0 : trace.XMax = 10
+        HistogramLayout.ComputeDensityTrace(hp, data, order, sortedGroups, trace)
+        Dim area As Double = 0
+        For pt As Integer = 2 To 101
+            area += (trace.XY(2, pt - 1).Partner + trace.XY(2, pt).Partner) / 2 * 0.1
+        Next
+        Assert.Equal(5 * hp.BinWidth, area, 6)
+    End Sub
+
 End Class
