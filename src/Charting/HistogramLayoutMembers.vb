@@ -31,17 +31,15 @@ Partial Module HistogramLayout
 
     ''' <summary>
     ''' Draws for each group the normal curve of its mean and standard deviation, scaled to its
-    ''' count times the bin width so that it matches the bars, at NumCalcs points across the axis.
+    ''' count (in the bars' scale, TotalCount times ScaleFactor) times the bin width so that it
+    ''' matches the bars, at NumCalcs points across the axis; its peak is MaxNormal's.
     ''' </summary>
     Public Sub DrawNormalCurve(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByRef gr As Graphics)
         If histo.N < 1 Or histo.NumBins < 1 Then Exit Sub
         Dim points As Integer = Math.Max(lineFill.NumCalcs, 2)
         For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
-            Dim sd As Double = histo.StdDevs(group), count As Double = 0
+            Dim sd As Double = histo.StdDevs(group), count As Double = histo.TotalCount(group) * histo.ScaleFactor(group)
             If sd <= 0 Or histo.Means(group) = -1.7E+308 Then Continue For
-            For bin As Integer = 1 To histo.NumBins
-                count += histo.Bins(group, bin).Count
-            Next
             Dim xs(points) As Double, ys(points) As Double
             For pt As Integer = 1 To points
                 xs(pt) = meta.XMin + (meta.XMax - meta.XMin) * (pt - 1) / (points - 1)

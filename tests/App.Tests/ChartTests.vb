@@ -278,4 +278,32 @@ Public Class ChartTests
         Assert.Equal(5 * hp.BinWidth, area, 6)
     End Sub
 
+    ' The normal curve over cumulative bars keeps the height of the group's normal density in
+    ' counts (its peak is MaxNormal, which the Y range allows for), not of the running totals.
+    <Fact>
+    Public Sub NormalCurveOverCumulativeBarsPeaksAtMaxNormal()
+        Dim data() As Double = {0, 2.1, 3.5, 4.0, 4.2, 5.5, 6.1, 6.3, 7.7, 8.0, 9.4}
+        Dim hp As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, curve As HistogramLayout.LineFillType
+        hp.N = 10 : hp.HistoType = 2 : hp.BinType = 1 : hp.BinCountIn = 5 : hp.XMin = 0 : hp.XMax = 10 : hp.CumulativeScale = 1
+        Dim order() As Integer = Nothing, groups(10) As Integer
+        SortRoutines.ArgSortDoubles(10, data, order)
+        HistogramLayout.ComputeHistogramBins(hp, data, order, groups)
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 10
+        curve.ActiveLine = 1 : curve.NumCalcs = 101
+        ReDim curve.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, curve.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawNormalCurve(curve, hp, meta, g)
+            Dim top As Integer = 120
+            For y As Integer = 119 To 0 Step -1
+                For x As Integer = 0 To 119
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then top = y
+                Next
+            Next
+            Assert.InRange(top, CInt(110 - hp.MaxNormal * 10) - 2, CInt(110 - hp.MaxNormal * 10) + 2)
+        End Using
+    End Sub
+
 End Class
