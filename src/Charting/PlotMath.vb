@@ -647,9 +647,10 @@ Namespace Charting
                 End If
 
                 ' move the window
-                If k > Int(windowSize / 2 + 0.5) Then lo = lo + 1
-                ' lo moves only after k passes half the window, so early points use a window
-                ' reaching to their right.
+                If lo + (windowSize - 1) / 2 <= k Then lo = lo + 1
+                ' lo moves on when the window, moved on, is centred at or before the next point,
+                ' so each point's window is centred on it once it can be; early points use a
+                ' window reaching to their right.
                 hi = lo + windowSize - 1
                 If hi > n Then hi = n
                 windowSize = hi - lo + 1

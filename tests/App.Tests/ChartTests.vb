@@ -306,4 +306,20 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' The running-median smoothing centres each point's window on it: points on a straight line
+    ' keep their heights inside the series, for every span the editor offers.
+    <Fact>
+    Public Sub MedianSmoothingIsCentredOnEachPoint()
+        Dim xs(20) As Double, ys(20) As Double
+        For k As Integer = 1 To 20
+            xs(k) = k : ys(k) = 2 * k
+        Next
+        For Each span As Integer In {3, 5, 7}
+            Dim xOut() As Double = Nothing, yOut() As Double = Nothing, errorCode As Integer
+            PlotMath.SmoothSeries(20, span, xs, ys, xOut, yOut, errorCode)
+            Assert.Equal(10.0, xOut(10))
+            Assert.Equal(20.0, yOut(10), 9)
+        Next
+    End Sub
+
 End Class
