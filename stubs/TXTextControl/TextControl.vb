@@ -883,6 +883,16 @@ Namespace TXTextControl
             _owner = owner
         End Sub
 
+        ''' <summary>The selection's length in characters of Text (Mono's box counts each line break in it twice).</summary>
+        Public Overrides Property SelectionLength As Integer
+            Get
+                Return SelectedText.Length
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.SelectionLength = value
+            End Set
+        End Property
+
         ''' <summary>Where a picture shows, in client pixels.</summary>
         Friend Function ImageBounds(ByVal img As Image) As Rectangle
             Dim p As Point = GetPositionFromCharIndex(img.Position)
