@@ -107,10 +107,10 @@ Namespace TXTextControl
             Me.Name = targetName
         End Sub
 
-        ''' <summary>Text position (0-based) of the target.</summary>
+        ''' <summary>Number of the target's character, counted from 1 (its text position plus 1), as the output window's tree and caret code count it.</summary>
         Public ReadOnly Property Start As Integer
             Get
-                Return Position
+                Return Position + 1
             End Get
         End Property
     End Class
@@ -328,7 +328,7 @@ Namespace TXTextControl
 
     ''' <summary>One shown line of text.</summary>
     Public Class Line
-        ''' <summary>Text position (0-based) of the line's first character.</summary>
+        ''' <summary>Number of the line's first character, counted from 1 (its text position plus 1), as the output window's tree and caret code count it.</summary>
         Public ReadOnly Property Start As Integer
         ''' <summary>Characters in the line, its line break included.</summary>
         Public ReadOnly Property Length As Integer
@@ -359,7 +359,7 @@ Namespace TXTextControl
                 If number < 1 OrElse number > Count Then Throw New ArgumentOutOfRangeException(NameOf(number))
                 Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
                 Dim [next] As Integer = If(number = Count, _editor.TextLength, _editor.GetFirstCharIndexFromLine(number))
-                Return New Line(start, [next] - start)
+                Return New Line(start + 1, [next] - start)
             End Get
         End Property
 
@@ -504,7 +504,7 @@ Namespace TXTextControl
         End Sub
 
         Public Sub ScrollTo()
-            _owner.InputPosition = New InputPosition(_target.Start)
+            _owner.InputPosition = New InputPosition(_target.Position)
             _owner.Editor.ScrollToCaret()
         End Sub
     End Class
