@@ -32,6 +32,14 @@ Namespace TXTextControl
         Private _ownEdit As Boolean
         Private _dirty As Boolean
         Private _allowUndo As Boolean = True
+        ''' <summary>The document as it stood before each edit kept for Undo, and before each undone one for Redo (Mono's box undoes an insertion one character too far).</summary>
+        Private ReadOnly _undo As New List(Of DocState)
+        Private ReadOnly _redo As New List(Of DocState)
+        Private Const UndoLevels As Integer = 100
+        ''' <summary>Above 0 while an edit already kept for Undo goes on.</summary>
+        Private _undoHold As Integer
+        ''' <summary>True while the user types on: the characters typed since the last kept state undo together.</summary>
+        Private _typing As Boolean
         Private _ruler As RulerBar
         ''' <summary>True while the text is read out for a file; the input position moves then without events.</summary>
         Friend Reading As Boolean
@@ -66,6 +74,9 @@ Namespace TXTextControl
             AddHandler Editor.VScroll, Sub(s, e) RaiseEvent VScroll(Me, EventArgs.Empty)
             AddHandler Editor.KeyDown, Sub(s, e) OnKeyDown(e)
             AddHandler Editor.KeyUp, Sub(s, e) OnKeyUp(e)
+            AddHandler Editor.KeyDown, AddressOf OnEditorKeyDown
+            AddHandler Editor.KeyPress, AddressOf OnEditorKeyPress
+            AddHandler Editor.MouseDown, Sub(s, e) _typing = False
             AddHandler Editor.MouseUp, AddressOf OnEditorMouseUp
             AddHandler Editor.DoubleClick, AddressOf OnEditorDoubleClick
             AddHandler Editor.MouseWheel, AddressOf OnEditorMouseWheel
@@ -97,8 +108,10 @@ Namespace TXTextControl
                 Return Editor.Text
             End Get
             Set(ByVal value As String)
-                ResetContents()
-                InsertText(value, New TextFormat(InputFormat))
+                AsOneEdit(Sub()
+                              ResetContents()
+                              InsertText(value, New TextFormat(InputFormat))
+                          End Sub)
             End Set
         End Property
 
@@ -124,6 +137,7 @@ Namespace TXTextControl
 
         ''' <summary>Replaces a range of the text, moving the targets, pictures and tab marks behind it.</summary>
         Friend Sub ReplaceRange(ByVal start As Integer, ByVal length As Integer, ByVal value As String)
+            SaveUndo()
             _ownEdit = True
             Try
                 Editor.Select(start, length)
@@ -144,6 +158,7 @@ Namespace TXTextControl
         Friend Function InsertRtf(ByVal start As Integer, ByVal expected As String, ByVal rtf As String) As Boolean
             Dim before As Integer = Editor.TextLength
             Dim ok As Boolean
+            SaveUndo()
             _ownEdit = True
             Try
                 Editor.Select(start, 0)
@@ -185,6 +200,7 @@ Namespace TXTextControl
         ''' <summary>Applies the input format to selected text (a format set on an empty selection waits for the next text).</summary>
         Friend Sub FormatSelection()
             If Editor.SelectionLength = 0 Then Return
+            SaveUndo()
             Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
             ApplyFormat(start, length, InputFormat)
             Editor.Select(start, length)
@@ -571,6 +587,7 @@ Namespace TXTextControl
 
         ''' <summary>Empties the document and its targets, pictures, tabs and headers.</summary>
         Public Sub ResetContents()
+            SaveUndo()
             _ownEdit = True
             Editor.Clear()
             _ownEdit = False
@@ -608,11 +625,117 @@ Namespace TXTextControl
         End Sub
 
         Public Sub Undo()
-            Editor.Undo()
+            If _undo.Count = 0 Then Return
+            _redo.Add(CaptureState())
+            RestoreState(_undo(_undo.Count - 1))
+            _undo.RemoveAt(_undo.Count - 1)
         End Sub
 
         Public Sub Redo()
-            Editor.Redo()
+            If _redo.Count = 0 Then Return
+            _undo.Add(CaptureState())
+            RestoreState(_redo(_redo.Count - 1))
+            _redo.RemoveAt(_redo.Count - 1)
+        End Sub
+
+        ''' <summary>Keeps the document as it stands for Undo, before an edit; not while undo is off or an edit already kept goes on.</summary>
+        Friend Sub SaveUndo()
+            _typing = False
+            If Not _allowUndo OrElse _undoHold > 0 Then Return
+            _undo.Add(CaptureState())
+            If _undo.Count > UndoLevels Then _undo.RemoveAt(0)
+            _redo.Clear()
+        End Sub
+
+        ''' <summary>Runs an edit made of several changes as one step of Undo.</summary>
+        Private Sub AsOneEdit(ByVal edit As Action)
+            SaveUndo()
+            _undoHold += 1
+            Try
+                edit()
+            Finally
+                _undoHold -= 1
+            End Try
+        End Sub
+
+        Private Function CaptureState() As DocState
+            Dim s As New DocState With {.Text = Editor.Text, .SelStart = Editor.SelectionStart, .SelLength = Editor.SelectionLength}
+            s.Formats = FormatMarks.Select(Function(m) New FormatMark With {.Position = m.Position, .Format = m.Format}).ToList()
+            s.Tabs = TabMarks.Select(Function(m) New TabMark With {.Position = m.Position, .Positions = m.Positions, .Types = m.Types}).ToList()
+            s.Links = LinkMarks.Select(Function(m) New LinkMark With {.Position = m.Position, .Length = m.Length, .TargetName = m.TargetName}).ToList()
+            s.Targets = _targets.Items.Select(Function(t) New KeyValuePair(Of DocumentTarget, Integer)(t, t.Position)).ToList()
+            s.Images = _images.Items.Select(Function(i) New KeyValuePair(Of Image, Integer)(i, i.Position)).ToList()
+            Reading = True
+            Dim p As Integer = 0
+            Do
+                Editor.Select(p, 0)
+                s.Aligns.Add(Editor.SelectionAlignment)
+                p = s.Text.IndexOf(vbLf, p) + 1
+            Loop While p > 0
+            Editor.Select(s.SelStart, s.SelLength)
+            Reading = False
+            Return s
+        End Function
+
+        ''' <summary>Puts a kept state back: its text with its formats and paragraph alignments, anchors and selection.</summary>
+        Private Sub RestoreState(ByVal s As DocState)
+            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
+            Dim pos As Integer = 0, f As TextFormat = DefaultFormat
+            For Each m In s.Formats
+                Dim at As Integer = Math.Min(m.Position, s.Text.Length)
+                If at > pos Then runs.Add(Tuple.Create(pos, at, f))
+                pos = Math.Max(pos, at)
+                f = m.Format
+            Next
+            If s.Text.Length > pos Then runs.Add(Tuple.Create(pos, s.Text.Length, f))
+            _ownEdit = True
+            Reading = True
+            Editor.Clear()
+            Editor.SelectedRtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns)
+            If Editor.Text <> s.Text Then
+                ' The box did not take the text as given: it goes in run by run.
+                Editor.Text = s.Text
+                For Each r In runs
+                    ApplyFormat(r.Item1, r.Item2 - r.Item1, r.Item3)
+                Next
+            End If
+            FormatMarks.Clear()
+            FormatMarks.AddRange(s.Formats)
+            TabMarks.Clear()
+            TabMarks.AddRange(s.Tabs)
+            LinkMarks.Clear()
+            LinkMarks.AddRange(s.Links)
+            _targets.Items.Clear()
+            For Each t In s.Targets
+                t.Key.Position = t.Value
+                _targets.Items.Add(t.Key)
+            Next
+            _images.Items.Clear()
+            For Each i In s.Images
+                i.Key.Position = i.Value
+                _images.Items.Add(i.Key)
+            Next
+            _lastLength = Editor.TextLength
+            Editor.Select(s.SelStart, s.SelLength)
+            Reading = False
+            _ownEdit = False
+            MarkChanged()
+        End Sub
+
+        ''' <summary>Keys that edit the text keep the document for Undo first; characters typed one after another undo together.</summary>
+        Private Sub OnEditorKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            Select Case e.KeyCode
+                Case Keys.Back, Keys.Delete
+                    SaveUndo()
+                Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                    _typing = False
+            End Select
+        End Sub
+
+        Private Sub OnEditorKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+            If e.KeyChar = vbBack OrElse (AscW(e.KeyChar) < 32 AndAlso e.KeyChar <> vbCr) OrElse _typing Then Return
+            SaveUndo()
+            _typing = True
         End Sub
 
         Public ReadOnly Property CanCopy As Boolean
@@ -629,25 +752,25 @@ Namespace TXTextControl
 
         Public ReadOnly Property CanUndo As Boolean
             Get
-                Return _allowUndo AndAlso Editor.CanUndo
+                Return _allowUndo AndAlso _undo.Count > 0
             End Get
         End Property
 
         Public ReadOnly Property CanRedo As Boolean
             Get
-                Return _allowUndo AndAlso Editor.CanRedo
+                Return _allowUndo AndAlso _redo.Count > 0
             End Get
         End Property
 
         Public ReadOnly Property UndoActionName As String
             Get
-                Return If(Editor.UndoActionName, "")
+                Return ""
             End Get
         End Property
 
         Public ReadOnly Property RedoActionName As String
             Get
-                Return If(Editor.RedoActionName, "")
+                Return ""
             End Get
         End Property
 
@@ -658,7 +781,8 @@ Namespace TXTextControl
             End Get
             Set(ByVal value As Boolean)
                 _allowUndo = value
-                Editor.ClearUndo()
+                _undo.Clear()
+                _redo.Clear()
             End Set
         End Property
 
@@ -688,13 +812,15 @@ Namespace TXTextControl
             Dim what As String = Interaction.InputBox("Find what:", "Replace")
             If what = "" Then Return
             Dim [with] As String = Interaction.InputBox("Replace with:", "Replace")
-            Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
-            Do While at >= 0
-                Dim f As TextFormat = FormatAt(at)
-                Editor.Select(at, what.Length)
-                InsertText([with], f)
-                at = Editor.Text.IndexOf(what, at + [with].Length, StringComparison.CurrentCultureIgnoreCase)
-            Loop
+            AsOneEdit(Sub()
+                          Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+                          Do While at >= 0
+                              Dim f As TextFormat = FormatAt(at)
+                              Editor.Select(at, what.Length)
+                              InsertText([with], f)
+                              at = Editor.Text.IndexOf(what, at + [with].Length, StringComparison.CurrentCultureIgnoreCase)
+                          Loop
+                      End Sub)
         End Sub
 
         ''' <summary>Shows the font dialog and applies the font chosen to the selection and the text set next.</summary>
@@ -808,8 +934,16 @@ Namespace TXTextControl
 
         ''' <summary>Replaces the document by a file in RTF or plain text.</summary>
         Public Sub Load(ByVal fileName As String, ByVal streamType As StreamType, Optional ByVal settings As LoadSettings = Nothing)
-            ResetContents()
-            ReadFile(fileName, streamType, True)
+            ' A document read from a file starts a new history of Undo.
+            _undoHold += 1
+            Try
+                ResetContents()
+                ReadFile(fileName, streamType, True)
+            Finally
+                _undoHold -= 1
+            End Try
+            _undo.Clear()
+            _redo.Clear()
             Editor.Select(0, 0)
             _dirty = False
             If settings IsNot Nothing Then
@@ -822,7 +956,7 @@ Namespace TXTextControl
         ''' <summary>Adds a file in RTF or plain text at the end of the document.</summary>
         Public Sub Append(ByVal fileName As String, ByVal streamType As StreamType, ByVal settings As AppendSettings)
             Editor.Select(Editor.TextLength, 0)
-            ReadFile(fileName, streamType, False)
+            AsOneEdit(Sub() ReadFile(fileName, streamType, False))
         End Sub
 
         Private Sub ReadFile(ByVal fileName As String, ByVal streamType As StreamType, ByVal takePageFormat As Boolean)
@@ -903,6 +1037,15 @@ Namespace TXTextControl
         End Function
 
         Protected Overrides Sub WndProc(ByRef m As Message)
+            ' The editing keys go to the control's own Undo, Redo, Cut and Paste, which keep its marks and its history.
+            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then
+                Select Case CType(m.WParam.ToInt32() And &HFFFF, Keys)
+                    Case Keys.Z : _owner.Undo() : Return
+                    Case Keys.Y : _owner.Redo() : Return
+                    Case Keys.X : _owner.Cut() : Return
+                    Case Keys.V : _owner.Paste() : Return
+                End Select
+            End If
             MyBase.WndProc(m)
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()

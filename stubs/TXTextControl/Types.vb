@@ -170,6 +170,19 @@ Namespace TXTextControl
         Friend Types As TabType()
     End Class
 
+    ''' <summary>The document as it stood at one step of Undo: text, marks, anchors with their positions, paragraph alignments, selection.</summary>
+    Friend Class DocState
+        Friend Text As String
+        Friend Formats As List(Of FormatMark)
+        Friend Tabs As List(Of TabMark)
+        Friend Links As List(Of LinkMark)
+        Friend Targets As List(Of KeyValuePair(Of DocumentTarget, Integer))
+        Friend Images As List(Of KeyValuePair(Of Image, Integer))
+        Friend ReadOnly Aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
+        Friend SelStart As Integer
+        Friend SelLength As Integer
+    End Class
+
     ''' <summary>The character format from a text position on, until the next such mark.</summary>
     Friend Class FormatMark
         Inherits TextAnchor
@@ -424,6 +437,7 @@ Namespace TXTextControl
 
         Public Sub Remove(ByVal image As Image)
             If Not Items.Contains(image) Then Return
+            _owner.SaveUndo()
             _owner.Editor.Select(image.Position, 1)
             _owner.Editor.SelectedText = ""
             Items.Remove(image)
