@@ -202,7 +202,7 @@ Namespace TXTextControl
             If Editor.SelectionLength = 0 Then Return
             SaveUndo()
             Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
-            ApplyFormat(start, length, InputFormat)
+            ApplyFormat(start, length, New TextFormat(InputFormat))
             Editor.Select(start, length)
             MarkChanged()
         End Sub
