@@ -22,6 +22,7 @@ Namespace TXTextControl
             Friend Font As Integer
             Friend HalfPoints As Integer = 24
             Friend Bold As Boolean
+            Friend Styles As FontStyle
             Friend ColorIndex As Integer
             Friend SkipResult As Boolean
 
@@ -69,7 +70,7 @@ Namespace TXTextControl
                         Case Dest.Main
                             If st.SkipResult Then Return
                             Dim f As New TextFormat(If(fonts.ContainsKey(st.Font), fonts(st.Font), tc.Font.Name), st.HalfPoints / 2.0F, st.Bold,
-                                                    If(st.ColorIndex > 0 AndAlso st.ColorIndex < colors.Count, colors(st.ColorIndex), Color.Black))
+                                                    If(st.ColorIndex > 0 AndAlso st.ColorIndex < colors.Count, colors(st.ColorIndex), Color.Black)) With {.Styles = st.Styles}
                             formats.Add(New KeyValuePair(Of Integer, TextFormat)(text.Length, f))
                             For Each ch As Char In s
                                 text.Append(ch)
@@ -221,8 +222,12 @@ Namespace TXTextControl
                                     End If
                                 Case "fs" : st.HalfPoints = If(hasParam, param, 24)
                                 Case "b" : st.Bold = Not hasParam OrElse param <> 0
+                                Case "i" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Italic, st.Styles And Not FontStyle.Italic)
+                                Case "ul" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Underline, st.Styles And Not FontStyle.Underline)
+                                Case "ulnone" : st.Styles = st.Styles And Not FontStyle.Underline
+                                Case "strike" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Strikeout, st.Styles And Not FontStyle.Strikeout)
                                 Case "cf" : st.ColorIndex = param
-                                Case "plain" : st.Font = 0 : st.HalfPoints = 24 : st.Bold = False : st.ColorIndex = 0
+                                Case "plain" : st.Font = 0 : st.HalfPoints = 24 : st.Bold = False : st.Styles = FontStyle.Regular : st.ColorIndex = 0
                                 Case "pard"
                                     If Not inMain Then Exit Select
                                     align = System.Windows.Forms.HorizontalAlignment.Left
@@ -393,7 +398,7 @@ Namespace TXTextControl
             startPara()
             For Each r In runs
                 Dim f As TextFormat = r.Item3
-                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "") & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
+                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "") & RtfWriter.StyleWords(f) & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
                 Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
                 For k As Integer = 0 To parts.Length - 1
                     If k > 0 Then

@@ -63,6 +63,7 @@ Namespace TXTextControl
                     Else
                         sb.Append("{\f").Append(fonts.IndexOf(r.Format.FontName)).Append("\fs").Append(CInt(r.Format.Size * 2))
                         If r.Format.Bold Then sb.Append("\b")
+                        sb.Append(StyleWords(r.Format))
                         sb.Append("\cf").Append(colors.IndexOf(r.Format.Color.ToArgb()) + 1).Append(" ")
                         sb.Append(Escape(r.Text)).Append("}")
                     End If
@@ -71,6 +72,11 @@ Namespace TXTextControl
             Next
             sb.Append("}")
             Return sb.ToString()
+        End Function
+
+        ''' <summary>The RTF words of a format's italic, underline and strikeout.</summary>
+        Friend Function StyleWords(ByVal f As TextFormat) As String
+            Return If((f.Styles And FontStyle.Italic) <> 0, "\i", "") & If((f.Styles And FontStyle.Underline) <> 0, "\ul", "") & If((f.Styles And FontStyle.Strikeout) <> 0, "\strike", "")
         End Function
 
         ''' <summary>1/100 inch to twips.</summary>

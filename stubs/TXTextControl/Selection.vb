@@ -98,12 +98,14 @@ Namespace TXTextControl
         End Property
     End Class
 
-    ''' <summary>A character format: font, size in points, bold and colour.</summary>
+    ''' <summary>A character format: font, size in points, bold, the other styles (italic, underline, strikeout) and colour.</summary>
     Friend Class TextFormat
         Friend FontName As String
         Friend Size As Single
         Friend Bold As Boolean
         Friend Color As Color
+        ''' <summary>Italic, Underline and Strikeout, as the font dialog gives them.</summary>
+        Friend Styles As FontStyle
 
         Friend Sub New(ByVal fontName As String, ByVal size As Single, ByVal bold As Boolean, ByVal color As Color)
             Me.FontName = fontName
@@ -114,14 +116,15 @@ Namespace TXTextControl
 
         Friend Sub New(ByVal other As TextFormat)
             Me.New(other.FontName, other.Size, other.Bold, other.Color)
+            Styles = other.Styles
         End Sub
 
         Friend Function SameAs(ByVal other As TextFormat) As Boolean
-            Return other IsNot Nothing AndAlso FontName = other.FontName AndAlso Size = other.Size AndAlso Bold = other.Bold AndAlso Color.ToArgb() = other.Color.ToArgb()
+            Return other IsNot Nothing AndAlso FontName = other.FontName AndAlso Size = other.Size AndAlso Bold = other.Bold AndAlso Styles = other.Styles AndAlso Color.ToArgb() = other.Color.ToArgb()
         End Function
 
         Friend Function ToFont() As Font
-            Return New Font(FontName, Size, If(Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Point)
+            Return New Font(FontName, Size, If(Bold, FontStyle.Bold, FontStyle.Regular) Or Styles, GraphicsUnit.Point)
         End Function
     End Class
 

@@ -831,7 +831,7 @@ Namespace TXTextControl
                 dlg.Color = InputFormat.Color
                 Dim result As DialogResult = dlg.ShowDialog(Me)
                 If result = DialogResult.OK Then
-                    InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color)
+                    InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
                     FormatSelection()
                 End If
                 Return result
