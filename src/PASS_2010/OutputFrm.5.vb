@@ -180,7 +180,7 @@ Partial Public NotInheritable Class OutputFrm
                 Paste()
             Case ClickMenuItem5.Name, ClickMenuItem10.Name
                 Font()
-            Case PrintMenuItem.Name, ClickMenuItem11.Name
+            Case Menu_Edit_Delete.Name, ClickMenuItem11.Name
                 textControl1.Clear()
             Case PrintPreviewItem.Name, ClickMenuItem12.Name
                 textControl1.SelectAll()

@@ -115,6 +115,7 @@ Partial Public NotInheritable Class OutputFrm
         Me.ExportMenuItem = NewMenuItem("ExportMenuItem")
         Me.ExportCsvItem = NewMenuItem("ExportCsvItem")
         Me.ExportPdfItem = NewMenuItem("ExportPdfItem")
+        Me.Menu_Edit_Delete = NewMenuItem("Menu_Edit_Delete")
         Me.PrintPreviewItem = NewMenuItem("PrintPreviewItem")
         Me.ViewMenuItem = NewMenuItem("ViewMenuItem")
         Me.ViewZoomItem = NewMenuItem("ViewZoomItem")
@@ -199,7 +200,7 @@ Partial Public NotInheritable Class OutputFrm
         Me.PrintMenuItem2 = NewMenuItem("PrintMenuItem2")
         Me.menuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_File, Me.Menu_Edit, Me.Menu_View, Me.WindowMenuItemA, Me.Menu_Help})
         Me.Menu_File.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClickMenuItem3, Me.TenthMenuItem, Me.MenuItem, Me.ClickMenuItem6, Me.MenuFileOpenInNewWindow, Me.Separator4, Me.RecentFilesClearItem, Me.FavoritesMenuItem, Me.FavoritesClearItem, Me.WindowMenuItemE, Me.ClickMenuItem2, New System.Windows.Forms.ToolStripSeparator(), Me.SaveMenuItem, Me.CurrentsClearItem, Me.CurrentsSaveItem, New System.Windows.Forms.ToolStripSeparator(), Me.openMenuItem, Me.CurrentsMenuItem, New System.Windows.Forms.ToolStripSeparator(), Me.ClickMenuItem4, Me.MenuFileExit})
-        Me.Menu_Edit.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FavoritesAddItem, Me.FavoritesRemoveItem, New System.Windows.Forms.ToolStripSeparator(), Me.ExportMenuItem, Me.ExportCsvItem, Me.ExportPdfItem, Me.PrintPreviewItem, New System.Windows.Forms.ToolStripSeparator(), Me.ViewMenuItem, Me.ViewZoomItem, New System.Windows.Forms.ToolStripSeparator(), Me.ClickMenuItem5, Me.FourthMenuItem, Me.Separator7, Me.ClickMenuItem7})
+        Me.Menu_Edit.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FavoritesAddItem, Me.FavoritesRemoveItem, New System.Windows.Forms.ToolStripSeparator(), Me.ExportMenuItem, Me.ExportCsvItem, Me.ExportPdfItem, Me.Menu_Edit_Delete, Me.PrintPreviewItem, New System.Windows.Forms.ToolStripSeparator(), Me.ViewMenuItem, Me.ViewZoomItem, New System.Windows.Forms.ToolStripSeparator(), Me.ClickMenuItem5, Me.FourthMenuItem, Me.Separator7, Me.ClickMenuItem7})
         Me.Menu_View.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem, Me.MenuViewStatusBar, Me.MenuViewHorizontalRuler, Me.ThirdMenuItem, Me.WindowMenuItemC, Me.WindowMenuItemD, New System.Windows.Forms.ToolStripSeparator(), Me.HelpMenu, Me.MenuViewPageLayout, Me.MenuSeparator8, Me.MenuItem2, Me.SecondMenuItem, New System.Windows.Forms.ToolStripSeparator(), Me.PrintMenuItem, Me.SaveMenuItem2, Me.ExitMenuItem, Me.MenuViewZoom})
         Me.MenuViewZoom.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuViewZoom25, Me.MenuViewZoom50, Me.MenuViewZoom75, Me.MenuViewZoom100, Me.MenuViewZoom125, Me.MenuViewZoom150, Me.MenuViewZoom200})
         Me.WindowMenuItemA.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Menu_Window_PASSHome, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.Menu_Window_Favorites, Me.Menu_Window_Recent, Me.Menu_Window_Separator, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
@@ -229,6 +230,7 @@ Partial Public NotInheritable Class OutputFrm
         AddHandler Me.ExportMenuItem.Click, AddressOf Me.EditMenuItemClick
         AddHandler Me.ExportCsvItem.Click, AddressOf Me.EditMenuItemClick
         AddHandler Me.ExportPdfItem.Click, AddressOf Me.EditMenuItemClick
+        AddHandler Me.Menu_Edit_Delete.Click, AddressOf Me.EditMenuItemClick
         AddHandler Me.PrintPreviewItem.Click, AddressOf Me.EditMenuItemClick
         AddHandler Me.ViewMenuItem.Click, AddressOf Me.EditMenuItemClick
         AddHandler Me.ViewZoomItem.Click, AddressOf Me.EditMenuItemClick
