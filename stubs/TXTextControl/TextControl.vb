@@ -665,13 +665,27 @@ Namespace TXTextControl
             s.Links = LinkMarks.Select(Function(m) New LinkMark With {.Position = m.Position, .Length = m.Length, .TargetName = m.TargetName}).ToList()
             s.Targets = _targets.Items.Select(Function(t) New KeyValuePair(Of DocumentTarget, Integer)(t, t.Position)).ToList()
             s.Images = _images.Items.Select(Function(i) New KeyValuePair(Of Image, Integer)(i, i.Position)).ToList()
-            Reading = True
+            ' Reading a paragraph's alignment means selecting it, which is slow; so only the paragraphs that
+            ' start right of the leftmost start are read, unless that one is not left-aligned itself.
+            Dim starts As New List(Of Integer)
             Dim p As Integer = 0
             Do
-                Editor.Select(p, 0)
-                s.Aligns.Add(Editor.SelectionAlignment)
+                starts.Add(p)
                 p = s.Text.IndexOf(vbLf, p) + 1
             Loop While p > 0
+            Dim xs As List(Of Integer) = starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList()
+            Dim leftX As Integer = xs.Min()
+            Reading = True
+            Editor.Select(starts(xs.IndexOf(leftX)), 0)
+            Dim readAll As Boolean = Editor.SelectionAlignment <> System.Windows.Forms.HorizontalAlignment.Left
+            For k As Integer = 0 To starts.Count - 1
+                If readAll OrElse xs(k) > leftX Then
+                    Editor.Select(starts(k), 0)
+                    s.Aligns.Add(Editor.SelectionAlignment)
+                Else
+                    s.Aligns.Add(System.Windows.Forms.HorizontalAlignment.Left)
+                End If
+            Next
             Editor.Select(s.SelStart, s.SelLength)
             Reading = False
             Return s
