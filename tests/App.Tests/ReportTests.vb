@@ -135,4 +135,62 @@ Public Class ReportTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    ' A report of two sections, each a title over a result title and a row, with the targets the
+    ' report writer sets at each title's last character (section names "T1…", result names "T2…",
+    ' two-character prefixes as the hidden ones are) and the navigation tree built from them, its
+    ' menu joined as the window's Load joins it.
+    Private Function TwoSectionReport() As OutputFrm
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        GetType(OutputFrm).GetMethod("AttachMenuHandlers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(output, Nothing)
+        For Each line As String In {"T1A|Section A", "T2A|Results A", "|Power 0.8", "T1B|Section B", "T2B|Results B", "|Power 0.9"}
+            Dim parts As String() = line.Split("|"c)
+            output.textControl1.Selection.Text = parts(1)
+            If parts(0) <> "" Then
+                Dim position As Integer = output.textControl1.InputPosition.TextPosition
+                output.textControl1.InputPosition = New TXTextControl.InputPosition(position - 1)
+                output.textControl1.DocumentTargets.Add(New TXTextControl.DocumentTarget(parts(0)) With {.Name = parts(1)})
+                output.textControl1.InputPosition = New TXTextControl.InputPosition(position)
+            End If
+            output.textControl1.Selection.Text = vbLf
+        Next
+        output.ProcNotRunning = True
+        output.TreeView_Init()
+        Return output
+    End Function
+
+    ' The tree's Delete takes out the selected section's lines and no more (its selection spans
+    ' line breaks), and Undo brings them back as they were.
+    <Fact>
+    Public Sub TreeDeleteTakesOutTheSectionAndUndoBringsItBack()
+        Dim output As OutputFrm = TwoSectionReport()
+        Dim written As String = output.textControl1.Text
+        output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+        output.EighthMenuItem.PerformClick()
+        Assert.Equal("Section B" & vbLf & "Results B" & vbLf & "Power 0.9" & vbLf, output.textControl1.Text)
+        output.Undo()
+        Assert.Equal(written, output.textControl1.Text)
+    End Sub
+
+    ' With the caret at the end of the report, the tree lights the last section (or its last
+    ' result), not the first.
+    <Fact>
+    Public Sub CaretAtTheEndOfTheReportLightsTheLastSection()
+        Dim output As OutputFrm = TwoSectionReport()
+        output.textControl1.Select(output.textControl1.Text.Length, 0)
+        output.InputPositionEvents()
+        Dim last As Windows.Forms.TreeNode = output.NavigationTree.Nodes(1)
+        Assert.True(last.BackColor = output.NodeBackColor OrElse last.Nodes(0).BackColor = output.NodeBackColor)
+        Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
+    End Sub
+
+    ' The Edit menu's Delete takes out the selected text.
+    <Fact>
+    Public Sub EditMenuDeleteTakesOutTheSelection()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.textControl1.Select(5, 4)
+        output.Menu_Edit_Delete.PerformClick()
+        Assert.Equal("Power", output.textControl1.Text)
+    End Sub
+
 End Class
