@@ -107,10 +107,10 @@ Namespace TXTextControl
             Me.Name = targetName
         End Sub
 
-        ''' <summary>Text position (0-based) of the target.</summary>
+        ''' <summary>Number of the target's character, counted from 1 (its text position plus 1), as the output window's tree and caret code count it.</summary>
         Public ReadOnly Property Start As Integer
             Get
-                Return Position
+                Return Position + 1
             End Get
         End Property
     End Class
@@ -168,6 +168,19 @@ Namespace TXTextControl
         Inherits TextAnchor
         Friend Positions As Integer()
         Friend Types As TabType()
+    End Class
+
+    ''' <summary>The document as it stood at one step of Undo: text, marks, anchors with their positions, paragraph alignments, selection.</summary>
+    Friend Class DocState
+        Friend Text As String
+        Friend Formats As List(Of FormatMark)
+        Friend Tabs As List(Of TabMark)
+        Friend Links As List(Of LinkMark)
+        Friend Targets As List(Of KeyValuePair(Of DocumentTarget, Integer))
+        Friend Images As List(Of KeyValuePair(Of Image, Integer))
+        Friend ReadOnly Aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
+        Friend SelStart As Integer
+        Friend SelLength As Integer
     End Class
 
     ''' <summary>The character format from a text position on, until the next such mark.</summary>
@@ -328,7 +341,7 @@ Namespace TXTextControl
 
     ''' <summary>One shown line of text.</summary>
     Public Class Line
-        ''' <summary>Text position (0-based) of the line's first character.</summary>
+        ''' <summary>Number of the line's first character, counted from 1 (its text position plus 1), as the output window's tree and caret code count it.</summary>
         Public ReadOnly Property Start As Integer
         ''' <summary>Characters in the line, its line break included.</summary>
         Public ReadOnly Property Length As Integer
@@ -359,7 +372,7 @@ Namespace TXTextControl
                 If number < 1 OrElse number > Count Then Throw New ArgumentOutOfRangeException(NameOf(number))
                 Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
                 Dim [next] As Integer = If(number = Count, _editor.TextLength, _editor.GetFirstCharIndexFromLine(number))
-                Return New Line(start, [next] - start)
+                Return New Line(start + 1, [next] - start)
             End Get
         End Property
 
@@ -424,6 +437,7 @@ Namespace TXTextControl
 
         Public Sub Remove(ByVal image As Image)
             If Not Items.Contains(image) Then Return
+            _owner.SaveUndo()
             _owner.Editor.Select(image.Position, 1)
             _owner.Editor.SelectedText = ""
             Items.Remove(image)
@@ -504,7 +518,7 @@ Namespace TXTextControl
         End Sub
 
         Public Sub ScrollTo()
-            _owner.InputPosition = New InputPosition(_target.Start)
+            _owner.InputPosition = New InputPosition(_target.Position)
             _owner.Editor.ScrollToCaret()
         End Sub
     End Class
