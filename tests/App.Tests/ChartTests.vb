@@ -247,6 +247,9 @@ Public Class ChartTests
         For k As Integer = 1 To 12
             xs(k) = k : ys(k) = k * k
         Next
+        ' The fits' tolerance (MinValue, 10 ^ MinIndex as the start reads it); another test's LoadSettings may have
+        ' left the stand-in's default, whose power overflows.
+        AppGlobals.MinValue = 0.000000000001
         Dim fit As ChartHelpers.FitContext
         fit.NumPoints = 12 : fit.Degree = 2 : fit.SpanFraction = 0.5 : fit.NumOutput = 12 : fit.XMin = 1 : fit.XMax = 12
         Dim xOut() As Double = Nothing, yOut() As Double = Nothing
