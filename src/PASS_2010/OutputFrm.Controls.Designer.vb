@@ -333,7 +333,7 @@ Partial Public NotInheritable Class OutputFrm
             b.Size = New Size(32, 28)
         Next
         Me.FirstNcButton = NewZoomButton("FirstNcButton", 460, Global.Charting.ImageResources.Zoom_Minus_White)
-        Me.zoomTrackBar = New System.Windows.Forms.TrackBar() With {.Name = "zoomTrackBar", .Location = New Point(488, 2), .Size = New Size(160, 30), .Minimum = 100, .Maximum = 4000, .Value = 1000, .TickStyle = TickStyle.None}
+        Me.zoomTrackBar = New System.Windows.Forms.TrackBar() With {.Name = "zoomTrackBar", .Location = New Point(488, 2), .Size = New Size(160, 30), .Minimum = 100, .Maximum = 1900, .Value = 1000, .TickStyle = TickStyle.None}
         Me.SecondNcButton = NewZoomButton("SecondNcButton", 652, Global.Charting.ImageResources.Zoom_Plus_White)
         Me.ComboBox = New Global.Controls.ComboBoxNC() With {.Name = "ComboBox", .Location = New Point(684, 6), .Width = 70}
         AddHandler Me.FirstNcButton.MouseEnter, AddressOf Me.ZoomMinusEnter

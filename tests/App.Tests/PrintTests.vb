@@ -58,4 +58,14 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The output window's zoom slider spans the zoom's range: 400%, the largest zoom, puts it at
+    ' its right end.
+    <Fact>
+    Public Sub LargestZoomPutsTheSliderAtItsEnd()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output.UpdateZoomControls(400)
+            Assert.Equal(output.zoomTrackBar.Maximum, output.zoomTrackBar.Value)
+        End Using
+    End Sub
+
 End Class
