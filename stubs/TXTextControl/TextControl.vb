@@ -167,9 +167,34 @@ Namespace TXTextControl
 
         Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
             Editor.Select(start, length)
-            Editor.SelectionFont = format.ToFont()
+            Editor.SelectionFont = ShownFont(format)
             Editor.SelectionColor = format.Color
             MarkFormat(start, length, format)
+        End Sub
+
+        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself).</summary>
+        Private Function ShownFont(ByVal format As TextFormat) As Font
+            Return New Font(format.FontName, format.Size * _zoom / 100.0F, If(format.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Point)
+        End Function
+
+        ''' <summary>Shows a range of the text in the fonts of its format marks at the zoom; the text and its marks stay.</summary>
+        Friend Sub ShowFormats(ByVal start As Integer, ByVal length As Integer)
+            Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
+            Reading = True
+            _ownEdit = True
+            Dim p As Integer = start
+            Do While p < start + length
+                Dim nextMark As FormatMark = FormatMarks.FirstOrDefault(Function(m) m.Position > p)
+                Dim e As Integer = Math.Min(start + length, If(nextMark Is Nothing, Editor.TextLength, nextMark.Position))
+                ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+                Editor.Select(p, 0)
+                Editor.Select(p, e - p)
+                Editor.SelectionFont = ShownFont(FormatAt(p))
+                p = e
+            Loop
+            Editor.Select(keepStart, keepLength)
+            _ownEdit = False
+            Reading = False
         End Sub
 
         ''' <summary>Records the format of a range in the format marks.</summary>
@@ -330,7 +355,7 @@ Namespace TXTextControl
         Private ReadOnly Property TwipsPerPixel As Single
             Get
                 Using g As Graphics = Editor.CreateGraphics()
-                    Return 1440.0F / g.DpiY
+                    Return 1440.0F / g.DpiY * 100 / _zoom
                 End Using
             End Get
         End Property
@@ -405,10 +430,7 @@ Namespace TXTextControl
                 value = Math.Max(10, Math.Min(400, value))
                 If value = _zoom Then Return
                 _zoom = value
-                Try
-                    Editor.ZoomFactor = value / 100.0F
-                Catch ex As ArgumentException
-                End Try
+                ShowFormats(0, Editor.TextLength)
                 Editor.Invalidate()
                 RaiseEvent Zoomed(Me, EventArgs.Empty)
             End Set
