@@ -379,7 +379,21 @@ Namespace TXTextControl
 
         Friend Function LocationOf(ByVal position As Integer) As Point
             Dim tp As Single = TwipsPerPixel
-            Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(DocumentY(position) * tp))
+            Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(PageViewY(DocumentY(position) * tp)))
+        End Function
+
+        ''' <summary>Twips from the top of the page view, where the pages stand one below another with a gap of 567 twips
+        ''' (as the output window counts them), each page's text below its top margin; textY is in twips from the top of the text.</summary>
+        Private Function PageViewY(ByVal textY As Single) As Single
+            Dim onPage As Single = PageTextHeight * TwipsPerPixel, page As Integer = CInt(Math.Floor(textY / onPage))
+            Return page * (PrintedPageSize.Height * 14.4F + 567) + _pageMargins.Top * 14.4F + (textY - page * onPage)
+        End Function
+
+        ''' <summary>The text's place (twips from its top) shown at a place of the page view; a margin or gap shows the next page's text.</summary>
+        Private Function TextY(ByVal pageViewY As Single) As Single
+            Dim onPage As Single = PageTextHeight * TwipsPerPixel, pitch As Single = PrintedPageSize.Height * 14.4F + 567
+            Dim page As Integer = CInt(Math.Floor(pageViewY / pitch))
+            Return page * onPage + Math.Max(0, Math.Min(onPage, pageViewY - page * pitch - _pageMargins.Top * 14.4F))
         End Function
 
         ''' <summary>The position of a column on a line (from 1) of a page.</summary>
@@ -400,13 +414,13 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>The scrolled place of the text, in twips.</summary>
+        ''' <summary>The scrolled place of the page view, in twips.</summary>
         Public Property ScrollLocation As Point
             Get
-                Return New Point(0, CInt(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel))
+                Return New Point(0, CInt(PageViewY(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel)))
             End Get
             Set(ByVal value As Point)
-                Dim y As Single = Math.Max(0, value.Y) / TwipsPerPixel
+                Dim y As Single = TextY(Math.Max(0, value.Y)) / TwipsPerPixel
                 Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
                 Dim line As Integer = 0
                 Do While line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line + 1)) <= y

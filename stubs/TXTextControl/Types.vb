@@ -318,7 +318,7 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>The position's place in the document, in twips.</summary>
+        ''' <summary>The position's place in the page view, in twips.</summary>
         Public ReadOnly Property Location As Point
             Get
                 Return _owner.LocationOf(_textPosition)
