@@ -16,14 +16,14 @@ Namespace TXTextControl
         ''' <summary>False for the last paragraph when the text does not end with a line break.</summary>
         Friend HasBreak As Boolean
 
-        ''' <summary>Tab stops in twips, ascending, with True where the stop aligns right.</summary>
-        Friend Function TabStops() As List(Of KeyValuePair(Of Integer, Boolean))
-            Dim stops As New List(Of KeyValuePair(Of Integer, Boolean))
+        ''' <summary>Tab stops in twips, ascending, with their types.</summary>
+        Friend Function TabStops() As List(Of KeyValuePair(Of Integer, TabType))
+            Dim stops As New List(Of KeyValuePair(Of Integer, TabType))
             For i As Integer = 0 To Tabs.Positions.Length - 1
                 Dim position As Integer = Tabs.Positions(i)
                 If position > 0 AndAlso Not stops.Any(Function(s) s.Key = position) Then
-                    Dim right As Boolean = Tabs.Types IsNot Nothing AndAlso i < Tabs.Types.Length AndAlso Tabs.Types(i) = TabType.RightTab
-                    stops.Add(New KeyValuePair(Of Integer, Boolean)(position, right))
+                    Dim type As TabType = If(Tabs.Types IsNot Nothing AndAlso i < Tabs.Types.Length, Tabs.Types(i), TabType.LeftTab)
+                    stops.Add(New KeyValuePair(Of Integer, TabType)(position, type))
                 End If
             Next
             Return stops.OrderBy(Function(s) s.Key).ToList()

@@ -47,14 +47,14 @@ Namespace TXTextControl
                     Dim stops = p.TabStops()
                     Dim line As New List(Of PlacedItem)
                     Dim x As Single = 0, lineHeight As Single = 0
-                    Dim rightStop As Single = -1, rightFirst As Integer = 0, rightStartX As Single = 0
+                    Dim rightStop As Single = -1, rightFirst As Integer = 0, rightStartX As Single = 0, rightShare As Single = 1
                     Dim breakPage As Boolean = False
-                    ' Moves the text after a right tab so that it ends at the stop.
+                    ' Moves the text after a right tab so that it ends at the stop (after a centre tab, so that its middle is there).
                     Dim settleRight As Action =
                         Sub()
                             If rightStop < 0 Then Return
                             Dim used As Single = x - rightStartX
-                            Dim newStart As Single = Math.Max(rightStartX, rightStop - used)
+                            Dim newStart As Single = Math.Max(rightStartX, rightStop - used * rightShare)
                             For k As Integer = rightFirst To line.Count - 1
                                 line(k).X += newStart - rightStartX
                             Next
@@ -107,8 +107,9 @@ Namespace TXTextControl
                                         settleRight()
                                         Dim stopAt = stops.FirstOrDefault(Function(s) s.Key / 20.0F > x + 0.5F)
                                         If stopAt.Key > 0 Then
-                                            If stopAt.Value Then
+                                            If stopAt.Value = TabType.RightTab OrElse stopAt.Value = TabType.CenterTab Then
                                                 rightStop = stopAt.Key / 20.0F
+                                                rightShare = If(stopAt.Value = TabType.CenterTab, 0.5F, 1)
                                                 rightFirst = line.Count
                                                 rightStartX = x
                                             Else

@@ -47,7 +47,7 @@ Namespace TXTextControl
             Dim mar As Integer() = {tc.PageMargins.Left * 144 \ 10, tc.PageMargins.Top * 144 \ 10, tc.PageMargins.Right * 144 \ 10, tc.PageMargins.Bottom * 144 \ 10}
             Dim landscape As Boolean = tc.Landscape
             Dim align As System.Windows.Forms.HorizontalAlignment = System.Windows.Forms.HorizontalAlignment.Left
-            Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTabRight As Boolean = False
+            Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTab As TabType = TabType.LeftTab
             Dim st As New State(), stack As New Stack(Of State)
             Dim fontName As New StringBuilder(), fontNumber As Integer = 0
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
@@ -230,12 +230,13 @@ Namespace TXTextControl
                                 Case "ql" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Left
                                 Case "qc" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Center
                                 Case "qr" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Right
-                                Case "tqr" : nextTabRight = inMain
+                                Case "tqr" : nextTab = If(inMain, TabType.RightTab, TabType.LeftTab)
+                                Case "tqc" : nextTab = If(inMain, TabType.CenterTab, TabType.LeftTab)
                                 Case "tx"
                                     If Not inMain Then Exit Select
                                     tabPos.Add(param)
-                                    tabTypes.Add(If(nextTabRight, TabType.RightTab, TabType.LeftTab))
-                                    nextTabRight = False
+                                    tabTypes.Add(nextTab)
+                                    nextTab = TabType.LeftTab
                                 Case "par", "line" : If Not inPict Then emit(vbLf)
                                 Case "tab" : emit(vbTab)
                                 Case "page" : emit(ChrW(12))

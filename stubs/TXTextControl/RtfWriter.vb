@@ -51,7 +51,8 @@ Namespace TXTextControl
                 If p.Alignment = System.Windows.Forms.HorizontalAlignment.Center Then sb.Append("\qc")
                 If p.Alignment = System.Windows.Forms.HorizontalAlignment.Right Then sb.Append("\qr")
                 For Each t In p.TabStops()
-                    If t.Value Then sb.Append("\tqr")
+                    If t.Value = TabType.RightTab Then sb.Append("\tqr")
+                    If t.Value = TabType.CenterTab Then sb.Append("\tqc")
                     sb.Append("\tx").Append(t.Key)
                 Next
                 sb.Append(" ")

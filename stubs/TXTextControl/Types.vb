@@ -42,10 +42,11 @@ Namespace TXTextControl
         Center = 2
     End Enum
 
-    ''' <summary>The program casts ruler styles 1 and 2 (style + 1).</summary>
+    ''' <summary>The program casts ruler styles 1, 2 and 3 (style + 1).</summary>
     Public Enum TabType
         LeftTab = 1
         RightTab = 2
+        CenterTab = 3
     End Enum
 
     ''' <summary>The program casts 6 for the page number of a header.</summary>

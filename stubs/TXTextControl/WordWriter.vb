@@ -21,7 +21,7 @@ Namespace TXTextControl
                     Dim props As New ParagraphProperties()
                     Dim stops = p.TabStops()
                     If stops.Count > 0 Then
-                        props.Append(New Tabs(stops.Select(Function(s) New TabStop With {.Val = If(s.Value, TabStopValues.Right, TabStopValues.Left), .Position = s.Key})))
+                        props.Append(New Tabs(stops.Select(Function(s) New TabStop With {.Val = If(s.Value = TabType.RightTab, TabStopValues.Right, If(s.Value = TabType.CenterTab, TabStopValues.Center, TabStopValues.Left)), .Position = s.Key})))
                     End If
                     If p.Alignment = System.Windows.Forms.HorizontalAlignment.Center Then props.Append(New Justification With {.Val = JustificationValues.Center})
                     If p.Alignment = System.Windows.Forms.HorizontalAlignment.Right Then props.Append(New Justification With {.Val = JustificationValues.Right})
