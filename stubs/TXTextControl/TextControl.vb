@@ -382,16 +382,16 @@ Namespace TXTextControl
             Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(PageViewY(DocumentY(position) * tp)))
         End Function
 
-        ''' <summary>Twips from the top of the page view, where the pages stand one below another with a gap of 567 twips
-        ''' (as the output window counts them), each page's text below its top margin; textY is in twips from the top of the text.</summary>
+        ''' <summary>Twips from the top of the page view, where the pages stand one below another, PageSize.Height apart and a gap
+        ''' of 567 twips (as the output window counts them), each page's text below its top margin; textY is in twips from the top of the text.</summary>
         Private Function PageViewY(ByVal textY As Single) As Single
             Dim onPage As Single = PageTextHeight * TwipsPerPixel, page As Integer = CInt(Math.Floor(textY / onPage))
-            Return page * (PrintedPageSize.Height * 14.4F + 567) + _pageMargins.Top * 14.4F + (textY - page * onPage)
+            Return page * (_pageSize.Height * 14.4F + 567) + _pageMargins.Top * 14.4F + (textY - page * onPage)
         End Function
 
         ''' <summary>The text's place (twips from its top) shown at a place of the page view; a margin or gap shows the next page's text.</summary>
         Private Function TextY(ByVal pageViewY As Single) As Single
-            Dim onPage As Single = PageTextHeight * TwipsPerPixel, pitch As Single = PrintedPageSize.Height * 14.4F + 567
+            Dim onPage As Single = PageTextHeight * TwipsPerPixel, pitch As Single = _pageSize.Height * 14.4F + 567
             Dim page As Integer = CInt(Math.Floor(pageViewY / pitch))
             Return page * onPage + Math.Max(0, Math.Min(onPage, pageViewY - page * pitch - _pageMargins.Top * 14.4F))
         End Function
