@@ -312,11 +312,10 @@ Namespace TXTextControl
                 If [end] > start Then runs.Add(Tuple.Create(start, [end], formats(f).Value))
             Next
             Dim at As Integer = tc.Editor.SelectionStart
-            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign)) Then
+            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign, tc.ZoomFactor / 100.0F)) Then
                 For Each r In runs
                     tc.MarkFormat(at + r.Item1, r.Item2 - r.Item1, r.Item3)
                 Next
-                If tc.ZoomFactor <> 100 Then tc.ShowFormats(at, all.Length)
             Else
                 ' The box did not take the text as given: it goes in run by run.
                 tc.Editor.Select(at, 0)
@@ -370,9 +369,9 @@ Namespace TXTextControl
             End If
         End Sub
 
-        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it.</summary>
+        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom).</summary>
         Private Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
-                                    ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment)) As String
+                                    ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment), ByVal scale As Single) As String
             Dim fonts As List(Of String) = runs.Select(Function(r) r.Item3.FontName).Distinct().ToList()
             Dim colors As List(Of Integer) = runs.Select(Function(r) r.Item3.Color.ToArgb()).Distinct().ToList()
             Dim sb As New StringBuilder("{\rtf1\ansi\deff0{\fonttbl")
@@ -395,7 +394,7 @@ Namespace TXTextControl
             startPara()
             For Each r In runs
                 Dim f As TextFormat = r.Item3
-                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "") & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
+                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2 * scale) & If(f.Bold, "\b", "") & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
                 Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
                 For k As Integer = 0 To parts.Length - 1
                     If k > 0 Then

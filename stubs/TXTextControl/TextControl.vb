@@ -178,7 +178,7 @@ Namespace TXTextControl
         End Function
 
         ''' <summary>Shows a range of the text in the fonts of its format marks at the zoom; the text and its marks stay.</summary>
-        Friend Sub ShowFormats(ByVal start As Integer, ByVal length As Integer)
+        Private Sub ShowFormats(ByVal start As Integer, ByVal length As Integer)
             Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
             Reading = True
             _ownEdit = True
