@@ -370,7 +370,7 @@ Namespace TXTextControl
         End Sub
 
         ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom).</summary>
-        Private Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
+        Friend Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
                                     ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment), ByVal scale As Single) As String
             Dim fonts As List(Of String) = runs.Select(Function(r) r.Item3.FontName).Distinct().ToList()
             Dim colors As List(Of Integer) = runs.Select(Function(r) r.Item3.Color.ToArgb()).Distinct().ToList()

@@ -177,21 +177,51 @@ Namespace TXTextControl
             Return New Font(format.FontName, format.Size * _zoom / 100.0F, If(format.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Point)
         End Function
 
-        ''' <summary>Shows a range of the text in the fonts of its format marks at the zoom; the text and its marks stay.</summary>
-        Private Sub ShowFormats(ByVal start As Integer, ByVal length As Integer)
+        ''' <summary>
+        ''' Shows the text in the fonts of its format marks at the zoom; the text and its marks stay. The box takes the
+        ''' whole text again as RTF with the sizes scaled, which is quick; should it not give the same text back, the
+        ''' text goes back in plain and the formats and alignments are set range by range.
+        ''' </summary>
+        Private Sub ShowFormats()
+            Dim all As String = Editor.Text
+            If all = "" Then Return
             Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
+            Dim bounds As New List(Of Integer) From {0}
+            bounds.AddRange(FormatMarks.Select(Function(m) m.Position).Where(Function(x) x > 0 AndAlso x < all.Length))
+            bounds.Add(all.Length)
+            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
+            For i As Integer = 0 To bounds.Count - 2
+                If bounds(i + 1) > bounds(i) Then runs.Add(Tuple.Create(bounds(i), bounds(i + 1), FormatAt(bounds(i))))
+            Next
             Reading = True
             _ownEdit = True
-            Dim p As Integer = start
-            Do While p < start + length
-                Dim nextMark As FormatMark = FormatMarks.FirstOrDefault(Function(m) m.Position > p)
-                Dim e As Integer = Math.Min(start + length, If(nextMark Is Nothing, Editor.TextLength, nextMark.Position))
-                ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+            Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
+            Dim p As Integer = 0
+            Do
                 Editor.Select(p, 0)
-                Editor.Select(p, e - p)
-                Editor.SelectionFont = ShownFont(FormatAt(p))
-                p = e
-            Loop
+                aligns.Add(Editor.SelectionAlignment)
+                p = all.IndexOf(vbLf, p) + 1
+            Loop While p > 0
+            Try
+                Editor.Rtf = RtfReader.DisplayRtf(all, runs, aligns, _zoom / 100.0F)
+            Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
+            End Try
+            If Editor.Text <> all Then
+                Editor.Text = all
+                For Each r In runs
+                    ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+                    Editor.Select(r.Item1, 0)
+                    Editor.Select(r.Item1, r.Item2 - r.Item1)
+                    Editor.SelectionFont = ShownFont(r.Item3)
+                    Editor.SelectionColor = r.Item3.Color
+                Next
+                p = 0
+                For Each a As System.Windows.Forms.HorizontalAlignment In aligns
+                    Editor.Select(p, 0)
+                    Editor.SelectionAlignment = a
+                    p = all.IndexOf(vbLf, p) + 1
+                Next
+            End If
             Editor.Select(keepStart, keepLength)
             _ownEdit = False
             Reading = False
@@ -444,7 +474,7 @@ Namespace TXTextControl
                 value = Math.Max(10, Math.Min(400, value))
                 If value = _zoom Then Return
                 _zoom = value
-                ShowFormats(0, Editor.TextLength)
+                ShowFormats()
                 Editor.Invalidate()
                 RaiseEvent Zoomed(Me, EventArgs.Empty)
             End Set
