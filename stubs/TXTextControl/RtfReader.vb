@@ -48,7 +48,7 @@ Namespace TXTextControl
             Dim mar As Integer() = {tc.PageMargins.Left * 144 \ 10, tc.PageMargins.Top * 144 \ 10, tc.PageMargins.Right * 144 \ 10, tc.PageMargins.Bottom * 144 \ 10}
             Dim landscape As Boolean = tc.Landscape
             Dim align As System.Windows.Forms.HorizontalAlignment = System.Windows.Forms.HorizontalAlignment.Left
-            Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTabRight As Boolean = False
+            Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTab As TabType = TabType.LeftTab
             Dim st As New State(), stack As New Stack(Of State)
             Dim fontName As New StringBuilder(), fontNumber As Integer = 0
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
@@ -235,12 +235,13 @@ Namespace TXTextControl
                                 Case "ql" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Left
                                 Case "qc" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Center
                                 Case "qr" : If inMain Then align = System.Windows.Forms.HorizontalAlignment.Right
-                                Case "tqr" : nextTabRight = inMain
+                                Case "tqr" : nextTab = If(inMain, TabType.RightTab, TabType.LeftTab)
+                                Case "tqc" : nextTab = If(inMain, TabType.CenterTab, TabType.LeftTab)
                                 Case "tx"
                                     If Not inMain Then Exit Select
                                     tabPos.Add(param)
-                                    tabTypes.Add(If(nextTabRight, TabType.RightTab, TabType.LeftTab))
-                                    nextTabRight = False
+                                    tabTypes.Add(nextTab)
+                                    nextTab = TabType.LeftTab
                                 Case "par", "line" : If Not inPict Then emit(vbLf)
                                 Case "tab" : emit(vbTab)
                                 Case "page" : emit(ChrW(12))
@@ -316,7 +317,7 @@ Namespace TXTextControl
                 If [end] > start Then runs.Add(Tuple.Create(start, [end], formats(f).Value))
             Next
             Dim at As Integer = tc.Editor.SelectionStart
-            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign)) Then
+            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign, tc.ZoomFactor / 100.0F)) Then
                 For Each r In runs
                     tc.MarkFormat(at + r.Item1, r.Item2 - r.Item1, r.Item3)
                 Next
@@ -373,9 +374,9 @@ Namespace TXTextControl
             End If
         End Sub
 
-        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it.</summary>
+        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom).</summary>
         Friend Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
-                                    ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment)) As String
+                                    ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment), ByVal scale As Single) As String
             Dim fonts As List(Of String) = runs.Select(Function(r) r.Item3.FontName).Distinct().ToList()
             Dim colors As List(Of Integer) = runs.Select(Function(r) r.Item3.Color.ToArgb()).Distinct().ToList()
             Dim sb As New StringBuilder("{\rtf1\ansi\deff0{\fonttbl")
@@ -398,7 +399,7 @@ Namespace TXTextControl
             startPara()
             For Each r In runs
                 Dim f As TextFormat = r.Item3
-                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2) & If(f.Bold, "\b", "") & RtfWriter.StyleWords(f) & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
+                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2 * scale) & If(f.Bold, "\b", "") & RtfWriter.StyleWords(f) & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
                 Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
                 For k As Integer = 0 To parts.Length - 1
                     If k > 0 Then

@@ -182,9 +182,64 @@ Namespace TXTextControl
 
         Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
             Editor.Select(start, length)
-            Editor.SelectionFont = format.ToFont()
+            Editor.SelectionFont = ShownFont(format)
             Editor.SelectionColor = format.Color
             MarkFormat(start, length, format)
+        End Sub
+
+        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself).</summary>
+        Private Function ShownFont(ByVal format As TextFormat) As Font
+            Return New Font(format.FontName, format.Size * _zoom / 100.0F, If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
+        End Function
+
+        ''' <summary>
+        ''' Shows the text in the fonts of its format marks at the zoom; the text and its marks stay. The box takes the
+        ''' whole text again as RTF with the sizes scaled, which is quick; should it not give the same text back, the
+        ''' text goes back in plain and the formats and alignments are set range by range.
+        ''' </summary>
+        Private Sub ShowFormats()
+            Dim all As String = Editor.Text
+            If all = "" Then Return
+            Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
+            Dim bounds As New List(Of Integer) From {0}
+            bounds.AddRange(FormatMarks.Select(Function(m) m.Position).Where(Function(x) x > 0 AndAlso x < all.Length))
+            bounds.Add(all.Length)
+            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
+            For i As Integer = 0 To bounds.Count - 2
+                If bounds(i + 1) > bounds(i) Then runs.Add(Tuple.Create(bounds(i), bounds(i + 1), FormatAt(bounds(i))))
+            Next
+            Reading = True
+            _ownEdit = True
+            Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
+            Dim p As Integer = 0
+            Do
+                Editor.Select(p, 0)
+                aligns.Add(Editor.SelectionAlignment)
+                p = all.IndexOf(vbLf, p) + 1
+            Loop While p > 0
+            Try
+                Editor.Rtf = RtfReader.DisplayRtf(all, runs, aligns, _zoom / 100.0F)
+            Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
+            End Try
+            If Editor.Text <> all Then
+                Editor.Text = all
+                For Each r In runs
+                    ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+                    Editor.Select(r.Item1, 0)
+                    Editor.Select(r.Item1, r.Item2 - r.Item1)
+                    Editor.SelectionFont = ShownFont(r.Item3)
+                    Editor.SelectionColor = r.Item3.Color
+                Next
+                p = 0
+                For Each a As System.Windows.Forms.HorizontalAlignment In aligns
+                    Editor.Select(p, 0)
+                    Editor.SelectionAlignment = a
+                    p = all.IndexOf(vbLf, p) + 1
+                Next
+            End If
+            Editor.Select(keepStart, keepLength)
+            _ownEdit = False
+            Reading = False
         End Sub
 
         ''' <summary>Records the format of a range in the format marks.</summary>
@@ -346,7 +401,7 @@ Namespace TXTextControl
         Private ReadOnly Property TwipsPerPixel As Single
             Get
                 Using g As Graphics = Editor.CreateGraphics()
-                    Return 1440.0F / g.DpiY
+                    Return 1440.0F / g.DpiY * 100 / _zoom
                 End Using
             End Get
         End Property
@@ -370,7 +425,21 @@ Namespace TXTextControl
 
         Friend Function LocationOf(ByVal position As Integer) As Point
             Dim tp As Single = TwipsPerPixel
-            Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(DocumentY(position) * tp))
+            Return New Point(CInt(Editor.GetPositionFromCharIndex(position).X * tp), CInt(PageViewY(DocumentY(position) * tp)))
+        End Function
+
+        ''' <summary>Twips from the top of the page view, where the pages stand one below another, PageSize.Height apart and a gap
+        ''' of 567 twips (as the output window counts them), each page's text below its top margin; textY is in twips from the top of the text.</summary>
+        Private Function PageViewY(ByVal textY As Single) As Single
+            Dim onPage As Single = PageTextHeight * TwipsPerPixel, page As Integer = CInt(Math.Floor(textY / onPage))
+            Return page * (_pageSize.Height * 14.4F + 567) + _pageMargins.Top * 14.4F + (textY - page * onPage)
+        End Function
+
+        ''' <summary>The text's place (twips from its top) shown at a place of the page view; a margin or gap shows the next page's text.</summary>
+        Private Function TextY(ByVal pageViewY As Single) As Single
+            Dim onPage As Single = PageTextHeight * TwipsPerPixel, pitch As Single = _pageSize.Height * 14.4F + 567
+            Dim page As Integer = CInt(Math.Floor(pageViewY / pitch))
+            Return page * onPage + Math.Max(0, Math.Min(onPage, pageViewY - page * pitch - _pageMargins.Top * 14.4F))
         End Function
 
         ''' <summary>The position of a column on a line (from 1) of a page.</summary>
@@ -391,13 +460,13 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>The scrolled place of the text, in twips.</summary>
+        ''' <summary>The scrolled place of the page view, in twips.</summary>
         Public Property ScrollLocation As Point
             Get
-                Return New Point(0, CInt(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel))
+                Return New Point(0, CInt(PageViewY(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel)))
             End Get
             Set(ByVal value As Point)
-                Dim y As Single = Math.Max(0, value.Y) / TwipsPerPixel
+                Dim y As Single = TextY(Math.Max(0, value.Y)) / TwipsPerPixel
                 Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
                 Dim line As Integer = 0
                 Do While line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line + 1)) <= y
@@ -421,10 +490,7 @@ Namespace TXTextControl
                 value = Math.Max(10, Math.Min(400, value))
                 If value = _zoom Then Return
                 _zoom = value
-                Try
-                    Editor.ZoomFactor = value / 100.0F
-                Catch ex As ArgumentException
-                End Try
+                ShowFormats()
                 Editor.Invalidate()
                 RaiseEvent Zoomed(Me, EventArgs.Empty)
             End Set
@@ -705,7 +771,7 @@ Namespace TXTextControl
             _ownEdit = True
             Reading = True
             Editor.Clear()
-            Editor.SelectedRtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns)
+            Editor.SelectedRtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
             If Editor.Text <> s.Text Then
                 ' The box did not take the text as given: it goes in run by run.
                 Editor.Text = s.Text

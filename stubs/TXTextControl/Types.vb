@@ -42,10 +42,11 @@ Namespace TXTextControl
         Center = 2
     End Enum
 
-    ''' <summary>The program casts ruler styles 1 and 2 (style + 1).</summary>
+    ''' <summary>The program casts ruler styles 1, 2 and 3 (style + 1).</summary>
     Public Enum TabType
         LeftTab = 1
         RightTab = 2
+        CenterTab = 3
     End Enum
 
     ''' <summary>The program casts 6 for the page number of a header.</summary>
@@ -331,7 +332,7 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>The position's place in the document, in twips.</summary>
+        ''' <summary>The position's place in the page view, in twips.</summary>
         Public ReadOnly Property Location As Point
             Get
                 Return _owner.LocationOf(_textPosition)
