@@ -372,8 +372,9 @@ Namespace Charting
                 blue = value
             End If
             hue = hue / 60
-            ' hue / 60 picks a 60-degree sector. A stored hue of 255 reaches 360 degrees and
-            ' sector 6, which falls to Case Else.
+            ' hue / 60 picks a 60-degree sector. A stored hue of 255 reaches 360 degrees, which
+            ' is red as 0 is, so it is turned back to sector 0.
+            If hue >= 6 Then hue = hue - 6
             sector = CInt(Int(hue))
             fraction = hue - sector
             ' With saturation 0, p, q and t all equal value, so every sector yields grey.

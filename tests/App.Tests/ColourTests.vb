@@ -44,6 +44,17 @@ Public Class ColourTests
         Assert.InRange(CInt(back.B), 87, 93)
     End Sub
 
+    ' The HSV page's hue runs 0..255 round the circle, so its top value (360 degrees) is red as
+    ' 0 is, not magenta (RenderHelpers.SetCounterBounds from page 3).
+    <Fact>
+    Public Sub HsvPageHueAtTheTopOfItsRangeIsRed()
+        Dim page As PassStructures.GroupEntry
+        RenderHelpers.AllocateRowCells(page)
+        page.Channels(3).Values = {255, 255, 255}
+        RenderHelpers.SetCounterBounds(3, -1, page)
+        Assert.Equal(RGB(255, 0, 0), page.ColorValue)
+    End Sub
+
     ' A gradient between two colours given as colour values blends their RGB channels
     ' (the palette's gradient style: SetCounterBounds to RGB, then FillInterpolatedRow).
     <Fact>
