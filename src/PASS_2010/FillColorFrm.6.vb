@@ -269,8 +269,8 @@ Partial Public NotInheritable Class FillColorFrm
     End Sub
 
     Private Sub LoadFromStructure()
-        Do While _fill.Angle < CSng(FirstSpinBox.Value)
-            _fill.Angle = 360
+        Do While _fill.Angle < 0
+            _fill.Angle = _fill.Angle + 360
         Loop
         FirstSpinBox.Value = CDec(_fill.Angle)
         SecondComboBox.SelectedIndex = _fill.GradientType

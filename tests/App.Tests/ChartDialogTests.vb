@@ -126,6 +126,32 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.FromArgb(255, 0, 1).ToArgb, chosen.ToArgb)
     End Sub
 
+    ' The fill dialog as PlotHelpers.EditFill opens it: a saved fill picked from its style presets
+    ' (cell 81, the first saved fill) comes in at its own gradient angle, whatever angle the box
+    ' showed before, and OK hands that angle back.
+    <Fact>
+    Public Sub FillPresetKeepsItsAngle()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-preset-test.ini")
+        Dim savedPreset As Charting2.FillStructure = AppGlobals.ChartSettings.ExtraFills(1)
+        Dim preset As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        preset.Angle = 30
+        AppGlobals.ChartSettings.ExtraFills(1) = preset
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.FirstSpinBox.Value = 90
+                GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.StyleDropDownButton, {81})
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        Try
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Finally
+            AppGlobals.ChartSettings.ExtraFills(1) = savedPreset
+        End Try
+        Assert.Equal(30, fill.Angle)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
