@@ -374,7 +374,7 @@ Namespace TXTextControl
             End If
         End Sub
 
-        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom).</summary>
+        ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom) in whole points, since the box's reader drops a half point.</summary>
         Friend Function DisplayRtf(ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)),
                                     ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment), ByVal scale As Single) As String
             Dim fonts As List(Of String) = runs.Select(Function(r) r.Item3.FontName).Distinct().ToList()
@@ -399,7 +399,7 @@ Namespace TXTextControl
             startPara()
             For Each r In runs
                 Dim f As TextFormat = r.Item3
-                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & CInt(f.Size * 2 * scale) & If(f.Bold, "\b", "") & RtfWriter.StyleWords(f) & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
+                Dim head As String = "{\f" & fonts.IndexOf(f.FontName) & "\fs" & 2 * Math.Max(1, CInt(f.Size * scale)) & If(f.Bold, "\b", "") & RtfWriter.StyleWords(f) & "\cf" & (colors.IndexOf(f.Color.ToArgb()) + 1) & " "
                 Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
                 For k As Integer = 0 To parts.Length - 1
                     If k > 0 Then

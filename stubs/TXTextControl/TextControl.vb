@@ -187,9 +187,9 @@ Namespace TXTextControl
             MarkFormat(start, length, format)
         End Sub
 
-        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself).</summary>
+        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself), in whole points as DisplayRtf gives them.</summary>
         Private Function ShownFont(ByVal format As TextFormat) As Font
-            Return New Font(format.FontName, format.Size * _zoom / 100.0F, If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
+            Return New Font(format.FontName, Math.Max(1, CInt(format.Size * _zoom / 100.0F)), If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
         End Function
 
         ''' <summary>
