@@ -770,8 +770,8 @@ Namespace TXTextControl
             If s.Text.Length > pos Then runs.Add(Tuple.Create(pos, s.Text.Length, f))
             _ownEdit = True
             Reading = True
-            Editor.Clear()
-            Editor.SelectedRtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
+            ' The whole text goes in as Rtf: put in as SelectedRtf, a last line break ends no line, and what is written after it joins the last line.
+            Editor.Rtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
             If Editor.Text <> s.Text Then
                 ' The box did not take the text as given: it goes in run by run.
                 Editor.Text = s.Text
