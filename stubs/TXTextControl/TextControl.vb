@@ -164,6 +164,11 @@ Namespace TXTextControl
                 Editor.Select(start, 0)
                 Editor.SelectedRtf = rtf
                 ok = Editor.TextLength - before = expected.Length AndAlso Editor.Text.Substring(start, expected.Length) = expected
+                ' A last line break put in as SelectedRtf ends no line (the text after it shows on that line); a plain one in its place does.
+                If ok AndAlso expected.EndsWith(vbLf) Then
+                    Editor.Select(start + expected.Length - 1, 1)
+                    Editor.SelectedText = vbLf
+                End If
             Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
                 ok = False
             End Try
