@@ -164,6 +164,11 @@ Namespace TXTextControl
                 Editor.Select(start, 0)
                 Editor.SelectedRtf = rtf
                 ok = Editor.TextLength - before = expected.Length AndAlso Editor.Text.Substring(start, expected.Length) = expected
+                ' A last line break put in as SelectedRtf ends no line (the text after it shows on that line); a plain one in its place does.
+                If ok AndAlso expected.EndsWith(vbLf) Then
+                    Editor.Select(start + expected.Length - 1, 1)
+                    Editor.SelectedText = vbLf
+                End If
             Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
                 ok = False
             End Try
@@ -187,9 +192,9 @@ Namespace TXTextControl
             MarkFormat(start, length, format)
         End Sub
 
-        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself).</summary>
+        ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself), in whole points as DisplayRtf gives them.</summary>
         Private Function ShownFont(ByVal format As TextFormat) As Font
-            Return New Font(format.FontName, format.Size * _zoom / 100.0F, If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
+            Return New Font(format.FontName, Math.Max(1, CInt(format.Size * _zoom / 100.0F)), If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
         End Function
 
         ''' <summary>
@@ -770,8 +775,8 @@ Namespace TXTextControl
             If s.Text.Length > pos Then runs.Add(Tuple.Create(pos, s.Text.Length, f))
             _ownEdit = True
             Reading = True
-            Editor.Clear()
-            Editor.SelectedRtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
+            ' The whole text goes in as Rtf: put in as SelectedRtf, a last line break ends no line, and what is written after it joins the last line.
+            Editor.Rtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
             If Editor.Text <> s.Text Then
                 ' The box did not take the text as given: it goes in run by run.
                 Editor.Text = s.Text
