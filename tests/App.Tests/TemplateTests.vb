@@ -69,6 +69,61 @@ Public Class TemplateTests
         Assert.Equal("10 20", fields(1).Values(0))
     End Sub
 
+    ' Closing a panel saves its inputs in mode 1 to the project's file numbered with the procedure
+    ' id, and the next open reads that file by the same name. (Under the stand-in the closing and
+    ' opening names are hidden texts 135842 and 311027; the name LoadRecords maps is used for both.)
+    <Fact>
+    Public Sub AutoSavedInputsComeBackFromTheNumberedProjectFile()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim name As String = StringTable5.GetResourceId(311027)
+        Dim other As String = name
+        Dim saved As Integer
+        Dim project As String = AppGlobals.ProjectName
+        AppGlobals.ProjectName = TemplatePath()
+        Try
+            ScriptRunner.InitializeRecords(fields, 3, Nothing)
+            fields(1).Values(0) = "0.2 0.4"
+            ScriptRunner.SendChunks(saved, 1, name, 3, fields, 12)
+            ScriptRunner.InitializeRecords(fields, 3, Nothing)
+            ScriptRunner.LoadRecords(name, 3, 12, fields)
+            ScriptRunner.LoadRecords(other, 3, 13, fields)
+
+            Assert.Equal(1, saved)
+            Assert.Equal("0.2 0.4", fields(1).Values(0))
+            Assert.Equal("", other)
+        Finally
+            For Each file As String In IO.Directory.GetFiles(IO.Path.GetTempPath(), IO.Path.GetFileName(AppGlobals.ProjectName) & "*")
+                IO.File.Delete(file)
+            Next
+            AppGlobals.ProjectName = project
+        End Try
+    End Sub
+
+    ' A template keeps the decimal and list separators it was saved under (header slots 2 and 3);
+    ' opened where the decimal separator differs, the numbers in its texts take the current ones.
+    <Fact>
+    Public Sub TemplateFromAnotherLocaleOpensWithTheCurrentSeparators()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim path As String = TemplatePath()
+        Dim saved As Integer
+        Dim decimalSeparator As String = AppGlobals.DisplayText, listSeparator As String = SpreadDefaults.DefaultText
+        Try
+            AppGlobals.DisplayText = "."
+            SpreadDefaults.DefaultText = ","
+            ScriptRunner.InitializeRecords(fields, 3, Nothing)
+            fields(1).Values(0) = "0.1,0.25"
+            ScriptRunner.SendChunks(saved, 0, path, 3, fields, 0)
+            AppGlobals.DisplayText = ","
+            SpreadDefaults.DefaultText = ";"
+            ScriptRunner.LoadRecords(path, 3, 0, fields)
+
+            Assert.Equal("0,1;0,25", fields(1).Values(0))
+        Finally
+            AppGlobals.DisplayText = decimalSeparator
+            SpreadDefaults.DefaultText = listSeparator
+        End Try
+    End Sub
+
     ' Load Example: the dialog lists the templates named in ReportTitle/ExampleTemplates_<id>, one
     ' a line with the name in its first comma-separated field; the one chosen opens like a saved
     ' template.
