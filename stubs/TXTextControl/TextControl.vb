@@ -197,22 +197,11 @@ Namespace TXTextControl
             Return New Font(format.FontName, Math.Max(1, CInt(format.Size * _zoom / 100.0F)), If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, GraphicsUnit.Point)
         End Function
 
-        ''' <summary>
-        ''' Shows the text in the fonts of its format marks at the zoom; the text and its marks stay. The box takes the
-        ''' whole text again as RTF with the sizes scaled, which is quick; should it not give the same text back, the
-        ''' text goes back in plain and the formats and alignments are set range by range.
-        ''' </summary>
+        ''' <summary>Shows the text in the fonts of its format marks at the zoom, with its paragraph alignments; the text and its marks stay.</summary>
         Private Sub ShowFormats()
             Dim all As String = Editor.Text
             If all = "" Then Return
             Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
-            Dim bounds As New List(Of Integer) From {0}
-            bounds.AddRange(FormatMarks.Select(Function(m) m.Position).Where(Function(x) x > 0 AndAlso x < all.Length))
-            bounds.Add(all.Length)
-            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
-            For i As Integer = 0 To bounds.Count - 2
-                If bounds(i + 1) > bounds(i) Then runs.Add(Tuple.Create(bounds(i), bounds(i + 1), FormatAt(bounds(i))))
-            Next
             Reading = True
             _ownEdit = True
             Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
@@ -222,6 +211,26 @@ Namespace TXTextControl
                 aligns.Add(Editor.SelectionAlignment)
                 p = all.IndexOf(vbLf, p) + 1
             Loop While p > 0
+            ShowText(all, aligns)
+            Editor.Select(keepStart, keepLength)
+            _ownEdit = False
+            Reading = False
+        End Sub
+
+        ''' <summary>
+        ''' Puts a text into the box in the fonts of the format marks at the zoom, with its paragraph alignments. The box
+        ''' takes the whole text as RTF with the sizes scaled, which is quick (put in as SelectedRtf, a last line break
+        ''' would end no line); should it not give the same text back, the text goes in plain and the formats and
+        ''' alignments are set range by range.
+        ''' </summary>
+        Private Sub ShowText(ByVal all As String, ByVal aligns As List(Of System.Windows.Forms.HorizontalAlignment))
+            Dim bounds As New List(Of Integer) From {0}
+            bounds.AddRange(FormatMarks.Select(Function(m) m.Position).Where(Function(x) x > 0 AndAlso x < all.Length))
+            bounds.Add(all.Length)
+            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
+            For i As Integer = 0 To bounds.Count - 2
+                If bounds(i + 1) > bounds(i) Then runs.Add(Tuple.Create(bounds(i), bounds(i + 1), FormatAt(bounds(i))))
+            Next
             Try
                 Editor.Rtf = RtfReader.DisplayRtf(all, runs, aligns, _zoom / 100.0F)
             Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
@@ -235,16 +244,13 @@ Namespace TXTextControl
                     Editor.SelectionFont = ShownFont(r.Item3)
                     Editor.SelectionColor = r.Item3.Color
                 Next
-                p = 0
+                Dim p As Integer = 0
                 For Each a As System.Windows.Forms.HorizontalAlignment In aligns
                     Editor.Select(p, 0)
                     Editor.SelectionAlignment = a
                     p = all.IndexOf(vbLf, p) + 1
                 Next
             End If
-            Editor.Select(keepStart, keepLength)
-            _ownEdit = False
-            Reading = False
         End Sub
 
         ''' <summary>Records the format of a range in the format marks.</summary>
@@ -764,28 +770,11 @@ Namespace TXTextControl
 
         ''' <summary>Puts a kept state back: its text with its formats and paragraph alignments, anchors and selection.</summary>
         Private Sub RestoreState(ByVal s As DocState)
-            Dim runs As New List(Of Tuple(Of Integer, Integer, TextFormat))
-            Dim pos As Integer = 0, f As TextFormat = DefaultFormat
-            For Each m In s.Formats
-                Dim at As Integer = Math.Min(m.Position, s.Text.Length)
-                If at > pos Then runs.Add(Tuple.Create(pos, at, f))
-                pos = Math.Max(pos, at)
-                f = m.Format
-            Next
-            If s.Text.Length > pos Then runs.Add(Tuple.Create(pos, s.Text.Length, f))
             _ownEdit = True
             Reading = True
-            ' The whole text goes in as Rtf: put in as SelectedRtf, a last line break ends no line, and what is written after it joins the last line.
-            Editor.Rtf = RtfReader.DisplayRtf(s.Text, runs, s.Aligns, _zoom / 100.0F)
-            If Editor.Text <> s.Text Then
-                ' The box did not take the text as given: it goes in run by run.
-                Editor.Text = s.Text
-                For Each r In runs
-                    ApplyFormat(r.Item1, r.Item2 - r.Item1, r.Item3)
-                Next
-            End If
             FormatMarks.Clear()
             FormatMarks.AddRange(s.Formats)
+            ShowText(s.Text, s.Aligns)
             TabMarks.Clear()
             TabMarks.AddRange(s.Tabs)
             LinkMarks.Clear()
