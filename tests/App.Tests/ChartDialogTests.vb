@@ -30,6 +30,17 @@ Public Class ChartDialogTests
         Assert.Equal(start + 1, plot.RegLine.LineAddEnds.AddToStart)
     End Sub
 
+    ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
+    ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
+    <Fact>
+    Public Sub LinePresetGridDrawsEveryPreset()
+        PlotParameterReader.InitializeMarkers()
+        PlotParameterReader.DrawLegend()
+        Dim button As New Controls.DropDownButton
+        PlotHelpers.ConfigureButtonMode(0, button)
+        Assert.NotNull(button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount).Image)
+    End Sub
+
     ' The symbol dialog's save button opens SaveSymbolFrm on the dialog's symbol; its OK keeps the
     ' symbol in the first saved-symbol slot, the one the settings file writes and the symbol
     ' presets offer after the built-in ones (PlotHelpers.ApplySymbolStyle 61).
