@@ -198,14 +198,13 @@ Public NotInheritable Class BorderDotFrm
     End Sub
 
     ''' <summary>
-    ''' This restores Frame or DotFill from the copies in _lineGroupSettings or _fillSettings,
-    ''' chosen by the _editTarget set in PrevNext_ButtonClicked. Targets 0 and 2 only refresh the
-    ''' notes.
+    ''' This restores Fill, Frame or DotFill from the copies in _lineGroupSettings or _fillSettings,
+    ''' chosen by the _editTarget set in PrevNext_ButtonClicked. Target 2 only refreshes the notes.
     ''' </summary>
     Public Sub GhostReset()
         Select Case _editTarget
             Case 0
-
+                _plotSettings.Fill = CType(DeepClone(_fillSettings), FillStructure)
             Case 1
                 _plotSettings.Frame = CType(DeepClone(_lineGroupSettings), LineGroupsStructure)
 

@@ -105,6 +105,40 @@ Public Class ChartDialogTests
         Assert.Equal(start, plot.BorderBoxVert.OutColor)
     End Sub
 
+    ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
+    ' there shows in the dot plot's settings while the fill dialog is open, and the fill dialog's
+    ' Cancel puts the fill back.
+    <Fact>
+    Public Sub DotPlotFillShowsWhilePicked()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "dot-fill-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        ' Lists split at a hidden separator hold one item, so the stored indexes stay at 0.
+        plot.BorderDotVert.DotStyle = 0 : plot.BorderDotVert.Position = 0 : plot.BorderDotVert.GroupType = 0
+        Dim start As Integer = plot.BorderDotVert.Fill.SolidColor.ToArgb
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim dialog As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
+        Dim fillDialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim picked, shown As Integer
+        AddHandler fillDialog.Shown, Sub()
+                                         GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", flags).Invoke(fillDialog.StyleDropDownButton, {5})
+                                         ' The fill dialog hands its fill on at its refresh timer's tick.
+                                         GetType(PASS_2010.FillColorFrm).GetMethod("OnPositionValueChanged", flags).Invoke(fillDialog, {fillDialog, EventArgs.Empty})
+                                         picked = CType(GetType(PASS_2010.FillColorFrm).GetField("_fill", flags).GetValue(fillDialog), Charting2.FillStructure).SolidColor.ToArgb
+                                         shown = dialog._plotSettings.Fill.SolidColor.ToArgb
+                                         fillDialog.FourthButton.PerformClick()
+                                     End Sub
+        AddHandler dialog.Shown, Sub()
+                                     GetType(PASS_2010.BorderDotFrm).GetMethod("PrevNext_ButtonClicked", flags).Invoke(dialog, {dialog.Btn_Fill, EventArgs.Empty})
+                                     dialog.OkBtn.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderDotPlot("", New Button, plot.BorderDotVert, 14)
+        Assert.NotEqual(start, picked)
+        Assert.Equal(picked, shown)
+        Assert.Equal(start, plot.BorderDotVert.Fill.SolidColor.ToArgb)
+    End Sub
+
     ' The colour chooser (PlotHelpers.ChooseColor) opens with its channel boxes in hue, saturation
     ' and luminosity; a click on its RGB option (SolidRadioButton) shows the colour's red, green and
     ' blue there, so a blue raised by one hands back that colour, not one read from the HSL values.
