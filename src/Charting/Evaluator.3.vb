@@ -133,7 +133,7 @@ NextStep:
                     .Textbox1(index).Focus()
                 Case 4, 43, 44, 45
                     .Combobox1(index).Focus()
-                Case 5, 13, 31
+                Case 5, 13, 15, 31
                     .Textbox1(index).Focus()
                 Case 6
                 Case 7
@@ -142,7 +142,7 @@ NextStep:
                     .Textbox1(index).Focus()
                 Case 14, 21
                     .Checkbox1(index).Focus()
-                Case 15, 16
+                Case 16
                     .Picturebox1(index).Focus()
                 Case 17
                 Case 18

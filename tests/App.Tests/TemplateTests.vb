@@ -197,6 +197,30 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' Guide Me on a multi-line text field (kind 15), which the panel builds as a text box with a back-space button:
+    ' the walk focuses that text box and highlights it.
+    <Fact>
+    Public Sub GuideMeReachesAMultiLineTextField()
+        Dim walk As PassStructures.ColorSet
+        Dim fields(1) As PassStructures.WorksheetData
+        Using panel As New PASS_2010.PanelFrm
+            panel.ProcIdNum = 5
+            panel.NumFields = 1
+            panel.ActiveTabIndex = 1
+            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1), panel.Picturebox1(1)
+            panel.Textbox1(1) = New Global.Controls.TextBoxNC
+            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
+            AppGlobals.PanelForms(5) = panel
+            fields(1).ControlKind = 15
+            fields(1).IsEnabled = 1
+            walk.FocusBackColor = System.Drawing.Color.Yellow
+
+            Evaluator.LoadPanelItems(panel, walk)
+            Evaluator.NavigateFields(1, walk, fields, panel)
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+        End Using
+    End Sub
+
     ' Guide Me as the panel runs it (its menu items are joined after the Load's stop, so the routine is called by
     ' name): once the walk passes its last field, that field gets its own colour back.
     <Fact>
