@@ -59,6 +59,7 @@ Partial Module PanelModule
                 AppGlobals.RegionRecords(ProcNum).Entered = 1
                 'Now initialize the frouter panel
                 AppGlobals.PanelForms(ProcNum) = New PanelFrm
+                AppGlobals.RegionRecords(ProcNum).InUse = 1
                 Application.DoEvents()
                 ShowWaitCursor()
                 With AppGlobals.PanelForms(ProcNum)

@@ -156,6 +156,7 @@ Partial Public NotInheritable Class PanelFrm
 
         ' Cleared whether or not the closing log and send ran.
         AppGlobals.RegionRecords(ProcIdNum).Entered = 0
+        AppGlobals.RegionRecords(ProcIdNum).InUse = 0
 
         PanelLayout.IndexVisiblePanels()
 

@@ -87,6 +87,48 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' Save Macro Set: the macro it names is the one Tools > Macros > Play runs, in the main window's menu and in each
+    ' open procedure window's menu (the window is made before its set-up stops at the hidden field table).
+    <Fact>
+    Public Sub MacroSetReachesThePlayItemOfAnOpenProcedureWindow()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "macroset-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        LicenseChecker.InitializeTables()
+        If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < AppGlobals.MaxRecords Then ReDim Preserve AppGlobals.PanelForms(AppGlobals.MaxRecords)
+        ' Windows other tests left open count towards the limit of six open procedures.
+        Dim entered() As Integer = AppGlobals.RegionRecords.Select(Function(record) record.Entered).ToArray()
+        For k As Integer = 0 To UBound(entered)
+            AppGlobals.RegionRecords(k).Entered = 0
+        Next
+        Try
+            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
+            AppGlobals.TargetName = AppGlobals.SourceName
+            AppGlobals.ColorSettings.MacroFolder = folder
+            AppGlobals.ColorSettings.Macro_Name = "daily"
+            Try
+                PanelModule.OpenSelectedForm(5)
+            Catch ex As Exception
+            End Try
+
+            Using macros As New PASS_2010.MacroFrm
+                macros.Show()
+                macros.MenuMacroSetButton.PerformClick()
+            End Using
+            Assert.Equal("daily", AppGlobals.PanelForms(5).Menu_Tools_Macros_Play.ToolTipText)
+        Finally
+            For k As Integer = 0 To UBound(entered)
+                AppGlobals.RegionRecords(k).Entered = entered(k)
+            Next
+            AppGlobals.RegionRecords(5).InUse = 0
+            AppGlobals.ColorSettings.Macro_MenuAnnotation = ""
+            If AppGlobals.PanelForms(5) IsNot Nothing Then AppGlobals.PanelForms(5).Dispose()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
