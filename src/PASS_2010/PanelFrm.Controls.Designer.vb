@@ -430,6 +430,7 @@ Partial Public NotInheritable Class PanelFrm
         Me.Menu_Help_GuideMe_Start = NewMenuItem("Menu_Help_GuideMe_Start")
         Me.Menu_Help_GuideMe_Forward = NewMenuItem("Menu_Help_GuideMe_Forward")
         Me.Menu_Help_GuideMe_Backward = NewMenuItem("Menu_Help_GuideMe_Backward")
+        Me.Menu_Help_GuideMe_Forward.Enabled = False : Me.Menu_Help_GuideMe_Backward.Enabled = False
         Me.Menu_Help_ViewPDF_QuickStart = NewMenuItem("Menu_Help_ViewPDF_QuickStart")
         Me.Menu_Help_ViewPDF_Referencess = NewMenuItem("Menu_Help_ViewPDF_Referencess")
         Me.Menu_Help_MoreHelp_QuickStart = NewMenuItem("Menu_Help_MoreHelp_QuickStart")
@@ -526,6 +527,8 @@ Partial Public NotInheritable Class PanelFrm
         Me.ApplyButton = NewToolbarButton("ApplyButton", 560, Global.Charting.ImageResources.Panel_Expand_Light)
         Me.CloseButton.Width = 120
         Me.ApplyButton.Left = 644
+        ' Guide Me's back and forward are enabled while a walk runs (UpdateGuideMeButtons).
+        Me.CancelButton.Enabled = False : Me.ApplyButton.Enabled = False
         Me.PanelCurvedNCSix = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCSix", .Dock = DockStyle.Right, .Width = 140}
         Me.OrangeButtonTwo = NewToolbarButton("OrangeButtonTwo", 10, Global.Charting.ImageResources.Procs_Favorites_Add)
         Me.SecondOrangeButton = NewToolbarButton("SecondOrangeButton", 50, Global.Charting.ImageResources.Help_Small)
