@@ -167,7 +167,8 @@ Partial Friend Module MenuCommands
     End Sub
     ''' <summary>
     ''' Most cases list both the main and the panel form item names, so one handler serves both
-    ''' menus. Citation, contact and purchase items match only from the main form.
+    ''' menus. Citation, contact and purchase items are listed under the main form's names, which
+    ''' the panel's items share.
     ''' </summary>
     Public Sub HelpMenuClicked(ByVal d As Object, ByVal e As System.EventArgs)
         Try

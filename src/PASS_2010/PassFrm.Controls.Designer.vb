@@ -112,7 +112,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Help_Support = NewMenuItem("Menu_Help_Support")
         Me.Menu_Help_Updates = NewMenuItem("Menu_Help_Updates")
         Me.Menu_Help_Citation = NewMenuItem("Menu_Help_Citation")
-        Me.ContactUsMenuItem = NewMenuItem("ContactUsMenuItem")
+        Me.ContactUsMenuItem = NewMenuItem("Menu_Help_ContactUs")
         Me.Menu_Help_PurchaseInfo = NewMenuItem("Menu_Help_PurchaseInfo")
         Me.Menu_Help_SerialNumber = NewMenuItem("Menu_Help_SerialNumber")
         Me.Menu_Help_About = NewMenuItem("Menu_Help_About")

@@ -27,4 +27,21 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' Help > Contact Us in a procedure panel opens the contact window, as the main window's item does:
+    ' MenuCommands.HelpMenuClicked serves the panel's Help items under the main window's item names.
+    <Fact>
+    Public Sub PanelContactItemOpensTheContactWindow()
+        Dim opened As Form = Nothing
+        Using closer As New Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        closer.Stop()
+                                        opened = Application.OpenForms.OfType(Of PASS_2010.ContactUsFrm)().FirstOrDefault()
+                                        If opened IsNot Nothing Then opened.Close()
+                                    End Sub
+            closer.Start()
+            Charting.MenuCommands.HelpMenuClicked(My.Forms.GetPanelForm().Menu_Help_ContactUs, EventArgs.Empty)
+        End Using
+        Assert.IsType(Of PASS_2010.ContactUsFrm)(opened)
+    End Sub
+
 End Class
