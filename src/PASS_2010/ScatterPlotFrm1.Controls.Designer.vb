@@ -3521,6 +3521,13 @@ Partial Class ScatterPlotFrm1
         Me.Btn_Cancel.Size = New System.Drawing.Size(100, 26)
         AddHandler Me.Btn_Cancel.Click, AddressOf CancelClick
         Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
+        Me.Btn_Help = New Global.Controls.ButtonOrange()
+        Me.Btn_Help.Name = "Btn_Help"
+        Me.Btn_Help.Image = Global.Charting.ImageResources.Help_Small
+        Me.Btn_Help.Location = New System.Drawing.Point(748, 5)
+        Me.Btn_Help.Size = New System.Drawing.Size(26, 26)
+        AddHandler Me.Btn_Help.Click, AddressOf ShowHelp
+        Me.Panel_Buttons.Controls.Add(Me.Btn_Help)
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)

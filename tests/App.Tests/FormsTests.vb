@@ -44,4 +44,34 @@ Public Class FormsTests
         Assert.IsType(Of PASS_2010.ContactUsFrm)(opened)
     End Sub
 
+    ' The scatter-plot editor's Help button opens the topic its ShowHelp names through
+    ' LabelFormatter.ApplyLabelTemplate and ShellHelper.OpenPath, which names a missing document in
+    ' a message under title 486. The editor's Load stops at hidden texts, so the button's click is
+    ' raised on the editor as built.
+    <Fact>
+    Public Sub ScatterEditorHelpButtonReachesItsTopic()
+        Dim titles() As String = Charting.AppGlobals.TitleList
+        Dim shown As New List(Of String)
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            ReDim Charting.AppGlobals.TitleList(486)
+            Charting.AppGlobals.TitleList(486) = "help-" & Guid.NewGuid().ToString("N")
+            Charting.AppGlobals.ReportSubtitle = IO.Path.Combine(IO.Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
+            Using closer As New Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If open.Modal Then shown.Add(open.Text) : open.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor.Btn_Help, {EventArgs.Empty})
+            End Using
+            Assert.Equal({Charting.AppGlobals.TitleList(486)}, shown)
+        Finally
+            editor.Dispose()
+            Charting.AppGlobals.TitleList = titles
+        End Try
+    End Sub
+
 End Class
