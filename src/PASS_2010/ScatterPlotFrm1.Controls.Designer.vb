@@ -3528,6 +3528,13 @@ Partial Class ScatterPlotFrm1
         Me.Btn_Help.Size = New System.Drawing.Size(26, 26)
         AddHandler Me.Btn_Help.Click, AddressOf ShowHelp
         Me.Panel_Buttons.Controls.Add(Me.Btn_Help)
+        Me.Btn_PDF = New Global.Controls.ButtonOrange()
+        Me.Btn_PDF.Name = "Btn_PDF"
+        Me.Btn_PDF.Image = Global.Charting.ImageResources.HelpPDF_Small
+        Me.Btn_PDF.Location = New System.Drawing.Point(716, 5)
+        Me.Btn_PDF.Size = New System.Drawing.Size(26, 26)
+        AddHandler Me.Btn_PDF.Click, AddressOf ShowMessage
+        Me.Panel_Buttons.Controls.Add(Me.Btn_PDF)
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)

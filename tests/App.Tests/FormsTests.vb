@@ -44,12 +44,12 @@ Public Class FormsTests
         Assert.IsType(Of PASS_2010.ContactUsFrm)(opened)
     End Sub
 
-    ' The scatter-plot editor's Help button opens the topic its ShowHelp names through
-    ' LabelFormatter.ApplyLabelTemplate and ShellHelper.OpenPath, which names a missing document in
-    ' a message under title 486. The editor's Load stops at hidden texts, so the button's click is
-    ' raised on the editor as built.
+    ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
+    ' LabelFormatter.ApplyLabelTemplate) and the document ShowMessage names, each through
+    ' ShellHelper.OpenPath, which names a missing document in a message under title 486. The
+    ' editor's Load stops at hidden texts, so the buttons' clicks are raised on the editor as built.
     <Fact>
-    Public Sub ScatterEditorHelpButtonReachesItsTopic()
+    Public Sub ScatterEditorHelpButtonsReachTheirDocuments()
         Dim titles() As String = Charting.AppGlobals.TitleList
         Dim shown As New List(Of String)
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -64,10 +64,12 @@ Public Class FormsTests
                                                 If open.Modal Then shown.Add(open.Text) : open.Close()
                                             Next
                                         End Sub
-                closer.Start()
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor.Btn_Help, {EventArgs.Empty})
+                For Each button As Control In {editor.Btn_Help, editor.Btn_PDF}
+                    closer.Start()
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+                Next
             End Using
-            Assert.Equal({Charting.AppGlobals.TitleList(486)}, shown)
+            Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown)
         Finally
             editor.Dispose()
             Charting.AppGlobals.TitleList = titles
