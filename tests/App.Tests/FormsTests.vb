@@ -27,21 +27,25 @@ Public Class FormsTests
         End Using
     End Sub
 
-    ' Help > Contact Us in a procedure panel opens the contact window, as the main window's item does:
-    ' MenuCommands.HelpMenuClicked serves the panel's Help items under the main window's item names.
+    ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
+    ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
+    ' window's item names.
     <Fact>
-    Public Sub PanelContactItemOpensTheContactWindow()
-        Dim opened As Form = Nothing
-        Using closer As New Timer With {.Interval = 300}
+    Public Sub PanelAndOutputContactItemsOpenTheContactWindow()
+        Dim opened As New List(Of Form)
+        Using closer As New Timer With {.Interval = 300}, output As New PASS_2010.OutputFrm(Charting.ScreenLayoutHelper.DpiMode.Unaware, 0)
             AddHandler closer.Tick, Sub()
                                         closer.Stop()
-                                        opened = Application.OpenForms.OfType(Of PASS_2010.ContactUsFrm)().FirstOrDefault()
-                                        If opened IsNot Nothing Then opened.Close()
+                                        For Each contact As Form In Application.OpenForms.OfType(Of PASS_2010.ContactUsFrm)().ToList()
+                                            opened.Add(contact) : contact.Close()
+                                        Next
                                     End Sub
-            closer.Start()
-            Charting.MenuCommands.HelpMenuClicked(My.Forms.GetPanelForm().Menu_Help_ContactUs, EventArgs.Empty)
+            For Each item As ToolStripMenuItem In {My.Forms.GetPanelForm().Menu_Help_ContactUs, output.Menu_Help_ContactUs}
+                closer.Start()
+                Charting.MenuCommands.HelpMenuClicked(item, EventArgs.Empty)
+            Next
         End Using
-        Assert.IsType(Of PASS_2010.ContactUsFrm)(opened)
+        Assert.Equal(2, opened.Count)
     End Sub
 
     ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
