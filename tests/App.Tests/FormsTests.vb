@@ -27,4 +27,57 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
+    ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
+    ' window's item names.
+    <Fact>
+    Public Sub PanelAndOutputContactItemsOpenTheContactWindow()
+        Dim opened As New List(Of Form)
+        Using closer As New Timer With {.Interval = 300}, output As New PASS_2010.OutputFrm(Charting.ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AddHandler closer.Tick, Sub()
+                                        closer.Stop()
+                                        For Each contact As Form In Application.OpenForms.OfType(Of PASS_2010.ContactUsFrm)().ToList()
+                                            opened.Add(contact) : contact.Close()
+                                        Next
+                                    End Sub
+            For Each item As ToolStripMenuItem In {My.Forms.GetPanelForm().Menu_Help_ContactUs, output.Menu_Help_ContactUs}
+                closer.Start()
+                Charting.MenuCommands.HelpMenuClicked(item, EventArgs.Empty)
+            Next
+        End Using
+        Assert.Equal(2, opened.Count)
+    End Sub
+
+    ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
+    ' LabelFormatter.ApplyLabelTemplate) and the document ShowMessage names, each through
+    ' ShellHelper.OpenPath, which names a missing document in a message under title 486. The
+    ' editor's Load stops at hidden texts, so the buttons' clicks are raised on the editor as built.
+    <Fact>
+    Public Sub ScatterEditorHelpButtonsReachTheirDocuments()
+        Dim titles() As String = Charting.AppGlobals.TitleList
+        Dim shown As New List(Of String)
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            ReDim Charting.AppGlobals.TitleList(486)
+            Charting.AppGlobals.TitleList(486) = "help-" & Guid.NewGuid().ToString("N")
+            Charting.AppGlobals.ReportSubtitle = IO.Path.Combine(IO.Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
+            Using closer As New Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If open.Modal Then shown.Add(open.Text) : open.Close()
+                                            Next
+                                        End Sub
+                For Each button As Control In {editor.Btn_Help, editor.Btn_PDF}
+                    closer.Start()
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+                Next
+            End Using
+            Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown)
+        Finally
+            editor.Dispose()
+            Charting.AppGlobals.TitleList = titles
+        End Try
+    End Sub
+
 End Class
