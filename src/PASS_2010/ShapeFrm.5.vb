@@ -55,6 +55,8 @@ Partial Public NotInheritable Class ShapeFrm
                 StyleComboBox.Text = Symbol.Shape.FontName
         End Select
         NotesTextBox.Text = Symbol.Shape.Text
+        ' Joined once the box holds the shape's text, so filling it does not turn the shape into a text symbol.
+        AddHandler NotesTextBox.TextChanged, AddressOf OnShapeTextChanged
         ReDim _symbolButtons(255)
         For Each B In ReadPanel.Controls
             ' Each control in ReadPanel must be a Button named with an eight-character prefix

@@ -251,7 +251,7 @@ Partial Public NotInheritable Class ShapeFrm
         AxisTextDrawing.ApplyShape(IsFillEnabled, SymbolIndex, Symbol.Shape)
     End Sub
 
-    Private Sub OnShapeTextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles NotesTextBox.TextChanged
+    Private Sub OnShapeTextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         ' Every keystroke rewrites the fill, border and font and pushes the shape to the chart.
         ' This happens before OK is pressed.
         Symbol.Shape.Text = NotesTextBox.Text

@@ -76,6 +76,22 @@ Public Class ChartDialogTests
         Next
     End Sub
 
+    ' The shape dialog opened on a drawn shape (the default symbol's, type 0) and closed with OK
+    ' unchanged hands the same shape back: filling its text box on Load does not make it a text
+    ' symbol (Value -999).
+    <Fact>
+    Public Sub ShapeDialogOkWithoutChangeKeepsTheShape()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shape As Charting2.ShapeStructure = plot.Symbols.Group(1).Shape
+        Dim start As Integer = shape.Value
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub() dialog.Btn_OK.PerformClick()
+        PlotHelpers.EditShape(New Button, shape, "", 16)
+        Assert.Equal(start, shape.Value)
+        Assert.NotEqual(-999, start)
+    End Sub
+
     ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
     ' a colour picked there shows in the dialog's settings while the chooser is open, and the
     ' chooser's Cancel puts the colour back.
