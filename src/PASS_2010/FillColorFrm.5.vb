@@ -153,11 +153,12 @@ Partial Public NotInheritable Class FillColorFrm
                 _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(Column)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
               Case 31 To 50
-                ' Columns 31 to 50 map to entries 1 to 20 of the second set.
-                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats(Column - 30)), GradientStructure)
+                ' Columns 31 to 50 map to entries 1 to 20 of the saved set, 51 to 70 to the recent set,
+                ' as the preset grid draws them.
+                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats(Column - 30)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
               Case 51 To 70
-                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats(Column - 50)), GradientStructure)
+                _fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats(Column - 50)), GradientStructure)
                 RenderHelpers.SortGradients(_fill.Gradient)
             End Select
             LoadFromStructure()

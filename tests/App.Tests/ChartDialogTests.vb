@@ -168,6 +168,36 @@ Public Class ChartDialogTests
         Assert.Equal(30, fill.Angle)
     End Sub
 
+    ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
+    ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
+    ' to 70 recent); picked there after another preset, it comes back as saved.
+    <Fact>
+    Public Sub SavedGradientComesBackFromItsPresetCell()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "gradient-preset-test.ini")
+        Dim savedLists = {AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats), AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats)}
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(7)), Charting2.GradientStructure)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim pick = Sub(cell As Integer) GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.ColorDropDownButton, {cell})
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                Dim saveDialog As PASS_2010.SaveGradientFrm = My.Forms.SaveGradientFrm
+                AddHandler saveDialog.Shown, Sub() saveDialog.OKBtn.PerformClick()
+                dialog.OkButton.PerformClick()
+                pick(2)
+                pick(31)
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        Try
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+            Assert.True(PlotHelpers.AreGradientsEqual(AppGlobals.PrintSettings.PrimaryFormats(7), fill.Gradient))
+        Finally
+            AppGlobals.PrintSettings.SecondaryFormats = savedLists(0)
+            AppGlobals.PrintSettings.TertiaryFormats = savedLists(1)
+        End Try
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
