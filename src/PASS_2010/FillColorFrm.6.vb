@@ -272,6 +272,10 @@ Partial Public NotInheritable Class FillColorFrm
         Do While _fill.Angle < 0
             _fill.Angle = _fill.Angle + 360
         Loop
+        ' The loaded fill is where the angle box turns the centre from, so showing its angle
+        ' leaves its centre in place.
+        _fill.AngleLast = _fill.Angle
+        _fill.CenterLast = _fill.Center
         FirstSpinBox.Value = CDec(_fill.Angle)
         SecondComboBox.SelectedIndex = _fill.GradientType
         RebuildStopButtons()

@@ -168,6 +168,28 @@ Public Class ChartDialogTests
         Assert.Equal(30, fill.Angle)
     End Sub
 
+    ' The fill dialog opened on a path gradient of another gradient type than 0, turned (Angle 20)
+    ' and off centre, as a fill read from the chart settings comes (no AngleLast): OK without
+    ' change hands back the same centre; showing the angle on Load does not turn it.
+    <Fact>
+    Public Sub FillDialogOkWithoutChangeKeepsTheGradientCentre()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-centre-test.ini")
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.GradientType = 1
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
+        fill.Center = New Drawing.PointF(30, 60)
+        fill.CenterLast = fill.Center
+        fill.Angle = 20
+        fill.AngleLast = 0
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(Sub() dialog.ThirdButton.PerformClick()))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(30, fill.Center.X, 2)
+        Assert.Equal(60, fill.Center.Y, 2)
+        Assert.Equal(20, fill.Angle)
+    End Sub
+
     ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
     ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
     ' to 70 recent); picked there after another preset, it comes back as saved.
