@@ -111,6 +111,11 @@ Partial Module AxisTextDrawing
                         ._symbolData = AppHelpers.DeepClone(settings)
                         .GhostReset()
                     End With
+                Case 9 'Histo
+                    With MyServices.Forms.HistogramFrm()
+                        ._symbolStructure = AppHelpers.DeepClone(settings)
+                        .GhostReset()
+                    End With
                 Case 3
 
             End Select

@@ -92,6 +92,40 @@ Public Class ChartDialogTests
         Assert.NotEqual(-999, start)
     End Sub
 
+    ' The symbol dialog opened from the histogram editor (HistogramFrm.OnSymbolSelected: edit code
+    ' 47, the symbol's number, AxisTextDrawing.EditSymbol with the editor's number 9) shows a
+    ' change in the editor's chart while it is open, as it does in the scatter-plot editor (14).
+    <Fact>
+    Public Sub HistogramSymbolChangeShowsWhileTheSymbolDialogIsOpen()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-symbol-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim editorType = GetType(PASS_2010.HistogramFrm)
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Try
+            Dim histogramField = editorType.GetField("_histogram", flags)
+            Dim histogram As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+            histogram.Symbols = CType(AppHelpers.DeepClone(plot.Symbols), Charting2.SymbolGroupsStructure)
+            histogramField.SetValue(editor, histogram)
+            editorType.GetField("_intField3", flags).SetValue(editor, 47)
+            editorType.GetField("_intField12", flags).SetValue(editor, 1)
+            Dim symbol As Charting2.SymbolStructure = plot.Symbols.Group(1)
+            Dim shown As Double
+            Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Spin_Size0.Value += 37
+                                         Dim live As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+                                         shown = live.Symbols.Group(1).PcntSize
+                                         dialog.CancelBtn.PerformClick()
+                                     End Sub
+            AxisTextDrawing.EditSymbol(symbol, "", 9)
+            Assert.Equal(symbol.PcntSize + 37, shown)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
     ' a colour picked there shows in the dialog's settings while the chooser is open, and the
     ' chooser's Cancel puts the colour back.
