@@ -56,6 +56,7 @@ Namespace Charting
                 .Text = Caption
                 ._lineGroups = CType(AppHelpers.DeepClone(LineGroup), ChartStructures.LineGroupsStructure)
                 ._lineAddEnds = CType(AppHelpers.DeepClone(AddEnds), ChartStructures.LineAddEndsType)
+                .StSymbolGroups = CType(AppHelpers.DeepClone(SymbolGroup), ChartStructures.SymbolGroupsStructure)
                 ._selectedIndex = Index
                 .ShowDialog()
                 ' Same rule with _useDefaults. Only False keeps the edited group and ends.

@@ -4,7 +4,7 @@ Imports Controls
 Namespace PASS_2010
 Public NotInheritable Class LineDefaultStyleFrm
     Private ChangesMade As Boolean = False
-    Dim StSymbolGroups As Charting2.SymbolGroupsStructure
+    Friend StSymbolGroups As Charting2.SymbolGroupsStructure
     Friend _lineGroups As Charting2.LineGroupsStructure
     Friend _lineAddEnds As Charting2.LineAddEndsType
     Friend _fillStyle As Charting2.FillStructure

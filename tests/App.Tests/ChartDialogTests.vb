@@ -126,6 +126,28 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The default-line dialog as the chart editors open it (PlotHelpers.EditDefaultLineStyle with
+    ' the chart's symbols) on a line whose fill comes from its symbol (FillType 2): it draws its
+    ' preview from those symbols, and a width changed in it comes back on OK.
+    <Fact>
+    Public Sub DefaultLineDialogEditsALineFilledFromItsSymbol()
+        PlotParameterReader.DrawLegend()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "default-line-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
+        lines.Grp = 0
+        lines.Group(0).FillType = 2
+        Dim start As Integer = lines.Group(0).Style.Width
+        Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+        AddHandler dialog.Shown, Sub()
+                                     dialog.WidthSpin.Value += 1
+                                     dialog.OkButton.PerformClick()
+                                 End Sub
+        PlotHelpers.EditDefaultLineStyle("", New Controls.SplitButton, lines, plot.RegLine.LineAddEnds, plot.Symbols, 0)
+        Assert.Equal(start + 1, lines.Group(0).Style.Width)
+    End Sub
+
     ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
     ' a colour picked there shows in the dialog's settings while the chooser is open, and the
     ' chooser's Cancel puts the colour back.
