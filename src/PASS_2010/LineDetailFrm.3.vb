@@ -49,8 +49,8 @@ Partial Public NotInheritable Class LineDetailFrm
                     radioButton12.Checked = True
                     TransparencyCustomRadio.Checked = True
                     RenderHelpers.SortLineGroups(_lineGroups)
-                    ' Reloads all controls, because a preset changes fill, width, pattern and
-                    ' arrows together.
+                    ' Reloads all controls, because a preset changes fill, width, transparency,
+                    ' pattern and arrows together.
                     LoadGroupSettings()
                 Case Button3.Name
                     GraphicsHelpers.ResolveLineFormat(_lineGroups, _symbolGroups, lineFormat)
@@ -203,6 +203,7 @@ Partial Public NotInheritable Class LineDetailFrm
         ' gets a value it can hold.
         If _lineGroups.Group(GroupNum).Style.Width < 1 Then _lineGroups.Group(GroupNum).Style.Width = 1
         SpinBox2.Value = SpecialFunctions.Maximum(_lineGroups.Group(GroupNum).Style.Width, 1)
+        TransparencySpin.Value = _lineGroups.Group(GroupNum).Transparency
 
         Dim dropDown As DropDownButton = PatternButton
         PlotHelpers.SetDropDownPattern(_lineGroups, dropDown)

@@ -148,6 +148,32 @@ Public Class ChartDialogTests
         Assert.Equal(start + 1, lines.Group(0).Style.Width)
     End Sub
 
+    ' The line-detail dialog (PlotHelpers.EditLineDetail, as the line-format dialog opens it for a
+    ' group): after a preset is picked its transparency box shows the preset's transparency, so a
+    ' step up from there hands back the preset's value plus one, not the old value plus one.
+    <Fact>
+    Public Sub LineDetailPresetShowsItsTransparency()
+        PlotParameterReader.DrawLegend()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "line-detail-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
+        lines.Grp = 1
+        lines.Group(1).TransparencyType = 0
+        lines.Group(1).Transparency = 35
+        Dim preset As Charting2.LineFormatStructure = CType(AppHelpers.DeepClone(lines.Group(1)), Charting2.LineFormatStructure)
+        PlotHelpers.ApplyLineFormatStyle(5, preset)
+        Dim dialog As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
+        AddHandler dialog.Shown, Sub()
+                                     GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.DropDownButton, {5})
+                                     dialog.TransparencySpin.Value += 1
+                                     dialog.Button2.PerformClick()
+                                 End Sub
+        PlotHelpers.EditLineDetail("", New Controls.SplitButton, lines, plot.Symbols, 0)
+        Assert.NotEqual(35, preset.Transparency)
+        Assert.Equal(preset.Transparency + 1, lines.Group(1).Transparency)
+    End Sub
+
     ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
     ' a colour picked there shows in the dialog's settings while the chooser is open, and the
     ' chooser's Cancel puts the colour back.
