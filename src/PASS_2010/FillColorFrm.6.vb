@@ -280,16 +280,17 @@ Partial Public NotInheritable Class FillColorFrm
         SecondComboBox.SelectedIndex = _fill.GradientType
         RebuildStopButtons()
 
+        ' The center is stored as a 0..100 percentage, while the spin boxes show the offset from
+        ' 50 with Y inverted. For example, Center (70, 20) shows as 20 and 30. They show it for
+        ' every brush type, so a fill switched to a path gradient turns about its own center.
+        ValueSpinBox.Value = CDec(_fill.Center.X - 50)
+        SecondSpinBox2.Value = CDec(100 - _fill.Center.Y - 50)
         Select Case _fill.BrushType
             Case 0
                 ThirdRadioButton.Checked = True
             Case 1
                 SecondRadioButton.Checked = True
             Case 2
-                ' The center is stored as a 0..100 percentage, while the spin boxes show the
-                ' offset from 50 with Y inverted. For example, Center (70, 20) shows as 20 and 30.
-                ValueSpinBox.Value = CDec(_fill.Center.X - 50)
-                SecondSpinBox2.Value = CDec(100 - _fill.Center.Y - 50)
                 FirstRadioButton.Checked = True
         End Select
 

@@ -272,6 +272,33 @@ Public Class ChartDialogTests
         Assert.Equal(20, fill.Angle)
     End Sub
 
+    ' The fill dialog opened on a solid fill centred at (50, 50) and switched to a path gradient
+    ' shows that centre in its centre boxes, so turning the gradient (after the preview timer's
+    ' redraw, called here as the timer calls it) turns it about itself and OK hands back (50, 50).
+    <Fact>
+    Public Sub FillSwitchedToPathGradientTurnsAboutItsCentre()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-switch-test.ini")
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 1
+        fill.GradientType = 1
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
+        fill.Center = New Drawing.PointF(50, 50)
+        fill.Angle = 0
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim redraw = Sub() GetType(PASS_2010.FillColorFrm).GetMethod("OnPositionValueChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {dialog.RefreshTimer, EventArgs.Empty})
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.FirstRadioButton.Checked = True
+                redraw()
+                dialog.FirstSpinBox.Value = 30
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(2, fill.BrushType)
+        Assert.Equal(50, fill.Center.X, 2)
+        Assert.Equal(50, fill.Center.Y, 2)
+    End Sub
+
     ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
     ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
     ' to 70 recent); picked there after another preset, it comes back as saved.
