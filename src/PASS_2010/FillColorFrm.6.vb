@@ -272,20 +272,25 @@ Partial Public NotInheritable Class FillColorFrm
         Do While _fill.Angle < 0
             _fill.Angle = _fill.Angle + 360
         Loop
+        ' The loaded fill is where the angle box turns the centre from, so showing its angle
+        ' leaves its centre in place.
+        _fill.AngleLast = _fill.Angle
+        _fill.CenterLast = _fill.Center
         FirstSpinBox.Value = CDec(_fill.Angle)
         SecondComboBox.SelectedIndex = _fill.GradientType
         RebuildStopButtons()
 
+        ' The center is stored as a 0..100 percentage, while the spin boxes show the offset from
+        ' 50 with Y inverted. For example, Center (70, 20) shows as 20 and 30. They show it for
+        ' every brush type, so a fill switched to a path gradient turns about its own center.
+        ValueSpinBox.Value = CDec(_fill.Center.X - 50)
+        SecondSpinBox2.Value = CDec(100 - _fill.Center.Y - 50)
         Select Case _fill.BrushType
             Case 0
                 ThirdRadioButton.Checked = True
             Case 1
                 SecondRadioButton.Checked = True
             Case 2
-                ' The center is stored as a 0..100 percentage, while the spin boxes show the
-                ' offset from 50 with Y inverted. For example, Center (70, 20) shows as 20 and 30.
-                ValueSpinBox.Value = CDec(_fill.Center.X - 50)
-                SecondSpinBox2.Value = CDec(100 - _fill.Center.Y - 50)
                 FirstRadioButton.Checked = True
         End Select
 

@@ -87,6 +87,104 @@ Public Class ChartDialogTests
         Next
     End Sub
 
+    ' The shape dialog opened on a drawn shape (the default symbol's, type 0) and closed with OK
+    ' unchanged hands the same shape back: filling its text box on Load does not make it a text
+    ' symbol (Value -999).
+    <Fact>
+    Public Sub ShapeDialogOkWithoutChangeKeepsTheShape()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shape As Charting2.ShapeStructure = plot.Symbols.Group(1).Shape
+        Dim start As Integer = shape.Value
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub() dialog.Btn_OK.PerformClick()
+        PlotHelpers.EditShape(New Button, shape, "", 16)
+        Assert.Equal(start, shape.Value)
+        Assert.NotEqual(-999, start)
+    End Sub
+
+    ' The symbol dialog opened from the histogram editor (HistogramFrm.OnSymbolSelected: edit code
+    ' 47, the symbol's number, AxisTextDrawing.EditSymbol with the editor's number 9) shows a
+    ' change in the editor's chart while it is open, as it does in the scatter-plot editor (14).
+    <Fact>
+    Public Sub HistogramSymbolChangeShowsWhileTheSymbolDialogIsOpen()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-symbol-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim editorType = GetType(PASS_2010.HistogramFrm)
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Try
+            Dim histogramField = editorType.GetField("_histogram", flags)
+            Dim histogram As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+            histogram.Symbols = CType(AppHelpers.DeepClone(plot.Symbols), Charting2.SymbolGroupsStructure)
+            histogramField.SetValue(editor, histogram)
+            editorType.GetField("_intField3", flags).SetValue(editor, 47)
+            editorType.GetField("_intField12", flags).SetValue(editor, 1)
+            Dim symbol As Charting2.SymbolStructure = plot.Symbols.Group(1)
+            Dim shown As Double
+            Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Spin_Size0.Value += 37
+                                         Dim live As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+                                         shown = live.Symbols.Group(1).PcntSize
+                                         dialog.CancelBtn.PerformClick()
+                                     End Sub
+            AxisTextDrawing.EditSymbol(symbol, "", 9)
+            Assert.Equal(symbol.PcntSize + 37, shown)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The default-line dialog as the chart editors open it (PlotHelpers.EditDefaultLineStyle with
+    ' the chart's symbols) on a line whose fill comes from its symbol (FillType 2): it draws its
+    ' preview from those symbols, and a width changed in it comes back on OK.
+    <Fact>
+    Public Sub DefaultLineDialogEditsALineFilledFromItsSymbol()
+        PlotParameterReader.DrawLegend()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "default-line-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
+        lines.Grp = 0
+        lines.Group(0).FillType = 2
+        Dim start As Integer = lines.Group(0).Style.Width
+        Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+        AddHandler dialog.Shown, Sub()
+                                     dialog.WidthSpin.Value += 1
+                                     dialog.OkButton.PerformClick()
+                                 End Sub
+        PlotHelpers.EditDefaultLineStyle("", New Controls.SplitButton, lines, plot.RegLine.LineAddEnds, plot.Symbols, 0)
+        Assert.Equal(start + 1, lines.Group(0).Style.Width)
+    End Sub
+
+    ' The line-detail dialog (PlotHelpers.EditLineDetail, as the line-format dialog opens it for a
+    ' group): after a preset is picked its transparency box shows the preset's transparency, so a
+    ' step up from there hands back the preset's value plus one, not the old value plus one.
+    <Fact>
+    Public Sub LineDetailPresetShowsItsTransparency()
+        PlotParameterReader.DrawLegend()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "line-detail-test.ini")
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
+        lines.Grp = 1
+        lines.Group(1).TransparencyType = 0
+        lines.Group(1).Transparency = 35
+        Dim preset As Charting2.LineFormatStructure = CType(AppHelpers.DeepClone(lines.Group(1)), Charting2.LineFormatStructure)
+        PlotHelpers.ApplyLineFormatStyle(5, preset)
+        Dim dialog As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
+        AddHandler dialog.Shown, Sub()
+                                     GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.DropDownButton, {5})
+                                     dialog.TransparencySpin.Value += 1
+                                     dialog.Button2.PerformClick()
+                                 End Sub
+        PlotHelpers.EditLineDetail("", New Controls.SplitButton, lines, plot.Symbols, 0)
+        Assert.NotEqual(35, preset.Transparency)
+        Assert.Equal(preset.Transparency + 1, lines.Group(1).Transparency)
+    End Sub
+
     ' The box-plot dialog's outlier colour button opens the colour chooser (PlotHelpers.ChooseColor);
     ' a colour picked there shows in the dialog's settings while the chooser is open, and the
     ' chooser's Cancel puts the colour back.
@@ -195,6 +293,85 @@ Public Class ChartDialogTests
             AppGlobals.ChartSettings.ExtraFills(1) = savedPreset
         End Try
         Assert.Equal(30, fill.Angle)
+    End Sub
+
+    ' The fill dialog opened on a path gradient of another gradient type than 0, turned (Angle 20)
+    ' and off centre, as a fill read from the chart settings comes (no AngleLast): OK without
+    ' change hands back the same centre; showing the angle on Load does not turn it.
+    <Fact>
+    Public Sub FillDialogOkWithoutChangeKeepsTheGradientCentre()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-centre-test.ini")
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.GradientType = 1
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
+        fill.Center = New Drawing.PointF(30, 60)
+        fill.CenterLast = fill.Center
+        fill.Angle = 20
+        fill.AngleLast = 0
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(Sub() dialog.ThirdButton.PerformClick()))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(30, fill.Center.X, 2)
+        Assert.Equal(60, fill.Center.Y, 2)
+        Assert.Equal(20, fill.Angle)
+    End Sub
+
+    ' The fill dialog opened on a solid fill centred at (50, 50) and switched to a path gradient
+    ' shows that centre in its centre boxes, so turning the gradient (after the preview timer's
+    ' redraw, called here as the timer calls it) turns it about itself and OK hands back (50, 50).
+    <Fact>
+    Public Sub FillSwitchedToPathGradientTurnsAboutItsCentre()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-switch-test.ini")
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 1
+        fill.GradientType = 1
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
+        fill.Center = New Drawing.PointF(50, 50)
+        fill.Angle = 0
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim redraw = Sub() GetType(PASS_2010.FillColorFrm).GetMethod("OnPositionValueChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {dialog.RefreshTimer, EventArgs.Empty})
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.FirstRadioButton.Checked = True
+                redraw()
+                dialog.FirstSpinBox.Value = 30
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(2, fill.BrushType)
+        Assert.Equal(50, fill.Center.X, 2)
+        Assert.Equal(50, fill.Center.Y, 2)
+    End Sub
+
+    ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
+    ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
+    ' to 70 recent); picked there after another preset, it comes back as saved.
+    <Fact>
+    Public Sub SavedGradientComesBackFromItsPresetCell()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "gradient-preset-test.ini")
+        Dim savedLists = {AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats), AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats)}
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(7)), Charting2.GradientStructure)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim pick = Sub(cell As Integer) GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.ColorDropDownButton, {cell})
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                Dim saveDialog As PASS_2010.SaveGradientFrm = My.Forms.SaveGradientFrm
+                AddHandler saveDialog.Shown, Sub() saveDialog.OKBtn.PerformClick()
+                dialog.OkButton.PerformClick()
+                pick(2)
+                pick(31)
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        Try
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+            Assert.True(PlotHelpers.AreGradientsEqual(AppGlobals.PrintSettings.PrimaryFormats(7), fill.Gradient))
+        Finally
+            AppGlobals.PrintSettings.SecondaryFormats = savedLists(0)
+            AppGlobals.PrintSettings.TertiaryFormats = savedLists(1)
+        End Try
     End Sub
 
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
