@@ -204,10 +204,10 @@ Partial Module PlotHelpers
                 Case TotalFunctions.Data_Bars
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), py As Integer = CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY)
-                        DrawDataBar(sp.DataBarBottom, px, py, sp.Meta.AxisBottom, True, gr)
-                        DrawDataBar(sp.DataBarTop, px, py, sp.Meta.AxisTop, True, gr)
-                        DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, gr)
-                        DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, gr)
+                        DrawDataBar(sp.DataBarBottom, px, py, sp.Meta.AxisBottom, True, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarTop, px, py, sp.Meta.AxisTop, True, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, sp.Symbols.Group(group).Fill, gr)
                     Next
                 Case TotalFunctions.SUN_GRAPH
                     If group = 1 Then DrawSunflowers(plot, sp, gr)
@@ -249,16 +249,16 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' A bar Width wide from an axis edge to a point: across is the bar's centre along the axis,
-    ''' reach the point's pixel across it. FillType 1 leaves the bar unfilled; BorderType 0 leaves
-    ''' it without a border.
+    ''' reach the point's pixel across it. FillType 1 leaves the bar unfilled and FillType 2 (the bars
+    ''' dialog's choice that follows the fill colours) fills it with groupFill, its group's symbol fill.
     ''' </summary>
-    Private Sub DrawDataBar(ByVal bar As ChartStructures.BarType, ByVal across As Integer, ByVal reach As Integer, ByVal edge As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
+    Private Sub DrawDataBar(ByVal bar As ChartStructures.BarType, ByVal across As Integer, ByVal reach As Integer, ByVal edge As Integer, ByVal horizontal As Boolean, ByVal groupFill As ChartStructures.FillStructure, ByRef gr As Drawing.Graphics)
         If bar.Active = 0 Then Exit Sub
         Dim half As Integer = Math.Max(bar.Width, 1) \ 2
         Dim left As Integer = If(horizontal, across - half, Math.Min(edge, reach)), right As Integer = If(horizontal, across - half + Math.Max(bar.Width, 1), Math.Max(edge, reach))
         Dim top As Integer = If(horizontal, Math.Min(edge, reach), across - half), bottom As Integer = If(horizontal, Math.Max(edge, reach), across - half + Math.Max(bar.Width, 1))
-        If bar.FillType <> 1 Then PlotLayoutHelpers.FillPlotArea(bar.FillTransparency, bar.Fill, left, right, top, bottom, gr)
-        If bar.BorderType <> 0 And bar.BorderWidth > 0 Then
+        If bar.FillType <> 1 Then PlotLayoutHelpers.FillPlotArea(bar.FillTransparency, If(bar.FillType = 2, groupFill, bar.Fill), left, right, top, bottom, gr)
+        If bar.BorderWidth > 0 Then
             Using borderPen As New Drawing.Pen(Drawing.Color.FromArgb(AxisTextDrawing.TransparencyToAlpha(bar.BorderColorTransparency), Drawing.Color.FromArgb(bar.BorderColor)), bar.BorderWidth)
                 gr.DrawRectangle(borderPen, left, top, right - left, bottom - top)
             End Using

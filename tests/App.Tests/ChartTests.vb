@@ -325,4 +325,30 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A data bar drawn with its own border (BorderType 0, the bars dialog's choice that enables
+    ' the border colour) shows that border; one set to follow the fill colours (FillType 2, the
+    ' choice that disables the bar's own fill) is filled with its group's symbol fill.
+    <Fact>
+    Public Sub DataBarsDrawTheirBorderAndFollowTheGroupFill()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 1
+        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        sp.DataBarBottom.Active = 1 : sp.DataBarBottom.Width = 20 : sp.DataBarBottom.FillType = 2
+        sp.DataBarBottom.BorderType = 0 : sp.DataBarBottom.BorderWidth = 3 : sp.DataBarBottom.BorderColor = Color.Red.ToArgb
+        sp.Symbols.Group(1).Fill.BrushType = PassFillStyleConstants.pSolid : sp.Symbols.Group(1).Fill.SolidColor = Color.Blue
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "8" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Bars, points, sp, g, Nothing)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(50, 70).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 70).ToArgb)
+        End Using
+    End Sub
+
 End Class
