@@ -5,7 +5,8 @@ Partial Friend Module ChartRenderer
     ''' values X (in the order SortNum, groups GroupId), between Bound1 and Bound2 along the axis,
     ''' in the band Width wide from LeftOrTop that the layout gives it: left of the axis box
     ''' (Position 0) or right (1) for a vertical trace (VertHort 0), above (0) or below (1) for a
-    ''' horizontal one. Traces rise from the band side nearest the plot (Faces 0) or farthest (1).
+    ''' horizontal one. Traces rise from the band's outer side (Faces 0) or the side nearest the plot
+    ''' (1), as the border histogram's bars do (ChartRenderer.DrawHistogram).
     ''' </summary>
     Public Sub PlotDTrace(ByVal BorderDT As BorderDTraceType, ByVal Meta As MetaType, ByVal X As Double(), ByVal SortNum As Integer(), ByVal GroupId As Integer(), ByVal Symbols As SymbolGroupsStructure, ByRef g As Graphics)
         If BorderDT.N < 2 Then Exit Sub
@@ -19,7 +20,7 @@ Partial Friend Module ChartRenderer
         Dim vertical As Boolean = BorderDT.VertHort = 0, inner, outer As Integer
         inner = CInt(If(BorderDT.Position = 0, BorderDT.LeftOrTop + BorderDT.Width, BorderDT.LeftOrTop))
         outer = If(BorderDT.Position = 0, inner - BorderDT.Width, inner + BorderDT.Width)
-        Dim baseLine As Integer = If(BorderDT.Faces = 0, inner, outer), rise As Integer = If(BorderDT.Faces = 0, outer - inner, inner - outer)
+        Dim baseLine As Integer = If(BorderDT.Faces = 0, outer, inner), rise As Integer = If(BorderDT.Faces = 0, inner - outer, outer - inner)
         If BorderDT.ShowPlotFill <> 0 Then
             If vertical Then
                 PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, inner, outer, BorderDT.Bound1, BorderDT.Bound2, g)

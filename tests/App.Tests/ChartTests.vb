@@ -351,4 +351,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border density trace stands on the same side of its band as a border histogram with the
+    ' same Faces: Faces 1 (the default) on the side nearest the plot, Faces 0 on the outer side.
+    <Fact>
+    Public Sub BorderDensityTraceStandsWhereTheHistogramsBarsDo()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumCalcs = 50 : trace.PcntData = 40 : trace.XMin = 0 : trace.XMax = 10
+        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+        For Each faces As Integer In {1, 0}
+            trace.Faces = faces
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+                ' Value 3.2, where the trace is low: filled beside its base, clear across the band.
+                Assert.Equal(If(faces = 1, Color.Blue, Color.White).ToArgb, bmp.GetPixel(48, 78).ToArgb)
+                Assert.Equal(If(faces = 1, Color.White, Color.Blue).ToArgb, bmp.GetPixel(12, 78).ToArgb)
+            End Using
+        Next
+    End Sub
+
 End Class
