@@ -87,7 +87,8 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' One tick mark at value: Length long, Width wide; Position 0 outside the axis line, 1 inside,
-    ''' 2 across it. The axis line's fill is used when AxisFill is set.
+    ''' 2 across it. AxisFill 0 (the dialog's Auto) takes the axis line's fill and transparency, as
+    ''' the tick mark dialog's preview (PlotHelpers.5) does; other values the tick's own fill.
     ''' </summary>
     Private Sub DrawTick(ByVal axis As ChartStructures.AxisParmsType, ByVal tick As ChartStructures.TickmarkStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal outward As Integer, ByRef gr As Drawing.Graphics)
         If tick.Active = 0 Then Exit Sub
@@ -96,7 +97,7 @@ Partial Module PlotHelpers
         Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length))
         Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length))
         Dim fill As ChartStructures.FillStructure = tick.TickFill
-        If tick.AxisFill <> 0 Then fill = axis.Line.Group(0).Fill
+        If tick.AxisFill = 0 Then fill = axis.Line.Group(0).Fill : tick.Transparency = axis.Line.Group(0).Transparency
         Dim halfWidth As Integer = Math.Max(tick.Width, 1) \ 2
         Dim across1 As Integer = axis.Level1 + outward * outside, across2 As Integer = axis.Level1 - outward * inside
         If horizontal Then

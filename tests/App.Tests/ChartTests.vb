@@ -371,4 +371,26 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
+    ' swatch) takes the axis line's fill, as the dialog's preview draws it; Custom (1) its own.
+    <Fact>
+    Public Sub AutoTickMarksTakeTheAxisLinesFill()
+        Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Level1 = 50
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, axis.Intercept, axis.Slope)
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5}
+        ReDim axis.Line.Group(0)
+        axis.Line.Group(0).Fill.BrushType = PassFillStyleConstants.pSolid : axis.Line.Group(0).Fill.SolidColor = Color.Red
+        axis.TickMajor.Active = 1 : axis.TickMajor.Length = 10 : axis.TickMajor.Width = 3
+        axis.TickMajor.TickFill.BrushType = PassFillStyleConstants.pSolid : axis.TickMajor.TickFill.SolidColor = Color.Blue
+        For Each axisFill As Integer In {0, 1}
+            axis.TickMajor.AxisFill = axisFill
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, symbols, meta, g)
+                Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 55).ToArgb)
+            End Using
+        Next
+    End Sub
+
 End Class
