@@ -87,7 +87,8 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' One tick mark at value: Length long, Width wide; Position 0 outside the axis line, 1 inside,
-    ''' 2 across it. The axis line's fill is used when AxisFill is set.
+    ''' 2 across it. AxisFill 0 (the dialog's Auto) takes the axis line's fill and transparency, as
+    ''' the tick mark dialog's preview (PlotHelpers.5) does; other values the tick's own fill.
     ''' </summary>
     Private Sub DrawTick(ByVal axis As ChartStructures.AxisParmsType, ByVal tick As ChartStructures.TickmarkStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal outward As Integer, ByRef gr As Drawing.Graphics)
         If tick.Active = 0 Then Exit Sub
@@ -96,7 +97,7 @@ Partial Module PlotHelpers
         Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length))
         Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length))
         Dim fill As ChartStructures.FillStructure = tick.TickFill
-        If tick.AxisFill <> 0 Then fill = axis.Line.Group(0).Fill
+        If tick.AxisFill = 0 Then fill = axis.Line.Group(0).Fill : tick.Transparency = axis.Line.Group(0).Transparency
         Dim halfWidth As Integer = Math.Max(tick.Width, 1) \ 2
         Dim across1 As Integer = axis.Level1 + outward * outside, across2 As Integer = axis.Level1 - outward * inside
         If horizontal Then
@@ -204,10 +205,10 @@ Partial Module PlotHelpers
                 Case TotalFunctions.Data_Bars
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), py As Integer = CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY)
-                        DrawDataBar(sp.DataBarBottom, px, py, sp.Meta.AxisBottom, True, gr)
-                        DrawDataBar(sp.DataBarTop, px, py, sp.Meta.AxisTop, True, gr)
-                        DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, gr)
-                        DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, gr)
+                        DrawDataBar(sp.DataBarBottom, px, py, sp.Meta.AxisBottom, True, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarTop, px, py, sp.Meta.AxisTop, True, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, sp.Symbols.Group(group).Fill, gr)
+                        DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, sp.Symbols.Group(group).Fill, gr)
                     Next
                 Case TotalFunctions.SUN_GRAPH
                     If group = 1 Then DrawSunflowers(plot, sp, gr)
@@ -249,16 +250,16 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' A bar Width wide from an axis edge to a point: across is the bar's centre along the axis,
-    ''' reach the point's pixel across it. FillType 1 leaves the bar unfilled; BorderType 0 leaves
-    ''' it without a border.
+    ''' reach the point's pixel across it. FillType 1 leaves the bar unfilled and FillType 2 (the bars
+    ''' dialog's choice that follows the fill colours) fills it with groupFill, its group's symbol fill.
     ''' </summary>
-    Private Sub DrawDataBar(ByVal bar As ChartStructures.BarType, ByVal across As Integer, ByVal reach As Integer, ByVal edge As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
+    Private Sub DrawDataBar(ByVal bar As ChartStructures.BarType, ByVal across As Integer, ByVal reach As Integer, ByVal edge As Integer, ByVal horizontal As Boolean, ByVal groupFill As ChartStructures.FillStructure, ByRef gr As Drawing.Graphics)
         If bar.Active = 0 Then Exit Sub
         Dim half As Integer = Math.Max(bar.Width, 1) \ 2
         Dim left As Integer = If(horizontal, across - half, Math.Min(edge, reach)), right As Integer = If(horizontal, across - half + Math.Max(bar.Width, 1), Math.Max(edge, reach))
         Dim top As Integer = If(horizontal, Math.Min(edge, reach), across - half), bottom As Integer = If(horizontal, Math.Max(edge, reach), across - half + Math.Max(bar.Width, 1))
-        If bar.FillType <> 1 Then PlotLayoutHelpers.FillPlotArea(bar.FillTransparency, bar.Fill, left, right, top, bottom, gr)
-        If bar.BorderType <> 0 And bar.BorderWidth > 0 Then
+        If bar.FillType <> 1 Then PlotLayoutHelpers.FillPlotArea(bar.FillTransparency, If(bar.FillType = 2, groupFill, bar.Fill), left, right, top, bottom, gr)
+        If bar.BorderWidth > 0 Then
             Using borderPen As New Drawing.Pen(Drawing.Color.FromArgb(AxisTextDrawing.TransparencyToAlpha(bar.BorderColorTransparency), Drawing.Color.FromArgb(bar.BorderColor)), bar.BorderWidth)
                 gr.DrawRectangle(borderPen, left, top, right - left, bottom - top)
             End Using

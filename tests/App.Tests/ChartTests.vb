@@ -325,4 +325,72 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A data bar drawn with its own border (BorderType 0, the bars dialog's choice that enables
+    ' the border colour) shows that border; one set to follow the fill colours (FillType 2, the
+    ' choice that disables the bar's own fill) is filled with its group's symbol fill.
+    <Fact>
+    Public Sub DataBarsDrawTheirBorderAndFollowTheGroupFill()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 1
+        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        sp.DataBarBottom.Active = 1 : sp.DataBarBottom.Width = 20 : sp.DataBarBottom.FillType = 2
+        sp.DataBarBottom.BorderType = 0 : sp.DataBarBottom.BorderWidth = 3 : sp.DataBarBottom.BorderColor = Color.Red.ToArgb
+        sp.Symbols.Group(1).Fill.BrushType = PassFillStyleConstants.pSolid : sp.Symbols.Group(1).Fill.SolidColor = Color.Blue
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "8" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Bars, points, sp, g, Nothing)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(50, 70).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 70).ToArgb)
+        End Using
+    End Sub
+
+    ' A border density trace stands on the same side of its band as a border histogram with the
+    ' same Faces: Faces 1 (the default) on the side nearest the plot, Faces 0 on the outer side.
+    <Fact>
+    Public Sub BorderDensityTraceStandsWhereTheHistogramsBarsDo()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumCalcs = 50 : trace.PcntData = 40 : trace.XMin = 0 : trace.XMax = 10
+        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+        For Each faces As Integer In {1, 0}
+            trace.Faces = faces
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+                ' Value 3.2, where the trace is low: filled beside its base, clear across the band.
+                Assert.Equal(If(faces = 1, Color.Blue, Color.White).ToArgb, bmp.GetPixel(48, 78).ToArgb)
+                Assert.Equal(If(faces = 1, Color.White, Color.Blue).ToArgb, bmp.GetPixel(12, 78).ToArgb)
+            End Using
+        Next
+    End Sub
+
+    ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
+    ' swatch) takes the axis line's fill, as the dialog's preview draws it; Custom (1) its own.
+    <Fact>
+    Public Sub AutoTickMarksTakeTheAxisLinesFill()
+        Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Level1 = 50
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, axis.Intercept, axis.Slope)
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5}
+        ReDim axis.Line.Group(0)
+        axis.Line.Group(0).Fill.BrushType = PassFillStyleConstants.pSolid : axis.Line.Group(0).Fill.SolidColor = Color.Red
+        axis.TickMajor.Active = 1 : axis.TickMajor.Length = 10 : axis.TickMajor.Width = 3
+        axis.TickMajor.TickFill.BrushType = PassFillStyleConstants.pSolid : axis.TickMajor.TickFill.SolidColor = Color.Blue
+        For Each axisFill As Integer In {0, 1}
+            axis.TickMajor.AxisFill = axisFill
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, symbols, meta, g)
+                Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 55).ToArgb)
+            End Using
+        Next
+    End Sub
+
 End Class
