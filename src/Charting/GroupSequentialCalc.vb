@@ -2520,8 +2520,8 @@ Namespace Charting
             SavedTop = AppGlobals.MarginTop
             AppGlobals.MarginLeft = 0
             AppGlobals.MarginTop = 0
-            AppGlobals.ProcessData.PageRow = -1
-            AppGlobals.ProcessData.PageColumn = -1
+            AppGlobals.ProcessData.TabRow = -1
+            AppGlobals.ProcessData.TabColumn = -1
             ReportWriter.FlushPageBreak(Layout)
             ReportWriter.RenderSectionRuler(RulerIndex, StringTable5.GetResourceId(1136010), 4, 4, 1, MetaNames, RulerCount, Notes, Rulers, Sections, Layout)
             AppGlobals.MarginTop = SavedTop
@@ -2635,8 +2635,8 @@ Namespace Charting
             SavedTop = AppGlobals.MarginTop
             AppGlobals.MarginLeft = 0
             AppGlobals.MarginTop = 0
-            AppGlobals.ProcessData.PageRow = -1
-            AppGlobals.ProcessData.PageColumn = -1
+            AppGlobals.ProcessData.TabRow = -1
+            AppGlobals.ProcessData.TabColumn = -1
             ReportWriter.FlushPageBreak(Layout)
             ReportWriter.RenderSectionRuler(RulerIndex, StringTable5.GetResourceId(1136093), 4, 4, 1, MetaNames, RulerCount, Notes, Rulers, Sections, Layout)
             AppGlobals.MarginTop = SavedTop

@@ -70,12 +70,12 @@ Namespace Charting
                         AppGlobals.ColorSettings.SelectedProcId = procId
                         AppGlobals.ColorSettings.ErrorCode = AppGlobals.ColorSettings.ErrorCode + 1
                         ' ErrorCode counts procedure runs made by this command. Only on the second
-                        ' and later runs are the marks cleared and, if the report already holds
+                        ' and later runs are the page-break flags set and, if the report already holds
                         ' text, a page break is flushed. The first result therefore starts on the
                         ' current page.
                         If AppGlobals.ColorSettings.ErrorCode > 1 Then
-                            AppGlobals.ProcessData.MarkStart = -1
-                            AppGlobals.ProcessData.MarkEnd = -1
+                            AppGlobals.ProcessData.TabColumn = -1
+                            AppGlobals.ProcessData.TabRow = -1
                             If AppGlobals.ProcessData.CursorPosition > 0 Then
                                 ReportWriter.FlushPageBreak(layout)
                                 AppGlobals.ColorSettings.RefreshNeeded = 1

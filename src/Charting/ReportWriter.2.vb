@@ -81,7 +81,7 @@ Partial Module ReportWriter
                 ' No break is flushed at cursor 0, so the first page does not open with an empty
                 ' page.
                 If AppGlobals.ProcessData.CursorPosition > 0 Then
-                    AppGlobals.ProcessData.PageBreakFlag = -1
+                    AppGlobals.ProcessData.TabRow = -1
                     FlushPageBreak(layout)
                 End If
                 ' Both counters always advance together. NumberingMode only picks which one is

@@ -211,4 +211,32 @@ Public Class ReportTests
         Assert.Equal("Power", output.textControl1.Text)
     End Sub
 
+    ' A report that reaches its page limit starts the next page with a page break before the page's
+    ' header (WriteReport and the other callers of FlushPageBreak set the flags that it reads).
+    <Fact>
+    Public Sub ReportPastItsPageLimitBreaksBeforeTheNextPage()
+        AppGlobals.ColumnWidth = 1
+        AppGlobals.PageLayoutSettings.ViewMode = 1
+        AppGlobals.PageWidth = 0
+        AppGlobals.MarginBottom = 0
+        AppGlobals.MarginRight = 1
+        AppGlobals.PageHeight = 0
+        AppGlobals.FontName = ""
+        AppGlobals.ColorSettings.NumberingMode = 0
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.LabelText = "Black"
+        AppGlobals.ProcessData = New ReportPosition With {.PageLimit = 50, .Increment = 10}
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim layout As PassStructures.PlotLayout
+        layout.PageTitle.Title = "Sample Size"
+        ReportWriter.SetRulerTabs(layout.Ruler, 2, 0.5, 3.0, 0, 1)
+        ReportWriter.WriteReport(layout)
+        ReportWriter.AppendText("Power", 0, layout)
+        AppGlobals.ProcessData.CursorPosition = AppGlobals.ProcessData.PageLimit
+        ReportWriter.WriteReport(layout)
+        Dim lineEnd As String = StringTable5.GetResourceId(102634)
+        Assert.Contains("Power" & lineEnd & StringTable5.GetResourceId(101395) & "Sample Size", AppGlobals.ActiveOutputForm.textControl1.Text)
+    End Sub
+
 End Class
