@@ -165,7 +165,7 @@ Namespace TXTextControl
                         ElseIf closing.Dest = Dest.Bookmark AndAlso st.Dest <> Dest.Bookmark Then
                             Dim name As String = bookmark.ToString().Trim()
                             bookmark.Clear()
-                            If name <> "" AndAlso Not targets.Any(Function(t) t.TargetName = name) Then targets.Add(New DocumentTarget(name) With {.Position = text.Length})
+                            If name <> "" Then targets.Add(New DocumentTarget(name) With {.Position = text.Length})
                         ElseIf closing.Dest = Dest.FontTable AndAlso st.Dest = Dest.FontTable AndAlso fontName.Length > 0 Then
                             fonts(fontNumber) = fontName.ToString().Trim()
                             fontName.Clear()
@@ -357,7 +357,7 @@ Namespace TXTextControl
             Next
             For Each t In targets
                 t.Position += at
-                If Not tc.DocumentTargets.Items.Any(Function(x) x.TargetName = t.TargetName) Then tc.DocumentTargets.Items.Add(t)
+                tc.DocumentTargets.Items.Add(t)
             Next
             For Each l In links
                 l.Position += at

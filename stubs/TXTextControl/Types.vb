@@ -402,9 +402,8 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>Sets the target at the input position; False when its name is taken.</summary>
+        ''' <summary>Sets the target at the input position. Names may repeat (a title written twice in one second): the output window tells same-named targets apart by their places.</summary>
         Public Function Add(ByVal target As DocumentTarget) As Boolean
-            If Items.Any(Function(t) t.TargetName = target.TargetName) Then Return False
             target.Position = _owner.Editor.SelectionStart
             Items.Add(target)
             Return True
