@@ -449,7 +449,7 @@ Partial Class ScatterPlotFrm1
     Friend WithEvents Line1HortSelSplitButton As Controls.SplitButton
     Friend WithEvents Line2HortSelSplitButton As Controls.SplitButton
     Friend WithEvents Line3SelSplitButton As Controls.SplitButton
-    Friend WithEvents Line3SelList As Controls.ListBoxNC
+    Friend WithEvents Line3SelList As System.Windows.Forms.CheckedListBox
     Friend WithEvents SunSelSplitButton As Controls.SplitButton
     Friend WithEvents ExportSplitButton As Controls.SplitButton
     Friend WithEvents PrintSplitButton As Controls.SplitButton
@@ -3217,23 +3217,6 @@ Partial Class ScatterPlotFrm1
         Me.ComboBox88 = New Controls.ComboBoxNC()
         Me.XAxisComboBox = New Controls.ComboBoxNC()
         Me.ComboBox90 = New Controls.ComboBoxNC()
-        Me.LineSel1SplitButton = New Controls.SplitButton()
-        Me.SvgHorzAxis1SplitButton = New Controls.SplitButton()
-        Me.SvgVertAxis1SplitButton = New Controls.SplitButton()
-        Me.AxisTopSplitButton = New Controls.SplitButton()
-        Me.AxisBottomSplitButton = New Controls.SplitButton()
-        Me.FrameStyleSplitButton = New Controls.SplitButton()
-        Me.GridMajorVertLineSplitButton = New Controls.SplitButton()
-        Me.GridMinorVertLineSplitButton = New Controls.SplitButton()
-        Me.GridMajorHorzLineSplitButton = New Controls.SplitButton()
-        Me.GridMinorHorzLineSplitButton = New Controls.SplitButton()
-        Me.Line1VertSelSplitButton = New Controls.SplitButton()
-        Me.Line2VertSelSplitButton = New Controls.SplitButton()
-        Me.Line1HortSelSplitButton = New Controls.SplitButton()
-        Me.Line2HortSelSplitButton = New Controls.SplitButton()
-        Me.Line3SelSplitButton = New Controls.SplitButton()
-        Me.Line3SelList = New Controls.ListBoxNC()
-        Me.SunSelSplitButton = New Controls.SplitButton()
         Me.ExportSplitButton = New Controls.SplitButton()
         Me.PrintSplitButton = New Controls.SplitButton()
         Me.MainSplitButton = New Controls.SplitButton()
@@ -3257,6 +3240,24 @@ Partial Class ScatterPlotFrm1
         Me.SplitButton8 = New Controls.SplitButton()
         Me.SplitButton9 = New Controls.SplitButton()
         Me.SplitButton10 = New Controls.SplitButton()
+        ' The style pickers' handler (ApplyLineFormat) names the line buttons by the setting they serve.
+        Me.LineSel1SplitButton = Me.MainSplitButton
+        Me.SvgHorzAxis1SplitButton = Me.SplitButton1
+        Me.SvgVertAxis1SplitButton = Me.ExportSplitButton
+        Me.AxisTopSplitButton = Me.PrintSplitButton
+        Me.AxisBottomSplitButton = Me.SplitButton2
+        Me.FrameStyleSplitButton = Me.SplitButton1Alt
+        Me.GridMajorVertLineSplitButton = Me.SplitButton6
+        Me.GridMinorVertLineSplitButton = Me.SplitButton5
+        Me.GridMajorHorzLineSplitButton = Me.SplitButton10
+        Me.GridMinorHorzLineSplitButton = Me.SplitButton9
+        Me.Line1VertSelSplitButton = Me.SplitButton4
+        Me.Line2VertSelSplitButton = Me.SplitButton3
+        Me.Line1HortSelSplitButton = Me.SplitButton8
+        Me.Line2HortSelSplitButton = Me.SplitButton7
+        Me.Line3SelSplitButton = Me.SplitButtonSlot19
+        Me.Line3SelList = Me.CheckedListBox5
+        Me.SunSelSplitButton = Me.SplitButton111
         Me.Button2 = New Controls.ButtonNC()
         Me.Button3 = New Controls.ButtonNC()
         Me.Button4 = New Controls.ButtonNC()
@@ -4088,23 +4089,6 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Button40, "Button40", Me.TabPanel_10, 218, 1386, 100, 26)
         PlaceControl(Me.ListBox37, "ListBox37", Me.TabPanel_10, 324, 1386, 200, 90)
         PlaceControl(Me.ListBox51, "ListBox51", Me.TabPanel_10, 6, 1482, 200, 90)
-        PlaceControl(Me.LineSel1SplitButton, "LineSel1SplitButton", Me.TabPanel_10, 212, 1482, 100, 26)
-        PlaceControl(Me.SvgHorzAxis1SplitButton, "SvgHorzAxis1SplitButton", Me.TabPanel_10, 318, 1482, 100, 26)
-        PlaceControl(Me.SvgVertAxis1SplitButton, "SvgVertAxis1SplitButton", Me.TabPanel_10, 424, 1482, 100, 26)
-        PlaceControl(Me.AxisTopSplitButton, "AxisTopSplitButton", Me.TabPanel_10, 6, 1578, 100, 26)
-        PlaceControl(Me.AxisBottomSplitButton, "AxisBottomSplitButton", Me.TabPanel_10, 112, 1578, 100, 26)
-        PlaceControl(Me.FrameStyleSplitButton, "FrameStyleSplitButton", Me.TabPanel_10, 218, 1578, 100, 26)
-        PlaceControl(Me.GridMajorVertLineSplitButton, "GridMajorVertLineSplitButton", Me.TabPanel_10, 324, 1578, 100, 26)
-        PlaceControl(Me.GridMinorVertLineSplitButton, "GridMinorVertLineSplitButton", Me.TabPanel_10, 430, 1578, 100, 26)
-        PlaceControl(Me.GridMajorHorzLineSplitButton, "GridMajorHorzLineSplitButton", Me.TabPanel_10, 6, 1610, 100, 26)
-        PlaceControl(Me.GridMinorHorzLineSplitButton, "GridMinorHorzLineSplitButton", Me.TabPanel_10, 112, 1610, 100, 26)
-        PlaceControl(Me.Line1VertSelSplitButton, "Line1VertSelSplitButton", Me.TabPanel_10, 218, 1610, 100, 26)
-        PlaceControl(Me.Line2VertSelSplitButton, "Line2VertSelSplitButton", Me.TabPanel_10, 324, 1610, 100, 26)
-        PlaceControl(Me.Line1HortSelSplitButton, "Line1HortSelSplitButton", Me.TabPanel_10, 430, 1610, 100, 26)
-        PlaceControl(Me.Line2HortSelSplitButton, "Line2HortSelSplitButton", Me.TabPanel_10, 6, 1642, 100, 26)
-        PlaceControl(Me.Line3SelSplitButton, "Line3SelSplitButton", Me.TabPanel_10, 112, 1642, 100, 26)
-        PlaceControl(Me.Line3SelList, "Line3SelList", Me.TabPanel_10, 218, 1642, 200, 90)
-        PlaceControl(Me.SunSelSplitButton, "SunSelSplitButton", Me.TabPanel_10, 424, 1642, 100, 26)
         PlaceControl(Me.LegendFrameSplitButton, "LegendFrameSplitButton", Me.TabPanel_10, 6, 1738, 100, 26)
         PlaceControl(Me.Button20, "Button20", Me.TabPanel_10, 112, 1738, 100, 26)
         PlaceControl(Me.LinearRadio, "LinearRadio", Me.TabPanel_10, 218, 1738, 170, 22)

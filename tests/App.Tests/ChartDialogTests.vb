@@ -177,6 +177,34 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A line style picked from a scatter-plot editor's line button (ApplyLineFormat, the buttons'
+    ' ButtonClicked as the init code binds them) restyles the line that button serves: the left
+    ' axis button (SplitButton1) takes the picked preset onto the left axis line.
+    <Fact>
+    Public Sub ScatterEditorLineStylePickReachesItsLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-line-pick-test.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            PlotParameterReader.DrawLegend()
+            Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
+            GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(editor.SplitButton1, 6)
+            editorType.GetMethod("ApplyLineFormat", flags).Invoke(editor, {editor.SplitButton1, EventArgs.Empty})
+            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            Dim line As Charting2.LineFormatStructure = plot.AxisLeft.Line.Group(plot.AxisLeft.Line.Grp)
+            Assert.Equal(preset.Style.Width, line.Style.Width)
+            Assert.Equal(preset.Fill.SolidColor.ToArgb, line.Fill.SolidColor.ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
