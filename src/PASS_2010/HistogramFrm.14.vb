@@ -27,8 +27,8 @@ Partial Public NotInheritable Class HistogramFrm
                 PlotHelpers.SetSplitButtonFill(1, Index, SplitButton13, _histogram.PD.BackgroundFill)
             Case SplitButtonSlot1.Name
                 PlotHelpers.SetSplitButtonFill(1, Index, SplitButtonSlot1, _histogram.PD.InteriorFill)
-            Case SplitButton42.Name
-                PlotHelpers.SetSplitButtonFill(1, Index, SplitButton42, _histogram.Legend.Fill)
+            Case GetSplitButton42().Name
+                PlotHelpers.SetSplitButtonFill(1, Index, GetSplitButton42(), _histogram.Legend.Fill)
             Case SplitButton2.Name
                 PlotHelpers.SetSplitButtonFill(1, Index, SplitButton2, _histogram.HP.Histo.Fill)
             ' This button sets the histogram's line style rather than a fill.
@@ -55,9 +55,9 @@ Partial Public NotInheritable Class HistogramFrm
             Case SplitButtonSlot1.Name
                 _intField3 = 45
                 PlotHelpers.EditFill(SplitButtonSlot1, _histogram.PD.InteriorFill, _digitLimit)
-            Case SplitButton42.Name
+            Case GetSplitButton42().Name
                 _intField3 = 43
-                PlotHelpers.EditFill(SplitButton42, _histogram.Legend.Fill, _digitLimit)
+                PlotHelpers.EditFill(GetSplitButton42(), _histogram.Legend.Fill, _digitLimit)
             Case SplitButton2.Name
                 _intField3 = 48
                 PlotHelpers.EditFill(SplitButton2, _histogram.HP.Histo.Fill, _digitLimit)

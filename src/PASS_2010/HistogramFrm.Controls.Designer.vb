@@ -2146,8 +2146,8 @@ Partial Class HistogramFrm
         Me.LegendFrmBtn = New Controls.SplitButton()
         Me.LineSeriesBtn = New Controls.SplitButton()
         Me.cboLine = New Controls.ComboBoxNC()
-        Me.SplitButton111 = New Controls.SplitButton()
-        Me.SplitButton13 = New Controls.SplitButton()
+        Me.SplitButton111 = Me.SplitButton1Get
+        Me.SplitButton13 = Me.SplitButton13Get
         Me.CheckBox562 = New Controls.CheckBoxNC()
         Me.PictureBox52 = New Controls.PictureBoxNC()
         Me.Button142 = New Controls.ButtonNC()
@@ -3186,8 +3186,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.Line1VertBtn, "Line1VertBtn", Me.TabPanel_13, 218, 2232, 100, 26)
         PlaceControl(Me.Line2VertBtn, "Line2VertBtn", Me.TabPanel_13, 324, 2232, 100, 26)
         PlaceControl(Me.cboLine, "cboLine", Me.TabPanel_13, 6, 2264, 170, 24)
-        PlaceControl(Me.SplitButton111, "SplitButton111", Me.TabPanel_13, 182, 2264, 100, 26)
-        PlaceControl(Me.SplitButton13, "SplitButton13", Me.TabPanel_13, 288, 2264, 100, 26)
         PlaceControl(Me.CheckBox562, "CheckBox562", Me.TabPanel_13, 6, 2296, 170, 22)
         PlaceControl(Me.Button142, "Button142", Me.TabPanel_13, 182, 2296, 100, 26)
         PlaceControl(Me.ButtonFour, "ButtonFour", Me.TabPanel_13, 288, 2296, 100, 26)

@@ -205,6 +205,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
+    ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
+    ' fill in the histogram settings.
+    <Fact>
+    Public Sub HistogramEditorFillPickReachesItsPart()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-fill-pick-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            Dim preset As Integer = AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb
+            For Each button As Controls.SplitButton In {editor.SplitButton13Get, editor.SplitButton1Get, editor.SplitButton42Get}
+                GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(button, 4)
+                editorType.GetMethod("OnSeriesSelected", flags).Invoke(editor, {button, EventArgs.Empty})
+            Next
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(preset, histogram.PD.BackgroundFill.SolidColor.ToArgb)
+            Assert.Equal(preset, histogram.FreqPoly.Fill.SolidColor.ToArgb)
+            Assert.Equal(preset, histogram.Legend.Fill.SolidColor.ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
