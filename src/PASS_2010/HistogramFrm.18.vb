@@ -30,7 +30,7 @@ Partial Public NotInheritable Class HistogramFrm
             ' The array holds five keys, so Ind must be 1 to 5; for example, Ind 3 loads the key
             ' in a(2).
             AppHelpers.LoadComboFromKey(r, a(Ind - 1))
-            SetComboBox33(CType(r, ComboBoxNC))
+            SetComboBox36(CType(r, ComboBoxNC))
             BLab = Ind
             ' The item's check state is written back into Show here, and the option panels are
             ' enabled only for shown labels.

@@ -1671,8 +1671,8 @@ Partial Class HistogramFrm
     Private Sub SetButtonThree(ByVal value As Controls.ButtonNC)
         ButtonThree = value
     End Sub
-    Private Sub SetComboBox33(ByVal value As Controls.ComboBoxNC)
-        ComboBox33 = value
+    Private Sub SetComboBox36(ByVal value As Controls.ComboBoxNC)
+        ComboBox36 = value
     End Sub
     Private Sub SetListBox1(ByVal value As Controls.ListBoxNC)
         ListBox1 = value

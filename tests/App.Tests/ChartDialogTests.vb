@@ -232,6 +232,32 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does (SetUpHistogramControls, which also selects the
+    ' first legend label and loads its settings): a text typed into the second bottom title's box
+    ' becomes that title's text.
+    <Fact>
+    Public Sub HistogramEditorBottomTitleTextReachesItsTitle()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-title-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            Dim bottomTitle As Controls.ComboBoxNC = editor.ComboBox33
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            bottomTitle.Text = "Second bottom title"
+            editorType.GetMethod("ComboBoxSelectionChanged", flags).Invoke(editor, {bottomTitle, EventArgs.Empty})
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal("Second bottom title", histogram.Labs.TitleBottom2.Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
