@@ -399,6 +399,87 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A line style picked from a scatter-plot editor's line button (ApplyLineFormat, the buttons'
+    ' ButtonClicked as the init code binds them) restyles the line that button serves: the left
+    ' axis button (SplitButton1) takes the picked preset onto the left axis line.
+    <Fact>
+    Public Sub ScatterEditorLineStylePickReachesItsLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-line-pick-test.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            PlotParameterReader.DrawLegend()
+            Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
+            GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(editor.SplitButton1, 6)
+            editorType.GetMethod("ApplyLineFormat", flags).Invoke(editor, {editor.SplitButton1, EventArgs.Empty})
+            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            Dim line As Charting2.LineFormatStructure = plot.AxisLeft.Line.Group(plot.AxisLeft.Line.Grp)
+            Assert.Equal(preset.Style.Width, line.Style.Width)
+            Assert.Equal(preset.Fill.SolidColor.ToArgb, line.Fill.SolidColor.ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
+    ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
+    ' fill in the histogram settings.
+    <Fact>
+    Public Sub HistogramEditorFillPickReachesItsPart()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-fill-pick-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            Dim preset As Integer = AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb
+            For Each button As Controls.SplitButton In {editor.SplitButton13Get, editor.SplitButton1Get, editor.SplitButton42Get}
+                GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(button, 4)
+                editorType.GetMethod("OnSeriesSelected", flags).Invoke(editor, {button, EventArgs.Empty})
+            Next
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(preset, histogram.PD.BackgroundFill.SolidColor.ToArgb)
+            Assert.Equal(preset, histogram.FreqPoly.Fill.SolidColor.ToArgb)
+            Assert.Equal(preset, histogram.Legend.Fill.SolidColor.ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does (SetUpHistogramControls, which also selects the
+    ' first legend label and loads its settings): a text typed into the second bottom title's box
+    ' becomes that title's text.
+    <Fact>
+    Public Sub HistogramEditorBottomTitleTextReachesItsTitle()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-title-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            Dim bottomTitle As Controls.ComboBoxNC = editor.ComboBox33
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            bottomTitle.Text = "Second bottom title"
+            editorType.GetMethod("ComboBoxSelectionChanged", flags).Invoke(editor, {bottomTitle, EventArgs.Empty})
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal("Second bottom title", histogram.Labs.TitleBottom2.Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
