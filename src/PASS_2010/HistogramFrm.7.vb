@@ -514,28 +514,28 @@ Partial Public Class HistogramFrm
 			Case GetButton02().Name
 				Lst = GetListBox12()
 				Call PlotHelpers.ReorderListBoxItems(0, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				SetListBox1(Lst)
+				SetListBox12(Lst)
 			Case GetButton01().Name
 				Lst = GetListBox12()
 				Call PlotHelpers.ReorderListBoxItems(1, _binWidth, _histogram.Legend.EntryOrder, Lst, OK)
-				SetListBox1(Lst)
+				SetListBox12(Lst)
 
 			Case GetButton44().Name
 				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(0, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
+				SetListBox1(Lst)
 			Case GetButton34().Name
 				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(1, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
+				SetListBox1(Lst)
 			Case GetButton25().Name
 				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(2, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
+				SetListBox1(Lst)
 			Case GetButton19().Name
 				Lst = GetListBox1()
 				Call PlotHelpers.ReorderListBoxItems(3, _histogram.NumOrder, _histogram.Order, Lst, OK)
-				SetListBox12(Lst)
+				SetListBox1(Lst)
 			Case GetButton5().Name
 
 				' _intField3 keeps its previous value in this case.
