@@ -107,7 +107,7 @@ Partial Public Class HistogramFrm
 				' cast requires it to be a ButtonNC.
 				Btn = GetButton4()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleTop1, StringTable5.GetResourceId(62930), _digitLimit) 'Title
-				SetButton44(CType(Btn, ButtonNC))
+				SetButton4(CType(Btn, ButtonNC))
 
 			Case GetButton8().Name
 				_intField3 = 2
@@ -137,7 +137,7 @@ Partial Public Class HistogramFrm
 				_intField3 = 6
 				Btn = GetButton24()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Labs.TitleLeft2, StringTable5.GetResourceId(63279), _digitLimit) 'Title
-				SetButton23(CType(Btn, ButtonNC))
+				SetButton24(CType(Btn, ButtonNC))
 
 			Case GetNcButton4().Name
 				_intField3 = 7
@@ -217,7 +217,7 @@ Partial Public Class HistogramFrm
 				' TLab(0) has its own buttons. Other entries are reached through the selected
 				' row's mapped index.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(0).TxT, StringTable5.GetResourceId(64224), _digitLimit) 'Title
-				SetButton25(CType(Btn, ButtonNC))
+				SetButton26(CType(Btn, ButtonNC))
 
 			Case GetButton45().Name
 				_intField3 = 23
@@ -228,7 +228,7 @@ Partial Public Class HistogramFrm
 				Btn = GetButton45()
 				' The caption uses the mapped bin label, not the list row.
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(I).TxT, StringTable5.GetResourceId(64319) & _binLabels(I) & StringTable5.GetResourceId(64362), _digitLimit) 'Title
-				SetButton42(CType(Btn, ButtonNC))
+				SetButton45(CType(Btn, ButtonNC))
 
 			Case GetButton14().Name
 				_intField3 = 24
@@ -242,7 +242,7 @@ Partial Public Class HistogramFrm
 				_intField3 = 26
 				Btn = GetButton18()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), _digitLimit) 'Title
-				SetButton17(CType(Btn, ButtonNC))
+				SetButton18(CType(Btn, ButtonNC))
 
 			Case GetButton62().Name
 				_intField3 = 27
@@ -265,7 +265,7 @@ Partial Public Class HistogramFrm
 				L = _tLabIndexes(GetCheckedListBox1().SelectedIndex + 1)
 				Btn = GetButton27()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.TLab(L).Title, StringTable5.GetResourceId(64788), _digitLimit) 'Title
-				SetButton22(CType(Btn, ButtonNC))
+				SetButton27(CType(Btn, ButtonNC))
 
 			Case GetButton1().Name
 				_intField3 = 38
@@ -276,7 +276,7 @@ Partial Public Class HistogramFrm
 				K = _verticalLabelIndexes(GetCheckedListBox12().SelectedIndex + 1)
 				Btn = GetButton42()
 				Call PlotHelpers.EditTextLine(Btn, _histogram.Legend.VLab(K).Title, StringTable5.GetResourceId(64959), _digitLimit) 'Title
-				SetButton4(CType(Btn, ButtonNC))
+				SetButton42(CType(Btn, ButtonNC))
 
 			Case GetButton3().Name
 				_intField3 = 40

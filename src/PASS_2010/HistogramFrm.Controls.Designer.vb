@@ -1617,17 +1617,17 @@ Partial Class HistogramFrm
     Private Sub SetButton16(ByVal value As Controls.ButtonNC)
         Button16 = value
     End Sub
-    Private Sub SetButton17(ByVal value As Controls.ButtonNC)
-        Button17 = value
+    Private Sub SetButton18(ByVal value As Controls.ButtonNC)
+        Button18 = value
     End Sub
-    Private Sub SetButton22(ByVal value As Controls.ButtonNC)
-        Button22 = value
+    Private Sub SetButton27(ByVal value As Controls.ButtonNC)
+        Button27 = value
     End Sub
-    Private Sub SetButton23(ByVal value As Controls.ButtonNC)
-        Button23 = value
+    Private Sub SetButton24(ByVal value As Controls.ButtonNC)
+        Button24 = value
     End Sub
-    Private Sub SetButton25(ByVal value As Controls.ButtonNC)
-        Button25 = value
+    Private Sub SetButton26(ByVal value As Controls.ButtonNC)
+        Button26 = value
     End Sub
     Private Sub SetButton4(ByVal value As Controls.ButtonNC)
         Button4Get = value
@@ -1635,8 +1635,8 @@ Partial Class HistogramFrm
     Private Sub SetButton42(ByVal value As Controls.ButtonNC)
         Button42 = value
     End Sub
-    Private Sub SetButton44(ByVal value As Controls.ButtonNC)
-        Button44 = value
+    Private Sub SetButton45(ByVal value As Controls.ButtonNC)
+        Button45 = value
     End Sub
     Private Sub SetButton6(ByVal value As Controls.ButtonNC)
         Button6Get = value

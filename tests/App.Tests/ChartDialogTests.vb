@@ -480,6 +480,48 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does; the first-title button (its text dialog closed)
+    ' and the legend-entry move button are pressed, then the order list's move-up button still
+    ' moves the selected row of the order list up in the histogram's order.
+    <Fact>
+    Public Sub HistogramEditorOrderMoveAfterOtherButtonsReachesTheOrder()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-order-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            Dim click = Sub(button As Button) editorType.GetMethod("OnSettingsButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
+            Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
+            Using closer As New Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If open.Modal Then open.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                click(editor.Button4Get)
+            End Using
+            click(editor.Button02)
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Dim expected = CType(histogram.Order.Clone(), Integer())
+            expected(2) = histogram.Order(3)
+            expected(3) = histogram.Order(2)
+            orderList.SelectedIndex = 3
+            click(moveUp)
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(expected, histogram.Order)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
