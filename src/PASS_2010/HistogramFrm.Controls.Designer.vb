@@ -2155,7 +2155,6 @@ Partial Class HistogramFrm
         Me.Button11 = New Controls.ButtonNC()
         Me.ButtonTwo = New Controls.ButtonNC()
         Me.CheckedList1 = New System.Windows.Forms.CheckedListBox()
-        Me.Panel32 = New Controls.PanelNC()
         Me.ComboBox7A = New Controls.ComboBoxNC()
         Me.ComboBox6A = New Controls.ComboBoxNC()
         Me.Button5A = New Controls.ButtonNC()
@@ -2322,7 +2321,8 @@ Partial Class HistogramFrm
         Me.Worker = New System.ComponentModel.BackgroundWorker()
         Me.SelectionComboBox = New Controls.ComboBoxNC()
         Me.CaptionLabel1 = New Controls.LabelNC()
-        Me.OptionCheckBox4 = New Controls.CheckBoxNC()
+        Me.OptionCheckBox4 = Me.FillColorSourceCheck
+        Me.Panel32 = Me.FillColorSource_Panel
         Me.SplitButton2 = New Controls.SplitButton()
         Me.SpinBox1 = New Controls.SpinBoxNC()
         Me.Panel42 = New Controls.PanelNC()
@@ -3193,8 +3193,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.ButtonTwo, "ButtonTwo", Me.TabPanel_13, 6, 2328, 100, 26)
         PlaceControl(Me.CheckedList1, "CheckedList1", Me.TabPanel_13, 112, 2328, 200, 90)
         PlaceControl(Me.fraFillColor, "fraFillColor", Me.TabPanel_13, 318, 2328, 170, 24)
-        PlaceControl(Me.FillColorSourceCheck, "FillColorSourceCheck", Me.TabPanel_13, 6, 2424, 170, 22)
-        PlaceControl(Me.FillColorSource_Panel, "FillColorSource_Panel", Me.TabPanel_13, 182, 2424, 170, 24)
         PlaceControl(Me.LineColorSourceCheck, "LineColorSourceCheck", Me.TabPanel_13, 358, 2424, 170, 22)
         PlaceControl(Me.HistoActiveCheck, "HistoActiveCheck", Me.TabPanel_13, 6, 2454, 170, 22)
         PlaceControl(Me.HistoActive_Fill_Panel, "HistoActive_Fill_Panel", Me.TabPanel_13, 182, 2454, 170, 24)

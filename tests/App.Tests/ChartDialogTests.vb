@@ -522,6 +522,32 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up for grouped data (group type 100) as its Load does: checking the
+    ' fill-colour-source box sets the histogram's fill colour source.
+    <Fact>
+    Public Sub HistogramEditorFillColourSourceBoxReachesItsSetting()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-colour-source-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.GroupType = 100
+            histogram.HP.HistoType = 0
+            histogram.HP.FillColorSource = 0
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            editor.OptionCheckBox4.Checked = True
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(1, histogram.HP.FillColorSource)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
