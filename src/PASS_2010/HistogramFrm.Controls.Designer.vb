@@ -2154,7 +2154,7 @@ Partial Class HistogramFrm
         Me.ButtonFour = New Controls.ButtonNC()
         Me.Button11 = New Controls.ButtonNC()
         Me.ButtonTwo = New Controls.ButtonNC()
-        Me.CheckedList1 = New System.Windows.Forms.CheckedListBox()
+        Me.CheckedList1 = Me.CheckedList1Get
         Me.ComboBox7A = New Controls.ComboBoxNC()
         Me.ComboBox6A = New Controls.ComboBoxNC()
         Me.Button5A = New Controls.ButtonNC()
@@ -3191,7 +3191,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.ButtonFour, "ButtonFour", Me.TabPanel_13, 288, 2296, 100, 26)
         PlaceControl(Me.Button11, "Button11", Me.TabPanel_13, 394, 2296, 100, 26)
         PlaceControl(Me.ButtonTwo, "ButtonTwo", Me.TabPanel_13, 6, 2328, 100, 26)
-        PlaceControl(Me.CheckedList1, "CheckedList1", Me.TabPanel_13, 112, 2328, 200, 90)
         PlaceControl(Me.fraFillColor, "fraFillColor", Me.TabPanel_13, 318, 2328, 170, 24)
         PlaceControl(Me.LineColorSourceCheck, "LineColorSourceCheck", Me.TabPanel_13, 358, 2424, 170, 22)
         PlaceControl(Me.HistoActiveCheck, "HistoActiveCheck", Me.TabPanel_13, 6, 2454, 170, 22)
