@@ -405,8 +405,8 @@ Partial Public Class HistogramFrm
         GetTextBox14().Text = _histogram.Line(lineIndex).Y2
         Dim lineButton As Global.Controls.SplitButton = GetSplitButton19()
         Call Charting.PlotHelpers.DrawLineStyleButton(0, lineButton, _histogram.Line(lineIndex).Line)
-        ' The button is redrawn through a local copy and then stored back through SetSplitButton1.
-        SetSplitButton1(lineButton)
+        ' The button is redrawn through a local copy and then stored back through SetSplitButton19.
+        SetSplitButton19(lineButton)
     End Sub
 
     Private Sub OnCommentSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)

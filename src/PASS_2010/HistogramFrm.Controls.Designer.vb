@@ -1692,8 +1692,8 @@ Partial Class HistogramFrm
     Private Sub SetNcButton6(ByVal value As Controls.ButtonNC)
         NcButton6 = value
     End Sub
-    Private Sub SetSplitButton1(ByVal value As Controls.SplitButton)
-        SplitButton1Get = value
+    Private Sub SetSplitButton19(ByVal value As Controls.SplitButton)
+        LineSeriesBtn = value
     End Sub
     Private Sub SetWorker(ByVal value As System.ComponentModel.BackgroundWorker)
         Worker = value

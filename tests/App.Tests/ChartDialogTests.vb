@@ -548,6 +548,37 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does, which selects the first row of the line list:
+    ' a start X typed for the line goes to that line, and when the controls are loaded again (as
+    ' a reset or an opened settings file does) the frequency-polygon fill button shows the new fill.
+    <Fact>
+    Public Sub HistogramEditorLineListSelectsItsLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-list-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            editor.TextBox4.Text = "0.25"
+            editor.TextBox4.Modified = True
+            editorType.GetMethod("OnFieldTextChanged", flags).Invoke(editor, {editor.TextBox4, EventArgs.Empty})
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal("0.25", histogram.Line(1).X1)
+            histogram.FreqPoly.Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(5))
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            Dim swatch = CType(editor.SplitButton111.Image, Drawing.Bitmap)
+            Assert.Equal(AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb, swatch.GetPixel(swatch.Width \ 2, swatch.Height \ 2).ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
