@@ -1617,17 +1617,17 @@ Partial Class HistogramFrm
     Private Sub SetButton16(ByVal value As Controls.ButtonNC)
         Button16 = value
     End Sub
-    Private Sub SetButton17(ByVal value As Controls.ButtonNC)
-        Button17 = value
+    Private Sub SetButton18(ByVal value As Controls.ButtonNC)
+        Button18 = value
     End Sub
-    Private Sub SetButton22(ByVal value As Controls.ButtonNC)
-        Button22 = value
+    Private Sub SetButton27(ByVal value As Controls.ButtonNC)
+        Button27 = value
     End Sub
-    Private Sub SetButton23(ByVal value As Controls.ButtonNC)
-        Button23 = value
+    Private Sub SetButton24(ByVal value As Controls.ButtonNC)
+        Button24 = value
     End Sub
-    Private Sub SetButton25(ByVal value As Controls.ButtonNC)
-        Button25 = value
+    Private Sub SetButton26(ByVal value As Controls.ButtonNC)
+        Button26 = value
     End Sub
     Private Sub SetButton4(ByVal value As Controls.ButtonNC)
         Button4Get = value
@@ -1635,8 +1635,8 @@ Partial Class HistogramFrm
     Private Sub SetButton42(ByVal value As Controls.ButtonNC)
         Button42 = value
     End Sub
-    Private Sub SetButton44(ByVal value As Controls.ButtonNC)
-        Button44 = value
+    Private Sub SetButton45(ByVal value As Controls.ButtonNC)
+        Button45 = value
     End Sub
     Private Sub SetButton6(ByVal value As Controls.ButtonNC)
         Button6Get = value
@@ -1692,8 +1692,8 @@ Partial Class HistogramFrm
     Private Sub SetNcButton6(ByVal value As Controls.ButtonNC)
         NcButton6 = value
     End Sub
-    Private Sub SetSplitButton1(ByVal value As Controls.SplitButton)
-        SplitButton1Get = value
+    Private Sub SetSplitButton19(ByVal value As Controls.SplitButton)
+        LineSeriesBtn = value
     End Sub
     Private Sub SetWorker(ByVal value As System.ComponentModel.BackgroundWorker)
         Worker = value
@@ -2154,8 +2154,7 @@ Partial Class HistogramFrm
         Me.ButtonFour = New Controls.ButtonNC()
         Me.Button11 = New Controls.ButtonNC()
         Me.ButtonTwo = New Controls.ButtonNC()
-        Me.CheckedList1 = New System.Windows.Forms.CheckedListBox()
-        Me.Panel32 = New Controls.PanelNC()
+        Me.CheckedList1 = Me.CheckedList1Get
         Me.ComboBox7A = New Controls.ComboBoxNC()
         Me.ComboBox6A = New Controls.ComboBoxNC()
         Me.Button5A = New Controls.ButtonNC()
@@ -2322,7 +2321,8 @@ Partial Class HistogramFrm
         Me.Worker = New System.ComponentModel.BackgroundWorker()
         Me.SelectionComboBox = New Controls.ComboBoxNC()
         Me.CaptionLabel1 = New Controls.LabelNC()
-        Me.OptionCheckBox4 = New Controls.CheckBoxNC()
+        Me.OptionCheckBox4 = Me.FillColorSourceCheck
+        Me.Panel32 = Me.FillColorSource_Panel
         Me.SplitButton2 = New Controls.SplitButton()
         Me.SpinBox1 = New Controls.SpinBoxNC()
         Me.Panel42 = New Controls.PanelNC()
@@ -3191,10 +3191,7 @@ Partial Class HistogramFrm
         PlaceControl(Me.ButtonFour, "ButtonFour", Me.TabPanel_13, 288, 2296, 100, 26)
         PlaceControl(Me.Button11, "Button11", Me.TabPanel_13, 394, 2296, 100, 26)
         PlaceControl(Me.ButtonTwo, "ButtonTwo", Me.TabPanel_13, 6, 2328, 100, 26)
-        PlaceControl(Me.CheckedList1, "CheckedList1", Me.TabPanel_13, 112, 2328, 200, 90)
         PlaceControl(Me.fraFillColor, "fraFillColor", Me.TabPanel_13, 318, 2328, 170, 24)
-        PlaceControl(Me.FillColorSourceCheck, "FillColorSourceCheck", Me.TabPanel_13, 6, 2424, 170, 22)
-        PlaceControl(Me.FillColorSource_Panel, "FillColorSource_Panel", Me.TabPanel_13, 182, 2424, 170, 24)
         PlaceControl(Me.LineColorSourceCheck, "LineColorSourceCheck", Me.TabPanel_13, 358, 2424, 170, 22)
         PlaceControl(Me.HistoActiveCheck, "HistoActiveCheck", Me.TabPanel_13, 6, 2454, 170, 22)
         PlaceControl(Me.HistoActive_Fill_Panel, "HistoActive_Fill_Panel", Me.TabPanel_13, 182, 2454, 170, 24)

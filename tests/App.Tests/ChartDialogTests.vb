@@ -480,6 +480,105 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does; the first-title button (its text dialog closed)
+    ' and the legend-entry move button are pressed, then the order list's move-up button still
+    ' moves the selected row of the order list up in the histogram's order.
+    <Fact>
+    Public Sub HistogramEditorOrderMoveAfterOtherButtonsReachesTheOrder()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-order-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            Dim click = Sub(button As Button) editorType.GetMethod("OnSettingsButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
+            Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
+            Using closer As New Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If open.Modal Then open.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                click(editor.Button4Get)
+            End Using
+            click(editor.Button02)
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Dim expected = CType(histogram.Order.Clone(), Integer())
+            expected(2) = histogram.Order(3)
+            expected(3) = histogram.Order(2)
+            orderList.SelectedIndex = 3
+            click(moveUp)
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(expected, histogram.Order)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up for grouped data (group type 100) as its Load does: checking the
+    ' fill-colour-source box sets the histogram's fill colour source.
+    <Fact>
+    Public Sub HistogramEditorFillColourSourceBoxReachesItsSetting()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-colour-source-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.GroupType = 100
+            histogram.HP.HistoType = 0
+            histogram.HP.FillColorSource = 0
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            editor.OptionCheckBox4.Checked = True
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal(1, histogram.HP.FillColorSource)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does, which selects the first row of the line list:
+    ' a start X typed for the line goes to that line, and when the controls are loaded again (as
+    ' a reset or an opened settings file does) the frequency-polygon fill button shows the new fill.
+    <Fact>
+    Public Sub HistogramEditorLineListSelectsItsLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-list-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.HistogramFrm)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            editorType.GetField("_isReady", flags).SetValue(editor, True)
+            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            editor.TextBox4.Text = "0.25"
+            editor.TextBox4.Modified = True
+            editorType.GetMethod("OnFieldTextChanged", flags).Invoke(editor, {editor.TextBox4, EventArgs.Empty})
+            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            Assert.Equal("0.25", histogram.Line(1).X1)
+            histogram.FreqPoly.Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(5))
+            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            Dim swatch = CType(editor.SplitButton111.Image, Drawing.Bitmap)
+            Assert.Equal(AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb, swatch.GetPixel(swatch.Width \ 2, swatch.Height \ 2).ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.
     Private Sub EditLineFormatPressing(ByRef plot As Charting2.ScatterPlotType, ByVal extension As Double, ByVal ok As Boolean)
