@@ -41,7 +41,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetGridCheckBox()
                     pan = GetLegendPanel()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.PD.ShowBackgroundFrame)
-                    SetLegendPanel2(CType(pan, PanelNC))
+                    SetLegendPanel(CType(pan, PanelNC))
                     SetGridCheckBox(CType(cb, CheckBoxNC))
 
                 Case GetAutoScaleCheckBox().Name
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = get_CheckBox13()
                     pan = GetFooterPanel2()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisTop.Label.Active)
-                    SetFooterPanel(CType(pan, PanelNC))
+                    SetFooterPanel2(CType(pan, PanelNC))
                     set_CheckBox13(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC3().Name
@@ -113,7 +113,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = get_CheckBox5()
                     pan = GetPanel16()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.Line.Active)
-                    SetPanel162(CType(pan, PanelNC))
+                    SetPanel16(CType(pan, PanelNC))
                     set_CheckBox5(CType(cb, CheckBoxNC))
 
                 ' Reference-line branch. The label's Active is copied from the line's Active only
@@ -135,7 +135,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = get_CheckBox3()
                     pan = GetOptionsPanel2()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.Ref.Active)
-                    SetOptionsPanel(CType(pan, PanelNC))
+                    SetOptionsPanel2(CType(pan, PanelNC))
                     set_CheckBox3(CType(cb, CheckBoxNC))
                     _plot.AxisRight.Ref.Label.Active = _plot.AxisRight.Ref.Active
                     UpdateAxisControlStates()
@@ -165,15 +165,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel132()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.TickMajor.Active)
                     SetPanel133(CType(pan, PanelNC))
-                    SetCheckBox25(CType(cb, CheckBoxNC))
+                    SetCheckBox22(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
                 Case GetCheckBox16().Name
                     cb = GetCheckBox16()
                     pan = GetPanel113()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMajor.Active)
-                    SetPanel11(CType(pan, PanelNC))
-                    SetCheckBox15(CType(cb, CheckBoxNC))
+                    SetPanel113(CType(pan, PanelNC))
+                    SetCheckBox16(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
                 Case get_CheckBox10().Name
@@ -204,7 +204,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = get_CheckBox1()
                     pan = GetPanel102()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisRight.TickMinor.Active)
-                    SetPanel104(CType(pan, PanelNC))
+                    SetPanel102(CType(pan, PanelNC))
                     set_CheckBox1(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
@@ -231,7 +231,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot9()
                     pan = GetPanel24()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderBoxVert.Active)
-                    SetPanel212(CType(pan, PanelNC))
+                    SetPanel24(CType(pan, PanelNC))
                     SetCheckBoxSlot9(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot8().Name
@@ -260,28 +260,28 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel44()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceVert.Active)
                     SetPanel46(CType(pan, PanelNC))
-                    SetCheckBox13(CType(cb, CheckBoxNC))
+                    SetCheckBox12(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox23().Name
                     cb = GetCheckBox23()
                     pan = GetPanel36()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderDTraceHort.Active)
-                    SetPanel35(CType(pan, PanelNC))
-                    SetCheckBox2(CType(cb, CheckBoxNC))
+                    SetPanel36(CType(pan, PanelNC))
+                    SetCheckBox23(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox36().Name
                     cb = GetCheckBox36()
                     pan = GetPanel163()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoVert.Active)
                     SetPanel163(CType(pan, PanelNC))
-                    SetCheckBox34(CType(cb, CheckBoxNC))
+                    SetCheckBox36(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox45().Name
                     cb = GetCheckBox45()
                     pan = GetPanel153()
                     PlotHelpers.SetPanelEnabledOnCheck(cb, pan, _plot.BorderHistoHort.Active)
-                    SetPanel15(CType(pan, PanelNC))
-                    SetCheckBox4(CType(cb, CheckBoxNC))
+                    SetPanel153(CType(pan, PanelNC))
+                    SetCheckBox45(CType(cb, CheckBoxNC))
 
                 ' From here to the grid branches, each option only toggles its panel and needs no
                 ' further refresh.
@@ -296,29 +296,29 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot23()
                     pan = GetPanel4()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineLeft.Active)
-                    SetPanel42(CType(pan, PanelNC))
+                    SetPanel4(CType(pan, PanelNC))
                     SetCheckBoxSlot23(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC12().Name
                     cb = GetCheckBoxNC12()
                     pan = GetPanel52()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineRight.Active)
-                    SetPanel54(CType(pan, PanelNC))
-                    SetCheckBoxNC1(CType(cb, CheckBoxNC))
+                    SetPanel52(CType(pan, PanelNC))
+                    SetCheckBoxNC12(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot24().Name
                     cb = GetCheckBoxSlot24()
                     pan = GetPanel32()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineTop.Active)
-                    SetPanel33(CType(pan, PanelNC))
+                    SetPanel32(CType(pan, PanelNC))
                     SetCheckBoxSlot24(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC22().Name
                     cb = GetCheckBoxNC22()
                     pan = GetPanel29()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataLineBottom.Active)
-                    SetPanel210(CType(pan, PanelNC))
-                    SetCheckBoxNC2(CType(cb, CheckBoxNC))
+                    SetPanel29(CType(pan, PanelNC))
+                    SetCheckBoxNC22(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot18().Name
                     cb = GetCheckBoxSlot18()
@@ -338,14 +338,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot20()
                     pan = GetPanel11()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarTop.Active)
-                    SetPanel112(CType(pan, PanelNC))
+                    SetPanel11(CType(pan, PanelNC))
                     SetCheckBoxSlot20(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot21().Name
                     cb = GetCheckBoxSlot21()
                     pan = GetPanel104()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataBarBottom.Active)
-                    SetPanel10(CType(pan, PanelNC))
+                    SetPanel104(CType(pan, PanelNC))
                     SetCheckBoxSlot21(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot22().Name
@@ -359,7 +359,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxNC9()
                     pan = GetPanel93()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickRight.Active)
-                    SetPanel92(CType(pan, PanelNC))
+                    SetPanel93(CType(pan, PanelNC))
                     SetCheckBoxNC9(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC8().Name
@@ -373,8 +373,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox1()
                     pan = GetPanel73()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.DataTickBottom.Active)
-                    SetPanel76(CType(pan, PanelNC))
-                    SetCheckBox16(CType(cb, CheckBoxNC))
+                    SetPanel73(CType(pan, PanelNC))
+                    SetCheckBox1(CType(cb, CheckBoxNC))
 
                 ' Grid options exist here only for the bottom and left axes. Like the tick
                 ' branches, they refresh the axis control states after the helper has run.
@@ -382,7 +382,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot10()
                     pan = GetPanel232()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMajor.Active)
-                    SetPanel23(CType(pan, PanelNC))
+                    SetPanel232(CType(pan, PanelNC))
                     SetCheckBoxSlot10(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
@@ -390,7 +390,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot11()
                     pan = GetPanel222()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisBottom.GridMinor.Active)
-                    SetPanel22(CType(pan, PanelNC))
+                    SetPanel222(CType(pan, PanelNC))
                     SetCheckBoxSlot11(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
@@ -398,7 +398,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot14()
                     pan = GetPanel152()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.AxisLeft.GridMajor.Active)
-                    SetPanel153(CType(pan, PanelNC))
+                    SetPanel152(CType(pan, PanelNC))
                     SetCheckBoxSlot14(CType(cb, CheckBoxNC))
                     UpdateAxisControlStates()
 
@@ -459,13 +459,13 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel052()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label.Active)
                     SetPanel053(CType(pan, PanelNC))
-                    SetCheckBox1(CType(cb, CheckBoxNC))
+                    SetCheckBox17(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox07().Name
                     cb = GetCheckBox07()
                     pan = GetPanel062()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.Label2.Active)
-                    SetPanel12(CType(pan, PanelNC))
+                    SetPanel062(CType(pan, PanelNC))
                     SetCheckBox07(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC1().Name
@@ -473,14 +473,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanelNC72()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFrame)
                     SetPanelNC72(CType(pan, PanelNC))
-                    SetCheckBoxNC12(CType(cb, CheckBoxNC))
+                    SetCheckBoxNC1(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxNC2().Name
                     cb = GetCheckBoxNC2()
                     pan = GetPanelNC8()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.ShowFill)
                     SetPanelNC8(CType(pan, PanelNC))
-                    SetCheckBoxNC22(CType(cb, CheckBoxNC))
+                    SetCheckBoxNC2(CType(cb, CheckBoxNC))
 
                 ' Per-entry legend options act on the entry selected in the matching
                 ' CheckedListBox at the moment this handler runs. SelectedIndex is zero-based and
@@ -502,7 +502,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                     cb = GetCheckBox25()
                     PlotHelpers.SetValueFromCheck(cb, _plot.Legend.TLab(CurveNum).NewColumn)
-                    SetCheckBox24(CType(cb, CheckBoxNC))
+                    SetCheckBox25(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox02().Name
                     ' These entries always pair CheckedListBox3 with SymbolIndexMap, and the
@@ -529,8 +529,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox35()
                     pan = GetPanel210()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).ShowVertSpace)
-                    SetPanel2(CType(pan, PanelNC))
-                    SetCheckBox3(CType(cb, CheckBoxNC))
+                    SetPanel210(CType(pan, PanelNC))
+                    SetCheckBox35(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox4().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
@@ -538,15 +538,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel35()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowVertSpace)
                     SetPanel34(CType(pan, PanelNC))
-                    SetCheckBox45(CType(cb, CheckBoxNC))
+                    SetCheckBox4(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox5().Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
                     cb = GetCheckBox5()
                     pan = GetPanel43()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).ShowVertSpace)
-                    SetPanel4(CType(pan, PanelNC))
-                    SetCheckBox52(CType(cb, CheckBoxNC))
+                    SetPanel43(CType(pan, PanelNC))
+                    SetCheckBox5(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox62().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
@@ -562,14 +562,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel83()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomTitle)
                     SetPanel83(CType(pan, PanelNC))
-                    SetCheckBox72(CType(cb, CheckBoxNC))
+                    SetCheckBox7(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox8().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                     cb = GetCheckBox8()
                     pan = GetPanel92()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomTitle)
-                    SetPanel93(CType(pan, PanelNC))
+                    SetPanel92(CType(pan, PanelNC))
                     SetCheckBox8(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox9().Name
@@ -577,8 +577,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox9()
                     pan = GetPanel10()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomTitle)
-                    SetPanel102(CType(pan, PanelNC))
-                    SetCheckBox14(CType(cb, CheckBoxNC))
+                    SetPanel10(CType(pan, PanelNC))
+                    SetCheckBox9(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox24().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
@@ -586,7 +586,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel110()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomTitle)
                     SetPanel110(CType(pan, PanelNC))
-                    SetCheckBox23(CType(cb, CheckBoxNC))
+                    SetCheckBox24(CType(cb, CheckBoxNC))
 
                 ' ShowGroups drives two panels at once, so both are passed to the helper and both
                 ' are stored back afterwards.
@@ -596,7 +596,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     PanelBorder2 = GetPanel74()
                     PlotHelpers.DeriveIndexFromCheckBoxAndPanels(cb, pan, PanelBorder2, _plot.Legend.ShowGroups)
                     SetPanel72(CType(PanelBorder2, PanelNC))
-                    SetPanel022(CType(pan, PanelNC))
+                    SetPanel02(CType(pan, PanelNC))
                     SetCheckBox04(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox26().Name
@@ -607,7 +607,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel45()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomFont)
                     SetPanel47(CType(pan, PanelNC))
-                    SetCheckBox27(CType(cb, CheckBoxNC))
+                    SetCheckBox26(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox15().Name
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
@@ -615,7 +615,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel54()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLabel)
                     SetPanel56(CType(pan, PanelNC))
-                    SetCheckBox17(CType(cb, CheckBoxNC))
+                    SetCheckBox15(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox32().Name
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
@@ -623,7 +623,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel3()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.GLab(GroupNum).CustomLayout)
                     SetPanel3(CType(pan, PanelNC))
-                    SetCheckBox36(CType(cb, CheckBoxNC))
+                    SetCheckBox32(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox01().Name
                     GroupNum = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
@@ -639,15 +639,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel9()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomFont)
                     SetPanel9(CType(pan, PanelNC))
-                    SetCheckBox5(CType(cb, CheckBoxNC))
+                    SetCheckBox52(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox34().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                     cb = GetCheckBox34()
                     pan = GetPanel04()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).ShowByGroups)
-                    SetPanel042(CType(pan, PanelNC))
-                    SetCheckBox32(CType(cb, CheckBoxNC))
+                    SetPanel04(CType(pan, PanelNC))
+                    SetCheckBox34(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox43().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
@@ -662,8 +662,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox72()
                     pan = GetPanel76()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.TLab(CurveNum).CustomWidth)
-                    SetPanel7(CType(pan, PanelNC))
-                    SetCheckBox7(CType(cb, CheckBoxNC))
+                    SetPanel76(CType(pan, PanelNC))
+                    SetCheckBox72(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox6().Name
                     CurveNum = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
@@ -687,7 +687,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel182()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLayout)
                     SetPanel182(CType(pan, PanelNC))
-                    SetCheckBox35(CType(cb, CheckBoxNC))
+                    SetCheckBox3(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox2().Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
@@ -695,30 +695,30 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     pan = GetPanel17()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomWidth)
                     SetPanel174(CType(pan, PanelNC))
-                    SetCheckBox22(CType(cb, CheckBoxNC))
+                    SetCheckBox2(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox13().Name
                     ParmNum = SymbolIndexMap(GetCheckedListBox3().SelectedIndex + 1)
                     cb = GetCheckBox13()
                     pan = GetPanel162()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.VLab(ParmNum).CustomLength)
-                    SetPanel16(CType(pan, PanelNC))
-                    SetCheckBox12(CType(cb, CheckBoxNC))
+                    SetPanel162(CType(pan, PanelNC))
+                    SetCheckBox13(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox27().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                     cb = GetCheckBox27()
                     pan = GetPanel42()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomFont)
-                    SetPanel43(CType(pan, PanelNC))
-                    SetCheckBox26(CType(cb, CheckBoxNC))
+                    SetPanel42(CType(pan, PanelNC))
+                    SetCheckBox27(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox14().Name
                     LegNum = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                     cb = GetCheckBox14()
                     pan = GetPanel33()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomLayout)
-                    SetPanel32(CType(pan, PanelNC))
+                    SetPanel33(CType(pan, PanelNC))
                     SetCheckBox18(CType(cb, CheckBoxNC))
 
                 Case GetCheckBox05().Name
@@ -726,7 +726,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBox05()
                     pan = GetPanel032()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Legend.SLab(LegNum).CustomSize)
-                    SetPanel03(CType(pan, PanelNC))
+                    SetPanel032(CType(pan, PanelNC))
                     SetCheckBox05(CType(cb, CheckBoxNC))
 
                 ' The title branches toggle their own panel only. Each title slot has its own
@@ -749,28 +749,28 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot3()
                     pan = GetPanel05()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom1.Active)
-                    SetPanel052(CType(pan, PanelNC))
+                    SetPanel05(CType(pan, PanelNC))
                     SetCheckBoxSlot3(CType(cb, CheckBoxNC))
 
                 Case GetCheckBoxSlot2().Name
                     cb = GetCheckBoxSlot2()
                     pan = GetPanel042()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleBottom2.Active)
-                    SetPanel04(CType(pan, PanelNC))
+                    SetPanel042(CType(pan, PanelNC))
                     SetCheckBoxSlot2(CType(cb, CheckBoxNC))
 
                 Case get_TrendCheckBox().Name
                     cb = get_TrendCheckBox()
                     pan = GetPanel03()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft1.Active)
-                    SetPanel032(CType(pan, PanelNC))
+                    SetPanel03(CType(pan, PanelNC))
                     set_TrendCheckBox(CType(cb, CheckBoxNC))
 
                 Case get_LabelCheckBox().Name
                     cb = get_LabelCheckBox()
                     pan = GetPanel022()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.Labs.TitleLeft2.Active)
-                    SetPanel02(CType(pan, PanelNC))
+                    SetPanel022(CType(pan, PanelNC))
                     set_LabelCheckBox(CType(cb, CheckBoxNC))
 
                 Case get_GridCheckBox().Name
@@ -858,7 +858,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxNc03()
                     pan = GetPanelNC3()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.ConnLine.Active)
-                    SetPanelNC32(CType(pan, PanelNC))
+                    SetPanelNC3(CType(pan, PanelNC))
                     SetCheckBoxNc03(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 
@@ -876,7 +876,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                     cb = GetCheckBoxSlot27()
                     pan = GetPanelNC1()
                     PlotHelpers.SetPanelEnabled(cb, pan, _plot.MeanLineHort.Active)
-                    SetPanelNC14(CType(pan, PanelNC))
+                    SetPanelNC1(CType(pan, PanelNC))
                     SetCheckBoxSlot27(CType(cb, CheckBoxNC))
                     FillLegendCombo()
 

@@ -1989,8 +1989,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetCheckBox13(ByVal value As Controls.CheckBoxNC)
         CheckBox13Alt = value
     End Sub
-    Private Sub SetCheckBox14(ByVal value As Controls.CheckBoxNC)
-        CheckBox14 = value
+    Private Sub SetCheckBox9(ByVal value As Controls.CheckBoxNC)
+        CheckBox9Alt = value
     End Sub
     Private Sub SetCheckBox15(ByVal value As Controls.CheckBoxNC)
         CheckBox15 = value
@@ -2238,8 +2238,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetFilterPanel(ByVal value As Controls.PanelNC)
         FilterPanel = value
     End Sub
-    Private Sub SetFooterPanel(ByVal value As Controls.PanelNC)
-        FooterPanel = value
+    Private Sub SetFooterPanel2(ByVal value As Controls.PanelNC)
+        FooterPanel2 = value
     End Sub
     Private Sub SetGridCheckBox(ByVal value As Controls.CheckBoxNC)
         GridCheckBoxAlt = value
@@ -2247,8 +2247,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetHeaderPanel(ByVal value As Controls.PanelNC)
         HeaderPanel = value
     End Sub
-    Private Sub SetLegendPanel2(ByVal value As Controls.PanelNC)
-        LegendPanel2 = value
+    Private Sub SetLegendPanel(ByVal value As Controls.PanelNC)
+        LegendPanel = value
     End Sub
     Private Sub SetListBox1(ByVal value As Controls.ListBoxNC)
         ListBox1 = value
@@ -2265,8 +2265,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetMainSplitter(ByVal value As System.Windows.Forms.SplitContainer)
         MainSplitter = value
     End Sub
-    Private Sub SetOptionsPanel(ByVal value As Controls.PanelNC)
-        OptionsPanel = value
+    Private Sub SetOptionsPanel2(ByVal value As Controls.PanelNC)
+        OptionsPanel2 = value
     End Sub
     Private Sub SetPanel01(ByVal value As Controls.PanelNC)
         Panel01 = value
@@ -2289,8 +2289,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel042(ByVal value As Controls.PanelNC)
         Panel042 = value
     End Sub
-    Private Sub SetPanel052(ByVal value As Controls.PanelNC)
-        Panel052 = value
+    Private Sub SetPanel05(ByVal value As Controls.PanelNC)
+        Panel05 = value
     End Sub
     Private Sub SetPanel053(ByVal value As Controls.PanelNC)
         Panel053 = value
@@ -2319,6 +2319,9 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel11(ByVal value As Global.Controls.PanelNC)
         Panel11 = value
     End Sub
+    Private Sub SetPanel113(ByVal value As Global.Controls.PanelNC)
+        Panel113 = value
+    End Sub
     Private Sub SetPanel110(ByVal value As Controls.PanelNC)
         Panel110 = value
     End Sub
@@ -2328,8 +2331,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel112(ByVal value As Controls.PanelNC)
         Panel112 = value
     End Sub
-    Private Sub SetPanel12(ByVal value As Global.Controls.PanelNC)
-        Panel12 = value
+    Private Sub SetPanel062(ByVal value As Global.Controls.PanelNC)
+        Panel062 = value
     End Sub
     Private Sub SetPanel122(ByVal value As Controls.PanelNC)
         Panel122 = value
@@ -2351,6 +2354,9 @@ Partial Class ScatterPlotFrm1
     End Sub
     Private Sub SetPanel153(ByVal value As Controls.PanelNC)
         Panel153 = value
+    End Sub
+    Private Sub SetPanel152(ByVal value As Controls.PanelNC)
+        Panel152 = value
     End Sub
     Private Sub SetPanel16(ByVal value As Global.Controls.PanelNC)
         Panel16 = value
@@ -2394,17 +2400,20 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel210(ByVal value As Controls.PanelNC)
         Panel210 = value
     End Sub
-    Private Sub SetPanel212(ByVal value As Controls.PanelNC)
-        Panel212 = value
+    Private Sub SetPanel29(ByVal value As Controls.PanelNC)
+        Panel29 = value
+    End Sub
+    Private Sub SetPanel24(ByVal value As Controls.PanelNC)
+        Panel24 = value
     End Sub
     Private Sub SetPanel213(ByVal value As Controls.PanelNC)
         Panel213 = value
     End Sub
-    Private Sub SetPanel22(ByVal value As Controls.PanelNC)
-        Panel22 = value
+    Private Sub SetPanel222(ByVal value As Controls.PanelNC)
+        Panel222 = value
     End Sub
-    Private Sub SetPanel23(ByVal value As Controls.PanelNC)
-        Panel23 = value
+    Private Sub SetPanel232(ByVal value As Controls.PanelNC)
+        Panel232 = value
     End Sub
     Private Sub SetPanel25(ByVal value As Controls.PanelNC)
         Panel25 = value
@@ -2430,8 +2439,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel34(ByVal value As Controls.PanelNC)
         Panel34 = value
     End Sub
-    Private Sub SetPanel35(ByVal value As Controls.PanelNC)
-        Panel35 = value
+    Private Sub SetPanel36(ByVal value As Controls.PanelNC)
+        Panel36 = value
     End Sub
     Private Sub SetPanel4(ByVal value As Controls.PanelNC)
         Panel4 = value
@@ -2448,8 +2457,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel47(ByVal value As Global.Controls.PanelNC)
         Panel47 = value
     End Sub
-    Private Sub SetPanel54(ByVal value As Controls.PanelNC)
-        Panel54 = value
+    Private Sub SetPanel52(ByVal value As Controls.PanelNC)
+        Panel52 = value
     End Sub
     Private Sub SetPanel55(ByVal value As Controls.PanelNC)
         Panel55 = value
@@ -2471,6 +2480,9 @@ Partial Class ScatterPlotFrm1
     End Sub
     Private Sub SetPanel76(ByVal value As Controls.PanelNC)
         Panel76 = value
+    End Sub
+    Private Sub SetPanel73(ByVal value As Controls.PanelNC)
+        Panel73 = value
     End Sub
     Private Sub SetPanel8(ByVal value As Global.Controls.PanelNC)
         Panel8 = value
@@ -2502,14 +2514,14 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanelNC13(ByVal value As Global.Controls.PanelNC)
         PanelNC13 = value
     End Sub
-    Private Sub SetPanelNC14(ByVal value As Global.Controls.PanelNC)
-        PanelNC14 = value
+    Private Sub SetPanelNC1(ByVal value As Global.Controls.PanelNC)
+        PanelNC1 = value
     End Sub
     Private Sub SetPanelNC22(ByVal value As Global.Controls.PanelNC)
         PanelNC22 = value
     End Sub
-    Private Sub SetPanelNC32(ByVal value As Global.Controls.PanelNC)
-        PanelNC32 = value
+    Private Sub SetPanelNC3(ByVal value As Global.Controls.PanelNC)
+        PanelNC3 = value
     End Sub
     Private Sub SetPanelNC4(ByVal value As Global.Controls.PanelNC)
         PanelNC4 = value

@@ -399,6 +399,41 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
+    ' each put their box and panel back in their own fields: after the bottom data-tick box and
+    ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
+    ' setting, and the bottom data-bar box still enables its own panel.
+    <Fact>
+    Public Sub ScatterEditorOptionBoxesKeepTheirOwnSettingAndPanel()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plot.AxisRight.TickMajor.Active = 1
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            Dim use = Sub(box As CheckBox, checked As Boolean)
+                          box.Checked = checked
+                          editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {box, EventArgs.Empty})
+                      End Sub
+            Dim rightMajorBox As CheckBox = editor.CheckBox16
+            Dim barBox As CheckBox = editor.CheckBoxSlot21
+            Dim barPanel As Panel = editor.Panel104
+            use(editor.CheckBox1Alt, True)
+            use(editor.CheckBox1, True)
+            use(rightMajorBox, False)
+            use(barBox, False)
+            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            Assert.Equal(0, plot.AxisRight.TickMajor.Active)
+            Assert.False(barPanel.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A line style picked from a scatter-plot editor's line button (ApplyLineFormat, the buttons'
     ' ButtonClicked as the init code binds them) restyles the line that button serves: the left
     ' axis button (SplitButton1) takes the picked preset onto the left axis line.
