@@ -196,7 +196,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 18
                 buttonTemp = GetButton14()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(0).TxT, StringTable5.GetResourceId(278743), SymbolColor)
-                SetButton12(CType(buttonTemp, ButtonNC))
+                SetButton14(CType(buttonTemp, ButtonNC))
 
             Case GetButton35().Name
                 SelectedSymbolKind = 19
@@ -228,7 +228,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 tLabTxtNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 buttonTemp = GetButton73()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTxtNo).TxT, StringTable5.GetResourceId(278902) & _currentTitle & StringTable5.GetResourceId(147461) & _labels(tLabTxtNo) & StringTable5.GetResourceId(64362), SymbolColor)
-                SetButton72(CType(buttonTemp, ButtonNC))
+                SetButton73(CType(buttonTemp, ButtonNC))
 
             Case GetButton43().Name
                 SelectedSymbolKind = 24
@@ -242,7 +242,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 26
                 buttonTemp = GetButton24()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.VLab(0).TxT, StringTable5.GetResourceId(64515), SymbolColor)
-                SetButton23(CType(buttonTemp, ButtonNC))
+                SetButton24(CType(buttonTemp, ButtonNC))
             Case GetButton63().Name
                 SelectedSymbolKind = 27
                 ' SymbolIndexMap turns the 1-based row of the third checked list into a VLab
@@ -285,7 +285,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 gLabTitleNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
                 buttonTemp = GetButton44()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.GLab(gLabTitleNo).Title, StringTable5.GetResourceId(279118), SymbolColor)
-                SetButton4(CType(buttonTemp, ButtonNC))
+                SetButton44(CType(buttonTemp, ButtonNC))
             Case GetButton36().Name
                 SelectedSymbolKind = 36
                 gLabTitleValNo = _plot.Legend.GroupOrder(GetCheckedListBox4().SelectedIndex + 1)
@@ -295,7 +295,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 tLabTitleNo = _indexesA(GetCheckedListBox1().SelectedIndex + 1)
                 buttonTemp = GetButton65()
                 PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.TLab(tLabTitleNo).Title, StringTable5.GetResourceId(64788), SymbolColor)
-                SetButton6(CType(buttonTemp, ButtonNC))
+                SetButton65(CType(buttonTemp, ButtonNC))
 
             Case GetButton5().Name
                 SelectedSymbolKind = 38
@@ -366,7 +366,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 210
                 buttonTemp = GetButton45()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisRight.Line, _plot.DataTickRight, StringTable5.GetResourceId(279246), 0, SymbolColor)
-                SetButton44(CType(buttonTemp, ButtonNC))
+                SetButton45(CType(buttonTemp, ButtonNC))
             Case GetButtonNC9().Name
                 SelectedSymbolKind = 211
                 buttonTemp = GetButtonNC9()
@@ -376,7 +376,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 212
                 buttonTemp = GetButton33()
                 PlotHelpers.EditTickmarks(1, buttonTemp, _plot.AxisBottom.Line, _plot.DataTickBottom, StringTable5.GetResourceId(279340), 1, SymbolColor)
-                SetButton34(CType(buttonTemp, ButtonNC))
+                SetButton33(CType(buttonTemp, ButtonNC))
             Case GetButton11().Name
                 SelectedSymbolKind = 213
                 buttonTemp = GetButton11()

@@ -1863,8 +1863,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton11(ByVal value As Controls.ButtonNC)
         Button11Alt = value
     End Sub
-    Private Sub SetButton12(ByVal value As Controls.ButtonNC)
-        Button12Alt = value
+    Private Sub SetButton14(ByVal value As Controls.ButtonNC)
+        Button14Alt = value
     End Sub
     Private Sub SetButton122(ByVal value As Controls.ButtonNC)
         Button122 = value
@@ -1872,14 +1872,14 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton2(ByVal value As Controls.ButtonNC)
         Button2Alt = value
     End Sub
-    Private Sub SetButton23(ByVal value As Controls.ButtonNC)
-        Button23 = value
+    Private Sub SetButton24(ByVal value As Controls.ButtonNC)
+        Button24 = value
     End Sub
     Private Sub SetButton25(ByVal value As Controls.ButtonNC)
         Button25 = value
     End Sub
-    Private Sub SetButton34(ByVal value As Controls.ButtonNC)
-        Button34 = value
+    Private Sub SetButton33(ByVal value As Controls.ButtonNC)
+        Button33 = value
     End Sub
     Private Sub SetButton4(ByVal value As Controls.ButtonNC)
         Button4Alt = value
@@ -1890,17 +1890,20 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton44(ByVal value As Controls.ButtonNC)
         Button44 = value
     End Sub
+    Private Sub SetButton45(ByVal value As Controls.ButtonNC)
+        Button45 = value
+    End Sub
     Private Sub SetButton53(ByVal value As Controls.ButtonNC)
         Button53 = value
     End Sub
-    Private Sub SetButton6(ByVal value As Controls.ButtonNC)
-        Button6Alt = value
+    Private Sub SetButton65(ByVal value As Controls.ButtonNC)
+        Button65 = value
     End Sub
     Private Sub SetButton63(ByVal value As Controls.ButtonNC)
         Button63 = value
     End Sub
-    Private Sub SetButton72(ByVal value As Controls.ButtonNC)
-        Button72 = value
+    Private Sub SetButton73(ByVal value As Controls.ButtonNC)
+        Button73 = value
     End Sub
     Private Sub SetButton8(ByVal value As Controls.ButtonNC)
         Button8Alt = value

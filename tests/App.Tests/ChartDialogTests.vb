@@ -434,6 +434,42 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's edit buttons (HandleOptionButtonClick) each put their button back
+    ' in its own field: after the right data-tick button was used, the group-title button still
+    ' opens its own editor and the data-tick button too (the editors are closed at once).
+    <Fact>
+    Public Sub ScatterEditorEditButtonsKeepTheirOwnEditors()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                        dialog.DialogResult = DialogResult.Cancel
+                                    Next
+                                End Sub
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            closer.Start()
+            Dim click = Function(button As Button) As Integer
+                            editorType.GetMethod("HandleOptionButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
+                            Return CInt(editorType.GetField("SelectedSymbolKind", flags).GetValue(editor))
+                        End Function
+            Dim titleButton As Button = editor.Button44
+            Dim tickButton As Button = editor.Button45
+            Assert.Equal(210, click(tickButton))
+            Assert.Equal(35, click(titleButton))
+            Assert.Equal(210, click(tickButton))
+        Finally
+            closer.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A line style picked from a scatter-plot editor's line button (ApplyLineFormat, the buttons'
     ' ButtonClicked as the init code binds them) restyles the line that button serves: the left
     ' axis button (SplitButton1) takes the picked preset onto the left axis line.
