@@ -38,7 +38,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' s holds keys for label numbers 1 to 11, so label lp uses s(lp - 1). The key for label 1
         ' depends on ModeSwitch and stays Nothing for any other state.
         AppHelpers.LoadComboFromKey(cb, s(lp - 1))
-        SetComboBox13(CType(cb, ComboBoxNC))
+        SetComboBox5(CType(cb, ComboBoxNC))
 
         With _plot.Legend
             ' The list checkbox is written back to the label's Show flag, so selecting a row also

@@ -2220,8 +2220,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetCheckBoxSlot9(ByVal value As Controls.CheckBoxNC)
         CheckBoxSlot9 = value
     End Sub
-    Private Sub SetComboBox13(ByVal value As Controls.ComboBoxNC)
-        ComboBox13 = value
+    Private Sub SetComboBox5(ByVal value As Controls.ComboBoxNC)
+        ComboBox5 = value
     End Sub
     Private Sub SetDetailPanel(ByVal value As Controls.PanelNC)
         DetailPanel = value

@@ -402,9 +402,12 @@ Public Class ChartDialogTests
     ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
     ' each put their box and panel back in their own fields: after the bottom data-tick box and
     ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
-    ' setting, and the bottom data-bar box still enables its own panel.
+    ' setting, and the bottom data-bar box still enables its own panel. Selecting a text-label
+    ' row (LoadTextLabel) puts the label-text box it refills back in its own field too, so the
+    ' group-label colour box (ComboBox13, OnLegendOptionChanged) still sets its setting.
     <Fact>
-    Public Sub ScatterEditorOptionBoxesKeepTheirOwnSettingAndPanel()
+    Public Sub ScatterEditorOptionControlsKeepTheirOwnSettings()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-options-test.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
@@ -426,9 +429,20 @@ Public Class ChartDialogTests
             use(editor.CheckBox1, True)
             use(rightMajorBox, False)
             use(barBox, False)
+            CType(editorType.GetField("_indexesA", flags).GetValue(editor), Integer())(1) = 1
+            editor.CheckedListBox1.Items.Add("1")
+            editor.CheckedListBox1.SelectedIndex = 0
+            For Each box As ComboBox In {editor.ComboBox06, editor.ComboBox07, editor.ComboBox13}
+                box.Items.AddRange({"0", "1", "2", "3"})
+            Next
+            Dim colourBox As ComboBox = editor.ComboBox13
+            editorType.GetMethod("LoadTextLabel", flags).Invoke(editor, {editor.CheckedListBox1, EventArgs.Empty})
+            colourBox.SelectedIndex = 2
+            editorType.GetMethod("OnLegendOptionChanged", flags).Invoke(editor, {colourBox, EventArgs.Empty})
             plot = editorType.GetField("_plot", flags).GetValue(editor)
             Assert.Equal(0, plot.AxisRight.TickMajor.Active)
             Assert.False(barPanel.Enabled)
+            Assert.Equal(2, plot.Legend.GLabColorSource)
         Finally
             editor.Dispose()
         End Try
