@@ -1881,9 +1881,6 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton33(ByVal value As Controls.ButtonNC)
         Button33 = value
     End Sub
-    Private Sub SetButton4(ByVal value As Controls.ButtonNC)
-        Button4Alt = value
-    End Sub
     Private Sub SetButton42(ByVal value As Controls.ButtonNC)
         Button42 = value
     End Sub
@@ -2331,9 +2328,6 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel111(ByVal value As Controls.PanelNC)
         Panel111 = value
     End Sub
-    Private Sub SetPanel112(ByVal value As Controls.PanelNC)
-        Panel112 = value
-    End Sub
     Private Sub SetPanel062(ByVal value As Global.Controls.PanelNC)
         Panel062 = value
     End Sub
@@ -2351,9 +2345,6 @@ Partial Class ScatterPlotFrm1
     End Sub
     Private Sub SetPanel143(ByVal value As Controls.PanelNC)
         Panel143 = value
-    End Sub
-    Private Sub SetPanel15(ByVal value As Controls.PanelNC)
-        Panel15 = value
     End Sub
     Private Sub SetPanel153(ByVal value As Controls.PanelNC)
         Panel153 = value
@@ -2393,9 +2384,6 @@ Partial Class ScatterPlotFrm1
     End Sub
     Private Sub SetPanel193(ByVal value As Controls.PanelNC)
         Panel193 = value
-    End Sub
-    Private Sub SetPanel2(ByVal value As Global.Controls.PanelNC)
-        Panel2 = value
     End Sub
     Private Sub SetPanel20(ByVal value As Controls.PanelNC)
         Panel20 = value
@@ -2474,9 +2462,6 @@ Partial Class ScatterPlotFrm1
     End Sub
     Private Sub SetPanel65(ByVal value As Controls.PanelNC)
         Panel65 = value
-    End Sub
-    Private Sub SetPanel7(ByVal value As Global.Controls.PanelNC)
-        Panel7 = value
     End Sub
     Private Sub SetPanel72(ByVal value As Controls.PanelNC)
         Panel72 = value
