@@ -1863,8 +1863,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton11(ByVal value As Controls.ButtonNC)
         Button11Alt = value
     End Sub
-    Private Sub SetButton12(ByVal value As Controls.ButtonNC)
-        Button12Alt = value
+    Private Sub SetButton14(ByVal value As Controls.ButtonNC)
+        Button14Alt = value
     End Sub
     Private Sub SetButton122(ByVal value As Controls.ButtonNC)
         Button122 = value
@@ -1872,17 +1872,14 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton2(ByVal value As Controls.ButtonNC)
         Button2Alt = value
     End Sub
-    Private Sub SetButton23(ByVal value As Controls.ButtonNC)
-        Button23 = value
+    Private Sub SetButton24(ByVal value As Controls.ButtonNC)
+        Button24 = value
     End Sub
     Private Sub SetButton25(ByVal value As Controls.ButtonNC)
         Button25 = value
     End Sub
-    Private Sub SetButton34(ByVal value As Controls.ButtonNC)
-        Button34 = value
-    End Sub
-    Private Sub SetButton4(ByVal value As Controls.ButtonNC)
-        Button4Alt = value
+    Private Sub SetButton33(ByVal value As Controls.ButtonNC)
+        Button33 = value
     End Sub
     Private Sub SetButton42(ByVal value As Controls.ButtonNC)
         Button42 = value
@@ -1890,17 +1887,20 @@ Partial Class ScatterPlotFrm1
     Private Sub SetButton44(ByVal value As Controls.ButtonNC)
         Button44 = value
     End Sub
+    Private Sub SetButton45(ByVal value As Controls.ButtonNC)
+        Button45 = value
+    End Sub
     Private Sub SetButton53(ByVal value As Controls.ButtonNC)
         Button53 = value
     End Sub
-    Private Sub SetButton6(ByVal value As Controls.ButtonNC)
-        Button6Alt = value
+    Private Sub SetButton65(ByVal value As Controls.ButtonNC)
+        Button65 = value
     End Sub
     Private Sub SetButton63(ByVal value As Controls.ButtonNC)
         Button63 = value
     End Sub
-    Private Sub SetButton72(ByVal value As Controls.ButtonNC)
-        Button72 = value
+    Private Sub SetButton73(ByVal value As Controls.ButtonNC)
+        Button73 = value
     End Sub
     Private Sub SetButton8(ByVal value As Controls.ButtonNC)
         Button8Alt = value
@@ -1989,8 +1989,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetCheckBox13(ByVal value As Controls.CheckBoxNC)
         CheckBox13Alt = value
     End Sub
-    Private Sub SetCheckBox14(ByVal value As Controls.CheckBoxNC)
-        CheckBox14 = value
+    Private Sub SetCheckBox9(ByVal value As Controls.CheckBoxNC)
+        CheckBox9Alt = value
     End Sub
     Private Sub SetCheckBox15(ByVal value As Controls.CheckBoxNC)
         CheckBox15 = value
@@ -2217,8 +2217,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetCheckBoxSlot9(ByVal value As Controls.CheckBoxNC)
         CheckBoxSlot9 = value
     End Sub
-    Private Sub SetComboBox13(ByVal value As Controls.ComboBoxNC)
-        ComboBox13 = value
+    Private Sub SetComboBox5(ByVal value As Controls.ComboBoxNC)
+        ComboBox5 = value
     End Sub
     Private Sub SetDetailPanel(ByVal value As Controls.PanelNC)
         DetailPanel = value
@@ -2238,8 +2238,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetFilterPanel(ByVal value As Controls.PanelNC)
         FilterPanel = value
     End Sub
-    Private Sub SetFooterPanel(ByVal value As Controls.PanelNC)
-        FooterPanel = value
+    Private Sub SetFooterPanel2(ByVal value As Controls.PanelNC)
+        FooterPanel2 = value
     End Sub
     Private Sub SetGridCheckBox(ByVal value As Controls.CheckBoxNC)
         GridCheckBoxAlt = value
@@ -2247,8 +2247,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetHeaderPanel(ByVal value As Controls.PanelNC)
         HeaderPanel = value
     End Sub
-    Private Sub SetLegendPanel2(ByVal value As Controls.PanelNC)
-        LegendPanel2 = value
+    Private Sub SetLegendPanel(ByVal value As Controls.PanelNC)
+        LegendPanel = value
     End Sub
     Private Sub SetListBox1(ByVal value As Controls.ListBoxNC)
         ListBox1 = value
@@ -2265,8 +2265,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetMainSplitter(ByVal value As System.Windows.Forms.SplitContainer)
         MainSplitter = value
     End Sub
-    Private Sub SetOptionsPanel(ByVal value As Controls.PanelNC)
-        OptionsPanel = value
+    Private Sub SetOptionsPanel2(ByVal value As Controls.PanelNC)
+        OptionsPanel2 = value
     End Sub
     Private Sub SetPanel01(ByVal value As Controls.PanelNC)
         Panel01 = value
@@ -2289,8 +2289,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel042(ByVal value As Controls.PanelNC)
         Panel042 = value
     End Sub
-    Private Sub SetPanel052(ByVal value As Controls.PanelNC)
-        Panel052 = value
+    Private Sub SetPanel05(ByVal value As Controls.PanelNC)
+        Panel05 = value
     End Sub
     Private Sub SetPanel053(ByVal value As Controls.PanelNC)
         Panel053 = value
@@ -2319,17 +2319,17 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel11(ByVal value As Global.Controls.PanelNC)
         Panel11 = value
     End Sub
+    Private Sub SetPanel113(ByVal value As Global.Controls.PanelNC)
+        Panel113 = value
+    End Sub
     Private Sub SetPanel110(ByVal value As Controls.PanelNC)
         Panel110 = value
     End Sub
     Private Sub SetPanel111(ByVal value As Controls.PanelNC)
         Panel111 = value
     End Sub
-    Private Sub SetPanel112(ByVal value As Controls.PanelNC)
-        Panel112 = value
-    End Sub
-    Private Sub SetPanel12(ByVal value As Global.Controls.PanelNC)
-        Panel12 = value
+    Private Sub SetPanel062(ByVal value As Global.Controls.PanelNC)
+        Panel062 = value
     End Sub
     Private Sub SetPanel122(ByVal value As Controls.PanelNC)
         Panel122 = value
@@ -2346,11 +2346,11 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel143(ByVal value As Controls.PanelNC)
         Panel143 = value
     End Sub
-    Private Sub SetPanel15(ByVal value As Controls.PanelNC)
-        Panel15 = value
-    End Sub
     Private Sub SetPanel153(ByVal value As Controls.PanelNC)
         Panel153 = value
+    End Sub
+    Private Sub SetPanel152(ByVal value As Controls.PanelNC)
+        Panel152 = value
     End Sub
     Private Sub SetPanel16(ByVal value As Global.Controls.PanelNC)
         Panel16 = value
@@ -2385,26 +2385,26 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel193(ByVal value As Controls.PanelNC)
         Panel193 = value
     End Sub
-    Private Sub SetPanel2(ByVal value As Global.Controls.PanelNC)
-        Panel2 = value
-    End Sub
     Private Sub SetPanel20(ByVal value As Controls.PanelNC)
         Panel20 = value
     End Sub
     Private Sub SetPanel210(ByVal value As Controls.PanelNC)
         Panel210 = value
     End Sub
-    Private Sub SetPanel212(ByVal value As Controls.PanelNC)
-        Panel212 = value
+    Private Sub SetPanel29(ByVal value As Controls.PanelNC)
+        Panel29 = value
+    End Sub
+    Private Sub SetPanel24(ByVal value As Controls.PanelNC)
+        Panel24 = value
     End Sub
     Private Sub SetPanel213(ByVal value As Controls.PanelNC)
         Panel213 = value
     End Sub
-    Private Sub SetPanel22(ByVal value As Controls.PanelNC)
-        Panel22 = value
+    Private Sub SetPanel222(ByVal value As Controls.PanelNC)
+        Panel222 = value
     End Sub
-    Private Sub SetPanel23(ByVal value As Controls.PanelNC)
-        Panel23 = value
+    Private Sub SetPanel232(ByVal value As Controls.PanelNC)
+        Panel232 = value
     End Sub
     Private Sub SetPanel25(ByVal value As Controls.PanelNC)
         Panel25 = value
@@ -2430,8 +2430,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel34(ByVal value As Controls.PanelNC)
         Panel34 = value
     End Sub
-    Private Sub SetPanel35(ByVal value As Controls.PanelNC)
-        Panel35 = value
+    Private Sub SetPanel36(ByVal value As Controls.PanelNC)
+        Panel36 = value
     End Sub
     Private Sub SetPanel4(ByVal value As Controls.PanelNC)
         Panel4 = value
@@ -2448,8 +2448,8 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel47(ByVal value As Global.Controls.PanelNC)
         Panel47 = value
     End Sub
-    Private Sub SetPanel54(ByVal value As Controls.PanelNC)
-        Panel54 = value
+    Private Sub SetPanel52(ByVal value As Controls.PanelNC)
+        Panel52 = value
     End Sub
     Private Sub SetPanel55(ByVal value As Controls.PanelNC)
         Panel55 = value
@@ -2463,14 +2463,14 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanel65(ByVal value As Controls.PanelNC)
         Panel65 = value
     End Sub
-    Private Sub SetPanel7(ByVal value As Global.Controls.PanelNC)
-        Panel7 = value
-    End Sub
     Private Sub SetPanel72(ByVal value As Controls.PanelNC)
         Panel72 = value
     End Sub
     Private Sub SetPanel76(ByVal value As Controls.PanelNC)
         Panel76 = value
+    End Sub
+    Private Sub SetPanel73(ByVal value As Controls.PanelNC)
+        Panel73 = value
     End Sub
     Private Sub SetPanel8(ByVal value As Global.Controls.PanelNC)
         Panel8 = value
@@ -2502,14 +2502,14 @@ Partial Class ScatterPlotFrm1
     Private Sub SetPanelNC13(ByVal value As Global.Controls.PanelNC)
         PanelNC13 = value
     End Sub
-    Private Sub SetPanelNC14(ByVal value As Global.Controls.PanelNC)
-        PanelNC14 = value
+    Private Sub SetPanelNC1(ByVal value As Global.Controls.PanelNC)
+        PanelNC1 = value
     End Sub
     Private Sub SetPanelNC22(ByVal value As Global.Controls.PanelNC)
         PanelNC22 = value
     End Sub
-    Private Sub SetPanelNC32(ByVal value As Global.Controls.PanelNC)
-        PanelNC32 = value
+    Private Sub SetPanelNC3(ByVal value As Global.Controls.PanelNC)
+        PanelNC3 = value
     End Sub
     Private Sub SetPanelNC4(ByVal value As Global.Controls.PanelNC)
         PanelNC4 = value

@@ -399,6 +399,91 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
+    ' each put their box and panel back in their own fields: after the bottom data-tick box and
+    ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
+    ' setting, and the bottom data-bar box still enables its own panel. Selecting a text-label
+    ' row (LoadTextLabel) puts the label-text box it refills back in its own field too, so the
+    ' group-label colour box (ComboBox13, OnLegendOptionChanged) still sets its setting.
+    <Fact>
+    Public Sub ScatterEditorOptionControlsKeepTheirOwnSettings()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-options-test.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plot.AxisRight.TickMajor.Active = 1
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            Dim use = Sub(box As CheckBox, checked As Boolean)
+                          box.Checked = checked
+                          editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {box, EventArgs.Empty})
+                      End Sub
+            Dim rightMajorBox As CheckBox = editor.CheckBox16
+            Dim barBox As CheckBox = editor.CheckBoxSlot21
+            Dim barPanel As Panel = editor.Panel104
+            use(editor.CheckBox1Alt, True)
+            use(editor.CheckBox1, True)
+            use(rightMajorBox, False)
+            use(barBox, False)
+            CType(editorType.GetField("_indexesA", flags).GetValue(editor), Integer())(1) = 1
+            editor.CheckedListBox1.Items.Add("1")
+            editor.CheckedListBox1.SelectedIndex = 0
+            For Each box As ComboBox In {editor.ComboBox06, editor.ComboBox07, editor.ComboBox13}
+                box.Items.AddRange({"0", "1", "2", "3"})
+            Next
+            Dim colourBox As ComboBox = editor.ComboBox13
+            editorType.GetMethod("LoadTextLabel", flags).Invoke(editor, {editor.CheckedListBox1, EventArgs.Empty})
+            colourBox.SelectedIndex = 2
+            editorType.GetMethod("OnLegendOptionChanged", flags).Invoke(editor, {colourBox, EventArgs.Empty})
+            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            Assert.Equal(0, plot.AxisRight.TickMajor.Active)
+            Assert.False(barPanel.Enabled)
+            Assert.Equal(2, plot.Legend.GLabColorSource)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The scatter-plot editor's edit buttons (HandleOptionButtonClick) each put their button back
+    ' in its own field: after the right data-tick button was used, the group-title button still
+    ' opens its own editor and the data-tick button too (the editors are closed at once).
+    <Fact>
+    Public Sub ScatterEditorEditButtonsKeepTheirOwnEditors()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                        dialog.DialogResult = DialogResult.Cancel
+                                    Next
+                                End Sub
+        Try
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            editorType.GetField("_plot", flags).SetValue(editor, plot)
+            editorType.GetField("AutoFit", flags).SetValue(editor, True)
+            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            closer.Start()
+            Dim click = Function(button As Button) As Integer
+                            editorType.GetMethod("HandleOptionButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
+                            Return CInt(editorType.GetField("SelectedSymbolKind", flags).GetValue(editor))
+                        End Function
+            Dim titleButton As Button = editor.Button44
+            Dim tickButton As Button = editor.Button45
+            Assert.Equal(210, click(tickButton))
+            Assert.Equal(35, click(titleButton))
+            Assert.Equal(210, click(tickButton))
+        Finally
+            closer.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A line style picked from a scatter-plot editor's line button (ApplyLineFormat, the buttons'
     ' ButtonClicked as the init code binds them) restyles the line that button serves: the left
     ' axis button (SplitButton1) takes the picked preset onto the left axis line.
