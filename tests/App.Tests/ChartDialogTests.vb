@@ -3,6 +3,8 @@ Imports Charting
 
 Public Class ChartDialogTests
 
+    Private Const HiddenMember As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
     Public Sub New()
         LicenseChecker.InitializeTables()
         PlotHelpers.InitializeSymbolTables()
@@ -111,22 +113,19 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-symbol-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim editorType = GetType(PASS_2010.HistogramFrm)
         Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
         Try
-            Dim histogramField = editorType.GetField("_histogram", flags)
-            Dim histogram As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+            Dim histogram As HistogramLayout.HistogramType = GetHidden(editor, "_histogram")
             histogram.Symbols = CType(AppHelpers.DeepClone(plot.Symbols), Charting2.SymbolGroupsStructure)
-            histogramField.SetValue(editor, histogram)
-            editorType.GetField("_intField3", flags).SetValue(editor, 47)
-            editorType.GetField("_intField12", flags).SetValue(editor, 1)
+            SetHidden(editor, "_histogram", histogram)
+            SetHidden(editor, "_intField3", 47)
+            SetHidden(editor, "_intField12", 1)
             Dim symbol As Charting2.SymbolStructure = plot.Symbols.Group(1)
             Dim shown As Double
             Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
             AddHandler dialog.Shown, Sub()
                                          dialog.Spin_Size0.Value += 37
-                                         Dim live As HistogramLayout.HistogramType = histogramField.GetValue(editor)
+                                         Dim live As HistogramLayout.HistogramType = GetHidden(editor, "_histogram")
                                          shown = live.Symbols.Group(1).PcntSize
                                          dialog.CancelBtn.PerformClick()
                                      End Sub
@@ -176,7 +175,7 @@ Public Class ChartDialogTests
         PlotHelpers.ApplyLineFormatStyle(5, preset)
         Dim dialog As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
         AddHandler dialog.Shown, Sub()
-                                     GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.DropDownButton, {5})
+                                     PickCell(dialog.DropDownButton, 5)
                                      dialog.TransparencySpin.Value += 1
                                      dialog.Button2.PerformClick()
                                  End Sub
@@ -193,18 +192,17 @@ Public Class ChartDialogTests
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         Dim start As Integer = plot.BorderBoxVert.OutColor
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
         Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
         Dim picked, shown As Integer
         AddHandler chooser.Shown, Sub()
-                                      GetType(PASS_2010.ColorChooserFrm).GetMethod("OnBasicColorClick2", flags).Invoke(chooser, {chooser.BasicColorsPB(3), EventArgs.Empty})
+                                      CallHidden(chooser, "OnBasicColorClick2", chooser.BasicColorsPB(3), EventArgs.Empty)
                                       picked = chooser.BasicColorsPB(3).BackColor.ToArgb()
                                       shown = dialog.PlotType.OutColor
                                       chooser.CancelButton.PerformClick()
                                   End Sub
         AddHandler dialog.Shown, Sub()
-                                     GetType(PASS_2010.BorderBoxFrm).GetMethod("CustomSetPopupBoxFrame", flags).Invoke(dialog, {dialog.SplitButton5, EventArgs.Empty})
+                                     CallHidden(dialog, "CustomSetPopupBoxFrame", dialog.SplitButton5, EventArgs.Empty)
                                      dialog.NcButton1.PerformClick()
                                      dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
                                  End Sub
@@ -225,20 +223,19 @@ Public Class ChartDialogTests
         ' Lists split at a hidden separator hold one item, so the stored indexes stay at 0.
         plot.BorderDotVert.DotStyle = 0 : plot.BorderDotVert.Position = 0 : plot.BorderDotVert.GroupType = 0
         Dim start As Integer = plot.BorderDotVert.Fill.SolidColor.ToArgb
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim dialog As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
         Dim fillDialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
         Dim picked, shown As Integer
         AddHandler fillDialog.Shown, Sub()
-                                         GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", flags).Invoke(fillDialog.StyleDropDownButton, {5})
+                                         PickCell(fillDialog.StyleDropDownButton, 5)
                                          ' The fill dialog hands its fill on at its refresh timer's tick.
-                                         GetType(PASS_2010.FillColorFrm).GetMethod("OnPositionValueChanged", flags).Invoke(fillDialog, {fillDialog, EventArgs.Empty})
-                                         picked = CType(GetType(PASS_2010.FillColorFrm).GetField("_fill", flags).GetValue(fillDialog), Charting2.FillStructure).SolidColor.ToArgb
+                                         CallHidden(fillDialog, "OnPositionValueChanged", fillDialog, EventArgs.Empty)
+                                         picked = CType(GetHidden(fillDialog, "_fill"), Charting2.FillStructure).SolidColor.ToArgb
                                          shown = dialog._plotSettings.Fill.SolidColor.ToArgb
                                          fillDialog.FourthButton.PerformClick()
                                      End Sub
         AddHandler dialog.Shown, Sub()
-                                     GetType(PASS_2010.BorderDotFrm).GetMethod("PrevNext_ButtonClicked", flags).Invoke(dialog, {dialog.Btn_Fill, EventArgs.Empty})
+                                     CallHidden(dialog, "PrevNext_ButtonClicked", dialog.Btn_Fill, EventArgs.Empty)
                                      dialog.OkBtn.PerformClick()
                                      dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
                                  End Sub
@@ -284,7 +281,7 @@ Public Class ChartDialogTests
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 dialog.FirstSpinBox.Value = 90
-                GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.StyleDropDownButton, {81})
+                PickCell(dialog.StyleDropDownButton, 81)
                 dialog.ThirdButton.PerformClick()
             End Sub))
         Try
@@ -330,7 +327,7 @@ Public Class ChartDialogTests
         fill.Center = New Drawing.PointF(50, 50)
         fill.Angle = 0
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        Dim redraw = Sub() GetType(PASS_2010.FillColorFrm).GetMethod("OnPositionValueChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {dialog.RefreshTimer, EventArgs.Empty})
+        Dim redraw = Sub() CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 dialog.FirstRadioButton.Checked = True
@@ -355,7 +352,7 @@ Public Class ChartDialogTests
         fill.BrushType = 2
         fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(7)), Charting2.GradientStructure)
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        Dim pick = Sub(cell As Integer) GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.ColorDropDownButton, {cell})
+        Dim pick = Sub(cell As Integer) PickCell(dialog.ColorDropDownButton, cell)
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 Dim saveDialog As PASS_2010.SaveGradientFrm = My.Forms.SaveGradientFrm
@@ -382,17 +379,14 @@ Public Class ChartDialogTests
     Public Sub ScatterEditorReferenceLineBoxSetsItsSetting()
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
-            editorType.GetField("AutoFit", flags).SetValue(editor, True)
-            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            MakeScatterEditorReady(editor)
             editor.CheckBox7.Checked = False
-            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
             Assert.False(editor.HeaderPanel.Enabled)
             editor.CheckBox7.Checked = True
-            editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {editor.CheckBox7, EventArgs.Empty})
+            CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
             Assert.True(editor.HeaderPanel.Enabled)
-            Dim plot As Charting2.ScatterPlotType = editorType.GetField("_plot", flags).GetValue(editor)
+            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
             Assert.Equal(1, plot.AxisBottom.Ref.Active)
         Finally
             editor.Dispose()
@@ -410,17 +404,14 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-options-test.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
             Dim plot As Charting2.ScatterPlotType
             PlotHelpers.ApplyDefaults(plot)
             plot.AxisRight.TickMajor.Active = 1
-            editorType.GetField("_plot", flags).SetValue(editor, plot)
-            editorType.GetField("AutoFit", flags).SetValue(editor, True)
-            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
             Dim use = Sub(box As CheckBox, checked As Boolean)
                           box.Checked = checked
-                          editorType.GetMethod("this_CheckedChanged", flags).Invoke(editor, {box, EventArgs.Empty})
+                          CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
                       End Sub
             Dim rightMajorBox As CheckBox = editor.CheckBox16
             Dim barBox As CheckBox = editor.CheckBoxSlot21
@@ -429,17 +420,17 @@ Public Class ChartDialogTests
             use(editor.CheckBox1, True)
             use(rightMajorBox, False)
             use(barBox, False)
-            CType(editorType.GetField("_indexesA", flags).GetValue(editor), Integer())(1) = 1
+            CType(GetHidden(editor, "_indexesA"), Integer())(1) = 1
             editor.CheckedListBox1.Items.Add("1")
             editor.CheckedListBox1.SelectedIndex = 0
             For Each box As ComboBox In {editor.ComboBox06, editor.ComboBox07, editor.ComboBox13}
                 box.Items.AddRange({"0", "1", "2", "3"})
             Next
             Dim colourBox As ComboBox = editor.ComboBox13
-            editorType.GetMethod("LoadTextLabel", flags).Invoke(editor, {editor.CheckedListBox1, EventArgs.Empty})
+            CallHidden(editor, "LoadTextLabel", editor.CheckedListBox1, EventArgs.Empty)
             colourBox.SelectedIndex = 2
-            editorType.GetMethod("OnLegendOptionChanged", flags).Invoke(editor, {colourBox, EventArgs.Empty})
-            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            CallHidden(editor, "OnLegendOptionChanged", colourBox, EventArgs.Empty)
+            plot = GetHidden(editor, "_plot")
             Assert.Equal(0, plot.AxisRight.TickMajor.Active)
             Assert.False(barPanel.Enabled)
             Assert.Equal(2, plot.Legend.GLabColorSource)
@@ -454,32 +445,23 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub ScatterEditorEditButtonsKeepTheirOwnEditors()
         Dim editor As New PASS_2010.ScatterPlotFrm1
-        Dim closer As New Timer With {.Interval = 50}
-        AddHandler closer.Tick, Sub()
-                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                        dialog.DialogResult = DialogResult.Cancel
-                                    Next
-                                End Sub
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
             Dim plot As Charting2.ScatterPlotType
             PlotHelpers.ApplyDefaults(plot)
-            editorType.GetField("_plot", flags).SetValue(editor, plot)
-            editorType.GetField("AutoFit", flags).SetValue(editor, True)
-            editorType.GetField("_busyState", flags).SetValue(editor, 1)
-            closer.Start()
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
             Dim click = Function(button As Button) As Integer
-                            editorType.GetMethod("HandleOptionButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
-                            Return CInt(editorType.GetField("SelectedSymbolKind", flags).GetValue(editor))
+                            CallHidden(editor, "HandleOptionButtonClick", button, EventArgs.Empty)
+                            Return CInt(GetHidden(editor, "SelectedSymbolKind"))
                         End Function
             Dim titleButton As Button = editor.Button44
             Dim tickButton As Button = editor.Button45
-            Assert.Equal(210, click(tickButton))
-            Assert.Equal(35, click(titleButton))
-            Assert.Equal(210, click(tickButton))
+            Using CancelModalDialogs()
+                Assert.Equal(210, click(tickButton))
+                Assert.Equal(35, click(titleButton))
+                Assert.Equal(210, click(tickButton))
+            End Using
         Finally
-            closer.Dispose()
             editor.Dispose()
         End Try
     End Sub
@@ -492,18 +474,15 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-line-pick-test.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.ScatterPlotFrm1)
             Dim plot As Charting2.ScatterPlotType
             PlotHelpers.ApplyDefaults(plot)
-            editorType.GetField("_plot", flags).SetValue(editor, plot)
-            editorType.GetField("AutoFit", flags).SetValue(editor, True)
-            editorType.GetField("_busyState", flags).SetValue(editor, 1)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
             PlotParameterReader.DrawLegend()
             Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
-            GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(editor.SplitButton1, 6)
-            editorType.GetMethod("ApplyLineFormat", flags).Invoke(editor, {editor.SplitButton1, EventArgs.Empty})
-            plot = editorType.GetField("_plot", flags).GetValue(editor)
+            SelectCell(editor.SplitButton1, 6)
+            CallHidden(editor, "ApplyLineFormat", editor.SplitButton1, EventArgs.Empty)
+            plot = GetHidden(editor, "_plot")
             Dim line As Charting2.LineFormatStructure = plot.AxisLeft.Line.Group(plot.AxisLeft.Line.Grp)
             Assert.Equal(preset.Style.Width, line.Style.Width)
             Assert.Equal(preset.Fill.SolidColor.ToArgb, line.Fill.SolidColor.ToArgb)
@@ -520,17 +499,15 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-fill-pick-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.HistogramFrm)
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            SetHidden(editor, "_histogram", histogram)
             Dim preset As Integer = AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb
             For Each button As Controls.SplitButton In {editor.SplitButton13Get, editor.SplitButton1Get, editor.SplitButton42Get}
-                GetType(Controls.PopupGridButton).GetField("_selectedIndex", flags).SetValue(button, 4)
-                editorType.GetMethod("OnSeriesSelected", flags).Invoke(editor, {button, EventArgs.Empty})
+                SelectCell(button, 4)
+                CallHidden(editor, "OnSeriesSelected", button, EventArgs.Empty)
             Next
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            histogram = GetHidden(editor, "_histogram")
             Assert.Equal(preset, histogram.PD.BackgroundFill.SolidColor.ToArgb)
             Assert.Equal(preset, histogram.FreqPoly.Fill.SolidColor.ToArgb)
             Assert.Equal(preset, histogram.Legend.Fill.SolidColor.ToArgb)
@@ -547,18 +524,14 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-title-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.HistogramFrm)
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
+            SetHidden(editor, "_histogram", histogram)
             Dim bottomTitle As Controls.ComboBoxNC = editor.ComboBox33
-            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
-            editorType.GetField("_isReady", flags).SetValue(editor, True)
-            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            SetUpHistogramEditor(editor)
             bottomTitle.Text = "Second bottom title"
-            editorType.GetMethod("ComboBoxSelectionChanged", flags).Invoke(editor, {bottomTitle, EventArgs.Empty})
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            CallHidden(editor, "ComboBoxSelectionChanged", bottomTitle, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
             Assert.Equal("Second bottom title", histogram.Labs.TitleBottom2.Text)
         Finally
             editor.Dispose()
@@ -573,34 +546,23 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-order-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.HistogramFrm)
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
-            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
-            editorType.GetField("_isReady", flags).SetValue(editor, True)
-            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
-            Dim click = Sub(button As Button) editorType.GetMethod("OnSettingsButtonClick", flags).Invoke(editor, {button, EventArgs.Empty})
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            Dim click = Sub(button As Button) CallHidden(editor, "OnSettingsButtonClick", button, EventArgs.Empty)
             Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
-            Using closer As New Timer With {.Interval = 300}
-                AddHandler closer.Tick, Sub()
-                                            closer.Stop()
-                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                                If open.Modal Then open.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
+            Using CancelModalDialogs()
                 click(editor.Button4Get)
             End Using
             click(editor.Button02)
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            histogram = GetHidden(editor, "_histogram")
             Dim expected = CType(histogram.Order.Clone(), Integer())
             expected(2) = histogram.Order(3)
             expected(3) = histogram.Order(2)
             orderList.SelectedIndex = 3
             click(moveUp)
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            histogram = GetHidden(editor, "_histogram")
             Assert.Equal(expected, histogram.Order)
         Finally
             editor.Dispose()
@@ -614,19 +576,15 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-colour-source-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.HistogramFrm)
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             histogram.GroupType = 100
             histogram.HP.HistoType = 0
             histogram.HP.FillColorSource = 0
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
-            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
-            editorType.GetField("_isReady", flags).SetValue(editor, True)
-            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
             editor.OptionCheckBox4.Checked = True
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            histogram = GetHidden(editor, "_histogram")
             Assert.Equal(1, histogram.HP.FillColorSource)
         Finally
             editor.Dispose()
@@ -641,28 +599,73 @@ Public Class ChartDialogTests
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-list-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
-            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim editorType = GetType(PASS_2010.HistogramFrm)
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
-            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
-            editorType.GetField("_isReady", flags).SetValue(editor, True)
-            editorType.GetField("WorkerState", flags).SetValue(editor, 1)
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
             editor.TextBox4.Text = "0.25"
             editor.TextBox4.Modified = True
-            editorType.GetMethod("OnFieldTextChanged", flags).Invoke(editor, {editor.TextBox4, EventArgs.Empty})
-            histogram = editorType.GetField("_histogram", flags).GetValue(editor)
+            CallHidden(editor, "OnFieldTextChanged", editor.TextBox4, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
             Assert.Equal("0.25", histogram.Line(1).X1)
             histogram.FreqPoly.Fill = AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(5))
-            editorType.GetField("_histogram", flags).SetValue(editor, histogram)
-            editorType.GetMethod("SetUpHistogramControls", flags).Invoke(editor, Nothing)
+            SetHidden(editor, "_histogram", histogram)
+            CallHidden(editor, "SetUpHistogramControls")
             Dim swatch = CType(editor.SplitButton111.Image, Drawing.Bitmap)
             Assert.Equal(AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb, swatch.GetPixel(swatch.Width \ 2, swatch.Height \ 2).ToArgb)
         Finally
             editor.Dispose()
         End Try
     End Sub
+
+    ' Reads, sets or calls a form's private member, as its own code and event wiring do.
+    Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, HiddenMember).GetValue(target)
+    End Function
+
+    Private Shared Sub SetHidden(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, HiddenMember).SetValue(target, value)
+    End Sub
+
+    Private Shared Sub CallHidden(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object)
+        target.GetType().GetMethod(name, HiddenMember).Invoke(target, args)
+    End Sub
+
+    ' A pick in a drop-down button's grid (cell numbers from 1), and the grid's selected index set
+    ' as a pick leaves it (from 0).
+    Private Shared Sub PickCell(ByVal button As Controls.PopupGridButton, ByVal cell As Integer)
+        GetType(Controls.PopupGridButton).GetMethod("OnCellPicked", HiddenMember).Invoke(button, {cell})
+    End Sub
+
+    Private Shared Sub SelectCell(ByVal button As Controls.PopupGridButton, ByVal index As Integer)
+        GetType(Controls.PopupGridButton).GetField("_selectedIndex", HiddenMember).SetValue(button, index)
+    End Sub
+
+    ' The editors' Load stops at hidden texts before it makes them ready, so a test does what it
+    ' would: the scatter-plot editor's ready flag, with a redraw marked as running (none starts);
+    ' the histogram editor's controls set up (SetUpHistogramControls) and its ready flags.
+    Private Shared Sub MakeScatterEditorReady(ByVal editor As PASS_2010.ScatterPlotFrm1)
+        SetHidden(editor, "AutoFit", True)
+        SetHidden(editor, "_busyState", 1)
+    End Sub
+
+    Private Shared Sub SetUpHistogramEditor(ByVal editor As PASS_2010.HistogramFrm)
+        CallHidden(editor, "SetUpHistogramControls")
+        SetHidden(editor, "_isReady", True)
+        SetHidden(editor, "WorkerState", 1)
+    End Sub
+
+    ' Cancels, every 50 ms until disposed, each modal dialog a pressed button opens.
+    Private Shared Function CancelModalDialogs() As Timer
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                        dialog.DialogResult = DialogResult.Cancel
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
+    End Function
 
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
     ' presses OK or Cancel; a dialog still open after that is closed, so the test fails, not hangs.

@@ -167,15 +167,9 @@ Public Class TemplateTests
     Public Sub GuideMeWalksTheFieldsWithInputControls()
         Dim walk As PassStructures.ColorSet
         Dim fields(3) As PassStructures.WorksheetData
-        Using panel As New PASS_2010.PanelFrm
-            panel.ProcIdNum = 5
-            panel.NumFields = 3
-            panel.ActiveTabIndex = 1
-            ReDim panel.Textbox1(3), panel.Combobox1(3), panel.Checkbox1(3), panel.Picturebox1(3)
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(3)
             panel.Textbox1(1) = New Global.Controls.TextBoxNC
             panel.Checkbox1(3) = New Global.Controls.CheckBoxNC
-            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
-            AppGlobals.PanelForms(5) = panel
             fields(1).ControlKind = 0
             fields(3).ControlKind = 2
             For index As Integer = 1 To 3
@@ -203,14 +197,8 @@ Public Class TemplateTests
     Public Sub GuideMeReachesAMultiLineTextField()
         Dim walk As PassStructures.ColorSet
         Dim fields(1) As PassStructures.WorksheetData
-        Using panel As New PASS_2010.PanelFrm
-            panel.ProcIdNum = 5
-            panel.NumFields = 1
-            panel.ActiveTabIndex = 1
-            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1), panel.Picturebox1(1)
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
             panel.Textbox1(1) = New Global.Controls.TextBoxNC
-            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
-            AppGlobals.PanelForms(5) = panel
             fields(1).ControlKind = 15
             fields(1).IsEnabled = 1
             walk.FocusBackColor = System.Drawing.Color.Yellow
@@ -228,14 +216,8 @@ Public Class TemplateTests
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim fields(1) As PassStructures.WorksheetData
         Dim walk As PassStructures.ColorSet
-        Using panel As New PASS_2010.PanelFrm
-            panel.ProcIdNum = 5
-            panel.NumFields = 1
-            panel.ActiveTabIndex = 1
-            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1), panel.Picturebox1(1)
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
             panel.Textbox1(1) = New Global.Controls.TextBoxNC With {.BackColor = System.Drawing.Color.White}
-            If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
-            AppGlobals.PanelForms(5) = panel
             fields(1).IsEnabled = 1
             GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
             ' The Load sets the highlight colour after the menu set-up where it stops.
@@ -249,5 +231,17 @@ Public Class TemplateTests
             Assert.Equal(System.Drawing.Color.White, panel.Textbox1(1).BackColor)
         End Using
     End Sub
+
+    ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
+    Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
+        Dim panel As New PASS_2010.PanelFrm
+        panel.ProcIdNum = 5
+        panel.NumFields = fieldCount
+        panel.ActiveTabIndex = 1
+        ReDim panel.Textbox1(fieldCount), panel.Combobox1(fieldCount), panel.Checkbox1(fieldCount), panel.Picturebox1(fieldCount)
+        If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < 5 Then ReDim Preserve AppGlobals.PanelForms(5)
+        AppGlobals.PanelForms(5) = panel
+        Return panel
+    End Function
 
 End Class
