@@ -702,17 +702,19 @@ Namespace TXTextControl
         End Sub
 
         Public Sub Undo()
-            If _undo.Count = 0 Then Return
-            _redo.Add(CaptureState())
-            RestoreState(_undo(_undo.Count - 1))
-            _undo.RemoveAt(_undo.Count - 1)
+            StepHistory(_undo, _redo)
         End Sub
 
         Public Sub Redo()
-            If _redo.Count = 0 Then Return
-            _undo.Add(CaptureState())
-            RestoreState(_redo(_redo.Count - 1))
-            _redo.RemoveAt(_redo.Count - 1)
+            StepHistory(_redo, _undo)
+        End Sub
+
+        ''' <summary>Puts back the last state kept in one history, keeping the document as it stands in the other.</summary>
+        Private Sub StepHistory(ByVal source As List(Of DocState), ByVal target As List(Of DocState))
+            If source.Count = 0 Then Return
+            target.Add(CaptureState())
+            RestoreState(source(source.Count - 1))
+            source.RemoveAt(source.Count - 1)
         End Sub
 
         ''' <summary>Keeps the document as it stands for Undo, before an edit; not while undo is off or an edit already kept goes on.</summary>
