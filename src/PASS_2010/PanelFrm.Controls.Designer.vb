@@ -529,12 +529,16 @@ Partial Public NotInheritable Class PanelFrm
         Me.ApplyButton.Left = 644
         ' Guide Me's back and forward are enabled while a walk runs (UpdateGuideMeButtons).
         Me.CancelButton.Enabled = False : Me.ApplyButton.Enabled = False
-        Me.PanelCurvedNCSix = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCSix", .Dock = DockStyle.Right, .Width = 140}
+        ' PanelCurvedNCSix fills Panel_Help, so its own bounds start at 0 as ShowControlsInBounds
+        ' compares them with its buttons' positions.
+        Me.Panel_Help = New Global.Controls.PanelNC() With {.Name = "Panel_Help", .Dock = DockStyle.Right, .Width = 140}
+        Me.PanelCurvedNCSix = New Global.Controls.PanelCurvedNC() With {.Name = "PanelCurvedNCSix", .Dock = DockStyle.Fill}
+        Me.Panel_Help.Controls.Add(Me.PanelCurvedNCSix)
         Me.OrangeButtonTwo = NewToolbarButton("OrangeButtonTwo", 10, Global.Charting.ImageResources.Procs_Favorites_Add)
         Me.SecondOrangeButton = NewToolbarButton("SecondOrangeButton", 50, Global.Charting.ImageResources.Help_Small)
         Me.OrangeButton = NewToolbarButton("OrangeButton", 90, Global.Charting.ImageResources.HelpPDF_Small)
         Me.PanelCurvedNCSix.Controls.AddRange(New Control() {Me.OrangeButtonTwo, Me.SecondOrangeButton, Me.OrangeButton})
-        Me.SidePanel.Controls.AddRange(New Control() {Me.FourthLabel, Me.ThirdLabel, Me.CancelButton, Me.CloseButton, Me.ApplyButton, Me.PanelCurvedNCSix})
+        Me.SidePanel.Controls.AddRange(New Control() {Me.FourthLabel, Me.ThirdLabel, Me.CancelButton, Me.CloseButton, Me.ApplyButton, Me.Panel_Help})
 
         ' The tab column. PanelNCOne takes one curved panel per tab, laid out from the hidden
         ' template PanelCurvedNCTwo and its button ButtonNCTwo; PanelNCNine is the silver strip

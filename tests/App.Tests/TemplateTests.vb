@@ -232,6 +232,20 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' The procedure's heading keeps its favourite, help and PDF buttons when the panel is shown: its Shown handler
+    ' hides only the buttons that stand within 5 pixels of their strip's edges. (The panel's Load stops at hidden
+    ' texts, so its heading is shown in a window of the panel's width and the handler is called by name.)
+    <Fact>
+    Public Sub ShownPanelKeepsItsHeadingButtons()
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(0), host As New Windows.Forms.Form With {.ClientSize = panel.ClientSize}
+            host.Controls.Add(panel.SidePanel)
+            host.Show()
+            GetType(PASS_2010.PanelFrm).GetMethod("OnFormActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {panel, EventArgs.Empty})
+
+            Assert.All({panel.OrangeButtonTwo, panel.SecondOrangeButton, panel.OrangeButton}, Sub(button) Assert.True(button.Visible, button.Name))
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
