@@ -862,6 +862,7 @@ Partial Public NotInheritable Class PanelFrm
                     'only add this group button once, if the user puts in more then one button name in a row - only add the first one.
                     If ControlType = 48 And CurrentIndex = 0 Then
                         CurrentIndex = PanelNum
+                        SpreadsheetEnabled = True
                     End If
                 End With
 

@@ -246,6 +246,26 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' A data-sheet field (type 48) gives the panel its input sheet: its record holds the sheet's text, and the flag
+    ' it sets is what the panel's Load reads to create the sheet, as do the Tools menu's Spreadsheet item, the
+    ' template save and the macro commands. (Load itself stops at hidden texts before that point.)
+    <Fact>
+    Public Sub DataSheetFieldGivesThePanelItsInputSheet()
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 48
+        fields(1).Caption = "Data"
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
+            ReDim panel.LayoutPanel1(1), panel.Button1(1)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
+            GetType(PASS_2010.PanelFrm).GetMethod("AddRowControls", flags).Invoke(panel, {1, 48, 1, "Data", 10, 10, 0, 30, 100})
+
+            Assert.Equal(1, panel.CurrentIndex)
+            Assert.True(panel.SpreadsheetEnabled)
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
