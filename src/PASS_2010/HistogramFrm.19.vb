@@ -81,6 +81,7 @@ Partial Public NotInheritable Class HistogramFrm
         If Not _isReady Then
             AddHandler SpinBox1.ValueChanged, AddressOf FillTransparencyChanged
         End If
+        SpinBox1.Value = _histogram.HP.Histo.FillTransparency
 
         SyncEnabledWithCheck(OptionCheckBox1, Panel2, _histogram.HP.Histo.ActiveFill)
         SyncEnabledWithCheck(OptionCheckBox2, Panel1, _histogram.HP.Histo.ActiveLine)

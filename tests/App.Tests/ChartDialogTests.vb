@@ -618,6 +618,27 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up on saved settings as its Load does: the bars' fill transparency
+    ' box shows the saved transparency, and a change in it reaches the settings.
+    <Fact>
+    Public Sub HistogramEditorFillTransparencyBoxShowsItsSetting()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-transparency-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.HP.Histo.FillTransparency = 70
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            Assert.Equal(70D, editor.SpinBox1.Value)
+            editor.SpinBox1.Value = 40
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(40, histogram.HP.Histo.FillTransparency)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Reads, sets or calls a form's private member, as its own code and event wiring do.
     Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, HiddenMember).GetValue(target)
