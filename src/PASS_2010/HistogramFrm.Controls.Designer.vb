@@ -472,9 +472,9 @@ Partial Class HistogramFrm
     Friend WithEvents Legend_ShowFillCheck As Controls.CheckBoxNC
     Friend WithEvents Legend_ShowFill_Panel As Controls.PanelNC
     Friend WithEvents Legend_Labels_T_LabelsNewColumnCheck As Controls.CheckBoxNC
-    Friend WithEvents Legend_Labels_T_Selected_ComboBox As Controls.ComboBoxNC
+    Friend WithEvents Legend_Labels_T_Selected_ComboBox As System.Windows.Forms.CheckedListBox
     Friend WithEvents Legend_Labels_V_LabelsNewColumnCheck As Controls.CheckBoxNC
-    Friend WithEvents Legend_Labels_V_Selected_ComboBox As Controls.ComboBoxNC
+    Friend WithEvents Legend_Labels_V_Selected_ComboBox As System.Windows.Forms.CheckedListBox
     Friend WithEvents Legend_Labels_T_LabelsShowVertSpaceCheck As Controls.CheckBoxNC
     Friend WithEvents Legend_Labels_T_LabelsShowVertSpace_Panel As Controls.PanelNC
     Friend WithEvents Legend_Labels_V_LabelsShowVertSpaceCheck As Controls.CheckBoxNC
@@ -2268,9 +2268,9 @@ Partial Class HistogramFrm
         Me.Legend_ShowFillCheck = New Controls.CheckBoxNC()
         Me.Legend_ShowFill_Panel = New Controls.PanelNC()
         Me.Legend_Labels_T_LabelsNewColumnCheck = New Controls.CheckBoxNC()
-        Me.Legend_Labels_T_Selected_ComboBox = New Controls.ComboBoxNC()
+        Me.Legend_Labels_T_Selected_ComboBox = Me.CheckedListBox1
         Me.Legend_Labels_V_LabelsNewColumnCheck = New Controls.CheckBoxNC()
-        Me.Legend_Labels_V_Selected_ComboBox = New Controls.ComboBoxNC()
+        Me.Legend_Labels_V_Selected_ComboBox = Me.CheckedListBox12
         Me.Legend_Labels_T_LabelsShowVertSpaceCheck = New Controls.CheckBoxNC()
         Me.Legend_Labels_T_LabelsShowVertSpace_Panel = New Controls.PanelNC()
         Me.Legend_Labels_V_LabelsShowVertSpaceCheck = New Controls.CheckBoxNC()
@@ -3237,8 +3237,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.Line1VertCheck, "Line1VertCheck", Me.TabPanel_13, 358, 2844, 170, 22)
         PlaceControl(Me.Line1Vert_Panel, "Line1Vert_Panel", Me.TabPanel_13, 6, 2874, 170, 24)
         PlaceControl(Me.Line2Vert_Panel, "Line2Vert_Panel", Me.TabPanel_13, 182, 2874, 170, 24)
-        PlaceControl(Me.Legend_Labels_T_Selected_ComboBox, "Legend_Labels_T_Selected_ComboBox", Me.TabPanel_13, 358, 2874, 170, 24)
-        PlaceControl(Me.Legend_Labels_V_Selected_ComboBox, "Legend_Labels_V_Selected_ComboBox", Me.TabPanel_13, 6, 2904, 170, 24)
         PlaceControl(Me.Panel42, "Panel42", Me.TabPanel_13, 182, 2904, 170, 24)
         PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 358, 2904, 140, 28)
         PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 2938, 140, 28)

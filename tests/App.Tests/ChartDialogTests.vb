@@ -639,6 +639,31 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does, which selects the first row of the horizontal
+    ' and vertical legend label lists: a label's new-column box changes the label selected there,
+    ' the one the other label controls edit and show.
+    <Fact>
+    Public Sub HistogramEditorLabelCheckBoxesReachTheSelectedLabel()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-label-check-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.Line(1).Active = 1
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            editor.Legend_Labels_T_LabelsNewColumnCheck.Checked = True
+            editor.Legend_Labels_V_LabelsNewColumnCheck.Checked = True
+            histogram = GetHidden(editor, "_histogram")
+            Dim horizontal = CType(GetHidden(editor, "_tLabIndexes"), Integer())(editor.CheckedListBox1.SelectedIndex + 1)
+            Dim vertical = CType(GetHidden(editor, "_verticalLabelIndexes"), Integer())(editor.CheckedListBox12.SelectedIndex + 1)
+            Assert.Equal(1, histogram.Legend.TLab(horizontal).NewColumn)
+            Assert.Equal(1, histogram.Legend.VLab(vertical).NewColumn)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Reads, sets or calls a form's private member, as its own code and event wiring do.
     Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, HiddenMember).GetValue(target)
