@@ -327,7 +327,7 @@ Partial Class HistogramFrm
     Friend WithEvents ButtonNC77 As Controls.ButtonNC
     Friend WithEvents Button16 As Controls.ButtonNC
     Friend WithEvents LineMoreSplitBtn As Controls.SplitButton
-    Friend WithEvents LineMoreTypeCombo As Controls.ComboBoxNC
+    Friend WithEvents LineMoreTypeCombo As System.Windows.Forms.CheckedListBox
     Friend WithEvents DrawLineFrameBtn As Controls.SplitButton
     Friend WithEvents DTraceLineBtn As Controls.SplitButton
     Friend WithEvents FreqPolyBtn As Controls.SplitButton
@@ -348,7 +348,7 @@ Partial Class HistogramFrm
     Friend WithEvents BorderFrmBtn As Controls.SplitButton
     Friend WithEvents LegendFrmBtn As Controls.SplitButton
     Friend WithEvents LineSeriesBtn As Controls.SplitButton
-    Friend WithEvents cboLine As Controls.ComboBoxNC
+    Friend WithEvents cboLine As System.Windows.Forms.CheckedListBox
     Friend WithEvents SplitButton111 As Controls.SplitButton
     Friend WithEvents SplitButton13 As Controls.SplitButton
     Friend WithEvents CheckBox562 As Controls.CheckBoxNC
@@ -2123,8 +2123,6 @@ Partial Class HistogramFrm
         Me.ButtonSlot4 = New ButtonNC()
         Me.ComboBox8 = New Global.Controls.ComboBoxNC()
         Me.ComboBox7 = New Global.Controls.ComboBoxNC()
-        Me.LineMoreSplitBtn = New Controls.SplitButton()
-        Me.LineMoreTypeCombo = New Controls.ComboBoxNC()
         Me.DrawLineFrameBtn = New Controls.SplitButton()
         Me.DTraceLineBtn = New Controls.SplitButton()
         Me.FreqPolyBtn = New Controls.SplitButton()
@@ -2145,7 +2143,9 @@ Partial Class HistogramFrm
         Me.BorderFrmBtn = New Controls.SplitButton()
         Me.LegendFrmBtn = New Controls.SplitButton()
         Me.LineSeriesBtn = New Controls.SplitButton()
-        Me.cboLine = New Controls.ComboBoxNC()
+        Me.LineMoreSplitBtn = Me.LineSeriesBtn
+        Me.LineMoreTypeCombo = Me.CheckedList1Get
+        Me.cboLine = Me.CheckedList1Get
         Me.SplitButton111 = Me.SplitButton1Get
         Me.SplitButton13 = Me.SplitButton13Get
         Me.CheckBox562 = New Controls.CheckBoxNC()
@@ -3174,8 +3174,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.ButtonNC67, "ButtonNC67", Me.TabPanel_13, 388, 2062, 100, 26)
         PlaceControl(Me.ButtonNC77, "ButtonNC77", Me.TabPanel_13, 6, 2168, 100, 26)
         PlaceControl(Me.Button16, "Button16", Me.TabPanel_13, 112, 2168, 100, 26)
-        PlaceControl(Me.LineMoreSplitBtn, "LineMoreSplitBtn", Me.TabPanel_13, 218, 2168, 100, 26)
-        PlaceControl(Me.LineMoreTypeCombo, "LineMoreTypeCombo", Me.TabPanel_13, 324, 2168, 170, 24)
         PlaceControl(Me.DrawLineFrameBtn, "DrawLineFrameBtn", Me.TabPanel_13, 6, 2200, 100, 26)
         PlaceControl(Me.DTraceLineBtn, "DTraceLineBtn", Me.TabPanel_13, 112, 2200, 100, 26)
         PlaceControl(Me.NormalBtn, "NormalBtn", Me.TabPanel_13, 218, 2200, 100, 26)
@@ -3185,7 +3183,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.AxisBottomBtn, "AxisBottomBtn", Me.TabPanel_13, 112, 2232, 100, 26)
         PlaceControl(Me.Line1VertBtn, "Line1VertBtn", Me.TabPanel_13, 218, 2232, 100, 26)
         PlaceControl(Me.Line2VertBtn, "Line2VertBtn", Me.TabPanel_13, 324, 2232, 100, 26)
-        PlaceControl(Me.cboLine, "cboLine", Me.TabPanel_13, 6, 2264, 170, 24)
         PlaceControl(Me.CheckBox562, "CheckBox562", Me.TabPanel_13, 6, 2296, 170, 22)
         PlaceControl(Me.Button142, "Button142", Me.TabPanel_13, 182, 2296, 100, 26)
         PlaceControl(Me.ButtonFour, "ButtonFour", Me.TabPanel_13, 288, 2296, 100, 26)

@@ -664,6 +664,38 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does, which selects the first row of the line list:
+    ' the line's style button (LineSeriesBtn, bound to OnSelectedIndexChanged for a picked preset
+    ' and to ShowSelectedLine for its dialog) restyles that line, Line(1).
+    <Fact>
+    Public Sub HistogramEditorLineButtonStylesTheSelectedLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-button-test.ini")
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            PlotParameterReader.DrawLegend()
+            Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
+            SelectCell(editor.LineSeriesBtn, 6)
+            CallHidden(editor, "OnSelectedIndexChanged", editor.LineSeriesBtn, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Dim line As Charting2.LineFormatStructure = histogram.Line(1).Line.Group(histogram.Line(1).Line.Grp)
+            Assert.Equal(preset.Fill.SolidColor.ToArgb, line.Fill.SolidColor.ToArgb)
+            Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.WidthSpin.Value = 7
+                                         dialog.OkButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, "ShowSelectedLine", editor.LineSeriesBtn, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(7, histogram.Line(1).Line.Group(histogram.Line(1).Line.Grp).Style.Width)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Reads, sets or calls a form's private member, as its own code and event wiring do.
     Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, HiddenMember).GetValue(target)
