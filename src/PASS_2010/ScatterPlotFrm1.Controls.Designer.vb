@@ -3220,7 +3220,6 @@ Partial Class ScatterPlotFrm1
         Me.ExportSplitButton = New Controls.SplitButton()
         Me.PrintSplitButton = New Controls.SplitButton()
         Me.MainSplitButton = New Controls.SplitButton()
-        Me.LegendFrameSplitButton = New Controls.SplitButton()
         Me.SplitButton111 = New Controls.SplitButton()
         Me.SplitButtonSlot7 = New Controls.SplitButton()
         Me.SplitButtonSlot6 = New Controls.SplitButton()
@@ -3247,6 +3246,7 @@ Partial Class ScatterPlotFrm1
         Me.AxisTopSplitButton = Me.PrintSplitButton
         Me.AxisBottomSplitButton = Me.SplitButton2
         Me.FrameStyleSplitButton = Me.SplitButton1Alt
+        Me.LegendFrameSplitButton = Me.SplitButton1Alt
         Me.GridMajorVertLineSplitButton = Me.SplitButton6
         Me.GridMinorVertLineSplitButton = Me.SplitButton5
         Me.GridMajorHorzLineSplitButton = Me.SplitButton10
@@ -4103,7 +4103,6 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Button40, "Button40", Me.TabPanel_10, 218, 1386, 100, 26)
         PlaceControl(Me.ListBox37, "ListBox37", Me.TabPanel_10, 324, 1386, 200, 90)
         PlaceControl(Me.ListBox51, "ListBox51", Me.TabPanel_10, 6, 1482, 200, 90)
-        PlaceControl(Me.LegendFrameSplitButton, "LegendFrameSplitButton", Me.TabPanel_10, 6, 1738, 100, 26)
         PlaceControl(Me.Button20, "Button20", Me.TabPanel_10, 112, 1738, 100, 26)
         PlaceControl(Me.LinearRadio, "LinearRadio", Me.TabPanel_10, 218, 1738, 170, 22)
         PlaceControl(Me.LogRadio, "LogRadio", Me.TabPanel_10, 6, 1770, 170, 22)

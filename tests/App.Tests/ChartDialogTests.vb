@@ -491,6 +491,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's legend frame button (SplitButton1Alt, whose CustomButtonClicked the
+    ' init code binds to ApplyLineFormat2) opens the line-style dialog on the legend frame, and a
+    ' width set there reaches the frame.
+    <Fact>
+    Public Sub ScatterEditorLegendFrameButtonEditsTheFrame()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-legend-frame-test.ini")
+        Dim editor As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+        Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            PlotParameterReader.DrawLegend()
+            AddHandler dialog.Shown, Sub()
+                                         dialog.WidthSpin.Value = 7
+                                         dialog.OkButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, "ApplyLineFormat2", editor.SplitButton1Alt, EventArgs.Empty)
+            plot = GetHidden(editor, "_plot")
+            Assert.Equal(7, plot.Legend.Frame.Group(plot.Legend.Frame.Grp).Style.Width)
+        Finally
+            dialog.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
