@@ -491,6 +491,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's legend frame button (SplitButton1Alt, whose CustomButtonClicked the
+    ' init code binds to ApplyLineFormat2) opens the line-style dialog on the legend frame, and a
+    ' width set there reaches the frame.
+    <Fact>
+    Public Sub ScatterEditorLegendFrameButtonEditsTheFrame()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-legend-frame-test.ini")
+        Dim editor As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+        Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            PlotParameterReader.DrawLegend()
+            AddHandler dialog.Shown, Sub()
+                                         dialog.WidthSpin.Value = 7
+                                         dialog.OkButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, "ApplyLineFormat2", editor.SplitButton1Alt, EventArgs.Empty)
+            plot = GetHidden(editor, "_plot")
+            Assert.Equal(7, plot.Legend.Frame.Group(plot.Legend.Frame.Grp).Style.Width)
+        Finally
+            dialog.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
@@ -613,6 +640,84 @@ Public Class ChartDialogTests
             CallHidden(editor, "SetUpHistogramControls")
             Dim swatch = CType(editor.SplitButton111.Image, Drawing.Bitmap)
             Assert.Equal(AppGlobals.ChartSettings.Fills(5).SolidColor.ToArgb, swatch.GetPixel(swatch.Width \ 2, swatch.Height \ 2).ToArgb)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up on saved settings as its Load does: the bars' fill transparency
+    ' box shows the saved transparency, and a change in it reaches the settings.
+    <Fact>
+    Public Sub HistogramEditorFillTransparencyBoxShowsItsSetting()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-transparency-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.HP.Histo.FillTransparency = 70
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            Assert.Equal(70D, editor.SpinBox1.Value)
+            editor.SpinBox1.Value = 40
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(40, histogram.HP.Histo.FillTransparency)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does, which selects the first row of the horizontal
+    ' and vertical legend label lists: a label's new-column box changes the label selected there,
+    ' the one the other label controls edit and show.
+    <Fact>
+    Public Sub HistogramEditorLabelCheckBoxesReachTheSelectedLabel()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-label-check-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.Line(1).Active = 1
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            editor.Legend_Labels_T_LabelsNewColumnCheck.Checked = True
+            editor.Legend_Labels_V_LabelsNewColumnCheck.Checked = True
+            histogram = GetHidden(editor, "_histogram")
+            Dim horizontal = CType(GetHidden(editor, "_tLabIndexes"), Integer())(editor.CheckedListBox1.SelectedIndex + 1)
+            Dim vertical = CType(GetHidden(editor, "_verticalLabelIndexes"), Integer())(editor.CheckedListBox12.SelectedIndex + 1)
+            Assert.Equal(1, histogram.Legend.TLab(horizontal).NewColumn)
+            Assert.Equal(1, histogram.Legend.VLab(vertical).NewColumn)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does, which selects the first row of the line list:
+    ' the line's style button (LineSeriesBtn, bound to OnSelectedIndexChanged for a picked preset
+    ' and to ShowSelectedLine for its dialog) restyles that line, Line(1).
+    <Fact>
+    Public Sub HistogramEditorLineButtonStylesTheSelectedLine()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-button-test.ini")
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            PlotParameterReader.DrawLegend()
+            Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
+            SelectCell(editor.LineSeriesBtn, 6)
+            CallHidden(editor, "OnSelectedIndexChanged", editor.LineSeriesBtn, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Dim line As Charting2.LineFormatStructure = histogram.Line(1).Line.Group(histogram.Line(1).Line.Grp)
+            Assert.Equal(preset.Fill.SolidColor.ToArgb, line.Fill.SolidColor.ToArgb)
+            Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.WidthSpin.Value = 7
+                                         dialog.OkButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, "ShowSelectedLine", editor.LineSeriesBtn, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(7, histogram.Line(1).Line.Group(histogram.Line(1).Line.Grp).Style.Width)
         Finally
             editor.Dispose()
         End Try
