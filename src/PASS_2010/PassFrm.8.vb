@@ -291,7 +291,7 @@ Partial Public NotInheritable Class PassFrm
                 Me.MenuItemThree.PerformClick()
                 Me.PanelTwo.Focus()
             Case Me.ButtonOrange3.Name
-                Me.ToolStripMenuItem3.PerformClick()
+                Me.menuHomeOptions.PerformClick()
             Case Me.ButtonOrange2.Name
                 Me.Menu_Help_Support.PerformClick()
         End Select

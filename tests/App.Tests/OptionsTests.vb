@@ -58,6 +58,45 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The main window's tool bar Options button (OnNavButtonClick, ButtonOrange3) opens the options
+    ' dialog through the File menu's Options item.
+    <Fact>
+    Public Sub ToolbarOptionsButtonOpensTheOptionsDialog()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim names() As String = AppGlobals.NameList
+        Dim output As PASS_2010.OutputFrm = AppGlobals.OutputForm, activeOutput As PASS_2010.OutputFrm = AppGlobals.ActiveOutputForm
+        Dim opened As Boolean = False
+        Try
+            AppGlobals.SourceName = settingsFile
+            AppGlobals.TargetName = settingsFile
+            AppGlobals.TimeStamp = 0
+            ReDim AppGlobals.NameList(99999)
+            ' Closing the dialog re-applies the page settings to the two output windows.
+            AppGlobals.OutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Using closer As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each dialog As PASS_2010.OptionsFrm In Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.OptionsFrm).ToList()
+                                                opened = True
+                                                dialog.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                GetType(PASS_2010.PassFrm).GetMethod("OnNavButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.ButtonOrange3, EventArgs.Empty})
+            End Using
+            Assert.True(opened)
+        Finally
+            AppGlobals.OutputForm.Dispose()
+            AppGlobals.ActiveOutputForm.Dispose()
+            AppGlobals.OutputForm = output
+            AppGlobals.ActiveOutputForm = activeOutput
+            AppGlobals.NameList = names
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
     ' Help > View PDF: the main window's item opens its document in the documents folder through
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
