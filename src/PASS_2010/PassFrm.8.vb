@@ -19,7 +19,7 @@ Partial Public NotInheritable Class PassFrm
                 btn = Me.ButtonOrange1
                 tb.Image = AppGlobals.RegionRecords(CInt(tb.Tag)).Image
             Case ButtonState.Standard
-                btn = Me.OkButton
+                btn = Me.ProcButtonMediumBase
                 tb.Image = ScreenLayoutHelper.ResizeImage(AppGlobals.RegionRecords(CInt(tb.Tag)).ImageLarge, 0.5, True)
             Case ButtonState.Advanced
                 btn = Me.SelectedButton

@@ -97,6 +97,37 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
+    ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
+    <Fact>
+    Public Sub TilesViewButtonsTakeTheTileTemplate()
+        Dim recent() As Integer = AppGlobals.IndexD
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim mode As Reflection.FieldInfo = GetType(PASS_2010.PassFrm).GetField("_buttonBinder", flags)
+        Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
+        Try
+            ' The tile's image is the procedure's large image at half the screen scale.
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+            AppGlobals.IndexD = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            AppGlobals.RegionRecords(3).ImageLarge = ImageResources.Procs_Recent
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            GetType(PASS_2010.PassFrm).GetField("_configPath", flags).SetValue(main, "31")
+            GetType(PASS_2010.PassFrm).GetMethod("SetDisplayMode", flags).Invoke(main, {2})
+            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
+            Assert.Equal(main.ProcButtonMediumBase.Size, button.Size)
+        Finally
+            mode.SetValue(main, 0)
+            AppGlobals.AnalysisData.ScaleFactorX = scaleX
+            AppGlobals.AnalysisData.ScaleFactorY = scaleY
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.RegionRecords(3).ImageLarge = Nothing
+            AppGlobals.IndexD = recent
+        End Try
+    End Sub
+
     ' Help > View PDF: the main window's item opens its document in the documents folder through
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
