@@ -19,7 +19,7 @@ Partial Public NotInheritable Class PassFrm
                 btn = Me.ButtonOrange1
                 tb.Image = AppGlobals.RegionRecords(CInt(tb.Tag)).Image
             Case ButtonState.Standard
-                btn = Me.OkButton
+                btn = Me.ProcButtonMediumBase
                 tb.Image = ScreenLayoutHelper.ResizeImage(AppGlobals.RegionRecords(CInt(tb.Tag)).ImageLarge, 0.5, True)
             Case ButtonState.Advanced
                 btn = Me.SelectedButton
@@ -291,7 +291,7 @@ Partial Public NotInheritable Class PassFrm
                 Me.MenuItemThree.PerformClick()
                 Me.PanelTwo.Focus()
             Case Me.ButtonOrange3.Name
-                Me.ToolStripMenuItem3.PerformClick()
+                Me.menuHomeOptions.PerformClick()
             Case Me.ButtonOrange2.Name
                 Me.Menu_Help_Support.PerformClick()
         End Select

@@ -58,6 +58,76 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The main window's tool bar Options button (OnNavButtonClick, ButtonOrange3) opens the options
+    ' dialog through the File menu's Options item.
+    <Fact>
+    Public Sub ToolbarOptionsButtonOpensTheOptionsDialog()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim names() As String = AppGlobals.NameList
+        Dim output As PASS_2010.OutputFrm = AppGlobals.OutputForm, activeOutput As PASS_2010.OutputFrm = AppGlobals.ActiveOutputForm
+        Dim opened As Boolean = False
+        Try
+            AppGlobals.SourceName = settingsFile
+            AppGlobals.TargetName = settingsFile
+            AppGlobals.TimeStamp = 0
+            ReDim AppGlobals.NameList(99999)
+            ' Closing the dialog re-applies the page settings to the two output windows.
+            AppGlobals.OutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Using closer As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each dialog As PASS_2010.OptionsFrm In Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.OptionsFrm).ToList()
+                                                opened = True
+                                                dialog.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                GetType(PASS_2010.PassFrm).GetMethod("OnNavButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.ButtonOrange3, EventArgs.Empty})
+            End Using
+            Assert.True(opened)
+        Finally
+            AppGlobals.OutputForm.Dispose()
+            AppGlobals.ActiveOutputForm.Dispose()
+            AppGlobals.OutputForm = output
+            AppGlobals.ActiveOutputForm = activeOutput
+            AppGlobals.NameList = names
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
+    ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
+    ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
+    <Fact>
+    Public Sub TilesViewButtonsTakeTheTileTemplate()
+        Dim recent() As Integer = AppGlobals.IndexD
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim mode As Reflection.FieldInfo = GetType(PASS_2010.PassFrm).GetField("_buttonBinder", flags)
+        Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
+        Try
+            ' The tile's image is the procedure's large image at half the screen scale.
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+            AppGlobals.IndexD = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            AppGlobals.RegionRecords(3).ImageLarge = ImageResources.Procs_Recent
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            GetType(PASS_2010.PassFrm).GetField("_configPath", flags).SetValue(main, "31")
+            GetType(PASS_2010.PassFrm).GetMethod("SetDisplayMode", flags).Invoke(main, {2})
+            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
+            Assert.Equal(main.ProcButtonMediumBase.Size, button.Size)
+        Finally
+            mode.SetValue(main, 0)
+            AppGlobals.AnalysisData.ScaleFactorX = scaleX
+            AppGlobals.AnalysisData.ScaleFactorY = scaleY
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.RegionRecords(3).ImageLarge = Nothing
+            AppGlobals.IndexD = recent
+        End Try
+    End Sub
+
     ' Help > View PDF: the main window's item opens its document in the documents folder through
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
@@ -125,6 +195,36 @@ Public Class OptionsTests
         Finally
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
+            File.Delete(settingsFile)
+        End Try
+    End Sub
+
+    ' Elsewhere than the Favorites node, the same context item adds the button's procedure to the
+    ' favourites: it shows in the main window's Favorites list and in its Favorites node (30).
+    <Fact>
+    Public Sub ButtonItemOutsideTheFavoritesNodeAddsTheFavourite()
+        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim favourites() As Integer = AppGlobals.IndexC, recent() As Integer = AppGlobals.IndexD
+        Try
+            AppGlobals.SourceName = settingsFile
+            ReDim AppGlobals.IndexC(0)
+            AppGlobals.IndexD = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            main.FillListBoxfromNode(31)
+            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
+            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
+            GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
+            Assert.Equal({1, 3}, AppGlobals.IndexC)
+            Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
+            main.FillListBoxfromNode(30)
+            Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.IndexC = favourites
+            AppGlobals.IndexD = recent
             File.Delete(settingsFile)
         End Try
     End Sub
