@@ -105,6 +105,7 @@ Partial Class SigmaFrm
         Me.PrimaryButton = New Global.Controls.ButtonOrange()
         Me.SecondaryButton = New Global.Controls.ButtonOrange()
         Me.TertiaryButton = New Global.Controls.ButtonOrange()
+        Me.btnClose = New Global.Controls.ButtonNC()
         Me.labelNC2 = New Global.Controls.LabelNC()
         Me.tabPage3 = New System.Windows.Forms.TabPage()
         Me.tabPage4 = New System.Windows.Forms.TabPage()
@@ -208,6 +209,12 @@ Partial Class SigmaFrm
         Me.PrimaryButton.Dock = DockStyle.Top
         Me.PrimaryButton.Height = 28
         Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Text = "btnClose"
+        Me.btnClose.Dock = DockStyle.Bottom
+        Me.btnClose.Height = 28
+        Me.splitContainer1.Panel1.Controls.Add(Me.btnClose)
+        AddHandler Me.btnClose.Click, AddressOf OnExitClick
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
         PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)
         PlaceControl(Me.CodeTextBox, "CodeTextBox", Me.tabPage2, 6, 24, 170, 24)

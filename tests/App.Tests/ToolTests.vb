@@ -71,6 +71,25 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The close button beside the side buttons closes the window, which then no longer counts as open
+    ' (its record, 137); closing writes the window's place into the settings file.
+    <Fact>
+    Public Sub SdEstimatorsCloseButtonClosesIt()
+        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
+        Try
+            Using f As New PASS_2010.SigmaFrm
+                f.Show()
+                f.btnClose.PerformClick()
+                Assert.True(f.IsDisposed)
+                Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
+            End Using
+        Finally
+            IO.File.Delete(settingsFile)
+        End Try
+    End Sub
+
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
     ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
     <Fact>
