@@ -9,7 +9,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Security.Cryptography
 Namespace Charting
 Module AppHelpers
-    Public Declare Function ShowWindow Lib "user32" (ByVal hWnd As Integer, ByVal nCmdShow As Integer) As Integer
 
     Public Sub RestoreAndShow(ByRef frm As Form)
         frm.Show()
