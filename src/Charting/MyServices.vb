@@ -82,9 +82,9 @@ Friend Module MyServices
         Public Function GetColorChooserForm() As PASS_2010.ColorChooserFrm
             Return My.Forms.ColorChooserFrm
         End Function
-        ''' <summary>The scatter plot's data view, which it closes as it closes (as HistogramFrm does).</summary>
-        Public Function GetScatterPlotHelpForm() As PASS_2010.DataViewFrm
-            Return My.Forms.DataViewFrm
+        ''' <summary>The chart's display form, which the scatter plot closes as it closes (as HistogramFrm does); its closing clears SeriesCount.</summary>
+        Public Function GetScatterPlotHelpForm() As PASS_2010.MetaDisplayFrm
+            Return My.Forms.MetaDisplayFrm
         End Function
         Public Function GetLineFormatForm() As PASS_2010.LineFormatFrm
             Return My.Forms.LineFormatFrm

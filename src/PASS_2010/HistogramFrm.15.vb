@@ -89,7 +89,7 @@ Partial Public NotInheritable Class HistogramFrm
         Application.DoEvents()
 
         Dim SaveSeriesCount As Integer = AppGlobals.SeriesCount
-        My.Forms.DataViewFrm.Close()
+        My.Forms.MetaDisplayFrm.Close()
         ' The count is restored to its value from before the data view closed, so that value is
         ' the one written to the settings file below.
         AppGlobals.SeriesCount = SaveSeriesCount

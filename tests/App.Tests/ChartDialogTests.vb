@@ -618,6 +618,38 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
+    ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
+    ' display setting that the display's own closing clears.
+    <Theory>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "HandleClosing")>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "ExportAndClose")>
+    Public Sub ChartDisplayClosesWithItsEditor(ByVal editorType As Type, ByVal closingHandler As String)
+        Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "chart-display-" & Guid.NewGuid().ToString("N") & ".png")
+        AppGlobals.SourceName = IO.Path.ChangeExtension(picture, ".ini")
+        AppGlobals.TargetName = AppGlobals.SourceName
+        Using image As New Drawing.Bitmap(40, 30)
+            image.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim chart As Charting2.SpInParmsType
+        chart.MetaFileName = picture
+        AppGlobals.SeriesCount = 1
+        AxisTextDrawing.ShowMetaDisplay(chart)
+        Dim display As PASS_2010.MetaDisplayFrm = My.Forms.MetaDisplayFrm
+        Dim editor As Form = CType(Activator.CreateInstance(editorType), Form)
+        Try
+            Assert.True(display.Visible)
+            CallHidden(editor, closingHandler, editor, New FormClosingEventArgs(CloseReason.UserClosing, False))
+            Assert.False(display.Visible)
+            Assert.Equal(1, AppGlobals.SeriesCount)
+        Finally
+            display.Close()
+            editor.Dispose()
+            IO.File.Delete(picture)
+            IO.File.Delete(AppGlobals.SourceName)
+        End Try
+    End Sub
+
     ' Reads, sets or calls a form's private member, as its own code and event wiring do.
     Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, HiddenMember).GetValue(target)
