@@ -121,6 +121,31 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A panel's variable button opens VarSelFrm on the panel's sheet: it lists the sheet's columns by
+    ' name, marking those without data, and a column picked in the list becomes the selection text
+    ' that OK hands back to the panel's field.
+    <Fact>
+    Public Sub VariableDialogListsTheColumnsAndWritesThePick()
+        AppGlobals.SourceName = Path.Combine(Path.GetTempPath(), "variable-dialog-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.ProcessIndex = 1
+        AppGlobals.IsRunning = False
+        Try
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+                StatTransferBridge.SetColumnLabel(1, sheet, "Dose")
+                StatTransferBridge.SetColumnLabel(2, sheet, "Group")
+                StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+                Using dialog As New PASS_2010.VarSelFrm("", False, "Dose:", "", sheet)
+                    dialog.Show()
+                    Assert.Equal({"Dose", "Group*", "Variable 3*", "Variable 4*", "Variable 5*"}, dialog.ListBox_Vars.Items.Cast(Of String)())
+                    dialog.ListBox_Vars.SetSelected(1, True)
+                    Assert.Equal("Group", dialog.TextBox_SelVars.Text)
+                End Using
+            End Using
+        Finally
+            File.Delete(AppGlobals.SourceName)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
