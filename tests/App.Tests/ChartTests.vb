@@ -35,15 +35,6 @@ Public Class ChartTests
         Assert.Equal({0, 6}, rows)
     End Sub
 
-    ' A crossing typed as a number puts the axis line at that value of the other axis, kept
-    ' between the two axis lines; other text leaves it where the layout put it.
-    <Fact>
-    Public Sub AxisCrossingStaysBetweenTheAxisLines()
-        Assert.Equal(150, PlotLayoutHelpers.ComputeExactAxisPosition("5", 1, 0, 100, 400, 100, 10))
-        Assert.Equal(400, PlotLayoutHelpers.ComputeExactAxisPosition("99", 1, 0, 100, 400, 100, 10))
-        Assert.Equal(100, PlotLayoutHelpers.ComputeExactAxisPosition("", 1, 0, 100, 400, 100, 10))
-    End Sub
-
     ' A fill record is read back in SerializeFill's field order; a short one gives a solid white fill.
     <Fact>
     Public Sub FillRecordIsReadInItsFieldOrder()
@@ -99,15 +90,20 @@ Public Class ChartTests
         Assert.Equal(40, legend.Height)
     End Sub
 
-    ' An axis typed to cross at a value of the other axis is placed at that value.
+    ' An axis typed to cross at a value of the other axis is placed at that value, kept between
+    ' the two axis lines; other text leaves it on its own axis line.
     <Fact>
     Public Sub AnAxisCrossesAtItsValueOfTheOtherAxis()
         Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType
-        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.CrossesAxis = "15" : axis.ScaleOpposite = 1
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.ScaleOpposite = 1
         meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
         PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
-        PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
-        Assert.Equal(460, axis.Level1)
+        Dim crossings() As String = {"15", "99", ""}, levels() As Integer = {460, 43, 543}
+        For k As Integer = 0 To 2
+            axis.CrossesAxis = crossings(k)
+            PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
+            Assert.Equal(levels(k), axis.Level1)
+        Next
     End Sub
 
     ' A line format record is read in DescribeLineFormat's order: a pattern other than 0 carries

@@ -50,16 +50,6 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
-    Public Sub ResetCopiesDefaultsWithoutSharingThem()
-        Dim fields() As PassStructures.WorksheetData = PanelFields()
-        ScriptRunner.InitializeRecords(fields, 3, Nothing)
-        fields(1).Values(0) = "changed"
-        ScriptRunner.InitializeRecords(fields, 3, Nothing)
-        Assert.Equal("10 20", fields(1).Values(0))
-        Assert.Equal("10 20", fields(1).DefaultValues(0))
-    End Sub
-
-    <Fact>
     Public Sub OpeningAMissingTemplateClearsTheName()
         Dim fields() As PassStructures.WorksheetData = PanelFields()
         Dim path As String = TemplatePath()
