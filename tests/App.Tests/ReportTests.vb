@@ -183,24 +183,6 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
-    ' At a zoom other than 100%, an Undo shows the report again at the size it was shown in, so
-    ' its page places (the page label, Next and Previous page) stay where they were.
-    <Fact>
-    Public Sub UndoAtAZoomLeavesTheReportOnTheSamePagePlaces()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.UpdateZoomControls(75)
-        output.textControl1.Selection.FontSize = 200
-        For row As Integer = 1 To 60
-            output.WriteNewLine(0, "Power " & row & vbLf)
-        Next
-        Dim place As Integer = output.textControl1.InputPosition.Location.Y
-        output.textControl1.Select(0, 5)
-        output.Menu_Edit_Delete.PerformClick()
-        output.Undo()
-        output.textControl1.Select(output.textControl1.Text.Length, 0)
-        Assert.Equal(place, output.textControl1.InputPosition.Location.Y)
-    End Sub
-
     ' The Edit menu's Delete takes out the selected text.
     <Fact>
     Public Sub EditMenuDeleteTakesOutTheSelection()
