@@ -2,6 +2,35 @@ Imports System.Windows.Forms
 
 Public Class FormsTests
 
+    ' Closing the main window asks ExitWindowFrm what to do (PassFrm.OnFormClosing, while the program is not
+    ' shutting down): closed without an answer, the window stays as it was; Minimize minimises it. Either way
+    ' the close itself is cancelled. The dialog is answered by a timer that runs in its modal loop.
+    <Fact>
+    Public Sub ClosingTheMainWindowAsksWhetherToMinimise()
+        Charting.AppGlobals.IsActive = False
+        Charting.AppGlobals.WindowIndex = 0
+        Dim onClosing As Reflection.MethodInfo = GetType(PASS_2010.PassFrm).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly, Nothing, {GetType(Object), GetType(FormClosingEventArgs)}, Nothing)
+        Using main As New PASS_2010.PassFrm
+            main.IsInitialized = True
+            For Each answer As Integer In {-1, 0}
+                Dim chosen As Integer = answer
+                Dim closing As New FormClosingEventArgs(CloseReason.UserClosing, False)
+                Using answerer As New Timer With {.Interval = 300}
+                    AddHandler answerer.Tick, Sub()
+                                                  For Each dialog As PASS_2010.ExitWindowFrm In Application.OpenForms.OfType(Of PASS_2010.ExitWindowFrm)().ToList()
+                                                      answerer.Stop()
+                                                      If chosen < 0 Then dialog.Close() Else dialog.Controls.OfType(Of Button)().Single(Function(b) CInt(b.Tag) = chosen).PerformClick()
+                                                  Next
+                                              End Sub
+                    answerer.Start()
+                    onClosing.Invoke(main, {main, closing})
+                End Using
+                Assert.True(closing.Cancel)
+                Assert.Equal(If(answer = 0, FormWindowState.Minimized, FormWindowState.Normal), main.WindowState)
+            Next
+        End Using
+    End Sub
+
     ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
     ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
     ' window's item names.
