@@ -52,6 +52,32 @@ Public Class FormsTests
         Assert.Equal(2, opened.Count)
     End Sub
 
+    ' Help > Serial Number and Help > Citation in the main window open the registration and citation dialogs
+    ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by a timer that
+    ' runs in its modal loop. The registration dialog re-checks the licence of a first start as it loads.
+    <Fact>
+    Public Sub SerialNumberAndCitationItemsOpenTheirDialogs()
+        Charting.AppGlobals.PageLayoutSettings = New Charting.Codes.PageLayout2
+        ' The registration dialog writes the serial to the licence settings file as it closes.
+        Charting.AppGlobals.StatusText = IO.Path.Combine(IO.Path.GetTempPath(), "registration-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim opened As New List(Of Type)
+        Dim main As PASS_2010.PassFrm = Charting.MyServices.Forms.GetPassForm()
+        Using closer As New Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            closer.Stop()
+                                            opened.Add(dialog.GetType()) : dialog.Close()
+                                        Next
+                                    End Sub
+            For Each item As ToolStripMenuItem In {main.Menu_Help_SerialNumber, main.Menu_Help_Citation}
+                closer.Start()
+                Charting.MenuCommands.HelpMenuClicked(item, EventArgs.Empty)
+            Next
+        End Using
+        IO.File.Delete(Charting.AppGlobals.StatusText)
+        Assert.Equal({GetType(PASS_2010.RegistrationFrm), GetType(PASS_2010.CitationFrm)}, opened)
+    End Sub
+
     ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
     ' LabelFormatter.ApplyLabelTemplate) and the document ShowMessage names, each through
     ' ShellHelper.OpenPath, which names a missing document in a message under title 486. The

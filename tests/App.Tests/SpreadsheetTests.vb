@@ -121,6 +121,38 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A procedure's variable field opens VarSelFrm on its panel's sheet (ShowVarSelDialog): the dialog lists the
+    ' sheet's named columns, and the one picked comes back as the field's text on OK.
+    <Fact>
+    Public Sub VariableDialogListsTheColumnsAndHandsBackThePick()
+        ' The list opens in the order and the number of columns last chosen (unsorted, one column here), which the
+        ' start reads from the settings the dialog writes as it closes.
+        AppGlobals.IsRunning = False
+        AppGlobals.ProcessIndex = 1
+        AppGlobals.SourceName = Path.Combine(Path.GetTempPath(), "varsel-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim listed As String = "", selected As String = ""
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm, picker As New System.Windows.Forms.Timer With {.Interval = 300}
+            StatTransferBridge.SetColumnLabel(1, sheet, "Dose")
+            StatTransferBridge.SetColumnLabel(2, sheet, "Group")
+            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+            StatTransferBridge.WriteCellValue("a", 1, 2, sheet)
+            panel.Spreadsheet = sheet
+            AddHandler picker.Tick, Sub()
+                                        Dim dialog As PASS_2010.VarSelFrm = System.Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.VarSelFrm)().FirstOrDefault()
+                                        If dialog Is Nothing Then Exit Sub
+                                        picker.Stop()
+                                        listed = String.Join(";", dialog.ListBox_Vars.Items.Cast(Of Object)())
+                                        dialog.ListBox_Vars.SelectedIndex = 1
+                                        dialog.Btn_OK.PerformClick()
+                                    End Sub
+            picker.Start()
+            PASS_2010.VarSelFrm.ShowVarSelDialog(selected, False, "Data", "", panel)
+        End Using
+        File.Delete(AppGlobals.SourceName)
+        Assert.StartsWith("Dose;Group", listed)
+        Assert.Equal("Group", selected)
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
