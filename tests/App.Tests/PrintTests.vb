@@ -17,7 +17,7 @@ Public Class PrintTests
         AppGlobals.SourceName = Path.Combine(folder, "main.ini")
         AppGlobals.TargetName = Path.Combine(folder, "windows.ini")
         ' The start reads the screen's resolution from the panel window.
-        If AppGlobals.AnalysisData.DpiX = 0 Then AppGlobals.AnalysisData.DpiX = 96
+        AppGlobals.AnalysisData.DpiX = 96
         Dim picture As New PASS_2010.BigPicFrm
         Try
             Using bmp As New Bitmap(40, 30)
