@@ -1,29 +1,33 @@
 Imports System.Windows.Forms
 
-' The question the main window asks as it closes: PassFrm.OnFormClosing minimises on 0, exits on 1 and
-' keeps the window on 2, reading ExitWindowFrm.ExitWindowAnswer after the dialog.
 Public Class FormsTests
 
-    <Theory>
-    <InlineData(0, DialogResult.OK)>
-    <InlineData(1, DialogResult.OK)>
-    <InlineData(2, DialogResult.Cancel)>
-    Public Sub ExitWindowAnswerIsTheButtonChosen(answer As Integer, result As DialogResult)
-        Using dialog As New PASS_2010.ExitWindowFrm
-            dialog.Show()
-            Dim chosen = dialog.Controls.OfType(Of Button)().Single(Function(b) CInt(b.Tag) = answer)
-            chosen.PerformClick()
-            Assert.Equal(answer, dialog.ExitWindowAnswer)
-            Assert.Equal(result, dialog.DialogResult)
-        End Using
-    End Sub
-
+    ' Closing the main window asks ExitWindowFrm what to do (PassFrm.OnFormClosing, while the program is not
+    ' shutting down): closed without an answer, the window stays as it was; Minimize minimises it. Either way
+    ' the close itself is cancelled. The dialog is answered by a timer that runs in its modal loop.
     <Fact>
-    Public Sub ExitWindowClosedWithoutAnswerCancels()
-        Using dialog As New PASS_2010.ExitWindowFrm
-            dialog.Show()
-            dialog.Close()
-            Assert.Equal(2, dialog.ExitWindowAnswer)
+    Public Sub ClosingTheMainWindowAsksWhetherToMinimise()
+        Charting.AppGlobals.IsActive = False
+        Charting.AppGlobals.WindowIndex = 0
+        Dim onClosing As Reflection.MethodInfo = GetType(PASS_2010.PassFrm).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly, Nothing, {GetType(Object), GetType(FormClosingEventArgs)}, Nothing)
+        Using main As New PASS_2010.PassFrm
+            main.IsInitialized = True
+            For Each answer As Integer In {-1, 0}
+                Dim chosen As Integer = answer
+                Dim closing As New FormClosingEventArgs(CloseReason.UserClosing, False)
+                Using answerer As New Timer With {.Interval = 300}
+                    AddHandler answerer.Tick, Sub()
+                                                  For Each dialog As PASS_2010.ExitWindowFrm In Application.OpenForms.OfType(Of PASS_2010.ExitWindowFrm)().ToList()
+                                                      answerer.Stop()
+                                                      If chosen < 0 Then dialog.Close() Else dialog.Controls.OfType(Of Button)().Single(Function(b) CInt(b.Tag) = chosen).PerformClick()
+                                                  Next
+                                              End Sub
+                    answerer.Start()
+                    onClosing.Invoke(main, {main, closing})
+                End Using
+                Assert.True(closing.Cancel)
+                Assert.Equal(If(answer = 0, FormWindowState.Minimized, FormWindowState.Normal), main.WindowState)
+            Next
         End Using
     End Sub
 
@@ -46,6 +50,32 @@ Public Class FormsTests
             Next
         End Using
         Assert.Equal(2, opened.Count)
+    End Sub
+
+    ' Help > Serial Number and Help > Citation in the main window open the registration and citation dialogs
+    ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by a timer that
+    ' runs in its modal loop. The registration dialog re-checks the licence of a first start as it loads.
+    <Fact>
+    Public Sub SerialNumberAndCitationItemsOpenTheirDialogs()
+        Charting.AppGlobals.PageLayoutSettings = New Charting.Codes.PageLayout2
+        ' The registration dialog writes the serial to the licence settings file as it closes.
+        Charting.AppGlobals.StatusText = IO.Path.Combine(IO.Path.GetTempPath(), "registration-" & Guid.NewGuid().ToString("N") & ".ini")
+        Dim opened As New List(Of Type)
+        Dim main As PASS_2010.PassFrm = Charting.MyServices.Forms.GetPassForm()
+        Using closer As New Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            closer.Stop()
+                                            opened.Add(dialog.GetType()) : dialog.Close()
+                                        Next
+                                    End Sub
+            For Each item As ToolStripMenuItem In {main.Menu_Help_SerialNumber, main.Menu_Help_Citation}
+                closer.Start()
+                Charting.MenuCommands.HelpMenuClicked(item, EventArgs.Empty)
+            Next
+        End Using
+        IO.File.Delete(Charting.AppGlobals.StatusText)
+        Assert.Equal({GetType(PASS_2010.RegistrationFrm), GetType(PASS_2010.CitationFrm)}, opened)
     End Sub
 
     ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
