@@ -80,9 +80,9 @@ Public NotInheritable Class RegistrationFrm
 
         Dim ModuleCnt As Integer
 
-        ' Slots run from 1 to MaxRecords. Slots with ItemState 0 keep their title.
+        ' Slots run from 1 to MaxRecords. Slots with no open procedure window keep their title.
         For ModuleCnt = 1 To AppGlobals.MaxRecords
-            If AppGlobals.RegionRecords(ModuleCnt).ItemState <> 0 Then
+            If AppGlobals.RegionRecords(ModuleCnt).InUse <> 0 Then
                 AppGlobals.PanelForms(ModuleCnt).Text = Trim(AppGlobals.RegionRecords(ModuleCnt).ProcName & " " & AppGlobals.PageLayoutSettings.ConfigName)
             End If
         Next
