@@ -517,11 +517,12 @@ Partial Public NotInheritable Class PanelFrm
         Me.ResetButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.MainPanel.Controls.AddRange(New Control() {Me.BackButton, Me.OrangeButtonOne, Me.NextButton, Me.MeansTwoIndGroupSeqSimNIPanelSecond, Me.RunButton, Me.StopButton, Me.CalculatorButton, Me.HelpButton, Me.ResetButton})
 
-        ' The procedure's heading: its title and number, the guide-me buttons, and the help and
-        ' favourite buttons in PanelCurvedNCSix at the right.
+        ' The procedure's heading: its title and number, the option number of the field under the
+        ' mouse, the guide-me buttons, and the help and favourite buttons in PanelCurvedNCSix at the right.
         Me.SidePanel = New Global.Controls.PanelNC() With {.Name = "SidePanel", .Dock = DockStyle.Top, .Height = 48}
         Me.FourthLabel = New Global.Controls.LabelNC() With {.Name = "FourthLabel", .Location = New Point(6, 4), .AutoSize = True, .Font = New Font(Control.DefaultFont.FontFamily, 11, FontStyle.Bold)}
         Me.ThirdLabel = New Global.Controls.LabelNC() With {.Name = "ThirdLabel", .Location = New Point(6, 28), .AutoSize = True}
+        Me.Label_OptNum = New Global.Controls.LabelNC() With {.Name = "Label_OptNum", .Location = New Point(240, 28), .AutoSize = True}
         Me.CancelButton = NewToolbarButton("CancelButton", 480, Global.Charting.ImageResources.Panel_Collapse_Light)
         Me.CloseButton = NewToolbarButton("CloseButton", 520, Global.Charting.ImageResources.GuideMe)
         Me.ApplyButton = NewToolbarButton("ApplyButton", 560, Global.Charting.ImageResources.Panel_Expand_Light)
@@ -538,7 +539,7 @@ Partial Public NotInheritable Class PanelFrm
         Me.SecondOrangeButton = NewToolbarButton("SecondOrangeButton", 50, Global.Charting.ImageResources.Help_Small)
         Me.OrangeButton = NewToolbarButton("OrangeButton", 90, Global.Charting.ImageResources.HelpPDF_Small)
         Me.PanelCurvedNCSix.Controls.AddRange(New Control() {Me.OrangeButtonTwo, Me.SecondOrangeButton, Me.OrangeButton})
-        Me.SidePanel.Controls.AddRange(New Control() {Me.FourthLabel, Me.ThirdLabel, Me.CancelButton, Me.CloseButton, Me.ApplyButton, Me.Panel_Help})
+        Me.SidePanel.Controls.AddRange(New Control() {Me.FourthLabel, Me.ThirdLabel, Me.Label_OptNum, Me.CancelButton, Me.CloseButton, Me.ApplyButton, Me.Panel_Help})
 
         ' The tab column. PanelNCOne takes one curved panel per tab, laid out from the hidden
         ' template PanelCurvedNCTwo and its button ButtonNCTwo; PanelNCNine is the silver strip

@@ -266,6 +266,27 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' A field whose help tag carries an option number after the separator shows that number in the panel's option
+    ' label when the mouse enters it (the Load joins every tagged control to it through AttachTipHandlers, after
+    ' the stop at hidden texts, so the joining is called here).
+    <Fact>
+    Public Sub PointingAtAFieldShowsItsOptionNumber()
+        Dim names() As String = AppGlobals.NameList
+        Try
+            ReDim AppGlobals.NameList(1)
+            Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
+                Dim field As New Global.Controls.TextBoxNC With {.Tag = "1" & Left(StringTable5.GetResourceId(78962), 1) & "3"}
+                panel.PanelNCEleven.Controls.Add(field)
+                RichTextFormatter.AttachTipHandlers(panel)
+
+                GetType(Windows.Forms.Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(field, {EventArgs.Empty})
+                Assert.Equal(StringTable5.GetResourceId(314359) & "3", panel.Label_OptNum.Text)
+            End Using
+        Finally
+            AppGlobals.NameList = names
+        End Try
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
