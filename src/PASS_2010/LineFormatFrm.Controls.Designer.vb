@@ -436,6 +436,9 @@ Partial Class LineFormatFrm
         PlaceControl(Me.Btn_Sym100, "Btn_Sym100", Me.LinePanel8, 6, 664, 100, 26)
         PlaceControl(Me.StartSpinBox, "StartSpinBox", Me.BottomPanel, 6, 24, 80, 24)
         PlaceControl(Me.EndSpinBox, "EndSpinBox", Me.BottomPanel, 92, 24, 80, 24)
+        ' Line extensions run from -100 (shortened) to 100, as in the line-style dialog's boxes.
+        Me.StartSpinBox.Minimum = -100
+        Me.EndSpinBox.Minimum = -100
         Me.ClientSize = New System.Drawing.Size(760, 560)
         Me.Name = "LineFormatFrm"
         Me.ResumeLayout(False)

@@ -19,11 +19,13 @@ Public Class ChartDialogTests
 
     ' The line-format dialog as the scatter-plot editor opens it (PlotHelpers.EditLineFormat): a
     ' line extension changed in it comes back to the chart's line settings when OK is pressed,
-    ' and not when Cancel is pressed.
+    ' and not when Cancel is pressed. The line is shortened at its start (a negative extension, which
+    ' the line-style dialog's extension boxes allow down to -100).
     <Fact>
     Public Sub LineFormatDialogHandsTheChangeBackOnOkOnly()
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
+        plot.RegLine.LineAddEnds.AddToStart = -20
         Dim start As Double = plot.RegLine.LineAddEnds.AddToStart
 
         EditLineFormatPressing(plot, start + 1, False)
