@@ -3239,6 +3239,19 @@ Partial Class HistogramFrm
         PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 2938, 140, 28)
         PlaceControl(Me.panel50, "panel50", Me.TabPanel_13, 152, 2938, 170, 24)
         PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 2938, 140, 28)
+        ' Beyond 0..100: the plot area (500 by 500 by default) and the comment and legend shifts in
+        ' the text-layout dialog's pixel range, the comment angle in its -90..90, and the density
+        ' trace's and normal curve's points up to the density-trace dialog's 1000.
+        Me.SpinBox2Get.Maximum = 10000
+        Me.SpinBox16.Maximum = 10000
+        For Each box As NumericUpDown In {Me.SpinBox13, Me.SpinBoxSlot1, Me.SpinBox01, Me.SpinBoxNC86}
+            box.Minimum = -10000
+            box.Maximum = 10000
+        Next
+        Me.SpinBoxSlot2.Minimum = -90
+        Me.SpinBoxSlot2.Maximum = 90
+        Me.SpinBox3Get.Maximum = 1000
+        Me.SpinBox23.Maximum = 1000
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "HistogramFrm"
         Me.ResumeLayout(False)

@@ -668,6 +668,29 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up on settings at the edges of their ranges, as its Load does: the
+    ' default 500 by 500 plot area, a comment turned and shifted left and a legend shifted down (as
+    ' the text-layout dialog allows), and a density trace of 200 points (as its options dialog
+    ' allows) show as they are, not clipped to 0..100.
+    <Fact>
+    Public Sub HistogramEditorShowsSettingsBeyondAHundred()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-ranges-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.Labs.Comments(1).Rotation = -45
+            histogram.Labs.Comments(1).ShiftH = -30
+            histogram.Legend.ShiftV = -20
+            histogram.DTraceLine.NumCalcs = 200
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            Assert.Equal({500D, 500D, -45D, -30D, -20D, 200D}, {editor.SpinBox2Get.Value, editor.SpinBox16.Value, editor.SpinBoxSlot2.Value, editor.SpinBoxSlot1.Value, editor.SpinBox01.Value, editor.SpinBox3Get.Value})
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the horizontal
     ' and vertical legend label lists: a label's new-column box changes the label selected there,
     ' the one the other label controls edit and show.
