@@ -4132,6 +4132,16 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 6, 1998, 170, 24)
         PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 182, 1998, 170, 24)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPanel_10, 358, 1998, 170, 20)
+        ' Beyond 0..100: the plot area (500 by 500 by default), the comment and legend shifts in the
+        ' text-layout dialog's pixel range and the comment angle in its -90..90.
+        Me.MaximumSpinBox.Maximum = 10000
+        Me.TickSpinBox.Maximum = 10000
+        For Each box As NumericUpDown In {Me.SpinBoxNcSlot55, Me.SpinBoxNcSlot57, Me.MinimumSpinBox, Me.ScaleSpinBox}
+            box.Minimum = -10000
+            box.Maximum = 10000
+        Next
+        Me.SpinBoxNcSlot51.Minimum = -90
+        Me.SpinBoxNcSlot51.Maximum = 90
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "ScatterPlotFrm1"
         Me.ResumeLayout(False)

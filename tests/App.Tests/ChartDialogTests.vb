@@ -395,6 +395,28 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's plot-size, comment and legend-shift boxes (OnSpinValueChanged, as
+    ' SetSpinBoxValue binds them) take the default 500 by 500 plot area and shifts and angles in the
+    ' text-layout dialog's ranges, and hand them to the settings.
+    <Fact>
+    Public Sub ScatterEditorSizeAndShiftBoxesSetTheirSettings()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            For Each box As NumericUpDown In {editor.MaximumSpinBox, editor.TickSpinBox, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.ScaleSpinBox}
+                box.Value = If(box Is editor.MaximumSpinBox, 600, If(box Is editor.TickSpinBox, 500, -40))
+                CallHidden(editor, "OnSpinValueChanged", box, EventArgs.Empty)
+            Next
+            plot = GetHidden(editor, "_plot")
+            Assert.Equal({600, 500, -40, -40, -40}, {plot.PD.DataWidth, plot.PD.DataHeight, CInt(plot.Labs.Comments(0).Rotation), CInt(plot.Labs.Comments(0).ShiftV), plot.Legend.ShiftH})
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
     ' each put their box and panel back in their own fields: after the bottom data-tick box and
     ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
