@@ -4142,6 +4142,10 @@ Partial Class ScatterPlotFrm1
         Next
         Me.SpinBoxNcSlot51.Minimum = -90
         Me.SpinBoxNcSlot51.Maximum = 90
+        ' The legend's symbol sizes are percents, up to the symbol dialog's 5000.
+        For Each box As NumericUpDown In {Me.SpinBox12, Me.IntervalSpinBox, Me.SpinBox07, Me.SpinBox06}
+            box.Maximum = 5000
+        Next
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "ScatterPlotFrm1"
         Me.ResumeLayout(False)

@@ -395,9 +395,10 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The scatter-plot editor's plot-size, comment and legend-shift boxes (OnSpinValueChanged, as
-    ' SetSpinBoxValue binds them) take the default 500 by 500 plot area and shifts and angles in the
-    ' text-layout dialog's ranges, and hand them to the settings.
+    ' The scatter-plot editor's plot-size, comment, legend-shift and legend symbol-size boxes
+    ' (OnSpinValueChanged, as SetSpinBoxValue binds them) take the default 500 by 500 plot area,
+    ' shifts and angles in the text-layout dialog's ranges and symbol sizes above 100 percent as the
+    ' symbol dialog's size box does, and hand them to the settings.
     <Fact>
     Public Sub ScatterEditorSizeAndShiftBoxesSetTheirSettings()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -406,12 +407,14 @@ Public Class ChartDialogTests
             PlotHelpers.ApplyDefaults(plot)
             SetHidden(editor, "_plot", plot)
             MakeScatterEditorReady(editor)
-            For Each box As NumericUpDown In {editor.MaximumSpinBox, editor.TickSpinBox, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.ScaleSpinBox}
-                box.Value = If(box Is editor.MaximumSpinBox, 600, If(box Is editor.TickSpinBox, 500, -40))
-                CallHidden(editor, "OnSpinValueChanged", box, EventArgs.Empty)
+            Dim boxes As NumericUpDown() = {editor.MaximumSpinBox, editor.TickSpinBox, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.ScaleSpinBox, editor.SpinBox12}
+            Dim values As Integer() = {600, 500, -40, -40, -40, 150}
+            For i As Integer = 0 To boxes.Length - 1
+                boxes(i).Value = values(i)
+                CallHidden(editor, "OnSpinValueChanged", boxes(i), EventArgs.Empty)
             Next
             plot = GetHidden(editor, "_plot")
-            Assert.Equal({600, 500, -40, -40, -40}, {plot.PD.DataWidth, plot.PD.DataHeight, CInt(plot.Labs.Comments(0).Rotation), CInt(plot.Labs.Comments(0).ShiftV), plot.Legend.ShiftH})
+            Assert.Equal(values, {plot.PD.DataWidth, plot.PD.DataHeight, CInt(plot.Labs.Comments(0).Rotation), CInt(plot.Labs.Comments(0).ShiftV), plot.Legend.ShiftH, CInt(plot.Legend.GLab(0).SymbolSize)})
         Finally
             editor.Dispose()
         End Try
