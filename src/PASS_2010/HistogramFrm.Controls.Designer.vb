@@ -2672,6 +2672,8 @@ Partial Class HistogramFrm
         Me.TabButton_1.Dock = DockStyle.Top
         Me.TabButton_1.Height = 28
         Me.NcPanel1.Controls.Add(Me.TabButton_1)
+        ' Only the selected side button is a tab stop (the selection handler moves it), so Tab leaves the column and Up and Down move the selection.
+        For Each sideButton As Control In Me.NcPanel1.Controls : sideButton.TabStop = False : Next
         Me.Panel_Buttons.Name = "Panel_Buttons"
         Me.Panel_Buttons.Dock = DockStyle.Bottom
         Me.Panel_Buttons.Height = 36

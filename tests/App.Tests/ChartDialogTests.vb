@@ -773,6 +773,29 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A chart editor's side buttons take the keyboard in turn: only the selected one stands in the
+    ' tab order, as the selection handler hands the tab stop on, so Tab leaves the column and Up and
+    ' Down (which act only while the selected button has focus) move the selection; so at the start
+    ' (the init code's first selection) and after another button is chosen.
+    <Theory>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "WireUpButtons", "SelectButton", "NcPanel1")>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "WireButtonEvents", "OnButtonMouseDown", "NcPanel")>
+    Public Sub ChartEditorTabsOnlyToTheSelectedSideButton(ByVal editorType As Type, ByVal init As String, ByVal selectionHandler As String, ByVal column As String)
+        Dim editor As Form = CType(Activator.CreateInstance(editorType), Form)
+        Try
+            CallHidden(editor, init)
+            Dim sideButtons = CType(editorType.GetProperty(column, HiddenMember).GetValue(editor), Control).Controls.OfType(Of Controls.ButtonOrange)().ToList()
+            Dim tabStops As Func(Of String) = Function() String.Join(",", sideButtons.Where(Function(b) b.TabStop).Select(Function(b) b.Name))
+            Dim first As Controls.ButtonOrange = sideButtons.Single(Function(b) b.IsSelected)
+            Assert.Equal(first.Name, tabStops())
+            Dim other As Controls.ButtonOrange = sideButtons.First(Function(b) b IsNot first)
+            CallHidden(editor, selectionHandler, other, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Assert.Equal(other.Name, tabStops())
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
     ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
     ' display setting that the display's own closing clears.
