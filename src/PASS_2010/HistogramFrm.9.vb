@@ -226,8 +226,8 @@ Inherits System.Windows.Forms.Form
             Case GetComboTwo().Name
                 _histogram.AxisRight.Ref.DecimalsIn = GetComboTwo().SelectedIndex
 
-            Case ComboBox1.Name
-                _histogram.AxisBottom.Ref.DecimalsIn = ComboBox1.SelectedIndex
+            Case ComboBox1A.Name
+                _histogram.AxisBottom.Ref.DecimalsIn = ComboBox1A.SelectedIndex
 
             Case GetComboBox6().Name
                 _histogram.AxisTop.Ref.DecimalsIn = GetComboBox6().SelectedIndex

@@ -565,6 +565,28 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: a decimals choice in the bottom axis's
+    ' reference-line box (ComboBox1A, which SetUpHistogramControls joins to LegendComboChanged)
+    ' becomes that axis's reference decimals, as the other three axes' boxes set theirs.
+    <Fact>
+    Public Sub HistogramEditorBottomReferenceDecimalsReachItsAxis()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-decimals-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.AxisBottom.Ref.DecimalsIn = 0
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            editor.ComboBox1A.Items.AddRange({"1", "2", "3"})
+            editor.ComboBox1A.SelectedIndex = 2
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(2, histogram.AxisBottom.Ref.DecimalsIn)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does; the first-title button (its text dialog closed)
     ' and the legend-entry move button are pressed, then the order list's move-up button still
     ' moves the selected row of the order list up in the histogram's order.
