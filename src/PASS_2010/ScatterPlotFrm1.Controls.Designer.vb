@@ -4129,6 +4129,13 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.TitlePanel, "TitlePanel", Me.TabPanel_10, 6, 1968, 170, 24)
         PlaceControl(Me.SeriesPanel, "SeriesPanel", Me.TabPanel_10, 182, 1968, 170, 24)
         PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 358, 1968, 170, 24)
+        ' The symbol groups' buttons, 1 to 100 (NumSyms), 20 a panel: RefreshPlot files each split
+        ' button of these five panels under the number that ends its name.
+        Dim symbolPanels() As Controls.PanelNC = {Me.AxisPanel, Me.OptionsPanel, Me.TitlePanel, Me.MarkerPanel, Me.SeriesPanel}
+        For symbolNo As Integer = 1 To 100
+            symbolPanels((symbolNo - 1) \ 20).AutoScroll = True
+            PlaceControl(New Controls.SplitButton(), "SymbolButton" & symbolNo, symbolPanels((symbolNo - 1) \ 20), ((symbolNo - 1) Mod 20) * 34, 0, 32, 24)
+        Next
         PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 6, 1998, 170, 24)
         PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 182, 1998, 170, 24)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPanel_10, 358, 1998, 170, 20)

@@ -393,6 +393,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
+    ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
+    ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
+    ' becomes group 5's symbol and the button's picture.
+    <Fact>
+    Public Sub ScatterEditorSymbolButtonPresetReachesItsGroup()
+        PlotParameterReader.PopulateSymbolTables()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-test.ini")
+        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Try
+                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
+            Catch ex As Reflection.TargetInvocationException
+            End Try
+            MakeScatterEditorReady(editor)
+            Dim button As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())(5)
+            SelectCell(button, 6)
+            CallHidden(editor, "ApplyExtraSymbolImage", button, EventArgs.Empty)
+            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
+            Assert.Equal(AppGlobals.ReportSettings.PrimaryFormats(7).Fill.SolidColor.ToArgb, plot.Symbols.Group(5).Fill.SolidColor.ToArgb)
+            Assert.NotNull(button.Image)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
     ' each put their box and panel back in their own fields: after the bottom data-tick box and
     ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
