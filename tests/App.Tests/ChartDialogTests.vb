@@ -420,6 +420,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
+    ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
+    ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
+    ' becomes group 5's symbol and the button's picture.
+    <Fact>
+    Public Sub ScatterEditorSymbolButtonPresetReachesItsGroup()
+        PlotParameterReader.PopulateSymbolTables()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-test.ini")
+        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Try
+                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
+            Catch ex As Reflection.TargetInvocationException
+            End Try
+            MakeScatterEditorReady(editor)
+            Dim button As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())(5)
+            SelectCell(button, 6)
+            CallHidden(editor, "ApplyExtraSymbolImage", button, EventArgs.Empty)
+            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
+            Assert.Equal(AppGlobals.ReportSettings.PrimaryFormats(7).Fill.SolidColor.ToArgb, plot.Symbols.Group(5).Fill.SolidColor.ToArgb)
+            Assert.NotNull(button.Image)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
     ' each put their box and panel back in their own fields: after the bottom data-tick box and
     ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
@@ -587,6 +614,28 @@ Public Class ChartDialogTests
             CallHidden(editor, "ComboBoxSelectionChanged", bottomTitle, EventArgs.Empty)
             histogram = GetHidden(editor, "_histogram")
             Assert.Equal("Second bottom title", histogram.Labs.TitleBottom2.Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does: a decimals choice in the bottom axis's
+    ' reference-line box (ComboBox1A, which SetUpHistogramControls joins to LegendComboChanged)
+    ' becomes that axis's reference decimals, as the other three axes' boxes set theirs.
+    <Fact>
+    Public Sub HistogramEditorBottomReferenceDecimalsReachItsAxis()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-decimals-test.ini")
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.AxisBottom.Ref.DecimalsIn = 0
+            SetHidden(editor, "_histogram", histogram)
+            SetUpHistogramEditor(editor)
+            editor.ComboBox1A.Items.AddRange({"1", "2", "3"})
+            editor.ComboBox1A.SelectedIndex = 2
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(2, histogram.AxisBottom.Ref.DecimalsIn)
         Finally
             editor.Dispose()
         End Try
