@@ -582,6 +582,13 @@ Partial Class ShapeFrm
         PlaceControl(Me.ButtonNC253, "ButtonNC253", Me.ReadPanel, 422, 536, 26, 26)
         PlaceControl(Me.ButtonNC254, "ButtonNC254", Me.ReadPanel, 454, 536, 26, 26)
         PlaceControl(Me.ButtonNC255, "ButtonNC255", Me.ReadPanel, 6, 568, 26, 26)
+        ' The grid stands in rows of ten, as the Load's re-layout after scaling expects (button 10
+        ' under button 0), 16 pixels a button with neighbours overlapping by one, so all 256
+        ' fit the panel in the 521 by 624 window that Load sets.
+        For Each symbolButton As Control In Me.ReadPanel.Controls
+            Dim index As Integer = CInt(symbolButton.Name.Remove(0, 8))
+            symbolButton.SetBounds(6 + 15 * (index Mod 10), 24 + 15 * (index \ 10), 16, 16)
+        Next
         PlaceControl(Me.ScaleComboBox, "ScaleComboBox", Me.InputsPanel, 6, 24, 170, 24)
         PlaceControl(Me.UnitComboBox, "UnitComboBox", Me.InputsPanel, 182, 24, 170, 24)
         ' The character sets (0 to 10) and alphabets (0 to 5) that the symbol grid draws; their

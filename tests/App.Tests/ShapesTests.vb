@@ -80,6 +80,46 @@ Public Class ShapesTests
         Assert.Equal(CInt(picked), shape.Value)
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol, shows the
+    ' characters of the set (RenderSymbolGrid) inside its window, where each can be clicked.
+    <Fact>
+    Public Sub SymbolDialogShowsEveryCharacterInsideItsWindow()
+        PlotHelpers.InitializeSymbolTables()
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.FontName = "Arial"
+        Dim shown, outside As New List(Of String)
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     For Each symbol As Button In dialog.ReadPanel.Controls.OfType(Of Button)().Where(Function(b) b.Visible)
+                                         shown.Add(symbol.Name)
+                                         If Not InsideWindow(symbol) Then outside.Add(symbol.Name)
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        Dim savedPointer As Point = Cursor.Position
+        Cursor.Position = New Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
+        Try
+            PlotHelpers.EditShape(New Button, shape, "", 1)
+        Finally
+            Cursor.Position = savedPointer
+        End Try
+        Assert.NotEmpty(shown)
+        Assert.Empty(outside)
+    End Sub
+
+    ' Whether the whole control lies inside the client area of each of its containers up to the window.
+    Private Shared Function InsideWindow(ByVal ctl As Control) As Boolean
+        Dim area As Rectangle = ctl.Parent.RectangleToScreen(ctl.Bounds)
+        Dim container As Control = ctl.Parent
+        While container IsNot Nothing
+            If Not container.RectangleToScreen(container.ClientRectangle).Contains(area) Then Return False
+            container = container.Parent
+        End While
+        Return True
+    End Function
+
     ' The fill-colour dialog as PlotHelpers.EditFill opens it from a chart editor's fill button: a gradient
     ' fill made solid with its radio button comes back to the caller when OK is pressed, and stays as it
     ' was when Close is pressed.
