@@ -471,8 +471,9 @@ Partial Public NotInheritable Class PassFrm
         ' its place while the tool bar is hidden.
         Me.PrintButton = NewButton("PrintButton", 4, Nothing)
         Me.Button01 = New Global.Controls.ButtonNC()
-        PlaceButton(Me.Button01, "Button01", 88, Charting.ImageResources.ToggleToolbar3)
-        Me.Button01.Width = 40
+        ' Ten pixels clear of PrintButton, the gap OnFormResize keeps, or it hides the toggle.
+        PlaceButton(Me.Button01, "Button01", 94, Charting.ImageResources.ToggleToolbar3)
+        Me.Button01.Width = 36
         AddHandler Me.Button01.Click, AddressOf OnToggleToolbarClick
         AddHandler Me.Button01.MouseEnter, AddressOf OnToolbarToolOneClick
         AddHandler Me.Button01.MouseLeave, AddressOf OnToolbarMouseLeave

@@ -31,6 +31,23 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' The main window's tool bar keeps its show/hide toggle (Button01, OnToggleToolbarClick) as the window is
+    ' sized: OnFormResize hides only what stands within 10 pixels of PrintButton or SaveButton. (The window's
+    ' Load stops at hidden texts, so its tool bar is shown in a window of its size and the handler is called
+    ' by name.)
+    <Fact>
+    Public Sub ResizedMainWindowKeepsItsToolbarToggle()
+        Charting.AppGlobals.PageLayoutSettings = New Charting.Codes.PageLayout2
+        Using main As New PASS_2010.PassFrm, host As New Form With {.ClientSize = main.ClientSize}
+            host.Controls.Add(main.HeaderPanel)
+            host.Show()
+            GetType(PASS_2010.PassFrm).GetMethod("OnFormResize", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
+
+            Assert.True(main.Button01.Visible)
+            Assert.True(main.OkButton.Visible)
+        End Using
+    End Sub
+
     ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
     ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
     ' window's item names.
