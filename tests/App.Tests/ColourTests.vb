@@ -123,6 +123,40 @@ Public Class ColourTests
         End Try
     End Sub
 
+    ' The colour chooser's custom-colour page, as PlotHelpers.ChooseColor opens it on a screen that the
+    ' program scales (not 120 DPI): after its Load lines its boxes up beside their labels (OnFormLoad,
+    ' LayoutButtons), each channel, wheel and segments box is the control the user reaches at its middle.
+    <Fact>
+    Public Sub ChooserPageShowsEachBoxItLinesUp()
+        PlotParameterReader.InitializeFills()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
+        Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
+        Dim unreachable As New List(Of String)
+        Try
+            AppGlobals.AnalysisData.ScalingActive = True
+            AppGlobals.AnalysisData.ScaleFactorX = 0.824
+            AppGlobals.AnalysisData.ScaleFactorY = 0.824
+            WhenChooserShows(Sub(dialog)
+                                 Dim page As TabPage = dialog.TabPage2
+                                 dialog.TabControl1.SelectedTab = page
+                                 For Each box As Control In {dialog.RedSpinBox, dialog.GreenSpinBox, dialog.BlueSpinBox, dialog.SpinBox1, dialog.SpinBox3, dialog.SpinBox2, dialog.AlphaSpinBox}
+                                     page.ScrollControlIntoView(box)
+                                     Dim middle As Point = page.PointToClient(box.PointToScreen(New Point(box.Width \ 2, box.Height \ 2)))
+                                     If page.GetChildAtPoint(middle) IsNot box Then unreachable.Add(box.Name)
+                                 Next
+                                 dialog.CancelButton.PerformClick()
+                             End Sub)
+            PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = scaling
+            AppGlobals.AnalysisData.ScaleFactorX = scaleX
+            AppGlobals.AnalysisData.ScaleFactorY = scaleY
+        End Try
+        Assert.Empty(unreachable)
+    End Sub
+
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
