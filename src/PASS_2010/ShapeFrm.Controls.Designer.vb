@@ -317,7 +317,8 @@ Partial Class ShapeFrm
         Me.ReadPanel.Size = New System.Drawing.Size(490, 430)
         Me.SymbolsPanel.Controls.Add(Me.ReadPanel)
         Me.ReadSpinBox.Name = "ReadSpinBox"
-        Me.ReadSpinBox.Location = New System.Drawing.Point(300, 6)
+        ' The code page's row, above the rows RefreshPanels places (label at 5, box at 107).
+        Me.ReadSpinBox.Location = New System.Drawing.Point(107, 6)
         Me.ReadSpinBox.Maximum = 65535
         AddHandler Me.ReadSpinBox.ValueChanged, AddressOf OnNumericValueChanged
         Me.InputsPanel.Controls.Add(Me.ReadSpinBox)
@@ -604,7 +605,7 @@ Partial Class ShapeFrm
         PlaceControl(Me.NotesTextBox, "NotesTextBox", Me.InputsPanel, 6, 84, 170, 24)
         PlaceControl(Me.CaptionLabel, "CaptionLabel", Me.InputsPanel, 182, 84, 170, 20)
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.InputsPanel, 6, 114, 170, 20)
-        PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 182, 114, 170, 20)
+        PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 5, 9, 100, 20)
         PlaceControl(Me.Button20, "Button20", Me.InputsPanel, 358, 114, 100, 26)
         PlaceControl(Me.PictureBox01, "PictureBox01", Me.InputsPanel, 6, 146, 200, 150)
         PlaceControl(Me.PictureBox02, "PictureBox02", Me.InputsPanel, 212, 146, 200, 150)

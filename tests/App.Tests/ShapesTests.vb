@@ -80,18 +80,20 @@ Public Class ShapesTests
         Assert.Equal(CInt(picked), shape.Value)
     End Sub
 
-    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol, shows the
-    ' characters of the set (RenderSymbolGrid) inside its window, where each can be clicked.
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with
+    ' a code page (10), shows the characters of the set (RenderSymbolGrid) and the code page's box and
+    ' label (RefreshPanels) inside its window, where each can be reached.
     <Fact>
     Public Sub SymbolDialogShowsEveryCharacterInsideItsWindow()
         PlotHelpers.InitializeSymbolTables()
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
+        shape.CharacterSet = 10
         shape.FontName = "Arial"
         Dim shown, outside As New List(Of String)
         Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
         AddHandler dialog.Shown, Sub()
-                                     For Each symbol As Button In dialog.ReadPanel.Controls.OfType(Of Button)().Where(Function(b) b.Visible)
+                                     For Each symbol As Control In dialog.ReadPanel.Controls.Cast(Of Control)().Concat(New Control() {dialog.ReadSpinBox, dialog.Label01}).Where(Function(b) b.Visible)
                                          shown.Add(symbol.Name)
                                          If Not InsideWindow(symbol) Then outside.Add(symbol.Name)
                                      Next
@@ -105,7 +107,7 @@ Public Class ShapesTests
         Finally
             Cursor.Position = savedPointer
         End Try
-        Assert.NotEmpty(shown)
+        Assert.Contains("Label01", shown)
         Assert.Empty(outside)
     End Sub
 
