@@ -4068,7 +4068,7 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Panel19, "Panel19", Me.TabPanel_10, 182, 948, 170, 24)
         PlaceControl(Me.SecondarySplitter, "SecondarySplitter", Me.TabPanel_10, 6, 978, 200, 100)
         PlaceControl(Me.LegendPanel2, "LegendPanel2", Me.TabPanel_10, 212, 978, 170, 24)
-        PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPanel_10, 6, 1084, 170, 24)
+        PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPanel_10, 6, 2088, 350, 56)
         PlaceControl(Me.Panel133, "Panel133", Me.TabPanel_10, 182, 1084, 170, 24)
         PlaceControl(Me.Panel213, "Panel213", Me.TabPanel_10, 358, 1084, 170, 24)
         PlaceControl(Me.Panel124, "Panel124", Me.TabPanel_10, 6, 1114, 170, 24)
@@ -4127,16 +4127,16 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.RadioOption18, "RadioOption18", Me.TabPanel_10, 358, 1910, 170, 22)
         PlaceControl(Me.RadioOption19, "RadioOption19", Me.TabPanel_10, 6, 1938, 170, 22)
         PlaceControl(Me.RadioOption20, "RadioOption20", Me.TabPanel_10, 182, 1938, 170, 22)
-        PlaceControl(Me.AxisPanel, "AxisPanel", Me.TabPanel_10, 358, 1938, 170, 24)
-        PlaceControl(Me.TitlePanel, "TitlePanel", Me.TabPanel_10, 6, 1968, 170, 24)
-        PlaceControl(Me.SeriesPanel, "SeriesPanel", Me.TabPanel_10, 182, 1968, 170, 24)
-        PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 358, 1968, 170, 24)
-        ' The symbol groups' buttons, 1 to 100 (NumSyms), 20 a panel: RefreshPlot files each split
-        ' button of these five panels under the number that ends its name.
+        PlaceControl(Me.AxisPanel, "AxisPanel", Me.TabPanel_10, 6, 2030, 350, 56)
+        PlaceControl(Me.TitlePanel, "TitlePanel", Me.TabPanel_10, 6, 2146, 350, 56)
+        PlaceControl(Me.SeriesPanel, "SeriesPanel", Me.TabPanel_10, 6, 2262, 350, 56)
+        PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 6, 2204, 350, 56)
+        ' The symbol groups' buttons, 1 to 100 (NumSyms), 20 a panel in two rows of ten, the five panels
+        ' one under another below the page's other controls: RefreshPlot files each split button of these
+        ' five panels under the number that ends its name.
         Dim symbolPanels() As Controls.PanelNC = {Me.AxisPanel, Me.OptionsPanel, Me.TitlePanel, Me.MarkerPanel, Me.SeriesPanel}
         For symbolNo As Integer = 1 To 100
-            symbolPanels((symbolNo - 1) \ 20).AutoScroll = True
-            PlaceControl(New Controls.SplitButton(), "SymbolButton" & symbolNo, symbolPanels((symbolNo - 1) \ 20), ((symbolNo - 1) Mod 20) * 34, 0, 32, 24)
+            PlaceControl(New Controls.SplitButton(), "SymbolButton" & symbolNo, symbolPanels((symbolNo - 1) \ 20), ((symbolNo - 1) Mod 10) * 34, (((symbolNo - 1) Mod 20) \ 10) * 28, 32, 24)
         Next
         PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 6, 1998, 170, 24)
         PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 182, 1998, 170, 24)

@@ -447,6 +447,27 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The symbol groups' split buttons that the scatter-plot editor's Load (RefreshPlot) files in
+    ' SymbolButtons each stand whole inside their panel, where the user can press them.
+    <Fact>
+    Public Sub ScatterEditorSymbolButtonsStandInsideTheirPanels()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-test.ini")
+        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Try
+                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
+            Catch ex As Reflection.TargetInvocationException
+            End Try
+            Dim buttons() As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())
+            Dim outside = buttons.Skip(1).Where(Function(b) Not b.Parent.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name).ToList()
+            Assert.Equal(100, buttons.Skip(1).Count(Function(b) b IsNot Nothing))
+            Assert.Empty(outside)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's option boxes (this_CheckedChanged, as the init code binds them)
     ' each put their box and panel back in their own fields: after the bottom data-tick box and
     ' the right axis's minor-tick box were used, the right axis's major-tick box still sets its
