@@ -191,6 +191,11 @@ Partial Class SigmaFrm
         Me.tabPage7.Name = "tabPage7"
         Me.tabPage7.AutoScroll = True
         Me.tabControlNC1.TabPages.Add(Me.tabPage7)
+        ' Each page's name stands as its tab's caption until the program sets one; a tab without a
+        ' caption is drawn a few pixels high and can hardly be picked.
+        For Each page As TabPage In Me.tabControlNC1.TabPages
+            page.Text = page.Name
+        Next
         Me.TertiaryButton.Name = "TertiaryButton"
         Me.TertiaryButton.Text = "TertiaryButton"
         Me.TertiaryButton.Image = Global.Charting.ImageResources.Help_Small

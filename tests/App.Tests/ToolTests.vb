@@ -55,6 +55,17 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The SD estimator's pages are picked by their tabs, each at least a line of text high.
+    <Fact>
+    Public Sub SdEstimatorShowsATabForEachPage()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            For index As Integer = 0 To f.MainTabControl.TabCount - 1
+                Assert.True(f.MainTabControl.GetTabRect(index).Height >= f.MainTabControl.Font.Height, f.MainTabControl.TabPages(index).Name)
+            Next
+        End Using
+    End Sub
+
     ' Intraclass correlation from MSB 10, MSW 2 and groups of 5: the section's second option solves
     ' 4r + 3r^2 + 2r^3 + r^4 = 40/9 (r = 0.6367820132) where the first gives the ANOVA's 4/9; choosing
     ' it clears the first, as the two options share one group.
