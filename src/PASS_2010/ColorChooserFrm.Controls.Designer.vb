@@ -327,6 +327,11 @@ Partial Class ColorChooserFrm
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.AutoScroll = True
         Me.TabControl1.TabPages.Add(Me.TabPage3)
+        ' Each page's name stands as its tab's caption until the program sets one; a tab without a
+        ' caption is drawn a few pixels high and can hardly be picked.
+        For Each page As TabPage In Me.TabControl1.TabPages
+            page.Text = page.Name
+        Next
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Dock = DockStyle.Bottom
         Me.Panel3.Height = 36

@@ -123,11 +123,12 @@ Public Class ColourTests
         End Try
     End Sub
 
-    ' The colour chooser's custom-colour page, as PlotHelpers.ChooseColor opens it on a screen that the
-    ' program scales (not 120 DPI): after its Load lines its boxes up beside their labels (OnFormLoad,
-    ' LayoutButtons), each channel, wheel and segments box is the control the user reaches at its middle.
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it on a screen that the program scales (not
+    ' 120 DPI): its pages are picked by tabs at least a line of text high, and after its Load lines the
+    ' custom-colour page's boxes up beside their labels (OnFormLoad, LayoutButtons), each channel, wheel
+    ' and segments box is the control the user reaches at its middle.
     <Fact>
-    Public Sub ChooserPageShowsEachBoxItLinesUp()
+    Public Sub ChooserShowsItsTabsAndEachBoxItLinesUp()
         PlotParameterReader.InitializeFills()
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
@@ -145,6 +146,9 @@ Public Class ColourTests
                                      page.ScrollControlIntoView(box)
                                      Dim middle As Point = page.PointToClient(box.PointToScreen(New Point(box.Width \ 2, box.Height \ 2)))
                                      If page.GetChildAtPoint(middle) IsNot box Then unreachable.Add(box.Name)
+                                 Next
+                                 For index As Integer = 0 To dialog.TabControl1.TabCount - 1
+                                     If dialog.TabControl1.GetTabRect(index).Height < dialog.TabControl1.Font.Height Then unreachable.Add(dialog.TabControl1.TabPages(index).Name)
                                  Next
                                  dialog.CancelButton.PerformClick()
                              End Sub)
