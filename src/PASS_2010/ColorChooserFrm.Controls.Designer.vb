@@ -483,14 +483,15 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 6, 336, 200, 150)
         ' The boxes that the Load lines up 3 pixels right of a label stand in rows beside it: red, green
         ' and blue (hue, saturation, luminosity) beside TitleLabel, HexLabel and RgbLabel (OnFormLoad), the
-        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons).
-        PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPage2, 435, 180, 80, 24)
-        PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPage2, 435, 206, 80, 24)
-        PlaceControl(Me.SpinBox2, "SpinBox2", Me.TabPage2, 435, 232, 80, 24)
-        PlaceControl(Me.BlueSpinBox, "BlueSpinBox", Me.TabPage2, 179, 232, 80, 24)
-        PlaceControl(Me.RedSpinBox, "RedSpinBox", Me.TabPage2, 179, 180, 80, 24)
-        PlaceControl(Me.GreenSpinBox, "GreenSpinBox", Me.TabPage2, 179, 206, 80, 24)
-        PlaceControl(Me.RgbLabel, "RgbLabel", Me.TabPage2, 6, 232, 170, 20)
+        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons),
+        ' clear of the column (x 212 to 312, y 0 to 281) that ColorWheelButton travels with the luminosity.
+        PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPage2, 443, 180, 80, 24)
+        PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPage2, 443, 206, 80, 24)
+        PlaceControl(Me.SpinBox2, "SpinBox2", Me.TabPage2, 443, 232, 80, 24)
+        PlaceControl(Me.BlueSpinBox, "BlueSpinBox", Me.TabPage2, 129, 232, 80, 24)
+        PlaceControl(Me.RedSpinBox, "RedSpinBox", Me.TabPage2, 129, 180, 80, 24)
+        PlaceControl(Me.GreenSpinBox, "GreenSpinBox", Me.TabPage2, 129, 206, 80, 24)
+        PlaceControl(Me.RgbLabel, "RgbLabel", Me.TabPage2, 6, 232, 120, 20)
         PlaceControl(Me.SolidRadioButton, "SolidRadioButton", Me.TabPage2, 354, 492, 170, 22)
         PlaceControl(Me.TransparentRadioButton, "TransparentRadioButton", Me.TabPage2, 6, 522, 170, 22)
         PlaceControl(Me.HeaderLabel, "HeaderLabel", Me.TabPage2, 182, 522, 170, 20)
@@ -499,8 +500,8 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.PreviewLabel, "PreviewLabel", Me.TabPage2, 182, 550, 170, 20)
         PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.TabPage2, 6, 576, 200, 150)
         PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.TabPage2, 212, 576, 100, 26)
-        PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 6, 180, 170, 20)
-        PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 206, 170, 20)
+        PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 6, 180, 120, 20)
+        PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 206, 120, 20)
         PlaceControl(Me.HuePickerBox, "HuePickerBox", Me.TabPage2, 182, 732, 8, 3)
         PlaceControl(Me.SaturationPickerBox, "SaturationPickerBox", Me.TabPage2, 6, 888, 8, 3)
         ' The four cross-hair ticks around the picked point sit above the colour quad.
@@ -508,15 +509,15 @@ Partial Class ColorChooserFrm
         Me.SaturationPickerBox.BringToFront()
         PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPage2, 212, 888, 170, 24)
         PlaceControl(Me.PreviewBox, "PreviewBox", Me.TabPage2, 6, 1044, 200, 150)
-        PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 179, 258, 80, 24)
+        PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 129, 258, 80, 24)
         AddHandler Me.AlphaSpinBox.ValueChanged, AddressOf OnComponentValueChanged
-        PlaceControl(Me.ValueLabel, "ValueLabel", Me.TabPage2, 6, 258, 170, 20)
-        PlaceControl(Me.ResetButton, "ResetButton", Me.TabPage2, 262, 258, 100, 26)
+        PlaceControl(Me.ValueLabel, "ValueLabel", Me.TabPage2, 6, 258, 120, 20)
+        PlaceControl(Me.ResetButton, "ResetButton", Me.TabPage2, 320, 258, 100, 26)
         AddHandler Me.ResetButton.Click, AddressOf OnShowPaletteClick
         PlaceControl(Me.newColor, "newColor", Me.TabPage2, 112, 1200, 200, 150)
         PlaceControl(Me.okButton, "okButton", Me.TabPage2, 318, 1200, 100, 26)
         AddHandler Me.okButton.Click, AddressOf OnDefineColorClick
-        PlaceControl(Me.Label4, "Label4", Me.TabPage2, 262, 180, 170, 20)
+        PlaceControl(Me.Label4, "Label4", Me.TabPage2, 320, 180, 120, 20)
         PlaceControl(Me.Panel2, "Panel2", Me.TabPage2, 6, 1386, 540, 24)
         ' Channels run 0..255; the red/hue and wheel-hue boxes reach one step past each end, where the code wraps them.
         For Each box As NumericUpDown In {Me.RedSpinBox, Me.GreenSpinBox, Me.BlueSpinBox, Me.SpinBox3, Me.SpinBox2, Me.SpinBox1}
