@@ -3239,7 +3239,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.Panel42, "Panel42", Me.TabPanel_13, 182, 2904, 170, 24)
         PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 358, 2904, 140, 28)
         PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 2938, 140, 28)
-        PlaceControl(Me.panel50, "panel50", Me.TabPanel_13, 152, 2938, 170, 24)
         PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 2938, 140, 28)
         ' Beyond 0..100: the plot area (500 by 500 by default) and the comment and legend shifts in
         ' the text-layout dialog's pixel range, the comment angle in its -90..90, and the density

@@ -715,6 +715,39 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The chart the histogram editor draws (LoadPictureBox puts the chart file's picture in
+    ' PictureBox52) shows in the editor's chart pane, beside its option pages, where nothing covers it.
+    ' (The editor's Load leaves a drawing surface that Mono's finalizer fails on, so its split view is
+    ' shown in a window of its size.)
+    <Fact>
+    Public Sub HistogramEditorShowsItsChartBesideTheOptions()
+        Dim chartFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-chart-test.png")
+        Using picture As New Drawing.Bitmap(40, 30)
+            picture.Save(chartFile, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim seriesCount As Integer = AppGlobals.SeriesCount
+        Using editor As New PASS_2010.HistogramFrm, host As New Form With {.ClientSize = editor.ClientSize}
+            Try
+                AppGlobals.SeriesCount = 0
+                host.Controls.Add(editor.MainSplitter)
+                host.Show()
+                editor.ChartData.SPL.MetaFileName = chartFile
+                CallHidden(editor, "LoadPictureBox")
+                Dim chart As Control = editor.PictureBox52
+                Dim middle As Drawing.Point = chart.PointToScreen(New Drawing.Point(chart.Width \ 2, chart.Height \ 2))
+                Dim atMiddle As Control = host
+                Do
+                    Dim inner As Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
+                    If inner Is Nothing Then Exit Do
+                    atMiddle = inner
+                Loop
+                Assert.Same(chart, atMiddle)
+            Finally
+                AppGlobals.SeriesCount = seriesCount
+            End Try
+        End Using
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the line list:
     ' a start X typed for the line goes to that line, and when the controls are loaded again (as
     ' a reset or an opened settings file does) the frequency-polygon fill button shows the new fill.
