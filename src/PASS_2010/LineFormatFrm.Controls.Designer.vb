@@ -434,8 +434,8 @@ Partial Class LineFormatFrm
         PlaceControl(Me.Btn_Sym98, "Btn_Sym98", Me.LinePanel8, 324, 632, 100, 26)
         PlaceControl(Me.Btn_Sym99, "Btn_Sym99", Me.LinePanel8, 430, 632, 100, 26)
         PlaceControl(Me.Btn_Sym100, "Btn_Sym100", Me.LinePanel8, 6, 664, 100, 26)
-        PlaceControl(Me.StartSpinBox, "StartSpinBox", Me.BottomPanel, 6, 24, 80, 24)
-        PlaceControl(Me.EndSpinBox, "EndSpinBox", Me.BottomPanel, 92, 24, 80, 24)
+        PlaceControl(Me.StartSpinBox, "StartSpinBox", Me.BottomPanel, 6, 8, 80, 24)
+        PlaceControl(Me.EndSpinBox, "EndSpinBox", Me.BottomPanel, 92, 8, 80, 24)
         ' Line extensions run from -100 (shortened) to 100, as in the line-style dialog's boxes.
         Me.StartSpinBox.Minimum = -100
         Me.EndSpinBox.Minimum = -100

@@ -34,6 +34,28 @@ Public Class ChartDialogTests
         Assert.Equal(start + 1, plot.RegLine.LineAddEnds.AddToStart)
     End Sub
 
+    ' The line-format dialog opened on a line with extended ends (EditLineFormat; its Load shows the
+    ' bottom strip when LineAddEnds is active) shows its start and end extension boxes whole.
+    <Fact>
+    Public Sub LineFormatDialogShowsItsExtensionBoxesWhole()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.RegLine.LineAddEnds.Active = 1
+        Dim shown, cut As New List(Of String)
+        Dim dialog As PASS_2010.LineFormatFrm = MyServices.Forms.GetLineFormatForm()
+        AddHandler dialog.Shown, Sub()
+                                     For Each box As Control In {dialog.StartSpinBox, dialog.EndSpinBox}.Where(Function(b) b.Visible)
+                                         shown.Add(box.Name)
+                                         If Not dialog.BottomPanel.ClientRectangle.Contains(box.Bounds) Then cut.Add(box.Name)
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditLineFormat("", plot.RegLine.Line, plot.RegLine.LineAddEnds, plot.Symbols, 14)
+        Assert.Equal(2, shown.Count)
+        Assert.Empty(cut)
+    End Sub
+
     ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
     ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
     <Fact>
