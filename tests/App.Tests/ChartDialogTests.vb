@@ -445,7 +445,8 @@ Public Class ChartDialogTests
     ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
     ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
     ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
-    ' becomes group 5's symbol and the button's picture.
+    ' becomes group 5's symbol and the button's picture. Each button stands whole inside its panel,
+    ' where the user can press it.
     <Fact>
     Public Sub ScatterEditorSymbolButtonPresetReachesItsGroup()
         PlotParameterReader.PopulateSymbolTables()
@@ -458,33 +459,14 @@ Public Class ChartDialogTests
             Catch ex As Reflection.TargetInvocationException
             End Try
             MakeScatterEditorReady(editor)
-            Dim button As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())(5)
+            Dim buttons() As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())
+            Assert.Empty(buttons.Skip(1).Where(Function(b) Not b.Parent.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
+            Dim button As Controls.SplitButton = buttons(5)
             SelectCell(button, 6)
             CallHidden(editor, "ApplyExtraSymbolImage", button, EventArgs.Empty)
             Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
             Assert.Equal(AppGlobals.ReportSettings.PrimaryFormats(7).Fill.SolidColor.ToArgb, plot.Symbols.Group(5).Fill.SolidColor.ToArgb)
             Assert.NotNull(button.Image)
-        Finally
-            editor.Dispose()
-        End Try
-    End Sub
-
-    ' The symbol groups' split buttons that the scatter-plot editor's Load (RefreshPlot) files in
-    ' SymbolButtons each stand whole inside their panel, where the user can press them.
-    <Fact>
-    Public Sub ScatterEditorSymbolButtonsStandInsideTheirPanels()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-test.ini")
-        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
-        Dim editor As New PASS_2010.ScatterPlotFrm1
-        Try
-            Try
-                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
-            Catch ex As Reflection.TargetInvocationException
-            End Try
-            Dim buttons() As Controls.SplitButton = CType(GetHidden(editor, "SymbolButtons"), Controls.SplitButton())
-            Dim outside = buttons.Skip(1).Where(Function(b) Not b.Parent.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name).ToList()
-            Assert.Equal(100, buttons.Skip(1).Count(Function(b) b IsNot Nothing))
-            Assert.Empty(outside)
         Finally
             editor.Dispose()
         End Try

@@ -199,10 +199,11 @@ Public Class OptionsTests
         End Try
     End Sub
 
-    ' Elsewhere than the Favorites node, the same context item adds the button's procedure to the
-    ' favourites: it shows in the main window's Favorites list and in its Favorites node (30).
+    ' A procedure button's context item (PassFrm.UpdateRecentList) adds the button's procedure to the
+    ' favourites elsewhere than the Favorites node: it shows in the main window's Favorites list and in
+    ' its Favorites node (30). In that node, the same item takes it off the favourites.
     <Fact>
-    Public Sub ButtonItemOutsideTheFavoritesNodeAddsTheFavourite()
+    Public Sub ButtonItemAddsTheFavouriteAndTakesItOffInTheFavoritesNode()
         Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim favourites() As Integer = AppGlobals.IndexC, recent() As Integer = AppGlobals.IndexD
         Try
@@ -212,44 +213,22 @@ Public Class OptionsTests
             AppGlobals.RegionRecords(3).Name = "Proc3"
             If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-            main.FillListBoxfromNode(31)
-            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
             Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-            GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
-            GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
-            Assert.Equal({1, 3}, AppGlobals.IndexC)
-            Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
-            main.FillListBoxfromNode(30)
-            Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
-        Finally
-            AppGlobals.RegionRecords(3).Name = Nothing
-            AppGlobals.IndexC = favourites
-            AppGlobals.IndexD = recent
-            File.Delete(settingsFile)
-        End Try
-    End Sub
-
-    ' A procedure button's context item (PassFrm.UpdateRecentList) takes the procedure off the
-    ' favourites when the button stands in the Favorites node (30).
-    <Fact>
-    Public Sub ButtonItemInTheFavoritesNodeRemovesTheFavourite()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
-        Dim favourites() As Integer = AppGlobals.IndexC
-        Try
-            AppGlobals.SourceName = settingsFile
-            AppGlobals.IndexC = {1, 3}
-            AppGlobals.RegionRecords(3).Name = "Proc3"
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-            main.FillListBoxfromNode(30)
-            Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
-            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-            GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
-            GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
+            For Each node As Integer In {31, 30}
+                main.FillListBoxfromNode(node)
+                Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
+                GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
+                GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
+                If node = 31 Then
+                    Assert.Equal({1, 3}, AppGlobals.IndexC)
+                    Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
+                End If
+            Next
             Assert.Equal(0, AppGlobals.IndexC(0))
         Finally
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
+            AppGlobals.IndexD = recent
             File.Delete(settingsFile)
         End Try
     End Sub
