@@ -66,15 +66,7 @@ Public Class ShapesTests
                                    If dialog.Visible Then dialog.Close()
                                End Sub
         timer.Start()
-        ' The pointer stays off the symbol grid: a symbol's tool tip is a hidden text followed by the
-        ' symbol's number, which the tip formatter reads as a help-table id out of range.
-        Dim savedPointer As Point = Cursor.Position
-        Cursor.Position = New Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
-        Try
-            PlotHelpers.EditShape(New Button, shape, "", 1)
-        Finally
-            Cursor.Position = savedPointer
-        End Try
+        EditShapeWithThePointerOffTheGrid(shape)
         Assert.Equal(10, shape.CharacterSet)
         Assert.Equal(3, shape.CodePage)
         Assert.Equal(CInt(picked), shape.Value)
@@ -100,6 +92,15 @@ Public Class ShapesTests
                                      dialog.Btn_Cancel.PerformClick()
                                      dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
                                  End Sub
+        EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Contains("Label01", shown)
+        Assert.Empty(outside)
+    End Sub
+
+    ' Opens the symbol dialog as PlotHelpers.EditShape does, with the pointer off the symbol grid: a symbol's tool
+    ' tip is a hidden text followed by the symbol's number, which the tip formatter reads as a help-table id out of
+    ' range.
+    Private Shared Sub EditShapeWithThePointerOffTheGrid(ByRef shape As Charting2.ShapeStructure)
         Dim savedPointer As Point = Cursor.Position
         Cursor.Position = New Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
         Try
@@ -107,8 +108,6 @@ Public Class ShapesTests
         Finally
             Cursor.Position = savedPointer
         End Try
-        Assert.Contains("Label01", shown)
-        Assert.Empty(outside)
     End Sub
 
     ' Whether the whole control lies inside the client area of each of its containers up to the window.
