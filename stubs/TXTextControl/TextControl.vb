@@ -1013,6 +1013,8 @@ Namespace TXTextControl
             ' A document read from a file starts a new history of Undo.
             _undoHold += 1
             Try
+                ' A file that can't be read in the format asked for leaves the document as it was.
+                If streamType = StreamType.RichTextFormat Then ReadRtf(fileName)
                 ResetContents()
                 ReadFile(fileName, streamType, True)
             Finally
@@ -1038,13 +1040,20 @@ Namespace TXTextControl
         Private Sub ReadFile(ByVal fileName As String, ByVal streamType As StreamType, ByVal takePageFormat As Boolean)
             Select Case streamType
                 Case StreamType.RichTextFormat
-                    RtfReader.Read(Me, IO.File.ReadAllText(fileName, System.Text.Encoding.Default), takePageFormat)
+                    RtfReader.Read(Me, ReadRtf(fileName), takePageFormat)
                 Case StreamType.PlainText
                     InsertText(IO.File.ReadAllText(fileName), New TextFormat(InputFormat))
                 Case Else
                     Throw New NotSupportedException("This control does not read the " & streamType.ToString() & " format.")
             End Select
         End Sub
+
+        ''' <summary>The text of an RTF file; a file that doesn't start as RTF does is refused, as a rich-text box refuses it.</summary>
+        Private Shared Function ReadRtf(ByVal fileName As String) As String
+            Dim rtf As String = IO.File.ReadAllText(fileName, System.Text.Encoding.Default)
+            If Not rtf.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal) Then Throw New ArgumentException("The file is not in the RTF format: " & fileName)
+            Return rtf
+        End Function
 
         Friend Sub SetPageFormat(ByVal size As Size, ByVal margins As PageMargins)
             _pageSize = size
