@@ -193,6 +193,30 @@ Public Class ReportTests
         Assert.Equal("Power", output.textControl1.Text)
     End Sub
 
+    ' Clear in a numbered output window with unsaved changes asks whether to save them (PromptForSave):
+    ' answered Cancel (the question closed), the report stays as it was and still counts as unsaved.
+    <Fact>
+    Public Sub ClearAnsweredCancelKeepsTheReport()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        output._fileHandler.TextControl = output.textControl1
+        output.textControl1.Text = "Power"
+        output._fileHandler.DocumentDirty = True
+        Dim asked As Integer = 0
+        Using answerer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler answerer.Tick, Sub()
+                                          For Each question In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                              asked += 1
+                                              question.Close()
+                                          Next
+                                      End Sub
+            answerer.Start()
+            output.Clear()
+        End Using
+        Assert.Equal(1, asked)
+        Assert.Equal("Power", output.textControl1.Text)
+        Assert.True(output._fileHandler.DocumentDirty)
+    End Sub
+
     ' A report that reaches its page limit starts the next page with a page break before the page's
     ' header (WriteReport and the other callers of FlushPageBreak set the flags that it reads).
     <Fact>

@@ -59,6 +59,30 @@ Public Class TemplateTests
         Assert.Equal("10 20", fields(1).Values(0))
     End Sub
 
+    ' A file that is no template (plain text here) is refused with the program's message (328178), and the
+    ' fields keep their values.
+    <Fact>
+    Public Sub OpeningAFileThatIsNoTemplateShowsTheMessageAndKeepsTheFields()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim path As String = TemplatePath()
+        IO.File.WriteAllText(path, "just some words")
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        Dim shown As Integer = 0
+        Using closer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each message In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            shown += 1
+                                            message.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            ScriptRunner.LoadRecords(path, 3, 0, fields)
+        End Using
+        IO.File.Delete(path)
+        Assert.Equal(1, shown)
+        Assert.Equal("10 20", fields(1).Values(0))
+    End Sub
+
     ' Closing a panel saves its inputs in mode 1 to the project's file numbered with the procedure
     ' id, and the next open reads that file by the same name. (Under the stand-in the closing and
     ' opening names are hidden texts 135842 and 311027; the name LoadRecords maps is used for both.)
