@@ -2676,7 +2676,7 @@ Partial Class HistogramFrm
         For Each sideButton As Control In Me.NcPanel1.Controls : sideButton.TabStop = False : Next
         Me.Panel_Buttons.Name = "Panel_Buttons"
         Me.Panel_Buttons.Dock = DockStyle.Bottom
-        Me.Panel_Buttons.Height = 36
+        Me.Panel_Buttons.Size = New System.Drawing.Size(1000, 36)
         Me.Controls.Add(Me.Panel_Buttons)
         Me.Btn_OK.Name = "Btn_OK"
         Me.Btn_OK.Text = "Btn_OK"
@@ -2690,6 +2690,8 @@ Partial Class HistogramFrm
         Me.Btn_Cancel.Size = New System.Drawing.Size(100, 26)
         AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClick
         Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
+        ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
+        For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
         PlaceControl(Me.SelectionComboBox, "SelectionComboBox", Me.TabPanel_1, 6, 24, 170, 24)
         PlaceControl(Me.OptionCheckBox4, "OptionCheckBox4", Me.TabPanel_1, 182, 24, 170, 22)
         PlaceControl(Me.Panel32, "Panel32", Me.TabPanel_1, 358, 24, 170, 24)

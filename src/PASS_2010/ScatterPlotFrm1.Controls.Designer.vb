@@ -3510,7 +3510,7 @@ Partial Class ScatterPlotFrm1
         For Each sideButton As Control In Me.NcPanel.Controls : sideButton.TabStop = False : Next
         Me.Panel_Buttons.Name = "Panel_Buttons"
         Me.Panel_Buttons.Dock = DockStyle.Bottom
-        Me.Panel_Buttons.Height = 36
+        Me.Panel_Buttons.Size = New System.Drawing.Size(1000, 36)
         Me.Controls.Add(Me.Panel_Buttons)
         Me.Btn_OK.Name = "Btn_OK"
         Me.Btn_OK.Text = "Btn_OK"
@@ -3538,6 +3538,8 @@ Partial Class ScatterPlotFrm1
         Me.Btn_PDF.Size = New System.Drawing.Size(26, 26)
         AddHandler Me.Btn_PDF.Click, AddressOf ShowMessage
         Me.Panel_Buttons.Controls.Add(Me.Btn_PDF)
+        ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
+        For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)

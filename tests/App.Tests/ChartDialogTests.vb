@@ -903,6 +903,24 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A chart editor placed as its Load places it (PlaceFormOnScreen: 957 wide by default, no stored
+    ' size), and narrowed to the least width the code keeps (618), shows the buttons of its foot strip
+    ' (OK, Cancel; the scatter editor's help and PDF) whole in the strip.
+    <Theory>
+    <InlineData(GetType(PASS_2010.HistogramFrm), 770)>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), 790)>
+    Public Sub ChartEditorFootButtonsStayInsideTheWindow(ByVal editorType As Type, ByVal height As Integer)
+        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "editor-place-" & Guid.NewGuid().ToString("N") & ".ini")
+        Using editor As Form = CType(Activator.CreateInstance(editorType), Form)
+            Dim strip As Control = editor.Controls("Panel_Buttons")
+            Dim cut As Func(Of String) = Function() String.Join(",", strip.Controls.Cast(Of Control)().Where(Function(b) Not strip.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
+            ScreenLayoutHelper.PlaceFormOnScreen(editor, 957, height, 618, height, "")
+            Assert.Equal("", cut())
+            editor.Width = ScreenLayoutHelper.ScaleX(618)
+            Assert.Equal("", cut())
+        End Using
+    End Sub
+
     ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
     ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
     ' display setting that the display's own closing clears.
