@@ -635,6 +635,8 @@ Partial Public NotInheritable Class PassFrm
         Me.MainSplitContainer.Dock = DockStyle.Fill
         Me.MainSplitContainer.Size = New Size(1050, 692)
         Me.MainSplitContainer.SplitterDistance = 300
+        ' The procedure column keeps the width the Load gives it (ScaleX(300)) whatever size the window is placed or resized to.
+        Me.MainSplitContainer.FixedPanel = FixedPanel.Panel1
         Me.MainSplitContainer.Panel1.Controls.AddRange(New Control() {Me.Tree, Me.panelHelp, Me.PanelTwo, Me.PanelNC2, Me.Panel26})
         Me.MainSplitContainer.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ButtonOrange1, Me.ProcButtonMediumBase, Me.SelectedButton})
 

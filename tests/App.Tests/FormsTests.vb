@@ -48,6 +48,20 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' The main window's procedure column keeps the width its Load gives it (SplitterDistance ScaleX(300),
+    ' then PlaceFormOnScreen) when the window is placed at the least size the code keeps (710 by 520), so
+    ' the category buttons above the tree stand whole in it.
+    <Fact>
+    Public Sub MainWindowAtItsLeastSizeShowsTheCategoryButtonsWhole()
+        Charting.AppGlobals.AnalysisData.ScalingActive = False
+        Using main As New PASS_2010.PassFrm
+            main.MainSplitContainer.SplitterDistance = Charting.ScreenLayoutHelper.ScaleX(300)
+            main.Size = New Drawing.Size(Charting.ScreenLayoutHelper.ScaleX(710), Charting.ScreenLayoutHelper.ScaleY(520))
+            Dim row As Control = main.CatAll.Parent
+            Assert.Empty(row.Controls.Cast(Of Control)().Where(Function(b) Not row.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
+        End Using
+    End Sub
+
     ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
     ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
     ' window's item names.
