@@ -136,12 +136,14 @@ Partial Class SigmaFrm
         Me.splitContainer1.Name = "splitContainer1"
         Me.splitContainer1.Dock = DockStyle.Fill
         Me.splitContainer1.Size = New System.Drawing.Size(848, 677)
-        Me.splitContainer1.SplitterDistance = 150
+        ' The pages stand in the first panel, which the code keeps at its designer width and which takes the whole window when it is
+        ' narrower (OnResizeLayout, SetSplitPanelCollapsed; the tab control's least width 578); the side buttons stand in the second.
+        Me.splitContainer1.SplitterDistance = 599
         Me.Controls.Add(Me.splitContainer1)
         Me.FooterPanel.Name = "FooterPanel"
         Me.FooterPanel.Dock = DockStyle.Fill
         Me.FooterPanel.Padding = New Padding(10, 8, 10, 8)
-        Me.splitContainer1.Panel2.Controls.Add(Me.FooterPanel)
+        Me.splitContainer1.Panel1.Controls.Add(Me.FooterPanel)
         Me.tabControlNC1.Name = "tabControlNC1"
         Me.tabControlNC1.Dock = DockStyle.Fill
         Me.FooterPanel.Controls.Add(Me.tabControlNC1)
@@ -201,24 +203,24 @@ Partial Class SigmaFrm
         Me.TertiaryButton.Image = Global.Charting.ImageResources.Help_Small
         Me.TertiaryButton.Dock = DockStyle.Top
         Me.TertiaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.TertiaryButton)
+        Me.splitContainer1.Panel2.Controls.Add(Me.TertiaryButton)
         Me.SecondaryButton.Name = "SecondaryButton"
         Me.SecondaryButton.Text = "SecondaryButton"
         Me.SecondaryButton.Image = Global.Charting.ImageResources.HelpPDF_Small
         Me.SecondaryButton.Dock = DockStyle.Top
         Me.SecondaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.SecondaryButton)
+        Me.splitContainer1.Panel2.Controls.Add(Me.SecondaryButton)
         Me.PrimaryButton.Name = "PrimaryButton"
         Me.PrimaryButton.Text = "PrimaryButton"
         Me.PrimaryButton.Image = Global.Charting.ImageResources.Procs_Favorites_Add
         Me.PrimaryButton.Dock = DockStyle.Top
         Me.PrimaryButton.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.PrimaryButton)
+        Me.splitContainer1.Panel2.Controls.Add(Me.PrimaryButton)
         Me.btnClose.Name = "btnClose"
         Me.btnClose.Text = "btnClose"
         Me.btnClose.Dock = DockStyle.Bottom
         Me.btnClose.Height = 28
-        Me.splitContainer1.Panel1.Controls.Add(Me.btnClose)
+        Me.splitContainer1.Panel2.Controls.Add(Me.btnClose)
         AddHandler Me.btnClose.Click, AddressOf OnExitClick
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
         PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)

@@ -101,6 +101,26 @@ Public Class ToolTests
         End Try
     End Sub
 
+    ' The SD estimator placed as its Load places it (848 wide, no stored size) and narrowed to the least
+    ' width the code keeps (619) shows its pages whole: the code keeps the pages' panel at its designer
+    ' width (OnResizeLayout; the tab control at least 578 wide) and the side buttons' panel gives way.
+    <Fact>
+    Public Sub SdEstimatorShowsItsPagesWholeAtItsLeastWidth()
+        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
+        Try
+            Using f As New PASS_2010.SigmaFrm
+                f.Show()
+                f.Width = ScreenLayoutHelper.ScaleX(619)
+                Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
+                Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
+            End Using
+        Finally
+            IO.File.Delete(settingsFile)
+        End Try
+    End Sub
+
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
     ' residuals +-0.5, so the three SDs (divisor the count) are 2.5, 1.5 and 0.5.
     <Fact>
