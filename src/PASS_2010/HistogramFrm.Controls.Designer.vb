@@ -2701,7 +2701,8 @@ Partial Class HistogramFrm
         PlaceControl(Me.RadioButton3, "RadioButton3", Me.TabPanel_2, 358, 24, 170, 22)
         PlaceControl(Me.RadioButton2, "RadioButton2", Me.TabPanel_2, 6, 52, 170, 22)
         PlaceControl(Me.SpinBox62, "SpinBox62", Me.TabPanel_2, 182, 52, 80, 24)
-        PlaceControl(Me.SpinBox53, "SpinBox53", Me.TabPanel_2, 268, 52, 80, 24)
+        PlaceControl(Me.Label52Get, "Label52Get", Me.TabPanel_2, 6, 174, 170, 20)
+        PlaceControl(Me.SpinBox53, "SpinBox53", Me.TabPanel_2, 178, 174, 80, 24)
         PlaceControl(Me.SplitButton2, "SplitButton2", Me.TabPanel_2, 354, 52, 100, 26)
         PlaceControl(Me.TextBox32, "TextBox32", Me.TabPanel_2, 6, 84, 170, 24)
         PlaceControl(Me.TextBox15, "TextBox15", Me.TabPanel_2, 182, 84, 170, 24)
@@ -3150,7 +3151,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.SplitButton24, "SplitButton24", Me.TabPanel_13, 6, 1442, 100, 26)
         PlaceControl(Me.Panel56, "Panel56", Me.TabPanel_13, 112, 1442, 170, 24)
         PlaceControl(Me.Panel72Get, "Panel72Get", Me.TabPanel_13, 288, 1442, 170, 24)
-        PlaceControl(Me.Label52Get, "Label52Get", Me.TabPanel_13, 6, 1474, 170, 20)
         PlaceControl(Me.ListBox1, "ListBox1", Me.TabPanel_13, 182, 1474, 200, 90)
         PlaceControl(Me.ListBox12, "ListBox12", Me.TabPanel_13, 6, 1570, 200, 90)
         PlaceControl(Me.ListBoxSlot1, "ListBoxSlot1", Me.TabPanel_13, 212, 1570, 200, 90)
@@ -3241,6 +3241,9 @@ Partial Class HistogramFrm
         PlaceControl(Me.Panel42, "Panel42", Me.TabPanel_13, 182, 2904, 170, 24)
         PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 358, 2904, 140, 28)
         PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 2938, 140, 28)
+        ' The help and PDF buttons show their icons, which the Load scales on a scaled screen (ResizeImage).
+        Me.ButtonHelp.Image = Global.Charting.ImageResources.Help_Small
+        Me.ButtonPdf.Image = Global.Charting.ImageResources.HelpPDF_Small
         PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 2938, 140, 28)
         ' Beyond 0..100: the plot area (500 by 500 by default) and the comment and legend shifts in
         ' the text-layout dialog's pixel range, the comment angle in its -90..90, and the density

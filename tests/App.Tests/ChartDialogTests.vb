@@ -921,6 +921,34 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
+    ' The histogram editor's Load on a scaled screen (as the start scales at 96 DPI: 1.03 * 96 / 120)
+    ' scales its help and PDF buttons' icons and sets the largest-unique-values box just right of its
+    ' label (SpinBox53 beside Label52, which the bin-type options enable together), where no other
+    ' control of the page covers it. (The chart is not drawn: its drawing leaves a surface that Mono's
+    ' finalizer fails on.)
+    <Fact>
+    Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabel()
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-scaled-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.TargetName = AppGlobals.SourceName
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using editor As New PASS_2010.HistogramFrm
+                SetHidden(editor, "WorkerState", 1)
+                CallHidden(editor, "HandleFormLoad", editor, EventArgs.Empty)
+                Dim box As Control = editor.SpinBox53, label As Control = editor.Label52Get
+                Assert.Same(label.Parent, box.Parent)
+                Assert.Empty(box.Parent.Controls.Cast(Of Control)().Where(Function(c) c IsNot box AndAlso c.Visible AndAlso c.Bounds.IntersectsWith(box.Bounds)).Select(Function(c) c.Name))
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+            IO.File.Delete(AppGlobals.SourceName)
+        End Try
+    End Sub
+
     ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
     ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
     ' display setting that the display's own closing clears.
