@@ -334,7 +334,8 @@ Partial Class ColorChooserFrm
         Next
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Dock = DockStyle.Bottom
-        Me.Panel3.Height = 36
+        ' As wide as the window, so the Load's right-aligning of its buttons on a scaled screen counts from the window's width.
+        Me.Panel3.Size = New System.Drawing.Size(600, 36)
         Me.Controls.Add(Me.Panel3)
         Me.ConfirmButton.Name = "ConfirmButton"
         Me.ConfirmButton.Text = "ConfirmButton"

@@ -126,7 +126,8 @@ Public Class ColourTests
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on a screen that the program scales (not
     ' 120 DPI): its pages are picked by tabs at least a line of text high, and after its Load lines the
     ' custom-colour page's boxes up beside their labels (OnFormLoad, LayoutButtons), each channel, wheel
-    ' and segments box is the control the user reaches at its middle.
+    ' and segments box is the control the user reaches at its middle, and its Cancel button ends 5 pixels
+    ' from the right of the window-wide button strip (Panel3), where the Load aligns it.
     <Fact>
     Public Sub ChooserShowsItsTabsAndEachBoxItLinesUp()
         PlotParameterReader.InitializeFills()
@@ -135,6 +136,7 @@ Public Class ColourTests
         Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
         Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
         Dim unreachable As New List(Of String)
+        Dim cancelGap As Integer
         Try
             AppGlobals.AnalysisData.ScalingActive = True
             AppGlobals.AnalysisData.ScaleFactorX = 0.824
@@ -150,6 +152,7 @@ Public Class ColourTests
                                  For index As Integer = 0 To dialog.TabControl1.TabCount - 1
                                      If dialog.TabControl1.GetTabRect(index).Height < dialog.TabControl1.Font.Height Then unreachable.Add(dialog.TabControl1.TabPages(index).Name)
                                  Next
+                                 cancelGap = dialog.ClientSize.Width - dialog.CancelButton.Right
                                  dialog.CancelButton.PerformClick()
                              End Sub)
             PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
@@ -159,6 +162,7 @@ Public Class ColourTests
             AppGlobals.AnalysisData.ScaleFactorY = scaleY
         End Try
         Assert.Empty(unreachable)
+        Assert.Equal(5, cancelGap)
     End Sub
 
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
