@@ -33,10 +33,10 @@ Partial Public NotInheritable Class ProbCalcFrm
             Me.MaximumSize = New Size(Me.Width, Me.Height)
             ' Undocked first, because a docked panel's size is set by its parent and the explicit
             ' size would not hold.
-            PanelNC1.Dock = DockStyle.None
-            PanelNC1.Size = _backPanel.Size
+            PanelNC2.Dock = DockStyle.None
+            PanelNC2.Size = PanelNC1.Size
             ' Centres the footer, e.g. back 700 and footer 500 give a border width of 100.
-            SecondaryBorderPanel.Width = CInt((_backPanel.Width - FooterPanel.Width) / 2)
+            SecondaryBorderPanel.Width = CInt((PanelNC1.Width - FooterPanel.Width) / 2)
 
             Charting.ToolTipStyler.ConfigureToolTip(ToolTipNC1, Me)
 

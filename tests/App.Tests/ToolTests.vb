@@ -101,6 +101,32 @@ Public Class ToolTests
         End Try
     End Sub
 
+    ' The probability calculator placed as its Load places it (580 by 738, no stored size) shows its foot
+    ' strip's close button where the user can press it: the Load sizes its inner page (PanelNC2) to the
+    ' scrolling panel around it (PanelNC1), which keeps clear of the foot strip.
+    <Fact>
+    Public Sub ProbabilityCalculatorShowsItsCloseButton()
+        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "probcalc-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
+        AppGlobals.ProbIndex = 8
+        Try
+            Using f As New PASS_2010.ProbCalcFrm
+                f.Show()
+                Dim middle As Drawing.Point = f.ActionButton.PointToScreen(New Drawing.Point(f.ActionButton.Width \ 2, f.ActionButton.Height \ 2))
+                Dim atMiddle As Windows.Forms.Control = f
+                Do
+                    Dim inner As Windows.Forms.Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
+                    If inner Is Nothing Then Exit Do
+                    atMiddle = inner
+                Loop
+                Assert.Same(f.ActionButton, atMiddle)
+            End Using
+        Finally
+            IO.File.Delete(settingsFile)
+        End Try
+    End Sub
+
     ' The SD estimator placed as its Load places it (848 wide, no stored size) and narrowed to the least
     ' width the code keeps (619) shows its pages whole: the code keeps the pages' panel at its designer
     ' width (OnResizeLayout; the tab control at least 578 wide) and the side buttons' panel gives way.
