@@ -161,6 +161,37 @@ Public Class ColourTests
         Assert.Empty(unreachable)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: after a click on a basic colour, Down frames
+    ' the colour below it and Right the one beside it, as ProcessCmdKey numbers the 88 basic colours down
+    ' 11 columns of 8 (each column one hue, light to dark); after a click on a shade, Down frames the one
+    ' below it in the shades' two rows of ten.
+    <Fact>
+    Public Sub ChooserArrowKeysFrameTheNeighbouringSwatch()
+        PlotParameterReader.InitializeFills()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim moves As New List(Of String)
+        WhenChooserShows(Sub(dialog)
+                             Dim framed As Func(Of Control) = Function()
+                                                                  Dim index As Integer = CInt(GetType(PASS_2010.ColorChooserFrm).GetField("_selectedIndex", hidden).GetValue(dialog))
+                                                                  Return If(index > 88, dialog.PicBox(index - 88), dialog.BasicColorsPB(index))
+                                                              End Function
+                             For Each swatch As Control In {dialog.BasicColorsPB(1), dialog.PicBox(1)}
+                                 GetType(Control).GetMethod("OnClick", hidden).Invoke(swatch, {EventArgs.Empty})
+                                 For Each key As Keys In If(swatch Is dialog.PicBox(1), {Keys.Down}, {Keys.Down, Keys.Right})
+                                     Dim before As Point = framed().Location
+                                     GetType(PASS_2010.ColorChooserFrm).GetMethod("ProcessCmdKey", hidden).Invoke(dialog, {New Message, key})
+                                     Dim after As Point = framed().Location
+                                     moves.Add(key.ToString() & ": " & Math.Sign(after.X - before.X) & "," & Math.Sign(after.Y - before.Y))
+                                 Next
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub)
+        PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
+        Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
+    End Sub
+
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
