@@ -5,8 +5,8 @@ Partial Public NotInheritable Class ShapeFrm
     Inherits System.Windows.Forms.Form
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
-        ' Starts True, so Up and Down are always consumed, even when nothing moves, and never
-        ' reach the base handler.
+        ' Starts True, so Up and Down are consumed while the selected side button has focus, even
+        ' when nothing moves; any other focused control gets them through the base handler.
         Dim handled = True
 
         ' keyData carries modifier bits, so Shift+Up or Ctrl+Down fail these tests and go to the
@@ -27,6 +27,8 @@ Partial Public NotInheritable Class ShapeFrm
                             OnButtonMouseDown(Buttons(selectbutton + 1), New MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
                         End If
                 End Select
+            Else
+                handled = MyBase.ProcessCmdKey(msg, keyData)
             End If
         Else
             handled = MyBase.ProcessCmdKey(msg, keyData)

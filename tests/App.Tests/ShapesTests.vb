@@ -97,6 +97,35 @@ Public Class ShapesTests
         Assert.Empty(outside)
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it: Up and Down are left to the focused control,
+    ' such as the code page's box, and move the selection among the side buttons only while the selected one has
+    ' focus (ProcessCmdKey); the shape type reached that way comes back on OK.
+    <Fact>
+    Public Sub SymbolDialogArrowKeysReachTheFocusedBox()
+        PlotHelpers.InitializeSymbolTables()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.CharacterSet = 10
+        shape.FontName = "Arial"
+        Dim keptByTheBox, takenBySideButton As Boolean
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        Dim press = Function(key As Keys) CBool(GetType(PASS_2010.ShapeFrm).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(dialog, {New Message, key}))
+        AddHandler dialog.Shown, Sub()
+                                     dialog.ReadSpinBox.Focus()
+                                     keptByTheBox = Not press(Keys.Up)
+                                     dialog.ContentPanel.Controls.OfType(Of Controls.ButtonOrange)().Single(Function(b) b.IsSelected).Focus()
+                                     takenBySideButton = press(Keys.Down)
+                                     dialog.Btn_OK.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        EditShapeWithThePointerOffTheGrid(shape)
+        Assert.True(keptByTheBox)
+        Assert.True(takenBySideButton)
+        Assert.Equal(2, shape.ShapeType)
+    End Sub
+
     ' Opens the symbol dialog as PlotHelpers.EditShape does, with the pointer off the symbol grid: a symbol's tool
     ' tip is a hidden text followed by the symbol's number, which the tip formatter reads as a help-table id out of
     ' range.
