@@ -508,7 +508,7 @@ Partial Class ColorChooserFrm
         Me.HuePickerBox.BringToFront()
         Me.SaturationPickerBox.BringToFront()
         PlaceControl(Me.OptionsPanel, "OptionsPanel", Me.TabPage2, 212, 888, 170, 24)
-        PlaceControl(Me.PreviewBox, "PreviewBox", Me.TabPage2, 6, 1044, 200, 150)
+        PlaceControl(Me.PreviewBox, "PreviewBox", Me.TabPage2, 6, 1044, 150, 150)
         PlaceControl(Me.AlphaSpinBox, "AlphaSpinBox", Me.TabPage2, 129, 258, 80, 24)
         AddHandler Me.AlphaSpinBox.ValueChanged, AddressOf OnComponentValueChanged
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.TabPage2, 6, 258, 120, 20)

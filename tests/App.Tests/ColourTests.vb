@@ -161,6 +161,31 @@ Public Class ColourTests
         Assert.Empty(unreachable)
     End Sub
 
+    ' The colour chooser's wheel (PreviewBox, drawn and hit-tested about half its width on both axes): a press in
+    ' the box's lower corner, off the drawn wheel, picks no colour, so OK hands back the colour it opened with.
+    <Fact>
+    Public Sub PressOffTheColourWheelPicksNoColour()
+        PlotParameterReader.InitializeFills()
+        PlotParameterReader.ApplyDefaultStyles()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim savedSettings As String = AppGlobals.SourceName
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
+        Try
+            Dim chosen As Color = Color.FromArgb(0, 0, 200)
+            WhenChooserShows(Sub(dialog)
+                                 Dim wheel As PictureBox = dialog.PreviewBox
+                                 Dim press As New MouseEventArgs(MouseButtons.Left, 1, 10, wheel.Height - 10, 0)
+                                 GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(wheel, {press})
+                                 dialog.ConfirmButton.PerformClick()
+                             End Sub)
+            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            Assert.Equal(Color.FromArgb(0, 0, 200).ToArgb, chosen.ToArgb)
+        Finally
+            AppGlobals.SourceName = savedSettings
+        End Try
+    End Sub
+
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
