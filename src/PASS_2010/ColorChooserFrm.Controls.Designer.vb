@@ -480,7 +480,9 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.SecondaryPictureBox, "SecondaryPictureBox", Me.TabPage2, 212, 24, 200, 150)
         PlaceControl(Me.HuePictureBox, "HuePictureBox", Me.TabPage2, 6, 180, 3, 8)
         PlaceControl(Me.SamplePictureBox, "SamplePictureBox", Me.TabPage2, 212, 180, 3, 8)
-        PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 6, 336, 200, 150)
+        ' The hue and saturation quad and the luminosity bar span the 0 to 255 that a press maps to (UpdateFromQuadCursor,
+        ' UpdateFromSpectrumCursor, PaintColorLines), on rows of their own.
+        PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 316, 576, 256, 256)
         ' The boxes that the Load lines up 3 pixels right of a label stand in rows beside it: red, green
         ' and blue (hue, saturation, luminosity) beside TitleLabel, HexLabel and RgbLabel (OnFormLoad), the
         ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons),
@@ -498,7 +500,7 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.ValueLabel2, "ValueLabel2", Me.TabPage2, 358, 522, 170, 20)
         PlaceControl(Me.NameLabel, "NameLabel", Me.TabPage2, 6, 550, 170, 20)
         PlaceControl(Me.PreviewLabel, "PreviewLabel", Me.TabPage2, 182, 550, 170, 20)
-        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.TabPage2, 6, 576, 200, 150)
+        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.TabPage2, 6, 576, 200, 258)
         PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.TabPage2, 212, 576, 100, 26)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 6, 180, 120, 20)
         PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 206, 120, 20)

@@ -186,6 +186,34 @@ Public Class ColourTests
         End Try
     End Sub
 
+    ' The colour chooser's hue and saturation quad and its luminosity bar map a press's offset in them to 0..255
+    ' (UpdateFromQuadCursor, UpdateFromSpectrumCursor): the quad's far corner (hue 255, saturation 0) and the
+    ' bar's foot (luminosity 0) are on them, where the user can press.
+    <Fact>
+    Public Sub ChooserQuadAndBarTakeEveryValueTheyMap()
+        PlotParameterReader.InitializeFills()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
+        Dim missed As New List(Of String)
+        Try
+            AppGlobals.AnalysisData.ScalingActive = False
+            WhenChooserShows(Sub(dialog)
+                                 Dim page As TabPage = dialog.TabPage2
+                                 dialog.TabControl1.SelectedTab = page
+                                 For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 257))}
+                                     Dim at As Point = page.PointToClient(target.Key.PointToScreen(target.Value))
+                                     If page.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
+                                 Next
+                                 dialog.CancelButton.PerformClick()
+                             End Sub)
+            PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = scaling
+        End Try
+        Assert.Empty(missed)
+    End Sub
+
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
