@@ -372,6 +372,8 @@ Namespace TXTextControl
                     tc.HeadersAndFooters.GetItem(HeaderFooterType.Header).Content = headerText.ToString()
                 End If
             End If
+            ' Changed is raised again once the targets are in, as the output window's handler reads them to build its tree.
+            tc.MarkChanged()
         End Sub
 
         ''' <summary>Plain RTF of text, runs and paragraph alignments, as the box's own reader takes it, its sizes shown at a scale (the zoom) in whole points, since the box's reader drops a half point.</summary>

@@ -308,7 +308,7 @@ Namespace TXTextControl
             MarkChanged()
         End Sub
 
-        Private Sub MarkChanged()
+        Friend Sub MarkChanged()
             _dirty = True
             Editor.Invalidate()
             RaiseEvent Changed(Me, EventArgs.Empty)

@@ -47,9 +47,14 @@ Public Class ReportTests
         output._fileHandler.DocumentFileName = saved
         Assert.Equal(Windows.Forms.DialogResult.OK, output._fileHandler.FileSave())
         Assert.Contains("\picscalex50", IO.File.ReadAllText(saved))
+        ' Emptied, the window's tree empties too; the opened report's sections come back in it.
+        Dim section As String = output.NavigationTree.Nodes(0).Name
+        output.ProcNotRunning = True
         output.textControl1.Text = ""
+        Assert.Equal(0, output.NavigationTree.Nodes.Count)
         Assert.True(output._fileHandler.FileOpen())
         Assert.Equal(written, output.textControl1.Text)
+        Assert.NotEmpty(output.NavigationTree.Nodes.Find(section, True))
     End Sub
 
     ' Send to Gallery (the output window's File menu) copies the output's report into the Gallery
