@@ -121,6 +121,7 @@ Namespace TXTextControl
                                         lineHeight = Math.Max(lineHeight, h)
                                     ElseIf piece = ChrW(12) Then
                                         breakPage = True
+                                        flush()
                                     Else
                                         place(New PlacedItem With {.Text = piece, .Format = r.Format, .Width = If(measure Is Nothing, g.MeasureString(piece, f, PointF.Empty, fmt).Width, measure(piece, r.Format)), .Height = h})
                                     End If
