@@ -21,6 +21,8 @@ Namespace FarPoint.Win.Spread.UndoRedo
         Public Overrides Function PerformUndoAction(ByVal sender As Object) As Boolean
             Dim view As SpreadView = TryCast(sender, SpreadView)
             If view Is Nothing OrElse view.GetSheetView() Is Nothing Then Return False
+            ' Redone, the same cells are emptied again.
+            If _saved IsNot Nothing Then _sheet.ClearRange(_range.Row, _range.Column, _range.RowCount, _range.ColumnCount, True) : Return True
             _sheet = view.GetSheetView()
             _range = _sheet.CopyRange()
             If Not SaveUndoState() Then Return False
@@ -47,10 +49,13 @@ Namespace FarPoint.Win.Spread.UndoRedo
         Private _sheet As SheetView
         Private _range As CellRange
         Private _saved As CellInfoRange
+        Private _pasted As CellInfoRange
 
         Public Overrides Function PerformUndoAction(ByVal sender As Object) As Boolean
             Dim view As SpreadView = TryCast(sender, SpreadView)
             If view Is Nothing OrElse view.GetSheetView() Is Nothing Then Return False
+            ' Redone, the values pasted before go back into the same cells.
+            If _pasted IsNot Nothing Then _pasted.PasteInto(_sheet, _range.Row, _range.Column) : Return True
             _sheet = view.GetSheetView()
             Dim values As Object(,) = SheetView.ParseText(Clipboard.GetText())
             If values Is Nothing Then Return False
@@ -68,12 +73,14 @@ Namespace FarPoint.Win.Spread.UndoRedo
                         _sheet.SetValue(target.Row + r, target.Column + c, values(r Mod values.GetLength(0), c Mod values.GetLength(1)))
                     Next
                 Next
-                Return True
+            Else
+                If Not SaveUndoState() Then Return False
+                Dim data As New DataObject
+                data.SetData(DataFormats.UnicodeText, Clipboard.GetText())
+                If _sheet.ClipboardPaste(ClipboardPasteOptions.All, data) Is Nothing Then Return False
             End If
-            If Not SaveUndoState() Then Return False
-            Dim data As New DataObject
-            data.SetData(DataFormats.UnicodeText, Clipboard.GetText())
-            Return _sheet.ClipboardPaste(ClipboardPasteOptions.All, data) IsNot Nothing
+            _pasted = CellInfoRange.FromCellRange(_sheet, _range, Nothing, Nothing)
+            Return True
         End Function
 
         Protected Overrides Function SaveUndoState() As Boolean
