@@ -320,9 +320,13 @@ Namespace FarPoint.Win.Spread
             e.Handled = True
         End Sub
 
-        ''' <summary>A shift click extends the selection from the active cell, which stays the active one.</summary>
+        ''' <summary>
+        ''' A shift click extends the selection from the active cell, which stays the active one. A right click
+        ''' leaves the active cell and the selection to the menu that acts on them (Mono's grid selects the cell).
+        ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             EndCellEdit(True)
+            If e.Button = MouseButtons.Right Then Return
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
