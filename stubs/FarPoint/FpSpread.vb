@@ -36,6 +36,8 @@ Namespace FarPoint.Win.Spread
         Private _editColumn As Integer
         Private _rowReach As Integer
         Private _columnReach As Integer
+        ''' <summary>The cell a drag from a cell last reached; Nothing when the button was not pressed on a cell.</summary>
+        Private _dragTo As Point?
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
@@ -327,6 +329,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             EndCellEdit(True)
             If e.Button = MouseButtons.Right Then Return
+            _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
@@ -335,6 +338,16 @@ Namespace FarPoint.Win.Spread
             For Each cell In selected
                 cell.Selected = True
             Next
+        End Sub
+
+        ''' <summary>A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects nothing).</summary>
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode Then Return
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If Not _dragTo.HasValue OrElse hit.Type <> DataGridViewHitTestType.Cell OrElse _dragTo.Value = New Point(hit.ColumnIndex, hit.RowIndex) Then Return
+            _dragTo = New Point(hit.ColumnIndex, hit.RowIndex)
+            _sheet.Models.Selection.ExtendSelection(hit.RowIndex, hit.ColumnIndex)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
