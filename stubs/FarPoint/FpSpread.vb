@@ -178,7 +178,7 @@ Namespace FarPoint.Win.Spread
             If Not _syncing AndAlso _sheet IsNot Nothing Then _sheet.Columns(e.Column.Index).Width = e.Column.Width
         End Sub
 
-        ''' <summary>A click on a column (or row) header selects the whole column (or row).</summary>
+        ''' <summary>A click on a column header selects the whole column, one on a row header the whole row.</summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
@@ -186,11 +186,13 @@ Namespace FarPoint.Win.Spread
             _sheet.Models.Selection.SetSelection(0, e.ColumnIndex, _sheet.RowCount, 1)
         End Sub
 
-        Protected Overrides Sub OnRowHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
-            MyBase.OnRowHeaderMouseClick(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 Then Return
-            _sheet.SetActiveCell(e.RowIndex, 0)
-            _sheet.Models.Selection.SetSelection(e.RowIndex, 0, 1, _sheet.ColumnCount)
+        ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
+        Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseClick(e)
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 Then Return
+            _sheet.SetActiveCell(hit.RowIndex, 0)
+            _sheet.Models.Selection.SetSelection(hit.RowIndex, 0, 1, _sheet.ColumnCount)
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
