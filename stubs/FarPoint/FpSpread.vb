@@ -374,8 +374,8 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab and the up and down arrows set
-        ''' the value and move, Escape drops it.
+        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab (forward or with Shift back) and
+        ''' the up and down arrows set the value and move, Escape drops it.
         ''' </summary>
         Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
             If Not EditMode Then
@@ -395,6 +395,9 @@ Namespace FarPoint.Win.Spread
                 Case Keys.Tab
                     EndCellEdit(True)
                     MoveActiveCell(0, 1)
+                Case Keys.Shift Or Keys.Tab
+                    EndCellEdit(True)
+                    MoveActiveCell(0, -1)
                 Case Else
                     Return False
             End Select
