@@ -36,6 +36,8 @@ Namespace FarPoint.Win.Spread
         Private _editColumn As Integer
         Private _rowReach As Integer
         Private _columnReach As Integer
+        ''' <summary>The cell a drag from a cell last reached; Nothing when the button was not pressed on a cell.</summary>
+        Private _dragTo As Point?
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
@@ -176,7 +178,7 @@ Namespace FarPoint.Win.Spread
             If Not _syncing AndAlso _sheet IsNot Nothing Then _sheet.Columns(e.Column.Index).Width = e.Column.Width
         End Sub
 
-        ''' <summary>A click on a column (or row) header selects the whole column (or row).</summary>
+        ''' <summary>A click on a column header selects the whole column, one on a row header the whole row.</summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
@@ -184,11 +186,13 @@ Namespace FarPoint.Win.Spread
             _sheet.Models.Selection.SetSelection(0, e.ColumnIndex, _sheet.RowCount, 1)
         End Sub
 
-        Protected Overrides Sub OnRowHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
-            MyBase.OnRowHeaderMouseClick(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 Then Return
-            _sheet.SetActiveCell(e.RowIndex, 0)
-            _sheet.Models.Selection.SetSelection(e.RowIndex, 0, 1, _sheet.ColumnCount)
+        ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
+        Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseClick(e)
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 Then Return
+            _sheet.SetActiveCell(hit.RowIndex, 0)
+            _sheet.Models.Selection.SetSelection(hit.RowIndex, 0, 1, _sheet.ColumnCount)
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
@@ -320,9 +324,14 @@ Namespace FarPoint.Win.Spread
             e.Handled = True
         End Sub
 
-        ''' <summary>A shift click extends the selection from the active cell, which stays the active one.</summary>
+        ''' <summary>
+        ''' A shift click extends the selection from the active cell, which stays the active one. A right click
+        ''' leaves the active cell and the selection to the menu that acts on them (Mono's grid selects the cell).
+        ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             EndCellEdit(True)
+            If e.Button = MouseButtons.Right Then Return
+            _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
@@ -331,6 +340,16 @@ Namespace FarPoint.Win.Spread
             For Each cell In selected
                 cell.Selected = True
             Next
+        End Sub
+
+        ''' <summary>A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects nothing).</summary>
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode Then Return
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If Not _dragTo.HasValue OrElse hit.Type <> DataGridViewHitTestType.Cell OrElse _dragTo.Value = New Point(hit.ColumnIndex, hit.RowIndex) Then Return
+            _dragTo = New Point(hit.ColumnIndex, hit.RowIndex)
+            _sheet.Models.Selection.ExtendSelection(hit.RowIndex, hit.ColumnIndex)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
@@ -355,8 +374,8 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab and the up and down arrows set
-        ''' the value and move, Escape drops it.
+        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab (forward or with Shift back) and
+        ''' the up and down arrows set the value and move, Escape drops it.
         ''' </summary>
         Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
             If Not EditMode Then
@@ -376,6 +395,9 @@ Namespace FarPoint.Win.Spread
                 Case Keys.Tab
                     EndCellEdit(True)
                     MoveActiveCell(0, 1)
+                Case Keys.Shift Or Keys.Tab
+                    EndCellEdit(True)
+                    MoveActiveCell(0, -1)
                 Case Else
                     Return False
             End Select
