@@ -196,19 +196,31 @@ Public Class ColourTests
         Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
     End Sub
 
-    ' The colour chooser's wheel (PreviewBox, drawn and hit-tested about half its width on both axes): a press in
-    ' the box's lower corner, off the drawn wheel, picks no colour, so OK hands back the colour it opened with.
+    ' The colour chooser's wheel page, as its press code maps it: a press in the wheel's (PreviewBox, drawn and
+    ' hit-tested about half its width on both axes) lower corner, off the drawn wheel, picks no colour, so OK hands
+    ' back the colour it opened with; the hue and saturation quad and the luminosity bar map a press's offset in them
+    ' to 0..255 (UpdateFromQuadCursor, UpdateFromSpectrumCursor), so the quad's far corner (hue 255, saturation 0)
+    ' and the bar's foot (luminosity 0) are on them, where the user can press.
     <Fact>
-    Public Sub PressOffTheColourWheelPicksNoColour()
+    Public Sub ChooserWheelPageTakesThePressesItMaps()
         PlotParameterReader.InitializeFills()
         PlotParameterReader.ApplyDefaultStyles()
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim savedSettings As String = AppGlobals.SourceName
+        Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
+        Dim missed As New List(Of String)
         Try
+            AppGlobals.AnalysisData.ScalingActive = False
             Dim chosen As Color = Color.FromArgb(0, 0, 200)
             WhenChooserShows(Sub(dialog)
+                                 Dim page As TabPage = dialog.TabPage2
+                                 dialog.TabControl1.SelectedTab = page
+                                 For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 257))}
+                                     Dim at As Point = page.PointToClient(target.Key.PointToScreen(target.Value))
+                                     If page.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
+                                 Next
                                  Dim wheel As PictureBox = dialog.PreviewBox
                                  Dim press As New MouseEventArgs(MouseButtons.Left, 1, 10, wheel.Height - 10, 0)
                                  GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(wheel, {press})
@@ -218,32 +230,6 @@ Public Class ColourTests
             Assert.Equal(Color.FromArgb(0, 0, 200).ToArgb, chosen.ToArgb)
         Finally
             AppGlobals.SourceName = savedSettings
-        End Try
-    End Sub
-
-    ' The colour chooser's hue and saturation quad and its luminosity bar map a press's offset in them to 0..255
-    ' (UpdateFromQuadCursor, UpdateFromSpectrumCursor): the quad's far corner (hue 255, saturation 0) and the
-    ' bar's foot (luminosity 0) are on them, where the user can press.
-    <Fact>
-    Public Sub ChooserQuadAndBarTakeEveryValueTheyMap()
-        PlotParameterReader.InitializeFills()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-        Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
-        Dim missed As New List(Of String)
-        Try
-            AppGlobals.AnalysisData.ScalingActive = False
-            WhenChooserShows(Sub(dialog)
-                                 Dim page As TabPage = dialog.TabPage2
-                                 dialog.TabControl1.SelectedTab = page
-                                 For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 257))}
-                                     Dim at As Point = page.PointToClient(target.Key.PointToScreen(target.Value))
-                                     If page.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
-                                 Next
-                                 dialog.CancelButton.PerformClick()
-                             End Sub)
-            PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
-        Finally
             AppGlobals.AnalysisData.ScalingActive = scaling
         End Try
         Assert.Empty(missed)
