@@ -16,6 +16,8 @@ Namespace Controls
 
         Public Sub New()
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
+            ' A heading's height where the code sets only its width (the panel's heading rows).
+            Size = New Size(150, 21)
         End Sub
 
         Public Property LabelText As String
@@ -66,6 +68,7 @@ Namespace Controls
 
         Public Sub New()
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
+            Size = New Size(150, 16)
         End Sub
 
         Public Property LabelText As String
