@@ -25,6 +25,18 @@ Namespace Controls
 
     Public Class SpinBoxNC
         Inherits NumericUpDown
+
+        ' A press on the arrows takes the focus, as the code reads Focused to tell a user's change
+        ' (Mono leaves it where it was).
+        Public Overrides Sub UpButton()
+            Focus()
+            MyBase.UpButton()
+        End Sub
+
+        Public Overrides Sub DownButton()
+            Focus()
+            MyBase.DownButton()
+        End Sub
     End Class
 
     Public Class RadioButtonNC
