@@ -301,6 +301,31 @@ Public Class TemplateTests
         End Try
     End Sub
 
+    ' A heading row (field type 36: underlined where its caption holds 136447, else dotted) built by the panel's
+    ' AddRowControls, which sets only the heading's width, lies over none of the field row below it.
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub HeadingRowLeavesTheFieldBelowItUncovered(ByVal underlined As Boolean)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim fields(2) As PassStructures.WorksheetData
+        fields(1).ControlKind = 36
+        fields(1).Caption = If(underlined, StringTable5.GetResourceId(136447), "Heading")
+        fields(2).ControlKind = 0
+        fields(2).Caption = "Value"
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(2)
+            ReDim panel.LayoutPanel1(1), panel.HeadingPanel1(2), panel.HeadingPanel2(2), panel.Label1(2), panel.Button1(2)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC With {.Size = New System.Drawing.Size(600, 300)}
+            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
+            Dim addRow As Reflection.MethodInfo = GetType(PASS_2010.PanelFrm).GetMethod("AddRowControls", flags)
+            addRow.Invoke(panel, {1, 36, 1, fields(1).Caption, 20, 20, 0, 20, 500})
+            addRow.Invoke(panel, {1, 0, 2, "Value", 50, 20, 0, 20, 200})
+
+            Dim heading As Windows.Forms.Control = If(underlined, CType(panel.HeadingPanel1(1), Windows.Forms.Control), panel.HeadingPanel2(1))
+            Assert.Empty(panel.LayoutPanel1(1).Controls.Cast(Of Windows.Forms.Control)().Where(Function(c) c IsNot heading AndAlso c.Bounds.IntersectsWith(heading.Bounds)))
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
