@@ -18,6 +18,8 @@ Namespace Controls
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
             ' A heading's height where the code sets only its width (the panel's heading rows).
             Size = New Size(150, 21)
+            ' A heading takes no focus: Tab passes it by.
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
 
         Public Property LabelText As String
@@ -69,6 +71,7 @@ Namespace Controls
         Public Sub New()
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
             Size = New Size(150, 16)
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
 
         Public Property LabelText As String
