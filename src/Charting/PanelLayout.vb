@@ -237,7 +237,7 @@ Partial Module PanelLayout
             AddHandler item.Click, AddressOf MenuCommands.WindowTagMenuClicked
             button.DDWT.B(i).Image = AppGlobals.RegionRecords(ids(i)).Image
         Next i
-        button.ButtonWidth = menu.Width
+        button.ButtonWidth = menu.PreferredSize.Width
         button.DDWT.ButtonHeightInc = 7
         button.DDWT.ButtonTextString = String.Join("~", menu.Items.Cast(Of ToolStripItem).Select(Function(m) m.Text))
     End Sub

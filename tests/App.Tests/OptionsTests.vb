@@ -147,6 +147,25 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The tool bar's Favorites drop-down, filled beside the Favorites list (SetPanelState), gives its cells the
+    ' width of the list's items, so a long procedure name shows whole in the grid that opens.
+    <Fact>
+    Public Sub FavouritesDropDownShowsLongNamesWhole()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Dim name As String = AppGlobals.RegionRecords(4).Name
+        Try
+            AppGlobals.IndexC = {1, 4}
+            AppGlobals.RegionRecords(4).Name = "Two-Sample T-Tests Assuming Equal Variance"
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            PanelLayout.SetPanelState(PanelLayout.ValueKind.Zero, main, True)
+            Dim button As Controls.DropDownButtonOrange = main.FavoritesButton
+            Assert.InRange(button.ButtonWidth, Windows.Forms.TextRenderer.MeasureText(AppGlobals.RegionRecords(4).Name, button.Font).Width, Integer.MaxValue)
+        Finally
+            AppGlobals.RegionRecords(4).Name = name
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
     ' Favorites list, its tool bar's Favorites drop-down and its Favorites node (30), and in the
     ' dialog's list when it opens again.
