@@ -214,10 +214,10 @@ Partial Module PlotHelpers
                     If group = 1 Then DrawSunflowers(plot, sp, gr)
                 Case TotalFunctions.Data_Tick
                     For k As Integer = 1 To n
-                        DrawDataTick(sp.DataTickBottom, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisBottom, 1, True, gr)
-                        DrawDataTick(sp.DataTickTop, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisTop, -1, True, gr)
-                        DrawDataTick(sp.DataTickLeft, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisLeft, -1, False, gr)
-                        DrawDataTick(sp.DataTickRight, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisRight, 1, False, gr)
+                        DrawDataTick(sp.DataTickBottom, sp.AxisBottom.Line, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisBottom, 1, True, gr)
+                        DrawDataTick(sp.DataTickTop, sp.AxisTop.Line, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisTop, -1, True, gr)
+                        DrawDataTick(sp.DataTickLeft, sp.AxisLeft.Line, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisLeft, -1, False, gr)
+                        DrawDataTick(sp.DataTickRight, sp.AxisRight.Line, ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY, sp.Meta.AxisRight, 1, False, gr)
                     Next
             End Select
         Next
@@ -297,10 +297,12 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' A data tick mark at pixel position along one axis, reaching Length from the axis edge
-    ''' into the plot (outward -1 for the top and left edges).
+    ''' into the plot (outward -1 for the top and left edges). AxisFill 0 (Auto) takes the fill of
+    ''' that axis's line, as the tick mark dialog's preview does; other values the tick's own fill.
     ''' </summary>
-    Private Sub DrawDataTick(ByVal tick As ChartStructures.TickmarkStructure, ByVal along As Double, ByVal edge As Integer, ByVal outward As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
+    Private Sub DrawDataTick(ByVal tick As ChartStructures.TickmarkStructure, ByVal axisLine As ChartStructures.LineGroupsStructure, ByVal along As Double, ByVal edge As Integer, ByVal outward As Integer, ByVal horizontal As Boolean, ByRef gr As Drawing.Graphics)
         If tick.Active = 0 Then Exit Sub
+        If tick.AxisFill = 0 Then tick.TickFill = axisLine.Group(0).Fill : tick.Transparency = axisLine.Group(0).Transparency
         Dim width As Integer = Math.Max(tick.Width, 1), start As Integer = CInt(along) - width \ 2
         If horizontal Then
             PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, start, start + width, edge, edge - outward * CInt(tick.Length), gr)

@@ -389,4 +389,31 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A data tick set to Auto (AxisFill 0, the default) takes the fill of its axis's line, as the
+    ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own.
+    <Fact>
+    Public Sub AutoDataTicksTakeTheirAxisLinesFill()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 1
+        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        sp.AxisBottom.Line.Group(0).Fill.BrushType = PassFillStyleConstants.pSolid : sp.AxisBottom.Line.Group(0).Fill.SolidColor = Color.Red
+        sp.DataTickBottom.Active = 1 : sp.DataTickBottom.Length = 10 : sp.DataTickBottom.Width = 3
+        sp.DataTickBottom.TickFill.BrushType = PassFillStyleConstants.pSolid : sp.DataTickBottom.TickFill.SolidColor = Color.Blue
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "8" : points(1).Group = 1
+        For Each axisFill As Integer In {0, 1}
+            sp.DataTickBottom.AxisFill = axisFill
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Data_Tick, points, sp, g, Nothing)
+                Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 105).ToArgb)
+            End Using
+        Next
+    End Sub
+
 End Class
