@@ -78,7 +78,6 @@ Public Module Codes
         Public UsesTree As Integer
         Public Entered As Integer
         Public InUse As Integer
-        Public ItemState As Integer
         Public Flag As Integer
         Public RecordCount As Integer
     End Structure
