@@ -222,8 +222,9 @@ Partial Class SigmaFrm
         Me.btnClose.Height = 28
         Me.splitContainer1.Panel2.Controls.Add(Me.btnClose)
         AddHandler Me.btnClose.Click, AddressOf OnExitClick
-        PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
+        ' The grid comes before the reset button in the tab order: Tab from the grid goes to the button (ProcessCmdKey).
         PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)
+        PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)
         PlaceControl(Me.CodeTextBox, "CodeTextBox", Me.tabPage2, 6, 24, 170, 24)
         PlaceControl(Me.NameTextBox2, "NameTextBox2", Me.tabPage2, 182, 24, 170, 24)
         PlaceControl(Me.NameTextBox, "NameTextBox", Me.tabPage2, 358, 24, 170, 24)

@@ -82,6 +82,16 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Tab from the SD estimator's grid goes to the reset button (the form's ProcessCmdKey); Tab from the
+    ' button goes on to the next control, not back into the grid, which held the focus between the two.
+    <Fact>
+    Public Sub SdEstimatorsTabLeavesTheGridAndItsButton()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            Assert.NotSame(f.DataSpread, f.GetNextControl(f.SaveButton, True))
+        End Using
+    End Sub
+
     ' The close button beside the side buttons closes the window, which then no longer counts as open
     ' (its record, 137); closing writes the window's place into the settings file.
     <Fact>
