@@ -436,8 +436,24 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If ProcessMenuShortcut(keyData) Then Return True
             If PerformKey(New Keystroke(keyData And Keys.KeyCode, keyData And Keys.Modifiers)) OrElse ProcessEditKey(keyData) OrElse ExtendByKey(keyData) Then Return True
             Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        ''' <summary>
+        ''' A shortcut of the grid's own context menu clicks its item; Mono's own search takes the first menu that
+        ''' holds the keys, which on a form with two grids may be the other grid's.
+        ''' </summary>
+        Private Function ProcessMenuShortcut(ByVal keyData As Keys) As Boolean
+            If ContextMenuStrip Is Nothing Then Return False
+            For Each item As ToolStripItem In ContextMenuStrip.Items
+                If TypeOf item Is ToolStripMenuItem AndAlso CType(item, ToolStripMenuItem).ShortcutKeys = keyData AndAlso item.Enabled Then
+                    item.PerformClick()
+                    Return True
+                End If
+            Next
+            Return False
         End Function
 
         ''' <summary>Shift and an arrow move the far corner of the selection by one cell; the active cell stays.</summary>
