@@ -37,6 +37,13 @@ Namespace Controls
             Focus()
             MyBase.DownButton()
         End Sub
+
+        ' The number ends where the arrows begin (Mono lays its box under them, so a right-aligned
+        ' number was hidden).
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            If Controls.Count = 2 AndAlso TypeOf Controls(1) Is TextBox Then Controls(1).Width = Math.Max(0, Controls(0).Left - Controls(1).Left)
+        End Sub
     End Class
 
     Public Class RadioButtonNC
