@@ -5,6 +5,19 @@ Namespace Controls
 
     Public Class PanelNC
         Inherits Panel
+
+        ' An auto-sized panel takes the size its controls need, those anchored to its right or bottom edge included, as
+        ' the framework counts them; Mono leaves those out, so a docked strip of right-anchored buttons shrank to nothing.
+        Public Overrides Function GetPreferredSize(ByVal proposedSize As Size) As Size
+            Dim preferred As Size = MyBase.GetPreferredSize(proposedSize)
+            If Not AutoSize Then Return preferred
+            For Each child As Control In Controls
+                If (child.Anchor And (AnchorStyles.Left Or AnchorStyles.Top)) = (AnchorStyles.Left Or AnchorStyles.Top) Then Continue For
+                If Visible AndAlso Not child.Visible Then Continue For
+                preferred = New Size(Math.Max(preferred.Width, child.Right + child.Margin.Right + Padding.Right), Math.Max(preferred.Height, child.Bottom + child.Margin.Bottom + Padding.Bottom))
+            Next
+            Return preferred
+        End Function
     End Class
 
     Public Class LabelNC
