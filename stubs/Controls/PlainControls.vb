@@ -51,6 +51,13 @@ Namespace Controls
             MyBase.DownButton()
         End Sub
 
+        ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
+        ' at Enter or when the form validates its active control, so a number typed before clicking another box was lost).
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            ValidateEditText()
+            MyBase.OnLeave(e)
+        End Sub
+
         ' The number ends where the arrows begin (Mono lays its box under them, so a right-aligned
         ' number was hidden).
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
