@@ -12,13 +12,13 @@ Public Class AxisExtendFrm
     Friend sCustom As String
     Friend nItem As Integer
     Friend bCancel As Boolean = True
-    Private ReadOnly _extendBoxes(3) As NumericUpDown
+    Private ReadOnly _extendBoxes(3) As SpinBoxNC
 
     Public Sub New()
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.ClientSize = New Size(200, 160)
         For i As Integer = 0 To 3
-            _extendBoxes(i) = New NumericUpDown With {.Minimum = -1000, .Maximum = 1000, .Location = New Point(10, 10 + 28 * i)}
+            _extendBoxes(i) = New SpinBoxNC With {.Minimum = -1000, .Maximum = 1000, .Location = New Point(10, 10 + 28 * i)}
             Me.Controls.Add(_extendBoxes(i))
         Next
         Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 125)}

@@ -290,6 +290,22 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.FromArgb(255, 0, 1).ToArgb, chosen.ToArgb)
     End Sub
 
+    ' The axis extension dialog (PlotHelpers.EditAxisExtension) takes a number typed in a box when
+    ' the user moves on to the next box before pressing OK.
+    <Fact>
+    Public Sub AxisExtensionDialogTakesANumberTypedBeforeMovingOn()
+        Dim dialog As New PASS_2010.AxisExtendFrm
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.Controls(0).Focus()
+                dialog.Controls(0).Text = "5"
+                dialog.Controls(1).Focus()
+                CType(dialog.Controls(4), Button).PerformClick()
+            End Sub))
+        dialog.ShowDialog()
+        Assert.Equal(5, dialog.sMetaChange.ExtendXLeft)
+    End Sub
+
     ' The fill dialog as PlotHelpers.EditFill opens it: a saved fill picked from its style presets
     ' (cell 81, the first saved fill) comes in at its own gradient angle, whatever angle the box
     ' showed before, and OK hands that angle back.
