@@ -648,9 +648,8 @@ Public Class ChartDialogTests
         Try
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            SetHidden(editor, "_histogram", histogram)
             Dim bottomTitle As Controls.ComboBoxNC = editor.ComboBox33
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             bottomTitle.Text = "Second bottom title"
             CallHidden(editor, "ComboBoxSelectionChanged", bottomTitle, EventArgs.Empty)
             histogram = GetHidden(editor, "_histogram")
@@ -671,8 +670,7 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             histogram.AxisBottom.Ref.DecimalsIn = 0
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             editor.ComboBox1A.Items.AddRange({"1", "2", "3"})
             editor.ComboBox1A.SelectedIndex = 2
             histogram = GetHidden(editor, "_histogram")
@@ -692,8 +690,7 @@ Public Class ChartDialogTests
         Try
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             Dim click = Sub(button As Button) CallHidden(editor, "OnSettingsButtonClick", button, EventArgs.Empty)
             Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
             Using CancelModalDialogs()
@@ -725,8 +722,7 @@ Public Class ChartDialogTests
             histogram.GroupType = 100
             histogram.HP.HistoType = 0
             histogram.HP.FillColorSource = 0
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             editor.OptionCheckBox4.Checked = True
             histogram = GetHidden(editor, "_histogram")
             Assert.Equal(1, histogram.HP.FillColorSource)
@@ -778,8 +774,7 @@ Public Class ChartDialogTests
         Try
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             editor.TextBox4.Text = "0.25"
             editor.TextBox4.Modified = True
             CallHidden(editor, "OnFieldTextChanged", editor.TextBox4, EventArgs.Empty)
@@ -805,8 +800,7 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             histogram.HP.Histo.FillTransparency = 70
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             Assert.Equal(70D, editor.SpinBox1.Value)
             editor.SpinBox1.Value = 40
             histogram = GetHidden(editor, "_histogram")
@@ -831,8 +825,7 @@ Public Class ChartDialogTests
             histogram.Labs.Comments(1).ShiftH = -30
             histogram.Legend.ShiftV = -20
             histogram.DTraceLine.NumCalcs = 200
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             Assert.Equal({500D, 500D, -45D, -30D, -20D, 200D}, {editor.SpinBox2Get.Value, editor.SpinBox16.Value, editor.SpinBoxSlot2.Value, editor.SpinBoxSlot1.Value, editor.SpinBox01.Value, editor.SpinBox3Get.Value})
         Finally
             editor.Dispose()
@@ -850,8 +843,7 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             histogram.Line(1).Active = 1
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             editor.Legend_Labels_T_LabelsNewColumnCheck.Checked = True
             editor.Legend_Labels_V_LabelsNewColumnCheck.Checked = True
             histogram = GetHidden(editor, "_histogram")
@@ -874,8 +866,7 @@ Public Class ChartDialogTests
         Try
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            SetHidden(editor, "_histogram", histogram)
-            SetUpHistogramEditor(editor)
+            SetUpHistogramEditor(editor, histogram)
             PlotParameterReader.DrawLegend()
             Dim preset As Charting2.LineFormatStructure = AppGlobals.ColumnSettings.PrimaryFormats(7)
             SelectCell(editor.LineSeriesBtn, 6)
@@ -1022,13 +1013,15 @@ Public Class ChartDialogTests
 
     ' The editors' Load stops at hidden texts before it makes them ready, so a test does what it
     ' would: the scatter-plot editor's ready flag, with a redraw marked as running (none starts);
-    ' the histogram editor's controls set up (SetUpHistogramControls) and its ready flags.
+    ' the histogram editor on the given settings (by reference: Mono refuses value arguments of their size), its
+    ' controls set up (SetUpHistogramControls) and its ready flags.
     Private Shared Sub MakeScatterEditorReady(ByVal editor As PASS_2010.ScatterPlotFrm1)
         SetHidden(editor, "AutoFit", True)
         SetHidden(editor, "_busyState", 1)
     End Sub
 
-    Private Shared Sub SetUpHistogramEditor(ByVal editor As PASS_2010.HistogramFrm)
+    Private Shared Sub SetUpHistogramEditor(ByVal editor As PASS_2010.HistogramFrm, ByRef histogram As HistogramLayout.HistogramType)
+        SetHidden(editor, "_histogram", histogram)
         CallHidden(editor, "SetUpHistogramControls")
         SetHidden(editor, "_isReady", True)
         SetHidden(editor, "WorkerState", 1)
