@@ -206,17 +206,7 @@ Public Class ReportTests
         output._fileHandler.TextControl = output.textControl1
         output.textControl1.Text = "Power"
         output._fileHandler.DocumentDirty = True
-        Dim asked As Integer = 0
-        Using answerer As New Windows.Forms.Timer With {.Interval = 200}
-            AddHandler answerer.Tick, Sub()
-                                          For Each question In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                              asked += 1
-                                              question.Close()
-                                          Next
-                                      End Sub
-            answerer.Start()
-            output.Clear()
-        End Using
+        Dim asked As Integer = ModalForms.CountClosedWhile(Sub() output.Clear())
         Assert.Equal(1, asked)
         Assert.Equal("Power", output.textControl1.Text)
         Assert.True(output._fileHandler.DocumentDirty)

@@ -67,17 +67,7 @@ Public Class TemplateTests
         Dim path As String = TemplatePath()
         IO.File.WriteAllText(path, "just some words")
         ScriptRunner.InitializeRecords(fields, 3, Nothing)
-        Dim shown As Integer = 0
-        Using closer As New Windows.Forms.Timer With {.Interval = 200}
-            AddHandler closer.Tick, Sub()
-                                        For Each message In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                            shown += 1
-                                            message.Close()
-                                        Next
-                                    End Sub
-            closer.Start()
-            ScriptRunner.LoadRecords(path, 3, 0, fields)
-        End Using
+        Dim shown As Integer = ModalForms.CountClosedWhile(Sub() ScriptRunner.LoadRecords(path, 3, 0, fields))
         IO.File.Delete(path)
         Assert.Equal(1, shown)
         Assert.Equal("10 20", fields(1).Values(0))

@@ -1,0 +1,21 @@
+' For the tests: the modal windows (messages, questions) that a routine shows while it runs.
+Friend Module ModalForms
+
+    ' Runs the routine while a timer closes, every 200 ms, each modal window it shows (as the close
+    ' box does); returns how many were closed.
+    Function CountClosedWhile(ByVal routine As Action) As Integer
+        Dim closed As Integer = 0
+        Using closer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            closed += 1
+                                            modal.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            routine()
+        End Using
+        Return closed
+    End Function
+
+End Module
