@@ -326,14 +326,8 @@ Public Class ChartTests
     ' choice that disables the bar's own fill) is filled with its group's symbol fill.
     <Fact>
     Public Sub DataBarsDrawTheirBorderAndFollowTheGroupFill()
-        PlotHelpers.InitializeSymbolTables()
-        PlotParameterReader.ApplyDefaultStyles()
         Dim sp As Charting2.ScatterPlotType
-        PlotHelpers.ApplyDefaults(sp)
-        sp.PD.NumGroups = 1
-        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
-        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
-        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        SetUpSmallScatterPlot(sp)
         sp.DataBarBottom.Active = 1 : sp.DataBarBottom.Width = 20 : sp.DataBarBottom.FillType = 2
         sp.DataBarBottom.BorderType = 0 : sp.DataBarBottom.BorderWidth = 3 : sp.DataBarBottom.BorderColor = Color.Red.ToArgb
         sp.Symbols.Group(1).Fill.BrushType = PassFillStyleConstants.pSolid : sp.Symbols.Group(1).Fill.SolidColor = Color.Blue
@@ -393,14 +387,8 @@ Public Class ChartTests
     ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own.
     <Fact>
     Public Sub AutoDataTicksTakeTheirAxisLinesFill()
-        PlotHelpers.InitializeSymbolTables()
-        PlotParameterReader.ApplyDefaultStyles()
         Dim sp As Charting2.ScatterPlotType
-        PlotHelpers.ApplyDefaults(sp)
-        sp.PD.NumGroups = 1
-        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
-        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
-        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        SetUpSmallScatterPlot(sp)
         sp.AxisBottom.Line.Group(0).Fill.BrushType = PassFillStyleConstants.pSolid : sp.AxisBottom.Line.Group(0).Fill.SolidColor = Color.Red
         sp.DataTickBottom.Active = 1 : sp.DataTickBottom.Length = 10 : sp.DataTickBottom.Width = 3
         sp.DataTickBottom.TickFill.BrushType = PassFillStyleConstants.pSolid : sp.DataTickBottom.TickFill.SolidColor = Color.Blue
@@ -414,6 +402,18 @@ Public Class ChartTests
                 Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 105).ToArgb)
             End Using
         Next
+    End Sub
+
+    ' A one-group scatter plot with the default styles whose axes map 0 to 10 onto pixels 10 to 110 both ways (the
+    ' plot record is handed by reference: Mono refuses value arguments of its size).
+    Private Shared Sub SetUpSmallScatterPlot(ByRef sp As Charting2.ScatterPlotType)
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 1
+        sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
     End Sub
 
 End Class
