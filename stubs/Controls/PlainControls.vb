@@ -26,10 +26,32 @@ Namespace Controls
 
     Public Class ButtonNC
         Inherits Button
+
+        ' The text is drawn opaque, whatever the colour's alpha, as the framework draws it (through GDI); the
+        ' procedure panel colours its buttons and check boxes from a table of packed RGB values, whose alpha is
+        ' 0, and Mono drew those captions invisible.
+        Public Overrides Property ForeColor As Color
+            Get
+                Return MyBase.ForeColor
+            End Get
+            Set(ByVal value As Color)
+                MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
+            End Set
+        End Property
     End Class
 
     Public Class CheckBoxNC
         Inherits CheckBox
+
+        ' The text is drawn opaque, as ButtonNC's is.
+        Public Overrides Property ForeColor As Color
+            Get
+                Return MyBase.ForeColor
+            End Get
+            Set(ByVal value As Color)
+                MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
+            End Set
+        End Property
     End Class
 
     Public Class PictureBoxNC
