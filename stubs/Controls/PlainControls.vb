@@ -38,12 +38,26 @@ Namespace Controls
                 MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
             End Set
         End Property
+
+        ' An arrow key moves to the next or previous control among the button's siblings, as the framework's
+        ' containers move it (Mono's split container sent it to the other pane, the procedure panel's notes).
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            Return MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        Friend Shared Function MoveAmongSiblings(ByVal control As Control, ByVal keyData As Keys) As Boolean
+            Select Case keyData
+                Case Keys.Up, Keys.Left, Keys.Down, Keys.Right
+                    Return control.Parent IsNot Nothing AndAlso control.Parent.SelectNextControl(control, keyData = Keys.Down OrElse keyData = Keys.Right, False, False, True)
+            End Select
+            Return False
+        End Function
     End Class
 
     Public Class CheckBoxNC
         Inherits CheckBox
 
-        ' The text is drawn opaque, as ButtonNC's is.
+        ' The text is drawn opaque and arrow keys move among the siblings, as ButtonNC's.
         Public Overrides Property ForeColor As Color
             Get
                 Return MyBase.ForeColor
@@ -52,6 +66,10 @@ Namespace Controls
                 MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
             End Set
         End Property
+
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            Return ButtonNC.MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
+        End Function
     End Class
 
     Public Class PictureBoxNC
