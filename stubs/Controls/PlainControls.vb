@@ -18,6 +18,18 @@ Namespace Controls
             Next
             Return preferred
         End Function
+
+        ' A control of a scrolling panel is scrolled into view as it takes the focus, as the framework's scrolling
+        ' containers do (Mono left it where it was, so Tab reached the fields below the shown part of a procedure
+        ' panel's tab and the typing went into a field out of sight).
+        Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            AddHandler e.Control.Enter, AddressOf ScrollIntoView
+        End Sub
+
+        Private Sub ScrollIntoView(ByVal sender As Object, ByVal e As EventArgs)
+            If AutoScroll Then ScrollControlIntoView(CType(sender, Control))
+        End Sub
     End Class
 
     Public Class LabelNC
