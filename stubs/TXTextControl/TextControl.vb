@@ -685,17 +685,37 @@ Namespace TXTextControl
             Clear()
         End Sub
 
+        ''' <summary>The picture copied last; pasted while the clipboard holds its image, it keeps its data (a chart's metafile) and scaling.</summary>
+        Private Shared _copiedPicture As Image
+
+        ''' <summary>Copies the selected text, or the selected picture as an image.</summary>
         Public Sub Copy()
-            If Editor.SelectionLength > 0 Then Editor.Copy()
+            Dim picture As Image = _images.GetItem()
+            If picture IsNot Nothing Then
+                Clipboard.SetImage(System.Drawing.Image.FromStream(New IO.MemoryStream(picture.ToPng())))
+                _copiedPicture = picture
+            ElseIf Editor.SelectionLength > 0 Then
+                Editor.Copy()
+            End If
         End Sub
 
         Public Sub Paste()
             If Clipboard.ContainsText() Then
-                InsertText(Clipboard.GetText(), New TextFormat(InputFormat))
+                ' A picture's placeholder character in copied text comes without its picture.
+                InsertText(Clipboard.GetText().Replace(ImageChar, ""), New TextFormat(InputFormat))
             ElseIf Clipboard.ContainsImage() Then
-                Dim ms As New IO.MemoryStream()
-                Clipboard.GetImage().Save(ms, Imaging.ImageFormat.Png)
-                Dim img As New Image With {.Data = ms.ToArray()}
+                Dim clip As System.Drawing.Image = Clipboard.GetImage()
+                Dim img As Image
+                ' Mono's clipboard tells of the image it holds but gives none back; the picture copied here is the one.
+                If _copiedPicture IsNot Nothing AndAlso (clip Is Nothing OrElse clip.Size = _copiedPicture.Picture.Size) Then
+                    img = New Image With {.Data = _copiedPicture.Data, .HorizontalScaling = _copiedPicture.HorizontalScaling, .VerticalScaling = _copiedPicture.VerticalScaling}
+                ElseIf clip Is Nothing Then
+                    Return
+                Else
+                    Dim ms As New IO.MemoryStream()
+                    clip.Save(ms, Imaging.ImageFormat.Png)
+                    img = New Image With {.Data = ms.ToArray()}
+                End If
                 img.LoadPicture()
                 InsertImage(img, Editor.SelectionStart)
             End If
@@ -1122,12 +1142,13 @@ Namespace TXTextControl
         End Function
 
         Protected Overrides Sub WndProc(ByRef m As Message)
-            ' The editing keys go to the control's own Undo, Redo, Cut and Paste, which keep its marks and its history.
+            ' The editing keys go to the control's own Undo, Redo, Cut, Copy and Paste, which keep its marks, its pictures and its history.
             If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then
                 Select Case CType(m.WParam.ToInt32() And &HFFFF, Keys)
                     Case Keys.Z : _owner.Undo() : Return
                     Case Keys.Y : _owner.Redo() : Return
                     Case Keys.X : _owner.Cut() : Return
+                    Case Keys.C : _owner.Copy() : Return
                     Case Keys.V : _owner.Paste() : Return
                 End Select
             End If
