@@ -29,6 +29,8 @@ Namespace TXTextControl
         Private _zoom As Integer = 100
         Private _viewMode As ViewMode = ViewMode.PageView
         Private _lastLength As Integer
+        ''' <summary>The selection (start, length) at the last key pressed: what the user's edit typed over (Mono's box moves the selection before it tells of the change).</summary>
+        Private _selectedBefore As Point
         Private _ownEdit As Boolean
         Private _dirty As Boolean
         Private _allowUndo As Boolean = True
@@ -297,9 +299,13 @@ Namespace TXTextControl
 
         Private Sub OnEditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
             If _ownEdit Then Return
-            ' An edit by the user: the text changed by delta characters just before the caret.
+            ' An edit by the user: the selection gave way to the characters before the caret, or the text changed by delta
+            ' characters just before the caret.
             Dim delta As Integer = Editor.TextLength - _lastLength
-            If delta > 0 Then
+            If _selectedBefore.Y > 0 AndAlso _selectedBefore.X + _selectedBefore.Y <= _lastLength AndAlso Editor.SelectionStart = _selectedBefore.X + _selectedBefore.Y + delta Then
+                ShiftAnchors(_selectedBefore.X, _selectedBefore.Y, Math.Max(0, _selectedBefore.Y + delta))
+                _selectedBefore = New Point(Editor.SelectionStart, 0)
+            ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
@@ -820,6 +826,7 @@ Namespace TXTextControl
 
         ''' <summary>Keys that edit the text keep the document for Undo first; characters typed one after another undo together.</summary>
         Private Sub OnEditorKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            _selectedBefore = New Point(Editor.SelectionStart, Editor.SelectionLength)
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
                     SaveUndo()
