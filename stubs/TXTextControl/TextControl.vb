@@ -27,6 +27,8 @@ Namespace TXTextControl
         Private _pageMargins As New PageMargins(100, 100, 100, 100)
         Private _landscape As Boolean
         Private _zoom As Integer = 100
+        ''' <summary>The zoom the box shows the text at.</summary>
+        Private _shownZoom As Integer = 100
         Private _viewMode As ViewMode = ViewMode.PageView
         Private _lastLength As Integer
         ''' <summary>The selection (start, length) at the last key pressed: what the user's edit typed over (Mono's box moves the selection before it tells of the change).</summary>
@@ -417,6 +419,7 @@ Namespace TXTextControl
 
         Private ReadOnly Property TwipsPerPixel As Single
             Get
+                ShowZoom()
                 Using g As Graphics = Editor.CreateGraphics()
                     Return 1440.0F / g.DpiY * 100 / _zoom
                 End Using
@@ -425,6 +428,7 @@ Namespace TXTextControl
 
         ''' <summary>Vertical place of a position in the text, in pixels from the top of the text.</summary>
         Private Function DocumentY(ByVal position As Integer) As Integer
+            ShowZoom()
             Return Editor.GetPositionFromCharIndex(position).Y - Editor.GetPositionFromCharIndex(0).Y
         End Function
 
@@ -480,6 +484,7 @@ Namespace TXTextControl
         ''' <summary>The scrolled place of the page view, in twips.</summary>
         Public Property ScrollLocation As Point
             Get
+                ShowZoom()
                 Return New Point(0, CInt(PageViewY(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel)))
             End Get
             Set(ByVal value As Point)
@@ -507,11 +512,20 @@ Namespace TXTextControl
                 value = Math.Max(10, Math.Min(400, value))
                 If value = _zoom Then Return
                 _zoom = value
-                ShowFormats()
-                Editor.Invalidate()
+                ' Showing the text anew takes a while; it waits until the window is free (a held zoom button steps on
+                ' meanwhile and sees its release) or until a place in the text is read.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowZoom)) Else ShowZoom()
                 RaiseEvent Zoomed(Me, EventArgs.Empty)
             End Set
         End Property
+
+        ''' <summary>Shows the text at the zoom set, unless it is shown so already.</summary>
+        Private Sub ShowZoom()
+            If _shownZoom = _zoom OrElse IsDisposed Then Return
+            _shownZoom = _zoom
+            ShowFormats()
+            Editor.Invalidate()
+        End Sub
 
         Private Sub OnEditorMouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
             If (Control.ModifierKeys And Keys.Control) = Keys.Control Then ZoomFactor = _zoom + If(e.Delta > 0, 10, -10)
