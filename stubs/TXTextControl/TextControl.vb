@@ -708,6 +708,12 @@ Namespace TXTextControl
         ''' <summary>The picture copied last; pasted while the clipboard holds its image, it keeps its data (a chart's metafile) and scaling.</summary>
         Private Shared _copiedPicture As Image
 
+        ''' <summary>The text copied last, with its formats (from a position in it on) and pictures (at a position in it); pasted
+        ''' so while the clipboard holds that text (the clipboard holds it plain).</summary>
+        Private Shared _copiedText As String
+        Private Shared _copiedFormats As List(Of FormatMark)
+        Private Shared _copiedPictures As List(Of Image)
+
         ''' <summary>Copies the selected text, or the selected picture as an image.</summary>
         Public Sub Copy()
             Dim picture As Image = _images.GetItem()
@@ -716,13 +722,23 @@ Namespace TXTextControl
                 _copiedPicture = picture
             ElseIf Editor.SelectionLength > 0 Then
                 Editor.Copy()
+                Dim start As Integer = Editor.SelectionStart
+                _copiedText = Editor.SelectedText
+                _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
+                _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
+                _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) New Image With {.Data = i.Data, .HorizontalScaling = i.HorizontalScaling, .VerticalScaling = i.VerticalScaling, .Position = i.Position - start}).ToList()
             End If
         End Sub
 
         Public Sub Paste()
             If Clipboard.ContainsText() Then
-                ' A picture's placeholder character in copied text comes without its picture.
-                InsertText(Clipboard.GetText().Replace(ImageChar, ""), New TextFormat(InputFormat))
+                Dim pasted As String = Clipboard.GetText().Replace(vbCrLf, vbLf)
+                If pasted = _copiedText Then
+                    AsOneEdit(Sub() PasteCopiedText())
+                Else
+                    ' A picture's placeholder character in copied text comes without its picture.
+                    InsertText(pasted.Replace(ImageChar, ""), New TextFormat(InputFormat))
+                End If
             ElseIf Clipboard.ContainsImage() Then
                 Dim clip As System.Drawing.Image = Clipboard.GetImage()
                 Dim img As Image
@@ -739,6 +755,25 @@ Namespace TXTextControl
                 img.LoadPicture()
                 InsertImage(img, Editor.SelectionStart)
             End If
+        End Sub
+
+        ''' <summary>Puts the text copied last in place of the selection, in its formats and with its pictures.</summary>
+        Private Sub PasteCopiedText()
+            Dim at As Integer = Editor.SelectionStart
+            InsertText(_copiedText, New TextFormat(InputFormat))
+            For k As Integer = 0 To _copiedFormats.Count - 1
+                Dim ends As Integer = If(k < _copiedFormats.Count - 1, _copiedFormats(k + 1).Position, _copiedText.Length)
+                ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+                Editor.Select(at + _copiedFormats(k).Position, 0)
+                ApplyFormat(at + _copiedFormats(k).Position, ends - _copiedFormats(k).Position, New TextFormat(_copiedFormats(k).Format))
+            Next
+            For Each p As Image In _copiedPictures
+                Dim img As New Image With {.Data = p.Data, .HorizontalScaling = p.HorizontalScaling, .VerticalScaling = p.VerticalScaling, .Position = at + p.Position}
+                img.LoadPicture()
+                _images.Items.Add(img)
+            Next
+            Editor.Select(at + _copiedText.Length, 0)
+            Editor.Invalidate()
         End Sub
 
         Public Sub Undo()
