@@ -27,8 +27,12 @@ Namespace TXTextControl
         Private _pageMargins As New PageMargins(100, 100, 100, 100)
         Private _landscape As Boolean
         Private _zoom As Integer = 100
+        ''' <summary>The zoom the box shows the text at.</summary>
+        Private _shownZoom As Integer = 100
         Private _viewMode As ViewMode = ViewMode.PageView
         Private _lastLength As Integer
+        ''' <summary>The selection (start, length) at the last key pressed: what the user's edit typed over (Mono's box moves the selection before it tells of the change).</summary>
+        Private _selectedBefore As Point
         Private _ownEdit As Boolean
         Private _dirty As Boolean
         Private _allowUndo As Boolean = True
@@ -297,9 +301,13 @@ Namespace TXTextControl
 
         Private Sub OnEditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
             If _ownEdit Then Return
-            ' An edit by the user: the text changed by delta characters just before the caret.
+            ' An edit by the user: the selection gave way to the characters before the caret, or the text changed by delta
+            ' characters just before the caret.
             Dim delta As Integer = Editor.TextLength - _lastLength
-            If delta > 0 Then
+            If _selectedBefore.Y > 0 AndAlso _selectedBefore.X + _selectedBefore.Y <= _lastLength AndAlso Editor.SelectionStart = _selectedBefore.X + _selectedBefore.Y + delta Then
+                ShiftAnchors(_selectedBefore.X, _selectedBefore.Y, Math.Max(0, _selectedBefore.Y + delta))
+                _selectedBefore = New Point(Editor.SelectionStart, 0)
+            ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
@@ -411,6 +419,7 @@ Namespace TXTextControl
 
         Private ReadOnly Property TwipsPerPixel As Single
             Get
+                ShowZoom()
                 Using g As Graphics = Editor.CreateGraphics()
                     Return 1440.0F / g.DpiY * 100 / _zoom
                 End Using
@@ -419,6 +428,7 @@ Namespace TXTextControl
 
         ''' <summary>Vertical place of a position in the text, in pixels from the top of the text.</summary>
         Private Function DocumentY(ByVal position As Integer) As Integer
+            ShowZoom()
             Return Editor.GetPositionFromCharIndex(position).Y - Editor.GetPositionFromCharIndex(0).Y
         End Function
 
@@ -474,6 +484,7 @@ Namespace TXTextControl
         ''' <summary>The scrolled place of the page view, in twips.</summary>
         Public Property ScrollLocation As Point
             Get
+                ShowZoom()
                 Return New Point(0, CInt(PageViewY(-Editor.GetPositionFromCharIndex(0).Y * TwipsPerPixel)))
             End Get
             Set(ByVal value As Point)
@@ -501,11 +512,20 @@ Namespace TXTextControl
                 value = Math.Max(10, Math.Min(400, value))
                 If value = _zoom Then Return
                 _zoom = value
-                ShowFormats()
-                Editor.Invalidate()
+                ' Showing the text anew takes a while; it waits until the window is free (a held zoom button steps on
+                ' meanwhile and sees its release) or until a place in the text is read.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowZoom)) Else ShowZoom()
                 RaiseEvent Zoomed(Me, EventArgs.Empty)
             End Set
         End Property
+
+        ''' <summary>Shows the text at the zoom set, unless it is shown so already.</summary>
+        Private Sub ShowZoom()
+            If _shownZoom = _zoom OrElse IsDisposed Then Return
+            _shownZoom = _zoom
+            ShowFormats()
+            Editor.Invalidate()
+        End Sub
 
         Private Sub OnEditorMouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
             If (Control.ModifierKeys And Keys.Control) = Keys.Control Then ZoomFactor = _zoom + If(e.Delta > 0, 10, -10)
@@ -685,20 +705,75 @@ Namespace TXTextControl
             Clear()
         End Sub
 
+        ''' <summary>The picture copied last; pasted while the clipboard holds its image, it keeps its data (a chart's metafile) and scaling.</summary>
+        Private Shared _copiedPicture As Image
+
+        ''' <summary>The text copied last, with its formats (from a position in it on) and pictures (at a position in it); pasted
+        ''' so while the clipboard holds that text (the clipboard holds it plain).</summary>
+        Private Shared _copiedText As String
+        Private Shared _copiedFormats As List(Of FormatMark)
+        Private Shared _copiedPictures As List(Of Image)
+
+        ''' <summary>Copies the selected text, or the selected picture as an image.</summary>
         Public Sub Copy()
-            If Editor.SelectionLength > 0 Then Editor.Copy()
+            Dim picture As Image = _images.GetItem()
+            If picture IsNot Nothing Then
+                Clipboard.SetImage(System.Drawing.Image.FromStream(New IO.MemoryStream(picture.ToPng())))
+                _copiedPicture = picture
+            ElseIf Editor.SelectionLength > 0 Then
+                Editor.Copy()
+                Dim start As Integer = Editor.SelectionStart
+                _copiedText = Editor.SelectedText
+                _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
+                _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
+                _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) New Image With {.Data = i.Data, .HorizontalScaling = i.HorizontalScaling, .VerticalScaling = i.VerticalScaling, .Position = i.Position - start}).ToList()
+            End If
         End Sub
 
         Public Sub Paste()
             If Clipboard.ContainsText() Then
-                InsertText(Clipboard.GetText(), New TextFormat(InputFormat))
+                Dim pasted As String = Clipboard.GetText().Replace(vbCrLf, vbLf)
+                If pasted = _copiedText Then
+                    AsOneEdit(Sub() PasteCopiedText())
+                Else
+                    ' A picture's placeholder character in copied text comes without its picture.
+                    InsertText(pasted.Replace(ImageChar, ""), New TextFormat(InputFormat))
+                End If
             ElseIf Clipboard.ContainsImage() Then
-                Dim ms As New IO.MemoryStream()
-                Clipboard.GetImage().Save(ms, Imaging.ImageFormat.Png)
-                Dim img As New Image With {.Data = ms.ToArray()}
+                Dim clip As System.Drawing.Image = Clipboard.GetImage()
+                Dim img As Image
+                ' Mono's clipboard tells of the image it holds but gives none back; the picture copied here is the one.
+                If _copiedPicture IsNot Nothing AndAlso (clip Is Nothing OrElse clip.Size = _copiedPicture.Picture.Size) Then
+                    img = New Image With {.Data = _copiedPicture.Data, .HorizontalScaling = _copiedPicture.HorizontalScaling, .VerticalScaling = _copiedPicture.VerticalScaling}
+                ElseIf clip Is Nothing Then
+                    Return
+                Else
+                    Dim ms As New IO.MemoryStream()
+                    clip.Save(ms, Imaging.ImageFormat.Png)
+                    img = New Image With {.Data = ms.ToArray()}
+                End If
                 img.LoadPicture()
                 InsertImage(img, Editor.SelectionStart)
             End If
+        End Sub
+
+        ''' <summary>Puts the text copied last in place of the selection, in its formats and with its pictures.</summary>
+        Private Sub PasteCopiedText()
+            Dim at As Integer = Editor.SelectionStart
+            InsertText(_copiedText, New TextFormat(InputFormat))
+            For k As Integer = 0 To _copiedFormats.Count - 1
+                Dim ends As Integer = If(k < _copiedFormats.Count - 1, _copiedFormats(k + 1).Position, _copiedText.Length)
+                ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
+                Editor.Select(at + _copiedFormats(k).Position, 0)
+                ApplyFormat(at + _copiedFormats(k).Position, ends - _copiedFormats(k).Position, New TextFormat(_copiedFormats(k).Format))
+            Next
+            For Each p As Image In _copiedPictures
+                Dim img As New Image With {.Data = p.Data, .HorizontalScaling = p.HorizontalScaling, .VerticalScaling = p.VerticalScaling, .Position = at + p.Position}
+                img.LoadPicture()
+                _images.Items.Add(img)
+            Next
+            Editor.Select(at + _copiedText.Length, 0)
+            Editor.Invalidate()
         End Sub
 
         Public Sub Undo()
@@ -800,6 +875,7 @@ Namespace TXTextControl
 
         ''' <summary>Keys that edit the text keep the document for Undo first; characters typed one after another undo together.</summary>
         Private Sub OnEditorKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            _selectedBefore = New Point(Editor.SelectionStart, Editor.SelectionLength)
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
                     SaveUndo()
@@ -1122,12 +1198,13 @@ Namespace TXTextControl
         End Function
 
         Protected Overrides Sub WndProc(ByRef m As Message)
-            ' The editing keys go to the control's own Undo, Redo, Cut and Paste, which keep its marks and its history.
+            ' The editing keys go to the control's own Undo, Redo, Cut, Copy and Paste, which keep its marks, its pictures and its history.
             If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then
                 Select Case CType(m.WParam.ToInt32() And &HFFFF, Keys)
                     Case Keys.Z : _owner.Undo() : Return
                     Case Keys.Y : _owner.Redo() : Return
                     Case Keys.X : _owner.Cut() : Return
+                    Case Keys.C : _owner.Copy() : Return
                     Case Keys.V : _owner.Paste() : Return
                 End Select
             End If
