@@ -51,6 +51,17 @@ Namespace Controls
             MyBase.DownButton()
         End Sub
 
+        ' The first focus that comes without a mouse press selects the number, so typing replaces it, as the framework's
+        ' box does (Mono's box never focuses its text box, which would select it, so a 5 typed over 0 gave 50).
+        Private _selectionSet As Boolean
+
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+            MyBase.OnGotFocus(e)
+            If _selectionSet Then Return
+            _selectionSet = True
+            If MouseButtons = MouseButtons.None Then [Select](0, Text.Length)
+        End Sub
+
         ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
         ' at Enter or when the form validates its active control, so a number typed before clicking another box was lost).
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
