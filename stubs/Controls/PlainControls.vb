@@ -39,15 +39,32 @@ Namespace Controls
     Public Class SpinBoxNC
         Inherits NumericUpDown
 
+        ' Whether the box shows text other than its value: set as its text changes, cleared as it shows its value (Mono's
+        ' UserEdit doesn't tell typed text).
+        Private _typed As Boolean
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            _typed = True
+            MyBase.OnTextChanged(e)
+        End Sub
+
+        Protected Overrides Sub UpdateEditText()
+            MyBase.UpdateEditText()
+            _typed = False
+        End Sub
+
         ' A press on the arrows takes the focus, as the code reads Focused to tell a user's change
-        ' (Mono leaves it where it was).
+        ' (Mono leaves it where it was), and steps from a number typed in the box, as the framework's
+        ' box does (Mono stepped from the value before the typing).
         Public Overrides Sub UpButton()
             Focus()
+            If _typed Then ValidateEditText()
             MyBase.UpButton()
         End Sub
 
         Public Overrides Sub DownButton()
             Focus()
+            If _typed Then ValidateEditText()
             MyBase.DownButton()
         End Sub
 
