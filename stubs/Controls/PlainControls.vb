@@ -123,6 +123,22 @@ Namespace Controls
 
     Public Class TabControlNC
         Inherits TabControl
+
+        ' Ctrl+Tab and Ctrl+Page Down turn to the next page, with Shift or Ctrl+Page Up to the one before, also from a
+        ' control on a page, as the framework's tab control does (Mono turns them only while its tab strip has the focus).
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If TabCount > 0 AndAlso Not Focused Then
+                Select Case keyData
+                    Case Keys.Control Or Keys.Tab, Keys.Control Or Keys.Next
+                        SelectedIndex = (SelectedIndex + 1) Mod TabCount
+                        Return True
+                    Case Keys.Control Or Keys.Shift Or Keys.Tab, Keys.Control Or Keys.Prior
+                        SelectedIndex = (SelectedIndex + TabCount - 1) Mod TabCount
+                        Return True
+                End Select
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
     End Class
 
     Public Class ToolTipNC
