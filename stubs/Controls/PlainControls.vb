@@ -91,16 +91,44 @@ Namespace Controls
     Public Class SpinBoxNC
         Inherits NumericUpDown
 
+        ' Whether the box shows text other than its value: set as its text changes, cleared as it shows its value (Mono's
+        ' UserEdit doesn't tell typed text).
+        Private _typed As Boolean
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            _typed = True
+            MyBase.OnTextChanged(e)
+        End Sub
+
+        Protected Overrides Sub UpdateEditText()
+            MyBase.UpdateEditText()
+            _typed = False
+        End Sub
+
         ' A press on the arrows takes the focus, as the code reads Focused to tell a user's change
-        ' (Mono leaves it where it was).
+        ' (Mono leaves it where it was), and steps from a number typed in the box, as the framework's
+        ' box does (Mono stepped from the value before the typing).
         Public Overrides Sub UpButton()
             Focus()
+            If _typed Then ValidateEditText()
             MyBase.UpButton()
         End Sub
 
         Public Overrides Sub DownButton()
             Focus()
+            If _typed Then ValidateEditText()
             MyBase.DownButton()
+        End Sub
+
+        ' The first focus that comes without a mouse press selects the number, so typing replaces it, as the framework's
+        ' box does (Mono's box never focuses its text box, which would select it, so a 5 typed over 0 gave 50).
+        Private _selectionSet As Boolean
+
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+            MyBase.OnGotFocus(e)
+            If _selectionSet Then Return
+            _selectionSet = True
+            If MouseButtons = MouseButtons.None Then [Select](0, Text.Length)
         End Sub
 
         ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
@@ -120,6 +148,17 @@ Namespace Controls
 
     Public Class RadioButtonNC
         Inherits RadioButton
+
+        ' An arrow key moves to the next or previous control of the same container and, on an option button, chooses it,
+        ' as the framework's buttons do (Mono's arrow keys leave the focus and the choice where they were).
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If Parent Is Nothing OrElse (keyData <> Keys.Up AndAlso keyData <> Keys.Down AndAlso keyData <> Keys.Left AndAlso keyData <> Keys.Right) Then Return MyBase.ProcessDialogKey(keyData)
+            Parent.SelectNextControl(Me, keyData = Keys.Down OrElse keyData = Keys.Right, False, False, True)
+            For Each sibling As Control In Parent.Controls
+                If sibling.Focused AndAlso TypeOf sibling Is RadioButton AndAlso CType(sibling, RadioButton).AutoCheck Then CType(sibling, RadioButton).PerformClick()
+            Next
+            Return True
+        End Function
     End Class
 
     Public Class ComboBoxNC
@@ -136,6 +175,22 @@ Namespace Controls
 
     Public Class TabControlNC
         Inherits TabControl
+
+        ' Ctrl+Tab and Ctrl+Page Down turn to the next page, with Shift or Ctrl+Page Up to the one before, also from a
+        ' control on a page, as the framework's tab control does (Mono turns them only while its tab strip has the focus).
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If TabCount > 0 AndAlso Not Focused Then
+                Select Case keyData
+                    Case Keys.Control Or Keys.Tab, Keys.Control Or Keys.Next
+                        SelectedIndex = (SelectedIndex + 1) Mod TabCount
+                        Return True
+                    Case Keys.Control Or Keys.Shift Or Keys.Tab, Keys.Control Or Keys.Prior
+                        SelectedIndex = (SelectedIndex + TabCount - 1) Mod TabCount
+                        Return True
+                End Select
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
     End Class
 
     Public Class ToolTipNC
