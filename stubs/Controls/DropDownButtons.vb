@@ -257,7 +257,7 @@ Namespace Controls
         Public CustomButtonPadding As Padding
         Friend BorderWidth As Integer = 1
 
-        Private _popup As ToolStripDropDown
+        Private _popup As GridDropDown
         Private _panel As Panel
         Private _customButton As Button
         Private ReadOnly _cells As New List(Of Button)
@@ -305,7 +305,7 @@ Namespace Controls
         End Sub
 
         Private Sub Close()
-            If _popup IsNot Nothing AndAlso _popup.Visible Then _popup.Close()
+            If _popup IsNot Nothing AndAlso _popup.Visible Then _popup.ClosePicked()
         End Sub
 
         ''' <summary>Lays the grid out from the current settings and shows it under owner.</summary>
@@ -319,7 +319,7 @@ Namespace Controls
                 Dim host As New ToolStripControlHost(_panel)
                 host.Margin = Padding.Empty
                 host.Padding = Padding.Empty
-                _popup = New ToolStripDropDown()
+                _popup = New GridDropDown()
                 _popup.Padding = Padding.Empty
                 _popup.Items.Add(host)
             End If
@@ -412,6 +412,18 @@ Namespace Controls
                 c.Dispose()
             Next
             _cells.Clear()
+        End Sub
+    End Class
+
+    ' The popup that holds the grid. A pick closes it as a clicked item closes a drop-down, which gives the keyboard
+    ' back to the dialog: Mono keeps it with a drop-down that is only closed, so keys went nowhere after a pick until
+    ' the user clicked into the dialog again.
+    Friend Class GridDropDown
+        Inherits ToolStripDropDown
+
+        Friend Sub ClosePicked()
+            Close(ToolStripDropDownCloseReason.ItemClicked)
+            OnItemClicked(New ToolStripItemClickedEventArgs(Items(0)))
         End Sub
     End Class
 
