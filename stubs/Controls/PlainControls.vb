@@ -68,6 +68,19 @@ Namespace Controls
 
     Public Class RadioButtonNC
         Inherits RadioButton
+
+        ' An arrow key moves to the next or previous control of the radio's group, and checks a radio it reaches, as
+        ' the framework does; Mono looks for the next control among the window's own controls only, so in a group that
+        ' stands in a panel the arrows did nothing.
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If Parent IsNot Nothing AndAlso Array.IndexOf({Keys.Left, Keys.Up, Keys.Right, Keys.Down}, keyData) >= 0 Then
+                Parent.SelectNextControl(Me, keyData = Keys.Right OrElse keyData = Keys.Down, False, False, True)
+                Dim reached As RadioButton = TryCast(FindForm()?.ActiveControl, RadioButton)
+                If reached IsNot Nothing AndAlso reached IsNot Me AndAlso reached.AutoCheck Then reached.Checked = True
+                Return True
+            End If
+            Return MyBase.ProcessDialogKey(keyData)
+        End Function
     End Class
 
     Public Class ComboBoxNC
