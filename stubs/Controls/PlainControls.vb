@@ -75,8 +75,10 @@ Namespace Controls
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
             If Parent IsNot Nothing AndAlso Array.IndexOf({Keys.Left, Keys.Up, Keys.Right, Keys.Down}, keyData) >= 0 Then
                 Parent.SelectNextControl(Me, keyData = Keys.Right OrElse keyData = Keys.Down, False, False, True)
-                Dim reached As RadioButton = TryCast(FindForm()?.ActiveControl, RadioButton)
-                If reached IsNot Nothing AndAlso reached IsNot Me AndAlso reached.AutoCheck Then reached.Checked = True
+                For Each sibling As Control In Parent.Controls
+                    Dim reached As RadioButton = TryCast(sibling, RadioButton)
+                    If reached IsNot Nothing AndAlso reached IsNot Me AndAlso reached.Focused AndAlso reached.AutoCheck Then reached.Checked = True
+                Next
                 Return True
             End If
             Return MyBase.ProcessDialogKey(keyData)
