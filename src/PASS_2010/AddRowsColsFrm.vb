@@ -4,8 +4,8 @@ Public Class AddRowsColsFrm
     Inherits System.Windows.Forms.Form
 
     Private ReadOnly _sheet As SpreadsheetFrm
-    Private ReadOnly _rowsBox As New NumericUpDown With {.Maximum = 100000, .Location = New Point(10, 10)}
-    Private ReadOnly _columnsBox As New NumericUpDown With {.Maximum = 10000, .Location = New Point(10, 40)}
+    Private ReadOnly _rowsBox As New SpinBoxNC With {.Maximum = 100000, .Location = New Point(10, 10)}
+    Private ReadOnly _columnsBox As New SpinBoxNC With {.Maximum = 10000, .Location = New Point(10, 40)}
 
     Public Sub New(ByVal sheet As SpreadsheetFrm)
         _sheet = sheet

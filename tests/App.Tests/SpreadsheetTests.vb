@@ -153,6 +153,24 @@ Public Class SpreadsheetTests
         Assert.Equal("Group", selected)
     End Sub
 
+    ' Edit > Add Rows/Columns: a number of rows typed in the dialog is taken when the user moves on to the
+    ' columns box before pressing OK, and the sheet grows by that many rows.
+    <Fact>
+    Public Sub AddRowsDialogTakesANumberTypedBeforeMovingOn()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), dialog As New PASS_2010.AddRowsColsFrm(sheet)
+            Dim rows As Integer = sheet.FpSpread1_Sheet1.RowCount
+            AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New System.Windows.Forms.MethodInvoker(
+                Sub()
+                    dialog.Controls(0).Focus()
+                    dialog.Controls(0).Text = "5"
+                    dialog.Controls(1).Focus()
+                    CType(dialog.Controls(2), System.Windows.Forms.Button).PerformClick()
+                End Sub))
+            dialog.ShowDialog()
+            Assert.Equal(rows + 5, sheet.FpSpread1_Sheet1.RowCount)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
