@@ -506,8 +506,9 @@ Namespace FarPoint.Win.Spread
             Return 0
         End Function
 
+        ''' <summary>The first row shown, told by the scrolled offset (Mono's grid leaves FirstDisplayedScrollingRowIndex at 0 as it scrolls).</summary>
         Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
-            Return Math.Max(0, FirstDisplayedScrollingRowIndex)
+            Return Math.Max(0, Math.Min(MyBase.RowCount - 1, VerticalScrollingOffset \ Math.Max(2, RowTemplate.Height)))
         End Function
 
         Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
@@ -515,7 +516,12 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Public Function GetViewportLeftColumn(ByVal viewport As Integer) As Integer
-            Return Math.Max(0, FirstDisplayedScrollingColumnIndex)
+            Dim offset As Integer = HorizontalScrollingOffset, column As Integer = 0
+            While column < Columns.Count - 1 AndAlso offset >= Columns(column).Width
+                offset -= Columns(column).Width
+                column += 1
+            End While
+            Return column
         End Function
 
         Public Function GetViewportRightColumn(ByVal viewport As Integer) As Integer
@@ -527,14 +533,35 @@ Namespace FarPoint.Win.Spread
             Reach(row, 0)
             If row < 0 OrElse row >= MyBase.RowCount Then Return
             If position = VerticalPosition.Bottom Then row = Math.Max(0, row - Math.Max(1, DisplayedRowCount(False)) + 1)
-            FirstDisplayedScrollingRowIndex = row
+            ScrollTo(VerticalScrollBar, row * Math.Max(2, RowTemplate.Height))
         End Sub
 
         Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
             Reach(0, column)
             If column < 0 OrElse column >= MyBase.ColumnCount Then Return
-            If position = HorizontalPosition.Right Then column = Math.Max(0, column - Math.Max(1, DisplayedColumnCount(False)) + 1)
-            FirstDisplayedScrollingColumnIndex = column
+            If position = HorizontalPosition.Right Then
+                Dim room As Integer = ClientSize.Width - RowHeadersWidth - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - Columns(column).Width
+                While column > 0 AndAlso room >= Columns(column - 1).Width
+                    column -= 1
+                    room -= Columns(column).Width
+                End While
+            End If
+            Dim offset As Integer = 0
+            For i As Integer = 0 To column - 1
+                offset += Columns(i).Width
+            Next
+            ScrollTo(HorizontalScrollBar, offset)
+        End Sub
+
+        ''' <summary>
+        ''' Moves a scroll bar and scrolls the grid with it: Mono's grid scrolls on its bars' Scroll event only, and
+        ''' only stores FirstDisplayedScrollingRowIndex and FirstDisplayedScrollingColumnIndex.
+        ''' </summary>
+        Private Shared Sub ScrollTo(ByVal bar As ScrollBar, ByVal offset As Integer)
+            offset = Math.Max(bar.Minimum, Math.Min(Math.Max(bar.Minimum, bar.Maximum - bar.LargeChange + 1), offset))
+            If offset = bar.Value Then Return
+            bar.Value = offset
+            GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, offset)})
         End Sub
 
         Public Sub ShowActiveCell(ByVal vertical As VerticalPosition, ByVal horizontal As HorizontalPosition)
