@@ -508,7 +508,8 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>The first row shown, told by the scrolled offset (Mono's grid leaves FirstDisplayedScrollingRowIndex at 0 as it scrolls).</summary>
         Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
-            Return Math.Max(0, Math.Min(MyBase.RowCount - 1, VerticalScrollingOffset \ Math.Max(2, RowTemplate.Height)))
+            ' At the end Mono stops the first row where the last rows fill the view, while the offset goes on.
+            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), VerticalScrollingOffset \ Math.Max(2, RowTemplate.Height)))
         End Function
 
         Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
@@ -521,7 +522,7 @@ Namespace FarPoint.Win.Spread
                 offset -= Columns(column).Width
                 column += 1
             End While
-            Return column
+            Return Math.Max(0, Math.Min(Columns.Count - DisplayedColumnCount(False), column))
         End Function
 
         Public Function GetViewportRightColumn(ByVal viewport As Integer) As Integer
