@@ -374,13 +374,22 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab (forward or with Shift back) and
+        ''' Keys the grid handles itself: F2 edits, Ctrl+Down and Ctrl+Right go to the last row and column; while editing, Enter, Tab (forward or with Shift back) and
         ''' the up and down arrows set the value and move, Escape drops it.
         ''' </summary>
         Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
             If Not EditMode Then
-                If keyData <> Keys.F2 Then Return False
-                BeginCellEdit(Nothing)
+                Select Case keyData
+                    Case Keys.F2
+                        BeginCellEdit(Nothing)
+                    Case Keys.Control Or Keys.Down
+                        ' To the sheet's last row (and column): Mono's grid would stop at the last one it holds.
+                        If _sheet IsNot Nothing Then MoveActiveCell(_sheet.RowCount, 0)
+                    Case Keys.Control Or Keys.Right
+                        If _sheet IsNot Nothing Then MoveActiveCell(0, _sheet.ColumnCount)
+                    Case Else
+                        Return False
+                End Select
                 Return True
             End If
             Select Case keyData
