@@ -465,14 +465,27 @@ Namespace FarPoint.Win.Spread
             Return False
         End Function
 
-        ''' <summary>Shift and an arrow move the far corner of the selection by one cell; the active cell stays.</summary>
+        ''' <summary>
+        ''' Shift and an arrow move the far corner of the selection by one cell, Shift and Page Down or Up by a
+        ''' page, Shift+Home to the first column, Ctrl+Shift+Home to the first cell; the active cell stays.
+        ''' </summary>
         Private Function ExtendByKey(ByVal keyData As Keys) As Boolean
-            Dim rows As Integer = If(keyData = (Keys.Shift Or Keys.Down), 1, If(keyData = (Keys.Shift Or Keys.Up), -1, 0))
-            Dim columns As Integer = If(keyData = (Keys.Shift Or Keys.Right), 1, If(keyData = (Keys.Shift Or Keys.Left), -1, 0))
-            If _sheet Is Nothing OrElse EditMode OrElse (rows = 0 AndAlso columns = 0) Then Return False
+            If _sheet Is Nothing OrElse EditMode Then Return False
             Dim range As Model.CellRange = If(_sheet.GetSelection(0), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
-            Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1) + rows
-            Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1) + columns
+            Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1)
+            Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1)
+            Dim page As Integer = Math.Max(1, DisplayedRowCount(False))
+            Select Case keyData
+                Case Keys.Shift Or Keys.Down : row += 1
+                Case Keys.Shift Or Keys.Up : row -= 1
+                Case Keys.Shift Or Keys.Right : column += 1
+                Case Keys.Shift Or Keys.Left : column -= 1
+                Case Keys.Shift Or Keys.PageDown : row += page
+                Case Keys.Shift Or Keys.PageUp : row -= page
+                Case Keys.Shift Or Keys.Home : column = 0
+                Case Keys.Control Or Keys.Shift Or Keys.Home : row = 0 : column = 0
+                Case Else : Return False
+            End Select
             row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
             column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
             _sheet.Models.Selection.ExtendSelection(row, column)
