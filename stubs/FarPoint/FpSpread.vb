@@ -178,12 +178,16 @@ Namespace FarPoint.Win.Spread
             If Not _syncing AndAlso _sheet IsNot Nothing Then _sheet.Columns(e.Column.Index).Width = e.Column.Width
         End Sub
 
-        ''' <summary>A click on a column header selects the whole column, one on a row header the whole row.</summary>
+        ''' <summary>
+        ''' A click on a column header selects the whole column, one on a row header the whole row; with Shift, the
+        ''' columns (or rows) from the active cell's to the one clicked, and the active cell stays.
+        ''' </summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
-            _sheet.SetActiveCell(0, e.ColumnIndex)
-            _sheet.Models.Selection.SetSelection(0, e.ColumnIndex, _sheet.RowCount, 1)
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(0, e.ColumnIndex)
+            Dim active As Integer = _sheet.ActiveColumnIndex
+            _sheet.Models.Selection.SetSelection(0, Math.Min(active, e.ColumnIndex), _sheet.RowCount, Math.Abs(e.ColumnIndex - active) + 1)
         End Sub
 
         ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
@@ -191,8 +195,9 @@ Namespace FarPoint.Win.Spread
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 Then Return
-            _sheet.SetActiveCell(hit.RowIndex, 0)
-            _sheet.Models.Selection.SetSelection(hit.RowIndex, 0, 1, _sheet.ColumnCount)
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(hit.RowIndex, 0)
+            Dim active As Integer = _sheet.ActiveRowIndex
+            _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
