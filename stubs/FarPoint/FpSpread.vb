@@ -379,8 +379,9 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Keys the grid handles itself: F2 edits, Ctrl+Down and Ctrl+Right go to the last row and column; while editing, Enter, Tab (forward or with Shift back) and
-        ''' the up and down arrows set the value and move, Escape drops it.
+        ''' Keys the grid handles itself: F2 edits, Ctrl+Down and Ctrl+Right go to the last row and column, Ctrl+A selects the
+        ''' sheet; while editing, Enter, Tab (forward or with Shift back) and the up and down arrows set the value and move,
+        ''' Escape drops it.
         ''' </summary>
         Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
             If Not EditMode Then
@@ -392,6 +393,9 @@ Namespace FarPoint.Win.Spread
                         If _sheet IsNot Nothing Then MoveActiveCell(_sheet.RowCount, 0)
                     Case Keys.Control Or Keys.Right
                         If _sheet IsNot Nothing Then MoveActiveCell(0, _sheet.ColumnCount)
+                    Case Keys.Control Or Keys.A
+                        ' The whole sheet: Mono's grid would select the cells it holds.
+                        If _sheet IsNot Nothing Then _sheet.Models.Selection.SetSelection(0, 0, _sheet.RowCount, _sheet.ColumnCount)
                     Case Else
                         Return False
                 End Select
