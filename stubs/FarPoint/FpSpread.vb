@@ -184,7 +184,8 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
+            ' A drag from a cell that ends on the header is no click on it.
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 OrElse _dragTo.HasValue Then Return
             If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(0, e.ColumnIndex)
             Dim active As Integer = _sheet.ActiveColumnIndex
             _sheet.Models.Selection.SetSelection(0, Math.Min(active, e.ColumnIndex), _sheet.RowCount, Math.Abs(e.ColumnIndex - active) + 1)
@@ -194,7 +195,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 Then Return
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue Then Return
             If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(hit.RowIndex, 0)
             Dim active As Integer = _sheet.ActiveRowIndex
             _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
@@ -347,14 +348,30 @@ Namespace FarPoint.Win.Spread
             Next
         End Sub
 
-        ''' <summary>A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects nothing).</summary>
+        ''' <summary>
+        ''' A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects
+        ''' nothing); past an edge of the cells shown, to the row or column beyond it, which is scrolled in.
+        ''' </summary>
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode Then Return
-            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
-            If Not _dragTo.HasValue OrElse hit.Type <> DataGridViewHitTestType.Cell OrElse _dragTo.Value = New Point(hit.ColumnIndex, hit.RowIndex) Then Return
-            _dragTo = New Point(hit.ColumnIndex, hit.RowIndex)
-            _sheet.Models.Selection.ExtendSelection(hit.RowIndex, hit.ColumnIndex)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode OrElse Not _dragTo.HasValue Then Return
+            Dim corner As Rectangle = GetCellDisplayRectangle(GetViewportRightColumn(0), GetViewportBottomRow(0), False)
+            Dim hit As HitTestInfo = HitTest(Math.Min(Math.Max(e.X, RowHeadersWidth + 2), corner.Right - 2), Math.Min(Math.Max(e.Y, ColumnHeadersHeight + 2), corner.Bottom - 2))
+            If hit.Type <> DataGridViewHitTestType.Cell Then Return
+            Dim row As Integer = hit.RowIndex + If(e.Y < ColumnHeadersHeight, -1, If(e.Y >= corner.Bottom, 1, 0))
+            Dim column As Integer = hit.ColumnIndex + If(e.X < RowHeadersWidth, -1, If(e.X >= corner.Right, 1, 0))
+            row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
+            column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
+            If _dragTo.Value = New Point(column, row) Then Return
+            _dragTo = New Point(column, row)
+            _sheet.Models.Selection.ExtendSelection(row, column)
+            ScrollInto(row, column)
+        End Sub
+
+        ''' <summary>Scrolls a cell outside the rows and columns shown into view, at the edge it lies beyond.</summary>
+        Private Sub ScrollInto(ByVal row As Integer, ByVal column As Integer)
+            If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
+            If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
@@ -498,8 +515,7 @@ Namespace FarPoint.Win.Spread
             row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
             column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
             _sheet.Models.Selection.ExtendSelection(row, column)
-            If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
-            If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
+            ScrollInto(row, column)
             Return True
         End Function
 
