@@ -178,21 +178,27 @@ Namespace FarPoint.Win.Spread
             If Not _syncing AndAlso _sheet IsNot Nothing Then _sheet.Columns(e.Column.Index).Width = e.Column.Width
         End Sub
 
-        ''' <summary>A click on a column header selects the whole column, one on a row header the whole row.</summary>
+        ''' <summary>
+        ''' A click on a column header selects the whole column, one on a row header the whole row; with Shift, the
+        ''' columns (or rows) from the active cell's to the one clicked, and the active cell stays.
+        ''' </summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 Then Return
-            _sheet.SetActiveCell(0, e.ColumnIndex)
-            _sheet.Models.Selection.SetSelection(0, e.ColumnIndex, _sheet.RowCount, 1)
+            ' A drag from a cell that ends on the header is no click on it.
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 OrElse _dragTo.HasValue Then Return
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(0, e.ColumnIndex)
+            Dim active As Integer = _sheet.ActiveColumnIndex
+            _sheet.Models.Selection.SetSelection(0, Math.Min(active, e.ColumnIndex), _sheet.RowCount, Math.Abs(e.ColumnIndex - active) + 1)
         End Sub
 
         ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 Then Return
-            _sheet.SetActiveCell(hit.RowIndex, 0)
-            _sheet.Models.Selection.SetSelection(hit.RowIndex, 0, 1, _sheet.ColumnCount)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue Then Return
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(hit.RowIndex, 0)
+            Dim active As Integer = _sheet.ActiveRowIndex
+            _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(ByVal e As DataGridViewCellValueEventArgs)
@@ -342,14 +348,30 @@ Namespace FarPoint.Win.Spread
             Next
         End Sub
 
-        ''' <summary>A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects nothing).</summary>
+        ''' <summary>
+        ''' A drag with the left button selects from the active cell to the cell under the pointer (Mono's grid selects
+        ''' nothing); past an edge of the cells shown, to the row or column beyond it, which is scrolled in.
+        ''' </summary>
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode Then Return
-            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
-            If Not _dragTo.HasValue OrElse hit.Type <> DataGridViewHitTestType.Cell OrElse _dragTo.Value = New Point(hit.ColumnIndex, hit.RowIndex) Then Return
-            _dragTo = New Point(hit.ColumnIndex, hit.RowIndex)
-            _sheet.Models.Selection.ExtendSelection(hit.RowIndex, hit.ColumnIndex)
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode OrElse Not _dragTo.HasValue Then Return
+            Dim corner As Rectangle = GetCellDisplayRectangle(GetViewportRightColumn(0), GetViewportBottomRow(0), False)
+            Dim hit As HitTestInfo = HitTest(Math.Min(Math.Max(e.X, RowHeadersWidth + 2), corner.Right - 2), Math.Min(Math.Max(e.Y, ColumnHeadersHeight + 2), corner.Bottom - 2))
+            If hit.Type <> DataGridViewHitTestType.Cell Then Return
+            Dim row As Integer = hit.RowIndex + If(e.Y < ColumnHeadersHeight, -1, If(e.Y >= corner.Bottom, 1, 0))
+            Dim column As Integer = hit.ColumnIndex + If(e.X < RowHeadersWidth, -1, If(e.X >= corner.Right, 1, 0))
+            row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
+            column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
+            If _dragTo.Value = New Point(column, row) Then Return
+            _dragTo = New Point(column, row)
+            _sheet.Models.Selection.ExtendSelection(row, column)
+            ScrollInto(row, column)
+        End Sub
+
+        ''' <summary>Scrolls a cell outside the rows and columns shown into view, at the edge it lies beyond.</summary>
+        Private Sub ScrollInto(ByVal row As Integer, ByVal column As Integer)
+            If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
+            If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
@@ -374,13 +396,26 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' Keys the grid handles itself: F2 edits; while editing, Enter, Tab (forward or with Shift back) and
-        ''' the up and down arrows set the value and move, Escape drops it.
+        ''' Keys the grid handles itself: F2 edits, Ctrl+Down and Ctrl+Right go to the last row and column, Ctrl+A selects the
+        ''' sheet; while editing, Enter, Tab (forward or with Shift back) and the up and down arrows set the value and move,
+        ''' Escape drops it.
         ''' </summary>
         Private Function ProcessEditKey(ByVal keyData As Keys) As Boolean
             If Not EditMode Then
-                If keyData <> Keys.F2 Then Return False
-                BeginCellEdit(Nothing)
+                Select Case keyData
+                    Case Keys.F2
+                        BeginCellEdit(Nothing)
+                    Case Keys.Control Or Keys.Down
+                        ' To the sheet's last row (and column): Mono's grid would stop at the last one it holds.
+                        If _sheet IsNot Nothing Then MoveActiveCell(_sheet.RowCount, 0)
+                    Case Keys.Control Or Keys.Right
+                        If _sheet IsNot Nothing Then MoveActiveCell(0, _sheet.ColumnCount)
+                    Case Keys.Control Or Keys.A
+                        ' The whole sheet: Mono's grid would select the cells it holds.
+                        If _sheet IsNot Nothing Then _sheet.Models.Selection.SetSelection(0, 0, _sheet.RowCount, _sheet.ColumnCount)
+                    Case Else
+                        Return False
+                End Select
                 Return True
             End If
             Select Case keyData
@@ -456,19 +491,31 @@ Namespace FarPoint.Win.Spread
             Return False
         End Function
 
-        ''' <summary>Shift and an arrow move the far corner of the selection by one cell; the active cell stays.</summary>
+        ''' <summary>
+        ''' Shift and an arrow move the far corner of the selection by one cell, Shift and Page Down or Up by a
+        ''' page, Shift+Home to the first column, Ctrl+Shift+Home to the first cell; the active cell stays.
+        ''' </summary>
         Private Function ExtendByKey(ByVal keyData As Keys) As Boolean
-            Dim rows As Integer = If(keyData = (Keys.Shift Or Keys.Down), 1, If(keyData = (Keys.Shift Or Keys.Up), -1, 0))
-            Dim columns As Integer = If(keyData = (Keys.Shift Or Keys.Right), 1, If(keyData = (Keys.Shift Or Keys.Left), -1, 0))
-            If _sheet Is Nothing OrElse EditMode OrElse (rows = 0 AndAlso columns = 0) Then Return False
+            If _sheet Is Nothing OrElse EditMode Then Return False
             Dim range As Model.CellRange = If(_sheet.GetSelection(0), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
-            Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1) + rows
-            Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1) + columns
+            Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1)
+            Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1)
+            Dim page As Integer = Math.Max(1, DisplayedRowCount(False))
+            Select Case keyData
+                Case Keys.Shift Or Keys.Down : row += 1
+                Case Keys.Shift Or Keys.Up : row -= 1
+                Case Keys.Shift Or Keys.Right : column += 1
+                Case Keys.Shift Or Keys.Left : column -= 1
+                Case Keys.Shift Or Keys.PageDown : row += page
+                Case Keys.Shift Or Keys.PageUp : row -= page
+                Case Keys.Shift Or Keys.Home : column = 0
+                Case Keys.Control Or Keys.Shift Or Keys.Home : row = 0 : column = 0
+                Case Else : Return False
+            End Select
             row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
             column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
             _sheet.Models.Selection.ExtendSelection(row, column)
-            If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
-            If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
+            ScrollInto(row, column)
             Return True
         End Function
 
@@ -506,8 +553,10 @@ Namespace FarPoint.Win.Spread
             Return 0
         End Function
 
+        ''' <summary>The first row shown, told by the scrolled offset (Mono's grid leaves FirstDisplayedScrollingRowIndex at 0 as it scrolls).</summary>
         Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
-            Return Math.Max(0, FirstDisplayedScrollingRowIndex)
+            ' At the end Mono stops the first row where the last rows fill the view, while the offset goes on.
+            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), VerticalScrollingOffset \ Math.Max(2, RowTemplate.Height)))
         End Function
 
         Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
@@ -515,7 +564,12 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Public Function GetViewportLeftColumn(ByVal viewport As Integer) As Integer
-            Return Math.Max(0, FirstDisplayedScrollingColumnIndex)
+            Dim offset As Integer = HorizontalScrollingOffset, column As Integer = 0
+            While column < Columns.Count - 1 AndAlso offset >= Columns(column).Width
+                offset -= Columns(column).Width
+                column += 1
+            End While
+            Return Math.Max(0, Math.Min(Columns.Count - DisplayedColumnCount(False), column))
         End Function
 
         Public Function GetViewportRightColumn(ByVal viewport As Integer) As Integer
@@ -527,14 +581,35 @@ Namespace FarPoint.Win.Spread
             Reach(row, 0)
             If row < 0 OrElse row >= MyBase.RowCount Then Return
             If position = VerticalPosition.Bottom Then row = Math.Max(0, row - Math.Max(1, DisplayedRowCount(False)) + 1)
-            FirstDisplayedScrollingRowIndex = row
+            ScrollTo(VerticalScrollBar, row * Math.Max(2, RowTemplate.Height))
         End Sub
 
         Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
             Reach(0, column)
             If column < 0 OrElse column >= MyBase.ColumnCount Then Return
-            If position = HorizontalPosition.Right Then column = Math.Max(0, column - Math.Max(1, DisplayedColumnCount(False)) + 1)
-            FirstDisplayedScrollingColumnIndex = column
+            If position = HorizontalPosition.Right Then
+                Dim room As Integer = ClientSize.Width - RowHeadersWidth - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - Columns(column).Width
+                While column > 0 AndAlso room >= Columns(column - 1).Width
+                    column -= 1
+                    room -= Columns(column).Width
+                End While
+            End If
+            Dim offset As Integer = 0
+            For i As Integer = 0 To column - 1
+                offset += Columns(i).Width
+            Next
+            ScrollTo(HorizontalScrollBar, offset)
+        End Sub
+
+        ''' <summary>
+        ''' Moves a scroll bar and scrolls the grid with it: Mono's grid scrolls on its bars' Scroll event only, and
+        ''' only stores FirstDisplayedScrollingRowIndex and FirstDisplayedScrollingColumnIndex.
+        ''' </summary>
+        Private Shared Sub ScrollTo(ByVal bar As ScrollBar, ByVal offset As Integer)
+            offset = Math.Max(bar.Minimum, Math.Min(Math.Max(bar.Minimum, bar.Maximum - bar.LargeChange + 1), offset))
+            If offset = bar.Value Then Return
+            bar.Value = offset
+            GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, offset)})
         End Sub
 
         Public Sub ShowActiveCell(ByVal vertical As VerticalPosition, ByVal horizontal As HorizontalPosition)
