@@ -593,17 +593,23 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>Shows the page setup dialog and takes the page size and margins chosen.</summary>
+        ''' <summary>Shows the page setup dialog and takes the page size and margins chosen. The dialog lists the printer's papers
+        ''' and hands back one of them, so the page's paper goes in as the printer's paper of its size; the printer's "Custom"
+        ''' has no size, and the page keeps its own then. Mono's dialog shows margins in whole millimetres, so a margin that
+        ''' comes back within that rounding of its old value keeps the old value.</summary>
         Public Sub SectionFormatDialog(ByVal page As Integer)
             Using dlg As New PageSetupDialog()
                 dlg.PageSettings = New Drawing.Printing.PageSettings()
-                dlg.PageSettings.PaperSize = New Drawing.Printing.PaperSize("Custom", _pageSize.Width, _pageSize.Height)
+                Dim w As Integer = _pageSize.Width, h As Integer = _pageSize.Height
+                dlg.PageSettings.PaperSize = If(dlg.PageSettings.PrinterSettings.PaperSizes.Cast(Of Drawing.Printing.PaperSize)().FirstOrDefault(Function(p) Math.Abs(p.Width - w) <= 5 AndAlso Math.Abs(p.Height - h) <= 5),
+                                                New Drawing.Printing.PaperSize("Custom", w, h))
                 dlg.PageSettings.Margins = New Drawing.Printing.Margins(_pageMargins.Left, _pageMargins.Right, _pageMargins.Top, _pageMargins.Bottom)
                 dlg.PageSettings.Landscape = _landscape
                 If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
-                Dim m = dlg.PageSettings.Margins
-                _pageSize = New Size(dlg.PageSettings.PaperSize.Width, dlg.PageSettings.PaperSize.Height)
-                _pageMargins = New PageMargins(m.Left, m.Top, m.Right, m.Bottom)
+                Dim m = dlg.PageSettings.Margins, paper = dlg.PageSettings.PaperSize
+                Dim kept = Function(chosen As Integer, old As Integer) If(Math.Abs(chosen - old) <= 2, old, chosen)
+                If paper.Width > 0 AndAlso paper.Height > 0 Then _pageSize = New Size(paper.Width, paper.Height)
+                _pageMargins = New PageMargins(kept(m.Left, _pageMargins.Left), kept(m.Top, _pageMargins.Top), kept(m.Right, _pageMargins.Right), kept(m.Bottom, _pageMargins.Bottom))
                 Landscape = dlg.PageSettings.Landscape
             End Using
         End Sub
