@@ -157,16 +157,21 @@ Namespace TXTextControl
             Return result
         End Function
 
-        ''' <summary>A print document that draws the laid out pages, the header on each.</summary>
+        ''' <summary>A print document that draws the laid out pages (those of the range chosen for printing), the header on each.</summary>
         Friend Function CreatePrintDocument(ByVal tc As TextControl, ByVal docName As String) As PrintDocument
             Dim doc As New PrintDocument With {.DocumentName = docName}
             Dim laid As LaidOutDocument = Nothing
-            Dim page As Integer = 0
+            Dim page As Integer = 0, last As Integer = 0
             Dim size As Size = tc.PrintedPageSize
             doc.DefaultPageSettings.PaperSize = New PaperSize("Custom", size.Width, size.Height)
             AddHandler doc.BeginPrint, Sub(s, e)
                                            laid = Layout(tc)
                                            page = 0
+                                           last = laid.PageCount
+                                           If doc.PrinterSettings.PrintRange = PrintRange.SomePages Then
+                                               page = Math.Max(1, doc.PrinterSettings.FromPage) - 1
+                                               last = Math.Min(last, doc.PrinterSettings.ToPage)
+                                           End If
                                        End Sub
             AddHandler doc.PrintPage,
                 Sub(s As Object, e As PrintPageEventArgs)
@@ -187,7 +192,7 @@ Namespace TXTextControl
                             End Using
                         End If
                     Next
-                    e.HasMorePages = page < laid.PageCount
+                    e.HasMorePages = page < last
                 End Sub
             Return doc
         End Function

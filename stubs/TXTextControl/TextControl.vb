@@ -1143,13 +1143,18 @@ Namespace TXTextControl
             RaiseEvent PageFormatChanged(Me, EventArgs.Empty)
         End Sub
 
-        ''' <summary>Prints the document after the print dialog.</summary>
+        ''' <summary>Prints the document after the print dialog, all pages or the range chosen in it.</summary>
         Public Sub Print(ByVal docName As String)
             Using doc As Drawing.Printing.PrintDocument = PageRenderer.CreatePrintDocument(Me, docName)
                 Try
                     Using dlg As New PrintDialog()
                         dlg.Document = doc
                         dlg.UseEXDialog = True
+                        dlg.AllowSomePages = True
+                        doc.PrinterSettings.MinimumPage = 1
+                        doc.PrinterSettings.MaximumPage = PageRenderer.Layout(Me).PageCount
+                        doc.PrinterSettings.FromPage = 1
+                        doc.PrinterSettings.ToPage = doc.PrinterSettings.MaximumPage
                         If dlg.ShowDialog(Me) = DialogResult.OK Then doc.Print()
                     End Using
                 Catch ex As Drawing.Printing.InvalidPrinterException
