@@ -34,6 +34,17 @@ Namespace Controls
 
     Public Class LabelNC
         Inherits Label
+
+        ' The text is drawn opaque, as ButtonNC's is (the text dialog's preview label takes the line's transparency
+        ' as alpha, and Mono drew it faded, or not at all at full transparency).
+        Public Overrides Property ForeColor As Color
+            Get
+                Return MyBase.ForeColor
+            End Get
+            Set(ByVal value As Color)
+                MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
+            End Set
+        End Property
     End Class
 
     Public Class ButtonNC
