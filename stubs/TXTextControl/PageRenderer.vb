@@ -187,7 +187,8 @@ Namespace TXTextControl
                         If it.Image IsNot Nothing Then
                             g.DrawImage(it.Image.Picture, it.X, it.Y, it.Width, it.Height)
                         Else
-                            Using f As Font = it.Format.ToFont(), b As New SolidBrush(it.Format.Color)
+                            ' Text prints opaque whatever its colour's alpha, as the box and the PDF show it.
+                            Using f As Font = it.Format.ToFont(), b As New SolidBrush(Color.FromArgb(255, it.Format.Color))
                                 g.DrawString(it.Text, f, b, it.X, it.Y, StringFormat.GenericTypographic)
                             End Using
                         End If
