@@ -370,17 +370,24 @@ Namespace TXTextControl
 
         Default Public ReadOnly Property Item(ByVal number As Integer) As Line
             Get
-                If number < 1 OrElse number > Count Then Throw New ArgumentOutOfRangeException(NameOf(number))
-                Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
-                Dim [next] As Integer = If(number = Count, _editor.TextLength, _editor.GetFirstCharIndexFromLine(number))
-                Return New Line(start + 1, [next] - start)
+                Return GetLine(number, Count, _editor.TextLength)
             End Get
         End Property
 
+        ' The count and the text's length are read once for a whole walk: Mono's box counts its text at each read, so
+        ' a walk of a long report (the output window's caret timer) held the window for seconds.
+        Private Function GetLine(ByVal number As Integer, ByVal count As Integer, ByVal length As Integer) As Line
+            If number < 1 OrElse number > count Then Throw New ArgumentOutOfRangeException(NameOf(number))
+            Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
+            Dim [next] As Integer = If(number = count, length, _editor.GetFirstCharIndexFromLine(number))
+            Return New Line(start + 1, [next] - start)
+        End Function
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Dim all As New List(Of Line)
-            For i As Integer = 1 To Count
-                all.Add(Item(i))
+            Dim lineCount As Integer = Count, length As Integer = _editor.TextLength
+            For i As Integer = 1 To lineCount
+                all.Add(GetLine(i, lineCount, length))
             Next
             Return all.GetEnumerator()
         End Function
