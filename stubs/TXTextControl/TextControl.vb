@@ -208,14 +208,7 @@ Namespace TXTextControl
             Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
             Reading = True
             _ownEdit = True
-            Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
-            Dim p As Integer = 0
-            Do
-                Editor.Select(p, 0)
-                aligns.Add(Editor.SelectionAlignment)
-                p = all.IndexOf(vbLf, p) + 1
-            Loop While p > 0
-            ShowText(all, aligns)
+            ShowText(all, ReadAligns(all))
             Editor.Select(keepStart, keepLength)
             _ownEdit = False
             Reading = False
@@ -825,30 +818,38 @@ Namespace TXTextControl
             s.Links = LinkMarks.Select(Function(m) New LinkMark With {.Position = m.Position, .Length = m.Length, .TargetName = m.TargetName}).ToList()
             s.Targets = _targets.Items.Select(Function(t) New KeyValuePair(Of DocumentTarget, Integer)(t, t.Position)).ToList()
             s.Images = _images.Items.Select(Function(i) New KeyValuePair(Of Image, Integer)(i, i.Position)).ToList()
-            ' Reading a paragraph's alignment means selecting it, which is slow; so only the paragraphs that
-            ' start right of the leftmost start are read, unless that one is not left-aligned itself.
+            Reading = True
+            s.Aligns.AddRange(ReadAligns(s.Text))
+            Editor.Select(s.SelStart, s.SelLength)
+            Reading = False
+            Return s
+        End Function
+
+        ''' <summary>
+        ''' The alignment of each paragraph of the text shown. Reading one means selecting it, which is slow; so only the
+        ''' paragraphs that start right of the leftmost start are read, unless that one is not left-aligned itself.
+        ''' </summary>
+        Private Function ReadAligns(ByVal all As String) As List(Of System.Windows.Forms.HorizontalAlignment)
+            Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
             Dim starts As New List(Of Integer)
             Dim p As Integer = 0
             Do
                 starts.Add(p)
-                p = s.Text.IndexOf(vbLf, p) + 1
+                p = all.IndexOf(vbLf, p) + 1
             Loop While p > 0
             Dim xs As List(Of Integer) = starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList()
             Dim leftX As Integer = xs.Min()
-            Reading = True
             Editor.Select(starts(xs.IndexOf(leftX)), 0)
             Dim readAll As Boolean = Editor.SelectionAlignment <> System.Windows.Forms.HorizontalAlignment.Left
             For k As Integer = 0 To starts.Count - 1
                 If readAll OrElse xs(k) > leftX Then
                     Editor.Select(starts(k), 0)
-                    s.Aligns.Add(Editor.SelectionAlignment)
+                    aligns.Add(Editor.SelectionAlignment)
                 Else
-                    s.Aligns.Add(System.Windows.Forms.HorizontalAlignment.Left)
+                    aligns.Add(System.Windows.Forms.HorizontalAlignment.Left)
                 End If
             Next
-            Editor.Select(s.SelStart, s.SelLength)
-            Reading = False
-            Return s
+            Return aligns
         End Function
 
         ''' <summary>Puts a kept state back: its text with its formats and paragraph alignments, anchors and selection.</summary>
