@@ -64,6 +64,7 @@ Namespace TXTextControl
             Editor.HideSelection = False
             Editor.WordWrap = False
             Editor.BorderStyle = System.Windows.Forms.BorderStyle.None
+            SetScrollStep()
             Controls.Add(Editor)
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
             _selection = New Selection(Me)
@@ -517,7 +518,15 @@ Namespace TXTextControl
             If _shownZoom = _zoom OrElse IsDisposed Then Return
             _shownZoom = _zoom
             ShowFormats()
+            SetScrollStep()
             Editor.Invalidate()
+        End Sub
+
+        ' Mono's box steps its scroll bar's arrows by one pixel, so a held arrow crept 16 pixels a second; the framework's
+        ' box steps them by a line.
+        Private Sub SetScrollStep()
+            Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Editor), ScrollBar)
+            If bar IsNot Nothing Then bar.SmallChange = Math.Max(1, Editor.Font.Height * _zoom \ 100)
         End Sub
 
         Private Sub OnEditorMouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
