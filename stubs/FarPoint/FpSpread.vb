@@ -38,6 +38,8 @@ Namespace FarPoint.Win.Spread
         Private _columnReach As Integer
         ''' <summary>The cell a drag from a cell last reached; Nothing when the button was not pressed on a cell.</summary>
         Private _dragTo As Point?
+        ''' <summary>Repeats a drag held past an edge of the cells shown, as the framework's grid scrolls on while the pointer rests there.</summary>
+        Private WithEvents _dragTimer As New Timer With {.Interval = 100}
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
@@ -356,6 +358,7 @@ Namespace FarPoint.Win.Spread
             MyBase.OnMouseMove(e)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode OrElse Not _dragTo.HasValue Then Return
             Dim corner As Rectangle = GetCellDisplayRectangle(GetViewportRightColumn(0), GetViewportBottomRow(0), False)
+            _dragTimer.Enabled = e.Y < ColumnHeadersHeight OrElse e.Y >= corner.Bottom OrElse e.X < RowHeadersWidth OrElse e.X >= corner.Right
             Dim hit As HitTestInfo = HitTest(Math.Min(Math.Max(e.X, RowHeadersWidth + 2), corner.Right - 2), Math.Min(Math.Max(e.Y, ColumnHeadersHeight + 2), corner.Bottom - 2))
             If hit.Type <> DataGridViewHitTestType.Cell Then Return
             Dim row As Integer = hit.RowIndex + If(e.Y < ColumnHeadersHeight, -1, If(e.Y >= corner.Bottom, 1, 0))
@@ -366,6 +369,12 @@ Namespace FarPoint.Win.Spread
             _dragTo = New Point(column, row)
             _sheet.Models.Selection.ExtendSelection(row, column)
             ScrollInto(row, column)
+        End Sub
+
+        Private Sub OnDragTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _dragTimer.Tick
+            If IsDisposed OrElse MouseButtons <> MouseButtons.Left Then _dragTimer.Stop() : Return
+            Dim p As Point = PointToClient(MousePosition)
+            OnMouseMove(New MouseEventArgs(MouseButtons.Left, 0, p.X, p.Y, 0))
         End Sub
 
         ''' <summary>Scrolls a cell outside the rows and columns shown into view, at the edge it lies beyond.</summary>
