@@ -90,7 +90,9 @@ Module ScreenLayoutHelper
             ' Sizes are rounded to whole pixels. A result of 0 in either direction makes the
             ' Bitmap constructor throw, for example 4 pixels * 0.12 = 0.48.
             bm = New System.Drawing.Bitmap(CInt(bm_source.Width * x), CInt(bm_source.Height * y))
-            bm.SetResolution(bm_source.HorizontalResolution, bm_source.VerticalResolution)
+            ' A bitmap the program draws has no resolution under Mono (0, which SetResolution refuses);
+            ' the new one then keeps none either.
+            If bm_source.HorizontalResolution > 0 Then bm.SetResolution(bm_source.HorizontalResolution, bm_source.VerticalResolution)
             gr = Graphics.FromImage(bm)
             gr.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
             ' The destination rectangle is rounded the same way as the bitmap size, so the drawing

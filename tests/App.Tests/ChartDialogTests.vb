@@ -1051,4 +1051,35 @@ Public Class ChartDialogTests
         PlotHelpers.EditLineFormat("", plot.RegLine.Line, plot.RegLine.LineAddEnds, plot.Symbols, 14)
     End Sub
 
+    ' The tick mark dialog opened on a scaled screen (the start's 1.03 * 96 / 120) shows its axis
+    ' sample and its new and current previews, which its Load scales (ScreenLayoutHelper.ResizeImage)
+    ' from the bitmaps it draws.
+    <Fact>
+    Public Sub ScaledTickmarkDialogShowsItsPreviews()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim previews() As Drawing.Image = Nothing
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using closer As New Timer With {.Interval = 200}
+                AddHandler closer.Tick, Sub()
+                                            For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TickmarksFrm)().ToList()
+                                                previews = {dialog.PicBox_Axis.Image, dialog.PicBox_New.Image, dialog.PicBox_Current.Image}
+                                                dialog.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                PlotHelpers.EditTickmarks(0, New Button, plot.AxisLeft.Line, plot.AxisLeft.TickMajor, "", 0, 0)
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+        Assert.NotNull(previews)
+        Assert.All(previews, Sub(preview) Assert.NotNull(preview))
+    End Sub
+
 End Class
