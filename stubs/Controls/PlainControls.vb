@@ -178,9 +178,12 @@ Namespace Controls
 
         ' Ctrl+Tab and Ctrl+Page Down turn to the next page, with Shift or Ctrl+Page Up to the one before, also from a
         ' control on a page, as the framework's tab control does (Mono turns them only while its tab strip has the focus).
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            If TabCount > 0 AndAlso Not Focused Then
-                Select Case keyData
+        ' They are taken as the framework takes them, in the preview of a key that the control on the page and the
+        ' dialog keys left alone, so the spreadsheet grid's Ctrl+Tab still goes on to the next control.
+        Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
+            Const WM_KEYDOWN As Integer = &H100
+            If m.Msg = WM_KEYDOWN AndAlso TabCount > 0 AndAlso Not Focused Then
+                Select Case CType(m.WParam.ToInt32(), Keys) Or ModifierKeys
                     Case Keys.Control Or Keys.Tab, Keys.Control Or Keys.Next
                         SelectedIndex = (SelectedIndex + 1) Mod TabCount
                         Return True
@@ -189,7 +192,7 @@ Namespace Controls
                         Return True
                 End Select
             End If
-            Return MyBase.ProcessCmdKey(msg, keyData)
+            Return MyBase.ProcessKeyPreview(m)
         End Function
     End Class
 
