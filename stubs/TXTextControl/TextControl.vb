@@ -1140,9 +1140,10 @@ Namespace TXTextControl
             End Select
         End Sub
 
-        ''' <summary>The text of an RTF file; a file that doesn't start as RTF does is refused, as a rich-text box refuses it.</summary>
+        ''' <summary>The text of an RTF file; a file that doesn't start as RTF does is refused, as a rich-text box refuses it.
+        ''' Its bytes are read in code page 1252, as its \'xx escapes are (not in Encoding.Default, which is UTF-8 under Mono).</summary>
         Private Shared Function ReadRtf(ByVal fileName As String) As String
-            Dim rtf As String = IO.File.ReadAllText(fileName, System.Text.Encoding.Default)
+            Dim rtf As String = IO.File.ReadAllText(fileName, System.Text.Encoding.GetEncoding(1252))
             If Not rtf.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal) Then Throw New ArgumentException("The file is not in the RTF format: " & fileName)
             Return rtf
         End Function
