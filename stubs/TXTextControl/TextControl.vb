@@ -84,7 +84,6 @@ Namespace TXTextControl
             AddHandler Editor.MouseDown, Sub(s, e) _typing = False
             AddHandler Editor.MouseUp, AddressOf OnEditorMouseUp
             AddHandler Editor.DoubleClick, AddressOf OnEditorDoubleClick
-            AddHandler Editor.MouseWheel, AddressOf OnEditorMouseWheel
             ' The box marks web addresses in the text as links and reports a click on one.
             AddHandler Editor.LinkClicked, Sub(s, e) RaiseEvent HypertextLinkClicked(Me, New HypertextLinkEventArgs(New HypertextLink With {.Target = e.LinkText}))
         End Sub
@@ -517,8 +516,11 @@ Namespace TXTextControl
         Private Sub ShowZoom()
             If _shownZoom = _zoom OrElse IsDisposed Then Return
             _shownZoom = _zoom
+            ' The text is put in anew, which scrolled the box to its top; the line at the top stays there.
+            Dim topLine As Integer = Editor.FirstVisibleLine
             ShowFormats()
             SetScrollStep()
+            Editor.ScrollToLine(topLine)
             Editor.Invalidate()
         End Sub
 
@@ -527,10 +529,6 @@ Namespace TXTextControl
         Private Sub SetScrollStep()
             Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Editor), ScrollBar)
             If bar IsNot Nothing Then bar.SmallChange = Math.Max(1, Editor.Font.Height * _zoom \ 100)
-        End Sub
-
-        Private Sub OnEditorMouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
-            If (Control.ModifierKeys And Keys.Control) = Keys.Control Then ZoomFactor = _zoom + If(e.Delta > 0, 10, -10)
         End Sub
 
         Public Property ViewMode As ViewMode
@@ -1236,6 +1234,33 @@ Namespace TXTextControl
                     DrawImages(g)
                 End Using
             End If
+        End Sub
+
+        ' Ctrl with the wheel zooms; the wheel alone scrolls a notch by the system's wheel lines, as the framework's box
+        ' does (Mono's box scrolled it by 15 pixels, about a line).
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
+                _owner.ZoomFactor = _owner.ZoomFactor + If(e.Delta > 0, 10, -10)
+                Return
+            End If
+            Dim lines As Integer = SystemInformation.MouseWheelScrollLines * e.Delta \ 120
+            If SystemInformation.MouseWheelScrollLines < 0 Then lines = Math.Sign(e.Delta) * ClientSize.Height \ Font.Height
+            ScrollToLine(FirstVisibleLine - lines)
+        End Sub
+
+        Friend ReadOnly Property FirstVisibleLine As Integer
+            Get
+                Return GetLineFromCharIndex(GetCharIndexFromPosition(Point.Empty))
+            End Get
+        End Property
+
+        ''' <summary>Scrolls the box so that a line stands at its top, or as near as the scroll bar goes.</summary>
+        Friend Sub ScrollToLine(ByVal line As Integer)
+            Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
+            If bar Is Nothing OrElse Not bar.Enabled Then Return
+            line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
+            Dim top As Integer = bar.Value + GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y
+            bar.Value = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, top))
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
