@@ -30,6 +30,22 @@ Namespace Controls
         Private Sub ScrollIntoView(ByVal sender As Object, ByVal e As EventArgs)
             If AutoScroll Then ScrollControlIntoView(CType(sender, Control))
         End Sub
+
+        ' A notch of the wheel scrolls the panel by its delta in pixels, as the framework's panel does, unless the focused
+        ' control in it takes the notch itself (Mono scrolled 200 pixels a notch, and also when a spin, combo or list box
+        ' in the panel had just stepped on the same notch, so the page moved away from under the value being wheeled).
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            If Not VScroll Then
+                MyBase.OnMouseWheel(e)
+                Return
+            End If
+            Dim focused As Control = FindForm()?.ActiveControl
+            While TypeOf focused Is ContainerControl AndAlso Not TypeOf focused Is UpDownBase AndAlso CType(focused, ContainerControl).ActiveControl IsNot Nothing
+                focused = CType(focused, ContainerControl).ActiveControl
+            End While
+            If focused IsNot Me AndAlso Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return
+            AutoScrollPosition = New Point(-AutoScrollPosition.X, -AutoScrollPosition.Y - e.Delta)
+        End Sub
     End Class
 
     Public Class LabelNC
