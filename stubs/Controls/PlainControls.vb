@@ -147,6 +147,11 @@ Namespace Controls
             MyBase.DownButton()
         End Sub
 
+        ' The wheel steps the value only without Shift or Alt held, as in the framework's box (Mono's stepped with them).
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            If (ModifierKeys And (Keys.Shift Or Keys.Alt)) = Keys.None Then MyBase.OnMouseWheel(e)
+        End Sub
+
         ' The first focus that comes without a mouse press selects the number, so typing replaces it, as the framework's
         ' box does (Mono's box never focuses its text box, which would select it, so a 5 typed over 0 gave 50).
         Private _selectionSet As Boolean
