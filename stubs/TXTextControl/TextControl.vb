@@ -1085,7 +1085,15 @@ Namespace TXTextControl
                 Case StreamType.PlainText
                     IO.File.WriteAllText(fileName, Editor.Text.Replace(ImageChar, "").Replace(vbLf, vbCrLf), System.Text.Encoding.UTF8)
                 Case StreamType.HTMLFormat
-                    IO.File.WriteAllText(fileName, RtfPipe.Rtf.ToHtml(RtfWriter.Write(Me, True)), System.Text.Encoding.UTF8)
+                    ' The converter writes CSS numbers in the user's culture ("10,5pt" under a decimal comma), which
+                    ' browsers drop, so it runs in the invariant culture.
+                    Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+                    Try
+                        IO.File.WriteAllText(fileName, RtfPipe.Rtf.ToHtml(RtfWriter.Write(Me, True)), System.Text.Encoding.UTF8)
+                    Finally
+                        Threading.Thread.CurrentThread.CurrentCulture = culture
+                    End Try
                 Case StreamType.WordprocessingML
                     WordWriter.Write(Me, fileName)
                 Case StreamType.AdobePDF
