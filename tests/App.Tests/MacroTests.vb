@@ -19,6 +19,22 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' A number in a macro file reads the same under a user culture with a decimal comma, whose comma separates arguments.
+    <Fact>
+    Public Sub NumberReadsWithADecimalPointUnderEveryCulture()
+        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            File.WriteAllLines(macroFile, {"8 count, 2.5"})
+            MacroRunner.PlayMacro(macroFile)
+            Assert.Equal(2.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            File.Delete(macroFile)
+        End Try
+    End Sub
+
     ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
     ' spelled as their hidden texts' digits (312105 add, 78956 less than).
     <Fact>
