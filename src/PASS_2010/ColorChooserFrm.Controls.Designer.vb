@@ -334,19 +334,22 @@ Partial Class ColorChooserFrm
         Next
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Dock = DockStyle.Bottom
-        ' As wide as the window, so the Load's right-aligning of its buttons on a scaled screen counts from the window's width.
+        ' As wide as the window, so the Load's right-aligning of its buttons on a scaled screen counts from the window's width;
+        ' they keep to its right edge as the window is resized.
         Me.Panel3.Size = New System.Drawing.Size(600, 36)
         Me.Controls.Add(Me.Panel3)
         Me.ConfirmButton.Name = "ConfirmButton"
         Me.ConfirmButton.Text = "ConfirmButton"
         Me.ConfirmButton.Location = New System.Drawing.Point(380, 5)
         Me.ConfirmButton.Size = New System.Drawing.Size(100, 26)
+        Me.ConfirmButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         AddHandler Me.ConfirmButton.Click, AddressOf OnOkClick
         Me.Panel3.Controls.Add(Me.ConfirmButton)
         Me.CancelButton.Name = "CancelButton"
         Me.CancelButton.Text = "CancelButton"
         Me.CancelButton.Location = New System.Drawing.Point(486, 5)
         Me.CancelButton.Size = New System.Drawing.Size(100, 26)
+        Me.CancelButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         AddHandler Me.CancelButton.Click, AddressOf OnCancelClick
         Me.Panel3.Controls.Add(Me.CancelButton)
         PlaceControl(Me.GradientBox, "GradientBox", Me.TabPage1, 6, 24, 22, 22)
