@@ -185,7 +185,7 @@ Namespace Controls
         ' as the framework's buttons do (Mono's arrow keys leave the focus and the choice where they were).
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
             If Parent Is Nothing OrElse (keyData <> Keys.Up AndAlso keyData <> Keys.Down AndAlso keyData <> Keys.Left AndAlso keyData <> Keys.Right) Then Return MyBase.ProcessDialogKey(keyData)
-            Parent.SelectNextControl(Me, keyData = Keys.Down OrElse keyData = Keys.Right, False, False, True)
+            ButtonNC.MoveAmongSiblings(Me, keyData)
             For Each sibling As Control In Parent.Controls
                 If sibling.Focused AndAlso TypeOf sibling Is RadioButton AndAlso CType(sibling, RadioButton).AutoCheck Then CType(sibling, RadioButton).PerformClick()
             Next

@@ -732,7 +732,7 @@ Namespace TXTextControl
                 _copiedText = Editor.SelectedText
                 _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
                 _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
-                _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) New Image With {.Data = i.Data, .HorizontalScaling = i.HorizontalScaling, .VerticalScaling = i.VerticalScaling, .Position = i.Position - start}).ToList()
+                _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) i.CopyAt(i.Position - start)).ToList()
             End If
         End Sub
 
@@ -750,7 +750,7 @@ Namespace TXTextControl
                 Dim img As Image
                 ' Mono's clipboard tells of the image it holds but gives none back; the picture copied here is the one.
                 If _copiedPicture IsNot Nothing AndAlso (clip Is Nothing OrElse clip.Size = _copiedPicture.Picture.Size) Then
-                    img = New Image With {.Data = _copiedPicture.Data, .HorizontalScaling = _copiedPicture.HorizontalScaling, .VerticalScaling = _copiedPicture.VerticalScaling}
+                    img = _copiedPicture.CopyAt(0)
                 ElseIf clip Is Nothing Then
                     Return
                 Else
@@ -774,7 +774,7 @@ Namespace TXTextControl
                 ApplyFormat(at + _copiedFormats(k).Position, ends - _copiedFormats(k).Position, New TextFormat(_copiedFormats(k).Format))
             Next
             For Each p As Image In _copiedPictures
-                Dim img As New Image With {.Data = p.Data, .HorizontalScaling = p.HorizontalScaling, .VerticalScaling = p.VerticalScaling, .Position = at + p.Position}
+                Dim img As Image = p.CopyAt(at + p.Position)
                 img.LoadPicture()
                 _images.Items.Add(img)
             Next

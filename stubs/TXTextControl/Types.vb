@@ -136,6 +136,11 @@ Namespace TXTextControl
             Picture = System.Drawing.Image.FromStream(New IO.MemoryStream(Data))
         End Sub
 
+        ''' <summary>A new picture of the same data and scaling at a text position (its picture not yet read).</summary>
+        Friend Function CopyAt(ByVal position As Integer) As Image
+            Return New Image With {.Data = Data, .HorizontalScaling = HorizontalScaling, .VerticalScaling = VerticalScaling, .Position = position}
+        End Function
+
         ''' <summary>Shown size in points.</summary>
         Friend ReadOnly Property SizeInPoints As SizeF
             Get
