@@ -89,10 +89,8 @@ Public Class ColourTests
     ' it; opened again, Cancel leaves the colour as it was.
     <Fact>
     Public Sub ChooserHandsBackThePointPickedInItsQuad()
-        PlotParameterReader.InitializeFills()
+        SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim savedSettings As String = AppGlobals.SourceName
         Dim savedPointer As Point = Cursor.Position
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
@@ -130,9 +128,7 @@ Public Class ColourTests
     ' from the right of the window-wide button strip (Panel3), where the Load aligns it.
     <Fact>
     Public Sub ChooserShowsItsTabsAndEachBoxItLinesUp()
-        PlotParameterReader.InitializeFills()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        SetUpChooserTables()
         Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
         Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
         Dim unreachable As New List(Of String)
@@ -171,9 +167,7 @@ Public Class ColourTests
     ' below it in the shades' two rows of ten.
     <Fact>
     Public Sub ChooserArrowKeysFrameTheNeighbouringSwatch()
-        PlotParameterReader.InitializeFills()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        SetUpChooserTables()
         Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim moves As New List(Of String)
         WhenChooserShows(Sub(dialog)
@@ -203,10 +197,8 @@ Public Class ColourTests
     ' and the bar's foot (luminosity 0) are on them, where the user can press.
     <Fact>
     Public Sub ChooserWheelPageTakesThePressesItMaps()
-        PlotParameterReader.InitializeFills()
+        SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim savedSettings As String = AppGlobals.SourceName
         Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
         AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
@@ -233,6 +225,13 @@ Public Class ColourTests
             AppGlobals.AnalysisData.ScalingActive = scaling
         End Try
         Assert.Empty(missed)
+    End Sub
+
+    ' The fill tables the chooser's Load reads, and the empty tooltip and help tables that its tagged controls look up.
+    Private Sub SetUpChooserTables()
+        PlotParameterReader.InitializeFills()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
     End Sub
 
     Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
