@@ -8,12 +8,17 @@ Public Module PrivateProfile
 
     ''' <summary>
     ''' Copies the value of key in section of the file into returnedString, or defaultValue when the
-    ''' file, section or key is missing, cut to nSize - 1 characters. Returns the number of
-    ''' characters copied.
+    ''' file, section or key is missing or the file can't be read, cut to nSize - 1 characters.
+    ''' Returns the number of characters copied.
     ''' </summary>
     Public Function GetPrivateProfileString(ByVal section As String, ByVal key As String, ByVal defaultValue As String, ByRef returnedString As String, ByVal nSize As Integer, ByVal fileName As String) As Integer
         Dim value As String = If(defaultValue, "").TrimEnd(" "c)
-        Dim lines As List(Of String) = ReadLines(fileName)
+        Dim lines As List(Of String)
+        Try
+            lines = ReadLines(fileName)
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            lines = New List(Of String)
+        End Try
         Dim index As Integer = FindKey(lines, section, key)
         If index >= 0 Then
             value = lines(index).Substring(lines(index).IndexOf("="c) + 1).Trim()
