@@ -627,17 +627,20 @@ Partial Module FileUtilities
   ''' Reads the list of example templates of a procedure from fileName: one template a line, its
   ''' name in the first comma-separated field (quotes and blanks trimmed); the template itself is
   ''' the file of that name followed by suffix. names is filled from index 1 to count. result is 0
-  ''' when the list was read and 1 when the file is missing, with count 0.
+  ''' when the list was read and 1 when the file is missing or can't be read, with count 0.
   ''' </summary>
   Public Sub GetFauxCSVExample(ByRef result As Integer, ByVal fileName As String, ByVal suffix As String, ByRef count As Integer, ByRef names() As String)
     Dim name As String
+    Dim lines() As String
     count = 0
     ReDim names(0)
-    If Not IO.File.Exists(fileName) Then
+    Try
+      lines = IO.File.ReadAllLines(fileName)
+    Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException
       result = 1
       Exit Sub
-    End If
-    For Each line As String In IO.File.ReadAllLines(fileName)
+    End Try
+    For Each line As String In lines
       name = Trim(Split(line, ",")(0)).Trim(""""c).Trim()
       If Len(name) > 0 Then
         count = count + 1

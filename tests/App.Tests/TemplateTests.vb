@@ -164,6 +164,27 @@ Public Class TemplateTests
         End Try
     End Sub
 
+    ' A list that can't be read (here held by another writer) leaves the dialog with no templates and its
+    ' message, as a missing list does.
+    <Fact>
+    Public Sub ExampleListThatCannotBeReadListsNoTemplates()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "examples-" & Guid.NewGuid().ToString("N"))
+        Dim list As String = IO.Path.Combine(folder, "ExampleTemplates_5")
+        Dim result As Windows.Forms.DialogResult
+        IO.Directory.CreateDirectory(folder)
+        Try
+            AppGlobals.ReportTitle = folder
+            IO.File.WriteAllLines(list, {"First, one"})
+            Using writer As New IO.FileStream(list, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None), dialog As New PASS_2010.ExampleTemplatesFrm(5)
+                ModalForms.CountClosedWhile(Sub() result = dialog.ShowDialog())
+                Assert.Equal(Windows.Forms.DialogResult.Cancel, result)
+                Assert.Equal(0, dialog.TemplatesListBox.Items.Count)
+            End Using
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' Guide Me on a panel whose fields 1 (a text box) and 3 (a check box) have input controls and
     ' field 2 has none: forward visits 1 then 3, highlighting only the current one, back returns
     ' to 1, and the walk ends after the last field.
