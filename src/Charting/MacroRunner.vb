@@ -283,7 +283,7 @@ Friend Module MacroRunner
     Public Function FindActionIndex(ByVal name As String) As Integer
         If AppGlobals.ColorSettings.ActionList Is Nothing Then Return 0
         For k As Integer = 1 To UBound(AppGlobals.ColorSettings.ActionList)
-            If UCase(AppGlobals.ColorSettings.ActionList(k).Args(1).Name) = UCase(name) Then Return k
+            If SameName(AppGlobals.ColorSettings.ActionList(k).Args(1).Name, name) Then Return k
         Next
         Return 0
     End Function
@@ -294,10 +294,18 @@ Friend Module MacroRunner
     Public Function FindStepIndex(ByVal name As String) As Integer
         For k As Integer = 1 To UBound(AppGlobals.ColorSettings.Macros)
             If AppGlobals.ColorSettings.Macros(k).Command = 1 AndAlso AppGlobals.ColorSettings.Macros(k).ArgCount >= 1 Then
-                If UCase(GetTokenText(AppGlobals.ColorSettings.Macros(k).Args(1))) = UCase(name) Then Return k
+                If SameName(GetTokenText(AppGlobals.ColorSettings.Macros(k).Args(1)), name) Then Return k
             End If
         Next
         Return 0
+    End Function
+
+    ''' <summary>
+    ''' Names in a macro file (variables, labels, procedures) match without case by one rule on every machine; UCase
+    ''' follows the user's culture, under which Turkish "Visits" becomes "VİSİTS" and misses "VISITS".
+    ''' </summary>
+    Private Function SameName(ByVal first As String, ByVal second As String) As Boolean
+        Return String.Equals(first & "", second & "", StringComparison.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>
@@ -344,7 +352,7 @@ Friend Module MacroRunner
         argFlag = 0
         If (token.TokenType = nameKind Or token.TokenType = nameKind + 2) And Not IsNumeric(text) Then
             For k As Integer = 1 To AppGlobals.MaxRecords
-                If UCase(Trim(AppGlobals.RegionRecords(k).Name)) = UCase(text) Then
+                If SameName(Trim(AppGlobals.RegionRecords(k).Name), text) Then
                     procId = k
                     Exit For
                 End If

@@ -35,6 +35,22 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' Variable and label names match without case under a Turkish culture too, whose upper case of i is İ.
+    <Fact>
+    Public Sub NamesMatchWithoutCaseUnderTurkishCulture()
+        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+            File.WriteAllLines(macroFile, {"8 Visits, 5", "4 ""Finish""", "8 Visits, 99", "1 ""FINISH""", "9 total, VISITS, 312105, 1"})
+            MacroRunner.PlayMacro(macroFile)
+            Assert.Equal(6.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            File.Delete(macroFile)
+        End Try
+    End Sub
+
     ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
     ' spelled as their hidden texts' digits (312105 add, 78956 less than).
     <Fact>
