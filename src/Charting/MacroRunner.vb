@@ -313,6 +313,10 @@ Friend Module MacroRunner
     ''' </summary>
     Public Function GetTokenText(ByVal token As MacroToken) As String
         Select Case token.TokenType
+            Case 1
+                ' A number goes on in the user's culture, as a variable's does, for the cells that read it so: 7.5 as 7,5
+                ' under de-DE, not as "7.5" read as 75.
+                Return CStr(token.Value)
             Case 3
                 Return Trim(CStr(AppGlobals.ColorSettings.ActionList(FindActionIndex(token.Name)).Args(1).Value))
             Case 4

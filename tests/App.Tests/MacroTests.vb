@@ -84,6 +84,25 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' A number that a step writes into the sheet keeps its value under a culture with a decimal comma.
+    <Fact>
+    Public Sub SheetStepWritesANumberUnderADecimalCommaCulture()
+        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            StatTransferBridge.InitialRowCapacity = 20
+            StatTransferBridge.InitialColumnCapacity = 5
+            StatTransferBridge.SetColumnLabel(2, My.Forms.SpreadsheetFrm, "Dose")
+            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"})
+            MacroRunner.PlayMacro(macroFile)
+            Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            File.Delete(macroFile)
+        End Try
+    End Sub
+
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
     ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
     <Fact>
