@@ -163,7 +163,7 @@ Namespace TXTextControl
                                 linkDepth = stack.Count
                             End If
                         ElseIf closing.Dest = Dest.Bookmark AndAlso st.Dest <> Dest.Bookmark Then
-                            Dim name As String = bookmark.ToString().Trim()
+                            Dim name As String = bookmark.ToString()
                             bookmark.Clear()
                             If name <> "" Then targets.Add(New DocumentTarget(name) With {.Position = text.Length})
                         ElseIf closing.Dest = Dest.FontTable AndAlso st.Dest = Dest.FontTable AndAlso fontName.Length > 0 Then
