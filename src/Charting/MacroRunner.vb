@@ -309,13 +309,12 @@ Friend Module MacroRunner
     End Function
 
     ''' <summary>
-    ''' An argument's text: a literal as written, a variable's current value.
+    ''' An argument's text: a text as written; a number, or a variable's current value, in the user's culture.
     ''' </summary>
     Public Function GetTokenText(ByVal token As MacroToken) As String
         Select Case token.TokenType
             Case 1
-                ' A number goes on in the user's culture, as a variable's does, for the cells that read it so: 7.5 as 7,5
-                ' under de-DE, not as "7.5" read as 75.
+                ' The sheet reads it in that culture: under de-DE 7.5 goes on as 7,5, where "7.5" read as 75.
                 Return CStr(token.Value)
             Case 3
                 Return Trim(CStr(AppGlobals.ColorSettings.ActionList(FindActionIndex(token.Name)).Args(1).Value))
