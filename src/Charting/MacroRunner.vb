@@ -283,7 +283,7 @@ Friend Module MacroRunner
     Public Function FindActionIndex(ByVal name As String) As Integer
         If AppGlobals.ColorSettings.ActionList Is Nothing Then Return 0
         For k As Integer = 1 To UBound(AppGlobals.ColorSettings.ActionList)
-            If UCase(AppGlobals.ColorSettings.ActionList(k).Args(1).Name) = UCase(name) Then Return k
+            If SameName(AppGlobals.ColorSettings.ActionList(k).Args(1).Name, name) Then Return k
         Next
         Return 0
     End Function
@@ -294,17 +294,28 @@ Friend Module MacroRunner
     Public Function FindStepIndex(ByVal name As String) As Integer
         For k As Integer = 1 To UBound(AppGlobals.ColorSettings.Macros)
             If AppGlobals.ColorSettings.Macros(k).Command = 1 AndAlso AppGlobals.ColorSettings.Macros(k).ArgCount >= 1 Then
-                If UCase(GetTokenText(AppGlobals.ColorSettings.Macros(k).Args(1))) = UCase(name) Then Return k
+                If SameName(GetTokenText(AppGlobals.ColorSettings.Macros(k).Args(1)), name) Then Return k
             End If
         Next
         Return 0
     End Function
 
     ''' <summary>
-    ''' An argument's text: a literal as written, a variable's current value.
+    ''' Names in a macro file (variables, labels, procedures) match without case by one rule on every machine; UCase
+    ''' follows the user's culture, under which Turkish "Visits" becomes "VİSİTS" and misses "VISITS".
+    ''' </summary>
+    Private Function SameName(ByVal first As String, ByVal second As String) As Boolean
+        Return String.Equals(first & "", second & "", StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' An argument's text: a text as written; a number, or a variable's current value, in the user's culture.
     ''' </summary>
     Public Function GetTokenText(ByVal token As MacroToken) As String
         Select Case token.TokenType
+            Case 1
+                ' The sheet reads it in that culture: under de-DE 7.5 goes on as 7,5, where "7.5" read as 75.
+                Return CStr(token.Value)
             Case 3
                 Return Trim(CStr(AppGlobals.ColorSettings.ActionList(FindActionIndex(token.Name)).Args(1).Value))
             Case 4
@@ -344,7 +355,7 @@ Friend Module MacroRunner
         argFlag = 0
         If (token.TokenType = nameKind Or token.TokenType = nameKind + 2) And Not IsNumeric(text) Then
             For k As Integer = 1 To AppGlobals.MaxRecords
-                If UCase(Trim(AppGlobals.RegionRecords(k).Name)) = UCase(text) Then
+                If SameName(Trim(AppGlobals.RegionRecords(k).Name), text) Then
                     procId = k
                     Exit For
                 End If
