@@ -333,9 +333,9 @@ Namespace FarPoint.Win.Spread
             Return New CellRange(row, column, rows, columns)
         End Function
 
-        ''' <summary>Tab-separated lines to values; numeric text becomes a Double, empty text Nothing.</summary>
+        ''' <summary>Tab-separated lines to values; numeric text becomes a Double, an empty field Nothing; no text (the clipboard holding none) gives Nothing.</summary>
         Friend Shared Function ParseText(ByVal text As String) As Object(,)
-            If text Is Nothing Then Return Nothing
+            If String.IsNullOrEmpty(text) Then Return Nothing
             Dim lines As String() = text.Replace(vbCrLf, vbLf).TrimEnd(ChrW(10)).Split(ChrW(10))
             Dim width As Integer = 0
             For Each line In lines
