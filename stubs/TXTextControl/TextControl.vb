@@ -685,7 +685,8 @@ Namespace TXTextControl
 
         ''' <summary>Deletes the selected text.</summary>
         Public Sub Clear()
-            ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
+            ' With nothing selected (Cut or Delete) nothing goes, and no step is kept to undo.
+            If Editor.SelectionLength > 0 Then ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
         End Sub
 
         ''' <summary>Empties the document and its targets, pictures, tabs and headers.</summary>
@@ -894,7 +895,8 @@ Namespace TXTextControl
             _selectedBefore = New Point(Editor.SelectionStart, Editor.SelectionLength)
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
-                    SaveUndo()
+                    ' Backspace at the start or Delete at the end takes nothing out, and keeps no step.
+                    If Editor.SelectionLength > 0 OrElse If(e.KeyCode = Keys.Back, Editor.SelectionStart > 0, Editor.SelectionStart < Editor.TextLength) Then SaveUndo()
                 Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
                     _typing = False
             End Select
