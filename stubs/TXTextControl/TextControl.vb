@@ -982,6 +982,8 @@ Namespace TXTextControl
             Dim what As String = Interaction.InputBox("Find what:", "Replace")
             If what = "" Then Return
             Dim [with] As String = Interaction.InputBox("Replace with:", "Replace")
+            ' A text that isn't there is replaced nowhere, and no step is kept to undo.
+            If Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase) < 0 Then Return
             AsOneEdit(Sub()
                           Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
                           Do While at >= 0
