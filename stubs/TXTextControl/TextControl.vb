@@ -685,7 +685,8 @@ Namespace TXTextControl
 
         ''' <summary>Deletes the selected text.</summary>
         Public Sub Clear()
-            ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
+            ' With nothing selected (Cut or Delete) nothing goes, and no step is kept to undo.
+            If Editor.SelectionLength > 0 Then ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
         End Sub
 
         ''' <summary>Empties the document and its targets, pictures, tabs and headers.</summary>
@@ -730,6 +731,8 @@ Namespace TXTextControl
                 Editor.Copy()
                 Dim start As Integer = Editor.SelectionStart
                 _copiedText = Editor.SelectedText
+                ' Other windows and programs get the text without the pictures' placeholders, as a plain-text save writes it.
+                If _copiedText.Contains(ImageChar) Then Clipboard.SetText(_copiedText.Replace(ImageChar, ""))
                 _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
                 _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
                 _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) i.CopyAt(i.Position - start)).ToList()
@@ -739,7 +742,7 @@ Namespace TXTextControl
         Public Sub Paste()
             If Clipboard.ContainsText() Then
                 Dim pasted As String = Clipboard.GetText().Replace(vbCrLf, vbLf)
-                If pasted = _copiedText Then
+                If pasted = Strings.Replace(_copiedText, ImageChar, "") Then
                     AsOneEdit(Sub() PasteCopiedText())
                 Else
                     ' A picture's placeholder character in copied text comes without its picture.
@@ -892,7 +895,8 @@ Namespace TXTextControl
             _selectedBefore = New Point(Editor.SelectionStart, Editor.SelectionLength)
             Select Case e.KeyCode
                 Case Keys.Back, Keys.Delete
-                    SaveUndo()
+                    ' Backspace at the start or Delete at the end takes nothing out, and keeps no step.
+                    If Editor.SelectionLength > 0 OrElse If(e.KeyCode = Keys.Back, Editor.SelectionStart > 0, Editor.SelectionStart < Editor.TextLength) Then SaveUndo()
                 Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
                     _typing = False
             End Select
@@ -978,6 +982,8 @@ Namespace TXTextControl
             Dim what As String = Interaction.InputBox("Find what:", "Replace")
             If what = "" Then Return
             Dim [with] As String = Interaction.InputBox("Replace with:", "Replace")
+            ' A text that isn't there is replaced nowhere, and no step is kept to undo.
+            If Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase) < 0 Then Return
             AsOneEdit(Sub()
                           Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
                           Do While at >= 0
