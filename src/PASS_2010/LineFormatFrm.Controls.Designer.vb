@@ -319,6 +319,10 @@ Partial Class LineFormatFrm
         Me.BottomPanel.Height = 40
         Me.MainSplitter.Panel1.Controls.Add(Me.BottomPanel)
         AddHandler Me.TickTimer.Tick, AddressOf OnFormLoad
+        Me.ModeDropDown.Name = "ModeDropDown"
+        Me.ModeDropDown.Location = New System.Drawing.Point(6, 6)
+        Me.ModeDropDown.Size = New System.Drawing.Size(120, 26)
+        Me.MainSplitter.Panel2.Controls.Add(Me.ModeDropDown)
         Me.Btn_OK.Name = "Btn_OK"
         Me.Btn_OK.Text = "Btn_OK"
         Me.Btn_OK.Location = New System.Drawing.Point(6, 40)
@@ -329,10 +333,6 @@ Partial Class LineFormatFrm
         Me.Btn_Cancel.Location = New System.Drawing.Point(6, 70)
         AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClicked
         Me.MainSplitter.Panel2.Controls.Add(Me.Btn_Cancel)
-        Me.ModeDropDown.Name = "ModeDropDown"
-        Me.ModeDropDown.Location = New System.Drawing.Point(6, 6)
-        Me.ModeDropDown.Size = New System.Drawing.Size(120, 26)
-        Me.MainSplitter.Panel2.Controls.Add(Me.ModeDropDown)
         PlaceControl(Me.Btn_Sym0, "Btn_Sym0", Me.LinePanel8, 6, 24, 100, 26)
         PlaceControl(Me.Btn_Sym1, "Btn_Sym1", Me.LinePanel8, 112, 24, 100, 26)
         PlaceControl(Me.Btn_Sym2, "Btn_Sym2", Me.LinePanel8, 218, 24, 100, 26)

@@ -56,6 +56,16 @@ Public Class ChartDialogTests
         Assert.Empty(cut)
     End Sub
 
+    ' The line-format dialog's button column (the preset mode above OK above Cancel) is walked by Tab
+    ' from top to bottom.
+    <Fact>
+    Public Sub LineFormatDialogTabsDownItsButtonColumn()
+        Using dialog As PASS_2010.LineFormatFrm = MyServices.Forms.GetLineFormatForm()
+            Dim tops As List(Of Integer) = dialog.MainSplitter.Panel2.Controls.Cast(Of Control)().OrderBy(Function(c) c.TabIndex).Select(Function(c) c.Top).ToList()
+            Assert.Equal(tops.OrderBy(Function(t) t), tops)
+        End Using
+    End Sub
+
     ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
     ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
     <Fact>
