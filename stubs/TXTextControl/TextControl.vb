@@ -961,8 +961,8 @@ Namespace TXTextControl
 
         ''' <summary>Asks for a text and selects its next occurrence after the input position.</summary>
         Public Sub Find()
-            Dim what As String = Interaction.InputBox("Find what:", "Find")
-            If what = "" Then Return
+            Dim what As String = ""
+            If Not AskText("Find what:", "Find", what) OrElse what = "" Then Return
             Dim at As Integer = Editor.Text.IndexOf(what, Math.Min(Editor.TextLength, Editor.SelectionStart + Editor.SelectionLength), StringComparison.CurrentCultureIgnoreCase)
             If at < 0 Then at = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
             If at < 0 Then
@@ -975,9 +975,9 @@ Namespace TXTextControl
 
         ''' <summary>Asks for a text and its replacement and replaces every occurrence.</summary>
         Public Sub Replace()
-            Dim what As String = Interaction.InputBox("Find what:", "Replace")
-            If what = "" Then Return
-            Dim [with] As String = Interaction.InputBox("Replace with:", "Replace")
+            Dim what As String = "", [with] As String = ""
+            If Not AskText("Find what:", "Replace", what) OrElse what = "" Then Return
+            If Not AskText("Replace with:", "Replace", [with]) Then Return
             AsOneEdit(Sub()
                           Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
                           Do While at >= 0
@@ -988,6 +988,22 @@ Namespace TXTextControl
                           Loop
                       End Sub)
         End Sub
+
+        ''' <summary>Asks for a text (Enter takes it, Escape cancels); False when the user cancels, so an empty
+        ''' answer is told from a cancelled one.</summary>
+        Private Function AskText(ByVal prompt As String, ByVal title As String, ByRef answer As String) As Boolean
+            Using dlg As New Form With {.Text = title, .FormBorderStyle = FormBorderStyle.FixedDialog, .MinimizeBox = False, .MaximizeBox = False, .ShowInTaskbar = False, .StartPosition = FormStartPosition.CenterParent, .ClientSize = New Size(360, 90)}
+                Dim box As New TextBox With {.Location = New Point(10, 30), .Width = 340}
+                Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(194, 58)}
+                Dim cancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(275, 58)}
+                dlg.Controls.AddRange(New Control() {New Label With {.Text = prompt, .Location = New Point(10, 8), .AutoSize = True}, box, ok, cancel})
+                dlg.AcceptButton = ok
+                dlg.CancelButton = cancel
+                If dlg.ShowDialog(Me) <> DialogResult.OK Then Return False
+                answer = box.Text
+                Return True
+            End Using
+        End Function
 
         ''' <summary>Shows the font dialog and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
