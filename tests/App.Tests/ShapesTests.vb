@@ -7,6 +7,7 @@ Public Class ShapesTests
     Public Sub New()
         LicenseChecker.InitializeTables()
         PlotParameterReader.InitializeFills()
+        PlotHelpers.InitializeSymbolTables()
         ' Tool tips whose text is a hidden text are looked up in UnitList, which the program fills nowhere.
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
@@ -43,11 +44,6 @@ Public Class ShapesTests
     ' character set and code page chosen, a symbol clicked, OK hands the set, page and symbol back.
     <Fact>
     Public Sub SymbolDialogHandsBackTheChosenSetAndSymbol()
-        LicenseChecker.InitializeTables()
-        PlotHelpers.InitializeSymbolTables()
-        PlotParameterReader.InitializeFills()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
         shape.FontName = "Arial"
@@ -77,7 +73,6 @@ Public Class ShapesTests
     ' label (RefreshPanels) inside its window, where each can be reached.
     <Fact>
     Public Sub SymbolDialogShowsEveryCharacterInsideItsWindow()
-        PlotHelpers.InitializeSymbolTables()
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
         shape.CharacterSet = 10
@@ -102,9 +97,6 @@ Public Class ShapesTests
     ' focus (ProcessCmdKey); the shape type reached that way comes back on OK.
     <Fact>
     Public Sub SymbolDialogArrowKeysReachTheFocusedBox()
-        PlotHelpers.InitializeSymbolTables()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
         shape.CharacterSet = 10
