@@ -5,6 +5,12 @@ Imports Charting
 ' number, then its arguments) and runs each step through MacroExecutor.ExecuteCommand.
 Public Class MacroTests
 
+    ' The macro dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+    Public Sub New()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
     <Fact>
     Public Sub JumpToALabelSkipsTheStepsBetween()
         Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
@@ -77,9 +83,6 @@ Public Class MacroTests
         Dim settingsFile As String = startFolder & ".ini"
         Try
             Directory.CreateDirectory(movedFolder)
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             AppGlobals.SourceName = settingsFile
             AppGlobals.TargetName = settingsFile
             AppGlobals.ColorSettings.MacroFolder = startFolder
@@ -117,9 +120,6 @@ Public Class MacroTests
             AppGlobals.RegionRecords(k).Entered = 0
         Next
         Try
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
             AppGlobals.TargetName = AppGlobals.SourceName
             AppGlobals.ColorSettings.MacroFolder = folder
@@ -158,9 +158,6 @@ Public Class MacroTests
             AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
             Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
             MarkingDocument.Write(document, mark)
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
 
             Using macros As New PASS_2010.MacroFrm
                 macros.Show()
