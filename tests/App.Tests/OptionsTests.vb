@@ -5,70 +5,68 @@ Imports Charting
 ' closes with OK (OptionsFrm.SaveSettings), and LicenseChecker.LoadSettings reads it back at the next
 ' start.
 Public Class OptionsTests
+    Implements IDisposable
+
+    ' Each test's own Main and window settings file; a procedure button's tool tip is looked up in UnitList, which
+    ' the program fills nowhere.
+    Private ReadOnly settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
+
+    Public Sub New()
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(settingsFile)
+    End Sub
 
     <Fact>
     Public Sub OptionSavedOnOkIsReadAtTheNextStart()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
-        Try
-            AppGlobals.SourceName = settingsFile
-            AppGlobals.TargetName = settingsFile
-            StatTransferBridge.InitialColumnCapacity = 12
-            ' Another test's LoadSettings may have left the stand-in's default 1949, an index ComboBox1 doesn't hold.
-            AppGlobals.TimeStamp = 0
-            Using options As New PASS_2010.OptionsFrm
-                Try
-                    options.Show()
-                Catch ex As NullReferenceException
-                    ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
-                End Try
-                options.SpinBox4.Value = 37
-                Try
-                    options.Button2.PerformClick()
-                Catch ex As NullReferenceException
-                    ' Closing re-applies page settings to the output windows, which no test opens.
-                End Try
-            End Using
+        StatTransferBridge.InitialColumnCapacity = 12
+        ' Another test's LoadSettings may have left the stand-in's default 1949, an index ComboBox1 doesn't hold.
+        AppGlobals.TimeStamp = 0
+        Using options As New PASS_2010.OptionsFrm
+            Try
+                options.Show()
+            Catch ex As NullReferenceException
+                ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
+            End Try
+            options.SpinBox4.Value = 37
+            Try
+                options.Button2.PerformClick()
+            Catch ex As NullReferenceException
+                ' Closing re-applies page settings to the output windows, which no test opens.
+            End Try
+        End Using
 
-            StatTransferBridge.InitialColumnCapacity = 0
-            LicenseChecker.LoadSettings()
-            Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
-        Finally
-            File.Delete(settingsFile)
-        End Try
+        StatTransferBridge.InitialColumnCapacity = 0
+        LicenseChecker.LoadSettings()
+        Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
     End Sub
 
     ' The output window's File-menu toggle of the same setting as the options dialog's LogCheckBox
     ' (AppGlobals.MarginRight) is read back at the next start.
     <Fact>
     Public Sub OutputWindowToggleIsReadAtTheNextStart()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
-        Try
-            AppGlobals.SourceName = settingsFile
-            AppGlobals.TargetName = settingsFile
-            AppGlobals.MarginRight = 0
-            Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-                output.openMenuItem.PerformClick()
-            End Using
+        AppGlobals.MarginRight = 0
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output.openMenuItem.PerformClick()
+        End Using
 
-            AppGlobals.MarginRight = 0
-            LicenseChecker.LoadSettings()
-            Assert.Equal(1, AppGlobals.MarginRight)
-        Finally
-            File.Delete(settingsFile)
-        End Try
+        AppGlobals.MarginRight = 0
+        LicenseChecker.LoadSettings()
+        Assert.Equal(1, AppGlobals.MarginRight)
     End Sub
 
     ' The main window's tool bar Options button (OnNavButtonClick, ButtonOrange3) opens the options
     ' dialog through the File menu's Options item.
     <Fact>
     Public Sub ToolbarOptionsButtonOpensTheOptionsDialog()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim names() As String = AppGlobals.NameList
         Dim output As PASS_2010.OutputFrm = AppGlobals.OutputForm, activeOutput As PASS_2010.OutputFrm = AppGlobals.ActiveOutputForm
         Dim opened As Boolean = False
         Try
-            AppGlobals.SourceName = settingsFile
-            AppGlobals.TargetName = settingsFile
             AppGlobals.TimeStamp = 0
             ReDim AppGlobals.NameList(99999)
             ' Closing the dialog re-applies the page settings to the two output windows.
@@ -93,7 +91,6 @@ Public Class OptionsTests
             AppGlobals.OutputForm = output
             AppGlobals.ActiveOutputForm = activeOutput
             AppGlobals.NameList = names
-            File.Delete(settingsFile)
         End Try
     End Sub
 
@@ -113,7 +110,6 @@ Public Class OptionsTests
             AppGlobals.IndexD = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
             AppGlobals.RegionRecords(3).ImageLarge = ImageResources.Procs_Recent
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             GetType(PASS_2010.PassFrm).GetField("_configPath", flags).SetValue(main, "31")
             GetType(PASS_2010.PassFrm).GetMethod("SetDisplayMode", flags).Invoke(main, {2})
             Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
@@ -171,11 +167,9 @@ Public Class OptionsTests
     ' dialog's list when it opens again.
     <Fact>
     Public Sub FavouriteAddedShowsInTheListsAndTheNode()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim favourites() As Integer = AppGlobals.IndexC
         Dim listed As String = ""
         Try
-            AppGlobals.SourceName = settingsFile
             ReDim AppGlobals.IndexC(0)
             AppGlobals.RegionRecords(3).Name = "Proc3"
             Using picker As New Windows.Forms.Timer With {.Interval = 300}
@@ -194,8 +188,6 @@ Public Class OptionsTests
             Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
             Assert.Equal(1, main.FavoritesButton.ButtonCount)
             Assert.Equal("Proc3", main.FavoritesButton.DDWT.ButtonTextString)
-            ' A procedure button's tool tip is looked up in UnitList, which the program fills nowhere.
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             ' The search row's Favorites button shows the node (the window is not shown, so its click is raised).
             GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.CatFavorites, {EventArgs.Empty})
             Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
@@ -214,7 +206,6 @@ Public Class OptionsTests
         Finally
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
-            File.Delete(settingsFile)
         End Try
     End Sub
 
@@ -223,14 +214,11 @@ Public Class OptionsTests
     ' its Favorites node (30). In that node, the same item takes it off the favourites.
     <Fact>
     Public Sub ButtonItemAddsTheFavouriteAndTakesItOffInTheFavoritesNode()
-        Dim settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim favourites() As Integer = AppGlobals.IndexC, recent() As Integer = AppGlobals.IndexD
         Try
-            AppGlobals.SourceName = settingsFile
             ReDim AppGlobals.IndexC(0)
             AppGlobals.IndexD = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
             Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
             For Each node As Integer In {31, 30}
@@ -248,7 +236,6 @@ Public Class OptionsTests
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
             AppGlobals.IndexD = recent
-            File.Delete(settingsFile)
         End Try
     End Sub
 
