@@ -3,6 +3,10 @@ Imports Charting
 ' The tool calculators, opened as the Tools menu opens them (shown, so their Load sets them up) and driven
 ' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
 Public Class ToolTests
+    Implements IDisposable
+
+    ' Each test's own settings file, where a window writes its place as it closes.
+    Private ReadOnly settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "tool-" & Guid.NewGuid().ToString("N") & ".ini")
 
     ' The scale the program's start sets on a 120 dpi screen; the forms' Load scales their images by it.
     Public Sub New()
@@ -19,6 +23,12 @@ Public Class ToolTests
         ' The results' number formats are hidden texts that another class's InitializeTables may have
         ' set; the general format stands in, so the values can be read.
         Array.Clear(AppGlobals.LabelsA, 0, AppGlobals.LabelsA.Length)
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.File.Delete(settingsFile)
     End Sub
 
     ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
@@ -96,19 +106,12 @@ Public Class ToolTests
     ' (its record, 137); closing writes the window's place into the settings file.
     <Fact>
     Public Sub SdEstimatorsCloseButtonClosesIt()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-        Try
-            Using f As New PASS_2010.SigmaFrm
-                f.Show()
-                f.btnClose.PerformClick()
-                Assert.True(f.IsDisposed)
-                Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.btnClose.PerformClick()
+            Assert.True(f.IsDisposed)
+            Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
+        End Using
     End Sub
 
     ' The probability calculator placed as its Load places it (580 by 738, no stored size) shows its foot
@@ -116,25 +119,18 @@ Public Class ToolTests
     ' scrolling panel around it (PanelNC1), which keeps clear of the foot strip.
     <Fact>
     Public Sub ProbabilityCalculatorShowsItsCloseButton()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "probcalc-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
         AppGlobals.ProbIndex = 8
-        Try
-            Using f As New PASS_2010.ProbCalcFrm
-                f.Show()
-                Dim middle As Drawing.Point = f.ActionButton.PointToScreen(New Drawing.Point(f.ActionButton.Width \ 2, f.ActionButton.Height \ 2))
-                Dim atMiddle As Windows.Forms.Control = f
-                Do
-                    Dim inner As Windows.Forms.Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
-                    If inner Is Nothing Then Exit Do
-                    atMiddle = inner
-                Loop
-                Assert.Same(f.ActionButton, atMiddle)
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            Dim middle As Drawing.Point = f.ActionButton.PointToScreen(New Drawing.Point(f.ActionButton.Width \ 2, f.ActionButton.Height \ 2))
+            Dim atMiddle As Windows.Forms.Control = f
+            Do
+                Dim inner As Windows.Forms.Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
+                If inner Is Nothing Then Exit Do
+                atMiddle = inner
+            Loop
+            Assert.Same(f.ActionButton, atMiddle)
+        End Using
     End Sub
 
     ' The SD estimator placed as its Load places it (848 wide, no stored size) and narrowed to the least
@@ -142,19 +138,12 @@ Public Class ToolTests
     ' width (OnResizeLayout; the tab control at least 578 wide) and the side buttons' panel gives way.
     <Fact>
     Public Sub SdEstimatorShowsItsPagesWholeAtItsLeastWidth()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-        Try
-            Using f As New PASS_2010.SigmaFrm
-                f.Show()
-                f.Width = ScreenLayoutHelper.ScaleX(619)
-                Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
-                Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.Width = ScreenLayoutHelper.ScaleX(619)
+            Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
+            Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
+        End Using
     End Sub
 
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
