@@ -15,6 +15,8 @@ Public Class ChartDialogTests
         AppGlobals.AnalysisData.ScaleFactorY = 1
         If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        ' The dialogs and editors write their lists and settings to the Main settings file.
+        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "chart-dialog-test.ini")
     End Sub
 
     ' The line-format dialog as the scatter-plot editor opens it (PlotHelpers.EditLineFormat): a
@@ -73,7 +75,6 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub SavedSymbolGoesToTheSavedSymbolList()
         PlotParameterReader.PopulateSymbolTables()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "symbol-dialog-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
@@ -134,7 +135,6 @@ Public Class ChartDialogTests
     ' change in the editor's chart while it is open, as it does in the scatter-plot editor (14).
     <Fact>
     Public Sub HistogramSymbolChangeShowsWhileTheSymbolDialogIsOpen()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-symbol-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
@@ -166,7 +166,6 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub DefaultLineDialogEditsALineFilledFromItsSymbol()
         PlotParameterReader.DrawLegend()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "default-line-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
@@ -188,7 +187,6 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub LineDetailPresetShowsItsTransparency()
         PlotParameterReader.DrawLegend()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "line-detail-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         Dim lines As Charting2.LineGroupsStructure = plot.RegLine.Line
@@ -241,7 +239,6 @@ Public Class ChartDialogTests
     ' Cancel puts the fill back.
     <Fact>
     Public Sub DotPlotFillShowsWhilePicked()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "dot-fill-test.ini")
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         ' Lists split at a hidden separator hold one item, so the stored indexes stay at 0.
@@ -274,7 +271,6 @@ Public Class ChartDialogTests
     ' blue there, so a blue raised by one hands back that colour, not one read from the HSL values.
     <Fact>
     Public Sub ColourChooserRgbOptionEditsRedGreenAndBlue()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-mode-test.ini")
         Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
         ' Once it shows, the custom page is opened, RGB chosen, blue raised as typed (focused box), OK.
         AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
@@ -311,7 +307,6 @@ Public Class ChartDialogTests
     ' showed before, and OK hands that angle back.
     <Fact>
     Public Sub FillPresetKeepsItsAngle()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-preset-test.ini")
         Dim savedPreset As Charting2.FillStructure = AppGlobals.ChartSettings.ExtraFills(1)
         Dim preset As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
         preset.Angle = 30
@@ -337,7 +332,6 @@ Public Class ChartDialogTests
     ' change hands back the same centre; showing the angle on Load does not turn it.
     <Fact>
     Public Sub FillDialogOkWithoutChangeKeepsTheGradientCentre()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-centre-test.ini")
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
         fill.BrushType = 2
         fill.GradientType = 1
@@ -359,7 +353,6 @@ Public Class ChartDialogTests
     ' redraw, called here as the timer calls it) turns it about itself and OK hands back (50, 50).
     <Fact>
     Public Sub FillSwitchedToPathGradientTurnsAboutItsCentre()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-switch-test.ini")
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
         fill.BrushType = 1
         fill.GradientType = 1
@@ -386,7 +379,6 @@ Public Class ChartDialogTests
     ' to 70 recent); picked there after another preset, it comes back as saved.
     <Fact>
     Public Sub SavedGradientComesBackFromItsPresetCell()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "gradient-preset-test.ini")
         Dim savedLists = {AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats), AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats)}
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
         fill.BrushType = 2
@@ -466,7 +458,6 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub ScatterEditorSymbolButtonPresetReachesItsGroup()
         PlotParameterReader.PopulateSymbolTables()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-test.ini")
         AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
@@ -496,7 +487,6 @@ Public Class ChartDialogTests
     ' group-label colour box (ComboBox13, OnLegendOptionChanged) still sets its setting.
     <Fact>
     Public Sub ScatterEditorOptionControlsKeepTheirOwnSettings()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-options-test.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim plot As Charting2.ScatterPlotType
@@ -566,7 +556,6 @@ Public Class ChartDialogTests
     ' axis button (SplitButton1) takes the picked preset onto the left axis line.
     <Fact>
     Public Sub ScatterEditorLineStylePickReachesItsLine()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-line-pick-test.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim plot As Charting2.ScatterPlotType
@@ -591,7 +580,6 @@ Public Class ChartDialogTests
     ' width set there reaches the frame.
     <Fact>
     Public Sub ScatterEditorLegendFrameButtonEditsTheFrame()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-legend-frame-test.ini")
         Dim editor As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
         Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
         Try
@@ -618,7 +606,6 @@ Public Class ChartDialogTests
     ' fill in the histogram settings.
     <Fact>
     Public Sub HistogramEditorFillPickReachesItsPart()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-fill-pick-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -643,7 +630,6 @@ Public Class ChartDialogTests
     ' becomes that title's text.
     <Fact>
     Public Sub HistogramEditorBottomTitleTextReachesItsTitle()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-title-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -664,7 +650,6 @@ Public Class ChartDialogTests
     ' becomes that axis's reference decimals, as the other three axes' boxes set theirs.
     <Fact>
     Public Sub HistogramEditorBottomReferenceDecimalsReachItsAxis()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-decimals-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -685,7 +670,6 @@ Public Class ChartDialogTests
     ' moves the selected row of the order list up in the histogram's order.
     <Fact>
     Public Sub HistogramEditorOrderMoveAfterOtherButtonsReachesTheOrder()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-order-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -714,7 +698,6 @@ Public Class ChartDialogTests
     ' fill-colour-source box sets the histogram's fill colour source.
     <Fact>
     Public Sub HistogramEditorFillColourSourceBoxReachesItsSetting()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-colour-source-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -769,7 +752,6 @@ Public Class ChartDialogTests
     ' a reset or an opened settings file does) the frequency-polygon fill button shows the new fill.
     <Fact>
     Public Sub HistogramEditorLineListSelectsItsLine()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-list-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -794,7 +776,6 @@ Public Class ChartDialogTests
     ' box shows the saved transparency, and a change in it reaches the settings.
     <Fact>
     Public Sub HistogramEditorFillTransparencyBoxShowsItsSetting()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-transparency-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -816,7 +797,6 @@ Public Class ChartDialogTests
     ' allows) show as they are, not clipped to 0..100.
     <Fact>
     Public Sub HistogramEditorShowsSettingsBeyondAHundred()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-ranges-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -837,7 +817,6 @@ Public Class ChartDialogTests
     ' the one the other label controls edit and show.
     <Fact>
     Public Sub HistogramEditorLabelCheckBoxesReachTheSelectedLabel()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-label-check-test.ini")
         Dim editor As New PASS_2010.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
@@ -861,7 +840,6 @@ Public Class ChartDialogTests
     ' and to ShowSelectedLine for its dialog) restyles that line, Line(1).
     <Fact>
     Public Sub HistogramEditorLineButtonStylesTheSelectedLine()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-line-button-test.ini")
         Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
         Try
             Dim histogram As HistogramLayout.HistogramType
