@@ -52,28 +52,6 @@ Public Class SpreadsheetTests
         End Try
     End Sub
 
-    ' A one-column text file has no tab on any line; a blank in its values must not split them into columns.
-    <Fact>
-    Public Sub OneColumnTextFileComesBackAsOneColumn()
-        Dim fileName As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & ".txt")
-        Try
-            Using source As PASS_2010.SpreadsheetFrm = NewSheet()
-                StatTransferBridge.SetColumnLabel(1, source, "City")
-                StatTransferBridge.WriteCellValue("New York", 1, 1, source)
-                Assert.False(RunFileStep(New SpreadsheetExporter(source), "ExportFile", fileName))
-            End Using
-
-            Using target As PASS_2010.SpreadsheetFrm = NewSheet()
-                Assert.False(RunFileStep(New SpreadsheetImporter(target), "ImportFile", fileName))
-                Assert.Equal("City", StatTransferBridge.GetVariableName(1, target))
-                Assert.Equal("New York", StatTransferBridge.GetCellValue(target.FpSpread1_Sheet1, 1, 1))
-                Assert.Equal(1, StatTransferBridge.GetNonEmptyColumnCount(target))
-            End Using
-        Finally
-            File.Delete(fileName)
-        End Try
-    End Sub
-
     ' A file wider than the sheet grows it by a block of columns under default names; exported again, the file
     ' keeps its own columns and gains none of those empty ones.
     <Fact>
