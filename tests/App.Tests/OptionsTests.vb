@@ -231,7 +231,7 @@ Public Class OptionsTests
                     Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
                 End If
             Next
-            Assert.Equal(0, AppGlobals.IndexC(0))
+            Assert.Equal({0}, AppGlobals.IndexC)
         Finally
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
