@@ -31,15 +31,16 @@ Public Class ToolTests
         IO.File.Delete(settingsFile)
     End Sub
 
-    ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
+    ' Normal distribution (the table's type 8), mean 100 and SD 15: X = 129.4 is Z = 1.96, and
+    ' Pr(X <= 129.4) = 0.9750021048517795.
     <Fact>
     Public Sub ProbabilityCalculatorGivesTheNormalCdf()
         AppGlobals.ProbIndex = 8
         Using f As New PASS_2010.ProbCalcFrm
             f.Show()
-            f.TextBoxNC7.Text = "0"
-            f.TextBoxNC10.Text = "1"
-            f.TextBoxNC6.Text = "1.96"
+            f.TextBoxNC7.Text = "100"
+            f.TextBoxNC10.Text = "15"
+            f.TextBoxNC6.Text = "129.4"
             Assert.Equal(1.96, CDbl(f.InputTextBox.Text), 10)
             Assert.Equal(0.9750021048517795, CDbl(f.ValueTextBox.Text), 9)
             Assert.Equal(0.0249978951482205, CDbl(f.DescriptionTextBox.Text), 9)
