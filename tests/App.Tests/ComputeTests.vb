@@ -10,19 +10,19 @@ Public Class ComputeTests
         AppGlobals.MaxValue = 0.000000000001
     End Sub
 
-    ' One-proportion exact test, upper alternative (AltHypo 1), n = 20, p0 = 0.5, alpha = 0.05:
-    ' P(X ≤ 13) = 0.94234 < 0.95 ≤ P(X ≤ 14) = 0.97931, so the critical count is 14 and the actual
-    ' alpha is P(X ≥ 15) = 5425 / 262144 = 0.0206947.
+    ' One-proportion exact test, upper alternative (AltHypo 1), n = 30, p0 = 0.5, alpha = 0.05:
+    ' P(X ≤ 18) = 0.89976 < 0.95 ≤ P(X ≤ 19) = 0.95063, so the critical count is 19 (the two-sided
+    ' level 0.975 would give 20) and the actual alpha is P(X ≥ 20) = 26504551 / 536870912 = 0.0493686.
     <Fact>
     Public Sub ExactProportionTestGivesCriticalCountAndActualAlpha()
         Dim settings As New SampleSizeTypes.PassProp1Type
         settings.AltHypo = 1
         settings.PopN = 0
-        Dim alpha As Double = 0.05, actualAlpha As Double, n As Double = 20, p0 As Double = 0.5
+        Dim alpha As Double = 0.05, actualAlpha As Double, n As Double = 30, p0 As Double = 0.5
         Dim bound As Double, lowerBound As Double, upperBound As Double
         ProportionMath2.ComputeExactBounds(alpha, actualAlpha, n, p0, bound, lowerBound, upperBound, settings)
-        Assert.Equal(14.0, bound)
-        Assert.Equal(5425.0 / 262144.0, actualAlpha, 9)
+        Assert.Equal(19.0, bound)
+        Assert.Equal(26504551.0 / 536870912.0, actualAlpha, 9)
     End Sub
 
     ' Sign-test tables of RankTests: with p = 0.3 and n = 10, P(X ≤ 3) = 0.6496107184 and
