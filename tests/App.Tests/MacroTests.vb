@@ -65,10 +65,10 @@ Public Class MacroTests
             StatTransferBridge.InitialColumnCapacity = 5
             Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
             StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
-            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"})
+            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"})
             MacroRunner.PlayMacro(macroFile)
             Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
-            Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
+            Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
         Finally
             File.Delete(macroFile)
         End Try
