@@ -98,8 +98,8 @@ Public Class ChartTests
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.ScaleOpposite = 1
         meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
         PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
-        Dim crossings() As String = {"15", "99", ""}, levels() As Integer = {460, 43, 543}
-        For k As Integer = 0 To 2
+        Dim crossings() As String = {"15", "99", "-50", ""}, levels() As Integer = {460, 43, 543, 543}
+        For k As Integer = 0 To 3
             axis.CrossesAxis = crossings(k)
             PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
             Assert.Equal(levels(k), axis.Level1)
