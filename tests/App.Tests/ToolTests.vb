@@ -209,13 +209,14 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' Survival 0.8 at T0 = 1: hazard -ln 0.8, median survival ln 2 / hazard, mortality 0.2.
+    ' Survival 0.8 at T0 = 2: hazard -ln 0.8 / 2, median survival ln 2 / hazard, mortality 0.2.
     <Fact>
     Public Sub SurvivalConverterTurnsASurvivalProportionIntoHazardAndMedian()
         Using f As New PASS_2010.SurviveFrm
             f.Show()
+            f.NameTextBox.Text = "2"
             f.CodeTextBox.Text = "0.8"
-            Dim hazard As Double = -Math.Log(0.8)
+            Dim hazard As Double = -Math.Log(0.8) / 2
             Assert.Equal(hazard, CDbl(f.FilterTextBox.Text), 12)
             Assert.Equal(Math.Log(2) / hazard, CDbl(f.ValueTextBox.Text), 12)
             Assert.Equal(0.2, CDbl(f.UserTextBox.Text), 12)
