@@ -50,15 +50,15 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' Percentile method: 2.5th percentile 0 and 97.5th 3.92 give SD = 3.92 / (2 * 1.959963984540054).
+    ' Percentile method: 2.5th percentile 1 and 97.5th 4.92 give SD = 3.92 / (2 * 1.959963984540054).
     <Fact>
     Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
         Using f As New PASS_2010.SigmaFrm
             f.Show()
             f.TextBoxNc5.Text = "2.5"
-            f.TextBoxNc4.Text = "0"
+            f.TextBoxNc4.Text = "1"
             f.TextBoxNc7.Text = "97.5"
-            f.TextBoxNc6.Text = "3.92"
+            f.TextBoxNc6.Text = "4.92"
             Assert.Equal(3.92 / (2 * 1.959963984540054), CDbl(f.TextBox1.Text), 6)
             ' A percentile outside 0 to 100 leaves the estimate blank.
             f.TextBoxNc5.Text = "150"
