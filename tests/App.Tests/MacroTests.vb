@@ -5,6 +5,12 @@ Imports Charting
 ' number, then its arguments) and runs each step through MacroExecutor.ExecuteCommand.
 Public Class MacroTests
 
+    ' The macro dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+    Public Sub New()
+        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
+        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+    End Sub
+
     <Fact>
     Public Sub JumpToALabelSkipsTheStepsBetween()
         Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
@@ -75,10 +81,10 @@ Public Class MacroTests
             StatTransferBridge.InitialColumnCapacity = 5
             Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
             StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
-            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"})
+            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"})
             MacroRunner.PlayMacro(macroFile)
             Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
-            Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
+            Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
         Finally
             File.Delete(macroFile)
         End Try
@@ -112,9 +118,6 @@ Public Class MacroTests
         Dim settingsFile As String = startFolder & ".ini"
         Try
             Directory.CreateDirectory(movedFolder)
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             AppGlobals.SourceName = settingsFile
             AppGlobals.TargetName = settingsFile
             AppGlobals.ColorSettings.MacroFolder = startFolder
@@ -152,9 +155,6 @@ Public Class MacroTests
             AppGlobals.RegionRecords(k).Entered = 0
         Next
         Try
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
             AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
             AppGlobals.TargetName = AppGlobals.SourceName
             AppGlobals.ColorSettings.MacroFolder = folder
@@ -193,9 +193,6 @@ Public Class MacroTests
             AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
             Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
             MarkingDocument.Write(document, mark)
-            ' The dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
-            If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-            If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
 
             Using macros As New PASS_2010.MacroFrm
                 macros.Show()

@@ -3,6 +3,10 @@ Imports Charting
 ' The tool calculators, opened as the Tools menu opens them (shown, so their Load sets them up) and driven
 ' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
 Public Class ToolTests
+    Implements IDisposable
+
+    ' Each test's own settings file, where a window writes its place as it closes.
+    Private ReadOnly settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "tool-" & Guid.NewGuid().ToString("N") & ".ini")
 
     ' The scale the program's start sets on a 120 dpi screen; the forms' Load scales their images by it.
     Public Sub New()
@@ -19,17 +23,24 @@ Public Class ToolTests
         ' The results' number formats are hidden texts that another class's InitializeTables may have
         ' set; the general format stands in, so the values can be read.
         Array.Clear(AppGlobals.LabelsA, 0, AppGlobals.LabelsA.Length)
+        AppGlobals.SourceName = settingsFile
+        AppGlobals.TargetName = settingsFile
     End Sub
 
-    ' Normal distribution (the table's type 8), mean 0 and SD 1: Pr(X <= 1.96) = 0.9750021048517795.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.File.Delete(settingsFile)
+    End Sub
+
+    ' Normal distribution (the table's type 8), mean 100 and SD 15: X = 129.4 is Z = 1.96, and
+    ' Pr(X <= 129.4) = 0.9750021048517795.
     <Fact>
     Public Sub ProbabilityCalculatorGivesTheNormalCdf()
         AppGlobals.ProbIndex = 8
         Using f As New PASS_2010.ProbCalcFrm
             f.Show()
-            f.TextBoxNC7.Text = "0"
-            f.TextBoxNC10.Text = "1"
-            f.TextBoxNC6.Text = "1.96"
+            f.TextBoxNC7.Text = "100"
+            f.TextBoxNC10.Text = "15"
+            f.TextBoxNC6.Text = "129.4"
             Assert.Equal(1.96, CDbl(f.InputTextBox.Text), 10)
             Assert.Equal(0.9750021048517795, CDbl(f.ValueTextBox.Text), 9)
             Assert.Equal(0.0249978951482205, CDbl(f.DescriptionTextBox.Text), 9)
@@ -39,15 +50,15 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' Percentile method: 2.5th percentile 0 and 97.5th 3.92 give SD = 3.92 / (2 * 1.959963984540054).
+    ' Percentile method: 2.5th percentile 1 and 97.5th 4.92 give SD = 3.92 / (2 * 1.959963984540054).
     <Fact>
     Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
         Using f As New PASS_2010.SigmaFrm
             f.Show()
             f.TextBoxNc5.Text = "2.5"
-            f.TextBoxNc4.Text = "0"
+            f.TextBoxNc4.Text = "1"
             f.TextBoxNc7.Text = "97.5"
-            f.TextBoxNc6.Text = "3.92"
+            f.TextBoxNc6.Text = "4.92"
             Assert.Equal(3.92 / (2 * 1.959963984540054), CDbl(f.TextBox1.Text), 6)
             ' A percentile outside 0 to 100 leaves the estimate blank.
             f.TextBoxNc5.Text = "150"
@@ -96,19 +107,12 @@ Public Class ToolTests
     ' (its record, 137); closing writes the window's place into the settings file.
     <Fact>
     Public Sub SdEstimatorsCloseButtonClosesIt()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-        Try
-            Using f As New PASS_2010.SigmaFrm
-                f.Show()
-                f.btnClose.PerformClick()
-                Assert.True(f.IsDisposed)
-                Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.btnClose.PerformClick()
+            Assert.True(f.IsDisposed)
+            Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
+        End Using
     End Sub
 
     ' The probability calculator placed as its Load places it (580 by 738, no stored size) shows its foot
@@ -116,25 +120,18 @@ Public Class ToolTests
     ' scrolling panel around it (PanelNC1), which keeps clear of the foot strip.
     <Fact>
     Public Sub ProbabilityCalculatorShowsItsCloseButton()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "probcalc-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
         AppGlobals.ProbIndex = 8
-        Try
-            Using f As New PASS_2010.ProbCalcFrm
-                f.Show()
-                Dim middle As Drawing.Point = f.ActionButton.PointToScreen(New Drawing.Point(f.ActionButton.Width \ 2, f.ActionButton.Height \ 2))
-                Dim atMiddle As Windows.Forms.Control = f
-                Do
-                    Dim inner As Windows.Forms.Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
-                    If inner Is Nothing Then Exit Do
-                    atMiddle = inner
-                Loop
-                Assert.Same(f.ActionButton, atMiddle)
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            Dim middle As Drawing.Point = f.ActionButton.PointToScreen(New Drawing.Point(f.ActionButton.Width \ 2, f.ActionButton.Height \ 2))
+            Dim atMiddle As Windows.Forms.Control = f
+            Do
+                Dim inner As Windows.Forms.Control = atMiddle.GetChildAtPoint(atMiddle.PointToClient(middle))
+                If inner Is Nothing Then Exit Do
+                atMiddle = inner
+            Loop
+            Assert.Same(f.ActionButton, atMiddle)
+        End Using
     End Sub
 
     ' The SD estimator placed as its Load places it (848 wide, no stored size) and narrowed to the least
@@ -142,19 +139,12 @@ Public Class ToolTests
     ' width (OnResizeLayout; the tab control at least 578 wide) and the side buttons' panel gives way.
     <Fact>
     Public Sub SdEstimatorShowsItsPagesWholeAtItsLeastWidth()
-        Dim settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sigma-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-        Try
-            Using f As New PASS_2010.SigmaFrm
-                f.Show()
-                f.Width = ScreenLayoutHelper.ScaleX(619)
-                Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
-                Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
-            End Using
-        Finally
-            IO.File.Delete(settingsFile)
-        End Try
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.Width = ScreenLayoutHelper.ScaleX(619)
+            Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
+            Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
+        End Using
     End Sub
 
     ' Table of means 1 3 / 5 9: grand mean 4.5, row effects -2.5 and 2.5, column effects -1.5 and 1.5,
@@ -219,13 +209,14 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' Survival 0.8 at T0 = 1: hazard -ln 0.8, median survival ln 2 / hazard, mortality 0.2.
+    ' Survival 0.8 at T0 = 2: hazard -ln 0.8 / 2, median survival ln 2 / hazard, mortality 0.2.
     <Fact>
     Public Sub SurvivalConverterTurnsASurvivalProportionIntoHazardAndMedian()
         Using f As New PASS_2010.SurviveFrm
             f.Show()
+            f.NameTextBox.Text = "2"
             f.CodeTextBox.Text = "0.8"
-            Dim hazard As Double = -Math.Log(0.8)
+            Dim hazard As Double = -Math.Log(0.8) / 2
             Assert.Equal(hazard, CDbl(f.FilterTextBox.Text), 12)
             Assert.Equal(Math.Log(2) / hazard, CDbl(f.ValueTextBox.Text), 12)
             Assert.Equal(0.2, CDbl(f.UserTextBox.Text), 12)
