@@ -289,7 +289,7 @@ Partial Public NotInheritable Class OutputFrm
 
         ' The tool bar. ArrangeControls hides what comes too near the help buttons at its right;
         ' NavPanel stands in its place while it is hidden.
-        Me.PrimaryPanel = New Global.Controls.PanelNC() With {.Name = "PrimaryPanel", .Dock = DockStyle.Top, .Size = New Size(1000, 44)}
+        Me.PrimaryPanel = New Global.Controls.PanelNC() With {.Name = "PrimaryPanel", .Dock = DockStyle.Top, .Size = New Size(1000, 40)}
         Me.NavPanel = New Global.Controls.PanelNC() With {.Name = "NavPanel", .Dock = DockStyle.Top, .Height = 6, .Visible = False}
         Me.FirstButton = NewToolbarButton("FirstButton", 4, Global.Charting.ImageResources.OutputIcon.ToBitmap())
         Me.SecondButton2 = NewToolbarButton("SecondButton2", 44, Global.Charting.ImageResources.File_Print)
@@ -314,6 +314,11 @@ Partial Public NotInheritable Class OutputFrm
         Me.NinthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.EighthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.PrimaryPanel.Controls.AddRange(New Control() {Me.FirstButton, Me.SecondButton2, Me.SixthButton, Me.ThirdButton, Me.ContentPanel, Me.SecondButton, Me.CheckBox, Me.SeventhButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.ThirdButton2, Me.OutputButton, Me.SidePanel, Me.NinthButton, Me.EighthButton})
+        ' The scaled Load makes the bar 3 pixels higher than its buttons (ArrangeToolbarButtons), so its row
+        ' stands 2 pixels from the top.
+        For Each c As Control In Me.PrimaryPanel.Controls
+            c.Top -= 2
+        Next
 
         ' The page and zoom bar, shown and hidden with TopPanel and BottomPanel. PanelNcB holds
         ' the page buttons, which only the page view shows.
@@ -358,13 +363,16 @@ Partial Public NotInheritable Class OutputFrm
         Me.MainSplitContainer = New System.Windows.Forms.SplitContainer() With {.Name = "MainSplitContainer", .Dock = DockStyle.Fill, .Size = New Size(1000, 600), .FixedPanel = FixedPanel.Panel1, .SplitterDistance = 220}
         Me.MainSplitContainer.SuspendLayout()
         AddHandler Me.MainSplitContainer.SplitterMoved, AddressOf Me.OnSplitterMoved
-        Me.PanelNavPane = New Global.Controls.PanelNC() With {.Name = "PanelNavPane", .Dock = DockStyle.Top, .Height = 34}
+        Me.PanelNavPane = New Global.Controls.PanelNC() With {.Name = "PanelNavPane", .Dock = DockStyle.Top, .Size = New Size(220, 34)}
         Me.StatusLabel = New Global.Controls.LabelNC() With {.Name = "StatusLabel", .Location = New Point(4, 9), .AutoSize = True}
         Me.EleventhButton = NewToolbarButton("EleventhButton", 100, Global.Charting.ImageResources.TreeCircle_Gold)
         Me.TwelfthButton = NewToolbarButton("TwelfthButton", 136, Global.Charting.ImageResources.TreeCircle_LightBlue)
         Me.ThirteenthButton = NewToolbarButton("ThirteenthButton", 172, Global.Charting.ImageResources.TreeCircle_Blue)
+        ' The tree buttons keep to the pane's right edge, so they follow the splitter (OnSplitterMoved hides
+        ' those that come near the status label).
         For Each b As Global.Controls.ButtonOrange In New Global.Controls.ButtonOrange() {Me.EleventhButton, Me.TwelfthButton, Me.ThirteenthButton}
             b.Size = New Size(32, 28)
+            b.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Next
         Me.PanelNavPane.Controls.AddRange(New Control() {Me.StatusLabel, Me.EleventhButton, Me.TwelfthButton, Me.ThirteenthButton})
         Me.NavigationTree = New System.Windows.Forms.TreeView() With {.Name = "NavigationTree", .Dock = DockStyle.Fill, .HideSelection = False}

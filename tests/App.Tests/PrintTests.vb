@@ -68,4 +68,29 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
+    ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
+    ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
+    <Fact>
+    Public Sub ScaledOutputWindowShowsItsToolbarAndTreeButtonsWhole()
+        AppGlobals.TargetName = Path.Combine(Path.GetTempPath(), "output-place-" & Guid.NewGuid().ToString("N") & ".ini")
+        AppGlobals.AnalysisData.ScaleFactorX = 1.236
+        AppGlobals.AnalysisData.ScaleFactorY = 1.236
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+                output.GetType().GetMethod("ArrangeToolbarButtons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(output, Nothing)
+                For Each strip As Control In {output.PrimaryPanel, output.PanelNavPane}
+                    strip.PerformLayout()
+                    Assert.Empty(strip.Controls.Cast(Of Control)().Where(Function(b) b.Dock = DockStyle.None AndAlso Not strip.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
+                Next
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+            File.Delete(AppGlobals.TargetName)
+        End Try
+    End Sub
+
 End Class
