@@ -162,6 +162,11 @@ Namespace Controls
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
         End Sub
 
+        Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+            PanelNC.ScaleSpacing(Me, factor)
+            MyBase.ScaleControl(factor, specified)
+        End Sub
+
         Public Property LabelText As String
             Get
                 Return _labelText

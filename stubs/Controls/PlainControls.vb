@@ -6,6 +6,20 @@ Namespace Controls
     Public Class PanelNC
         Inherits Panel
 
+        ' Scale changes a panel's padding and margin with its bounds, as the framework's ScaleControl does (Mono scales
+        ' the bounds alone, so at the program's 96-dpi scale a docked panel kept its full padding at each edge, and the
+        ' survival converter's right-hand boxes ran past their page).
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            ScaleSpacing(Me, factor)
+            MyBase.ScaleControl(factor, specified)
+        End Sub
+
+        Friend Shared Sub ScaleSpacing(ByVal panel As Control, ByVal factor As SizeF)
+            Dim p As Padding = panel.Padding, m As Padding = panel.Margin
+            panel.Padding = New Padding(CInt(Math.Round(p.Left * factor.Width)), CInt(Math.Round(p.Top * factor.Height)), CInt(Math.Round(p.Right * factor.Width)), CInt(Math.Round(p.Bottom * factor.Height)))
+            panel.Margin = New Padding(CInt(Math.Round(m.Left * factor.Width)), CInt(Math.Round(m.Top * factor.Height)), CInt(Math.Round(m.Right * factor.Width)), CInt(Math.Round(m.Bottom * factor.Height)))
+        End Sub
+
         ' An auto-sized panel takes the size its controls need, those anchored to its right or bottom edge included, as
         ' the framework counts them; Mono leaves those out, so a docked strip of right-anchored buttons shrank to nothing.
         Public Overrides Function GetPreferredSize(ByVal proposedSize As Size) As Size
@@ -208,6 +222,14 @@ Namespace Controls
     Public Class TabControlNC
         Inherits TabControl
 
+        ' Its pages' padding scales with them, as PanelNC's does.
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            For Each page As TabPage In TabPages
+                PanelNC.ScaleSpacing(page, factor)
+            Next
+            MyBase.ScaleControl(factor, specified)
+        End Sub
+
         ' Ctrl+Tab and Ctrl+Page Down turn to the next page, with Shift or Ctrl+Page Up to the one before, also from a
         ' control on a page, as the framework's tab control does (Mono turns them only while its tab strip has the focus).
         ' They are taken as the framework takes them, in the preview of a key that the control on the page and the
@@ -238,6 +260,11 @@ Namespace Controls
         Public Sub New()
             Dock = DockStyle.Fill
         End Sub
+
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            PanelNC.ScaleSpacing(Me, factor)
+            MyBase.ScaleControl(factor, specified)
+        End Sub
     End Class
 
     Public Class PanelBlueTop
@@ -249,6 +276,11 @@ Namespace Controls
         Inherits Panel
         Public Sub New()
             Dock = DockStyle.Fill
+        End Sub
+
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            PanelNC.ScaleSpacing(Me, factor)
+            MyBase.ScaleControl(factor, specified)
         End Sub
     End Class
 
