@@ -228,8 +228,22 @@ Namespace Controls
         End Function
     End Class
 
+    ' The tip goes with the window whose controls it serves: Windows destroys a tip's window with the form that owns it,
+    ' while Mono keeps it, and through it the closed form, so each window so opened stayed in memory. Once every
+    ' control given a tip here is disposed, the tip is disposed too.
     Public Class ToolTipNC
         Inherits ToolTip
+        Private ReadOnly _tipped As New HashSet(Of Control)
+
+        Public Shadows Sub SetToolTip(ByVal control As Control, ByVal caption As String)
+            MyBase.SetToolTip(control, caption)
+            If _tipped.Add(control) Then AddHandler control.Disposed, AddressOf OnTippedDisposed
+        End Sub
+
+        Private Sub OnTippedDisposed(ByVal sender As Object, ByVal e As EventArgs)
+            _tipped.Remove(CType(sender, Control))
+            If _tipped.Count = 0 Then Dispose()
+        End Sub
     End Class
 
     ' Fills its container unless the designer docks it otherwise (the forms set Dock only where it isn't Fill).
