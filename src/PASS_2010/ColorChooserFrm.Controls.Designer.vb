@@ -140,6 +140,7 @@ Partial Class ColorChooserFrm
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeControls()
+        Me.components = New System.ComponentModel.Container()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.TabPage2 = New System.Windows.Forms.TabPage()
         Me.TabPage3 = New System.Windows.Forms.TabPage()
@@ -307,7 +308,7 @@ Partial Class ColorChooserFrm
         Me.okButton = New ButtonNC()
         Me.Label4 = New LabelNC()
         Me.TabControl1 = New TabControlNC()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Panel2 = New PanelNC()
         Me.ListBoxNamedColors = New ListBoxColors()
         Me.SuspendLayout()
@@ -540,6 +541,18 @@ Partial Class ColorChooserFrm
         Me.ResumeLayout(False)
     End Sub
 
+
+    ' The form disposes its components as it is disposed: the tool tip's window would outlive it.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
 
     Public Sub New()
         MyBase.New()

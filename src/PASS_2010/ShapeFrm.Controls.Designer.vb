@@ -11,6 +11,7 @@ Partial Class ShapeFrm
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.ReadSpinBox = New Controls.SpinBoxNC()
         Me.ReadPanel = New Controls.PanelNC()
         Me.SymbolsPanel = New Controls.PanelNC()
@@ -288,7 +289,7 @@ Partial Class ShapeFrm
         Me.SectionUnderline = New Controls.HeadingUnderline()
         Me.StyleComboBox = New Controls.ComboBoxNC()
         Me.ColorComboBox = New Controls.ComboBoxNC()
-        Me.HelpToolTip = New System.Windows.Forms.ToolTip()
+        Me.HelpToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.NotesTextBox = New Controls.TextBoxNC()
         Me.Btn_OK = New Controls.ButtonNC()
         Me.Btn_Cancel = New Controls.ButtonNC()
@@ -619,6 +620,18 @@ Partial Class ShapeFrm
         Me.ResumeLayout(False)
     End Sub
 
+
+    ' The form disposes its components as it is disposed: the tool tip's window would outlive it.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
 
     Public Sub New()
         MyBase.New()

@@ -227,6 +227,20 @@ Public Class ColourTests
         Assert.Empty(missed)
     End Sub
 
+    ' The colour chooser and the symbol dialog, which PlotHelpers.ChooseColor and EditShape dispose after each pick,
+    ' dispose their tool tip with them, whose window would otherwise stay open.
+    <Fact>
+    Public Sub ChooserAndSymbolDialogDisposeTheirToolTipWithThem()
+        Dim disposed As New List(Of String)
+        Dim chooser As New PASS_2010.ColorChooserFrm
+        AddHandler chooser.ToolTip1.Disposed, Sub() disposed.Add("chooser")
+        chooser.Dispose()
+        Dim symbols As New PASS_2010.ShapeFrm
+        AddHandler symbols.HelpToolTip.Disposed, Sub() disposed.Add("symbols")
+        symbols.Dispose()
+        Assert.Equal({"chooser", "symbols"}, disposed)
+    End Sub
+
     ' The fill tables the chooser's Load reads, and the empty tooltip and help tables that its tagged controls look up.
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()
