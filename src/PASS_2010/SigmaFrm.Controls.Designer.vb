@@ -49,6 +49,7 @@ Partial Class SigmaFrm
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me._components = New System.ComponentModel.Container()
         Me.CodeTextBox = New Controls.TextBoxNC()
         Me.NameTextBox2 = New Controls.TextBoxNC()
         Me.NameTextBox = New Controls.TextBoxNC()
@@ -80,7 +81,7 @@ Partial Class SigmaFrm
         Me.tabControlNC1 = New Global.Controls.TabControlNC()
         Me.tabPage1 = New System.Windows.Forms.TabPage()
         Me.btnDataResetTable = New Global.Controls.ButtonNC()
-        Me.contextEditData = New System.Windows.Forms.ContextMenuStrip()
+        Me.contextEditData = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.dataMenuUndo = New System.Windows.Forms.ToolStripMenuItem()
         Me.dataMenuRedo = New System.Windows.Forms.ToolStripMenuItem()
         Me.dataMenuSeparator1 = New System.Windows.Forms.ToolStripSeparator()
@@ -102,6 +103,7 @@ Partial Class SigmaFrm
         Me.AltOptionRadioButton = New Global.Controls.RadioButtonNC()
         Me.ExpiryLabel = New Global.Controls.LabelNC()
         Me.InfoToolTip = New Global.Controls.ToolTipNC()
+        Me._components.Add(Me.InfoToolTip)
         Me.PrimaryButton = New Global.Controls.ButtonOrange()
         Me.SecondaryButton = New Global.Controls.ButtonOrange()
         Me.TertiaryButton = New Global.Controls.ButtonOrange()

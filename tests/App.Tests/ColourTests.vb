@@ -228,9 +228,10 @@ Public Class ColourTests
     End Sub
 
     ' The colour chooser and the symbol dialog, which PlotHelpers.ChooseColor and EditShape dispose after each pick,
-    ' dispose their tool tip with them, whose window would otherwise stay open.
+    ' and the SD estimator, disposed as it closes, dispose their tool tip with them, whose window would otherwise
+    ' stay open.
     <Fact>
-    Public Sub ChooserAndSymbolDialogDisposeTheirToolTipWithThem()
+    Public Sub DisposedWindowsDisposeTheirToolTipWithThem()
         Dim disposed As New List(Of String)
         Dim chooser As New PASS_2010.ColorChooserFrm
         AddHandler chooser.ToolTip1.Disposed, Sub() disposed.Add("chooser")
@@ -238,7 +239,10 @@ Public Class ColourTests
         Dim symbols As New PASS_2010.ShapeFrm
         AddHandler symbols.HelpToolTip.Disposed, Sub() disposed.Add("symbols")
         symbols.Dispose()
-        Assert.Equal({"chooser", "symbols"}, disposed)
+        Dim estimator As New PASS_2010.SigmaFrm
+        AddHandler estimator.InfoToolTip.Disposed, Sub() disposed.Add("estimator")
+        estimator.Dispose()
+        Assert.Equal({"chooser", "symbols", "estimator"}, disposed)
     End Sub
 
     ' The fill tables the chooser's Load reads, and the empty tooltip and help tables that its tagged controls look up.
