@@ -31,10 +31,10 @@ Partial Public NotInheritable Class Means2SmFrm
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Finally makes the base Dispose run even if disposing the components throws.
         Try
-            ' components is only disposed on an explicit Dispose, not from the finalizer. It stays
-            ' Nothing when the designer created no components that need disposing.
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
+            ' The designer's container (_components) is only disposed on an explicit Dispose, not from
+            ' the finalizer.
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
