@@ -73,9 +73,11 @@ Module TailProbability
 
     ''' <summary>
     ''' Inverse of RegularizedBeta: the smallest count x in 0…n with P(X ≤ x) ≥ probability. With a
-    ''' uniform probability this draws a binomial count.
+    ''' uniform probability this draws a binomial count. A probability of 1 gives n, as only there
+    ''' P(X ≤ x) is 1 exactly (below it, the distribution function rounds to 1 first).
     ''' </summary>
     Public Function SeriesTailProbability(ByRef tail As Integer, ByRef probability As Double, ByRef n As Double, ByRef p As Double) As Double
+        If probability >= 1 Then Return Int(n)
         Return FindQuantile(probability, n, p, 0)
     End Function
 

@@ -50,6 +50,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Binomial inverse (type 2), 1000000 trials at 1E-06: Pr(X <= x) = 1 holds exactly only at x = N,
+    ' though in double precision it rounds to 1 from x = 18 on.
+    <Fact>
+    Public Sub ProbabilityCalculatorsBinomialInverseOfOneIsAllTrials()
+        AppGlobals.ProbIndex = 2
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC7.Text = "1000000"
+            f.TextBoxNC10.Text = "0.000001"
+            f.TextBoxNC6.Text = "1"
+            Assert.Equal("1000000", f.InputTextBox.Text)
+            Assert.Equal("0", f.ValueTextBox.Text)
+        End Using
+    End Sub
+
     ' Percentile method: 2.5th percentile 1 and 97.5th 4.92 give SD = 3.92 / (2 * 1.959963984540054).
     <Fact>
     Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
