@@ -582,6 +582,9 @@ Partial Module SpecialFunctions2
             result = (cdfH + cdfAH) / 2 - cdfH * cdfAH - OwenT(ah, inverse)
         Else
             Dim halfH2 As Double = absH * absH / 2
+            ' Above h²/2 = 708, e^(−h²/2) is below the smallest normal Double: the Poisson weights
+            ' underflow and the series would stop only at its term cap. T, under e^(−h²/2)/8, is 0.
+            If halfH2 > 708 Then Return 0
             Dim poissonTerm As Double = Math.Exp(-halfH2)
             Dim remainder As Double = 1 - poissonTerm
             Dim powerTerm As Double = 1

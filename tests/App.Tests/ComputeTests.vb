@@ -44,12 +44,14 @@ Public Class ComputeTests
     End Sub
 
     ' Owen's T: T(0.5, 0.5) = 0.0644886028475 by the series, T(1, 2) = 0.0784681869931 through the
-    ' reciprocal identity, and T is odd in a and even in h.
+    ' reciprocal identity, and T is odd in a and even in h. T(150, 1) = Φ(150)(1 − Φ(150))/2 is 0 in
+    ' double precision (the noncentral t with δ = 150 at t = √df uses it).
     <Fact>
     Public Sub OwenTMatchesItsIntegral()
         Assert.Equal(0.0644886028475038, SpecialFunctions2.OwenT(0.5, 0.5), 12)
         Assert.Equal(0.0784681869930841, SpecialFunctions2.OwenT(1.0, 2.0), 12)
         Assert.Equal(-0.0784681869930841, SpecialFunctions2.OwenT(-1.0, -2.0), 12)
+        Assert.Equal(0.0, SpecialFunctions2.OwenT(150.0, 1.0), 15)
     End Sub
 
 End Class
