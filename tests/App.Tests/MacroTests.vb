@@ -11,102 +11,71 @@ Public Class MacroTests
         If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
     End Sub
 
-    <Fact>
-    Public Sub JumpToALabelSkipsTheStepsBetween()
+    ' Plays the lines as a macro file, under the given user culture if one is named.
+    Private Shared Sub Play(ByVal lines() As String, Optional ByVal cultureName As String = Nothing)
         Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Try
-            File.WriteAllLines(macroFile, {"8 count, 5", "4 ""done""", "8 count, 99", "1 ""done"""})
+            If cultureName IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultureName)
+            File.WriteAllLines(macroFile, lines)
             MacroRunner.PlayMacro(macroFile)
-            Dim index As Integer = MacroRunner.FindActionIndex("COUNT")
-            Assert.True(index > 0)
-            Assert.Equal(5.0, AppGlobals.ColorSettings.ActionList(index).Args(1).Value)
         Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
             File.Delete(macroFile)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub JumpToALabelSkipsTheStepsBetween()
+        Play({"8 count, 5", "4 ""done""", "8 count, 99", "1 ""done"""})
+        Dim index As Integer = MacroRunner.FindActionIndex("COUNT")
+        Assert.True(index > 0)
+        Assert.Equal(5.0, AppGlobals.ColorSettings.ActionList(index).Args(1).Value)
     End Sub
 
     ' A number in a macro file reads the same under a user culture with a decimal comma, whose comma separates arguments.
     <Fact>
     Public Sub NumberReadsWithADecimalPointUnderEveryCulture()
-        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Try
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-            File.WriteAllLines(macroFile, {"8 count, 2.5"})
-            MacroRunner.PlayMacro(macroFile)
-            Assert.Equal(2.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-            File.Delete(macroFile)
-        End Try
+        Play({"8 count, 2.5"}, "de-DE")
+        Assert.Equal(2.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
     End Sub
 
     ' Variable and label names match without case under a Turkish culture too, whose upper case of i is İ.
     <Fact>
     Public Sub NamesMatchWithoutCaseUnderTurkishCulture()
-        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Try
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
-            File.WriteAllLines(macroFile, {"8 Visits, 5", "4 ""Finish""", "8 Visits, 99", "1 ""FINISH""", "9 total, VISITS, 312105, 1"})
-            MacroRunner.PlayMacro(macroFile)
-            Assert.Equal(6.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-            File.Delete(macroFile)
-        End Try
+        Play({"8 Visits, 5", "4 ""Finish""", "8 Visits, 99", "1 ""FINISH""", "9 total, VISITS, 312105, 1"}, "tr-TR")
+        Assert.Equal(6.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
     End Sub
 
     ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
     ' spelled as their hidden texts' digits (312105 add, 78956 less than).
     <Fact>
     Public Sub ConditionalJumpLoopsUntilItFails()
-        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
-        Try
-            File.WriteAllLines(macroFile, {"8 count, 0", "1 ""top""", "9 count, count, 312105, 1", "5 count, 78956, 3, ""top"""})
-            MacroRunner.PlayMacro(macroFile)
-            Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
-        Finally
-            File.Delete(macroFile)
-        End Try
+        Play({"8 count, 0", "1 ""top""", "9 count, count, 312105, 1", "5 count, 78956, 3, ""top"""})
+        Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
     End Sub
 
     ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names,
     ' 49 reads a cell of a column given by number back into a variable.
     <Fact>
     Public Sub SheetStepsWriteAndReadTheDataSpreadsheet()
-        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
-        Try
-            StatTransferBridge.InitialRowCapacity = 20
-            StatTransferBridge.InitialColumnCapacity = 5
-            Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
-            StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
-            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"})
-            MacroRunner.PlayMacro(macroFile)
-            Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
-            Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
-        Finally
-            File.Delete(macroFile)
-        End Try
+        StatTransferBridge.InitialRowCapacity = 20
+        StatTransferBridge.InitialColumnCapacity = 5
+        Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
+        StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
+        Play({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"})
+        Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
+        Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
 
     ' A number that a step writes into the sheet keeps its value under a culture with a decimal comma.
     <Fact>
     Public Sub SheetStepWritesANumberUnderADecimalCommaCulture()
-        Dim macroFile As String = Path.Combine(Path.GetTempPath(), "macro-" & Guid.NewGuid().ToString("N") & ".txt")
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Try
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-            StatTransferBridge.InitialRowCapacity = 20
-            StatTransferBridge.InitialColumnCapacity = 5
-            StatTransferBridge.SetColumnLabel(2, My.Forms.SpreadsheetFrm, "Dose")
-            File.WriteAllLines(macroFile, {"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"})
-            MacroRunner.PlayMacro(macroFile)
-            Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-            File.Delete(macroFile)
-        End Try
+        StatTransferBridge.InitialRowCapacity = 20
+        StatTransferBridge.InitialColumnCapacity = 5
+        StatTransferBridge.SetColumnLabel(2, My.Forms.SpreadsheetFrm, "Dose")
+        Play({"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"}, "de-DE")
+        Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
 
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
