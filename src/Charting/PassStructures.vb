@@ -828,8 +828,9 @@ Namespace Charting
             Public Low As Double
             Public Ratio As Double
             ''' <summary>
-            ''' Integration settings (SpecialFunctions3, ExactOddsMath): bounds Low…High, tolerances,
-            ''' iteration and level limits, and the density's location, slope and mode.
+            ''' Integration settings that SpecialFunctions3 sets and ExactOddsMath reads: bounds Low…High,
+            ''' RelTolerance, MaxLevels, DensityType and the integrand's Alpha and Beta. Tolerance,
+            ''' MaxIterations, Location, Slope and Mode are read by nothing.
             ''' </summary>
             Public Tolerance As Double
             Public RelTolerance As Double

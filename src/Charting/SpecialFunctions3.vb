@@ -13,11 +13,11 @@ Module SpecialFunctions3
             Return SpecialFunctions2.NormalCdf(o)
         End If
 
-        j.Tolerance = 0.00000000001
-        j.MaxIterations = 14
-        j.Location = d
-        j.Slope = e
-        j.Mode = 2
+        j.RelTolerance = 0.00000000001
+        j.MaxLevels = 14
+        j.Alpha = d
+        j.Beta = e
+        j.DensityType = 2
         ' Probabilities of 0 or 1 have no finite quantile, so they are clamped to -7 or 7.
         If g <= 0 Then
             j.Low = -7

@@ -54,4 +54,11 @@ Public Class ComputeTests
         Assert.Equal(0.0, SpecialFunctions2.OwenT(150.0, 1.0), 15)
     End Sub
 
+    ' Partial binormal area: the integral of phi(x) Phi(0.5 + 1.5 x) between the normal quantiles of
+    ' 0.1 and 0.9 is 0.506558032313999 (Simpson's rule, 200000 steps).
+    <Fact>
+    Public Sub BoundaryRootIntegratesThePartialBinormalArea()
+        Assert.Equal(0.506558032313999, SpecialFunctions3.EstimateBoundaryRoot(0.5, 1.5, 0.1, 0.9), 9)
+    End Sub
+
 End Class
