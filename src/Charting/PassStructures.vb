@@ -829,17 +829,11 @@ Namespace Charting
             Public Ratio As Double
             ''' <summary>
             ''' Integration settings that SpecialFunctions3 sets and ExactOddsMath reads: bounds Low…High,
-            ''' RelTolerance, MaxLevels, DensityType and the integrand's Alpha and Beta. Tolerance,
-            ''' MaxIterations, Location, Slope and Mode are read by nothing.
+            ''' RelTolerance, MaxLevels, DensityType and the integrand's Alpha and Beta.
             ''' </summary>
-            Public Tolerance As Double
             Public RelTolerance As Double
-            Public MaxIterations As Int32
             Public MaxLevels As Int32
             Public DensityType As Int32
-            Public Location As Double
-            Public Slope As Double
-            Public Mode As Int32
             Public Mean2 As Double
             Public StdDev2 As Double
         End Structure
