@@ -62,8 +62,68 @@ Namespace Controls
         End Sub
     End Class
 
+    ' Mono lays a button's or label's caption out with StringFormatFlags.LineLimit, and libgdiplus then draws no line that
+    ' the layout rectangle is too low to hold whole, where the framework draws the line clipped: a line of the 8.25-point
+    ' font takes 14 pixels at 96 dpi and a button's layout is 8 pixels lower than the button, so at the start's 96-dpi
+    ' scale (0.824) the 21-pixel buttons of the scatter editor and the shape dialog and the 13-pixel labels showed blank.
+    Friend Module Captions
+        ' Where libgdiplus fits no line of the caption into Mono's layout rectangle (a zero height is no limit to it), that
+        ' rectangle grown about the text's alignment to the height of one line, for the caption to be drawn there as Mono
+        ' draws it; else Rectangle.Empty.
+        Friend Function GrownLayout(ByVal control As Control, ByVal g As Graphics, ByVal layout As Rectangle, ByVal align As ContentAlignment) As Rectangle
+            Dim lines As Integer
+            If control.Text = "" OrElse layout.Width <= 0 OrElse layout.Height = 0 Then Return Rectangle.Empty
+            Using limit As New StringFormat(StringFormatFlags.LineLimit)
+                g.MeasureString(control.Text, control.Font, layout.Size, limit, 0, lines)
+                If lines > 0 Then Return Rectangle.Empty
+                Dim height As Integer = CInt(Math.Ceiling(g.MeasureString(control.Text, control.Font, New SizeF(layout.Width, Short.MaxValue), limit, 0, lines).Height / Math.Max(lines, 1)))
+                Return New Rectangle(layout.Left, layout.Top + (layout.Height - height) * Placement(align, True) \ 2, layout.Width, height)
+            End Using
+        End Function
+
+        ' 0, 1 or 2 for an alignment's left, centre or right (top, middle or bottom), as StringAlignment and, times 4
+        ' for the vertical, TextFormatFlags number them.
+        Friend Function Placement(ByVal align As ContentAlignment, ByVal vertical As Boolean) As Integer
+            Return If((align And If(vertical, &H70, &H222)) <> 0, 1, If((align And If(vertical, &H700, &H444)) <> 0, 2, 0))
+        End Function
+
+        ' A button's caption where Mono drops it: Mono lays it out in the button less its padding and 4 pixels at each
+        ' edge, at least a font's height high, and draws it through TextRenderer with its alignment's flags. A button
+        ' that shows an image is left as Mono draws it: the only ones whose caption Mono drops are the shape dialog's
+        ' symbol buttons, whose caption is the designer code's placeholder name, and it covered the symbols.
+        Friend Sub DrawButtonCaption(ByVal button As ButtonBase, ByVal g As Graphics)
+            If button.Image IsNot Nothing Then Return
+            Dim p As Padding = button.Padding
+            Dim layout As Rectangle = GrownLayout(button, g, New Rectangle(p.Left + 4, p.Top + 4, button.ClientSize.Width - p.Horizontal - 8, Math.Max(button.ClientSize.Height - p.Vertical - 8, button.Font.Height)), button.TextAlign)
+            If layout.IsEmpty Then Return
+            Dim flags As TextFormatFlags = TextFormatFlags.TextBoxControl Or CType(Placement(button.TextAlign, False) Or Placement(button.TextAlign, True) * 4, TextFormatFlags)
+            If button.Enabled Then
+                TextRenderer.DrawText(g, button.Text, button.Font, layout, button.ForeColor, flags)
+            Else
+                ControlPaint.DrawStringDisabled(g, button.Text, button.Font, button.BackColor, layout, flags)
+            End If
+        End Sub
+    End Module
+
     Public Class LabelNC
         Inherits Label
+
+        ' The caption shows clipped where Mono would drop it (see Captions); Mono lays a label's caption out in the label
+        ' less its padding and draws it with DrawString.
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim layout As Rectangle = Captions.GrownLayout(Me, e.Graphics, New Rectangle(Padding.Left, Padding.Top, ClientSize.Width - Padding.Horizontal, ClientSize.Height - Padding.Vertical), TextAlign)
+            If layout.IsEmpty Then Return
+            Using format As New StringFormat(StringFormatFlags.LineLimit) With {.HotkeyPrefix = Drawing.Text.HotkeyPrefix.Show, .Alignment = CType(Captions.Placement(TextAlign, False), StringAlignment), .LineAlignment = CType(Captions.Placement(TextAlign, True), StringAlignment)}
+                If Enabled Then
+                    Using brush As New SolidBrush(ForeColor)
+                        e.Graphics.DrawString(Text, Font, brush, layout, format)
+                    End Using
+                Else
+                    ControlPaint.DrawStringDisabled(e.Graphics, Text, Font, BackColor, layout, format)
+                End If
+            End Using
+        End Sub
 
         ' The text is drawn opaque, as ButtonNC's is (the text dialog's preview label takes the line's transparency
         ' as alpha, and Mono drew it faded, or not at all at full transparency).
@@ -91,6 +151,12 @@ Namespace Controls
                 MyBase.ForeColor = If(value.IsEmpty, value, Color.FromArgb(255, value))
             End Set
         End Property
+
+        ' The caption shows clipped where Mono would drop it (see Captions).
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Captions.DrawButtonCaption(Me, e.Graphics)
+        End Sub
 
         ' An arrow key moves to the next or previous control among the button's siblings, as the framework's
         ' containers move it (Mono's split container sent it to the other pane, the procedure panel's notes).
