@@ -2692,6 +2692,13 @@ Partial Class HistogramFrm
         Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
         ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
         For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
+        ' The settings file's open and save buttons stand at the strip's left.
+        Me.Btn_Open = New Controls.ButtonNC()
+        Me.Btn_Save = New Controls.ButtonNC()
+        PlaceControl(Me.Btn_Open, "Btn_Open", Me.Panel_Buttons, 6, 5, 100, 26)
+        PlaceControl(Me.Btn_Save, "Btn_Save", Me.Panel_Buttons, 112, 5, 100, 26)
+        AddHandler Me.Btn_Open.Click, AddressOf OnOpenFileClicked
+        AddHandler Me.Btn_Save.Click, AddressOf SaveHistogramToFile
         PlaceControl(Me.SelectionComboBox, "SelectionComboBox", Me.TabPanel_1, 6, 24, 170, 24)
         PlaceControl(Me.OptionCheckBox4, "OptionCheckBox4", Me.TabPanel_1, 182, 24, 170, 22)
         PlaceControl(Me.Panel32, "Panel32", Me.TabPanel_1, 358, 24, 170, 24)

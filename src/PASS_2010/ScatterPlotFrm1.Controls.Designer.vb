@@ -3540,6 +3540,13 @@ Partial Class ScatterPlotFrm1
         Me.Panel_Buttons.Controls.Add(Me.Btn_PDF)
         ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
         For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
+        ' The settings file's open and save buttons stand at the strip's left.
+        Me.Btn_Open = New Global.Controls.ButtonNC()
+        Me.Btn_Save = New Global.Controls.ButtonNC()
+        PlaceControl(Me.Btn_Open, "Btn_Open", Me.Panel_Buttons, 6, 5, 100, 26)
+        PlaceControl(Me.Btn_Save, "Btn_Save", Me.Panel_Buttons, 112, 5, 100, 26)
+        AddHandler Me.Btn_Open.Click, AddressOf OpenDataFile
+        AddHandler Me.Btn_Save.Click, AddressOf SaveDataFile
         PlaceControl(Me.CheckBoxNc16, "CheckBoxNc16", Me.TabPanel_1, 6, 24, 170, 22)
         PlaceControl(Me.Panel07, "Panel07", Me.TabPanel_1, 6, 52, 548, 56)
         PlaceControl(Me.ComboBoxSlot4, "ComboBoxSlot4", Me.Panel07, 6, 24, 170, 24)

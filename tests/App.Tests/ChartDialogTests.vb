@@ -976,6 +976,42 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The chart editors' Save buttons (Btn_Save, which their designer code joins to SaveHistogramToFile
+    ' and SaveDataFile) write the editor's settings, wrapped, to the file named in the save dialog.
+    <Fact>
+    Public Sub ChartEditorSaveButtonsWriteTheSettings()
+        Dim histogramEditor As New PASS_2010.HistogramFrm, scatterEditor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetHidden(histogramEditor, "_histogram", histogram)
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(scatterEditor, "_plot", plot)
+            Assert.Equal(TextCodec.Wrap(HistogramLayout.BuildDescription(histogram)), SaveThrough(histogramEditor.Btn_Save))
+            Assert.Equal(TextCodec.Wrap(PlotParameterReader.DescribeScatterPlot(plot)), SaveThrough(scatterEditor.Btn_Save))
+        Finally
+            histogramEditor.Dispose()
+            scatterEditor.Dispose()
+        End Try
+    End Sub
+
+    ' The chart editors' Open buttons (Btn_Open, joined to OpenDataFile and OnOpenFileClicked): the
+    ' scatter editor's shows the open dialog (closed here); the histogram editor's stops at its
+    ' file filter, hidden text 65758 without "|", which the dialog refuses.
+    <Fact>
+    Public Sub ChartEditorOpenButtonsReachTheOpenDialog()
+        Dim histogramEditor As New PASS_2010.HistogramFrm, scatterEditor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Assert.Equal(1, ModalForms.CountClosedWhile(Sub() Click(scatterEditor.Btn_Open)))
+            Dim refused = Assert.Throws(Of Reflection.TargetInvocationException)(Sub() Click(histogramEditor.Btn_Open))
+            Assert.IsType(Of ArgumentException)(refused.InnerException)
+        Finally
+            histogramEditor.Dispose()
+            scatterEditor.Dispose()
+        End Try
+    End Sub
+
     ' Reads, sets or calls a form's private member, as its own code and event wiring do.
     Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, HiddenMember).GetValue(target)
@@ -1014,6 +1050,42 @@ Public Class ChartDialogTests
         SetHidden(editor, "_isReady", True)
         SetHidden(editor, "WorkerState", 1)
     End Sub
+
+    ' Clicks the button as the mouse does (its Click event), on an editor that isn't shown.
+    Private Shared Sub Click(ByVal button As Control)
+        GetType(Control).GetMethod("OnClick", HiddenMember).Invoke(button, {EventArgs.Empty})
+    End Sub
+
+    ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
+    ' folder AppGlobals.UserName, here the temporary folder) and accepts it; returns what was
+    ' written there.
+    Private Shared Function SaveThrough(ByVal saveButton As Control) As String
+        Dim name As String = "chart-settings-" & Guid.NewGuid().ToString("N") & ".txt"
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        AppGlobals.UserName = IO.Path.GetTempPath()
+        Using namer As New Timer With {.Interval = 200}
+            AddHandler namer.Tick, Sub()
+                                       For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                           Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
+                                           If nameBox Is Nothing Then Continue For
+                                           namer.Stop()
+                                           nameBox.Text = name
+                                           CType(dialog.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            namer.Start()
+            Click(saveButton)
+        End Using
+        Try
+            Return IO.File.ReadAllText(file)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Function
+
+    Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(child) {child}.Concat(Descendants(child)))
+    End Function
 
     ' Cancels, every 50 ms until disposed, each modal dialog a pressed button opens.
     Private Shared Function CancelModalDialogs() As Timer
