@@ -368,6 +368,8 @@ Namespace FarPoint.Win.Spread
     ''' <summary>The cells of a sheet or of a header, kept only where something was set.</summary>
     Public Class Cells
         Private _items As New Dictionary(Of Long, Cell)
+        ''' <summary>No cell was made past this row or column, so rows or columns added after it move nothing.</summary>
+        Private _lastRow As Integer = -1, _lastColumn As Integer = -1
         Friend ReadOnly Sheet As SheetView
         ''' <summary>True for the data cells, False for the cells of a header.</summary>
         Friend ReadOnly IsData As Boolean
@@ -388,6 +390,8 @@ Namespace FarPoint.Win.Spread
                 If Not _items.TryGetValue(key, found) Then
                     found = New Cell(Me, row, column)
                     _items(key) = found
+                    _lastRow = Math.Max(_lastRow, row)
+                    _lastColumn = Math.Max(_lastColumn, column)
                 End If
                 Return found
             End Get
@@ -457,6 +461,8 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>Moves the cells from index on by count rows (or columns).</summary>
         Friend Sub Shift(ByVal byRow As Boolean, ByVal index As Integer, ByVal count As Integer)
+            If index > If(byRow, _lastRow, _lastColumn) Then Return
+            If byRow Then _lastRow += count Else _lastColumn += count
             Dim moved As New Dictionary(Of Long, Cell)
             For Each c In _items.Values
                 If byRow AndAlso c.Row >= index Then c.Row += count
