@@ -141,7 +141,8 @@ Namespace FarPoint.Win.Spread
 
         Friend Sub RaiseCellChanged(ByVal row As Integer, ByVal column As Integer)
             RaiseEvent CellChanged(Me, New SheetViewEventArgs)
-            If View IsNot Nothing AndAlso row < View.RowCount AndAlso column < View.ColumnCount Then View.InvalidateCell(column, row)
+            ' The grid is repainted whole, once it is free: Mono's InvalidateCell walks every row held to find the cell.
+            If View IsNot Nothing AndAlso row < View.RowCount AndAlso column < View.ColumnCount Then View.Invalidate()
         End Sub
 #End Region
 
