@@ -40,15 +40,15 @@ Namespace TXTextControl
             Dim text As String = ed.Text
             Dim targets = tc.DocumentTargets.Items.OrderBy(Function(t) t.Position).ToList()
             Dim images = tc.Images.Items.ToDictionary(Function(i) i.Position)
+            ' Read once for all paragraphs: a selection moved to each one re-reads the whole text in Mono's box.
+            Dim aligns = tc.ReadAligns(text)
             Dim result As New List(Of DocParagraph)
             Dim para As DocParagraph = Nothing
             Dim run As DocRun = Nothing
             Dim ti As Integer = 0
             For i As Integer = 0 To text.Length
                 If para Is Nothing Then
-                    para = New DocParagraph With {.Tabs = tc.TabsAt(i, text)}
-                    ed.Select(i, 0)
-                    para.Alignment = ed.SelectionAlignment
+                    para = New DocParagraph With {.Tabs = tc.TabsAt(i, text), .Alignment = aligns(result.Count)}
                     result.Add(para)
                     run = Nothing
                 End If

@@ -839,7 +839,7 @@ Namespace TXTextControl
         ''' The alignment of each paragraph of the text shown. Reading one means selecting it, which is slow; so only the
         ''' paragraphs that start right of the leftmost start are read, unless that one is not left-aligned itself.
         ''' </summary>
-        Private Function ReadAligns(ByVal all As String) As List(Of System.Windows.Forms.HorizontalAlignment)
+        Friend Function ReadAligns(ByVal all As String) As List(Of System.Windows.Forms.HorizontalAlignment)
             Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
             Dim starts As New List(Of Integer)
             Dim p As Integer = 0
