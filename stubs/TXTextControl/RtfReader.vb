@@ -317,7 +317,8 @@ Namespace TXTextControl
                 If [end] > start Then runs.Add(Tuple.Create(start, [end], formats(f).Value))
             Next
             Dim at As Integer = tc.Editor.SelectionStart
-            If tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign, tc.ZoomFactor / 100.0F)) Then
+            Dim tookRtf As Boolean = tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign, tc.ZoomFactor / 100.0F))
+            If tookRtf Then
                 For Each r In runs
                     tc.MarkFormat(at + r.Item1, r.Item2 - r.Item1, r.Item3)
                 Next
@@ -328,11 +329,16 @@ Namespace TXTextControl
                     tc.InsertText(all.Substring(r.Item1, r.Item2 - r.Item1), r.Item3)
                 Next
             End If
-            ' Paragraphs whose alignment the box did not take get it here (each change lays out the whole text again).
+            ' Paragraphs whose alignment the box did not take get it here (each change lays out the whole text again). Of
+            ' text the box took as RTF, only the first and last paragraphs, which join the text around them, and those not
+            ' on the left are looked at: each selection moved makes Mono's box re-read its whole text.
             Dim ps As Integer = 0
-            For Each a As System.Windows.Forms.HorizontalAlignment In paraAlign
-                tc.Editor.Select(at + ps, 0)
-                If tc.Editor.SelectionAlignment <> a Then tc.Editor.SelectionAlignment = a
+            For k As Integer = 0 To paraAlign.Count - 1
+                Dim a As System.Windows.Forms.HorizontalAlignment = paraAlign(k)
+                If Not tookRtf OrElse a <> System.Windows.Forms.HorizontalAlignment.Left OrElse k = 0 OrElse k = paraAlign.Count - 1 Then
+                    tc.Editor.Select(at + ps, 0)
+                    If tc.Editor.SelectionAlignment <> a Then tc.Editor.SelectionAlignment = a
+                End If
                 ps = all.IndexOf(vbLf, ps) + 1
                 If ps = 0 Then Exit For
             Next
