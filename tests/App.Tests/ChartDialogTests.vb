@@ -1058,24 +1058,28 @@ Public Class ChartDialogTests
 
     ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
     ' folder AppGlobals.UserName, here the temporary folder) and accepts it; returns what was
-    ' written there.
+    ' written there. Under Mono and Xvfb a dialog shown right after other tests' windows is at
+    ' times closed before it is named; the button is then clicked again, up to three times.
     Private Shared Function SaveThrough(ByVal saveButton As Control) As String
         Dim name As String = "chart-settings-" & Guid.NewGuid().ToString("N") & ".txt"
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
-        AppGlobals.UserName = IO.Path.GetTempPath()
-        Using namer As New Timer With {.Interval = 200}
-            AddHandler namer.Tick, Sub()
-                                       For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                           Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
-                                           If nameBox Is Nothing Then Continue For
-                                           namer.Stop()
-                                           nameBox.Text = name
-                                           CType(dialog.AcceptButton, Button).PerformClick()
-                                       Next
-                                   End Sub
-            namer.Start()
-            Click(saveButton)
-        End Using
+        For attempt As Integer = 1 To 3
+            AppGlobals.UserName = IO.Path.GetTempPath()
+            Using namer As New Timer With {.Interval = 200}
+                AddHandler namer.Tick, Sub()
+                                           For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                               Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
+                                               If nameBox Is Nothing Then Continue For
+                                               namer.Stop()
+                                               nameBox.Text = name
+                                               CType(dialog.AcceptButton, Button).PerformClick()
+                                           Next
+                                       End Sub
+                namer.Start()
+                Click(saveButton)
+            End Using
+            If IO.File.Exists(file) Then Exit For
+        Next
         Try
             Return IO.File.ReadAllText(file)
         Finally
