@@ -1002,6 +1002,7 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub ChartEditorOpenButtonsReachTheOpenDialog()
         Dim histogramEditor As New PASS_2010.HistogramFrm, scatterEditor As New PASS_2010.ScatterPlotFrm1
+        AppGlobals.UserName = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "chart-open-" & Guid.NewGuid().ToString("N"))).FullName
         Try
             Assert.Equal(1, ModalForms.CountClosedWhile(Sub() Click(scatterEditor.Btn_Open)))
             Dim refused = Assert.Throws(Of Reflection.TargetInvocationException)(Sub() Click(histogramEditor.Btn_Open))
@@ -1009,6 +1010,7 @@ Public Class ChartDialogTests
         Finally
             histogramEditor.Dispose()
             scatterEditor.Dispose()
+            IO.Directory.Delete(AppGlobals.UserName, True)
         End Try
     End Sub
 
@@ -1057,33 +1059,30 @@ Public Class ChartDialogTests
     End Sub
 
     ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
-    ' folder AppGlobals.UserName, here the temporary folder) and accepts it; returns what was
-    ' written there. Under Mono and Xvfb a dialog shown right after other tests' windows is at
-    ' times closed before it is named; the button is then clicked again, up to three times.
+    ' folder AppGlobals.UserName, here a new empty folder: Mono's dialog fails to draw a list of
+    ' thousands of files) and accepts it; returns what was written there.
     Private Shared Function SaveThrough(ByVal saveButton As Control) As String
-        Dim name As String = "chart-settings-" & Guid.NewGuid().ToString("N") & ".txt"
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
-        For attempt As Integer = 1 To 3
-            AppGlobals.UserName = IO.Path.GetTempPath()
-            Using namer As New Timer With {.Interval = 200}
-                AddHandler namer.Tick, Sub()
-                                           For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                               Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
-                                               If nameBox Is Nothing Then Continue For
-                                               namer.Stop()
-                                               nameBox.Text = name
-                                               CType(dialog.AcceptButton, Button).PerformClick()
-                                           Next
-                                       End Sub
-                namer.Start()
-                Click(saveButton)
-            End Using
-            If IO.File.Exists(file) Then Exit For
-        Next
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "chart-settings-" & Guid.NewGuid().ToString("N"))
+        Dim name As String = "settings.txt"
+        IO.Directory.CreateDirectory(folder)
+        AppGlobals.UserName = folder
+        Using namer As New Timer With {.Interval = 200}
+            AddHandler namer.Tick, Sub()
+                                       For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                           Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
+                                           If nameBox Is Nothing Then Continue For
+                                           namer.Stop()
+                                           nameBox.Text = name
+                                           CType(dialog.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            namer.Start()
+            Click(saveButton)
+        End Using
         Try
-            Return IO.File.ReadAllText(file)
+            Return IO.File.ReadAllText(IO.Path.Combine(folder, name))
         Finally
-            IO.File.Delete(file)
+            IO.Directory.Delete(folder, True)
         End Try
     End Function
 
