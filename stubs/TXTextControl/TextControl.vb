@@ -527,7 +527,7 @@ Namespace TXTextControl
         ' Mono's box steps its scroll bar's arrows by one pixel, so a held arrow crept 16 pixels a second; the framework's
         ' box steps them by a line.
         Private Sub SetScrollStep()
-            Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Editor), ScrollBar)
+            Dim bar As ScrollBar = Editor.VerticalBar
             If bar IsNot Nothing Then bar.SmallChange = Math.Max(1, Editor.Font.Height * _zoom \ 100)
         End Sub
 
@@ -983,9 +983,9 @@ Namespace TXTextControl
             If Not AskText("Find what:", "Replace", what) OrElse what = "" Then Return
             If Not AskText("Replace with:", "Replace", [with]) Then Return
             ' A text that isn't there is replaced nowhere, and no step is kept to undo.
-            If Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase) < 0 Then Return
+            Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+            If at < 0 Then Return
             AsOneEdit(Sub()
-                          Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
                           Do While at >= 0
                               Dim f As TextFormat = FormatAt(at)
                               Editor.Select(at, what.Length)
@@ -1284,9 +1284,16 @@ Namespace TXTextControl
             End Get
         End Property
 
+        ''' <summary>The box's vertical scroll bar (Mono's own, which it keeps private); Nothing where there is none.</summary>
+        Friend ReadOnly Property VerticalBar As ScrollBar
+            Get
+                Return TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
+            End Get
+        End Property
+
         ''' <summary>Scrolls the box so that a line stands at its top, or as near as the scroll bar goes.</summary>
         Friend Sub ScrollToLine(ByVal line As Integer)
-            Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
+            Dim bar As ScrollBar = VerticalBar
             If bar Is Nothing OrElse Not bar.Enabled Then Return
             line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
             Dim top As Integer = bar.Value + GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y
