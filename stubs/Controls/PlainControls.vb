@@ -15,9 +15,9 @@ Namespace Controls
         End Sub
 
         Friend Shared Sub ScaleSpacing(ByVal panel As Control, ByVal factor As SizeF)
-            Dim p As Padding = panel.Padding, m As Padding = panel.Margin
-            panel.Padding = New Padding(CInt(Math.Round(p.Left * factor.Width)), CInt(Math.Round(p.Top * factor.Height)), CInt(Math.Round(p.Right * factor.Width)), CInt(Math.Round(p.Bottom * factor.Height)))
-            panel.Margin = New Padding(CInt(Math.Round(m.Left * factor.Width)), CInt(Math.Round(m.Top * factor.Height)), CInt(Math.Round(m.Right * factor.Width)), CInt(Math.Round(m.Bottom * factor.Height)))
+            Dim scaled = Function(p As Padding) New Padding(CInt(Math.Round(p.Left * factor.Width)), CInt(Math.Round(p.Top * factor.Height)), CInt(Math.Round(p.Right * factor.Width)), CInt(Math.Round(p.Bottom * factor.Height)))
+            panel.Padding = scaled(panel.Padding)
+            panel.Margin = scaled(panel.Margin)
         End Sub
 
         ' An auto-sized panel takes the size its controls need, those anchored to its right or bottom edge included, as
