@@ -48,6 +48,7 @@ Partial Public NotInheritable Class HistogramFrm
                 ' major grid style just chosen for the left axis rather than the old one.
                 Dim AxisRightMajor = AppHelpers.DeepClone(_histogram.AxisLeft.GridMajor.Line)
                 _histogram.AxisRight.GridMajor.Line = AxisRightMajor
+                _histogram.AxisRight.GridMajor.LineAddEnds = AppHelpers.DeepClone(_histogram.AxisLeft.GridMajor.LineAddEnds)
             Case AxisRightMinorBtn.Name
                 _intField3 = 306
                 PlotHelpers.EditDefaultLineStyle(StringTable5.GetResourceId(66468), AxisRightMinorBtn, _histogram.AxisLeft.GridMinor.Line, _histogram.AxisLeft.GridMinor.LineAddEnds, _histogram.Symbols, _digitLimit)
@@ -55,6 +56,7 @@ Partial Public NotInheritable Class HistogramFrm
                 ' axis the same minor grid style.
                 Dim AxisRightMinor = AppHelpers.DeepClone(_histogram.AxisLeft.GridMinor.Line)
                 _histogram.AxisRight.GridMinor.Line = AxisRightMinor
+                _histogram.AxisRight.GridMinor.LineAddEnds = AppHelpers.DeepClone(_histogram.AxisLeft.GridMinor.LineAddEnds)
             Case Line1VertBtn.Name
                 _intField3 = 309
                 PlotHelpers.EditDefaultLineStyle(StringTable5.GetResourceId(66537), Line1VertBtn, _histogram.Line1Vert.Line, _histogram.Line1Vert.LineAddEnds, _histogram.Symbols, _digitLimit)
@@ -68,11 +70,13 @@ Partial Public NotInheritable Class HistogramFrm
                 ' horizontal-edge grids always match after this button.
                 Dim AxisMajorMagTop = AppHelpers.DeepClone(_histogram.AxisBottom.GridMajor.Line)
                 _histogram.AxisTop.GridMajor.Line = AxisMajorMagTop
+                _histogram.AxisTop.GridMajor.LineAddEnds = AppHelpers.DeepClone(_histogram.AxisBottom.GridMajor.LineAddEnds)
             Case AxisMinorMagBottomBtn.Name
                 _intField3 = 308
                 PlotHelpers.EditDefaultLineStyle(StringTable5.GetResourceId(66740), AxisMinorMagBottomBtn, _histogram.AxisBottom.GridMinor.Line, _histogram.AxisBottom.GridMinor.LineAddEnds, _histogram.Symbols, _digitLimit)
                 Dim AxisMinorMagTop As Charting2.LineGroupsStructure = AppHelpers.DeepClone(_histogram.AxisBottom.GridMinor.Line)
                 _histogram.AxisTop.GridMinor.Line = AxisMinorMagTop
+                _histogram.AxisTop.GridMinor.LineAddEnds = AppHelpers.DeepClone(_histogram.AxisBottom.GridMinor.LineAddEnds)
             Case Line1HortBtn.Name
                 _intField3 = 311
                 PlotHelpers.EditDefaultLineStyle(StringTable5.GetResourceId(66537), Line1HortBtn, _histogram.Line1Hort.Line, _histogram.Line1Hort.LineAddEnds, _histogram.Symbols, _digitLimit)

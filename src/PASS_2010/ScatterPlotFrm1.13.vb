@@ -50,6 +50,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Else
                     _plot.AxisRight.GridMajor.Line = CType(af1, Charting2.LineGroupsStructure)
                 End If
+                _plot.AxisRight.GridMajor.LineAddEnds = AppHelpers.DeepClone(_plot.AxisLeft.GridMajor.LineAddEnds)
 
             Case SplitButton5.Name
                 SelectedSymbolKind = 306
@@ -71,6 +72,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Else
                     _plot.AxisRight.GridMinor.Line = CType(af1, Charting2.LineGroupsStructure)
                 End If
+                _plot.AxisRight.GridMinor.LineAddEnds = AppHelpers.DeepClone(_plot.AxisLeft.GridMinor.LineAddEnds)
 
             Case SplitButton4.Name
                 SelectedSymbolKind = 309
@@ -98,6 +100,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Else
                     _plot.AxisTop.GridMajor.Line = CType(af1, Charting2.LineGroupsStructure)
                 End If
+                _plot.AxisTop.GridMajor.LineAddEnds = AppHelpers.DeepClone(_plot.AxisBottom.GridMajor.LineAddEnds)
 
             Case SplitButton9.Name
                 SelectedSymbolKind = 308
@@ -118,6 +121,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Else
                     _plot.AxisTop.GridMinor.Line = CType(af1, Charting2.LineGroupsStructure)
                 End If
+                _plot.AxisTop.GridMinor.LineAddEnds = AppHelpers.DeepClone(_plot.AxisBottom.GridMinor.LineAddEnds)
 
             Case SplitButton8.Name
                 SelectedSymbolKind = 311

@@ -611,6 +611,43 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The chart editors' left-axis major grid button edits the left axis's grid, which the right
+    ' axis's grid follows: a line extension changed in the line-style dialog, shown on both grids
+    ' while it is open, is gone from both after Cancel and on both after OK.
+    <Theory>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "ApplyLineFormat2", "SplitButton6", "_plot")>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "ShowSelectedLine", "AxisLeftMinorBtn", "_histogram")>
+    Public Sub ChartEditorGridExtensionFollowsTheDialogOnBothAxes(ByVal editorType As Type, ByVal handler As String, ByVal button As String, ByVal settings As String)
+        Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
+        Try
+            If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
+                Dim plot As Charting2.ScatterPlotType
+                PlotHelpers.ApplyDefaults(plot)
+                SetHidden(editor, settings, plot)
+                MakeScatterEditorReady(editor)
+            Else
+                Dim histogram As HistogramLayout.HistogramType
+                HistogramLayout.ApplyHistogramDefaults(1, histogram)
+                SetHidden(editor, settings, histogram)
+            End If
+            PlotParameterReader.DrawLegend()
+            For Each ok As Boolean In {False, True}
+                Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+                AddHandler dialog.Shown, Sub()
+                                             dialog.AddStartSpin.Value = 7
+                                             If ok Then dialog.OkButton.PerformClick() Else dialog.CancelButton.PerformClick()
+                                         End Sub
+                CallHidden(editor, handler, editorType.GetProperty(button, HiddenMember).GetValue(editor), EventArgs.Empty)
+                Dim chart As Object = GetHidden(editor, settings)
+                Dim expected As Double = If(ok, 7, 0)
+                Assert.Equal(expected, CDbl(chart.AxisLeft.GridMajor.LineAddEnds.AddToStart))
+                Assert.Equal(expected, CDbl(chart.AxisRight.GridMajor.LineAddEnds.AddToStart))
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
