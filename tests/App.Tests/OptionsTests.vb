@@ -45,6 +45,28 @@ Public Class OptionsTests
         Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
     End Sub
 
+    ' The options dialog closed by its close box, not OK, saves nothing: the changed option isn't
+    ' read at the next start.
+    <Fact>
+    Public Sub OptionChangedAndClosedIsNotSaved()
+        AppGlobals.TimeStamp = 0
+        Using options As New PASS_2010.OptionsFrm
+            Try
+                options.Show()
+            Catch ex As NullReferenceException
+            End Try
+            options.SpinBox4.Value = 37
+            Try
+                options.Close()
+            Catch ex As NullReferenceException
+            End Try
+        End Using
+
+        StatTransferBridge.InitialColumnCapacity = 0
+        LicenseChecker.LoadSettings()
+        Assert.NotEqual(37, StatTransferBridge.InitialColumnCapacity)
+    End Sub
+
     ' The output window's File-menu toggle of the same setting as the options dialog's LogCheckBox
     ' (AppGlobals.MarginRight) is read back at the next start.
     <Fact>
