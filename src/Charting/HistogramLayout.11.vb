@@ -482,6 +482,7 @@ Partial Module HistogramLayout
         ' whatever the dialog does to its own copies.
         caAX = CType(AppHelpers.DeepClone(caAxisParms), Charting2.AxisParmsType)
         cccAX = CType(AppHelpers.DeepClone(cccAxisParms), Charting2.AxisParmsType)
+        Dim cHSSaved As HistoParmsType = CType(AppHelpers.DeepClone(cHS), HistoParmsType)
 
         Dim frmTicks As PASS_2010.TicksHistoFrm = My.Forms.TicksHistoFrm
 
@@ -503,7 +504,7 @@ Partial Module HistogramLayout
             .ShowDialog()
 
             ' Edited values are copied back only when ShouldApply is False. When it is True the
-            ' snapshots are restored instead and cHS is left unchanged.
+            ' snapshots are restored instead, cHS's too, which the dialog's preview writes into.
             If Not .ShouldApply Then
 
                 caAxisParms = CType(AppHelpers.DeepClone(.CurrentAxisParms), Charting2.AxisParmsType)
@@ -518,6 +519,7 @@ Partial Module HistogramLayout
 
                 caAxisParms = CType(AppHelpers.DeepClone(caAX), Charting2.AxisParmsType)
                 cccAxisParms = CType(AppHelpers.DeepClone(cccAX), Charting2.AxisParmsType)
+                cHS = CType(AppHelpers.DeepClone(cHSSaved), HistoParmsType)
 
             End If
 

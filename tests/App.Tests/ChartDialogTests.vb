@@ -648,6 +648,36 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor's horizontal axis button opens the tick dialog (ShowHistogramDialog),
+    ' whose preview shows a bin label skip in the histogram while it is open; closed by its close
+    ' box, the dialog leaves the histogram's skip as it was.
+    <Fact>
+    Public Sub HistogramTickDialogClosedKeepsTheBinLabelSkip()
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Dim dialog As PASS_2010.TicksHistoFrm = My.Forms.TicksHistoFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            ' The unit lists hold one item (hidden texts split at a hidden separator), so their indexes stay 0.
+            histogram.AxisTop.Ref.MajorUnitType = 0 : histogram.AxisTop.Ref.MajorUnitIn = 0
+            SetUpHistogramEditor(editor, histogram)
+            Dim shown As Integer
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Radio_BndSkipCount.Checked = True
+                                         dialog.Spin_BndSkip.Value = 3
+                                         shown = CType(GetHidden(editor, "_histogram"), HistogramLayout.HistogramType).HP.BinBndSkipCount
+                                         dialog.Close()
+                                     End Sub
+            CallHidden(editor, "OnSettingsButtonClick", editor.Button142Get, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(3, shown)
+            Assert.Equal(0, histogram.HP.BinBndSkipCount)
+        Finally
+            dialog.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
