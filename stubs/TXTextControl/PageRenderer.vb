@@ -177,19 +177,23 @@ Namespace TXTextControl
                 Sub(s As Object, e As PrintPageEventArgs)
                     page += 1
                     Dim g As Graphics = e.Graphics
-                    g.PageUnit = GraphicsUnit.Point
+                    ' A preview draws in hundredths of an inch, the unit of its page, with places in points times k: Mono's
+                    ' preview places text in that unit whatever the page unit (a printed page places it in points).
+                    Dim k As Single = 1
+                    If doc.PrintController IsNot Nothing AndAlso doc.PrintController.IsPreview Then k = 100 / 72.0F
+                    g.PageUnit = If(k = 1, GraphicsUnit.Point, GraphicsUnit.Display)
                     If laid.Header IsNot Nothing Then
                         Using f As Font = laid.HeaderFormat.ToFont()
-                            g.DrawString(laid.Header.TextForPage(page), f, Brushes.Black, laid.Left, laid.HeaderY)
+                            g.DrawString(laid.Header.TextForPage(page), f, Brushes.Black, laid.Left * k, laid.HeaderY * k)
                         End Using
                     End If
                     For Each it In laid.Items.Where(Function(i) i.Page = page)
                         If it.Image IsNot Nothing Then
-                            g.DrawImage(it.Image.Picture, it.X, it.Y, it.Width, it.Height)
+                            g.DrawImage(it.Image.Picture, it.X * k, it.Y * k, it.Width * k, it.Height * k)
                         Else
                             ' Text prints opaque whatever its colour's alpha, as the box and the PDF show it.
                             Using f As Font = it.Format.ToFont(), b As New SolidBrush(Color.FromArgb(255, it.Format.Color))
-                                g.DrawString(it.Text, f, b, it.X, it.Y, StringFormat.GenericTypographic)
+                                g.DrawString(it.Text, f, b, it.X * k, it.Y * k, StringFormat.GenericTypographic)
                             End Using
                         End If
                     Next
