@@ -40,6 +40,8 @@ Namespace TXTextControl
             Dim bottom As Single = doc.PageHeight - m.Bottom * 0.72F
             Dim page As Integer = 1, y As Single = top
             Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                ' Fonts are measured and drawn in world units: libgdiplus measures and draws a font given in points at 96 dpi
+                ' whatever the page unit, so printed text came out 4/3 of its size.
                 g.PageUnit = GraphicsUnit.Point
                 Dim fmt As New StringFormat(StringFormat.GenericTypographic)
                 fmt.FormatFlags = fmt.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
@@ -100,7 +102,7 @@ Namespace TXTextControl
                             Dim scale As Single = Math.Min(1, Math.Min(width / s.Width, (bottom - top) / s.Height))
                             place(New PlacedItem With {.Image = r.Image, .Width = s.Width * scale, .Height = s.Height * scale})
                         ElseIf r.Format IsNot Nothing Then
-                            Using f As Font = r.Format.ToFont()
+                            Using f As Font = r.Format.ToFont(GraphicsUnit.World)
                                 Dim h As Single = r.Format.Size * 1.2F
                                 For Each piece As String In SplitWords(r.Text)
                                     If piece = vbTab Then
@@ -177,13 +179,13 @@ Namespace TXTextControl
                 Sub(s As Object, e As PrintPageEventArgs)
                     page += 1
                     Dim g As Graphics = e.Graphics
-                    ' A preview draws in hundredths of an inch, the unit of its page, with places in points times k: Mono's
+                    ' A preview draws in hundredths of an inch, the unit of its page, with places and sizes in points times k: Mono's
                     ' preview places text in that unit whatever the page unit (a printed page places it in points).
                     Dim k As Single = 1
                     If doc.PrintController IsNot Nothing AndAlso doc.PrintController.IsPreview Then k = 100 / 72.0F
                     g.PageUnit = If(k = 1, GraphicsUnit.Point, GraphicsUnit.Display)
                     If laid.Header IsNot Nothing Then
-                        Using f As Font = laid.HeaderFormat.ToFont()
+                        Using f As Font = laid.HeaderFormat.ToFont(GraphicsUnit.World, k)
                             g.DrawString(laid.Header.TextForPage(page), f, Brushes.Black, laid.Left * k, laid.HeaderY * k)
                         End Using
                     End If
@@ -192,7 +194,7 @@ Namespace TXTextControl
                             g.DrawImage(it.Image.Picture, it.X * k, it.Y * k, it.Width * k, it.Height * k)
                         Else
                             ' Text prints opaque whatever its colour's alpha, as the box and the PDF show it.
-                            Using f As Font = it.Format.ToFont(), b As New SolidBrush(Color.FromArgb(255, it.Format.Color))
+                            Using f As Font = it.Format.ToFont(GraphicsUnit.World, k), b As New SolidBrush(Color.FromArgb(255, it.Format.Color))
                                 g.DrawString(it.Text, f, b, it.X * k, it.Y * k, StringFormat.GenericTypographic)
                             End Using
                         End If

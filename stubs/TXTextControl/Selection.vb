@@ -123,8 +123,9 @@ Namespace TXTextControl
             Return other IsNot Nothing AndAlso FontName = other.FontName AndAlso Size = other.Size AndAlso Bold = other.Bold AndAlso Styles = other.Styles AndAlso Color.ToArgb() = other.Color.ToArgb()
         End Function
 
-        Friend Function ToFont() As Font
-            Return New Font(FontName, Size, If(Bold, FontStyle.Bold, FontStyle.Regular) Or Styles, GraphicsUnit.Point)
+        ''' <summary>The font in points, or in another unit at scale units a point.</summary>
+        Friend Function ToFont(Optional ByVal unit As GraphicsUnit = GraphicsUnit.Point, Optional ByVal scale As Single = 1) As Font
+            Return New Font(FontName, Size * scale, If(Bold, FontStyle.Bold, FontStyle.Regular) Or Styles, unit)
         End Function
     End Class
 
