@@ -3,8 +3,6 @@ Imports Charting
 
 Public Class ChartDialogTests
 
-    Private Const HiddenMember As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-
     Public Sub New()
         LicenseChecker.InitializeTables()
         PlotHelpers.InitializeSymbolTables()
@@ -1014,19 +1012,6 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' Reads, sets or calls a form's private member, as its own code and event wiring do.
-    Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, HiddenMember).GetValue(target)
-    End Function
-
-    Private Shared Sub SetHidden(ByVal target As Object, ByVal name As String, ByVal value As Object)
-        target.GetType().GetField(name, HiddenMember).SetValue(target, value)
-    End Sub
-
-    Private Shared Sub CallHidden(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object)
-        target.GetType().GetMethod(name, HiddenMember).Invoke(target, args)
-    End Sub
-
     ' A pick in a drop-down button's grid (cell numbers from 1), and the grid's selected index set
     ' as a pick leaves it (from 0).
     Private Shared Sub PickCell(ByVal button As Controls.PopupGridButton, ByVal cell As Integer)
@@ -1051,11 +1036,6 @@ Public Class ChartDialogTests
         CallHidden(editor, "SetUpHistogramControls")
         SetHidden(editor, "_isReady", True)
         SetHidden(editor, "WorkerState", 1)
-    End Sub
-
-    ' Clicks the button as the mouse does (its Click event), on an editor that isn't shown.
-    Private Shared Sub Click(ByVal button As Control)
-        GetType(Control).GetMethod("OnClick", HiddenMember).Invoke(button, {EventArgs.Empty})
     End Sub
 
     ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the

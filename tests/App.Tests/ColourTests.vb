@@ -100,8 +100,8 @@ Public Class ColourTests
                             dialog.TabControl1.SelectedIndex = 1
                             Cursor.Position = quad.PointToScreen(pressAt)
                             Dim press As New MouseEventArgs(MouseButtons.Left, 1, pressAt.X, pressAt.Y, 0)
-                            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(quad, {press})
-                            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(quad, {press})
+                            CallHidden(quad, "OnMouseDown", press)
+                            CallHidden(quad, "OnMouseUp", press)
                             dialog.ConfirmButton.PerformClick()
                         End Sub
         Try
@@ -168,18 +168,17 @@ Public Class ColourTests
     <Fact>
     Public Sub ChooserArrowKeysFrameTheNeighbouringSwatch()
         SetUpChooserTables()
-        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim moves As New List(Of String)
         WhenChooserShows(Sub(dialog)
                              Dim framed As Func(Of Control) = Function()
-                                                                  Dim index As Integer = CInt(GetType(PASS_2010.ColorChooserFrm).GetField("_selectedIndex", hidden).GetValue(dialog))
+                                                                  Dim index As Integer = CInt(GetHidden(dialog, "_selectedIndex"))
                                                                   Return If(index > 88, dialog.PicBox(index - 88), dialog.BasicColorsPB(index))
                                                               End Function
                              For Each swatch As Control In {dialog.BasicColorsPB(1), dialog.PicBox(1)}
-                                 GetType(Control).GetMethod("OnClick", hidden).Invoke(swatch, {EventArgs.Empty})
+                                 Click(swatch)
                                  For Each key As Keys In If(swatch Is dialog.PicBox(1), {Keys.Down}, {Keys.Down, Keys.Right})
                                      Dim before As Point = framed().Location
-                                     GetType(PASS_2010.ColorChooserFrm).GetMethod("ProcessCmdKey", hidden).Invoke(dialog, {New Message, key})
+                                     CallHidden(dialog, "ProcessCmdKey", New Message, key)
                                      Dim after As Point = framed().Location
                                      moves.Add(key.ToString() & ": " & Math.Sign(after.X - before.X) & "," & Math.Sign(after.Y - before.Y))
                                  Next
@@ -215,7 +214,7 @@ Public Class ColourTests
                                  Next
                                  Dim wheel As PictureBox = dialog.PreviewBox
                                  Dim press As New MouseEventArgs(MouseButtons.Left, 1, 10, wheel.Height - 10, 0)
-                                 GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(wheel, {press})
+                                 CallHidden(wheel, "OnMouseDown", press)
                                  dialog.ConfirmButton.PerformClick()
                              End Sub)
             PlotHelpers.ChooseColor(New Button, chosen, 0)

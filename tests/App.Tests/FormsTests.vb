@@ -41,7 +41,7 @@ Public Class FormsTests
         Using main As New PASS_2010.PassFrm, host As New Form With {.ClientSize = main.ClientSize}
             host.Controls.Add(main.HeaderPanel)
             host.Show()
-            GetType(PASS_2010.PassFrm).GetMethod("OnFormResize", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
+            CallHidden(main, "OnFormResize", main, EventArgs.Empty)
 
             Assert.True(main.Button01.Visible)
             Assert.True(main.OkButton.Visible)
@@ -131,7 +131,7 @@ Public Class FormsTests
                                         End Sub
                 For Each button As Control In {editor.Btn_Help, editor.Btn_PDF}
                     closer.Start()
-                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+                    Click(button)
                 Next
             End Using
             Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown)

@@ -82,7 +82,7 @@ Public Class OptionsTests
                                             Next
                                         End Sub
                 closer.Start()
-                GetType(PASS_2010.PassFrm).GetMethod("OnNavButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.ButtonOrange3, EventArgs.Empty})
+                CallHidden(main, "OnNavButtonClick", main.ButtonOrange3, EventArgs.Empty)
             End Using
             Assert.True(opened)
         Finally
@@ -100,8 +100,6 @@ Public Class OptionsTests
     Public Sub TilesViewButtonsTakeTheTileTemplate()
         Dim recent() As Integer = AppGlobals.IndexD
         Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim mode As Reflection.FieldInfo = GetType(PASS_2010.PassFrm).GetField("_buttonBinder", flags)
         Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
         Try
             ' The tile's image is the procedure's large image at half the screen scale.
@@ -110,12 +108,12 @@ Public Class OptionsTests
             AppGlobals.IndexD = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
             AppGlobals.RegionRecords(3).ImageLarge = ImageResources.Procs_Recent
-            GetType(PASS_2010.PassFrm).GetField("_configPath", flags).SetValue(main, "31")
-            GetType(PASS_2010.PassFrm).GetMethod("SetDisplayMode", flags).Invoke(main, {2})
+            SetHidden(main, "_configPath", "31")
+            CallHidden(main, "SetDisplayMode", 2)
             Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
             Assert.Equal(main.ProcButtonMediumBase.Size, button.Size)
         Finally
-            mode.SetValue(main, 0)
+            SetHidden(main, "_buttonBinder", 0)
             AppGlobals.AnalysisData.ScaleFactorX = scaleX
             AppGlobals.AnalysisData.ScaleFactorY = scaleY
             AppGlobals.RegionRecords(3).Name = Nothing
@@ -189,7 +187,7 @@ Public Class OptionsTests
             Assert.Equal(1, main.FavoritesButton.ButtonCount)
             Assert.Equal("Proc3", main.FavoritesButton.DDWT.ButtonTextString)
             ' The search row's Favorites button shows the node (the window is not shown, so its click is raised).
-            GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.CatFavorites, {EventArgs.Empty})
+            Click(main.CatFavorites)
             Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
 
             Using reader As New Windows.Forms.Timer With {.Interval = 300}
@@ -220,12 +218,11 @@ Public Class OptionsTests
             AppGlobals.IndexD = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
             Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
             For Each node As Integer In {31, 30}
                 main.FillListBoxfromNode(node)
                 Dim button = main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single(Function(b) b.Text = "Proc3")
-                GetType(Windows.Forms.Control).GetMethod("OnMouseDown", flags).Invoke(button, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0)})
-                GetType(PASS_2010.PassFrm).GetMethod("OnMenuItemClick", flags).Invoke(main, {main.ExportMenu, EventArgs.Empty})
+                CallHidden(button, "OnMouseDown", New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0))
+                CallHidden(main, "OnMenuItemClick", main.ExportMenu, EventArgs.Empty)
                 If node = 31 Then
                     Assert.Equal({1, 3}, AppGlobals.IndexC)
                     Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)

@@ -79,7 +79,7 @@ Public Class PrintTests
         AppGlobals.AnalysisData.ScalingActive = True
         Try
             Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-                output.GetType().GetMethod("ArrangeToolbarButtons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(output, Nothing)
+                CallHidden(output, "ArrangeToolbarButtons")
                 For Each strip As Control In {output.PrimaryPanel, output.PanelNavPane}
                     strip.PerformLayout()
                     Assert.Empty(strip.Controls.Cast(Of Control)().Where(Function(b) b.Dock = DockStyle.None AndAlso Not strip.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))

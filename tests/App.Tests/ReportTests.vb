@@ -146,7 +146,7 @@ Public Class ReportTests
     ' menu joined as the window's Load joins it.
     Private Function TwoSectionReport() As OutputFrm
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        GetType(OutputFrm).GetMethod("AttachMenuHandlers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(output, Nothing)
+        CallHidden(output, "AttachMenuHandlers")
         For Each line As String In {"T1A|Section A", "T2A|Results A", "|Power 0.8", "T1B|Section B", "T2B|Results B", "|Power 0.9"}
             Dim parts As String() = line.Split("|"c)
             output.textControl1.Selection.Text = parts(1)

@@ -103,7 +103,7 @@ Public Class ShapesTests
         shape.FontName = "Arial"
         Dim keptByTheBox, takenBySideButton As Boolean
         Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
-        Dim press = Function(key As Keys) CBool(GetType(PASS_2010.ShapeFrm).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(dialog, {New Message, key}))
+        Dim press = Function(key As Keys) CBool(CallHidden(dialog, "ProcessCmdKey", New Message, key))
         AddHandler dialog.Shown, Sub()
                                      dialog.ReadSpinBox.Focus()
                                      keptByTheBox = Not press(Keys.Up)

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports Charting
 
 ' The data spreadsheet's File > Export and File > Import: SpreadsheetExporter writes the grid's
@@ -17,7 +16,7 @@ Public Class SpreadsheetTests
 
     Private Shared Function RunFileStep(ByVal worker As Object, ByVal methodName As String, ByVal fileName As String) As Boolean
         Dim args() As Object = {fileName, False}
-        worker.GetType().GetMethod(methodName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(worker, args)
+        CallHidden(worker, methodName, args)
         Return CBool(args(1))
     End Function
 
@@ -91,8 +90,7 @@ Public Class SpreadsheetTests
         Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
             StatTransferBridge.WriteCellValue(4.5, 2, 1, sheet)
             sheet.FpSpread1_Sheet1.SetActiveCell(1, 0)
-            Dim pressKey As MethodInfo = GetType(FarPoint.Win.Spread.SpreadView).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic)
-            Assert.True(CBool(pressKey.Invoke(sheet.FpSpread1, {New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete})))
+            Assert.True(CBool(CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete)))
             Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
             sheet.FpSpread1.UndoManager.Undo()
             Assert.Equal(4.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))

@@ -238,21 +238,19 @@ Public Class TemplateTests
     ' name): once the walk passes its last field, that field gets its own colour back.
     <Fact>
     Public Sub GuideMeEndGivesTheLastFieldItsColourBack()
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim fields(1) As PassStructures.WorksheetData
         Dim walk As PassStructures.ColorSet
         Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
             panel.Textbox1(1) = New Global.Controls.TextBoxNC With {.BackColor = System.Drawing.Color.White}
             fields(1).IsEnabled = 1
-            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
+            SetHidden(panel, "Records", fields)
             ' The Load sets the highlight colour after the menu set-up where it stops.
             walk.FocusBackColor = System.Drawing.Color.Yellow
-            GetType(PASS_2010.PanelFrm).GetField("_macroState", flags).SetValue(panel, walk)
-            Dim guide As Reflection.MethodInfo = GetType(PASS_2010.PanelFrm).GetMethod("UpdateGuideMeButtons", flags)
+            SetHidden(panel, "_macroState", walk)
 
-            guide.Invoke(panel, {"SHOW"})
+            CallHidden(panel, "UpdateGuideMeButtons", "SHOW")
             Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
-            guide.Invoke(panel, {"NEXT"})
+            CallHidden(panel, "UpdateGuideMeButtons", "NEXT")
             Assert.Equal(System.Drawing.Color.White, panel.Textbox1(1).BackColor)
         End Using
     End Sub
@@ -265,7 +263,7 @@ Public Class TemplateTests
         Using panel As PASS_2010.PanelFrm = GuideMePanel(0), host As New Windows.Forms.Form With {.ClientSize = panel.ClientSize}
             host.Controls.Add(panel.SidePanel)
             host.Show()
-            GetType(PASS_2010.PanelFrm).GetMethod("OnFormActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {panel, EventArgs.Empty})
+            CallHidden(panel, "OnFormActivated", panel, EventArgs.Empty)
 
             Assert.All({panel.OrangeButtonTwo, panel.SecondOrangeButton, panel.OrangeButton}, Sub(button) Assert.True(button.Visible, button.Name))
         End Using
@@ -276,15 +274,14 @@ Public Class TemplateTests
     ' template save and the macro commands. (Load itself stops at hidden texts before that point.)
     <Fact>
     Public Sub DataSheetFieldGivesThePanelItsInputSheet()
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim fields(1) As PassStructures.WorksheetData
         fields(1).ControlKind = 48
         fields(1).Caption = "Data"
         Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
             ReDim panel.LayoutPanel1(1), panel.Button1(1)
             panel.LayoutPanel1(1) = New Global.Controls.PanelNC
-            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
-            GetType(PASS_2010.PanelFrm).GetMethod("AddRowControls", flags).Invoke(panel, {1, 48, 1, "Data", 10, 10, 0, 30, 100})
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 48, 1, "Data", 10, 10, 0, 30, 100)
 
             Assert.Equal(1, panel.CurrentIndex)
             Assert.True(panel.SpreadsheetEnabled)
@@ -304,7 +301,7 @@ Public Class TemplateTests
                 panel.PanelNCEleven.Controls.Add(field)
                 RichTextFormatter.AttachTipHandlers(panel)
 
-                GetType(Windows.Forms.Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(field, {EventArgs.Empty})
+                CallHidden(field, "OnMouseEnter", EventArgs.Empty)
                 Assert.Equal(StringTable5.GetResourceId(314359) & "3", panel.Label_OptNum.Text)
             End Using
         Finally
@@ -318,7 +315,6 @@ Public Class TemplateTests
     <InlineData(True)>
     <InlineData(False)>
     Public Sub HeadingRowLeavesTheFieldBelowItUncovered(ByVal underlined As Boolean)
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim fields(2) As PassStructures.WorksheetData
         fields(1).ControlKind = 36
         fields(1).Caption = If(underlined, StringTable5.GetResourceId(136447), "Heading")
@@ -327,10 +323,9 @@ Public Class TemplateTests
         Using panel As PASS_2010.PanelFrm = GuideMePanel(2)
             ReDim panel.LayoutPanel1(1), panel.HeadingPanel1(2), panel.HeadingPanel2(2), panel.Label1(2), panel.Button1(2)
             panel.LayoutPanel1(1) = New Global.Controls.PanelNC With {.Size = New System.Drawing.Size(600, 300)}
-            GetType(PASS_2010.PanelFrm).GetField("Records", flags).SetValue(panel, fields)
-            Dim addRow As Reflection.MethodInfo = GetType(PASS_2010.PanelFrm).GetMethod("AddRowControls", flags)
-            addRow.Invoke(panel, {1, 36, 1, fields(1).Caption, 20, 20, 0, 20, 500})
-            addRow.Invoke(panel, {1, 0, 2, "Value", 50, 20, 0, 20, 200})
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 36, 1, fields(1).Caption, 20, 20, 0, 20, 500)
+            CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 50, 20, 0, 20, 200)
 
             Dim heading As Windows.Forms.Control = If(underlined, CType(panel.HeadingPanel1(1), Windows.Forms.Control), panel.HeadingPanel2(1))
             Assert.Empty(panel.LayoutPanel1(1).Controls.Cast(Of Windows.Forms.Control)().Where(Function(c) c IsNot heading AndAlso c.Bounds.IntersectsWith(heading.Bounds)))

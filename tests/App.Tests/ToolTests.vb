@@ -202,7 +202,7 @@ Public Class ToolTests
     End Sub
 
     Private Shared Function OddsRatioField(ByVal f As PASS_2010.OddsRatioFrm, ByVal name As String) As Double
-        Return CDbl(GetType(PASS_2010.OddsRatioFrm).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+        Return CDbl(GetHidden(f, name))
     End Function
 
     ' 2x2 table 10 20 / 30 40: expected 12 18 / 28 42, chi-square 0.7936508 on 1 df, p = 0.3729985,
