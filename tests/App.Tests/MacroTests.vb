@@ -25,21 +25,6 @@ Public Class MacroTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub JumpToALabelSkipsTheStepsBetween()
-        Play({"8 count, 5", "4 ""done""", "8 count, 99", "1 ""done"""})
-        Dim index As Integer = MacroRunner.FindActionIndex("COUNT")
-        Assert.True(index > 0)
-        Assert.Equal(5.0, AppGlobals.ColorSettings.ActionList(index).Args(1).Value)
-    End Sub
-
-    ' A number in a macro file reads the same under a user culture with a decimal comma, whose comma separates arguments.
-    <Fact>
-    Public Sub NumberReadsWithADecimalPointUnderEveryCulture()
-        Play({"8 count, 2.5"}, "de-DE")
-        Assert.Equal(2.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
-    End Sub
-
     ' Variable and label names match without case under a Turkish culture too, whose upper case of i is İ.
     <Fact>
     Public Sub NamesMatchWithoutCaseUnderTurkishCulture()

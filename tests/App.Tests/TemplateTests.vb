@@ -49,16 +49,6 @@ Public Class TemplateTests
         Assert.Equal(2, fields(2).State)
     End Sub
 
-    <Fact>
-    Public Sub OpeningAMissingTemplateClearsTheName()
-        Dim fields() As PassStructures.WorksheetData = PanelFields()
-        Dim path As String = TemplatePath()
-        ScriptRunner.InitializeRecords(fields, 3, Nothing)
-        ScriptRunner.LoadRecords(path, 3, 0, fields)
-        Assert.Equal("", path)
-        Assert.Equal("10 20", fields(1).Values(0))
-    End Sub
-
     ' A file that is no template (plain text here) is refused with the program's message (328178), and the
     ' fields keep their values.
     <Fact>
@@ -74,7 +64,8 @@ Public Class TemplateTests
     End Sub
 
     ' Closing a panel saves its inputs in mode 1 to the project's file numbered with the procedure
-    ' id, and the next open reads that file by the same name. (Under the stand-in the closing and
+    ' id, and the next open reads that file by the same name; under another id, where no file is, the
+    ' open clears the name and leaves the fields as they are. (Under the stand-in the closing and
     ' opening names are hidden texts 135842 and 311027; the name LoadRecords maps is used for both.)
     <Fact>
     Public Sub AutoSavedInputsComeBackFromTheNumberedProjectFile()
