@@ -1,11 +1,20 @@
 Imports Charting
 
 Public Class LicenceTests
+    Implements IDisposable
+
+    ' Each test's settings folder, deleted after it with the licence settings file named in it.
+    Private ReadOnly folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly layoutFileBefore As String = AppGlobals.StatusText
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppGlobals.StatusText = layoutFileBefore
+        IO.Directory.Delete(folder, True)
+    End Sub
 
     ' A fresh, empty settings folder with the licence (Layout) settings file path in it, and a
     ' licence state that nothing has set, as at the first start.
-    Private Shared Function FreshLayoutFile() As String
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence-" & Guid.NewGuid().ToString("N"))
+    Private Function FreshLayoutFile() As String
         IO.Directory.CreateDirectory(folder)
         AppGlobals.PageLayoutSettings = New Codes.PageLayout2
         AppGlobals.SelectedRow = 7

@@ -39,6 +39,7 @@ Public Class TemplateTests
         ScriptRunner.InitializeRecords(fields, 3, Nothing)
         Assert.Equal("10 20", fields(1).Values(0))
         ScriptRunner.LoadRecords(path, 3, 0, fields)
+        IO.File.Delete(path)
 
         Assert.Equal("0.01 0.05", fields(1).Values(0))
         Assert.Equal(1, CInt(fields(2).Values(0)))
@@ -116,6 +117,7 @@ Public Class TemplateTests
         Finally
             AppGlobals.DisplayText = decimalSeparator
             SpreadDefaults.DefaultText = listSeparator
+            IO.File.Delete(path)
         End Try
     End Sub
 
