@@ -534,7 +534,7 @@ Public Class ChartDialogTests
 
     ' The scatter-plot editor's edit buttons (HandleOptionButtonClick) each put their button back
     ' in its own field: after the right data-tick button was used, the group-title button still
-    ' opens its own editor and the data-tick button too (the editors are closed at once).
+    ' opens its own editor and the data-tick button too (the editors are closed as they open).
     <Fact>
     Public Sub ScatterEditorEditButtonsKeepTheirOwnEditors()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -549,11 +549,11 @@ Public Class ChartDialogTests
                         End Function
             Dim titleButton As Button = editor.Button44
             Dim tickButton As Button = editor.Button45
-            Using CancelModalDialogs()
-                Assert.Equal(210, click(tickButton))
-                Assert.Equal(35, click(titleButton))
-                Assert.Equal(210, click(tickButton))
-            End Using
+            ModalForms.CountClosedWhile(Sub()
+                                            Assert.Equal(210, click(tickButton))
+                                            Assert.Equal(35, click(titleButton))
+                                            Assert.Equal(210, click(tickButton))
+                                        End Sub)
         Finally
             editor.Dispose()
         End Try
@@ -685,9 +685,7 @@ Public Class ChartDialogTests
             SetUpHistogramEditor(editor, histogram)
             Dim click = Sub(button As Button) CallHidden(editor, "OnSettingsButtonClick", button, EventArgs.Empty)
             Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
-            Using CancelModalDialogs()
-                click(editor.Button4Get)
-            End Using
+            ModalForms.CountClosedWhile(Sub() click(editor.Button4Get))
             click(editor.Button02)
             histogram = GetHidden(editor, "_histogram")
             Dim expected = CType(histogram.Order.Clone(), Integer())
@@ -1068,18 +1066,6 @@ Public Class ChartDialogTests
 
     Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(child) {child}.Concat(Descendants(child)))
-    End Function
-
-    ' Cancels, every 50 ms until disposed, each modal dialog a pressed button opens.
-    Private Shared Function CancelModalDialogs() As Timer
-        Dim closer As New Timer With {.Interval = 50}
-        AddHandler closer.Tick, Sub()
-                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                        dialog.DialogResult = DialogResult.Cancel
-                                    Next
-                                End Sub
-        closer.Start()
-        Return closer
     End Function
 
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
