@@ -3,8 +3,6 @@ Imports Charting
 
 Public Class ChartDialogTests
 
-    Private Const HiddenMember As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-
     Public Sub New()
         LicenseChecker.InitializeTables()
         PlotHelpers.InitializeSymbolTables()
@@ -536,7 +534,7 @@ Public Class ChartDialogTests
 
     ' The scatter-plot editor's edit buttons (HandleOptionButtonClick) each put their button back
     ' in its own field: after the right data-tick button was used, the group-title button still
-    ' opens its own editor and the data-tick button too (the editors are closed at once).
+    ' opens its own editor and the data-tick button too (the editors are closed as they open).
     <Fact>
     Public Sub ScatterEditorEditButtonsKeepTheirOwnEditors()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -551,11 +549,11 @@ Public Class ChartDialogTests
                         End Function
             Dim titleButton As Button = editor.Button44
             Dim tickButton As Button = editor.Button45
-            Using CancelModalDialogs()
-                Assert.Equal(210, click(tickButton))
-                Assert.Equal(35, click(titleButton))
-                Assert.Equal(210, click(tickButton))
-            End Using
+            ModalForms.CountClosedWhile(Sub()
+                                            Assert.Equal(210, click(tickButton))
+                                            Assert.Equal(35, click(titleButton))
+                                            Assert.Equal(210, click(tickButton))
+                                        End Sub)
         Finally
             editor.Dispose()
         End Try
@@ -754,9 +752,7 @@ Public Class ChartDialogTests
             SetUpHistogramEditor(editor, histogram)
             Dim click = Sub(button As Button) CallHidden(editor, "OnSettingsButtonClick", button, EventArgs.Empty)
             Dim orderList As ListBox = editor.ListBox1, moveUp As Button = editor.Button44
-            Using CancelModalDialogs()
-                click(editor.Button4Get)
-            End Using
+            ModalForms.CountClosedWhile(Sub() click(editor.Button4Get))
             click(editor.Button02)
             histogram = GetHidden(editor, "_histogram")
             Dim expected = CType(histogram.Order.Clone(), Integer())
@@ -1081,19 +1077,6 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' Reads, sets or calls a form's private member, as its own code and event wiring do.
-    Private Shared Function GetHidden(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, HiddenMember).GetValue(target)
-    End Function
-
-    Private Shared Sub SetHidden(ByVal target As Object, ByVal name As String, ByVal value As Object)
-        target.GetType().GetField(name, HiddenMember).SetValue(target, value)
-    End Sub
-
-    Private Shared Sub CallHidden(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object)
-        target.GetType().GetMethod(name, HiddenMember).Invoke(target, args)
-    End Sub
-
     ' A pick in a drop-down button's grid (cell numbers from 1), and the grid's selected index set
     ' as a pick leaves it (from 0).
     Private Shared Sub PickCell(ByVal button As Controls.PopupGridButton, ByVal cell As Integer)
@@ -1118,11 +1101,6 @@ Public Class ChartDialogTests
         CallHidden(editor, "SetUpHistogramControls")
         SetHidden(editor, "_isReady", True)
         SetHidden(editor, "WorkerState", 1)
-    End Sub
-
-    ' Clicks the button as the mouse does (its Click event), on an editor that isn't shown.
-    Private Shared Sub Click(ByVal button As Control)
-        GetType(Control).GetMethod("OnClick", HiddenMember).Invoke(button, {EventArgs.Empty})
     End Sub
 
     ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
@@ -1155,18 +1133,6 @@ Public Class ChartDialogTests
 
     Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(child) {child}.Concat(Descendants(child)))
-    End Function
-
-    ' Cancels, every 50 ms until disposed, each modal dialog a pressed button opens.
-    Private Shared Function CancelModalDialogs() As Timer
-        Dim closer As New Timer With {.Interval = 50}
-        AddHandler closer.Tick, Sub()
-                                    For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                        dialog.DialogResult = DialogResult.Cancel
-                                    Next
-                                End Sub
-        closer.Start()
-        Return closer
     End Function
 
     ' Opens the dialog through EditLineFormat, sets the start extension once it shows, then
