@@ -609,6 +609,73 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The chart editors' left-axis major grid button edits the left axis's grid, which the right
+    ' axis's grid follows: a line extension changed in the line-style dialog, shown on both grids
+    ' while it is open, is gone from both after Cancel and on both after OK.
+    <Theory>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "ApplyLineFormat2", "SplitButton6", "_plot")>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "ShowSelectedLine", "AxisLeftMinorBtn", "_histogram")>
+    Public Sub ChartEditorGridExtensionFollowsTheDialogOnBothAxes(ByVal editorType As Type, ByVal handler As String, ByVal button As String, ByVal settings As String)
+        Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
+        Try
+            If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
+                Dim plot As Charting2.ScatterPlotType
+                PlotHelpers.ApplyDefaults(plot)
+                SetHidden(editor, settings, plot)
+                MakeScatterEditorReady(editor)
+            Else
+                Dim histogram As HistogramLayout.HistogramType
+                HistogramLayout.ApplyHistogramDefaults(1, histogram)
+                SetHidden(editor, settings, histogram)
+            End If
+            PlotParameterReader.DrawLegend()
+            For Each ok As Boolean In {False, True}
+                Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+                AddHandler dialog.Shown, Sub()
+                                             dialog.AddStartSpin.Value = 7
+                                             If ok Then dialog.OkButton.PerformClick() Else dialog.CancelButton.PerformClick()
+                                         End Sub
+                CallHidden(editor, handler, editorType.GetProperty(button, HiddenMember).GetValue(editor), EventArgs.Empty)
+                Dim chart As Object = GetHidden(editor, settings)
+                Dim expected As Double = If(ok, 7, 0)
+                Assert.Equal(expected, CDbl(chart.AxisLeft.GridMajor.LineAddEnds.AddToStart))
+                Assert.Equal(expected, CDbl(chart.AxisRight.GridMajor.LineAddEnds.AddToStart))
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor's horizontal axis button opens the tick dialog (ShowHistogramDialog),
+    ' whose preview shows a bin label skip in the histogram while it is open; closed by its close
+    ' box, the dialog leaves the histogram's skip as it was.
+    <Fact>
+    Public Sub HistogramTickDialogClosedKeepsTheBinLabelSkip()
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Dim dialog As PASS_2010.TicksHistoFrm = My.Forms.TicksHistoFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            ' The unit lists hold one item (hidden texts split at a hidden separator), so their indexes stay 0.
+            histogram.AxisTop.Ref.MajorUnitType = 0 : histogram.AxisTop.Ref.MajorUnitIn = 0
+            SetUpHistogramEditor(editor, histogram)
+            Dim shown As Integer
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Radio_BndSkipCount.Checked = True
+                                         dialog.Spin_BndSkip.Value = 3
+                                         shown = CType(GetHidden(editor, "_histogram"), HistogramLayout.HistogramType).HP.BinBndSkipCount
+                                         dialog.Close()
+                                     End Sub
+            CallHidden(editor, "OnSettingsButtonClick", editor.Button142Get, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal(3, shown)
+            Assert.Equal(0, histogram.HP.BinBndSkipCount)
+        Finally
+            dialog.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
