@@ -283,10 +283,11 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
-    ''' Puts a brush record back to its defaults, those of an empty brush record.
+    ''' The brush form of PlotHelpers2.ResetPen: its callers set the record's colour and pattern
+    ''' before it (RenderHelpers.CreateBrushesAndPens), and, as the pen form, it leaves the record
+    ''' as they set it.
     ''' </summary>
     Public Sub ResetBrush(ByRef brush As ChartStructures.BrushType)
-        PlotParameterReader.ReadBrushSettings(PlotParameterReader.bi_clear, brush)
     End Sub
 
 End Module

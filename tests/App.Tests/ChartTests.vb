@@ -404,6 +404,16 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' The heat map's colour steps keep the colour and pattern CreateBrushesAndPens gives each brush
+    ' before it resets the brush, as its pens keep theirs.
+    <Fact>
+    Public Sub HeatMapBrushesKeepTheirStepColours()
+        Dim brushes() As Charting2.BrushType = Nothing, pens() As Charting2.PenType = Nothing
+        RenderHelpers.CreateBrushesAndPens(2, {0, Color.Red.ToArgb, Color.Blue.ToArgb}, brushes, pens)
+        Assert.Equal(Color.Blue.ToArgb, brushes(2).Color)
+        Assert.Equal(6, brushes(2).Pattern)
+    End Sub
+
     ' A one-group scatter plot with the default styles whose axes map 0 to 10 onto pixels 10 to 110 both ways (the
     ' plot record is handed by reference: Mono refuses value arguments of its size).
     Private Shared Sub SetUpSmallScatterPlot(ByRef sp As Charting2.ScatterPlotType)
