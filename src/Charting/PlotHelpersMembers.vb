@@ -131,6 +131,7 @@ Partial Module PlotHelpers
     ''' </summary>
     Public Sub Render(ByVal stepCode As Integer, ByVal plot() As ChartStructures.PlotArrayType, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics, ByVal worker As System.ComponentModel.BackgroundWorker)
         Dim numGroups As Integer = Math.Max(sp.PD.NumGroups, 1)
+        If stepCode = TotalFunctions.SUN_GRAPH Then DrawSunflowers(plot, sp, gr) : Exit Sub
         For group As Integer = 1 To numGroups
             If worker IsNot Nothing AndAlso worker.CancellationPending Then Exit Sub
             Dim n As Integer = 0, xs(UBound(plot)) As Double, ys(UBound(plot)) As Double
@@ -210,8 +211,6 @@ Partial Module PlotHelpers
                         DrawDataBar(sp.DataBarLeft, py, px, sp.Meta.AxisLeft, False, sp.Symbols.Group(group).Fill, gr)
                         DrawDataBar(sp.DataBarRight, py, px, sp.Meta.AxisRight, False, sp.Symbols.Group(group).Fill, gr)
                     Next
-                Case TotalFunctions.SUN_GRAPH
-                    If group = 1 Then DrawSunflowers(plot, sp, gr)
                 Case TotalFunctions.Data_Tick
                     For k As Integer = 1 To n
                         DrawDataTick(sp.DataTickBottom, sp.AxisBottom.Line, xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX, sp.Meta.AxisBottom, 1, True, gr)

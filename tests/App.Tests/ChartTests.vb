@@ -404,6 +404,23 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' The sunflower cells count every point whatever its group: a grouped plot whose first group
+    ' has no points still draws the flower of the cell that holds the others.
+    <Fact>
+    Public Sub SunflowersAreDrawnWhenTheFirstGroupHasNoPoints()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.PD.NumGroups = 2 : sp.Sun.NumXBins = 2 : sp.Sun.NumYBins = 2
+        Dim points(2) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "8" : points(1).Group = 2
+        points(2).X = "3" : points(2).Y = "7" : points(2).Group = 2
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 35).ToArgb)
+        End Using
+    End Sub
+
     ' The heat map's colour steps keep the colour and pattern CreateBrushesAndPens gives each brush
     ' before it resets the brush, as its pens keep theirs.
     <Fact>
