@@ -37,7 +37,8 @@ Namespace TXTextControl
 
         Private Sub DrawText(ByVal g As XGraphics, ByVal text As String, ByVal format As TextFormat, ByVal x As Single, ByVal y As Single)
             If text.Trim() = "" Then Return
-            g.DrawString(text, PdfFont(format), New XSolidBrush(XColor.FromArgb(format.Color.ToArgb())), x, y, XStringFormats.TopLeft)
+            ' Opaque whatever the colour's alpha, as the box and the printed page show the text.
+            g.DrawString(text, PdfFont(format), New XSolidBrush(XColor.FromArgb(Color.FromArgb(255, format.Color).ToArgb())), x, y, XStringFormats.TopLeft)
         End Sub
 
         Private Function PdfFont(ByVal format As TextFormat) As XFont
