@@ -501,6 +501,8 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.RgbLabel, "RgbLabel", Me.TabPage2, 6, 232, 120, 20)
         PlaceControl(Me.SolidRadioButton, "SolidRadioButton", Me.TabPage2, 354, 492, 170, 22)
         PlaceControl(Me.TransparentRadioButton, "TransparentRadioButton", Me.TabPage2, 6, 522, 170, 22)
+        ' The channel boxes open in hue, saturation and luminosity (the Load's case without SolidRadioButton), so that option is ticked.
+        Me.TransparentRadioButton.Checked = True
         PlaceControl(Me.HeaderLabel, "HeaderLabel", Me.TabPage2, 182, 522, 170, 20)
         PlaceControl(Me.ValueLabel2, "ValueLabel2", Me.TabPage2, 358, 522, 170, 20)
         PlaceControl(Me.NameLabel, "NameLabel", Me.TabPage2, 6, 550, 170, 20)

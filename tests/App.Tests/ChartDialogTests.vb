@@ -296,6 +296,24 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.FromArgb(255, 0, 1).ToArgb, chosen.ToArgb)
     End Sub
 
+    ' The chooser opens in hue, saturation and luminosity with that option ticked, so Tab from the
+    ' named-colour list (areas 22, 23, then the options, 6) focuses it and the mode stays.
+    <Fact>
+    Public Sub ColourChooserTabsToItsOptionsInTheModeItOpensIn()
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        Dim rgb As Boolean = True
+        AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
+            Sub()
+                chooser.TabControl1.SelectedIndex = 1
+                CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab)
+                CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab)
+                rgb = chooser.SolidRadioButton.Checked
+                chooser.CancelButton.PerformClick()
+            End Sub))
+        PlotHelpers.ChooseColor(New Button, Drawing.Color.FromArgb(255, 0, 0), 0)
+        Assert.False(rgb)
+    End Sub
+
     ' The axis extension dialog (PlotHelpers.EditAxisExtension) takes a number typed in a box when
     ' the user moves on to the next box before pressing OK.
     <Fact>
