@@ -485,7 +485,9 @@ Namespace Charting
             Dim half As Double = 0.5
             Dim xPower1 As Double
 
-            If x > 0.0 Then
+            ' At x = 0 a negative power1 (exponent1 above 1) gives x^power1 = +Infinity, the
+            ' distribution's unbounded lower tail.
+            If x > 0.0 Or power1 < 0.0 Then
                 xPower1 = x ^ power1
             Else
                 xPower1 = 0.0

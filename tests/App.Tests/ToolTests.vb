@@ -66,6 +66,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' S distribution (type 16), median 0, rate 1, G 1.5, H 3: below the median, with G above 1 the lower tail is
+    ' unbounded, and Pr(X <= -2) = 0.20230314856 (the integral of dx/dF = 1 / (F^1.5 - F^3) from F = 0.5).
+    <Fact>
+    Public Sub ProbabilityCalculatorsSDistributionBelowTheMedian()
+        AppGlobals.ProbIndex = 16
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "0"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC8.Text = "1.5"
+            f.TextBoxNC9.Text = "3"
+            f.TextBoxNC6.Text = "-2"
+            Assert.Equal(0.20230314856, CDbl(f.InputTextBox.Text), 8)
+        End Using
+    End Sub
+
     ' Percentile method: 2.5th percentile 1 and 97.5th 4.92 give SD = 3.92 / (2 * 1.959963984540054).
     <Fact>
     Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
