@@ -38,21 +38,6 @@ Partial Public NotInheritable Class OutputFrm
         toolTip = Tip
     End Sub
 
-    ''' <summary>
-    ''' Joins the tool-bar toggle button to its click and icon handlers, each once however often it
-    ''' is called.
-    ''' </summary>
-    Private Sub BindNcButtonEvents(ByVal b As ButtonNC)
-        RemoveHandler b.Click, AddressOf HandleToolbarThreeToggle
-        RemoveHandler b.MouseEnter, AddressOf SetToolbarThreeIcon
-        RemoveHandler b.MouseLeave, AddressOf SetToolbarOneIcon
-        RemoveHandler b.MouseDown, AddressOf SetToolbarTwoIcon
-        AddHandler b.Click, AddressOf HandleToolbarThreeToggle
-        AddHandler b.MouseEnter, AddressOf SetToolbarThreeIcon
-        AddHandler b.MouseLeave, AddressOf SetToolbarOneIcon
-        AddHandler b.MouseDown, AddressOf SetToolbarTwoIcon
-    End Sub
-
     Private Sub ToggleTreeView()
         ' ToggleTreeView reads _isZoomChanging because SetTreeViewVisible stores the tree panel
         ' state there.
