@@ -149,7 +149,8 @@ Namespace Charting
         ''' does for a hypothesis: a factor in the term contributes its contrast, an active factor
         ''' outside it the averaging row 1/Sqrt(levels), an inactive one its 1 x 1 unit. Factors 1-3
         ''' give BetweenContrast (RowCount x groups) and factors 4-6 WithinContrast (measures x
-        ''' ColCount, stored transposed), with factor 1 and factor 4 changing fastest.
+        ''' ColCount, stored transposed), with factor 1 and factor 4 changing slowest, as
+        ''' KroneckerProduct builds them and as ReadPassInputs orders the groups (A1B1, A1B2 …).
         ''' </summary>
         Public Sub ProcessTerm(ByRef termIndex As Integer, ByRef grid As Model2.Grid)
             Dim factorMatrices(6) As MatrixOps.MatrixType
