@@ -93,6 +93,25 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The SD estimator closed at a place, size and page of the user's opens there again: its closing
+    ' writes them to the settings file (SaveWindowState) and its Load reads them (PlaceFormOnScreen).
+    <Fact>
+    Public Sub SdEstimatorReopensWhereItWasClosed()
+        Dim closedAt As Drawing.Rectangle
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.Bounds = New Drawing.Rectangle(101, 77, f.Width + 31, f.Height + 17)
+            f.MainTabControl.SelectedIndex = 3
+            closedAt = f.Bounds
+            f.Close()
+        End Using
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            Assert.Equal(closedAt, f.Bounds)
+            Assert.Equal(3, f.MainTabControl.SelectedIndex)
+        End Using
+    End Sub
+
     ' Intraclass correlation from MSB 10, MSW 2 and groups of 5: the section's second option solves
     ' 4r + 3r^2 + 2r^3 + r^4 = 40/9 (r = 0.6367820132) where the first gives the ANOVA's 4/9; choosing
     ' it clears the first, as the two options share one group.
