@@ -98,6 +98,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The SD estimator's seven methods stand each on its own page, in the order of its code's calculations, with their
+    ' results beside their inputs: the grid's count, mean and SD on the grid's page, the percentile method apart from
+    ' the range method, the confidence level beside its limits.
+    <Fact>
+    Public Sub SdEstimatorShowsEachMethodOnItsOwnPage()
+        Using f As New PASS_2010.SigmaFrm
+            Dim items As Windows.Forms.Control() = {f.DataSpread, f.CodeTextBox, f.NameTextBox, f.PrimaryRadio, f.EntryTextBox, f.SearchTextBox2,
+                f.TextBoxNc3, f.TextBoxNc1, f.TextBoxNc5, f.TextBox1, f.TextBox4, f.TextBox2, f.SearchTextBox, f.TextBox5, f.Label6,
+                f.PathTextBox, f.NoteTextBox, f.ExpiryLabel}
+            Dim onPage As Integer() = {0, 0, 0, 0, 1, 1, 2, 2, 3, 3, 4, 4, 5, 5, 5, 6, 6, 6}
+            For index As Integer = 0 To items.Length - 1
+                Assert.Same(f.MainTabControl.TabPages(onPage(index)), items(index).Parent)
+            Next
+        End Using
+    End Sub
+
     ' The SD estimator's pages are picked by their tabs, each at least a line of text high.
     <Fact>
     Public Sub SdEstimatorShowsATabForEachPage()
