@@ -704,7 +704,7 @@ Module PlotHelpers2
                 Pts(5) = 50
                 Pts(6) = 60
             Case Is = 63
-                tickCount = 5
+                tickCount = 8
                 ReDim Pts(7)
                 Pts(0) = 0
                 Pts(1) = 9

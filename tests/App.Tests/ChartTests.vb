@@ -78,6 +78,14 @@ Public Class ChartTests
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
     End Sub
 
+    ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
+    <Fact>
+    Public Sub TicksOverASpanOf63AreEvenlySpaced()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(0, 63, count, ticks)
+        Assert.Equal({0.0, 0, 9, 18, 27, 36, 45, 54, 63}, ticks)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
