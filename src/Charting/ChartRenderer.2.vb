@@ -426,9 +426,10 @@ Partial Friend Module ChartRenderer
 
                 If Grp = GrCnt Then
                     XValue = X(SortNum(IDX))
-                    BinPos = (XValue - XLow) / BorderHist.BinWidth
+                    BinPos = Math.Round((XValue - XLow) / BorderHist.BinWidth, 9)
                     ' Rounds up, so bin k covers (Lower, Upper] and a value on a boundary goes to
                     ' the lower bin. Example: XLow 0 and width 10 put 25 in bin 3 and 20 in bin 2.
+                    ' Rounding to 9 decimals first keeps 0.3 on bins 0.1 wide on its boundary.
                     If Int(BinPos) <> BinPos Then BinPos = BinPos + 1
                     If BinPos > BorderHist.NumBins + 1 Then BinPos = 0
                     If BinPos < 0 Then BinPos = 0

@@ -214,8 +214,9 @@ Partial Module HistogramLayout
                     Sum2 = Sum2 + 1
                     ' Bin index is the ceiling of the offset in bin widths, so each bin holds
                     ' values above its lower edge up to and including its upper edge. With MinX 0
-                    ' and width 2, 3 goes to bin 2 and 4 stays in bin 2.
-                    dBin = ((Xp - MinX) / h.BinWidth)
+                    ' and width 2, 3 goes to bin 2 and 4 stays in bin 2. The offset is rounded to 9
+                    ' decimals, so an edge value such as 0.3 on bins 0.1 wide is not pushed a bin up.
+                    dBin = Math.Round((Xp - MinX) / h.BinWidth, 9)
                     If (Int(dBin) <> dBin) Then
                         dBin = dBin + 1
                     End If
