@@ -40,15 +40,14 @@ Module PlotHelpers2
         Difference = Math.Abs(values(count) - values(1))
 
         Const Tol As Double = 100.0
-        ' A span over 100 counts as nice even when values have fractions, so wide axes still go on
-        ' to the decimal search.
+        ' A span over 100 counts as nice even when values have fractions.
         If Difference > Tol Then
             Nice = True
         End If
 
-        ' Reached when some value has a fraction and the span is 100 or less. The labels then get
-        ' no decimals.
-        If Not Nice Then
+        ' Whole values, and any values over a span above 100, get no decimals; the others go on to
+        ' the decimal search.
+        If Nice Then
             ComputeDecimals = 0
             Exit Function
         End If

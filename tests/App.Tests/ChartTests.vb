@@ -78,6 +78,14 @@ Public Class ChartTests
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
     End Sub
 
+    ' Whole tick values are labelled without decimals, and ticks with fractions (0.1 to 0.3 in
+    ' steps of 0.05) with as many as they need, not rounded to whole numbers.
+    <Fact>
+    Public Sub TickLabelsTakeDecimalsOnlyForFractions()
+        Assert.Equal(0, PlotHelpers2.ComputeDecimals(0, 6, {0, 0, 2, 4, 6, 8, 10}))
+        Assert.InRange(PlotHelpers2.ComputeDecimals(0, 5, {0, 0.1, 0.15, 0.2, 0.25, 0.3}), 2, 10)
+    End Sub
+
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
     Public Sub TicksOverASpanOf63AreEvenlySpaced()
