@@ -1270,7 +1270,7 @@ Module PlotHelpers2
     ''' powers of ten until the span holds between 2 and 20 steps.
     ''' </summary>
     Public Sub SetupStepAxis(ByRef axis As AxisParmsType, ByVal labelFormat As String)
-        Dim Top, Bottom, W, Position, Scale, Units As Double
+        Dim Top, Bottom, W, Position, Scale, Units, Ep As Double
         Dim Count As Integer
         Dim k As Integer = 0
 
@@ -1381,6 +1381,9 @@ Module PlotHelpers2
 
                 ' set values for labels
                 Count = 0
+                ' Ep keeps the rounding of the sums (0.1 + 0.1 + 0.1 = 0.30000000000000004) from
+                ' dropping a tick on Minimum or Maximum.
+                Ep = axis.Ref.MajorUnit * 0.000000001
 
                 For k = 1 To axis.Ref.MajorCount
                     If k = 1 Then
@@ -1388,7 +1391,7 @@ Module PlotHelpers2
                     Else
                         W = W + axis.Ref.MajorUnit
                     End If
-                    If axis.Ref.Minimum <= W And W <= axis.Ref.Maximum Then
+                    If axis.Ref.Minimum - Ep <= W And W <= axis.Ref.Maximum + Ep Then
                         Count = Count + 1
                         dataBounds.X(Count) = W
                     ElseIf W > axis.Ref.Maximum Then

@@ -86,6 +86,17 @@ Public Class ChartTests
         Assert.InRange(PlotHelpers2.ComputeDecimals(0, 5, {0, 0.1, 0.15, 0.2, 0.25, 0.3}), 2, 10)
     End Sub
 
+    ' Ticks every 0.1 from 0 to 0.3 (the major unit) reach the axis maximum, though three steps
+    ' of 0.1 add up to 0.30000000000000004.
+    <Fact>
+    Public Sub TicksByMajorUnitReachTheAxisMaximum()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
     Public Sub TicksOverASpanOf63AreEvenlySpaced()
