@@ -40,15 +40,14 @@ Module PlotHelpers2
         Difference = Math.Abs(values(count) - values(1))
 
         Const Tol As Double = 100.0
-        ' A span over 100 counts as nice even when values have fractions, so wide axes still go on
-        ' to the decimal search.
+        ' A span over 100 counts as nice even when values have fractions.
         If Difference > Tol Then
             Nice = True
         End If
 
-        ' Reached when some value has a fraction and the span is 100 or less. The labels then get
-        ' no decimals.
-        If Not Nice Then
+        ' Whole values, and any values over a span above 100, get no decimals; the others go on to
+        ' the decimal search.
+        If Nice Then
             ComputeDecimals = 0
             Exit Function
         End If
@@ -704,7 +703,7 @@ Module PlotHelpers2
                 Pts(5) = 50
                 Pts(6) = 60
             Case Is = 63
-                tickCount = 5
+                tickCount = 8
                 ReDim Pts(7)
                 Pts(0) = 0
                 Pts(1) = 9
@@ -1271,7 +1270,7 @@ Module PlotHelpers2
     ''' powers of ten until the span holds between 2 and 20 steps.
     ''' </summary>
     Public Sub SetupStepAxis(ByRef axis As AxisParmsType, ByVal labelFormat As String)
-        Dim Top, Bottom, W, Position, Scale, Units As Double
+        Dim Top, Bottom, W, Position, Scale, Units, Ep As Double
         Dim Count As Integer
         Dim k As Integer = 0
 
@@ -1382,6 +1381,9 @@ Module PlotHelpers2
 
                 ' set values for labels
                 Count = 0
+                ' Ep keeps the rounding of the sums (0.1 + 0.1 + 0.1 = 0.30000000000000004) from
+                ' dropping a tick on Minimum or Maximum.
+                Ep = axis.Ref.MajorUnit * 0.000000001
 
                 For k = 1 To axis.Ref.MajorCount
                     If k = 1 Then
@@ -1389,7 +1391,7 @@ Module PlotHelpers2
                     Else
                         W = W + axis.Ref.MajorUnit
                     End If
-                    If axis.Ref.Minimum <= W And W <= axis.Ref.Maximum Then
+                    If axis.Ref.Minimum - Ep <= W And W <= axis.Ref.Maximum + Ep Then
                         Count = Count + 1
                         dataBounds.X(Count) = W
                     ElseIf W > axis.Ref.Maximum Then

@@ -78,6 +78,48 @@ Public Class ChartTests
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
     End Sub
 
+    ' Whole tick values are labelled without decimals, and ticks with fractions (0.1 to 0.3 in
+    ' steps of 0.05) with as many as they need, not rounded to whole numbers.
+    <Fact>
+    Public Sub TickLabelsTakeDecimalsOnlyForFractions()
+        Assert.Equal(0, PlotHelpers2.ComputeDecimals(0, 6, {0, 0, 2, 4, 6, 8, 10}))
+        Assert.InRange(PlotHelpers2.ComputeDecimals(0, 5, {0, 0.1, 0.15, 0.2, 0.25, 0.3}), 2, 10)
+    End Sub
+
+    ' Ticks every 0.1 from 0 to 0.3 (the major unit) reach the axis maximum, though three steps
+    ' of 0.1 add up to 0.30000000000000004.
+    <Fact>
+    Public Sub TicksByMajorUnitReachTheAxisMaximum()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
+    ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
+    <Fact>
+    Public Sub TicksOverASpanOf63AreEvenlySpaced()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(0, 63, count, ticks)
+        Assert.Equal({0.0, 0, 9, 18, 27, 36, 45, 54, 63}, ticks)
+    End Sub
+
+    ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
+    ' number does, and the largest value stays in the last bin (histogram and border histogram).
+    <Fact>
+    Public Sub ValuesOnDecimalBinEdgesFallInTheBinBelow()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 9 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 8
+        histo.XMin = 0.1 : histo.XMax = 0.9
+        HistogramLayout.ComputeHistogramBins(histo, {0, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}, {0, 1, 2, 3, 4, 5, 6, 7, 8, 9}, New Integer(9) {})
+        Assert.Equal({2.0, 1, 1, 1, 1, 1, 1, 1}, Enumerable.Range(1, 8).Select(Function(k) histo.Bins(0, k).Count))
+        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
+        border.N = 2 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "7" : border.XMin = -3 : border.XMax = -0.9
+        ChartRenderer.ComputeHistogramBins(border, {0, -3, -0.9}, {0, 1, 2}, {0, 1, 1}, bins)
+        Assert.Equal(1.0, bins(0, 7).Count)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
