@@ -738,6 +738,36 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: a part's tick box enables that part's own buttons and no other
+    ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
+    ' major tick button and the first horizontal line's button stay enabled while the second right title, the bottom
+    ' axis's minor ticks and the second horizontal line are ticked off, and those parts' own buttons are disabled.
+    <Fact>
+    Public Sub HistogramEditorPartTickEnablesOnlyItsOwnButtons()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            For Each pair As CheckBox() In {New CheckBox() {editor.TitleTop1Check, editor.TitleRight2Check},
+                    New CheckBox() {editor.AxisLeft_TickMajor_ShowCheck, editor.AxisBottom_TickMinor_ShowCheck},
+                    New CheckBox() {editor.Line1HortCheck, editor.Line2HortCheck}}
+                pair(0).Checked = False
+                pair(0).Checked = True
+                pair(1).Checked = True
+                pair(1).Checked = False
+            Next
+            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn}
+                Assert.True(kept.Enabled, kept.Name)
+            Next
+            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn}
+                Assert.False(off.Enabled, off.Name)
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: a decimals choice in the bottom axis's
     ' reference-line box (ComboBox1A, which SetUpHistogramControls joins to LegendComboChanged)
     ' becomes that axis's reference decimals, as the other three axes' boxes set theirs.
