@@ -451,6 +451,30 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's tick boxes for the second right title and the bottom axis's reference line, ticked
+    ' off through their change handler as the editor's init binds them to their panels, disable those parts' own
+    ' buttons only: the first top title's font and layout buttons and the left axis's reference-line button stay
+    ' enabled.
+    <Fact>
+    Public Sub ScatterEditorPartTickEnablesOnlyItsOwnButtons()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            MakeScatterEditorReady(editor)
+            For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7}
+                box.Checked = False
+                CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
+            Next
+            For Each kept As Control In {editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7}
+                Assert.True(kept.Enabled, kept.Name)
+            Next
+            For Each off As Control In {editor.ClearButton, editor.ButtonNC8}
+                Assert.False(off.Enabled, off.Name)
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's plot-size, comment, legend-shift and legend symbol-size boxes
     ' (OnSpinValueChanged, as SetSpinBoxValue binds them) take the default 500 by 500 plot area,
     ' shifts and angles in the text-layout dialog's ranges and symbol sizes above 100 percent as the
