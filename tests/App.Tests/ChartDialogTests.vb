@@ -764,8 +764,9 @@ Public Class ChartDialogTests
 
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own buttons and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
-    ' major tick button and the first horizontal line's button stay enabled while the second right title, the bottom
-    ' axis's minor ticks and the second horizontal line are ticked off, and those parts' own buttons are disabled.
+    ' major tick button and the first horizontal line's and the histogram's line buttons stay enabled while the second
+    ' right title, the bottom axis's minor ticks, the second horizontal line and the normal curve's line are ticked off,
+    ' and those parts' own buttons are disabled.
     <Fact>
     Public Sub HistogramEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.HistogramFrm
@@ -775,16 +776,17 @@ Public Class ChartDialogTests
             SetUpHistogramEditor(editor, histogram)
             For Each pair As CheckBox() In {New CheckBox() {editor.TitleTop1Check, editor.TitleRight2Check},
                     New CheckBox() {editor.AxisLeft_TickMajor_ShowCheck, editor.AxisBottom_TickMinor_ShowCheck},
-                    New CheckBox() {editor.Line1HortCheck, editor.Line2HortCheck}}
+                    New CheckBox() {editor.Line1HortCheck, editor.Line2HortCheck},
+                    New CheckBox() {editor.HistoActiveLineCheck, editor.NormalActiveLineCheck}}
                 pair(0).Checked = False
                 pair(0).Checked = True
                 pair(1).Checked = True
                 pair(1).Checked = False
             Next
-            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn}
+            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn}
                 Assert.True(kept.Enabled, kept.Name)
             Next
-            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn}
+            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn}
                 Assert.False(off.Enabled, off.Name)
             Next
         Finally
