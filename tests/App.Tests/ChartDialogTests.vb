@@ -451,23 +451,23 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The scatter-plot editor's tick boxes for the second right title and the bottom axis's reference line, ticked
-    ' off through their change handler as the editor's init binds them to their panels, disable those parts' own
-    ' buttons only: the first top title's font and layout buttons and the left axis's reference-line button stay
-    ' enabled.
+    ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line and the left
+    ' axis's labels, ticked off through their change handler as the editor's init binds them to their panels, disable
+    ' those parts' own controls only: the first top title's font and layout buttons and the left axis's reference-line
+    ' button and box stay enabled.
     <Fact>
     Public Sub ScatterEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             MakeScatterEditorReady(editor)
-            For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7}
+            For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7, editor.CheckBoxNC5}
                 box.Checked = False
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
-            For Each kept As Control In {editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7}
+            For Each kept As Control In {editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}
                 Assert.True(kept.Enabled, kept.Name)
             Next
-            For Each off As Control In {editor.ClearButton, editor.ButtonNC8}
+            For Each off As Control In {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1}
                 Assert.False(off.Enabled, off.Name)
             Next
         Finally
@@ -762,11 +762,11 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The histogram editor set up as its Load does: a part's tick box enables that part's own buttons and no other
+    ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
-    ' major tick button and the first horizontal line's and the histogram's line buttons stay enabled while the second
-    ' right title, the bottom axis's minor ticks, the second horizontal line and the normal curve's line are ticked off,
-    ' and those parts' own buttons are disabled.
+    ' major tick button, the first horizontal line's and the histogram's line buttons and the left axis's label box
+    ' stay enabled while the second right title, the bottom axis's minor ticks, the second horizontal line, the normal
+    ' curve's line and the density trace's fill are ticked off, and those parts' own controls are disabled.
     <Fact>
     Public Sub HistogramEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.HistogramFrm
@@ -777,16 +777,17 @@ Public Class ChartDialogTests
             For Each pair As CheckBox() In {New CheckBox() {editor.TitleTop1Check, editor.TitleRight2Check},
                     New CheckBox() {editor.AxisLeft_TickMajor_ShowCheck, editor.AxisBottom_TickMinor_ShowCheck},
                     New CheckBox() {editor.Line1HortCheck, editor.Line2HortCheck},
-                    New CheckBox() {editor.HistoActiveLineCheck, editor.NormalActiveLineCheck}}
+                    New CheckBox() {editor.HistoActiveLineCheck, editor.NormalActiveLineCheck},
+                    New CheckBox() {editor.AxisLeft_Label_ActiveCheck, editor.DensityActiveFillCheck}}
                 pair(0).Checked = False
                 pair(0).Checked = True
                 pair(1).Checked = True
                 pair(1).Checked = False
             Next
-            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn}
+            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4}
                 Assert.True(kept.Enabled, kept.Name)
             Next
-            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn}
+            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2}
                 Assert.False(off.Enabled, off.Name)
             Next
         Finally
