@@ -464,12 +464,7 @@ Public Class ChartDialogTests
                 box.Checked = False
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
-            For Each kept As Control In {editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}
-                Assert.True(kept.Enabled, kept.Name)
-            Next
-            For Each off As Control In {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1}
-                Assert.False(off.Enabled, off.Name)
-            Next
+            AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1})
         Finally
             editor.Dispose()
         End Try
@@ -784,12 +779,7 @@ Public Class ChartDialogTests
                 pair(1).Checked = True
                 pair(1).Checked = False
             Next
-            For Each kept As Control In {editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4}
-                Assert.True(kept.Enabled, kept.Name)
-            Next
-            For Each off As Control In {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2}
-                Assert.False(off.Enabled, off.Name)
-            Next
+            AssertOnlyTickedOffDisabled({editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4}, {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2})
         Finally
             editor.Dispose()
         End Try
@@ -1251,6 +1241,16 @@ Public Class ChartDialogTests
         End Try
         Assert.NotNull(previews)
         Assert.All(previews, Sub(preview) Assert.NotNull(preview))
+    End Sub
+
+    ' The controls of the parts left ticked on stay enabled; those of the parts ticked off are disabled.
+    Private Shared Sub AssertOnlyTickedOffDisabled(ByVal kept As Control(), ByVal off As Control())
+        For Each c As Control In kept
+            Assert.True(c.Enabled, c.Name)
+        Next
+        For Each c As Control In off
+            Assert.False(c.Enabled, c.Name)
+        Next
     End Sub
 
 End Class

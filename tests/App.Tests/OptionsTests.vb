@@ -24,6 +24,19 @@ Public Class OptionsTests
     <Fact>
     Public Sub OptionSavedOnOkIsReadAtTheNextStart()
         StatTransferBridge.InitialColumnCapacity = 12
+        Assert.Equal(37, OptionReadAfterClosing(Sub(options) options.Button2.PerformClick()))
+    End Sub
+
+    ' The options dialog closed by its close box, not OK, saves nothing: the changed option isn't
+    ' read at the next start.
+    <Fact>
+    Public Sub OptionChangedAndClosedIsNotSaved()
+        Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Close()))
+    End Sub
+
+    ' Sets the dialog's number box SpinBox4 to 37, closes the dialog by close, and gives the value LoadSettings reads
+    ' back at the next start.
+    Private Shared Function OptionReadAfterClosing(ByVal close As Action(Of PASS_2010.OptionsFrm)) As Integer
         ' Another test's LoadSettings may have left the stand-in's default 1949, an index ComboBox1 doesn't hold.
         AppGlobals.TimeStamp = 0
         Using options As New PASS_2010.OptionsFrm
@@ -34,7 +47,7 @@ Public Class OptionsTests
             End Try
             options.SpinBox4.Value = 37
             Try
-                options.Button2.PerformClick()
+                close(options)
             Catch ex As NullReferenceException
                 ' Closing re-applies page settings to the output windows, which no test opens.
             End Try
@@ -42,30 +55,8 @@ Public Class OptionsTests
 
         StatTransferBridge.InitialColumnCapacity = 0
         LicenseChecker.LoadSettings()
-        Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
-    End Sub
-
-    ' The options dialog closed by its close box, not OK, saves nothing: the changed option isn't
-    ' read at the next start.
-    <Fact>
-    Public Sub OptionChangedAndClosedIsNotSaved()
-        AppGlobals.TimeStamp = 0
-        Using options As New PASS_2010.OptionsFrm
-            Try
-                options.Show()
-            Catch ex As NullReferenceException
-            End Try
-            options.SpinBox4.Value = 37
-            Try
-                options.Close()
-            Catch ex As NullReferenceException
-            End Try
-        End Using
-
-        StatTransferBridge.InitialColumnCapacity = 0
-        LicenseChecker.LoadSettings()
-        Assert.NotEqual(37, StatTransferBridge.InitialColumnCapacity)
-    End Sub
+        Return StatTransferBridge.InitialColumnCapacity
+    End Function
 
     ' The output window's File-menu toggle of the same setting as the options dialog's LogCheckBox
     ' (AppGlobals.MarginRight) is read back at the next start.
