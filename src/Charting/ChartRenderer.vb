@@ -1682,17 +1682,18 @@ Partial Friend Module ChartRenderer
                         DotPos = BoxMid - HalfDot
 
                         ' GroupId(I) and X(SortNum(I)) both refer to the I-th smallest value. This
-                        ' loop therefore walks the group from its largest value downward and stops
-                        ' at the first group member outside the band.
+                        ' loop therefore walks the group (every point for the pooled box, slot 0)
+                        ' from its largest value downward, past the severe outliers, and stops at
+                        ' the first group member at or below the adjacent value.
                         For I = BorderBox.N To 1 Step -1
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 If (X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent) And (X(SortNum(I)) < FiveNumSum(GrCnt).UpperSevere) Then
 
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DotPos, DataPos, DotSize, SolidBrush1, g)
 
-                                Else
+                                ElseIf X(SortNum(I)) <= FiveNumSum(GrCnt).UpperAdjacent Then
 
                                     Exit For
 
@@ -1705,7 +1706,7 @@ Partial Friend Module ChartRenderer
 
                         For I = 1 To BorderBox.N
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 ' The same walk, from the smallest value upward, for points below
                                 ' the lower adjacent value.
@@ -1713,7 +1714,7 @@ Partial Friend Module ChartRenderer
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DotPos, DataPos, DotSize, SolidBrush1, g)
 
-                                Else
+                                ElseIf X(SortNum(I)) >= FiveNumSum(GrCnt).LowerAdjacent Then
                                     Exit For
 
                                 End If
@@ -1745,7 +1746,7 @@ Partial Friend Module ChartRenderer
                         ' well.
                         For I = BorderBox.N To 1 Step -1
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
 
                                 If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere Then
@@ -1769,7 +1770,7 @@ Partial Friend Module ChartRenderer
                         For I = 1 To BorderBox.N
 
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere Then
 
@@ -1961,7 +1962,7 @@ Partial Friend Module ChartRenderer
 
                         For I = BorderBox.N To 1 Step -1
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 If (X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent) And (X(SortNum(I)) < FiveNumSum(GrCnt).UpperSevere) Then
 
@@ -1970,7 +1971,7 @@ Partial Friend Module ChartRenderer
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)
 
-                                Else
+                                ElseIf X(SortNum(I)) <= FiveNumSum(GrCnt).UpperAdjacent Then
                                     Exit For
 
                                 End If
@@ -1984,14 +1985,14 @@ Partial Friend Module ChartRenderer
                         For I = 1 To BorderBox.N
 
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 If (X(SortNum(I)) < FiveNumSum(GrCnt).LowerAdjacent) And (X(SortNum(I)) > FiveNumSum(GrCnt).LowerSevere) Then
 
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)
 
-                                Else
+                                ElseIf X(SortNum(I)) >= FiveNumSum(GrCnt).LowerAdjacent Then
                                     Exit For
                                 End If
                             End If
@@ -2019,7 +2020,7 @@ Partial Friend Module ChartRenderer
 
                         For I = BorderBox.N To 1 Step -1
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
                                 If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere Then
 
@@ -2036,7 +2037,7 @@ Partial Friend Module ChartRenderer
 
                         For I = 1 To BorderBox.N
 
-                            If GroupId(I) = GrCnt Then
+                            If GroupId(I) = GrCnt Or GrCnt = 0 Then
                                 If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere Then
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
 

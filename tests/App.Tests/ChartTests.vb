@@ -473,6 +473,32 @@ Public Class ChartTests
         Assert.Equal(6, brushes(2).Pattern)
     End Sub
 
+    ' A border box plot marks a mild outlier (135: beyond the whisker, inside the outer fence) also
+    ' when a severe one (300) lies beyond it, and the pooled box (group type 1) marks its outliers too.
+    <Fact>
+    Public Sub BoxPlotMarksMildOutliersBesideSevereOnesAndInThePooledBox()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        Dim points(22) As Charting2.PlotArrayType
+        For k As Integer = 1 To 22
+            points(k).X = "1" : points(k).Y = CStr(If(k <= 20, 99 + k, If(k = 21, 135, 300))) : points(k).Group = 1
+        Next
+        sp.PD.N = 22
+        For Each groupType As Integer In {0, 1}
+            ChartRenderer.InitBoxPlotDefaults(0, sp.BorderBoxVert)
+            sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.GroupType = groupType
+            sp.BorderBoxVert.ShowBoxFill = 0 : sp.BorderBoxVert.ShowFence = 0 : sp.BorderBoxVert.ShowPlotFill = 0
+            sp.BorderBoxVert.ShowOutliers = 1 : sp.BorderBoxVert.OutColor = Color.Red.ToArgb : sp.BorderBoxVert.OutSize = 4
+            sp.BorderBoxVert.BoxLeftOrTop = 10 : sp.BorderBoxVert.BoxWidth = 18
+            sp.AxisLeft.Scale = 1 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 400 : sp.Meta.AxisTop = 0 : sp.Meta.AxisBottom = 400
+            Using bmp As New Bitmap(40, 420), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawScatterPlot(sp, points, g)
+                Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(19, 400 - 135).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A one-group scatter plot with the default styles whose axes map 0 to 10 onto pixels 10 to 110 both ways (the
     ' plot record is handed by reference: Mono refuses value arguments of its size).
     Private Shared Sub SetUpSmallScatterPlot(ByRef sp As Charting2.ScatterPlotType)
