@@ -285,27 +285,26 @@ Partial Module HistogramLayout
         ReDim h.ScaleFactor(h.NumGroupsActive), h.ScaleC(h.NumGroupsActive)
         h.MaxNormal = 0
         For GroupID = FirstGroup To h.NumGroupsActive
+            ' 1 gives proportions, 2 percentages, 0 raw counts; any other value leaves the
+            ' factor at 0.
+            Select Case h.HistoScale
+                Case 1
+                    h.ScaleFactor(GroupID) = (1 / h.TotalCount(GroupID))
+                Case 2
+                    h.ScaleFactor(GroupID) = (100 / h.TotalCount(GroupID))
+                Case 0
+                    h.ScaleFactor(GroupID) = 1
+            End Select
             If (h.StdDevs(GroupID) > 0) Then
                 ' 0.39894227636383106 is 1/sqrt(2*pi); this is the peak height of a normal curve
                 ' in count units. With total 100, width 2 and std dev 4 it is about 19.9.
                 h.ScaleC(GroupID) = 0.39894227636383106 * h.TotalCount(GroupID) * h.BinWidth / h.StdDevs(GroupID)
-                ' 1 gives proportions, 2 percentages, 0 raw counts; any other value leaves the
-                ' factor at 0.
-                Select Case h.HistoScale
-                    Case 1
-                        h.ScaleFactor(GroupID) = (1 / h.TotalCount(GroupID))
-                    Case 2
-                        h.ScaleFactor(GroupID) = (100 / h.TotalCount(GroupID))
-                    Case 0
-                        h.ScaleFactor(GroupID) = 1
-                End Select
                 Xp = (h.ScaleC(GroupID) * h.ScaleFactor(GroupID))
                 If (Xp > h.MaxNormal) Then
                     h.MaxNormal = Xp
                 End If
             Else
-                ' A group with one point or zero spread keeps raw counts whatever HistoScale says.
-                h.ScaleFactor(GroupID) = 1
+                ' A group with one point or zero spread has no normal curve.
                 h.ScaleC(GroupID) = 1
             End If
         Next

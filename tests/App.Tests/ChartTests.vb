@@ -120,6 +120,18 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' A histogram in percentages shows each group's bars in percent of its count, also a group
+    ' whose values are all equal (no spread, so no normal curve).
+    <Fact>
+    Public Sub PercentHistogramScalesAGroupWithoutSpread()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 7 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 5
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 2
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 2, 3, 4, 6, 6, 6}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, 1, 1, 1, 1, 2, 2, 2})
+        Assert.Equal(50.0, histo.Bins(1, 1).Count)
+        Assert.Equal(100.0, histo.Bins(2, 3).Count)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
