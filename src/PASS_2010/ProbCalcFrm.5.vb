@@ -78,7 +78,7 @@ Partial Public Class ProbCalcFrm
                 ReDim Preserve atype.DistParmLabel(atype.NumDistParms)
                 ReDim Preserve atype.DistParmValue(atype.NumDistParms)
                 atype.DistParmLabel(atype.NumDistParms) = Trim(subtuff(1))
-                atype.DistParmValue(atype.NumDistParms) = Trim(subtuff(2))
+                atype.DistParmValue(atype.NumDistParms) = CStr(Val(subtuff(2)))
             Case "RIN:"
                 atype.NumRegInputs = atype.NumRegInputs + 1
                 Dim tdum0 As Integer
@@ -86,7 +86,7 @@ Partial Public Class ProbCalcFrm
                 ReDim Preserve atype.RegInLabel(atype.NumRegInputs)
                 ReDim Preserve atype.RegInValue(atype.NumRegInputs)
                 atype.RegInLabel(atype.NumRegInputs) = Trim(subtuff(1))
-                atype.RegInValue(atype.NumRegInputs) = Trim(subtuff(2))
+                atype.RegInValue(atype.NumRegInputs) = CStr(Val(subtuff(2)))
             Case "ROUT"
                 atype.NumRegOutputs = atype.NumRegOutputs + 1
                 ReDim Preserve atype.RegOutLabel(atype.NumRegOutputs)
@@ -98,7 +98,7 @@ Partial Public Class ProbCalcFrm
                 ReDim Preserve atype.InvInLabel(atype.NumInvInputs)
                 ReDim Preserve atype.InvInValue(atype.NumInvInputs)
                 atype.InvInLabel(atype.NumInvInputs) = Trim(subtuff(1))
-                atype.InvInValue(atype.NumInvInputs) = Trim(subtuff(2))
+                atype.InvInValue(atype.NumInvInputs) = CStr(Val(subtuff(2)))
             Case "IOUT"
                 atype.NumInvOutputs = atype.NumInvOutputs + 1
                 ReDim Preserve atype.InvOutLabel(atype.NumInvOutputs)

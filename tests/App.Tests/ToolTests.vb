@@ -82,6 +82,25 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The calculator's default values, read from its table with a decimal point, reach the boxes in the user's culture:
+    ' under de-DE the Binomial's 0.5 is 0,5, and the defaults (20 trials, x = 10) give Pr(X <= 10) = 0.588098526000978.
+    <Fact>
+    Public Sub ProbabilityCalculatorsDefaultsUnderADecimalCommaCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            AppGlobals.ProbCount = 0
+            AppGlobals.ProbIndex = 2
+            Using f As New PASS_2010.ProbCalcFrm
+                f.Show()
+                Assert.Equal(0.588098526000978, CDbl(f.ValueTextBox.Text), 9)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            AppGlobals.ProbCount = 0
+        End Try
+    End Sub
+
     ' Percentile method: 2.5th percentile 1 and 97.5th 4.92 give SD = 3.92 / (2 * 1.959963984540054).
     <Fact>
     Public Sub SdEstimatorTakesTheSdFromTwoPercentiles()
