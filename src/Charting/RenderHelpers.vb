@@ -138,12 +138,12 @@ Namespace Charting
         End Sub
 
         ''' <summary>
-        ''' Non-numeric text gives 0. Val reads a leading number with '.' as the decimal point.
+        ''' Non-numeric text gives 0. A number is read in the current culture, as the records' ToString writes it.
         ''' </summary>
         Public Function ParseDoubleOrZero(ByRef text As String) As Double
             Dim result As Double
             If IsNumeric(text) Then
-                result = Val(text)
+                result = CDbl(text)
             Else
                 result = 0
             End If

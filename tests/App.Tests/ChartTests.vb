@@ -50,6 +50,22 @@ Public Class ChartTests
         Assert.Equal(Color.White.ToArgb, fill.SolidColor.ToArgb)
     End Sub
 
+    ' A record written under a culture with a decimal comma (ToString writes 1,5) is read back with its fractions.
+    <Fact>
+    Public Sub RecordKeepsItsFractionsUnderADecimalCommaCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Dim lineFill, readBack As HistogramLayout.LineFillType
+            HistogramLayout.SetLineFillDefaults(lineFill)
+            lineFill.xOption1 = 1.5
+            HistogramLayout.ReadLineFill(HistogramLayout.BuildLineFillString(lineFill), readBack)
+            Assert.Equal(1.5, readBack.xOption1)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     ' On log axes the points are drawn at their logarithms, the units the axes are scaled in.
     <Fact>
     Public Sub PointsOnALogAxisAreDrawnAtTheirLogarithms()
