@@ -1,9 +1,9 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
 ' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
-' quotes is read without them; a line without tabs is split at blanks, and a field in quotes may hold
-' blanks). The first line holds the variable names; each further line is one record. Other file kinds
-' are refused.
+' quotes is read without them; a file whose names line has no tabs is split at blanks, and a field in
+' quotes may hold blanks). The first line holds the variable names; each further line is one record.
+' Other file kinds are refused.
 Imports System.IO
 Imports System.Text
 
@@ -14,6 +14,8 @@ Public Module StatTransfer
 
     Private Class Environment
         Public Kind As Integer
+        ' A text file's names line holds tabs, so every record of the file is split at tabs.
+        Public Tabbed As Boolean
         Public Names As New List(Of String)
         Public Values() As String = New String() {}
         Public Reader As StreamReader
@@ -191,7 +193,8 @@ Public Module StatTransfer
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
         If env.Kind = DelimitedTextFile Then
-            If line.Contains(vbTab) Then
+            If env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab)
+            If env.Tabbed Then
                 For Each part As String In line.Split(ControlChars.Tab)
                     If part.Length > 1 AndAlso part.StartsWith("""") AndAlso part.EndsWith("""") Then part = part.Substring(1, part.Length - 2).Replace("""""", """")
                     fields.Add(part)
