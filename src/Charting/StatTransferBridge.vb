@@ -564,15 +564,15 @@ Module StatTransferBridge
         If row = 0 Or column = 0 Then Exit Sub
 
         ''check that enough rows & columns are available in the spreadsheet
-        If row > sheetForm._sheetData.FirstIndex Then
-            ' The sheet grows by one block per call, 100 rows or 10 columns, rather than one row
-            ' or column at a time.
+        Do While row > sheetForm._sheetData.FirstIndex
+            ' The sheet grows by blocks of 100 rows or 10 columns, rather than one row or column
+            ' at a time, until the cell lies inside it.
             InsertRows(sheetForm._sheetData.FirstIndex + 1, 100, sheetForm)
-        End If
+        Loop
 
-        If column > sheetForm._sheetData.LastIndex Then
+        Do While column > sheetForm._sheetData.LastIndex
             InsertColumns(sheetForm._sheetData.LastIndex + 1, 10, sheetForm)
-        End If
+        Loop
 
         ' The value is converted to the Number kind before it is stored.
         SetCellValue(sheetForm.FpSpread1_Sheet1, row, column, SpreadHelpers.ConvertToValueKind(value, SpreadDefaults.ValueKind.Number))

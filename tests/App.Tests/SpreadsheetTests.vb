@@ -83,6 +83,17 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A value written far below and right of the sheet's last cell, as a macro step or a procedure's output column
+    ' may write it, grows the sheet until the cell lies inside it, and a procedure reads it back.
+    <Fact>
+    Public Sub ValueWrittenFarPastTheSheetReadsBack()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.WriteCellValue(7.5, 250, 18, sheet)
+            Dim cell As New SpreadDefaults.ValueType With {.Row = 250, .VarNo = 18}
+            Assert.Equal(7.5, StatTransferBridge.ReadVariableValue(cell, sheet))
+        End Using
+    End Sub
+
     ' The Delete key runs the clear action that StatTransferBridge.ConfigureKeyMap binds to it; Undo brings the
     ' value back.
     <Fact>
