@@ -14,7 +14,7 @@ Public Module StatTransfer
 
     Private Class Environment
         Public Kind As Integer
-        ' A text file's names line holds tabs, so every record of the file is split at tabs.
+        ' Set when a text file's names line holds tabs: then each of its records is split at tabs.
         Public Tabbed As Boolean
         Public Names As New List(Of String)
         Public Values() As String = New String() {}
