@@ -536,8 +536,9 @@ Partial Class ColorChooserFrm
         Me.RedSpinBox.Maximum = 256
         Me.SpinBox3.Minimum = -1
         Me.SpinBox3.Maximum = 256
-        ' The wheel has at least one segment.
+        ' The wheel has at least one segment, and at most the 20 that the palette save (SaveSlicesFrm) holds.
         Me.AlphaSpinBox.Minimum = 1
+        Me.AlphaSpinBox.Maximum = 20
         Me.ClientSize = New System.Drawing.Size(600, 520)
         Me.Name = "ColorChooserFrm"
         Me.ResumeLayout(False)
