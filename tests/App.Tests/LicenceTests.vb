@@ -89,39 +89,21 @@ Public Class LicenceTests
     End Sub
 
     ' Closing the registration dialog puts the configuration name into the title of each open
-    ' procedure window (the window is made before its set-up stops at the hidden field table).
+    ' procedure window.
     <Fact>
     Public Sub ClosingTheRegistrationDialogRetitlesOpenProcedureWindows()
-        Dim file As String = FreshLayoutFile()
-        LicenseChecker.InitializeTables()
-        If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < AppGlobals.MaxRecords Then ReDim Preserve AppGlobals.PanelForms(AppGlobals.MaxRecords)
-        ' Windows other tests left open count towards the limit of six open procedures.
-        Dim entered() As Integer = AppGlobals.RegionRecords.Select(Function(record) record.Entered).ToArray()
-        For k As Integer = 0 To UBound(entered)
-            AppGlobals.RegionRecords(k).Entered = 0
-        Next
-        Try
-            AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetDirectoryName(file), "settings.ini")
-            AppGlobals.TargetName = AppGlobals.SourceName
-            Try
-                PanelModule.OpenSelectedForm(5)
-            Catch ex As Exception
-            End Try
-            AppGlobals.RegionRecords(5).ProcName = "Means"
-            AppGlobals.PageLayoutSettings.ConfigName = "Site"
-            Using registration As New PASS_2010.RegistrationFrm
-                registration.Show()
-                registration.Close()
-            End Using
-            Assert.Equal("Means Site", AppGlobals.PanelForms(5).Text)
-        Finally
-            For k As Integer = 0 To UBound(entered)
-                AppGlobals.RegionRecords(k).Entered = entered(k)
-            Next
-            AppGlobals.RegionRecords(5).InUse = 0
-            AppGlobals.RegionRecords(5).ProcName = Nothing
-            If AppGlobals.PanelForms(5) IsNot Nothing Then AppGlobals.PanelForms(5).Dispose()
-        End Try
+        FreshLayoutFile()
+        AppGlobals.SourceName = IO.Path.Combine(folder, "settings.ini")
+        AppGlobals.TargetName = AppGlobals.SourceName
+        InProcedureWindow5(Sub()
+                               AppGlobals.RegionRecords(5).ProcName = "Means"
+                               AppGlobals.PageLayoutSettings.ConfigName = "Site"
+                               Using registration As New PASS_2010.RegistrationFrm
+                                   registration.Show()
+                                   registration.Close()
+                               End Using
+                               Assert.Equal("Means Site", AppGlobals.PanelForms(5).Text)
+                           End Sub)
     End Sub
 
     <Fact>

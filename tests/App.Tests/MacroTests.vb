@@ -4,11 +4,11 @@ Imports Charting
 ' Tools > Macros > Play: MacroRunner.PlayMacro reads a macro file as MacroFrm saves it (one step a line: command
 ' number, then its arguments) and runs each step through MacroExecutor.ExecuteCommand.
 Public Class MacroTests
+    Inherits WithOwnFolder
 
-    ' The macro dialog's tool tips are looked up in KeyList and UnitList, which the program fills nowhere.
+    ' The macro dialog's tool tips are looked up in the help tables.
     Public Sub New()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        EmptyHelpTables()
     End Sub
 
     ' Plays the lines as a macro file, under the given user culture if one is named.
@@ -44,93 +44,71 @@ Public Class MacroTests
     ' 49 reads a cell of a column given by number back into a variable.
     <Fact>
     Public Sub SheetStepsWriteAndReadTheDataSpreadsheet()
-        StatTransferBridge.InitialRowCapacity = 20
-        StatTransferBridge.InitialColumnCapacity = 5
-        Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
-        StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
-        Play({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"})
-        Assert.Equal(7.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2))
+        Assert.Equal(7.5, PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"}))
         Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
 
     ' A number that a step writes into the sheet keeps its value under a culture with a decimal comma.
     <Fact>
     Public Sub SheetStepWritesANumberUnderADecimalCommaCulture()
-        StatTransferBridge.InitialRowCapacity = 20
-        StatTransferBridge.InitialColumnCapacity = 5
-        StatTransferBridge.SetColumnLabel(2, My.Forms.SpreadsheetFrm, "Dose")
-        Play({"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"}, "de-DE")
+        PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"}, "de-DE")
         Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
+
+    ' Plays the lines with the data spreadsheet's column 2 labelled Dose, then closes the sheet, which writes its place
+    ' to the settings file as it closes; gives the sheet's cell in row 2 of that column as it stood before.
+    Private Shared Function PlayOnTheSheet(ByVal lines() As String, Optional ByVal cultureName As String = Nothing) As Object
+        StatTransferBridge.InitialRowCapacity = 20
+        StatTransferBridge.InitialColumnCapacity = 5
+        Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
+        Try
+            StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
+            Play(lines, cultureName)
+            Return StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2)
+        Finally
+            sheet.Close()
+        End Try
+    End Function
 
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
     ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
     <Fact>
     Public Sub RecordedStepsAreSavedInTheDataFolder()
-        Dim startFolder As String = Path.Combine(Path.GetTempPath(), "macros-" & Guid.NewGuid().ToString("N"))
-        Dim movedFolder As String = startFolder & "-moved"
-        Dim settingsFile As String = startFolder & ".ini"
-        Try
-            Directory.CreateDirectory(movedFolder)
-            AppGlobals.SourceName = settingsFile
-            AppGlobals.TargetName = settingsFile
-            AppGlobals.ColorSettings.MacroFolder = startFolder
-            MacroRunner.InitializeCounters()
-            ' Set as ScreenLayoutHelper.EnsureDataFolder sets it when the options dialog moves the data folder.
-            AppGlobals.ColorSettings.MacroFolder = movedFolder
-            Using macros As New PASS_2010.MacroFrm
-                macros.Show()
-                macros.TemplateNameBox.Text = "recorded"
-                macros.RecordButton.PerformClick()
-                MacroRunner.WriteLogEntry(-5)
-                MacroRunner.WriteLogEntry(5)
-                macros.SaveRecordingButton.PerformClick()
-            End Using
+        Dim startFolder As String = Path.Combine(folder, "macros")
+        Dim movedFolder As String = Directory.CreateDirectory(startFolder & "-moved").FullName
+        AppGlobals.ColorSettings.MacroFolder = startFolder
+        MacroRunner.InitializeCounters()
+        ' Set as ScreenLayoutHelper.EnsureDataFolder sets it when the options dialog moves the data folder.
+        AppGlobals.ColorSettings.MacroFolder = movedFolder
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.TemplateNameBox.Text = "recorded"
+            macros.RecordButton.PerformClick()
+            MacroRunner.WriteLogEntry(-5)
+            MacroRunner.WriteLogEntry(5)
+            macros.SaveRecordingButton.PerformClick()
+        End Using
 
-            Dim saved As String = Path.Combine(movedFolder, "recorded" & StringTable5.GetResourceId(78242))
-            Assert.Equal({"2 5", "3 5"}, File.ReadAllLines(saved).Skip(1))
-        Finally
-            Directory.Delete(movedFolder, True)
-            File.Delete(settingsFile)
-        End Try
+        Dim saved As String = Path.Combine(movedFolder, "recorded" & StringTable5.GetResourceId(78242))
+        Assert.Equal({"2 5", "3 5"}, File.ReadAllLines(saved).Skip(1))
     End Sub
 
     ' Save Macro Set: the macro it names is the one Tools > Macros > Play runs, in the main window's menu and in each
-    ' open procedure window's menu (the window is made before its set-up stops at the hidden field table).
+    ' open procedure window's menu.
     <Fact>
     Public Sub MacroSetReachesThePlayItemOfAnOpenProcedureWindow()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "macroset-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        LicenseChecker.InitializeTables()
-        If AppGlobals.PanelForms Is Nothing OrElse UBound(AppGlobals.PanelForms) < AppGlobals.MaxRecords Then ReDim Preserve AppGlobals.PanelForms(AppGlobals.MaxRecords)
-        ' Windows other tests left open count towards the limit of six open procedures.
-        Dim entered() As Integer = AppGlobals.RegionRecords.Select(Function(record) record.Entered).ToArray()
-        For k As Integer = 0 To UBound(entered)
-            AppGlobals.RegionRecords(k).Entered = 0
-        Next
+        AppGlobals.ColorSettings.MacroFolder = folder
+        AppGlobals.ColorSettings.Macro_Name = "daily"
         Try
-            AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
-            AppGlobals.TargetName = AppGlobals.SourceName
-            AppGlobals.ColorSettings.MacroFolder = folder
-            AppGlobals.ColorSettings.Macro_Name = "daily"
-            Try
-                PanelModule.OpenSelectedForm(5)
-            Catch ex As Exception
-            End Try
-
-            Using macros As New PASS_2010.MacroFrm
-                macros.Show()
-                macros.MenuMacroSetButton.PerformClick()
-            End Using
-            Assert.Equal("daily", AppGlobals.PanelForms(5).Menu_Tools_Macros_Play.ToolTipText)
+            InProcedureWindow5(Sub()
+                                   Using macros As New PASS_2010.MacroFrm
+                                       macros.Show()
+                                       macros.MenuMacroSetButton.PerformClick()
+                                   End Using
+                                   Assert.Equal("daily", AppGlobals.PanelForms(5).Menu_Tools_Macros_Play.ToolTipText)
+                               End Sub)
         Finally
-            For k As Integer = 0 To UBound(entered)
-                AppGlobals.RegionRecords(k).Entered = entered(k)
-            Next
-            AppGlobals.RegionRecords(5).InUse = 0
             AppGlobals.ColorSettings.Macro_MenuAnnotation = ""
-            If AppGlobals.PanelForms(5) IsNot Nothing Then AppGlobals.PanelForms(5).Dispose()
-            Directory.Delete(folder, True)
         End Try
     End Sub
 
@@ -138,24 +116,16 @@ Public Class MacroTests
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
     Public Sub HelpButtonOpensItsTopicsDocument()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
         Dim mark As String = Path.Combine(folder, "opened")
-        Directory.CreateDirectory(folder)
-        Try
-            AppGlobals.SourceName = Path.Combine(folder, "settings.ini")
-            AppGlobals.TargetName = AppGlobals.SourceName
-            AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
-            Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
-            MarkingDocument.Write(document, mark)
+        AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+        Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(78927) & StringTable5.GetResourceId(310787)
+        MarkingDocument.Write(document, mark)
 
-            Using macros As New PASS_2010.MacroFrm
-                macros.Show()
-                macros.HelpButton.PerformClick()
-            End Using
-            Assert.True(MarkingDocument.WasOpened(mark))
-        Finally
-            Directory.Delete(folder, True)
-        End Try
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.HelpButton.PerformClick()
+        End Using
+        Assert.True(MarkingDocument.WasOpened(mark))
     End Sub
 
 End Class
