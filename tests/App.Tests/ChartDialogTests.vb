@@ -2,6 +2,7 @@ Imports System.Windows.Forms
 Imports Charting
 
 Public Class ChartDialogTests
+    Inherits WithOwnFolder
 
     Public Sub New()
         LicenseChecker.InitializeTables()
@@ -11,10 +12,7 @@ Public Class ChartDialogTests
         PlotParameterReader.ApplyDefaultStyles()
         AppGlobals.AnalysisData.ScaleFactorX = 1
         AppGlobals.AnalysisData.ScaleFactorY = 1
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-        ' The dialogs and editors write their lists and settings to the Main settings file.
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "chart-dialog-test.ini")
+        EmptyHelpTables()
     End Sub
 
     ' The line-format dialog as the scatter-plot editor opens it (PlotHelpers.EditLineFormat): a
@@ -503,7 +501,6 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub ScatterEditorSymbolButtonPresetReachesItsGroup()
         PlotParameterReader.PopulateSymbolTables()
-        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-symbols-windows.ini")
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Try
@@ -858,7 +855,7 @@ Public Class ChartDialogTests
     ' shown in a window of its size.)
     <Fact>
     Public Sub HistogramEditorShowsItsChartBesideTheOptions()
-        Dim chartFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-chart-test.png")
+        Dim chartFile As String = IO.Path.Combine(folder, "chart.png")
         Using picture As New Drawing.Bitmap(40, 30)
             picture.Save(chartFile, Drawing.Imaging.ImageFormat.Png)
         End Using
@@ -1033,7 +1030,6 @@ Public Class ChartDialogTests
     <InlineData(GetType(PASS_2010.HistogramFrm), 770)>
     <InlineData(GetType(PASS_2010.ScatterPlotFrm1), 790)>
     Public Sub ChartEditorFootButtonsStayInsideTheWindow(ByVal editorType As Type, ByVal height As Integer)
-        AppGlobals.TargetName = IO.Path.Combine(IO.Path.GetTempPath(), "editor-place-" & Guid.NewGuid().ToString("N") & ".ini")
         Using editor As Form = CType(Activator.CreateInstance(editorType), Form)
             Dim strip As Control = editor.Controls("Panel_Buttons")
             Dim cut As Func(Of String) = Function() String.Join(",", strip.Controls.Cast(Of Control)().Where(Function(b) Not strip.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
@@ -1051,8 +1047,6 @@ Public Class ChartDialogTests
     ' finalizer fails on.)
     <Fact>
     Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabel()
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-scaled-" & Guid.NewGuid().ToString("N") & ".ini")
-        AppGlobals.TargetName = AppGlobals.SourceName
         AppGlobals.AnalysisData.ScaleFactorX = 0.824
         AppGlobals.AnalysisData.ScaleFactorY = 0.824
         AppGlobals.AnalysisData.ScalingActive = True
@@ -1068,7 +1062,6 @@ Public Class ChartDialogTests
             AppGlobals.AnalysisData.ScalingActive = False
             AppGlobals.AnalysisData.ScaleFactorX = 1
             AppGlobals.AnalysisData.ScaleFactorY = 1
-            IO.File.Delete(AppGlobals.SourceName)
         End Try
     End Sub
 
@@ -1079,9 +1072,7 @@ Public Class ChartDialogTests
     <InlineData(GetType(PASS_2010.HistogramFrm), "HandleClosing")>
     <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "ExportAndClose")>
     Public Sub ChartDisplayClosesWithItsEditor(ByVal editorType As Type, ByVal closingHandler As String)
-        Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "chart-display-" & Guid.NewGuid().ToString("N") & ".png")
-        AppGlobals.SourceName = IO.Path.ChangeExtension(picture, ".ini")
-        AppGlobals.TargetName = AppGlobals.SourceName
+        Dim picture As String = IO.Path.Combine(folder, "chart.png")
         Using image As New Drawing.Bitmap(40, 30)
             image.Save(picture, Drawing.Imaging.ImageFormat.Png)
         End Using
@@ -1099,8 +1090,6 @@ Public Class ChartDialogTests
         Finally
             display.Close()
             editor.Dispose()
-            IO.File.Delete(picture)
-            IO.File.Delete(AppGlobals.SourceName)
         End Try
     End Sub
 

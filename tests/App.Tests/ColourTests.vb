@@ -3,6 +3,7 @@ Imports System.Windows.Forms
 Imports Charting
 
 Public Class ColourTests
+    Inherits WithOwnFolder
 
     ' A preset colour scheme replaces the legend's colours and shows exactly the colours it uses
     ' (PanelColorizer.LoadColorScheme on the legend record RenderHelpers.AllocateLegend builds).
@@ -91,9 +92,7 @@ Public Class ColourTests
     Public Sub ChooserHandsBackThePointPickedInItsQuad()
         SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
-        Dim savedSettings As String = AppGlobals.SourceName
         Dim savedPointer As Point = Cursor.Position
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
         Dim pressAt As New Point(40, 30)
         Dim quadPress = Sub(dialog As PASS_2010.ColorChooserFrm)
                             Dim quad As PictureBox = dialog.PreviewPictureBox
@@ -107,16 +106,13 @@ Public Class ColourTests
         Try
             Dim chosen As Color = Color.FromArgb(0, 0, 200)
             Dim lum As Integer = ColorConversion.RgbToHsl(0, 0, 200).Luminosity
-            WhenChooserShows(quadPress)
-            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            WhenChooserShows(quadPress, chosen)
             Dim expected As Color = ColorConversion.HslToColor(pressAt.X, 255 - pressAt.Y, lum)
             Assert.Equal(expected.ToArgb, chosen.ToArgb)
             Assert.Equal(expected.ToArgb, AppGlobals.GridSettings.SecondaryFormats(1))
-            WhenChooserShows(Sub(dialog) dialog.CancelButton.PerformClick())
-            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            WhenChooserShows(Sub(dialog) dialog.CancelButton.PerformClick(), chosen)
             Assert.Equal(expected.ToArgb, chosen.ToArgb)
         Finally
-            AppGlobals.SourceName = savedSettings
             Cursor.Position = savedPointer
         End Try
     End Sub
@@ -150,8 +146,7 @@ Public Class ColourTests
                                  Next
                                  cancelGap = dialog.ClientSize.Width - dialog.CancelButton.Right
                                  dialog.CancelButton.PerformClick()
-                             End Sub)
-            PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
+                             End Sub, Color.Blue)
         Finally
             AppGlobals.AnalysisData.ScalingActive = scaling
             AppGlobals.AnalysisData.ScaleFactorX = scaleX
@@ -184,8 +179,7 @@ Public Class ColourTests
                                  Next
                              Next
                              dialog.CancelButton.PerformClick()
-                         End Sub)
-        PlotHelpers.ChooseColor(New Button, Color.Blue, 0)
+                         End Sub, Color.Blue)
         Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
     End Sub
 
@@ -198,9 +192,7 @@ Public Class ColourTests
     Public Sub ChooserWheelPageTakesThePressesItMaps()
         SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
-        Dim savedSettings As String = AppGlobals.SourceName
         Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
         Dim missed As New List(Of String)
         Try
             AppGlobals.AnalysisData.ScalingActive = False
@@ -216,11 +208,9 @@ Public Class ColourTests
                                  Dim press As New MouseEventArgs(MouseButtons.Left, 1, 10, wheel.Height - 10, 0)
                                  CallHidden(wheel, "OnMouseDown", press)
                                  dialog.ConfirmButton.PerformClick()
-                             End Sub)
-            PlotHelpers.ChooseColor(New Button, chosen, 0)
+                             End Sub, chosen)
             Assert.Equal(Color.FromArgb(0, 0, 200).ToArgb, chosen.ToArgb)
         Finally
-            AppGlobals.SourceName = savedSettings
             AppGlobals.AnalysisData.ScalingActive = scaling
         End Try
         Assert.Empty(missed)
@@ -244,22 +234,24 @@ Public Class ColourTests
         Assert.Equal({"chooser", "symbols", "estimator"}, disposed)
     End Sub
 
-    ' The fill tables the chooser's Load reads, and the empty tooltip and help tables that its tagged controls look up.
+    ' The fill tables the chooser's Load reads, and the help tables that its tagged controls look up.
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        EmptyHelpTables()
     End Sub
 
-    Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm))
-        Dim timer As New Timer With {.Interval = 300}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ColorChooserFrm)().FirstOrDefault()
-                                   If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
-                                   timer.Dispose()
-                                   act(dialog)
-                               End Sub
-        timer.Start()
+    ' Opens the colour chooser on the colour as PlotHelpers.ChooseColor opens it, and acts on it once it shows.
+    Private Sub WhenChooserShows(act As Action(Of PASS_2010.ColorChooserFrm), ByRef color As Color)
+        Using timer As New Timer With {.Interval = 300}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ColorChooserFrm)().FirstOrDefault()
+                                       If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
+                                       timer.Stop()
+                                       act(dialog)
+                                   End Sub
+            timer.Start()
+            PlotHelpers.ChooseColor(New Button, color, 0)
+        End Using
     End Sub
 
 End Class

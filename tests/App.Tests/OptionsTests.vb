@@ -5,20 +5,11 @@ Imports Charting
 ' closes with OK (OptionsFrm.SaveSettings), and LicenseChecker.LoadSettings reads it back at the next
 ' start.
 Public Class OptionsTests
-    Implements IDisposable
+    Inherits WithOwnFolder
 
-    ' Each test's own Main and window settings file; a procedure button's tool tip is looked up in UnitList, which
-    ' the program fills nowhere.
-    Private ReadOnly settingsFile As String = Path.Combine(Path.GetTempPath(), "options-" & Guid.NewGuid().ToString("N") & ".ini")
-
+    ' A procedure button's tool tip is looked up in the help tables.
     Public Sub New()
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        File.Delete(settingsFile)
+        EmptyHelpTables()
     End Sub
 
     <Fact>
@@ -139,19 +130,13 @@ Public Class OptionsTests
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
     Public Sub HelpItemOpensItsDocument()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
         Dim mark As String = Path.Combine(folder, "opened")
-        Directory.CreateDirectory(folder)
-        Try
-            AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
-            Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(327897) & StringTable5.GetResourceId(310787)
-            MarkingDocument.Write(document, mark)
+        AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+        Dim document As String = AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(327897) & StringTable5.GetResourceId(310787)
+        MarkingDocument.Write(document, mark)
 
-            MenuCommands.HelpMenuClicked(MyServices.Forms.GetPassForm().Menu_Help_ViewPDF_QuickStart, EventArgs.Empty)
-            Assert.True(MarkingDocument.WasOpened(mark))
-        Finally
-            Directory.Delete(folder, True)
-        End Try
+        MenuCommands.HelpMenuClicked(MyServices.Forms.GetPassForm().Menu_Help_ViewPDF_QuickStart, EventArgs.Empty)
+        Assert.True(MarkingDocument.WasOpened(mark))
     End Sub
 
     ' The tool bar's Favorites drop-down, filled beside the Favorites list (SetPanelState), gives its cells the

@@ -5,6 +5,7 @@ Imports PASS_2010
 ' ReportWriter reach the output window's text, the title and the row as its navigation nodes, and
 ' the window saves the report as RTF and opens it again.
 Public Class ReportTests
+    Inherits WithOwnFolder
 
     <Fact>
     Public Sub SectionRowAndPictureReachTheOutputWindowAndItsNavigationTree()
@@ -14,15 +15,14 @@ Public Class ReportTests
         AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
         AppGlobals.LineStructure.Font.Size = 10
         AppGlobals.LabelText = "Black"
-        ' The settings file and recent list as the start sets them.
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.ini")
+        ' The recent list as the start sets it.
         AppGlobals.RecentFiles = New Specialized.StringCollection
         AppGlobals.FileCount = 8
         ' The windows are made but not shown: their Load stops at the window menu's hidden names.
         AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
         Dim output As OutputFrm = AppGlobals.ActiveOutputForm
-        Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.png")
+        Dim picture As String = IO.Path.Combine(folder, "chart.png")
         Using bmp As New Drawing.Bitmap(40, 20)
             bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
         End Using
@@ -41,7 +41,7 @@ Public Class ReportTests
         Assert.StartsWith("Sample Size", output.NavigationTree.Nodes(0).Text)
         Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
         ' The window's file handler saves the report as RTF and opens it again with the same text.
-        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "report-test.rtf")
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
         Dim written As String = output.textControl1.Text
         output._fileHandler.TextControl = output.textControl1 ' as the window's Load hands it on
         output._fileHandler.DocumentFileName = saved
@@ -89,11 +89,8 @@ Public Class ReportTests
     ' temporary file that the attempt wrote.
     <Fact>
     Public Sub PictureThatCannotBeOpenedStaysInTheSavedReport()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
-        AppGlobals.InputPath = folder
-        AppGlobals.SourceName = IO.Path.Combine(folder, "main.ini")
-        AppGlobals.TargetName = IO.Path.Combine(folder, "windows.ini")
+        ' The work files' names start with the work folder's path (their hidden separator is left out).
+        AppGlobals.InputPath = IO.Path.Combine(folder, "work")
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         Dim picture As String = IO.Path.Combine(folder, "plain.png")
         Using bmp As New Drawing.Bitmap(40, 20)
@@ -102,29 +99,24 @@ Public Class ReportTests
         output.WriteNewImage(picture, -1, 1)
         output.textControl1.Select(0, 1)
         ' The failed attempt's messages are closed as they come.
-        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) Not TypeOf x Is OutputFrm AndAlso Not TypeOf x Is BigPicFrm).ToList()
-                                        f.Close()
-                                    Next
-                                End Sub
-        closer.Start()
-        output.ClickMenuItem7.PerformClick()
-        closer.Stop()
+        Using closer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) Not TypeOf x Is OutputFrm AndAlso Not TypeOf x Is BigPicFrm).ToList()
+                                            f.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            output.ClickMenuItem7.PerformClick()
+        End Using
         Dim saved As String = IO.Path.Combine(folder, "report.rtf")
         output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
         Assert.Contains("\pict", IO.File.ReadAllText(saved))
-        IO.Directory.Delete(folder, True)
     End Sub
 
     ' A report saved from the output window is in its recent files list at the next start
     ' (LicenseChecker.LoadSettings reads the list that the window's file handler writes).
     <Fact>
     Public Sub SavedReportIsInTheRecentFilesAtTheNextStart()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
-        AppGlobals.SourceName = IO.Path.Combine(folder, "main.ini")
-        AppGlobals.TargetName = IO.Path.Combine(folder, "windows.ini")
         AppGlobals.RecentFiles = New Specialized.StringCollection
         AppGlobals.FileCount = 8
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
@@ -137,7 +129,6 @@ Public Class ReportTests
         AppGlobals.RecentFiles = New Specialized.StringCollection
         LicenseChecker.LoadSettings()
         Assert.Equal({saved}, AppGlobals.RecentFiles.Cast(Of String)().ToArray())
-        IO.Directory.Delete(folder, True)
     End Sub
 
     ' A report of two sections, each a title over a result title and a row, with the targets the

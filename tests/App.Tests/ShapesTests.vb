@@ -3,16 +3,15 @@ Imports System.Windows.Forms
 Imports Charting
 
 Public Class ShapesTests
+    Inherits WithOwnFolder
 
+    ' The dialogs' OK files fills and gradients in lists that are written to the settings file; tool tips whose text
+    ' is a hidden text are looked up in the help tables.
     Public Sub New()
         LicenseChecker.InitializeTables()
         PlotParameterReader.InitializeFills()
         PlotHelpers.InitializeSymbolTables()
-        ' Tool tips whose text is a hidden text are looked up in UnitList, which the program fills nowhere.
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
-        ' The dialogs' OK files fills and gradients in lists that are written to the settings file.
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "fill-dialog-test.ini")
+        EmptyHelpTables()
     End Sub
 
     ' The fill-colour dialog, opened on a gradient fill as PlotHelpers.EditFill opens it, draws its two
@@ -48,21 +47,22 @@ Public Class ShapesTests
         shape.ShapeType = 1
         shape.FontName = "Arial"
         Dim picked As String = Nothing
-        Dim timer As New Timer With {.Interval = 300}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ShapeFrm)().FirstOrDefault()
-                                   If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
-                                   timer.Dispose()
-                                   dialog.ScaleComboBox.SelectedIndex = 10
-                                   dialog.ReadSpinBox.Value = 3
-                                   Dim symbol As Button = dialog.ReadPanel.Controls.OfType(Of Button)().First(Function(b) b.Visible AndAlso CInt(b.Tag) > 60)
-                                   picked = CStr(symbol.Tag)
-                                   symbol.PerformClick()
-                                   dialog.Btn_OK.PerformClick()
-                                   If dialog.Visible Then dialog.Close()
-                               End Sub
-        timer.Start()
-        EditShapeWithThePointerOffTheGrid(shape)
+        Using timer As New Timer With {.Interval = 300}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog = Application.OpenForms.OfType(Of PASS_2010.ShapeFrm)().FirstOrDefault()
+                                       If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
+                                       timer.Stop()
+                                       dialog.ScaleComboBox.SelectedIndex = 10
+                                       dialog.ReadSpinBox.Value = 3
+                                       Dim symbol As Button = dialog.ReadPanel.Controls.OfType(Of Button)().First(Function(b) b.Visible AndAlso CInt(b.Tag) > 60)
+                                       picked = CStr(symbol.Tag)
+                                       symbol.PerformClick()
+                                       dialog.Btn_OK.PerformClick()
+                                       If dialog.Visible Then dialog.Close()
+                                   End Sub
+            timer.Start()
+            EditShapeWithThePointerOffTheGrid(shape)
+        End Using
         Assert.Equal(10, shape.CharacterSet)
         Assert.Equal(3, shape.CodePage)
         Assert.Equal(CInt(picked), shape.Value)

@@ -3,10 +3,7 @@ Imports Charting
 ' The tool calculators, opened as the Tools menu opens them (shown, so their Load sets them up) and driven
 ' through their own boxes and grids: each value typed raises the recalculation the form joins to it.
 Public Class ToolTests
-    Implements IDisposable
-
-    ' Each test's own settings file, where a window writes its place as it closes.
-    Private ReadOnly settingsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "tool-" & Guid.NewGuid().ToString("N") & ".ini")
+    Inherits WithOwnFolder
 
     ' The scale the program's start sets on a 120 dpi screen; the forms' Load scales their images by it.
     Public Sub New()
@@ -15,20 +12,11 @@ Public Class ToolTests
         ' The precision the start reads into MaxValue, which the distributions' series and iterations stop at.
         ' Another class's LoadSettings leaves the hidden default's digits (about 1949) there, which stops them at once.
         AppGlobals.MaxValue = 0.000000000001
-        ' The help text a page shows for the control entered, and a numeric tooltip, are looked up in
-        ' KeyList and UnitList by hidden texts; the program fills those tables nowhere, so empty ones
-        ' stand in.
-        If AppGlobals.KeyList Is Nothing Then ReDim AppGlobals.KeyList(999999)
-        If AppGlobals.UnitList Is Nothing Then ReDim AppGlobals.UnitList(999999)
+        ' The help text a page shows for the control entered, and a numeric tooltip, are looked up in the help tables.
+        EmptyHelpTables()
         ' The results' number formats are hidden texts that another class's InitializeTables may have
         ' set; the general format stands in, so the values can be read.
         Array.Clear(AppGlobals.LabelsA, 0, AppGlobals.LabelsA.Length)
-        AppGlobals.SourceName = settingsFile
-        AppGlobals.TargetName = settingsFile
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        IO.File.Delete(settingsFile)
     End Sub
 
     ' Normal distribution (the table's type 8), mean 100 and SD 15: X = 129.4 is Z = 1.96, and
