@@ -1,11 +1,13 @@
 Imports Charting
 
 ' For the tests: a class whose each test has its own temporary folder, deleted after it, with the Main and window
-' settings files (AppGlobals.SourceName, TargetName) in it, where dialogs keep their lists and windows their place.
+' settings files (AppGlobals.SourceName, TargetName) in it, where dialogs keep their lists and windows their place;
+' the settings files named before are named again after the test.
 Public MustInherit Class WithOwnFolder
     Implements IDisposable
 
     Protected ReadOnly folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+    Private ReadOnly settingsBefore() As String = {AppGlobals.SourceName, AppGlobals.TargetName}
 
     Public Sub New()
         AppGlobals.SourceName = IO.Path.Combine(folder, "settings.ini")
@@ -13,6 +15,8 @@ Public MustInherit Class WithOwnFolder
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        AppGlobals.SourceName = settingsBefore(0)
+        AppGlobals.TargetName = settingsBefore(1)
         IO.Directory.Delete(folder, True)
     End Sub
 
