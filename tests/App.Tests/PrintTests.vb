@@ -4,18 +4,14 @@ Imports System.Windows.Forms
 Imports Charting
 
 Public Class PrintTests
+    Inherits WithOwnFolder
 
     ' The picture window's Print button opens the print window on the picture of its slot
     ' (BigPicFrm.PrintButton_Click hands the slot on through LineCount; PrintingFrm loads that slot's file).
     <Fact>
     Public Sub PrintButtonOpensThePrintWindowOnTheSlotsPicture()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
-        Dim savedInput As String = AppGlobals.InputPath, savedMain As String = AppGlobals.SourceName, savedWindows As String = AppGlobals.TargetName
+        Dim savedInput As String = AppGlobals.InputPath
         AppGlobals.InputPath = folder
-        ' The print window keeps its place in the settings files as it closes.
-        AppGlobals.SourceName = Path.Combine(folder, "main.ini")
-        AppGlobals.TargetName = Path.Combine(folder, "windows.ini")
         ' The start reads the screen's resolution from the panel window.
         AppGlobals.AnalysisData.DpiX = 96
         Dim picture As New PASS_2010.BigPicFrm
@@ -38,9 +34,6 @@ Public Class PrintTests
         Finally
             picture.Dispose()
             AppGlobals.InputPath = savedInput
-            AppGlobals.SourceName = savedMain
-            AppGlobals.TargetName = savedWindows
-            Directory.Delete(folder, True)
         End Try
     End Sub
 
@@ -73,7 +66,6 @@ Public Class PrintTests
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
     <Fact>
     Public Sub ScaledOutputWindowShowsItsToolbarAndTreeButtonsWhole()
-        AppGlobals.TargetName = Path.Combine(Path.GetTempPath(), "output-place-" & Guid.NewGuid().ToString("N") & ".ini")
         AppGlobals.AnalysisData.ScaleFactorX = 1.236
         AppGlobals.AnalysisData.ScaleFactorY = 1.236
         AppGlobals.AnalysisData.ScalingActive = True
@@ -89,7 +81,6 @@ Public Class PrintTests
             AppGlobals.AnalysisData.ScalingActive = False
             AppGlobals.AnalysisData.ScaleFactorX = 1
             AppGlobals.AnalysisData.ScaleFactorY = 1
-            File.Delete(AppGlobals.TargetName)
         End Try
     End Sub
 

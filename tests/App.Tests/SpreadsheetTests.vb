@@ -5,6 +5,7 @@ Imports Charting
 ' columns, under their names, to a .csv or .txt file, and SpreadsheetImporter reads such a file back
 ' into a grid. The file dialogs are skipped: the tests call the file step that follows each dialog.
 Public Class SpreadsheetTests
+    Inherits WithOwnFolder
 
     Private Shared Function NewSheet() As PASS_2010.SpreadsheetFrm
         StatTransferBridge.InitialRowCapacity = 20
@@ -105,7 +106,6 @@ Public Class SpreadsheetTests
         ' start reads from the settings the dialog writes as it closes.
         AppGlobals.IsRunning = False
         AppGlobals.ProcessIndex = 1
-        AppGlobals.SourceName = Path.Combine(Path.GetTempPath(), "varsel-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim listed As String = "", selected As String = ""
         Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm, picker As New System.Windows.Forms.Timer With {.Interval = 300}
             StatTransferBridge.SetColumnLabel(1, sheet, "Dose")
@@ -124,7 +124,6 @@ Public Class SpreadsheetTests
             picker.Start()
             PASS_2010.VarSelFrm.ShowVarSelDialog(selected, False, "Data", "", panel)
         End Using
-        File.Delete(AppGlobals.SourceName)
         Assert.StartsWith("Dose;Group", listed)
         Assert.Equal("Group", selected)
     End Sub
