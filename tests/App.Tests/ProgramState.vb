@@ -22,7 +22,8 @@ Public MustInherit Class WithOwnFolder
 
 End Class
 
-' For the tests: the program's state that its windows read and that the start, or no part of the program, sets.
+' For the tests: program state that the windows read and nothing in the program sets, and a procedure window opened
+' as the program opens it.
 Friend Module ProgramState
 
     ' Tool tips and help texts are looked up in KeyList and UnitList by hidden texts; the program fills those tables
