@@ -123,31 +123,24 @@ Public Class ColourTests
     Public Sub ChooserSavesAWheelSteppedPastTwentySlices()
         SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
-        Dim savedSettings As String = AppGlobals.SourceName
-        AppGlobals.SourceName = IO.Path.Combine(IO.Path.GetTempPath(), "colour-chooser-test.ini")
         Dim slices As New List(Of Integer)
         Dim failure As Exception = Nothing
-        Try
-            WhenChooserShows(Sub(dialog)
-                                 Try
-                                     dialog.TabControl1.SelectedIndex = 1
-                                     For press As Integer = 1 To 20 : dialog.AlphaSpinBox.UpButton() : Next
-                                     Dim save As PASS_2010.SaveSlicesFrm = My.Forms.SaveSlicesFrm
-                                     AddHandler save.Shown, Sub() save.OKBtn.PerformClick()
-                                     dialog.ResetButton.PerformClick()
-                                     slices.AddRange(ColorConversion.Palette.Skip(1).Select(Function(c) c.ToArgb))
-                                 Catch ex As Exception
-                                     failure = ex
-                                 Finally
-                                     dialog.CancelButton.PerformClick()
-                                 End Try
-                             End Sub)
-            PlotHelpers.ChooseColor(New Button, Color.Red, 0)
-            Assert.Null(failure)
-            Assert.Equal(slices, AppGlobals.GridSettings.TertiaryFormats.Skip(1))
-        Finally
-            AppGlobals.SourceName = savedSettings
-        End Try
+        WhenChooserShows(Sub(dialog)
+                             Try
+                                 dialog.TabControl1.SelectedIndex = 1
+                                 For press As Integer = 1 To 20 : dialog.AlphaSpinBox.UpButton() : Next
+                                 Dim save As PASS_2010.SaveSlicesFrm = My.Forms.SaveSlicesFrm
+                                 AddHandler save.Shown, Sub() save.OKBtn.PerformClick()
+                                 dialog.ResetButton.PerformClick()
+                                 slices.AddRange(ColorConversion.Palette.Skip(1).Select(Function(c) c.ToArgb))
+                             Catch ex As Exception
+                                 failure = ex
+                             Finally
+                                 dialog.CancelButton.PerformClick()
+                             End Try
+                         End Sub, Color.Red)
+        Assert.Null(failure)
+        Assert.Equal(slices, AppGlobals.GridSettings.TertiaryFormats.Skip(1))
     End Sub
 
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on a screen that the program scales (not
