@@ -65,7 +65,8 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' The same for a border box plot: one box per group (one pooled box for GroupType 1), spaced
-    ''' by MarginBetween and the frame width. The outside margin comes first on side 0.
+    ''' by MarginBetween and the boxes' frame width, as DrawBoxPlot steps them. The outside margin
+    ''' comes first on side 0.
     ''' </summary>
     Public Sub LayoutBorderBox(ByRef cursor As Integer, ByRef box As ChartStructures.BorderBoxPlotType, ByVal side As Integer, ByVal numGroups As Integer)
         If box.Active = 0 Or box.Position <> side Then Exit Sub
@@ -74,7 +75,7 @@ Module PlotLayoutHelpers
         If side = 0 Then cursor = cursor + box.MarginOutside Else cursor = cursor + box.MarginInside
         box.FrameLeftOrTop = cursor
         box.BoxLeftOrTop = cursor
-        cursor = cursor + boxes * box.BoxWidth + (boxes - 1) * (box.MarginBetween + box.FrameWidth)
+        cursor = cursor + boxes * box.BoxWidth + (boxes - 1) * (box.MarginBetween + box.BoxFrame.Group(0).Style.Width)
         box.FrameRightOrBottom = cursor
         If side = 0 Then cursor = cursor + box.MarginInside Else cursor = cursor + box.MarginOutside
     End Sub

@@ -277,6 +277,23 @@ Public Class ChartTests
         Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
     End Sub
 
+    ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
+    ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
+    <Fact>
+    Public Sub BorderBoxPlotBandHoldsEveryBox()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 3
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.BoxFrame.Group(0).Style.Width = 4
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotLayoutHelpers.LayoutPlotArea(sp, g)
+        End Using
+        Dim box As Charting2.BorderBoxPlotType = sp.BorderBoxVert
+        Assert.Equal(CInt(box.BoxLeftOrTop + 2 * (box.BoxWidth + box.MarginBetween + 4) + box.BoxWidth), box.FrameRightOrBottom)
+    End Sub
+
     ' A LOWESS curve of local degree 2 (the scatter plot's Lowess.Option1) follows points that lie
     ' on a parabola exactly, as a weighted quadratic fit must.
     <Fact>
