@@ -191,7 +191,7 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
-    ''' Outlines the rectangle with the first line format of lines.
+    ''' Outlines the rectangle with the first line format of lines, in its dash pattern.
     ''' </summary>
     Public Sub DrawRectangleOutline(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByRef gr As Graphics)
         Dim area As RectangleF = ToRectangle(left, right, top, bottom)
@@ -227,6 +227,7 @@ Module PlotLayoutHelpers
         lineFill.Bounds = New RectangleF(area.X - format.Style.Width, area.Y - format.Style.Width, area.Width + 2 * format.Style.Width + 1, area.Height + 2 * format.Style.Width + 1)
         PlotHelpers.CreateFillBrushWithOpacity(1, lineFill, transparency, lineBrush)
         CreateOutlinePen = New Pen(lineBrush, Math.Max(format.Style.Width, 1))
+        PlotHelpers.ApplyDashPattern(format.Style.Pattern.PatternChoice, CreateOutlinePen)
         lineBrush.Dispose()
     End Function
 

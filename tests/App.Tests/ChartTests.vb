@@ -195,6 +195,21 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A frame (legend, background, border plot) drawn in a dashed line format shows its dashes.
+    <Fact>
+    Public Sub FramesAreDrawnInTheirDashPattern()
+        PlotParameterReader.InitializeMarkers()
+        Dim lines As Charting2.LineGroupsStructure
+        ReDim lines.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 2, 2, Color.Black, lines.Group(0))
+        Using bmp As New Bitmap(120, 60), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotLayoutHelpers.DrawRectangleOutline(0, lines, 10, 110, 10, 50, g)
+            Dim gaps As Integer = Enumerable.Range(15, 90).Count(Function(x) bmp.GetPixel(x, 10).ToArgb = Color.White.ToArgb)
+            Assert.InRange(gaps, 10, 60)
+        End Using
+    End Sub
+
     ' The density trace over pooled bars is drawn from the rows ComputeDensityTrace fills.
     <Fact>
     Public Sub DensityTraceOverPooledBarsIsDrawn()
