@@ -56,7 +56,7 @@ Partial Module PlotHelpers
         If ((firstInside = False) And (secondInside = False)) Then
             Dim hitCount As Integer = 0
             ' Edges 1 and 2 are the vertical sides at boxX1 and boxX2, and 3 and 4 the horizontal
-            ' sides at boxY1 and boxY2. The first crossing found becomes the start of the clip.
+            ' sides at boxY1 and boxY2. The crossing nearer (x1, y1) becomes the start of the clip.
             For edge = 1 To 4
                 Select Case edge
                     Case 1
@@ -82,6 +82,10 @@ Partial Module PlotHelpers
                     End Select
                 End If
             Next
+            If hitCount = 2 AndAlso Math.Abs(clipX2 - x1) + Math.Abs(clipY2 - y1) < Math.Abs(clipX1 - x1) + Math.Abs(clipY1 - y1) Then
+                Dim firstX As Integer = clipX1, firstY As Integer = clipY1
+                clipX1 = clipX2 : clipY1 = clipY2 : clipX2 = firstX : clipY2 = firstY
+            End If
 
             Select Case hitCount
                 Case 2

@@ -179,6 +179,15 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A line drawn across the whole plot area keeps its direction when it is clipped to the box,
+    ' so its end arrow stays at its end: one running right to left starts on the right edge.
+    <Fact>
+    Public Sub ClippedLinesKeepTheirDirection()
+        Dim visible, x1, y1, x2, y2 As Integer
+        PlotHelpers.ClipSegmentIntersections(150, 40, -50, 60, 0, 0, 100, 100, visible, x1, y1, x2, y2)
+        Assert.Equal({1, 100, 0}, {visible, x1, x2})
+    End Sub
+
     ' A histogram bar standing on the horizontal axis (GetFrameSide 2) is outlined on every side
     ' but its base.
     <Fact>
