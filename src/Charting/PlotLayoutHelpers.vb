@@ -65,7 +65,8 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' The same for a border box plot: one box per group (one pooled box for GroupType 1), spaced
-    ''' by MarginBetween and the frame width. The outside margin comes first on side 0.
+    ''' by MarginBetween and the boxes' frame width, as DrawBoxPlot steps them. The outside margin
+    ''' comes first on side 0.
     ''' </summary>
     Public Sub LayoutBorderBox(ByRef cursor As Integer, ByRef box As ChartStructures.BorderBoxPlotType, ByVal side As Integer, ByVal numGroups As Integer)
         If box.Active = 0 Or box.Position <> side Then Exit Sub
@@ -74,7 +75,7 @@ Module PlotLayoutHelpers
         If side = 0 Then cursor = cursor + box.MarginOutside Else cursor = cursor + box.MarginInside
         box.FrameLeftOrTop = cursor
         box.BoxLeftOrTop = cursor
-        cursor = cursor + boxes * box.BoxWidth + (boxes - 1) * (box.MarginBetween + box.FrameWidth)
+        cursor = cursor + boxes * box.BoxWidth + (boxes - 1) * (box.MarginBetween + box.BoxFrame.Group(0).Style.Width)
         box.FrameRightOrBottom = cursor
         If side = 0 Then cursor = cursor + box.MarginInside Else cursor = cursor + box.MarginOutside
     End Sub
@@ -190,7 +191,7 @@ Module PlotLayoutHelpers
     End Sub
 
     ''' <summary>
-    ''' Outlines the rectangle with the first line format of lines.
+    ''' Outlines the rectangle with the first line format of lines, in its dash pattern.
     ''' </summary>
     Public Sub DrawRectangleOutline(ByVal transparency As Integer, ByVal lines As ChartStructures.LineGroupsStructure, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByRef gr As Graphics)
         Dim area As RectangleF = ToRectangle(left, right, top, bottom)
@@ -226,6 +227,7 @@ Module PlotLayoutHelpers
         lineFill.Bounds = New RectangleF(area.X - format.Style.Width, area.Y - format.Style.Width, area.Width + 2 * format.Style.Width + 1, area.Height + 2 * format.Style.Width + 1)
         PlotHelpers.CreateFillBrushWithOpacity(1, lineFill, transparency, lineBrush)
         CreateOutlinePen = New Pen(lineBrush, Math.Max(format.Style.Width, 1))
+        PlotHelpers.ApplyDashPattern(format.Style.Pattern.PatternChoice, CreateOutlinePen)
         lineBrush.Dispose()
     End Function
 

@@ -207,6 +207,15 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A line drawn across the whole plot area keeps its direction when it is clipped to the box,
+    ' so its end arrow stays at its end: one running right to left starts on the right edge.
+    <Fact>
+    Public Sub ClippedLinesKeepTheirDirection()
+        Dim visible, x1, y1, x2, y2 As Integer
+        PlotHelpers.ClipSegmentIntersections(150, 40, -50, 60, 0, 0, 100, 100, visible, x1, y1, x2, y2)
+        Assert.Equal({1, 100, 0}, {visible, x1, x2})
+    End Sub
+
     ' A histogram bar standing on the horizontal axis (GetFrameSide 2) is outlined on every side
     ' but its base.
     <Fact>
@@ -220,6 +229,21 @@ Public Class ChartTests
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(50, 30).ToArgb)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(30, 10).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(30, 50).ToArgb)
+        End Using
+    End Sub
+
+    ' A frame (legend, background, border plot) drawn in a dashed line format shows its dashes.
+    <Fact>
+    Public Sub FramesAreDrawnInTheirDashPattern()
+        PlotParameterReader.InitializeMarkers()
+        Dim lines As Charting2.LineGroupsStructure
+        ReDim lines.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 2, 2, Color.Black, lines.Group(0))
+        Using bmp As New Bitmap(120, 60), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotLayoutHelpers.DrawRectangleOutline(0, lines, 10, 110, 10, 50, g)
+            Dim gaps As Integer = Enumerable.Range(15, 90).Count(Function(x) bmp.GetPixel(x, 10).ToArgb = Color.White.ToArgb)
+            Assert.InRange(gaps, 10, 60)
         End Using
     End Sub
 
@@ -303,6 +327,23 @@ Public Class ChartTests
         Assert.True(sp.Meta.TitleLeft1 < sp.BorderDotVert.LeftOrTop)
         Assert.True(sp.BorderDotVert.LeftOrTop + sp.BorderDotVert.Width < sp.BorderBoxVert.FrameLeftOrTop)
         Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
+    End Sub
+
+    ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
+    ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
+    <Fact>
+    Public Sub BorderBoxPlotBandHoldsEveryBox()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.PD.NumGroups = 3
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.BoxFrame.Group(0).Style.Width = 4
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotLayoutHelpers.LayoutPlotArea(sp, g)
+        End Using
+        Dim box As Charting2.BorderBoxPlotType = sp.BorderBoxVert
+        Assert.Equal(CInt(box.BoxLeftOrTop + 2 * (box.BoxWidth + box.MarginBetween + 4) + box.BoxWidth), box.FrameRightOrBottom)
     End Sub
 
     ' A LOWESS curve of local degree 2 (the scatter plot's Lowess.Option1) follows points that lie
