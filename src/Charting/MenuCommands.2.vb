@@ -103,7 +103,7 @@ Partial Friend Module MenuCommands
                 ' Saved output is matched by caption, starting at slot 1, so OutputForms(0) is
                 ' never shown from here. The first window with that caption wins.
                 For m = 1 To AppGlobals.OutputForms.Length - 1
-                    If AppGlobals.OutputForms(m).Text = CType(d, ToolStripMenuItem).Text Then
+                    If Not AppGlobals.OutputForms(m) Is Nothing AndAlso AppGlobals.OutputForms(m).Text = CType(d, ToolStripMenuItem).Text Then
                         AppHelpers.RestoreAndShow(AppGlobals.OutputForms(m))
                         Exit For
                     End If

@@ -140,6 +140,25 @@ Public Class ReportTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    ' Window > (a numbered output window's item) shows the window of that title, also after a
+    ' numbered window before it was closed and its slot emptied (SetFormProperties lists the open
+    ' windows from the first item on).
+    <Fact>
+    Public Sub WindowItemShowsItsOutputWindowAfterAnEarlierOneClosed()
+        AppGlobals.FileIndex = 5
+        ReDim AppGlobals.OutputForms(AppGlobals.FileIndex)
+        Dim shown As Boolean
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 2) With {.Text = "Output 2"}
+            AppGlobals.OutputForms(2) = output
+            AddHandler output.HandleCreated, Sub() shown = True
+            output.Menu_Window_OutputSaved1.Text = output.Text
+            ' Its Load stops at the window menu's hidden names; the error messages are closed.
+            ModalForms.CountClosedWhile(Sub() MenuCommands.WindowMenuItemClicked(output.Menu_Window_OutputSaved1, EventArgs.Empty))
+        End Using
+        AppGlobals.OutputForms(2) = Nothing
+        Assert.True(shown)
+    End Sub
+
     ' A report of two sections, each a title over a result title and a row, with the targets the
     ' report writer sets at each title's last character (section names "T1…", result names "T2…",
     ' two-character prefixes as the hidden ones are) and the navigation tree built from them, its
