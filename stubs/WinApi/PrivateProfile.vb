@@ -82,16 +82,23 @@ Public Module PrivateProfile
     Private Function FindSection(ByVal lines As List(Of String), ByVal section As String) As Integer
         If section Is Nothing Then Return -1
         For i As Integer = 0 To lines.Count - 1
-            Dim line As String = lines(i).Trim()
-            If line.StartsWith("[") AndAlso line.EndsWith("]") AndAlso String.Equals(line.Substring(1, line.Length - 2).Trim(), section.Trim(), StringComparison.OrdinalIgnoreCase) Then Return i
+            If String.Equals(SectionName(lines(i)), section.Trim(), StringComparison.OrdinalIgnoreCase) Then Return i
         Next
         Return -1
+    End Function
+
+    ' Name of the section a "[name]" line opens, up to its last "]" (a comment after it is left
+    ' out), or Nothing for any other line.
+    Private Function SectionName(ByVal line As String) As String
+        line = line.Trim()
+        If Not line.StartsWith("[") OrElse line.LastIndexOf("]"c) < 1 Then Return Nothing
+        Return line.Substring(1, line.LastIndexOf("]"c) - 1).Trim()
     End Function
 
     ' Index of the line after the section's last line.
     Private Function SectionEnd(ByVal lines As List(Of String), ByVal start As Integer) As Integer
         Dim i As Integer = start + 1
-        Do While i < lines.Count AndAlso Not lines(i).Trim().StartsWith("[")
+        Do While i < lines.Count AndAlso SectionName(lines(i)) Is Nothing
             i += 1
         Loop
         Return i
