@@ -169,7 +169,8 @@ Namespace TXTextControl
                 Editor.SelectedRtf = rtf
                 ok = Editor.TextLength - before = expected.Length AndAlso Editor.Text.Substring(start, expected.Length) = expected
                 ' A last line break put in as SelectedRtf ends no line (the text after it shows on that line); a plain one in its place does.
-                If ok AndAlso expected.EndsWith(vbLf) Then
+                ' Compared by code: a culture's comparison ignores a picture's placeholder after the break.
+                If ok AndAlso expected.EndsWith(vbLf, StringComparison.Ordinal) Then
                     Editor.Select(start + expected.Length - 1, 1)
                     Editor.SelectedText = vbLf
                 End If
