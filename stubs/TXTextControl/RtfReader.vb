@@ -104,12 +104,16 @@ Namespace TXTextControl
             ' Adds the picture read from bytes at the end of the main text.
             Dim addPicture As Action(Of Byte()) =
                 Sub(data As Byte())
-                    Dim img As New Image With {.Data = data, .HorizontalScaling = pictScale(0), .VerticalScaling = pictScale(1)}
+                    Dim img As New Image With {.Data = data}
                     Try
                         img.LoadPicture()
                     Catch ex As ArgumentException
                         Return
                     End Try
+                    ' The size the picture is shown at (twips) comes before the picture's own resolution.
+                    Dim natural As SizeF = img.SizeInPoints
+                    img.HorizontalScaling = If(pictGoal(0) > 0, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0))
+                    img.VerticalScaling = If(pictGoal(1) > 0, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1))
                     img.Position = text.Length
                     images.Add(img)
                     Dim keep As Integer = st.HalfPoints
@@ -144,6 +148,7 @@ Namespace TXTextControl
                             Next
                             pictHex.Clear()
                             If bytes.Length > 0 Then addPicture(bytes)
+                            pictGoal = New Integer() {0, 0}
                         ElseIf closing.Dest = Dest.FieldInstruction AndAlso st.Dest <> Dest.FieldInstruction Then
                             Dim ins As String = instr.ToString().Trim()
                             instr.Clear()
@@ -197,7 +202,7 @@ Namespace TXTextControl
                             Select Case word
                                 Case "fonttbl" : st.Dest = Dest.FontTable
                                 Case "colortbl" : st.Dest = Dest.ColorTable
-                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100}
+                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
                                 Case "header", "headerl", "headerr", "headerf"
@@ -256,6 +261,8 @@ Namespace TXTextControl
                                 Case "u"
                                     emit(ChrW(If(param < 0, param + 65536, param)))
                                     skipChars = ucSkip
+                                Case "picwgoal" : If inPict Then pictGoal(0) = param
+                                Case "pichgoal" : If inPict Then pictGoal(1) = param
                                 Case "picscalex" : pictScale(0) = param
                                 Case "picscaley" : pictScale(1) = param
                                 Case "paperw" : pageW = param
