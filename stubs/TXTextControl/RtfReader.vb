@@ -350,14 +350,13 @@ Namespace TXTextControl
                 If ps = 0 Then Exit For
             Next
             Dim paraStart As Integer = 0
-            Dim lastTabs As TabMark = Nothing
+            ' A paragraph gets its stops where they differ from those in force before it, from the text's own at the insertion point on.
+            Dim lastTabs As TabMark = tc.TabsAt(at)
             For p As Integer = 0 To paraAlign.Count - 1
                 Dim t As TabMark = paraTabs(p)
-                If lastTabs Is Nothing OrElse Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
-                    If t.Positions.Length > 0 OrElse lastTabs IsNot Nothing Then
-                        t.Position = at + paraStart
-                        tc.TabMarks.Add(t)
-                    End If
+                If Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
+                    t.Position = at + paraStart
+                    tc.TabMarks.Add(t)
                     lastTabs = t
                 End If
                 Dim nextBreak As Integer = all.IndexOf(vbLf, paraStart)
