@@ -377,6 +377,11 @@ Namespace TXTextControl
             Next
             tc.Editor.Select(at + all.Length, 0)
             If takePageFormat Then
+                ' The paper is given as printed; the control keeps it upright, its orientation apart.
+                If pageW > pageH Then
+                    landscape = True
+                    Dim w As Integer = pageW : pageW = pageH : pageH = w
+                End If
                 tc.Landscape = landscape
                 tc.SetPageFormat(New Size(CInt(pageW / 14.4), CInt(pageH / 14.4)), New PageMargins(CInt(mar(0) / 14.4), CInt(mar(1) / 14.4), CInt(mar(2) / 14.4), CInt(mar(3) / 14.4)))
                 If hasHeader Then

@@ -30,7 +30,7 @@ Namespace TXTextControl
                 sb.Append("\red").Append(col.R).Append("\green").Append(col.G).Append("\blue").Append(col.B).Append(";")
             Next
             sb.Append("}").Append(vbCrLf)
-            Dim size As Size = tc.PageSize, m As PageMargins = tc.PageMargins
+            Dim size As Size = tc.PrintedPageSize, m As PageMargins = tc.PageMargins
             sb.Append("\paperw").Append(Twips(size.Width)).Append("\paperh").Append(Twips(size.Height))
             sb.Append("\margl").Append(Twips(m.Left)).Append("\margr").Append(Twips(m.Right))
             sb.Append("\margt").Append(Twips(m.Top)).Append("\margb").Append(Twips(m.Bottom))
