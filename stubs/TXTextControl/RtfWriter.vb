@@ -17,7 +17,9 @@ Namespace TXTextControl
                     If Not colors.Contains(r.Format.Color.ToArgb()) Then colors.Add(r.Format.Color.ToArgb())
                 Next
             Next
-            If fonts.Count = 0 Then fonts.Add(tc.Font.Name)
+            ' The header is written in the control's font, as the page layout draws it.
+            Dim header As HeaderFooter = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header)
+            If (fonts.Count = 0 OrElse header IsNot Nothing) AndAlso Not fonts.Contains(tc.Font.Name) Then fonts.Add(tc.Font.Name)
             Dim sb As New StringBuilder()
             sb.Append("{\rtf1\ansi\ansicpg1252\deff0\uc1").Append(vbCrLf)
             sb.Append("{\fonttbl")
@@ -36,9 +38,8 @@ Namespace TXTextControl
             sb.Append("\margt").Append(Twips(m.Top)).Append("\margb").Append(Twips(m.Bottom))
             If tc.Landscape Then sb.Append("\landscape")
             sb.Append(vbCrLf)
-            Dim header As HeaderFooter = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header)
             If header IsNot Nothing Then
-                sb.Append("{\header\pard\plain\f0 ")
+                sb.Append("{\header\pard\plain\f").Append(fonts.IndexOf(tc.Font.Name)).Append("\fs").Append(CInt(tc.Font.SizeInPoints * 2)).Append(" ")
                 Dim parts As String() = header.Content.Split(HeaderFooter.PageNumberMark)
                 For i As Integer = 0 To parts.Length - 1
                     If i > 0 Then sb.Append("{\field{\*\fldinst PAGE}{\fldrslt ").Append(header.FirstPageNumber).Append("}}")
