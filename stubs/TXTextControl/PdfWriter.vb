@@ -42,7 +42,8 @@ Namespace TXTextControl
         End Sub
 
         Private Function PdfFont(ByVal format As TextFormat) As XFont
-            Return New XFont(format.FontName, format.Size, If(format.Bold, XFontStyleEx.Bold, XFontStyleEx.Regular))
+            ' The styles' flags (bold, italic, underline, strikeout) are those of System.Drawing's FontStyle.
+            Return New XFont(format.FontName, format.Size, CType(If(format.Bold, FontStyle.Bold, FontStyle.Regular) Or format.Styles, XFontStyleEx))
         End Function
 
         ''' <summary>Finds TrueType files for font names in the usual font folders; a font not there is replaced by a common one.</summary>
@@ -65,9 +66,14 @@ Namespace TXTextControl
             Public Function ResolveTypeface(ByVal familyName As String, ByVal bold As Boolean, ByVal italic As Boolean) As FontResolverInfo Implements IFontResolver.ResolveTypeface
                 For Each family As String In {familyName, "Arial", "Liberation Sans", "DejaVu Sans"}
                     Dim name As String = family.Replace(" ", "")
-                    Dim keys As String() = If(bold, {name & "Bold", name & "bd", name & "b"}, {name, name & "Regular"})
-                    For Each k As String In keys
+                    Dim slanted As String = name & If(bold, "Bold", "")
+                    For Each k As String In If(italic, {slanted & "Italic", slanted & "Oblique", name & If(bold, "bi", "i")}, {})
                         If _files.ContainsKey(k) Then Return New FontResolverInfo(k)
+                    Next
+                    Dim keys As String() = If(bold, {name & "Bold", name & "bd", name & "b"}, {name, name & "Regular"})
+                    ' A family without a slanted face is slanted by the PDF writer.
+                    For Each k As String In keys
+                        If _files.ContainsKey(k) Then Return New FontResolverInfo(k, False, italic)
                     Next
                 Next
                 If _files.Count = 0 Then Return Nothing
