@@ -128,7 +128,7 @@ Namespace TXTextControl
         End Sub
 
         ''' <summary>The RTF picture kind of file bytes, or Nothing when they must be converted.</summary>
-        Private Function BlipKind(ByVal data As Byte()) As String
+        Friend Function BlipKind(ByVal data As Byte()) As String
             If data.Length > 8 AndAlso data(0) = &H89 AndAlso data(1) = &H50 AndAlso data(2) = &H4E AndAlso data(3) = &H47 Then Return "pngblip"
             If data.Length > 2 AndAlso data(0) = &HFF AndAlso data(1) = &HD8 Then Return "jpegblip"
             If data.Length > 44 AndAlso data(0) = 1 AndAlso data(40) = &H20 AndAlso data(41) = &H45 AndAlso data(42) = &H4D AndAlso data(43) = &H46 Then Return "emfblip"

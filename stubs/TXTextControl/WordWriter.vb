@@ -33,8 +33,10 @@ Namespace TXTextControl
                             para.Append(New BookmarkEnd With {.Id = CStr(bookmarkId)})
                             bookmarkId += 1
                         ElseIf r.Image IsNot Nothing Then
-                            Dim part As ImagePart = main.AddImagePart(ImagePartType.Png)
-                            Using ms As New IO.MemoryStream(r.Image.ToPng())
+                            ' A PNG, JPEG or metafile (a chart) goes in as read; other pictures as PNG.
+                            Dim kind As String = RtfWriter.BlipKind(r.Image.Data)
+                            Dim part As ImagePart = main.AddImagePart(If(kind = "emfblip", ImagePartType.Emf, If(kind = "jpegblip", ImagePartType.Jpeg, ImagePartType.Png)))
+                            Using ms As New IO.MemoryStream(If(kind Is Nothing, r.Image.ToPng(), r.Image.Data))
                                 part.FeedData(ms)
                             End Using
                             para.Append(New Run(PictureDrawing(main.GetIdOfPart(part), r.Image.SizeInPoints, pictureId)))
