@@ -104,6 +104,7 @@ Namespace TXTextControl
             ' Adds the picture read from bytes at the end of the main text.
             Dim addPicture As Action(Of Byte()) =
                 Sub(data As Byte())
+                    If st.SkipResult Then Return
                     Dim img As New Image With {.Data = data}
                     Try
                         img.LoadPicture()
@@ -158,11 +159,12 @@ Namespace TXTextControl
                             ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
                                 Dim q As String() = ins.Split(""""c)
                                 Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
+                                ' The linked file stands for the picture kept as the field's result; without it, the result shows.
                                 If IO.File.Exists(path) Then
                                     addPicture(IO.File.ReadAllBytes(path))
                                     images(images.Count - 1).FileName = path
+                                    st.SkipResult = True
                                 End If
-                                st.SkipResult = True
                             ElseIf ins.StartsWith("HYPERLINK", StringComparison.OrdinalIgnoreCase) AndAlso ins.Contains("\l") AndAlso ins.Split(""""c).Length > 2 Then
                                 links.Add(New LinkMark With {.TargetName = ins.Split(""""c)(1), .Position = text.Length})
                                 linkDepth = stack.Count
