@@ -104,12 +104,17 @@ Namespace TXTextControl
             ' Adds the picture read from bytes at the end of the main text.
             Dim addPicture As Action(Of Byte()) =
                 Sub(data As Byte())
-                    Dim img As New Image With {.Data = data, .HorizontalScaling = pictScale(0), .VerticalScaling = pictScale(1)}
+                    If st.SkipResult Then Return
+                    Dim img As New Image With {.Data = data}
                     Try
                         img.LoadPicture()
                     Catch ex As ArgumentException
                         Return
                     End Try
+                    ' The size the picture is shown at (twips) comes before the picture's own resolution.
+                    Dim natural As SizeF = img.SizeInPoints
+                    img.HorizontalScaling = If(pictGoal(0) > 0, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0))
+                    img.VerticalScaling = If(pictGoal(1) > 0, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1))
                     img.Position = text.Length
                     images.Add(img)
                     Dim keep As Integer = st.HalfPoints
@@ -144,6 +149,7 @@ Namespace TXTextControl
                             Next
                             pictHex.Clear()
                             If bytes.Length > 0 Then addPicture(bytes)
+                            pictGoal = New Integer() {0, 0}
                         ElseIf closing.Dest = Dest.FieldInstruction AndAlso st.Dest <> Dest.FieldInstruction Then
                             Dim ins As String = instr.ToString().Trim()
                             instr.Clear()
@@ -153,11 +159,12 @@ Namespace TXTextControl
                             ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
                                 Dim q As String() = ins.Split(""""c)
                                 Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
+                                ' The linked file stands for the picture kept as the field's result; without it, the result shows.
                                 If IO.File.Exists(path) Then
                                     addPicture(IO.File.ReadAllBytes(path))
                                     images(images.Count - 1).FileName = path
+                                    st.SkipResult = True
                                 End If
-                                st.SkipResult = True
                             ElseIf ins.StartsWith("HYPERLINK", StringComparison.OrdinalIgnoreCase) AndAlso ins.Contains("\l") AndAlso ins.Split(""""c).Length > 2 Then
                                 links.Add(New LinkMark With {.TargetName = ins.Split(""""c)(1), .Position = text.Length})
                                 linkDepth = stack.Count
@@ -197,7 +204,7 @@ Namespace TXTextControl
                             Select Case word
                                 Case "fonttbl" : st.Dest = Dest.FontTable
                                 Case "colortbl" : st.Dest = Dest.ColorTable
-                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100}
+                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
                                 Case "header", "headerl", "headerr", "headerf"
@@ -256,6 +263,8 @@ Namespace TXTextControl
                                 Case "u"
                                     emit(ChrW(If(param < 0, param + 65536, param)))
                                     skipChars = ucSkip
+                                Case "picwgoal" : If inPict Then pictGoal(0) = param
+                                Case "pichgoal" : If inPict Then pictGoal(1) = param
                                 Case "picscalex" : pictScale(0) = param
                                 Case "picscaley" : pictScale(1) = param
                                 Case "paperw" : pageW = param
@@ -343,14 +352,13 @@ Namespace TXTextControl
                 If ps = 0 Then Exit For
             Next
             Dim paraStart As Integer = 0
-            Dim lastTabs As TabMark = Nothing
+            ' A paragraph gets its stops where they differ from those in force before it, from the text's own at the insertion point on.
+            Dim lastTabs As TabMark = tc.TabsAt(at)
             For p As Integer = 0 To paraAlign.Count - 1
                 Dim t As TabMark = paraTabs(p)
-                If lastTabs Is Nothing OrElse Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
-                    If t.Positions.Length > 0 OrElse lastTabs IsNot Nothing Then
-                        t.Position = at + paraStart
-                        tc.TabMarks.Add(t)
-                    End If
+                If Not t.Positions.SequenceEqual(lastTabs.Positions) OrElse Not t.Types.SequenceEqual(lastTabs.Types) Then
+                    t.Position = at + paraStart
+                    tc.TabMarks.Add(t)
                     lastTabs = t
                 End If
                 Dim nextBreak As Integer = all.IndexOf(vbLf, paraStart)
@@ -371,6 +379,11 @@ Namespace TXTextControl
             Next
             tc.Editor.Select(at + all.Length, 0)
             If takePageFormat Then
+                ' The paper is given as printed; the control keeps it upright, its orientation apart.
+                If pageW > pageH Then
+                    landscape = True
+                    Dim w As Integer = pageW : pageW = pageH : pageH = w
+                End If
                 tc.Landscape = landscape
                 tc.SetPageFormat(New Size(CInt(pageW / 14.4), CInt(pageH / 14.4)), New PageMargins(CInt(mar(0) / 14.4), CInt(mar(1) / 14.4), CInt(mar(2) / 14.4), CInt(mar(3) / 14.4)))
                 If hasHeader Then

@@ -17,7 +17,9 @@ Namespace TXTextControl
                     If Not colors.Contains(r.Format.Color.ToArgb()) Then colors.Add(r.Format.Color.ToArgb())
                 Next
             Next
-            If fonts.Count = 0 Then fonts.Add(tc.Font.Name)
+            ' The header is written in the control's font, as the page layout draws it.
+            Dim header As HeaderFooter = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header)
+            If (fonts.Count = 0 OrElse header IsNot Nothing) AndAlso Not fonts.Contains(tc.Font.Name) Then fonts.Add(tc.Font.Name)
             Dim sb As New StringBuilder()
             sb.Append("{\rtf1\ansi\ansicpg1252\deff0\uc1").Append(vbCrLf)
             sb.Append("{\fonttbl")
@@ -30,15 +32,14 @@ Namespace TXTextControl
                 sb.Append("\red").Append(col.R).Append("\green").Append(col.G).Append("\blue").Append(col.B).Append(";")
             Next
             sb.Append("}").Append(vbCrLf)
-            Dim size As Size = tc.PageSize, m As PageMargins = tc.PageMargins
+            Dim size As Size = tc.PrintedPageSize, m As PageMargins = tc.PageMargins
             sb.Append("\paperw").Append(Twips(size.Width)).Append("\paperh").Append(Twips(size.Height))
             sb.Append("\margl").Append(Twips(m.Left)).Append("\margr").Append(Twips(m.Right))
             sb.Append("\margt").Append(Twips(m.Top)).Append("\margb").Append(Twips(m.Bottom))
             If tc.Landscape Then sb.Append("\landscape")
             sb.Append(vbCrLf)
-            Dim header As HeaderFooter = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header)
             If header IsNot Nothing Then
-                sb.Append("{\header\pard\plain\f0 ")
+                sb.Append("{\header\pard\plain\f").Append(fonts.IndexOf(tc.Font.Name)).Append("\fs").Append(CInt(tc.Font.SizeInPoints * 2)).Append(" ")
                 Dim parts As String() = header.Content.Split(HeaderFooter.PageNumberMark)
                 For i As Integer = 0 To parts.Length - 1
                     If i > 0 Then sb.Append("{\field{\*\fldinst PAGE}{\fldrslt ").Append(header.FirstPageNumber).Append("}}")
@@ -127,7 +128,7 @@ Namespace TXTextControl
         End Sub
 
         ''' <summary>The RTF picture kind of file bytes, or Nothing when they must be converted.</summary>
-        Private Function BlipKind(ByVal data As Byte()) As String
+        Friend Function BlipKind(ByVal data As Byte()) As String
             If data.Length > 8 AndAlso data(0) = &H89 AndAlso data(1) = &H50 AndAlso data(2) = &H4E AndAlso data(3) = &H47 Then Return "pngblip"
             If data.Length > 2 AndAlso data(0) = &HFF AndAlso data(1) = &HD8 Then Return "jpegblip"
             If data.Length > 44 AndAlso data(0) = 1 AndAlso data(40) = &H20 AndAlso data(41) = &H45 AndAlso data(42) = &H4D AndAlso data(43) = &H46 Then Return "emfblip"
