@@ -32,7 +32,7 @@ Partial Module HistogramLayout
         End If
 
         'Ajust the Bin Width
-        MaxWholeBins = PathLength / P.BinUnitIn
+        MaxWholeBins = PathLength / BinUnitOld
 
         Select Case P.BinUnitType
             Case 0

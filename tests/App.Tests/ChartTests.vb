@@ -136,6 +136,20 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
+    ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
+    ' 7 bins, not 500 hairline bins or a single one.
+    <Fact>
+    Public Sub ZeroBinWidthIsTakenAsOne()
+        Dim histo As HistogramLayout.HistoParmsType
+        For Each unitType As Integer In {0, 1}
+            histo.XMin = 1 : histo.XMax = 8 : histo.BinUnitIn = 0 : histo.BinUnitType = unitType
+            HistogramLayout.ComputeBins(histo)
+            Assert.Equal(7, histo.NumBins)
+            Assert.Equal(1.0, histo.BinWidth)
+        Next
+    End Sub
+
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
     ' whose values are all equal (no spread, so no normal curve).
     <Fact>
