@@ -361,6 +361,23 @@ Public Class ChartTests
         Assert.Equal(5 * hp.BinWidth, area, 6)
     End Sub
 
+    ' A density trace over bars in percent (HistoScale 2) of groups one of which has no points
+    ' lies flat at 0 for that group, not NaN, which stopped the histogram's drawing.
+    <Fact>
+    Public Sub DensityTraceOfAnEmptyGroupIsFlat()
+        Dim data() As Double = {0, 1, 2, 3, 6, 7, 8}, groups() As Integer = {0, 1, 1, 1, 3, 3, 3}
+        Dim hp As HistogramLayout.HistoParmsType
+        hp.N = 6 : hp.NumGroups = 3 : hp.HistoScale = 2 : hp.BinType = 1 : hp.BinCountIn = 7 : hp.XMin = 1 : hp.XMax = 8
+        Dim order() As Integer = Nothing, sortedGroups(6) As Integer
+        SortRoutines.ArgSortDoubles(6, data, order)
+        For k As Integer = 1 To 6 : sortedGroups(k) = groups(order(k)) : Next
+        HistogramLayout.ComputeHistogramBins(hp, data, order, sortedGroups)
+        Dim trace As Charting2.DensityTraceType
+        trace.DensityPercent = 40 : trace.NumDensities = 11 : trace.Wide = hp.BinWidth : trace.XMin = 1 : trace.XMax = 8
+        HistogramLayout.ComputeDensityTrace(hp, data, order, sortedGroups, trace)
+        Assert.All(Enumerable.Range(1, 11), Sub(pt) Assert.Equal(0.0, trace.XY(2, pt).Partner))
+    End Sub
+
     ' The normal curve over cumulative bars keeps the height of the group's normal density in
     ' counts (its peak is MaxNormal, which the Y range allows for), not of the running totals.
     <Fact>
