@@ -274,6 +274,7 @@ Partial Module PlotHelpers
         Dim cols As Integer = Math.Max(sp.Sun.NumXBins, 1), rows As Integer = Math.Max(sp.Sun.NumYBins, 1)
         Dim counts(cols, rows) As Integer
         Dim cellWidth As Double = (sp.Meta.AxisRight - sp.Meta.AxisLeft) / cols, cellHeight As Double = (sp.Meta.AxisBottom - sp.Meta.AxisTop) / rows
+        If cellWidth <= 0 Or cellHeight <= 0 Then Exit Sub
         For k As Integer = 1 To UBound(plot)
             Dim col As Integer = CInt(Math.Floor((AxisTextDrawing.ConvertToScaledValue(plot(k).X, sp.AxisTop.Scale, sp.AxisTop.LogBaseId) * sp.Meta.SlopeX + sp.Meta.InterceptX - sp.Meta.AxisLeft) / cellWidth))
             Dim row As Integer = CInt(Math.Floor((AxisTextDrawing.ConvertToScaledValue(plot(k).Y, sp.AxisLeft.Scale, sp.AxisLeft.LogBaseId) * sp.Meta.SlopeY + sp.Meta.InterceptY - sp.Meta.AxisTop) / cellHeight))

@@ -522,6 +522,21 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A scatter plot given a plot width of 0 (the editor's plot-size box goes down to 0) goes past
+    ' its sunflower step, whose cells then have no width, rather than stopping the drawing.
+    <Fact>
+    Public Sub SunflowersOnAPlotOfNoWidthDoNotStopTheDrawing()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Sun.NumXBins = 2 : sp.Sun.NumYBins = 2 : sp.Meta.AxisRight = sp.Meta.AxisLeft
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 10, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "8" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            Assert.Null(Record.Exception(Sub() PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)))
+        End Using
+    End Sub
+
     ' The heat map's colour steps keep the colour and pattern CreateBrushesAndPens gives each brush
     ' before it resets the brush, as its pens keep theirs.
     <Fact>
