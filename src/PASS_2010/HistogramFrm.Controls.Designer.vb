@@ -3265,6 +3265,8 @@ Partial Class HistogramFrm
         Me.SpinBoxSlot2.Maximum = 90
         Me.SpinBox3Get.Maximum = 1000
         Me.SpinBox23.Maximum = 1000
+        ' The bin count starts at 1, as the border histogram holds its bars: the bins' code divides by it.
+        Me.SpinBox62.Minimum = 1
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "HistogramFrm"
         Me.ResumeLayout(False)

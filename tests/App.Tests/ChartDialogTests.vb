@@ -950,6 +950,23 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: its bin-count box stepped down from 1 keeps one
+    ' bin; a count of 0 left every value outside the bins and stopped bin-edge labels.
+    <Fact>
+    Public Sub HistogramBinCountStaysAtOneOrMore()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 1
+            SetUpHistogramEditor(editor, histogram)
+            editor.SpinBox62.DownButton()
+            Assert.Equal(1, CType(GetHidden(editor, "_histogram"), HistogramLayout.HistogramType).HP.BinCountIn)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the horizontal
     ' and vertical legend label lists: a label's new-column box changes the label selected there,
     ' the one the other label controls edit and show.
