@@ -136,6 +136,20 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
+    ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
+    ' 7 bins, not 500 hairline bins or a single one.
+    <Fact>
+    Public Sub ZeroBinWidthIsTakenAsOne()
+        Dim histo As HistogramLayout.HistoParmsType
+        For Each unitType As Integer In {0, 1}
+            histo.XMin = 1 : histo.XMax = 8 : histo.BinUnitIn = 0 : histo.BinUnitType = unitType
+            HistogramLayout.ComputeBins(histo)
+            Assert.Equal(7, histo.NumBins)
+            Assert.Equal(1.0, histo.BinWidth)
+        Next
+    End Sub
+
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
     ' whose values are all equal (no spread, so no normal curve).
     <Fact>
@@ -388,6 +402,23 @@ Public Class ChartTests
         Assert.Equal(5 * hp.BinWidth, area, 6)
     End Sub
 
+    ' A density trace over bars in percent (HistoScale 2) of groups one of which has no points
+    ' lies flat at 0 for that group, not NaN, which stopped the histogram's drawing.
+    <Fact>
+    Public Sub DensityTraceOfAnEmptyGroupIsFlat()
+        Dim data() As Double = {0, 1, 2, 3, 6, 7, 8}, groups() As Integer = {0, 1, 1, 1, 3, 3, 3}
+        Dim hp As HistogramLayout.HistoParmsType
+        hp.N = 6 : hp.NumGroups = 3 : hp.HistoScale = 2 : hp.BinType = 1 : hp.BinCountIn = 7 : hp.XMin = 1 : hp.XMax = 8
+        Dim order() As Integer = Nothing, sortedGroups(6) As Integer
+        SortRoutines.ArgSortDoubles(6, data, order)
+        For k As Integer = 1 To 6 : sortedGroups(k) = groups(order(k)) : Next
+        HistogramLayout.ComputeHistogramBins(hp, data, order, sortedGroups)
+        Dim trace As Charting2.DensityTraceType
+        trace.DensityPercent = 40 : trace.NumDensities = 11 : trace.Wide = hp.BinWidth : trace.XMin = 1 : trace.XMax = 8
+        HistogramLayout.ComputeDensityTrace(hp, data, order, sortedGroups, trace)
+        Assert.All(Enumerable.Range(1, 11), Sub(pt) Assert.Equal(0.0, trace.XY(2, pt).Partner))
+    End Sub
+
     ' The normal curve over cumulative bars keeps the height of the group's normal density in
     ' counts (its peak is MaxNormal, which the Y range allows for), not of the running totals.
     <Fact>
@@ -529,6 +560,21 @@ Public Class ChartTests
             g.Clear(Color.White)
             PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 35).ToArgb)
+        End Using
+    End Sub
+
+    ' A scatter plot given a plot width of 0 (the editor's plot-size box goes down to 0) goes past
+    ' its sunflower step, whose cells then have no width, rather than stopping the drawing.
+    <Fact>
+    Public Sub SunflowersOnAPlotOfNoWidthDoNotStopTheDrawing()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Sun.NumXBins = 2 : sp.Sun.NumYBins = 2 : sp.Meta.AxisRight = sp.Meta.AxisLeft
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 10, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "8" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            Assert.Null(Record.Exception(Sub() PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)))
         End Using
     End Sub
 
