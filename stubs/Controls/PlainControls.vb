@@ -245,8 +245,9 @@ Namespace Controls
 
         ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
         ' at Enter or when the form validates its active control, so a number typed before clicking another box was lost).
+        ' An untouched box keeps its value, as there: one the code set finer than the box shows stays as set.
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-            ValidateEditText()
+            If _typed Then ValidateEditText()
             MyBase.OnLeave(e)
         End Sub
 
