@@ -1,8 +1,8 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
 ' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
-' quotes is read without them; a file whose names line has no tabs is split at blanks, and a field in
-' quotes may hold blanks). The first line holds the variable names; each further line is one record.
+' quotes is read without them and may hold tabs; a file whose names line has no tabs is split at blanks,
+' and a field in quotes may hold blanks). The first line holds the variable names; each further line is one record.
 ' Other file kinds are refused.
 Imports System.IO
 Imports System.Text
@@ -195,9 +195,9 @@ Public Module StatTransfer
         If env.Kind = DelimitedTextFile Then
             If env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab)
             If env.Tabbed Then
-                For Each part As String In line.Split(ControlChars.Tab)
-                    If part.Length > 1 AndAlso part.StartsWith("""") AndAlso part.EndsWith("""") Then part = part.Substring(1, part.Length - 2).Replace("""""", """")
-                    fields.Add(part)
+                ' A field in quotes may hold tabs; a doubled quote inside stands for one.
+                For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, "(?<=^|\t)(?:""((?:[^""]|"""")*)""(?=\t|$)|[^\t]*)")
+                    fields.Add(If(match.Groups(1).Success, match.Groups(1).Value.Replace("""""", """"), match.Value))
                 Next
             Else
                 ' A field in quotes may hold blanks; a doubled quote inside stands for one.
@@ -244,8 +244,8 @@ Public Module StatTransfer
     Private Sub WriteFields(ByVal env As Environment, ByVal fields As IList(Of String))
         Dim parts As New List(Of String)
         ' A text line of one field has no tab and is read back split at blanks, so a blank or a quote in it is quoted;
-        ' in a line of tabs, a quote is.
-        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {""""c}))
+        ' in a line of tabs, a tab or a quote is.
+        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {ControlChars.Tab, """"c}))
         For Each value As String In fields
             value = If(value, "")
             If value.IndexOfAny(quotedChars) >= 0 Then
