@@ -188,7 +188,7 @@ Partial Module HistogramLayout
                 End If
             Next pt
             If trace.Wide <> -1 Then
-                If trace.DSum > 0 AndAlso count > 0 Then
+                If trace.DSum > 0 Then
                     ' This makes the area under the curve equal count × Wide × the scale factor
                     ' of the bars it stands over (row 0 when they are pooled), matching the scale
                     ' of the bars. After scaling, DSum holds the plain sum of the scaled heights.

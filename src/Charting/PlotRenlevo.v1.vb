@@ -295,6 +295,8 @@ Partial Module HistogramLayout
                 Case 0
                     h.ScaleFactor(GroupID) = 1
             End Select
+            ' A group with no points in the bins keeps the factor 1, as its bars stay untouched.
+            If h.TotalCount(GroupID) = 0 Then h.ScaleFactor(GroupID) = 1
             If (h.StdDevs(GroupID) > 0) Then
                 ' 0.39894227636383106 is 1/sqrt(2*pi); this is the peak height of a normal curve
                 ' in count units. With total 100, width 2 and std dev 4 it is about 19.9.
