@@ -785,9 +785,9 @@ Partial Friend Module ChartRenderer
                 FHtDelta = BinLen / TTk1
 
 
-                ' Both edges are moved down by half the frame line width.
+                ' Bar bases are inset by half the frame line width, as in the vertical case.
                 Edge1 = CInt(BorderHist.TopEdge + BorderHist.HistoFrame.Group(0).Style.Width / 2)
-                Edge2 = CInt(BorderHist.BottomEdge + BorderHist.HistoFrame.Group(0).Style.Width / 2)
+                Edge2 = CInt(BorderHist.BottomEdge - BorderHist.HistoFrame.Group(0).Style.Width / 2)
 
                 GroupCnt = 1
                 If BorderHist.NumGroupsActive = 0 Then GroupCnt = 0
@@ -1083,8 +1083,8 @@ Partial Friend Module ChartRenderer
 
                             Fbox = CInt(BorderHist.HistoFrame.Group(0).Style.Width / 2)
 
-                            ' FramePos is the bars' base: TopEdge when Faces equals Position,
-                            ' otherwise BottomEdge shifted by Fbox, like Edge2.
+                            ' FramePos is the strip's edge at the bars' base: TopEdge when Faces
+                            ' equals Position, otherwise BottomEdge.
                             Select Case BorderHist.Position
 
                                 Case 0
@@ -1093,7 +1093,7 @@ Partial Friend Module ChartRenderer
                                         Case 0
                                             FramePos = BorderHist.TopEdge
                                         Case 1
-                                            FramePos = BorderHist.BottomEdge + Fbox
+                                            FramePos = BorderHist.BottomEdge
 
                                     End Select
 
@@ -1101,7 +1101,7 @@ Partial Friend Module ChartRenderer
                                     Select Case BorderHist.Faces
 
                                         Case 0
-                                            FramePos = BorderHist.BottomEdge + Fbox
+                                            FramePos = BorderHist.BottomEdge
 
                                         Case 1
                                             FramePos = BorderHist.TopEdge

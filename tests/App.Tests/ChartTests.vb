@@ -542,6 +542,29 @@ Public Class ChartTests
         Assert.Equal(6, brushes(2).Pattern)
     End Sub
 
+    ' A horizontal border histogram whose bars rise from the band's bottom edge (below the plot,
+    ' Faces 0) keeps them inside its band, half the bar frame's width from that edge, as the
+    ' vertical one does, and draws its base-only frame on that edge.
+    <Fact>
+    Public Sub HorizontalBorderHistogramBarsStandInTheirBand()
+        Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitHistogramDefaults(1, h)
+        h.Position = 1 : h.Faces = 0 : h.N = 5 : h.HistoType = 2 : h.NumBars = "5" : h.XMin = 0 : h.XMax = 10
+        h.LeftOrTop = 20 : h.Width = 40 : h.Bound1 = 20 : h.Bound2 = 120
+        h.ShowPlotFill = 0 : h.ShowHistoFrame = 0 : h.ShowFrameBaseOnly = 1 : h.HistoFrame.Group(0).Style.Width = 8
+        h.HistoFill.BrushType = PassFillStyleConstants.pSolid : h.HistoFill.SolidColor = Color.Blue : h.HistoFillTransparency = 0 : h.FillColorSource = 0
+        h.PlotFrame.Group(0).Fill.BrushType = PassFillStyleConstants.pSolid : h.PlotFrame.Group(0).Fill.SolidColor = Color.Red
+        ReDim symbols.Group(1)
+        Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawHistogram(h, meta, {0, 5, 5, 5, 5, 5}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(70, 55).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(70, 57).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(70, 60).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(70, 64).ToArgb)
+        End Using
+    End Sub
+
     ' A border box plot marks a mild outlier (135: beyond the whisker, inside the outer fence) also
     ' when a severe one (300) lies beyond it, and the pooled box (group type 1) marks its outliers too.
     <Fact>
