@@ -1632,7 +1632,7 @@ Partial Friend Module ChartRenderer
 
                             Case 1
 
-                                LineTemp = AppHelpers.DeepClone(BorderBox.BoxFrame)
+                                LineTemp = AppHelpers.DeepClone(BorderBox.Median)
                                 LineTemp.Group(0).Fill = AppHelpers.DeepClone(Symbols.Group(Grp).Fill)
 
                                 PlotHelpers2.DrawLineSegment(3, Left1, PosQ50, Right1, PosQ50, LineTemp, MedianSymbols, g)
@@ -1911,7 +1911,7 @@ Partial Friend Module ChartRenderer
 
                             Case 1
 
-                                LineTemp = AppHelpers.DeepClone(BorderBox.BoxFrame)
+                                LineTemp = AppHelpers.DeepClone(BorderBox.Median)
                                 LineTemp.Group(0).Fill = AppHelpers.DeepClone(Symbols.Group(Grp).Fill)
 
                                 PlotHelpers2.DrawLineSegment(3, PosQ50, Left1, PosQ50, Right1, LineTemp, MedianSymbols, g)

@@ -565,6 +565,31 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border box plot's median drawn in its group's colour keeps its own line format (here 6
+    ' pixels wide), as the fence and box frame do in theirs, in both orientations.
+    <Fact>
+    Public Sub BoxPlotMedianInGroupColourKeepsItsOwnLine()
+        For Each vertHort As Integer In {0, 1}
+            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+            box.N = 20 : box.NumGroups = 1 : box.XMin = 0 : box.XMax = 100 : box.BoxLeftOrTop = 20 : box.Bound1 = 20 : box.Bound2 = 120
+            box.ShowBoxFill = 0 : box.ShowBoxFrame = 0 : box.ShowFence = 0 : box.ShowPlotFill = 0 : box.ShowPlotFrame = 0
+            box.Median.Group(0).Style.Width = 6 : box.MedianColorSource = 1
+            ReDim symbols.Group(1)
+            symbols.Group(1).Fill.BrushType = PassFillStyleConstants.pSolid : symbols.Group(1).Fill.SolidColor = Color.Red
+            Dim values(20) As Double, order(20) As Integer, groups(20) As Integer
+            For k As Integer = 1 To 20
+                values(k) = 40 + k : order(k) = k : groups(k) = 1
+            Next
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawBoxPlot(box, meta, values, order, groups, symbols, g)
+                ' The median (50.5) lies across pixel 70; 3 pixels off it is still the line.
+                Assert.NotEqual(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(29, 67), bmp.GetPixel(67, 29)).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A border box plot marks a mild outlier (135: beyond the whisker, inside the outer fence) also
     ' when a severe one (300) lies beyond it, and the pooled box (group type 1) marks its outliers too.
     <Fact>
