@@ -51,6 +51,40 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The picture window's Save, with the PNG type chosen, writes the slot's picture as a PNG file of its size.
+    <Fact>
+    Public Sub PictureWindowSavesItsPictureAsPng()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = folder
+        AppGlobals.LastDirectory = folder
+        AppGlobals.DefaultTwo = 1
+        Using picture As New PASS_2010.BigPicFrm, namer As New Timer With {.Interval = 200}
+            Using bmp As New Bitmap(40, 30)
+                bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
+                picture.PictureBox1.BackgroundImage = New Bitmap(bmp)
+            End Using
+            picture.PictureBox1.Tag = 7
+            picture.Show()
+            AddHandler namer.Tick, Sub()
+                                       For Each dialog In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal).ToList()
+                                           namer.Stop()
+                                           dialog.ActiveControl.Text = "chart"
+                                           CType(dialog.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            namer.Start()
+            Try
+                picture.SaveButton.PerformClick()
+            Finally
+                AppGlobals.InputPath = savedInput
+            End Try
+            Using saved As Image = Image.FromFile(Path.Combine(folder, "chart.png"))
+                Assert.Equal(Imaging.ImageFormat.Png, saved.RawFormat)
+                Assert.Equal(New Size(40, 30), saved.Size)
+            End Using
+        End Using
+    End Sub
+
     ' The output window's zoom slider spans the zoom's range: 400%, the largest zoom, puts it at
     ' its right end.
     <Fact>
