@@ -56,19 +56,20 @@ Namespace Charting
                             Case 0
                                 labelText = CType(AppHelpers.DeepClone(hist.Legend.TLab(0).TxT), TextLineStructure)
                                 ' TLabColorSource 0 keeps the shared text colour. A value of 1
-                                ' takes the colour from the overlay's group 1 or from the symbol.
+                                ' takes the colour from the overlay's line or from the symbol.
                                 Select Case hist.Legend.TLabColorSource
                                     Case 0
                                         labelText.Color = hist.Legend.TLab(0).TxT.Color
 
                                     Case 1
-                                        ' FillType 0 uses group 1's own fill, 1 uses the Group(0)
-                                        ' fill and 2 uses group 1's symbol fill. Transparency
-                                        ' follows the same source as the colour.
-                                        Select Case lineFill.Line.Group(1).FillType
+                                        ' The overlay's line holds only Group(0), the group its
+                                        ' sample is drawn with. FillType 0 and 1 use its fill and 2
+                                        ' uses group 1's symbol fill. Transparency follows the
+                                        ' same source as the colour.
+                                        Select Case lineFill.Line.Group(0).FillType
                                             Case 0
-                                                labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(1).Fill)
-                                                labelText.Transparency = lineFill.Line.Group(1).Transparency
+                                                labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)
+                                                labelText.Transparency = lineFill.Line.Group(0).Transparency
 
                                             Case 1
                                                 labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)

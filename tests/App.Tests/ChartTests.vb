@@ -162,6 +162,20 @@ Public Class ChartTests
         Assert.Equal(100.0, histo.Bins(2, 3).Count)
     End Sub
 
+    ' A histogram legend entry whose text takes its line's colour (TLabColorSource 1) reads the
+    ' overlay's line, which holds group 0 only, and the legend is laid out.
+    <Fact>
+    Public Sub HistogramLegendTextTakesItsLinesColour()
+        Dim histogram As HistogramLayout.HistogramType
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLabColorSource = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegend(1, 0, histogram, g)
+        End Using
+        Assert.Equal(1, histogram.Legend.NumEntries)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
