@@ -84,10 +84,9 @@ Partial Module HistogramLayout
             .PD.ShowBackgroundFrame = 0
             .PD.ShowInteriorFill = 1
 
-            ' With NumSyms = 1, the loop below fills Group(0) and Group(1), so only Case 0 and
-            ' Case 1 run. The other cases are reached only when NumSyms is raised, and Group and
+            ' One symbol group for each of the up to 100 groups, as the scatter plot holds; Group and
             ' Value grow with it because NumGroups copies NumSyms.
-            .NumSyms = 1
+            .NumSyms = 100
 
             .Symbols.NumGroups = .NumSyms
             .Symbols.NumRefs = 0

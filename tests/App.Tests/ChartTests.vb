@@ -167,6 +167,7 @@ Public Class ChartTests
     <Fact>
     Public Sub HistogramLegendTextTakesItsLinesColour()
         Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
         HistogramLayout.ApplyHistogramDefaults(0, histogram)
         histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLabColorSource = 1
         Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
@@ -312,6 +313,27 @@ Public Class ChartTests
             g.Clear(Color.White)
             HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 85).ToArgb)
+        End Using
+    End Sub
+
+    ' A histogram of three groups (the editor's example group count) drawn in overlay with the
+    ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
+    <Fact>
+    Public Sub HistogramOfThreeGroupsFillsEachGroupsBars()
+        Dim histogram As HistogramLayout.HistogramType, meta As Charting2.MetaType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Symbols.Group(3).Fill.BrushType = 1 : histogram.Symbols.Group(3).Fill.SolidColor = Color.Blue
+        Dim histo As HistogramLayout.HistoParmsType = histogram.HP
+        histo.N = 3 : histo.NumGroups = 3 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 5
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.FillColorSource = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 5, 9}, {0, 1, 2, 3}, {0, 1, 2, 3})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 2
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, histogram.Symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(100, 100).ToArgb)
         End Using
     End Sub
 
