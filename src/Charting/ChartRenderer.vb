@@ -1274,12 +1274,12 @@ Partial Friend Module ChartRenderer
                                     DotFill = AppHelpers.DeepClone(Symbols.Group(GroupId(IDX)).Fill)
                                 End If
 
-                            ' GroupId is in sorted order, so GroupId(1) is the group of the
-                            ' smallest value, and every dot takes that group's fill.
+                            ' Pooled data: every dot takes group 1's fill, as pooled border
+                            ' histograms take group 1's colours.
                             Case 1
                                 If BorderDot.DotColorSource = 1 Then
                                     'Color all dots by the first group
-                                    DotFill = AppHelpers.DeepClone(Symbols.Group(GroupId(1)).Fill)
+                                    DotFill = AppHelpers.DeepClone(Symbols.Group(1).Fill)
                                 End If
 
                         End Select
@@ -1386,7 +1386,7 @@ Partial Friend Module ChartRenderer
                             Case 1
 
                                 If BorderDot.DotColorSource = 1 Then
-                                    DotFill = AppHelpers.DeepClone(Symbols.Group(GroupId(1)).Fill)
+                                    DotFill = AppHelpers.DeepClone(Symbols.Group(1).Fill)
                                 End If
 
                         End Select

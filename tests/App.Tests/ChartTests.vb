@@ -614,6 +614,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border dot plot of pooled data (GroupType 1) coloured by group draws every dot in the first
+    ' group's fill, whichever group holds the smallest value.
+    <Fact>
+    Public Sub PooledDotPlotTakesTheFirstGroupsFill()
+        Dim dots As Charting2.BorderDotPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitDotPlotDefaults(0, dots)
+        dots.N = 2 : dots.XMin = 0 : dots.XMax = 10 : dots.Bound1 = 10 : dots.Bound2 = 110 : dots.LeftOrTop = 10
+        dots.DotStyle = 1 : dots.DotSize = 6 : dots.GroupType = 1 : dots.ShowFill = 0 : dots.ShowFrame = 0
+        ReDim symbols.Group(3)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(3).Fill.BrushType = 1 : symbols.Group(3).Fill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(40, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawDotPlot(dots, meta, {0, 2, 8}, {0, 1, 2}, {0, 3, 1}, symbols, g)
+            Dim colours = Enumerable.Range(0, 40).SelectMany(Function(x) Enumerable.Range(0, 120).Select(Function(y) bmp.GetPixel(x, y).ToArgb)).ToList()
+            Assert.Contains(Color.Red.ToArgb, colours)
+            Assert.DoesNotContain(Color.Blue.ToArgb, colours)
+        End Using
+    End Sub
+
     ' The heat map's colour steps keep the colour and pattern CreateBrushesAndPens gives each brush
     ' before it resets the brush, as its pens keep theirs.
     <Fact>
