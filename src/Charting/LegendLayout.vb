@@ -134,8 +134,10 @@ Namespace Charting
 
             ' EntryId restarts at 0, so the n-th shown entry gets id n in every pass. Entry(n),
             ' written in passes 1 and 2, is what pass 3 reads back. The set of shown entries must
-            ' therefore stay the same between passes.
+            ' therefore stay the same between passes. Entry is created here when it is Nothing,
+            ' whichever kind of entry comes first.
             plot.Legend.EntryId = 0
+            If IsNothing(plot.Legend.Entry) Then ReDim plot.Legend.Entry(0)
             For i As Integer = 0 To 3
                 ' Codes outside 0 to 3 skip that slot. A repeated code lays out that category
                 ' twice.
@@ -1143,8 +1145,8 @@ Namespace Charting
 
                     End Select
 
-                    ' This is the only place Entry is created when it is Nothing. Its single slot
-                    ' 0 then grows through the check below.
+                    ' Entry is created when it is Nothing. Its single slot 0 then grows through the
+                    ' check below.
                     If IsNothing(legend.Entry) Then ReDim legend.Entry(0)
                     lastEntry = legend.Entry.Count - 1
                     If lastEntry < legend.EntryId Then

@@ -177,6 +177,20 @@ Public Class ChartTests
         Assert.Equal(1, histogram.Legend.NumEntries)
     End Sub
 
+    ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
+    ' list) lays out the regression line's label and the group's.
+    <Fact>
+    Public Sub LegendWithFitLinesFirstLaysOutItsEntries()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.RegLine.Active = 1 : sp.Legend.TLab(1).Show = 1 : sp.Legend.EntryOrder = {1, 0, 2, 3}
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, sp.Legend, g)
+            LegendLayout.DrawEntries(1, sp, g)
+        End Using
+        Assert.Equal(2, sp.Legend.NumEntries)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
