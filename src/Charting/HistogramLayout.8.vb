@@ -158,6 +158,8 @@ Partial Module HistogramLayout
         Dim i As Integer
 
         H.Legend.EntryId = 0
+        ' Entry is created when it is Nothing, whichever kind of entry comes first.
+        If IsNothing(H.Legend.Entry) Then ReDim H.Legend.Entry(0)
         i = 0
         ' EntryOrder needs at least six slots. Values 0 to 4 draw fixed entries, 5 draws line
         ' entries, and any other value draws nothing.

@@ -191,6 +191,22 @@ Public Class ChartTests
         Assert.Equal(2, sp.Legend.NumEntries)
     End Sub
 
+    ' A histogram legend whose first entry is a line's label (the overlays' labels are off by
+    ' default) lays it out.
+    <Fact>
+    Public Sub HistogramLegendWithOnlyALineLabelLaysItOut()
+        Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Line(1).Active = 1 : histogram.Line(1).X1 = "1" : histogram.Line(1).X2 = "5" : histogram.Line(1).Y1 = "1" : histogram.Line(1).Y2 = "5"
+        histogram.Legend.VLab(1).Show = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegendEntries(1, histogram, g)
+        End Using
+        Assert.Equal(1, histogram.Legend.NumEntries)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
