@@ -162,6 +162,51 @@ Public Class ChartTests
         Assert.Equal(100.0, histo.Bins(2, 3).Count)
     End Sub
 
+    ' A histogram legend entry whose text takes its line's colour (TLabColorSource 1) reads the
+    ' overlay's line, which holds group 0 only, and the legend is laid out.
+    <Fact>
+    Public Sub HistogramLegendTextTakesItsLinesColour()
+        Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLabColorSource = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegend(1, 0, histogram, g)
+        End Using
+        Assert.Equal(1, histogram.Legend.NumEntries)
+    End Sub
+
+    ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
+    ' list) lays out the regression line's label and the group's.
+    <Fact>
+    Public Sub LegendWithFitLinesFirstLaysOutItsEntries()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.RegLine.Active = 1 : sp.Legend.TLab(1).Show = 1 : sp.Legend.EntryOrder = {1, 0, 2, 3}
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, sp.Legend, g)
+            LegendLayout.DrawEntries(1, sp, g)
+        End Using
+        Assert.Equal(2, sp.Legend.NumEntries)
+    End Sub
+
+    ' A histogram legend whose first entry is a line's label (the overlays' labels are off by
+    ' default) lays it out.
+    <Fact>
+    Public Sub HistogramLegendWithOnlyALineLabelLaysItOut()
+        Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Line(1).Active = 1 : histogram.Line(1).X1 = "1" : histogram.Line(1).X2 = "5" : histogram.Line(1).Y1 = "1" : histogram.Line(1).Y2 = "5"
+        histogram.Legend.VLab(1).Show = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegendEntries(1, histogram, g)
+        End Using
+        Assert.Equal(1, histogram.Legend.NumEntries)
+    End Sub
+
     ' A legend left to fit its columns (NumColumns 0) stacks its entries in a column.
     <Fact>
     Public Sub LegendLeftToFitItsColumnsStacksItsEntries()
@@ -298,6 +343,27 @@ Public Class ChartTests
             g.Clear(Color.White)
             HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 85).ToArgb)
+        End Using
+    End Sub
+
+    ' A histogram of three groups (the editor's example group count) drawn in overlay with the
+    ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
+    <Fact>
+    Public Sub HistogramOfThreeGroupsFillsEachGroupsBars()
+        Dim histogram As HistogramLayout.HistogramType, meta As Charting2.MetaType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.Symbols.Group(3).Fill.BrushType = 1 : histogram.Symbols.Group(3).Fill.SolidColor = Color.Blue
+        Dim histo As HistogramLayout.HistoParmsType = histogram.HP
+        histo.N = 3 : histo.NumGroups = 3 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 5
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.FillColorSource = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 5, 9}, {0, 1, 2, 3}, {0, 1, 2, 3})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 2
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, histogram.Symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(100, 100).ToArgb)
         End Using
     End Sub
 
@@ -575,6 +641,26 @@ Public Class ChartTests
         points(1).X = "2" : points(1).Y = "8" : points(1).Group = 1
         Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
             Assert.Null(Record.Exception(Sub() PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)))
+        End Using
+    End Sub
+
+    ' A border dot plot of pooled data (GroupType 1) coloured by group draws every dot in the first
+    ' group's fill, whichever group holds the smallest value.
+    <Fact>
+    Public Sub PooledDotPlotTakesTheFirstGroupsFill()
+        Dim dots As Charting2.BorderDotPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitDotPlotDefaults(0, dots)
+        dots.N = 2 : dots.XMin = 0 : dots.XMax = 10 : dots.Bound1 = 10 : dots.Bound2 = 110 : dots.LeftOrTop = 10
+        dots.DotStyle = 1 : dots.DotSize = 6 : dots.GroupType = 1 : dots.ShowFill = 0 : dots.ShowFrame = 0
+        ReDim symbols.Group(3)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(3).Fill.BrushType = 1 : symbols.Group(3).Fill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(40, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawDotPlot(dots, meta, {0, 2, 8}, {0, 1, 2}, {0, 3, 1}, symbols, g)
+            Dim colours = Enumerable.Range(0, 40).SelectMany(Function(x) Enumerable.Range(0, 120).Select(Function(y) bmp.GetPixel(x, y).ToArgb)).ToList()
+            Assert.Contains(Color.Red.ToArgb, colours)
+            Assert.DoesNotContain(Color.Blue.ToArgb, colours)
         End Using
     End Sub
 
