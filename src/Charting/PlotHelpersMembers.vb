@@ -170,14 +170,9 @@ Partial Module PlotHelpers
                     DrawConfidenceBands(0, group, stats, gr, sp)
                 Case TotalFunctions.Class_Individual
                     DrawConfidenceBands(1, group, stats, gr, sp)
-                Case TotalFunctions.Mean_Line_Vertical
-                    sp.MeanLineVert.Line.Grp = group
-                    Dim px As Integer = CInt(stats.SumX / stats.Count * sp.Meta.SlopeX + sp.Meta.InterceptX)
-                    PlotHelpers2.DrawLineSegment(2, px, sp.Meta.AxisTop, px, sp.Meta.AxisBottom, sp.MeanLineVert.Line, sp.Symbols, gr)
-                Case TotalFunctions.Mean_Line_Horiz
-                    sp.MeanLineHort.Line.Grp = group
-                    Dim py As Integer = CInt(stats.SumY / stats.Count * sp.Meta.SlopeY + sp.Meta.InterceptY)
-                    PlotHelpers2.DrawLineSegment(2, sp.Meta.AxisLeft, py, sp.Meta.AxisRight, py, sp.MeanLineHort.Line, sp.Symbols, gr)
+                Case TotalFunctions.Mean_Line_Vertical, TotalFunctions.Mean_Line_Horiz
+                    stats.Major = stats.SumX : stats.Minor = stats.SumY : stats.OnOff = stats.Count
+                    If stepCode = TotalFunctions.Mean_Line_Vertical Then DrawGridLine(1, group, stats, sp.MeanLineVert, sp.Meta, sp.AxisLeft, sp.Symbols, gr) Else DrawGridLine(0, group, stats, sp.MeanLineHort, sp.Meta, sp.AxisTop, sp.Symbols, gr)
                 Case TotalFunctions.Polygon
                     PlotMath.ComputeRegressionCurve(n, sp.Poly, sp.AxisTop.Ref.Minimum, sp.AxisTop.Ref.Maximum, xs, ys, xOut, yOut, errorCode)
                     If errorCode = 0 Then DrawDataLine(CInt(sp.Poly.NumCalcs), xOut, yOut, sp.Poly.Line, group, sp, gr)

@@ -612,6 +612,27 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A group's mean lines run across the axes and reach past them by the line's start and end
+    ' extensions (LineAddEnds, which the mean lines' line-format dialog shows), as reference lines do.
+    <Fact>
+    Public Sub MeanLinesReachPastTheAxesByTheirExtensions()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
+        sp.MeanLineVert.LineAddEnds.AddToEnd = 8 : sp.MeanLineHort.LineAddEnds.AddToStart = 8
+        Dim points(2) As Charting2.PlotArrayType
+        points(1).X = "4" : points(1).Y = "4" : points(1).Group = 1
+        points(2).X = "6" : points(2).Y = "6" : points(2).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Horiz, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(5, 60).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
+        End Using
+    End Sub
+
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
     ' has no points still draws the flower of the cell that holds the others.
     <Fact>
