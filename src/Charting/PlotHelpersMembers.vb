@@ -164,7 +164,7 @@ Partial Module PlotHelpers
                     sp.ResidLine.Line.Grp = group
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX)
-                        PlotHelpers2.DrawLineSegment(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt((stats.Intercept + stats.Slope * xs(k)) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.Symbols, gr)
+                        PlotHelpers2.DrawLineWithEnds(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt((stats.Intercept + stats.Slope * xs(k)) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.ResidLine.LineAddEnds, sp.Symbols, gr)
                     Next
                 Case TotalFunctions.Class_Mean
                     DrawConfidenceBands(0, group, stats, gr, sp)
@@ -234,12 +234,13 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A line from a point to an axis edge, in the line format of group, when the line is active.
+    ''' A line from a point to an axis edge, in the line format of group and stretched by its extensions
+    ''' (DrawLineWithEnds), when the line is active.
     ''' </summary>
     Private Sub DrawDropLine(ByVal line As ChartStructures.LineType, ByVal group As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
         If line.Active = 0 Then Exit Sub
         line.Line.Grp = group
-        PlotHelpers2.DrawLineSegment(2, x1, y1, x2, y2, line.Line, sp.Symbols, gr)
+        PlotHelpers2.DrawLineWithEnds(2, x1, y1, x2, y2, line.Line, line.LineAddEnds, sp.Symbols, gr)
     End Sub
 
     ''' <summary>

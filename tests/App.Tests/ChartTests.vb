@@ -633,6 +633,29 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Drop lines to the axes and residual lines are stretched by their line's start and end
+    ' extensions (LineAddEnds, shown in their line-format dialog): below the bottom axis, above
+    ' the point.
+    <Fact>
+    Public Sub DropAndResidualLinesReachByTheirExtensions()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.DataLineBottom.Active = 1 : sp.DataLineBottom.LineAddEnds.AddToStart = 8
+        sp.ResidLine.LineAddEnds.AddToEnd = 6
+        Dim points(3) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "2" : points(1).Group = 1
+        points(2).X = "5" : points(2).Y = "8" : points(2).Group = 1
+        points(3).X = "8" : points(3).Y = "2" : points(3).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 26).ToArgb)
+        End Using
+    End Sub
+
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
     ' has no points still draws the flower of the cell that holds the others.
     <Fact>
