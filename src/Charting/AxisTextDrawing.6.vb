@@ -249,10 +249,11 @@ Partial Module AxisTextDrawing
                         yEnd = yEnd - meta.ExtendYBottom - lineEnds(index).AddToEnd  'correct for rounding = extend lines
                         xPos = CInt(ConvertToScaledValue(lines(index).Value, horzAxis.Scale, horzAxis.LogBaseId) * meta.SlopeX + meta.InterceptX)
 
-                        ' The checks apply to the extended ends. A line whose ends or position
+                        ' The checks apply to the extended ends, within the axis lines' box (the
+                        ' data box widened by meta's extensions). A line whose ends or position
                         ' fail IsWithinBounds is skipped entirely, not clipped.
-                        If IsWithinBounds(yStart, meta.AxisBottom, meta.AxisTop) Then 'within vertical axis
-                            If IsWithinBounds(yEnd, meta.AxisBottom, meta.AxisTop) Then 'within vertical axis
+                        If IsWithinBounds(yStart, meta.AxisLineBottom, meta.AxisLineTop) Then 'within vertical axis
+                            If IsWithinBounds(yEnd, meta.AxisLineBottom, meta.AxisLineTop) Then 'within vertical axis
                                 If IsWithinBounds(xPos, meta.AxisLeft, meta.AxisRight) Then 'within horizontal axis
                                     PlotHelpers2.DrawLineSegment(3, xPos, yStart, xPos, yEnd, lines(index).Line, symbols, gr)
                                 End If
@@ -271,8 +272,8 @@ Partial Module AxisTextDrawing
                         xEnd = xEnd + meta.ExtendXRight + lineEnds(index).AddToEnd  'correct for rounding = extend lines
 
                         If IsWithinBounds(yPos, meta.AxisBottom, meta.AxisTop) Then 'within vertical axis
-                            If IsWithinBounds(xStart, meta.AxisLeft, meta.AxisRight) Then 'within horizontal axis
-                                If IsWithinBounds(xEnd, meta.AxisLeft, meta.AxisRight) Then 'within horizontal axis
+                            If IsWithinBounds(xStart, meta.AxisLineLeft, meta.AxisLineRight) Then 'within horizontal axis
+                                If IsWithinBounds(xEnd, meta.AxisLineLeft, meta.AxisLineRight) Then 'within horizontal axis
                                     PlotHelpers2.DrawLineSegment(5, xStart, yPos, xEnd, yPos, lines(index).Line, symbols, gr)
                                 End If
                             End If

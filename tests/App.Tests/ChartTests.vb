@@ -247,11 +247,13 @@ Public Class ChartTests
         Assert.Equal(Color.Blue.ToArgb, line.Fill.SolidColor.ToArgb)
     End Sub
 
-    ' A reference line on a log axis is drawn at its value's logarithm, across the whole box.
+    ' A reference line on a log axis is drawn at its value's logarithm, across the whole box, and
+    ' across the axes' extensions (the extension dialog's gaps between the data and the axis lines).
     <Fact>
     Public Sub ReferenceLinesOnALogAxisSpanTheBox()
         Dim meta As Charting2.MetaType, axis As Charting2.AxisParmsType, symbols As Charting2.SymbolGroupsStructure
         meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.AxisLineLeft = 5 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110 : meta.ExtendXLeft = 5
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 10, 110, meta.InterceptX, meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 110, 10, meta.InterceptY, meta.SlopeY)
         axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 2
@@ -263,6 +265,7 @@ Public Class ChartTests
             g.Clear(Color.White)
             AxisTextDrawing.DrawExtraLines(5, meta, 1, lines, ends, axis, axis, symbols, g)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(7, 60).ToArgb)
         End Using
     End Sub
 
