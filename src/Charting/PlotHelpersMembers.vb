@@ -74,12 +74,12 @@ Partial Module PlotHelpers
             Case AxisTextDrawing.FT.Axis_Grid_Lines, AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines
                 If axis.GridMajor.Active <> 0 Then
                     For k As Integer = 1 To axis.Ref.MajorCount
-                        DrawGridLine(axis, axis.GridMajor.Line, axis.Ref.RefValue(k), horizontal, symbols, meta, gr)
+                        DrawGridLine(axis, axis.GridMajor, axis.Ref.RefValue(k), horizontal, symbols, meta, gr)
                     Next
                 End If
                 If axis.GridMinor.Active <> 0 Then
                     For k As Integer = 1 To axis.Ref.NumMinorValues
-                        DrawGridLine(axis, axis.GridMinor.Line, axis.Ref.MinorValue(k), horizontal, symbols, meta, gr)
+                        DrawGridLine(axis, axis.GridMinor, axis.Ref.MinorValue(k), horizontal, symbols, meta, gr)
                     Next
                 End If
         End Select
@@ -108,15 +108,16 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A grid line at value across the data box, perpendicular to the axis.
+    ''' A grid line at value across the data box, perpendicular to the axis, stretched by the grid's
+    ''' extensions (DrawLineWithEnds).
     ''' </summary>
-    Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal lines As ChartStructures.LineGroupsStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
+    Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal grid As ChartStructures.GridParmsType, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
         Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
         If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
         If horizontal Then
-            PlotHelpers2.DrawLineSegment(2, along, meta.AxisTop, along, meta.AxisBottom, lines, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, along, meta.AxisTop, along, meta.AxisBottom, grid.Line, grid.LineAddEnds, symbols, gr)
         Else
-            PlotHelpers2.DrawLineSegment(2, meta.AxisLeft, along, meta.AxisRight, along, lines, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, meta.AxisLeft, along, meta.AxisRight, along, grid.Line, grid.LineAddEnds, symbols, gr)
         End If
     End Sub
 

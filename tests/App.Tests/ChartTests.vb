@@ -615,44 +615,35 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A group's mean lines run across the axes and reach past them by the line's start and end
-    ' extensions (LineAddEnds, which the mean lines' line-format dialog shows), as reference lines do.
+    ' Mean lines, drop lines to the axes, residual lines and grid lines are stretched by their
+    ' line's start and end extensions (LineAddEnds, shown in their line-format dialogs): the start
+    ' below or left of the line, the end above or right of it.
     <Fact>
-    Public Sub MeanLinesReachPastTheAxesByTheirExtensions()
+    Public Sub LinesReachPastTheirEndsByTheirExtensions()
         Dim sp As Charting2.ScatterPlotType
         SetUpSmallScatterPlot(sp)
         sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
         sp.MeanLineVert.LineAddEnds.AddToEnd = 8 : sp.MeanLineHort.LineAddEnds.AddToStart = 8
-        Dim points(2) As Charting2.PlotArrayType
-        points(1).X = "4" : points(1).Y = "4" : points(1).Group = 1
-        points(2).X = "6" : points(2).Y = "6" : points(2).Group = 1
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
-            PlotHelpers.Render(TotalFunctions.Mean_Line_Horiz, points, sp, g, Nothing)
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(5, 60).ToArgb)
-            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
-        End Using
-    End Sub
-
-    ' Drop lines to the axes and residual lines are stretched by their line's start and end
-    ' extensions (LineAddEnds, shown in their line-format dialog): below the bottom axis, above
-    ' the point.
-    <Fact>
-    Public Sub DropAndResidualLinesReachByTheirExtensions()
-        Dim sp As Charting2.ScatterPlotType
-        SetUpSmallScatterPlot(sp)
         sp.DataLineBottom.Active = 1 : sp.DataLineBottom.LineAddEnds.AddToStart = 8
         sp.ResidLine.LineAddEnds.AddToEnd = 6
+        Dim axis As Charting2.AxisParmsType = sp.AxisBottom
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptX : axis.Slope = sp.Meta.SlopeX
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 3} : axis.GridMajor.Active = 1 : axis.GridMajor.LineAddEnds.AddToStart = 8
         Dim points(3) As Charting2.PlotArrayType
         points(1).X = "2" : points(1).Y = "2" : points(1).Group = 1
         points(2).X = "5" : points(2).Y = "8" : points(2).Group = 1
         points(3).X = "8" : points(3).Y = "2" : points(3).Group = 1
         Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Horiz, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(5, 70).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
             PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(40, 115).ToArgb)
             g.Clear(Color.White)
             PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 26).ToArgb)
