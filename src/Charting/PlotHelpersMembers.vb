@@ -60,9 +60,9 @@ Partial Module PlotHelpers
                 axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2)
             Case AxisTextDrawing.FT.Axis_Line, AxisTextDrawing.FT.Axis_Left_Line
                 If horizontal Then
-                    PlotHelpers2.DrawLineSegment(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, symbols, gr)
+                    PlotHelpers2.DrawLineWithEnds(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, axis.LineAddEnds, symbols, gr)
                 Else
-                    PlotHelpers2.DrawLineSegment(2, axis.Level1, axis.Begin, axis.Level1, axis.EndPt, axis.Line, symbols, gr)
+                    PlotHelpers2.DrawLineWithEnds(2, axis.Level1, axis.Begin, axis.Level1, axis.EndPt, axis.Line, axis.LineAddEnds, symbols, gr)
                 End If
             Case AxisTextDrawing.FT.Axis_Major_Tick_Marks, AxisTextDrawing.FT.Axis_Left_Major_Tick_Marks
                 For k As Integer = 1 To axis.Ref.MajorCount

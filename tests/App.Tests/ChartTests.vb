@@ -615,9 +615,9 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' Mean lines, drop lines to the axes, residual lines and grid lines are stretched by their
-    ' line's start and end extensions (LineAddEnds, shown in their line-format dialogs): the start
-    ' below or left of the line, the end above or right of it.
+    ' Mean lines, drop lines to the axes, residual lines, grid lines and axis lines are stretched
+    ' by their line's start and end extensions (LineAddEnds, shown in their line-format dialogs):
+    ' the start below or left of the line, the end above or right of it.
     <Fact>
     Public Sub LinesReachPastTheirEndsByTheirExtensions()
         Dim sp As Charting2.ScatterPlotType
@@ -642,8 +642,11 @@ Public Class ChartTests
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
             PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
             PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
+            axis.Level1 = 112 : axis.LineAddEnds.AddToEnd = 6
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Line, axis, sp.Symbols, sp.Meta, g)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(40, 115).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(114, 112).ToArgb)
             g.Clear(Color.White)
             PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 26).ToArgb)
