@@ -60,9 +60,9 @@ Partial Module PlotHelpers
                 axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + 2)
             Case AxisTextDrawing.FT.Axis_Line, AxisTextDrawing.FT.Axis_Left_Line
                 If horizontal Then
-                    PlotHelpers2.DrawLineSegment(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, symbols, gr)
+                    PlotHelpers2.DrawLineWithEnds(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, axis.LineAddEnds, symbols, gr)
                 Else
-                    PlotHelpers2.DrawLineSegment(2, axis.Level1, axis.Begin, axis.Level1, axis.EndPt, axis.Line, symbols, gr)
+                    PlotHelpers2.DrawLineWithEnds(2, axis.Level1, axis.Begin, axis.Level1, axis.EndPt, axis.Line, axis.LineAddEnds, symbols, gr)
                 End If
             Case AxisTextDrawing.FT.Axis_Major_Tick_Marks, AxisTextDrawing.FT.Axis_Left_Major_Tick_Marks
                 For k As Integer = 1 To axis.Ref.MajorCount
@@ -74,12 +74,12 @@ Partial Module PlotHelpers
             Case AxisTextDrawing.FT.Axis_Grid_Lines, AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines
                 If axis.GridMajor.Active <> 0 Then
                     For k As Integer = 1 To axis.Ref.MajorCount
-                        DrawGridLine(axis, axis.GridMajor.Line, axis.Ref.RefValue(k), horizontal, symbols, meta, gr)
+                        DrawGridLine(axis, axis.GridMajor, axis.Ref.RefValue(k), horizontal, symbols, meta, gr)
                     Next
                 End If
                 If axis.GridMinor.Active <> 0 Then
                     For k As Integer = 1 To axis.Ref.NumMinorValues
-                        DrawGridLine(axis, axis.GridMinor.Line, axis.Ref.MinorValue(k), horizontal, symbols, meta, gr)
+                        DrawGridLine(axis, axis.GridMinor, axis.Ref.MinorValue(k), horizontal, symbols, meta, gr)
                     Next
                 End If
         End Select
@@ -108,15 +108,16 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A grid line at value across the data box, perpendicular to the axis.
+    ''' A grid line at value across the data box, perpendicular to the axis, stretched by the grid's
+    ''' extensions (DrawLineWithEnds).
     ''' </summary>
-    Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal lines As ChartStructures.LineGroupsStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
+    Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal grid As ChartStructures.GridParmsType, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
         Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
         If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
         If horizontal Then
-            PlotHelpers2.DrawLineSegment(2, along, meta.AxisTop, along, meta.AxisBottom, lines, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, along, meta.AxisTop, along, meta.AxisBottom, grid.Line, grid.LineAddEnds, symbols, gr)
         Else
-            PlotHelpers2.DrawLineSegment(2, meta.AxisLeft, along, meta.AxisRight, along, lines, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, meta.AxisLeft, along, meta.AxisRight, along, grid.Line, grid.LineAddEnds, symbols, gr)
         End If
     End Sub
 
@@ -164,20 +165,15 @@ Partial Module PlotHelpers
                     sp.ResidLine.Line.Grp = group
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX)
-                        PlotHelpers2.DrawLineSegment(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt((stats.Intercept + stats.Slope * xs(k)) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.Symbols, gr)
+                        PlotHelpers2.DrawLineWithEnds(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt((stats.Intercept + stats.Slope * xs(k)) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.ResidLine.LineAddEnds, sp.Symbols, gr)
                     Next
                 Case TotalFunctions.Class_Mean
                     DrawConfidenceBands(0, group, stats, gr, sp)
                 Case TotalFunctions.Class_Individual
                     DrawConfidenceBands(1, group, stats, gr, sp)
-                Case TotalFunctions.Mean_Line_Vertical
-                    sp.MeanLineVert.Line.Grp = group
-                    Dim px As Integer = CInt(stats.SumX / stats.Count * sp.Meta.SlopeX + sp.Meta.InterceptX)
-                    PlotHelpers2.DrawLineSegment(2, px, sp.Meta.AxisTop, px, sp.Meta.AxisBottom, sp.MeanLineVert.Line, sp.Symbols, gr)
-                Case TotalFunctions.Mean_Line_Horiz
-                    sp.MeanLineHort.Line.Grp = group
-                    Dim py As Integer = CInt(stats.SumY / stats.Count * sp.Meta.SlopeY + sp.Meta.InterceptY)
-                    PlotHelpers2.DrawLineSegment(2, sp.Meta.AxisLeft, py, sp.Meta.AxisRight, py, sp.MeanLineHort.Line, sp.Symbols, gr)
+                Case TotalFunctions.Mean_Line_Vertical, TotalFunctions.Mean_Line_Horiz
+                    stats.Major = stats.SumX : stats.Minor = stats.SumY : stats.OnOff = stats.Count
+                    If stepCode = TotalFunctions.Mean_Line_Vertical Then DrawGridLine(1, group, stats, sp.MeanLineVert, sp.Meta, sp.AxisLeft, sp.Symbols, gr) Else DrawGridLine(0, group, stats, sp.MeanLineHort, sp.Meta, sp.AxisTop, sp.Symbols, gr)
                 Case TotalFunctions.Polygon
                     PlotMath.ComputeRegressionCurve(n, sp.Poly, sp.AxisTop.Ref.Minimum, sp.AxisTop.Ref.Maximum, xs, ys, xOut, yOut, errorCode)
                     If errorCode = 0 Then DrawDataLine(CInt(sp.Poly.NumCalcs), xOut, yOut, sp.Poly.Line, group, sp, gr)
@@ -239,12 +235,13 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A line from a point to an axis edge, in the line format of group, when the line is active.
+    ''' A line from a point to an axis edge, in the line format of group and stretched by its extensions
+    ''' (DrawLineWithEnds), when the line is active.
     ''' </summary>
     Private Sub DrawDropLine(ByVal line As ChartStructures.LineType, ByVal group As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
         If line.Active = 0 Then Exit Sub
         line.Line.Grp = group
-        PlotHelpers2.DrawLineSegment(2, x1, y1, x2, y2, line.Line, sp.Symbols, gr)
+        PlotHelpers2.DrawLineWithEnds(2, x1, y1, x2, y2, line.Line, line.LineAddEnds, sp.Symbols, gr)
     End Sub
 
     ''' <summary>

@@ -247,11 +247,13 @@ Public Class ChartTests
         Assert.Equal(Color.Blue.ToArgb, line.Fill.SolidColor.ToArgb)
     End Sub
 
-    ' A reference line on a log axis is drawn at its value's logarithm, across the whole box.
+    ' A reference line on a log axis is drawn at its value's logarithm, across the whole box, and
+    ' across the axes' extensions (the extension dialog's gaps between the data and the axis lines).
     <Fact>
     Public Sub ReferenceLinesOnALogAxisSpanTheBox()
         Dim meta As Charting2.MetaType, axis As Charting2.AxisParmsType, symbols As Charting2.SymbolGroupsStructure
         meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.AxisLineLeft = 5 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110 : meta.ExtendXLeft = 5
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 10, 110, meta.InterceptX, meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 110, 10, meta.InterceptY, meta.SlopeY)
         axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 2
@@ -263,6 +265,7 @@ Public Class ChartTests
             g.Clear(Color.White)
             AxisTextDrawing.DrawExtraLines(5, meta, 1, lines, ends, axis, axis, symbols, g)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(7, 60).ToArgb)
         End Using
     End Sub
 
@@ -610,6 +613,44 @@ Public Class ChartTests
                 Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 105).ToArgb)
             End Using
         Next
+    End Sub
+
+    ' Mean lines, drop lines to the axes, residual lines, grid lines and axis lines are stretched
+    ' by their line's start and end extensions (LineAddEnds, shown in their line-format dialogs):
+    ' the start below or left of the line, the end above or right of it.
+    <Fact>
+    Public Sub LinesReachPastTheirEndsByTheirExtensions()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
+        sp.MeanLineVert.LineAddEnds.AddToEnd = 8 : sp.MeanLineHort.LineAddEnds.AddToStart = 8
+        sp.DataLineBottom.Active = 1 : sp.DataLineBottom.LineAddEnds.AddToStart = 8
+        sp.ResidLine.LineAddEnds.AddToEnd = 6
+        Dim axis As Charting2.AxisParmsType = sp.AxisBottom
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptX : axis.Slope = sp.Meta.SlopeX
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 3} : axis.GridMajor.Active = 1 : axis.GridMajor.LineAddEnds.AddToStart = 8
+        Dim points(3) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "2" : points(1).Group = 1
+        points(2).X = "5" : points(2).Y = "8" : points(2).Group = 1
+        points(3).X = "8" : points(3).Y = "2" : points(3).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Horiz, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(5, 70).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
+            PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
+            axis.Level1 = 112 : axis.LineAddEnds.AddToEnd = 6
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Line, axis, sp.Symbols, sp.Meta, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(40, 115).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(114, 112).ToArgb)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 26).ToArgb)
+        End Using
     End Sub
 
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
