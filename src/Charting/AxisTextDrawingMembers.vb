@@ -45,7 +45,8 @@ Partial Module AxisTextDrawing
     ''' the layout keeps for it from x rightward, one text height wide (LayoutTextLine): turned to
     ''' read upward (Rotation 0, the left titles' default) or downward (2, the right titles'),
     ''' placed between top and bottom by HortAlign. Rotation 3 keeps an axis label flat, from x
-    ''' at the VertPosition the layout sets for it.
+    ''' at the VertPosition the layout sets for it. ShiftH moves the text right and ShiftV up on
+    ''' the page, as they move the top and bottom titles, whichever way the text is turned.
     ''' </summary>
     Public Sub DrawTextLine(ByVal line As ChartStructures.TextLineStructure, ByVal x As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal side As Integer, ByRef gr As Drawing.Graphics)
         Dim width, height As Single
@@ -56,6 +57,7 @@ Partial Module AxisTextDrawing
         End If
         PlotLayoutHelpers.MeasureTextLine(line, width, height, gr)
         Dim state As Drawing.Drawing2D.GraphicsState = gr.Save()
+        gr.TranslateTransform(line.ShiftH, -line.ShiftV) : line.ShiftH = 0 : line.ShiftV = 0
         If line.Rotation = 2 Then
             gr.TranslateTransform(x + height, Math.Min(top, bottom)) : gr.RotateTransform(90)
         Else

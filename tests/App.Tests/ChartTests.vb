@@ -389,6 +389,30 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A turned side title's shifts move it on the page as they move a top title: ShiftH to the
+    ' right, ShiftV up.
+    <Fact>
+    Public Sub SideTitlesShiftOnThePage()
+        Dim left As Charting2.TextLineStructure = PlotHelpers.CreateTextLine(1, "Left", 11, Color.Black, "Arial", 0, 0, 0, 0, 1, 1, 0, 0, 0)
+        Dim right As Charting2.TextLineStructure = PlotHelpers.CreateTextLine(1, "Right", 11, Color.Black, "Arial", 0, 0, 0, 2, 1, 1, 0, 0, 0)
+        left.ShiftH = 40 : right.ShiftV = 60
+        Using bmp As New Bitmap(120, 200), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawTextLine(10, 0, 200, 0, left, g)
+            PlotHelpers.DrawTextLine(90, 0, 200, 1, right, g)
+            Dim inkLeft As New List(Of Point), inkRight As New List(Of Point)
+            For x As Integer = 0 To 119
+                For y As Integer = 0 To 199
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then If x < 70 Then inkLeft.Add(New Point(x, y)) Else inkRight.Add(New Point(x, y))
+                Next
+            Next
+            Assert.InRange(inkLeft.Min(Function(p) p.X), 48, 54)
+            Assert.InRange(inkLeft.Average(Function(p) p.Y), 90, 110)
+            Assert.InRange(inkRight.Min(Function(p) p.X), 88, 94)
+            Assert.InRange(inkRight.Average(Function(p) p.Y), 30, 50)
+        End Using
+    End Sub
+
     ' A scatter plot's left border plots are laid out in a band between the left title and the
     ' axis label, the box plot nearest the axis when the editor lists it first.
     <Fact>
