@@ -63,8 +63,10 @@ Partial Module AxisTextDrawing
         Else
             gr.TranslateTransform(x, Math.Max(top, bottom)) : gr.RotateTransform(-90)
         End If
-        ' Turned, the text runs along the band from 0 and its glyphs stand from 0 across it.
-        DrawTextLine(gr, line, CInt(Math.Abs(bottom - top) * line.HortAlign / 2), CInt(height * line.VertAlign / 2), 0, 0, 0, 0)
+        ' Turned, the text runs along the band from 0 and its glyphs stand from 0 across it; a text
+        ' longer than the band wraps within it, cut to one line, as DrawClippedText keeps the top
+        ' and bottom titles to their span.
+        DrawClippedText(line, 0, Math.Abs(bottom - top), 0, Math.Abs(bottom - top), 0, 0, gr)
         gr.Restore(state)
     End Sub
 End Module

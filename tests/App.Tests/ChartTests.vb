@@ -413,6 +413,22 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A side title longer than the axis keeps to the axis span, cut to the words that fit, as the
+    ' top and bottom titles keep to theirs.
+    <Fact>
+    Public Sub LongSideTitleKeepsToTheAxisSpan()
+        Dim title As Charting2.TextLineStructure = PlotHelpers.CreateTextLine(1, "A left title far longer than its axis", 11, Color.Black, "Arial", 0, 0, 0, 0, 1, 1, 0, 0, 0)
+        Using bmp As New Bitmap(40, 300), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawTextLine(10, 100, 200, 0, title, g)
+            For y As Integer = 0 To 299
+                For x As Integer = 0 To 39
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then Assert.InRange(y, 100, 200)
+                Next
+            Next
+        End Using
+    End Sub
+
     ' A scatter plot's left border plots are laid out in a band between the left title and the
     ' axis label, the box plot nearest the axis when the editor lists it first.
     <Fact>
