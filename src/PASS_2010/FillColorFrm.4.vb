@@ -338,7 +338,7 @@ Partial Public NotInheritable Class FillColorFrm
         End If
     End Sub
     Private Sub OnStopKeyUp(ByVal Sender As System.Object, ByVal e As KeyEventArgs)
-        If e.KeyCode = Keys.Delete Then
+        If e.KeyCode = Keys.Delete AndAlso _fill.Gradient.N > 2 Then
             RemoveStop()
             ' Focus goes to whatever _selectedIndex refers to once RemoveStop has run.
             _colorButtons(_selectedIndex).Focus()

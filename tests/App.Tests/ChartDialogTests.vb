@@ -427,6 +427,26 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The Delete key on a gradient stop removes it as the Remove button does, keeping two stops: on
+    ' a two-stop gradient it removes none (one stop more, and the next Delete stopped the dialog).
+    <Fact>
+    Public Sub DeleteKeyKeepsTwoGradientStops()
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient.N = 2
+        fill.Gradient.Position = {0, 0, 1}
+        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue}
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                CallHidden(dialog, "OnStopKeyUp", stops(2), New KeyEventArgs(Keys.Delete))
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(2, fill.Gradient.N)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
