@@ -245,6 +245,7 @@ Partial Public NotInheritable Class FillColorFrm
         'add a new gradient handler
         AddGradientStop(SingleTemp, TempColor)
         InsertStop()
+        SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
     End Sub
     Private Sub AddGradientStop(ByVal newPosition As Single, ByVal newColor As Color)
 

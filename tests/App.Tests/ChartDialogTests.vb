@@ -447,6 +447,31 @@ Public Class ChartDialogTests
         Assert.Equal(2, fill.Gradient.N)
     End Sub
 
+    ' The fill dialog's Add button puts a stop at the position typed beside it; the stop list then
+    ' shows that stop, in its place among the others by position, as a click on the bar does.
+    <Fact>
+    Public Sub AddedGradientStopIsTheOneTheStopListShows()
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim listed As Integer, position As Double
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                ' The stop takes its colour from the bar, which the preview timer draws.
+                CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
+                dialog.ThirdComboBox.Text = "1"
+                dialog.FirstButton.PerformClick()
+                Dim edited = CType(GetHidden(dialog, "_fill"), Charting2.FillStructure)
+                listed = dialog.FirstComboBox.SelectedIndex + 1
+                position = edited.Gradient.Position(listed)
+                dialog.FourthButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(2, listed)
+        Assert.Equal(0.01, position, 4)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
