@@ -329,7 +329,7 @@ Partial Public NotInheritable Class FillColorFrm
                 ' stop 4 selected, stop 3 becomes selected.
                 If _selectedIndex > _fill.Gradient.N Then _selectedIndex = _fill.Gradient.N
                 'Select previous member
-                Call SetColorStop(True, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
+                Call SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
 
             ElseIf _fill.Gradient.N = 1 And _selectedIndex = 1 Then
                 _colorButtons(1).Dispose()

@@ -448,14 +448,15 @@ Public Class ChartDialogTests
     End Sub
 
     ' The fill dialog's Add button puts a stop at the position typed beside it; the stop list then
-    ' shows that stop, in its place among the others by position, as a click on the bar does.
+    ' shows that stop, in its place among the others by position, as a click on the bar does. The
+    ' Remove button removes it, and the list shows the stop selected in its place.
     <Fact>
-    Public Sub AddedGradientStopIsTheOneTheStopListShows()
+    Public Sub StopListShowsTheStopAddedOrSelectedAfterARemove()
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
         fill.BrushType = 2
         fill.Gradient = CType(AppHelpers.DeepClone(AppGlobals.PrintSettings.PrimaryFormats(3)), Charting2.GradientStructure)
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        Dim listed As Integer, position As Double
+        Dim listed, listedAfterRemove As Integer, position As Double
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 ' The stop takes its colour from the bar, which the preview timer draws.
@@ -465,11 +466,14 @@ Public Class ChartDialogTests
                 Dim edited = CType(GetHidden(dialog, "_fill"), Charting2.FillStructure)
                 listed = dialog.FirstComboBox.SelectedIndex + 1
                 position = edited.Gradient.Position(listed)
+                dialog.SecondButton.PerformClick()
+                listedAfterRemove = dialog.FirstComboBox.SelectedIndex + 1
                 dialog.FourthButton.PerformClick()
             End Sub))
         PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
         Assert.Equal(2, listed)
         Assert.Equal(0.01, position, 4)
+        Assert.Equal(2, listedAfterRemove)
     End Sub
 
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
