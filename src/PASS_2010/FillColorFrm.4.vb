@@ -245,6 +245,7 @@ Partial Public NotInheritable Class FillColorFrm
         'add a new gradient handler
         AddGradientStop(SingleTemp, TempColor)
         InsertStop()
+        SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
     End Sub
     Private Sub AddGradientStop(ByVal newPosition As Single, ByVal newColor As Color)
 
@@ -338,7 +339,7 @@ Partial Public NotInheritable Class FillColorFrm
         End If
     End Sub
     Private Sub OnStopKeyUp(ByVal Sender As System.Object, ByVal e As KeyEventArgs)
-        If e.KeyCode = Keys.Delete Then
+        If e.KeyCode = Keys.Delete AndAlso _fill.Gradient.N > 2 Then
             RemoveStop()
             ' Focus goes to whatever _selectedIndex refers to once RemoveStop has run.
             _colorButtons(_selectedIndex).Focus()
