@@ -24,7 +24,7 @@ Partial Module AxisTextDrawing
         ' name.
         If FileUtilities.FileExists(spIn.SPL.MetaFileName) Then FileUtilities.DeleteFileIfExists(spIn.SPL.MetaFileName)
         sp.MFName = spIn.SPL.MetaFileName
-        Using metaImage As Imaging.Metafile = LoadMetafile(sp.MFName)
+        Using metaStream As New IO.FileStream(sp.MFName, IO.FileMode.Create), metaImage As Imaging.Metafile = LoadMetafile(metaStream)
             ' Nothing has been substituted yet at this point, so returning here leaves all labels
             ' unchanged.
             If IsNothing(metaImage) Then Exit Sub

@@ -201,7 +201,8 @@ Partial Module AxisTextDrawing
         ' is checked or trimmed.
         GetResourcePath = Path3 + "\TXFiles\" + FName
     End Function
-    Function LoadMetafile(ByVal PicFile As String) As Metafile
+    ' Written through the caller's stream, as libgdiplus opens a file by its own name, without Mono's mapping of "\".
+    Function LoadMetafile(ByVal PicFile As IO.Stream) As Metafile
 
         Dim g As Graphics = MetaDisplayFrm.CreateGraphics
         Dim HD As IntPtr = g.GetHdc

@@ -16,7 +16,7 @@ Partial Module HistogramLayout
 			hist.MFName = plotIn.SPL.MetaFileName
 			' False lets the Y-range retry happen once.
 			Calculate = False
-			Using Mf As Metafile = AxisTextDrawing.LoadMetafile(hist.MFName)
+			Using MfStream As New IO.FileStream(hist.MFName, IO.FileMode.Create), Mf As Metafile = AxisTextDrawing.LoadMetafile(MfStream)
 
 
 				' Label substitution has not happened yet, so returning here leaves every label as

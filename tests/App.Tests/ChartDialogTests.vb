@@ -1148,6 +1148,26 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A chart editor's drawing (DrawScatterPlot) records the chart into the file the editor names
+    ' (PlotMath.NextUniqueName: <InputPath>\TXFiles\<name>), where its preview and Close look for it.
+    <Fact>
+    Public Sub ChartIsRecordedIntoTheFileTheEditorNames()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = IO.Path.Combine(folder, "work")
+        IO.Directory.CreateDirectory(IO.Path.Combine(AppGlobals.InputPath, "TXFiles"))
+        Try
+            Dim plotIn As Charting2.ScatterPlotInType, plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plotIn.SPL.MetaFileName = PlotMath.NextUniqueName("Chart")
+            ReDim plotIn.XYData(1)
+            plotIn.XYData(1).X = "2" : plotIn.XYData(1).Y = "8" : plotIn.XYData(1).Group = 1
+            AxisTextDrawing.DrawScatterPlot(plotIn, plot, New System.ComponentModel.BackgroundWorker)
+            Assert.True(IO.File.Exists(plotIn.SPL.MetaFileName))
+        Finally
+            AppGlobals.InputPath = savedInput
+        End Try
+    End Sub
+
     ' A pick in a drop-down button's grid (cell numbers from 1), and the grid's selected index set
     ' as a pick leaves it (from 0).
     Private Shared Sub PickCell(ByVal button As Controls.PopupGridButton, ByVal cell As Integer)
