@@ -851,8 +851,7 @@ Public Class ChartDialogTests
 
     ' The chart the histogram editor draws (LoadPictureBox puts the chart file's picture in
     ' PictureBox52) shows in the editor's chart pane, beside its option pages, where nothing covers it.
-    ' (The editor's Load leaves a drawing surface that Mono's finalizer fails on, so its split view is
-    ' shown in a window of its size.)
+    ' (Its split view is shown without the editor's Load, in a window of its size.)
     <Fact>
     Public Sub HistogramEditorShowsItsChartBesideTheOptions()
         Dim chartFile As String = IO.Path.Combine(folder, "chart.png")
@@ -1060,8 +1059,7 @@ Public Class ChartDialogTests
     ' The histogram editor's Load on a scaled screen (as the start scales at 96 DPI: 1.03 * 96 / 120)
     ' scales its help and PDF buttons' icons and sets the largest-unique-values box just right of its
     ' label (SpinBox53 beside Label52, which the bin-type options enable together), where no other
-    ' control of the page covers it. (The chart is not drawn: its drawing leaves a surface that Mono's
-    ' finalizer fails on.)
+    ' control of the page covers it. (The chart is not drawn.)
     <Fact>
     Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabel()
         AppGlobals.AnalysisData.ScaleFactorX = 0.824
