@@ -900,8 +900,7 @@ Public Class ChartDialogTests
 
     ' The chart the histogram editor draws (LoadPictureBox puts the chart file's picture in
     ' PictureBox52) shows in the editor's chart pane, beside its option pages, where nothing covers it.
-    ' (The editor's Load leaves a drawing surface that Mono's finalizer fails on, so its split view is
-    ' shown in a window of its size.)
+    ' (Its split view is shown without the editor's Load, in a window of its size.)
     <Fact>
     Public Sub HistogramEditorShowsItsChartBesideTheOptions()
         Dim chartFile As String = IO.Path.Combine(folder, "chart.png")
@@ -1109,8 +1108,7 @@ Public Class ChartDialogTests
     ' The histogram editor's Load on a scaled screen (as the start scales at 96 DPI: 1.03 * 96 / 120)
     ' scales its help and PDF buttons' icons and sets the largest-unique-values box just right of its
     ' label (SpinBox53 beside Label52, which the bin-type options enable together), where no other
-    ' control of the page covers it. (The chart is not drawn: its drawing leaves a surface that Mono's
-    ' finalizer fails on.)
+    ' control of the page covers it. (The chart is not drawn.)
     <Fact>
     Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabel()
         AppGlobals.AnalysisData.ScaleFactorX = 0.824
@@ -1194,6 +1192,26 @@ Public Class ChartDialogTests
             histogramEditor.Dispose()
             scatterEditor.Dispose()
             IO.Directory.Delete(AppGlobals.UserName, True)
+        End Try
+    End Sub
+
+    ' A chart editor's drawing (DrawScatterPlot) records the chart into the file the editor names
+    ' (PlotMath.NextUniqueName: <InputPath>\TXFiles\<name>), where its preview and Close look for it.
+    <Fact>
+    Public Sub ChartIsRecordedIntoTheFileTheEditorNames()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = IO.Path.Combine(folder, "work")
+        IO.Directory.CreateDirectory(IO.Path.Combine(AppGlobals.InputPath, "TXFiles"))
+        Try
+            Dim plotIn As Charting2.ScatterPlotInType, plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plotIn.SPL.MetaFileName = PlotMath.NextUniqueName("Chart")
+            ReDim plotIn.XYData(1)
+            plotIn.XYData(1).X = "2" : plotIn.XYData(1).Y = "8" : plotIn.XYData(1).Group = 1
+            AxisTextDrawing.DrawScatterPlot(plotIn, plot, New System.ComponentModel.BackgroundWorker)
+            Assert.True(IO.File.Exists(plotIn.SPL.MetaFileName))
+        Finally
+            AppGlobals.InputPath = savedInput
         End Try
     End Sub
 
