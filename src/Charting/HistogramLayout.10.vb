@@ -329,7 +329,7 @@ Partial Module HistogramLayout
 		Dim startGroup As Integer
 		Dim axisSpan As Double = Math.Abs(histo.RightEdge - histo.LeftEdge)
 		Dim xPos As Integer
-		Dim range As Double = Math.Abs(histo.XMax - histo.XMin)
+		Dim range As Double = Math.Abs(meta.XMax - meta.XMin)
 		' A zero data range would divide by zero; 1 keeps the scale finite.
 		If range = 0 Then
 			range = 1
@@ -354,7 +354,7 @@ Partial Module HistogramLayout
 			If histo.Means(grp) <> -1.7E+308 Then
 				' Example: LeftEdge 100, XMin 0, XMax 10, span 500 gives scale 50. A mean of 4
 				' lands at x 300.
-				xPos = CInt(histo.LeftEdge + (histo.Means(grp) - histo.XMin) * scale)
+				xPos = CInt(histo.LeftEdge + (histo.Means(grp) - meta.XMin) * scale)
 				PlotHelpers2.DrawLineSegment(16, xPos, bottomY, xPos, topY, lineFill.Line, symbols, gr)
 			End If
 		Next grp

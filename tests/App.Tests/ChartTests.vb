@@ -370,6 +370,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
+    ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
+    <Fact>
+    Public Sub GroupMeanLineStandsAtItsMeanOnTheAxis()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, means As HistogramLayout.LineFillType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 4, 6}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 20 : meta.YMin = 0 : meta.YMax = 2
+        means.ActiveLine = 1
+        ReDim means.Line.Group(0), histo.Histo.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, means.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawGroupMeans(means, histo, meta, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 60).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A left title is drawn turned to read upward in its band beside the axis box, centred
     ' between the axis top and bottom.
     <Fact>
