@@ -90,10 +90,11 @@ Partial Module HistogramLayout
                                     Index(0) = 0
                                 Else
                                     For group = GroupStart To .NumGroupsActive
-                                        Sort(group) = .Bins(group, bin).Count
+                                        Sort(group) = .Bins(group, bin).Count * ddeltaY
                                     Next
                                     ' Fills are painted in the order the sort gives for this bin's
-                                    ' counts, so where bars overlap the later group covers the
+                                    ' bar heights in pixels (proportions are below 1), tallest
+                                    ' first, so where bars overlap the later group covers the
                                     ' earlier one.
                                     SortRoutines.ArgSortInts(1, .NumGroupsActive, Sort, Index)
                                 End If

@@ -349,6 +349,28 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Overlaid bars in proportions are painted tallest first, so a group's shorter bar stays in
+    ' sight over a taller one (0.25 over 0.4; both round to 0 as whole counts).
+    <Fact>
+    Public Sub OverlaidProportionBarsShowTheShorterBar()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 9 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 2
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 6, 7, 8, 2, 6, 7, 8}, Enumerable.Range(0, 10).ToArray, {0, 1, 1, 1, 1, 1, 2, 2, 2, 2})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 1
+        ReDim symbols.Group(2)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
+        histo.Histo.ActiveFill = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 95).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 80).ToArgb)
+        End Using
+    End Sub
+
     ' A histogram of three groups (the editor's example group count) drawn in overlay with the
     ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
     <Fact>
