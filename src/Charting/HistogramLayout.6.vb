@@ -164,7 +164,8 @@ Partial Module HistogramLayout
                                                 PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, .Histo.Fill, left, right, top, bottom, gr)
 
                                             Case 1
-                                                fillStyle = AppHelpers.DeepClone(symbols.Group(group).Fill)
+                                                ' Pooled bars (HistoType 2) take symbol group 1's colours, as below.
+                                                fillStyle = AppHelpers.DeepClone(symbols.Group(If(.HistoType = 2, 1, group)).Fill)
                                                 PlotLayoutHelpers.FillPlotArea(.Histo.FillTransparency, fillStyle, left, right, top, bottom, gr)
 
                                         End Select
@@ -261,7 +262,7 @@ Partial Module HistogramLayout
                                         lineGroups = AppHelpers.DeepClone(.Histo.Line)
                                         Select Case .LineColorSource
                                             Case 1
-                                                lineGroups.Group(0).Fill = AppHelpers.DeepClone(symbols.Group(lastGroup).Fill)
+                                                lineGroups.Group(0).Fill = AppHelpers.DeepClone(symbols.Group(If(.HistoType = 2, 1, lastGroup)).Fill)
                                         End Select
 
                                         ' The pen is set up by DrawLineSegment and disposed after

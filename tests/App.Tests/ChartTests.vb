@@ -371,6 +371,29 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Pooled bars (type 2) filled and outlined by group take symbol group 1's colours, the
+    ' symbol the editor shows, with interior lines off as with them on.
+    <Fact>
+    Public Sub PooledBarsWithoutInteriorLinesTakeTheFirstGroupsColours()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.LineColorSource = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
+        ReDim symbols.Group(1), histo.Histo.Line.Group(0)
+        symbols.Group(0).Fill.BrushType = 1 : symbols.Group(0).Fill.SolidColor = Color.Red
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Blue
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
+        histo.Histo.ActiveFill = 1 : histo.Histo.ActiveLine = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 90).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 59).ToArgb)
+        End Using
+    End Sub
+
     ' A histogram of three groups (the editor's example group count) drawn in overlay with the
     ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
     <Fact>
