@@ -203,10 +203,12 @@ SortedTable, SortedGroup, trace)
 
 						End If
 
-						' An explicit plot maximum caps the upper edge of the last bin. For
+						' An explicit plot maximum caps the upper edge of each group's last bin. For
 						' example, MaxPlot 100 and an upper edge of 105 give 100. The sentinel
 						' value means no cap.
-						If hist.AxisTop.Ref.MaxPlot = -1.7E+308 Then Else If hist.AxisTop.Ref.MaxPlot < hist.HP.Bins(0, hist.HP.NumBins).Upper Then hist.HP.Bins(0, hist.HP.NumBins).Upper = hist.AxisTop.Ref.MaxPlot
+						For i = 0 To hist.HP.NumGroupsActive
+							If hist.AxisTop.Ref.MaxPlot = -1.7E+308 Then Else If hist.AxisTop.Ref.MaxPlot < hist.HP.Bins(i, hist.HP.NumBins).Upper Then hist.HP.Bins(i, hist.HP.NumBins).Upper = hist.AxisTop.Ref.MaxPlot
+						Next
 
 						Dim ya, yb As Double
 

@@ -394,6 +394,30 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A bottom-axis maximum typed inside the last bin (7.4 in a bin up to 7.5) ends every group's
+    ' last bar at the axis end, as it ends the pooled bar's.
+    <Fact>
+    Public Sub AxisMaximumEndsEachGroupsLastBar()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 2 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a", "b"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = {"", "1", "3", "5", "1", "7", "7.3"}(k) : plotIn.XYData(k).Group = If(k < 4, 1, 2)
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoType = 0 : histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 4 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisTop.Ref.MaxHold = "7.4" : histogram.AxisBottom.Ref.MaxHold = "7.4"
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Assert.Equal(7.4, histogram.Meta.XMax)
+            Assert.Equal(7.4, histogram.HP.Bins(2, 4).Upper)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A histogram of three groups (the editor's example group count) drawn in overlay with the
     ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
     <Fact>
