@@ -349,6 +349,75 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Overlaid bars in proportions are painted tallest first, so a group's shorter bar stays in
+    ' sight over a taller one (0.25 over 0.4; both round to 0 as whole counts).
+    <Fact>
+    Public Sub OverlaidProportionBarsShowTheShorterBar()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 9 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 2
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 6, 7, 8, 2, 6, 7, 8}, Enumerable.Range(0, 10).ToArray, {0, 1, 1, 1, 1, 1, 2, 2, 2, 2})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 1
+        ReDim symbols.Group(2)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
+        histo.Histo.ActiveFill = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 95).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 80).ToArgb)
+        End Using
+    End Sub
+
+    ' Pooled bars (type 2) filled and outlined by group take symbol group 1's colours, the
+    ' symbol the editor shows, with interior lines off as with them on.
+    <Fact>
+    Public Sub PooledBarsWithoutInteriorLinesTakeTheFirstGroupsColours()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.LineColorSource = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
+        ReDim symbols.Group(1), histo.Histo.Line.Group(0)
+        symbols.Group(0).Fill.BrushType = 1 : symbols.Group(0).Fill.SolidColor = Color.Red
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Blue
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
+        histo.Histo.ActiveFill = 1 : histo.Histo.ActiveLine = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 90).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 59).ToArgb)
+        End Using
+    End Sub
+
+    ' A bottom-axis maximum typed inside the last bin (7.4 in a bin up to 7.5) ends every group's
+    ' last bar at the axis end, as it ends the pooled bar's.
+    <Fact>
+    Public Sub AxisMaximumEndsEachGroupsLastBar()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 2 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a", "b"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = {"", "1", "3", "5", "1", "7", "7.3"}(k) : plotIn.XYData(k).Group = If(k < 4, 1, 2)
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoType = 0 : histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 4 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisTop.Ref.MaxHold = "7.4" : histogram.AxisBottom.Ref.MaxHold = "7.4"
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Assert.Equal(7.4, histogram.Meta.XMax)
+            Assert.Equal(7.4, histogram.HP.Bins(2, 4).Upper)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A histogram of three groups (the editor's example group count) drawn in overlay with the
     ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
     <Fact>
@@ -367,6 +436,26 @@ Public Class ChartTests
             g.Clear(Color.White)
             HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, histogram.Symbols, g)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(100, 100).ToArgb)
+        End Using
+    End Sub
+
+    ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
+    ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
+    <Fact>
+    Public Sub GroupMeanLineStandsAtItsMeanOnTheAxis()
+        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, means As HistogramLayout.LineFillType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 4, 6}, {0, 1, 2}, {0, 1, 1})
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = 20 : meta.YMin = 0 : meta.YMax = 2
+        means.ActiveLine = 1
+        ReDim means.Line.Group(0), histo.Histo.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, means.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawGroupMeans(means, histo, meta, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 60).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
         End Using
     End Sub
 
