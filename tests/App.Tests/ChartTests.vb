@@ -220,11 +220,13 @@ Public Class ChartTests
     End Sub
 
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
-    ' the two axis lines; other text leaves it on its own axis line.
+    ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
+    ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
     <Fact>
     Public Sub AnAxisCrossesAtItsValueOfTheOtherAxis()
         Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.ScaleOpposite = 1
+        axis.Line.Active = 1 : ReDim axis.Line.Group(0) : axis.Line.Group(0).Style.Width = 12
         meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
         PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
         Dim crossings() As String = {"15", "99", "-50", ""}, levels() As Integer = {460, 43, 543, 543}
@@ -232,6 +234,7 @@ Public Class ChartTests
             axis.CrossesAxis = crossings(k)
             PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
             Assert.Equal(levels(k), axis.Level1)
+            Assert.Equal(levels(k) + 8, axis.Level2)
         Next
     End Sub
 
