@@ -108,16 +108,17 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A grid line at value across the data box, perpendicular to the axis, stretched by the grid's
-    ''' extensions (DrawLineWithEnds).
+    ''' A grid line at value across the data box and the axes' extensions beside it (the box the
+    ''' interior fill covers), perpendicular to the axis, stretched by the grid's extensions
+    ''' (DrawLineWithEnds).
     ''' </summary>
     Private Sub DrawGridLine(ByVal axis As ChartStructures.AxisParmsType, ByVal grid As ChartStructures.GridParmsType, ByVal value As Double, ByVal horizontal As Boolean, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
         Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
         If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
         If horizontal Then
-            PlotHelpers2.DrawLineWithEnds(2, along, meta.AxisTop, along, meta.AxisBottom, grid.Line, grid.LineAddEnds, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, along, meta.AxisTop - meta.ExtendYBottom, along, meta.AxisBottom + meta.ExtendYTop, grid.Line, grid.LineAddEnds, symbols, gr)
         Else
-            PlotHelpers2.DrawLineWithEnds(2, meta.AxisLeft, along, meta.AxisRight, along, grid.Line, grid.LineAddEnds, symbols, gr)
+            PlotHelpers2.DrawLineWithEnds(2, meta.AxisLeft - meta.ExtendXLeft, along, meta.AxisRight + meta.ExtendXRight, along, grid.Line, grid.LineAddEnds, symbols, gr)
         End If
     End Sub
 

@@ -238,6 +238,24 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' Grid lines cross the gaps the axis-extension dialog opens between the data box and the axis
+    ' lines, as the interior fill, mean lines and reference lines do: a left-axis grid line reaches
+    ' the left axis line 5 pixels left of the data.
+    <Fact>
+    Public Sub GridLinesCrossTheAxesExtensions()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Meta.AxisLeft = 15 : sp.Meta.ExtendXLeft = 5
+        Dim axis As Charting2.AxisParmsType = sp.AxisLeft
+        axis.WhichAxis = CodeTables.Axis.LEFT : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptY : axis.Slope = sp.Meta.SlopeY
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5} : axis.GridMajor.Active = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(11, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A line format record is read in DescribeLineFormat's order: a pattern other than 0 carries
     ' sixteen lengths, and the fill comes after them.
     <Fact>
