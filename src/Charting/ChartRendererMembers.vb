@@ -21,18 +21,20 @@ Partial Friend Module ChartRenderer
         inner = CInt(If(BorderDT.Position = 0, BorderDT.LeftOrTop + BorderDT.Width, BorderDT.LeftOrTop))
         outer = If(BorderDT.Position = 0, inner - BorderDT.Width, inner + BorderDT.Width)
         Dim baseLine As Integer = If(BorderDT.Faces = 0, outer, inner), rise As Integer = If(BorderDT.Faces = 0, inner - outer, outer - inner)
+        ' The band's fill and frame reach across the axes' extensions, as the other border plots' do.
+        Dim bandStart As Integer = CInt(BorderDT.Bound1 - If(vertical, Meta.ExtendYBottom, Meta.ExtendXLeft)), bandEnd As Integer = CInt(BorderDT.Bound2 + If(vertical, Meta.ExtendYTop, Meta.ExtendXRight))
         If BorderDT.ShowPlotFill <> 0 Then
             If vertical Then
-                PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, inner, outer, BorderDT.Bound1, BorderDT.Bound2, g)
+                PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, inner, outer, bandStart, bandEnd, g)
             Else
-                PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, BorderDT.Bound1, BorderDT.Bound2, inner, outer, g)
+                PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, bandStart, bandEnd, inner, outer, g)
             End If
         End If
         If BorderDT.ShowPlotFrame <> 0 Then
             If vertical Then
-                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, inner, outer, BorderDT.Bound1, BorderDT.Bound2, g)
+                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, inner, outer, bandStart, bandEnd, g)
             Else
-                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, BorderDT.Bound1, BorderDT.Bound2, inner, outer, g)
+                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, bandStart, bandEnd, inner, outer, g)
             End If
         End If
 

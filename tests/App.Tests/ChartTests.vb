@@ -633,6 +633,21 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
+    ' histogram's and box plot's bands do: a band below the plot fills the 5 pixels left of the data.
+    <Fact>
+    Public Sub BorderDensityTraceBandCrossesTheAxesExtensions()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumCalcs = 50 : trace.PcntData = 40 : trace.XMin = 0 : trace.XMax = 10 : meta.ExtendXLeft = 5
+        trace.VertHort = 1 : trace.Position = 1 : trace.LeftOrTop = 60 : trace.Width = 40 : trace.Bound1 = 15 : trace.Bound2 = 110
+        trace.ShowPlotFill = 1 : trace.PlotFill.BrushType = PassFillStyleConstants.pSolid : trace.PlotFill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 80).ToArgb)
+        End Using
+    End Sub
+
     ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
     ' swatch) takes the axis line's fill, as the dialog's preview draws it; Custom (1) its own.
     <Fact>
