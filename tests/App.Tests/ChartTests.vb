@@ -220,11 +220,13 @@ Public Class ChartTests
     End Sub
 
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
-    ' the two axis lines; other text leaves it on its own axis line.
+    ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
+    ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
     <Fact>
     Public Sub AnAxisCrossesAtItsValueOfTheOtherAxis()
         Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.ScaleOpposite = 1
+        axis.Line.Active = 1 : ReDim axis.Line.Group(0) : axis.Line.Group(0).Style.Width = 12
         meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
         PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
         Dim crossings() As String = {"15", "99", "-50", ""}, levels() As Integer = {460, 43, 543, 543}
@@ -232,7 +234,26 @@ Public Class ChartTests
             axis.CrossesAxis = crossings(k)
             PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
             Assert.Equal(levels(k), axis.Level1)
+            Assert.Equal(levels(k) + 8, axis.Level2)
         Next
+    End Sub
+
+    ' Grid lines cross the gaps the axis-extension dialog opens between the data box and the axis
+    ' lines, as the interior fill, mean lines and reference lines do: a left-axis grid line reaches
+    ' the left axis line 5 pixels left of the data.
+    <Fact>
+    Public Sub GridLinesCrossTheAxesExtensions()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Meta.AxisLeft = 15 : sp.Meta.ExtendXLeft = 5
+        Dim axis As Charting2.AxisParmsType = sp.AxisLeft
+        axis.WhichAxis = CodeTables.Axis.LEFT : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptY : axis.Slope = sp.Meta.SlopeY
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5} : axis.GridMajor.Active = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(11, 60).ToArgb)
+        End Using
     End Sub
 
     ' A line format record is read in DescribeLineFormat's order: a pattern other than 0 carries
@@ -699,6 +720,21 @@ Public Class ChartTests
                 Assert.Equal(If(faces = 1, Color.White, Color.Blue).ToArgb, bmp.GetPixel(12, 78).ToArgb)
             End Using
         Next
+    End Sub
+
+    ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
+    ' histogram's and box plot's bands do: a band below the plot fills the 5 pixels left of the data.
+    <Fact>
+    Public Sub BorderDensityTraceBandCrossesTheAxesExtensions()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumCalcs = 50 : trace.PcntData = 40 : trace.XMin = 0 : trace.XMax = 10 : meta.ExtendXLeft = 5
+        trace.VertHort = 1 : trace.Position = 1 : trace.LeftOrTop = 60 : trace.Width = 40 : trace.Bound1 = 15 : trace.Bound2 = 110
+        trace.ShowPlotFill = 1 : trace.PlotFill.BrushType = PassFillStyleConstants.pSolid : trace.PlotFill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 80).ToArgb)
+        End Using
     End Sub
 
     ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
