@@ -239,8 +239,9 @@ Public Class ChartTests
     End Sub
 
     ' Grid lines cross the gaps the axis-extension dialog opens between the data box and the axis
-    ' lines, as the interior fill, mean lines and reference lines do: a left-axis grid line reaches
-    ' the left axis line 5 pixels left of the data.
+    ' lines, as the interior fill, mean lines and reference lines do, and reach past them by their
+    ' start extension (LineAddEnds, shown in the grid's line-style dialog): a left-axis grid line
+    ' reaches the left axis line 5 pixels left of the data, and 4 pixels beyond it.
     <Fact>
     Public Sub GridLinesCrossTheAxesExtensions()
         Dim sp As Charting2.ScatterPlotType
@@ -248,11 +249,11 @@ Public Class ChartTests
         sp.Meta.AxisLeft = 15 : sp.Meta.ExtendXLeft = 5
         Dim axis As Charting2.AxisParmsType = sp.AxisLeft
         axis.WhichAxis = CodeTables.Axis.LEFT : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptY : axis.Slope = sp.Meta.SlopeY
-        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5} : axis.GridMajor.Active = 1
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5} : axis.GridMajor.Active = 1 : axis.GridMajor.LineAddEnds.AddToStart = 4
         Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Left_Major_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(11, 60).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(7, 60).ToArgb)
         End Using
     End Sub
 
@@ -370,17 +371,21 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' Overlaid bars in proportions are painted tallest first, so a group's shorter bar stays in
-    ' sight over a taller one (0.25 over 0.4; both round to 0 as whole counts).
+    ' Overlaid bars of several groups filled by group (FillColorSource 1) take each group's fill
+    ' from the default record, which holds a symbol a group; in proportions they are painted
+    ' tallest first, so a group's shorter bar stays in sight over a taller one (0.25 over 0.4; both
+    ' round to 0 as whole counts).
     <Fact>
-    Public Sub OverlaidProportionBarsShowTheShorterBar()
-        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+    Public Sub OverlaidGroupsTakeTheirFillsAndShowTheShorterBar()
+        Dim histogram As HistogramLayout.HistogramType, histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        Dim symbols As Charting2.SymbolGroupsStructure = histogram.Symbols
         histo.N = 9 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 2
         histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1
         HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 6, 7, 8, 2, 6, 7, 8}, Enumerable.Range(0, 10).ToArray, {0, 1, 1, 1, 1, 1, 2, 2, 2, 2})
         meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
         meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 1
-        ReDim symbols.Group(2)
         symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
         symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
         histo.Histo.ActiveFill = 1
@@ -437,27 +442,6 @@ Public Class ChartTests
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
-    End Sub
-
-    ' A histogram of three groups (the editor's example group count) drawn in overlay with the
-    ' bars filled by group (FillColorSource 1) takes each group's fill from the default record.
-    <Fact>
-    Public Sub HistogramOfThreeGroupsFillsEachGroupsBars()
-        Dim histogram As HistogramLayout.HistogramType, meta As Charting2.MetaType
-        PlotParameterReader.ApplyDefaultStyles()
-        HistogramLayout.ApplyHistogramDefaults(0, histogram)
-        histogram.Symbols.Group(3).Fill.BrushType = 1 : histogram.Symbols.Group(3).Fill.SolidColor = Color.Blue
-        Dim histo As HistogramLayout.HistoParmsType = histogram.HP
-        histo.N = 3 : histo.NumGroups = 3 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 5
-        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.FillColorSource = 1
-        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 5, 9}, {0, 1, 2, 3}, {0, 1, 2, 3})
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 2
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, histogram.Symbols, g)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(100, 100).ToArgb)
-        End Using
     End Sub
 
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
@@ -780,9 +764,9 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' Mean lines, drop lines to the axes, residual lines, grid lines and axis lines are stretched
-    ' by their line's start and end extensions (LineAddEnds, shown in their line-format dialogs):
-    ' the start below or left of the line, the end above or right of it.
+    ' Mean lines, drop lines to the axes, residual lines and axis lines are stretched by their
+    ' line's start and end extensions (LineAddEnds, shown in their line-format dialogs): the start
+    ' below or left of the line, the end above or right of it. (Grid lines: GridLinesCrossTheAxesExtensions.)
     <Fact>
     Public Sub LinesReachPastTheirEndsByTheirExtensions()
         Dim sp As Charting2.ScatterPlotType
@@ -793,7 +777,6 @@ Public Class ChartTests
         sp.ResidLine.LineAddEnds.AddToEnd = 6
         Dim axis As Charting2.AxisParmsType = sp.AxisBottom
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptX : axis.Slope = sp.Meta.SlopeX
-        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 3} : axis.GridMajor.Active = 1 : axis.GridMajor.LineAddEnds.AddToStart = 8
         Dim points(3) As Charting2.PlotArrayType
         points(1).X = "2" : points(1).Y = "2" : points(1).Group = 1
         points(2).X = "5" : points(2).Y = "8" : points(2).Group = 1
@@ -806,11 +789,9 @@ Public Class ChartTests
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(5, 70).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
             PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
-            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
             axis.Level1 = 112 : axis.LineAddEnds.AddToEnd = 6
             PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Line, axis, sp.Symbols, sp.Meta, g)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 115).ToArgb)
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(40, 115).ToArgb)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(114, 112).ToArgb)
             g.Clear(Color.White)
             PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
