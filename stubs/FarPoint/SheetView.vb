@@ -97,6 +97,8 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Public Sub SetValue(ByVal row As Integer, ByVal column As Integer, ByVal value As Object)
+            ' Emptying a cell that was never set changes nothing, so no cell is made for it.
+            If value Is Nothing AndAlso _cells.Find(row, column) Is Nothing Then Return
             _cells(row, column).Value = value
         End Sub
 
@@ -334,10 +336,16 @@ Namespace FarPoint.Win.Spread
             Return New CellRange(row, column, rows, columns)
         End Function
 
-        ''' <summary>Tab-separated lines to values; numeric text becomes a Double, an empty field Nothing; no text (the clipboard holding none) gives Nothing.</summary>
+        ''' <summary>
+        ''' Tab-separated lines to values; numeric text becomes a Double, an empty field or line Nothing, so a copied
+        ''' block's empty last rows are pasted too; the break ending the last line starts no row. No text (the
+        ''' clipboard holding none) gives Nothing.
+        ''' </summary>
         Friend Shared Function ParseText(ByVal text As String) As Object(,)
             If String.IsNullOrEmpty(text) Then Return Nothing
-            Dim lines As String() = text.Replace(vbCrLf, vbLf).TrimEnd(ChrW(10)).Split(ChrW(10))
+            text = text.Replace(vbCrLf, vbLf)
+            If text.EndsWith(vbLf) Then text = text.Substring(0, text.Length - 1)
+            Dim lines As String() = text.Split(ChrW(10))
             Dim width As Integer = 0
             For Each line In lines
                 width = Math.Max(width, line.Split(ChrW(9)).Length)
