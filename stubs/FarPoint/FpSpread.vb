@@ -338,6 +338,8 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             EndCellEdit(True)
+            ' A press takes the focus, as the framework's grid does: Mono's leaves it where it was, nowhere once a dialog closed.
+            If Not Focused Then Focus()
             If e.Button = MouseButtons.Right Then Return
             _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
