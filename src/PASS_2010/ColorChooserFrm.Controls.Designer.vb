@@ -69,6 +69,7 @@ Partial Class ColorChooserFrm
     Friend WithEvents Swatch38 As Controls.PictureBoxNC
     Friend WithEvents SwatchPictureBox As Controls.PictureBoxNC
     Friend WithEvents ColorWheelButton As Controls.ButtonNC
+    Friend WithEvents SpectrumPanel As Controls.PanelNC
     Friend WithEvents PictureBox09 As Controls.PictureBoxNC
     Friend WithEvents PictureBox08 As Controls.PictureBoxNC
     Friend WithEvents PictureBox07 As Controls.PictureBoxNC
@@ -206,6 +207,7 @@ Partial Class ColorChooserFrm
         Me.Swatch38 = New Controls.PictureBoxNC()
         Me.SwatchPictureBox = New Controls.PictureBoxNC()
         Me.ColorWheelButton = New Controls.ButtonNC()
+        Me.SpectrumPanel = New Controls.PanelNC()
         Me.PictureBox09 = New Controls.PictureBoxNC()
         Me.PictureBox08 = New Controls.PictureBoxNC()
         Me.PictureBox07 = New Controls.PictureBoxNC()
@@ -490,8 +492,7 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 316, 576, 256, 256)
         ' The boxes that the Load lines up 3 pixels right of a label stand in rows beside it: red, green
         ' and blue (hue, saturation, luminosity) beside TitleLabel, HexLabel and RgbLabel (OnFormLoad), the
-        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons),
-        ' clear of the column (x 212 to 312, y 0 to 281) that ColorWheelButton travels with the luminosity.
+        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons).
         PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPage2, 443, 180, 80, 24)
         PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPage2, 443, 206, 80, 24)
         PlaceControl(Me.SpinBox2, "SpinBox2", Me.TabPage2, 443, 232, 80, 24)
@@ -507,8 +508,11 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.ValueLabel2, "ValueLabel2", Me.TabPage2, 358, 522, 170, 20)
         PlaceControl(Me.NameLabel, "NameLabel", Me.TabPage2, 6, 550, 170, 20)
         PlaceControl(Me.PreviewLabel, "PreviewLabel", Me.TabPage2, 182, 550, 170, 20)
-        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.TabPage2, 6, 576, 200, 258)
-        PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.TabPage2, 212, 576, 100, 26)
+        ' The luminosity arrow's Top is 255 less the luminosity (PositionValueIndicator, UpdateFromSpectrumCursor), so it
+        ' shares a panel with the bar, whose row for that luminosity is 9 lower, at the arrow's tip.
+        PlaceControl(Me.SpectrumPanel, "SpectrumPanel", Me.TabPage2, 6, 570, 306, 281)
+        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.SpectrumPanel, 0, 9, 200, 258)
+        PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.SpectrumPanel, 206, 0, 100, 26)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 6, 180, 120, 20)
         PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 206, 120, 20)
         PlaceControl(Me.HuePickerBox, "HuePickerBox", Me.TabPage2, 182, 732, 8, 3)

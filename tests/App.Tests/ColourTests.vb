@@ -213,7 +213,8 @@ Public Class ColourTests
     ' hit-tested about half its width on both axes) lower corner, off the drawn wheel, picks no colour, so OK hands
     ' back the colour it opened with; the hue and saturation quad and the luminosity bar map a press's offset in them
     ' to 0..255 (UpdateFromQuadCursor, UpdateFromSpectrumCursor), so the quad's far corner (hue 255, saturation 0)
-    ' and the bar's foot (luminosity 0) are on them, where the user can press.
+    ' and the bar's foot (luminosity 0) are on them, where the user can press; the luminosity arrow, whose Top is
+    ' 255 less the luminosity (PositionValueIndicator), points beside the bar at the bar's row for it.
     <Fact>
     Public Sub ChooserWheelPageTakesThePressesItMaps()
         SetUpChooserTables()
@@ -227,9 +228,13 @@ Public Class ColourTests
                                  Dim page As TabPage = dialog.TabPage2
                                  dialog.TabControl1.SelectedTab = page
                                  For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 257))}
-                                     Dim at As Point = page.PointToClient(target.Key.PointToScreen(target.Value))
-                                     If page.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
+                                     Dim at As Point = target.Key.Parent.PointToClient(target.Key.PointToScreen(target.Value))
+                                     If target.Key.Parent.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
                                  Next
+                                 Dim bar As PictureBox = dialog.SwatchPictureBox
+                                 Dim tip As Point = dialog.ColorWheelButton.PointToScreen(New Point(2, 9))
+                                 Dim row As Point = bar.PointToScreen(New Point(bar.Width, 255 - ColorConversion.RgbToHsl(0, 0, 200).Luminosity))
+                                 If tip.Y <> row.Y OrElse tip.X < row.X OrElse tip.X > row.X + 10 Then missed.Add(dialog.ColorWheelButton.Name)
                                  Dim wheel As PictureBox = dialog.PreviewBox
                                  Dim press As New MouseEventArgs(MouseButtons.Left, 1, 10, wheel.Height - 10, 0)
                                  CallHidden(wheel, "OnMouseDown", press)
