@@ -85,6 +85,7 @@ Top2:
 						Dim SortedTable(plotIn.SPL.NumRows) As Integer
 						Dim SortedGroup(plotIn.SPL.NumRows) As Integer
 						Dim GroupTable(plotIn.SPL.NumRows) As Integer
+						Dim KeptRows(plotIn.SPL.NumRows) As Charting2.PlotArrayType
 
 
 						For ii2 = 1 To plotIn.SPL.NumRows
@@ -93,7 +94,7 @@ PlotLowerBound, PlotUpperBound, ValueCalc, ValueOK)
 
 
 							' -1.7E+308 marks an unset limit, and for that value the comparison is
-							' skipped. Rows rejected here affect neither the bins nor DataMin and
+							' skipped. Rows rejected here affect neither the bins, the border plots nor DataMin and
 							' DataMax.
 							If hist.HP.BinIntMin = -1.7E+308 Then Else If ValueCalc < hist.HP.BinIntMin Then ValueOK = False
 							If hist.HP.BinNumMin = -1.7E+308 Then Else If ValueCalc < hist.HP.BinNumMin Then ValueOK = False
@@ -104,6 +105,7 @@ PlotLowerBound, PlotUpperBound, ValueCalc, ValueOK)
 
 								DataTable(NumData) = ValueCalc
 								GroupTable(NumData) = plotIn.XYData(ii2).Group
+								KeptRows(NumData) = plotIn.XYData(ii2)
 
 								If ValueCalc > DataMax Then DataMax = ValueCalc
 								If ValueCalc < DataMin Then DataMin = ValueCalc
@@ -543,7 +545,7 @@ hist.BorderBoxHort.Active <> 0 Then
 
 													If iii Then
 
-														DrawHistogramBorders(hist, plotIn.XYData, g1)
+														DrawHistogramBorders(hist, KeptRows, g1)
 													End If
 
 

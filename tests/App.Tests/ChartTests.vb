@@ -444,6 +444,31 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' The histogram's border dot and box plots take the values its bars keep: a missing value
+    ' (-1.7E+308) or one past the axis maximum among the first rows is left out, not drawn at its
+    ' pixel (the marker's stopped the drawing with an OverflowException).
+    <Fact>
+    Public Sub HistogramBorderPlotsLeaveOutMissingValues()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(5)
+        For k As Integer = 1 To 5
+            plotIn.XYData(k).X = {"", "1", "-1.7E+308", "12", "3", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 4 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisTop.Ref.MaxHold = "9" : histogram.AxisBottom.Ref.MaxHold = "9"
+        histogram.BorderDotHort.Active = 1 : histogram.BorderBoxHort.Active = 1
+        Try
+            Assert.Null(Record.Exception(Sub() HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)))
+            Assert.Equal(3, histogram.PD.N)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
     ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
     <Fact>
