@@ -2422,7 +2422,7 @@ Namespace Charting
                         newRow = True
                     End If
                     reason = 2
-                ElseIf hortPosition + entryWidth > availWidth Then
+                ElseIf hortPosition + legend.MarginInsideBetweenColumns + entryWidth > availWidth Then
                     'entry does not fit in the row
                     newRow = True
                     reason = 3

@@ -219,6 +219,20 @@ Public Class ChartTests
         Assert.Equal(40, legend.Height)
     End Sub
 
+    ' A legend in rows wraps an entry that would end past its room once the column gap before it is added.
+    <Fact>
+    Public Sub LegendRowWrapsAnEntryPastItsRoomWithTheGap()
+        Dim legend As Charting2.LegendType, temp As Charting2.LegendTempType
+        legend.NumEntries = 2 : legend.SectionCount = {2} : legend.MarginInsideBetweenColumns = 10
+        ReDim legend.Entry(2)
+        legend.Entry(1).Height = 20 : legend.Entry(2).Height = 20
+        legend.Entry(1).WidthText = 50 : legend.Entry(2).WidthText = 50
+        LegendLayout.ComputeColumnLayout(0, 105, legend, temp)
+        Assert.Equal(20.0, legend.Entry(2).Vert)
+        Assert.Equal(50, legend.Width)
+    End Sub
+
+
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
     ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
