@@ -2572,10 +2572,8 @@ Namespace Charting
                     If temp.MaxSymWidth(column) < legend.Entry(entry).WidthSymbol Then temp.MaxSymWidth(column) = legend.Entry(entry).WidthSymbol
                     If temp.MaxTextWidth(column) < legend.Entry(entry).WidthText Then temp.MaxTextWidth(column) = legend.Entry(entry).WidthText
 
-                    temp.MaxColHeight(column) += (legend.Entry(entry).Height + legend.Entry(previous).TitleHeight)
+                    temp.MaxColHeight(column) += (legend.Entry(entry).Height + legend.Entry(entry).TitleHeight)
                 Next
-
-                temp.MaxColHeight(column) += legend.Entry(entry).TitleHeight
 
             Next
 

@@ -232,6 +232,20 @@ Public Class ChartTests
         Assert.Equal(50, legend.Width)
     End Sub
 
+    ' A legend in two columns of titled entries is as tall as its columns: the second column's height
+    ' leaves out the title of the first column's last entry.
+    <Fact>
+    Public Sub LegendColumnsOfTitledEntriesFitTheirHeight()
+        Dim legend As Charting2.LegendType, temp As Charting2.LegendTempType
+        legend.NumEntries = 4 : legend.SectionCount = {4} : legend.NumColumns = 2
+        ReDim legend.Entry(4)
+        For entry As Integer = 1 To 4
+            legend.Entry(entry).Height = 20 : legend.Entry(entry).TitleHeight = 15
+        Next
+        LegendLayout.ApplyColumnLayout(0, legend, temp)
+        Assert.Equal(35.0, legend.Entry(4).Vert)
+        Assert.Equal(70, legend.Height)
+    End Sub
 
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
