@@ -2422,7 +2422,7 @@ Namespace Charting
                         newRow = True
                     End If
                     reason = 2
-                ElseIf hortPosition + entryWidth > availWidth Then
+                ElseIf hortPosition + legend.MarginInsideBetweenColumns + entryWidth > availWidth Then
                     'entry does not fit in the row
                     newRow = True
                     reason = 3
@@ -2572,10 +2572,8 @@ Namespace Charting
                     If temp.MaxSymWidth(column) < legend.Entry(entry).WidthSymbol Then temp.MaxSymWidth(column) = legend.Entry(entry).WidthSymbol
                     If temp.MaxTextWidth(column) < legend.Entry(entry).WidthText Then temp.MaxTextWidth(column) = legend.Entry(entry).WidthText
 
-                    temp.MaxColHeight(column) += (legend.Entry(entry).Height + legend.Entry(previous).TitleHeight)
+                    temp.MaxColHeight(column) += (legend.Entry(entry).Height + legend.Entry(entry).TitleHeight)
                 Next
-
-                temp.MaxColHeight(column) += legend.Entry(entry).TitleHeight
 
             Next
 
