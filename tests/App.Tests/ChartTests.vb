@@ -365,8 +365,7 @@ Public Class ChartTests
         Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, trace As Charting2.DensityTraceType
         Dim curve As HistogramLayout.LineFillType
         histo.NumGroups = 1 : histo.NumGroupsActive = 0
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 10
+        meta = PlotBox(10, 10)
         trace.TraceDone = 1 : trace.NumDensities = 2
         ReDim trace.XY(1, 2)
         trace.XY(1, 1).Values = 0 : trace.XY(1, 1).Partner = 5
@@ -385,16 +384,12 @@ Public Class ChartTests
     ' on the axis.
     <Fact>
     Public Sub OverlaidHistogramWithInteriorLinesIsDrawn()
-        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
         histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 1
         histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 0 : histo.InteriorLines = 1 : histo.Faces = 1
         HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
         histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+        Using bmp As Bitmap = DrawnHistogram(histo, 4, symbols)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 85).ToArgb)
         End Using
     End Sub
@@ -405,21 +400,17 @@ Public Class ChartTests
     ' round to 0 as whole counts).
     <Fact>
     Public Sub OverlaidGroupsTakeTheirFillsAndShowTheShorterBar()
-        Dim histogram As HistogramLayout.HistogramType, histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType
+        Dim histogram As HistogramLayout.HistogramType, histo As HistogramLayout.HistoParmsType
         PlotParameterReader.ApplyDefaultStyles()
         HistogramLayout.ApplyHistogramDefaults(0, histogram)
         Dim symbols As Charting2.SymbolGroupsStructure = histogram.Symbols
         histo.N = 9 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 2
         histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1
         HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 6, 7, 8, 2, 6, 7, 8}, Enumerable.Range(0, 10).ToArray, {0, 1, 1, 1, 1, 1, 2, 2, 2, 2})
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 1
         symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
         symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
         histo.Histo.ActiveFill = 1
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+        Using bmp As Bitmap = DrawnHistogram(histo, 1, symbols)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 95).ToArgb)
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 80).ToArgb)
         End Using
@@ -429,20 +420,16 @@ Public Class ChartTests
     ' symbol the editor shows, with interior lines off as with them on.
     <Fact>
     Public Sub PooledBarsWithoutInteriorLinesTakeTheFirstGroupsColours()
-        Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
         histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
         histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.LineColorSource = 1
         HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 4
         ReDim symbols.Group(1), histo.Histo.Line.Group(0)
         symbols.Group(0).Fill.BrushType = 1 : symbols.Group(0).Fill.SolidColor = Color.Red
         symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Blue
         PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
         histo.Histo.ActiveFill = 1 : histo.Histo.ActiveLine = 1
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+        Using bmp As Bitmap = DrawnHistogram(histo, 4, symbols)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 90).ToArgb)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 59).ToArgb)
         End Using
@@ -504,8 +491,7 @@ Public Class ChartTests
         Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, means As HistogramLayout.LineFillType
         histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
         HistogramLayout.ComputeHistogramBins(histo, {0, 4, 6}, {0, 1, 2}, {0, 1, 1})
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 20 : meta.YMin = 0 : meta.YMax = 2
+        meta = PlotBox(20, 2)
         means.ActiveLine = 1
         ReDim means.Line.Group(0), histo.Histo.Line.Group(0)
         PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, means.Line.Group(0))
@@ -685,8 +671,7 @@ Public Class ChartTests
         Dim order() As Integer = Nothing, groups(10) As Integer
         SortRoutines.ArgSortDoubles(10, data, order)
         HistogramLayout.ComputeHistogramBins(hp, data, order, groups)
-        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
-        meta.XMin = 0 : meta.XMax = 10 : meta.YMin = 0 : meta.YMax = 10
+        meta = PlotBox(10, 10)
         curve.ActiveLine = 1 : curve.NumCalcs = 101
         ReDim curve.Line.Group(0)
         PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, curve.Line.Group(0))
@@ -999,5 +984,24 @@ Public Class ChartTests
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
     End Sub
+
+    ' The data box of the drawing tests: 10 to 110 pixels both ways, over 0 to xMax on the bottom axis and 0 to yMax
+    ' on the left.
+    Private Function PlotBox(ByVal xMax As Double, ByVal yMax As Double) As Charting2.MetaType
+        Dim meta As Charting2.MetaType
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.XMin = 0 : meta.XMax = xMax : meta.YMin = 0 : meta.YMax = yMax
+        Return meta
+    End Function
+
+    ' A histogram's bars drawn by HistogramLayout.DrawHistogram on a white 120 by 120 picture in PlotBox(10, yMax).
+    Private Function DrawnHistogram(ByVal histo As HistogramLayout.HistoParmsType, ByVal yMax As Double, ByVal symbols As Charting2.SymbolGroupsStructure) As Bitmap
+        Dim bmp As New Bitmap(120, 120)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, PlotBox(10, yMax), Nothing, Nothing, Nothing, symbols, g)
+        End Using
+        Return bmp
+    End Function
 
 End Class

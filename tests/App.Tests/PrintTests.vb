@@ -16,12 +16,7 @@ Public Class PrintTests
         AppGlobals.AnalysisData.DpiX = 96
         Dim picture As New PASS_2010.BigPicFrm
         Try
-            Using bmp As New Bitmap(40, 30)
-                bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
-                picture.PictureBox1.BackgroundImage = New Bitmap(bmp)
-            End Using
-            picture.PictureBox1.Tag = 7
-            picture.Show()
+            ShowSlotSevenPicture(picture)
             Dim opened As Boolean
             ' Runs inside the print window's modal loop.
             picture.BeginInvoke(Sub()
@@ -59,12 +54,7 @@ Public Class PrintTests
         AppGlobals.LastDirectory = folder
         AppGlobals.DefaultTwo = 1
         Using picture As New PASS_2010.BigPicFrm, namer As New Timer With {.Interval = 200}
-            Using bmp As New Bitmap(40, 30)
-                bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
-                picture.PictureBox1.BackgroundImage = New Bitmap(bmp)
-            End Using
-            picture.PictureBox1.Tag = 7
-            picture.Show()
+            ShowSlotSevenPicture(picture)
             AddHandler namer.Tick, Sub()
                                        For Each dialog In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal).ToList()
                                            namer.Stop()
@@ -116,6 +106,17 @@ Public Class PrintTests
             AppGlobals.AnalysisData.ScaleFactorX = 1
             AppGlobals.AnalysisData.ScaleFactorY = 1
         End Try
+    End Sub
+
+    ' The picture window on slot 7, whose 40 by 30 picture the program keeps as Temp7.bmp in the work folder
+    ' (InputPath), shown.
+    Private Sub ShowSlotSevenPicture(ByVal picture As PASS_2010.BigPicFrm)
+        Using bmp As New Bitmap(40, 30)
+            bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
+            picture.PictureBox1.BackgroundImage = New Bitmap(bmp)
+        End Using
+        picture.PictureBox1.Tag = 7
+        picture.Show()
     End Sub
 
 End Class
