@@ -629,12 +629,12 @@ Namespace Charting
 
         ''' <summary>
         ''' Loads the GridSettings recent and tertiary colours. Slot 0 of each array stays unused,
-        ''' and the default is white, 16777215.
+        ''' and the default is opaque white in the ARGB form the readers take, -1.
         ''' </summary>
         Public Sub InitColorTables()
             Dim key As String
             Dim defaultValue As String
-            defaultValue = Trim(Str(RGB(255, 255, 255))) '#FFFFFF
+            defaultValue = Trim(Str(System.Drawing.Color.White.ToArgb))
             ReDim AppGlobals.GridSettings.SecondaryFormats(AppGlobals.GridSettings.SecondaryCount)
             For index As Integer = 1 To AppGlobals.GridSettings.SecondaryCount
                 key = StringTable5.GetResourceId(92433) & Trim(Str(index))

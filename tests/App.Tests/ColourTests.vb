@@ -85,6 +85,15 @@ Public Class ColourTests
         Assert.Equal(Color.Blue.ToArgb, AppGlobals.GridSettings.SecondaryFormats(2))
     End Sub
 
+    ' A new settings file's recent and saved colours are opaque white, as their readers (the chooser's swatches,
+    ' the colour grids) take them as ARGB; RenderHelpers.InitColorTables gave them white with alpha 0.
+    <Fact>
+    Public Sub NewRecentAndSavedColoursAreOpaqueWhite()
+        PlotParameterReader.ApplyDefaultStyles()
+        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.SecondaryFormats(20))
+        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.TertiaryFormats(20))
+    End Sub
+
     ' The colour chooser, opened as PlotHelpers.ChooseColor opens it: a press on its hue and
     ' saturation quad picks that point's colour, OK hands it back and leads the recent colours with
     ' it; opened again, Cancel leaves the colour as it was.
