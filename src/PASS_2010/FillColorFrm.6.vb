@@ -214,8 +214,10 @@ Partial Public NotInheritable Class FillColorFrm
     Private Sub OnAngleMouseMove(d As Object, e As System.EventArgs) Handles ColorPreviewBox.MouseMove
         If _angleDragging Then
             Dim Pos As Point = ColorPreviewBox.PointToClient(MousePosition)
-            Dim halfHeight As Double = ColorPreviewBox.Size.Height / 2
-            Dim halfWidth As Double = ColorPreviewBox.Size.Width / 2
+            ' DrawGradientPreview centres the ring and its marks at x0 + WidthR / 2, 2 pixels above and left of the
+            ' box's middle, so the angle is measured from there.
+            Dim halfHeight As Double = ColorPreviewBox.Size.Height / 2 - 2
+            Dim halfWidth As Double = ColorPreviewBox.Size.Width / 2 - 2
             Dim x As Double = Pos.X - halfWidth
             Dim y As Double = Pos.Y - halfHeight
             ' Converts to degrees, offsets by 90, then wraps into the 0..360 range. For example, a
@@ -231,8 +233,8 @@ Partial Public NotInheritable Class FillColorFrm
         _angleDragging = True
         ColorPreviewBox.Cursor = Cursors.Cross
         Dim Pos As Point = ColorPreviewBox.PointToClient(MousePosition)
-        Dim halfHeight As Double = ColorPreviewBox.Size.Height / 2
-        Dim halfWidth As Double = ColorPreviewBox.Size.Width / 2
+        Dim halfHeight As Double = ColorPreviewBox.Size.Height / 2 - 2
+        Dim halfWidth As Double = ColorPreviewBox.Size.Width / 2 - 2
         Dim x As Double = Pos.X - halfWidth
         Dim y As Double = Pos.Y - halfHeight
         Dim dANGLE As Double = (SpecialFunctions.Atan2(x, y) / Math.PI * 180) - 90

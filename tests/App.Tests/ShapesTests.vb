@@ -39,6 +39,32 @@ Public Class ShapesTests
         End Try
     End Sub
 
+    ' The fill-colour dialog's angle ring, as DrawGradientPreview draws it in its 128-pixel box (marks 10 pixels wide
+    ' on a ring 104 wide from x0 = 10): a press on the top mark, centred at (62, 10), turns the gradient to 90 degrees,
+    ' and one on the right mark, at (114, 62), to 0.
+    <Fact>
+    Public Sub FillDialogAngleRingPressTakesTheMarksAngle()
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim savedPointer As Point = Cursor.Position
+        Dim angles As New List(Of Integer)
+        Try
+            dialog._fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
+            dialog.Show()
+            Dim ring As PictureBox = dialog.ColorPreviewBox
+            For Each mark As Point In {New Point(62, 10), New Point(114, 62)}
+                Cursor.Position = ring.PointToScreen(mark)
+                Dim press As New MouseEventArgs(MouseButtons.Left, 1, mark.X, mark.Y, 0)
+                CallHidden(ring, "OnMouseDown", press)
+                CallHidden(ring, "OnMouseUp", press)
+                angles.Add(CInt(Math.Round(dialog.FirstSpinBox.Value)))
+            Next
+        Finally
+            Cursor.Position = savedPointer
+            dialog.Dispose()
+        End Try
+        Assert.Equal({90, 0}, angles)
+    End Sub
+
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol: another
     ' character set and code page chosen, a symbol clicked, OK hands the set, page and symbol back.
     <Fact>
