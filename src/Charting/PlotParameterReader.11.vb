@@ -28,7 +28,7 @@ Partial Module PlotParameterReader
             ParsePen(temp, sym.PN)
             sym.Fontnum = 0
             sym.Radius = 0
-            sym.Text = ""
+            sym.Text = False
             sym.Type = 0
             temp = ""
             ReadFillSettings(temp, sym.Fill)

@@ -50,6 +50,20 @@ Public Class ChartTests
         Assert.Equal(Color.White.ToArgb, fill.SolidColor.ToArgb)
     End Sub
 
+    ' A scatter-plot settings text (the editor's Open) whose axis records are short reads them as their defaults; the
+    ' data bar's symbol record, short too, takes its text flag as False (it stopped the read with an InvalidCastException).
+    <Fact>
+    Public Sub ShortAxisRecordsReadAsTheirDefaults()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim text As String = String.Join(StringTable5.GetResourceId(1449043), {"1", "0", "0", "0", "0", "0"}.Concat(Enumerable.Repeat("", 80)))
+        Dim sp As Charting2.ScatterPlotType
+        PlotParameterReader.ReadScatterPlotSettings(text, sp)
+        Assert.Equal(8, sp.AxisBottom.LogBaseId)
+        Assert.Equal(1, sp.AxisBottom.Scale)
+        Assert.False(sp.AxisBottom.DataBar.Sym.Text)
+    End Sub
+
     ' A record written under a culture with a decimal comma (ToString writes 1,5) is read back with its fractions.
     <Fact>
     Public Sub RecordKeepsItsFractionsUnderADecimalCommaCulture()
