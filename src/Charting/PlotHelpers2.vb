@@ -2330,8 +2330,7 @@ Module PlotHelpers2
                 Case PassFillStyleConstants.pGradient
                     Dim i As Integer
                     ' A gradient uses a middle stop: N of 1–2 uses color 1, 3–4 color 2, and so
-                    ' on. Above 8, CInt(N/2) rounds halves to even, so N 9 gives 4 and N 11 gives
-                    ' 6.
+                    ' on, also above 8: N 9 gives 5 and N 11 gives 6.
                     Select Case .Gradient.N
                         Case 1, 2
                             i = 1
@@ -2342,7 +2341,7 @@ Module PlotHelpers2
                         Case 7, 8
                             i = 4
                         Case Else
-                            i = CInt(.Gradient.N / 2)
+                            i = (.Gradient.N + 1) \ 2
                     End Select
                     GetFillArgb = .Gradient.Color(i).ToArgb
 

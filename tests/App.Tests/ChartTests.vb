@@ -177,6 +177,17 @@ Public Class ChartTests
         Assert.Equal(1, histogram.Legend.NumEntries)
     End Sub
 
+    ' A legend label coloured by its line's or symbol's gradient takes the middle stop: the
+    ' fifth of nine, as the third of five (PlotHelpers2.GetFillArgb).
+    <Fact>
+    Public Sub GradientLabelColourIsItsMiddleStop()
+        Dim fill As Charting2.FillStructure
+        fill.BrushType = PassFillStyleConstants.pGradient : fill.Gradient.N = 9
+        ReDim fill.Gradient.Color(9)
+        For i As Integer = 1 To 9 : fill.Gradient.Color(i) = Color.FromArgb(i * 20, 0, 0) : Next
+        Assert.Equal(Color.FromArgb(100, 0, 0).ToArgb, PlotHelpers2.GetFillArgb(fill))
+    End Sub
+
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
     ' list) lays out the regression line's label and the group's.
     <Fact>
