@@ -126,9 +126,9 @@ Partial Public NotInheritable Class OutputFrm
 				' scroll units. With a height of 1100 that is 16407, so a scroll offset of 20000
 				' gives 1.22.
 				dblTemp = textControl1.ScrollLocation.Y / (textControl1.PageSize.Height * 14.4 + ImageSpacing)
-				' CInt rounds rather than truncates, so 1.22 becomes page 2 and 1.6 already shows
-				' page 3. The result is then clamped to 1 through Pages.
-				currentPage = CInt(dblTemp + 1)
+				' The page is the one the offset lies in, so 1.22 and 1.6 both show page 2. The
+				' result is then clamped to 1 through Pages.
+				currentPage = CInt(Int(dblTemp + 1))
 				If (currentPage < 1) Then currentPage = 1
                 If (currentPage > textControl1.Pages) Then currentPage = textControl1.Pages
 				Label.Text = StringTable5.GetResourceId(101130) & currentPage & StringTable5.GetResourceId(101143) & textControl1.Pages

@@ -198,6 +198,31 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
+    ' The status bar names the page the view's top lies in, as the text control counts pages:
+    ' scrolled past the middle of page 1, it still shows page 1.
+    <Fact>
+    Public Sub StatusBarShowsThePageAtTheTopOfTheView()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Using host As New Windows.Forms.Form With {.Width = 800, .Height = 600}
+            host.Controls.Add(output.textControl1)
+            host.Show()
+            output.textControl1.Text = String.Join(vbLf, Enumerable.Range(1, 300))
+            Dim editor As Windows.Forms.RichTextBox = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+            Dim pitch As Double = output.textControl1.PageSize.Height * 14.4 + 567, pages As Double
+            For line As Integer = 0 To 150 Step 5
+                editor.Select(editor.TextLength, 0) : editor.ScrollToCaret()
+                editor.Select(editor.GetFirstCharIndexFromLine(line), 0) : editor.ScrollToCaret()
+                Windows.Forms.Application.DoEvents()
+                pages = output.textControl1.ScrollLocation.Y / pitch
+                If pages > 0.55 Then Exit For
+            Next
+            Assert.InRange(pages, 0.55, 0.95)
+            output.VerticalScrollEvents()
+            Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & output.textControl1.Pages, output.Label.Text)
+        End Using
+        output.Dispose()
+    End Sub
+
     ' The Edit menu's Delete takes out the selected text.
     <Fact>
     Public Sub EditMenuDeleteTakesOutTheSelection()
