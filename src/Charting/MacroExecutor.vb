@@ -882,15 +882,15 @@ Namespace Charting
 
         ''' <summary>
         ''' Returns the 1-based position of the first variable whose name equals varName, so with
-        ''' duplicate names the first one wins. It returns 0 when none match. The comparison is
-        ''' case-sensitive under the default binary compare.
+        ''' duplicate names the first one wins. It returns 0 when none match. Names match without
+        ''' case, through the sheet's upper-case names, as the sheet keeps them unique.
         ''' </summary>
         Public Function FindSheetIndex(ByVal varName As String, ByRef sheet As PASS_2010.SpreadsheetFrm) As Object
             Dim result As Object = 0
 
             ' If LastIndex is 0 the loop does not run and the result stays 0.
             For k As Integer = 1 To sheet._sheetData.LastIndex
-                If varName = sheet._sheetData.ColumnNames(k) Then
+                If UCase(varName) = sheet._sheetData.UpperColumnNames(k) Then
                     result = k
                     Exit For
                 End If

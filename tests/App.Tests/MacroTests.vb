@@ -40,11 +40,11 @@ Public Class MacroTests
         Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
     End Sub
 
-    ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names,
-    ' 49 reads a cell of a column given by number back into a variable.
+    ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names, in
+    ' any case, 49 reads a cell of a column given by number back into a variable.
     <Fact>
     Public Sub SheetStepsWriteAndReadTheDataSpreadsheet()
-        Assert.Equal(7.5, PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""Dose"", 3, 3, 9", "49 73, 2, 3, dose"}))
+        Assert.Equal(7.5, PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""DOSE"", 3, 3, 9", "49 73, 2, 3, dose"}))
         Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
 
@@ -56,14 +56,15 @@ Public Class MacroTests
     End Sub
 
     ' Plays the lines with the data spreadsheet's column 2 labelled Dose, then closes the sheet, which writes its place
-    ' to the settings file as it closes; gives the sheet's cell in row 2 of that column as it stood before.
+    ' to the settings file as it closes; gives the sheet's cell in row 2 of that column as it stood before. A step's error
+    ' message is closed, so the macro stops there.
     Private Shared Function PlayOnTheSheet(ByVal lines() As String, Optional ByVal cultureName As String = Nothing) As Object
         StatTransferBridge.InitialRowCapacity = 20
         StatTransferBridge.InitialColumnCapacity = 5
         Dim sheet As PASS_2010.SpreadsheetFrm = My.Forms.SpreadsheetFrm
         Try
             StatTransferBridge.SetColumnLabel(2, sheet, "Dose")
-            Play(lines, cultureName)
+            CountClosedWhile(Sub() Play(lines, cultureName))
             Return StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 2)
         Finally
             sheet.Close()
