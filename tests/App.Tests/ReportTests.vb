@@ -216,6 +216,7 @@ Public Class ReportTests
                 pages = output.textControl1.ScrollLocation.Y / pitch
                 If pages > 0.55 Then Exit For
             Next
+            output.SecondTimer.Enabled = False ' the scroll's re-armed timer would tick after the window is gone
             Assert.InRange(pages, 0.55, 0.95)
             output.VerticalScrollEvents()
             Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & output.textControl1.Pages, output.Label.Text)
