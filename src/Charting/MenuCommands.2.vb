@@ -119,6 +119,7 @@ Partial Friend Module MenuCommands
                     End If
                 Next
         End Select
+        Cursor.Current = Cursors.Default
 
 
     End Sub
@@ -162,6 +163,7 @@ Partial Friend Module MenuCommands
         Catch ex As Exception
 
         End Try
+        Cursor.Current = Cursors.Default
 
 
     End Sub

@@ -74,6 +74,7 @@ Partial Module PanelModule
             End If
             AppHelpers.RestoreAndShow(AppGlobals.PanelForms(ProcNum))
         End Select
+        Cursor.Current = Cursors.Default
     End Sub
     ' Sets Cursor to a Wait Cursor until everthing catches up...
     Public Sub ShowWaitCursor()

@@ -148,6 +148,8 @@ Public Class ReportTests
         End Using
         AppGlobals.OutputForms(2) = Nothing
         Assert.True(shown)
+        ' Mono keeps the wait cursor the item sets over every window until it is put back.
+        Assert.Equal(Windows.Forms.Cursors.Default, Windows.Forms.Cursor.Current)
     End Sub
 
     ' A report of two sections, each a title over a result title and a row, with the targets the

@@ -300,4 +300,23 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' A tool opened as the main window's buttons and lists open it (PanelModule.OpenSelectedForm), and the Tools menu's
+    ' Play of a macro whose file is gone, run under the wait cursor; Mono keeps a cursor set through Cursor.Current over
+    ' every window until it is set again, so each puts the default back when it is done.
+    <Fact>
+    Public Sub OpeningAToolAndPlayingAMacroPutTheWaitCursorBack()
+        Try
+            PanelModule.OpenSelectedForm(PanelModule.FormCode.ProbCalc)
+            Assert.Equal(Windows.Forms.Cursors.Default, Windows.Forms.Cursor.Current)
+            AppGlobals.ColorSettings.MacroFolder = folder
+            AppGlobals.ColorSettings.Macro_MenuAnnotation = "gone"
+            MenuCommands.ToolsMenuClicked(MyServices.Forms.GetPassForm().Menu_Tools_Macros_Play, EventArgs.Empty)
+            Assert.Equal(Windows.Forms.Cursors.Default, Windows.Forms.Cursor.Current)
+        Finally
+            AppGlobals.ColorSettings.Macro_MenuAnnotation = ""
+            My.Forms.ProbCalcFrm.Close()
+            AppGlobals.RegionRecords(PanelModule.FormCode.ProbCalc).Entered = 0
+        End Try
+    End Sub
+
 End Class
