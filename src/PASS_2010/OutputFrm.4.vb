@@ -253,6 +253,7 @@ Partial Public NotInheritable Class OutputFrm
         ' Same rule as Clear: any answer except Cancel goes ahead.
         If _dataStore <> ScreenLayoutHelper.DpiMode.Unaware Then result = PromptForSave()
         If result <> Windows.Forms.DialogResult.Cancel Then
+            Dim shownDocument As String = _fileHandler.DocumentFileName
             _fileHandler.DocumentFileName = Document
             FileOpen = _fileHandler.FileOpen
             If FileOpen Then
@@ -264,6 +265,9 @@ Partial Public NotInheritable Class OutputFrm
                 End If
                 UpdateSaveState()
                 TreeView_Init()
+            Else
+                ' A file not opened leaves the report under its own name, which Save writes.
+                _fileHandler.DocumentFileName = shownDocument
             End If
         End If
     End Function

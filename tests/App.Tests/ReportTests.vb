@@ -222,6 +222,19 @@ Public Class ReportTests
         Assert.True(output._fileHandler.DocumentDirty)
     End Sub
 
+    ' A file that can't be opened in the Gallery window (here one that isn't RTF) leaves the report under its
+    ' own name, so the window's Save writes that report's file and not the one that failed.
+    <Fact>
+    Public Sub FileNotOpenedLeavesTheReportItsName()
+        Dim gallery As New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf"), notes As String = IO.Path.Combine(folder, "notes.rtf")
+        IO.File.WriteAllText(notes, "notes")
+        gallery._fileHandler.TextControl = gallery.textControl1
+        gallery._fileHandler.DocumentFileName = saved
+        Assert.Equal(1, ModalForms.CountClosedWhile(Sub() gallery.FileOpen(notes)))
+        Assert.Equal(saved, gallery._fileHandler.DocumentFileName)
+    End Sub
+
     ' A report that reaches its page limit starts the next page with a page break before the page's
     ' header (WriteReport and the other callers of FlushPageBreak set the flags that it reads).
     <Fact>
