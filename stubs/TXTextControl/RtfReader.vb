@@ -31,8 +31,9 @@ Namespace TXTextControl
             End Function
         End Class
 
-        ''' <summary>Inserts the RTF at the input position; takePageFormat also takes its page size, margins and header.</summary>
-        Friend Sub Read(ByVal tc As TextControl, ByVal rtf As String, ByVal takePageFormat As Boolean)
+        ''' <summary>Inserts the RTF at the input position; takePageFormat also takes its page size, margins and header.
+        ''' beforeInsert runs once the whole RTF is read, before the control is changed.</summary>
+        Friend Sub Read(ByVal tc As TextControl, ByVal rtf As String, ByVal takePageFormat As Boolean, Optional ByVal beforeInsert As Action = Nothing)
             Dim fonts As New Dictionary(Of Integer, String)
             Dim colors As New List(Of Color)
             Dim text As New StringBuilder()
@@ -325,6 +326,7 @@ Namespace TXTextControl
                 Dim [end] As Integer = If(f + 1 < formats.Count, formats(f + 1).Key, all.Length)
                 If [end] > start Then runs.Add(Tuple.Create(start, [end], formats(f).Value))
             Next
+            If beforeInsert IsNot Nothing Then beforeInsert()
             Dim at As Integer = tc.Editor.SelectionStart
             Dim tookRtf As Boolean = tc.InsertRtf(at, all, DisplayRtf(all, runs, paraAlign, tc.ZoomFactor / 100.0F))
             If tookRtf Then

@@ -1134,10 +1134,13 @@ Namespace TXTextControl
             ' A document read from a file starts a new history of Undo.
             _undoHold += 1
             Try
-                ' A file that can't be read in the format asked for leaves the document as it was.
-                If streamType = StreamType.RichTextFormat Then ReadRtf(fileName)
-                ResetContents()
-                ReadFile(fileName, streamType, True)
+                ' A file that can't be read in the format asked for, or whose RTF doesn't parse, leaves the document as it was.
+                If streamType = StreamType.RichTextFormat Then
+                    RtfReader.Read(Me, ReadRtf(fileName), True, AddressOf ResetContents)
+                Else
+                    ResetContents()
+                    ReadFile(fileName, streamType, True)
+                End If
             Finally
                 _undoHold -= 1
             End Try
