@@ -663,13 +663,14 @@ Module ScreenLayoutHelper
             Catch ex As Exception
                 MsgBox(StringTable5.GetResourceId(313177), MsgBoxStyle.Exclamation, StringTable5.GetResourceId(313409))
                 ' The first failure clears the path, so the next pass uses the default under the
-                ' base dir. A second failure ends the sub.
-                AppGlobals.ColorSettings.MacroFolder = ""            'clear & repeat loop
+                ' base dir. A second failure names that folder and ends the sub.
                 If retried Then
                     MsgBox(StringTable5.GetResourceId(313452) & FormattingHelpers.QuoteText(AppGlobals.ColorSettings.MacroFolder, False) & StringTable5.GetResourceId(136506), MsgBoxStyle.Exclamation, StringTable5.GetResourceId(313409))
+                    AppGlobals.ColorSettings.MacroFolder = ""
                     Exit Sub
                 Else
                     retried = True
+                    AppGlobals.ColorSettings.MacroFolder = ""            'clear & repeat loop
                     Continue Do
                 End If
             End Try

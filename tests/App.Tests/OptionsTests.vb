@@ -63,6 +63,36 @@ Public Class OptionsTests
         Assert.Equal(1, AppGlobals.MarginRight)
     End Sub
 
+    ' A data folder set in the options (EnsureDataFolder, as SaveSettings calls it) that can't be made, where the
+    ' default folder it falls back to can't be made either (both under a file): the last message names that folder.
+    <Fact>
+    Public Sub DataFolderNotMadeIsNamedInTheMessage()
+        Dim blocker As String = Path.Combine(folder, "file")
+        Dim messages As New List(Of String)
+        Dim selected As String = AppGlobals.SelectedName
+        File.WriteAllText(blocker, "")
+        AppGlobals.DateText = Path.Combine(blocker, "base")
+        AppGlobals.LastMessage = "App"
+        ' The folder is written to the registry under the program's key, here a key of the test's own.
+        AppGlobals.SelectedName = Path.GetFileName(folder)
+        Try
+            Using closer As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler closer.Tick, Sub()
+                                            For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                                messages.Add(CStr(GetHidden(modal, "msgbox_text")))
+                                                modal.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                ScreenLayoutHelper.EnsureDataFolder(Path.Combine(blocker, "chosen"), False)
+            End Using
+            Assert.Contains(AppGlobals.DateText & StringTable5.GetResourceId(21941) & "App" & StringTable5.GetResourceId(313162), messages.Last())
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AppGlobals.SelectedName & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(87049))
+            AppGlobals.SelectedName = selected
+        End Try
+    End Sub
+
     ' The main window's tool bar Options button (OnNavButtonClick, ButtonOrange3) opens the options
     ' dialog through the File menu's Options item.
     <Fact>
