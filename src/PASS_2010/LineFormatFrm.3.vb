@@ -92,13 +92,16 @@ Partial Public NotInheritable Class LineFormatFrm
         Dim TempBtn As SplitButton
         TempBtn = Btn
         TextUtilities.SplitTrailingNumber(TempBtn.Name, TempString, LineGroups.Grp)
-        ' Group 0 opens the EditDefaultLineStyle editor and then redraws groups 1 to 100. Other
-        ' groups get a caption ending in their number, for example group 7 ends in "7: ".
+        ' Group 0 opens the EditDefaultLineStyle editor and then redraws groups 1 to 100, and the
+        ' extension boxes show the extensions it handed back. Other groups get a caption ending in
+        ' their number, for example group 7 ends in "7: ".
         Select Case LineGroups.Grp
             Case 0
                 GrpText = NotesText + StringTable5.GetResourceId(75374)
                 PlotHelpers.EditDefaultLineStyle(GrpText, Btn, LineGroups, LineAddEnds, SymbolGroups, _lineLength)
                 RefreshGroup(1)
+                StartSpinBox.Value = CDec(LineAddEnds.AddToStart)
+                EndSpinBox.Value = CDec(LineAddEnds.AddToEnd)
             Case Else
                 SubGrpText = NotesText & StringTable5.GetResourceId(75395) & LineGroups.Grp & ": "
                 PlotHelpers.EditLineDetail(SubGrpText, Btn, LineGroups, SymbolGroups, _lineLength)

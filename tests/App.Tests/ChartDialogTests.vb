@@ -64,6 +64,32 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
+    ' The line-format dialog's default-line button (group 0, OnCustomGroupButtonClicked) opens the
+    ' line-style dialog on the lines and their extensions; a start extension set there and taken
+    ' with OK shows in the line-format dialog's own start box, and the chart gets it on OK.
+    <Fact>
+    Public Sub LineFormatDialogShowsTheExtensionTheDefaultLineDialogSet()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        PlotParameterReader.DrawLegend()
+        Dim shown As Decimal = -1
+        Dim dialog As PASS_2010.LineFormatFrm = MyServices.Forms.GetLineFormatForm()
+        AddHandler dialog.Shown, Sub()
+                                     Dim lineStyle As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+                                     AddHandler lineStyle.Shown, Sub()
+                                                                     lineStyle.AddStartSpin.Value = 15
+                                                                     lineStyle.OkButton.PerformClick()
+                                                                 End Sub
+                                     CallHidden(dialog, "OnCustomGroupButtonClicked", dialog.Btn_Sym0, EventArgs.Empty)
+                                     shown = dialog.StartSpinBox.Value
+                                     dialog.Btn_OK.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditLineFormat("", plot.MeanLineVert.Line, plot.MeanLineVert.LineAddEnds, plot.Symbols, 14)
+        Assert.Equal(15D, shown)
+        Assert.Equal(15.0, plot.MeanLineVert.LineAddEnds.AddToStart)
+    End Sub
+
     ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
     ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
     <Fact>
