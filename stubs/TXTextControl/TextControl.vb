@@ -523,6 +523,7 @@ Namespace TXTextControl
             SetScrollStep()
             Editor.ScrollToLine(topLine)
             Editor.Invalidate()
+            If _ruler IsNot Nothing Then _ruler.Invalidate()
         End Sub
 
         ' Mono's box steps its scroll bar's arrows by one pixel, so a held arrow crept 16 pixels a second; the framework's
