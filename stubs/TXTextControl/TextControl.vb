@@ -964,12 +964,13 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>Asks for a text and selects its next occurrence after the input position.</summary>
+        ''' <summary>Asks for a text and selects its next occurrence after the input position. Letters are compared
+        ''' one for one without case, so an occurrence is as long as the text asked for.</summary>
         Public Sub Find()
             Dim what As String = ""
             If Not AskText("Find what:", "Find", what) OrElse what = "" Then Return
-            Dim at As Integer = Editor.Text.IndexOf(what, Math.Min(Editor.TextLength, Editor.SelectionStart + Editor.SelectionLength), StringComparison.CurrentCultureIgnoreCase)
-            If at < 0 Then at = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+            Dim at As Integer = Editor.Text.IndexOf(what, Math.Min(Editor.TextLength, Editor.SelectionStart + Editor.SelectionLength), StringComparison.OrdinalIgnoreCase)
+            If at < 0 Then at = Editor.Text.IndexOf(what, StringComparison.OrdinalIgnoreCase)
             If at < 0 Then
                 MessageBox.Show(Me, "The text was not found.", "Find")
                 Return
@@ -984,14 +985,14 @@ Namespace TXTextControl
             If Not AskText("Find what:", "Replace", what) OrElse what = "" Then Return
             If Not AskText("Replace with:", "Replace", [with]) Then Return
             ' A text that isn't there is replaced nowhere, and no step is kept to undo.
-            Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.CurrentCultureIgnoreCase)
+            Dim at As Integer = Editor.Text.IndexOf(what, StringComparison.OrdinalIgnoreCase)
             If at < 0 Then Return
             AsOneEdit(Sub()
                           Do While at >= 0
                               Dim f As TextFormat = FormatAt(at)
                               Editor.Select(at, what.Length)
                               InsertText([with], f)
-                              at = Editor.Text.IndexOf(what, at + [with].Length, StringComparison.CurrentCultureIgnoreCase)
+                              at = Editor.Text.IndexOf(what, at + [with].Length, StringComparison.OrdinalIgnoreCase)
                           Loop
                       End Sub)
         End Sub
