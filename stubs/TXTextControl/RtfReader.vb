@@ -25,6 +25,8 @@ Namespace TXTextControl
             Friend Styles As FontStyle
             Friend ColorIndex As Integer
             Friend SkipResult As Boolean
+            ' The characters read in place of a \u character (\uc), kept with the group as the other properties.
+            Friend UcSkip As Integer = 1
 
             Friend Function Clone() As State
                 Return DirectCast(MemberwiseClone(), State)
@@ -55,7 +57,7 @@ Namespace TXTextControl
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
             Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}
             Dim instr As New StringBuilder(), bookmark As New StringBuilder()
-            Dim ucSkip As Integer = 1, skipChars As Integer = 0
+            Dim skipChars As Integer = 0
             Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
 
             ' Adds text to where the current group's text goes.
@@ -260,10 +262,10 @@ Namespace TXTextControl
                                 Case "rquote" : emit(ChrW(&H2019))
                                 Case "ldblquote" : emit(ChrW(&H201C))
                                 Case "rdblquote" : emit(ChrW(&H201D))
-                                Case "uc" : ucSkip = param
+                                Case "uc" : st.UcSkip = param
                                 Case "u"
                                     emit(ChrW(If(param < 0, param + 65536, param)))
-                                    skipChars = ucSkip
+                                    skipChars = st.UcSkip
                                 Case "picwgoal" : If inPict Then pictGoal(0) = param
                                 Case "pichgoal" : If inPict Then pictGoal(1) = param
                                 Case "picscalex" : pictScale(0) = param
