@@ -218,7 +218,9 @@ Public Class ReportTests
                 pages = output.textControl1.ScrollLocation.Y / pitch
                 If pages > 0.55 Then Exit For
             Next
-            output.SecondTimer.Enabled = False ' the scroll's re-armed timer would tick after the window is gone
+            ' The scroll's and the caret's re-armed timers would tick after the window is gone.
+            output.SecondTimer.Enabled = False
+            output.ThirdTimer.Enabled = False
             Assert.InRange(pages, 0.55, 0.95)
             output.VerticalScrollEvents()
             Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & output.textControl1.Pages, output.Label.Text)
