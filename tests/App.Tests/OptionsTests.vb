@@ -69,7 +69,7 @@ Public Class OptionsTests
     Public Sub DataFolderNotMadeIsNamedInTheMessage()
         Dim blocker As String = Path.Combine(folder, "file")
         Dim messages As New List(Of String)
-        Dim selected As String = AppGlobals.SelectedName
+        Dim before() As String = {AppGlobals.SelectedName, AppGlobals.DateText, AppGlobals.LastMessage}
         File.WriteAllText(blocker, "")
         AppGlobals.DateText = Path.Combine(blocker, "base")
         AppGlobals.LastMessage = "App"
@@ -89,7 +89,7 @@ Public Class OptionsTests
             Assert.Contains(AppGlobals.DateText & StringTable5.GetResourceId(21941) & "App" & StringTable5.GetResourceId(313162), messages.Last())
         Finally
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AppGlobals.SelectedName & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(87049))
-            AppGlobals.SelectedName = selected
+            AppGlobals.SelectedName = before(0) : AppGlobals.DateText = before(1) : AppGlobals.LastMessage = before(2)
         End Try
     End Sub
 
