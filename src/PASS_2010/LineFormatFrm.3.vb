@@ -100,8 +100,8 @@ Partial Public NotInheritable Class LineFormatFrm
                 GrpText = NotesText + StringTable5.GetResourceId(75374)
                 PlotHelpers.EditDefaultLineStyle(GrpText, Btn, LineGroups, LineAddEnds, SymbolGroups, _lineLength)
                 RefreshGroup(1)
-                StartSpinBox.Value = CDec(LineAddEnds.AddToStart)
-                EndSpinBox.Value = CDec(LineAddEnds.AddToEnd)
+                StartSpinBox.Value = LineAddEnds.AddToStart
+                EndSpinBox.Value = LineAddEnds.AddToEnd
             Case Else
                 SubGrpText = NotesText & StringTable5.GetResourceId(75395) & LineGroups.Grp & ": "
                 PlotHelpers.EditLineDetail(SubGrpText, Btn, LineGroups, SymbolGroups, _lineLength)
