@@ -76,16 +76,7 @@ Public Class OptionsTests
         ' The folder is written to the registry under the program's key, here a key of the test's own.
         AppGlobals.SelectedName = Path.GetFileName(folder)
         Try
-            Using closer As New Windows.Forms.Timer With {.Interval = 200}
-                AddHandler closer.Tick, Sub()
-                                            For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                                messages.Add(CStr(GetHidden(modal, "msgbox_text")))
-                                                modal.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
-                ScreenLayoutHelper.EnsureDataFolder(Path.Combine(blocker, "chosen"), False)
-            End Using
+            CountClosedWhile(Sub() ScreenLayoutHelper.EnsureDataFolder(Path.Combine(blocker, "chosen"), False), messages)
             Assert.Contains(AppGlobals.DateText & StringTable5.GetResourceId(21941) & "App" & StringTable5.GetResourceId(313162), messages.Last())
         Finally
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AppGlobals.SelectedName & StringTable5.GetResourceId(21941) & StringTable5.GetResourceId(87049))
