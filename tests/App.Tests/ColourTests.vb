@@ -74,24 +74,19 @@ Public Class ColourTests
 
     ' The colour chooser's recent colours (AppGlobals.GridSettings.SecondaryFormats, 20 after the
     ' palette's defaults): a chosen colour goes first and the ones before its old place shift down.
+    ' A new settings file's recent and saved colours are opaque white, as their readers (the chooser's
+    ' swatches, the colour grids) take them as ARGB; RenderHelpers.InitColorTables gave them white with alpha 0.
     <Fact>
     Public Sub ChosenColourLeadsTheRecentColours()
         PlotParameterReader.ApplyDefaultStyles()
         Assert.Equal(20, AppGlobals.GridSettings.SecondaryFormats.Length - 1)
+        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.SecondaryFormats(20))
+        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.TertiaryFormats(20))
         RenderHelpers.MoveToFront(Color.Red)
         RenderHelpers.MoveToFront(Color.Blue)
         RenderHelpers.MoveToFront(Color.Red)
         Assert.Equal(Color.Red.ToArgb, AppGlobals.GridSettings.SecondaryFormats(1))
         Assert.Equal(Color.Blue.ToArgb, AppGlobals.GridSettings.SecondaryFormats(2))
-    End Sub
-
-    ' A new settings file's recent and saved colours are opaque white, as their readers (the chooser's swatches,
-    ' the colour grids) take them as ARGB; RenderHelpers.InitColorTables gave them white with alpha 0.
-    <Fact>
-    Public Sub NewRecentAndSavedColoursAreOpaqueWhite()
-        PlotParameterReader.ApplyDefaultStyles()
-        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.SecondaryFormats(20))
-        Assert.Equal(Color.White.ToArgb, AppGlobals.GridSettings.TertiaryFormats(20))
     End Sub
 
     ' The colour chooser, opened as PlotHelpers.ChooseColor opens it: a press on its hue and
