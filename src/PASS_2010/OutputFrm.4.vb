@@ -266,8 +266,10 @@ Partial Public NotInheritable Class OutputFrm
                 UpdateSaveState()
                 TreeView_Init()
             Else
-                ' A file not opened leaves the report under its own name, which Save writes.
+                ' A file not opened leaves the report under its own name, which Save writes, and the changes No left
+                ' unsaved.
                 _fileHandler.DocumentFileName = shownDocument
+                If result = Windows.Forms.DialogResult.No Then _fileHandler.DocumentDirty = True
             End If
         End If
     End Function

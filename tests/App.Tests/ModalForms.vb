@@ -2,15 +2,17 @@
 Friend Module ModalForms
 
     ' Runs the routine while a timer closes, every 200 ms, each modal window it shows (as the close
-    ' box does); returns how many were closed, and adds the messages' texts to texts where it is given.
-    Function CountClosedWhile(ByVal routine As Action, Optional ByVal texts As List(Of String) = Nothing) As Integer
+    ' box does), or clicks its button captioned answer where it has one; returns how many were closed, and adds the
+    ' messages' texts to texts where it is given.
+    Function CountClosedWhile(ByVal routine As Action, Optional ByVal texts As List(Of String) = Nothing, Optional ByVal answer As String = Nothing) As Integer
         Dim closed As Integer = 0
         Using closer As New Windows.Forms.Timer With {.Interval = 200}
             AddHandler closer.Tick, Sub()
                                         For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
                                             closed += 1
                                             If texts IsNot Nothing Then texts.Add(CStr(GetHidden(modal, "msgbox_text")))
-                                            modal.Close()
+                                            Dim button = modal.Controls.OfType(Of Windows.Forms.Button)().FirstOrDefault(Function(b) answer IsNot Nothing AndAlso b.Text.Replace("&", "") = answer)
+                                            If button Is Nothing Then modal.Close() Else button.PerformClick()
                                         Next
                                     End Sub
             closer.Start()

@@ -252,17 +252,23 @@ Public Class ReportTests
         Assert.True(output._fileHandler.DocumentDirty)
     End Sub
 
-    ' A file that can't be opened in the Gallery window (here one that isn't RTF) leaves the report under its
-    ' own name, so the window's Save writes that report's file and not the one that failed.
+    ' Open in a numbered output window with unsaved changes, answered No at the save-changes question, that opens
+    ' nothing (the file isn't RTF, or its dialog is cancelled): the window keeps its report, its file and its changes
+    ' unsaved, so a later Save writes its own file and closing still asks.
     <Fact>
-    Public Sub FileNotOpenedLeavesTheReportItsName()
-        Dim gallery As New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf"), notes As String = IO.Path.Combine(folder, "notes.rtf")
-        IO.File.WriteAllText(notes, "notes")
-        gallery._fileHandler.TextControl = gallery.textControl1
-        gallery._fileHandler.DocumentFileName = saved
-        Assert.Equal(1, ModalForms.CountClosedWhile(Sub() gallery.FileOpen(notes)))
-        Assert.Equal(saved, gallery._fileHandler.DocumentFileName)
+    Public Sub OpenAnsweredNoThatOpensNothingKeepsTheChangesUnsaved()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        output._fileHandler.TextControl = output.textControl1
+        output.textControl1.Text = "Power"
+        Dim own As String = IO.Path.Combine(folder, "report.rtf"), other As String = IO.Path.Combine(folder, "other.rtf")
+        output._fileHandler.DocumentFileName = own
+        output._fileHandler.DocumentDirty = True
+        IO.File.WriteAllText(other, "not RTF")
+        ' The question answered No, then the open's error message.
+        Assert.Equal(2, ModalForms.CountClosedWhile(Sub() Assert.False(output.FileOpen(other)), answer:="No"))
+        Assert.Equal("Power", output.textControl1.Text)
+        Assert.True(output._fileHandler.DocumentDirty)
+        Assert.Equal(own, output._fileHandler.DocumentFileName)
     End Sub
 
     ' A report that reaches its page limit starts the next page with a page break before the page's
