@@ -71,6 +71,8 @@ Partial Public NotInheritable Class FillColorFrm
       Dim Index As Integer = Array.IndexOf(_colorButtons, sender)
       If Index >= 1 Then
         _selectedIndex = Index
+        ' Shown as a left click shows it, list included: the focus shows a stop only when it moves.
+        SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
         _colorButtons(_selectedIndex).Focus()
 
       End If

@@ -502,6 +502,30 @@ Public Class ChartDialogTests
         Assert.Equal(2, listedAfterRemove)
     End Sub
 
+    ' A right click on a gradient stop selects it for the stop menu, and the dialog shows it as a
+    ' left click does: the stop list names it and the position box holds its position.
+    <Fact>
+    Public Sub RightClickedStopIsTheOneTheDialogShows()
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient.N = 3
+        fill.Gradient.Position = {0, 0, 0.6, 1}
+        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue}
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim listed As Integer, shown As Decimal
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                CallHidden(dialog, "ButtonMouseUp", stops(2), New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                listed = dialog.FirstComboBox.SelectedIndex + 1
+                shown = dialog.SecondSpinBox.Value
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(2, listed)
+        Assert.Equal(60D, shown)
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
