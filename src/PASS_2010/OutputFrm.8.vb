@@ -292,7 +292,7 @@ Partial Public Class OutputFrm
             ' interval, and is not run on each change. BackTimer_Tick rebuilds and then turns the
             ' timer off.
             If textControl1.Pages > 30 Then
-                Timer.Dispose()
+                Timer.Stop()
                 Timer.Enabled = True
                 Timer.Interval = 2000
                 Exit Sub
@@ -307,7 +307,7 @@ Partial Public Class OutputFrm
     ''' once and stops it.
     ''' </summary>
     Private Sub OnInputPositionTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles textControl1.InputPositionChanged
-        ThirdTimer.Dispose()
+        ThirdTimer.Stop()
         ThirdTimer.Enabled = True
         ThirdTimer.Interval = 100
     End Sub
@@ -350,7 +350,7 @@ Partial Public Class OutputFrm
     ''' </summary>
     Private Sub OnVerticalScrollTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles textControl1.VScroll
 
-        SecondTimer.Dispose()
+        SecondTimer.Stop()
         SecondTimer.Enabled = True
         SecondTimer.Interval = 100
     End Sub

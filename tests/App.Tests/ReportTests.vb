@@ -218,14 +218,23 @@ Public Class ReportTests
                 pages = output.textControl1.ScrollLocation.Y / pitch
                 If pages > 0.55 Then Exit For
             Next
-            ' The scroll's and the caret's re-armed timers would tick after the window is gone.
-            output.SecondTimer.Enabled = False
-            output.ThirdTimer.Enabled = False
             Assert.InRange(pages, 0.55, 0.95)
             output.VerticalScrollEvents()
             Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & output.textControl1.Pages, output.Label.Text)
         End Using
         output.Dispose()
+    End Sub
+
+    ' A scroll and a caret move re-arm the window's timers; a closed window's Dispose stops them,
+    ' so neither ticks on the gone window.
+    <Fact>
+    Public Sub DisposedWindowStopsItsReArmedTimers()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        CallHidden(output, "OnVerticalScrollTimerTick", output, EventArgs.Empty)
+        CallHidden(output, "OnInputPositionTimerTick", output, EventArgs.Empty)
+        output.Dispose()
+        Assert.False(output.SecondTimer.Enabled)
+        Assert.False(output.ThirdTimer.Enabled)
     End Sub
 
     ' The Edit menu's Delete takes out the selected text.
