@@ -67,6 +67,8 @@ Partial Public NotInheritable Class FillColorFrm
         End Select
     End Sub
     Private Sub ConfirmButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ThirdButton.Click
+        ' A stop position typed just before the click is applied here, not left to the next tick.
+        OnPositionValueChanged(RefreshTimer, EventArgs.Empty)
         _fill.Angle = CSng(FirstSpinBox.Value)
         Call RenderHelpers.SortGradients(_fill.Gradient)
         Call RenderHelpers.SortFills(_fill)

@@ -424,6 +424,26 @@ Public Class ChartDialogTests
         Assert.Equal(50, fill.Center.Y, 2)
     End Sub
 
+    ' A stop position typed in the fill dialog and OK clicked before the preview timer's next tick
+    ' (80 ms) comes back with the fill.
+    <Fact>
+    Public Sub FillDialogOkKeepsAPositionTypedBeforeTheTimerTicks()
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient.N = 3
+        fill.Gradient.Position = {0, 0, 0.5F, 1}
+        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue}
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                dialog.SecondSpinBox.Value = 20
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(0.2, CDbl(fill.Gradient.Position(1)), 3)
+    End Sub
+
     ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
     ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
     ' to 70 recent); picked there after another preset, it comes back as saved.
