@@ -428,11 +428,7 @@ Public Class ChartDialogTests
     ' (80 ms) comes back with the fill.
     <Fact>
     Public Sub FillDialogOkKeepsAPositionTypedBeforeTheTimerTicks()
-        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
-        fill.BrushType = 2
-        fill.Gradient.N = 3
-        fill.Gradient.Position = {0, 0, 0.5F, 1}
-        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue}
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.5F, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue})
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
@@ -477,11 +473,7 @@ Public Class ChartDialogTests
     ' a two-stop gradient it removes none (one stop more, and the next Delete stopped the dialog).
     <Fact>
     Public Sub DeleteKeyKeepsTwoGradientStops()
-        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
-        fill.BrushType = 2
-        fill.Gradient.N = 2
-        fill.Gradient.Position = {0, 0, 1}
-        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue}
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
@@ -526,11 +518,7 @@ Public Class ChartDialogTests
     ' left click does: the stop list names it and the position box holds its position.
     <Fact>
     Public Sub RightClickedStopIsTheOneTheDialogShows()
-        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
-        fill.BrushType = 2
-        fill.Gradient.N = 3
-        fill.Gradient.Position = {0, 0, 0.6, 1}
-        fill.Gradient.Color = {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue}
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue})
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
         Dim listed As Integer, shown As Decimal
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
@@ -1314,6 +1302,16 @@ Public Class ChartDialogTests
     ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
     ' folder AppGlobals.UserName, here a new empty folder: Mono's dialog fails to draw a list of
     ' thousands of files) and accepts it; returns what was written there.
+    ' A gradient fill (brush type 2) of the stops given from slot 1, slot 0 unused, on a copy of fill 1.
+    Private Shared Function GradientFill(ByVal positions() As Double, ByVal colors() As Drawing.Color) As Charting2.FillStructure
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
+        fill.BrushType = 2
+        fill.Gradient.N = positions.Length - 1
+        fill.Gradient.Position = positions
+        fill.Gradient.Color = colors
+        Return fill
+    End Function
+
     Private Shared Function SaveThrough(ByVal saveButton As Control) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "chart-settings-" & Guid.NewGuid().ToString("N"))
         Dim name As String = "settings.txt"
