@@ -403,10 +403,11 @@ Module PlotHelpers2
         Scale = R - B
         Dim M, Scaled As Double
         M = ComputeScaleFactor(1, Scale)
-        Scaled = Scale * M
+        ' Rounded so that a span such as 0.14, which scales to 14.000000000000002, finds its row.
+        Scaled = Math.Round(Scale * M, 9)
         Dim Pts() As Double
-        ' This compares Doubles for exact equality. Only a scaled span that is exactly one of
-        ' these whole numbers uses a table row; a span such as 37.5 falls to Case Else.
+        ' Only a scaled span that is one of these whole numbers uses a table row; a span such as
+        ' 37.5 falls to Case Else.
         Select Case Scaled
             Case 10
                 tickCount = 6

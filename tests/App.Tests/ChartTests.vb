@@ -135,6 +135,15 @@ Public Class ChartTests
         Assert.Equal({0.0, 0, 9, 18, 27, 36, 45, 54, 63}, ticks)
     End Sub
 
+    ' An axis from 0 to 0.14 gets the ticks of one from 0 to 14, every 0.02, though its span
+    ' scales to 14.000000000000002: not 0, 0.035, 0.07, 0.105 and 0.14.
+    <Fact>
+    Public Sub TicksOverADecimalSpanAreThoseOfItsWholeSpan()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(0, 0.14, count, ticks)
+        Assert.Equal(8, count)
+    End Sub
+
     ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
     ' number does, and the largest value stays in the last bin (histogram and border histogram).
     <Fact>
