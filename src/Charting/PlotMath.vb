@@ -888,9 +888,11 @@ Namespace Charting
 
             logBase = divisions + 2
             If high > 0.0 Then
-                highLog = SpecialFunctions.SafeLogBase(high, logBase)
+                ' IntegerLogBase gives a power of the base, such as 1000 (log 2.9999999999999996),
+                ' its whole exponent.
+                highLog = SpecialFunctions.IntegerLogBase(high, logBase)
                 If low > 0.0 Then
-                    lowLog = SpecialFunctions.SafeLogBase(low, logBase)
+                    lowLog = SpecialFunctions.IntegerLogBase(low, logBase)
                 Else
                     If highLog <= 0.0 Then
                         lowLog = highLog - 5.0

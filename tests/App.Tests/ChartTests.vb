@@ -101,6 +101,18 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
+    ' 1000 to 100000 give 10^3 to 10^5 (the logarithm of 1000 is 2.9999999999999996), and data
+    ' from 0.001 to 0.1 give 10^-3 to 10^-1, with no empty decade beyond.
+    <Fact>
+    Public Sub LogAxisEndsAtADataValueThatIsAPowerOfItsBase()
+        Dim lower, upper As Double
+        PlotMath.ComputeAxisRangeByDivisions(1000, 100000, lower, upper, 2, 8)
+        Assert.Equal({3.0, 5}, {lower, upper})
+        PlotMath.ComputeAxisRangeByDivisions(0.001, 0.1, lower, upper, 2, 8)
+        Assert.Equal({-3.0, -1}, {lower, upper})
+    End Sub
+
     ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
