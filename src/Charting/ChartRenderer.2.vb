@@ -38,6 +38,7 @@ Partial Friend Module ChartRenderer
         Dim IQR As Double
         Dim FENCEU As Double
         Dim FENCEL As Double
+        Dim Ep As Double
         Dim HalfPop As Integer
         Dim QuarterPop As Integer
         Dim StartIdx As Integer
@@ -78,10 +79,14 @@ Partial Friend Module ChartRenderer
 
             ' An IQR of 0 puts every fence on the quartiles.
             IQR = FiveNumSum(GrCnt).Q75 - FiveNumSum(GrCnt).Q25
-            FENCEU = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).InnerFence * IQR
-            FiveNumSum(GrCnt).UpperSevere = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).OuterFence * IQR
-            FENCEL = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).InnerFence * IQR
-            FiveNumSum(GrCnt).LowerSevere = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).OuterFence * IQR
+            ' Ep keeps a value on a fence on its side (inside the inner fences, severe on the outer
+            ' ones) when the quartiles' rounding moves the fence past it: 1.4 + 1.5 * 0.8 comes out
+            ' 2.5999999999999996, below a value of 2.6.
+            Ep = IQR * 0.000000001
+            FENCEU = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).InnerFence * IQR + Ep
+            FiveNumSum(GrCnt).UpperSevere = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).OuterFence * IQR - Ep
+            FENCEL = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).InnerFence * IQR - Ep
+            FiveNumSum(GrCnt).LowerSevere = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).OuterFence * IQR + Ep
 
             ' The searches start near the upper and lower quartile ranks. Example: NumPop 20 gives
             ' HalfPop 10, QuarterPop 5, an upper start of 13 and a lower start of 7. CInt rounds

@@ -1019,6 +1019,21 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A box plot's value on a fence written in decimals stays on its side, as the same value times
+    ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
+    ' whisker, and 0.4 on the outer fence of 0.4, 2.5 ... 3.3 is a severe outlier.
+    <Fact>
+    Public Sub BoxPlotValuesOnDecimalFencesStayOnTheirSide()
+        Dim box As Charting2.BorderBoxPlotType, summary(0) As Charting2.FiveNumberSummaryType
+        box.GroupType = 1
+        For Each values As Double() In {New Double() {0, 0.1, 0.3, 0.6, 0.6, 0.6, 0.7, 0.9, 1.1, 1.4, 2.6, 3.7}, New Double() {0, 0.4, 2.5, 2.5, 2.7, 2.8, 3.2, 3.3}}
+            box.N = values.Length - 1
+            summary(0).Percentile = 1 : summary(0).InnerFence = 1.5 : summary(0).OuterFence = 3
+            ChartRenderer.ComputeFiveNumberSummary(box, values, Enumerable.Range(0, values.Length).ToArray(), New Integer(box.N) {}, summary)
+            If box.N = 11 Then Assert.Equal(2.6, summary(0).UpperAdjacent) Else Assert.True(0.4 <= summary(0).LowerSevere)
+        Next
+    End Sub
+
     ' A one-group scatter plot with the default styles whose axes map 0 to 10 onto pixels 10 to 110 both ways (the
     ' plot record is handed by reference: Mono refuses value arguments of its size).
     Private Shared Sub SetUpSmallScatterPlot(ByRef sp As Charting2.ScatterPlotType)
