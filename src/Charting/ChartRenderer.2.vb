@@ -393,10 +393,12 @@ Partial Friend Module ChartRenderer
             ' and 100 give 7; 1000 give 10, which is raised by half to 15 because there are more
             ' than 500 points.
             Sturges = Int(SpecialFunctions.SafeLogBase(BorderHist.N, 2) + 1)
+            ' Rounded before Int, as 5 x log10(10) comes out 4.999999999999991, which gave 10
+            ' points 4 bars.
             If BorderHist.N > 50 Then
-                LogBins = Int(3 * SpecialFunctions.SafeLog10(BorderHist.N))
+                LogBins = Int(Math.Round(3 * SpecialFunctions.SafeLog10(BorderHist.N), 9))
             Else
-                LogBins = Int(5 * SpecialFunctions.SafeLog10(BorderHist.N))
+                LogBins = Int(Math.Round(5 * SpecialFunctions.SafeLog10(BorderHist.N), 9))
             End If
 
             If Sturges > LogBins Then

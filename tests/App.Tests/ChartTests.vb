@@ -171,6 +171,16 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' A border histogram whose bar count is left to the rule (the dialog's list items are not
+    ' numbers) gives 10 points 5 bars, the larger of log2(10) + 1 and 5 log10(10), not 4.
+    <Fact>
+    Public Sub BorderHistogramOfTenPointsHasFiveBars()
+        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
+        border.N = 10 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "Color(s)" : border.XMin = 1 : border.XMax = 10
+        ChartRenderer.ComputeHistogramBins(border, Enumerable.Range(0, 11).Select(Function(k) CDbl(k)).ToArray(), Enumerable.Range(0, 11).ToArray(), New Integer(10) {}, bins)
+        Assert.Equal(5.0, border.NumBins)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
