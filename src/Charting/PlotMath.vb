@@ -470,9 +470,9 @@ Namespace Charting
         ''' </summary>
         Public Sub BuildFitSamples(ByVal fit As ChartHelpers.FitContext, ByVal xData() As Double, ByVal yData() As Double, ByRef xOut() As Double, ByRef yOut() As Double, ByRef count As Integer)
             ' number of neighbours from the span
-            fit.NumNeighbors = CInt(Int(fit.SpanFraction * fit.NumPoints) + 1)
+            fit.NumNeighbors = CInt(Int(Math.Round(fit.SpanFraction * fit.NumPoints, 9)) + 1)
             ' Example span 0.3 with 20 points gives Int(6) + 1 = 7 neighbours, kept between 3 and
-            ' NumPoints.
+            ' NumPoints. The product is rounded first: 0.29 x 100 comes out 28.999999999999996.
             If fit.NumNeighbors < 3 Then fit.NumNeighbors = 3
             If fit.NumNeighbors > fit.NumPoints Then fit.NumNeighbors = fit.NumPoints
 

@@ -678,6 +678,25 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A LOWESS span of 29 percent of 100 points takes Int(29) + 1 = 30 neighbours, as 29.5 percent
+    ' does (0.29 x 100 came out 28.999999999999996, and it took 29).
+    <Fact>
+    Public Sub LowessSpanInWholePercentTakesItsNeighbours()
+        AppGlobals.MinValue = 0.000000000001
+        Dim xs(100) As Double, ys(100) As Double
+        For k As Integer = 1 To 100
+            xs(k) = k : ys(k) = k Mod 7
+        Next
+        Dim curves = {29 / 100, 0.295}.Select(Function(span)
+                                                  Dim fit As ChartHelpers.FitContext
+                                                  fit.NumPoints = 100 : fit.Degree = 1 : fit.SpanFraction = span : fit.NumOutput = 20 : fit.XMin = 1 : fit.XMax = 100
+                                                  Dim xOut() As Double = Nothing, yOut() As Double = Nothing
+                                                  PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, 0)
+                                                  Return yOut
+                                              End Function).ToArray()
+        Assert.Equal(curves(1), curves(0))
+    End Sub
+
     ' A histogram's density trace over bars drawn per group is scaled like that group's bars: the
     ' area under it is the group's count times the bin width.
     <Fact>
