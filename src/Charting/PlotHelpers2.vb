@@ -1302,7 +1302,9 @@ Module PlotHelpers2
         ' A zero unit would divide by zero below, so it becomes 1. A negative unit is used as its
         ' size.
         If axis.Ref.MajorUnit = 0 Then axis.Ref.MajorUnit = 1
-        Units = Scale / axis.Ref.MajorUnit
+        ' The step counts are rounded, so that 0.1 to 0.3 by 0.1 (1.9999999999999998) counts 2
+        ' steps, as 1 to 3 by 1 does.
+        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
         Select Case axis.Ref.MajorUnitType
             Case 0
                 ' Example: a span of 1000 with unit 1 is 1000 steps, so the unit becomes 2.
@@ -1322,7 +1324,7 @@ Module PlotHelpers2
                     FoundLow = False
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit / 10
-                        Units = Scale / axis.Ref.MajorUnit
+                        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
                         If Units > Lo Then
                             FoundLow = True
                             Exit For
@@ -1338,7 +1340,7 @@ Module PlotHelpers2
                     FoundHigh = False
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit * 10
-                        Units = Scale / axis.Ref.MajorUnit
+                        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
                         If Units < Hi Then
                             FoundHigh = True
                             Exit For

@@ -139,6 +139,18 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
+    ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
+    ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
+    <Fact>
+    Public Sub MajorUnitOfHalfADecimalSpanIsKept()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0.1 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1 : axis.Ref.MajorUnitType = 1
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(3, axis.Ref.MajorCount)
+    End Sub
+
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
     Public Sub TicksOverASpanOf63AreEvenlySpaced()
