@@ -32,7 +32,9 @@ Partial Module HistogramLayout
         End If
 
         'Ajust the Bin Width
-        MaxWholeBins = PathLength / BinUnitOld
+        ' The bin counts are rounded, so that 0.1 to 0.3 in bins of 0.1 (1.9999999999999998) counts
+        ' 2 bins, as 1 to 3 in bins of 1 does.
+        MaxWholeBins = Math.Round(PathLength / BinUnitOld, 9)
 
         Select Case P.BinUnitType
             Case 0
@@ -57,7 +59,7 @@ Partial Module HistogramLayout
                     ' holds more than two bins.
                     For NumDecimal = 2 To 100
                         BinUnitOld /= 10.0#
-                        MaxWholeBins = PathLength / BinUnitOld
+                        MaxWholeBins = Math.Round(PathLength / BinUnitOld, 9)
 
                         If MaxWholeBins > MinWholeBins Then
                             Found = True
@@ -75,7 +77,7 @@ Partial Module HistogramLayout
                     For NumDecimal = 2 To 100
 
                         BinUnitOld *= 10.0#
-                        MaxWholeBins = PathLength / BinUnitOld
+                        MaxWholeBins = Math.Round(PathLength / BinUnitOld, 9)
                         If MaxWholeBins < TestLength Then
                             Found = True
                             Exit For

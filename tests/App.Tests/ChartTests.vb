@@ -207,6 +207,17 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A bin width that may shift by powers of ten (unit type 1, the default) is kept when the
+    ' axis holds twenty bins of it: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in
+    ' bins of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
+    <Fact>
+    Public Sub BinWidthOfATwentiethOfADecimalSpanIsKept()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.XMin = 100.2 : histo.XMax = 100.4 : histo.BinUnitIn = 0.01 : histo.BinUnitType = 1
+        HistogramLayout.ComputeBins(histo)
+        Assert.Equal(20, histo.NumBins)
+    End Sub
+
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
     ' whose values are all equal (no spread, so no normal curve).
     <Fact>
