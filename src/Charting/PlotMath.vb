@@ -825,9 +825,11 @@ Namespace Charting
             step2 = 2 * tickStep
             step5 = 5 * tickStep
 
-            diff1 = Math.Abs(spacing - tickStep)
-            diff2 = Math.Abs(spacing - step2)
-            diff5 = Math.Abs(spacing - step5)
+            ' The distances are taken in steps and rounded, so that a tie stays a tie: spacing
+            ' 1.5000000000000002 (10.5 / 7) is as near 1 as 2.
+            diff1 = Math.Round(Math.Abs(spacing - tickStep) / tickStep, 9)
+            diff2 = Math.Round(Math.Abs(spacing - step2) / tickStep, 9)
+            diff5 = Math.Round(Math.Abs(spacing - step5) / tickStep, 9)
 
             ' Ties keep the smaller step; 5 must beat both 1 and 2. Example spacing 5.29:
             ' distances 4.29, 3.29 and 0.29, so the step is 5.
@@ -845,10 +847,11 @@ Namespace Charting
                 lower = -1.0E+300
             End If
 
-            lowCount = CInt(Int(99 + lower / tickStep) - 99)
+            ' The quotients are rounded first: 4.1 / 0.01 comes out 409.99999999999994.
+            lowCount = CInt(Int(99 + Math.Round(lower / tickStep, 9)) - 99)
             ' 99 - Int(99 - x) is the ceiling of x, so the counts enclose lower and upper. Example
             ' 3 to 40 with step 5 gives 0 and 8.
-            highCount = CInt(99 - Int(99 - upper / tickStep))
+            highCount = CInt(99 - Int(99 - Math.Round(upper / tickStep, 9)))
 
             lower = PlotHelpers2.ScaleByPowerOfTen(lowCount, multiplier, power)
             upper = PlotHelpers2.ScaleByPowerOfTen(highCount, multiplier, power)

@@ -101,6 +101,18 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' The nice range of data in decimals is that of the data times ten: 4.1 to 4.2 gives 4.1 to
+    ' 4.2 (4.1 / 0.01 came out 409.99999999999994 and the axis started at 4.09), and 5.6 to 16.1
+    ' gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is as near 1 as 2).
+    <Fact>
+    Public Sub NiceRangeOfDecimalDataIsThatOfTheDataTimesTen()
+        Dim lower, upper As Double
+        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
+        Assert.Equal({4.1, 4.2}, {lower, upper})
+        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
+        Assert.Equal({5.0, 17}, {lower, upper})
+    End Sub
+
     ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
     ' 1000 to 100000 give 10^3 to 10^5 (the logarithm of 1000 is 2.9999999999999996), and data
     ' from 0.001 to 0.1 give 10^-3 to 10^-1, with no empty decade beyond.
