@@ -1553,7 +1553,9 @@ Module PlotHelpers2
                 If SmallestIncrement <> 1.7E+308 Then
                     For k = 2 To 1000
                         HighestVal = HighestVal + SmallestIncrement
-                        If HighestVal < axis.Ref.Maximum Then
+                        ' The billionth of a step keeps a sum that comes out a rounding error below
+                        ' Maximum (0.6 and two steps of 0.1: 0.7999999999999999) from adding a tick on it.
+                        If HighestVal < axis.Ref.Maximum - SmallestIncrement * 0.000000001 Then
                             axis.Ref.NumMinorValues = axis.Ref.NumMinorValues + 1
                             If axis.Ref.NumMinorValues > ArrSize Then
                                 ArrSize = ArrSize + 100
@@ -1567,7 +1569,7 @@ Module PlotHelpers2
 
                     For k = 2 To 1000
                         LowestVal = LowestVal - SmallestIncrement
-                        If LowestVal > axis.Ref.Minimum Then
+                        If LowestVal > axis.Ref.Minimum + SmallestIncrement * 0.000000001 Then
                             axis.Ref.NumMinorValues = axis.Ref.NumMinorValues + 1
                             If axis.Ref.NumMinorValues > ArrSize Then
                                 ArrSize = ArrSize + 100

@@ -163,6 +163,20 @@ Public Class ChartTests
         Assert.Equal(3, axis.Ref.MajorCount)
     End Sub
 
+    ' Minor ticks extended past the majors stop before the axis end also when their steps add up
+    ' a rounding error short of it: 0 to 0.8 by 0.3 with two minor ticks a gap gets 0.7 past 0.6
+    ' and none on 0.8 (0.7999999999999999), as 0 to 8 by 3 gets 7 and none on 8.
+    <Fact>
+    Public Sub ExtendedMinorTicksStopBeforeADecimalAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.8 : axis.Ref.MajorUnitIn = 0.3
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        axis.Ref.MinorCount = 2 : axis.Ref.ExtendMinorTicks = 1
+        PlotHelpers2.ComputeMinorTicks(axis)
+        Assert.Equal(5, CInt(axis.Ref.NumMinorValues))
+    End Sub
+
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
     Public Sub TicksOverASpanOf63AreEvenlySpaced()
