@@ -219,6 +219,20 @@ Public Class ChartTests
         Assert.Equal(5.0, border.NumBins)
     End Sub
 
+    ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
+    ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
+    ' 10000.400000000001), as three bins from 1 to 4 do.
+    <Fact>
+    Public Sub BinBoundaryTicksReachTheLastBoundary()
+        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = 10000.1 : histo.XMax = 10000.4
+        HistogramLayout.ComputeHistogramBins(histo, {0, 10000.1, 10000.4}, {0, 1, 2}, {0, 1, 1})
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMinNice = 10000.1 : axis.Ref.DataMaxNice = 10000.4
+        axis.Ref.MajorType = 4 : axis.Ref.DecimalsIn = 3
+        HistogramLayout.ComputeAxisTicks(axis, histo, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
