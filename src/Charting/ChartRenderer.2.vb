@@ -38,6 +38,7 @@ Partial Friend Module ChartRenderer
         Dim IQR As Double
         Dim FENCEU As Double
         Dim FENCEL As Double
+        Dim Ep As Double
         Dim HalfPop As Integer
         Dim QuarterPop As Integer
         Dim StartIdx As Integer
@@ -78,10 +79,14 @@ Partial Friend Module ChartRenderer
 
             ' An IQR of 0 puts every fence on the quartiles.
             IQR = FiveNumSum(GrCnt).Q75 - FiveNumSum(GrCnt).Q25
-            FENCEU = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).InnerFence * IQR
-            FiveNumSum(GrCnt).UpperSevere = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).OuterFence * IQR
-            FENCEL = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).InnerFence * IQR
-            FiveNumSum(GrCnt).LowerSevere = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).OuterFence * IQR
+            ' Ep keeps a value on a fence on its side (inside the inner fences, severe on the outer
+            ' ones) when the quartiles' rounding moves the fence past it: 1.4 + 1.5 * 0.8 comes out
+            ' 2.5999999999999996, below a value of 2.6.
+            Ep = IQR * 0.000000001
+            FENCEU = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).InnerFence * IQR + Ep
+            FiveNumSum(GrCnt).UpperSevere = FiveNumSum(GrCnt).Q75 + FiveNumSum(GrCnt).OuterFence * IQR - Ep
+            FENCEL = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).InnerFence * IQR - Ep
+            FiveNumSum(GrCnt).LowerSevere = FiveNumSum(GrCnt).Q25 - FiveNumSum(GrCnt).OuterFence * IQR + Ep
 
             ' The searches start near the upper and lower quartile ranks. Example: NumPop 20 gives
             ' HalfPop 10, QuarterPop 5, an upper start of 13 and a lower start of 7. CInt rounds
@@ -388,10 +393,12 @@ Partial Friend Module ChartRenderer
             ' and 100 give 7; 1000 give 10, which is raised by half to 15 because there are more
             ' than 500 points.
             Sturges = Int(SpecialFunctions.SafeLogBase(BorderHist.N, 2) + 1)
+            ' Rounded before Int, as 5 x log10(10) comes out 4.999999999999991, which gave 10
+            ' points 4 bars.
             If BorderHist.N > 50 Then
-                LogBins = Int(3 * SpecialFunctions.SafeLog10(BorderHist.N))
+                LogBins = Int(Math.Round(3 * SpecialFunctions.SafeLog10(BorderHist.N), 9))
             Else
-                LogBins = Int(5 * SpecialFunctions.SafeLog10(BorderHist.N))
+                LogBins = Int(Math.Round(5 * SpecialFunctions.SafeLog10(BorderHist.N), 9))
             End If
 
             If Sturges > LogBins Then

@@ -403,10 +403,11 @@ Module PlotHelpers2
         Scale = R - B
         Dim M, Scaled As Double
         M = ComputeScaleFactor(1, Scale)
-        Scaled = Scale * M
+        ' Rounded so that a span such as 0.14, which scales to 14.000000000000002, finds its row.
+        Scaled = Math.Round(Scale * M, 9)
         Dim Pts() As Double
-        ' This compares Doubles for exact equality. Only a scaled span that is exactly one of
-        ' these whole numbers uses a table row; a span such as 37.5 falls to Case Else.
+        ' Only a scaled span that is one of these whole numbers uses a table row; a span such as
+        ' 37.5 falls to Case Else.
         Select Case Scaled
             Case 10
                 tickCount = 6
@@ -1301,7 +1302,9 @@ Module PlotHelpers2
         ' A zero unit would divide by zero below, so it becomes 1. A negative unit is used as its
         ' size.
         If axis.Ref.MajorUnit = 0 Then axis.Ref.MajorUnit = 1
-        Units = Scale / axis.Ref.MajorUnit
+        ' The step counts are rounded, so that 0.1 to 0.3 by 0.1 (1.9999999999999998) counts 2
+        ' steps, as 1 to 3 by 1 does.
+        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
         Select Case axis.Ref.MajorUnitType
             Case 0
                 ' Example: a span of 1000 with unit 1 is 1000 steps, so the unit becomes 2.
@@ -1321,7 +1324,7 @@ Module PlotHelpers2
                     FoundLow = False
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit / 10
-                        Units = Scale / axis.Ref.MajorUnit
+                        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
                         If Units > Lo Then
                             FoundLow = True
                             Exit For
@@ -1337,7 +1340,7 @@ Module PlotHelpers2
                     FoundHigh = False
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit * 10
-                        Units = Scale / axis.Ref.MajorUnit
+                        Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
                         If Units < Hi Then
                             FoundHigh = True
                             Exit For
@@ -1550,7 +1553,9 @@ Module PlotHelpers2
                 If SmallestIncrement <> 1.7E+308 Then
                     For k = 2 To 1000
                         HighestVal = HighestVal + SmallestIncrement
-                        If HighestVal < axis.Ref.Maximum Then
+                        ' The billionth of a step keeps a sum that comes out a rounding error below
+                        ' Maximum (0.6 and two steps of 0.1: 0.7999999999999999) from adding a tick on it.
+                        If HighestVal < axis.Ref.Maximum - SmallestIncrement * 0.000000001 Then
                             axis.Ref.NumMinorValues = axis.Ref.NumMinorValues + 1
                             If axis.Ref.NumMinorValues > ArrSize Then
                                 ArrSize = ArrSize + 100
@@ -1564,7 +1569,7 @@ Module PlotHelpers2
 
                     For k = 2 To 1000
                         LowestVal = LowestVal - SmallestIncrement
-                        If LowestVal > axis.Ref.Minimum Then
+                        If LowestVal > axis.Ref.Minimum + SmallestIncrement * 0.000000001 Then
                             axis.Ref.NumMinorValues = axis.Ref.NumMinorValues + 1
                             If axis.Ref.NumMinorValues > ArrSize Then
                                 ArrSize = ArrSize + 100

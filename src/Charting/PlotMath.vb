@@ -470,9 +470,9 @@ Namespace Charting
         ''' </summary>
         Public Sub BuildFitSamples(ByVal fit As ChartHelpers.FitContext, ByVal xData() As Double, ByVal yData() As Double, ByRef xOut() As Double, ByRef yOut() As Double, ByRef count As Integer)
             ' number of neighbours from the span
-            fit.NumNeighbors = CInt(Int(fit.SpanFraction * fit.NumPoints) + 1)
+            fit.NumNeighbors = CInt(Int(Math.Round(fit.SpanFraction * fit.NumPoints, 9)) + 1)
             ' Example span 0.3 with 20 points gives Int(6) + 1 = 7 neighbours, kept between 3 and
-            ' NumPoints.
+            ' NumPoints. The product is rounded first: 0.29 x 100 comes out 28.999999999999996.
             If fit.NumNeighbors < 3 Then fit.NumNeighbors = 3
             If fit.NumNeighbors > fit.NumPoints Then fit.NumNeighbors = fit.NumPoints
 
@@ -825,9 +825,11 @@ Namespace Charting
             step2 = 2 * tickStep
             step5 = 5 * tickStep
 
-            diff1 = Math.Abs(spacing - tickStep)
-            diff2 = Math.Abs(spacing - step2)
-            diff5 = Math.Abs(spacing - step5)
+            ' The distances are taken in steps and rounded, so that a tie stays a tie: spacing
+            ' 1.5000000000000002 (10.5 / 7) is as near 1 as 2.
+            diff1 = Math.Round(Math.Abs(spacing - tickStep) / tickStep, 9)
+            diff2 = Math.Round(Math.Abs(spacing - step2) / tickStep, 9)
+            diff5 = Math.Round(Math.Abs(spacing - step5) / tickStep, 9)
 
             ' Ties keep the smaller step; 5 must beat both 1 and 2. Example spacing 5.29:
             ' distances 4.29, 3.29 and 0.29, so the step is 5.
@@ -845,10 +847,11 @@ Namespace Charting
                 lower = -1.0E+300
             End If
 
-            lowCount = CInt(Int(99 + lower / tickStep) - 99)
+            ' The quotients are rounded first: 4.1 / 0.01 comes out 409.99999999999994.
+            lowCount = CInt(Int(99 + Math.Round(lower / tickStep, 9)) - 99)
             ' 99 - Int(99 - x) is the ceiling of x, so the counts enclose lower and upper. Example
             ' 3 to 40 with step 5 gives 0 and 8.
-            highCount = CInt(99 - Int(99 - upper / tickStep))
+            highCount = CInt(99 - Int(99 - Math.Round(upper / tickStep, 9)))
 
             lower = PlotHelpers2.ScaleByPowerOfTen(lowCount, multiplier, power)
             upper = PlotHelpers2.ScaleByPowerOfTen(highCount, multiplier, power)
@@ -888,9 +891,11 @@ Namespace Charting
 
             logBase = divisions + 2
             If high > 0.0 Then
-                highLog = SpecialFunctions.SafeLogBase(high, logBase)
+                ' IntegerLogBase gives a power of the base, such as 1000 (log 2.9999999999999996),
+                ' its whole exponent.
+                highLog = SpecialFunctions.IntegerLogBase(high, logBase)
                 If low > 0.0 Then
-                    lowLog = SpecialFunctions.SafeLogBase(low, logBase)
+                    lowLog = SpecialFunctions.IntegerLogBase(low, logBase)
                 Else
                     If highLog <= 0.0 Then
                         lowLog = highLog - 5.0

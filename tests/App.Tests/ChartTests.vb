@@ -101,6 +101,30 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' The nice range of data in decimals is that of the data times ten: 4.1 to 4.2 gives 4.1 to
+    ' 4.2 (4.1 / 0.01 came out 409.99999999999994 and the axis started at 4.09), and 5.6 to 16.1
+    ' gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is as near 1 as 2).
+    <Fact>
+    Public Sub NiceRangeOfDecimalDataIsThatOfTheDataTimesTen()
+        Dim lower, upper As Double
+        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
+        Assert.Equal({4.1, 4.2}, {lower, upper})
+        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
+        Assert.Equal({5.0, 17}, {lower, upper})
+    End Sub
+
+    ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
+    ' 1000 to 100000 give 10^3 to 10^5 (the logarithm of 1000 is 2.9999999999999996), and data
+    ' from 0.001 to 0.1 give 10^-3 to 10^-1, with no empty decade beyond.
+    <Fact>
+    Public Sub LogAxisEndsAtADataValueThatIsAPowerOfItsBase()
+        Dim lower, upper As Double
+        PlotMath.ComputeAxisRangeByDivisions(1000, 100000, lower, upper, 2, 8)
+        Assert.Equal({3.0, 5}, {lower, upper})
+        PlotMath.ComputeAxisRangeByDivisions(0.001, 0.1, lower, upper, 2, 8)
+        Assert.Equal({-3.0, -1}, {lower, upper})
+    End Sub
+
     ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
@@ -127,12 +151,47 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
+    ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
+    ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
+    <Fact>
+    Public Sub MajorUnitOfHalfADecimalSpanIsKept()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0.1 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1 : axis.Ref.MajorUnitType = 1
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(3, axis.Ref.MajorCount)
+    End Sub
+
+    ' Minor ticks extended past the majors stop before the axis end also when their steps add up
+    ' a rounding error short of it: 0 to 0.8 by 0.3 with two minor ticks a gap gets 0.7 past 0.6
+    ' and none on 0.8 (0.7999999999999999), as 0 to 8 by 3 gets 7 and none on 8.
+    <Fact>
+    Public Sub ExtendedMinorTicksStopBeforeADecimalAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.8 : axis.Ref.MajorUnitIn = 0.3
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        axis.Ref.MinorCount = 2 : axis.Ref.ExtendMinorTicks = 1
+        PlotHelpers2.ComputeMinorTicks(axis)
+        Assert.Equal(5, CInt(axis.Ref.NumMinorValues))
+    End Sub
+
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
     Public Sub TicksOverASpanOf63AreEvenlySpaced()
         Dim count As Integer, ticks() As Double = Nothing
         PlotHelpers2.ComputeTickValues(0, 63, count, ticks)
         Assert.Equal({0.0, 0, 9, 18, 27, 36, 45, 54, 63}, ticks)
+    End Sub
+
+    ' An axis from 0 to 0.14 gets the ticks of one from 0 to 14, every 0.02, though its span
+    ' scales to 14.000000000000002: not 0, 0.035, 0.07, 0.105 and 0.14.
+    <Fact>
+    Public Sub TicksOverADecimalSpanAreThoseOfItsWholeSpan()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(0, 0.14, count, ticks)
+        Assert.Equal(8, count)
     End Sub
 
     ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
@@ -150,6 +209,30 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' A border histogram whose bar count is left to the rule (the dialog's list items are not
+    ' numbers) gives 10 points 5 bars, the larger of log2(10) + 1 and 5 log10(10), not 4.
+    <Fact>
+    Public Sub BorderHistogramOfTenPointsHasFiveBars()
+        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
+        border.N = 10 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "Color(s)" : border.XMin = 1 : border.XMax = 10
+        ChartRenderer.ComputeHistogramBins(border, Enumerable.Range(0, 11).Select(Function(k) CDbl(k)).ToArray(), Enumerable.Range(0, 11).ToArray(), New Integer(10) {}, bins)
+        Assert.Equal(5.0, border.NumBins)
+    End Sub
+
+    ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
+    ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
+    ' 10000.400000000001), as three bins from 1 to 4 do.
+    <Fact>
+    Public Sub BinBoundaryTicksReachTheLastBoundary()
+        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = 10000.1 : histo.XMax = 10000.4
+        HistogramLayout.ComputeHistogramBins(histo, {0, 10000.1, 10000.4}, {0, 1, 2}, {0, 1, 1})
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMinNice = 10000.1 : axis.Ref.DataMaxNice = 10000.4
+        axis.Ref.MajorType = 4 : axis.Ref.DecimalsIn = 3
+        HistogramLayout.ComputeAxisTicks(axis, histo, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
@@ -162,6 +245,17 @@ Public Class ChartTests
             Assert.Equal(7, histo.NumBins)
             Assert.Equal(1.0, histo.BinWidth)
         Next
+    End Sub
+
+    ' A bin width that may shift by powers of ten (unit type 1, the default) is kept when the
+    ' axis holds twenty bins of it: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in
+    ' bins of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
+    <Fact>
+    Public Sub BinWidthOfATwentiethOfADecimalSpanIsKept()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.XMin = 100.2 : histo.XMax = 100.4 : histo.BinUnitIn = 0.01 : histo.BinUnitType = 1
+        HistogramLayout.ComputeBins(histo)
+        Assert.Equal(20, histo.NumBins)
     End Sub
 
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
@@ -647,6 +741,25 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A LOWESS span of 29 percent of 100 points takes Int(29) + 1 = 30 neighbours, as 29.5 percent
+    ' does (0.29 x 100 came out 28.999999999999996, and it took 29).
+    <Fact>
+    Public Sub LowessSpanInWholePercentTakesItsNeighbours()
+        AppGlobals.MinValue = 0.000000000001
+        Dim xs(100) As Double, ys(100) As Double
+        For k As Integer = 1 To 100
+            xs(k) = k : ys(k) = k Mod 7
+        Next
+        Dim curves = {29 / 100, 0.295}.Select(Function(span)
+                                                  Dim fit As ChartHelpers.FitContext
+                                                  fit.NumPoints = 100 : fit.Degree = 1 : fit.SpanFraction = span : fit.NumOutput = 20 : fit.XMin = 1 : fit.XMax = 100
+                                                  Dim xOut() As Double = Nothing, yOut() As Double = Nothing
+                                                  PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, 0)
+                                                  Return yOut
+                                              End Function).ToArray()
+        Assert.Equal(curves(1), curves(0))
+    End Sub
+
     ' A histogram's density trace over bars drawn per group is scaled like that group's bars: the
     ' area under it is the group's count times the bin width.
     <Fact>
@@ -995,6 +1108,21 @@ Public Class ChartTests
                 ChartRenderer.DrawScatterPlot(sp, points, g)
                 Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(19, 400 - 135).ToArgb)
             End Using
+        Next
+    End Sub
+
+    ' A box plot's value on a fence written in decimals stays on its side, as the same value times
+    ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
+    ' whisker, and 0.4 on the outer fence of 0.4, 2.5 ... 3.3 is a severe outlier.
+    <Fact>
+    Public Sub BoxPlotValuesOnDecimalFencesStayOnTheirSide()
+        Dim box As Charting2.BorderBoxPlotType, summary(0) As Charting2.FiveNumberSummaryType
+        box.GroupType = 1
+        For Each values As Double() In {New Double() {0, 0.1, 0.3, 0.6, 0.6, 0.6, 0.7, 0.9, 1.1, 1.4, 2.6, 3.7}, New Double() {0, 0.4, 2.5, 2.5, 2.7, 2.8, 3.2, 3.3}}
+            box.N = values.Length - 1
+            summary(0).Percentile = 1 : summary(0).InnerFence = 1.5 : summary(0).OuterFence = 3
+            ChartRenderer.ComputeFiveNumberSummary(box, values, Enumerable.Range(0, values.Length).ToArray(), New Integer(box.N) {}, summary)
+            If box.N = 11 Then Assert.Equal(2.6, summary(0).UpperAdjacent) Else Assert.True(0.4 <= summary(0).LowerSevere)
         Next
     End Sub
 
