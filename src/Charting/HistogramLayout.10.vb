@@ -34,7 +34,8 @@ Partial Module HistogramLayout
 		' *** INTIALIZES THE REFERENCE TIC ARRAYS ***
 		ReDim axis.Ref.RefValue(0)
 		ReDim axis.Ref.RefLab(0)
-		binIdx = 0
+		' A histogram drawn by group holds its bins in group rows from 1; row 0 only when pooled.
+		binIdx = If(histo.HistoType = 2, 0, 1)
 		' With no bins, only the one-element arrays from above remain and no labels are built.
 		If histo.NumBins > 0 Then
 			Dim count As Integer

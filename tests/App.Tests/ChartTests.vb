@@ -233,6 +233,21 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' Bin-boundary ticks of a histogram drawn by group start at the first bin's lower edge, as a
+    ' pooled one's do: its bins stand in group rows from 1, and row 0's empty edge (0) gave ticks
+    ' from 0 on up to the 5000 cap.
+    <Fact>
+    Public Sub GroupedHistogramBinBoundaryTicksStartAtTheFirstBin()
+        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = 1000.1 : histo.XMax = 1000.4
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1000.1, 1000.4}, {0, 1, 2}, {0, 1, 1})
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMinNice = 1000.1 : axis.Ref.DataMaxNice = 1000.4
+        axis.Ref.MajorType = 4 : axis.Ref.DecimalsIn = 3
+        HistogramLayout.ComputeAxisTicks(axis, histo, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+        Assert.Equal(1000.1, axis.Ref.RefValue(1), 9)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
