@@ -248,9 +248,9 @@ Partial Module HistogramLayout
             For i As Integer = 1 To .NumSyms
                 .Legend.GroupOrder(i) = i
             Next
-            ' NumGLab = 0 still creates GLab(0), and the loop configures it, so GLab always has at
-            ' least one entry. SLab below follows the same pattern.
-            .Legend.NumGLab = 0
+            ' A group label for each symbol group (GLab(0) holds the defaults), as the scatter plot
+            ' holds, for the legend's entries by group. SLab below starts at 0 alone.
+            .Legend.NumGLab = .NumSyms
             ReDim .Legend.GLab(.Legend.NumGLab)
             For i As Integer = 0 To .Legend.NumGLab
                 PlotHelpers.ConfigureLegendGroup(1, i, .Legend.GLab(i))

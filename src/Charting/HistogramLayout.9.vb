@@ -428,8 +428,8 @@ Namespace Charting
                                                 Case 1
                                                     LegendLayout.AddSection(column, hist.Legend.TLab(labelIndex).NewColumn, hist.Legend)
                                             End Select
-                                            ' Points the overlay's line at this group, so colour
-                                            ' and drawing use the group's style.
+                                            ' Points the overlay's line at this group; the line
+                                            ' holds group 0 only, whose format each entry takes.
                                             lineFill.Line.Grp = groupNo
                                             Select Case hist.Legend.TLab(labelIndex).CustomFont
                                                 Case 0
@@ -439,10 +439,10 @@ Namespace Charting
                                                             labelText.Color = hist.Legend.TLab(0).TxT.Color
 
                                                         Case 1
-                                                            Select Case lineFill.Line.Group(groupNo).FillType
+                                                            Select Case lineFill.Line.Group(0).FillType
                                                                 Case 0
-                                                                    labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(groupNo).Fill)
-                                                                    labelText.Transparency = lineFill.Line.Group(groupNo).Transparency
+                                                                    labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)
+                                                                    labelText.Transparency = lineFill.Line.Group(0).Transparency
 
                                                                 Case 1
                                                                     labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)
@@ -540,7 +540,7 @@ Namespace Charting
                                                             titleHeight = 0.0F
                                                             titleWidth = 0.0F
                                                     End Select
-                                                    lineFill.Line.Group(groupNo).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
+                                                    lineFill.Line.Group(0).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
 
                                                 Case 3
                                                     textWidth = hist.Legend.TLab(labelIndex).TWidth
@@ -611,7 +611,6 @@ Namespace Charting
                                                     ' that stage 2 stored.
                                                     lineLength = CInt(hist.Legend.TLab(labelIndex).LineLength)
                                                     lineFill.Line.Group(0).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
-                                                    lineFill.Line.Group(groupNo).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
                                                     Dim entryHeight As Single
                                                     Select Case hist.Legend.Orientation
                                                         Case 1
@@ -715,10 +714,10 @@ Namespace Charting
                                                             labelText.Color = hist.Legend.TLab(0).TxT.Color
 
                                                         Case 1
-                                                            Select Case lineFill.Line.Group(groupNo).FillType
+                                                            Select Case lineFill.Line.Group(0).FillType
                                                                 Case 0
-                                                                    labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(groupNo).Fill)
-                                                                    labelText.Transparency = lineFill.Line.Group(groupNo).Transparency
+                                                                    labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)
+                                                                    labelText.Transparency = lineFill.Line.Group(0).Transparency
 
                                                                 Case 1
                                                                     labelText.Color = PlotHelpers2.GetFillArgb(lineFill.Line.Group(0).Fill)
@@ -873,7 +872,7 @@ Namespace Charting
                                                             titleHeight = 0.0F
                                                             titleWidth = 0.0F
                                                     End Select
-                                                    lineFill.Line.Group(groupNo).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
+                                                    lineFill.Line.Group(0).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
                                                     ' The radius must be restored before symbolBoxHeight
                                                     ' is computed below. Otherwise the stage 2 heights
                                                     ' would differ from those measured in stage 1.
@@ -973,7 +972,6 @@ Namespace Charting
                                                     End Select
 
                                                 Case 3
-                                                    lineFill.Line.Group(groupNo).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
                                                     lineFill.Line.Group(0).Style.Width = CInt(hist.Legend.TLab(labelIndex).LineWidth)
                                                     Dim lineLength As Single = hist.Legend.TLab(labelIndex).LineLength
                                                     ' The taller of the line and symbol boxes. The text

@@ -300,6 +300,24 @@ Public Class ChartTests
         Assert.Equal(1, histogram.Legend.NumEntries)
     End Sub
 
+    ' A histogram legend entry shown by groups (the editor's show-by-groups box) makes an entry
+    ' for each group: the default legend holds a label for each group, and each entry's sample
+    ' takes the overlay line's group 0, the only group it holds.
+    <Fact>
+    Public Sub HistogramLegendEntryByGroupsIsLaidOut()
+        Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.PD.NumGroups = 2 : histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLab(1).ShowByGroups = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegendEntries(1, histogram, g)
+            histogram.Legend.Entry = New Charting2.LegendEntryStructure(histogram.Legend.NumEntries + 10) {}
+            HistogramLayout.DrawLegendEntries(2, histogram, g)
+        End Using
+        Assert.Equal(2, histogram.Legend.NumEntries)
+    End Sub
+
     ' A legend label coloured by its line's or symbol's gradient takes the middle stop: the
     ' fifth of nine, as the third of five (PlotHelpers2.GetFillArgb).
     <Fact>
