@@ -50,7 +50,8 @@ Partial Module HistogramLayout
                 Case 0
                     PlotLayoutHelpers.LayoutBorderSegment(t.Meta.AxisTop, t.BorderDotHort.Active, t.BorderDotHort.Position, 0, t.BorderDotHort.MarginOutside, t.BorderDotHort.LeftOrTop, t.BorderDotHort.Width, t.BorderDotHort.Frame.Group(0).Style.Width, t.BorderDotHort.MarginInside)
                 Case 1
-                    PlotLayoutHelpers.LayoutBorderBox(t.Meta.AxisTop, t.BorderBoxHort, 0, t.PD.NumGroups)
+                    ' The histogram's border box pools its groups (DrawHistogramBorders), so its band holds one box.
+                    PlotLayoutHelpers.LayoutBorderBox(t.Meta.AxisTop, t.BorderBoxHort, 0, 1)
             End Select
         Next
 
@@ -181,7 +182,7 @@ Partial Module HistogramLayout
                     ' instead of 0.
                     PlotLayoutHelpers.LayoutBorderSegment(k, t.BorderDotHort.Active, t.BorderDotHort.Position, 1, t.BorderDotHort.MarginInside, t.BorderDotHort.LeftOrTop, t.BorderDotHort.Width, t.BorderDotHort.Frame.Group(0).Style.Width, t.BorderDotHort.MarginOutside)
                 Case 1
-                    PlotLayoutHelpers.LayoutBorderBox(k, t.BorderBoxHort, 1, t.PD.NumGroups)
+                    PlotLayoutHelpers.LayoutBorderBox(k, t.BorderBoxHort, 1, 1)
             End Select
         Next
 

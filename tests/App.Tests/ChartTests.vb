@@ -636,6 +636,29 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' The histogram's border box plot pools its groups whatever group type its dialog holds, so
+    ' its band is one box wide, not one box per group with the pooled box in the first.
+    <Fact>
+    Public Sub HistogramBorderBoxBandHoldsOneBox()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 3 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a", "b", "c"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = k.ToString : plotIn.XYData(k).Group = (k + 1) \ 2
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 3 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.BorderBoxHort.Active = 1 : histogram.BorderBoxHort.GroupType = 0
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Assert.Equal(histogram.BorderBoxHort.BoxWidth, histogram.BorderBoxHort.FrameRightOrBottom - histogram.BorderBoxHort.FrameLeftOrTop)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
     ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
     <Fact>
