@@ -300,6 +300,24 @@ Public Class ChartTests
         Assert.Equal(1, histogram.Legend.NumEntries)
     End Sub
 
+    ' A histogram legend entry shown by groups (the editor's show-by-groups box) makes an entry
+    ' for each group: the default legend holds a label for each group, and each entry's sample
+    ' takes the overlay line's group 0, the only group it holds.
+    <Fact>
+    Public Sub HistogramLegendEntryByGroupsIsLaidOut()
+        Dim histogram As HistogramLayout.HistogramType
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.PD.NumGroups = 2 : histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLab(1).ShowByGroups = 1
+        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            LegendLayout.LayoutLabels(1, histogram.Legend, g)
+            HistogramLayout.DrawLegendEntries(1, histogram, g)
+            histogram.Legend.Entry = New Charting2.LegendEntryStructure(histogram.Legend.NumEntries + 10) {}
+            HistogramLayout.DrawLegendEntries(2, histogram, g)
+        End Using
+        Assert.Equal(2, histogram.Legend.NumEntries)
+    End Sub
+
     ' A legend label coloured by its line's or symbol's gradient takes the middle stop: the
     ' fifth of nine, as the third of five (PlotHelpers2.GetFillArgb).
     <Fact>
@@ -613,6 +631,29 @@ Public Class ChartTests
         Try
             Assert.Null(Record.Exception(Sub() HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)))
             Assert.Equal(3, histogram.PD.N)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
+    ' The histogram's border box plot pools its groups whatever group type its dialog holds, so
+    ' its band is one box wide, not one box per group with the pooled box in the first.
+    <Fact>
+    Public Sub HistogramBorderBoxBandHoldsOneBox()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 3 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a", "b", "c"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = k.ToString : plotIn.XYData(k).Group = (k + 1) \ 2
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 3 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.BorderBoxHort.Active = 1 : histogram.BorderBoxHort.GroupType = 0
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Assert.Equal(histogram.BorderBoxHort.BoxWidth, histogram.BorderBoxHort.FrameRightOrBottom - histogram.BorderBoxHort.FrameLeftOrTop)
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
