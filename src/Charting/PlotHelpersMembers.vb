@@ -143,6 +143,9 @@ Partial Module PlotHelpers
                 End If
             Next
             If n = 0 Then Continue For
+            ' With fewer than two points no line is fitted (UpdateRegressionStatistics), so a group of
+            ' one point gets no regression or residual lines.
+            If n < 2 And (stepCode = TotalFunctions.Regression_Line Or stepCode = TotalFunctions.Residual_Line) Then Continue For
             ReDim Preserve xs(n) : ReDim Preserve ys(n)
             Dim stats As ChartStructures.GroupStatistics = Nothing, dataSet As ChartStructures.PlotDataSet = Nothing
             stats.LineType = ChartStructures.Def.Lines.Normal

@@ -1031,6 +1031,25 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A group of one point has no least-squares line (UpdateRegressionStatistics fits none), so
+    ' neither a regression line nor a residual line is drawn for it; they lay along y = 0.
+    <Fact>
+    Public Sub GroupOfOnePointGetsNoRegressionLine()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Minimum = 0 : sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Minimum = -1 : sp.AxisLeft.Ref.Maximum = 10
+        PlotLayoutHelpers.ComputeLinearFit(-1, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "8" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Regression_Line, points, sp, g, Nothing)
+            PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(30, 101).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
     ' has no points still draws the flower of the cell that holds the others.
     <Fact>
