@@ -2065,7 +2065,11 @@ Module PlotHelpers2
                 If axis.Ref.Type = 0 Then
                     ' Log majors sit at whole exponents from Minimum to Maximum, counted back from
                     ' Maximum. Example: Minimum 0 and Maximum 3 give 4 ticks at 0, 1, 2 and 3.
-                    axis.Ref.MajorCount = CInt(axis.Ref.Maximum - axis.Ref.Minimum + 1)
+                    ' An end that a reference line or point moved off a whole exponent keeps the
+                    ' ticks inside the axis, within a billionth (a logarithm may be a rounding
+                    ' error off its whole exponent).
+                    Dim topExponent As Integer = CInt(Math.Floor(Math.Round(axis.Ref.Maximum, 9)))
+                    axis.Ref.MajorCount = topExponent - CInt(Math.Ceiling(Math.Round(axis.Ref.Minimum, 9))) + 1
                     axis.Ref.NumRefs = axis.Ref.MajorCount
                     ReDim axis.Ref.RefLab(axis.Ref.MajorCount)
                     ReDim axis.Ref.RefValue(axis.Ref.MajorCount)
@@ -2073,9 +2077,9 @@ Module PlotHelpers2
 
                     For i = 1 To axis.Ref.MajorCount
                         If i = axis.Ref.MajorCount Then
-                            Xi = CInt(axis.Ref.Maximum)
+                            Xi = topExponent
                         Else
-                            Xi = CInt(axis.Ref.Maximum - (axis.Ref.MajorCount - i))
+                            Xi = topExponent - (axis.Ref.MajorCount - i)
                         End If
                         axis.Ref.RefValue(i) = Xi
                         If axis.LogFormat = 0 Then ' linear labels

@@ -137,6 +137,21 @@ Public Class ChartTests
         Assert.Equal(Math.Log10(5000), axis.Ref.Maximum, 9)
     End Sub
 
+    ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
+    ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
+    <Fact>
+    Public Sub LogAxisTicksStayInsideAnEndOffAWholeExponent()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisLeft.Scale = 2 : sp.AxisLeft.Ref.Type = 0 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = Math.Log10(5000)
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotHelpers2.LayoutAxisLabels(sp.AxisLeft, "", g)
+        End Using
+        Assert.Equal({0.0, 1, 2, 3}, sp.AxisLeft.Ref.RefValue.Skip(1))
+    End Sub
+
     ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
