@@ -98,7 +98,7 @@ Partial Module AxisTextDrawing
 
                 ' MinLine and MaxLine are converted to log units in place. A second call on the
                 ' same axis would take the log of values already converted. Zero or negative means
-                ' no line, and such a value is left unconverted.
+                ' no line: such a value becomes the unset marker on both axes, not an exponent.
                 If axis.Ref.MaxLine > 0 Then
                     ' LargeConstant asks for the line at the data maximum. The comparison is made
                     ' before conversion, so it sees the raw setting.
@@ -108,6 +108,8 @@ Partial Module AxisTextDrawing
                         axis.Ref.MaxLine = SpecialFunctions.SafeLogBase(axis.Ref.MaxLine, axis.LogBaseId + 2)
                     End If
                     oppositeAxis.Ref.MaxLine = axis.Ref.MaxLine
+                Else
+                    axis.Ref.MaxLine = -1.7E+308 : oppositeAxis.Ref.MaxLine = -1.7E+308
                 End If
 
                 If axis.Ref.MinLine > 0 Then
@@ -117,6 +119,8 @@ Partial Module AxisTextDrawing
                         axis.Ref.MinLine = SpecialFunctions.SafeLogBase(axis.Ref.MinLine, axis.LogBaseId + 2)
                     End If
                     oppositeAxis.Ref.MinLine = axis.Ref.MinLine
+                Else
+                    axis.Ref.MinLine = -1.7E+308 : oppositeAxis.Ref.MinLine = -1.7E+308
                 End If
 
                 ' Only LogFormat 1 forces alignment 0 on both axes; other formats keep their

@@ -137,6 +137,18 @@ Public Class ChartTests
         Assert.Equal(Math.Log10(5000), axis.Ref.Maximum, 9)
     End Sub
 
+    ' A reference line at or below zero (an axis minimum line of -3 kept from a linear axis) is no
+    ' line on a log axis and leaves the axis at its data: 200 to 5000 gives 10^2, not 10^-3.
+    <Fact>
+    Public Sub LineAtOrBelowZeroLeavesALogAxisAtItsData()
+        Dim axis, opposite As Charting2.AxisParmsType
+        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinLine = -3
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        AxisTextDrawing.ApplyNiceScale(axis, opposite, 200, 5000)
+        PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(2.0, axis.Ref.Minimum)
+    End Sub
+
     ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
     ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
     <Fact>
