@@ -122,6 +122,10 @@ Partial Module AxisTextDrawing
                 Else
                     axis.Ref.MinLine = -1.7E+308 : oppositeAxis.Ref.MinLine = -1.7E+308
                 End If
+                ' Reference points (the tick dialog's) are converted the same way.
+                If axis.Ref.MaxRefPt > 0 Then axis.Ref.MaxRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MaxRefPt, axis.LogBaseId + 2) Else axis.Ref.MaxRefPt = -1.7E+308
+                If axis.Ref.MinRefPt > 0 Then axis.Ref.MinRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MinRefPt, axis.LogBaseId + 2) Else axis.Ref.MinRefPt = -1.7E+308
+                oppositeAxis.Ref.MaxRefPt = axis.Ref.MaxRefPt : oppositeAxis.Ref.MinRefPt = axis.Ref.MinRefPt
 
                 ' Only LogFormat 1 forces alignment 0 on both axes; other formats keep their
                 ' alignment.

@@ -87,10 +87,10 @@ Partial Module PlotHelpers
         ' MaxLine widens the range only when it is neither the -1.7E+308 "not set" marker nor
         ' AppGlobals.LargeConstant.
         If (Axis.Ref.MaxLine <> -1.7E+308) And (Axis.Ref.MaxLine <> AppGlobals.LargeConstant) Then dataMax = SpecialFunctions.Maximum(Axis.Ref.DataMaxNice, Axis.Ref.MaxLine)
-        If (Axis.Ref.MaxRefPt <> -1.7E+308) Then dataMax = SpecialFunctions.Maximum(dataMax, AxisTextDrawing.ConvertToScaledValue(Axis.Ref.MaxRefPt, Axis.Scale, Axis.LogBaseId))
+        If (Axis.Ref.MaxRefPt <> -1.7E+308) Then dataMax = SpecialFunctions.Maximum(dataMax, Axis.Ref.MaxRefPt)
 
         If (Axis.Ref.MinLine <> -1.7E+308) And (Axis.Ref.MinLine <> AppGlobals.LargeConstant) Then dataMin = SpecialFunctions.Minimum(Axis.Ref.DataMinNice, Axis.Ref.MinLine)
-        If (Axis.Ref.MinRefPt <> -1.7E+308) Then dataMin = SpecialFunctions.Minimum(dataMin, AxisTextDrawing.ConvertToScaledValue(Axis.Ref.MinRefPt, Axis.Scale, Axis.LogBaseId))
+        If (Axis.Ref.MinRefPt <> -1.7E+308) Then dataMin = SpecialFunctions.Minimum(dataMin, Axis.Ref.MinRefPt)
         If Axis.Ref.MajorType = 3 Then
             ' With MajorType 3, the tick positions come from explicit lists. Only the first and
             ' last entries widen the range, so the lists are expected in ascending order and

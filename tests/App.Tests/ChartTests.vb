@@ -125,15 +125,16 @@ Public Class ChartTests
         Assert.Equal({-3.0, -1}, {lower, upper})
     End Sub
 
-    ' A reference point typed in the tick dialog widens a log axis to its logarithm: 5000 on an
-    ' axis of 10^0 to 10^3 ends it at 10^3.699, not at 10^5000.
+    ' Reference points typed in the tick dialog widen a log axis to their logarithms, and one at
+    ' zero is left out: 0 and 5000 on data from 1 to 1000 give 10^0 to 10^3.699, not 10^5000.
     <Fact>
     Public Sub ReferencePointWidensALogAxisToItsLogarithm()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.DataMinNice = 0 : axis.Ref.DataMaxNice = 3
-        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = 5000
+        Dim axis, opposite As Charting2.AxisParmsType
+        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.MinRefPt = 0 : axis.Ref.MaxRefPt = 5000
+        AxisTextDrawing.ApplyNiceScale(axis, opposite, 1, 1000)
         PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(0.0, axis.Ref.Minimum)
         Assert.Equal(Math.Log10(5000), axis.Ref.Maximum, 9)
     End Sub
 
