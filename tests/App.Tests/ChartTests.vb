@@ -125,6 +125,46 @@ Public Class ChartTests
         Assert.Equal({-3.0, -1}, {lower, upper})
     End Sub
 
+    ' Reference points typed in the tick dialog widen a log axis to their logarithms, and one at
+    ' zero is left out: 0 and 5000 on data from 1 to 1000 give 10^0 to 10^3.699, not 10^5000.
+    <Fact>
+    Public Sub ReferencePointWidensALogAxisToItsLogarithm()
+        Dim axis, opposite As Charting2.AxisParmsType
+        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.MinRefPt = 0 : axis.Ref.MaxRefPt = 5000
+        AxisTextDrawing.ApplyNiceScale(axis, opposite, 1, 1000)
+        PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(0.0, axis.Ref.Minimum)
+        Assert.Equal(Math.Log10(5000), axis.Ref.Maximum, 9)
+    End Sub
+
+    ' A reference line at or below zero (an axis minimum line of -3 kept from a linear axis) is no
+    ' line on a log axis and leaves the axis at its data: 200 to 5000 gives 10^2, not 10^-3.
+    <Fact>
+    Public Sub LineAtOrBelowZeroLeavesALogAxisAtItsData()
+        Dim axis, opposite As Charting2.AxisParmsType
+        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinLine = -3
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        AxisTextDrawing.ApplyNiceScale(axis, opposite, 200, 5000)
+        PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(2.0, axis.Ref.Minimum)
+    End Sub
+
+    ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
+    ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
+    <Fact>
+    Public Sub LogAxisTicksStayInsideAnEndOffAWholeExponent()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisLeft.Scale = 2 : sp.AxisLeft.Ref.Type = 0 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = Math.Log10(5000)
+        Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+            PlotHelpers2.LayoutAxisLabels(sp.AxisLeft, "", g)
+        End Using
+        Assert.Equal({0.0, 1, 2, 3}, sp.AxisLeft.Ref.RefValue.Skip(1))
+    End Sub
+
     ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
