@@ -32,9 +32,8 @@ Partial Public Class OutputFrm
         For Each Target In textControl1.DocumentTargets
             ' The second character of the target name picks the node level: a 1 makes a top-level
             ' input node, and any other character makes a child node. Val returns 0 for a
-            ' non-digit, so such a target becomes a child. A target name shorter than two
-            ' characters throws here.
-            TargetNumber = Val(Target.TargetName.Chars(1))
+            ' non-digit or a name of one character, so such a target becomes a child.
+            TargetNumber = Val(Mid(Target.TargetName, 2, 1))
             Select Case TargetNumber
                 Case 1 ' Add Input Nodes
                     Node = New TreeNode

@@ -58,10 +58,10 @@ Partial Public NotInheritable Class OutputFrm
 
         '@@## Code added here to highlight the current target ##@@
         Dim ar1() As TreeNode = NavigationTree.Nodes.Find(foundTarget.TargetName, True)
-        ' Chars(1) is the second character, so target names must be at least two characters long.
-        ' When it is not 2 and no node has the exact name, the first character is swapped between
-        ' two prefixes and the search repeated.
-        If Val(foundTarget.TargetName.Chars(1)) <> 2 AndAlso ar1.Length = 0 Then
+        ' The second character (none in a name of one) picks the level. When it is not 2 and no
+        ' node has the exact name, the first character is swapped between two prefixes and the
+        ' search repeated.
+        If Val(Mid(foundTarget.TargetName, 2, 1)) <> 2 AndAlso ar1.Length = 0 Then
             Dim xt As String = foundTarget.TargetName
             Dim xt1 As String = Microsoft.VisualBasic.Left(xt, 1)
             Dim xt2 As String = Microsoft.VisualBasic.Right(xt, xt.Length - 1)
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class OutputFrm
             ' Only nodes whose Tag equals the target's start position count. Same-named nodes for
             ' other positions are skipped.
             If nd.Tag = foundTarget.Start Then
-                If Val(nd.Name.Chars(1)) = 1 Then  ' To check that node is tree node or results node
+                If Val(Mid(nd.Name, 2, 1)) = 1 Then  ' To check that node is tree node or results node
                     nd.BackColor = OldBackColor
                     PreviousNode = nd
                     Exit For

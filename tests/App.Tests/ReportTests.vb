@@ -200,6 +200,25 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
+    ' A report file with a bookmark of one character (a word processor's "A") opens with its tree, as the recent
+    ' files menu opens it: the tree's rebuild read the name's second character and threw, so the open said it
+    ' failed and the tree stayed hidden under "Organizing Input...".
+    <Fact>
+    Public Sub ReportWithAOneCharacterBookmarkOpensWithItsTree()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "notes.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart A}Point{\*\bkmkend A}\par End\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            Dim opened As Boolean
+            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() opened = output.FileOpen(report)))
+            Assert.True(opened)
+            Assert.Equal("", output.VersionLabel.Text)
+            Assert.NotEmpty(output.NavigationTree.Nodes.Find("A", True))
+        End Using
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
