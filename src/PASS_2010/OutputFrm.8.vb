@@ -104,7 +104,7 @@ Partial Public Class OutputFrm
                 If Not (currentMouseOverNode Is Nothing) Then
                     ' This uses the same second-character rule as TreeView_Init, so menu wording
                     ' follows the node level.
-                    Select Case Val(currentMouseOverNode.Name.Chars(1))
+                    Select Case Val(Mid(currentMouseOverNode.Name, 2, 1))
                         Case 1 'is input node
                             NinthMenuItem.Text = "Cut this Input Field"
                             SeventhMenuItem.Text = "Copy this Input Field"
@@ -216,7 +216,7 @@ Partial Public Class OutputFrm
             Start1 = 0
         End If
 
-        Select Case Val(NavigationTree.SelectedNode.Name.Chars(1))
+        Select Case Val(Mid(NavigationTree.SelectedNode.Name, 2, 1))
             Case 1 'If selected node is actual input field
                 ' The last top-level node runs to the end of the document. Lines is indexed from 1
                 ' to Count.

@@ -215,7 +215,20 @@ Public Class ReportTests
             Assert.Equal(0, ModalForms.CountClosedWhile(Sub() opened = output.FileOpen(report)))
             Assert.True(opened)
             Assert.Equal("", output.VersionLabel.Text)
-            Assert.NotEmpty(output.NavigationTree.Nodes.Find("A", True))
+            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes.Find("A", True).Single()
+            ' Its node's menu, right-clicked, names a collection, and its Delete takes out the node's text.
+            CallHidden(output, "AttachMenuHandlers")
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(output.NavigationTree)
+                host.Show()
+                output.NavigationTree.ExpandAll()
+                Dim place As Drawing.Rectangle = node.Bounds
+                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+                output.ContextMenu.Close()
+                Assert.Equal("Delete this Collection", output.EighthMenuItem.Text)
+                output.EighthMenuItem.PerformClick()
+                Assert.DoesNotContain("Point", output.textControl1.Text)
+            End Using
         End Using
     End Sub
 
