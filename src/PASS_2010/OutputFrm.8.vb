@@ -32,9 +32,8 @@ Partial Public Class OutputFrm
         For Each Target In textControl1.DocumentTargets
             ' The second character of the target name picks the node level: a 1 makes a top-level
             ' input node, and any other character makes a child node. Val returns 0 for a
-            ' non-digit, so such a target becomes a child. A target name shorter than two
-            ' characters throws here.
-            TargetNumber = Val(Target.TargetName.Chars(1))
+            ' non-digit or a name of one character, so such a target becomes a child.
+            TargetNumber = Val(Mid(Target.TargetName, 2, 1))
             Select Case TargetNumber
                 Case 1 ' Add Input Nodes
                     Node = New TreeNode
@@ -105,7 +104,7 @@ Partial Public Class OutputFrm
                 If Not (currentMouseOverNode Is Nothing) Then
                     ' This uses the same second-character rule as TreeView_Init, so menu wording
                     ' follows the node level.
-                    Select Case Val(currentMouseOverNode.Name.Chars(1))
+                    Select Case Val(Mid(currentMouseOverNode.Name, 2, 1))
                         Case 1 'is input node
                             NinthMenuItem.Text = "Cut this Input Field"
                             SeventhMenuItem.Text = "Copy this Input Field"
@@ -217,7 +216,7 @@ Partial Public Class OutputFrm
             Start1 = 0
         End If
 
-        Select Case Val(NavigationTree.SelectedNode.Name.Chars(1))
+        Select Case Val(Mid(NavigationTree.SelectedNode.Name, 2, 1))
             Case 1 'If selected node is actual input field
                 ' The last top-level node runs to the end of the document. Lines is indexed from 1
                 ' to Count.

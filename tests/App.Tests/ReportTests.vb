@@ -200,6 +200,38 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
+    ' A report file with a bookmark of one character (a word processor's "A") opens with its tree, as the recent
+    ' files menu opens it: the tree's rebuild read the name's second character and threw, so the open said it
+    ' failed and the tree stayed hidden under "Organizing Input...".
+    <Fact>
+    Public Sub ReportWithAOneCharacterBookmarkOpensWithItsTree()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "notes.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart A}Point{\*\bkmkend A}\par End\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            Dim opened As Boolean
+            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() opened = output.FileOpen(report)))
+            Assert.True(opened)
+            Assert.Equal("", output.VersionLabel.Text)
+            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes.Find("A", True).Single()
+            ' Its node's menu, right-clicked, names a collection, and its Delete takes out the node's text.
+            CallHidden(output, "AttachMenuHandlers")
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(output.NavigationTree)
+                host.Show()
+                output.NavigationTree.ExpandAll()
+                Dim place As Drawing.Rectangle = node.Bounds
+                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+                output.ContextMenu.Close()
+                Assert.Equal("Delete this Collection", output.EighthMenuItem.Text)
+                output.EighthMenuItem.PerformClick()
+                Assert.DoesNotContain("Point", output.textControl1.Text)
+            End Using
+        End Using
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
