@@ -157,7 +157,8 @@ Partial Module HistogramLayout
                 Loop
                 For idx As Integer = lowIndex To highIndex
                     value = values(members(idx))
-                    If value >= lowerBounds(pt) AndAlso value <= upperBounds(pt) Then
+                    ' A group with no points adds nothing: its window reads slot 0 or another group's members.
+                    If count > 0 AndAlso value >= lowerBounds(pt) AndAlso value <= upperBounds(pt) Then
                         distance = (trace.XY(groupIndex, pt).Values - value) / bandwidth
                         If Math.Abs(distance) < 0.5 Then
                             ' Raised-cosine kernel spanning one bandwidth: the weight is 2 at the

@@ -938,6 +938,22 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A group with no points in the plot (all its rows outside the typed axis limits) draws no
+    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there.
+    <Fact>
+    Public Sub BorderDensityTraceOfAnEmptyGroupIsFlat()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
+        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
     ' histogram's and box plot's bands do: a band below the plot fills the 5 pixels left of the data.
     <Fact>
