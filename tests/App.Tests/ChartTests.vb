@@ -611,6 +611,36 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A frequency polygon keeps to the bottom axis: bins 0.4 wide from 0 over data up to 5.1 and
+    ' an axis maximum of 5.2 cut the last bin (5.2 to 5.6) to nothing, and its midpoint 5.4 drew
+    ' the polygon's last segment 20 pixels past the axis end.
+    <Fact>
+    Public Sub FrequencyPolygonEndsAtTheAxisMaximum()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = {"", "0.5", "1", "2", "3", "4.5", "5.1"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 2 : histogram.HP.BinUnitIn = 4 : histogram.HP.BinIntMinStr = "0" : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisTop.Ref.MaxHold = "5.2" : histogram.AxisBottom.Ref.MaxHold = "5.2"
+        histogram.FreqPoly.ActiveLine = 1
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.AxisRight + 60, histogram.Meta.AxisBottom + 10), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawFreqPolygon(histogram.FreqPoly, histogram.HP, histogram.Meta, g)
+                Dim ink = Enumerable.Range(0, bmp.Width).Where(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb))
+                Assert.InRange(ink.Max(), histogram.Meta.AxisRight - 2, histogram.Meta.AxisRight + 2)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' The histogram's border dot and box plots take the values its bars keep: a missing value
     ' (-1.7E+308) or one past the axis maximum among the first rows is left out, not drawn at its
     ' pixel (the marker's stopped the drawing with an OverflowException).
