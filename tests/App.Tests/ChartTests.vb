@@ -651,6 +651,36 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A frequency polygon keeps to the bottom axis: bins 0.4 wide from 0 over data up to 5.1 and
+    ' an axis maximum of 5.2 cut the last bin (5.2 to 5.6) to nothing, and its midpoint 5.4 drew
+    ' the polygon's last segment 20 pixels past the axis end.
+    <Fact>
+    Public Sub FrequencyPolygonEndsAtTheAxisMaximum()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 6 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(6)
+        For k As Integer = 1 To 6
+            plotIn.XYData(k).X = {"", "0.5", "1", "2", "3", "4.5", "5.1"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 2 : histogram.HP.BinUnitIn = 4 : histogram.HP.BinIntMinStr = "0" : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisTop.Ref.MaxHold = "5.2" : histogram.AxisBottom.Ref.MaxHold = "5.2"
+        histogram.FreqPoly.ActiveLine = 1
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.AxisRight + 60, histogram.Meta.AxisBottom + 10), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawFreqPolygon(histogram.FreqPoly, histogram.HP, histogram.Meta, g)
+                Dim ink = Enumerable.Range(0, bmp.Width).Where(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb))
+                Assert.InRange(ink.Max(), histogram.Meta.AxisRight - 2, histogram.Meta.AxisRight + 2)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' The histogram's border dot and box plots take the values its bars keep: a missing value
     ' (-1.7E+308) or one past the axis maximum among the first rows is left out, not drawn at its
     ' pixel (the marker's stopped the drawing with an OverflowException).
@@ -976,6 +1006,22 @@ Public Class ChartTests
                 Assert.Equal(If(faces = 1, Color.White, Color.Blue).ToArgb, bmp.GetPixel(12, 78).ToArgb)
             End Using
         Next
+    End Sub
+
+    ' A group with no points in the plot (all its rows outside the typed axis limits) draws no
+    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there.
+    <Fact>
+    Public Sub BorderDensityTraceOfAnEmptyGroupIsFlat()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 5 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
+        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
+        End Using
     End Sub
 
     ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
