@@ -480,7 +480,7 @@ Partial Module HistogramLayout
             '****************************************************
             If t.Legend.Inside = 1 Then
                 ' Inside legends are pushed out by the extension gaps so they line up with the
-                ' axis lines rather than the data edge. Positions 6, 8, 9 and 11 are not shifted.
+                ' axis lines rather than the data edge; a corner takes both shifts, whichever side lists it.
                 Select Case t.Legend.Position
                     Case 1
                         t.Legend.Top = t.Legend.Top - t.Meta.ExtendYBottom
@@ -490,16 +490,16 @@ Partial Module HistogramLayout
                         t.Legend.Left = t.Legend.Left + t.Meta.ExtendXRight
                     Case 7
                         t.Legend.Left = t.Legend.Left - t.Meta.ExtendXLeft
-                    Case 0
+                    Case 0, 6
                         t.Legend.Left = t.Legend.Left - t.Meta.ExtendXLeft
                         t.Legend.Top = t.Legend.Top - t.Meta.ExtendYBottom
-                    Case 2
+                    Case 2, 9
                         t.Legend.Top = t.Legend.Top - t.Meta.ExtendYBottom
                         t.Legend.Left = t.Legend.Left + t.Meta.ExtendXRight
-                    Case 3
+                    Case 3, 8
                         t.Legend.Left = t.Legend.Left - t.Meta.ExtendXLeft
                         t.Legend.Top = t.Legend.Top + t.Meta.ExtendYTop
-                    Case 5
+                    Case 5, 11
                         t.Legend.Top = t.Legend.Top + t.Meta.ExtendYTop
                         t.Legend.Left = t.Legend.Left + t.Meta.ExtendXRight
                 End Select

@@ -439,6 +439,30 @@ Public Class ChartTests
         Assert.Equal(70, legend.Height)
     End Sub
 
+    ' An inside legend in a corner of the plot stands where it does whether the corner is picked
+    ' from the top or bottom row of positions or from the left or right column: with the axes
+    ' extended, at its margins from the axis lines (top-left 0 and 6, bottom-right 5 and 11).
+    <Fact>
+    Public Sub InsideCornerLegendStandsAlikeFromEitherSide()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        For Each corner() As Integer In {New Integer() {0, 6}, New Integer() {5, 11}}
+            Dim places As New List(Of Point)
+            For Each position As Integer In corner
+                Dim h As HistogramLayout.HistogramType
+                HistogramLayout.ApplyHistogramDefaults(0, h)
+                h.Legend.Active = 1 : h.Legend.ShowLegend = 1 : h.Legend.Inside = 1 : h.Legend.Position = position
+                h.Legend.Width = 60 : h.Legend.Height = 40
+                h.Meta.ExtendXLeft = 10 : h.Meta.ExtendXRight = 10 : h.Meta.ExtendYTop = 10 : h.Meta.ExtendYBottom = 10
+                Using bmp As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(bmp)
+                    HistogramLayout.LayoutPlotArea(h, g)
+                End Using
+                places.Add(New Point(h.Legend.Left, h.Legend.Top))
+            Next
+            Assert.Equal(places(0), places(1))
+        Next
+    End Sub
+
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
     ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
