@@ -585,7 +585,7 @@ FINIS:
 		If probCurrent < prob Then
 			lower = current
 			upper = current + stepSize
-			Do While probCurrent < prob
+			Do While (probCurrent < prob) And iterations <= maxIterations
 				current = upper + stepSize
 				probCurrent = NoncentralChiSquareCdf(current, df, noncentrality)
 				iterations = iterations + 1

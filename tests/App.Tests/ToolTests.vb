@@ -54,6 +54,35 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
+    ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
+    ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
+    ' its own, so a search that never ends fails the test after a minute.
+    <Fact>
+    Public Sub ProbabilityCalculatorsNoncentralChiSquareInverseEnds()
+        AppGlobals.ProbIndex = 4
+        Dim shown As String = Nothing
+        Dim failure As Exception = Nothing
+        Dim calculator As New Threading.Thread(
+            Sub()
+                Try
+                    Using f As New PASS_2010.ProbCalcFrm
+                        f.Show()
+                        f.RadioButtonNC15.Checked = True
+                        f.TextBoxNC10.Text = "100000"
+                        shown = f.InputTextBox.Text
+                    End Using
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        calculator.IsBackground = True
+        calculator.Start()
+        Assert.True(calculator.Join(60000), "the inverse did not end")
+        If failure IsNot Nothing Then Throw failure
+        Assert.True(IsNumeric(shown), shown)
+    End Sub
+
     ' S distribution (type 16), median 0, rate 1, G 1.5, H 3: below the median, with G above 1 the lower tail is
     ' unbounded, and Pr(X <= -2) = 0.20230314856 (the integral of dx/dF = 1 / (F^1.5 - F^3) from F = 0.5).
     <Fact>
