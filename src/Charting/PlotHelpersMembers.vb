@@ -198,10 +198,10 @@ Partial Module PlotHelpers
                 Case TotalFunctions.Data_Line
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX), py As Integer = CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY)
-                        DrawDropLine(sp.DataLineBottom, group, px, py, px, sp.Meta.AxisBottom, sp, gr)
-                        DrawDropLine(sp.DataLineTop, group, px, py, px, sp.Meta.AxisTop, sp, gr)
-                        DrawDropLine(sp.DataLineLeft, group, px, py, sp.Meta.AxisLeft, py, sp, gr)
-                        DrawDropLine(sp.DataLineRight, group, px, py, sp.Meta.AxisRight, py, sp, gr)
+                        DrawDropLine(sp.DataLineBottom, group, px, py, px, sp.AxisBottom.Level1, sp, gr)
+                        DrawDropLine(sp.DataLineTop, group, px, py, px, sp.AxisTop.Level1, sp, gr)
+                        DrawDropLine(sp.DataLineLeft, group, px, py, sp.AxisLeft.Level1, py, sp, gr)
+                        DrawDropLine(sp.DataLineRight, group, px, py, sp.AxisRight.Level1, py, sp, gr)
                     Next
                 Case TotalFunctions.Data_Bars
                     For k As Integer = 1 To n
@@ -239,7 +239,7 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' A line from a point to an axis edge, in the line format of group and stretched by its extensions
+    ''' A line from a point to an axis line (Level1, where the axis crosses), in the line format of group and stretched by its extensions
     ''' (DrawLineWithEnds), when the line is active.
     ''' </summary>
     Private Sub DrawDropLine(ByVal line As ChartStructures.LineType, ByVal group As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)

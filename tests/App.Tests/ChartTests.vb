@@ -1115,7 +1115,7 @@ Public Class ChartTests
         SetUpSmallScatterPlot(sp)
         sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
         sp.MeanLineVert.LineAddEnds.AddToEnd = 8 : sp.MeanLineHort.LineAddEnds.AddToStart = 8
-        sp.DataLineBottom.Active = 1 : sp.DataLineBottom.LineAddEnds.AddToStart = 8
+        sp.DataLineBottom.Active = 1 : sp.DataLineBottom.LineAddEnds.AddToStart = 8 : sp.AxisBottom.Level1 = 110
         sp.ResidLine.LineAddEnds.AddToEnd = 6
         Dim axis As Charting2.AxisParmsType = sp.AxisBottom
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptX : axis.Slope = sp.Meta.SlopeX
@@ -1138,6 +1138,24 @@ Public Class ChartTests
             g.Clear(Color.White)
             PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
             Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 26).ToArgb)
+        End Using
+    End Sub
+
+    ' A drop line reaches its axis line (Level1) across the gap the axis-extension dialog opens
+    ' below the data: with the bottom axis line 10 pixels below the data box, it ended at the box.
+    <Fact>
+    Public Sub DropLineReachesItsAxisLineAcrossTheExtension()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Meta.AxisLineTop = 10 : sp.Meta.AxisLineBottom = 120 : sp.Meta.ExtendYTop = 10
+        sp.AxisBottom.WhichAxis = CodeTables.Axis.BOTTOM : sp.AxisBottom.ScaleOpposite = 1 : sp.DataLineBottom.Active = 1
+        PlotHelpers.DrawAxisPart(-1, sp.AxisBottom, sp.Symbols, sp.Meta, Nothing)
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "5" : points(1).Group = 1
+        Using bmp As New Bitmap(130, 130), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Line, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 118).ToArgb)
         End Using
     End Sub
 
