@@ -89,7 +89,9 @@ Partial Module HistogramLayout
 			' Walks down from the first bin's lower edge until one step past Minimum, then steps
 			' back. The result is the lowest grid value at or above Minimum. Example: edge 0, step
 			' 1, Minimum -2.5 gives -2. The 5000 cap bounds the loop, and a billionth of the step
-			' absorbs rounding (steps of 0.1 from 10000.1 reach 10000.400000000001).
+			' absorbs rounding (steps of 0.1 from 10000.1 reach 10000.400000000001). A Minimum above
+			' the edge (typed inside the first bin) takes no step and keeps the edge.
+			prevValue = refVal
 			Do While axis.Ref.Minimum - refVal < increment * 0.000000001 And count < 5000
 				count = count + 1
 				prevValue = refVal

@@ -288,6 +288,21 @@ Public Class ChartTests
         Assert.Equal(1000.1, axis.Ref.RefValue(1), 9)
     End Sub
 
+    ' Bin-midpoint ticks (those of a Likert scale) under a bottom-axis minimum typed inside the
+    ' first bin start at that bin: a scale of 101 to 105 (bins 100.5 to 105.5) with the axis
+    ' from 101 gets ticks 101 to 105, not 106 ticks from 0.5 (an unset start of 0).
+    <Fact>
+    Public Sub MidpointTicksStartAtTheFirstBinUnderATypedMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 100.5 : histo.XMax = 105.5
+        HistogramLayout.ComputeHistogramBins(histo, {0, 101, 105}, {0, 1, 2}, {0, 1, 1})
+        axis.Ref.MinPlot = 101 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMaxNice = 105.5
+        axis.Ref.MajorType = 5 : axis.Ref.DecimalsIn = 1
+        HistogramLayout.ComputeAxisTicks(axis, histo, "")
+        Assert.Equal(5, axis.Ref.MajorCount)
+        Assert.Equal(101.0, axis.Ref.RefValue(1), 9)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
