@@ -89,8 +89,9 @@ Partial Module HistogramLayout
 			' Walks down from the first bin's lower edge until one step past Minimum, then steps
 			' back. The result is the lowest grid value at or above Minimum. Example: edge 0, step
 			' 1, Minimum -2.5 gives -2. The 5000 cap bounds the loop, and a billionth of the step
-			' absorbs rounding (steps of 0.1 from 10000.1 reach 10000.400000000001).
-			Do While axis.Ref.Minimum - refVal < increment * 0.000000001 And count < 5000
+			' (steps of 0.1 from 10000.1 reach 10000.400000000001), or 1.0E-12 where that is less
+			' (steps of 0.00001 from 100 reach 100.00003000000001), absorbs rounding.
+			Do While axis.Ref.Minimum - refVal < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
 				count = count + 1
 				prevValue = refVal
 				refVal = refVal - increment
@@ -102,7 +103,7 @@ Partial Module HistogramLayout
 			maxRef = refVal
 			' The count of steps until maxRef passes Maximum becomes the tick count. Example:
 			' start -2, step 1, Maximum 3 gives 6 ticks, -2 through 3.
-			Do While maxRef - axis.Ref.Maximum < increment * 0.000000001 And count < 5000
+			Do While maxRef - axis.Ref.Maximum < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
 				count = count + 1
 				maxRef = maxRef + increment
 			Loop

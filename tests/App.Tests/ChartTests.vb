@@ -261,16 +261,18 @@ Public Class ChartTests
 
     ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
     ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
-    ' 10000.400000000001), as three bins from 1 to 4 do.
+    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003.
     <Fact>
     Public Sub BinBoundaryTicksReachTheLastBoundary()
-        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = 10000.1 : histo.XMax = 10000.4
-        HistogramLayout.ComputeHistogramBins(histo, {0, 10000.1, 10000.4}, {0, 1, 2}, {0, 1, 1})
-        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMinNice = 10000.1 : axis.Ref.DataMaxNice = 10000.4
-        axis.Ref.MajorType = 4 : axis.Ref.DecimalsIn = 3
-        HistogramLayout.ComputeAxisTicks(axis, histo, "")
-        Assert.Equal(4, axis.Ref.MajorCount)
+        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}}
+            Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+            histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = ends(0) : histo.XMax = ends(1)
+            HistogramLayout.ComputeHistogramBins(histo, {0, ends(0), ends(1)}, {0, 1, 2}, {0, 1, 1})
+            axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMinNice = ends(0) : axis.Ref.DataMaxNice = ends(1)
+            axis.Ref.MajorType = 4 : axis.Ref.DecimalsIn = 3
+            HistogramLayout.ComputeAxisTicks(axis, histo, "")
+            Assert.Equal(4, axis.Ref.MajorCount)
+        Next
     End Sub
 
     ' Bin-boundary ticks of a histogram drawn by group start at the first bin's lower edge, as a
