@@ -135,8 +135,11 @@ Partial Module HistogramLayout
 
                                                 Case 0 'top
 
+                                                    ' The bar rises from the left axis's minimum at the
+                                                    ' bottom edge; a count below it stays there, as the
+                                                    ' curves' points do.
                                                     top = bottomEdge - 0
-                                                    bottom = CInt(bottomEdge - .Bins(group, bin).Count * ddeltaY)
+                                                    bottom = CInt(bottomEdge - (Math.Max(.Bins(group, bin).Count, meta.YMin) - meta.YMin) * ddeltaY)
                                                     baseLine = bottomEdge
 
                                                 Case 1 'bottom
@@ -320,8 +323,8 @@ Partial Module HistogramLayout
 
                                                 Case 0 'top
 
-                                                    top = bottomEdge - .Bins(group, bin).GroupCumBefore * ddeltaY
-                                                    bottom = bottomEdge - .Bins(group, bin).GroupCum * ddeltaY
+                                                    top = bottomEdge - (Math.Max(.Bins(group, bin).GroupCumBefore, meta.YMin) - meta.YMin) * ddeltaY
+                                                    bottom = bottomEdge - (Math.Max(.Bins(group, bin).GroupCum, meta.YMin) - meta.YMin) * ddeltaY
 
                                                 Case 1 'bottom
 
