@@ -103,8 +103,10 @@ Partial Module HistogramLayout
 
                                     group = Index(sortedIndex)
 
-                                    left = CInt(.LeftEdge + (.Bins(group, bin).Upper - meta.XMin) * ddeltaX)
-                                    right = CInt(.LeftEdge + (.Bins(group, bin).Lower - meta.XMin) * ddeltaX)
+                                    ' A bin edge below a typed bottom-axis minimum stands at the
+                                    ' axis start, as a typed maximum ends the last bin at the axis end.
+                                    left = CInt(.LeftEdge + (Math.Max(.Bins(group, bin).Upper, meta.XMin) - meta.XMin) * ddeltaX)
+                                    right = CInt(.LeftEdge + (Math.Max(.Bins(group, bin).Lower, meta.XMin) - meta.XMin) * ddeltaX)
 
                                     Select Case .Faces
 
@@ -296,8 +298,8 @@ Partial Module HistogramLayout
 
                                     'for eachbin in each group do
 
-                                    left = .LeftEdge + (.Bins(group, bin).Upper - meta.XMin) * ddeltaX
-                                    right = .LeftEdge + (.Bins(group, bin).Lower - meta.XMin) * ddeltaX
+                                    left = .LeftEdge + (Math.Max(.Bins(group, bin).Upper, meta.XMin) - meta.XMin) * ddeltaX
+                                    right = .LeftEdge + (Math.Max(.Bins(group, bin).Lower, meta.XMin) - meta.XMin) * ddeltaX
 
                                     Select Case .Faces
 

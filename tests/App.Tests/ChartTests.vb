@@ -689,6 +689,28 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A bottom-axis minimum typed inside the first bin (2 in a bin from 0) starts the bar at the
+    ' axis start, not left of the box, with interior lines off and on.
+    <Fact>
+    Public Sub HistogramBarsStartAtATypedAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.XMin = 2
+        For lines As Integer = 0 To 1
+            histo.InteriorLines = lines
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(15, 100).ToArgb)
+                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(5, 100).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A bottom-axis maximum typed inside the last bin (7.4 in a bin up to 7.5) ends every group's
     ' last bar at the axis end, as it ends the pooled bar's.
     <Fact>
