@@ -17,14 +17,15 @@ Partial Module HistogramLayout
 
     ''' <summary>
     ''' Joins each group's bin midpoints at the heights of their counts; a midpoint past the axis
-    ''' maximum (a last bin cut by a typed maximum) stands at the axis end, where its bar ends.
+    ''' maximum (a last bin cut by a typed maximum) stands at the axis end, where its bar ends, and
+    ''' one before a typed minimum at the axis start, where its bar starts.
     ''' </summary>
     Public Sub DrawFreqPolygon(ByVal lineFill As LineFillType, ByVal histo As HistoParmsType, ByVal meta As Charting2.MetaType, ByRef gr As Graphics)
         If histo.N < 1 Or histo.NumBins < 1 Then Exit Sub
         For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
             Dim xs(histo.NumBins) As Double, ys(histo.NumBins) As Double
             For bin As Integer = 1 To histo.NumBins
-                xs(bin) = Math.Min(histo.Bins(group, bin).Midpoint, meta.XMax) : ys(bin) = histo.Bins(group, bin).Count
+                xs(bin) = Math.Max(Math.Min(histo.Bins(group, bin).Midpoint, meta.XMax), meta.XMin) : ys(bin) = histo.Bins(group, bin).Count
             Next
             DrawCurve(lineFill, meta, histo.NumBins, xs, ys, gr)
         Next

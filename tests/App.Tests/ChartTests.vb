@@ -765,6 +765,25 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A frequency polygon keeps to the bottom axis at a typed minimum too: bins 2 wide from 0 with
+    ' the axis from 1.5 put the first bin's midpoint 1 six pixels left of the box.
+    <Fact>
+    Public Sub FrequencyPolygonStartsAtTheAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, polygon As HistogramLayout.LineFillType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 3, 8}, {0, 1, 2}, {0, 1, 1})
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.XMin = 1.5
+        polygon.ActiveLine = 1
+        ReDim polygon.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, polygon.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawFreqPolygon(polygon, histo, meta, g)
+            Assert.True(Enumerable.Range(0, 120).All(Function(y) bmp.GetPixel(6, y).ToArgb = Color.White.ToArgb))
+        End Using
+    End Sub
+
     ' The histogram's border dot and box plots take the values its bars keep: a missing value
     ' (-1.7E+308) or one past the axis maximum among the first rows is left out, not drawn at its
     ' pixel (the marker's stopped the drawing with an OverflowException).
