@@ -1257,6 +1257,25 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A residual line ends on the regression line where that is cut at the left axis's minimum:
+    ' points (0, 0), (1, 0), (2, 0), (3, 10) fit -2 + 3x, whose value -2 at x 0 lies below an axis
+    ' from 0; the line ran 20 pixels past the box's foot into the axis labels.
+    <Fact>
+    Public Sub ResidualLineEndsWhereTheRegressionLineIsCut()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Minimum = 0 : sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 10
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4
+            points(k).X = CStr(k - 1) : points(k).Y = If(k = 4, "10", "0") : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 140), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(10, 120).ToArgb)
+        End Using
+    End Sub
+
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
     ' has no points still draws the flower of the cell that holds the others.
     <Fact>
