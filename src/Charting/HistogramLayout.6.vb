@@ -103,10 +103,10 @@ Partial Module HistogramLayout
 
                                     group = Index(sortedIndex)
 
-                                    ' A bin edge below a typed bottom-axis minimum stands at the
-                                    ' axis start, as a typed maximum ends the last bin at the axis end.
-                                    left = CInt(.LeftEdge + (Math.Max(.Bins(group, bin).Upper, meta.XMin) - meta.XMin) * ddeltaX)
-                                    right = CInt(.LeftEdge + (Math.Max(.Bins(group, bin).Lower, meta.XMin) - meta.XMin) * ddeltaX)
+                                    ' A bin edge outside a typed bottom-axis minimum or maximum
+                                    ' stands at that axis end, as the typed maximum ends the last bin.
+                                    left = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
+                                    right = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
 
                                     Select Case .Faces
 
@@ -298,8 +298,8 @@ Partial Module HistogramLayout
 
                                     'for eachbin in each group do
 
-                                    left = .LeftEdge + (Math.Max(.Bins(group, bin).Upper, meta.XMin) - meta.XMin) * ddeltaX
-                                    right = .LeftEdge + (Math.Max(.Bins(group, bin).Lower, meta.XMin) - meta.XMin) * ddeltaX
+                                    left = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
+                                    right = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
 
                                     Select Case .Faces
 

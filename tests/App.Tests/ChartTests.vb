@@ -689,25 +689,30 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A bottom-axis minimum typed inside the first bin (2 in a bin from 0) starts the bar at the
-    ' axis start, not left of the box, with interior lines off and on.
+    ' A bar keeps to a typed bottom-axis range that cuts its bin: a minimum of 2 in a bin from 0
+    ' starts it at the axis start, not left of the box, and a maximum of 4 in a bin up to 5 that
+    ' is not the last (typed bin limits 0 to 10) ends it at the axis end, with interior lines off
+    ' and on.
     <Fact>
-    Public Sub HistogramBarsStartAtATypedAxisMinimum()
+    Public Sub HistogramBarsKeepToATypedBottomAxisRange()
         Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
         histo.XMin = 0 : histo.XMax = 10
-        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
         histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
-        Dim meta As Charting2.MetaType = PlotBox(10, 2)
-        meta.XMin = 2
-        For lines As Integer = 0 To 1
-            histo.InteriorLines = lines
-            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
-                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(15, 100).ToArgb)
-                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(5, 100).ToArgb)
-            End Using
+        For Each axisMax As Double In {10, 4}
+            Dim meta As Charting2.MetaType = PlotBox(axisMax, 2)
+            meta.XMin = If(axisMax = 10, 2, 0)
+            histo.Bins(0, 2).Upper = axisMax
+            For lines As Integer = 0 To 1
+                histo.InteriorLines = lines
+                Using bmp As New Bitmap(130, 120), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(If(axisMax = 10, 15, 105), 100).ToArgb)
+                    Assert.Equal(Color.White.ToArgb, bmp.GetPixel(If(axisMax = 10, 5, 115), 100).ToArgb)
+                End Using
+            Next
         Next
     End Sub
 
