@@ -103,8 +103,10 @@ Partial Module HistogramLayout
 
                                     group = Index(sortedIndex)
 
-                                    left = CInt(.LeftEdge + (.Bins(group, bin).Upper - meta.XMin) * ddeltaX)
-                                    right = CInt(.LeftEdge + (.Bins(group, bin).Lower - meta.XMin) * ddeltaX)
+                                    ' A bin edge outside a typed bottom-axis minimum or maximum
+                                    ' stands at that axis end, as the typed maximum ends the last bin.
+                                    left = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
+                                    right = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
 
                                     Select Case .Faces
 
@@ -135,8 +137,11 @@ Partial Module HistogramLayout
 
                                                 Case 0 'top
 
+                                                    ' The bar rises from the left axis's minimum at the
+                                                    ' bottom edge; a count below it stays there, as the
+                                                    ' curves' points do.
                                                     top = bottomEdge - 0
-                                                    bottom = CInt(bottomEdge - .Bins(group, bin).Count * ddeltaY)
+                                                    bottom = CInt(bottomEdge - (Math.Max(.Bins(group, bin).Count, meta.YMin) - meta.YMin) * ddeltaY)
                                                     baseLine = bottomEdge
 
                                                 Case 1 'bottom
@@ -293,8 +298,8 @@ Partial Module HistogramLayout
 
                                     'for eachbin in each group do
 
-                                    left = .LeftEdge + (.Bins(group, bin).Upper - meta.XMin) * ddeltaX
-                                    right = .LeftEdge + (.Bins(group, bin).Lower - meta.XMin) * ddeltaX
+                                    left = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
+                                    right = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
 
                                     Select Case .Faces
 
@@ -320,8 +325,8 @@ Partial Module HistogramLayout
 
                                                 Case 0 'top
 
-                                                    top = bottomEdge - .Bins(group, bin).GroupCumBefore * ddeltaY
-                                                    bottom = bottomEdge - .Bins(group, bin).GroupCum * ddeltaY
+                                                    top = bottomEdge - (Math.Max(.Bins(group, bin).GroupCumBefore, meta.YMin) - meta.YMin) * ddeltaY
+                                                    bottom = bottomEdge - (Math.Max(.Bins(group, bin).GroupCum, meta.YMin) - meta.YMin) * ddeltaY
 
                                                 Case 1 'bottom
 

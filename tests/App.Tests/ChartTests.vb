@@ -668,6 +668,56 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A bar rises on the left axis's scale from a typed minimum at the box's foot: a count of 2 on
+    ' an axis from 1 to 2 reaches the box top, not twice the box's height, with interior lines off
+    ' and on.
+    <Fact>
+    Public Sub HistogramBarsRiseFromATypedAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.YMin = 1
+        For lines As Integer = 0 To 1
+            histo.InteriorLines = lines
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 15).ToArgb)
+                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
+            End Using
+        Next
+    End Sub
+
+    ' A bar keeps to a typed bottom-axis range that cuts its bin: a minimum of 2 in a bin from 0
+    ' starts it at the axis start, not left of the box, and a maximum of 4 in a bin up to 5 that
+    ' is not the last (typed bin limits 0 to 10) ends it at the axis end, with interior lines off
+    ' and on.
+    <Fact>
+    Public Sub HistogramBarsKeepToATypedBottomAxisRange()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        For Each axisMax As Double In {10, 4}
+            Dim meta As Charting2.MetaType = PlotBox(axisMax, 2)
+            meta.XMin = If(axisMax = 10, 2, 0)
+            histo.Bins(0, 2).Upper = axisMax
+            For lines As Integer = 0 To 1
+                histo.InteriorLines = lines
+                Using bmp As New Bitmap(130, 120), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(If(axisMax = 10, 15, 105), 100).ToArgb)
+                    Assert.Equal(Color.White.ToArgb, bmp.GetPixel(If(axisMax = 10, 5, 115), 100).ToArgb)
+                End Using
+            Next
+        Next
+    End Sub
+
     ' A bottom-axis maximum typed inside the last bin (7.4 in a bin up to 7.5) ends every group's
     ' last bar at the axis end, as it ends the pooled bar's.
     <Fact>
@@ -720,6 +770,25 @@ Public Class ChartTests
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
+    End Sub
+
+    ' A frequency polygon keeps to the bottom axis at a typed minimum too: bins 2 wide from 0 with
+    ' the axis from 1.5 put the first bin's midpoint 1 six pixels left of the box.
+    <Fact>
+    Public Sub FrequencyPolygonStartsAtTheAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, polygon As HistogramLayout.LineFillType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 3, 8}, {0, 1, 2}, {0, 1, 1})
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.XMin = 1.5
+        polygon.ActiveLine = 1
+        ReDim polygon.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, polygon.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawFreqPolygon(polygon, histo, meta, g)
+            Assert.True(Enumerable.Range(0, 120).All(Function(y) bmp.GetPixel(6, y).ToArgb = Color.White.ToArgb))
+        End Using
     End Sub
 
     ' The histogram's border dot and box plots take the values its bars keep: a missing value
@@ -1192,6 +1261,25 @@ Public Class ChartTests
             PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(30, 101).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+        End Using
+    End Sub
+
+    ' A residual line ends on the regression line where that is cut at the left axis's minimum:
+    ' points (0, 0), (1, 0), (2, 0), (3, 10) fit -2 + 3x, whose value -2 at x 0 lies below an axis
+    ' from 0; the line ran 20 pixels past the box's foot into the axis labels.
+    <Fact>
+    Public Sub ResidualLineEndsWhereTheRegressionLineIsCut()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Minimum = 0 : sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 10
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4
+            points(k).X = CStr(k - 1) : points(k).Y = If(k = 4, "10", "0") : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 140), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Residual_Line, points, sp, g, Nothing)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(10, 120).ToArgb)
         End Using
     End Sub
 
