@@ -2846,7 +2846,7 @@ Module PlotHelpers2
     ''' value * multiplier is Integer arithmetic, so an overflow raises OverflowException before any
     ''' scaling. Example: 3, 4 and -2 give 0.12.
     ''' </summary>
-    Public Function ScaleByPowerOfTen(ByVal value As Integer, ByVal multiplier As Integer, _
+    Public Function ScaleByPowerOfTen(ByVal value As Long, ByVal multiplier As Integer, _
                                       ByVal exponent As Integer) As Double
         ' -------------------------------------------------
         ' computes value*multiplier*10^exponent

@@ -737,8 +737,8 @@ Namespace Charting
             Dim diff1 As Double
             Dim diff2 As Double
             Dim diff5 As Double
-            Dim highCount As Integer
-            Dim lowCount As Integer
+            Dim highCount As Long
+            Dim lowCount As Long
             Dim power As Integer
             Dim tickStep As Double
             Dim step2 As Double
@@ -848,10 +848,10 @@ Namespace Charting
             End If
 
             ' The quotients are rounded first: 4.1 / 0.01 comes out 409.99999999999994.
-            lowCount = CInt(Int(99 + Math.Round(lower / tickStep, 9)) - 99)
+            lowCount = CLng(Int(99 + Math.Round(lower / tickStep, 9)) - 99)
             ' 99 - Int(99 - x) is the ceiling of x, so the counts enclose lower and upper. Example
             ' 3 to 40 with step 5 gives 0 and 8.
-            highCount = CInt(99 - Int(99 - Math.Round(upper / tickStep, 9)))
+            highCount = CLng(99 - Int(99 - Math.Round(upper / tickStep, 9)))
 
             lower = PlotHelpers2.ScaleByPowerOfTen(lowCount, multiplier, power)
             upper = PlotHelpers2.ScaleByPowerOfTen(highCount, multiplier, power)

@@ -113,6 +113,15 @@ Public Class ChartTests
         Assert.Equal({5.0, 17}, {lower, upper})
     End Sub
 
+    ' Data near 1E8 with a spread of 0.5 (populations) get their nice range: the step counts,
+    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt.
+    <Fact>
+    Public Sub NiceRangeOfDataFarFromZeroWithASmallSpreadIsWorkedOut()
+        Dim lower, upper As Double
+        PlotMath.ComputeNiceScale(120000000, 120000000.5, lower, upper)
+        Assert.Equal({120000000, 120000000.5}, {lower, upper})
+    End Sub
+
     ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
     ' 1000 to 100000 give 10^3 to 10^5 (the logarithm of 1000 is 2.9999999999999996), and data
     ' from 0.001 to 0.1 give 10^-3 to 10^-1, with no empty decade beyond.
