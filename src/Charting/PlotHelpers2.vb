@@ -400,7 +400,7 @@ Module PlotHelpers2
         Dim R, B, Scale As Double
         R = highValue * Ratio
         B = lowValue * Ratio
-        Scale = R - B
+        Scale = (highValue - lowValue) * Ratio
         Dim M, Scaled As Double
         M = ComputeScaleFactor(1, Scale)
         ' Rounded so that a span such as 0.14, which scales to 14.000000000000002, finds its row.

@@ -243,6 +243,15 @@ Public Class ChartTests
         Assert.Equal(8, count)
     End Sub
 
+    ' An axis far from zero gets the ticks of its span: 1.2E8 to 1.2E8 + 21 every 3, as 0 to 21,
+    ' where both ends scaled down before the span was taken lost its digits (5 ticks, 5.25 apart).
+    <Fact>
+    Public Sub TicksFarFromZeroAreThoseOfTheirSpan()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(120000000, 120000021, count, ticks)
+        Assert.Equal(8, count)
+    End Sub
+
     ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
     ' number does, and the largest value stays in the last bin (histogram and border histogram).
     <Fact>
