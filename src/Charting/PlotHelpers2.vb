@@ -1384,7 +1384,7 @@ Module PlotHelpers2
 
                 ' set values for labels
                 Count = 0
-                ' Ep keeps the rounding of the sums (0.1 + 0.1 + 0.1 = 0.30000000000000004) from
+                ' Ep keeps the rounding of the steps (3 * 0.1 = 0.30000000000000004) from
                 ' dropping a tick on Minimum or Maximum.
                 Ep = axis.Ref.MajorUnit * 0.000000001
 
@@ -1392,7 +1392,7 @@ Module PlotHelpers2
                     If k = 1 Then
                         W = Bottom
                     Else
-                        W = W + axis.Ref.MajorUnit
+                        W = Bottom + (k - 1) * axis.Ref.MajorUnit
                     End If
                     If axis.Ref.Minimum - Ep <= W And W <= axis.Ref.Maximum + Ep Then
                         Count = Count + 1

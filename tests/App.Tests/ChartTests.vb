@@ -200,6 +200,17 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' Ticks by a major unit reach the axis maximum far from zero too: 1.2E8 to 1.2E8 + 1 by 0.2
+    ' gets six, as 0 to 1 does (the summed steps ended 1E-8 past the maximum and dropped it).
+    <Fact>
+    Public Sub TicksByMajorUnitReachTheMaximumFarFromZero()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 120000000 : axis.Ref.Maximum = 120000001 : axis.Ref.MajorUnitIn = 0.2
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(6, axis.Ref.MajorCount)
+    End Sub
+
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
     ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
     ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
