@@ -107,7 +107,7 @@ Partial Module HistogramLayout
 			' start -2, step 1, Maximum 3 gives 6 ticks, -2 through 3.
 			Do While maxRef - axis.Ref.Maximum < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
 				count = count + 1
-				maxRef = maxRef + increment
+				maxRef = refVal + count * increment
 			Loop
 			axis.Ref.MajorCount = count
 			axis.Ref.NumRefs = axis.Ref.MajorCount
@@ -117,7 +117,7 @@ Partial Module HistogramLayout
 			ReDim axis.Ref.RefLab(axis.Ref.MajorCount)
 			axis.Ref.RefValue(1) = refVal
 			For idx = 2 To axis.Ref.MajorCount
-				refVal = refVal + increment
+				refVal = axis.Ref.RefValue(1) + (idx - 1) * increment
 				axis.Ref.RefValue(idx) = refVal
 			Next idx
 

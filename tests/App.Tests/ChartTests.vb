@@ -290,10 +290,11 @@ Public Class ChartTests
 
     ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
     ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
-    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003.
+    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003,
+    ' and three from 1.2E8 to 1.2E8 + 0.6 (the summed steps ended a rounding error of 1.2E8 past).
     <Fact>
     Public Sub BinBoundaryTicksReachTheLastBoundary()
-        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}}
+        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}, New Double() {120000000, 120000000.6}}
             Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
             histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = ends(0) : histo.XMax = ends(1)
             HistogramLayout.ComputeHistogramBins(histo, {0, ends(0), ends(1)}, {0, 1, 2}, {0, 1, 1})
