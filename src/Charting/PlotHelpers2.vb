@@ -141,12 +141,12 @@ Module PlotHelpers2
         ' Computes the power of ten that scales value to a
         '  number between 10 and 100
         ' -------------------------------------------------------
-        Dim D_2 As Decimal
+        Dim D_2 As Double
         Dim Nice As Double
         Dim LogD, Z As Integer
 
         Nice = 1.0#
-        D_2 = CDec(value)
+        D_2 = CDbl(value)
 
         Select Case mode
             Case 0

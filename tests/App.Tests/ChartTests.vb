@@ -174,11 +174,13 @@ Public Class ChartTests
         Assert.Equal({0.0, 1, 2, 3}, sp.AxisLeft.Ref.RefValue.Skip(1))
     End Sub
 
-    ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
+    ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with,
+    ' and so are axis ends past the Decimal range (1E+29 stopped in ComputeScaleFactor's CDec).
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
         Assert.Equal(-0.25, SpecialFunctions.AddExact(-0.4, 0.15), 10)
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
+        Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeTickValues(1.0E+29, 2.0E+29, 0, Nothing)))
     End Sub
 
     ' Whole tick values are labelled without decimals, and ticks with fractions (0.1 to 0.3 in
