@@ -141,12 +141,12 @@ Module PlotHelpers2
         ' Computes the power of ten that scales value to a
         '  number between 10 and 100
         ' -------------------------------------------------------
-        Dim D_2 As Decimal
+        Dim D_2 As Double
         Dim Nice As Double
         Dim LogD, Z As Integer
 
         Nice = 1.0#
-        D_2 = CDec(value)
+        D_2 = CDbl(value)
 
         Select Case mode
             Case 0
@@ -400,7 +400,7 @@ Module PlotHelpers2
         Dim R, B, Scale As Double
         R = highValue * Ratio
         B = lowValue * Ratio
-        Scale = R - B
+        Scale = (highValue - lowValue) * Ratio
         Dim M, Scaled As Double
         M = ComputeScaleFactor(1, Scale)
         ' Rounded so that a span such as 0.14, which scales to 14.000000000000002, finds its row.
@@ -1384,7 +1384,7 @@ Module PlotHelpers2
 
                 ' set values for labels
                 Count = 0
-                ' Ep keeps the rounding of the sums (0.1 + 0.1 + 0.1 = 0.30000000000000004) from
+                ' Ep keeps the rounding of the steps (3 * 0.1 = 0.30000000000000004) from
                 ' dropping a tick on Minimum or Maximum.
                 Ep = axis.Ref.MajorUnit * 0.000000001
 
@@ -1392,7 +1392,7 @@ Module PlotHelpers2
                     If k = 1 Then
                         W = Bottom
                     Else
-                        W = W + axis.Ref.MajorUnit
+                        W = Bottom + (k - 1) * axis.Ref.MajorUnit
                     End If
                     If axis.Ref.Minimum - Ep <= W And W <= axis.Ref.Maximum + Ep Then
                         Count = Count + 1
@@ -2846,7 +2846,7 @@ Module PlotHelpers2
     ''' value * multiplier is Integer arithmetic, so an overflow raises OverflowException before any
     ''' scaling. Example: 3, 4 and -2 give 0.12.
     ''' </summary>
-    Public Function ScaleByPowerOfTen(ByVal value As Integer, ByVal multiplier As Integer, _
+    Public Function ScaleByPowerOfTen(ByVal value As Long, ByVal multiplier As Integer, _
                                       ByVal exponent As Integer) As Double
         ' -------------------------------------------------
         ' computes value*multiplier*10^exponent

@@ -113,6 +113,15 @@ Public Class ChartTests
         Assert.Equal({5.0, 17}, {lower, upper})
     End Sub
 
+    ' Data near 1E8 with a spread of 0.5 (populations) get their nice range: the step counts,
+    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt.
+    <Fact>
+    Public Sub NiceRangeOfDataFarFromZeroWithASmallSpreadIsWorkedOut()
+        Dim lower, upper As Double
+        PlotMath.ComputeNiceScale(120000000, 120000000.5, lower, upper)
+        Assert.Equal({120000000, 120000000.5}, {lower, upper})
+    End Sub
+
     ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
     ' 1000 to 100000 give 10^3 to 10^5 (the logarithm of 1000 is 2.9999999999999996), and data
     ' from 0.001 to 0.1 give 10^-3 to 10^-1, with no empty decade beyond.
@@ -165,11 +174,13 @@ Public Class ChartTests
         Assert.Equal({0.0, 1, 2, 3}, sp.AxisLeft.Ref.RefValue.Skip(1))
     End Sub
 
-    ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with.
+    ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with,
+    ' and so are axis ends past the Decimal range (1E+29 stopped in ComputeScaleFactor's CDec).
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
         Assert.Equal(-0.25, SpecialFunctions.AddExact(-0.4, 0.15), 10)
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
+        Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeTickValues(1.0E+29, 2.0E+29, 0, Nothing)))
     End Sub
 
     ' Whole tick values are labelled without decimals, and ticks with fractions (0.1 to 0.3 in
@@ -189,6 +200,17 @@ Public Class ChartTests
         axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
         PlotHelpers2.SetupStepAxis(axis, "")
         Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
+    ' Ticks by a major unit reach the axis maximum far from zero too: 1.2E8 to 1.2E8 + 1 by 0.2
+    ' gets six, as 0 to 1 does (the summed steps ended 1E-8 past the maximum and dropped it).
+    <Fact>
+    Public Sub TicksByMajorUnitReachTheMaximumFarFromZero()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 120000000 : axis.Ref.Maximum = 120000001 : axis.Ref.MajorUnitIn = 0.2
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(6, axis.Ref.MajorCount)
     End Sub
 
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
@@ -234,6 +256,15 @@ Public Class ChartTests
         Assert.Equal(8, count)
     End Sub
 
+    ' An axis far from zero gets the ticks of its span: 1.2E8 to 1.2E8 + 21 every 3, as 0 to 21,
+    ' where both ends scaled down before the span was taken lost its digits (5 ticks, 5.25 apart).
+    <Fact>
+    Public Sub TicksFarFromZeroAreThoseOfTheirSpan()
+        Dim count As Integer, ticks() As Double = Nothing
+        PlotHelpers2.ComputeTickValues(120000000, 120000021, count, ticks)
+        Assert.Equal(8, count)
+    End Sub
+
     ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
     ' number does, and the largest value stays in the last bin (histogram and border histogram).
     <Fact>
@@ -261,10 +292,11 @@ Public Class ChartTests
 
     ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
     ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
-    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003.
+    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003,
+    ' and three from 1.2E8 to 1.2E8 + 0.6 (the summed steps ended a rounding error of 1.2E8 past).
     <Fact>
     Public Sub BinBoundaryTicksReachTheLastBoundary()
-        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}}
+        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}, New Double() {120000000, 120000000.6}}
             Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
             histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = ends(0) : histo.XMax = ends(1)
             HistogramLayout.ComputeHistogramBins(histo, {0, ends(0), ends(1)}, {0, 1, 2}, {0, 1, 1})
