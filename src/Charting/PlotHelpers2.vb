@@ -2843,7 +2843,7 @@ Module PlotHelpers2
     End Sub
 
     ''' <summary>
-    ''' value * multiplier is Integer arithmetic, so an overflow raises OverflowException before any
+    ''' value * multiplier is Long arithmetic, so an overflow raises OverflowException before any
     ''' scaling. Example: 3, 4 and -2 give 0.12.
     ''' </summary>
     Public Function ScaleByPowerOfTen(ByVal value As Long, ByVal multiplier As Integer, _
