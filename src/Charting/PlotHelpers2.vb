@@ -30,8 +30,9 @@ Module PlotHelpers2
 
         'CHECK NICENESS OF LINEAR SCALE VALUES
         For sCounter = 1 To count
-            ' A value counts as whole when its magnitude equals its rounding.
-            If Math.Abs(values(sCounter)) <> Math.Round(Math.Abs(values(sCounter))) Then
+            ' A value counts as whole when it lies within a billionth of the span of its rounding
+            ' (a major unit of 0.07 shifted to 7.0000000000000009 gives whole ticks).
+            If Math.Abs(values(sCounter) - Math.Round(values(sCounter))) > Math.Abs(values(count) - values(1)) * 0.000000001 Then
                 Nice = False
                 Exit For
             End If

@@ -180,6 +180,18 @@ Public Class ChartTests
         Assert.InRange(PlotHelpers2.ComputeDecimals(0, 5, {0, 0.1, 0.15, 0.2, 0.25, 0.3}), 2, 10)
     End Sub
 
+    ' Whole ticks a rounding error off are labelled without decimals: a major unit of 0.07 over 0 to
+    ' 21, shifted by powers of ten to 7.0000000000000009, gives 0, 7, 14 and 21 (they took 2 decimals).
+    <Fact>
+    Public Sub WholeTicksARoundingErrorOffTakeNoDecimals()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 21 : axis.Ref.MajorUnitIn = 0.07 : axis.Ref.MajorUnitType = 1
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+        Assert.Equal(0, axis.Ref.Decimals)
+    End Sub
+
     ' Ticks every 0.1 from 0 to 0.3 (the major unit) reach the axis maximum, though three steps
     ' of 0.1 add up to 0.30000000000000004.
     <Fact>
