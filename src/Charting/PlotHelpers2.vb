@@ -398,9 +398,7 @@ Module PlotHelpers2
         ' highValue, the scaled high end stays at or below 100.
         Ratio = SpecialFunctions.Minimum(Nice, Over)
 
-        Dim R, B, Scale As Double
-        R = highValue * Ratio
-        B = lowValue * Ratio
+        Dim Scale As Double
         Scale = (highValue - lowValue) * Ratio
         Dim M, Scaled As Double
         M = ComputeScaleFactor(1, Scale)
