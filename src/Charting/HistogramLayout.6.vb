@@ -105,8 +105,8 @@ Partial Module HistogramLayout
 
                                     ' A bin edge outside a typed bottom-axis minimum or maximum
                                     ' stands at that axis end, as the typed maximum ends the last bin.
-                                    left = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
-                                    right = CInt(.LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX)
+                                    left = CInt(.LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Upper, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX)
+                                    right = CInt(.LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Lower, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX)
 
                                     Select Case .Faces
 
@@ -298,8 +298,8 @@ Partial Module HistogramLayout
 
                                     'for eachbin in each group do
 
-                                    left = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Upper, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
-                                    right = .LeftEdge + (Math.Min(Math.Max(.Bins(group, bin).Lower, meta.XMin), meta.XMax) - meta.XMin) * ddeltaX
+                                    left = .LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Upper, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX
+                                    right = .LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Lower, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX
 
                                     Select Case .Faces
 

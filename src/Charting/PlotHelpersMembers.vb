@@ -170,7 +170,7 @@ Partial Module PlotHelpers
                     ' A residual ends on the regression line, which DrawRegressionLine cuts at the left axis's limits.
                     For k As Integer = 1 To n
                         Dim px As Integer = CInt(xs(k) * sp.Meta.SlopeX + sp.Meta.InterceptX)
-                        PlotHelpers2.DrawLineWithEnds(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt(Math.Min(Math.Max(stats.Intercept + stats.Slope * xs(k), sp.AxisLeft.Ref.Minimum), sp.AxisLeft.Ref.Maximum) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.ResidLine.LineAddEnds, sp.Symbols, gr)
+                        PlotHelpers2.DrawLineWithEnds(2, px, CInt(ys(k) * sp.Meta.SlopeY + sp.Meta.InterceptY), px, CInt(GraphicsHelpers.ClampValue(stats.Intercept + stats.Slope * xs(k), sp.AxisLeft.Ref.Minimum, sp.AxisLeft.Ref.Maximum) * sp.Meta.SlopeY + sp.Meta.InterceptY), sp.ResidLine.Line, sp.ResidLine.LineAddEnds, sp.Symbols, gr)
                     Next
                 Case TotalFunctions.Class_Mean
                     DrawConfidenceBands(0, group, stats, gr, sp)
