@@ -195,34 +195,18 @@ Public Class ChartTests
     ' 21, shifted by powers of ten to 7.0000000000000009, gives 0, 7, 14 and 21 (they took 2 decimals).
     <Fact>
     Public Sub WholeTicksARoundingErrorOffTakeNoDecimals()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 21 : axis.Ref.MajorUnitIn = 0.07 : axis.Ref.MajorUnitType = 1
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
-        PlotHelpers2.SetupStepAxis(axis, "")
+        Dim axis As Charting2.AxisParmsType = StepAxis(0, 21, 0.07, 1)
         Assert.Equal(4, axis.Ref.MajorCount)
         Assert.Equal(0, axis.Ref.Decimals)
     End Sub
 
     ' Ticks every 0.1 from 0 to 0.3 (the major unit) reach the axis maximum, though three steps
-    ' of 0.1 add up to 0.30000000000000004.
-    <Fact>
-    Public Sub TicksByMajorUnitReachTheAxisMaximum()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
-        PlotHelpers2.SetupStepAxis(axis, "")
-        Assert.Equal(4, axis.Ref.MajorCount)
-    End Sub
-
-    ' Ticks by a major unit reach the axis maximum far from zero too: 1.2E8 to 1.2E8 + 1 by 0.2
+    ' of 0.1 add up to 0.30000000000000004; so do ticks far from zero: 1.2E8 to 1.2E8 + 1 by 0.2
     ' gets six, as 0 to 1 does (the summed steps ended 1E-8 past the maximum and dropped it).
     <Fact>
-    Public Sub TicksByMajorUnitReachTheMaximumFarFromZero()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 120000000 : axis.Ref.Maximum = 120000001 : axis.Ref.MajorUnitIn = 0.2
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
-        PlotHelpers2.SetupStepAxis(axis, "")
-        Assert.Equal(6, axis.Ref.MajorCount)
+    Public Sub TicksByMajorUnitReachTheAxisMaximum()
+        Assert.Equal(4, StepAxis(0, 0.3, 0.1).Ref.MajorCount)
+        Assert.Equal(6, StepAxis(120000000, 120000001, 0.2).Ref.MajorCount)
     End Sub
 
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
@@ -230,11 +214,7 @@ Public Class ChartTests
     ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
     <Fact>
     Public Sub MajorUnitOfHalfADecimalSpanIsKept()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 0.1 : axis.Ref.Maximum = 0.3 : axis.Ref.MajorUnitIn = 0.1 : axis.Ref.MajorUnitType = 1
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
-        PlotHelpers2.SetupStepAxis(axis, "")
-        Assert.Equal(3, axis.Ref.MajorCount)
+        Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
     End Sub
 
     ' Minor ticks extended past the majors stop before the axis end also when their steps add up
@@ -242,14 +222,21 @@ Public Class ChartTests
     ' and none on 0.8 (0.7999999999999999), as 0 to 8 by 3 gets 7 and none on 8.
     <Fact>
     Public Sub ExtendedMinorTicksStopBeforeADecimalAxisEnd()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 0.8 : axis.Ref.MajorUnitIn = 0.3
-        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
-        PlotHelpers2.SetupStepAxis(axis, "")
+        Dim axis As Charting2.AxisParmsType = StepAxis(0, 0.8, 0.3)
         axis.Ref.MinorCount = 2 : axis.Ref.ExtendMinorTicks = 1
         PlotHelpers2.ComputeMinorTicks(axis)
         Assert.Equal(5, CInt(axis.Ref.NumMinorValues))
     End Sub
+
+    ' A linear axis from minimum to maximum with ticks by a major unit (of unit type 0 or 1), no
+    ' reference points, laid out by SetupStepAxis.
+    Private Shared Function StepAxis(minimum As Double, maximum As Double, unit As Double, Optional unitType As Integer = 0) As Charting2.AxisParmsType
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = minimum : axis.Ref.Maximum = maximum : axis.Ref.MajorUnitIn = unit : axis.Ref.MajorUnitType = unitType
+        axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        PlotHelpers2.SetupStepAxis(axis, "")
+        Return axis
+    End Function
 
     ' A fixed axis range of 0 to 63 (or 6.3) gets its ticks every 9 (0.9), all eight of them.
     <Fact>
