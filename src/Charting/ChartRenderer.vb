@@ -1569,6 +1569,8 @@ Partial Friend Module ChartRenderer
                         FenceEnd = FenceEnd + FDelta
                         BoxMid = BoxMid + FDelta
                     End If
+                    ' A group with no points in the plot keeps its place empty (its summary reads slot 0).
+                    If BorderBox.GroupType = 0 AndAlso Array.IndexOf(GroupId, GrCnt, 1, BorderBox.N) < 0 Then Continue For
 
                     '"*        Plot BOX BAR
 
@@ -1850,6 +1852,8 @@ Partial Friend Module ChartRenderer
                         FenceEnd = FenceEnd + FDelta
                         BoxMid = BoxMid + FDelta
                     End If
+                    ' A group with no points in the plot keeps its place empty (its summary reads slot 0).
+                    If BorderBox.GroupType = 0 AndAlso Array.IndexOf(GroupId, GrCnt, 1, BorderBox.N) < 0 Then Continue For
 
                     '*        Plot BOX BAR
 

@@ -1450,6 +1450,21 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A border box plot by groups leaves the place of a group with no points in the plot (its rows all
+    ' outside the axis limits) empty: its flat box stood at value 0, below an axis from 2.
+    <Fact>
+    Public Sub BoxPlotOfAnEmptyGroupIsNotDrawn()
+        Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitBoxPlotDefaults(0, box)
+        box.N = 5 : box.NumGroups = 2 : box.XMin = 2 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 20 : box.Bound2 = 120
+        ReDim symbols.Group(2)
+        Using bmp As New Bitmap(140, 160), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawBoxPlot(box, meta, {0, 4, 5, 6, 7, 8}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(29, 145).ToArgb)
+        End Using
+    End Sub
+
     ' A box plot's value on a fence written in decimals stays on its side, as the same value times
     ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
     ' whisker, and 0.4 on the outer fence of 0.4, 2.5 ... 3.3 is a severe outlier.
