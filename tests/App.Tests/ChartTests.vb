@@ -1451,18 +1451,20 @@ Public Class ChartTests
     End Sub
 
     ' A border box plot by groups leaves the place of a group with no points in the plot (its rows all
-    ' outside the axis limits) empty: its flat box stood at value 0, below an axis from 2.
+    ' outside the axis limits) empty, both ways: its flat box stood at value 0, outside an axis from 2.
     <Fact>
     Public Sub BoxPlotOfAnEmptyGroupIsNotDrawn()
-        Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-        ChartRenderer.InitBoxPlotDefaults(0, box)
-        box.N = 5 : box.NumGroups = 2 : box.XMin = 2 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 20 : box.Bound2 = 120
-        ReDim symbols.Group(2)
-        Using bmp As New Bitmap(140, 160), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            ChartRenderer.DrawBoxPlot(box, meta, {0, 4, 5, 6, 7, 8}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
-            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(29, 145).ToArgb)
-        End Using
+        For Each vertHort As Integer In {0, 1}
+            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+            box.N = 5 : box.NumGroups = 2 : box.XMin = 2 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
+            ReDim symbols.Group(2)
+            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawBoxPlot(box, meta, {0, 4, 5, 6, 7, 8}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+                Assert.Equal(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(29, 165), bmp.GetPixel(15, 29)).ToArgb)
+            End Using
+        Next
     End Sub
 
     ' A box plot's value on a fence written in decimals stays on its side, as the same value times
