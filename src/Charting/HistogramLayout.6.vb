@@ -3,8 +3,9 @@ Partial Module HistogramLayout
 
     ''' <summary>
     ''' Draws each bin of each group as a box scaled from the meta axis limits into the plot area.
-    ''' InteriorLines 0 draws overlapping bars plus one stepped outline per group; InteriorLines 1
-    ''' outlines each bin's bar, the groups stacked within each bin for types 1 and 2.
+    ''' InteriorLines 0 fills each group's bar up to its GroupCum (stacked for type 1, overlapping
+    ''' otherwise) plus one stepped outline per group; InteriorLines 1 outlines each bin's bar, the
+    ''' groups stacked within each bin for types 1 and 2.
     ''' </summary>
     Public Sub DrawHistogram(ByVal histoParms As HistoParmsType, ByVal meta As Charting2.MetaType, ByVal values() As Double, ByVal groupIds() As Integer, ByVal rowIds() As Integer, ByVal symbols As Charting2.SymbolGroupsStructure, ByRef gr As Graphics)
 
@@ -90,7 +91,7 @@ Partial Module HistogramLayout
                                     Index(0) = 0
                                 Else
                                     For group = GroupStart To .NumGroupsActive
-                                        Sort(group) = .Bins(group, bin).Count * ddeltaY
+                                        Sort(group) = .Bins(group, bin).GroupCum * ddeltaY
                                     Next
                                     ' Fills are painted in the order the sort gives for this bin's
                                     ' bar heights in pixels (proportions are below 1), tallest
@@ -119,14 +120,14 @@ Partial Module HistogramLayout
                                                     ' Position 0 grows the bar down from the top edge,
                                                     ' Position 1 grows it up from the bottom edge; Faces
                                                     ' 1 swaps which edge is used.
-                                                    top = CInt(topEdge + .Bins(group, bin).Count * ddeltaY)
+                                                    top = CInt(topEdge + .Bins(group, bin).GroupCum * ddeltaY)
                                                     bottom = topEdge + 0
                                                     baseLine = topEdge
 
                                                 Case 1 'bottom
 
                                                     top = bottomEdge - 0
-                                                    bottom = CInt(bottomEdge - .Bins(group, bin).Count * ddeltaY)
+                                                    bottom = CInt(bottomEdge - .Bins(group, bin).GroupCum * ddeltaY)
                                                     baseLine = bottomEdge
 
                                             End Select
@@ -141,13 +142,13 @@ Partial Module HistogramLayout
                                                     ' bottom edge; a count below it stays there, as the
                                                     ' curves' points do.
                                                     top = bottomEdge - 0
-                                                    bottom = CInt(bottomEdge - (Math.Max(.Bins(group, bin).Count, meta.YMin) - meta.YMin) * ddeltaY)
+                                                    bottom = CInt(bottomEdge - (Math.Max(.Bins(group, bin).GroupCum, meta.YMin) - meta.YMin) * ddeltaY)
                                                     baseLine = bottomEdge
 
                                                 Case 1 'bottom
 
                                                     top = topEdge + 0
-                                                    bottom = CInt(topEdge + .Bins(group, bin).Count * ddeltaY)
+                                                    bottom = CInt(topEdge + .Bins(group, bin).GroupCum * ddeltaY)
                                                     baseLine = topEdge
 
                                             End Select
