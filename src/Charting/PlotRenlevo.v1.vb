@@ -284,14 +284,17 @@ Partial Module HistogramLayout
         Next
         ReDim h.ScaleFactor(h.NumGroupsActive), h.ScaleC(h.NumGroupsActive)
         h.MaxNormal = 0
+        ' Stacked groups (type 1) are scaled by the count of all groups, so each stack stands as
+        ' the pooled bar does; other types by each group's own count.
+        Dim stackTotal As Integer = h.TotalCount.Sum()
         For GroupID = FirstGroup To h.NumGroupsActive
             ' 1 gives proportions, 2 percentages, 0 raw counts; any other value leaves the
             ' factor at 0.
             Select Case h.HistoScale
                 Case 1
-                    h.ScaleFactor(GroupID) = (1 / h.TotalCount(GroupID))
+                    h.ScaleFactor(GroupID) = (1 / If(h.HistoType = 1, stackTotal, h.TotalCount(GroupID)))
                 Case 2
-                    h.ScaleFactor(GroupID) = (100 / h.TotalCount(GroupID))
+                    h.ScaleFactor(GroupID) = (100 / If(h.HistoType = 1, stackTotal, h.TotalCount(GroupID)))
                 Case 0
                     h.ScaleFactor(GroupID) = 1
             End Select

@@ -373,6 +373,19 @@ Public Class ChartTests
         Assert.Equal(100.0, histo.Bins(2, 3).Count)
     End Sub
 
+    ' A stacked histogram (type 1) in percentages scales its groups by the count of all groups,
+    ' so each stack stands as the pooled bar: groups of 4 and 6 with 3 and 5 in the first bin
+    ' reach 80 %, not 75 % + 83.3 % = 158.3 %.
+    <Fact>
+    Public Sub StackedPercentHistogramScalesByAllGroups()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 10 : histo.NumGroups = 2 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 2
+        histo.XMin = 1 : histo.XMax = 3 : histo.HistoScale = 2
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 1, 3, 1, 1, 1, 1, 1, 3}, Enumerable.Range(0, 11).ToArray, {0, 1, 1, 1, 1, 2, 2, 2, 2, 2, 2})
+        Assert.Equal(80.0, histo.Bins(2, 1).GroupCum, 9)
+        Assert.Equal(80.0, histo.MaxCount, 9)
+    End Sub
+
     ' A histogram legend entry whose text takes its line's colour (TLabColorSource 1) reads the
     ' overlay's line, which holds group 0 only, and the legend is laid out.
     <Fact>
