@@ -571,8 +571,8 @@ Partial Friend Module ChartRenderer
 
                             Next BinIdx
 
-                            ' At least two points are needed to draw a line.
-                            If FLastHtBar > 0 Then
+                            ' At least two points are needed to draw a line; the frame only when shown.
+                            If FLastHtBar > 0 AndAlso BorderHist.ShowHistoFrame <> 0 Then
                                 ' Unused slots are trimmed so the polyline does not run on to
                                 ' zeroed points.
                                 ReDim Preserve Polygon(FLastHtBar)
@@ -954,7 +954,7 @@ Partial Friend Module ChartRenderer
 
                             Next BinIdx
 
-                            If FLastHtBar > 0 Then
+                            If FLastHtBar > 0 AndAlso BorderHist.ShowHistoFrame <> 0 Then
 
                                 ReDim Preserve Polygon(FLastHtBar)
 

@@ -1430,6 +1430,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' An overlaid border histogram (type 0) with its bar frame off (ShowHistoFrame 0, the border
+    ' histogram dialog's frame box) draws no outline around its groups' bars, as the stacked and
+    ' pooled ones draw none, in both orientations; here with the fill off, it draws nothing.
+    <Fact>
+    Public Sub OverlaidBorderHistogramKeepsItsFrameOff()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.N = 8 : h.NumGroups = 2 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 0 : h.LineColorSource = 0
+            ReDim symbols.Group(2)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2}, symbols, g)
+                Assert.False(Enumerable.Range(0, 140).Any(Function(x) Enumerable.Range(0, 140).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
+            End Using
+        Next
+    End Sub
+
     ' A border box plot's median drawn in its group's colour keeps its own line format (here 6
     ' pixels wide), as the fence and box frame do in theirs, in both orientations.
     <Fact>
