@@ -373,6 +373,19 @@ Public Class ChartTests
         Assert.Equal(100.0, histo.Bins(2, 3).Count)
     End Sub
 
+    ' A stacked histogram (type 1) in percentages scales its groups by the count of all groups,
+    ' so each stack stands as the pooled bar: groups of 4 and 6 with 3 and 5 in the first bin
+    ' reach 80 %, not 75 % + 83.3 % = 158.3 %.
+    <Fact>
+    Public Sub StackedPercentHistogramScalesByAllGroups()
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 10 : histo.NumGroups = 2 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 2
+        histo.XMin = 1 : histo.XMax = 3 : histo.HistoScale = 2
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 1, 3, 1, 1, 1, 1, 1, 3}, Enumerable.Range(0, 11).ToArray, {0, 1, 1, 1, 1, 2, 2, 2, 2, 2, 2})
+        Assert.Equal(80.0, histo.Bins(2, 1).GroupCum, 9)
+        Assert.Equal(80.0, histo.MaxCount, 9)
+    End Sub
+
     ' A histogram legend entry whose text takes its line's colour (TLabColorSource 1) reads the
     ' overlay's line, which holds group 0 only, and the legend is laid out.
     <Fact>
@@ -677,6 +690,24 @@ Public Class ChartTests
         Using bmp As Bitmap = DrawnHistogram(histo, 1, symbols)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 95).ToArgb)
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 80).ToArgb)
+        End Using
+    End Sub
+
+    ' Stacked bars (type 1) without interior lines stand on one another as with them: counts of 3
+    ' and 5 in a bin reach 8, the top of the left axis the stacks set, not 5.
+    <Fact>
+    Public Sub StackedBarsWithoutInteriorLinesReachTheStacksTop()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 8 : histo.NumGroups = 2 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.Faces = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2})
+        ReDim symbols.Group(2)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
+        histo.Histo.ActiveFill = 1
+        Using bmp As Bitmap = DrawnHistogram(histo, 8, symbols)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 15).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(60, 100).ToArgb)
         End Using
     End Sub
 
@@ -1397,6 +1428,26 @@ Public Class ChartTests
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(70, 60).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(70, 64).ToArgb)
         End Using
+    End Sub
+
+    ' An overlaid border histogram (type 0) with its bar frame off (ShowHistoFrame 0, the border
+    ' histogram dialog's frame box) draws no outline around its groups' bars, as the stacked and
+    ' pooled ones draw none, in both orientations; here with the fill off, it draws nothing.
+    <Fact>
+    Public Sub OverlaidBorderHistogramKeepsItsFrameOff()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.N = 8 : h.NumGroups = 2 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 0 : h.LineColorSource = 0
+            ReDim symbols.Group(2)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2}, symbols, g)
+                Assert.False(Enumerable.Range(0, 140).Any(Function(x) Enumerable.Range(0, 140).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
+            End Using
+        Next
     End Sub
 
     ' A border box plot's median drawn in its group's colour keeps its own line format (here 6
