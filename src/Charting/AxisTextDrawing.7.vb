@@ -210,8 +210,9 @@ Partial Module AxisTextDrawing
                     Case -90 : posX = posX + (shiftH + textHeight) : posY = posY - (shiftV + textWidth / 2)
                     Case Else
                         ' This translation is appended before the rotation, so it moves the text
-                        ' in its own frame: here it is centered vertically on the anchor.
-                        posX = posX + shiftH : posY = posY - shiftV : gr.TranslateTransform(0, -textHeight / 2, MatrixOrder.Append)
+                        ' in its own frame: here it is centered vertically on the anchor, which
+                        ' moves out by the half height the turn swings back toward the axis.
+                        posX = posX + shiftH + textHeight / 2 * Math.Abs(GraphicsHelpers.SinDegrees(rotation)) : posY = posY - shiftV : gr.TranslateTransform(0, -textHeight / 2, MatrixOrder.Append)
                 End Select
             Case 0 'Left
                 Select Case rotation
@@ -219,8 +220,9 @@ Partial Module AxisTextDrawing
                     Case -90 : posX = posX + shiftH : posY = posY - (shiftV + textWidth / 2)
                     Case Else
                         ' This ends the text at the anchor and centers it vertically, in the
-                        ' text's own frame, before rotating.
-                        posX = posX + shiftH : posY = posY - shiftV : gr.TranslateTransform(-textWidth, -textHeight / 2, MatrixOrder.Append)
+                        ' text's own frame, before rotating; the anchor moves out by the half
+                        ' height the turn swings back toward the axis.
+                        posX = posX + shiftH - textHeight / 2 * Math.Abs(GraphicsHelpers.SinDegrees(rotation)) : posY = posY - shiftV : gr.TranslateTransform(-textWidth, -textHeight / 2, MatrixOrder.Append)
                 End Select
             Case 2
                 Select Case rotation

@@ -268,8 +268,8 @@ Partial Module HistogramLayout
                     i = Math.Abs(t.AxisLeft.Ref.Label.Rotation)
                     ' The horizontal sides use |rotation| directly rather than its complement,
                     ' because the needed room is horizontal. For example, at 30 degrees with W =
-                    ' 40 and H = 10, this gives 40*0.866 + 10/2*0.5, about 39.6, rounded by CInt.
-                    t.Meta.AxisLeft = CInt(t.Meta.AxisLeft + (t.AxisLeft.Ref.LabWidth * GraphicsHelpers.CosDegrees(i) + t.AxisLeft.Ref.LabHeight / 2 * GraphicsHelpers.SinDegrees(i)))
+                    ' 40 and H = 10, this gives 40*0.866 + 10*0.5, about 39.6, rounded by CInt.
+                    t.Meta.AxisLeft = CInt(t.Meta.AxisLeft + (t.AxisLeft.Ref.LabWidth * GraphicsHelpers.CosDegrees(i) + t.AxisLeft.Ref.LabHeight * GraphicsHelpers.SinDegrees(i)))
             End Select
 
             t.Meta.AxisLeft = t.Meta.AxisLeft + t.AxisLeft.Ref.Label.MarginAbove + t.AxisLeft.Ref.Label.MarginBelow
@@ -334,7 +334,7 @@ Partial Module HistogramLayout
                     m = CInt(m + t.AxisRight.Ref.LabWidth)
                 Case Else
                     i = Math.Abs(t.AxisRight.Ref.Label.Rotation)
-                    m = CInt(m + (t.AxisRight.Ref.LabWidth * GraphicsHelpers.CosDegrees(i) + t.AxisRight.Ref.LabHeight / 2 * GraphicsHelpers.SinDegrees(i)))
+                    m = CInt(m + (t.AxisRight.Ref.LabWidth * GraphicsHelpers.CosDegrees(i) + t.AxisRight.Ref.LabHeight * GraphicsHelpers.SinDegrees(i)))
             End Select
 
             m = m + t.AxisRight.Ref.Label.MarginAbove + t.AxisRight.Ref.Label.MarginBelow

@@ -530,6 +530,41 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' Tick labels turned to 85 degrees (the angle box of their layout dialog) on the right and left axes stand clear of
+    ' the axis line and its outside ticks, within the room the layout keeps and its outer margin: turned about the
+    ' middle of their height, half of it swung back over the right axis line and the left axis's ticks, and the room
+    ' held only the other half.
+    <Fact>
+    Public Sub TurnedTickLabelsStandClearOfTheAxisLine()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        PlotHelpers.ApplyDefaults(sp)
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 2 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "turned-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(2)
+        plotIn.XYData(1).X = "0" : plotIn.XYData(1).Y = "0" : plotIn.XYData(1).Group = 1 : plotIn.XYData(2).X = "10" : plotIn.XYData(2).Y = "10" : plotIn.XYData(2).Group = 1
+        sp.AxisRight.Ref.Active = 1 : sp.AxisRight.Ref.Label.Active = 1 : sp.AxisRight.Line.Active = 1
+        sp.AxisRight.Ref.Label.Rotation = 85 : sp.AxisLeft.Ref.Label.Rotation = 85
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+        Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotLayoutHelpers.DrawAxisLabels(sp.AxisRight, g)
+            PlotLayoutHelpers.DrawAxisLabels(sp.AxisLeft, g)
+            For x As Integer = 0 To bmp.Width - 1
+                For y As Integer = 0 To bmp.Height - 1
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then
+                        If x > sp.Meta.AxisLineLeft Then Assert.InRange(x, sp.Meta.AxisLineRight + 1, sp.Meta.PlotRight - sp.AxisRight.Ref.Label.MarginBelow) Else Assert.InRange(x, sp.Meta.PlotLeft, sp.Meta.AxisLineLeft - 7)
+                    End If
+                Next
+            Next
+        End Using
+    End Sub
+
     ' Grid lines cross the gaps the axis-extension dialog opens between the data box and the axis
     ' lines, as the interior fill, mean lines and reference lines do, and reach past them by their
     ' start extension (LineAddEnds, shown in the grid's line-style dialog): a left-axis grid line
