@@ -50,9 +50,10 @@ Friend Module MyServices
                 Return My.Forms.SymbolFrm
             End Get
         End Property
-        Public ReadOnly Property MainFrm As PASS_2010.MainFrm
+        ''' <summary>The main window, whose caption RegistrationFrm sets.</summary>
+        Public ReadOnly Property MainFrm As PASS_2010.PassFrm
             Get
-                Return My.Forms.MainFrm
+                Return My.Forms.PassFrm
             End Get
         End Property
         Public ReadOnly Property TheSplashScreen As PASS_2010.SplashScreenFrm

@@ -89,9 +89,9 @@ Public Class LicenceTests
     End Sub
 
     ' Closing the registration dialog puts the configuration name into the title of each open
-    ' procedure window.
+    ' procedure window and of the main window (MyServices.Forms.MainFrm), after the program's name.
     <Fact>
-    Public Sub ClosingTheRegistrationDialogRetitlesOpenProcedureWindows()
+    Public Sub ClosingTheRegistrationDialogRetitlesTheMainAndOpenProcedureWindows()
         FreshLayoutFile()
         AppGlobals.SourceName = IO.Path.Combine(folder, "settings.ini")
         AppGlobals.TargetName = AppGlobals.SourceName
@@ -103,6 +103,7 @@ Public Class LicenceTests
                                    registration.Close()
                                End Using
                                Assert.Equal("Means Site", AppGlobals.PanelForms(5).Text)
+                               Assert.Equal(Trim(AppGlobals.LastMessage & " Site"), MyServices.Forms.GetPassForm().Text)
                            End Sub)
     End Sub
 
