@@ -15,7 +15,7 @@ Public Module Charting2
     End Enum
 
     Public Enum BrushGradType
-        g_Linear = 0
+        g_Linear = 1
     End Enum
 
     ''' <summary>FillStructure.GradientType: 0 is a linear gradient along Angle, 7 a circular path.</summary>

@@ -262,7 +262,7 @@ Public Function CreateSimplePanelImage(ByVal target As Panel, ByVal style As Int
 
     brushInfo.Bounds = bounds
     brushInfo.BrushType = 1
-    brushInfo.N = 5
+    brushInfo.N = 2
     ReDim brushInfo.Color(brushInfo.N)
     brushInfo.Color(1) = Drawing.Color.FromArgb(247, 247, 247)
     brushInfo.Color(2) = Drawing.Color.FromArgb(220, 220, 220)

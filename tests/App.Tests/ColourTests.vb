@@ -72,6 +72,21 @@ Public Class ColourTests
         Assert.Equal({0, RGB(0, 0, 0), RGB(100, 50, 125), RGB(200, 100, 250)}, colors)
     End Sub
 
+    ' The windows' heading panels (ScreenLayoutHelper.ApplyPanelBackground: GradientImages' panel style 2) take a
+    ' background that runs from opaque grey 247 at the top to 220 at the bottom.
+    <Fact>
+    Public Sub PanelBackgroundRunsFromLightToDarkerGrey()
+        Using panel As New Panel With {.Width = 100, .Height = 40}
+            ScreenLayoutHelper.ApplyPanelBackground(panel)
+            Dim background As Bitmap = CType(panel.BackgroundImage, Bitmap)
+            For Each row In {New With {.Y = 1, .Grey = 246}, New With {.Y = 38, .Grey = 221}}
+                Dim pixel As Color = background.GetPixel(50, row.Y)
+                Assert.Equal(255, CInt(pixel.A))
+                Assert.InRange(CInt(pixel.G), row.Grey - 2, row.Grey + 2)
+            Next
+        End Using
+    End Sub
+
     ' The colour chooser's recent colours (AppGlobals.GridSettings.SecondaryFormats, 20 after the
     ' palette's defaults): a chosen colour goes first and the ones before its old place shift down.
     ' A new settings file's recent and saved colours are opaque white, as their readers (the chooser's
