@@ -291,14 +291,16 @@ Namespace FarPoint.Win.Spread
 #End Region
 
 #Region "Clipboard"
-        ''' <summary>Copies the selection, or the active cell, to the clipboard as tab-separated text.</summary>
+        ''' <summary>Copies the selection, or the active cell, to the clipboard as tab-separated text; a value holding a tab,
+        ''' a line break or a quote goes in quotes, its quotes doubled, as spreadsheets write it.</summary>
         Public Sub ClipboardCopy()
             Dim range As CellRange = CopyRange()
             Dim text As New System.Text.StringBuilder
             For r As Integer = range.Row To range.Row + range.RowCount - 1
                 For c As Integer = range.Column To range.Column + range.ColumnCount - 1
                     If c > range.Column Then text.Append(vbTab)
-                    text.Append(If(GetValue(r, c) Is Nothing, "", CStr(GetValue(r, c))))
+                    Dim value As String = If(GetValue(r, c) Is Nothing, "", CStr(GetValue(r, c)))
+                    text.Append(If(value.IndexOfAny({ChrW(9), ChrW(10), ChrW(13), """"c}) >= 0, """" & value.Replace("""", """""") & """", value))
                 Next
                 text.Append(vbCrLf)
             Next
@@ -343,17 +345,18 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Friend Shared Function ParseText(ByVal text As String) As Object(,)
             If String.IsNullOrEmpty(text) Then Return Nothing
-            text = text.Replace(vbCrLf, vbLf)
-            If text.EndsWith(vbLf) Then text = text.Substring(0, text.Length - 1)
-            Dim lines As String() = text.Split(ChrW(10))
-            Dim width As Integer = 0
-            For Each line In lines
-                width = Math.Max(width, line.Split(ChrW(9)).Length)
+            If text.EndsWith(vbLf) Then text = text.Substring(0, text.Length - If(text.EndsWith(vbCrLf), 2, 1))
+            ' A field in quotes may hold tabs, line breaks and doubled quotes, as ClipboardCopy writes them.
+            Dim lines As New List(Of List(Of String)) From {New List(Of String)}
+            For Each field As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, "(?<=^|\t|\n)(?:""((?:[^""]|"""")*)""|[^\t\n]*?)(?=\t|\r?\n|$)")
+                lines(lines.Count - 1).Add(If(field.Groups(1).Success, field.Groups(1).Value.Replace("""""", """"), field.Value))
+                If text.Length > field.Index + field.Length AndAlso text(field.Index + field.Length) <> vbTab Then lines.Add(New List(Of String))
             Next
-            Dim values(lines.Length - 1, width - 1) As Object
-            For r As Integer = 0 To lines.Length - 1
-                Dim parts As String() = lines(r).Split(ChrW(9))
-                For c As Integer = 0 To parts.Length - 1
+            Dim width As Integer = lines.Max(Function(line) line.Count)
+            Dim values(lines.Count - 1, width - 1) As Object
+            For r As Integer = 0 To lines.Count - 1
+                Dim parts As List(Of String) = lines(r)
+                For c As Integer = 0 To parts.Count - 1
                     If parts(c) = "" Then
                         values(r, c) = Nothing
                     ElseIf IsNumeric(parts(c)) Then
