@@ -166,9 +166,9 @@ Public Class TextFormatFrm
             Me.Text = _formTitle
 
             ' Len returns 0 for Nothing as well as for an empty string, so both show the
-            ' placeholder.
+            ' placeholder. An ampersand is doubled, as the label would take it for a mnemonic.
             If Len(_textLine.Text) >= 1 Then
-                PreviewLabel.Text = _textLine.Text
+                PreviewLabel.Text = Replace(_textLine.Text, "&", "&&")
             Else
                 PreviewLabel.Text = "Text"
             End If

@@ -861,6 +861,25 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The text-format dialog as the chart editors open it on a title (PlotHelpers.EditTextLine): its preview shows the
+    ' title's text with its ampersand, as the chart draws it, not as a mnemonic (which hid it).
+    <Fact>
+    Public Sub TextFormatPreviewShowsTheTitlesAmpersand()
+        Dim title As Charting2.TextLineStructure
+        PlotParameterReader.ParseTextLine("", title)
+        title.Text = "Sales & Costs"
+        Dim dialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
+        Dim shown, plain As Integer
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                shown = dialog.PreviewLabel.PreferredWidth
+                plain = New Label With {.UseMnemonic = False, .Font = dialog.PreviewLabel.Font, .Text = title.Text}.PreferredWidth
+                dialog.CancelButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditTextLine(New Button, title, "Title", 0)
+        Assert.Equal(plain, shown)
+    End Sub
+
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
     ' major tick button, the first horizontal line's and the histogram's line buttons and the left axis's label box
