@@ -398,8 +398,9 @@ Public NotInheritable Class OutputFileHandler
             ' create a new menu item
             Dim recentFileItem As New ToolStripMenuItem
 
-            ' set text to display (Hotkeys, numbers items)
-            recentFileItem.Text = CStr(FileUtilities.BuildLabel(_recentFiles(fileCount), _mainForm._currentPageIndex))
+            ' set text to display (Hotkeys, numbers items); an ampersand in the path is doubled, as the menu would take it
+            ' for a mnemonic
+            recentFileItem.Text = Replace(CStr(FileUtilities.BuildLabel(_recentFiles(fileCount), _mainForm._currentPageIndex)), "&", "&&")
 
             ' set the full file name to the tag to provide access
             ' later on

@@ -131,6 +131,23 @@ Public Class ReportTests
         Assert.Equal({saved}, AppGlobals.RecentFiles.Cast(Of String)().ToArray())
     End Sub
 
+    ' The recent files list in the output window's File menu shows a saved report's path with its ampersand (the menu
+    ' draws its items' text through TextRenderer, which takes "&" for a mnemonic and hid it).
+    <Fact>
+    Public Sub RecentFilesMenuShowsAnAmpersandInThePath()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim saved As String = IO.Path.Combine(folder, "R&D.rtf")
+        output.textControl1.Text = "Power"
+        output._fileHandler.TextControl = output.textControl1
+        output._fileHandler.DocumentFileName = saved
+        output._fileHandler.FileSave()
+        Dim item As Windows.Forms.ToolStripItem = output.MenuItem.DropDownItems(0)
+        Assert.Equal(saved, item.Tag)
+        Assert.Equal(Windows.Forms.TextRenderer.MeasureText(saved, item.Font, Drawing.Size.Empty, Windows.Forms.TextFormatFlags.NoPrefix), Windows.Forms.TextRenderer.MeasureText(item.Text, item.Font))
+    End Sub
+
     ' Window > (a numbered output window's item) shows the window of that title, also after a
     ' numbered window before it was closed and its slot emptied (SetFormProperties lists the open
     ' windows from the first item on).
