@@ -178,7 +178,8 @@ Partial Public NotInheritable Class OptionsFrm
 	End Sub
 	
 	Private Sub SetLabelText(ByRef labelThis As System.Windows.Forms.Label, ByVal this As String, ByRef savethis As String)
-		labelThis.Text = this
+		' An ampersand in a folder's path is doubled, as the label would take it for a mnemonic.
+		labelThis.Text = Replace(this, "&", "&&")
 		savethis = this
 	End Sub
 	

@@ -25,6 +25,27 @@ Public Class OptionsTests
         Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Close()))
     End Sub
 
+    ' The options dialog shows the data folder's path with its ampersand (the label took "&" for a mnemonic and hid it).
+    <Fact>
+    Public Sub DataFolderLabelShowsAnAmpersandInThePath()
+        Dim before As String = AppGlobals.ColorSettings.MacroFolder
+        AppGlobals.TimeStamp = 0
+        AppGlobals.ColorSettings.MacroFolder = Path.Combine(folder, "R&D")
+        Try
+            Using options As New PASS_2010.OptionsFrm
+                Try
+                    options.Show()
+                Catch ex As NullReferenceException
+                    ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
+                End Try
+                Dim label As Windows.Forms.Label = options.UserDataDirectoryLabel
+                Assert.Equal(New Windows.Forms.Label With {.UseMnemonic = False, .Font = label.Font, .Text = AppGlobals.ColorSettings.MacroFolder}.PreferredWidth, label.PreferredWidth)
+            End Using
+        Finally
+            AppGlobals.ColorSettings.MacroFolder = before
+        End Try
+    End Sub
+
     ' Sets the dialog's number box SpinBox4 to 37, closes the dialog by close, and gives the value LoadSettings reads
     ' back at the next start.
     Private Shared Function OptionReadAfterClosing(ByVal close As Action(Of PASS_2010.OptionsFrm)) As Integer
