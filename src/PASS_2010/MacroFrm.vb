@@ -31,7 +31,7 @@ Public Class MacroFrm
             ' This text matches MenuMacroSetButton_Click; keep the two in step.
             Me.MenuMacroLabel.Text = "(no annotation)"
         Else
-            Me.MenuMacroLabel.Text = "Macro Annotation: " & AppGlobals.ColorSettings.Macro_MenuAnnotation
+            Me.MenuMacroLabel.Text = "Macro Annotation: " & Replace(AppGlobals.ColorSettings.Macro_MenuAnnotation, "&", "&&")
         End If
 
         'tooltips
@@ -276,7 +276,7 @@ Public Class MacroFrm
         If Len(AppGlobals.ColorSettings.Macro_MenuAnnotation) = 0 Then
             Me.MenuMacroLabel.Text = "(no annotation)"
         Else
-            Me.MenuMacroLabel.Text = "Macro Annotation: " & AppGlobals.ColorSettings.Macro_MenuAnnotation
+            Me.MenuMacroLabel.Text = "Macro Annotation: " & Replace(AppGlobals.ColorSettings.Macro_MenuAnnotation, "&", "&&")
         End If
 
         'store the setting

@@ -113,6 +113,26 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' The macro dialog names the macro set for Play with its ampersand, as it opens and after Save Macro Set (the label
+    ' took "&" for a mnemonic and hid it).
+    <Fact>
+    Public Sub MacroSetLabelShowsAnAmpersandInTheName()
+        AppGlobals.ColorSettings.MacroFolder = folder
+        AppGlobals.ColorSettings.Macro_MenuAnnotation = "R&D"
+        Try
+            Using macros As New PASS_2010.MacroFrm
+                macros.Show()
+                Dim shown = Function(name As String) New Windows.Forms.Label With {.UseMnemonic = False, .Font = macros.MenuMacroLabel.Font, .Text = "Macro Annotation: " & name}.PreferredWidth
+                Assert.Equal(shown("R&D"), macros.MenuMacroLabel.PreferredWidth)
+                macros.TemplateNameBox.Text = "Q&A"
+                macros.MenuMacroSetButton.PerformClick()
+                Assert.Equal(shown("Q&A"), macros.MenuMacroLabel.PreferredWidth)
+            End Using
+        Finally
+            AppGlobals.ColorSettings.Macro_MenuAnnotation = ""
+        End Try
+    End Sub
+
     ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
