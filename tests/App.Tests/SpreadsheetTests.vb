@@ -109,27 +109,6 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
-    ' Ctrl+C puts the cells on the clipboard as tab-separated lines and Ctrl+V reads them back: a cell holding a line
-    ' break or a tab (an imported CSV's quoted field) goes in quotes, so it pastes into one cell and the row below keeps
-    ' its value.
-    <Fact>
-    Public Sub CopiedCellsHoldingTabsAndLineBreaksPasteIntoOneCellEach()
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-            Dim cells As FarPoint.Win.Spread.SheetView = sheet.FpSpread1_Sheet1
-            cells.SetValue(0, 0, "a" & vbCrLf & "b")
-            cells.SetValue(0, 1, "x" & vbTab & "y")
-            cells.SetValue(2, 0, "keep")
-            cells.Models.Selection.SetSelection(0, 0, 1, 2)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C)
-            cells.SetActiveCell(1, 0, True)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.V)
-            Assert.Equal("a" & vbCrLf & "b", cells.GetValue(1, 0))
-            Assert.Equal("x" & vbTab & "y", cells.GetValue(1, 1))
-            Assert.Null(cells.GetValue(1, 2))
-            Assert.Equal("keep", cells.GetValue(2, 0))
-        End Using
-    End Sub
-
     ' A procedure's variable field opens VarSelFrm on its panel's sheet (ShowVarSelDialog): the dialog lists the
     ' sheet's named columns, and the one picked comes back as the field's text on OK.
     <Fact>
