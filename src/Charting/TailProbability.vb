@@ -1,7 +1,7 @@
 Namespace Charting
 ''' <summary>
 ''' Binomial and hypergeometric tails used by the exact tests on counts. A count x out of n trials
-''' with success probability p has P(X ≤ x) = 1 − I_p(x + 1, n − x), the regularized incomplete beta
+''' with success probability p has P(X ≤ x) = I_(1−p)(n − x, x + 1) = 1 − I_p(x + 1, n − x), the regularized incomplete beta
 ''' of SpecialFunctions2. The first argument of RegularizedBeta, SeriesTailProbability and
 ''' ComputeExactProbability is the tail selector; every caller passes 0, the lower tail.
 ''' </summary>
@@ -19,7 +19,7 @@ Module TailProbability
         If p >= 1 Then Return 0
         Dim a As Double = k + 1
         Dim b As Double = n - k
-        Dim result As Double = 1 - SpecialFunctions2.IncompleteBetaSeries(p, a, b)
+        Dim result As Double = SpecialFunctions2.IncompleteBetaSeries(1 - p, b, a)
         If result < 0 Then result = 0
         If result > 1 Then result = 1
         Return result

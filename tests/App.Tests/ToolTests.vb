@@ -54,6 +54,23 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Binomial (type 2), 20 trials at 0.9: the lower tail keeps its digits far below 1, Pr(X <= 1) = 0.1^20 +
+    ' 20 * 0.9 * 0.1^19 = 1.81E-18, and the inverse of 1E-21, below Pr(X <= 0) = 1E-20, is no successes.
+    <Fact>
+    Public Sub ProbabilityCalculatorsBinomialLowerTailFarBelowOne()
+        AppGlobals.ProbIndex = 2
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "20"
+            f.TextBoxNC10.Text = "0.9"
+            f.TextBoxNC6.Text = "1"
+            Assert.Equal(1.81E-18, CDbl(f.ValueTextBox.Text), 1.0E-30)
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC6.Text = "1E-21"
+            Assert.Equal("0", f.InputTextBox.Text)
+        End Using
+    End Sub
+
     ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
     ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
     ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
