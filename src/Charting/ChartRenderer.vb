@@ -102,9 +102,10 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderDotVert.N = Scatter.PD.N
 
                 ' XMin and XMax are the data range the margin maps onto Bound1..Bound2. Using the
-                ' axis's own range keeps margin and scatter on one scale.
-                Scatter.BorderDotVert.XMin = Scatter.AxisLeft.Ref.Minimum
-                Scatter.BorderDotVert.XMax = Scatter.AxisLeft.Ref.Maximum
+                ' range the points are drawn on (Meta, set before the axes' tick setup may move
+                ' their records' ends) keeps margin and scatter on one scale.
+                Scatter.BorderDotVert.XMin = Scatter.Meta.YMin
+                Scatter.BorderDotVert.XMax = Scatter.Meta.YMax
 
 
                 ' Vertical margins span from the plot's top axis to its bottom axis; horizontal
@@ -124,8 +125,8 @@ Partial Friend Module ChartRenderer
 
                 Scatter.BorderDotHort.N = Scatter.PD.N
 
-                Scatter.BorderDotHort.XMin = Scatter.AxisBottom.Ref.Minimum
-                Scatter.BorderDotHort.XMax = Scatter.AxisBottom.Ref.Maximum
+                Scatter.BorderDotHort.XMin = Scatter.Meta.XMin
+                Scatter.BorderDotHort.XMax = Scatter.Meta.XMax
 
 
                 Scatter.BorderDotHort.Bound1 = Scatter.Meta.AxisLeft
@@ -149,8 +150,8 @@ Partial Friend Module ChartRenderer
                 ' draw one curve, bar set or box per group.
                 Scatter.BorderDTraceVert.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderDTraceVert.XMin = Scatter.AxisLeft.Ref.Minimum
-                Scatter.BorderDTraceVert.XMax = Scatter.AxisLeft.Ref.Maximum
+                Scatter.BorderDTraceVert.XMin = Scatter.Meta.YMin
+                Scatter.BorderDTraceVert.XMax = Scatter.Meta.YMax
 
 
                 Scatter.BorderDTraceVert.Bound1 = Scatter.Meta.AxisTop
@@ -168,8 +169,8 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderDTraceHort.N = Scatter.PD.N
                 Scatter.BorderDTraceHort.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderDTraceHort.XMin = Scatter.AxisBottom.Ref.Minimum
-                Scatter.BorderDTraceHort.XMax = Scatter.AxisBottom.Ref.Maximum
+                Scatter.BorderDTraceHort.XMin = Scatter.Meta.XMin
+                Scatter.BorderDTraceHort.XMax = Scatter.Meta.XMax
 
 
                 Scatter.BorderDTraceHort.Bound1 = Scatter.Meta.AxisLeft
@@ -186,8 +187,8 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderHistoVert.N = Scatter.PD.N
                 Scatter.BorderHistoVert.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderHistoVert.XMin = Scatter.AxisLeft.Ref.Minimum
-                Scatter.BorderHistoVert.XMax = Scatter.AxisLeft.Ref.Maximum
+                Scatter.BorderHistoVert.XMin = Scatter.Meta.YMin
+                Scatter.BorderHistoVert.XMax = Scatter.Meta.YMax
 
 
                 Scatter.BorderHistoVert.Bound1 = Scatter.Meta.AxisTop
@@ -208,8 +209,8 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderHistoHort.N = Scatter.PD.N
                 Scatter.BorderHistoHort.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderHistoHort.XMin = Scatter.AxisBottom.Ref.Minimum
-                Scatter.BorderHistoHort.XMax = Scatter.AxisBottom.Ref.Maximum
+                Scatter.BorderHistoHort.XMin = Scatter.Meta.XMin
+                Scatter.BorderHistoHort.XMax = Scatter.Meta.XMax
 
 
                 Scatter.BorderHistoHort.Bound1 = Scatter.Meta.AxisLeft
@@ -226,8 +227,8 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderBoxVert.N = Scatter.PD.N
                 Scatter.BorderBoxVert.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderBoxVert.XMin = Scatter.AxisLeft.Ref.Minimum
-                Scatter.BorderBoxVert.XMax = Scatter.AxisLeft.Ref.Maximum
+                Scatter.BorderBoxVert.XMin = Scatter.Meta.YMin
+                Scatter.BorderBoxVert.XMax = Scatter.Meta.YMax
 
 
                 Scatter.BorderBoxVert.Bound1 = Scatter.Meta.AxisTop
@@ -246,8 +247,8 @@ Partial Friend Module ChartRenderer
                 Scatter.BorderBoxHort.N = Scatter.PD.N
                 Scatter.BorderBoxHort.NumGroups = Scatter.PD.NumGroups
 
-                Scatter.BorderBoxHort.XMin = Scatter.AxisBottom.Ref.Minimum
-                Scatter.BorderBoxHort.XMax = Scatter.AxisBottom.Ref.Maximum
+                Scatter.BorderBoxHort.XMin = Scatter.Meta.XMin
+                Scatter.BorderBoxHort.XMax = Scatter.Meta.XMax
 
 
                 Scatter.BorderBoxHort.Bound1 = Scatter.Meta.AxisLeft

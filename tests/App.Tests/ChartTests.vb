@@ -1037,6 +1037,34 @@ Public Class ChartTests
         Assert.True(sp.BorderBoxVert.FrameRightOrBottom < sp.Meta.AxisLabelLeft)
     End Sub
 
+    ' A scatter plot's border plots map a value where the points are drawn: a left axis ticked at
+    ' listed values (MajorType 3) with a maximum line at 9 runs from 2 to 9, while the ticks' set-up
+    ' leaves the axis record's maximum at the data's 8, where the border's dot for 8 stood.
+    <Fact>
+    Public Sub ScatterBorderDotsStandWhereThePointsDo()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisLeft.Ref.MajorType = 3 : sp.AxisLeft.Ref.MajorList = "5" : sp.AxisLeft.Ref.MaxLineStr = "9" : sp.AxisRight.Ref.MaxLineStr = "9"
+        sp.BorderDotVert.Active = 1 : sp.BorderDotVert.DotStyle = 2 : sp.BorderDotVert.ShowFill = 0 : sp.BorderDotVert.ShowFrame = 0
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 2 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(2)
+        plotIn.XYData(1).X = "2" : plotIn.XYData(1).Y = "2" : plotIn.XYData(1).Group = 1
+        plotIn.XYData(2).X = "8" : plotIn.XYData(2).Y = "8" : plotIn.XYData(2).Group = 1
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawScatterPlot(sp, plotIn.XYData, g)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(sp.BorderDotVert.LeftOrTop + sp.BorderDotVert.Width / 2), CInt(sp.Meta.InterceptY + sp.Meta.SlopeY * 8)).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
     ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
     <Fact>
@@ -1527,7 +1555,7 @@ Public Class ChartTests
             sp.BorderBoxVert.ShowBoxFill = 0 : sp.BorderBoxVert.ShowFence = 0 : sp.BorderBoxVert.ShowPlotFill = 0
             sp.BorderBoxVert.ShowOutliers = 1 : sp.BorderBoxVert.OutColor = Color.Red.ToArgb : sp.BorderBoxVert.OutSize = 4
             sp.BorderBoxVert.BoxLeftOrTop = 10 : sp.BorderBoxVert.BoxWidth = 18
-            sp.AxisLeft.Scale = 1 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 400 : sp.Meta.AxisTop = 0 : sp.Meta.AxisBottom = 400
+            sp.AxisLeft.Scale = 1 : sp.Meta.YMin = 0 : sp.Meta.YMax = 400 : sp.Meta.AxisTop = 0 : sp.Meta.AxisBottom = 400
             Using bmp As New Bitmap(40, 420), g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.White)
                 ChartRenderer.DrawScatterPlot(sp, points, g)
