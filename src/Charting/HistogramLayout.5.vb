@@ -25,8 +25,8 @@ Partial Module HistogramLayout
         Select Case histogram.BorderDotHort.Active
             Case 1, 2
                 histogram.BorderDotHort.N = histogram.PD.N
-                histogram.BorderDotHort.XMin = histogram.AxisBottom.Ref.Minimum
-                histogram.BorderDotHort.XMax = histogram.AxisBottom.Ref.Maximum
+                histogram.BorderDotHort.XMin = histogram.Meta.XMin
+                histogram.BorderDotHort.XMax = histogram.Meta.XMax
                 histogram.BorderDotHort.Bound1 = histogram.Meta.AxisLeft
                 histogram.BorderDotHort.Bound2 = histogram.Meta.AxisRight
                 ChartRenderer.DrawDotPlot(histogram.BorderDotHort, histogram.Meta, scaledValues, sortIndex, groupIds, histogram.Symbols, canvas)
@@ -36,8 +36,8 @@ Partial Module HistogramLayout
                 histogram.BorderBoxHort.GroupType = 1
                 histogram.BorderBoxHort.N = histogram.PD.N
                 histogram.BorderBoxHort.NumGroups = histogram.PD.NumGroups
-                histogram.BorderBoxHort.XMin = histogram.AxisBottom.Ref.Minimum
-                histogram.BorderBoxHort.XMax = histogram.AxisBottom.Ref.Maximum
+                histogram.BorderBoxHort.XMin = histogram.Meta.XMin
+                histogram.BorderBoxHort.XMax = histogram.Meta.XMax
                 histogram.BorderBoxHort.Bound1 = histogram.Meta.AxisLeft
                 histogram.BorderBoxHort.Bound2 = histogram.Meta.AxisRight
                 ChartRenderer.DrawBoxPlot(histogram.BorderBoxHort, histogram.Meta, scaledValues, sortIndex, groupIds, histogram.Symbols, canvas)

@@ -936,6 +936,35 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' The histogram's border dot plot maps a value where the bars' axis does: bin-boundary ticks
+    ' (MajorType 4) and a bottom-axis minimum line at 0.3 put the axis from 0.3, while the ticks'
+    ' set-up leaves the axis record's minimum at the first bin's 1, where the dot for 1 stood.
+    <Fact>
+    Public Sub HistogramBorderDotsStandOnTheBarsAxis()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 4 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(4)
+        For k As Integer = 1 To 4
+            plotIn.XYData(k).X = {"", "1", "3", "3", "7.3"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 4 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisBottom.Ref.MajorType = 4 : histogram.AxisBottom.Ref.MinLineStr = "0.3" : histogram.AxisTop.Ref.MinLineStr = "0.3"
+        histogram.BorderDotHort.Active = 1 : histogram.BorderDotHort.DotStyle = 2 : histogram.BorderDotHort.ShowFill = 0 : histogram.BorderDotHort.ShowFrame = 0
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.RightEdge, histogram.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawHistogramBorders(histogram, plotIn.XYData, g)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(histogram.Meta.InterceptX + histogram.Meta.SlopeX * 1), CInt(histogram.BorderDotHort.LeftOrTop + histogram.BorderDotHort.Width / 2)).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
     ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
     <Fact>
