@@ -371,7 +371,7 @@ Partial Module SpecialFunctions2
         ' correction terms are added.
         r = 0.5 + 0.5 * d
         t3 = NormalQuantileIterative(r)
-        If g < arg Then t3 += (t3 ^ 4) / g / 4.0#
+        If g < arg Then t3 += (t3 ^ 3 + t3) / g / 4.0#
         ApproxInv = term1 - term2 * t3
         If g < arg Then ApproxInv = ApproxInv - term3 / g + term4 * t3 / g
         para = t3 * (ApproxInv * Math.Log(CDbl(e - 1.0#)) + rt2)

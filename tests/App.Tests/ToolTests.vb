@@ -116,6 +116,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Studentized range inverse (type 14), 5 degrees of freedom and 20 groups: Pr(Q <= q) = 0.999 at q = 19.50. The
+    ' search starts from AS 190.2's first guess, whose degrees-of-freedom term is (t^3 + t) / (4 df).
+    <Fact>
+    Public Sub ProbabilityCalculatorsStudentizedRangeInverseInTheFarTail()
+        AppGlobals.ProbIndex = 14
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC7.Text = "5"
+            f.TextBoxNC10.Text = "20"
+            f.TextBoxNC6.Text = "0.999"
+            Assert.Equal(19.5, CDbl(f.InputTextBox.Text), 1)
+        End Using
+    End Sub
+
     ' The calculator's default values, read from its table with a decimal point, reach the boxes in the user's culture:
     ' under de-DE the Binomial's 0.5 is 0,5, and the defaults (20 trials, x = 10) give Pr(X <= 10) = 0.588098526000978.
     <Fact>
