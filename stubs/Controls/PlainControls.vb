@@ -212,6 +212,14 @@ Namespace Controls
             _typed = False
         End Sub
 
+        ' A typed number is taken at the decimals the box shows, as it shows it (the framework's box shows 2.5 typed in a
+        ' box of whole numbers as 3 and kept 2.5, which the program's CInt read as 2).
+        Protected Overrides Sub ValidateEditText()
+            Dim typed As Boolean = _typed
+            MyBase.ValidateEditText()
+            If typed Then Value = Math.Round(Value, DecimalPlaces, MidpointRounding.AwayFromZero)
+        End Sub
+
         ' A press on the arrows takes the focus, as the code reads Focused to tell a user's change
         ' (Mono leaves it where it was), and steps from a number typed in the box, as the framework's
         ' box does (Mono stepped from the value before the typing).
