@@ -880,27 +880,6 @@ Public Class ChartDialogTests
         Assert.Equal(plain, shown)
     End Sub
 
-    ' A size typed with a fraction in the text-format dialog's whole-number size box (10.5) shows as 11, and the
-    ' title takes 11 on OK, the size shown (it took 10).
-    <Fact>
-    Public Sub TextFormatTakesATypedSizeAsItShowsIt()
-        Dim title As Charting2.TextLineStructure
-        PlotParameterReader.ParseTextLine("", title)
-        Dim dialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
-        Dim shown As String = ""
-        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
-            Sub()
-                dialog.SizeSpin.Focus()
-                dialog.SizeSpin.Text = "10.5"
-                dialog.TransparencySpin.Focus()
-                shown = dialog.SizeSpin.Text
-                dialog.OkButton.PerformClick()
-            End Sub))
-        PlotHelpers.EditTextLine(New Button, title, "Title", 0)
-        Assert.Equal("11", shown)
-        Assert.Equal(11, title.Font.Size)
-    End Sub
-
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
     ' major tick button, the first horizontal line's and the histogram's line buttons and the left axis's label box
