@@ -169,11 +169,15 @@ Friend Module MacroRunner
         Next
     End Sub
 
+    Private _playing As Boolean
+
     ''' <summary>
     ''' Reads the macro file, then runs its steps in order through ExecuteCommand; a jump moves CurrentIndex to its
-    ''' label. An error stops the macro with its message.
+    ''' label. An error stops the macro with its message. A Play that comes while a macro plays (its steps let
+    ''' pending clicks through) is ignored, as the main window ignores a second button click.
     ''' </summary>
     Public Sub PlayMacro(ByVal fileName As String)
+        If _playing Then Exit Sub
         Dim layout As PassStructures.PlotLayout
         Dim ruler As PassStructures.RulerType
         Dim macroFile As New DataFile
@@ -195,6 +199,7 @@ Friend Module MacroRunner
         AppGlobals.ColorSettings.RefreshNeeded = 0
         AppGlobals.ColorSettings.SelectedProcId = 0
         AppGlobals.ColorSettings.CurrentIndex = 1
+        _playing = True
         Try
             Do While AppGlobals.ColorSettings.CurrentIndex <= count
                 MacroExecutor.ExecuteCommand(layout, ruler)
@@ -202,6 +207,8 @@ Friend Module MacroRunner
             Loop
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            _playing = False
         End Try
 
         If AppGlobals.ColorSettings.RefreshNeeded = 1 Then

@@ -71,6 +71,21 @@ Public Class MacroTests
         End Try
     End Function
 
+    ' A Play clicked while a macro plays, let through as a step opens a window (2 73, the data spreadsheet), is
+    ' ignored: the macro that plays goes on to its last step.
+    <Fact>
+    Public Sub PlayClickedWhileAMacroPlaysIsIgnored()
+        AppGlobals.ColorSettings.MacroFolder = Path.Combine(folder, "macros")
+        AppGlobals.ColorSettings.Macro_Name = "other"
+        File.WriteAllLines(AppGlobals.ColorSettings.Macro_Path & StringTable5.GetResourceId(21941) & "other" & StringTable5.GetResourceId(78242), {"8 other, 1"})
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.BeginInvoke(New Action(AddressOf macros.PlayButton.PerformClick))
+            PlayOnTheSheet({"2 73", "8 last, 3"})
+        End Using
+        Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("last")).Args(1).Value)
+    End Sub
+
     ' Tools > Macros > Record: what a panel logs while MacroFrm records is saved by Save Recording as the steps of a
     ' macro file in the user's data folder, the one the options dialog has moved it to since the start included.
     <Fact>
