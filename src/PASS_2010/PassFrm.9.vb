@@ -297,11 +297,12 @@ Partial Public NotInheritable Class PassFrm
         'Set the cursor and suspend the content panel
         Cursor.Current = Cursors.WaitCursor
         ContentPanel.SuspendLayout()
+        _configPath = SelectedFormID
         ' Pending messages are processed here so the wait cursor shows before the long fill
-        ' starts.
+        ' starts. A node chosen meanwhile is filled there, and again here, so the last choice stays.
         Application.DoEvents()
 
-        _configPath = SelectedFormID
+        SelectedFormID = _configPath
 
         ' A tag that starts with the three-character prefix from the string table names a
         ' category. The rest of the tag is its number. Any other tag must parse as a node number,

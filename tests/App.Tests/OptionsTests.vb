@@ -276,4 +276,28 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' Two list clicks that wait while the main window is busy (Recent, then Favorites) leave the list last clicked:
+    ' the first fill lets the second through as it shows its wait cursor (PassFrm.HandleNodeSelection).
+    <Fact>
+    Public Sub QueuedListClicksShowTheLastList()
+        Dim favourites() As Integer = AppGlobals.IndexC, recent() As Integer = AppGlobals.IndexD
+        Try
+            AppGlobals.IndexC = {1, 144}
+            AppGlobals.IndexD = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            AppGlobals.RegionRecords(144).Name = "Odds"
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Dim window As IntPtr = main.Handle
+            main.BeginInvoke(New Action(Sub() Click(main.CatRecent)))
+            main.BeginInvoke(New Action(Sub() Click(main.CatFavorites)))
+            Windows.Forms.Application.DoEvents()
+            Assert.Equal("Odds", main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single().Text)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.RegionRecords(144).Name = Nothing
+            AppGlobals.IndexC = favourites
+            AppGlobals.IndexD = recent
+        End Try
+    End Sub
+
 End Class
