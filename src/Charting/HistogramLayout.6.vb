@@ -90,8 +90,11 @@ Partial Module HistogramLayout
                                 If GroupStart = 0 Then
                                     Index(0) = 0
                                 Else
+                                    ' A stack's running totals rise with the group, so stacked bars
+                                    ' sort by group, the last first: a group with nothing in the bin
+                                    ' (its stack as tall as the one below) stays under that one.
                                     For group = GroupStart To .NumGroupsActive
-                                        Sort(group) = .Bins(group, bin).GroupCum * ddeltaY
+                                        Sort(group) = If(.HistoType = 1, group, .Bins(group, bin).GroupCum * ddeltaY)
                                     Next
                                     ' Fills are painted in the order the sort gives for this bin's
                                     ' bar heights in pixels (proportions are below 1), tallest

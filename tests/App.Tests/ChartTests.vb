@@ -746,6 +746,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Stacked bars without interior lines keep each group's colour on its own part of the stack next to a
+    ' group with nothing in the bin, also for more than 16 groups (the sort's ties then fall either way):
+    ' 20 groups, the odd ones one point each; group 9's part was drawn in group 10's fill.
+    <Fact>
+    Public Sub StackedBarsWithoutInteriorLinesKeepEachGroupsColour()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 10 : histo.NumGroups = 20 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.Faces = 1 : histo.Histo.ActiveFill = 1
+        HistogramLayout.ComputeHistogramBins(histo, Enumerable.Repeat(5.0, 11).ToArray, Enumerable.Range(0, 11).ToArray, {0, 1, 3, 5, 7, 9, 11, 13, 15, 17, 19})
+        ReDim symbols.Group(20)
+        For k As Integer = 1 To 20
+            symbols.Group(k).Fill.BrushType = 1 : symbols.Group(k).Fill.SolidColor = If(k Mod 2 = 1, Color.Red, Color.Blue)
+        Next
+        Using bmp As Bitmap = DrawnHistogram(histo, 10, symbols)
+            For y As Integer = 12 To 108
+                Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(60, y).ToArgb)
+            Next
+        End Using
+    End Sub
+
     ' Pooled bars (type 2) filled and outlined by group take symbol group 1's colours, the
     ' symbol the editor shows, with interior lines off as with them on.
     <Fact>
