@@ -120,7 +120,7 @@ Partial Module SpecialFunctions2
 	End Function
 	''' <summary>
 	''' Brackets the root starting from 1, stepping up by stepSize or halving down, then bisects.
-	''' One iteration count of at most 4000 covers both phases. prob &lt; 0 gives 0, and prob &gt; 1
+	''' One iteration count of at most 4000 covers both phases. prob &lt;= 0 gives 0, and prob &gt; 1
 	''' gives 999.
 	''' </summary>
 	Public Function GammaQuantile(ByRef prob As Double, ByRef shape As Double) As Double
@@ -138,7 +138,7 @@ Partial Module SpecialFunctions2
 
 		iterations = 0
 		current = 1.0#
-		If prob < 0 Then
+		If prob <= 0 Then
 			result = 0
 			Return result
 		End If

@@ -131,6 +131,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Gamma inverse (type 7), shape 2, scale 1: the quantile of probability 0 is 0, as the chi-square's is (it showed
+    ' 2.22275874948508E-162, where the search halved x until the distribution function underflowed).
+    <Fact>
+    Public Sub ProbabilityCalculatorsGammaInverseOfZeroIsZero()
+        AppGlobals.ProbIndex = 7
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC7.Text = "2"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC6.Text = "0"
+            Assert.Equal("0", f.InputTextBox.Text)
+        End Using
+    End Sub
+
     ' The calculator's default values, read from its table with a decimal point, reach the boxes in the user's culture:
     ' under de-DE the Binomial's 0.5 is 0,5, and the defaults (20 trials, x = 10) give Pr(X <= 10) = 0.588098526000978.
     <Fact>
