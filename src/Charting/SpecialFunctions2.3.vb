@@ -560,7 +560,7 @@ FINIS:
 		'------------------------------------------------------------------------------------
 		Dim iterations, maxIterations As Integer
 		Dim probCurrent, current, upper, lower, stepSize As Double
-		If (prob < 0) Or (df <= 0) Then
+		If (prob <= 0) Or (df <= 0) Then
 			NoncentralChiSquareQuantile = 0
 			Exit Function
 		End If

@@ -131,19 +131,23 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' Gamma inverse (type 7), shape 2, scale 1: the quantile of probability 0 is 0, as the chi-square's is (it showed
-    ' 2.22275874948508E-162, where the search halved x until the distribution function underflowed).
+    ' The inverses whose search starts at x = 1 and halves x downward give 0 for probability 0, as the central
+    ' chi-square's does: Gamma (type 7), shape 2, scale 1 showed 2.22275874948508E-162, and the noncentral chi-square
+    ' (type 4), 5 df, noncentrality 2, 1.44265290902902E-129, where the search halved x until the distribution
+    ' function underflowed.
     <Fact>
-    Public Sub ProbabilityCalculatorsGammaInverseOfZeroIsZero()
-        AppGlobals.ProbIndex = 7
-        Using f As New PASS_2010.ProbCalcFrm
-            f.Show()
-            f.RadioButtonNC15.Checked = True
-            f.TextBoxNC7.Text = "2"
-            f.TextBoxNC10.Text = "1"
-            f.TextBoxNC6.Text = "0"
-            Assert.Equal("0", f.InputTextBox.Text)
-        End Using
+    Public Sub ProbabilityCalculatorsInversesOfZeroAreZero()
+        For Each distribution As Integer In {7, 4}
+            AppGlobals.ProbIndex = distribution
+            Using f As New PASS_2010.ProbCalcFrm
+                f.Show()
+                f.RadioButtonNC15.Checked = True
+                f.TextBoxNC7.Text = If(distribution = 7, "2", "5")
+                f.TextBoxNC10.Text = If(distribution = 7, "1", "2")
+                f.TextBoxNC6.Text = "0"
+                Assert.Equal("0", f.InputTextBox.Text)
+            End Using
+        Next
     End Sub
 
     ' The calculator's default values, read from its table with a decimal point, reach the boxes in the user's culture:
