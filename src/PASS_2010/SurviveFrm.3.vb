@@ -293,11 +293,13 @@ Partial Public NotInheritable Class SurviveFrm
                 Case 1, 11
                     If v >= 1.0# Then Exit Sub
                     If d = 11 Then v = 1.0# - v
-                    .H1 = -Math.Log(v) / .T0
+                    ' 0 - ln 1 is +0 where -ln 1 is -0, which a mortality that rounds 1 - M to 1 turned into
+                    ' median times and ratios of -Infinity.
+                    .H1 = (0.0# - Math.Log(v)) / .T0
                 Case 6, 12
                     If v >= 1.0# Then Exit Sub
                     If d = 12 Then v = 1.0# - v
-                    .H2 = -Math.Log(v) / .T0
+                    .H2 = (0.0# - Math.Log(v)) / .T0
                 Case 2 : .H1 = Math.Log(2.0#) / v
                 Case 5 : .H2 = Math.Log(2.0#) / v
                 Case 7, 10 : .H2 = .H1 / v

@@ -380,6 +380,18 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' A mortality so small that 1 - M rounds to 1 gives a hazard of 0, and so an infinite median survival time: it
+    ' showed -Infinity (the hazard was -ln 1 = -0), with the hazard and acceleration ratios.
+    <Fact>
+    Public Sub SurvivalConverterTakesATinyMortalityAsNoHazard()
+        Using f As New PASS_2010.SurviveFrm
+            f.Show()
+            f.UserTextBox.Text = "1E-17"
+            Assert.Equal("0", f.FilterTextBox.Text)
+            Assert.Equal(Double.PositiveInfinity, CDbl(f.ValueTextBox.Text))
+        End Using
+    End Sub
+
     ' A tool opened as the main window's buttons and lists open it (PanelModule.OpenSelectedForm), and the Tools menu's
     ' Play of a macro whose file is gone, run under the wait cursor; Mono keeps a cursor set through Cursor.Current over
     ' every window until it is set again, so each puts the default back when it is done.
