@@ -21,11 +21,10 @@ Partial Module PlotHelpers
 
         If (A.AxisFill = 0) Then
             ' When AxisFill is 0 the tick borrows the line group's fill and transparency.
-            ' Otherwise it uses its own TickFill, and transparency keeps the value set by
-            ' InitGroupsWithColor.
+            ' Otherwise it uses its own TickFill and transparency, as the chart draws it.
             S1.Group(S1.Grp).Fill = AppHelpers.DeepClone(S.Group(S.Grp).Fill)
             S1.Group(S1.Grp).Transparency = S.Group(S.Grp).Transparency
-        Else : S1.Group(S1.Grp).Fill = AppHelpers.DeepClone(A.TickFill)
+        Else : S1.Group(S1.Grp).Fill = AppHelpers.DeepClone(A.TickFill) : S1.Group(S1.Grp).Transparency = A.Transparency
         End If
 
         P1.Width = S.Group(S.Grp).Style.Width

@@ -1403,6 +1403,27 @@ Public Class ChartDialogTests
         Assert.All(previews, Sub(preview) Assert.NotNull(preview))
     End Sub
 
+    ' The tick mark dialog's preview of a tick with its own fill (Custom) shows the tick's transparency, which the
+    ' chart draws it with (PlotHelpersMembers.DrawTick): 80 percent leaves an alpha of 51, not an opaque tick.
+    <Fact>
+    Public Sub TickmarkPreviewShowsTheTicksOwnTransparency()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.AxisLeft.TickMajor.AxisFill = 1 : plot.AxisLeft.TickMajor.Transparency = 80 : plot.AxisLeft.TickMajor.Length = 10
+        Dim preview As Drawing.Bitmap = Nothing
+        Using closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TickmarksFrm)().ToList()
+                                            preview = New Drawing.Bitmap(dialog.PicBox_New.Image)
+                                            dialog.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            PlotHelpers.EditTickmarks(0, New Button, plot.AxisLeft.Line, plot.AxisLeft.TickMajor, "", 0, 0)
+        End Using
+        Assert.Equal(51, preview.GetPixel(preview.Width \ 2, preview.Height \ 2 - 1).A)
+    End Sub
+
     ' The controls of the parts left ticked on stay enabled; those of the parts ticked off are disabled.
     Private Shared Sub AssertOnlyTickedOffDisabled(ByVal kept As Control(), ByVal off As Control())
         For Each c As Control In kept
