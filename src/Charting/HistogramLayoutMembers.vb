@@ -25,7 +25,7 @@ Partial Module HistogramLayout
         For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
             Dim xs(histo.NumBins) As Double, ys(histo.NumBins) As Double
             For bin As Integer = 1 To histo.NumBins
-                xs(bin) = Math.Max(Math.Min(histo.Bins(group, bin).Midpoint, meta.XMax), meta.XMin) : ys(bin) = histo.Bins(group, bin).Count
+                xs(bin) = GraphicsHelpers.ClampValue(histo.Bins(group, bin).Midpoint, meta.XMin, meta.XMax) : ys(bin) = histo.Bins(group, bin).Count
             Next
             DrawCurve(lineFill, meta, histo.NumBins, xs, ys, gr)
         Next
