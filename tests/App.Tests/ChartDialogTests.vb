@@ -1384,16 +1384,7 @@ Public Class ChartDialogTests
         AppGlobals.AnalysisData.ScaleFactorY = 0.824
         AppGlobals.AnalysisData.ScalingActive = True
         Try
-            Using closer As New Timer With {.Interval = 200}
-                AddHandler closer.Tick, Sub()
-                                            For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TickmarksFrm)().ToList()
-                                                previews = {dialog.PicBox_Axis.Image, dialog.PicBox_New.Image, dialog.PicBox_Current.Image}
-                                                dialog.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
-                PlotHelpers.EditTickmarks(0, New Button, plot.AxisLeft.Line, plot.AxisLeft.TickMajor, "", 0, 0)
-            End Using
+            previews = TickmarkDialogPreviews(plot)
         Finally
             AppGlobals.AnalysisData.ScalingActive = False
             AppGlobals.AnalysisData.ScaleFactorX = 1
@@ -1410,19 +1401,26 @@ Public Class ChartDialogTests
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         plot.AxisLeft.TickMajor.AxisFill = 1 : plot.AxisLeft.TickMajor.Transparency = 80 : plot.AxisLeft.TickMajor.Length = 10
-        Dim preview As Drawing.Bitmap = Nothing
+        Dim preview As New Drawing.Bitmap(TickmarkDialogPreviews(plot)(1))
+        Assert.Equal(51, preview.GetPixel(preview.Width \ 2, preview.Height \ 2 - 1).A)
+    End Sub
+
+    ' The tick mark dialog's axis sample and its new and current previews, as it shows them on the left axis's major
+    ' ticks of plot (PlotHelpers.EditTickmarks), read before a timer closes it.
+    Private Shared Function TickmarkDialogPreviews(ByRef plot As Charting2.ScatterPlotType) As Drawing.Image()
+        Dim previews() As Drawing.Image = Nothing
         Using closer As New Timer With {.Interval = 200}
             AddHandler closer.Tick, Sub()
                                         For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TickmarksFrm)().ToList()
-                                            preview = New Drawing.Bitmap(dialog.PicBox_New.Image)
+                                            previews = {dialog.PicBox_Axis.Image, dialog.PicBox_New.Image, dialog.PicBox_Current.Image}
                                             dialog.Close()
                                         Next
                                     End Sub
             closer.Start()
             PlotHelpers.EditTickmarks(0, New Button, plot.AxisLeft.Line, plot.AxisLeft.TickMajor, "", 0, 0)
         End Using
-        Assert.Equal(51, preview.GetPixel(preview.Width \ 2, preview.Height \ 2 - 1).A)
-    End Sub
+        Return previews
+    End Function
 
     ' The controls of the parts left ticked on stay enabled; those of the parts ticked off are disabled.
     Private Shared Sub AssertOnlyTickedOffDisabled(ByVal kept As Control(), ByVal off As Control())

@@ -32,12 +32,7 @@ Public Class OptionsTests
         AppGlobals.TimeStamp = 0
         AppGlobals.ColorSettings.MacroFolder = Path.Combine(folder, "R&D")
         Try
-            Using options As New PASS_2010.OptionsFrm
-                Try
-                    options.Show()
-                Catch ex As NullReferenceException
-                    ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
-                End Try
+            Using options As PASS_2010.OptionsFrm = ShownOptions()
                 Dim label As Windows.Forms.Label = options.UserDataDirectoryLabel
                 Assert.Equal(New Windows.Forms.Label With {.UseMnemonic = False, .Font = label.Font, .Text = AppGlobals.ColorSettings.MacroFolder}.PreferredWidth, label.PreferredWidth)
             End Using
@@ -46,17 +41,23 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The options dialog, shown.
+    Private Shared Function ShownOptions() As PASS_2010.OptionsFrm
+        Dim options As New PASS_2010.OptionsFrm
+        Try
+            options.Show()
+        Catch ex As NullReferenceException
+            ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
+        End Try
+        Return options
+    End Function
+
     ' Sets the dialog's number box SpinBox4 to 37, closes the dialog by close, and gives the value LoadSettings reads
     ' back at the next start.
     Private Shared Function OptionReadAfterClosing(ByVal close As Action(Of PASS_2010.OptionsFrm)) As Integer
         ' Another test's LoadSettings may have left the stand-in's default 1949, an index ComboBox1 doesn't hold.
         AppGlobals.TimeStamp = 0
-        Using options As New PASS_2010.OptionsFrm
-            Try
-                options.Show()
-            Catch ex As NullReferenceException
-                ' The first control's help text is looked up in AppGlobals.NameList, which nothing loads.
-            End Try
+        Using options As PASS_2010.OptionsFrm = ShownOptions()
             options.SpinBox4.Value = 37
             Try
                 close(options)

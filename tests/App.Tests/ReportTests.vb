@@ -117,14 +117,8 @@ Public Class ReportTests
     ' (LicenseChecker.LoadSettings reads the list that the window's file handler writes).
     <Fact>
     Public Sub SavedReportIsInTheRecentFilesAtTheNextStart()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        AppGlobals.FileCount = 8
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Text = "Power"
-        output._fileHandler.TextControl = output.textControl1
-        output._fileHandler.DocumentFileName = saved
-        output._fileHandler.FileSave()
+        Dim output As OutputFrm = SavedReport(saved)
 
         AppGlobals.RecentFiles = New Specialized.StringCollection
         LicenseChecker.LoadSettings()
@@ -135,18 +129,25 @@ Public Class ReportTests
     ' draws its items' text through TextRenderer, which takes "&" for a mnemonic and hid it).
     <Fact>
     Public Sub RecentFilesMenuShowsAnAmpersandInThePath()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        AppGlobals.FileCount = 8
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         Dim saved As String = IO.Path.Combine(folder, "R&D.rtf")
-        output.textControl1.Text = "Power"
-        output._fileHandler.TextControl = output.textControl1
-        output._fileHandler.DocumentFileName = saved
-        output._fileHandler.FileSave()
+        Dim output As OutputFrm = SavedReport(saved)
         Dim item As Windows.Forms.ToolStripItem = output.MenuItem.DropDownItems(0)
         Assert.Equal(saved, item.Tag)
         Assert.Equal(Windows.Forms.TextRenderer.MeasureText(saved, item.Font, Drawing.Size.Empty, Windows.Forms.TextFormatFlags.NoPrefix), Windows.Forms.TextRenderer.MeasureText(item.Text, item.Font))
     End Sub
+
+    ' An output window holding a report saved to the file saved through its file handler, the recent files list
+    ' started empty.
+    Private Shared Function SavedReport(ByVal saved As String) As OutputFrm
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power"
+        output._fileHandler.TextControl = output.textControl1
+        output._fileHandler.DocumentFileName = saved
+        output._fileHandler.FileSave()
+        Return output
+    End Function
 
     ' Window > (a numbered output window's item) shows the window of that title, also after a
     ' numbered window before it was closed and its slot emptied (SetFormProperties lists the open
