@@ -192,7 +192,7 @@ Partial Public NotInheritable Class Means2SmFrm
         ' _isLoaded is cleared first so that Reset and ConfigureSheet below do not recompute.
         ' Statistics are computed once at the end, after _isLoaded is set again.
         _isLoaded = False : RemarkTextBox.Text = "" : NameTextBox.Text = "" : CodeTextBox.Text = ""
-        DataSheetView.Columns.Default.Width = ScreenLayoutHelper.ScaleX(60) : DataSheetView.Reset()
+        DataSheetView.Reset() : DataSheetView.Columns.Default.Width = ScreenLayoutHelper.ScaleX(60)
         ' Undo history is cleared so an undo cannot bring back cell values from before the reset.
         SpreadHelpers.ClearUndoRedo(DataSpread) : Call ConfigureSheet(DataSheetView) : If DataSpread.Focus() Then : End If
         _isLoaded = True : Call ComputeStatistics()

@@ -321,6 +321,25 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' On a scaled screen the table of means' Reset keeps the data grid's columns as wide as its Load made them; the
+    ' width was set before the sheet's Reset, which put the columns back to their unscaled default (49 became 60).
+    <Fact>
+    Public Sub MeansTableResetKeepsItsScaledColumnWidth()
+        AppGlobals.AnalysisData.ScalingActive = True
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        Try
+            Using f As New PASS_2010.Means2SmFrm
+                f.Show()
+                Dim loaded As Single = f.DataSheetView.Columns.Default.Width
+                f.CancelButton.PerformClick()
+                Assert.Equal(loaded, f.DataSheetView.Columns.Default.Width)
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+        End Try
+    End Sub
+
     ' Proportions 0.2 and 0.5: odds 0.25 and 1, odds ratio 4 (the box shows it in the form's hidden number
     ' format, so the value the form computed is read from the field it shows).
     <Fact>
