@@ -196,16 +196,17 @@ Namespace FarPoint.Win.Spread
             _columns(column).Width = width
         End Sub
 
-        ''' <summary>The text the header of a column shows: its label, or the auto text.</summary>
+        ''' <summary>The text the header of a column shows: its label, or the auto text where it has none or an
+        ''' empty one (the table of means deletes its old labels by setting them to "").</summary>
         Friend Function ColumnHeaderText(ByVal column As Integer) As String
             Dim label As Object = _columnHeader.Cells.ValueAt(0, column)
-            If label IsNot Nothing Then Return CStr(label)
+            If label IsNot Nothing AndAlso CStr(label) <> "" Then Return CStr(label)
             Return If(_columnHeader.AutoText = HeaderAutoText.Numbers, CStr(column + 1), "")
         End Function
 
         Friend Function RowHeaderText(ByVal row As Integer) As String
             Dim label As Object = _rowHeader.Cells.ValueAt(row, 0)
-            If label IsNot Nothing Then Return CStr(label)
+            If label IsNot Nothing AndAlso CStr(label) <> "" Then Return CStr(label)
             Return If(RowHeaderAutoText = HeaderAutoText.Numbers, CStr(row + 1), "")
         End Function
 
