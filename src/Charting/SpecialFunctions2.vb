@@ -118,11 +118,6 @@ Namespace Charting
 
             Dim absX As Double
             absX = Math.Abs(x)
-            ' Moves |x| = 7 exactly into the 7–50 fit, the same fit that covers everything above
-            ' 7. NormalCdfApproximation sends |x| ≥ 7 here.
-            If (absX = 7) Then
-                absX = 7.0000000000001
-            End If
             Select Case (absX)
                 ' Beyond 500 the upper tail is set to 0. −1.7E+308 stands in for the log, which is
                 ' not computed.
@@ -155,7 +150,9 @@ Namespace Charting
                     End Select
                     lowerTail = 1 - upperTail
                     Exit Select
-                Case Is > 7
+                ' Each fit holds for the band it was made for: this one from 5 to 50, the one below
+                ' up to 5, past which its error grows (2.7 % of the tail at 7).
+                Case Is > 5
                     logX = Math.Log(absX)
                     logX2 = logX * logX
                     logX3 = logX * logX2

@@ -38,6 +38,20 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Normal far tail (type 8), mean 0 and SD 1: Pr(X <= -6.9) = 2.60012696563817E-12. From |Z| = 6.2 the
+    ' tail comes from ComputeTailProbabilities' fits, of which the one for 5 to 50 holds here.
+    <Fact>
+    Public Sub ProbabilityCalculatorGivesTheNormalFarTail()
+        AppGlobals.ProbIndex = 8
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "0"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC6.Text = "-6.9"
+            Assert.InRange(CDbl(f.ValueTextBox.Text), 2.5998E-12, 2.6004E-12)
+        End Using
+    End Sub
+
     ' Binomial inverse (type 2), 1000000 trials at 1E-06: Pr(X <= x) = 1 holds exactly only at x = N,
     ' though in double precision it rounds to 1 from x = 18 on.
     <Fact>
