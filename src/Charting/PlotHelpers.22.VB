@@ -119,7 +119,7 @@ Partial Module PlotHelpers
 
 		Select Case rtSymbol.Shape.Value
 
-		Case Is = -999
+		Case Is <> -999
 
             MeasureSymbolHeight = rtSymbol.Radius * 2.0!
 

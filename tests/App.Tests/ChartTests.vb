@@ -444,6 +444,34 @@ Public Class ChartTests
         Assert.Equal(2, sp.Legend.NumEntries)
     End Sub
 
+    ' A group's text symbol (the shape dialog's text, shape -999) gets a legend slot as wide as its
+    ' text (PlotHelpers.MeasureSymbolHeight), so it stands inside the legend, left of its label.
+    <Fact>
+    Public Sub LegendTextSymbolStandsLeftOfItsLabel()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        With sp.Symbols.Group(1)
+            .Text = "Control" : .Shape.Value = -999 : .Shape.Text = "MMMMMM"
+            .Fill.BrushType = 1 : .Fill.SolidColor = Color.Red
+        End With
+        sp.Legend.ShowLegend = 1
+        Using bmp As New Bitmap(300, 100), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            LegendLayout.LayoutLabels(1, sp.Legend, g)
+            LegendLayout.DrawEntries(1, sp, g)
+            ReDim sp.Legend.Entry(sp.Legend.NumEntries + 10)
+            LegendLayout.DrawEntries(2, sp, g)
+            LegendLayout.LayoutLegend(200, 100, sp.Legend)
+            LegendLayout.DrawLegend(sp, g)
+            Dim pixels = Enumerable.Range(0, 300 * 100).Select(Function(i) New Point(i Mod 300, i \ 300)).ToList()
+            Dim red = pixels.Where(Function(p) bmp.GetPixel(p.X, p.Y).R > 200 AndAlso bmp.GetPixel(p.X, p.Y).G < 80).ToList()
+            Dim top As Integer = red.Min(Function(p) p.Y), bottom As Integer = red.Max(Function(p) p.Y)
+            Dim labelLeft As Integer = pixels.Where(Function(p) p.Y >= top AndAlso p.Y <= bottom AndAlso bmp.GetPixel(p.X, p.Y).R < 60).Min(Function(p) p.X)
+            Assert.InRange(red.Min(Function(p) p.X), sp.Legend.Left, labelLeft)
+            Assert.InRange(red.Max(Function(p) p.X), sp.Legend.Left, labelLeft - 1)
+        End Using
+    End Sub
+
     ' A histogram legend whose first entry is a line's label (the overlays' labels are off by
     ' default) lays it out.
     <Fact>
