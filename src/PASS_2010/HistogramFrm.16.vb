@@ -56,11 +56,31 @@ Partial Public NotInheritable Class HistogramFrm
             ' The symbol group is picked by _intField12, not by any list selection.
             Case 47 : _histogram.Symbols.Group(_intField12) = Charting.AppHelpers.DeepClone(_symbolStructure)
             Case 48 : _histogram.HP.Histo.Fill = Charting.AppHelpers.DeepClone(_fillStructure)
-            Case 49 : _histogram.HP.Histo.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
-            Case 50 : _histogram.DTraceLine.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
-            Case 51 : _histogram.FreqPoly.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
-            Case 52 : _histogram.Normal.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
-            Case 53 : _histogram.MeanLineHort.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 49
+                Select Case _intField11
+                    Case 0 : _histogram.HP.Histo.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.HP.Histo.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
+            Case 50
+                Select Case _intField11
+                    Case 0 : _histogram.DTraceLine.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.DTraceLine.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
+            Case 51
+                Select Case _intField11
+                    Case 0 : _histogram.FreqPoly.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.FreqPoly.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
+            Case 52
+                Select Case _intField11
+                    Case 0 : _histogram.Normal.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.Normal.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
+            Case 53
+                Select Case _intField11
+                    Case 0 : _histogram.MeanLineHort.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.MeanLineHort.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
             Case 54 : _histogram.DTraceLine.Fill = Charting.AppHelpers.DeepClone(_fillStructure)
             Case 55 : _histogram.FreqPoly.Fill = Charting.AppHelpers.DeepClone(_fillStructure)
             Case 56 : _histogram.Normal.Fill = Charting.AppHelpers.DeepClone(_fillStructure)
@@ -114,8 +134,8 @@ Partial Public NotInheritable Class HistogramFrm
             Case 219, 220 : _histogram.Meta = Charting.AppHelpers.DeepClone(_metaType)
             Case 301
                 ' _intField11 picks the part: 0 copies the line style and 1 copies LineAddEnds.
-                ' Any other value leaves the axis unchanged. Cases 302 to 312 and 611 follow the
-                ' same rule.
+                ' Any other value leaves the axis unchanged. Cases 49 to 53, 302 to 312, 319, 320,
+                ' 329 and 611 follow the same rule.
                 Select Case _intField11
                     Case 0 : _histogram.AxisLeft.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
                     Case 1 : _histogram.AxisLeft.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
@@ -201,14 +221,26 @@ Partial Public NotInheritable Class HistogramFrm
             Case 316 : _histogram.BorderDotHort = Charting.AppHelpers.DeepClone(_borderDotPlotType)
             Case 317
             Case 318
-            Case 319 : _histogram.Legend.Frame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 319
+                Select Case _intField11
+                    Case 0 : _histogram.Legend.Frame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.Legend.FrameAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
             ' The chart's Line collection is read with SelectedIndex + 1, so list row 0 maps to
             ' Line(1).
-            Case 320 : _histogram.Line(CType(GetCheckedList1(), ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 320
+                Select Case _intField11
+                    Case 0 : _histogram.Line(CType(GetCheckedList1(), ListBox).SelectedIndex + 1).Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.Line(CType(GetCheckedList1(), ListBox).SelectedIndex + 1).LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
             ' Comments are indexed the same way: list row 0 maps to Comments(1).
             Case 321 : _histogram.Labs.Comments(CType(GetCheckedList2(), ListBox).SelectedIndex + 1) = Charting.AppHelpers.DeepClone(_textLineStructure)
             Case 322 To 328
-            Case 329 : _histogram.PD.BackgroundFrame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+            Case 329
+                Select Case _intField11
+                    Case 0 : _histogram.PD.BackgroundFrame = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
+                    Case 1 : _histogram.PD.BackgroundFrameAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
+                End Select
             Case 330
             Case 331
             Case 332
@@ -271,8 +303,7 @@ Partial Public NotInheritable Class HistogramFrm
             Case 610
             Case 611
                 Select Case _intField11
-                    ' Same effect as code 53 when _intField11 is 0. Code 611 can also set
-                    ' LineAddEnds.
+                    ' Same effect as code 53.
                     Case 0 : _histogram.MeanLineHort.Line = Charting.AppHelpers.DeepClone(_lineGroupsStructure)
                     Case 1 : _histogram.MeanLineHort.LineAddEnds = Charting.AppHelpers.DeepClone(_lineAddEndsType)
                 End Select

@@ -191,7 +191,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case 301 'Axis
                 ' _borderWidth picks the part to write. 0 writes Line from _lineGroupsData, 1
                 ' writes LineAddEnds from _lineAddEnds, and any other value writes nothing. Every
-                ' later 'Axis, '2Col, 'DLine and 610 to 611 case follows the same rule.
+                ' later 'Axis, '2Col and 'DLine case, 319, 320, 328, 329 and 601 to 611 follow the
+                ' same rule.
                 Select Case _borderWidth
                     Case 0 'left
                         _plot.AxisLeft.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
@@ -310,13 +311,21 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         _plot.DataLineRight.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
                 End Select
             Case 319
-                ' The legend frame takes the full line group. It has no add-ends variant, so
-                ' _borderWidth is not read here.
-                _plot.Legend.Frame = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Legend.Frame = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Legend.FrameAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 320
                 ' No map is used here: list row n (zero-based) writes Line(n + 1) directly. Case
                 ' 321 indexes Comments the same way.
-                _plot.Line(GetCheckedListBox5().SelectedIndex + 1).Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Line(GetCheckedListBox5().SelectedIndex + 1).Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Line(GetCheckedListBox5().SelectedIndex + 1).LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 321
                 _plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1) = CType(AppHelpers.DeepClone(_textLineData), Charting2.TextLineStructure)
             Case 322 'DLine
@@ -342,13 +351,26 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case 327
                 _plot.BorderDTraceHort = CType(AppHelpers.DeepClone(_borderDTrace), Charting2.BorderDTraceType)
             Case 328
-                _plot.Sun.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Sun.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Sun.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 329
-                _plot.PD.BackgroundFrame = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.PD.BackgroundFrame = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.PD.BackgroundFrameAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 601 'Fit
-                ' RegLine, Poly, CLInd, CLMean, Lowess, MedSmooth, Spline and ConnLine take only
-                ' Line. Of the fits, only ResidLine reads _borderWidth.
-                _plot.RegLine.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.RegLine.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.RegLine.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 602 'Fit
                 Select Case _borderWidth
                     Case 0 'line
@@ -357,19 +379,54 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                         _plot.ResidLine.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
                 End Select
             Case 603 'Fit
-                _plot.Poly.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Poly.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Poly.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 604 'Fit
-                _plot.CLInd.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.CLInd.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.CLInd.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 605 'Fit
-                _plot.CLMean.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.CLMean.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.CLMean.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 606 'Fit
-                _plot.Lowess.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Lowess.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Lowess.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 607 'Fit
-                _plot.MedSmooth.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.MedSmooth.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.MedSmooth.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 608 'Fit
-                _plot.Spline.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.Spline.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.Spline.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 609 'Fit
-                _plot.ConnLine.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                Select Case _borderWidth
+                    Case 0 'line
+                        _plot.ConnLine.Line = CType(AppHelpers.DeepClone(_lineGroupsData), Charting2.LineGroupsStructure)
+                    Case 1 'addends
+                        _plot.ConnLine.LineAddEnds = CType(AppHelpers.DeepClone(_lineAddEnds), Charting2.LineAddEndsType)
+                End Select
             Case 610
                 Select Case _borderWidth
                     Case 0 'line

@@ -787,6 +787,51 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A line extension changed in a chart editor's line-style dialog shows on the part the dialog
+    ' was opened for, with that part's own line: the background frame's dialog, opened after the
+    ' left axis line's dialog widened the axis line, leaves the frame its width.
+    <Theory>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "ApplyLineFormat2", "SplitButton1", "MainSplitButton", "_plot")>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "ShowSelectedLine", "AxisLeftBtn", "BorderFrmBtn", "_histogram")>
+    Public Sub ChartEditorLineExtensionShowsOnItsOwnPart(ByVal editorType As Type, ByVal handler As String, ByVal axisButton As String, ByVal frameButton As String, ByVal settings As String)
+        Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
+        Try
+            If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
+                Dim plot As Charting2.ScatterPlotType
+                PlotHelpers.ApplyDefaults(plot)
+                SetHidden(editor, settings, plot)
+                MakeScatterEditorReady(editor)
+            Else
+                Dim histogram As HistogramLayout.HistogramType
+                HistogramLayout.ApplyHistogramDefaults(1, histogram)
+                SetHidden(editor, settings, histogram)
+            End If
+            PlotParameterReader.DrawLegend()
+            Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.WidthSpin.Value += 4
+                                         dialog.OkButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, handler, editorType.GetProperty(axisButton, HiddenMember).GetValue(editor), EventArgs.Empty)
+            Dim chart As Object = GetHidden(editor, settings)
+            Dim width As Double = chart.PD.BackgroundFrame.Group(chart.PD.BackgroundFrame.Grp).Style.Width
+            Dim shownWidth, shownStart As Double
+            dialog = My.Forms.LineDefaultStyleFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.AddStartSpin.Value = 7
+                                         Dim live As Object = GetHidden(editor, settings)
+                                         shownWidth = live.PD.BackgroundFrame.Group(live.PD.BackgroundFrame.Grp).Style.Width
+                                         shownStart = live.PD.BackgroundFrameAddEnds.AddToStart
+                                         dialog.CancelButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, handler, editorType.GetProperty(frameButton, HiddenMember).GetValue(editor), EventArgs.Empty)
+            Assert.Equal(width, shownWidth)
+            Assert.Equal(7.0, shownStart)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor's horizontal axis button opens the tick dialog (ShowHistogramDialog),
     ' whose preview shows a bin label skip in the histogram while it is open; closed by its close
     ' box, the dialog leaves the histogram's skip as it was.
