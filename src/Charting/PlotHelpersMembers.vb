@@ -223,11 +223,14 @@ Partial Module PlotHelpers
         Next
     End Sub
 
+    ''' <summary>
+    ''' Puts (xs(k), ys(k)), k = 1 To n, in x order; points of equal x keep their data order
+    ''' (OrderBy is stable, where Array.Sort reorders ties from 17 points on).
+    ''' </summary>
     Private Sub SortByX(ByVal n As Integer, ByRef xs() As Double, ByRef ys() As Double)
-        Dim keys(n - 1) As Double, values(n - 1) As Double
-        Array.Copy(xs, 1, keys, 0, n) : Array.Copy(ys, 1, values, 0, n)
-        Array.Sort(keys, values)
-        Array.Copy(keys, 0, xs, 1, n) : Array.Copy(values, 0, ys, 1, n)
+        Dim keys() As Double = xs, values() As Double = ys
+        Dim rows() As Integer = Enumerable.Range(1, n).OrderBy(Function(k) keys(k)).ToArray()
+        xs = {0.0}.Concat(rows.Select(Function(k) keys(k))).ToArray() : ys = {0.0}.Concat(rows.Select(Function(k) values(k))).ToArray()
     End Sub
 
     ''' <summary>

@@ -1280,6 +1280,27 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' The connecting line joins a group's points in x order, points of equal x in their data
+    ' order, however many there are: 20 points in pairs at x 0 to 9, each pair 1 then 9, give a
+    ' diagonal from 9 down to 1 between each two x values (Array.Sort had swapped some pairs).
+    <Fact>
+    Public Sub ConnectingLineKeepsTiedPointsInDataOrder()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.ConnLine.Active = 1
+        Dim points(20) As Charting2.PlotArrayType
+        For k As Integer = 1 To 20
+            points(k).X = CStr((k - 1) \ 2) : points(k).Y = If(k Mod 2 = 1, "1", "9") : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
+            For x As Integer = 0 To 8
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(15 + 10 * x, 60).ToArgb)
+            Next
+        End Using
+    End Sub
+
     ' A data bar drawn with its own border (BorderType 0, the bars dialog's choice that enables
     ' the border colour) shows that border; one set to follow the fill colours (FillType 2, the
     ' choice that disables the bar's own fill) is filled with its group's symbol fill.
