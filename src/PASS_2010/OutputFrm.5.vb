@@ -100,7 +100,8 @@ Partial Public NotInheritable Class OutputFrm
         ' InvalidCastException.
         FormattingHelpers.RemoveFirst(command, StringTable5.GetResourceId(48075))
 
-        textControl1.ZoomFactor = CInt(command)
+        ' The slider moves to the zoom chosen, as the zoom buttons step from it.
+        UpdateZoomControls(CInt(command))
         ' Keeps the zoom combo box showing the factor the control actually holds.
         ComboBox.Text = CStr(textControl1.ZoomFactor)
 

@@ -85,6 +85,20 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' View > Zoom > 200 moves the zoom slider too, so the zoom-in button steps on from 200% to 210% (it stepped
+    ' from the slider's old place, 100%, to 110%).
+    <Fact>
+    Public Sub ZoomInStepsOnFromAMenuZoom()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            CType(output.GetType().GetProperty("MenuViewZoom200", HiddenMember).GetValue(output), ToolStripMenuItem).PerformClick()
+            ' The button's press steps and then waits, taking events, for its release (posted to the window's handle).
+            Dim made As IntPtr = output.Handle
+            output.BeginInvoke(Sub() CallHidden(output, "ZoomPlusMouseUp", output, EventArgs.Empty))
+            CallHidden(output, "ZoomPlusMouseDown", output, EventArgs.Empty)
+            Assert.Equal(210, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
     ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
     ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
