@@ -100,7 +100,9 @@ Partial Public NotInheritable Class OutputFrm
         ' InvalidCastException.
         FormattingHelpers.RemoveFirst(command, StringTable5.GetResourceId(48075))
 
-        ' The slider moves to the zoom chosen, as the zoom buttons step from it.
+        ' The zoom chosen leaves the page-fit modes, as a zoom button's does, so a resize keeps it; the slider moves to
+        ' it, as the zoom buttons step from it.
+        SetPageFitState(_PageFit.Normal, False)
         UpdateZoomControls(CInt(command))
         ' Keeps the zoom combo box showing the factor the control actually holds.
         ComboBox.Text = CStr(textControl1.ZoomFactor)

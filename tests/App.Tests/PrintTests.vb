@@ -99,6 +99,20 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' View > Zoom > 200 in the fit-to-width mode leaves that mode, as the zoom buttons do, so showing the tree pane,
+    ' which narrows the text, keeps 200% (the text was fitted to its new width again).
+    <Fact>
+    Public Sub MenuZoomIsKeptWhenTheTreePaneShows()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.AnalysisData.DpiX = 96
+            ReportWriter.GetPageScale(0, output.WidthDivide, output.HeightDivide)
+            output.SetPageFitState(PASS_2010.OutputFrm._PageFit.FitToWidth, True)
+            CType(output.GetType().GetProperty("MenuViewZoom200", HiddenMember).GetValue(output), ToolStripMenuItem).PerformClick()
+            CallHidden(output, "ToggleTreeView")
+            Assert.Equal(200, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
     ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
     ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
