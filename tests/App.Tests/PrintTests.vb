@@ -113,6 +113,18 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The Left key on the zoom slider zooms out by 1% (its one-tick step, 0.1%, was rounded back to 100%).
+    <Fact>
+    Public Sub ZoomSliderStepsWithTheArrowKeys()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            ' Its Load stops at the window menu's hidden names; the error messages are closed.
+            ModalForms.CountClosedWhile(Sub() output.Show())
+            output.zoomTrackBar.Focus()
+            GetType(Control).GetMethod("OnKeyDown", HiddenMember).Invoke(output.zoomTrackBar, {New KeyEventArgs(Keys.Left)})
+            Assert.Equal(99, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
     ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
     ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
