@@ -303,8 +303,9 @@ Partial Public NotInheritable Class OutputFrm
     Private Sub TextControlResized(ByVal sender As Object, ByVal e As System.EventArgs) Handles textControl1.Zoomed
 
         ' Only zooms made by textControl1 while Ctrl is held are mirrored into the controls; other
-        ' zoom paths update them themselves.
-        If _ctrlDown = True Then
+        ' zoom paths update them themselves. Ctrl released outside textControl1 (Ctrl held over a
+        ' click on the tree) leaves _ctrlDown set, so Ctrl is read as it stands too.
+        If _ctrlDown = True AndAlso (Control.ModifierKeys And Keys.Control) = Keys.Control Then
 
             If Not PageFit = _PageFit.Normal Then
                 ' No recalculation, because it would reapply the combo's old text over the wheel

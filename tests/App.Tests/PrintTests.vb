@@ -113,6 +113,20 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' Ctrl pressed in the text and let go in another control (Ctrl held over a click on the tree), whose key-up the
+    ' text doesn't see: Fit to Width then stays in its mode (the zoom it set was taken for a Ctrl zoom, and the mode
+    ' fell back to normal).
+    <Fact>
+    Public Sub FitToWidthHoldsAfterCtrlIsLetGoOutsideTheText()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.AnalysisData.DpiX = 96
+            ReportWriter.GetPageScale(0, output.WidthDivide, output.HeightDivide)
+            GetType(Control).GetMethod("OnKeyDown", HiddenMember).Invoke(output.textControl1, {New KeyEventArgs(Keys.ControlKey Or Keys.Control)})
+            output.SetPageFitState(PASS_2010.OutputFrm._PageFit.FitToWidth, True)
+            Assert.Equal(PASS_2010.OutputFrm._PageFit.FitToWidth, output.PageFit)
+        End Using
+    End Sub
+
     ' The Left key on the zoom slider zooms out by 1% (its one-tick step, 0.1%, was rounded back to 100%).
     <Fact>
     Public Sub ZoomSliderStepsWithTheArrowKeys()
