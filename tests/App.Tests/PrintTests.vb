@@ -85,6 +85,60 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' View > Zoom > 200 moves the zoom slider too, so the zoom-in button steps on from 200% to 210% (it stepped
+    ' from the slider's old place, 100%, to 110%).
+    <Fact>
+    Public Sub ZoomInStepsOnFromAMenuZoom()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            CType(output.GetType().GetProperty("MenuViewZoom200", HiddenMember).GetValue(output), ToolStripMenuItem).PerformClick()
+            ' The button's press steps and then waits, taking events, for its release (posted to the window's handle).
+            Dim made As IntPtr = output.Handle
+            output.BeginInvoke(Sub() CallHidden(output, "ZoomPlusMouseUp", output, EventArgs.Empty))
+            CallHidden(output, "ZoomPlusMouseDown", output, EventArgs.Empty)
+            Assert.Equal(210, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
+    ' View > Zoom > 200 in the fit-to-width mode leaves that mode, as the zoom buttons do, so showing the tree pane,
+    ' which narrows the text, keeps 200% (the text was fitted to its new width again).
+    <Fact>
+    Public Sub MenuZoomIsKeptWhenTheTreePaneShows()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.AnalysisData.DpiX = 96
+            ReportWriter.GetPageScale(0, output.WidthDivide, output.HeightDivide)
+            output.SetPageFitState(PASS_2010.OutputFrm._PageFit.FitToWidth, True)
+            CType(output.GetType().GetProperty("MenuViewZoom200", HiddenMember).GetValue(output), ToolStripMenuItem).PerformClick()
+            CallHidden(output, "ToggleTreeView")
+            Assert.Equal(200, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
+    ' Ctrl pressed in the text and let go in another control (Ctrl held over a click on the tree), whose key-up the
+    ' text doesn't see: Fit to Width then stays in its mode (the zoom it set was taken for a Ctrl zoom, and the mode
+    ' fell back to normal).
+    <Fact>
+    Public Sub FitToWidthHoldsAfterCtrlIsLetGoOutsideTheText()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.AnalysisData.DpiX = 96
+            ReportWriter.GetPageScale(0, output.WidthDivide, output.HeightDivide)
+            GetType(Control).GetMethod("OnKeyDown", HiddenMember).Invoke(output.textControl1, {New KeyEventArgs(Keys.ControlKey Or Keys.Control)})
+            output.SetPageFitState(PASS_2010.OutputFrm._PageFit.FitToWidth, True)
+            Assert.Equal(PASS_2010.OutputFrm._PageFit.FitToWidth, output.PageFit)
+        End Using
+    End Sub
+
+    ' The Left key on the zoom slider zooms out by 1% (its one-tick step, 0.1%, was rounded back to 100%).
+    <Fact>
+    Public Sub ZoomSliderStepsWithTheArrowKeys()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            ' Its Load stops at the window menu's hidden names; the error messages are closed.
+            ModalForms.CountClosedWhile(Sub() output.Show())
+            output.zoomTrackBar.Focus()
+            GetType(Control).GetMethod("OnKeyDown", HiddenMember).Invoke(output.zoomTrackBar, {New KeyEventArgs(Keys.Left)})
+            Assert.Equal(99, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
     ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
     ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
