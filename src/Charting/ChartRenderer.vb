@@ -551,6 +551,8 @@ Partial Friend Module ChartRenderer
                                     AddPolygonPoint(FLastHtBar, HistBase, bartop, Polygon)
                                     AddPolygonPoint(FLastHtBar, barleft, bartop, Polygon)
                                     AddPolygonPoint(FLastHtBar, barright, barbottom, Polygon)
+                                    ' A single bin is the last one too, and returns to the base line.
+                                    If BinIdx = BorderHist.NumBins Then AddPolygonPoint(FLastHtBar, HistBase, barbottom, Polygon)
 
                                 ElseIf BinIdx = BorderHist.NumBins Then
 
@@ -934,6 +936,8 @@ Partial Friend Module ChartRenderer
                                     AddPolygonPoint(FLastHtBar, barleft, HistBase, Polygon)
                                     AddPolygonPoint(FLastHtBar, barleft, bartop, Polygon)
                                     AddPolygonPoint(FLastHtBar, barright, barbottom, Polygon)
+                                    ' A single bin is the last one too, and returns to the base line.
+                                    If BinIdx = BorderHist.NumBins Then AddPolygonPoint(FLastHtBar, barright, HistBase, Polygon)
 
                                 ElseIf BinIdx = BorderHist.NumBins Then
 

@@ -1590,6 +1590,26 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' An overlaid border histogram of a single bin (a bar count of 1) closes its bar's outline: the
+    ' one bin is also the last, which returns to the base line, in both orientations.
+    <Fact>
+    Public Sub OverlaidBorderHistogramOfOneBinClosesItsOutline()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 0
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 1, 1, 1, 1, 1}, symbols, g)
+                ' The side at the bin's upper limit, from the bar's end back to the base.
+                Assert.NotEqual(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(40, 20), bmp.GetPixel(120, 40)).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A border box plot's median drawn in its group's colour keeps its own line format (here 6
     ' pixels wide), as the fence and box frame do in theirs, in both orientations.
     <Fact>
