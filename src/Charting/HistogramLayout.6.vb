@@ -232,14 +232,13 @@ Partial Module HistogramLayout
 
                                     ' The first bin starts the outline on the baseline and the
                                     ' last bin returns to it. Middle bins first add a vertical
-                                    ' step at the previous bin's height. With a single bin only
-                                    ' the first case matches, so no closing baseline point is
-                                    ' added.
+                                    ' step at the previous bin's height. A single bin is both.
                                     Select Case bin
                                         Case 1
                                             ChartRenderer.AddPolygonPoint(lastCornerIndex, left, baseLine, Corners)
                                             ChartRenderer.AddPolygonPoint(lastCornerIndex, left, top, Corners)
                                             ChartRenderer.AddPolygonPoint(lastCornerIndex, right, bottom, Corners)
+                                            If bin = .NumBins Then ChartRenderer.AddPolygonPoint(lastCornerIndex, right, baseLine, Corners)
                                         Case .NumBins
                                             ChartRenderer.AddPolygonPoint(lastCornerIndex, left, top, Corners)
                                             ChartRenderer.AddPolygonPoint(lastCornerIndex, right, bottom, Corners)

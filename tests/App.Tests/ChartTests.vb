@@ -813,6 +813,22 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A histogram of a single bin (a bin count of 1) with interior lines off closes its bar's
+    ' outline: the one bin is also the last, which returns to the baseline at its right side.
+    <Fact>
+    Public Sub HistogramOfOneBinClosesItsOutline()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        ReDim symbols.Group(1), histo.Histo.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
+        histo.Histo.ActiveLine = 1
+        Using bmp As Bitmap = DrawnHistogram(histo, 4, symbols)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(110, 80).ToArgb)
+        End Using
+    End Sub
+
     ' A bar rises on the left axis's scale from a typed minimum at the box's foot: a count of 2 on
     ' an axis from 1 to 2 reaches the box top, not twice the box's height, with interior lines off
     ' and on.
