@@ -63,7 +63,8 @@ Public NotInheritable Class FavoritesFrm
         MoveDownButton.Enabled = True
         If FavoritesListBox.SelectedIndex = 0 Then
             MoveUpButton.Enabled = False
-        ElseIf FavoritesListBox.SelectedIndex = FavoritesListBox.Items.Count - 1 Then
+        End If
+        If FavoritesListBox.SelectedIndex = FavoritesListBox.Items.Count - 1 Then
             MoveDownButton.Enabled = False
         End If
     End Sub

@@ -201,6 +201,35 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The favourites dialog's only favourite, chosen, is both the first and the last: neither
+    ' Move Up nor Move Down is enabled, as neither can move it.
+    <Fact>
+    Public Sub OnlyFavouriteCanMoveNeitherUpNorDown()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Dim up As Boolean = True, down As Boolean = True
+        Try
+            AppGlobals.IndexC = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            Using picker As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            picker.Stop()
+                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
+                                            dialog.FavoritesListBox.SelectedIndex = 0
+                                            up = dialog.MoveUpButton.Enabled
+                                            down = dialog.MoveDownButton.Enabled
+                                            dialog.CancelButton.PerformClick()
+                                        End Sub
+                picker.Start()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
+            End Using
+            Assert.False(up)
+            Assert.False(down)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
     ' Favorites list, its tool bar's Favorites drop-down and its Favorites node (30), and in the
     ' dialog's list when it opens again.
