@@ -275,11 +275,12 @@ Friend Module MacroRunner
             token.TokenType = 2
             token.Text = Replace(Mid(text, 2, Len(text) - 2), AppGlobals.Quote & AppGlobals.Quote, AppGlobals.Quote)
             token.Name = token.Text
+        ElseIf text Like "[A-Za-z]*" AndAlso Not Mid(text, 2) Like "*[!A-Za-z0-9_$]*" Then
+            ' A word is a variable, also one the number parser takes (NaN, Infinity).
+            token.TokenType = If(Right(text, 1) = "$", 4, 3)
         ElseIf Double.TryParse(text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, token.Value) Then
             ' A number in the file has a decimal point under every culture, as a comma separates the arguments.
             token.TokenType = 1
-        ElseIf text Like "[A-Za-z]*" AndAlso Not Mid(text, 2) Like "*[!A-Za-z0-9_$]*" Then
-            token.TokenType = If(Right(text, 1) = "$", 4, 3)
         End If
         Return token
     End Function

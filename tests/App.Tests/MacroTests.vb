@@ -32,6 +32,14 @@ Public Class MacroTests
         Assert.Equal(6.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
     End Sub
 
+    ' A variable may be named as the words a number parser also takes (NaN, Infinity): an unquoted word is a variable,
+    ' matched without case, so NaN is the variable nan.
+    <Fact>
+    Public Sub WordsANumberParserTakesAreVariables()
+        Play({"8 nan, 5", "8 infinity, 2", "9 total, NaN, 312105, Infinity"})
+        Assert.Equal(7.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+    End Sub
+
     ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
     ' spelled as their hidden texts' digits (312105 add, 78956 less than).
     <Fact>
