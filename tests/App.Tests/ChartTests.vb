@@ -813,6 +813,22 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A histogram of a single bin (a bin count of 1) with interior lines off closes its bar's
+    ' outline: the one bin is also the last, which returns to the baseline at its right side.
+    <Fact>
+    Public Sub HistogramOfOneBinClosesItsOutline()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
+        ReDim symbols.Group(1), histo.Histo.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
+        histo.Histo.ActiveLine = 1
+        Using bmp As Bitmap = DrawnHistogram(histo, 4, symbols)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(110, 80).ToArgb)
+        End Using
+    End Sub
+
     ' A bar rises on the left axis's scale from a typed minimum at the box's foot: a count of 2 on
     ' an axis from 1 to 2 reaches the box top, not twice the box's height, with interior lines off
     ' and on.
@@ -1607,6 +1623,26 @@ Public Class ChartTests
                 g.Clear(Color.White)
                 ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2}, symbols, g)
                 Assert.False(Enumerable.Range(0, 140).Any(Function(x) Enumerable.Range(0, 140).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
+            End Using
+        Next
+    End Sub
+
+    ' An overlaid border histogram of a single bin (a bar count of 1) closes its bar's outline: the
+    ' one bin is also the last, which returns to the base line, in both orientations.
+    <Fact>
+    Public Sub OverlaidBorderHistogramOfOneBinClosesItsOutline()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 0
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 1, 1, 1, 1, 1}, symbols, g)
+                ' The side at the bin's upper limit, from the bar's end back to the base.
+                Assert.NotEqual(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(40, 20), bmp.GetPixel(120, 40)).ToArgb)
             End Using
         Next
     End Sub
