@@ -341,7 +341,7 @@ Partial Module PlotHelpers
                 Pa.Bounds.X = X
                 Pa.Bounds.Y = Y
                 CreateFillBrush(AxisTextDrawing.TransparencyToAlpha(Symbol.FillTransparency), _
-                            1, Pa, B)
+                            Fs, Pa, B)
                 TxG.SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
 
 

@@ -430,6 +430,24 @@ Public Class ChartTests
         Assert.Equal(Color.FromArgb(100, 0, 0).ToArgb, PlotHelpers2.GetFillArgb(fill))
     End Sub
 
+    ' A double star (shape -16) with a radial gradient (type 7) spreads it over the star's own
+    ' radius, as the oval does: halfway out, both show the same mix of the outer and centre colours.
+    <Fact>
+    Public Sub DoubleStarRadialGradientSpansTheStar()
+        Dim reds(1) As Integer
+        For Each k As Integer In {0, 1}
+            Dim s As Charting2.SymbolStructure
+            s.Shape.Value = If(k = 0, -3, -16) : s.Radius = If(k = 0, 48.4F, 40) : s.PcntSize = 100
+            s.Fill.BrushType = PassFillStyleConstants.pGradient : s.Fill.GradientType = 7 : s.Fill.Center = New PointF(50, 50)
+            s.Fill.Gradient.N = 2 : s.Fill.Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : s.Fill.Gradient.Position = {0.0, 0.0, 1.0}
+            Using bmp As New Bitmap(240, 240), g As Graphics = Graphics.FromImage(bmp)
+                PlotHelpers.DrawSymbol(s, 120, 120, g)
+                reds(k) = bmp.GetPixel(144, 120).R
+            End Using
+        Next
+        Assert.InRange(reds(1), reds(0) - 10, reds(0) + 10)
+    End Sub
+
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
     ' list) lays out the regression line's label and the group's.
     <Fact>
