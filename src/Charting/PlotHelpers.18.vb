@@ -354,7 +354,7 @@ Namespace Charting
 
                         fill.CenterFlag = 1
 
-                        CreateFillBrushWithOpacity(brushMode, fill, 0, fillBrush)
+                        CreateFillBrushWithOpacity(brushMode, fill, previewOption, fillBrush)
 
                         fill.CenterFlag = savedCenterFlag
 

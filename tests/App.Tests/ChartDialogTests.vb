@@ -1450,6 +1450,18 @@ Public Class ChartDialogTests
         Assert.Equal(51, preview.GetPixel(preview.Width \ 2, preview.Height \ 2 - 1).A)
     End Sub
 
+    ' The dialog's sample of the axis line's fill, which Auto ticks take with the line's transparency
+    ' (PlotHelpers.DrawAxisTickmarks), is drawn with that transparency, handed to RenderGradientPreview:
+    ' 80 percent leaves an alpha of 51, not an opaque sample.
+    <Fact>
+    Public Sub TickmarkAxisSampleShowsTheLinesTransparency()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.AxisLeft.Line.Group(plot.AxisLeft.Line.Grp).Transparency = 80
+        Dim sample As New Drawing.Bitmap(TickmarkDialogPreviews(plot)(0))
+        Assert.Equal(51, sample.GetPixel(sample.Width \ 2, sample.Height \ 2).A)
+    End Sub
+
     ' The tick mark dialog's axis sample and its new and current previews, as it shows them on the left axis's major
     ' ticks of plot (PlotHelpers.EditTickmarks), read before a timer closes it.
     Private Shared Function TickmarkDialogPreviews(ByRef plot As Charting2.ScatterPlotType) As Drawing.Image()
