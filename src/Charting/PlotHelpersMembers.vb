@@ -225,7 +225,7 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' Puts (xs(k), ys(k)), k = 1 To n, in x order; points of equal x keep their data order
-    ''' (OrderBy is stable, where Array.Sort reorders ties from 17 points on).
+    ''' (OrderBy is stable, where Array.Sort may reorder ties from 17 points on).
     ''' </summary>
     Private Sub SortByX(ByVal n As Integer, ByRef xs() As Double, ByRef ys() As Double)
         Dim keys() As Double = xs, values() As Double = ys

@@ -341,8 +341,8 @@ Partial Public NotInheritable Class OutputFrm
             b.Size = New Size(32, 28)
         Next
         Me.FirstNcButton = NewZoomButton("FirstNcButton", 460, Global.Charting.ImageResources.Zoom_Minus_White)
-        ' The slider's steps are the zoom buttons' steps on it, 10 ticks held and 100 below 100% clicked (a step of fewer
-        ' than 5 ticks is 0.5% or less, which the zoom, in whole percent, rounds back).
+        ' The slider's steps are the zoom buttons' steps on it, 10 ticks held and 100 below 100% clicked (a step of 1 tick,
+        ' 0.1% below 100% and a third of a percent above, the zoom, in whole percent, rounds back).
         Me.zoomTrackBar = New System.Windows.Forms.TrackBar() With {.Name = "zoomTrackBar", .Location = New Point(488, 2), .Size = New Size(160, 30), .Minimum = 100, .Maximum = 1900, .Value = 1000, .TickStyle = TickStyle.None, .SmallChange = 10, .LargeChange = 100}
         Me.SecondNcButton = NewZoomButton("SecondNcButton", 652, Global.Charting.ImageResources.Zoom_Plus_White)
         Me.ComboBox = New Global.Controls.ComboBoxNC() With {.Name = "ComboBox", .Location = New Point(684, 6), .Width = 70}
