@@ -45,6 +45,15 @@ Namespace Controls
             If AutoScroll Then ScrollControlIntoView(CType(sender, Control))
         End Sub
 
+        ' A scroll bar that a layout hides goes back to 0 with the content, as the framework's does: Mono put the content
+        ' back at the top but kept the hidden bar's value, and counted it into the scroll range when the bar came back, so
+        ' the main window's procedure buttons, filled again after a scroll, could be scrolled that far past their end.
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            If AutoScroll AndAlso Not VScroll Then VerticalScroll.Value = 0
+            If AutoScroll AndAlso Not HScroll Then HorizontalScroll.Value = 0
+        End Sub
+
         ' A notch of the wheel scrolls the panel by its delta in pixels, as the framework's panel does, unless the focused
         ' control in it takes the notch itself (Mono scrolled 200 pixels a notch, and also when a spin, combo or list box
         ' in the panel had just stepped on the same notch, so the page moved away from under the value being wheeled).
