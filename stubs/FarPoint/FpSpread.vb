@@ -168,7 +168,13 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds.</summary>
         Private Sub HoldMore()
-            If _sheet IsNot Nothing AndAlso (RowsHeld() <> MyBase.RowCount OrElse ColumnsHeld() <> Columns.Count) Then SyncLayout()
+            If _sheet Is Nothing OrElse (RowsHeld() = MyBase.RowCount AndAlso ColumnsHeld() = Columns.Count) Then Return
+            ' The rows and columns shown stay: Mono scrolls a current cell moved to the last of those held as far as its
+            ' bars' Maximum, past their end, and shows the last ones there, until more are added.
+            Dim top As Integer = GetViewportTopRow(0), left As Integer = GetViewportLeftColumn(0)
+            SyncLayout()
+            If GetViewportTopRow(0) <> top Then ShowRow(0, top, VerticalPosition.Top)
+            If GetViewportLeftColumn(0) <> left Then ShowColumn(0, left, HorizontalPosition.Left)
         End Sub
 
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
