@@ -77,6 +77,7 @@ Namespace TXTextControl
                                                     If _ruler IsNot Nothing Then _ruler.Invalidate()
                                                 End Sub
             AddHandler Editor.VScroll, Sub(s, e) RaiseEvent VScroll(Me, EventArgs.Empty)
+            AddHandler Editor.HScroll, Sub(s, e) If _ruler IsNot Nothing Then _ruler.Invalidate()
             AddHandler Editor.KeyDown, Sub(s, e) OnKeyDown(e)
             AddHandler Editor.KeyUp, Sub(s, e) OnKeyUp(e)
             AddHandler Editor.KeyDown, AddressOf OnEditorKeyDown
@@ -1294,6 +1295,14 @@ Namespace TXTextControl
         Friend ReadOnly Property VerticalBar As ScrollBar
             Get
                 Return TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
+            End Get
+        End Property
+
+        ''' <summary>How far the box is scrolled to the right, in pixels (Mono keeps its hidden bar's value, so only a shown bar counts).</summary>
+        Friend ReadOnly Property HorizontalOffset As Integer
+            Get
+                Dim bar As ScrollBar = TryCast(GetType(TextBoxBase).GetField("hscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
+                Return If(bar IsNot Nothing AndAlso bar.Visible, bar.Value, 0)
             End Get
         End Property
 

@@ -465,21 +465,23 @@ Namespace TXTextControl
             DoubleBuffered = True
         End Sub
 
-        ''' <summary>Draws an inch scale with the tab stops of the linked text at its input position, at the text's zoom.</summary>
+        ''' <summary>Draws an inch scale with the tab stops of the linked text at its input position, at the text's zoom and
+        ''' horizontal scroll.</summary>
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
             Dim dpi As Single = e.Graphics.DpiX * If(Linked Is Nothing, 100, Linked.ZoomFactor) / 100.0F
+            Dim left As Single = If(Linked Is Nothing, 0, -Linked.Editor.HorizontalOffset)
             ' At a small zoom the inches are numbered only as often as their numbers fit.
             Dim numberEvery As Integer = Math.Max(1, CInt(Math.Ceiling(24 / dpi)))
-            For i As Integer = 0 To CInt(Width / dpi * 8)
-                Dim x As Single = i * dpi / 8
+            For i As Integer = 0 To CInt((Width - left) / dpi * 8)
+                Dim x As Single = left + i * dpi / 8
                 Dim h As Single = If(i Mod 8 = 0, 10, If(i Mod 4 = 0, 6, 3))
                 e.Graphics.DrawLine(SystemPens.ControlDarkDark, x, Height - h, x, Height)
                 If i Mod (8 * numberEvery) = 0 AndAlso i > 0 Then e.Graphics.DrawString(CStr(i \ 8), Font, SystemBrushes.ControlText, x - 4, 1)
             Next
             If Linked IsNot Nothing Then
                 For Each t As Integer In Linked.TabsAt(Linked.Editor.SelectionStart).Positions
-                    Dim x As Single = t / 1440.0F * dpi
+                    Dim x As Single = left + t / 1440.0F * dpi
                     e.Graphics.FillRectangle(Brushes.Black, x - 1, Height - 8, 3, 8)
                 Next
             End If
