@@ -674,7 +674,8 @@ Partial Public NotInheritable Class PassFrm
         button.SetBounds(left, 5, 80, 34)
     End Sub
 
-    ' AddProcButton gives the procedure buttons no position: each goes after the one before it, in rows.
+    ' AddProcButton gives the procedure buttons no position: each goes after the one before it, in rows that keep clear
+    ' of the vertical scroll bar that their number may bring.
     Private Sub PlaceProcButton(ByVal sender As Object, ByVal e As ControlEventArgs)
         Dim count As Integer = ContentPanel.Controls.Count
         Dim x As Integer = 4
@@ -683,7 +684,7 @@ Partial Public NotInheritable Class PassFrm
             Dim previous As Control = ContentPanel.Controls(count - 2)
             x = previous.Right + 4
             y = previous.Top
-            If x + e.Control.Width > ContentPanel.ClientSize.Width Then
+            If x + e.Control.Width > ContentPanel.ClientSize.Width - SystemInformation.VerticalScrollBarWidth Then
                 x = 4
                 y = previous.Bottom + 4
             End If

@@ -301,4 +301,23 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' A category's procedure buttons, more rows than the main window's panel shows, keep clear of its vertical scroll
+    ' bar (PassFrm.PlaceProcButton): rows as wide as the panel put their last button under the bar.
+    <Fact>
+    Public Sub ProcedureButtonsKeepClearOfTheScrollBar()
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Dim categories As Object = GetHidden(main, "_categories"), width As Integer = main.Width
+        Try
+            ' Seven buttons of the default 75 pixels, 4 apart, fill the panel's width.
+            main.Width += 7 * 79 + 1 - main.ContentPanel.ClientSize.Width
+            SetHidden(main, "_categories", {New ProcessStates.CategoryRecord With {.ShortPrompts = Enumerable.Range(0, 201).ToArray()}})
+            CallHidden(main, "LoadCategory", 0)
+            Dim room As Integer = main.ContentPanel.ClientSize.Width - Windows.Forms.SystemInformation.VerticalScrollBarWidth
+            Assert.All(main.ContentPanel.Controls.Cast(Of Windows.Forms.Control)(), Sub(button) Assert.InRange(button.Right, 0, room))
+        Finally
+            SetHidden(main, "_categories", categories)
+            main.Width = width
+        End Try
+    End Sub
+
 End Class
