@@ -163,7 +163,7 @@ Namespace FarPoint.Win.Spread
             _columnReach = Math.Max(_columnReach, column + 1)
             SyncLayout()
             ' Mono's grid sets its scroll bars' range as it paints; a row or column shown at once is scrolled within the new one.
-            GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me, Nothing)
+            GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
         End Sub
 
         ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds.</summary>
