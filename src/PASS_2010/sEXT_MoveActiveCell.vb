@@ -198,13 +198,13 @@ Namespace PASS_2010
                 Dim rightColumn As Integer = spread.GetViewportRightColumn(spread.GetActiveColumnViewportIndex)
                 If (lastColumn < leftColumn) Or (lastColumn > rightColumn) Then
                     ' The scroll is skipped only when the active column is the last column and the
-                    ' new edge is column 0; otherwise the edge is aligned to the right of the
+                    ' new edge is column 0; otherwise the edge is aligned to the left of the
                     ' viewport.
                     If .ActiveColumnIndex <> .ColumnCount - 1 Then
-                        spread.ShowColumn(spread.GetActiveColumnViewportIndex, lastColumn, FarPoint.Win.Spread.HorizontalPosition.Right)
+                        spread.ShowColumn(spread.GetActiveColumnViewportIndex, lastColumn, FarPoint.Win.Spread.HorizontalPosition.Left)
 
                     ElseIf lastColumn <> 0 Then
-                        spread.ShowColumn(spread.GetActiveColumnViewportIndex, lastColumn, FarPoint.Win.Spread.HorizontalPosition.Right)
+                        spread.ShowColumn(spread.GetActiveColumnViewportIndex, lastColumn, FarPoint.Win.Spread.HorizontalPosition.Left)
                     End If
 
                 End If

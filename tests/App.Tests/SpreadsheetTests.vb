@@ -109,6 +109,23 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Ctrl+Shift+Left extends the selection to the block's left edge (MyExtendSelectionLeft); an edge left of the
+    ' view is scrolled to the view's left side, as Ctrl+Shift+Up puts its edge at the top.
+    <Fact>
+    Public Sub ExtendingLeftShowsTheNewEdgeAtTheLeft()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            For column As Integer = 16 To 41
+                StatTransferBridge.WriteCellValue(1.0, 1, column, sheet)
+            Next
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 40)
+            sheet.FpSpread1.ShowColumn(0, 40, FarPoint.Win.Spread.HorizontalPosition.Right)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Left Or System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Control)
+            Dim edge As Integer = sheet.FpSpread1_Sheet1.GetSelection(0).Column
+            Assert.True(edge < 20)
+            Assert.Equal(edge, sheet.FpSpread1.GetViewportLeftColumn(0))
+        End Using
+    End Sub
+
     ' A procedure's variable field opens VarSelFrm on its panel's sheet (ShowVarSelDialog): the dialog lists the
     ' sheet's named columns, and the one picked comes back as the field's text on OK.
     <Fact>
