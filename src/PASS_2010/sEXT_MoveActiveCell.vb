@@ -484,8 +484,8 @@ Namespace Charting
         ''' </summary>
         Public Function FindSelectionStartRow(ByVal sheet As FarPoint.Win.Spread.SheetView, ByRef column As Integer, ByVal startRow As Integer) As Integer
             Dim row As Integer
-            ' Row 0 is never tested by the loops; 0 is returned when no boundary is found above.
-            Dim firstRow As Integer = 0
+            ' Row 1 is returned when no boundary is found above, as the end search returns RowCount.
+            Dim firstRow As Integer = 1
 
             ' When startRow holds a value, the scan moves up from startRow - 1 and returns the
             ' first empty row above the run. Example: values in rows 4 to 6, row 3 empty, startRow
@@ -524,7 +524,7 @@ Namespace Charting
         Public Function FindSelectionStartColumn(ByVal sheet As FarPoint.Win.Spread.SheetView, ByRef row As Integer, ByVal startColumn As Integer) As Integer
             ' Same cases and results as FindSelectionStartRow, with rows and columns swapped.
             Dim column As Integer
-            Dim firstColumn As Integer = 0
+            Dim firstColumn As Integer = 1
 
             If SpreadHelpers.HasCellValue(sheet, row, startColumn) Then
                 For column = startColumn - 2 To 0 Step -1

@@ -126,6 +126,26 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Ctrl+Shift+Up and Ctrl+Shift+Left from a block that reaches row or column 1 (SelectionSearch.FindSelectionStartRow
+    ' and FindSelectionStartColumn) scroll that first row or column into view, as Down and Right show the sheet's last.
+    <Fact>
+    Public Sub ExtendingToTheFirstRowOrColumnShowsIt()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            For k As Integer = 1 To 41
+                StatTransferBridge.WriteCellValue(1.0, k, 1, sheet)
+                StatTransferBridge.WriteCellValue(1.0, 1, k, sheet)
+            Next
+            sheet.FpSpread1_Sheet1.SetActiveCell(40, 0)
+            sheet.FpSpread1.ShowRow(0, 40, FarPoint.Win.Spread.VerticalPosition.Bottom)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Up Or System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Control)
+            Assert.Equal(0, sheet.FpSpread1.GetViewportTopRow(0))
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 40, True)
+            sheet.FpSpread1.ShowColumn(0, 40, FarPoint.Win.Spread.HorizontalPosition.Right)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Left Or System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Control)
+            Assert.Equal(0, sheet.FpSpread1.GetViewportLeftColumn(0))
+        End Using
+    End Sub
+
     ' A procedure's variable field opens VarSelFrm on its panel's sheet (ShowVarSelDialog): the dialog lists the
     ' sheet's named columns, and the one picked comes back as the field's text on OK.
     <Fact>
