@@ -440,6 +440,22 @@ Public Class ChartDialogTests
         Assert.Equal(0.2, CDbl(fill.Gradient.Position(1)), 3)
     End Sub
 
+    ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
+    ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
+    <Fact>
+    Public Sub FillDialogTickWithoutChangeKeepsAStopsPosition()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0.333, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(0.333, CDbl(fill.Gradient.Position(1)), 4)
+    End Sub
+
     ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
     ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
     ' to 70 recent); picked there after another preset, it comes back as saved.
