@@ -54,8 +54,9 @@ Partial Public NotInheritable Class FillColorFrm
         _angleStep = 4
         CType(ThirdComboBox, ComboBox).Text = Charting.StringTable5.GetResourceId(9067)
         LoadFromStructure()
-        ' The position box's designer value raised the edit flag as the form was made; no edit has
-        ' started, so the first tick leaves the selected stop where it is.
+        ' The values put in the position box as the form was made and as the fill is shown (the
+        ' designer's 50, then the first stop's position) raised the edit flag; no edit has started,
+        ' so the first tick leaves the selected stop where it is.
         _positionState = 0
 
         Charting.PlotHelpers.DrawButtonColor(0, ConfirmSplitButton, _fill.SolidColor)
