@@ -766,6 +766,22 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' Gives a chart editor's default instance the default chart of its kind, ready for its handlers, with the legend
+    ' laid out as the editor's Load lays it out.
+    Private Shared Sub GiveDefaultSettings(ByVal editor As Form, ByVal editorType As Type, ByVal settings As String)
+        If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, settings, plot)
+            MakeScatterEditorReady(editor)
+        Else
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetHidden(editor, settings, histogram)
+        End If
+        PlotParameterReader.DrawLegend()
+    End Sub
+
     ' The chart editors' left-axis major grid button edits the left axis's grid, which the right
     ' axis's grid follows: a line extension changed in the line-style dialog, shown on both grids
     ' while it is open, is gone from both after Cancel and on both after OK.
@@ -775,17 +791,7 @@ Public Class ChartDialogTests
     Public Sub ChartEditorGridExtensionFollowsTheDialogOnBothAxes(ByVal editorType As Type, ByVal handler As String, ByVal button As String, ByVal settings As String)
         Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
         Try
-            If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
-                Dim plot As Charting2.ScatterPlotType
-                PlotHelpers.ApplyDefaults(plot)
-                SetHidden(editor, settings, plot)
-                MakeScatterEditorReady(editor)
-            Else
-                Dim histogram As HistogramLayout.HistogramType
-                HistogramLayout.ApplyHistogramDefaults(1, histogram)
-                SetHidden(editor, settings, histogram)
-            End If
-            PlotParameterReader.DrawLegend()
+            GiveDefaultSettings(editor, editorType, settings)
             For Each ok As Boolean In {False, True}
                 Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
                 AddHandler dialog.Shown, Sub()
@@ -812,17 +818,7 @@ Public Class ChartDialogTests
     Public Sub ChartEditorLineExtensionShowsOnItsOwnPart(ByVal editorType As Type, ByVal handler As String, ByVal axisButton As String, ByVal frameButton As String, ByVal settings As String)
         Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
         Try
-            If editorType Is GetType(PASS_2010.ScatterPlotFrm1) Then
-                Dim plot As Charting2.ScatterPlotType
-                PlotHelpers.ApplyDefaults(plot)
-                SetHidden(editor, settings, plot)
-                MakeScatterEditorReady(editor)
-            Else
-                Dim histogram As HistogramLayout.HistogramType
-                HistogramLayout.ApplyHistogramDefaults(1, histogram)
-                SetHidden(editor, settings, histogram)
-            End If
-            PlotParameterReader.DrawLegend()
+            GiveDefaultSettings(editor, editorType, settings)
             Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
             AddHandler dialog.Shown, Sub()
                                          dialog.WidthSpin.Value += 4

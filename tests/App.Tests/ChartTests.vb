@@ -1631,34 +1631,35 @@ Public Class ChartTests
     <Fact>
     Public Sub OverlaidBorderHistogramKeepsItsFrameOff()
         For Each vertHort As Integer In {0, 1}
-            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-            ChartRenderer.InitHistogramDefaults(vertHort, h)
-            h.N = 8 : h.NumGroups = 2 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
-            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
-            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 0 : h.LineColorSource = 0
-            ReDim symbols.Group(2)
-            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2}, symbols, g)
+            Using bmp As Bitmap = DrawnOverlaidBorderHistogram(vertHort, 2, 0, {0, 1, 1, 1, 2, 2, 2, 2, 2})
                 Assert.False(Enumerable.Range(0, 140).Any(Function(x) Enumerable.Range(0, 140).Any(Function(y) bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb)))
             End Using
         Next
     End Sub
+
+    ' An overlaid border histogram (type 0) of the values 1 to 8 in the given groups, one bar (a bar count of 1) from 0
+    ' to 10, 44 pixels wide at 20 over 20 to 120, without fills, its bar frame as given, on 140 by 140 white pixels.
+    Private Shared Function DrawnOverlaidBorderHistogram(ByVal vertHort As Integer, ByVal numGroups As Integer, ByVal showHistoFrame As Integer, ByVal groups() As Integer) As Bitmap
+        Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitHistogramDefaults(vertHort, h)
+        h.N = 8 : h.NumGroups = numGroups : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
+        h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
+        h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = showHistoFrame : h.LineColorSource = 0
+        ReDim symbols.Group(numGroups)
+        Dim bmp As New Bitmap(140, 140)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, groups, symbols, g)
+        End Using
+        Return bmp
+    End Function
 
     ' An overlaid border histogram of a single bin (a bar count of 1) closes its bar's outline: the
     ' one bin is also the last, which returns to the base line, in both orientations.
     <Fact>
     Public Sub OverlaidBorderHistogramOfOneBinClosesItsOutline()
         For Each vertHort As Integer In {0, 1}
-            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-            ChartRenderer.InitHistogramDefaults(vertHort, h)
-            h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "1" : h.XMin = 0 : h.XMax = 10
-            h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120
-            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 0
-            ReDim symbols.Group(1)
-            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 1, 1, 1, 1, 1}, symbols, g)
+            Using bmp As Bitmap = DrawnOverlaidBorderHistogram(vertHort, 1, 1, {0, 1, 1, 1, 1, 1, 1, 1, 1})
                 ' The side at the bin's upper limit, from the bar's end back to the base.
                 Assert.NotEqual(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(40, 20), bmp.GetPixel(120, 40)).ToArgb)
             End Using
