@@ -7,11 +7,15 @@ Namespace Charting
 ''' </summary>
 Public Module Charting2
 
+    ''' <summary>
+    ''' The tick types (RefStructure.MajorType) with reference points, as the histogram's tick dialog
+    ''' sets them: 1 a count and 2 an interval between them (ConfigureAxis reads the points for these).
+    ''' </summary>
     Public Enum eLABELPOS
-        mSPECIFIC = 0
-        mSHORT = 1
+        mSPECIFIC = 1
+        mSHORT = 2
         mENDS = 2
-        mDATUMSPECIFIC = 3
+        mDATUMSPECIFIC = 1
     End Enum
 
     Public Enum BrushGradType

@@ -874,6 +874,42 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A reference point typed in the histogram's tick dialog under an interval between points is
+    ' left out once Auto is picked, as the dialog disables its box: the bottom axis kept stretching
+    ' the data box to it (data 1 to 5, point 20: 20 for 5.5).
+    <Fact>
+    Public Sub HistogramTickDialogAutoLeavesOutAReferencePoint()
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Dim dialog As PASS_2010.TicksHistoFrm = My.Forms.TicksHistoFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType, plotIn As Charting2.ScatterPlotInType
+            PlotParameterReader.ApplyDefaultStyles()
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.AxisTop.Ref.MajorUnitType = 0 : histogram.AxisTop.Ref.MajorUnitIn = 0
+            SetUpHistogramEditor(editor, histogram)
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Radio_MajorInterval.Checked = True
+                                         dialog.TextBox_MaxRefPt.Text = "20" : dialog.TextBox_MaxRefPt.Modified = True
+                                         CallHidden(dialog, "TextChangedHandler", dialog.TextBox_MaxRefPt, EventArgs.Empty)
+                                         dialog.Radio_AutoUsingRange.Checked = True
+                                         dialog.OkBtn.PerformClick()
+                                     End Sub
+            CallHidden(editor, "OnSettingsButtonClick", editor.Button142Get, EventArgs.Empty)
+            histogram = GetHidden(editor, "_histogram")
+            plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+            plotIn.SPL.MetaFileName = IO.Path.Combine(folder, "histogram.emf")
+            ReDim plotIn.XYData(5)
+            For k As Integer = 1 To 5
+                plotIn.XYData(k).X = CStr(k) : plotIn.XYData(k).Group = 1
+            Next
+            HistogramLayout.RenderHistogram(plotIn, histogram, New System.ComponentModel.BackgroundWorker)
+            Assert.Equal(5.5, histogram.Meta.XMax)
+        Finally
+            dialog.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
