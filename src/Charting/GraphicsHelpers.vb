@@ -1228,10 +1228,10 @@ skipx:
             QB = (Slope * Intercept - Slope * fromY - fromX) * 2
             QC = fromX * fromX + fromY * fromY - Intercept * fromY * 2 + Intercept * Intercept - distance * distance
             ProportionIntervals.SolveQuadratic(QA, QB, QC, Root1, Root2)
-            ' A root equal to -1.7E+308 is treated as "no real solution". In that case the point
-            ' is pushed `distance` away from `to` along both axes at once, so it sits
-            ' `distance`·√2 from `from`, not `distance`.
-            If Root1 = -1.7E+308 Or Root2 = -1.7E+308 Then
+            ' A root at negative infinity, the Single overload's mark, is treated as "no real
+            ' solution". In that case the point is pushed `distance` away from `to` along both axes
+            ' at once, so it sits `distance`·√2 from `from`, not `distance`.
+            If Root1 = Single.NegativeInfinity Or Root2 = Single.NegativeInfinity Then
                 If fromX < toX Then
                     outX = fromX - distance
                 Else
@@ -1354,7 +1354,7 @@ skipx:
             ProportionIntervals.SolveQuadratic(QA, QB, QC, Root1, Root2)
             ' When a quadratic has no solution, that end collapses to its centre point. The box is
             ' then narrower than the stroke on that side.
-            If Root1 <> -1.7E+308 And Root2 <> -1.7E+308 Then
+            If Root1 <> Single.NegativeInfinity And Root2 <> Single.NegativeInfinity Then
                 AX1 = Root1
                 AY1 = Intercept + Slope * AX1
                 AX2 = Root2
@@ -1374,7 +1374,7 @@ skipx:
             QC = EndX * EndX + EndY * EndY - 2 * EndY * Intercept + Intercept * Intercept - HalfW * HalfW
 
             ProportionIntervals.SolveQuadratic(QA, QB, QC, Root1, Root2)
-            If Root1 <> -1.7E+308 And Root2 <> -1.7E+308 Then
+            If Root1 <> Single.NegativeInfinity And Root2 <> Single.NegativeInfinity Then
                 BX1 = Root1
                 BY1 = Intercept + Slope * BX1
                 BX2 = Root2

@@ -686,6 +686,32 @@ Public Class ChartTests
         Assert.Equal({1, 100, 0}, {visible, x1, x2})
     End Sub
 
+    ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
+    ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
+    ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
+    <Fact>
+    Public Sub SteepGradientLineWithArrowsIsDrawn()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Meta.AxisTop = 100 : sp.Meta.AxisBottom = 600
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 100, 600, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 600, 100, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        With sp.ConnLine.Line.Group(1)
+            .FillType = 0 : .StyleType = 0 : .WidthType = 0 : .Style.Width = 4 : .Style.BeginArrow = 1 : .Style.EndArrow = 1
+            .Fill.BrushType = 2 : .Fill.GradientType = 1 : .Fill.Gradient.N = 2
+            ReDim .Fill.Gradient.Color(2) : ReDim .Fill.Gradient.Position(2)
+            .Fill.Gradient.Color(1) = Color.Red : .Fill.Gradient.Color(2) = Color.Red : .Fill.Gradient.Position(2) = 1
+        End With
+        Dim points(2) As Charting2.PlotArrayType
+        points(1).X = "5" : points(1).Y = "1" : points(1).Group = 1
+        points(2).X = "5.02" : points(2).Y = "9" : points(2).Group = 1
+        Using bmp As New Bitmap(700, 700), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(350, 350).ToArgb)
+        End Using
+    End Sub
+
     ' A histogram bar standing on the horizontal axis (GetFrameSide 2) is outlined on every side
     ' but its base.
     <Fact>
