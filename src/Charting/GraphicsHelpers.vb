@@ -890,8 +890,8 @@ skipx:
                     LineFill.Bounds.Height = Math.Abs(linePoints.BY2 - linePoints.BY1) + Mag * 2.0 * CapScale + 1.0
                 Case 1
                     ' Turning the fill angle by 90 for vertical shapes (and by 45 for diagonal
-                    ' ones below) keeps a gradient running across the line the same way as on a
-                    ' horizontal line.
+                    ' ones below, -45 for falling ones) keeps a gradient running across the line the
+                    ' same way as on a horizontal line.
                     LineFill.Angle += 90
                     Dim ArrowSfla As PenCapAdjStructure
                     Dim ArrowSflb As PenCapAdjStructure
@@ -940,7 +940,9 @@ skipx:
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - M / 2 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + M * CapScale + 1.0
                 Case 2
-                    LineFill.Angle += 45
+                    ' A falling line (y growing with x on the page) turns the gradient the other way,
+                    ' so it runs along the line as it does on a rising one.
+                    If (linePoints.Y2 - linePoints.Y1) * (linePoints.X2 - linePoints.X1) > 0 Then LineFill.Angle -= 45 Else LineFill.Angle += 45
                     Dim ArrowSfla As PenCapAdjStructure
                     Dim ArrowSflb As PenCapAdjStructure
                     Dim MinX, MaxX, MinY, MaxY As Single
@@ -1155,7 +1157,9 @@ skipx:
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - M / 2 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + M * CapScale + 1.0
                 Case 2
-                    LineFill.Angle += 45
+                    ' A falling line (y growing with x on the page) turns the gradient the other way,
+                    ' so it runs along the line as it does on a rising one.
+                    If (linePoints.Y2 - linePoints.Y1) * (linePoints.X2 - linePoints.X1) > 0 Then LineFill.Angle -= 45 Else LineFill.Angle += 45
                     Dim ArrowSfla As PenCapAdjStructure
                     Dim ArrowSflb As PenCapAdjStructure
                     Dim MinX, MaxX, MinY, MaxY As Single

@@ -448,6 +448,25 @@ Public Class ChartTests
         Assert.InRange(reds(1), reds(0) - 10, reds(0) + 10)
     End Sub
 
+    ' A falling line with a two-colour gradient, drawn as the regression line (PlotHelpers2.DrawLineSegment)
+    ' and as a chart's typed line (PlotHelpers.DrawLineBetweenPoints) are, runs from the first colour to the
+    ' last along the line, as a rising one does (the gradient turned across it drew it all in the middle mix).
+    <Fact>
+    Public Sub FallingLineGradientRunsAlongTheLine()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        With sp.RegLine.Line.Group(0)
+            .Style.Width = 9 : .Fill.BrushType = PassFillStyleConstants.pGradient : .Fill.GradientType = 0 : .Fill.Angle = 0
+            .Fill.Gradient.N = 2 : .Fill.Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Fill.Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        For Each k As Integer In {0, 1}
+            Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+                If k = 0 Then PlotHelpers2.DrawLineSegment(2, 20, 20, 180, 180, sp.RegLine.Line, sp.Symbols, g) Else PlotHelpers.DrawLineBetweenPoints(2, 20, 20, 180, 180, sp.RegLine.Line, g)
+                Assert.True(bmp.GetPixel(36, 36).R > 200 AndAlso bmp.GetPixel(164, 164).B > 200)
+            End Using
+        Next
+    End Sub
+
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
     ' list) lays out the regression line's label and the group's.
     <Fact>
