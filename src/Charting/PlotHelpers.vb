@@ -52,7 +52,7 @@ Partial Module PlotHelpers
         End If
 
         ' With both ends outside, the segment is visible only when exactly two edge crossings are
-        ' found. A count of 0, 1, 3 or 4 gives visible 0.
+        ' found. A corner, where two edges cross, counts once. A count of 0 or 1 gives visible 0.
         If ((firstInside = False) And (secondInside = False)) Then
             Dim hitCount As Integer = 0
             ' Edges 1 and 2 are the vertical sides at boxX1 and boxX2, and 3 and 4 the horizontal
@@ -68,7 +68,7 @@ Partial Module PlotHelpers
                     Case 4
                         IntersectLines(x1, y1, x2, y2, boxX1, boxY2, boxX2, boxY2, hits(edge), hitX(edge), hitY(edge))
                 End Select
-                If (hits(edge) = 1) Then
+                If (hits(edge) = 1) AndAlso Not (hitCount >= 1 AndAlso CInt(hitX(edge)) = clipX1 AndAlso CInt(hitY(edge)) = clipY1) AndAlso Not (hitCount = 2 AndAlso CInt(hitX(edge)) = clipX2 AndAlso CInt(hitY(edge)) = clipY2) Then
                     hitCount = hitCount + 1
                     Select Case hitCount
                         Case 1

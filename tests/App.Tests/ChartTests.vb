@@ -705,6 +705,21 @@ Public Class ChartTests
         Assert.Equal({1, 100, 0}, {visible, x1, x2})
     End Sub
 
+    ' A line drawn from outside the plot area through one of its corners and out by another side
+    ' is drawn inside it: the corner, crossing two sides, counted as two of the three crossings.
+    <Fact>
+    Public Sub LineThroughACornerOfThePlotAreaIsDrawn()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        ReDim sp.Line(1)
+        PlotHelpers.ConfigureLineGroups(1, 1, 2, 0, 0, 1, 1, Color.Red, "-0.5", "3", "12", "-2", sp.Line(1))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawActiveLines(1, sp.Line, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
+            Assert.Contains(Enumerable.Range(10, 100), Function(x) bmp.GetPixel(x, 60).ToArgb <> Color.White.ToArgb)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
     ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
     ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
