@@ -72,11 +72,10 @@ Partial Module AxisTextDrawing
                                 y2 = ConvertToScaledValue(lines(k).Y2, yAxis.Scale, yAxis.LogBaseId) * meta.SlopeY + meta.InterceptY
                                 x1 = ConvertToScaledValue(lines(k).X1, xAxis.Scale, xAxis.LogBaseId) * meta.SlopeX + meta.InterceptX
                                 x2 = ConvertToScaledValue(lines(k).X2, xAxis.Scale, xAxis.LogBaseId) * meta.SlopeX + meta.InterceptX
-                                ' The segment is cut to the plot bounds. Only results 0, 1 and 2
-                                ' draw; any other result draws nothing.
+                                ' The segment is cut to the plot bounds. Only results 1 and 2
+                                ' draw; 0, a line outside the bounds, draws nothing.
                                 PlotHelpers.ClipSegmentIntersections(x1, y1, x2, y2, minX, minY, maxX, maxY, clipResult, clipX1, clipY1, clipX2, clipY2)
                                 Select Case clipResult
-                                    Case 0 : PlotHelpers.DrawLineBetweenPoints(2, clipX1, clipY1, clipX2, clipY2, lines(k).Line, gr)
                                     Case 1 : PlotHelpers.DrawLineBetweenPoints(2, clipX1, clipY1, clipX2, clipY2, lines(k).Line, gr)
                                     Case 2 : PlotHelpers.DrawLineBetweenPoints(2, clipX1, clipY1, clipX2, clipY2, lines(k).Line, gr)
                                 End Select

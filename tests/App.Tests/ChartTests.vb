@@ -720,6 +720,21 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A line wholly outside the plot area draws nothing: it redrew the line before it in its own format.
+    <Fact>
+    Public Sub LineOutsideThePlotAreaIsNotDrawn()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        ReDim sp.Line(2)
+        PlotHelpers.ConfigureLineGroups(1, 1, 2, 0, 0, 1, 1, Color.Red, "-1", "11", "5", "5", sp.Line(1))
+        PlotHelpers.ConfigureLineGroups(1, 1, 2, 0, 0, 1, 1, Color.Blue, "-1", "11", "12", "12", sp.Line(2))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawActiveLines(2, sp.Line, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
+            Assert.True(bmp.GetPixel(60, 60).R > bmp.GetPixel(60, 60).B)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
     ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
     ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
