@@ -51,10 +51,10 @@ Partial Module AxisTextDrawing
         maxX = SpecialFunctions.Maximum(meta.AxisLeft, meta.AxisRight)
         minY = SpecialFunctions.Minimum(meta.AxisBottom, meta.AxisTop)
         maxY = SpecialFunctions.Maximum(meta.AxisBottom, meta.AxisTop)
-        ' The plot size is held to at least 1 pixel, so a collapsed axis still yields a non-empty
-        ' clip rectangle.
-        plotHeight = SpecialFunctions.Maximum(maxY - minY, 1)
-        plotWidth = SpecialFunctions.Maximum(maxX - minX, 1)
+        ' The plot area holds its edge pixels (its frame is drawn on them), so the clip is one
+        ' pixel wider and higher than the edges lie apart, and a collapsed axis still yields 1.
+        plotHeight = maxY - minY + 1
+        plotWidth = maxX - minX + 1
         plotRect = New Drawing.RectangleF(minX, minY, plotWidth, plotHeight)
         ' Drawing is limited to the plot area until the previous clip is restored after the loop.
         gr.SetClip(plotRect) 'Default

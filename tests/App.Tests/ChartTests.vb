@@ -735,6 +735,21 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A line on the plot area's right edge (x at the axis maximum) is drawn, as one on its left edge
+    ' is: the clip left out the edge column.
+    <Fact>
+    Public Sub LineOnTheRightEdgeOfThePlotAreaIsDrawn()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        ReDim sp.Line(1)
+        PlotHelpers.ConfigureLineGroups(1, 1, 2, 0, 0, 1, 1, Color.Red, "10", "10", "2", "8", sp.Line(1))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawActiveLines(1, sp.Line, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(110, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
     ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
     ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
