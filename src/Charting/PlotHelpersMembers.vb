@@ -99,7 +99,8 @@ Partial Module PlotHelpers
         Dim fill As ChartStructures.FillStructure = tick.TickFill
         If tick.AxisFill = 0 Then fill = axis.Line.Group(0).Fill : tick.Transparency = axis.Line.Group(0).Transparency
         Dim halfWidth As Integer = Math.Max(tick.Width, 1) \ 2
-        Dim across1 As Integer = axis.Level1 + outward * outside, across2 As Integer = axis.Level1 - outward * inside
+        ' The tick covers the pixels from its one end to the other, both taken, on either side of the axis line.
+        Dim across1 As Integer = axis.Level1 - If(outward < 0, outside, inside), across2 As Integer = axis.Level1 + If(outward < 0, inside, outside) + 1
         If horizontal Then
             PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), fill, along - halfWidth, along - halfWidth + Math.Max(tick.Width, 1), across1, across2, gr)
         Else

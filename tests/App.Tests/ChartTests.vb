@@ -589,6 +589,21 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A tick mark 6 long outside the bottom axis reaches 6 pixels below the axis line, as one on the
+    ' left axis reaches 6 to its left: those of the bottom and right axes fell a pixel short.
+    <Fact>
+    Public Sub TickMarksBelowTheAxisReachTheirFullLength()
+        Dim axis As Charting2.AxisParmsType
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Level1 = 50 : axis.Begin = 10 : axis.EndPt = 110
+        axis.Slope = 10 : axis.Intercept = 10 : axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5}
+        PlotHelpers.SetTickmark(1, 1, 6, 0, Color.Black, axis.TickMajor) : axis.TickMajor.AxisFill = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, Nothing, Nothing, g)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 56).ToArgb)
+        End Using
+    End Sub
+
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
     ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
