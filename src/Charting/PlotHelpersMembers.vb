@@ -310,10 +310,12 @@ Partial Module PlotHelpers
         If tick.Active = 0 Then Exit Sub
         If tick.AxisFill = 0 Then tick.TickFill = axisLine.Group(0).Fill : tick.Transparency = axisLine.Group(0).Transparency
         Dim width As Integer = Math.Max(tick.Width, 1), start As Integer = CInt(along) - width \ 2
+        ' The tick covers the pixels from the edge to its end, both taken.
+        Dim near As Integer = Math.Min(edge, edge - outward * CInt(tick.Length)), far As Integer = Math.Max(edge, edge - outward * CInt(tick.Length)) + 1
         If horizontal Then
-            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, start, start + width, edge, edge - outward * CInt(tick.Length), gr)
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, start, start + width, near, far, gr)
         Else
-            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, edge, edge - outward * CInt(tick.Length), start, start + width, gr)
+            PlotLayoutHelpers.FillPlotArea(CInt(tick.Transparency), tick.TickFill, near, far, start, start + width, gr)
         End If
     End Sub
 End Module
