@@ -366,26 +366,6 @@ Partial Module PlotHelpers
         Dim endX As Single = x2
         Dim endY As Single = y2
 
-        ' Vertical lines always run from the larger Y to the smaller, and horizontal lines from
-        ' the smaller X to the larger. Diagonal lines keep the given order.
-        If x1 = x2 Then
-            If y1 <= y2 Then
-                startY = y2
-                endY = y1
-            Else
-                startY = y1
-                endY = y2
-            End If
-        ElseIf y1 = y2 Then
-            If x1 >= x2 Then
-                startX = x2
-                endX = x1
-            Else
-                startX = x1
-                endX = x2
-            End If
-        End If
-
         linePoints.BX1 = startX
         linePoints.BY1 = startY
         linePoints.BX2 = endX

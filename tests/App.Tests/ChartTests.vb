@@ -705,6 +705,23 @@ Public Class ChartTests
         Assert.Equal({1, 100, 0}, {visible, x1, x2})
     End Sub
 
+    ' A chart's typed line drawn right to left, from (8, 5) to (2, 5), has its end arrow at (2, 5), as a
+    ' slanting one has (it was turned to run left to right, with the arrow at (8, 5)).
+    <Fact>
+    Public Sub TypedLineRunningLeftHasItsArrowAtItsEnd()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        Dim lines(1) As Charting2.ActiveLineStructure
+        lines(1).Active = 1 : lines(1).X1 = "8" : lines(1).Y1 = "5" : lines(1).X2 = "2" : lines(1).Y2 = "5"
+        ReDim lines(1).Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, lines(1).Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawActiveLines(1, lines, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
+            Assert.True(bmp.GetPixel(34, 56).R < 128 AndAlso bmp.GetPixel(86, 56).R > 128)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
     ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
     ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
