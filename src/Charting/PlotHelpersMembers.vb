@@ -294,7 +294,8 @@ Partial Module PlotHelpers
                 PlotHelpers2.DrawLineSegment(2, cx - 1, cy, cx + 1, cy, sp.Sun.Line, sp.Symbols, gr)
                 For p As Integer = 0 To petals - 1
                     Dim angle As Double = 90 + p * 360.0# / petals
-                    PlotHelpers2.DrawLineSegment(2, cx, cy, CInt(cx + petal * GraphicsHelpers.CosDegrees(angle)), CInt(cy - petal * GraphicsHelpers.SinDegrees(angle)), sp.Sun.Line, sp.Symbols, gr)
+                    ' Code 16 keeps each petal's direction, from the centre out, whichever way it points.
+                    PlotHelpers2.DrawLineSegment(16, cx, cy, CInt(cx + petal * GraphicsHelpers.CosDegrees(angle)), CInt(cy - petal * GraphicsHelpers.SinDegrees(angle)), sp.Sun.Line, sp.Symbols, gr)
                 Next
             Next
         Next

@@ -1619,6 +1619,23 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Sunflower petals with an end arrow point outward whichever way they run: the petal running
+    ' left from the centre has its arrow at its tip, as the one running right has (it was at the centre).
+    <Fact>
+    Public Sub SunflowerPetalsRunningLeftPointOutward()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Sun.NumXBins = 1 : sp.Sun.NumYBins = 1 : sp.Sun.MaxPetals = 4
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, sp.Sun.Line.Group(0))
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4 : points(k).X = "5" : points(k).Y = "5" : points(k).Group = 1 : Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(24, 56).R < 128 AndAlso bmp.GetPixel(96, 56).R < 128)
+        End Using
+    End Sub
+
     ' A scatter plot given a plot width of 0 (the editor's plot-size box goes down to 0) goes past
     ' its sunflower step, whose cells then have no width, rather than stopping the drawing.
     <Fact>
