@@ -2613,11 +2613,13 @@ Module PlotHelpers2
         L4 = y2
         SymCode = symbolCode
 
-        ' For code 16 the endpoints keep the order in which they were passed.
+        ' For codes 16 and 5 the endpoints keep the order in which they were passed.
         Select Case SymCode
             Case 16
                 ' the large T symbol uses the pen of code 2
                 SymCode = 2
+            Case 5
+                ' a box plot's whiskers run from the box out to their fences, the lower one down or left
             Case Else
                 ' ------- ESTABLISH THE ENDPOINTS OF THE LINE -------
                 If x1 = x2 Then

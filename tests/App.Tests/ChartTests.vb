@@ -1238,6 +1238,33 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A border box plot's whiskers with an end arrow point out to their fences, the lower one down as
+    ' the upper one up (the lower one was turned to run up, its arrow at the box).
+    <Fact>
+    Public Sub LowerWhiskerArrowPointsToItsFence()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.ShowFence = True : sp.BorderBoxVert.BoxWidth = 30
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Red, sp.BorderBoxVert.Fence.Group(0))
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 9 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(9)
+        For k As Integer = 1 To 9 : plotIn.XYData(k).X = CStr(k) : plotIn.XYData(k).Y = CStr(k) : plotIn.XYData(k).Group = 1 : Next
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawScatterPlot(sp, plotIn.XYData, g)
+                Dim boxMid As Integer = sp.BorderBoxVert.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY)
+                Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(boxMid - 4, lower - 4).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
     ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
     <Fact>
