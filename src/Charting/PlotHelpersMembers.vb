@@ -234,12 +234,13 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group.
+    ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group, each piece
+    ''' in its own direction (code 16), also a vertical one between points of equal x.
     ''' </summary>
     Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
         Dim x(n - 1) As Double, y(n - 1) As Double
         Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
-        DrawConfidenceLine(2, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
+        DrawConfidenceLine(16, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
     End Sub
 
     ''' <summary>

@@ -722,6 +722,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A connecting line that runs down between two points of equal x, (5, 8) then (5, 2) in data order,
+    ' has that piece's end arrow at (5, 2), pointing down (the piece was turned to run up, its arrow at (5, 8)).
+    <Fact>
+    Public Sub ConnectingLineRunningDownHasItsArrowBelow()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, sp.ConnLine.Line.Group(1))
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4
+            points(k).X = CStr({0, 2, 5, 5, 8}(k)) : points(k).Y = CStr({0, 5, 8, 2, 5}(k)) : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(56, 86).R < 128)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
     ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
     ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
