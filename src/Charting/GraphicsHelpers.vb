@@ -1104,6 +1104,9 @@ skipx:
                     ComputeCapOffsets(ArrowSfla.CapLength, ArrowSflb.CapLength, R1, R2)
                     Mag = SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth) / 2
                     If Mag <= 0.0 Then Mag = 1
+                    ' A vertical line (a vertical box plot's whisker) turns the fill by 90, so a gradient
+                    ' runs along it as along a horizontal one.
+                    If linePoints.BX1 = linePoints.BX2 Then LineFill.Angle += 90
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - R1 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + R2 * CapScale + 1.0
                     LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - Mag * CapScale - 0.5
@@ -1135,7 +1138,9 @@ skipx:
                         LineFill.Bounds.Width = CapScale + 1
                     End If
                 Case 3
-                    LineFill.Angle += 90
+                    ' A horizontal line (a vertical box plot's fence or median) keeps the fill's angle,
+                    ' so a gradient runs along it as along a vertical one.
+                    If linePoints.BY1 <> linePoints.BY2 Then LineFill.Angle += 90
                     Dim ArrowSfla As PenCapAdjStructure
                     Dim ArrowSflb As PenCapAdjStructure
                     Dim ArrowSfl As PenCapAdjStructure

@@ -1260,28 +1260,54 @@ Public Class ChartTests
     ' the upper one up (the lower one was turned to run up, its arrow at the box).
     <Fact>
     Public Sub LowerWhiskerArrowPointsToItsFence()
-        PlotHelpers.InitializeSymbolTables()
-        PlotParameterReader.ApplyDefaultStyles()
-        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
-        PlotHelpers.ApplyDefaults(sp)
-        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.ShowFence = True : sp.BorderBoxVert.BoxWidth = 30
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
         PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Red, sp.BorderBoxVert.Fence.Group(0))
+        Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp)
+            Dim boxMid As Integer = sp.BorderBoxVert.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(boxMid - 4, lower - 4).ToArgb)
+        End Using
+    End Sub
+
+    ' A vertical border box plot's median in a red-to-blue gradient runs red to blue along it, as the
+    ' horizontal plot's does (its fill lay across the line, all one colour).
+    <Fact>
+    Public Sub VerticalBoxPlotsMedianGradientRunsAlongIt()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.BorderBoxVert.ShowMedian = True : sp.BorderBoxVert.MedianColorSource = 0
+        PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, sp.BorderBoxVert.Median.Group(0))
+        With sp.BorderBoxVert.Median.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp)
+            Dim left As Integer = sp.BorderBoxVert.BoxLeftOrTop, median As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY * 5)
+            Assert.True(bmp.GetPixel(left + 3, median).R > 200 AndAlso bmp.GetPixel(left + 27, median).B > 200)
+        End Using
+    End Sub
+
+    ' The left border box plot, 30 pixels wide with its fences shown, of a scatter plot of (k, k) for k = 1 To 9,
+    ' drawn as the editor draws it.
+    Private Shared Function DrawnBorderBoxPlotOfOneToNine(ByRef sp As Charting2.ScatterPlotType) As Bitmap
+        Dim plotIn As Charting2.ScatterPlotInType
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.ShowFence = True : sp.BorderBoxVert.BoxWidth = 30
         plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 9 : plotIn.SPL.GroupName = {"", "a"}
         plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
         ReDim plotIn.XYData(9)
         For k As Integer = 1 To 9 : plotIn.XYData(k).X = CStr(k) : plotIn.XYData(k).Y = CStr(k) : plotIn.XYData(k).Group = 1 : Next
         Try
             AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
-            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+            Dim bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom)
+            Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.White)
                 ChartRenderer.DrawScatterPlot(sp, plotIn.XYData, g)
-                Dim boxMid As Integer = sp.BorderBoxVert.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY)
-                Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(boxMid - 4, lower - 4).ToArgb)
             End Using
+            Return bmp
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
-    End Sub
+    End Function
 
     ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
     ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
