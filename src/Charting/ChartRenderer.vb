@@ -1117,7 +1117,7 @@ Partial Friend Module ChartRenderer
 
                             ' The base line overshoots both ends by Fbox and includes the
                             ' horizontal extensions.
-                            PlotHelpers2.DrawLineSegment(1, BorderHist.LeftEdge - Fbox + ExtX1, FramePos + ExtY1, BorderHist.RightEdge + Fbox + ExtX2, FramePos + ExtY2, _
+                            PlotHelpers2.DrawLineSegment(0, BorderHist.LeftEdge - Fbox + ExtX1, FramePos + ExtY1, BorderHist.RightEdge + Fbox + ExtX2, FramePos + ExtY2, _
                                        BorderHist.PlotFrame, Symbols, g)
 
                     End Select

@@ -1804,6 +1804,28 @@ Public Class ChartTests
         Return bmp
     End Function
 
+    ' A horizontal border histogram's base-only frame line in a red-to-blue gradient runs red to blue
+    ' along it, as the vertical one's does (its fill lay across it: a blue and a red stripe).
+    <Fact>
+    Public Sub HorizontalBorderHistogramsBaseLineGradientRunsAlongIt()
+        PlotHelpers.InitializeSymbolTables()
+        Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitHistogramDefaults(1, h)
+        h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "4" : h.XMin = 0 : h.XMax = 10
+        h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120 : h.ShowPlotFrame = 1 : h.ShowFrameBaseOnly = 1
+        PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, h.PlotFrame.Group(0))
+        With h.PlotFrame.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        ReDim symbols.Group(1)
+        Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 1, 1, 1, 1, 1}, symbols, g)
+            Assert.True(bmp.GetPixel(24, 20).R > 200 AndAlso bmp.GetPixel(116, 20).B > 200)
+        End Using
+    End Sub
+
     ' An overlaid border histogram of a single bin (a bar count of 1) closes its bar's outline: the
     ' one bin is also the last, which returns to the base line, in both orientations.
     <Fact>
