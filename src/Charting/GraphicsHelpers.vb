@@ -1128,7 +1128,9 @@ skipx:
                     End If
                     CapScale = GetArrowScale(ArrowSfl.LCType, LineStyle.Width)
 
-                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.Y1, linePoints.Y2) - ArrowSfla.CapLength * CapScale - 0.5
+                    ' The room above the line is for the cap of the end at the top (the end cap of a
+                    ' line drawn upward).
+                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.Y1, linePoints.Y2) - If(linePoints.Y1 <= linePoints.Y2, ArrowSfla, ArrowSflb).CapLength * CapScale - 0.5
                     LineFill.Bounds.Height = Math.Abs(linePoints.Y2 - linePoints.Y1) + (ArrowSfla.CapLength + ArrowSflb.CapLength) * CapScale + 1
                     If ArrowSfl.CapWidth <> 0 Then
                         LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.X1, linePoints.X2) - SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth) / 2 * CapScale - 0.5

@@ -467,6 +467,29 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A vertical mean line in a red-to-blue gradient with a begin arrow, drawn upward from the axis minimum,
+    ' has its arrow's tip in the first colour, as a horizontal one has (the fill's box left room for the
+    ' begin cap at the top, and the tip at the bottom wrapped round to blue).
+    <Fact>
+    Public Sub VerticalMeanLinesBeginArrowTakesTheFirstColour()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
+        PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, sp.MeanLineVert.Line.Group(1))
+        With sp.MeanLineVert.Line.Group(1).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Dim points(2) As Charting2.PlotArrayType
+        points(1).X = "4" : points(1).Y = "2" : points(1).Group = 1
+        points(2).X = "6" : points(2).Y = "8" : points(2).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(60, 111).R > 200)
+        End Using
+    End Sub
+
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
     ' list) lays out the regression line's label and the group's.
     <Fact>
