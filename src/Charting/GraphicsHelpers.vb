@@ -1159,7 +1159,8 @@ skipx:
                     CapScale = GetArrowScale(ArrowSfl.LCType, LineStyle.Width)
                     M = SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth)
                     If M <= 0.0 Then M = 1
-                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - ArrowSfla.CapLength * CapScale - 0.5
+                    ' The room above the line is for the cap of the end at the top.
+                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - If(linePoints.BY1 <= linePoints.BY2, ArrowSfla, ArrowSflb).CapLength * CapScale - 0.5
                     LineFill.Bounds.Height = Math.Abs(linePoints.BY2 - linePoints.BY1) + (ArrowSfla.CapLength + ArrowSflb.CapLength) * CapScale + 1
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - M / 2 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + M * CapScale + 1.0

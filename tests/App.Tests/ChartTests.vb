@@ -719,6 +719,31 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A vertical reference line in a red-to-blue gradient with a begin arrow has its arrow's tip, at the
+    ' bottom, in the first colour (the fill's box left room for the begin cap at the top: blue at the tip).
+    <Fact>
+    Public Sub VerticalReferenceLinesBeginArrowTakesTheFirstColour()
+        Dim meta As Charting2.MetaType, axis As Charting2.AxisParmsType, symbols As Charting2.SymbolGroupsStructure
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.AxisLineLeft = 10 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, meta.InterceptX, meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, meta.InterceptY, meta.SlopeY)
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 10
+        Dim lines(1) As Charting2.ExtraLineStructure, ends(1) As Charting2.LineAddEndsType
+        lines(1).Active = 1 : lines(1).LineDirection = 3 : lines(1).Value = 5
+        ReDim lines(1).Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, lines(1).Line.Group(0))
+        With lines(1).Line.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawExtraLines(3, meta, 1, lines, ends, axis, axis, symbols, g)
+            Assert.True(bmp.GetPixel(60, 111).R > 200)
+        End Using
+    End Sub
+
     ' A line drawn across the whole plot area keeps its direction when it is clipped to the box,
     ' so its end arrow stays at its end: one running right to left starts on the right edge.
     <Fact>
