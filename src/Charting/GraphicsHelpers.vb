@@ -1104,6 +1104,9 @@ skipx:
                     ComputeCapOffsets(ArrowSfla.CapLength, ArrowSflb.CapLength, R1, R2)
                     Mag = SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth) / 2
                     If Mag <= 0.0 Then Mag = 1
+                    ' A vertical line (a vertical box plot's whisker) turns the fill by 90, so a gradient
+                    ' runs along it as along a horizontal one.
+                    If linePoints.BX1 = linePoints.BX2 Then LineFill.Angle += 90
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - R1 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + R2 * CapScale + 1.0
                     LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - Mag * CapScale - 0.5
@@ -1125,7 +1128,9 @@ skipx:
                     End If
                     CapScale = GetArrowScale(ArrowSfl.LCType, LineStyle.Width)
 
-                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.Y1, linePoints.Y2) - ArrowSfla.CapLength * CapScale - 0.5
+                    ' The room above the line is for the cap of the end at the top (the end cap of a
+                    ' line drawn upward).
+                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.Y1, linePoints.Y2) - If(linePoints.Y1 <= linePoints.Y2, ArrowSfla, ArrowSflb).CapLength * CapScale - 0.5
                     LineFill.Bounds.Height = Math.Abs(linePoints.Y2 - linePoints.Y1) + (ArrowSfla.CapLength + ArrowSflb.CapLength) * CapScale + 1
                     If ArrowSfl.CapWidth <> 0 Then
                         LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.X1, linePoints.X2) - SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth) / 2 * CapScale - 0.5
@@ -1135,7 +1140,9 @@ skipx:
                         LineFill.Bounds.Width = CapScale + 1
                     End If
                 Case 3
-                    LineFill.Angle += 90
+                    ' A horizontal line (a vertical box plot's fence or median) keeps the fill's angle,
+                    ' so a gradient runs along it as along a vertical one.
+                    If linePoints.BY1 <> linePoints.BY2 Then LineFill.Angle += 90
                     Dim ArrowSfla As PenCapAdjStructure
                     Dim ArrowSflb As PenCapAdjStructure
                     Dim ArrowSfl As PenCapAdjStructure
@@ -1152,7 +1159,8 @@ skipx:
                     CapScale = GetArrowScale(ArrowSfl.LCType, LineStyle.Width)
                     M = SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth)
                     If M <= 0.0 Then M = 1
-                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - ArrowSfla.CapLength * CapScale - 0.5
+                    ' The room above the line is for the cap of the end at the top.
+                    LineFill.Bounds.Y = SpecialFunctions.Minimum(linePoints.BY1, linePoints.BY2) - If(linePoints.BY1 <= linePoints.BY2, ArrowSfla, ArrowSflb).CapLength * CapScale - 0.5
                     LineFill.Bounds.Height = Math.Abs(linePoints.BY2 - linePoints.BY1) + (ArrowSfla.CapLength + ArrowSflb.CapLength) * CapScale + 1
                     LineFill.Bounds.X = SpecialFunctions.Minimum(linePoints.BX1, linePoints.BX2) - M / 2 * CapScale - 0.5
                     LineFill.Bounds.Width = Math.Abs(linePoints.BX2 - linePoints.BX1) + M * CapScale + 1.0

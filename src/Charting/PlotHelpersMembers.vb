@@ -235,12 +235,13 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group.
+    ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group, each piece
+    ''' in its own direction (code 16), also a vertical one between points of equal x.
     ''' </summary>
     Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
         Dim x(n - 1) As Double, y(n - 1) As Double
         Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
-        DrawConfidenceLine(2, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
+        DrawConfidenceLine(16, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
     End Sub
 
     ''' <summary>
@@ -295,7 +296,8 @@ Partial Module PlotHelpers
                 PlotHelpers2.DrawLineSegment(2, cx - 1, cy, cx + 1, cy, sp.Sun.Line, sp.Symbols, gr)
                 For p As Integer = 0 To petals - 1
                     Dim angle As Double = 90 + p * 360.0# / petals
-                    PlotHelpers2.DrawLineSegment(2, cx, cy, CInt(cx + petal * GraphicsHelpers.CosDegrees(angle)), CInt(cy - petal * GraphicsHelpers.SinDegrees(angle)), sp.Sun.Line, sp.Symbols, gr)
+                    ' Code 16 keeps each petal's direction, from the centre out, whichever way it points.
+                    PlotHelpers2.DrawLineSegment(16, cx, cy, CInt(cx + petal * GraphicsHelpers.CosDegrees(angle)), CInt(cy - petal * GraphicsHelpers.SinDegrees(angle)), sp.Sun.Line, sp.Symbols, gr)
                 Next
             Next
         Next

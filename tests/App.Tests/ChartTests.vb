@@ -467,6 +467,29 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A vertical mean line in a red-to-blue gradient with a begin arrow, drawn upward from the axis minimum,
+    ' has its arrow's tip in the first colour, as a horizontal one has (the fill's box left room for the
+    ' begin cap at the top, and the tip at the bottom wrapped round to blue).
+    <Fact>
+    Public Sub VerticalMeanLinesBeginArrowTakesTheFirstColour()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
+        PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, sp.MeanLineVert.Line.Group(1))
+        With sp.MeanLineVert.Line.Group(1).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Dim points(2) As Charting2.PlotArrayType
+        points(1).X = "4" : points(1).Y = "2" : points(1).Group = 1
+        points(2).X = "6" : points(2).Y = "8" : points(2).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(60, 111).R > 200)
+        End Using
+    End Sub
+
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
     ' list) lays out the regression line's label and the group's.
     <Fact>
@@ -727,6 +750,31 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A vertical reference line in a red-to-blue gradient with a begin arrow has its arrow's tip, at the
+    ' bottom, in the first colour (the fill's box left room for the begin cap at the top: blue at the tip).
+    <Fact>
+    Public Sub VerticalReferenceLinesBeginArrowTakesTheFirstColour()
+        Dim meta As Charting2.MetaType, axis As Charting2.AxisParmsType, symbols As Charting2.SymbolGroupsStructure
+        meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
+        meta.AxisLineLeft = 10 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, meta.InterceptX, meta.SlopeX)
+        PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, meta.InterceptY, meta.SlopeY)
+        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 10
+        Dim lines(1) As Charting2.ExtraLineStructure, ends(1) As Charting2.LineAddEndsType
+        lines(1).Active = 1 : lines(1).LineDirection = 3 : lines(1).Value = 5
+        ReDim lines(1).Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, lines(1).Line.Group(0))
+        With lines(1).Line.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawExtraLines(3, meta, 1, lines, ends, axis, axis, symbols, g)
+            Assert.True(bmp.GetPixel(60, 111).R > 200)
+        End Using
+    End Sub
+
     ' A line drawn across the whole plot area keeps its direction when it is clipped to the box,
     ' so its end arrow stays at its end: one running right to left starts on the right edge.
     <Fact>
@@ -778,6 +826,41 @@ Public Class ChartTests
             g.Clear(Color.White)
             AxisTextDrawing.DrawActiveLines(1, sp.Line, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(110, 60).ToArgb)
+        End Using
+    End Sub
+
+    ' A chart's typed line drawn right to left, from (8, 5) to (2, 5), has its end arrow at (2, 5), as a
+    ' slanting one has (it was turned to run left to right, with the arrow at (8, 5)).
+    <Fact>
+    Public Sub TypedLineRunningLeftHasItsArrowAtItsEnd()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        Dim lines(1) As Charting2.ActiveLineStructure
+        lines(1).Active = 1 : lines(1).X1 = "8" : lines(1).Y1 = "5" : lines(1).X2 = "2" : lines(1).Y2 = "5"
+        ReDim lines(1).Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, lines(1).Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            AxisTextDrawing.DrawActiveLines(1, lines, sp.Meta, sp.AxisLeft, sp.AxisTop, g)
+            Assert.True(bmp.GetPixel(34, 56).R < 128 AndAlso bmp.GetPixel(86, 56).R > 128)
+        End Using
+    End Sub
+
+    ' A connecting line that runs down between two points of equal x, (5, 8) then (5, 2) in data order,
+    ' has that piece's end arrow at (5, 2), pointing down (the piece was turned to run up, its arrow at (5, 8)).
+    <Fact>
+    Public Sub ConnectingLineRunningDownHasItsArrowBelow()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, sp.ConnLine.Line.Group(1))
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4
+            points(k).X = CStr({0, 2, 5, 5, 8}(k)) : points(k).Y = CStr({0, 5, 8, 2, 5}(k)) : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(56, 86).R < 128)
         End Using
     End Sub
 
@@ -1297,6 +1380,59 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A border box plot's whiskers with an end arrow point out to their fences, the lower one down as
+    ' the upper one up (the lower one was turned to run up, its arrow at the box).
+    <Fact>
+    Public Sub LowerWhiskerArrowPointsToItsFence()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Red, sp.BorderBoxVert.Fence.Group(0))
+        Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp)
+            Dim boxMid As Integer = sp.BorderBoxVert.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(boxMid - 4, lower - 4).ToArgb)
+        End Using
+    End Sub
+
+    ' A vertical border box plot's median in a red-to-blue gradient runs red to blue along it, as the
+    ' horizontal plot's does (its fill lay across the line, all one colour).
+    <Fact>
+    Public Sub VerticalBoxPlotsMedianGradientRunsAlongIt()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.BorderBoxVert.ShowMedian = True : sp.BorderBoxVert.MedianColorSource = 0
+        PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, sp.BorderBoxVert.Median.Group(0))
+        With sp.BorderBoxVert.Median.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp)
+            Dim left As Integer = sp.BorderBoxVert.BoxLeftOrTop, median As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY * 5)
+            Assert.True(bmp.GetPixel(left + 3, median).R > 200 AndAlso bmp.GetPixel(left + 27, median).B > 200)
+        End Using
+    End Sub
+
+    ' The left border box plot, 30 pixels wide with its fences shown, of a scatter plot of (k, k) for k = 1 To 9,
+    ' drawn as the editor draws it.
+    Private Shared Function DrawnBorderBoxPlotOfOneToNine(ByRef sp As Charting2.ScatterPlotType) As Bitmap
+        Dim plotIn As Charting2.ScatterPlotInType
+        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.ShowFence = True : sp.BorderBoxVert.BoxWidth = 30
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 9 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(9)
+        For k As Integer = 1 To 9 : plotIn.XYData(k).X = CStr(k) : plotIn.XYData(k).Y = CStr(k) : plotIn.XYData(k).Group = 1 : Next
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Dim bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawScatterPlot(sp, plotIn.XYData, g)
+            End Using
+            Return bmp
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Function
+
     ' A border box plot's band holds all its boxes: DrawBoxPlot steps from box to box by the box
     ' width, MarginBetween and the box frame's width, so the layout makes room for as much.
     <Fact>
@@ -1678,6 +1814,23 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Sunflower petals with an end arrow point outward whichever way they run: the petal running
+    ' left from the centre has its arrow at its tip, as the one running right has (it was at the centre).
+    <Fact>
+    Public Sub SunflowerPetalsRunningLeftPointOutward()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.Sun.NumXBins = 1 : sp.Sun.NumYBins = 1 : sp.Sun.MaxPetals = 4
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 2, Color.Black, sp.Sun.Line.Group(0))
+        Dim points(4) As Charting2.PlotArrayType
+        For k As Integer = 1 To 4 : points(k).X = "5" : points(k).Y = "5" : points(k).Group = 1 : Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.SUN_GRAPH, points, sp, g, Nothing)
+            Assert.True(bmp.GetPixel(24, 56).R < 128 AndAlso bmp.GetPixel(96, 56).R < 128)
+        End Using
+    End Sub
+
     ' A scatter plot given a plot width of 0 (the editor's plot-size box goes down to 0) goes past
     ' its sunflower step, whose cells then have no width, rather than stopping the drawing.
     <Fact>
@@ -1774,6 +1927,28 @@ Public Class ChartTests
         End Using
         Return bmp
     End Function
+
+    ' A horizontal border histogram's base-only frame line in a red-to-blue gradient runs red to blue
+    ' along it, as the vertical one's does (its fill lay across it: a blue and a red stripe).
+    <Fact>
+    Public Sub HorizontalBorderHistogramsBaseLineGradientRunsAlongIt()
+        PlotHelpers.InitializeSymbolTables()
+        Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitHistogramDefaults(1, h)
+        h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "4" : h.XMin = 0 : h.XMax = 10
+        h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120 : h.ShowPlotFrame = 1 : h.ShowFrameBaseOnly = 1
+        PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, h.PlotFrame.Group(0))
+        With h.PlotFrame.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        ReDim symbols.Group(1)
+        Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 1, 1, 1, 1, 1}, symbols, g)
+            Assert.True(bmp.GetPixel(24, 20).R > 200 AndAlso bmp.GetPixel(116, 20).B > 200)
+        End Using
+    End Sub
 
     ' An overlaid border histogram of a single bin (a bar count of 1) closes its bar's outline: the
     ' one bin is also the last, which returns to the base line, in both orientations.
