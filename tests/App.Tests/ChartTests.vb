@@ -781,11 +781,12 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' A line in a gradient fill with arrows, from (5, 1) to (5.02, 9) over 500 pixels each way (one
-    ' pixel across, 400 up), is drawn: rounding leaves its arrow ends' quadratics without roots, and
-    ' the Single SolveQuadratic marks that with negative infinity, which the ends now take as such.
+    ' A line in a gradient fill with arrows is drawn when it runs steeply, from (5, 1) to (5.02, 9) over
+    ' 500 pixels each way (one pixel across, 400 up), or flatly, from (1, 5) to (9, 5.02): rounding leaves
+    ' the quadratics of its arrow ends (ComputeTangentPoints) or of its fill's box (ComputeArrowBounds)
+    ' without roots, and the Single SolveQuadratic marks that with negative infinity, which both now take as such.
     <Fact>
-    Public Sub SteepGradientLineWithArrowsIsDrawn()
+    Public Sub SteepAndFlatGradientLinesWithArrowsAreDrawn()
         Dim sp As Charting2.ScatterPlotType
         SetUpSmallScatterPlot(sp)
         sp.Meta.AxisTop = 100 : sp.Meta.AxisBottom = 600
@@ -797,14 +798,16 @@ Public Class ChartTests
             ReDim .Fill.Gradient.Color(2) : ReDim .Fill.Gradient.Position(2)
             .Fill.Gradient.Color(1) = Color.Red : .Fill.Gradient.Color(2) = Color.Red : .Fill.Gradient.Position(2) = 1
         End With
-        Dim points(2) As Charting2.PlotArrayType
-        points(1).X = "5" : points(1).Y = "1" : points(1).Group = 1
-        points(2).X = "5.02" : points(2).Y = "9" : points(2).Group = 1
-        Using bmp As New Bitmap(700, 700), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
-            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(350, 350).ToArgb)
-        End Using
+        For Each ends As String() In {New String() {"5", "1", "5.02", "9"}, New String() {"1", "5", "9", "5.02"}}
+            Dim points(2) As Charting2.PlotArrayType
+            points(1).X = ends(0) : points(1).Y = ends(1) : points(1).Group = 1
+            points(2).X = ends(2) : points(2).Y = ends(3) : points(2).Group = 1
+            Using bmp As New Bitmap(700, 700), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Connect_Points, points, sp, g, Nothing)
+                Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(350, 350).ToArgb)
+            End Using
+        Next
     End Sub
 
     ' A histogram bar standing on the horizontal axis (GetFrameSide 2) is outlined on every side
