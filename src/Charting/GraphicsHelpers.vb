@@ -890,7 +890,7 @@ skipx:
                     LineFill.Bounds.Height = Math.Abs(linePoints.BY2 - linePoints.BY1) + Mag * 2.0 * CapScale + 1.0
                 Case 1
                     ' Turning the fill angle by 90 for vertical shapes (and by 45 for diagonal
-                    ' ones below, -45 for falling ones) keeps a gradient running across the line the
+                    ' ones below, -45 for falling ones) keeps a gradient running along the line the
                     ' same way as on a horizontal line.
                     LineFill.Angle += 90
                     Dim ArrowSfla As PenCapAdjStructure
