@@ -56,12 +56,12 @@ Partial Module HistogramLayout
                     'Reduce the BinUnit if possible
                     Found = False
                     ' Each pass shrinks the unit tenfold, for at most 99 passes, until the path
-                    ' holds more than two bins.
+                    ' holds at least two bins (the 2 to 20 bins a typed unit is kept for).
                     For NumDecimal = 2 To 100
                         BinUnitOld /= 10.0#
                         MaxWholeBins = Math.Round(PathLength / BinUnitOld, 9)
 
-                        If MaxWholeBins > MinWholeBins Then
+                        If MaxWholeBins >= MinWholeBins Then
                             Found = True
                             Exit For
                         End If
@@ -78,7 +78,7 @@ Partial Module HistogramLayout
 
                         BinUnitOld *= 10.0#
                         MaxWholeBins = Math.Round(PathLength / BinUnitOld, 9)
-                        If MaxWholeBins < TestLength Then
+                        If MaxWholeBins <= TestLength Then
                             Found = True
                             Exit For
                         End If

@@ -361,6 +361,18 @@ Public Class ChartTests
         Assert.Equal(20, histo.NumBins)
     End Sub
 
+    ' A bin width shifted by powers of ten stops at the 2 to 20 bins a typed width is kept for: on 0 to 10,
+    ' 0.05 gives the 20 bins of 0.5 that 0.5 gives (not 2 of 5), and 50 the 2 bins of 5 that 5 gives (not 20 of 0.5).
+    <Fact>
+    Public Sub BinWidthShiftedByPowersOfTenStopsAtTwoToTwentyBins()
+        For Each typed() As Double In {New Double() {0.05, 20}, New Double() {50, 2}}
+            Dim histo As HistogramLayout.HistoParmsType
+            histo.XMin = 0 : histo.XMax = 10 : histo.BinUnitIn = typed(0) : histo.BinUnitType = 1
+            HistogramLayout.ComputeBins(histo)
+            Assert.Equal(CInt(typed(1)), histo.NumBins)
+        Next
+    End Sub
+
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
     ' whose values are all equal (no spread, so no normal curve).
     <Fact>
