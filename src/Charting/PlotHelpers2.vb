@@ -2502,22 +2502,21 @@ Module PlotHelpers2
             End If
         End If
 
-        ' Nothing is drawn if any extended coordinate is negative, but the pen is still disposed.
-        If xi >= 0 And yi >= 0 And L3 >= 0 And L4 >= 0 Then
-            ' ------- DRAW THE LINE -------
-            O2.BX1 = xi
-            O2.BY1 = L3
-            O2.BX2 = yi
-            O2.BY2 = L4
-            O2.X1 = xi
-            O2.X2 = yi
-            O2.Y1 = L3
-            O2.Y2 = L4
-            GraphicsHelpers.CreateSymbolArrowPen(symbolCode, lineGroups, O2, LineThick, symbolGroups)
+        ' ------- DRAW THE LINE -------
+        ' An end extended past the picture's left or top edge is drawn there, as one past its
+        ' right or bottom edge is.
+        O2.BX1 = xi
+        O2.BY1 = L3
+        O2.BX2 = yi
+        O2.BY2 = L4
+        O2.X1 = xi
+        O2.X2 = yi
+        O2.Y1 = L3
+        O2.Y2 = L4
+        GraphicsHelpers.CreateSymbolArrowPen(symbolCode, lineGroups, O2, LineThick, symbolGroups)
 
-            gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-            gr.DrawLine(LineThick, xi, L3, yi, L4)
-        End If
+        gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        gr.DrawLine(LineThick, xi, L3, yi, L4)
         LineThick.Dispose()
 
     End Sub
@@ -2639,22 +2638,21 @@ Module PlotHelpers2
                 End If
         End Select
 
-        ' only draw line if above 0
-        If L1 >= 0 And L2 >= 0 And L3 >= 0 And L4 >= 0 Then
-            ' ------- DRAW THE LINE -------
-            O2.BX1 = L1
-            O2.BY1 = L3
-            O2.BX2 = L2
-            O2.BY2 = L4
-            O2.X1 = L1
-            O2.X2 = L2
-            O2.Y1 = L3
-            O2.Y2 = L4
-            GraphicsHelpers.CreateSymbolArrowPen(SymCode, lineGroups, O2, LineThick, symbolGroups)
+        ' ------- DRAW THE LINE -------
+        ' An end extended past the picture's left or top edge is drawn there, as one past its
+        ' right or bottom edge is.
+        O2.BX1 = L1
+        O2.BY1 = L3
+        O2.BX2 = L2
+        O2.BY2 = L4
+        O2.X1 = L1
+        O2.X2 = L2
+        O2.Y1 = L3
+        O2.Y2 = L4
+        GraphicsHelpers.CreateSymbolArrowPen(SymCode, lineGroups, O2, LineThick, symbolGroups)
 
-            gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-            gr.DrawLine(LineThick, L1, L3, L2, L4)
-        End If
+        gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        gr.DrawLine(LineThick, L1, L3, L2, L4)
         LineThick.Dispose()
 
     End Sub

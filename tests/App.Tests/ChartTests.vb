@@ -693,6 +693,28 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A line whose end extension reaches past the picture's top edge is drawn up to that edge, as one
+    ' reaching past its right or bottom edge is: a bottom-axis grid line and a vertical mean line
+    ' ended 30 above a box 10 from the top were left out wholly.
+    <Fact>
+    Public Sub LinesExtendedPastThePicturesTopAreDrawn()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        Dim axis As Charting2.AxisParmsType = sp.AxisBottom
+        axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.Begin = 10 : axis.EndPt = 110 : axis.Intercept = sp.Meta.InterceptX : axis.Slope = sp.Meta.SlopeX
+        axis.Ref.MajorCount = 1 : axis.Ref.RefValue = {0, 5} : axis.GridMajor.Active = 1 : axis.GridMajor.LineAddEnds.AddToEnd = 30
+        sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 10 : sp.MeanLineVert.Active = 1 : sp.MeanLineVert.LineAddEnds.AddToEnd = 30
+        Dim points(1) As Charting2.PlotArrayType
+        points(1).X = "2" : points(1).Y = "5" : points(1).Group = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Grid_Lines, axis, sp.Symbols, sp.Meta, g)
+            PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(30, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A line format record is read in DescribeLineFormat's order: a pattern other than 0 carries
     ' sixteen lengths, and the fill comes after them.
     <Fact>
