@@ -196,14 +196,8 @@ Namespace Charting
                 End If
             Loop
 
-            ' The prefactor xx^pp·cx^(qq-1)/B(a,b) is built in logs; below -80 (about 1.8E-35) it
-            ' is taken as 0.
-            temp = pp * Math.Log(xx) + (qq - 1.0) * Math.Log(cx) - logBeta
-            If temp > -80.0 Then
-                temp = Math.Exp(temp)
-            Else
-                temp = 0.0
-            End If
+            ' The prefactor xx^pp·cx^(qq-1)/B(a,b) is built in logs.
+            temp = Math.Exp(pp * Math.Log(xx) + (qq - 1.0) * Math.Log(cx) - logBeta)
 
             sum = sum * temp / pp
             If swapped = -1 Then sum = 1.0 - sum

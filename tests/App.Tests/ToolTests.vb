@@ -85,6 +85,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Beta (type 1), shapes 5 and 5, noncentrality 1: Pr(X <= 1E-08) = 7.6423E-39 (the Poisson mixture of
+    ' I_x(5 + j, 5) summed in high precision). The central term, cut to 0 where its prefactor fell below 1E-35, less
+    ' the step gx, which was not cut, went negative, and its log made both results NaN.
+    <Fact>
+    Public Sub ProbabilityCalculatorsNoncentralBetaFarLowerTail()
+        AppGlobals.ProbIndex = 1
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "5"
+            f.TextBoxNC10.Text = "5"
+            f.TextBoxNC8.Text = "1"
+            f.TextBoxNC6.Text = "1E-08"
+            Assert.Equal(7.6423E-39, CDbl(f.InputTextBox.Text), 1.0E-42)
+        End Using
+    End Sub
+
     ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
     ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
     ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
