@@ -180,9 +180,9 @@ Partial Module SpecialFunctions2
         End If
         ib = -1.0#
         upr = 1.0#
-        ' Bisects r over [-1, 1], assuming ComputeTailProbability rises with r. Runs at most np +
-        ' 1 evaluations and returns the last midpoint, not the bracket.
-        Do While (Math.Abs(d - aj) > AppGlobals.MaxValue) And (j <= np)
+        ' Bisects r over [-1, 1], assuming ComputeTailProbability rises with r. Runs at least one and
+        ' at most np + 1 evaluations and returns the last midpoint, not the bracket.
+        Do
             r = (upr + ib) / 2.0#
             aj = ComputeTailProbability(r, e, g)
             j += 1
@@ -194,7 +194,7 @@ Partial Module SpecialFunctions2
                 ib = r
                 upr = r
             End If
-        Loop
+        Loop While (Math.Abs(d - aj) > AppGlobals.MaxValue) And (j <= np)
         FindRootBisection = r
     End Function
     Public Function ComputeBinomialTail(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Double

@@ -101,6 +101,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Correlation inverse (type 5), 20 pairs, population correlation 0: Pr(R <= r) = 0.999999999999 at r = 0.9694
+    ' (t = 16.753 on 18 df). The probability lies within the precision (1E-12) of the 1 the bisection's value starts
+    ' at, so its loop ran no step and showed r = 0, where Pr(R <= r) is 0.5.
+    <Fact>
+    Public Sub ProbabilityCalculatorsCorrelationInverseNextToOne()
+        AppGlobals.ProbIndex = 5
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC7.Text = "20"
+            f.TextBoxNC10.Text = "0"
+            f.TextBoxNC6.Text = "0.999999999999"
+            Assert.Equal(0.9694, CDbl(f.InputTextBox.Text), 2)
+        End Using
+    End Sub
+
     ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
     ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
     ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
