@@ -267,13 +267,6 @@ Namespace Charting
                         End If
                     End If
 
-                    Select Case AppGlobals.ColorSettings.Macros(AppGlobals.ColorSettings.CurrentIndex).Args(1).TokenType
-                        Case 3
-                            AppGlobals.ColorSettings.ActionList(index).Args(1).Value = numValue
-                        Case 4
-                            AppGlobals.ColorSettings.ActionList(index).Args(1).Text = textValue
-                    End Select
-
                 Case 6
 
                 Case 7

@@ -48,6 +48,14 @@ Public Class MacroTests
         Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("count")).Args(1).Value)
     End Sub
 
+    ' A conditional step that jumps to a label written as a word (a variable, whose value the jump compares) leaves
+    ' the other variables as they stand: total sums 0 + 1 + 2 over the loop.
+    <Fact>
+    Public Sub ConditionalJumpToAWordLabelKeepsTheVariables()
+        Play({"' recorded", "8 count, 0", "1 top", "9 total, total, 312105, count", "9 count, count, 312105, 1", "5 count, 78956, 3, top"})
+        Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+    End Sub
+
     ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names, in
     ' any case, 49 reads a cell of a column given by number back into a variable.
     <Fact>
