@@ -1101,7 +1101,9 @@ skipx:
                     End If
 
                     CapScale = GetArrowScale(ArrowSfl.LCType, LineStyle.Width)
-                    ComputeCapOffsets(ArrowSfla.CapLength, ArrowSflb.CapLength, R1, R2)
+                    ' The room left of the line is for the cap of the end at the left (the end cap of a
+                    ' line drawn leftward, a horizontal box plot's lower whisker).
+                    ComputeCapOffsets(If(linePoints.BX1 <= linePoints.BX2, ArrowSfla, ArrowSflb).CapLength, If(linePoints.BX1 <= linePoints.BX2, ArrowSflb, ArrowSfla).CapLength, R1, R2)
                     Mag = SpecialFunctions.Maximum(ArrowSfla.CapWidth, ArrowSflb.CapWidth) / 2
                     If Mag <= 0.0 Then Mag = 1
                     ' A vertical line (a vertical box plot's whisker) turns the fill by 90, so a gradient

@@ -1411,11 +1411,31 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' The left border box plot, 30 pixels wide with its fences shown, of a scatter plot of (k, k) for k = 1 To 9,
-    ' drawn as the editor draws it.
-    Private Shared Function DrawnBorderBoxPlotOfOneToNine(ByRef sp As Charting2.ScatterPlotType) As Bitmap
-        Dim plotIn As Charting2.ScatterPlotInType
-        sp.BorderBoxVert.Active = 1 : sp.BorderBoxVert.ShowFence = True : sp.BorderBoxVert.BoxWidth = 30
+    ' A horizontal border box plot's lower whisker, drawn right to left from the box, in a red-to-blue gradient
+    ' with an end arrow, has its arrow's tip at the lower fence in the first colour (the fill's box left room
+    ' for the cap at the right end, and the tip past the fence wrapped round to blue).
+    <Fact>
+    Public Sub LeftWhiskersArrowTipTakesTheFirstColour()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.BorderBoxHort.FenceColorSource = 0
+        PlotHelpers.InitLineFormat(0, 0, 3, 0, 4, Color.Red, sp.BorderBoxHort.Fence.Group(0))
+        With sp.BorderBoxHort.Fence.Group(0).Fill
+            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
+            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
+        End With
+        Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp, True)
+            Dim boxMid As Integer = sp.BorderBoxHort.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptX + sp.Meta.SlopeX)
+            Assert.True(bmp.GetPixel(lower - 2, boxMid).R > 150)
+        End Using
+    End Sub
+
+    ' The left (or, across, the bottom) border box plot, 30 pixels wide with its fences shown, of a scatter plot
+    ' of (k, k) for k = 1 To 9, drawn as the editor draws it.
+    Private Shared Function DrawnBorderBoxPlotOfOneToNine(ByRef sp As Charting2.ScatterPlotType, Optional ByVal across As Boolean = False) As Bitmap
+        Dim plotIn As Charting2.ScatterPlotInType, box As Charting2.BorderBoxPlotType = If(across, sp.BorderBoxHort, sp.BorderBoxVert)
+        box.Active = 1 : box.ShowFence = True : box.BoxWidth = 30
+        If across Then sp.BorderBoxHort = box Else sp.BorderBoxVert = box
         plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 9 : plotIn.SPL.GroupName = {"", "a"}
         plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
         ReDim plotIn.XYData(9)
