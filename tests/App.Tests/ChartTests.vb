@@ -467,10 +467,7 @@ Public Class ChartTests
     Public Sub FallingLineGradientRunsAlongTheLine()
         Dim sp As Charting2.ScatterPlotType
         SetUpSmallScatterPlot(sp)
-        With sp.RegLine.Line.Group(0)
-            .Style.Width = 9 : .Fill.BrushType = PassFillStyleConstants.pGradient : .Fill.GradientType = 0 : .Fill.Angle = 0
-            .Fill.Gradient.N = 2 : .Fill.Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Fill.Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        sp.RegLine.Line.Group(0).Style.Width = 9 : GiveRedToBlueGradient(sp.RegLine.Line.Group(0).Fill)
         For Each k As Integer In {0, 1}
             Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
                 If k = 0 Then PlotHelpers2.DrawLineSegment(2, 20, 20, 180, 180, sp.RegLine.Line, sp.Symbols, g) Else PlotHelpers.DrawLineBetweenPoints(2, 20, 20, 180, 180, sp.RegLine.Line, g)
@@ -488,10 +485,7 @@ Public Class ChartTests
         SetUpSmallScatterPlot(sp)
         sp.AxisTop.Ref.Maximum = 10 : sp.AxisLeft.Ref.Maximum = 10
         PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, sp.MeanLineVert.Line.Group(1))
-        With sp.MeanLineVert.Line.Group(1).Fill
-            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
-            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        GiveRedToBlueGradient(sp.MeanLineVert.Line.Group(1).Fill)
         Dim points(2) As Charting2.PlotArrayType
         points(1).X = "4" : points(1).Y = "2" : points(1).Group = 1
         points(2).X = "6" : points(2).Y = "8" : points(2).Group = 1
@@ -798,10 +792,7 @@ Public Class ChartTests
         lines(1).Active = 1 : lines(1).LineDirection = 3 : lines(1).Value = 5
         ReDim lines(1).Line.Group(0)
         PlotHelpers.InitLineFormat(0, 5, 0, 0, 4, Color.Red, lines(1).Line.Group(0))
-        With lines(1).Line.Group(0).Fill
-            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
-            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        GiveRedToBlueGradient(lines(1).Line.Group(0).Fill)
         Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             AxisTextDrawing.DrawExtraLines(3, meta, 1, lines, ends, axis, axis, symbols, g)
@@ -1438,10 +1429,7 @@ Public Class ChartTests
         SetUpSmallScatterPlot(sp)
         sp.BorderBoxVert.ShowMedian = True : sp.BorderBoxVert.MedianColorSource = 0
         PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, sp.BorderBoxVert.Median.Group(0))
-        With sp.BorderBoxVert.Median.Group(0).Fill
-            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
-            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        GiveRedToBlueGradient(sp.BorderBoxVert.Median.Group(0).Fill)
         Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp)
             Dim left As Integer = sp.BorderBoxVert.BoxLeftOrTop, median As Integer = CInt(sp.Meta.InterceptY + sp.Meta.SlopeY * 5)
             Assert.True(bmp.GetPixel(left + 3, median).R > 200 AndAlso bmp.GetPixel(left + 27, median).B > 200)
@@ -1457,14 +1445,17 @@ Public Class ChartTests
         SetUpSmallScatterPlot(sp)
         sp.BorderBoxHort.FenceColorSource = 0
         PlotHelpers.InitLineFormat(0, 0, 3, 0, 4, Color.Red, sp.BorderBoxHort.Fence.Group(0))
-        With sp.BorderBoxHort.Fence.Group(0).Fill
-            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
-            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        GiveRedToBlueGradient(sp.BorderBoxHort.Fence.Group(0).Fill)
         Using bmp As Bitmap = DrawnBorderBoxPlotOfOneToNine(sp, True)
             Dim boxMid As Integer = sp.BorderBoxHort.BoxLeftOrTop + 15, lower As Integer = CInt(sp.Meta.InterceptX + sp.Meta.SlopeX)
             Assert.True(bmp.GetPixel(lower - 2, boxMid).R > 150)
         End Using
+    End Sub
+
+    ' Gives a fill a linear gradient from red to blue at angle 0.
+    Private Shared Sub GiveRedToBlueGradient(ByRef fill As Charting2.FillStructure)
+        fill.BrushType = PassFillStyleConstants.pGradient : fill.GradientType = 0 : fill.Angle = 0
+        fill.Gradient.N = 2 : fill.Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : fill.Gradient.Position = {0.0, 0.0, 1.0}
     End Sub
 
     ' The left (or, across, the bottom) border box plot, 30 pixels wide with its fences shown, of a scatter plot
@@ -1995,10 +1986,7 @@ Public Class ChartTests
         h.N = 8 : h.NumGroups = 1 : h.HistoType = 0 : h.NumBars = "4" : h.XMin = 0 : h.XMax = 10
         h.LeftOrTop = 20 : h.Width = 44 : h.Bound1 = 20 : h.Bound2 = 120 : h.ShowPlotFrame = 1 : h.ShowFrameBaseOnly = 1
         PlotHelpers.InitLineFormat(0, 0, 0, 0, 7, Color.Red, h.PlotFrame.Group(0))
-        With h.PlotFrame.Group(0).Fill
-            .BrushType = PassFillStyleConstants.pGradient : .GradientType = 0 : .Angle = 0
-            .Gradient.N = 2 : .Gradient.Color = {Color.Empty, Color.Red, Color.Blue} : .Gradient.Position = {0.0, 0.0, 1.0}
-        End With
+        GiveRedToBlueGradient(h.PlotFrame.Group(0).Fill)
         ReDim symbols.Group(1)
         Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
