@@ -109,6 +109,8 @@ Public NotInheritable Class FavoritesFrm
         Next
         If proceedure = True Then Exit Sub
         FavoritesListBox.Items.Add(ProcedureListBox.SelectedItem)
+        ' The chosen favourite may have been the last one, whose Move Down was disabled.
+        FavoritesListBox_SelectedIndexChanged(FavoritesListBox, EventArgs.Empty)
     End Sub
 End Class
 End Namespace

@@ -230,6 +230,40 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The last favourite, chosen, can't move down; a procedure added after it makes it the last but
+    ' one, and Move Down is enabled for it.
+    <Fact>
+    Public Sub FavouriteBeforeAnAddedOneCanMoveDown()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Dim name As String = AppGlobals.RegionRecords(4).Name
+        Dim downBefore As Boolean = True, downAfter As Boolean = False
+        Try
+            AppGlobals.IndexC = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            AppGlobals.RegionRecords(4).Name = "Proc4"
+            Using picker As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            picker.Stop()
+                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
+                                            dialog.FavoritesListBox.SelectedIndex = 0
+                                            downBefore = dialog.MoveDownButton.Enabled
+                                            dialog.ProcedureListBox.SelectedItem = "Proc4"
+                                            dialog.AddtoFavsBtn.PerformClick()
+                                            downAfter = dialog.MoveDownButton.Enabled
+                                            dialog.CancelButton.PerformClick()
+                                        End Sub
+                picker.Start()
+                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
+            End Using
+            Assert.False(downBefore)
+            Assert.True(downAfter)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.RegionRecords(4).Name = name
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
     ' Favorites list, its tool bar's Favorites drop-down and its Favorites node (30), and in the
     ' dialog's list when it opens again.
