@@ -86,8 +86,8 @@ Public Class ToolTests
     End Sub
 
     ' Beta (type 1), shapes 5 and 5, noncentrality 1: Pr(X <= 1E-08) = 7.6423E-39 (the Poisson mixture of
-    ' I_x(5 + j, 5) summed in high precision). The central term, cut to 0 where its prefactor fell below 1E-35, less
-    ' the step gx, which was not cut, went negative, and its log made both results NaN.
+    ' I_x(5 + j, 5) summed in high precision). The central term, cut to 0 where its prefactor fell below exp(-80)
+    ' (about 1.8E-35), less the step gx, which was not cut, went negative, and its log made both results NaN.
     <Fact>
     Public Sub ProbabilityCalculatorsNoncentralBetaFarLowerTail()
         AppGlobals.ProbIndex = 1
