@@ -53,13 +53,14 @@ Module PlotLayoutHelpers
 
     ''' <summary>
     ''' Sets the band of a border plot that sits on this side (0 top or left, 1 bottom or right):
-    ''' cursor moves past marginBefore, the band (leftOrTop, width wide, plus its frame) and
-    ''' marginAfter. Inactive plots and plots on the other side leave everything unchanged.
+    ''' cursor moves past marginBefore, the band (leftOrTop, width wide, plus its frame, drawn
+    ''' on the band's edges, half of it each side) and marginAfter. Inactive plots and plots on
+    ''' the other side leave everything unchanged.
     ''' </summary>
     Public Sub LayoutBorderSegment(ByRef cursor As Integer, ByVal active As Integer, ByVal position As Integer, ByVal side As Integer, ByVal marginBefore As Integer, ByRef leftOrTop As Double, ByVal width As Integer, ByVal frameWidth As Integer, ByVal marginAfter As Integer)
         If active = 0 Or position <> side Then Exit Sub
         cursor = cursor + marginBefore
-        leftOrTop = cursor
+        leftOrTop = cursor + frameWidth \ 2
         cursor = cursor + width + frameWidth + marginAfter
     End Sub
 

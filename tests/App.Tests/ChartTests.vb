@@ -1279,6 +1279,32 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A border dot plot's frame is drawn on its band's edges, half of it each side, so a wide
+    ' frame on a top band keeps the inside margin to the axis, as a band at the bottom keeps it
+    ' (the whole frame width was laid out after the band: toward the axis on top, outward below).
+    <Fact>
+    Public Sub HistogramBorderDotFrameKeepsTheInsideMargin()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 3 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        plotIn.XYData = {Nothing, New Charting2.PlotArrayType With {.X = "1", .Group = 1}, New Charting2.PlotArrayType With {.X = "5", .Group = 1}, New Charting2.PlotArrayType With {.X = "9", .Group = 1}}
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 3 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.BorderDotHort.Active = 1 : histogram.BorderDotHort.Position = 0 : histogram.BorderDotHort.ShowFrame = 1
+        histogram.BorderDotHort.Frame.Group(0).Style.Width = 9
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.RightEdge, histogram.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawHistogramBorders(histogram, plotIn.XYData, g)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(histogram.Meta.AxisLeft + 5, histogram.Meta.AxisTop - histogram.BorderDotHort.MarginInside - 1).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
     ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
     <Fact>
