@@ -52,6 +52,19 @@ Public Class OptionsTests
         Return options
     End Function
 
+    ' Opens the favourites dialog as the main window does and, once it is shown, runs act on it; act
+    ' closes it with OK or Cancel.
+    Private Shared Sub OnFavouritesDialog(ByVal act As Action(Of PASS_2010.FavoritesFrm))
+        Using picker As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler picker.Tick, Sub()
+                                        picker.Stop()
+                                        act(Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First())
+                                    End Sub
+            picker.Start()
+            My.Forms.GetFavoritesForm().ShowFavoritesDialog()
+        End Using
+    End Sub
+
     ' Sets the dialog's number box SpinBox4 to 37, closes the dialog by close, and gives the value LoadSettings reads
     ' back at the next start.
     Private Shared Function OptionReadAfterClosing(ByVal close As Action(Of PASS_2010.OptionsFrm)) As Integer
@@ -210,18 +223,12 @@ Public Class OptionsTests
         Try
             AppGlobals.IndexC = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
-            Using picker As New Windows.Forms.Timer With {.Interval = 300}
-                AddHandler picker.Tick, Sub()
-                                            picker.Stop()
-                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
-                                            dialog.FavoritesListBox.SelectedIndex = 0
-                                            up = dialog.MoveUpButton.Enabled
-                                            down = dialog.MoveDownButton.Enabled
-                                            dialog.CancelButton.PerformClick()
-                                        End Sub
-                picker.Start()
-                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
-            End Using
+            OnFavouritesDialog(Sub(dialog)
+                                   dialog.FavoritesListBox.SelectedIndex = 0
+                                   up = dialog.MoveUpButton.Enabled
+                                   down = dialog.MoveDownButton.Enabled
+                                   dialog.CancelButton.PerformClick()
+                               End Sub)
             Assert.False(up)
             Assert.False(down)
         Finally
@@ -241,20 +248,14 @@ Public Class OptionsTests
             AppGlobals.IndexC = {1, 3}
             AppGlobals.RegionRecords(3).Name = "Proc3"
             AppGlobals.RegionRecords(4).Name = "Proc4"
-            Using picker As New Windows.Forms.Timer With {.Interval = 300}
-                AddHandler picker.Tick, Sub()
-                                            picker.Stop()
-                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
-                                            dialog.FavoritesListBox.SelectedIndex = 0
-                                            downBefore = dialog.MoveDownButton.Enabled
-                                            dialog.ProcedureListBox.SelectedItem = "Proc4"
-                                            dialog.AddtoFavsBtn.PerformClick()
-                                            downAfter = dialog.MoveDownButton.Enabled
-                                            dialog.CancelButton.PerformClick()
-                                        End Sub
-                picker.Start()
-                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
-            End Using
+            OnFavouritesDialog(Sub(dialog)
+                                   dialog.FavoritesListBox.SelectedIndex = 0
+                                   downBefore = dialog.MoveDownButton.Enabled
+                                   dialog.ProcedureListBox.SelectedItem = "Proc4"
+                                   dialog.AddtoFavsBtn.PerformClick()
+                                   downAfter = dialog.MoveDownButton.Enabled
+                                   dialog.CancelButton.PerformClick()
+                               End Sub)
             Assert.False(downBefore)
             Assert.True(downAfter)
         Finally
@@ -274,17 +275,11 @@ Public Class OptionsTests
         Try
             ReDim AppGlobals.IndexC(0)
             AppGlobals.RegionRecords(3).Name = "Proc3"
-            Using picker As New Windows.Forms.Timer With {.Interval = 300}
-                AddHandler picker.Tick, Sub()
-                                            picker.Stop()
-                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
-                                            dialog.ProcedureListBox.SelectedItem = "Proc3"
-                                            dialog.AddtoFavsBtn.PerformClick()
-                                            dialog.OKButton.PerformClick()
-                                        End Sub
-                picker.Start()
-                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
-            End Using
+            OnFavouritesDialog(Sub(dialog)
+                                   dialog.ProcedureListBox.SelectedItem = "Proc3"
+                                   dialog.AddtoFavsBtn.PerformClick()
+                                   dialog.OKButton.PerformClick()
+                               End Sub)
 
             Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
             Assert.Equal("Proc3", main.FavoritesList.Items(0).Text)
@@ -294,16 +289,10 @@ Public Class OptionsTests
             Click(main.CatFavorites)
             Assert.Contains(main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)(), Function(b) b.Text = "Proc3")
 
-            Using reader As New Windows.Forms.Timer With {.Interval = 300}
-                AddHandler reader.Tick, Sub()
-                                            reader.Stop()
-                                            Dim dialog As PASS_2010.FavoritesFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.FavoritesFrm).First()
-                                            listed = String.Join(";", dialog.FavoritesListBox.Items.Cast(Of String)())
-                                            dialog.CancelButton.PerformClick()
-                                        End Sub
-                reader.Start()
-                My.Forms.GetFavoritesForm().ShowFavoritesDialog()
-            End Using
+            OnFavouritesDialog(Sub(dialog)
+                                   listed = String.Join(";", dialog.FavoritesListBox.Items.Cast(Of String)())
+                                   dialog.CancelButton.PerformClick()
+                               End Sub)
             Assert.Equal("Proc3", listed)
         Finally
             AppGlobals.RegionRecords(3).Name = Nothing
