@@ -141,12 +141,13 @@ Partial Module HistogramLayout
 
                                                 Case 0 'top
 
-                                                    ' The bar rises from the left axis's minimum at the
-                                                    ' bottom edge; a count below it stays there, as the
-                                                    ' curves' points do.
-                                                    top = bottomEdge - 0
+                                                    ' The bar rises from 0, or from the left axis's
+                                                    ' minimum at the bottom edge when that lies above
+                                                    ' 0; a count below it stays there, as the curves'
+                                                    ' points do.
+                                                    top = CInt(bottomEdge - (Math.Max(0, meta.YMin) - meta.YMin) * ddeltaY)
                                                     bottom = CInt(bottomEdge - (Math.Max(.Bins(group, bin).GroupCum, meta.YMin) - meta.YMin) * ddeltaY)
-                                                    baseLine = bottomEdge
+                                                    baseLine = top
 
                                                 Case 1 'bottom
 

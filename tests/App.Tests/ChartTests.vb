@@ -1102,6 +1102,30 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' Under a left axis from below 0 a bar stands on 0, where the axis puts a count of 0: on an
+    ' axis from -2 to 2 a count of 2 fills 0 to 2 and an empty bin draws no bar, with interior
+    ' lines off as with them on.
+    <Fact>
+    Public Sub HistogramBarsStandOnZeroAboveANegativeAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
+        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.YMin = -2
+        For lines As Integer = 0 To 1
+            histo.InteriorLines = lines
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 35).ToArgb)
+                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(35, 85).ToArgb)
+                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(85, 85).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A bar keeps to a typed bottom-axis range that cuts its bin: a minimum of 2 in a bin from 0
     ' starts it at the axis start, not left of the box, and a maximum of 4 in a bin up to 5 that
     ' is not the last (typed bin limits 0 to 10) ends it at the axis end, with interior lines off
