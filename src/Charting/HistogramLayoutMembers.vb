@@ -53,8 +53,9 @@ Partial Module HistogramLayout
     End Sub
 
     ''' <summary>
-    ''' The curve through (xs(k), ys(k)), k = 1 To count, in axis units: the area down to the x
-    ''' axis in the fill when ActiveFill is set, and the line when ActiveLine is set.
+    ''' The curve through (xs(k), ys(k)), k = 1 To count, in axis units: the area down to 0, where
+    ''' the bars stand (the axis's foot when its minimum lies above 0), in the fill when ActiveFill
+    ''' is set, and the line when ActiveLine is set.
     ''' </summary>
     Private Sub DrawCurve(ByVal lineFill As LineFillType, ByVal meta As Charting2.MetaType, ByVal count As Integer, ByVal xs() As Double, ByVal ys() As Double, ByRef gr As Graphics)
         If count < 2 Then Exit Sub
@@ -65,7 +66,8 @@ Partial Module HistogramLayout
             points(k) = New Point(CInt(meta.AxisLeft + (xs(k) - meta.XMin) * xScale), CInt(meta.AxisBottom - (Math.Max(ys(k), meta.YMin) - meta.YMin) * yScale))
         Next
         If lineFill.ActiveFill <> 0 Then
-            points(0) = New Point(points(1).X, meta.AxisBottom) : points(count + 1) = New Point(points(count).X, meta.AxisBottom)
+            Dim baseY As Integer = CInt(meta.AxisBottom - (Math.Max(0, meta.YMin) - meta.YMin) * yScale)
+            points(0) = New Point(points(1).X, baseY) : points(count + 1) = New Point(points(count).X, baseY)
             Dim fill As Charting2.FillStructure = lineFill.Fill, fillBrush As Brush = Nothing
             fill.Bounds = New RectangleF(Math.Min(points(1).X, points(count).X), meta.AxisTop, Math.Abs(points(count).X - points(1).X) + 1, Math.Abs(meta.AxisBottom - meta.AxisTop) + 1)
             PlotHelpers.CreateFillBrushWithOpacity(1, fill, lineFill.FillTransparency, fillBrush)

@@ -1226,6 +1226,25 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A filled frequency polygon (and normal curve or density trace) shades the area down to 0, where
+    ' the bars stand, under a left axis from below 0: on an axis from -2 a bin of count 0 has no
+    ' shade beneath it.
+    <Fact>
+    Public Sub CurveFillStopsAtZeroAboveANegativeAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, polygon As HistogramLayout.LineFillType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
+        HistogramLayout.ComputeHistogramBins(histo, {0, 3, 8}, {0, 1, 2}, {0, 1, 1})
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.YMin = -2
+        polygon.ActiveFill = 1 : polygon.Fill.BrushType = 1 : polygon.Fill.SolidColor = Color.Blue
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawFreqPolygon(polygon, histo, meta, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(30, 55).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 85).ToArgb)
+        End Using
+    End Sub
+
     ' The histogram's border dot and box plots take the values its bars keep: a missing value
     ' (-1.7E+308) or one past the axis maximum among the first rows is left out, not drawn at its
     ' pixel (the marker's stopped the drawing with an OverflowException).
