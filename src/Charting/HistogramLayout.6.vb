@@ -358,7 +358,9 @@ Partial Module HistogramLayout
                                     End If
 
 
-                                    If .Histo.ActiveLine Then
+                                    ' A bin with nothing above 0 (or above the foot) gets no outline, as the
+                                    ' outline pass above draws none along the base.
+                                    If .Histo.ActiveLine AndAlso .Bins(group, bin).GroupCum > Math.Max(0, meta.YMin) Then
 
                                         Dim LineStyleID As Integer
                                         ' The frame side, chosen from orientation, position and
