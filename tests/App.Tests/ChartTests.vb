@@ -2036,6 +2036,28 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A pooled or stacked border histogram frames no bar in a bin with nothing in it, as the
+    ' overlaid one's outline runs along no empty bin: an axis from 0 over values 4 to 6 left the
+    ' empty first bin a frame line on the band's base, in both orientations.
+    <Fact>
+    Public Sub BorderHistogramFramesNoEmptyBin()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.Position = 0 : h.Faces = 0 : h.N = 5 : h.HistoType = 2 : h.NumBars = "5" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 40 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 0
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+                ' Across the first bin (0 to 2) at 1, from the band's edge in.
+                Assert.True(Enumerable.Range(0, 140).All(Function(k) If(vertHort = 0, bmp.GetPixel(k, 110), bmp.GetPixel(30, k)).ToArgb = Color.White.ToArgb))
+                Assert.False(Enumerable.Range(0, 140).All(Function(k) If(vertHort = 0, bmp.GetPixel(k, 70), bmp.GetPixel(70, k)).ToArgb = Color.White.ToArgb))
+            End Using
+        Next
+    End Sub
+
     ' An overlaid border histogram (type 0) with its bar frame off (ShowHistoFrame 0, the border
     ' histogram dialog's frame box) draws no outline around its groups' bars, as the stacked and
     ' pooled ones draw none, in both orientations; here with the fill off, it draws nothing.
