@@ -1126,6 +1126,26 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' With interior lines on, an empty bin gets no outline under a left axis from below 0, as
+    ' with them off: its outline was a flat line at 0 across the bin.
+    <Fact>
+    Public Sub EmptyBinHasNoOutlineAboveANegativeAxisMinimum()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.InteriorLines = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
+        histo.Histo.ActiveLine = 1 : ReDim histo.Histo.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Blue, histo.Histo.Line.Group(0))
+        Dim meta As Charting2.MetaType = PlotBox(10, 2)
+        meta.YMin = -2
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+            Assert.True(Enumerable.Range(0, 120).All(Function(y) bmp.GetPixel(85, y).ToArgb = Color.White.ToArgb))
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 10).ToArgb)
+        End Using
+    End Sub
+
     ' A bar keeps to a typed bottom-axis range that cuts its bin: a minimum of 2 in a bin from 0
     ' starts it at the axis start, not left of the box, and a maximum of 4 in a bin up to 5 that
     ' is not the last (typed bin limits 0 to 10) ends it at the axis end, with interior lines off
@@ -2014,6 +2034,28 @@ Public Class ChartTests
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(70, 60).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(70, 64).ToArgb)
         End Using
+    End Sub
+
+    ' A pooled or stacked border histogram frames no bar in a bin with nothing in it, as the
+    ' overlaid one's outline runs along no empty bin: an axis from 0 over values 4 to 6 left the
+    ' empty first bin a frame line on the band's base, in both orientations.
+    <Fact>
+    Public Sub BorderHistogramFramesNoEmptyBin()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.Position = 0 : h.Faces = 0 : h.N = 5 : h.HistoType = 2 : h.NumBars = "5" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 40 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 0
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawHistogram(h, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+                ' Across the first bin (0 to 2) at 1, from the band's edge in.
+                Assert.True(Enumerable.Range(0, 140).All(Function(k) If(vertHort = 0, bmp.GetPixel(k, 110), bmp.GetPixel(30, k)).ToArgb = Color.White.ToArgb))
+                Assert.False(Enumerable.Range(0, 140).All(Function(k) If(vertHort = 0, bmp.GetPixel(k, 70), bmp.GetPixel(70, k)).ToArgb = Color.White.ToArgb))
+            End Using
+        Next
     End Sub
 
     ' An overlaid border histogram (type 0) with its bar frame off (ShowHistoFrame 0, the border
