@@ -49,7 +49,9 @@ Partial Module SpecialFunctions2
         End If
     End Function
     Public Function ComputeTailProbability(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Double
-        Dim maxIter As Integer = 2000
+        ' The series' terms rise to a peak near k = (e - 3)/2 * g^2/(1 - g^2) before they fall, so it needs
+        ' about 6000 terms at g = 0.97 and 97000 at g = 0.999 before (1 - g^2)^((e-1)/2) underflows.
+        Dim maxIter As Integer = 100000
         Dim ab, area, gamma, c, di As Double
         ' A zero d is replaced before the ±1 checks. Later only ab carries it, but the normal
         ' approximation and the final sign test still read the original d.

@@ -117,6 +117,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Correlation (type 5), 400 pairs, population correlation 0.97: Pr(R <= 0.97) = 0.490298512 (the exact density
+    ' integrated in high precision). The series' terms peak near term 6000, so its 2000-term cap cut it off
+    ' before the peak and showed 2.98E-09.
+    <Fact>
+    Public Sub ProbabilityCalculatorsCorrelationNearOneSumsPastThePeak()
+        AppGlobals.ProbIndex = 5
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "400"
+            f.TextBoxNC10.Text = "0.97"
+            f.TextBoxNC6.Text = "0.97"
+            Assert.Equal(0.490298512, CDbl(f.InputTextBox.Text), 8)
+        End Using
+    End Sub
+
     ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
     ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
     ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
