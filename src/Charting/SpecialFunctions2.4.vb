@@ -186,8 +186,11 @@ Namespace Charting
                 ns = ns - 1.0
                 If ns >= 0.0 Then
                     iterations = iterations + 1
-                    ' Only steps taken while ns is non-negative count toward the 2000 cap.
-                    If iterations >= 2000 Then Exit Do
+                    ' Only steps taken while ns is non-negative count toward the cap. Near the mean these
+                    ' terms fall off over about 8 standard deviations of the binomial count, which the
+                    ' calculator's binomial (I_(1-p)(n - x, x + 1)) reaches with millions of trials: 2000
+                    ' steps cut 3000000 trials at 0.5 short of the mean; 100000 cover some 6E8 trials.
+                    If iterations >= 100000 Then Exit Do
                     temp = qq - ai
                     If ns = 0.0 Then ratio = xx
                 Else

@@ -85,6 +85,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Binomial (type 2), 3000000 trials at 0.5: Pr(X <= 1500000) = 0.5 + P(X = 1500000) / 2 = 0.50023033. The
+    ' incomplete beta series' terms fall off over some 8 standard deviations (6952 steps) from the mean, and its
+    ' 2000-step cap cut them short: 0.51064.
+    <Fact>
+    Public Sub ProbabilityCalculatorsBinomialOfMillionsOfTrialsSumsTheWholeSeries()
+        AppGlobals.ProbIndex = 2
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "3000000"
+            f.TextBoxNC10.Text = "0.5"
+            f.TextBoxNC6.Text = "1500000"
+            Assert.Equal(0.5002303, CDbl(f.ValueTextBox.Text), 7)
+        End Using
+    End Sub
+
     ' Beta (type 1), shapes 5 and 5, noncentrality 1: Pr(X <= 1E-08) = 7.6423E-39 (the Poisson mixture of
     ' I_x(5 + j, 5) summed in high precision). The central term, cut to 0 where its prefactor fell below exp(-80)
     ' (about 1.8E-35), less the step gx, which was not cut, went negative, and its log made both results NaN.
