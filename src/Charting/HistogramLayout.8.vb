@@ -109,13 +109,13 @@ Partial Module HistogramLayout
                     P.NumBins = 1
                 Case Else
                     TestLength = CDbl(P.NumBins) * BinUnitOld
-                    ' Drop the last bin if the axis already ends within it. Ep of a bin keeps
-                    ' rounding error from removing a needed bin, at any size of bin.
-                    If PathLength <= TestLength - BinUnitOld + Ep * BinUnitOld Then
+                    ' Drop the last bin if the axis already ends within it. Ep keeps rounding
+                    ' error from removing a needed bin.
+                    If PathLength <= TestLength - BinUnitOld + Ep Then
                         P.NumBins -= 1
                     End If
                     ' Add a bin if the bins still fall short of the path.
-                    If TestLength + Ep * BinUnitOld < PathLength Then
+                    If TestLength + Ep < PathLength Then
                         P.NumBins += 1
                     End If
             End Select

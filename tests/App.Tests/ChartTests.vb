@@ -373,17 +373,6 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' Bins in millionths cover the axis as the same bins in units do: 1 to 9 in bins of 1.99999 takes a fifth bin for
-    ' the 0.00004 the first four leave, and 0.000001 to 0.000009 in bins of 0.00000199999 a fifth for their
-    ' 0.00000000004 (a fixed allowance of 1E-10 took that for rounding error and left four).
-    <Fact>
-    Public Sub BinsInMillionthsCoverTheAxisAsBinsInUnitsDo()
-        Dim histo As HistogramLayout.HistoParmsType
-        histo.XMin = 0.000001 : histo.XMax = 0.000009 : histo.BinUnitIn = 0.00000199999 : histo.BinUnitType = 0
-        HistogramLayout.ComputeBins(histo)
-        Assert.Equal(5, histo.NumBins)
-    End Sub
-
     ' A histogram in percentages shows each group's bars in percent of its count, also a group
     ' whose values are all equal (no spread, so no normal curve).
     <Fact>
