@@ -97,7 +97,9 @@ Partial Module SpecialFunctions2
 	Public Function RegularizedGammaP(ByRef x As Double, ByRef shape As Double) As Double
 
 		Dim p, result As Double
-		Dim maxIterations As Integer = 1000
+		' Near the mean the series' terms fall off over about 8 standard deviations (8 * Sqrt(shape) terms):
+		' 1000 cut a shape of 1E5 short (Pr(X <= 1E5) = 0.49963 for 0.50042); 100000 cover shapes to about 1E8.
+		Dim maxIterations As Integer = 100000
 
 		If (x <= 0) Or (shape = 0) Then
 			result = 0

@@ -100,6 +100,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Gamma (type 7), shape 100000, scale 1: Pr(X <= 100000) = 0.5004205221 (the regularized incomplete gamma in high
+    ' precision). The series' terms fall off over some 8 standard deviations (2500 terms) from the mean, and its
+    ' 1000-term cap cut them short: 0.49963.
+    <Fact>
+    Public Sub ProbabilityCalculatorsGammaOfLargeShapeSumsTheWholeSeries()
+        AppGlobals.ProbIndex = 7
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "100000"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC6.Text = "100000"
+            Assert.Equal(0.5004205, CDbl(f.InputTextBox.Text), 7)
+        End Using
+    End Sub
+
     ' Beta (type 1), shapes 5 and 5, noncentrality 1: Pr(X <= 1E-08) = 7.6423E-39 (the Poisson mixture of
     ' I_x(5 + j, 5) summed in high precision). The central term, cut to 0 where its prefactor fell below exp(-80)
     ' (about 1.8E-35), less the step gx, which was not cut, went negative, and its log made both results NaN.
