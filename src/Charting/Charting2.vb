@@ -526,6 +526,10 @@ Public Module Charting2
         Dim SumXY As Double
         Dim SumY As Double
         Dim SumYY As Double
+        ' The point the sums are taken about (PlotHelpers.Render takes the group's first point), so
+        ' that data far from 0 keep their spread in the sums of squares.
+        Dim OriginX As Double
+        Dim OriginY As Double
     End Structure
 
     <Serializable()> Public Structure HistoType

@@ -38,8 +38,8 @@ Partial Module PlotHelpers
                     stats.Intercept = stats.SumY / stats.Count - stats.Slope * stats.SumX / stats.Count
                 End If
             Case ChartStructures.Def.Lines.Normal
-                ' These are centred sums. For example, x = 1, 2, 3 gives SumXX 14 and SumX 6, so
-                ' sxx = 14 - 36/3 = 2.
+                ' These are centred sums, from sums taken about (OriginX, OriginY). For example, x =
+                ' 1, 2, 3 about 0 gives SumXX 14 and SumX 6, so sxx = 14 - 36/3 = 2.
                 sxx = stats.SumXX - stats.SumX * stats.SumX / stats.Count
                 sxy = stats.SumXY - stats.SumY * stats.SumX / stats.Count
                 syy = stats.SumYY - stats.SumY * stats.SumY / stats.Count
@@ -54,7 +54,7 @@ Partial Module PlotHelpers
                             stats.RSquared = sxy / sxx * sxy / syy
                     End If
                     'intercept
-                    stats.Intercept = stats.SumY / stats.Count - stats.Slope * stats.SumX / stats.Count
+                    stats.Intercept = stats.OriginY + stats.SumY / stats.Count - stats.Slope * (stats.OriginX + stats.SumX / stats.Count)
                 Else
                     stats.Intercept = AppGlobals.DataSettings.Intercept
                     stats.Slope = AppGlobals.DataSettings.Slope
@@ -152,7 +152,7 @@ Partial Module PlotHelpers
                 stats.Slope = 0.0#
             End If
 
-            stats.Intercept = stats.SumY / stats.Count - stats.Slope * stats.SumX / stats.Count
+            stats.Intercept = stats.OriginY + stats.SumY / stats.Count - stats.Slope * (stats.OriginX + stats.SumX / stats.Count)
             ' With exactly two points, df would be 0. Variance and t are set to 0 so the bands
             ' collapse onto the fitted line.
             If stats.Count > 2 Then
@@ -168,7 +168,7 @@ Partial Module PlotHelpers
                 tValue = 0.0#
             End If
 
-            meanX = stats.SumX / stats.Count
+            meanX = stats.OriginX + stats.SumX / stats.Count
 
         End If
 

@@ -150,9 +150,11 @@ Partial Module PlotHelpers
             ReDim Preserve xs(n) : ReDim Preserve ys(n)
             Dim stats As ChartStructures.GroupStatistics = Nothing, dataSet As ChartStructures.PlotDataSet = Nothing
             stats.LineType = ChartStructures.Def.Lines.Normal
+            stats.OriginX = xs(1) : stats.OriginY = ys(1)
             For k As Integer = 1 To n
-                stats.Count += 1 : stats.SumX += xs(k) : stats.SumY += ys(k)
-                stats.SumXX += xs(k) * xs(k) : stats.SumXY += xs(k) * ys(k) : stats.SumYY += ys(k) * ys(k)
+                Dim dx As Double = xs(k) - stats.OriginX, dy As Double = ys(k) - stats.OriginY
+                stats.Count += 1 : stats.SumX += dx : stats.SumY += dy
+                stats.SumXX += dx * dx : stats.SumXY += dx * dy : stats.SumYY += dy * dy
             Next
             UpdateRegressionStatistics(stats, dataSet)
             Dim xOut() As Double = Nothing, yOut() As Double = Nothing, count As Integer = 0, errorCode As Integer = 0
@@ -178,7 +180,7 @@ Partial Module PlotHelpers
                 Case TotalFunctions.Class_Individual
                     DrawConfidenceBands(1, group, stats, gr, sp)
                 Case TotalFunctions.Mean_Line_Vertical, TotalFunctions.Mean_Line_Horiz
-                    stats.Major = stats.SumX : stats.Minor = stats.SumY : stats.OnOff = stats.Count
+                    stats.Major = stats.SumX + stats.Count * stats.OriginX : stats.Minor = stats.SumY + stats.Count * stats.OriginY : stats.OnOff = stats.Count
                     If stepCode = TotalFunctions.Mean_Line_Vertical Then DrawGridLine(1, group, stats, sp.MeanLineVert, sp.Meta, sp.AxisLeft, sp.Symbols, gr) Else DrawGridLine(0, group, stats, sp.MeanLineHort, sp.Meta, sp.AxisTop, sp.Symbols, gr)
                 Case TotalFunctions.Polygon
                     PlotMath.ComputeRegressionCurve(n, sp.Poly, sp.AxisTop.Ref.Minimum, sp.AxisTop.Ref.Maximum, xs, ys, xOut, yOut, errorCode)

@@ -1934,6 +1934,27 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A least-squares line through data far from 0 follows them: points (1.7E9 + k, k), k = 1 to 10
+    ' (times in seconds), lie on y = x - 1.7E9; the sums of squares about 0 lost the spread of x, so
+    ' the line lay flat at their mean 5.5.
+    <Fact>
+    Public Sub RegressionLineOfDataFarFromZeroFollowsThem()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        sp.AxisTop.Ref.Minimum = 1700000000.0 : sp.AxisTop.Ref.Maximum = 1700000010.0 : sp.AxisLeft.Ref.Minimum = 0 : sp.AxisLeft.Ref.Maximum = 10
+        PlotLayoutHelpers.ComputeLinearFit(1700000000.0, 1700000010.0, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
+        Dim points(10) As Charting2.PlotArrayType
+        For k As Integer = 1 To 10
+            points(k).X = CStr(1700000000 + k) : points(k).Y = CStr(k) : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Regression_Line, points, sp, g, Nothing)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(85, 35).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(85, 55).ToArgb)
+        End Using
+    End Sub
+
     ' The sunflower cells count every point whatever its group: a grouped plot whose first group
     ' has no points still draws the flower of the cell that holds the others.
     <Fact>
