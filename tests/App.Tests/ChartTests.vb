@@ -279,6 +279,24 @@ Public Class ChartTests
         Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
+    ' Values on bin edges far from 0 fall in the bin below, as the same values near 0 do: 1E7 + 0.1k,
+    ' k = 0 to 20, in ten bins of 0.2 count 3, 2, 2 ... 2 (the values' rounding, 1.5E-8 of a bin
+    ' there, pushed every other edge value a bin up: 3, 1, 3, 1, 3, 2, 1, 3, 1, 3), in the histogram
+    ' and in a border histogram.
+    <Fact>
+    Public Sub ValuesOnBinEdgesFarFromZeroFallInTheBinBelow()
+        Dim data() As Double = Enumerable.Range(-1, 22).Select(Function(k) CDbl(10000000D + 0.1D * k)).ToArray()
+        Dim order() As Integer = Enumerable.Range(0, 22).ToArray(), expected() As Double = {3, 2, 2, 2, 2, 2, 2, 2, 2, 2}
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 21 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 10 : histo.XMin = data(1) : histo.XMax = data(21)
+        HistogramLayout.ComputeHistogramBins(histo, data, order, New Integer(21) {})
+        Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) histo.Bins(0, k).Count))
+        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
+        border.N = 21 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "10" : border.XMin = data(1) : border.XMax = data(21)
+        ChartRenderer.ComputeHistogramBins(border, data, order, New Integer(21) {}, bins)
+        Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) bins(0, k).Count))
+    End Sub
+
     ' A border histogram whose bar count is left to the rule (the dialog's list items are not
     ' numbers) gives 10 points 5 bars, the larger of log2(10) + 1 and 5 log10(10), not 4.
     <Fact>
