@@ -197,6 +197,9 @@ Namespace Charting
             If fit.NumPoints <= 0 Then Exit Function
 
             Dim distances(fit.NumPoints) As Double
+            ' The fit is made in x measured from the target, so that data far from 0 (times in
+            ' seconds) keep the spread of x and x^2 a quadratic needs; its value there is the intercept.
+            Dim centred(fit.NumPoints) As Double
             Dim maxDistance As Double
             Dim minDistance As Double
             Dim iteration As Integer
@@ -221,6 +224,7 @@ Namespace Charting
             hasRight = 0
             For k = 1 To fit.NumPoints
                 distances(k) = Math.Abs(fit.XValue - xData(k))
+                centred(k) = xData(k) - fit.XValue
                 If fit.XValue >= xData(k) Then
                     hasLeft = 1
                 End If
@@ -258,7 +262,7 @@ Namespace Charting
                 weights(k) = weight
             Next k
 
-            FitLinearRegression(fit.NumNeighbors, fit.Degree, xData, yData, weights, nearestOrder, intercept, slope, curvature)
+            FitLinearRegression(fit.NumNeighbors, fit.Degree, centred, yData, weights, nearestOrder, intercept, slope, curvature)
 
             ' robustness iterations
             If fit.RobustIterations > 0 Then
@@ -268,7 +272,7 @@ Namespace Charting
                     ' compute new residuals
                     For k = 1 To fit.NumNeighbors
                         idx = nearestOrder(k)
-                        xi = xData(idx)
+                        xi = centred(idx)
 
                         ' residuals(k) is indexed by neighbour rank k, matching weights(k).
                         If curvature = 0.0 Then
@@ -302,17 +306,12 @@ Namespace Charting
                     End If
 
                     ' compute new estimate
-                    FitLinearRegression(fit.NumNeighbors, fit.Degree, xData, yData, weights, nearestOrder, intercept, slope, curvature)
+                    FitLinearRegression(fit.NumNeighbors, fit.Degree, centred, yData, weights, nearestOrder, intercept, slope, curvature)
                 Next iteration
             End If
 
             ' evaluate the fit at the target
-            If curvature = 0.0 Then
-                EvaluateFit = intercept + slope * fit.XValue
-            Else
-                EvaluateFit = intercept + slope * fit.XValue _
-                + curvature * fit.XValue * fit.XValue
-            End If
+            EvaluateFit = intercept
         End Function
 
         ''' <summary>

@@ -1625,6 +1625,25 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A LOWESS curve of local degree 2 through data far from 0 (times in seconds, 1.7E9 + k) follows
+    ' their parabola as the same data at 0 do: fitted in x from 0, whose x and x^2 differ in their last
+    ' digits only, the curve at 1.7E9 + 1 came out -0.82 for 1.
+    <Fact>
+    Public Sub QuadraticLowessFollowsAParabolaFarFromZero()
+        Dim xs(12) As Double, ys(12) As Double
+        For k As Integer = 1 To 12
+            xs(k) = 1700000000.0 + k : ys(k) = k * k
+        Next
+        AppGlobals.MinValue = 0.000000000001
+        Dim fit As ChartHelpers.FitContext
+        fit.NumPoints = 12 : fit.Degree = 2 : fit.SpanFraction = 0.5 : fit.NumOutput = 12 : fit.XMin = 1700000001.0 : fit.XMax = 1700000012.0
+        Dim xOut() As Double = Nothing, yOut() As Double = Nothing
+        PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, 0)
+        For k As Integer = 1 To 12
+            Assert.Equal(k * k, yOut(k), 6)
+        Next
+    End Sub
+
     ' A LOWESS span of 29 percent of 100 points takes Int(29) + 1 = 30 neighbours, as 29.5 percent
     ' does (0.29 x 100 came out 28.999999999999996, and it took 29).
     <Fact>
