@@ -187,7 +187,7 @@ Public Module StatTransfer
     End Sub
 
     ' Reads one line of fields, or Nothing at the end of the file. A quoted CSV field may hold
-    ' commas, doubled quotes and line breaks.
+    ' commas, doubled quotes and line breaks; a quote after other characters of a field is one of them.
     Private Function ReadFields(ByVal env As Environment) As List(Of String)
         Dim line As String = env.Reader.ReadLine()
         If line Is Nothing Then Return Nothing
@@ -228,7 +228,7 @@ Public Module StatTransfer
                 Else
                     field.Append(c)
                 End If
-            ElseIf c = """"c Then
+            ElseIf c = """"c AndAlso field.ToString().Trim() = "" Then
                 quoted = True
             ElseIf c = ","c Then
                 fields.Add(field.ToString()) : field.Clear()
