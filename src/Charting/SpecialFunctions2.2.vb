@@ -271,7 +271,9 @@ Partial Module SpecialFunctions2
             highBound = estimate
             lowBound = estimate
         End If
-        ' The 1000-evaluation cap also counts the bracketing probes.
+        ' The bisection has its own 1000 evaluations: counted with the bracketing probes, 2 apart from 3, they left
+        ' none for a quantile above about 2000 (1 df, noncentrality 30, p = 0.99: 2395 for 2393.59).
+        iterations = 0
         Do While Math.Abs(target - value) > AppGlobals.MaxValue And iterations <= maxIterations
             estimate = (highBound + lowBound) / 2
             value = InterpolateTabulated(estimate, df1, df2)

@@ -162,6 +162,22 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' t inverse (type 9), 1 df, noncentrality 5: Pr(T <= t) = 0.999 at t = 3989.42168 (the noncentral t integrated in
+    ' high precision). The search for a bracket steps up by 2 from 3, and its 1993 probes used the 1000 evaluations
+    ' the bisection had, so the bracket's end, 3991, was shown.
+    <Fact>
+    Public Sub ProbabilityCalculatorsNoncentralTInverseBisectsAFarBracket()
+        AppGlobals.ProbIndex = 9
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.RadioButtonNC15.Checked = True
+            f.TextBoxNC7.Text = "1"
+            f.TextBoxNC10.Text = "5"
+            f.TextBoxNC6.Text = "0.999"
+            Assert.Equal(3989.4217, CDbl(f.InputTextBox.Text), 3)
+        End Using
+    End Sub
+
     ' Chi-square inverse (type 4), noncentrality 100000: the distribution function's 30000 Poisson terms stay
     ' below the weights' bulk and give 0 at every x, so the search for an upper bracket stops at the quantile's
     ' 2000 steps, as the central quantile's search does, and the window answers. The form runs on a thread of
