@@ -542,7 +542,10 @@ Partial Module SpecialFunctions2
         largeDfLimit = 100000.0#
         blockSize = 15
         minSlots = 3
-        maxOuter = 15
+        ' The outer passes step halfWidth either side of ln(groups)/2, and 15 left out part of the upper tail from 10
+        ' groups on (500 groups, q = 10: 0.99985 for 0.9999998) and of the bulk for thousands (the SD estimator's median
+        ' range of 10000: 7.839 for 7.662); with 30 the stop on two small terms ends the sum to 10000 groups.
+        maxOuter = 30
         minOuter = 7
         result = 0
         total = 0

@@ -292,6 +292,20 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Range method, the count option: a range of 100 over 10000 values gives SD = 100 / 7.6616, the median range of
+    ' 10000 normal values (10000 df), which the studentized range's outer sum reaches only past its first 15 passes
+    ' either side of ln(10000)/2: with 15 the median was 7.839 (Pr(Q <= 7.839) = 0.657) and the SD 12.757.
+    <Fact>
+    Public Sub SdEstimatorTakesTheMedianRangeOfTenThousandValues()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.RadioButtonNc2.Checked = True
+            f.TextBoxNc3.Text = "100"
+            f.TextBoxNc2.Text = "10000"
+            Assert.Equal(100 / 7.6616, CDbl(f.TextBoxNc1.Text), 3)
+        End Using
+    End Sub
+
     ' The SD estimator's seven methods stand each on its own page, in the order of its code's calculations, with their
     ' results beside their inputs: the grid's count, mean and SD on the grid's page, the percentile method apart from
     ' the range method, the confidence level beside its limits.
