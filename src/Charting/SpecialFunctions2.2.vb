@@ -271,7 +271,9 @@ Partial Module SpecialFunctions2
             highBound = estimate
             lowBound = estimate
         End If
-        ' The 1000-evaluation cap also counts the bracketing probes.
+        ' The bisection has its own 1000 evaluations: counted with the bracketing probes, 2 apart from 3, they left
+        ' none for a quantile above about 2000 (1 df, noncentrality 30, p = 0.99: 2395 for 2393.59).
+        iterations = 0
         Do While Math.Abs(target - value) > AppGlobals.MaxValue And iterations <= maxIterations
             estimate = (highBound + lowBound) / 2
             value = InterpolateTabulated(estimate, df1, df2)
@@ -540,7 +542,10 @@ Partial Module SpecialFunctions2
         largeDfLimit = 100000.0#
         blockSize = 15
         minSlots = 3
-        maxOuter = 15
+        ' The outer passes step halfWidth either side of ln(groups)/2, and 15 left out part of the upper tail from 10
+        ' groups on (500 groups, q = 10: 0.99985 for 0.9999998) and of the bulk for thousands (the SD estimator's median
+        ' range of 10000: 7.839 for 7.662); with 30 the stop on two small terms ends the sum to 10000 groups.
+        maxOuter = 30
         minOuter = 7
         result = 0
         total = 0
