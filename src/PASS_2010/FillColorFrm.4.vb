@@ -329,6 +329,9 @@ Partial Public NotInheritable Class FillColorFrm
     End Sub
     Private Sub OnStopGotFocus(ByVal Sender As System.Object, ByVal e As System.EventArgs)
         Dim index As Integer
+        ' A position typed for the stop selected so far is applied to it first, as OK does; the
+        ' typed value reaches the position box only as the focus leaves it, that is now.
+        OnPositionValueChanged(RefreshTimer, EventArgs.Empty)
 
         index = Array.IndexOf(_colorButtons, Sender)
         ' IndexOf gives -1 for an unknown sender, and stop 0 is skipped too, so neither can be
