@@ -152,7 +152,11 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 _activeTab = 0
             End If
             _activeStage = 0
-            Worker.RunWorkerAsync(New Object() {_plot, _plotInput})
+            ' The drawing puts the comments' texts back as it found them when it ends, so it gets its
+            ' own copy of them, or what was typed while it drew would be undone.
+            Dim Drawn As Charting.Charting2.ScatterPlotType = _plot
+            Drawn.Labs.Comments = _plot.Labs.Comments?.Clone()
+            Worker.RunWorkerAsync(New Object() {Drawn, _plotInput})
         Else
             _activeStage = 1
         End If

@@ -611,6 +611,45 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A comment typed in the scatter-plot editor while its preview draws (OnLabelTextChanged starts
+    ' the drawing at "H"; the drawing, as DrawScatterPlot does, substitutes the comment's text at
+    ' its start and puts it back at its end, here around the second key) keeps the text typed.
+    <Fact>
+    Public Sub ScatterEditorCommentTypedWhileThePreviewDrawsIsKept()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            SetHidden(editor, "_busyState", 0)
+            editor._plotInput.SPL.GraphicsInitType = 2
+            Dim started As New Threading.ManualResetEvent(False), drawn() As Object = Nothing
+            editor.Worker = New System.ComponentModel.BackgroundWorker
+            AddHandler editor.Worker.DoWork, Sub(s, e)
+                                                 drawn = CType(e.Argument, Object())
+                                                 started.Set()
+                                             End Sub
+            editor.CheckedListBox7.Items.Add("1")
+            editor.CheckedListBox7.SelectedIndex = 0
+            Dim type = Sub(text As String)
+                           editor.TextBoxNcSlot45.Text = text
+                           editor.TextBoxNcSlot45.Modified = True
+                           CallHidden(editor, "OnLabelTextChanged", editor.TextBoxNcSlot45, EventArgs.Empty)
+                       End Sub
+            type("H")
+            Assert.True(started.WaitOne(10000))
+            Dim drawing As Charting2.ScatterPlotType = CType(drawn(0), Charting2.ScatterPlotType)
+            PlotHelpers.ApplyLabelSubstitutions(drawing.Labs.Comments(1), editor._plotInput.SPL)
+            type("He")
+            PlotHelpers.RestoreText(drawing.Labs.Comments(1))
+            plot = GetHidden(editor, "_plot")
+            Assert.Equal("He", plot.Labs.Comments(1).Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's plot-size, comment, legend-shift and legend symbol-size boxes
     ' (OnSpinValueChanged, as SetSpinBoxValue binds them) take the default 500 by 500 plot area,
     ' shifts and angles in the text-layout dialog's ranges and symbol sizes above 100 percent as the
