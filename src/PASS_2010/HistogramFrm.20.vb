@@ -387,9 +387,13 @@ Partial Public NotInheritable Class HistogramFrm
             ' render cause another one.
             RunPhase = 0
             Dim Worker As BackgroundWorker = GetWorker()
+            ' The drawing puts the comments' texts back as it found them when it ends, so it gets its
+            ' own copy of them, or what was typed while it drew would be undone.
+            Dim Drawn As HistogramLayout.HistogramType = _histogram
+            Drawn.Labs.Comments = _histogram.Labs.Comments?.Clone()
             ' The argument order matters: OnBackgroundDoWork reads the histogram from slot 0 and
             ' the chart data from slot 1.
-            Worker.RunWorkerAsync(New Object() {_histogram, ChartData})
+            Worker.RunWorkerAsync(New Object() {Drawn, ChartData})
         Else
             RunPhase = 1
         End If

@@ -1159,6 +1159,44 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
+    ' A comment typed in the histogram editor while its preview draws (OnFieldTextChanged starts the
+    ' drawing at "H"; the drawing, as RenderHistogram does, substitutes the comment's text at its
+    ' start and puts it back at its end, here around the second key) keeps the text typed.
+    <Fact>
+    Public Sub HistogramEditorCommentTypedWhileThePreviewDrawsIsKept()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            SetHidden(editor, "WorkerState", 0)
+            editor.ChartData.SPL.GraphicsInitType = 2
+            Dim started As New Threading.ManualResetEvent(False), drawn() As Object = Nothing
+            editor.Worker = New System.ComponentModel.BackgroundWorker
+            AddHandler editor.Worker.DoWork, Sub(s, e)
+                                                 drawn = CType(e.Argument, Object())
+                                                 started.Set()
+                                             End Sub
+            If editor.CheckedList2.Items.Count = 0 Then editor.CheckedList2.Items.Add("1")
+            editor.CheckedList2.SelectedIndex = 0
+            Dim type = Sub(text As String)
+                           editor.TextBoxSlot2.Text = text
+                           editor.TextBoxSlot2.Modified = True
+                           CallHidden(editor, "OnFieldTextChanged", editor.TextBoxSlot2, EventArgs.Empty)
+                       End Sub
+            type("H")
+            Assert.True(started.WaitOne(10000))
+            Dim drawing As HistogramLayout.HistogramType = CType(drawn(0), HistogramLayout.HistogramType)
+            PlotHelpers.ApplyLabelSubstitutions(drawing.Labs.Comments(1), editor.ChartData.SPL)
+            type("He")
+            PlotHelpers.RestoreText(drawing.Labs.Comments(1))
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal("He", histogram.Labs.Comments(1).Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the line list:
     ' a start X typed for the line goes to that line, and when the controls are loaded again (as
     ' a reset or an opened settings file does) the frequency-polygon fill button shows the new fill.
