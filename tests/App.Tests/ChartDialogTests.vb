@@ -440,6 +440,26 @@ Public Class ChartDialogTests
         Assert.Equal(0.2, CDbl(fill.Gradient.Position(1)), 3)
     End Sub
 
+    ' A stop position typed for stop 2, and another stop clicked before the preview timer's next
+    ' tick (the typed value reaches the box as the focus leaves it for the stop clicked), stays
+    ' with stop 2.
+    <Fact>
+    Public Sub FillDialogStopClickedAfterATypedPositionKeepsIt()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                CallHidden(dialog, "OnStopGotFocus", stops(2), EventArgs.Empty)
+                dialog.SecondSpinBox.Value = 45
+                CallHidden(dialog, "OnStopGotFocus", stops(3), EventArgs.Empty)
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({0.45, 0.6}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3)})
+    End Sub
+
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
@@ -586,6 +606,45 @@ Public Class ChartDialogTests
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
             AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1})
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' A comment typed in the scatter-plot editor while its preview draws (OnLabelTextChanged starts
+    ' the drawing at "H"; the drawing, as DrawScatterPlot does, substitutes the comment's text at
+    ' its start and puts it back at its end, here around the second key) keeps the text typed.
+    <Fact>
+    Public Sub ScatterEditorCommentTypedWhileThePreviewDrawsIsKept()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            SetHidden(editor, "_busyState", 0)
+            editor._plotInput.SPL.GraphicsInitType = 2
+            Dim started As New Threading.ManualResetEvent(False), drawn() As Object = Nothing
+            editor.Worker = New System.ComponentModel.BackgroundWorker
+            AddHandler editor.Worker.DoWork, Sub(s, e)
+                                                 drawn = CType(e.Argument, Object())
+                                                 started.Set()
+                                             End Sub
+            editor.CheckedListBox7.Items.Add("1")
+            editor.CheckedListBox7.SelectedIndex = 0
+            Dim type = Sub(text As String)
+                           editor.TextBoxNcSlot45.Text = text
+                           editor.TextBoxNcSlot45.Modified = True
+                           CallHidden(editor, "OnLabelTextChanged", editor.TextBoxNcSlot45, EventArgs.Empty)
+                       End Sub
+            type("H")
+            Assert.True(started.WaitOne(10000))
+            Dim drawing As Charting2.ScatterPlotType = CType(drawn(0), Charting2.ScatterPlotType)
+            PlotHelpers.ApplyLabelSubstitutions(drawing.Labs.Comments(1), editor._plotInput.SPL)
+            type("He")
+            PlotHelpers.RestoreText(drawing.Labs.Comments(1))
+            plot = GetHidden(editor, "_plot")
+            Assert.Equal("He", plot.Labs.Comments(1).Text)
         Finally
             editor.Dispose()
         End Try
@@ -1098,6 +1157,44 @@ Public Class ChartDialogTests
                 AppGlobals.SeriesCount = seriesCount
             End Try
         End Using
+    End Sub
+
+    ' A comment typed in the histogram editor while its preview draws (OnFieldTextChanged starts the
+    ' drawing at "H"; the drawing, as RenderHistogram does, substitutes the comment's text at its
+    ' start and puts it back at its end, here around the second key) keeps the text typed.
+    <Fact>
+    Public Sub HistogramEditorCommentTypedWhileThePreviewDrawsIsKept()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            SetHidden(editor, "WorkerState", 0)
+            editor.ChartData.SPL.GraphicsInitType = 2
+            Dim started As New Threading.ManualResetEvent(False), drawn() As Object = Nothing
+            editor.Worker = New System.ComponentModel.BackgroundWorker
+            AddHandler editor.Worker.DoWork, Sub(s, e)
+                                                 drawn = CType(e.Argument, Object())
+                                                 started.Set()
+                                             End Sub
+            If editor.CheckedList2.Items.Count = 0 Then editor.CheckedList2.Items.Add("1")
+            editor.CheckedList2.SelectedIndex = 0
+            Dim type = Sub(text As String)
+                           editor.TextBoxSlot2.Text = text
+                           editor.TextBoxSlot2.Modified = True
+                           CallHidden(editor, "OnFieldTextChanged", editor.TextBoxSlot2, EventArgs.Empty)
+                       End Sub
+            type("H")
+            Assert.True(started.WaitOne(10000))
+            Dim drawing As HistogramLayout.HistogramType = CType(drawn(0), HistogramLayout.HistogramType)
+            PlotHelpers.ApplyLabelSubstitutions(drawing.Labs.Comments(1), editor.ChartData.SPL)
+            type("He")
+            PlotHelpers.RestoreText(drawing.Labs.Comments(1))
+            histogram = GetHidden(editor, "_histogram")
+            Assert.Equal("He", histogram.Labs.Comments(1).Text)
+        Finally
+            editor.Dispose()
+        End Try
     End Sub
 
     ' The histogram editor set up as its Load does, which selects the first row of the line list:
