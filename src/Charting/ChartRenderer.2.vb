@@ -434,11 +434,11 @@ Partial Friend Module ChartRenderer
                 If Grp = GrCnt Then
                     XValue = X(SortNum(IDX))
                     BinPos = (XValue - XLow) / BorderHist.BinWidth
-                    If Math.Abs(BinPos - Math.Round(BinPos)) < 0.0000000005 + 1.0E-15 * (Math.Abs(XValue) + Math.Abs(XLow)) / BorderHist.BinWidth Then BinPos = Math.Round(BinPos)
+                    If Math.Abs(BinPos - Math.Round(BinPos)) < 0.0000000005 + 2.0E-16 * (Math.Abs(XValue) + Math.Abs(XLow)) / BorderHist.BinWidth Then BinPos = Math.Round(BinPos)
                     ' Rounds up, so bin k covers (Lower, Upper] and a value on a boundary goes to
                     ' the lower bin. Example: XLow 0 and width 10 put 25 in bin 3 and 20 in bin 2.
                     ' An offset within rounding error of a whole number of widths (5E-10 of a width,
-                    ' and 1E-15 of the values' size more, as far from 0 their rounding grows with
+                    ' and 2E-16 of the values' size more, as far from 0 their rounding grows with
                     ' them) is taken as whole first, which keeps 0.3 on bins 0.1 wide, and 1E7 + 0.2
                     ' on bins 0.2 wide from 1E7, on their boundary.
                     If Int(BinPos) <> BinPos Then BinPos = BinPos + 1

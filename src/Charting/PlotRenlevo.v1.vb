@@ -216,11 +216,12 @@ Partial Module HistogramLayout
                     ' values above its lower edge up to and including its upper edge. With MinX 0
                     ' and width 2, 3 goes to bin 2 and 4 stays in bin 2. An offset within rounding
                     ' error of a whole number of widths is taken as whole, so an edge value is not
-                    ' pushed a bin up: 5E-10 of a width (0.3 on bins 0.1 wide), and 1E-15 of the
+                    ' pushed a bin up: 5E-10 of a width (0.3 on bins 0.1 wide), and 2E-16 of the
                     ' values' size more, as far from 0 their rounding grows with them (1E7 + 0.2 on
-                    ' bins 0.2 wide from 1E7 came out 1.0000000149 widths).
+                    ' bins 0.2 wide from 1E7 came out 1.0000000149 widths); 1E-15 took 1.7E9 +
+                    ' 0.001002 (a time to the microsecond) on bins 0.001 wide as whole too.
                     dBin = (Xp - MinX) / h.BinWidth
-                    If Math.Abs(dBin - Math.Round(dBin)) < 0.0000000005 + 1.0E-15 * (Math.Abs(Xp) + Math.Abs(MinX)) / h.BinWidth Then dBin = Math.Round(dBin)
+                    If Math.Abs(dBin - Math.Round(dBin)) < 0.0000000005 + 2.0E-16 * (Math.Abs(Xp) + Math.Abs(MinX)) / h.BinWidth Then dBin = Math.Round(dBin)
                     If (Int(dBin) <> dBin) Then
                         dBin = dBin + 1
                     End If

@@ -295,6 +295,16 @@ Public Class ChartTests
         border.N = 21 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "10" : border.XMin = data(1) : border.XMax = data(21)
         ChartRenderer.ComputeHistogramBins(border, data, order, New Integer(21) {}, bins)
         Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) bins(0, k).Count))
+        ' A value 2 microseconds past an edge at 1.7E9 is not on it: on bins of 0.001 from 1.7E9,
+        ' 1.7E9 + 0.001002 falls in the second bin (1 and 2 counted, not 2 and 1).
+        Dim times() As Double = {0, 1700000000.0, 1700000000.001002, 1700000000.002}
+        Dim timeHisto As HistogramLayout.HistoParmsType, timeBorder As Charting2.BorderHistoType, timeBins(,) As ChartHelpers.BinDataType = Nothing
+        timeHisto.N = 3 : timeHisto.NumGroups = 1 : timeHisto.HistoType = 2 : timeHisto.BinType = 1 : timeHisto.BinCountIn = 2 : timeHisto.XMin = times(1) : timeHisto.XMax = times(3)
+        HistogramLayout.ComputeHistogramBins(timeHisto, times, {0, 1, 2, 3}, New Integer(3) {})
+        Assert.Equal(New Double() {1, 2}, Enumerable.Range(1, 2).Select(Function(k) timeHisto.Bins(0, k).Count))
+        timeBorder.N = 3 : timeBorder.NumGroups = 1 : timeBorder.HistoType = 2 : timeBorder.NumBars = "2" : timeBorder.XMin = times(1) : timeBorder.XMax = times(3)
+        ChartRenderer.ComputeHistogramBins(timeBorder, times, {0, 1, 2, 3}, New Integer(3) {}, timeBins)
+        Assert.Equal(New Double() {1, 2}, Enumerable.Range(1, 2).Select(Function(k) timeBins(0, k).Count))
     End Sub
 
     ' A border histogram whose bar count is left to the rule (the dialog's list items are not
