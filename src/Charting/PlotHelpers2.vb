@@ -1315,16 +1315,15 @@ Module PlotHelpers2
                 Dim Hi, Lo As Double
                 Hi = 20.0
                 Lo = 2.0
-                ' The bounds are strict. Example: span 1 with unit 5 is 0.2 steps. A unit of 0.5
-                ' gives exactly 2, which is not above Lo, so the unit goes on to 0.05 and 20
-                ' steps.
+                ' A shifted unit stops at 2 to 20 steps, the counts a typed unit is kept for.
+                ' Example: span 1 with unit 5 is 0.2 steps, and 0.5 gives 2, as typed 0.5 does.
                 If Units < Lo Then
                     Dim FoundLow As Boolean
                     FoundLow = False
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit / 10
                         Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
-                        If Units > Lo Then
+                        If Units >= Lo Then
                             FoundLow = True
                             Exit For
                         End If
@@ -1340,7 +1339,7 @@ Module PlotHelpers2
                     For k = 2 To 100
                         axis.Ref.MajorUnit = axis.Ref.MajorUnit * 10
                         Units = Math.Round(Scale / axis.Ref.MajorUnit, 9)
-                        If Units < Hi Then
+                        If Units <= Hi Then
                             FoundHigh = True
                             Exit For
                         End If

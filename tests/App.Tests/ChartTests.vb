@@ -217,6 +217,14 @@ Public Class ChartTests
         Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
     End Sub
 
+    ' A major unit shifted by powers of ten stops at the 2 to 20 steps a typed unit is kept for:
+    ' on 0 to 1, 5 gives the unit 0.5 that 0.5 gives (not 0.05), and 0.005 the 0.05 that 0.05 gives (not 0.5).
+    <Fact>
+    Public Sub MajorUnitShiftedByPowersOfTenStopsAtTwoToTwentySteps()
+        Assert.Equal(0.5, StepAxis(0, 1, 5, 1).Ref.MajorUnit, 9)
+        Assert.Equal(0.05, StepAxis(0, 1, 0.005, 1).Ref.MajorUnit, 9)
+    End Sub
+
     ' Minor ticks extended past the majors stop before the axis end also when their steps add up
     ' a rounding error short of it: 0 to 0.8 by 0.3 with two minor ticks a gap gets 0.7 past 0.6
     ' and none on 0.8 (0.7999999999999999), as 0 to 8 by 3 gets 7 and none on 8.
