@@ -193,7 +193,7 @@ Module PlotHelpers2
                         Exit Select
                     End If
                     ' Past the fixed bands the exponent formula is used again. Example: 3E7 has
-                    ' floor(log10) 7, which gives 1E-05 and a scaled value of 30.
+                    ' floor(log10) 7, which gives 1E-06 and a scaled value of 30.
                     LogD = CInt(Math.Floor(SpecialFunctions.SafeLog10(value)))
                     Nice = 10 ^ (1 - LogD)
                 End If
@@ -269,8 +269,8 @@ Module PlotHelpers2
 
     ''' <summary>
     ''' Character width for a label with the given decimals: decimals * 11 / 6 plus a step bonus,
-    ''' with CInt rounding halves to even. Example: 3 decimals gives 5.5, rounded to 6, plus 1 makes
-    ''' 7. Zero or negative decimals add 6.
+    ''' with CInt rounding halves to even. Example: 3 decimals gives 5.5 plus 1, 6.5, which rounds to
+    ''' 6. Zero or negative decimals add 6.
     ''' </summary>
     Public Function ClassifyRange( _
         ByVal decimals As Integer) As Integer
