@@ -125,7 +125,17 @@ Namespace TXTextControl
                                         breakPage = True
                                         flush()
                                     Else
-                                        place(New PlacedItem With {.Text = piece, .Format = r.Format, .Width = If(measure Is Nothing, g.MeasureString(piece, f, PointF.Empty, fmt).Width, measure(piece, r.Format)), .Height = h})
+                                        Dim font As Font = f, format As TextFormat = r.Format
+                                        Dim measureOf As Func(Of String, Single) = Function(t) If(measure Is Nothing, g.MeasureString(t, font, PointF.Empty, fmt).Width, measure(t, format))
+                                        ' A word wider than the line is broken at its characters, as the box wraps it on screen.
+                                        Dim rest As String = piece, n As Integer = 1
+                                        Do While rest.Length > 1 AndAlso measureOf(rest.TrimEnd()) > width
+                                            n = 1
+                                            Do While n < rest.Length - 1 AndAlso measureOf(rest.Substring(0, n + 1)) <= width : n += 1 : Loop
+                                            place(New PlacedItem With {.Text = rest.Substring(0, n), .Format = r.Format, .Width = measureOf(rest.Substring(0, n)), .Height = h})
+                                            rest = rest.Substring(n)
+                                        Loop
+                                        place(New PlacedItem With {.Text = rest, .Format = r.Format, .Width = measureOf(rest), .Height = h})
                                     End If
                                 Next
                             End Using
