@@ -90,7 +90,7 @@ Namespace TXTextControl
                         End Sub
                     Dim place As Action(Of PlacedItem) =
                         Sub(it As PlacedItem)
-                            If x + it.Width > width AndAlso line.Count > 0 AndAlso rightStop < 0 Then flush()
+                            If x + it.Width > width AndAlso line.Count > 0 Then flush()
                             it.X = x
                             line.Add(it)
                             x += it.Width
