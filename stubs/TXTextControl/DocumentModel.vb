@@ -46,6 +46,8 @@ Namespace TXTextControl
             Dim para As DocParagraph = Nothing
             Dim run As DocRun = Nothing
             Dim ti As Integer = 0
+            ' Texts of the runs are gathered in builders: adding character by character to a string took time growing with the square of a long paragraph.
+            Dim texts As New Dictionary(Of DocRun, Text.StringBuilder)
             For i As Integer = 0 To text.Length
                 If para Is Nothing Then
                     para = New DocParagraph With {.Tabs = tc.TabsAt(i, text), .Alignment = aligns(result.Count)}
@@ -70,10 +72,12 @@ Namespace TXTextControl
                     If run Is Nothing OrElse Not run.Format.SameAs(f) Then
                         run = New DocRun With {.Format = f}
                         para.Runs.Add(run)
+                        texts(run) = New Text.StringBuilder()
                     End If
-                    run.Text &= ch
+                    texts(run).Append(ch)
                 End If
             Next
+            For Each kv In texts : kv.Key.Text = kv.Value.ToString() : Next
             If para IsNot Nothing AndAlso para.Runs.Count = 0 AndAlso result.Count > 1 Then result.Remove(para)
             ed.Select(keepStart, keepLength)
             tc.Reading = False
