@@ -178,10 +178,10 @@ Module ColorConversion
         End If
         ' From here maxChroma holds the scaled hue. Hue is in sixths of a turn (-1 to 5), so
         ' multiplying by 255 and dividing by 6 maps it onto 0–255. For example, pure green gives
-        ' 2, then 510 \ 6 = 85.
+        ' 2, then 510 / 6 = 85.
         maxChroma = hue * 255
 
-        maxChroma = maxChroma \ 6
+        maxChroma = maxChroma / 6
         Select Case maxChroma
             ' A negative hue (red is the maximum and blue is above green) wraps by a full turn of
             ' 255.
@@ -190,9 +190,9 @@ Module ColorConversion
         End Select
 
         'Store in variables the values contained in the tuple.
-        hueValue = Int(maxChroma)
-        saturationValue = Int(saturation * 255)
-        lightnessValue = Int(lightness * 255)
+        hueValue = CInt(maxChroma) Mod 255
+        saturationValue = CInt(saturation * 255)
+        lightnessValue = CInt(lightness * 255)
 
         Dim hsl As HslValue
         hsl.Hue = hueValue

@@ -228,6 +228,26 @@ Public Class ColourTests
         Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a basic colour (BasicColors(37), made from hue 130,
+    ' saturation 255 and luminosity 106) shows those numbers in the hue, saturation and luminosity boxes, so leaving
+    ' the boxes, which makes the colour again from their numbers (ClampChannelInputs), keeps it.
+    <Fact>
+    Public Sub ChooserKeepsABasicColourThroughItsHslBoxes()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim chosen As Color = Color.Blue
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedIndex = 1
+                             Click(dialog.BasicColorsPB(37))
+                             For Each box As Control In {dialog.RedSpinBox, dialog.GreenSpinBox, dialog.BlueSpinBox, dialog.RedSpinBox}
+                                 box.Focus()
+                                 Application.DoEvents()
+                             Next
+                             dialog.ConfirmButton.PerformClick()
+                         End Sub, chosen)
+        Assert.Equal(Color.FromArgb(0, 200, 212).ToArgb, chosen.ToArgb)
+    End Sub
+
     ' The colour chooser's wheel page, as its press code maps it: a press in the wheel's (PreviewBox, drawn and
     ' hit-tested about half its width on both axes) lower corner, off the drawn wheel, picks no colour, so OK hands
     ' back the colour it opened with; the hue and saturation quad and the luminosity bar map a press's offset in them
