@@ -117,9 +117,9 @@ Public NotInheritable Class BigPicFrm
 
     ''' <summary>Saves the picture file a under fileName as PNG, the save dialog's first choice (a bitmap is copied as is).</summary>
     Private Sub SaveImage(ByVal a As String, ByVal fileName As String, ByVal filterIndex As Integer)
-        ' Read through a stream, as libgdiplus opens a file by its own name, without Mono's mapping of the "\" in a.
-        Using stream As New IO.FileStream(a, IO.FileMode.Open, IO.FileAccess.Read), picture As Image = Image.FromStream(stream)
-            picture.Save(fileName, System.Drawing.Imaging.ImageFormat.Png)
+        ' Read and written through streams, as libgdiplus opens a file by its own name, without Mono's mapping of a "\".
+        Using stream As New IO.FileStream(a, IO.FileMode.Open, IO.FileAccess.Read), picture As Image = Image.FromStream(stream), target As New IO.FileStream(fileName, IO.FileMode.Create)
+            picture.Save(target, System.Drawing.Imaging.ImageFormat.Png)
         End Using
     End Sub
 

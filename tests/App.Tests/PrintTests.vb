@@ -46,19 +46,21 @@ Public Class PrintTests
         End Using
     End Sub
 
-    ' The picture window's Save, with the PNG type chosen, writes the slot's picture as a PNG file of its size.
+    ' The picture window's Save, with the PNG type chosen, writes the slot's picture as a PNG file of its size, in the
+    ' folder the typed name gives, also through a "\".
     <Fact>
     Public Sub PictureWindowSavesItsPictureAsPng()
         Dim savedInput As String = AppGlobals.InputPath
         AppGlobals.InputPath = folder
         AppGlobals.LastDirectory = folder
+        Directory.CreateDirectory(Path.Combine(folder, "charts"))
         AppGlobals.DefaultTwo = 1
         Using picture As New PASS_2010.BigPicFrm, namer As New Timer With {.Interval = 200}
             ShowSlotSevenPicture(picture)
             AddHandler namer.Tick, Sub()
                                        For Each dialog In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal).ToList()
                                            namer.Stop()
-                                           dialog.ActiveControl.Text = "chart"
+                                           dialog.ActiveControl.Text = "charts\chart"
                                            CType(dialog.AcceptButton, Button).PerformClick()
                                        Next
                                    End Sub
@@ -68,7 +70,7 @@ Public Class PrintTests
             Finally
                 AppGlobals.InputPath = savedInput
             End Try
-            Using saved As Image = Image.FromFile(Path.Combine(folder, "chart.png"))
+            Using saved As Image = Image.FromFile(Path.Combine(folder, "charts", "chart.png"))
                 Assert.Equal(Imaging.ImageFormat.Png, saved.RawFormat)
                 Assert.Equal(New Size(40, 30), saved.Size)
             End Using
