@@ -176,8 +176,9 @@ Partial Public NotInheritable Class OddsRatioFrm
 						_proportionValue = Log(_oddsRatioValue)
 					End If
 					' A defined log odds ratio means the odds ratio is above zero, so the division
-					' below never divides by a zero odds ratio.
-					If _propOutputValue2 <> -1.7E+308 And _proportionValue <> -1.7E+308 Then
+					' below never divides by a zero odds ratio. A second proportion of 1 has no
+					' finite odds, so the first proportion stays undefined.
+					If _propOutputValue2 <> -1.7E+308 And _propOutputValue2 < 1 And _proportionValue <> -1.7E+308 Then
 						' d is the odds of the first proportion: the second proportion's odds
 						' divided by the odds ratio. d / (1 + d) turns those odds back into a
 						' proportion. For example, a second proportion of 0.5 and an odds ratio of
@@ -203,7 +204,7 @@ Partial Public NotInheritable Class OddsRatioFrm
 				' that, Exp stays finite.
 				If _proportionValue <> -1.7E+308 And _proportionValue < 250 Then
 					_oddsRatioValue = Exp(_proportionValue)
-					If _propOutputValue2 <> -1.7E+308 Then
+					If _propOutputValue2 <> -1.7E+308 And _propOutputValue2 < 1 Then
 						d = _propOutputValue2 / (_oddsRatioValue * (1 - _propOutputValue2))
 						If d <> -1 Then
 							_propOutputValue1 = d / (1 + d)

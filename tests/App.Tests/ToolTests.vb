@@ -479,6 +479,26 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' A second proportion of 1 has no finite odds, so with an odds ratio (or its log) the first proportion is left
+    ' undefined and its boxes blank, as a first proportion of 1 leaves the second; they showed NaN (1 / 0 odds over
+    ' infinite ones).
+    <Fact>
+    Public Sub OddsRatioWithASecondProportionOfOneLeavesTheFirstBlank()
+        Using f As New PASS_2010.OddsRatioFrm
+            f.Show()
+            f.RadioButton6.Checked = True
+            f.TextBox3.Text = "1"
+            f.TextBox4.Text = "2"
+            Assert.Equal("", f.TextBox2.Text)
+            Assert.Equal("", f.TextBox1.Text)
+            f.RadioButton4.Checked = True
+            f.TextBox3.Text = "1"
+            f.TextBox4.Text = "0.5"
+            Assert.Equal("", f.TextBox2.Text)
+            Assert.Equal("", f.DescriptionTextBox.Text)
+        End Using
+    End Sub
+
     Private Shared Function OddsRatioField(ByVal f As PASS_2010.OddsRatioFrm, ByVal name As String) As Double
         Return CDbl(GetHidden(f, name))
     End Function
