@@ -249,13 +249,15 @@ Partial Public NotInheritable Class FillColorFrm
         Dim LastSelectedMember As Integer
 
 		' Needs a selected stop and at least two stops. The stops are re-sorted by position, and
-		' the selection follows its stop to its new index.
+		' the selection and each stop's button follow the stop to its new index, so a button
+		' clicked as a typed position is applied (OnStopGotFocus) still stands for its stop.
 		If _selectedIndex > 0 And _fill.Gradient.N > 1 Then
 			
 			
 			Dim myOrder() As Integer
             Dim Position(_fill.Gradient.N) As Single
             Dim ColorArray(_fill.Gradient.N) As System.Drawing.Color
+            Dim buttons() As ButtonNC = CType(_colorButtons.Clone(), ButtonNC())
 			Dim i, j As Integer
 
 			j = 0
@@ -276,6 +278,7 @@ Partial Public NotInheritable Class FillColorFrm
                 If _selectedIndex = myOrder(i) Then LastSelectedMember = i
                 _fill.Gradient.Position(i) = Position(myOrder(i))
                 _fill.Gradient.Color(i) = ColorArray(myOrder(i))
+                _colorButtons(i) = buttons(myOrder(i))
                 _colorButtons(i).BackColor = _fill.Gradient.Color(i)
                 ' Example: position 0.5 with _barWidth 200 puts the button at Left = 100.
                 _colorButtons(i).Left = CInt(_fill.Gradient.Position(i) * _barWidth)

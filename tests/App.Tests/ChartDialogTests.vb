@@ -460,6 +460,28 @@ Public Class ChartDialogTests
         Assert.Equal({0.45, 0.6}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3)})
     End Sub
 
+    ' A position typed for stop 2 that moves it past the stop clicked next (0.2 typed 70, the
+    ' clicked stop at 0.4) leaves the clicked stop selected, so the position typed after the
+    ' click moves it: 50 puts the 0.4 stop at 0.5, not the 0.6 one.
+    <Fact>
+    Public Sub FillDialogStopClickedAfterATypedPositionMovingPastItIsSelected()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.2, 0.4, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Black})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                CallHidden(dialog, "OnStopGotFocus", stops(2), EventArgs.Empty)
+                dialog.SecondSpinBox.Value = 70
+                CallHidden(dialog, "OnStopGotFocus", stops(3), EventArgs.Empty)
+                dialog.SecondSpinBox.Value = 50
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({0.5, 0.6, 0.7}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3), Math.Round(fill.Gradient.Position(4), 3)})
+        Assert.Equal({Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Lime}, {fill.Gradient.Color(2), fill.Gradient.Color(3), fill.Gradient.Color(4)})
+    End Sub
+
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
