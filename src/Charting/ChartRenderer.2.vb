@@ -441,6 +441,8 @@ Partial Friend Module ChartRenderer
                     ' and 2E-16 of the values' size more, as far from 0 their rounding grows with
                     ' them) is taken as whole first, which keeps 0.3 on bins 0.1 wide, and 1E7 + 0.2
                     ' on bins 0.2 wide from 1E7, on their boundary.
+                    ' A value taken as on the first edge from above it goes to the first bin, as the first edge does.
+                    If BinPos = 0 And XValue > XLow Then BinPos = 1
                     If Int(BinPos) <> BinPos Then BinPos = BinPos + 1
                     If BinPos > BorderHist.NumBins + 1 Then BinPos = 0
                     If BinPos < 0 Then BinPos = 0

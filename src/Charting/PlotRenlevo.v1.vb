@@ -222,6 +222,8 @@ Partial Module HistogramLayout
                     ' 0.001002 (a time to the microsecond) on bins 0.001 wide as whole too.
                     dBin = (Xp - MinX) / h.BinWidth
                     If Math.Abs(dBin - Math.Round(dBin)) < 0.0000000005 + 2.0E-16 * (Math.Abs(Xp) + Math.Abs(MinX)) / h.BinWidth Then dBin = Math.Round(dBin)
+                    ' A value taken as on the first edge from above it goes to the first bin, as the first edge does.
+                    If dBin = 0 And Xp > MinX Then dBin = 1
                     If (Int(dBin) <> dBin) Then
                         dBin = dBin + 1
                     End If

@@ -315,6 +315,23 @@ Public Class ChartTests
         Assert.Equal(New Double() {1, 2}, Enumerable.Range(1, 2).Select(Function(k) timeBins(0, k).Count))
     End Sub
 
+    ' A value a hair above the first bin edge (p-values of 1E-12 and 3E-11 on bins 0.1 wide from 0)
+    ' is counted in the first bin, as a value on that edge is: 4 there, not 2 with the two left out
+    ' of every bin, in the histogram and in a border histogram.
+    <Fact>
+    Public Sub ValuesJustAboveTheFirstBinEdgeAreCounted()
+        Dim data() As Double = {0, 0, 0.000000000001, 0.00000000003, 0.02, 0.3, 0.5, 0.9, 1}
+        Dim order() As Integer = Enumerable.Range(0, 9).ToArray(), expected() As Double = {4, 0, 1, 0, 1, 0, 0, 0, 1, 1}
+        Dim histo As HistogramLayout.HistoParmsType
+        histo.N = 8 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 10 : histo.XMin = 0 : histo.XMax = 1
+        HistogramLayout.ComputeHistogramBins(histo, data, order, New Integer(8) {})
+        Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) histo.Bins(0, k).Count))
+        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
+        border.N = 8 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "10" : border.XMin = 0 : border.XMax = 1
+        ChartRenderer.ComputeHistogramBins(border, data, order, New Integer(8) {}, bins)
+        Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) bins(0, k).Count))
+    End Sub
+
     ' A border histogram whose bar count is left to the rule (the dialog's list items are not
     ' numbers) gives 10 points 5 bars, the larger of log2(10) + 1 and 5 log10(10), not 4.
     <Fact>
