@@ -90,7 +90,8 @@ Namespace TXTextControl
                         End Sub
                     Dim place As Action(Of PlacedItem) =
                         Sub(it As PlacedItem)
-                            If x + it.Width > width AndAlso line.Count > 0 Then flush()
+                            ' A line that holds only a tab's space so far is ended too, so the piece starts the next line.
+                            If x + it.Width > width AndAlso (line.Count > 0 OrElse x > 0) Then flush()
                             it.X = x
                             line.Add(it)
                             x += it.Width
