@@ -250,7 +250,8 @@ Partial Public NotInheritable Class FillColorFrm
 
 		' Needs a selected stop and at least two stops. The stops are re-sorted by position, and
 		' the selection and each stop's button follow the stop to its new index, so a button
-		' clicked as a typed position is applied (OnStopGotFocus) still stands for its stop.
+		' clicked as a typed position is applied (OnStopGotFocus) still stands for its stop; the
+		' index's tab order stays with the index, so the arrow keys go from stop to stop by position.
 		If _selectedIndex > 0 And _fill.Gradient.N > 1 Then
 			
 			
@@ -258,6 +259,7 @@ Partial Public NotInheritable Class FillColorFrm
             Dim Position(_fill.Gradient.N) As Single
             Dim ColorArray(_fill.Gradient.N) As System.Drawing.Color
             Dim buttons() As ButtonNC = CType(_colorButtons.Clone(), ButtonNC())
+            Dim tabs() As Integer = Array.ConvertAll(buttons, Function(b) If(b Is Nothing, 0, b.TabIndex))
 			Dim i, j As Integer
 
 			j = 0
@@ -279,6 +281,7 @@ Partial Public NotInheritable Class FillColorFrm
                 _fill.Gradient.Position(i) = Position(myOrder(i))
                 _fill.Gradient.Color(i) = ColorArray(myOrder(i))
                 _colorButtons(i) = buttons(myOrder(i))
+                _colorButtons(i).TabIndex = tabs(i)
                 _colorButtons(i).BackColor = _fill.Gradient.Color(i)
                 ' Example: position 0.5 with _barWidth 200 puts the button at Left = 100.
                 _colorButtons(i).Left = CInt(_fill.Gradient.Position(i) * _barWidth)

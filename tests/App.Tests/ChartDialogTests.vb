@@ -482,6 +482,30 @@ Public Class ChartDialogTests
         Assert.Equal({Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Lime}, {fill.Gradient.Color(2), fill.Gradient.Color(3), fill.Gradient.Color(4)})
     End Sub
 
+    ' A stop added by a click on the bar between two stops (0.3 between 0.2 and 0.4) is the one the
+    ' right arrow key reaches from the stop at 0.2, as it goes from stop to stop by position.
+    <Fact>
+    Public Sub FillDialogArrowKeyGoesToAStopAddedBetween()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.2, 0.4, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Black})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim reached As Drawing.Color
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
+                Dim x As Integer = CInt(0.3 * CSng(GetHidden(dialog, "_barWidth")))
+                CallHidden(dialog, "OnPictureMouseDown", dialog.ColorPictureBox, New MouseEventArgs(MouseButtons.Left, 1, x, 10, 0))
+                Dim fromStop As Controls.ButtonNC = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2)
+                fromStop.Focus()
+                fromStop.PreProcessMessage(Message.Create(fromStop.Handle, &H100, New IntPtr(Keys.Right), IntPtr.Zero))
+                reached = CType(GetHidden(dialog, "_fill"), Charting2.FillStructure).Gradient.Color(CInt(GetHidden(dialog, "_selectedIndex")))
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(0.3, CDbl(fill.Gradient.Position(3)), 3)
+        Assert.Equal(fill.Gradient.Color(3), reached)
+    End Sub
+
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
