@@ -67,13 +67,15 @@ Partial Public NotInheritable Class FillColorFrm
     _dragState = 0
     _lastIndex = 0
     If e.Button = Windows.Forms.MouseButtons.Right Then
+      ' The focus comes first, as a left press gives it, so a position typed for the stop selected
+      ' so far is applied to that stop (OnStopGotFocus), not to this one.
+      DirectCast(sender, Button).Focus()
 
       Dim Index As Integer = Array.IndexOf(_colorButtons, sender)
       If Index >= 1 Then
         _selectedIndex = Index
         ' Shown as a left click shows it, list included: the focus shows a stop only when it moves.
         SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
-        _colorButtons(_selectedIndex).Focus()
 
       End If
     Else

@@ -616,6 +616,27 @@ Public Class ChartDialogTests
         Assert.Equal(60D, shown)
     End Sub
 
+    ' A position typed for stop 2 (70, still in the box) and another stop right-clicked next goes to
+    ' stop 2, which moves past the right-clicked one, as it does when that stop is clicked.
+    <Fact>
+    Public Sub RightClickAfterATypedPositionKeepsIt()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.2, 0.4, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Black})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                stops(2).Focus()
+                dialog.SecondSpinBox.Focus()
+                dialog.SecondSpinBox.Text = "70"
+                CallHidden(dialog, "ButtonMouseUp", stops(3), New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({0.4, 0.7}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3)})
+        Assert.Equal(Drawing.Color.Lime, fill.Gradient.Color(3))
+    End Sub
+
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
     ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
     ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
