@@ -338,7 +338,8 @@ Partial Public NotInheritable Class FillColorFrm
         ' selected this way.
         If index >= 1 Then      'don't let the person drag the end points
             _selectedIndex = index
-            SetColorStop(True, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
+            ' Shown with the stop list too, as a click shows it: an arrow key selects a stop by the focus alone.
+            SetColorStop(False, _selectedIndex, _fill.Gradient.Position(_selectedIndex), _fill.Gradient.Color(_selectedIndex))
         End If
     End Sub
     Private Sub OnStopKeyUp(ByVal Sender As System.Object, ByVal e As KeyEventArgs)

@@ -506,6 +506,26 @@ Public Class ChartDialogTests
         Assert.Equal(fill.Gradient.Color(3), reached)
     End Sub
 
+    ' A stop reached by the right arrow key from another is the one the stop list names.
+    <Fact>
+    Public Sub FillDialogStopReachedByAnArrowKeyIsListed()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim selected, listed As Integer
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim fromStop As Controls.ButtonNC = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2)
+                fromStop.Focus()
+                fromStop.PreProcessMessage(Message.Create(fromStop.Handle, &H100, New IntPtr(Keys.Right), IntPtr.Zero))
+                selected = CInt(GetHidden(dialog, "_selectedIndex"))
+                listed = dialog.FirstComboBox.SelectedIndex + 1
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({3, 3}, {selected, listed})
+    End Sub
+
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
