@@ -166,8 +166,9 @@ Partial Public NotInheritable Class OutputFrm
         LastTime = 0L
         StopWatch.Reset()
         StopWatch.Start()
-        ' The handler does not return until the button is released. DoEvents lets MouseUp run and
-        ' clear TimeFlag, and each pass may add a repeat step.
+        ' The handler does not return until the button is released. DoEvents lets MouseUp (or the
+        ' button's loss of the mouse, as when its window closes) run and clear TimeFlag, and each
+        ' pass may add a repeat step.
         Do Until Not TimeFlag
             System.Windows.Forms.Application.DoEvents()
             Call RunZoomPlusLoop()

@@ -350,10 +350,12 @@ Partial Public NotInheritable Class OutputFrm
         AddHandler Me.FirstNcButton.MouseLeave, AddressOf Me.ZoomMinusLeave
         AddHandler Me.FirstNcButton.MouseDown, AddressOf Me.ZoomMinusMouseDown
         AddHandler Me.FirstNcButton.MouseUp, AddressOf Me.ZoomMinusMouseUp
+        AddHandler Me.FirstNcButton.MouseCaptureChanged, AddressOf Me.ZoomMinusMouseUp
         AddHandler Me.SecondNcButton.MouseEnter, AddressOf Me.ZoomPlusEnter
         AddHandler Me.SecondNcButton.MouseLeave, AddressOf Me.ZoomPlusLeave
         AddHandler Me.SecondNcButton.MouseDown, AddressOf Me.ZoomPlusMouseDown
         AddHandler Me.SecondNcButton.MouseUp, AddressOf Me.ZoomPlusMouseUp
+        AddHandler Me.SecondNcButton.MouseCaptureChanged, AddressOf Me.ZoomPlusMouseUp
         AddHandler Me.zoomTrackBar.ValueChanged, AddressOf Me.ZoomSpinLeave
         AddHandler Me.ComboBox.KeyPress, AddressOf Me.ZoomComboKeyPress
         AddHandler Me.ComboBox.Enter, AddressOf Me.ZoomComboFocusChanged

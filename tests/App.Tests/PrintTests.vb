@@ -129,6 +129,32 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The output window closed while its zoom-in button is held (Alt+F4): the button loses the mouse and never sees the
+    ' release, and the held repeat stops there; it ran on in the hidden window, and the press's handler never returned.
+    <Fact>
+    Public Sub ZoomButtonHeldAsItsWindowClosesStopsRepeating()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            ModalForms.CountClosedWhile(
+                Sub()
+                    output.Show()
+                    output.SecondNcButton.Capture = True
+                    Using closing As New Timer With {.Interval = 200}, guard As New Timer With {.Interval = 2000}
+                        AddHandler closing.Tick, Sub()
+                                                     closing.Stop()
+                                                     output.Close()
+                                                 End Sub
+                        ' Ends the press, as its release would, if nothing else has.
+                        AddHandler guard.Tick, Sub() output.TimeFlag = False
+                        closing.Start()
+                        guard.Start()
+                        GetType(Control).GetMethod("OnMouseDown", HiddenMember).Invoke(output.SecondNcButton, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                    End Using
+                End Sub)
+            ' The press's own step; the repeat starts after 600 ms.
+            Assert.Equal(110, output.textControl1.ZoomFactor)
+        End Using
+    End Sub
+
     ' The Left key on the zoom slider zooms out by 1% (its one-tick step, 0.1%, was rounded back to 100%).
     <Fact>
     Public Sub ZoomSliderStepsWithTheArrowKeys()
