@@ -172,6 +172,9 @@ Partial Public NotInheritable Class FillColorFrm
     End Sub
 
     Private Sub OnPositionTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton.Click
+        ' A position typed for the selected stop is applied to it before the new stop is selected, as
+        ' OK does.
+        OnPositionValueChanged(RefreshTimer, EventArgs.Empty)
 
         Dim idx As Integer
         Dim SingleTemp As Single

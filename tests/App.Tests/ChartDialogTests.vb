@@ -482,6 +482,24 @@ Public Class ChartDialogTests
         Assert.Equal({Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Lime}, {fill.Gradient.Color(2), fill.Gradient.Color(3), fill.Gradient.Color(4)})
     End Sub
 
+    ' A stop position typed for stop 2 and the Add button clicked (tapped) before the preview timer's next tick: the
+    ' position stays with stop 2, and the new stop is added.
+    <Fact>
+    Public Sub FillDialogStopAddedAfterATypedPositionKeepsIt()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                CallHidden(dialog, "OnStopGotFocus", CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2), EventArgs.Empty)
+                dialog.SecondSpinBox.Value = 45
+                dialog.FirstButton.PerformClick()
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({5, 0.45}, {fill.Gradient.N, Math.Round(fill.Gradient.Position(2), 3)})
+    End Sub
+
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
