@@ -652,7 +652,10 @@ Namespace TXTextControl
         Private Sub OnEditorMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
             Dim img As Image = ImageAt(e.Location)
             If img Is Nothing Then
-                If e.Button = MouseButtons.Left AndAlso Editor.SelectionLength = 0 Then OnLinkClick(Editor.GetCharIndexFromPosition(e.Location))
+                ' The box gives the caret place nearest the point; the character under it is the one before where that lies right of it.
+                Dim at As Integer = Editor.GetCharIndexFromPosition(e.Location)
+                If at > 0 AndAlso Editor.GetPositionFromCharIndex(at).X > e.X AndAlso Editor.GetPositionFromCharIndex(at - 1).Y = Editor.GetPositionFromCharIndex(at).Y Then at -= 1
+                If e.Button = MouseButtons.Left AndAlso Editor.SelectionLength = 0 Then OnLinkClick(at)
                 Return
             End If
             Editor.Select(img.Position, 1)
