@@ -203,6 +203,7 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
+            e = AtPixel(e)
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue Then Return
@@ -345,6 +346,7 @@ Namespace FarPoint.Win.Spread
         ''' leaves the active cell and the selection to the menu that acts on them (Mono's grid selects the cell).
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            e = AtPixel(e)
             EndCellEdit(True)
             ' A press takes the focus, as the framework's grid does: Mono's leaves it where it was, nowhere once a dialog closed.
             If Not Focused Then Focus()
@@ -365,11 +367,11 @@ Namespace FarPoint.Win.Spread
         ''' nothing); past an edge of the cells shown, to the row or column beyond it, which is scrolled in.
         ''' </summary>
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            MyBase.OnMouseMove(e)
+            MyBase.OnMouseMove(AtPixel(e))
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse EditMode OrElse Not _dragTo.HasValue Then Return
             Dim corner As Rectangle = GetCellDisplayRectangle(GetViewportRightColumn(0), GetViewportBottomRow(0), False)
             _dragTimer.Enabled = e.Y < ColumnHeadersHeight OrElse e.Y >= corner.Bottom OrElse e.X < RowHeadersWidth OrElse e.X >= corner.Right
-            Dim hit As HitTestInfo = HitTest(Math.Min(Math.Max(e.X, RowHeadersWidth + 2), corner.Right - 2), Math.Min(Math.Max(e.Y, ColumnHeadersHeight + 2), corner.Bottom - 2))
+            Dim hit As HitTestInfo = HitTest(Math.Min(Math.Max(e.X, RowHeadersWidth + 2), corner.Right - 2) + 1, Math.Min(Math.Max(e.Y, ColumnHeadersHeight + 2), corner.Bottom - 2) + 1)
             If hit.Type <> DataGridViewHitTestType.Cell Then Return
             Dim row As Integer = hit.RowIndex + If(e.Y < ColumnHeadersHeight, -1, If(e.Y >= corner.Bottom, 1, 0))
             Dim column As Integer = hit.ColumnIndex + If(e.X < RowHeadersWidth, -1, If(e.X >= corner.Right, 1, 0))
@@ -380,6 +382,18 @@ Namespace FarPoint.Win.Spread
             _sheet.Models.Selection.ExtendSelection(row, column)
             ScrollInto(row, column)
         End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(AtPixel(e))
+        End Sub
+
+        ''' <summary>
+        ''' The point Mono's grid takes for the pixel at e: its hit test counts each cell's, header's and row header's
+        ''' first pixel row and column to the part before it and the pixel past its last to it, one off from where it draws them.
+        ''' </summary>
+        Private Shared Function AtPixel(ByVal e As MouseEventArgs) As MouseEventArgs
+            Return New MouseEventArgs(e.Button, e.Clicks, e.X + 1, e.Y + 1, e.Delta)
+        End Function
 
         Private Sub OnDragTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _dragTimer.Tick
             If IsDisposed OrElse MouseButtons <> MouseButtons.Left Then _dragTimer.Stop() : Return
@@ -410,6 +424,7 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>A double click on a column header (Mono's grid tells OnCellDoubleClick of cells only).</summary>
         Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            e = AtPixel(e)
             MyBase.OnMouseDoubleClick(e)
             If HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(True))
         End Sub
