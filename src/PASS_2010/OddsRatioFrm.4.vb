@@ -147,7 +147,7 @@ Partial Public NotInheritable Class OddsRatioFrm
 				_propOutputValue3 = -1.7E+308
 				_oddsRatioValue = -1.7E+308
 				_proportionValue = -1.7E+308
-				If _propOutputValue2 <> -1.7E+308 And _propOutputValue4 <> -1.7E+308 Then
+				If _propOutputValue2 <> -1.7E+308 And _propOutputValue4 > 0 Then
 					' For example, a second proportion of 0.6 and a ratio of 1.5 give a first
 					' proportion of 0.4.
 					_propOutputValue1 = _propOutputValue2 / _propOutputValue4

@@ -499,6 +499,20 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' A second proportion of 0 with a ratio of 0 fits any first proportion, so it, and the difference, are left blank,
+    ' as a ratio of 0 with another second proportion leaves them; they showed NaN (0 / 0).
+    <Fact>
+    Public Sub OddsRatioWithARatioOfZeroLeavesTheFirstBlank()
+        Using f As New PASS_2010.OddsRatioFrm
+            f.Show()
+            f.RadioButton8.Checked = True
+            f.TextBox3.Text = "0"
+            f.TextBox4.Text = "0"
+            Assert.Equal("", f.TextBox2.Text)
+            Assert.Equal("", f.TextBox1.Text)
+        End Using
+    End Sub
+
     Private Shared Function OddsRatioField(ByVal f As PASS_2010.OddsRatioFrm, ByVal name As String) As Double
         Return CDbl(GetHidden(f, name))
     End Function
