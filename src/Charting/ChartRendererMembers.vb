@@ -30,13 +30,6 @@ Partial Friend Module ChartRenderer
                 PlotLayoutHelpers.FillPlotArea(BorderDT.PlotFillTransparency, BorderDT.PlotFill, bandStart, bandEnd, inner, outer, g)
             End If
         End If
-        If BorderDT.ShowPlotFrame <> 0 Then
-            If vertical Then
-                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, inner, outer, bandStart, bandEnd, g)
-            Else
-                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, bandStart, bandEnd, inner, outer, g)
-            End If
-        End If
 
         Dim range As Double = If(BorderDT.XMax = BorderDT.XMin, 1, BorderDT.XMax - BorderDT.XMin)
         For group As Integer = If(BorderDT.NumGroups = 0, 0, 1) To BorderDT.NumGroups
@@ -71,6 +64,14 @@ Partial Friend Module ChartRenderer
                 End If
             End If
         Next
+        ' The band's frame is drawn after the traces so it stays on top of them, as the other border plots' frames.
+        If BorderDT.ShowPlotFrame <> 0 Then
+            If vertical Then
+                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, inner, outer, bandStart, bandEnd, g)
+            Else
+                PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, bandStart, bandEnd, inner, outer, g)
+            End If
+        End If
     End Sub
 End Module
 End Namespace

@@ -1872,6 +1872,23 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border density trace's band frame lies over the trace, as the other border plots' frames
+    ' lie over their dots, bars and boxes: an opaque trace standing on the band's side nearest the
+    ' plot covered half of the frame's line there.
+    <Fact>
+    Public Sub BorderDensityTraceFrameLiesOverTheTrace()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitDensityTraceDefaults(1, trace)
+        trace.N = 5 : trace.XMin = 0 : trace.XMax = 10 : trace.LeftOrTop = 60 : trace.Width = 40 : trace.Bound1 = 15 : trace.Bound2 = 110
+        trace.FillColorSource = 0 : trace.LineColorSource = 0 : trace.DTFillTransparency = 0
+        trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Red
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(50, 60).ToArgb)
+        End Using
+    End Sub
+
     ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
     ' swatch) takes the axis line's fill, as the dialog's preview draws it; Custom (1) its own.
     <Fact>
