@@ -517,8 +517,9 @@ Namespace Charting
                         ' The document is loaded and panels reset only when a file name was given.
                         ' An empty name still leaves the frame open.
                         If AppGlobals.ColorSettings.TemplateFooter IsNot Nothing AndAlso AppGlobals.ColorSettings.TemplateFooter <> "" Then
+                            ' A file not opened leaves the new window unnamed, so its Save doesn't write over that file.
                             AppGlobals.OutputForms(frameIndex)._fileHandler.DocumentFileName = AppGlobals.ColorSettings.TemplateFooter
-                            AppGlobals.OutputForms(frameIndex)._fileHandler.FileOpen()
+                            If Not AppGlobals.OutputForms(frameIndex)._fileHandler.FileOpen() Then AppGlobals.OutputForms(frameIndex)._fileHandler.DocumentFileName = ""
                             AppGlobals.OutputForms(frameIndex).UpdateWindowTitle()
                             ' Panels are reset after the new document is shown, so their layout
                             ' fits the added window.

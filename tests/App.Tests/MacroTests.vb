@@ -87,6 +87,23 @@ Public Class MacroTests
         End Try
     End Function
 
+    ' Step 25 opens a file in a new output window; one that can't be opened there (here not RTF) leaves the window
+    ' unnamed, so the window's Save doesn't write its empty report over that file.
+    <Fact>
+    Public Sub FileNotOpenedByAStepLeavesTheNewWindowUnnamed()
+        Dim notes As String = Path.Combine(folder, "notes.rtf")
+        File.WriteAllText(notes, "notes")
+        AppGlobals.FileIndex = 5
+        ReDim AppGlobals.OutputForms(AppGlobals.FileIndex)
+        Try
+            ModalForms.CountClosedWhile(Sub() Play({"25 """ & notes & """"}))
+            Assert.Equal("", AppGlobals.OutputForms(1)._fileHandler.DocumentFileName)
+        Finally
+            If AppGlobals.OutputForms(1) IsNot Nothing Then AppGlobals.OutputForms(1).Dispose()
+            AppGlobals.OutputForms(1) = Nothing
+        End Try
+    End Sub
+
     ' A Play clicked while a macro plays, let through as a step opens a window (2 73, the data spreadsheet), is
     ' ignored: the macro that plays goes on to its last step.
     <Fact>
