@@ -482,6 +482,50 @@ Public Class ChartDialogTests
         Assert.Equal({Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Lime}, {fill.Gradient.Color(2), fill.Gradient.Color(3), fill.Gradient.Color(4)})
     End Sub
 
+    ' A stop added by a click on the bar between two stops (0.3 between 0.2 and 0.4) is the one the
+    ' right arrow key reaches from the stop at 0.2, as it goes from stop to stop by position.
+    <Fact>
+    Public Sub FillDialogArrowKeyGoesToAStopAddedBetween()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.2, 0.4, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow, Drawing.Color.Black})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim reached As Drawing.Color
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
+                Dim x As Integer = CInt(0.3 * CSng(GetHidden(dialog, "_barWidth")))
+                CallHidden(dialog, "OnPictureMouseDown", dialog.ColorPictureBox, New MouseEventArgs(MouseButtons.Left, 1, x, 10, 0))
+                Dim fromStop As Controls.ButtonNC = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2)
+                fromStop.Focus()
+                fromStop.PreProcessMessage(Message.Create(fromStop.Handle, &H100, New IntPtr(Keys.Right), IntPtr.Zero))
+                reached = CType(GetHidden(dialog, "_fill"), Charting2.FillStructure).Gradient.Color(CInt(GetHidden(dialog, "_selectedIndex")))
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(0.3, CDbl(fill.Gradient.Position(3)), 3)
+        Assert.Equal(fill.Gradient.Color(3), reached)
+    End Sub
+
+    ' A stop reached by the right arrow key from another is the one the stop list names.
+    <Fact>
+    Public Sub FillDialogStopReachedByAnArrowKeyIsListed()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim selected, listed As Integer
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim fromStop As Controls.ButtonNC = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2)
+                fromStop.Focus()
+                fromStop.PreProcessMessage(Message.Create(fromStop.Handle, &H100, New IntPtr(Keys.Right), IntPtr.Zero))
+                selected = CInt(GetHidden(dialog, "_selectedIndex"))
+                listed = dialog.FirstComboBox.SelectedIndex + 1
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({3, 3}, {selected, listed})
+    End Sub
+
     ' A stop position typed for stop 2 and the Add button clicked (tapped) before the preview timer's next tick: the
     ' position stays with stop 2, and the new stop is added.
     <Fact>
@@ -637,6 +681,27 @@ Public Class ChartDialogTests
         PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
         Assert.Equal(2, listed)
         Assert.Equal(60D, shown)
+    End Sub
+
+    ' A position typed for stop 2 (70, still in the box) and another stop right-clicked next goes to
+    ' stop 2, which moves past the right-clicked one, as it does when that stop is clicked.
+    <Fact>
+    Public Sub RightClickAfterATypedPositionKeepsIt()
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.2, 0.4, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Black})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                stops(2).Focus()
+                dialog.SecondSpinBox.Focus()
+                dialog.SecondSpinBox.Text = "70"
+                CallHidden(dialog, "ButtonMouseUp", stops(3), New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal({0.4, 0.7}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3)})
+        Assert.Equal(Drawing.Color.Lime, fill.Gradient.Color(3))
     End Sub
 
     ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
