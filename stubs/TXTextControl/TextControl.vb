@@ -599,7 +599,8 @@ Namespace TXTextControl
         ''' <summary>Shows the page setup dialog and takes the page size and margins chosen. The dialog lists the printer's papers
         ''' and hands back one of them, so the page's paper goes in as the printer's paper of its size; the printer's "Custom"
         ''' has no size, and the page keeps its own then. Mono's dialog shows margins in whole millimetres, so a margin that
-        ''' comes back within that rounding of its old value keeps the old value.</summary>
+        ''' comes back within that rounding of its old value keeps the old value; where the region doesn't count in metric units,
+        ''' the dialog shows and reads tenths of an inch, and a margin that comes back as its old value to the tenth keeps it too.</summary>
         Public Sub SectionFormatDialog(ByVal page As Integer)
             Using dlg As New PageSetupDialog()
                 dlg.PageSettings = New Drawing.Printing.PageSettings()
@@ -610,7 +611,7 @@ Namespace TXTextControl
                 dlg.PageSettings.Landscape = _landscape
                 If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
                 Dim m = dlg.PageSettings.Margins, paper = dlg.PageSettings.PaperSize
-                Dim kept = Function(chosen As Integer, old As Integer) If(Math.Abs(chosen - old) <= 2, old, chosen)
+                Dim kept = Function(chosen As Integer, old As Integer) If(Math.Abs(chosen - old) <= 2 OrElse (Not Globalization.RegionInfo.CurrentRegion.IsMetric AndAlso chosen = Math.Round(old / 10) * 10), old, chosen)
                 If paper.Width > 0 AndAlso paper.Height > 0 Then _pageSize = New Size(paper.Width, paper.Height)
                 _pageMargins = New PageMargins(kept(m.Left, _pageMargins.Left), kept(m.Top, _pageMargins.Top), kept(m.Right, _pageMargins.Right), kept(m.Bottom, _pageMargins.Bottom))
                 Landscape = dlg.PageSettings.Landscape
