@@ -216,7 +216,8 @@ Partial Public Class OutputFrm
             Start1 = 0
         End If
 
-        Select Case Val(Mid(NavigationTree.SelectedNode.Name, 2, 1))
+        ' A top-level node runs to the next one: an input field, or the End node that holds the sections before the first.
+        Select Case If(NavigationTree.SelectedNode.Parent Is Nothing, 1, Val(Mid(NavigationTree.SelectedNode.Name, 2, 1)))
             Case 1 'If selected node is actual input field
                 ' The last top-level node runs to the end of the document. Lines is indexed from 1
                 ' to Count.
@@ -236,7 +237,7 @@ Partial Public Class OutputFrm
                     j = textControl1.InputPosition.TextPosition + 1
                 End If
 
-            Case Else 'Is section end node
+            Case Else 'Is collection node
                 ' The last child of a parent ends where the next top-level node begins, or at the
                 ' document end if the parent is the last top-level node. Other children end at
                 ' their next sibling.

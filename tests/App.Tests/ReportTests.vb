@@ -250,6 +250,33 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' A report file whose first bookmark is no input field opens with an End node over it; that node's Delete, from
+    ' its right-click menu, takes out the text before the first input field and keeps the rest (it threw: its
+    ' selection read the End node's parent, and a top-level node has none).
+    <Fact>
+    Public Sub TreeDeleteOnTheEndNodeTakesOutTheTextBeforeTheFirstField()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "toc.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title {\*\bkmkstart _Toc1}T{\*\bkmkend _Toc1}\par Intro\par Input {\*\bkmkstart I1b}F{\*\bkmkend I1b}\par Value\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() output.FileOpen(report)))
+            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes(0)
+            Assert.Equal("End", node.Text)
+            CallHidden(output, "AttachMenuHandlers")
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(output.NavigationTree)
+                host.Show()
+                Dim place As Drawing.Rectangle = node.Bounds
+                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+                output.ContextMenu.Close()
+                output.EighthMenuItem.PerformClick()
+                Assert.Equal("Input F" & vbLf & "Value", output.textControl1.Text.TrimEnd(ChrW(10)))
+            End Using
+        End Using
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
