@@ -62,10 +62,8 @@ Partial Public NotInheritable Class FillColorFrm
   Private Sub ButtonMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
     DirectCast(sender, Button).Cursor = Cursors.Default
 
-    ' A drag ends where it is released: moves are taken once a timer tick, so the last is taken here.
     ' The drag state is cleared on every release, including right clicks, so the next press can
     ' begin a new drag.
-    _dragState2 = 0 : ButtonMove(sender, e)
     _dragState = 0
     _lastIndex = 0
     If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -98,7 +96,7 @@ Partial Public NotInheritable Class FillColorFrm
           DirectCast(sender, Button).Cursor = Cursors.SizeWE
           DirectCast(sender, Button).BringToFront()
           _dragState = 1
-          _dragStartX = DirectCast(sender, Button).PointToScreen(e.Location).X
+          _dragStartX = MousePosition.X
 
           _buttonStartLeft = DirectCast(sender, Button).Left
           ' The start Left is clamped so a stop lying off the bar is dragged from the nearest

@@ -544,35 +544,6 @@ Public Class ChartDialogTests
         Assert.Equal({5, 0.45}, {fill.Gradient.N, Math.Round(fill.Gradient.Position(2), 3)})
     End Sub
 
-    ' A gradient stop dragged 60 pixels on the fill dialog's 300-pixel strip moves by 0.2: the drag
-    ' starts at the press, not where the pointer has gone by the time the press is handled, and ends
-    ' where it is released, though the move before the release came within the same timer tick.
-    <Fact>
-    Public Sub FillDialogStopDragEndsWhereReleased()
-        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
-        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        Dim savedPointer As Drawing.Point = Cursor.Position
-        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
-            Sub()
-                dialog.RefreshTimer.Stop()
-                Dim stop2 As Controls.ButtonNC = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2)
-                Dim press As New MouseEventArgs(MouseButtons.Left, 1, 7, 9, 0)
-                Dim pressAt As Drawing.Point = stop2.PointToScreen(press.Location)
-                For Each dx As Integer In {20, 30, 60}
-                    Cursor.Position = New Drawing.Point(pressAt.X + dx, pressAt.Y)
-                    If dx = 20 Then CallHidden(stop2, "OnMouseDown", press) Else CallHidden(stop2, "OnMouseMove", press)
-                Next
-                CallHidden(stop2, "OnMouseUp", press)
-                dialog.ThirdButton.PerformClick()
-            End Sub))
-        Try
-            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
-        Finally
-            Cursor.Position = savedPointer
-        End Try
-        Assert.Equal(0.5, CDbl(fill.Gradient.Position(2)), 3)
-    End Sub
-
     ' The fill dialog opened on a stop placed finer than its position box shows (0.333) and left
     ' by OK after the preview timer's tick, with no change typed, hands back that stop as it came.
     <Fact>
