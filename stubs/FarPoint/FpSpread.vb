@@ -390,9 +390,12 @@ Namespace FarPoint.Win.Spread
         ''' <summary>
         ''' The point Mono's grid takes for the pixel at e: its hit test counts each cell's, header's and row header's
         ''' first pixel row and column to the part before it and the pixel past its last to it, one off from where it draws them.
+        ''' The pixel before a scroll bar stays, as the one past it is the bar's.
         ''' </summary>
-        Private Shared Function AtPixel(ByVal e As MouseEventArgs) As MouseEventArgs
-            Return New MouseEventArgs(e.Button, e.Clicks, e.X + 1, e.Y + 1, e.Delta)
+        Private Function AtPixel(ByVal e As MouseEventArgs) As MouseEventArgs
+            Dim x As Integer = If(HitTest(e.X + 1, e.Y).Type = DataGridViewHitTestType.VerticalScrollBar, e.X, e.X + 1)
+            Dim y As Integer = If(HitTest(e.X, e.Y + 1).Type = DataGridViewHitTestType.HorizontalScrollBar, e.Y, e.Y + 1)
+            Return New MouseEventArgs(e.Button, e.Clicks, x, y, e.Delta)
         End Function
 
         Private Sub OnDragTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _dragTimer.Tick
