@@ -1023,6 +1023,27 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A dashed density trace keeps its dashes however closely its points lie (50 points over 100 pixels).
+    <Fact>
+    Public Sub DashedDensityTraceOfManyPointsShowsItsDashes()
+        PlotParameterReader.InitializeMarkers()
+        Dim histo As HistogramLayout.HistoParmsType, trace As Charting2.DensityTraceType, curve As HistogramLayout.LineFillType
+        trace.TraceDone = 1 : trace.NumDensities = 50
+        ReDim trace.XY(0, 50)
+        For k As Integer = 1 To 50
+            trace.XY(0, k).Values = (k - 1) / 4.9 : trace.XY(0, k).Partner = 5
+        Next
+        curve.ActiveLine = 1
+        ReDim curve.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 0, 2, 2, Color.Black, curve.Line.Group(0))
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawDensityTrace(curve, histo, PlotBox(10, 10), trace, g)
+            Dim gaps As Integer = Enumerable.Range(15, 90).Count(Function(x) bmp.GetPixel(x, 60).ToArgb = Color.White.ToArgb)
+            Assert.InRange(gaps, 8, 30)
+        End Using
+    End Sub
+
     ' An overlaid histogram (type 0) drawn with interior lines shows each group's bars standing
     ' on the axis.
     <Fact>
