@@ -58,9 +58,9 @@ Partial Friend Module ChartRenderer
                 If BorderDT.ShowFrameBaseOnly <> 0 Then
                     HistogramLayout.DrawLineSegment(points(0).X, points(0).Y, points(trace.NumDensities + 1).X, points(trace.NumDensities + 1).Y, frame, g)
                 Else
-                    For k As Integer = 1 To trace.NumDensities - 1
-                        HistogramLayout.DrawLineSegment(points(k).X, points(k).Y, points(k + 1).X, points(k + 1).Y, frame, g)
-                    Next
+                    Dim run(trace.NumDensities - 1) As Point
+                    Array.Copy(points, 1, run, 0, trace.NumDensities)
+                    HistogramLayout.DrawPolyline(run, frame, g)
                 End If
             End If
         Next

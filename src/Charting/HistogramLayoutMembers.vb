@@ -75,17 +75,24 @@ Partial Module HistogramLayout
             fillBrush.Dispose()
         End If
         If lineFill.ActiveLine <> 0 Then
-            ' One pen for the whole curve, so its dashes run on past the sample points and its arrows stand at its
-            ' ends; a gradient spans the curve's box, as the fill's does.
-            Dim run(count - 1) As Point, ends As Charting2.LinePointsStructure, symbols As Charting2.SymbolGroupsStructure, pen As Pen = Nothing
+            Dim run(count - 1) As Point
             Array.Copy(points, 1, run, 0, count)
-            ends.X1 = run.Min(Function(p) p.X) : ends.X2 = run.Max(Function(p) p.X) : ends.Y1 = run.Max(Function(p) p.Y) : ends.Y2 = run.Min(Function(p) p.Y)
-            ends.BX1 = ends.X1 : ends.BX2 = ends.X2 : ends.BY1 = ends.Y1 : ends.BY2 = ends.Y2
-            GraphicsHelpers.CreateSymbolArrowPen(2, lineFill.Line, ends, pen, symbols)
-            gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-            gr.DrawLines(pen, run)
-            pen.Dispose()
+            DrawPolyline(run, lineFill.Line, gr)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the points as one line with one pen of the line format, so its dashes run on past the points and its
+    ''' arrows stand at its ends; a gradient spans the points' box, as a curve's fill does.
+    ''' </summary>
+    Public Sub DrawPolyline(ByVal run() As Point, ByVal lines As Charting2.LineGroupsStructure, ByRef gr As Graphics)
+        Dim ends As Charting2.LinePointsStructure, symbols As Charting2.SymbolGroupsStructure, pen As Pen = Nothing
+        ends.X1 = run.Min(Function(p) p.X) : ends.X2 = run.Max(Function(p) p.X) : ends.Y1 = run.Max(Function(p) p.Y) : ends.Y2 = run.Min(Function(p) p.Y)
+        ends.BX1 = ends.X1 : ends.BX2 = ends.X2 : ends.BY1 = ends.Y1 : ends.BY2 = ends.Y2
+        GraphicsHelpers.CreateSymbolArrowPen(2, lines, ends, pen, symbols)
+        gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        gr.DrawLines(pen, run)
+        pen.Dispose()
     End Sub
 End Module
 End Namespace

@@ -1910,6 +1910,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border density trace's line drawn dashed shows its dashes: fewer of its pixels are dark than when drawn solid.
+    <Fact>
+    Public Sub DashedBorderDensityTraceShowsItsDashes()
+        PlotParameterReader.InitializeMarkers()
+        Dim dark(2) As Integer
+        For Each pattern As Integer In {1, 2}
+            Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitDensityTraceDefaults(1, trace)
+            trace.N = 5 : trace.XMin = 0 : trace.XMax = 10 : trace.LeftOrTop = 60 : trace.Width = 40 : trace.Bound1 = 15 : trace.Bound2 = 110
+            trace.LineColorSource = 0 : trace.ShowDTFill = 0 : trace.ShowPlotFrame = 0 : trace.ShowPlotFill = 0
+            trace.DTFrame.Group(0).Style.Width = 2 : trace.DTFrame.Group(0).Style.Pattern.PatternChoice = pattern
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+                dark(pattern) = (From x In Enumerable.Range(0, 120) From y In Enumerable.Range(0, 120) Where bmp.GetPixel(x, y).R < 128).Count()
+            End Using
+        Next
+        Assert.InRange(dark(2), 1, dark(1) * 0.85)
+    End Sub
+
     ' A tick mark set to Auto (AxisFill 0, the tick mark dialog's choice that shows the axis
     ' swatch) takes the axis line's fill, as the dialog's preview draws it; Custom (1) its own.
     <Fact>
