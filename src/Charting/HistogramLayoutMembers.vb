@@ -75,10 +75,24 @@ Partial Module HistogramLayout
             fillBrush.Dispose()
         End If
         If lineFill.ActiveLine <> 0 Then
-            For k As Integer = 2 To count
-                DrawLineSegment(points(k - 1).X, points(k - 1).Y, points(k).X, points(k).Y, lineFill.Line, gr)
-            Next
+            Dim run(count - 1) As Point
+            Array.Copy(points, 1, run, 0, count)
+            DrawPolyline(run, lineFill.Line, gr)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the points as one line with one pen of the line format, so its dashes run on past the points and its
+    ''' arrows stand at its ends; a gradient spans the points' box, as a curve's fill does.
+    ''' </summary>
+    Public Sub DrawPolyline(ByVal run() As Point, ByVal lines As Charting2.LineGroupsStructure, ByRef gr As Graphics)
+        Dim ends As Charting2.LinePointsStructure, symbols As Charting2.SymbolGroupsStructure, pen As Pen = Nothing
+        ends.X1 = run.Min(Function(p) p.X) : ends.X2 = run.Max(Function(p) p.X) : ends.Y1 = run.Max(Function(p) p.Y) : ends.Y2 = run.Min(Function(p) p.Y)
+        ends.BX1 = ends.X1 : ends.BX2 = ends.X2 : ends.BY1 = ends.Y1 : ends.BY2 = ends.Y2
+        GraphicsHelpers.CreateSymbolArrowPen(2, lines, ends, pen, symbols)
+        gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        gr.DrawLines(pen, run)
+        pen.Dispose()
     End Sub
 End Module
 End Namespace
