@@ -282,7 +282,7 @@ Partial Public NotInheritable Class HistogramFrm
 
         ' _tLabIndexes maps each 1-based list position to its TLab entry (1 to 5), so list index =
         ' position - 1. Entries past J are left stale and are not read.
-        If _histogram.HP.Histo.ActiveLine <> 0 Then
+        If _histogram.HP.Histo.ActiveLine <> 0 Or _histogram.HP.Histo.ActiveFill <> 0 Then
             J = J + 1
             _tLabIndexes(J) = 1
             If _histogram.Legend.TLab(_tLabIndexes(J)).Show = 0 Then
@@ -293,7 +293,7 @@ Partial Public NotInheritable Class HistogramFrm
             GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(12035), Shown)
         End If
 
-        If _histogram.DTraceLine.ActiveLine <> 0 Then
+        If _histogram.DTraceLine.ActiveLine <> 0 Or _histogram.DTraceLine.ActiveFill <> 0 Then
             J = J + 1
             _tLabIndexes(J) = 2
             If _histogram.Legend.TLab(_tLabIndexes(J)).Show = 0 Then
@@ -304,7 +304,7 @@ Partial Public NotInheritable Class HistogramFrm
             GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(11367), Shown)
         End If
 
-        If _histogram.FreqPoly.ActiveLine <> 0 Then
+        If _histogram.FreqPoly.ActiveLine <> 0 Or _histogram.FreqPoly.ActiveFill <> 0 Then
             J = J + 1
             _tLabIndexes(J) = 3
             If _histogram.Legend.TLab(_tLabIndexes(J)).Show = 0 Then
@@ -315,7 +315,7 @@ Partial Public NotInheritable Class HistogramFrm
             GetCheckedListBox1().Items.Add(StringTable5.GetResourceId(45457), Shown)
         End If
 
-        If _histogram.Normal.ActiveLine <> 0 Then
+        If _histogram.Normal.ActiveLine <> 0 Or _histogram.Normal.ActiveFill <> 0 Then
             J = J + 1
             _tLabIndexes(J) = 4
             If _histogram.Legend.TLab(_tLabIndexes(J)).Show = 0 Then

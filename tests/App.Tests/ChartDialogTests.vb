@@ -1194,6 +1194,24 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: its legend label list offers the density trace shaded without its
+    ' line and the bars without their outline, as the legend draws an entry (a fill swatch) for a part with a line or a
+    ' fill; it listed only parts with a line, so neither label could be shown, nor hidden once shown.
+    <Fact>
+    Public Sub HistogramEditorListsTheLegendLabelOfAPartDrawnFilledOnly()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            editor.DensityActiveFillCheck.Checked = True
+            editor.HistoActiveLineCheck.Checked = False
+            Assert.Equal(2, editor.CheckedListBox1.Items.Count)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: a decimals choice in the bottom axis's
     ' reference-line box (ComboBox1A, which SetUpHistogramControls joins to LegendComboChanged)
     ' becomes that axis's reference decimals, as the other three axes' boxes set theirs.
