@@ -1165,6 +1165,27 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: the legend's shared line width boxes (TLab(0).Width, VLab(0).Width),
+    ' which the legend reads only for width source 1, grey with the panel their width-source list enables (source 0
+    ' disables it) and come back with another source.
+    <Fact>
+    Public Sub HistogramEditorSharedLegendWidthGreysWithItsSource()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            Assert.False(editor.SpinBox42.Enabled)
+            Assert.False(editor.SpinBox4.Enabled)
+            editor.ComboBox43.SelectedIndex = 1
+            editor.ComboBox2Get.SelectedIndex = 1
+            Assert.True(editor.SpinBox42.Enabled)
+            Assert.True(editor.SpinBox4.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: its legend label list offers the density trace shaded without its
     ' line and the bars without their outline, as the legend draws an entry (a fill swatch) for a part with a line or a
     ' fill; it listed only parts with a line, so neither label could be shown, nor hidden once shown.
