@@ -87,6 +87,9 @@ Partial Module HistogramLayout
     ''' </summary>
     Public Sub DrawPolyline(ByVal run() As Point, ByVal lines As Charting2.LineGroupsStructure, ByRef gr As Graphics)
         Dim ends As Charting2.LinePointsStructure, symbols As Charting2.SymbolGroupsStructure, pen As Pen = Nothing
+        ' A point on the pixel of the one before adds nothing, and at an end it would turn the arrow (more points than
+        ' pixels); a curve all on one pixel keeps its two ends.
+        run = run.Where(Function(p, k) k = 0 OrElse p <> run(k - 1) OrElse (k = run.Length - 1 AndAlso p = run(0))).ToArray()
         ends.X1 = run.Min(Function(p) p.X) : ends.X2 = run.Max(Function(p) p.X) : ends.Y1 = run.Max(Function(p) p.Y) : ends.Y2 = run.Min(Function(p) p.Y)
         ends.BX1 = ends.X1 : ends.BX2 = ends.X2 : ends.BY1 = ends.Y1 : ends.BY2 = ends.Y2
         GraphicsHelpers.CreateSymbolArrowPen(2, lines, ends, pen, symbols)

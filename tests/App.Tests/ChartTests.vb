@@ -1044,6 +1044,26 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A density trace of more points than pixels (1000 over 100) keeps its end arrow pointing along the curve, not past its end.
+    <Fact>
+    Public Sub DensityTraceOfMorePointsThanPixelsPointsItsArrowAlongTheCurve()
+        PlotParameterReader.InitializeMarkers()
+        Dim histo As HistogramLayout.HistoParmsType, trace As Charting2.DensityTraceType, curve As HistogramLayout.LineFillType
+        trace.TraceDone = 1 : trace.NumDensities = 1000
+        ReDim trace.XY(0, 1000)
+        For k As Integer = 1 To 1000
+            trace.XY(0, k).Values = (k - 1) / 99.9 : trace.XY(0, k).Partner = 5
+        Next
+        curve.ActiveLine = 1
+        ReDim curve.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, 5, 1, 2, Color.Black, curve.Line.Group(0))
+        Using bmp As New Bitmap(130, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawDensityTrace(curve, histo, PlotBox(10, 10), trace, g)
+            Assert.Equal(0, (From x In Enumerable.Range(113, 17) From y In Enumerable.Range(0, 120) Where bmp.GetPixel(x, y).R < 128).Count())
+        End Using
+    End Sub
+
     ' An overlaid histogram (type 0) drawn with interior lines shows each group's bars standing
     ' on the axis.
     <Fact>
