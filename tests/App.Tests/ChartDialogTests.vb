@@ -1186,6 +1186,23 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: the bin count and its range boxes serve only bins by count, the
+    ' interval start only bins by width, and they grey with the panels the bin type enables for them.
+    <Fact>
+    Public Sub HistogramEditorBinBoxesGreyWithTheirBinType()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            editor.RadioButton2.Checked = True
+            Assert.False(editor.SpinBox62.Enabled)
+            Assert.True(editor.TextBox32.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: its legend label list offers the density trace shaded without its
     ' line and the bars without their outline, as the legend draws an entry (a fill swatch) for a part with a line or a
     ' fill; it listed only parts with a line, so neither label could be shown, nor hidden once shown.
