@@ -697,6 +697,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's legend vertical-space tick boxes (the group, text, value and symbol labels'), ticked off
+    ' through their change handler, grey the spacing boxes the legend reads only while the tick is on, and ticked on
+    ' again, enable them.
+    <Fact>
+    Public Sub ScatterEditorLegendVerticalSpaceBoxesGreyWithTheirTicks()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            MakeScatterEditorReady(editor)
+            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
+            ReDim plot.Legend.GroupOrder(1), plot.Legend.GLab(1), plot.Legend.TLab(1), plot.Legend.VLab(1), plot.Legend.SLab(1)
+            SetHidden(editor, "_plot", plot)
+            SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
+            SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
+            For Each ticked As Boolean In {False, True}
+                For Each box As CheckBox In {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62}
+                    box.Checked = ticked
+                    CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
+                Next
+                For Each spin As Control In {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42}
+                    Assert.True(ticked = spin.Enabled, spin.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line and the left
     ' axis's labels, ticked off through their change handler as the editor's init binds them to their panels, disable
     ' those parts' own controls only: the first top title's font and layout buttons and the left axis's reference-line
