@@ -56,7 +56,7 @@ Namespace TXTextControl
                 For Each dir As String In {Environment.GetFolderPath(Environment.SpecialFolder.Fonts), "/usr/share/fonts", "/usr/local/share/fonts",
                                             System.IO.Path.Combine(home, ".fonts"), System.IO.Path.Combine(home, ".local/share/fonts")}
                     If String.IsNullOrEmpty(dir) OrElse Not System.IO.Directory.Exists(dir) Then Continue For
-                    For Each f As String In System.IO.Directory.GetFiles(dir, "*.ttf", System.IO.SearchOption.AllDirectories)
+                    For Each f As String In System.IO.Directory.GetFiles(dir, "*", System.IO.SearchOption.AllDirectories).Where(Function(p) p.EndsWith(".ttf", StringComparison.OrdinalIgnoreCase))
                         Dim key As String = System.IO.Path.GetFileNameWithoutExtension(f).Replace("-", "").Replace("_", "")
                         If Not _files.ContainsKey(key) Then _files(key) = f
                     Next
