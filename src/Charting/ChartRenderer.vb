@@ -1732,7 +1732,8 @@ Partial Friend Module ChartRenderer
                         Next I
 
                     End If
-                    ' Severe outliers are values at or beyond the outer fences.
+                    ' Severe outliers are values at or beyond the outer fences, past the whisker's
+                    ' end: an interquartile range of 0 puts the fences where the whiskers end.
                     If BorderBox.ShowOutliersSev Then
 
                         'Set color of outliers
@@ -1758,7 +1759,7 @@ Partial Friend Module ChartRenderer
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
 
-                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere Then
+                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent Then
 
 
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
@@ -1781,7 +1782,7 @@ Partial Friend Module ChartRenderer
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
-                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere Then
+                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).LowerAdjacent Then
 
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
 
@@ -2033,7 +2034,7 @@ Partial Friend Module ChartRenderer
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
-                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere Then
+                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent Then
 
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)
@@ -2049,7 +2050,7 @@ Partial Friend Module ChartRenderer
                         For I = 1 To BorderBox.N
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
-                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere Then
+                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).LowerAdjacent Then
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
 
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)

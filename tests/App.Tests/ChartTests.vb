@@ -2357,6 +2357,27 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A border box plot of tied values (1, six 2s, 3: both quartiles 2, so an interquartile range of 0
+    ' puts every fence on 2, where the whiskers end) marks 1 and 3 as severe outliers and not the 2s of
+    ' the box, both ways.
+    <Fact>
+    Public Sub BoxPlotOfTiedValuesMarksNoSevereOutlierOnTheBox()
+        For Each vertHort As Integer In {0, 1}
+            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+            box.N = 8 : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
+            box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawBoxPlot(box, meta, {0, 1, 2, 2, 2, 2, 2, 2, 3}, {0, 1, 2, 3, 4, 5, 6, 7, 8}, New Integer(8) {}, symbols, g)
+                ' 3 stands at y 110 (x 70 lying), 2 at y 120 (x 60).
+                Assert.Equal(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 110), bmp.GetPixel(70, 28)).ToArgb)
+                Assert.NotEqual(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 120), bmp.GetPixel(59, 28)).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A box plot's value on a fence written in decimals stays on its side, as the same value times
     ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
     ' whisker, and 0.4 on the outer fence of 0.4, 2.5 ... 3.3 is a severe outlier.
