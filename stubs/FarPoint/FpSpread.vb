@@ -592,8 +592,13 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>The first row shown, told by the scrolled offset (Mono's grid leaves FirstDisplayedScrollingRowIndex at 0 as it scrolls).</summary>
         Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
+            Dim offset As Integer = VerticalScrollingOffset, row As Integer = 0
+            While row < MyBase.RowCount - 1 AndAlso offset >= Rows(row).Height
+                offset -= Rows(row).Height
+                row += 1
+            End While
             ' At the end Mono stops the first row where the last rows fill the view, while the offset goes on.
-            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), VerticalScrollingOffset \ Math.Max(2, RowTemplate.Height)))
+            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), row))
         End Function
 
         Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
@@ -617,8 +622,18 @@ Namespace FarPoint.Win.Spread
         Public Sub ShowRow(ByVal viewport As Integer, ByVal row As Integer, ByVal position As VerticalPosition)
             Reach(row, 0)
             If row < 0 OrElse row >= MyBase.RowCount Then Return
-            If position = VerticalPosition.Bottom Then row = Math.Max(0, row - Math.Max(1, DisplayedRowCount(False)) + 1)
-            ScrollTo(VerticalScrollBar, row * Math.Max(2, RowTemplate.Height))
+            If position = VerticalPosition.Bottom Then
+                Dim room As Integer = ClientSize.Height - ColumnHeadersHeight - If(HorizontalScrollBar.Visible, HorizontalScrollBar.Height, 0) - Rows(row).Height
+                While row > 0 AndAlso room >= Rows(row - 1).Height
+                    row -= 1
+                    room -= Rows(row).Height
+                End While
+            End If
+            Dim offset As Integer = 0
+            For i As Integer = 0 To row - 1
+                offset += Rows(i).Height
+            Next
+            ScrollTo(VerticalScrollBar, offset)
         End Sub
 
         Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
