@@ -640,8 +640,9 @@ Public Function ParseClampedValues(intAction As Integer, _
 					If datStep = 0 Then datStep = 1
 					' Each item is expanded here, with values stored from index 1. Example: start
 					' 8, end 15, step 2 and an upper limit of 10 give 8 and 10, since the end is
-					' clamped before expansion.
-					For datValue = datA To datZ Step datStep
+					' clamped before expansion. A sum a rounding error past the end (2.22 + 4 =
+					' 6.2200000000000006), within a billionth of the step, is kept as the end.
+					For datValue = datA To datZ + datStep * 0.000000001 Step datStep
 						intY = intY + 1
 						' The array grows in blocks of 100 while it stays within
 						' AppGlobals.BatchSize. Past that, error 32007 is raised, and
@@ -655,7 +656,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								Error 32007
 							End If
 						End If
-						dblArray(intY) = datValue
+						dblArray(intY) = Math.Min(datValue, datZ)
 					Next datValue
 				End If
 			End If

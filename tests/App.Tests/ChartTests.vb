@@ -159,6 +159,21 @@ Public Class ChartTests
         Assert.Equal(2.0, axis.Ref.Minimum)
     End Sub
 
+    ' A tick list typed as a range, 2.22 to 6.22 by the default step of 1 (the range character is
+    ' hidden text 78953, here its first character), gets its five ticks, the last on 6.22: the steps add
+    ' up to 6.2200000000000006, a rounding error past the end, which dropped it (four ticks).
+    <Fact>
+    Public Sub TickListTypedAsARangeReachesItsEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.MajorType = 3 : axis.Ref.DataMaxNice = 1 : axis.Ref.MinorList = ""
+        axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308
+        axis.Ref.MajorList = "2.22 " & Left(StringTable5.GetResourceId(78953), 1) & " 6.22"
+        PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(5, axis.Ref.NMajor)
+        Assert.Equal(6.22, axis.Ref.XMajor(5))
+    End Sub
+
     ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
     ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
     <Fact>
