@@ -321,12 +321,10 @@ Partial Module PlotHelpers
                     ' Here Br still holds the shape's small scale factor from above, and it is
                     ' read before Br is reused as the diameter below, so these two lines must stay
                     ' ahead of that. Example for -16 with Radius 10 and PcntSize 100: Ra = 10 *
-                    ' 1.1 * 100 * 0.011 = 12.1 and the inner radius Rr1 = 2.4 * 100 * 0.011 =
-                    ' 2.64.
+                    ' 1.1 * 100 * 0.011 = 12.1 and the inner radius Rr1 = 2.4 * 10 / 5 * 100 *
+                    ' 0.011 = 5.28. When PcntSize is not positive Rr1 stays at 2.4 or 2.0 unscaled.
                     Ra = Ra * Symbol.PcntSize * Br
-                    ' Rr1 does not use Symbol.Radius, and when PcntSize is not positive it stays
-                    ' at 2.4 or 2.0 unscaled.
-                    Rr1 = CSng((Rr1 * Symbol.PcntSize * Br))
+                    Rr1 = CSng((Rr1 * Symbol.Radius / AppGlobals.SingleScale * Symbol.PcntSize * Br))
                 Else
                     Ra = AppGlobals.SingleScale
                 End If
@@ -520,10 +518,10 @@ Partial Module PlotHelpers
                 If Symbol.PcntSize > 0 Then
                     ' Ra is the side of the square brush box, Ra1 half the length of each stroke
                     ' and X1 the pen width. Example: Radius 10 and PcntSize 100 give a 30 wide
-                    ' box, strokes reaching 12 from the centre and a 2 wide pen.
+                    ' box, strokes reaching 12 from the centre and a 4 wide pen.
                     Ra = CSng((Symbol.Radius * Symbol.PcntSize * 0.03))
                     Ra1 = CSng((Ra * 0.4))
-                    X1 = CSng((Symbol.PcntSize * 0.02))
+                    X1 = CSng((Symbol.Radius / AppGlobals.SingleScale * Symbol.PcntSize * 0.02))
                 Else
                     X1 = 2
                     Ra1 = AppGlobals.SingleScale
@@ -547,11 +545,11 @@ Partial Module PlotHelpers
                     Case -2  ' filled square
                         ' Anti-aliasing is off while the square is filled and the previous mode is
                         ' put back afterwards, so a small square gets no blended edges. Example:
-                        ' PcntSize 100 gives a 1 by 1 square from Cx - 0.5 to Cx + 0.5.
+                        ' Radius 5 and PcntSize 100 give a 1 by 1 square from Cx - 0.5 to Cx + 0.5.
                         Sm = TxG.SmoothingMode
                         TxG.SmoothingMode = Drawing.Drawing2D.SmoothingMode.None
                         If Symbol.PcntSize > 0 Then
-                            X1 = CSng(Symbol.PcntSize * 0.01)
+                            X1 = CSng(Symbol.Radius / AppGlobals.SingleScale * Symbol.PcntSize * 0.01)
                             Ra1 = CSng((X1 / 2))
                         End If
                         TxG.FillRectangle(B2, Cx - Ra1, Cy - Ra1, X1, X1)

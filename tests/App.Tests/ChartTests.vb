@@ -606,6 +606,43 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A group's symbol drawn at 300 percent looks the same in a legend showing the symbols at their
+    ' own size (GLabUseActualSymSize 0) as at its point: the legend folds the percentage into the
+    ' radius, and the plus's pen, the filled square and the double star's inner points followed the
+    ' percentage alone (legend a third as heavy).
+    <Fact>
+    Public Sub LegendSymbolAtLargeSizeMatchesThePlotted()
+        For Each shape As Integer In {-23, -2, -16}
+            Dim sp As Charting2.ScatterPlotType
+            SetUpSmallScatterPlot(sp)
+            With sp.Symbols.Group(1)
+                .Text = "Control" : .Shape.Value = shape : .PcntSize = 300 : .BorderWidth = 0
+                .Fill.BrushType = 1 : .Fill.SolidColor = Color.Red
+            End With
+            sp.Legend.ShowLegend = 1 : sp.Legend.GLabUseActualSymSize = 0
+            Dim points(1) As Charting2.PlotArrayType
+            points(1).X = "5" : points(1).Y = "5" : points(1).Group = 1
+            Dim reds(1) As Integer
+            For Each k As Integer In {0, 1}
+                Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    If k = 0 Then
+                        PlotHelpers.Render(TotalFunctions.Poly_Data_Point, points, sp, g, Nothing)
+                    Else
+                        LegendLayout.LayoutLabels(1, sp.Legend, g)
+                        LegendLayout.DrawEntries(1, sp, g)
+                        ReDim Preserve sp.Legend.Entry(sp.Legend.NumEntries + 10)
+                        LegendLayout.DrawEntries(2, sp, g)
+                        LegendLayout.LayoutLegend(200, 200, sp.Legend)
+                        LegendLayout.DrawLegend(sp, g)
+                    End If
+                    reds(k) = Enumerable.Range(0, 200 * 200).Count(Function(i) bmp.GetPixel(i Mod 200, i \ 200).R > 150 AndAlso bmp.GetPixel(i Mod 200, i \ 200).G < 150)
+                End Using
+            Next
+            Assert.InRange(reds(1), reds(0) * 0.9, reds(0) * 1.1)
+        Next
+    End Sub
+
     ' A histogram legend whose first entry is a line's label (the overlays' labels are off by
     ' default) lays it out.
     <Fact>
