@@ -42,8 +42,9 @@ Partial Public Class Means2SmFrm
         ConfigureSheet(Sheet)
         _isLoaded = True
 
-        ' With an empty sheet, the result grid is only reset and the three summary boxes keep
-        ' their previous values.
+        ' The three summary boxes are blanked first, so with an empty sheet they stay blank, as
+        ' after Reset, and the result grid is only reset.
+        NameTextBox.Text = "" : RemarkTextBox.Text = "" : CodeTextBox.Text = ""
         If (r > 0 And c > 0) Then  'new equation calc if data on worksheet
             Dim DevFromColMean64 As System.Double(,)
             Dim DevFromRowMean64 As System.Double(,)

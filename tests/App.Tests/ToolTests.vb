@@ -442,6 +442,25 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The table of means cleared whole (its menu's Clear over the selected cells) leaves its three SDs blank, as Reset
+    ' does; they kept the values worked out as the cells emptied one by one (2.25 each for 1 3 / 5 9).
+    <Fact>
+    Public Sub MeansTableClearedLeavesItsSdsBlank()
+        For i As Integer = 0 To 16
+            AppGlobals.LabelsB(i) = "0.000000"
+        Next
+        Using f As New PASS_2010.Means2SmFrm
+            f.Show()
+            For Each cell In {({1, 1, 1}), ({1, 2, 3}), ({2, 1, 5}), ({2, 2, 9})}
+                StatTransferBridge.SetCellValue(f.DataSheetView, cell(0), cell(1), cell(2))
+            Next
+            f.DataSheetView.Models.Selection.SetSelection(0, 0, 2, 2)
+            f.HelpMenuItem.PerformClick()
+            Assert.Equal(0, f.DataSheetView.NonEmptyRowCount)
+            Assert.Equal({"", "", ""}, {f.NameTextBox.Text, f.RemarkTextBox.Text, f.CodeTextBox.Text})
+        End Using
+    End Sub
+
     ' On a scaled screen the table of means' Reset keeps the data grid's columns as wide as its Load made them; the
     ' width was set before the sheet's Reset, which put the columns back to their unscaled default (49 became 60).
     <Fact>
