@@ -372,7 +372,6 @@ Partial Public NotInheritable Class HistogramFrm
         GetPanel75.Enabled = False
         GetPanel11.Enabled = False
         OnIndexChanged(0)
-        FillLineList(0)
         ' Setting SelectedIndex on an empty list throws ArgumentOutOfRangeException, so the first
         ' item is selected only when one exists. Any first call has already attached
         ' LoadHorizontalLabelSettings to this list above, so this selection can raise that handler
@@ -528,6 +527,7 @@ Partial Public NotInheritable Class HistogramFrm
         ClampSpinValue(GetSpinBox01, _histogram.Legend.ShiftV)
         ClampSpinValue(GetSpinBoxNC86, _histogram.Legend.ShiftH)
         RebuildSeriesList()
+        FillLineList(0)
         BindButtonClick(ButtonSlot3)
         BindButtonClick(ButtonSlot2)
         ' These four text boxes are set to empty on every load rather than taken from the stored

@@ -1490,6 +1490,36 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up on saved settings as its Load does: the legend's line-label boxes show the label
+    ' its line-label list selects, here a horizontal reference line's (VLab(2)) as an earlier editor left it, not the
+    ' first data line's (VLab(1)), which the list doesn't hold. (A position of 6 holds no digit of the hidden
+    ' separators the positions are split at.)
+    <Fact>
+    Public Sub HistogramEditorLineLabelBoxesShowTheSelectedLabel()
+        Dim histogram As HistogramLayout.HistogramType
+        HistogramLayout.ApplyHistogramDefaults(1, histogram)
+        histogram.Line1Hort.Active = 1
+        histogram.Line1Hort.Txt = "6"
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            SetUpHistogramEditor(editor, histogram)
+            editor.Legend_Labels_V_LabelsNewColumnCheck.Checked = True
+            editor.SpinBox32.Value = 7
+            histogram = GetHidden(editor, "_histogram")
+        Finally
+            editor.Dispose()
+        End Try
+        editor = New PASS_2010.HistogramFrm
+        Try
+            SetUpHistogramEditor(editor, histogram)
+            Assert.Equal(2, CType(GetHidden(editor, "_verticalLabelIndexes"), Integer())(editor.CheckedListBox12.SelectedIndex + 1))
+            Assert.True(editor.Legend_Labels_V_LabelsNewColumnCheck.Checked)
+            Assert.Equal(7D, editor.SpinBox32.Value)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the line list:
     ' the line's style button (LineSeriesBtn, bound to OnSelectedIndexChanged for a picked preset
     ' and to ShowSelectedLine for its dialog) restyles that line, Line(1).
