@@ -85,8 +85,8 @@ Partial Module HistogramLayout
     ''' Draws the points as one line with one pen of the line format, so its dashes run on past the points and its
     ''' arrows stand at its ends; a gradient spans the points' box, as a curve's fill does.
     ''' </summary>
-    Public Sub DrawPolyline(ByVal run() As Point, ByVal lines As Charting2.LineGroupsStructure, ByRef gr As Graphics)
-        Dim ends As Charting2.LinePointsStructure, symbols As Charting2.SymbolGroupsStructure, pen As Pen = Nothing
+    Public Sub DrawPolyline(ByVal run() As Point, ByVal lines As Charting2.LineGroupsStructure, ByRef gr As Graphics, Optional ByVal symbols As Charting2.SymbolGroupsStructure = Nothing)
+        Dim ends As Charting2.LinePointsStructure, pen As Pen = Nothing
         ' A point on the pixel of the one before adds nothing, and at an end it would turn the arrow (more points than
         ' pixels); a curve all on one pixel keeps its two ends.
         run = run.Where(Function(p, k) k = 0 OrElse p <> run(k - 1) OrElse (k = run.Length - 1 AndAlso p = run(0))).ToArray()

@@ -19,17 +19,24 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' Joins the points (xValues(k), yValues(k)), k = 0 To count, given in axis units, with the
-    ''' line format of group. Segments with an end outside the axis box are left out.
+    ''' line format of group. Segments with an end outside the axis box are left out. A curve is drawn as one line over
+    ''' each stretch within the box (HistogramLayout.DrawPolyline), so its dashes run on past its points and its arrows
+    ''' stand at the stretch's ends; byPiece draws each segment with arrows of its own.
     ''' </summary>
-    Public Sub DrawConfidenceLine(ByVal symbolCode As Integer, ByVal count As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal meta As ChartStructures.MetaType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByRef graphics As Drawing.Graphics)
-        Dim x1, y1, x2, y2 As Integer
+    Public Sub DrawConfidenceLine(ByVal symbolCode As Integer, ByVal count As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal meta As ChartStructures.MetaType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByRef graphics As Drawing.Graphics, Optional ByVal byPiece As Boolean = False)
+        Dim x1, y1, x2, y2 As Integer, run As New List(Of Drawing.Point)
         lines.Grp = group
         For k As Integer = 1 To count
             x1 = CInt(xValues(k - 1) * meta.SlopeX + meta.InterceptX) : y1 = CInt(yValues(k - 1) * meta.SlopeY + meta.InterceptY)
             x2 = CInt(xValues(k) * meta.SlopeX + meta.InterceptX) : y2 = CInt(yValues(k) * meta.SlopeY + meta.InterceptY)
-            If AxisTextDrawing.IsWithinBounds(y1, meta.AxisTop, meta.AxisBottom) And AxisTextDrawing.IsWithinBounds(y2, meta.AxisTop, meta.AxisBottom) Then
+            Dim within As Boolean = AxisTextDrawing.IsWithinBounds(y1, meta.AxisTop, meta.AxisBottom) And AxisTextDrawing.IsWithinBounds(y2, meta.AxisTop, meta.AxisBottom)
+            If within And byPiece Then
                 PlotHelpers2.DrawLineSegment(If(symbolCode = 0, 2, symbolCode), x1, y1, x2, y2, lines, symbols, graphics)
+            ElseIf within Then
+                If run.Count = 0 Then run.Add(New Drawing.Point(x1, y1))
+                run.Add(New Drawing.Point(x2, y2))
             End If
+            If run.Count > 0 And (Not within Or k = count) Then HistogramLayout.DrawPolyline(run.ToArray(), lines, graphics, symbols) : run.Clear()
         Next
     End Sub
 
@@ -165,7 +172,7 @@ Partial Module PlotHelpers
                     Next
                 Case TotalFunctions.Connect_Points
                     SortByX(n, xs, ys)
-                    DrawDataLine(n, xs, ys, sp.ConnLine.Line, group, sp, gr)
+                    DrawDataLine(n, xs, ys, sp.ConnLine.Line, group, sp, gr, True)
                 Case TotalFunctions.Regression_Line
                     DrawRegressionLine(group, gr, stats, sp)
                 Case TotalFunctions.Residual_Line
@@ -238,12 +245,13 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' Joins (xs(k), ys(k)), k = 1 To n, in axis units, with the line format of group, each piece
-    ''' in its own direction (code 16), also a vertical one between points of equal x.
+    ''' in its own direction (code 16), also a vertical one between points of equal x: a connecting line (byPiece) piece
+    ''' by piece, a fitted curve as one line.
     ''' </summary>
-    Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics)
+    Private Sub DrawDataLine(ByVal n As Integer, ByVal xs() As Double, ByVal ys() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal group As Integer, ByRef sp As ChartStructures.ScatterPlotType, ByRef gr As Drawing.Graphics, Optional ByVal byPiece As Boolean = False)
         Dim x(n - 1) As Double, y(n - 1) As Double
         Array.Copy(xs, 1, x, 0, n) : Array.Copy(ys, 1, y, 0, n)
-        DrawConfidenceLine(16, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr)
+        DrawConfidenceLine(16, n - 1, group, x, y, lines, sp.Meta, sp.Symbols, gr, byPiece)
     End Sub
 
     ''' <summary>

@@ -942,6 +942,25 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A dashed LOWESS curve keeps its dashes over its 50 points (a flat one across 100 pixels).
+    <Fact>
+    Public Sub DashedLowessCurveShowsItsDashes()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        PlotParameterReader.InitializeMarkers()
+        AppGlobals.MinValue = 0.000000000001 ' the fit's tolerance, as QuadraticLowessFollowsAParabola sets it
+        PlotHelpers.InitLineFormat(0, 0, 0, 2, 2, Color.Black, sp.Lowess.Line.Group(1))
+        Dim points(11) As Charting2.PlotArrayType
+        For k As Integer = 1 To 11
+            points(k).X = CStr(k - 1) : points(k).Y = "5" : points(k).Group = 1
+        Next
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.LOWESS, points, sp, g, Nothing)
+            Assert.InRange(Enumerable.Range(15, 90).Count(Function(x) bmp.GetPixel(x, 60).R > 200), 8, 30)
+        End Using
+    End Sub
+
     ' A line in a gradient fill with arrows is drawn when it runs steeply, from (5, 1) to (5.02, 9) over
     ' 500 pixels each way (one pixel across, 400 up), or flatly, from (1, 5) to (9, 5.02): rounding leaves
     ' the quadratics of its arrow ends (ComputeTangentPoints) or of its fill's box (ComputeArrowBounds)
