@@ -1213,6 +1213,29 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: the legend's boxes for a text or value label's vertical space, own
+    ' line width, own sample length and own title, which the legend reads only while their tick is on (off by default),
+    ' grey with the panels the ticks enable.
+    <Fact>
+    Public Sub HistogramEditorLegendLabelBoxesGreyWithTheirTicks()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck}
+            Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1}
+            For Each ticked As Boolean In {False, True}
+                For k As Integer = 0 To ticks.Length - 1
+                    ticks(k).Checked = ticked
+                    Assert.True(ticked = boxes(k).Enabled, boxes(k).Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: the bin count and its range boxes serve only bins by count, the
     ' interval start only bins by width, and they grey with the panels the bin type enables for them.
     <Fact>
