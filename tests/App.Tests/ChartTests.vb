@@ -159,6 +159,21 @@ Public Class ChartTests
         Assert.Equal(2.0, axis.Ref.Minimum)
     End Sub
 
+    ' A tick list typed as a range, 2.22 to 6.22 by the default step of 1 (the range character is
+    ' hidden text 78953, here its first character), gets its five ticks, the last on 6.22: the steps add
+    ' up to 6.2200000000000006, a rounding error past the end, which dropped it (four ticks).
+    <Fact>
+    Public Sub TickListTypedAsARangeReachesItsEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.MajorType = 3 : axis.Ref.DataMaxNice = 1 : axis.Ref.MinorList = ""
+        axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = -1.7E+308
+        axis.Ref.MajorList = "2.22 " & Left(StringTable5.GetResourceId(78953), 1) & " 6.22"
+        PlotHelpers.ComputeAxisLimits(axis)
+        Assert.Equal(5, axis.Ref.NMajor)
+        Assert.Equal(6.22, axis.Ref.XMajor(5))
+    End Sub
+
     ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
     ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
     <Fact>
@@ -589,6 +604,43 @@ Public Class ChartTests
             Assert.InRange(red.Min(Function(p) p.X), sp.Legend.Left, labelLeft)
             Assert.InRange(red.Max(Function(p) p.X), sp.Legend.Left, labelLeft - 1)
         End Using
+    End Sub
+
+    ' A group's symbol drawn at 300 percent looks the same in a legend showing the symbols at their
+    ' own size (GLabUseActualSymSize 0) as at its point: the legend folds the percentage into the
+    ' radius, and the plus's pen, the filled square and the double star's inner points followed the
+    ' percentage alone (legend a third as heavy).
+    <Fact>
+    Public Sub LegendSymbolAtLargeSizeMatchesThePlotted()
+        For Each shape As Integer In {-23, -2, -16}
+            Dim sp As Charting2.ScatterPlotType
+            SetUpSmallScatterPlot(sp)
+            With sp.Symbols.Group(1)
+                .Text = "Control" : .Shape.Value = shape : .PcntSize = 300 : .BorderWidth = 0
+                .Fill.BrushType = 1 : .Fill.SolidColor = Color.Red
+            End With
+            sp.Legend.ShowLegend = 1 : sp.Legend.GLabUseActualSymSize = 0
+            Dim points(1) As Charting2.PlotArrayType
+            points(1).X = "5" : points(1).Y = "5" : points(1).Group = 1
+            Dim reds(1) As Integer
+            For Each k As Integer In {0, 1}
+                Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    If k = 0 Then
+                        PlotHelpers.Render(TotalFunctions.Poly_Data_Point, points, sp, g, Nothing)
+                    Else
+                        LegendLayout.LayoutLabels(1, sp.Legend, g)
+                        LegendLayout.DrawEntries(1, sp, g)
+                        ReDim Preserve sp.Legend.Entry(sp.Legend.NumEntries + 10)
+                        LegendLayout.DrawEntries(2, sp, g)
+                        LegendLayout.LayoutLegend(200, 200, sp.Legend)
+                        LegendLayout.DrawLegend(sp, g)
+                    End If
+                    reds(k) = Enumerable.Range(0, 200 * 200).Count(Function(i) bmp.GetPixel(i Mod 200, i \ 200).R > 150 AndAlso bmp.GetPixel(i Mod 200, i \ 200).G < 150)
+                End Using
+            Next
+            Assert.InRange(reds(1), reds(0) * 0.9, reds(0) * 1.1)
+        Next
     End Sub
 
     ' A histogram legend whose first entry is a line's label (the overlays' labels are off by
@@ -2372,6 +2424,27 @@ Public Class ChartTests
                 g.Clear(Color.White)
                 ChartRenderer.DrawBoxPlot(box, meta, {0, 4, 5, 6, 7, 8}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
                 Assert.Equal(Color.White.ToArgb, If(vertHort = 0, bmp.GetPixel(29, 165), bmp.GetPixel(15, 29)).ToArgb)
+            End Using
+        Next
+    End Sub
+
+    ' A border box plot of tied values (1, six 2s, 3: both quartiles 2, so an interquartile range of 0
+    ' puts every fence on 2, where the whiskers end) marks 1 and 3 as severe outliers and not the 2s of
+    ' the box, both ways.
+    <Fact>
+    Public Sub BoxPlotOfTiedValuesMarksNoSevereOutlierOnTheBox()
+        For Each vertHort As Integer In {0, 1}
+            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+            box.N = 8 : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
+            box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawBoxPlot(box, meta, {0, 1, 2, 2, 2, 2, 2, 2, 3}, {0, 1, 2, 3, 4, 5, 6, 7, 8}, New Integer(8) {}, symbols, g)
+                ' 3 stands at y 110 (x 70 lying), 2 at y 120 (x 60).
+                Assert.Equal(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 110), bmp.GetPixel(70, 28)).ToArgb)
+                Assert.NotEqual(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 120), bmp.GetPixel(59, 28)).ToArgb)
             End Using
         Next
     End Sub
