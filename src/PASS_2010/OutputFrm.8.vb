@@ -299,6 +299,20 @@ Partial Public Class OutputFrm
             End If
             Call TreeView_Init()
 
+        Else
+            ' Text typed or replaced before a target moves it under the same name: each node takes its target's new
+            ' place, and an End node its first child's, as TreeView_Init gives them, for the go-to, the highlight and
+            ' the node's Cut, Copy and Delete.
+            Dim k As Integer = 0
+            Dim targets As List(Of DocumentTarget) = textControl1.DocumentTargets.Cast(Of DocumentTarget)().ToList()
+            For Each node As TreeNode In NavigationTree.Nodes
+                Dim own As Boolean = k < targets.Count AndAlso node.Name = targets(k).TargetName
+                If own Then node.Tag = targets(k).Start : k += 1
+                For Each child As TreeNode In node.Nodes
+                    If k < targets.Count AndAlso child.Name = targets(k).TargetName Then child.Tag = targets(k).Start : k += 1
+                Next
+                If Not own AndAlso node.Nodes.Count > 0 Then node.Tag = node.Nodes(0).Tag
+            Next
         End If
 
     End Sub

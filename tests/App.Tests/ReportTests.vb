@@ -277,6 +277,34 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' A line typed above the report's input fields moves them under the same names; an input field's Delete, from
+    ' its node's right-click menu, still takes out that field's own lines (it took the lines before them: the node
+    ' kept the field's old place).
+    <Fact>
+    Public Sub TreeDeleteAfterTextTypedAboveTakesOutTheFieldsOwnLines()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "fields.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Input {\*\bkmkstart I1a}A{\*\bkmkend I1a}\par Alpha row\par Input {\*\bkmkstart I1b}B{\*\bkmkend I1b}\par Beta row\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            output.textControl1.InputPosition = New TXTextControl.InputPosition(0)
+            output.textControl1.Selection.Text = "Report of today" & vbLf
+            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes(1)
+            CallHidden(output, "AttachMenuHandlers")
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(output.NavigationTree)
+                host.Show()
+                Dim place As Drawing.Rectangle = node.Bounds
+                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+                output.ContextMenu.Close()
+                output.EighthMenuItem.PerformClick()
+                Assert.Equal("Report of today" & vbLf & "Input A" & vbLf & "Alpha row", output.textControl1.Text.TrimEnd(ChrW(10)))
+            End Using
+        End Using
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
