@@ -25,7 +25,7 @@ Partial Public NotInheritable Class OutputFrm
             Dim lnTextLine As Line
             For Each lnTextLine In textControl1.Lines
                 If (lnTextLine.Start + lnTextLine.Length - 1) > textControl1.InputPosition.TextPosition Then
-                    TempPosition = lnTextLine.Start + lnTextLine.Length
+                    TempPosition = lnTextLine.Start + lnTextLine.Length - 1
                     Exit For
                 End If
             Next lnTextLine

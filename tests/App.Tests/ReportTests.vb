@@ -218,6 +218,24 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
+    ' In a report whose bookmarks stand at the start of their lines (a word processor's), the caret on a section's
+    ' last line lights that section, not the next one, whose bookmark starts the line below.
+    <Fact>
+    Public Sub CaretOnTheLineBeforeASectionLightsItsOwnSection()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "starts.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par row a\par {\*\bkmkstart I1b}{\*\bkmkend I1b}Input B\par row b\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            output.textControl1.Select(output.textControl1.Text.IndexOf("row a") + 2, 0)
+            output.InputPositionEvents()
+            Assert.Equal(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
+            Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(1).BackColor)
+        End Using
+    End Sub
+
     ' A report file with a bookmark of one character (a word processor's "A") opens with its tree, as the recent
     ' files menu opens it: the tree's rebuild read the name's second character and threw, so the open said it
     ' failed and the tree stayed hidden under "Organizing Input...".
