@@ -206,7 +206,7 @@ Partial Public Class OutputFrm
         ' When the section starts past the first line, step back one character at a time until the
         ' caret leaves that line. One past that point is the first character of the section's
         ' line. Otherwise the selection starts at 0.
-        If textControl1.InputPosition.TextPosition >= textControl1.Lines(1).Start + textControl1.Lines(1).Length Then
+        If ii > 1 Then
             Do While textControl1.InputPosition.Line = ii
                 ii = textControl1.InputPosition.Line
                 textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)

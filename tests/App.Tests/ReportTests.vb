@@ -323,6 +323,24 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' An input field whose bookmark starts the report's second line (a word processor's heading): its Delete takes
+    ' out its own lines and keeps the first line (it took the report from its start).
+    <Fact>
+    Public Sub TreeDeleteOfAFieldStartingTheSecondLineKeepsTheFirst()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "second.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par Alpha row\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            CallHidden(output, "AttachMenuHandlers")
+            output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+            output.EighthMenuItem.PerformClick()
+            Assert.Equal("Title", output.textControl1.Text.TrimEnd(ChrW(10)))
+        End Using
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
