@@ -230,11 +230,11 @@ Partial Public Class OutputFrm
                     textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
-                    Do While textControl1.InputPosition.Line = ii
+                    Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                         ii = textControl1.InputPosition.Line
                         textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                     Loop
-                    j = textControl1.InputPosition.TextPosition + 1
+                    j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                 End If
 
             Case Else 'Is collection node
@@ -248,21 +248,21 @@ Partial Public Class OutputFrm
                         textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Parent.Index + 1).Tag) - 1)
                         ii = textControl1.InputPosition.Line
                         'Loop through the contents of the input field, until find the end of the line above the start of next field
-                        Do While textControl1.InputPosition.Line = ii
+                        Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                             ii = textControl1.InputPosition.Line
                             textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                         Loop
-                        j = textControl1.InputPosition.TextPosition + 1
+                        j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                     End If
                 Else
                     textControl1.InputPosition = New InputPosition(CInt(NavigationTree.SelectedNode.Parent.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
-                    Do While textControl1.InputPosition.Line = ii
+                    Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                         ii = textControl1.InputPosition.Line
                         textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                     Loop
-                    j = textControl1.InputPosition.TextPosition + 1
+                    j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                 End If
         End Select
 

@@ -341,6 +341,33 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' Two input fields on the report's first line: the first one's Delete ends at the head of the line holding the
+    ' next one, so it takes out nothing and returns (it stepped back from the next field's place for the line above,
+    ' which the first line has none of, without end). Run on a thread of its own, so that an endless step fails.
+    <Fact>
+    Public Sub TreeDeleteOfAFieldBeforeAnotherOnTheFirstLineReturns()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "oneline.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 One {\*\bkmkstart I1a}{\*\bkmkend I1a}line two {\*\bkmkstart I1b}{\*\bkmkend I1b}fields\par Row\par}")
+        Dim text As String = Nothing
+        Dim worker As New Threading.Thread(
+            Sub()
+                Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+                    output._fileHandler.TextControl = output.textControl1
+                    output.ProcNotRunning = True
+                    output.FileOpen(report)
+                    CallHidden(output, "AttachMenuHandlers")
+                    output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+                    output.EighthMenuItem.PerformClick()
+                    text = output.textControl1.Text
+                End Using
+            End Sub) With {.IsBackground = True}
+        worker.SetApartmentState(Threading.ApartmentState.STA)
+        worker.Start()
+        Assert.True(worker.Join(20000))
+        Assert.Equal("One line two fields" & vbLf & "Row", text.TrimEnd(ChrW(10)))
+    End Sub
+
     ' The status bar names the page the view's top lies in, as the text control counts pages:
     ' scrolled past the middle of page 1, it still shows page 1.
     <Fact>
