@@ -206,7 +206,7 @@ Partial Public Class OutputFrm
         ' When the section starts past the first line, step back one character at a time until the
         ' caret leaves that line. One past that point is the first character of the section's
         ' line. Otherwise the selection starts at 0.
-        If textControl1.InputPosition.TextPosition >= textControl1.Lines(1).Start + textControl1.Lines(1).Length Then
+        If ii > 1 Then
             Do While textControl1.InputPosition.Line = ii
                 ii = textControl1.InputPosition.Line
                 textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
@@ -230,11 +230,11 @@ Partial Public Class OutputFrm
                     textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
-                    Do While textControl1.InputPosition.Line = ii
+                    Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                         ii = textControl1.InputPosition.Line
                         textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                     Loop
-                    j = textControl1.InputPosition.TextPosition + 1
+                    j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                 End If
 
             Case Else 'Is collection node
@@ -248,21 +248,21 @@ Partial Public Class OutputFrm
                         textControl1.InputPosition = New InputPosition(CInt(NavigationTree.Nodes(NavigationTree.SelectedNode.Parent.Index + 1).Tag) - 1)
                         ii = textControl1.InputPosition.Line
                         'Loop through the contents of the input field, until find the end of the line above the start of next field
-                        Do While textControl1.InputPosition.Line = ii
+                        Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                             ii = textControl1.InputPosition.Line
                             textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                         Loop
-                        j = textControl1.InputPosition.TextPosition + 1
+                        j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                     End If
                 Else
                     textControl1.InputPosition = New InputPosition(CInt(NavigationTree.SelectedNode.Parent.Nodes(NavigationTree.SelectedNode.Index + 1).Tag) - 1)
                     ii = textControl1.InputPosition.Line
                     'Loop through the contents of the input field, until find the end of the line above the start of next field
-                    Do While textControl1.InputPosition.Line = ii
+                    Do While textControl1.InputPosition.Line = ii AndAlso ii > 1
                         ii = textControl1.InputPosition.Line
                         textControl1.InputPosition = New InputPosition(textControl1.InputPosition.TextPosition - 1)
                     Loop
-                    j = textControl1.InputPosition.TextPosition + 1
+                    j = If(ii > 1, textControl1.InputPosition.TextPosition + 1, 0)
                 End If
         End Select
 
@@ -299,6 +299,20 @@ Partial Public Class OutputFrm
             End If
             Call TreeView_Init()
 
+        Else
+            ' Text typed or replaced before a target moves it under the same name: each node takes its target's new
+            ' place, and an End node its first child's, as TreeView_Init gives them, for the go-to, the highlight and
+            ' the node's Cut, Copy and Delete.
+            Dim k As Integer = 0
+            Dim targets As List(Of DocumentTarget) = textControl1.DocumentTargets.Cast(Of DocumentTarget)().ToList()
+            For Each node As TreeNode In NavigationTree.Nodes
+                Dim own As Boolean = k < targets.Count AndAlso node.Name = targets(k).TargetName
+                If own Then node.Tag = targets(k).Start : k += 1
+                For Each child As TreeNode In node.Nodes
+                    If k < targets.Count AndAlso child.Name = targets(k).TargetName Then child.Tag = targets(k).Start : k += 1
+                Next
+                If Not own AndAlso node.Nodes.Count > 0 Then node.Tag = node.Nodes(0).Tag
+            Next
         End If
 
     End Sub

@@ -218,6 +218,24 @@ Public Class ReportTests
         Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
     End Sub
 
+    ' In a report whose bookmarks stand at the start of their lines (a word processor's), the caret on a section's
+    ' last line lights that section, not the next one, whose bookmark starts the line below.
+    <Fact>
+    Public Sub CaretOnTheLineBeforeASectionLightsItsOwnSection()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "starts.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par row a\par {\*\bkmkstart I1b}{\*\bkmkend I1b}Input B\par row b\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            output.textControl1.Select(output.textControl1.Text.IndexOf("row a") + 2, 0)
+            output.InputPositionEvents()
+            Assert.Equal(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
+            Assert.NotEqual(output.NodeBackColor, output.NavigationTree.Nodes(1).BackColor)
+        End Using
+    End Sub
+
     ' A report file with a bookmark of one character (a word processor's "A") opens with its tree, as the recent
     ' files menu opens it: the tree's rebuild read the name's second character and threw, so the open said it
     ' failed and the tree stayed hidden under "Organizing Input...".
@@ -275,6 +293,79 @@ Public Class ReportTests
                 Assert.Equal("Input F" & vbLf & "Value", output.textControl1.Text.TrimEnd(ChrW(10)))
             End Using
         End Using
+    End Sub
+
+    ' A line typed above the report's input fields moves them under the same names; an input field's Delete, from
+    ' its node's right-click menu, still takes out that field's own lines (it took the lines before them: the node
+    ' kept the field's old place).
+    <Fact>
+    Public Sub TreeDeleteAfterTextTypedAboveTakesOutTheFieldsOwnLines()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "fields.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Input {\*\bkmkstart I1a}A{\*\bkmkend I1a}\par Alpha row\par Input {\*\bkmkstart I1b}B{\*\bkmkend I1b}\par Beta row\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            output.textControl1.InputPosition = New TXTextControl.InputPosition(0)
+            output.textControl1.Selection.Text = "Report of today" & vbLf
+            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes(1)
+            CallHidden(output, "AttachMenuHandlers")
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(output.NavigationTree)
+                host.Show()
+                Dim place As Drawing.Rectangle = node.Bounds
+                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+                output.ContextMenu.Close()
+                output.EighthMenuItem.PerformClick()
+                Assert.Equal("Report of today" & vbLf & "Input A" & vbLf & "Alpha row", output.textControl1.Text.TrimEnd(ChrW(10)))
+            End Using
+        End Using
+    End Sub
+
+    ' An input field whose bookmark starts the report's second line (a word processor's heading): its Delete takes
+    ' out its own lines and keeps the first line (it took the report from its start).
+    <Fact>
+    Public Sub TreeDeleteOfAFieldStartingTheSecondLineKeepsTheFirst()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "second.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par Alpha row\par}")
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output._fileHandler.TextControl = output.textControl1
+            output.ProcNotRunning = True
+            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+            CallHidden(output, "AttachMenuHandlers")
+            output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+            output.EighthMenuItem.PerformClick()
+            Assert.Equal("Title", output.textControl1.Text.TrimEnd(ChrW(10)))
+        End Using
+    End Sub
+
+    ' Two input fields on the report's first line: the first one's Delete ends at the head of the line holding the
+    ' next one, so it takes out nothing and returns (it stepped back from the next field's place for the line above,
+    ' which the first line has none of, without end). Run on a thread of its own, so that an endless step fails.
+    <Fact>
+    Public Sub TreeDeleteOfAFieldBeforeAnotherOnTheFirstLineReturns()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, "oneline.rtf")
+        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 One {\*\bkmkstart I1a}{\*\bkmkend I1a}line two {\*\bkmkstart I1b}{\*\bkmkend I1b}fields\par Row\par}")
+        Dim text As String = Nothing
+        Dim worker As New Threading.Thread(
+            Sub()
+                Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+                    output._fileHandler.TextControl = output.textControl1
+                    output.ProcNotRunning = True
+                    output.FileOpen(report)
+                    CallHidden(output, "AttachMenuHandlers")
+                    output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+                    output.EighthMenuItem.PerformClick()
+                    text = output.textControl1.Text
+                End Using
+            End Sub) With {.IsBackground = True}
+        worker.SetApartmentState(Threading.ApartmentState.STA)
+        worker.Start()
+        Assert.True(worker.Join(20000))
+        Assert.Equal("One line two fields" & vbLf & "Row", text.TrimEnd(ChrW(10)))
     End Sub
 
     ' The status bar names the page the view's top lies in, as the text control counts pages:
