@@ -1732,8 +1732,8 @@ Partial Friend Module ChartRenderer
                         Next I
 
                     End If
-                    ' Severe outliers are values at or beyond the outer fences, past the whisker's
-                    ' end: an interquartile range of 0 puts the fences where the whiskers end.
+                    ' Severe outliers are values at or beyond the outer fences, outside the box: an
+                    ' interquartile range of 0 puts the fences on the quartiles.
                     If BorderBox.ShowOutliersSev Then
 
                         'Set color of outliers
@@ -1759,7 +1759,7 @@ Partial Friend Module ChartRenderer
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
 
-                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent Then
+                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).Q75 Then
 
 
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
@@ -1782,7 +1782,7 @@ Partial Friend Module ChartRenderer
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
-                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).LowerAdjacent Then
+                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).Q25 Then
 
                                     DataPos = CInt((BaseLine - HalfDot) - (X(SortNum(I)) - BorderBox.XMin) * ystep)
 
@@ -2034,7 +2034,7 @@ Partial Friend Module ChartRenderer
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
 
-                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).UpperAdjacent Then
+                                If X(SortNum(I)) >= FiveNumSum(GrCnt).UpperSevere And X(SortNum(I)) > FiveNumSum(GrCnt).Q75 Then
 
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)
@@ -2050,7 +2050,7 @@ Partial Friend Module ChartRenderer
                         For I = 1 To BorderBox.N
 
                             If GroupId(I) = GrCnt Or GrCnt = 0 Then
-                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).LowerAdjacent Then
+                                If X(SortNum(I)) <= FiveNumSum(GrCnt).LowerSevere And X(SortNum(I)) < FiveNumSum(GrCnt).Q25 Then
                                     DataPos = CInt((BaseLine - HalfDot) + (X(SortNum(I)) - BorderBox.XMin) * ystep)
 
                                     Call PlotHelpers2.FillMarker(DataPos, DotPos, DotSize, SolidBrush1, g)

@@ -2449,6 +2449,27 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' With the outer fence set below the inner one (0.5 and 1.5 times the interquartile range), a
+    ' value past the outer fence but inside the whisker is still a severe outlier: 1 of 1, 4 ... 6
+    ' (quartiles 3.25 and 5.625, outer fence 2.06, whisker to 1), both ways.
+    <Fact>
+    Public Sub BoxPlotMarksSevereOutlierPastAnOuterFenceSetBelowTheInner()
+        For Each vertHort As Integer In {0, 1}
+            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+            box.N = 6 : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
+            box.MultInnerFence = 1.5 : box.MultOuterFence = 0.5
+            box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
+            ReDim symbols.Group(1)
+            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ChartRenderer.DrawBoxPlot(box, meta, {0, 1, 4, 4.5, 5, 5.5, 6}, {0, 1, 2, 3, 4, 5, 6}, New Integer(6) {}, symbols, g)
+                ' 1 stands at y 130 (x 50 lying).
+                Assert.Equal(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 130), bmp.GetPixel(50, 28)).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' A box plot's value on a fence written in decimals stays on its side, as the same value times
     ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
     ' whisker, and 0.4 on the outer fence of 0.4, 2.5 ... 3.3 is a severe outlier.
