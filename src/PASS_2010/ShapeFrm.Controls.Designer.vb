@@ -608,8 +608,12 @@ Partial Class ShapeFrm
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.InputsPanel, 6, 114, 170, 20)
         PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 5, 9, 100, 20)
         PlaceControl(Me.Button20, "Button20", Me.InputsPanel, 358, 114, 100, 26)
-        PlaceControl(Me.PictureBox01, "PictureBox01", Me.InputsPanel, 6, 146, 200, 150)
-        PlaceControl(Me.PictureBox02, "PictureBox02", Me.InputsPanel, 212, 146, 200, 150)
+        ' The before and after previews stand right of the symbol grid, in front of its panel, so they show with
+        ' every shape type (type 0 hides InputsPanel, type 3 SymbolsPanel).
+        PlaceControl(Me.PictureBox01, "PictureBox01", Me.TitlePanel, 196, 140, 200, 150)
+        PlaceControl(Me.PictureBox02, "PictureBox02", Me.TitlePanel, 196, 296, 200, 150)
+        Me.PictureBox01.BringToFront()
+        Me.PictureBox02.BringToFront()
         PlaceControl(Me.TitleUnderline, "TitleUnderline", Me.InputsPanel, 6, 302, 560, 8)
         PlaceControl(Me.SectionUnderline, "SectionUnderline", Me.InputsPanel, 6, 316, 560, 8)
         PlaceControl(Me._orangeButton, "_orangeButton", Me.InputsPanel, 6, 330, 140, 28)

@@ -162,6 +162,28 @@ Public Class ChartDialogTests
         Assert.NotEqual(-999, start)
     End Sub
 
+    ' The shape dialog as the symbol dialog opens it (PlotHelpers.EditShape) shows its after preview, which each pick
+    ' draws into (HandleSymbolClick, the text box), within its panel with each of its four shape types: type 0 hides
+    ' the inputs' panel and type 3 the symbol grid's.
+    <Fact>
+    Public Sub ShapeDialogShowsItsPreviewWithEveryShapeType()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shown As New List(Of Boolean)
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     Dim buttons = CType(GetHidden(dialog, "Buttons"), Controls.ButtonOrange())
+                                     For Each typeButton In buttons
+                                         CallHidden(dialog, "OnButtonMouseDown", typeButton, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+                                         Dim preview = dialog.PictureBox02
+                                         shown.Add(preview.Visible AndAlso preview.Parent.ClientRectangle.Contains(preview.Bounds))
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                 End Sub
+        PlotHelpers.EditShape(New Button, plot.Symbols.Group(1).Shape, "", 16)
+        Assert.Equal({True, True, True, True}, shown)
+    End Sub
+
     ' The symbol dialog opened from the histogram editor (HistogramFrm.OnSymbolSelected: edit code
     ' 47, the symbol's number, AxisTextDrawing.EditSymbol with the editor's number 9) shows a
     ' change in the editor's chart while it is open, as it does in the scatter-plot editor (14).
