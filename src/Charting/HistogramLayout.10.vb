@@ -91,7 +91,9 @@ Partial Module HistogramLayout
 			' 1, Minimum -2.5 gives -2. The 5000 cap bounds the loop, and a billionth of the step
 			' (steps of 0.1 from 10000.1 reach 10000.400000000001), or 1.0E-12 where that is less
 			' (steps of 0.00001 from 100 reach 100.00003000000001), absorbs rounding. A Minimum above
-			' the edge (typed inside the first bin) takes no step and keeps the edge.
+			' the edge (typed inside the first bin) takes no step down; the start then steps up to
+			' the first tick (edge or midpoint) at or above Minimum, as the axis has no tick before it,
+			' short of passing Maximum.
 			prevValue = refVal
 			Do While axis.Ref.Minimum - refVal < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
 				count = count + 1
@@ -99,6 +101,12 @@ Partial Module HistogramLayout
 				refVal = refVal - increment
 			Loop
 			refVal = prevValue
+			idx = 0
+			Dim half As Double = If(axis.Ref.MajorType = 5, histo.BinWidth / 2, 0)
+			Do While axis.Ref.Minimum - refVal - half > Math.Max(increment * 0.000000001, 1.0E-12) And prevValue + (idx + 1) * increment + half - axis.Ref.Maximum < Math.Max(increment * 0.000000001, 1.0E-12)
+				idx = idx + 1
+				refVal = prevValue + idx * increment
+			Loop
 
 			' *** DETERIMIN MAX REF VALUE NEEDED TO INCLUDE ALL BINS
 			count = 0

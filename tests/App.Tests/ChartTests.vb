@@ -404,6 +404,25 @@ Public Class ChartTests
         Assert.Equal(101.0, axis.Ref.RefValue(1), 9)
     End Sub
 
+    ' Bin-boundary and midpoint ticks under a bottom-axis minimum typed inside the first bin
+    ' start at the first tick within the axis: bins of 10 from 10 with the axis from 15 get
+    ' boundary ticks from 20, and with the axis from 17 midpoints from 25; the tick below the
+    ' axis start was left out by the tick marks, while its label stood left of the axis, under
+    ' the left axis's labels.
+    <Fact>
+    Public Sub BinTicksUnderATypedMinimumStartWithinTheAxis()
+        For Each test() As Double In {New Double() {4, 15, 20, 8}, New Double() {5, 17, 25, 7}}
+            Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+            histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 8 : histo.XMin = 10 : histo.XMax = 90
+            HistogramLayout.ComputeHistogramBins(histo, {0, 12, 88}, {0, 1, 2}, {0, 1, 1})
+            axis.Ref.MinPlot = test(1) : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMaxNice = 90
+            axis.Ref.MajorType = CInt(test(0)) : axis.Ref.DecimalsIn = 1
+            HistogramLayout.ComputeAxisTicks(axis, histo, "")
+            Assert.Equal(test(2), axis.Ref.RefValue(1), 9)
+            Assert.Equal(CInt(test(3)), axis.Ref.MajorCount)
+        Next
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
