@@ -137,7 +137,9 @@ Partial Module HistogramLayout
 					axis.Ref.RefValue(idx) = axis.Ref.RefValue(idx) + histo.BinWidth / 2
 				Next idx
 				' *** KILL THE LAST TICS IF MAX IS GREATER THAN MAX FOR SOME REASON
-				If axis.Ref.RefValue(axis.Ref.MajorCount) > axis.Ref.Maximum Then
+				' (past it by more than the rounding allowance of the walks above: 0.35 on bins of 0.1
+				' from 0 comes out 0.35000000000000003)
+				If axis.Ref.RefValue(axis.Ref.MajorCount) - axis.Ref.Maximum > Math.Max(increment * 0.000000001, 1.0E-12) Then
 					axis.Ref.MajorCount = axis.Ref.MajorCount - 1
 					ReDim Preserve axis.Ref.RefValue(axis.Ref.MajorCount)
 					ReDim Preserve axis.Ref.RefLab(axis.Ref.MajorCount)

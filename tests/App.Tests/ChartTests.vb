@@ -423,6 +423,21 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A midpoint tick on a typed axis maximum is kept also when it comes out a rounding error
+    ' past it: bins of 0.1 from 0 with the axis to 0.35 get ticks 0.05 to 0.35 (the last came
+    ' out 0.35000000000000003 and was dropped, as 0.45 is kept).
+    <Fact>
+    Public Sub MidpointTickOnATypedMaximumIsKept()
+        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
+        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 10 : histo.XMin = 0 : histo.XMax = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 0, 1}, {0, 1, 2}, {0, 1, 1})
+        axis.Ref.MinPlot = -1.7E+308 : axis.Ref.MaxPlot = 0.35 : axis.Ref.DataMinNice = 0 : axis.Ref.DataMaxNice = 1
+        axis.Ref.MajorType = 5 : axis.Ref.DecimalsIn = 3
+        HistogramLayout.ComputeAxisTicks(axis, histo, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+        Assert.Equal(0.35, axis.Ref.RefValue(4), 9)
+    End Sub
+
     ' A bin width of 0 typed in the histogram's bin-width box is taken as 1, as ComputeBins' own
     ' check sets it, with the width kept (BinUnitType 0) or fitted to 2..20 bins (1): 1 to 8 gives
     ' 7 bins, not 500 hairline bins or a single one.
