@@ -1019,12 +1019,13 @@ Namespace TXTextControl
             End Using
         End Function
 
-        ''' <summary>Shows the font dialog and applies the font chosen to the selection and the text set next.</summary>
+        ''' <summary>Shows the font dialog, starting from the selection's format, and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), InputFormat)
                 dlg.ShowColor = True
-                dlg.Font = InputFormat.ToFont()
-                dlg.Color = InputFormat.Color
+                dlg.Font = current.ToFont()
+                dlg.Color = current.Color
                 Dim result As DialogResult = dlg.ShowDialog(Me)
                 If result = DialogResult.OK Then
                     InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
