@@ -106,11 +106,11 @@ Partial Public NotInheritable Class ColorChooserFrm
 			For HLoop = 0 To 255
 				For WLoop = 0 To 255
 					' Hue runs along x and saturation up y (saturation 255 at row 0), with
-					' luminosity fixed at 130. Each stroke is 3 pixels tall, from 255 - W to 257 -
-					' W, so neighbouring rows overlap. The bitmap needs to be at least 256 pixels
-					' wide.
+					' luminosity fixed at 130. Each stroke is 3 pixels tall, from 253 - W to 255 -
+					' W, so neighbouring rows overlap and row 255 - W keeps W. The bitmap needs to
+					' be at least 256 pixels wide.
 					Pen.Color = ColorConversion.HslToColor(HLoop, WLoop, 130)
-					NewPictureOut.DrawLine(Pen, HLoop, 255 - WLoop, HLoop, 256 - WLoop + 1)
+					NewPictureOut.DrawLine(Pen, HLoop, 253 - WLoop, HLoop, 255 - WLoop)
 				Next WLoop
 			Next HLoop
 		End Using
@@ -124,9 +124,9 @@ Partial Public NotInheritable Class ColorChooserFrm
 		Using NewPictureOut As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PgraphicOut)
 			Pen = New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 			For LoopH = 0 To 255
-				' Luminosity rises upward: LoopH 0 draws at y = 257 and LoopH 255 at y = 2.
+				' Luminosity rises upward: LoopH 0 draws at y = 255 and LoopH 255 at y = 0.
 				Pen.Color = ColorConversion.HslToColor(HueValue, SatValue, LoopH)
-				NewPictureOut.DrawLine(Pen, 1, 256 - LoopH + 1, SwatchPictureBox.Width, 256 - LoopH + 1)
+				NewPictureOut.DrawLine(Pen, 1, 255 - LoopH, SwatchPictureBox.Width, 255 - LoopH)
 			Next
 		End Using
 		SwatchPictureBox.BackgroundImage = PgraphicOut

@@ -511,7 +511,7 @@ Partial Class ColorChooserFrm
         ' The luminosity arrow's Top is 255 less the luminosity (PositionValueIndicator, UpdateFromSpectrumCursor), so it
         ' shares a panel with the bar, whose row for that luminosity is 9 lower, at the arrow's tip.
         PlaceControl(Me.SpectrumPanel, "SpectrumPanel", Me.TabPage2, 6, 570, 306, 281)
-        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.SpectrumPanel, 0, 9, 200, 258)
+        PlaceControl(Me.SwatchPictureBox, "SwatchPictureBox", Me.SpectrumPanel, 0, 9, 200, 256)
         PlaceControl(Me.ColorWheelButton, "ColorWheelButton", Me.SpectrumPanel, 206, 0, 100, 26)
         PlaceControl(Me.TitleLabel, "TitleLabel", Me.TabPage2, 6, 180, 120, 20)
         PlaceControl(Me.HexLabel, "HexLabel", Me.TabPage2, 6, 206, 120, 20)

@@ -266,7 +266,7 @@ Public Class ColourTests
             WhenChooserShows(Sub(dialog)
                                  Dim page As TabPage = dialog.TabPage2
                                  dialog.TabControl1.SelectedTab = page
-                                 For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 257))}
+                                 For Each target As KeyValuePair(Of PictureBox, Point) In {New KeyValuePair(Of PictureBox, Point)(dialog.PreviewPictureBox, New Point(255, 255)), New KeyValuePair(Of PictureBox, Point)(dialog.SwatchPictureBox, New Point(100, 255))}
                                      Dim at As Point = target.Key.Parent.PointToClient(target.Key.PointToScreen(target.Value))
                                      If target.Key.Parent.GetChildAtPoint(at) IsNot target.Key Then missed.Add(target.Key.Name)
                                  Next
@@ -284,6 +284,28 @@ Public Class ColourTests
             AppGlobals.AnalysisData.ScalingActive = scaling
         End Try
         Assert.Empty(missed)
+    End Sub
+
+    ' The chooser's luminosity bar shows the colour's luminosity on the row its arrow points at, and its hue and
+    ' saturation quad the colour's hue and saturation (at the quad's luminosity, 130) where the cross-hair stands,
+    ' the rows a press there maps to.
+    <Fact>
+    Public Sub ChooserBarAndQuadShowTheColourAtTheirMarks()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim chosen As Color = Color.FromArgb(200, 60, 30)
+        Dim hsl = ColorConversion.RgbToHsl(200, 60, 30)
+        Dim shown As New List(Of Integer)
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedTab = dialog.TabPage2
+                             Dim bar As PictureBox = dialog.SwatchPictureBox
+                             Dim tip As Point = bar.PointToClient(dialog.ColorWheelButton.PointToScreen(New Point(2, 9)))
+                             shown.Add(CType(bar.BackgroundImage, Bitmap).GetPixel(100, tip.Y).ToArgb)
+                             Dim cross As Point = dialog.HuePickerBox.Location + New Size(9, 1) - CType(dialog.PreviewPictureBox.Location, Size)
+                             shown.Add(CType(dialog.PreviewPictureBox.BackgroundImage, Bitmap).GetPixel(cross.X, cross.Y).ToArgb)
+                             dialog.CancelButton.PerformClick()
+                         End Sub, chosen)
+        Assert.Equal({ColorConversion.HslToColor(hsl.Hue, hsl.Saturation, hsl.Luminosity).ToArgb, ColorConversion.HslToColor(hsl.Hue, hsl.Saturation, 130).ToArgb}, shown)
     End Sub
 
     ' The colour chooser and the symbol dialog, which PlotHelpers.ChooseColor and EditShape dispose after each pick,
