@@ -528,6 +528,13 @@ Partial Public NotInheritable Class HistogramFrm
         ClampSpinValue(GetSpinBoxNC86, _histogram.Legend.ShiftH)
         RebuildSeriesList()
         FillLineList(0)
+        ' The two lists' selections loaded their labels' ticks, whose change handler does nothing until the editor is
+        ' ready: the ticks' panels follow them here rather than label 1's settings above.
+        GetPanel14.Enabled = GetCheckBox15.Checked : GetPanel84.Enabled = GetCheckBox83.Checked : GetPanel77.Enabled = GetCheckBox73.Checked
+        GetPanel39.Enabled = GetCheckBox2.Checked : GetPanel66.Enabled = GetCheckBox63.Checked : GetPanel53.Enabled = GetCheckBox52.Checked
+        GetPanel47.Enabled = GetCheckBox32.Checked : GetPanel92.Enabled = GetCheckBox72.Checked : GetPanel82.Enabled = GetCheckBox6.Checked
+        GetPanel42.Enabled = GetCheckBox1.Checked : GetPanel73.Enabled = GetCheckBox5.Checked : GetPanel67.Enabled = GetCheckBox45.Checked
+        GetPanel54.Enabled = GetCheckBox26.Checked
         BindButtonClick(ButtonSlot3)
         BindButtonClick(ButtonSlot2)
         ' These four text boxes are set to empty on every load rather than taken from the stored

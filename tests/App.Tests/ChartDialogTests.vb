@@ -1570,6 +1570,34 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up on settings whose first listed text label (density trace, bars off) and line label
+    ' (a reference line) have their own widths, which label 1 has not: the width boxes are open under their ticks.
+    <Fact>
+    Public Sub HistogramEditorSelectedLabelsWidthBoxesOpenUnderTheirTicks()
+        Dim histogram As HistogramLayout.HistogramType
+        HistogramLayout.ApplyHistogramDefaults(1, histogram)
+        histogram.Line1Hort.Active = 1
+        histogram.Line1Hort.Txt = "6"
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            SetUpHistogramEditor(editor, histogram)
+            histogram = GetHidden(editor, "_histogram")
+        Finally
+            editor.Dispose()
+        End Try
+        histogram.HP.Histo.ActiveFill = 0 : histogram.HP.Histo.ActiveLine = 0 : histogram.DTraceLine.ActiveLine = 1
+        histogram.Legend.TLab(2).CustomWidth = 1
+        histogram.Legend.VLab(2).CustomWidth = 1
+        editor = New PASS_2010.HistogramFrm
+        Try
+            SetUpHistogramEditor(editor, histogram)
+            Assert.True(editor.Legend_Labels_T_LabelsCustomWidthCheck.Checked AndAlso editor.SpinBox33.Enabled)
+            Assert.True(editor.Legend_Labels_V_LabelsCustomWidthCheck.Checked AndAlso editor.SpinBox32.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does, which selects the first row of the line list:
     ' the line's style button (LineSeriesBtn, bound to OnSelectedIndexChanged for a picked preset
     ' and to ShowSelectedLine for its dialog) restyles that line, Line(1).
