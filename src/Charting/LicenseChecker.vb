@@ -141,15 +141,20 @@ Partial Module LicenseChecker
     Public Sub CloseAllWindows()
 
         ' Every save prompt runs before any window is hidden, so Cancel on any form ends shutdown
-        ' with all windows still open.
-        If AppGlobals.OutputForm.PromptForSave() = DialogResult.Cancel Then Exit Sub
+        ' with all windows still open, those answered No before it with their changes unsaved.
+        Dim answeredNo As New List(Of PASS_2010.OutputFrm)
+        Dim answer As DialogResult = AppGlobals.OutputForm.PromptForSave()
+        If answer = DialogResult.Cancel Then Exit Sub
+        If answer = DialogResult.No Then answeredNo.Add(AppGlobals.OutputForm)
 
         Dim I, J, K As Integer
 
         ' Output forms are numbered from 1 to FileIndex, and empty slots are skipped.
         For I = 1 To AppGlobals.FileIndex
             If Not AppGlobals.OutputForms(I) Is Nothing Then
-                If AppGlobals.OutputForms(I).PromptForSave() = DialogResult.Cancel Then Exit Sub
+                answer = AppGlobals.OutputForms(I).PromptForSave()
+                If answer = DialogResult.Cancel Then answeredNo.ForEach(Sub(form) form._fileHandler.DocumentDirty = True) : Exit Sub
+                If answer = DialogResult.No Then answeredNo.Add(AppGlobals.OutputForms(I))
             End If
         Next I
 

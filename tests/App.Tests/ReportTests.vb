@@ -448,6 +448,31 @@ Public Class ReportTests
         Assert.Equal(own, output._fileHandler.DocumentFileName)
     End Sub
 
+    ' Exit (File > Exit, the main window's close) asks about every output window's unsaved changes before it closes
+    ' any; answered No at one window and Cancel at a later one, it ends with every window open, and the one answered
+    ' No still holds its changes unsaved, so closing it, or the next exit, asks again.
+    <Fact>
+    Public Sub ExitCancelledAfterANoKeepsThatWindowsChangesUnsaved()
+        Dim before() As Object = {AppGlobals.OutputForm, AppGlobals.FileIndex, AppGlobals.OutputForms}
+        Try
+            AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+            AppGlobals.FileIndex = 2
+            ReDim AppGlobals.OutputForms(2)
+            For window As Integer = 1 To 2
+                AppGlobals.OutputForms(window) = New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, window)
+                AppGlobals.OutputForms(window).textControl1.Text = "Power"
+                AppGlobals.OutputForms(window)._fileHandler.DocumentDirty = True
+            Next
+            Assert.Equal(2, ModalForms.CountClosedWhile(Sub() LicenseChecker.CloseAllWindows(), answer:="No|Cancel"))
+            Assert.Equal("Power", AppGlobals.OutputForms(1).textControl1.Text)
+            Assert.True(AppGlobals.OutputForms(1)._fileHandler.DocumentDirty)
+        Finally
+            AppGlobals.OutputForm = CType(before(0), OutputFrm)
+            AppGlobals.FileIndex = CInt(before(1))
+            AppGlobals.OutputForms = CType(before(2), OutputFrm())
+        End Try
+    End Sub
+
     ' A report that reaches its page limit starts the next page with a page break before the page's
     ' header (WriteReport and the other callers of FlushPageBreak set the flags that it reads).
     <Fact>
