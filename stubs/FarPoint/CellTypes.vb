@@ -50,7 +50,14 @@ Namespace FarPoint.Win.Spread.CellType
                     ' General: numbers to the right, text to the left.
                     If IsNumeric(value) AndAlso Not TypeOf value Is String Then flags = flags Or TextFormatFlags.Right
             End Select
-            TextRenderer.DrawText(g, text, appearance.Font, Rectangle.Inflate(r, -2, 0), appearance.ForeColor, flags)
+            ' Text that fits the cell (the program's number painter measures against the cell's whole width) but not within
+            ' the margins and the text's padding is drawn without them, so that no digit or minus sign is cut off.
+            Dim box As Rectangle = Rectangle.Inflate(r, -2, 0), tight As New Rectangle(r.X, r.Y, r.Width - 1, r.Height)
+            If TextRenderer.MeasureText(g, text, appearance.Font, Size.Empty, flags).Width > box.Width AndAlso TextRenderer.MeasureText(g, text, appearance.Font, Size.Empty, flags Or TextFormatFlags.NoPadding).Width <= tight.Width Then
+                box = tight
+                flags = flags Or TextFormatFlags.NoPadding
+            End If
+            TextRenderer.DrawText(g, text, appearance.Font, box, appearance.ForeColor, flags)
         End Sub
 
         Public Overridable Sub SetEditorValue(ByVal value As Object)
