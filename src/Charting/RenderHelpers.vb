@@ -1097,7 +1097,7 @@ Namespace Charting
         ''' Keeps a most-recently-used list in GridSettings.SecondaryFormats(1..SecondaryCount). The
         ''' colour moves to slot 1, or is inserted there, and the entries ahead of its old place
         ''' shift down one. Example: A, B, C, D with C gives C, A, B, D. With a new E it gives E, A,
-        ''' B, C, and D is dropped.
+        ''' B, C, and D is dropped. The list is then written to the settings file.
         ''' </summary>
         Public Sub MoveToFront(ByRef colorValue As Integer)
             Dim found As Integer = 0
@@ -1124,6 +1124,7 @@ Namespace Charting
                     AppGlobals.GridSettings.SecondaryFormats(1) = colorValue
                 End If
             End If
+            WriteLineGroupSection(1)
         End Sub
 
         ''' <summary>
@@ -1155,6 +1156,7 @@ Namespace Charting
                     AppGlobals.GridSettings.SecondaryFormats(1) = argb
                 End If
             End If
+            WriteLineGroupSection(1)
         End Sub
 
         ''' <summary>

@@ -1213,6 +1213,24 @@ Public Class ChartDialogTests
         Assert.Equal(plain, shown)
     End Sub
 
+    ' The text-format dialog as the chart editors open it (PlotHelpers.EditTextLine): a colour picked from its palette
+    ' grid leads the recent colours, and the start reads them so (RenderHelpers.InitColorTables); only the colour
+    ' chooser's OK wrote them, so the pick was gone at the next start.
+    <Fact>
+    Public Sub PaletteColourPickIsInTheRecentColoursAtTheNextStart()
+        Dim title As Charting2.TextLineStructure
+        PlotParameterReader.ParseTextLine("", title)
+        Dim dialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                PickCell(dialog.ColorButton, 11)
+                dialog.OkButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditTextLine(New Button, title, "Title", 0)
+        RenderHelpers.InitColorTables()
+        Assert.Equal(AppGlobals.GridSettings.ArgbColors(11), AppGlobals.GridSettings.SecondaryFormats(1))
+    End Sub
+
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
     ' major tick button, the first horizontal line's and the histogram's line buttons and the left axis's label box
