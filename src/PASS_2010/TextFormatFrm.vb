@@ -114,7 +114,6 @@ Public Class TextFormatFrm
         PlotHelpers.ChooseColor(BackBtn, CalColor, DefaultFontSize)
         ColorButton = DirectCast(BackBtn, SplitButton)
         _textLine.Color = CalColor.ToArgb
-        RenderHelpers.MoveToFront(CalColor)
         Refresh_Label()
     End Sub
 

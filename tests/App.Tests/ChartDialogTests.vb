@@ -1231,6 +1231,31 @@ Public Class ChartDialogTests
         Assert.Equal(AppGlobals.GridSettings.ArgbColors(11), AppGlobals.GridSettings.SecondaryFormats(1))
     End Sub
 
+    ' The text-format dialog's custom colour button opens the colour chooser (PlotHelpers.ChooseColor); left by Cancel,
+    ' the recent colours stay as they were (the dialog put the title's colour first in them all the same).
+    <Fact>
+    Public Sub TextColourChooserCancelLeavesTheRecentColours()
+        Dim title As Charting2.TextLineStructure
+        PlotParameterReader.ParseTextLine("", title)
+        title.Color = Drawing.Color.Blue.ToArgb
+        Dim before() As Integer = CType(AppGlobals.GridSettings.SecondaryFormats.Clone(), Integer())
+        Dim dialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                Using closer As New Timer With {.Interval = 300}
+                    AddHandler closer.Tick, Sub()
+                                                closer.Stop()
+                                                Application.OpenForms.OfType(Of PASS_2010.ColorChooserFrm)().First().CancelButton.PerformClick()
+                                            End Sub
+                    closer.Start()
+                    GetType(Controls.PopupGridButton).GetMethod("OnCustomPicked", HiddenMember).Invoke(dialog.ColorButton, Nothing)
+                End Using
+                dialog.CancelButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditTextLine(New Button, title, "Title", 0)
+        Assert.Equal(before, AppGlobals.GridSettings.SecondaryFormats)
+    End Sub
+
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
     ' major tick button, the first horizontal line's and the histogram's line buttons and the left axis's label box
