@@ -68,9 +68,10 @@ Public Class SymbolFrm
         ' prev_Symbol's shape whether or not the form has loaded.
         prev_Symbol = AppHelpers.DeepClone(_symbol)
         ' The clone is only used for the shape button icon: full size, black-to-white gradient
-        ' fill, no border. This way the icon shows the shape alone.
+        ' fill, opaque, no border. This way the icon shows the shape alone.
         prev_Symbol.Radius = AppGlobals.SingleScale
         prev_Symbol.PcntSize = 100
+        prev_Symbol.FillTransparency = 0
         prev_Symbol.Fill.Initialized = False
         PlotHelpers.SetColorToWhiteGradient(prev_Symbol.Fill, System.Drawing.Color.Black)
         prev_Symbol.BorderWidth = 0

@@ -125,6 +125,29 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The symbol dialog (AxisTextDrawing.EditSymbol) draws its shape button from the symbol's shape alone, as for a
+    ' symbol with an opaque fill, also for a hollow symbol (fill transparency 100), whose button was left empty.
+    <Fact>
+    Public Sub SymbolDialogShapeButtonShowsTheShapeOfAHollowSymbol()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim inked As New List(Of Integer)
+        For Each transparency As Integer In {0, 100}
+            Dim symbol As Charting2.SymbolStructure = plot.Symbols.Group(1)
+            symbol.FillTransparency = transparency
+            Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+            AddHandler dialog.Shown, Sub()
+                                         Using icon As New Drawing.Bitmap(dialog.Btn_Shape0.Image)
+                                             inked.Add(Enumerable.Range(0, icon.Width * icon.Height).Count(Function(i) icon.GetPixel(i Mod icon.Width, i \ icon.Width).A > 0))
+                                         End Using
+                                         dialog.CancelBtn.PerformClick()
+                                     End Sub
+            AxisTextDrawing.EditSymbol(symbol, "", 16)
+        Next
+        Assert.True(inked(0) > 0)
+        Assert.Equal(inked(0), inked(1))
+    End Sub
+
     ' The shape dialog as the symbol dialog opens it (PlotHelpers.EditShape): a text typed in it
     ' comes back to the symbol's shape when OK is pressed, and not when Cancel is pressed.
     <Fact>
