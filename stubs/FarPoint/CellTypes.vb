@@ -51,11 +51,12 @@ Namespace FarPoint.Win.Spread.CellType
                     If IsNumeric(value) AndAlso Not TypeOf value Is String Then flags = flags Or TextFormatFlags.Right
             End Select
             ' Text that fits the cell (the program's number painter measures against the cell's whole width) but not within
-            ' the margins and the text's padding is drawn without them, so that no digit or minus sign is cut off.
-            Dim box As Rectangle = Rectangle.Inflate(r, -2, 0), tight As New Rectangle(r.X, r.Y, r.Width - 1, r.Height)
+            ' the margins and the text's padding is drawn without them, so that no digit or minus sign is cut off. Mono draws such
+            ' text a pixel left of its box and clips a last letter's overhang (t, f), so the box starts a pixel in and isn't clipped.
+            Dim box As Rectangle = Rectangle.Inflate(r, -2, 0), tight As New Rectangle(r.X + 1, r.Y, r.Width - 1, r.Height)
             If TextRenderer.MeasureText(g, text, appearance.Font, Size.Empty, flags).Width > box.Width AndAlso TextRenderer.MeasureText(g, text, appearance.Font, Size.Empty, flags Or TextFormatFlags.NoPadding).Width <= tight.Width Then
                 box = tight
-                flags = flags Or TextFormatFlags.NoPadding
+                flags = flags Or TextFormatFlags.NoPadding Or TextFormatFlags.NoClipping
             End If
             TextRenderer.DrawText(g, text, appearance.Font, box, appearance.ForeColor, flags)
         End Sub
