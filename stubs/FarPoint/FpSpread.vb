@@ -592,13 +592,8 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>The first row shown, told by the scrolled offset (Mono's grid leaves FirstDisplayedScrollingRowIndex at 0 as it scrolls).</summary>
         Public Function GetViewportTopRow(ByVal viewport As Integer) As Integer
-            Dim offset As Integer = VerticalScrollingOffset, row As Integer = 0
-            While row < MyBase.RowCount - 1 AndAlso offset >= Rows(row).Height
-                offset -= Rows(row).Height
-                row += 1
-            End While
             ' At the end Mono stops the first row where the last rows fill the view, while the offset goes on.
-            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), row))
+            Return Math.Max(0, Math.Min(MyBase.RowCount - DisplayedRowCount(False), BandAt(AddressOf RowHeight, MyBase.RowCount, VerticalScrollingOffset)))
         End Function
 
         Public Function GetViewportBottomRow(ByVal viewport As Integer) As Integer
@@ -606,12 +601,7 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Public Function GetViewportLeftColumn(ByVal viewport As Integer) As Integer
-            Dim offset As Integer = HorizontalScrollingOffset, column As Integer = 0
-            While column < Columns.Count - 1 AndAlso offset >= Columns(column).Width
-                offset -= Columns(column).Width
-                column += 1
-            End While
-            Return Math.Max(0, Math.Min(Columns.Count - DisplayedColumnCount(False), column))
+            Return Math.Max(0, Math.Min(Columns.Count - DisplayedColumnCount(False), BandAt(AddressOf ColumnWidth, Columns.Count, HorizontalScrollingOffset)))
         End Function
 
         Public Function GetViewportRightColumn(ByVal viewport As Integer) As Integer
@@ -622,36 +612,53 @@ Namespace FarPoint.Win.Spread
         Public Sub ShowRow(ByVal viewport As Integer, ByVal row As Integer, ByVal position As VerticalPosition)
             Reach(row, 0)
             If row < 0 OrElse row >= MyBase.RowCount Then Return
-            If position = VerticalPosition.Bottom Then
-                Dim room As Integer = ClientSize.Height - ColumnHeadersHeight - If(HorizontalScrollBar.Visible, HorizontalScrollBar.Height, 0) - Rows(row).Height
-                While row > 0 AndAlso room >= Rows(row - 1).Height
-                    row -= 1
-                    room -= Rows(row).Height
-                End While
-            End If
-            Dim offset As Integer = 0
-            For i As Integer = 0 To row - 1
-                offset += Rows(i).Height
-            Next
-            ScrollTo(VerticalScrollBar, offset)
+            If position = VerticalPosition.Bottom Then row = FirstBandEndingWith(AddressOf RowHeight, row, ClientSize.Height - ColumnHeadersHeight - If(HorizontalScrollBar.Visible, HorizontalScrollBar.Height, 0))
+            ScrollTo(VerticalScrollBar, BandOffset(AddressOf RowHeight, row))
         End Sub
 
         Public Sub ShowColumn(ByVal viewport As Integer, ByVal column As Integer, ByVal position As HorizontalPosition)
             Reach(0, column)
             If column < 0 OrElse column >= MyBase.ColumnCount Then Return
-            If position = HorizontalPosition.Right Then
-                Dim room As Integer = ClientSize.Width - RowHeadersWidth - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - Columns(column).Width
-                While column > 0 AndAlso room >= Columns(column - 1).Width
-                    column -= 1
-                    room -= Columns(column).Width
-                End While
-            End If
-            Dim offset As Integer = 0
-            For i As Integer = 0 To column - 1
-                offset += Columns(i).Width
-            Next
-            ScrollTo(HorizontalScrollBar, offset)
+            If position = HorizontalPosition.Right Then column = FirstBandEndingWith(AddressOf ColumnWidth, column, ClientSize.Width - RowHeadersWidth - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0))
+            ScrollTo(HorizontalScrollBar, BandOffset(AddressOf ColumnWidth, column))
         End Sub
+
+        Private Function RowHeight(ByVal row As Integer) As Integer
+            Return Rows(row).Height
+        End Function
+
+        Private Function ColumnWidth(ByVal column As Integer) As Integer
+            Return Columns(column).Width
+        End Function
+
+        ''' <summary>The row or column (of count, sized by size) that a scrolled offset lies in; the last one past them all.</summary>
+        Private Shared Function BandAt(ByVal size As Func(Of Integer, Integer), ByVal count As Integer, ByVal offset As Integer) As Integer
+            Dim index As Integer = 0
+            While index < count - 1 AndAlso offset >= size(index)
+                offset -= size(index)
+                index += 1
+            End While
+            Return index
+        End Function
+
+        ''' <summary>The offset at which a row or column starts: the sizes of those before it.</summary>
+        Private Shared Function BandOffset(ByVal size As Func(Of Integer, Integer), ByVal index As Integer) As Integer
+            Dim offset As Integer = 0
+            For i As Integer = 0 To index - 1
+                offset += size(i)
+            Next
+            Return offset
+        End Function
+
+        ''' <summary>The first row or column of those that fill a view of the given room ending with the one at index.</summary>
+        Private Shared Function FirstBandEndingWith(ByVal size As Func(Of Integer, Integer), ByVal index As Integer, ByVal room As Integer) As Integer
+            room -= size(index)
+            While index > 0 AndAlso room >= size(index - 1)
+                index -= 1
+                room -= size(index)
+            End While
+            Return index
+        End Function
 
         ''' <summary>
         ''' Moves a scroll bar and scrolls the grid with it: Mono's grid scrolls on its bars' Scroll event only, and
