@@ -742,36 +742,9 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The scatter-plot editor's legend vertical-space tick boxes (the group, text, value and symbol labels'), ticked off
-    ' through their change handler, grey the spacing boxes the legend reads only while the tick is on, and ticked on
-    ' again, enable them.
-    <Fact>
-    Public Sub ScatterEditorLegendVerticalSpaceBoxesGreyWithTheirTicks()
-        Dim editor As New PASS_2010.ScatterPlotFrm1
-        Try
-            MakeScatterEditorReady(editor)
-            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
-            ReDim plot.Legend.GroupOrder(1), plot.Legend.GLab(1), plot.Legend.TLab(1), plot.Legend.VLab(1), plot.Legend.SLab(1)
-            SetHidden(editor, "_plot", plot)
-            SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
-            SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
-            For Each ticked As Boolean In {False, True}
-                For Each box As CheckBox In {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62}
-                    box.Checked = ticked
-                    CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
-                Next
-                For Each spin As Control In {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42}
-                    Assert.True(ticked = spin.Enabled, spin.Name)
-                Next
-            Next
-        Finally
-            editor.Dispose()
-        End Try
-    End Sub
-
-    ' The scatter-plot editor's legend ticks for a label's own title (group, text, value and symbol labels) and own line
-    ' width and sample length (text and value labels), ticked off through their change handler, grey the boxes the
-    ' legend reads only while the tick is on, and ticked on again, enable them.
+    ' The scatter-plot editor's legend ticks for a label's vertical space and own title (group, text, value and symbol
+    ' labels) and own line width and sample length (text and value labels), ticked off through their change handler,
+    ' grey the boxes the legend reads only while the tick is on, and ticked on again, enable them.
     <Fact>
     Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirTicks()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -782,13 +755,16 @@ Public Class ChartDialogTests
             SetHidden(editor, "_plot", plot)
             SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
             SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
-            Dim ticks() As CheckBox = {editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt}
-            Dim boxes() As Control = {editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1}
+            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt}
+            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1}
             For Each ticked As Boolean In {False, True}
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
                     CallHidden(editor, "this_CheckedChanged", ticks(k), EventArgs.Empty)
                     Assert.True(ticked = boxes(k).Enabled, boxes(k).Name)
+                Next
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
                 Next
             Next
         Finally

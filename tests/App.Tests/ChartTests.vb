@@ -1131,19 +1131,7 @@ Public Class ChartTests
     ' A dashed density trace keeps its dashes however closely its points lie (50 points over 100 pixels).
     <Fact>
     Public Sub DashedDensityTraceOfManyPointsShowsItsDashes()
-        PlotParameterReader.InitializeMarkers()
-        Dim histo As HistogramLayout.HistoParmsType, trace As Charting2.DensityTraceType, curve As HistogramLayout.LineFillType
-        trace.TraceDone = 1 : trace.NumDensities = 50
-        ReDim trace.XY(0, 50)
-        For k As Integer = 1 To 50
-            trace.XY(0, k).Values = (k - 1) / 4.9 : trace.XY(0, k).Partner = 5
-        Next
-        curve.ActiveLine = 1
-        ReDim curve.Line.Group(0)
-        PlotHelpers.InitLineFormat(0, 0, 0, 2, 2, Color.Black, curve.Line.Group(0))
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawDensityTrace(curve, histo, PlotBox(10, 10), trace, g)
+        Using bmp As Bitmap = DrawnDensityTrace(50, 0, 2, 120)
             Dim gaps As Integer = Enumerable.Range(15, 90).Count(Function(x) bmp.GetPixel(x, 60).ToArgb = Color.White.ToArgb)
             Assert.InRange(gaps, 8, 30)
         End Using
@@ -1152,19 +1140,7 @@ Public Class ChartTests
     ' A density trace of more points than pixels (1000 over 100) keeps its end arrow pointing along the curve, not past its end.
     <Fact>
     Public Sub DensityTraceOfMorePointsThanPixelsPointsItsArrowAlongTheCurve()
-        PlotParameterReader.InitializeMarkers()
-        Dim histo As HistogramLayout.HistoParmsType, trace As Charting2.DensityTraceType, curve As HistogramLayout.LineFillType
-        trace.TraceDone = 1 : trace.NumDensities = 1000
-        ReDim trace.XY(0, 1000)
-        For k As Integer = 1 To 1000
-            trace.XY(0, k).Values = (k - 1) / 99.9 : trace.XY(0, k).Partner = 5
-        Next
-        curve.ActiveLine = 1
-        ReDim curve.Line.Group(0)
-        PlotHelpers.InitLineFormat(0, 0, 5, 1, 2, Color.Black, curve.Line.Group(0))
-        Using bmp As New Bitmap(130, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawDensityTrace(curve, histo, PlotBox(10, 10), trace, g)
+        Using bmp As Bitmap = DrawnDensityTrace(1000, 5, 1, 130)
             Assert.Equal(0, (From x In Enumerable.Range(113, 17) From y In Enumerable.Range(0, 120) Where bmp.GetPixel(x, y).R < 128).Count())
         End Using
     End Sub
@@ -2538,6 +2514,27 @@ Public Class ChartTests
         meta.AxisLeft = 10 : meta.AxisRight = 110 : meta.AxisTop = 10 : meta.AxisBottom = 110
         meta.XMin = 0 : meta.XMax = xMax : meta.YMin = 0 : meta.YMax = yMax
         Return meta
+    End Function
+
+    ' A density trace of count points at 5 spread evenly over 0 to 10, drawn by HistogramLayout.DrawDensityTrace in PlotBox(10,
+    ' 10) in a black line 2 pixels wide of the given end arrow and pattern, on a white picture 120 high and width wide.
+    Private Function DrawnDensityTrace(ByVal count As Integer, ByVal endArrow As Integer, ByVal pattern As Integer, ByVal width As Integer) As Bitmap
+        PlotParameterReader.InitializeMarkers()
+        Dim histo As HistogramLayout.HistoParmsType, trace As Charting2.DensityTraceType, curve As HistogramLayout.LineFillType
+        trace.TraceDone = 1 : trace.NumDensities = count
+        ReDim trace.XY(0, count)
+        For k As Integer = 1 To count
+            trace.XY(0, k).Values = (k - 1) * 10 / (count - 1) : trace.XY(0, k).Partner = 5
+        Next
+        curve.ActiveLine = 1
+        ReDim curve.Line.Group(0)
+        PlotHelpers.InitLineFormat(0, 0, endArrow, pattern, 2, Color.Black, curve.Line.Group(0))
+        Dim bmp As New Bitmap(width, 120)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            HistogramLayout.DrawDensityTrace(curve, histo, PlotBox(10, 10), trace, g)
+        End Using
+        Return bmp
     End Function
 
     ' A histogram's bars drawn by HistogramLayout.DrawHistogram on a white 120 by 120 picture in PlotBox(10, yMax).

@@ -170,6 +170,38 @@ Public Class ReportTests
         Assert.Equal(Windows.Forms.Cursors.Default, Windows.Forms.Cursor.Current)
     End Sub
 
+    ' An output window that opened the report file of the given name and RTF text as the recent files menu opens it
+    ' (the recent files list started empty), with the number of message boxes the open showed.
+    Private Function OpenedReport(ByVal name As String, ByVal rtf As String, Optional ByRef messages As Integer = 0, Optional ByRef opened As Boolean = False) As OutputFrm
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        Dim report As String = IO.Path.Combine(folder, name)
+        IO.File.WriteAllText(report, rtf)
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output._fileHandler.TextControl = output.textControl1
+        output.ProcNotRunning = True
+        Dim done As Boolean
+        messages = ModalForms.CountClosedWhile(Sub() done = output.FileOpen(report))
+        opened = done
+        Return output
+    End Function
+
+    ' Opens a node's right-click menu in the window's navigation tree (shown in a form of its own, expanded, the menu
+    ' joined as the window's Load joins it), and clicks its Delete item; gives the item's text as the menu named it.
+    Private Shared Function DeleteThroughRightClick(ByVal output As OutputFrm, ByVal node As Windows.Forms.TreeNode) As String
+        CallHidden(output, "AttachMenuHandlers")
+        Using host As New Windows.Forms.Form
+            host.Controls.Add(output.NavigationTree)
+            host.Show()
+            output.NavigationTree.ExpandAll()
+            Dim place As Drawing.Rectangle = node.Bounds
+            CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
+            output.ContextMenu.Close()
+            Dim named As String = output.EighthMenuItem.Text
+            output.EighthMenuItem.PerformClick()
+            Return named
+        End Using
+    End Function
+
     ' A report of two sections, each a title over a result title and a row, with the targets the
     ' report writer sets at each title's last character (section names "T1…", result names "T2…",
     ' two-character prefixes as the hidden ones are) and the navigation tree built from them, its
@@ -222,13 +254,7 @@ Public Class ReportTests
     ' last line lights that section, not the next one, whose bookmark starts the line below.
     <Fact>
     Public Sub CaretOnTheLineBeforeASectionLightsItsOwnSection()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        Dim report As String = IO.Path.Combine(folder, "starts.rtf")
-        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par row a\par {\*\bkmkstart I1b}{\*\bkmkend I1b}Input B\par row b\par}")
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            output._fileHandler.TextControl = output.textControl1
-            output.ProcNotRunning = True
-            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+        Using output As OutputFrm = OpenedReport("starts.rtf", "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par row a\par {\*\bkmkstart I1b}{\*\bkmkend I1b}Input B\par row b\par}")
             output.textControl1.Select(output.textControl1.Text.IndexOf("row a") + 2, 0)
             output.InputPositionEvents()
             Assert.Equal(output.NodeBackColor, output.NavigationTree.Nodes(0).BackColor)
@@ -241,30 +267,15 @@ Public Class ReportTests
     ' failed and the tree stayed hidden under "Organizing Input...".
     <Fact>
     Public Sub ReportWithAOneCharacterBookmarkOpensWithItsTree()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        Dim report As String = IO.Path.Combine(folder, "notes.rtf")
-        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart A}Point{\*\bkmkend A}\par End\par}")
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            output._fileHandler.TextControl = output.textControl1
-            output.ProcNotRunning = True
-            Dim opened As Boolean
-            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() opened = output.FileOpen(report)))
+        Dim messages As Integer, opened As Boolean
+        Using output As OutputFrm = OpenedReport("notes.rtf", "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Intro\par {\*\bkmkstart A}Point{\*\bkmkend A}\par End\par}", messages, opened)
+            Assert.Equal(0, messages)
             Assert.True(opened)
             Assert.Equal("", output.VersionLabel.Text)
             Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes.Find("A", True).Single()
             ' Its node's menu, right-clicked, names a collection, and its Delete takes out the node's text.
-            CallHidden(output, "AttachMenuHandlers")
-            Using host As New Windows.Forms.Form
-                host.Controls.Add(output.NavigationTree)
-                host.Show()
-                output.NavigationTree.ExpandAll()
-                Dim place As Drawing.Rectangle = node.Bounds
-                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
-                output.ContextMenu.Close()
-                Assert.Equal("Delete this Collection", output.EighthMenuItem.Text)
-                output.EighthMenuItem.PerformClick()
-                Assert.DoesNotContain("Point", output.textControl1.Text)
-            End Using
+            Assert.Equal("Delete this Collection", DeleteThroughRightClick(output, node))
+            Assert.DoesNotContain("Point", output.textControl1.Text)
         End Using
     End Sub
 
@@ -273,25 +284,13 @@ Public Class ReportTests
     ' selection read the End node's parent, and a top-level node has none).
     <Fact>
     Public Sub TreeDeleteOnTheEndNodeTakesOutTheTextBeforeTheFirstField()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        Dim report As String = IO.Path.Combine(folder, "toc.rtf")
-        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title {\*\bkmkstart _Toc1}T{\*\bkmkend _Toc1}\par Intro\par Input {\*\bkmkstart I1b}F{\*\bkmkend I1b}\par Value\par}")
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            output._fileHandler.TextControl = output.textControl1
-            output.ProcNotRunning = True
-            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() output.FileOpen(report)))
+        Dim messages As Integer
+        Using output As OutputFrm = OpenedReport("toc.rtf", "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title {\*\bkmkstart _Toc1}T{\*\bkmkend _Toc1}\par Intro\par Input {\*\bkmkstart I1b}F{\*\bkmkend I1b}\par Value\par}", messages)
+            Assert.Equal(0, messages)
             Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes(0)
             Assert.Equal("End", node.Text)
-            CallHidden(output, "AttachMenuHandlers")
-            Using host As New Windows.Forms.Form
-                host.Controls.Add(output.NavigationTree)
-                host.Show()
-                Dim place As Drawing.Rectangle = node.Bounds
-                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
-                output.ContextMenu.Close()
-                output.EighthMenuItem.PerformClick()
-                Assert.Equal("Input F" & vbLf & "Value", output.textControl1.Text.TrimEnd(ChrW(10)))
-            End Using
+            DeleteThroughRightClick(output, node)
+            Assert.Equal("Input F" & vbLf & "Value", output.textControl1.Text.TrimEnd(ChrW(10)))
         End Using
     End Sub
 
@@ -300,26 +299,11 @@ Public Class ReportTests
     ' kept the field's old place).
     <Fact>
     Public Sub TreeDeleteAfterTextTypedAboveTakesOutTheFieldsOwnLines()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        Dim report As String = IO.Path.Combine(folder, "fields.rtf")
-        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Input {\*\bkmkstart I1a}A{\*\bkmkend I1a}\par Alpha row\par Input {\*\bkmkstart I1b}B{\*\bkmkend I1b}\par Beta row\par}")
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            output._fileHandler.TextControl = output.textControl1
-            output.ProcNotRunning = True
-            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+        Using output As OutputFrm = OpenedReport("fields.rtf", "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Input {\*\bkmkstart I1a}A{\*\bkmkend I1a}\par Alpha row\par Input {\*\bkmkstart I1b}B{\*\bkmkend I1b}\par Beta row\par}")
             output.textControl1.InputPosition = New TXTextControl.InputPosition(0)
             output.textControl1.Selection.Text = "Report of today" & vbLf
-            Dim node As Windows.Forms.TreeNode = output.NavigationTree.Nodes(1)
-            CallHidden(output, "AttachMenuHandlers")
-            Using host As New Windows.Forms.Form
-                host.Controls.Add(output.NavigationTree)
-                host.Show()
-                Dim place As Drawing.Rectangle = node.Bounds
-                CallHidden(output, "TreeView_MouseUp", output.NavigationTree, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, place.X + 2, place.Y + 2, 0))
-                output.ContextMenu.Close()
-                output.EighthMenuItem.PerformClick()
-                Assert.Equal("Report of today" & vbLf & "Input A" & vbLf & "Alpha row", output.textControl1.Text.TrimEnd(ChrW(10)))
-            End Using
+            DeleteThroughRightClick(output, output.NavigationTree.Nodes(1))
+            Assert.Equal("Report of today" & vbLf & "Input A" & vbLf & "Alpha row", output.textControl1.Text.TrimEnd(ChrW(10)))
         End Using
     End Sub
 
@@ -327,13 +311,7 @@ Public Class ReportTests
     ' out its own lines and keeps the first line (it took the report from its start).
     <Fact>
     Public Sub TreeDeleteOfAFieldStartingTheSecondLineKeepsTheFirst()
-        AppGlobals.RecentFiles = New Specialized.StringCollection
-        Dim report As String = IO.Path.Combine(folder, "second.rtf")
-        IO.File.WriteAllText(report, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par Alpha row\par}")
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            output._fileHandler.TextControl = output.textControl1
-            output.ProcNotRunning = True
-            ModalForms.CountClosedWhile(Sub() output.FileOpen(report))
+        Using output As OutputFrm = OpenedReport("second.rtf", "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0 Title\par {\*\bkmkstart I1a}{\*\bkmkend I1a}Input A\par Alpha row\par}")
             CallHidden(output, "AttachMenuHandlers")
             output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
             output.EighthMenuItem.PerformClick()
