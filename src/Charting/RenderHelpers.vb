@@ -1133,30 +1133,8 @@ Namespace Charting
         ''' module, so only entries stored in the same form match.
         ''' </summary>
         Public Sub MoveToFront(ByRef selectedColor As System.Drawing.Color)
-            Dim index, found As Integer
-            Dim argb As Integer
-            argb = selectedColor.ToArgb
-            found = 0
-            For index = 1 To AppGlobals.GridSettings.SecondaryCount
-                If AppGlobals.GridSettings.SecondaryFormats(index) = argb Then
-                    found = index
-                    Exit For
-                End If
-            Next index
-            If found = 0 Then
-                For index = AppGlobals.GridSettings.SecondaryCount To 2 Step -1
-                    AppGlobals.GridSettings.SecondaryFormats(index) = AppGlobals.GridSettings.SecondaryFormats(index - 1)
-                Next index
-                AppGlobals.GridSettings.SecondaryFormats(1) = argb
-            Else
-                If found <> 1 Then
-                    For index = found To 2 Step -1
-                        AppGlobals.GridSettings.SecondaryFormats(index) = AppGlobals.GridSettings.SecondaryFormats(index - 1)
-                    Next index
-                    AppGlobals.GridSettings.SecondaryFormats(1) = argb
-                End If
-            End If
-            WriteLineGroupSection(1)
+            Dim argb As Integer = selectedColor.ToArgb
+            MoveToFront(argb)
         End Sub
 
         ''' <summary>
