@@ -385,7 +385,6 @@ Public Class MacroFrm
         If KeyAscii = 13 Then
             Me.RecordButton.PerformClick()
         End If
-        e.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If

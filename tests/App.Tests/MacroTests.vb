@@ -181,6 +181,23 @@ Public Class MacroTests
         End Try
     End Sub
 
+    ' A macro name typed in the dialog keeps letters outside the ANSI code page: each key's character (WM_CHAR, as the
+    ' keyboard delivers it) reaches the name box and the macro's name as typed, not as "?".
+    <Fact>
+    Public Sub TypedMacroNameKeepsLettersOutsideTheAnsiCodePage()
+        AppGlobals.ColorSettings.MacroFolder = folder
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.TemplateNameBox.Text = ""
+            For Each typed As Char In "éσ中"
+                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(macros.TemplateNameBox.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(macros.TemplateNameBox, {message})
+            Next
+            Assert.Equal("éσ中", macros.TemplateNameBox.Text)
+        End Using
+        Assert.Equal("éσ中", AppGlobals.ColorSettings.Macro_Name)
+    End Sub
+
     ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
