@@ -293,14 +293,15 @@ Namespace FarPoint.Win.Spread
 
 #Region "Clipboard"
         ''' <summary>Copies the selection, or the active cell, to the clipboard as tab-separated text; a value holding a tab,
-        ''' a line break or a quote goes in quotes, its quotes doubled, as spreadsheets write it.</summary>
+        ''' a line break or a quote goes in quotes, its quotes doubled, as spreadsheets write it. A number goes in all the
+        ''' digits it needs to be read back the same.</summary>
         Public Sub ClipboardCopy()
             Dim range As CellRange = CopyRange()
             Dim text As New System.Text.StringBuilder
             For r As Integer = range.Row To range.Row + range.RowCount - 1
                 For c As Integer = range.Column To range.Column + range.ColumnCount - 1
                     If c > range.Column Then text.Append(vbTab)
-                    Dim value As String = If(GetValue(r, c) Is Nothing, "", CStr(GetValue(r, c)))
+                    Dim value As String = If(GetValue(r, c) Is Nothing, "", If(TypeOf GetValue(r, c) Is Double, CDbl(GetValue(r, c)).ToString("R"), CStr(GetValue(r, c))))
                     text.Append(If(value.IndexOfAny({ChrW(9), ChrW(10), ChrW(13), """"c}) >= 0, """" & value.Replace("""", """""") & """", value))
                 Next
                 text.Append(vbCrLf)

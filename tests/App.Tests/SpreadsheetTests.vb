@@ -193,6 +193,26 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Edit > Copy of a column and Edit > Paste into another give the same values, also those that need 17 digits
+    ' (they came back cut to 15: 1/3 as 0.333333333333333, 0.1 + 0.2 as 0.3).
+    <Fact>
+    Public Sub CopiedColumnPastesBackTheSameValues()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            Dim values() As Double = {1 / 3, 0.1 + 0.2, -2.5, 1.0E+20}
+            For row As Integer = 1 To values.Length
+                StatTransferBridge.WriteCellValue(values(row - 1), row, 1, sheet)
+            Next
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            sheet.FpSpread1_Sheet1.Models.Selection.SetSelection(0, 0, values.Length, 1)
+            sheet.Data_Menu_Copy.PerformClick()
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 2, True)
+            sheet.Data_Menu_Paste.PerformClick()
+            For row As Integer = 1 To values.Length
+                Assert.Equal(values(row - 1), CDbl(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, row, 3)))
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
