@@ -100,5 +100,10 @@ Namespace FarPoint.Win.Spread.CellType
             ' Mono's text box brings its own menu, which would open instead of the program's.
             ContextMenu = Nothing
         End Sub
+
+        ''' <summary>Pastes the clipboard's text up to its first line break, as a one-line text box does (Mono's pastes the breaks too).</summary>
+        Public Shadows Sub Paste()
+            If Clipboard.ContainsText() Then SelectedText = Clipboard.GetText().Split({ControlChars.Cr, ControlChars.Lf})(0)
+        End Sub
     End Class
 End Namespace

@@ -213,6 +213,22 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A cell copied (Ctrl+C puts its text and a line break on the clipboard) and pasted with Ctrl+V into the cell below
+    ' being edited (F2) gives that cell the same text; it kept the line break ("Group A" & vbCrLf).
+    <Fact>
+    Public Sub CellPastedIntoTheCellEditorKeepsNoLineBreak()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.WriteCellValue("Group A", 1, 1, sheet)
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C)
+            sheet.FpSpread1_Sheet1.SetActiveCell(1, 0, True)
+            For Each key As System.Windows.Forms.Keys In {System.Windows.Forms.Keys.F2, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.V, System.Windows.Forms.Keys.Enter}
+                CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, key)
+            Next
+            Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
