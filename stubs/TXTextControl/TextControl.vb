@@ -769,7 +769,11 @@ Namespace TXTextControl
                     img = New Image With {.Data = ms.ToArray()}
                 End If
                 img.LoadPicture()
-                InsertImage(img, Editor.SelectionStart)
+                ' The picture takes the selection's place, as pasted text does.
+                AsOneEdit(Sub()
+                              InsertText("", New TextFormat(InputFormat))
+                              InsertImage(img, Editor.SelectionStart)
+                          End Sub)
             End If
         End Sub
 

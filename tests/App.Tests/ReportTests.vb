@@ -225,6 +225,28 @@ Public Class ReportTests
         Return output
     End Function
 
+    ' A chart picture copied in the report (Ctrl+C on it) and pasted with Edit > Paste over selected text takes the
+    ' text's place, as pasted text does, in one step of Undo; the text stayed behind the picture ("abc " picture "def").
+    <Fact>
+    Public Sub PicturePastedOverSelectedTextTakesItsPlace()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        CallHidden(output, "AttachMenuHandlers")
+        Dim picture As String = IO.Path.Combine(folder, "chart.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        output.textControl1.Selection.Text = "abc def"
+        output.textControl1.Images.Add(New TXTextControl.Image With {.FileName = picture}, 0)
+        Dim written As String = output.textControl1.Text
+        output.textControl1.Select(0, 1)
+        output.textControl1.Copy()
+        output.textControl1.Select(5, 3)
+        output.ContextMenuEditPaste.PerformClick()
+        Assert.Equal(ChrW(&HFFFC) & "abc " & ChrW(&HFFFC), output.textControl1.Text)
+        output.Undo()
+        Assert.Equal(written, output.textControl1.Text)
+    End Sub
+
     ' The tree's Delete takes out the selected section's lines and no more (its selection spans
     ' line breaks), and Undo brings them back as they were.
     <Fact>
