@@ -193,6 +193,42 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Edit > Copy of a column and Edit > Paste into another give the same values, also those that need 17 digits
+    ' (they came back cut to 15: 1/3 as 0.333333333333333, 0.1 + 0.2 as 0.3).
+    <Fact>
+    Public Sub CopiedColumnPastesBackTheSameValues()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            Dim values() As Double = {1 / 3, 0.1 + 0.2, -2.5, 1.0E+20}
+            For row As Integer = 1 To values.Length
+                StatTransferBridge.WriteCellValue(values(row - 1), row, 1, sheet)
+            Next
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            sheet.FpSpread1_Sheet1.Models.Selection.SetSelection(0, 0, values.Length, 1)
+            sheet.Data_Menu_Copy.PerformClick()
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 2, True)
+            sheet.Data_Menu_Paste.PerformClick()
+            For row As Integer = 1 To values.Length
+                Assert.Equal(values(row - 1), CDbl(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, row, 3)))
+            Next
+        End Using
+    End Sub
+
+    ' A cell copied (Ctrl+C puts its text and a line break on the clipboard) and pasted with Ctrl+V into the cell below
+    ' being edited (F2) gives that cell the same text; it kept the line break ("Group A" & vbCrLf).
+    <Fact>
+    Public Sub CellPastedIntoTheCellEditorKeepsNoLineBreak()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.WriteCellValue("Group A", 1, 1, sheet)
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C)
+            sheet.FpSpread1_Sheet1.SetActiveCell(1, 0, True)
+            For Each key As System.Windows.Forms.Keys In {System.Windows.Forms.Keys.F2, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.V, System.Windows.Forms.Keys.Enter}
+                CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, key)
+            Next
+            Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
