@@ -807,6 +807,8 @@ Namespace TXTextControl
         ''' <summary>Puts back the last state kept in one history, keeping the document as it stands in the other.</summary>
         Private Sub StepHistory(ByVal source As List(Of DocState), ByVal target As List(Of DocState))
             If source.Count = 0 Then Return
+            ' Typing after an Undo or Redo is a new edit, kept as a step of its own.
+            _typing = False
             target.Add(CaptureState())
             RestoreState(source(source.Count - 1))
             source.RemoveAt(source.Count - 1)
