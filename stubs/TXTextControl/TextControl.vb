@@ -1276,6 +1276,8 @@ Namespace TXTextControl
                     Case Keys.V : _owner.Paste() : Return
                 End Select
             End If
+            ' Shift+Insert pastes as Ctrl+V does (Mono's box pasted it itself, keeping no step to undo).
+            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Shift AndAlso CType(m.WParam.ToInt32() And &HFFFF, Keys) = Keys.Insert Then _owner.Paste() : Return
             MyBase.WndProc(m)
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()
