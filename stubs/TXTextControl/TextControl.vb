@@ -44,6 +44,8 @@ Namespace TXTextControl
         Private _undoHold As Integer
         ''' <summary>True while the user types on: the characters typed since the last kept state undo together.</summary>
         Private _typing As Boolean
+        ''' <summary>Where the caret stands after the last character typed.</summary>
+        Private _typedEnd As Integer
         Private _ruler As RulerBar
         ''' <summary>True while the text is read out for a file; the input position moves then without events.</summary>
         Friend Reading As Boolean
@@ -916,9 +918,11 @@ Namespace TXTextControl
         End Sub
 
         Private Sub OnEditorKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-            If e.KeyChar = vbBack OrElse (AscW(e.KeyChar) < 32 AndAlso e.KeyChar <> vbCr) OrElse _typing Then Return
-            SaveUndo()
+            If e.KeyChar = vbBack OrElse (AscW(e.KeyChar) < 32 AndAlso e.KeyChar <> vbCr) Then Return
+            ' A character typed over a selection, or away from the last one typed (after Select All or Find), starts a new step.
+            If Not _typing OrElse Editor.SelectionLength > 0 OrElse Editor.SelectionStart <> _typedEnd Then SaveUndo()
             _typing = True
+            _typedEnd = Editor.SelectionStart + 1
         End Sub
 
         Public ReadOnly Property CanCopy As Boolean
