@@ -154,7 +154,7 @@ Partial Public NotInheritable Class ColorChooserFrm
     Private _secondaryColorState As Charting.ColorConversion.ColorInfo
     Public bHandled As Boolean
     Private _activeArea As Integer
-    Private _columnCount As Integer
+    Private _columnCount As Integer = 1
     Private _luminanceValue As Integer
     Private _selectedIndex As Integer
     Private _greenValue As Integer

@@ -228,6 +228,22 @@ Public Class ColourTests
         Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
+    ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
+    <Fact>
+    Public Sub ChooserTabReachesTheBasicColoursOnItsFirstPage()
+        SetUpChooserTables()
+        Dim reached As Boolean = False
+        WhenChooserShows(Sub(dialog)
+                             For press As Integer = 1 To 20
+                                 CallHidden(dialog, "ProcessCmdKey", New Message, Keys.Tab)
+                                 If dialog.BasicColorsPB(1).Focused Then reached = True : Exit For
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Red)
+        Assert.True(reached)
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it: a basic colour (BasicColors(37), made from hue 130,
     ' saturation 255 and luminosity 106) shows those numbers in the hue, saturation and luminosity boxes, so leaving
     ' the boxes, which makes the colour again from their numbers (ClampChannelInputs), keeps it.
