@@ -21,7 +21,7 @@ Public Class SpreadVarNameFrm
     End Sub
 
     Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
-        Charting.StatTransferBridge.SetColumnLabel(_sheet.FpSpread1_Sheet1.ActiveColumnIndex + 1, _sheet, _nameBox.Text)
+        If _nameBox.Text <> _sheet.FpSpread1_Sheet1.Columns(_sheet.FpSpread1_Sheet1.ActiveColumnIndex).Label Then Charting.StatTransferBridge.SetColumnLabel(_sheet.FpSpread1_Sheet1.ActiveColumnIndex + 1, _sheet, _nameBox.Text)
         Me.DialogResult = DialogResult.OK
     End Sub
 End Class

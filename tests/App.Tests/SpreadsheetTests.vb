@@ -84,6 +84,28 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Edit > Rename on a new sheet's first column, closed with OK (Enter) and its name untouched, leaves the column's
+    ' default name "Variable 1" as it was; its space was replaced as a typed name's would be.
+    <Fact>
+    Public Sub ColumnRenamedToItsOwnNameKeepsIt()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0)
+            Dim name As String = StatTransferBridge.GetVariableName(1, sheet)
+            Using ok As New System.Windows.Forms.Timer With {.Interval = 200}
+                AddHandler ok.Tick, Sub()
+                                        For Each dialog In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            dialog.AcceptButton.PerformClick()
+                                        Next
+                                    End Sub
+                ok.Start()
+                sheet.Menu_Edit_Rename.PerformClick()
+            End Using
+            Assert.Equal("Variable 1", name)
+            Assert.Equal(name, StatTransferBridge.GetVariableName(1, sheet))
+            Assert.Equal(name, sheet.FpSpread1_Sheet1.Columns(0).Label)
+        End Using
+    End Sub
+
     ' A value written far below and right of the sheet's last cell, as a macro step or a procedure's output column
     ' may write it, grows the sheet until the cell lies inside it, and a procedure reads it back.
     <Fact>
