@@ -140,6 +140,7 @@ Namespace TXTextControl
             ReplaceRange(start, Editor.SelectionLength, value)
             If value.Length > 0 Then ApplyFormat(start, value.Length, format)
             Editor.Select(start + value.Length, 0)
+            Editor.MeasureWidth()
         End Sub
 
         ''' <summary>Replaces a range of the text, moving the targets, pictures and tab marks behind it.</summary>
@@ -1322,6 +1323,24 @@ Namespace TXTextControl
                 Return If(bar IsNot Nothing AndAlso bar.Visible, bar.Value, 0)
             End Get
         End Property
+
+        ''' <summary>Takes the text's width as its widest line's once the window is free: Mono's box, as it gives a range a
+        ''' font, measures the range's first line again and takes its width for the text's, so its horizontal scroll bar hid
+        ''' or stopped short of a wider line.</summary>
+        Friend Sub MeasureWidth()
+            Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
+            If doc Is Nothing OrElse Not IsHandleCreated OrElse _widthPending Then Return
+            _widthPending = True
+            ' Lines already measured are not measured again (optimize), only their widths read.
+            BeginInvoke(New MethodInvoker(Sub()
+                                              _widthPending = False
+                                              If IsDisposed Then Return
+                                              Using g As Graphics = CreateGraphics()
+                                                  doc.GetType().GetMethod("RecalculateDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance, Nothing, {GetType(Graphics), GetType(Integer), GetType(Integer), GetType(Boolean)}, Nothing).Invoke(doc, {g, 1, Integer.MaxValue, True})
+                                              End Using
+                                          End Sub))
+        End Sub
+        Private _widthPending As Boolean
 
         ''' <summary>Scrolls the box so that a line stands at its top, or as near as the scroll bar goes.</summary>
         Friend Sub ScrollToLine(ByVal line As Integer)
