@@ -1277,12 +1277,14 @@ Namespace TXTextControl
                     Case Keys.Z : _owner.Undo() : Return
                     Case Keys.Y : _owner.Redo() : Return
                     Case Keys.X : _owner.Cut() : Return
-                    Case Keys.C : _owner.Copy() : Return
+                    Case Keys.C, Keys.Insert : _owner.Copy() : Return
                     Case Keys.V : _owner.Paste() : Return
                 End Select
             End If
-            ' Shift+Insert pastes as Ctrl+V does (Mono's box pasted it itself, keeping no step to undo).
+            ' Shift+Insert pastes as Ctrl+V does, Shift+Delete cuts as Ctrl+X does (Mono's box did them itself, keeping no step
+            ' to undo, and a picture went as its placeholder character).
             If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Shift AndAlso CType(m.WParam.ToInt32() And &HFFFF, Keys) = Keys.Insert Then _owner.Paste() : Return
+            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Shift AndAlso CType(m.WParam.ToInt32() And &HFFFF, Keys) = Keys.Delete Then _owner.Cut() : Return
             MyBase.WndProc(m)
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()
