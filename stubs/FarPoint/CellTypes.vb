@@ -105,5 +105,11 @@ Namespace FarPoint.Win.Spread.CellType
         Public Shadows Sub Paste()
             If Clipboard.ContainsText() Then SelectedText = Clipboard.GetText().Split({ControlChars.Cr, ControlChars.Lf})(0)
         End Sub
+
+        ' Shift+Insert pastes so too (Mono's box pasted the breaks).
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If keyData = (Keys.Shift Or Keys.Insert) Then Paste() : Return True
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
     End Class
 End Namespace

@@ -248,6 +248,12 @@ Public Class SpreadsheetTests
                 CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, key)
             Next
             Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
+            ' Shift+Insert in the cell editor pastes the same (it kept the line break).
+            sheet.FpSpread1_Sheet1.SetActiveCell(2, 0, True)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.F2)
+            CallHidden(sheet.FpSpread1.EditingControl, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Insert)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Enter)
+            Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 3, 1))
         End Using
     End Sub
 
