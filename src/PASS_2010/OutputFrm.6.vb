@@ -136,6 +136,7 @@ Partial Public NotInheritable Class OutputFrm
             Case (SixthButton.Name)
                 ' Focus moves to the text control before the export command runs.
                 textControl1.Focus()
+                ExportCsvItem.Enabled = textControl1.CanCopy
                 ExportCsvItem.PerformClick()
 
             Case (FifthButton2.Name)

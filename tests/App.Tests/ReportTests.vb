@@ -84,6 +84,20 @@ Public Class ReportTests
         output.Menu_Edit.HideDropDown()
     End Sub
 
+    ' The tool bar's Copy button copies the selection also after the Edit menu was opened with nothing selected (the
+    ' button clicks the menu's Copy item, which that opening had disabled).
+    <Fact>
+    Public Sub CopyButtonCopiesAfterTheEditMenuOpenedWithNothingSelected()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        Windows.Forms.Clipboard.SetText("before")
+        output.Menu_Edit.ShowDropDown()
+        output.Menu_Edit.HideDropDown()
+        output.textControl1.Select(0, 5)
+        Click(output.SixthButton)
+        Assert.Equal("Power", Windows.Forms.Clipboard.GetText())
+    End Sub
+
     ' When the picture window can't be opened on the selected picture (its picture data holds no
     ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
     ' temporary file that the attempt wrote.
