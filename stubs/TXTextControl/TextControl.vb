@@ -47,6 +47,8 @@ Namespace TXTextControl
         ''' <summary>Where the caret stands after the last character typed.</summary>
         Private _typedEnd As Integer
         Private _ruler As RulerBar
+        ''' <summary>Where the font dialog set the format of the text typed next, with nothing selected; -1 when it didn't.</summary>
+        Private _typedFormatAt As Integer = -1
         ''' <summary>True while the text is read out for a file; the input position moves then without events.</summary>
         Friend Reading As Boolean
 
@@ -307,6 +309,11 @@ Namespace TXTextControl
                 _selectedBefore = New Point(Editor.SelectionStart, 0)
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
+                If Editor.SelectionStart - delta = _typedFormatAt Then
+                    _typedFormatAt = Editor.SelectionStart
+                    ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
+                    Editor.Select(_typedFormatAt, 0)
+                End If
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
             End If
@@ -1041,6 +1048,7 @@ Namespace TXTextControl
                 If result = DialogResult.OK Then
                     InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
                     FormatSelection()
+                    _typedFormatAt = If(Editor.SelectionLength > 0, -1, Editor.SelectionStart)
                 End If
                 Return result
             End Using
