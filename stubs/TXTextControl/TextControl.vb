@@ -272,7 +272,13 @@ Namespace TXTextControl
             If Editor.SelectionLength = 0 Then Return
             SaveUndo()
             Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
+            ' A picture's placeholder keeps its size, which makes its line as tall as the picture.
+            Dim pictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + length).Select(Function(i) Tuple.Create(i.Position, FormatAt(i.Position).Size)).ToList()
             ApplyFormat(start, length, New TextFormat(InputFormat))
+            For Each p In pictures
+                Editor.Select(p.Item1, 0)
+                ApplyFormat(p.Item1, 1, New TextFormat(InputFormat) With {.Size = p.Item2})
+            Next
             Editor.Select(start, length)
             MarkChanged()
         End Sub
