@@ -1043,10 +1043,10 @@ Namespace TXTextControl
             End Using
         End Function
 
-        ''' <summary>Shows the font dialog, starting from the selection's format, and applies the font chosen to the selection and the text set next.</summary>
+        ''' <summary>Shows the font dialog, starting from the selection's format (with nothing selected, that of the text typed at the caret), and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), InputFormat)
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), If(Editor.SelectionStart = _typedFormatAt, InputFormat, FormatAt(Editor.SelectionStart - 1)))
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color

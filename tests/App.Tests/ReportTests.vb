@@ -71,12 +71,14 @@ Public Class ReportTests
         Assert.Equal("Power 0.8" & StringTable5.GetResourceId(101395) & "Power 0.8", AppGlobals.OutputForm.textControl1.Text)
     End Sub
 
-    ' Edit > Font with nothing selected sets the format of the text typed next: characters typed after Bold is
-    ' chosen in the dialog are bold in the saved report.
+    ' Edit > Font with nothing selected opens on the format of the text typed at the caret and sets the format of the
+    ' text typed next: characters typed after Bold is chosen in the dialog are bold in the saved report, and the
+    ' dialog opened again in the plain text before them shows it plain.
     <Fact>
     Public Sub FontChosenWithNothingSelectedFormatsTheTextTypedNext()
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         output.textControl1.Text = "ab"
+        Dim choice As String = "Bold", shown As String = Nothing
         Using chooser As New Windows.Forms.Timer With {.Interval = 200}
             AddHandler chooser.Tick, Sub()
                                          For Each dialog In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
@@ -85,18 +87,24 @@ Public Class ReportTests
                                                  If i >= controls.Count Then Exit For
                                                  controls.AddRange(controls(i).Controls.Cast(Of Windows.Forms.Control)())
                                              Next
-                                             controls.OfType(Of Windows.Forms.ListBox)().First(Function(l) l.Items.Contains("Bold")).SelectedItem = "Bold"
+                                             Dim styles = controls.OfType(Of Windows.Forms.ListBox)().First(Function(l) l.Items.Contains("Bold"))
+                                             shown = CStr(styles.SelectedItem)
+                                             If choice IsNot Nothing Then styles.SelectedItem = choice
                                              controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "OK").PerformClick()
                                          Next
                                      End Sub
             chooser.Start()
             output.ClickMenuItem5.PerformClick()
+            Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+            For Each typed As Char In "xy"
+                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+            Next
+            choice = Nothing
+            output.textControl1.InputPosition = New TXTextControl.InputPosition(1)
+            output.ClickMenuItem5.PerformClick()
         End Using
-        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        For Each typed As Char In "xy"
-            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
-            GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
-        Next
+        Assert.Equal("Regular", shown)
         Assert.Equal("abxy", output.textControl1.Text)
         Dim saved As String = IO.Path.Combine(folder, "report.rtf")
         output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
