@@ -132,6 +132,24 @@ Public Class ReportTests
         Assert.InRange(output.textControl1.InputPosition.Location.Y, 1440 + 2250, Integer.MaxValue)
     End Sub
 
+    ' A character typed at the start of a report's line takes that line's format, as the box shows it, not the format
+    ' of the bold title line before it.
+    <Fact>
+    Public Sub TypedAtTheStartOfALineTakesTheLinesFormat()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Selection.Bold = True
+        output.textControl1.Selection.Text = "Title" & vbLf
+        output.textControl1.Selection.Bold = False
+        output.textControl1.Selection.Text = "row"
+        output.textControl1.InputPosition = New TXTextControl.InputPosition(6)
+        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+        Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW("z"c)), IntPtr.Zero)
+        GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Contains("zrow", IO.File.ReadAllText(saved))
+    End Sub
+
     ' The output window's Edit menu offers its picture item (which opens the picture window on the
     ' selected picture) only while a picture is selected.
     <Fact>
