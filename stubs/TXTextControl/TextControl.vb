@@ -47,6 +47,8 @@ Namespace TXTextControl
         ''' <summary>Where the caret stands after the last character typed.</summary>
         Private _typedEnd As Integer
         Private _ruler As RulerBar
+        ''' <summary>Where the font dialog set the format of the text typed next, with nothing selected; -1 when it didn't.</summary>
+        Private _typedFormatAt As Integer = -1
         ''' <summary>True while the text is read out for a file; the input position moves then without events.</summary>
         Friend Reading As Boolean
 
@@ -270,7 +272,13 @@ Namespace TXTextControl
             If Editor.SelectionLength = 0 Then Return
             SaveUndo()
             Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
+            ' A picture's placeholder keeps its size, which makes its line as tall as the picture.
+            Dim pictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + length).Select(Function(i) Tuple.Create(i.Position, FormatAt(i.Position).Size)).ToList()
             ApplyFormat(start, length, New TextFormat(InputFormat))
+            For Each p In pictures
+                Editor.Select(p.Item1, 0)
+                ApplyFormat(p.Item1, 1, New TextFormat(InputFormat) With {.Size = p.Item2})
+            Next
             Editor.Select(start, length)
             MarkChanged()
         End Sub
@@ -307,6 +315,11 @@ Namespace TXTextControl
                 _selectedBefore = New Point(Editor.SelectionStart, 0)
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
+                If Editor.SelectionStart - delta = _typedFormatAt Then
+                    _typedFormatAt = Editor.SelectionStart
+                    ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
+                    Editor.Select(_typedFormatAt, 0)
+                End If
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
             End If
@@ -351,9 +364,10 @@ Namespace TXTextControl
                     m.Position = start
                 End If
             Next
-            ' Inserted text takes the format before it; of the format marks in a deleted range, the last one stays.
+            ' Inserted text takes the format before it (at a paragraph's start, the one after it, as the box shows it); of the
+            ' format marks in a deleted range, the last one stays.
             For Each m As FormatMark In FormatMarks
-                If m.Position >= start + removed Then
+                If m.Position >= start + removed AndAlso Not (removed = 0 AndAlso m.Position = start AndAlso (start = 0 OrElse Editor.Text(start - 1) = vbLf(0))) Then
                     m.Position += delta
                 ElseIf m.Position > start Then
                     m.Position = start
@@ -1030,10 +1044,10 @@ Namespace TXTextControl
             End Using
         End Function
 
-        ''' <summary>Shows the font dialog, starting from the selection's format, and applies the font chosen to the selection and the text set next.</summary>
+        ''' <summary>Shows the font dialog, starting from the selection's format (with nothing selected, that of the text typed at the caret), and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), InputFormat)
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), If(Editor.SelectionStart = _typedFormatAt, InputFormat, FormatAt(Editor.SelectionStart - If(Editor.SelectionStart = 0 OrElse Editor.Text(Editor.SelectionStart - 1) = vbLf(0), 0, 1))))
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color
@@ -1041,6 +1055,7 @@ Namespace TXTextControl
                 If result = DialogResult.OK Then
                     InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
                     FormatSelection()
+                    _typedFormatAt = If(Editor.SelectionLength > 0, -1, Editor.SelectionStart)
                 End If
                 Return result
             End Using

@@ -71,6 +71,85 @@ Public Class ReportTests
         Assert.Equal("Power 0.8" & StringTable5.GetResourceId(101395) & "Power 0.8", AppGlobals.OutputForm.textControl1.Text)
     End Sub
 
+    ' Edit > Font with nothing selected opens on the format of the text typed at the caret and sets the format of the
+    ' text typed next: characters typed after Bold is chosen in the dialog are bold in the saved report, and the
+    ' dialog opened again in the plain text before them shows it plain.
+    <Fact>
+    Public Sub FontChosenWithNothingSelectedFormatsTheTextTypedNext()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "ab"
+        Dim choice As String = "Bold", shown As String = Nothing
+        Using chooser As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler chooser.Tick, Sub()
+                                         For Each dialog In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                             Dim controls As New List(Of Windows.Forms.Control) From {dialog}
+                                             For i As Integer = 0 To Integer.MaxValue
+                                                 If i >= controls.Count Then Exit For
+                                                 controls.AddRange(controls(i).Controls.Cast(Of Windows.Forms.Control)())
+                                             Next
+                                             Dim styles = controls.OfType(Of Windows.Forms.ListBox)().First(Function(l) l.Items.Contains("Bold"))
+                                             shown = CStr(styles.SelectedItem)
+                                             If choice IsNot Nothing Then styles.SelectedItem = choice
+                                             controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                         Next
+                                     End Sub
+            chooser.Start()
+            output.ClickMenuItem5.PerformClick()
+            Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+            For Each typed As Char In "xy"
+                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+            Next
+            choice = Nothing
+            output.textControl1.InputPosition = New TXTextControl.InputPosition(1)
+            output.ClickMenuItem5.PerformClick()
+        End Using
+        Assert.Equal("Regular", shown)
+        Assert.Equal("abxy", output.textControl1.Text)
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Matches("\\b\b[^}]*xy", IO.File.ReadAllText(saved))
+    End Sub
+
+    ' Edit > Font on a selection that holds a picture leaves the picture's line as tall as the picture: after the
+    ' next zoom step the text below the picture still stands below it.
+    <Fact>
+    Public Sub FontOnASelectionWithAPictureKeepsTheTextBelowThePicture()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim picture As String = IO.Path.Combine(folder, "chart.png")
+        Using bmp As New Drawing.Bitmap(200, 150)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        output.textControl1.Selection.Text = "before" & vbLf
+        output.WriteNewImage(picture, -1, 1)
+        output.textControl1.Selection.Text = vbLf & "after"
+        output.textControl1.SelectAll()
+        Assert.Equal(1, ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK"))
+        CType(GetHidden(output, "_MenuViewZoom150"), Windows.Forms.ToolStripMenuItem).PerformClick()
+        CType(GetHidden(output, "_MenuViewZoom100"), Windows.Forms.ToolStripMenuItem).PerformClick()
+        output.textControl1.InputPosition = New TXTextControl.InputPosition(output.textControl1.Text.IndexOf("after"))
+        ' The page's top margin (an inch, 1440 twips) and 150 pixels of picture (2250 twips) stand above it.
+        Assert.InRange(output.textControl1.InputPosition.Location.Y, 1440 + 2250, Integer.MaxValue)
+    End Sub
+
+    ' A character typed at the start of a report's line takes that line's format, as the box shows it, not the format
+    ' of the bold title line before it.
+    <Fact>
+    Public Sub TypedAtTheStartOfALineTakesTheLinesFormat()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Selection.Bold = True
+        output.textControl1.Selection.Text = "Title" & vbLf
+        output.textControl1.Selection.Bold = False
+        output.textControl1.Selection.Text = "row"
+        output.textControl1.InputPosition = New TXTextControl.InputPosition(6)
+        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+        Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW("z"c)), IntPtr.Zero)
+        GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Contains("zrow", IO.File.ReadAllText(saved))
+    End Sub
+
     ' The output window's Edit menu offers its picture item (which opens the picture window on the
     ' selected picture) only while a picture is selected.
     <Fact>
