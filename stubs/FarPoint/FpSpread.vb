@@ -166,13 +166,14 @@ Namespace FarPoint.Win.Spread
             GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
         End Sub
 
-        ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds.</summary>
-        Private Sub HoldMore()
-            If _sheet Is Nothing OrElse (RowsHeld() = MyBase.RowCount AndAlso ColumnsHeld() = Columns.Count) Then Return
+        ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds; with resync, takes in a change of the sheet's layout (rows or columns added keep those shown).</summary>
+        Friend Sub HoldMore(Optional ByVal resync As Boolean = False)
+            If _sheet Is Nothing OrElse (Not resync AndAlso RowsHeld() = MyBase.RowCount AndAlso ColumnsHeld() = Columns.Count) Then Return
             ' The rows and columns shown stay: Mono scrolls a current cell moved to the last of those held as far as its
             ' bars' Maximum, past their end, and shows the last ones there, until more are added.
-            Dim top As Integer = GetViewportTopRow(0), left As Integer = GetViewportLeftColumn(0)
+            Dim top As Integer = GetViewportTopRow(0), left As Integer = GetViewportLeftColumn(0), held As Integer = MyBase.RowCount + Columns.Count
             SyncLayout()
+            If resync AndAlso MyBase.RowCount + Columns.Count <= held Then Return
             If GetViewportTopRow(0) <> top Then ShowRow(0, top, VerticalPosition.Top)
             If GetViewportLeftColumn(0) <> left Then ShowColumn(0, left, HorizontalPosition.Left)
         End Sub

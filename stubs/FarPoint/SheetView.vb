@@ -239,7 +239,7 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Tells the grid showing this sheet to repaint, or with layout True to rebuild.</summary>
         Friend Sub Changed(ByVal layout As Boolean)
             If View Is Nothing Then Return
-            If layout Then View.SyncLayout() Else View.Invalidate()
+            If layout Then View.HoldMore(True) Else View.Invalidate()
         End Sub
 #End Region
 
