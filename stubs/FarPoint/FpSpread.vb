@@ -411,6 +411,14 @@ Namespace FarPoint.Win.Spread
             If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
         End Sub
 
+        ''' <summary>
+        ''' A notch of the wheel scrolls by the system's wheel lines, in whole rows (Mono's notch is that many rows' height
+        ''' and a pixel each, so now and then it scrolled a row more).
+        ''' </summary>
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            ShowRow(0, Math.Max(0, GetViewportTopRow(0) - Math.Sign(e.Delta) * SystemInformation.MouseWheelScrollLines), VerticalPosition.Top)
+        End Sub
+
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
             EndCellEdit(True)
             MyBase.OnScroll(e)
