@@ -166,13 +166,14 @@ Namespace FarPoint.Win.Spread
             GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
         End Sub
 
-        ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds.</summary>
-        Private Sub HoldMore()
-            If _sheet Is Nothing OrElse (RowsHeld() = MyBase.RowCount AndAlso ColumnsHeld() = Columns.Count) Then Return
+        ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds; with resync, takes in a change of the sheet's layout (rows or columns added keep those shown).</summary>
+        Friend Sub HoldMore(Optional ByVal resync As Boolean = False)
+            If _sheet Is Nothing OrElse (Not resync AndAlso RowsHeld() = MyBase.RowCount AndAlso ColumnsHeld() = Columns.Count) Then Return
             ' The rows and columns shown stay: Mono scrolls a current cell moved to the last of those held as far as its
             ' bars' Maximum, past their end, and shows the last ones there, until more are added.
-            Dim top As Integer = GetViewportTopRow(0), left As Integer = GetViewportLeftColumn(0)
+            Dim top As Integer = GetViewportTopRow(0), left As Integer = GetViewportLeftColumn(0), held As Integer = MyBase.RowCount + Columns.Count
             SyncLayout()
+            If resync AndAlso MyBase.RowCount + Columns.Count <= held Then Return
             If GetViewportTopRow(0) <> top Then ShowRow(0, top, VerticalPosition.Top)
             If GetViewportLeftColumn(0) <> left Then ShowColumn(0, left, HorizontalPosition.Left)
         End Sub
@@ -408,6 +409,14 @@ Namespace FarPoint.Win.Spread
         Private Sub ScrollInto(ByVal row As Integer, ByVal column As Integer)
             If row > GetViewportBottomRow(0) Then ShowRow(0, row, VerticalPosition.Bottom) Else If row < GetViewportTopRow(0) Then ShowRow(0, row, VerticalPosition.Top)
             If column > GetViewportRightColumn(0) Then ShowColumn(0, column, HorizontalPosition.Right) Else If column < GetViewportLeftColumn(0) Then ShowColumn(0, column, HorizontalPosition.Left)
+        End Sub
+
+        ''' <summary>
+        ''' A notch of the wheel scrolls by the system's wheel lines, in whole rows (Mono's notch is that many rows' height
+        ''' and a pixel each, so now and then it scrolled a row more).
+        ''' </summary>
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            ShowRow(0, Math.Max(0, GetViewportTopRow(0) - Math.Sign(e.Delta) * SystemInformation.MouseWheelScrollLines), VerticalPosition.Top)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
