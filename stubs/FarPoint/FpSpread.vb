@@ -288,6 +288,8 @@ Namespace FarPoint.Win.Spread
             End If
             _editRow = CurrentCell.RowIndex
             _editColumn = CurrentCell.ColumnIndex
+            ' A cell scrolled out of view is brought back, so that the editor stands over it.
+            ScrollInto(_editRow, _editColumn)
             Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
             _editor.SetBounds(bounds.X + 1, bounds.Y + 1, Math.Max(bounds.Width - 2, 8), Math.Max(bounds.Height - 2, 8))
             _editor.Font = Font

@@ -235,6 +235,20 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A cell edited (F2, or typing) after the grid was scrolled away from it is scrolled back, and the editor stands over
+    ' that cell; it stood at the foot of the rows shown, over no cell, while the value went into the cell out of view.
+    <Fact>
+    Public Sub CellEditedAfterAScrollAwayShowsItsEditorOverIt()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            sheet.FpSpread1.ShowRow(0, 10, FarPoint.Win.Spread.VerticalPosition.Top)
+            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.F2)
+            Dim editor As System.Drawing.Rectangle = sheet.FpSpread1.EditingControl.Bounds
+            Dim hit As System.Windows.Forms.DataGridView.HitTestInfo = sheet.FpSpread1.HitTest(editor.X + 2, editor.Y + 2)
+            Assert.Equal({0, 0}, {hit.RowIndex, hit.ColumnIndex})
+        End Using
+    End Sub
+
     ' A cell copied (Ctrl+C puts its text and a line break on the clipboard) and pasted with Ctrl+V into the cell below
     ' being edited (F2) gives that cell the same text; it kept the line break ("Group A" & vbCrLf).
     <Fact>
