@@ -364,10 +364,10 @@ Namespace TXTextControl
                     m.Position = start
                 End If
             Next
-            ' Inserted text takes the format before it (at a paragraph's start, the one after it, as the box shows it); of the
-            ' format marks in a deleted range, the last one stays.
+            ' Inserted text takes the format before it (at a paragraph's start with text after it, the one after it, as the box
+            ' shows it); of the format marks in a deleted range, the last one stays.
             For Each m As FormatMark In FormatMarks
-                If m.Position >= start + removed AndAlso Not (removed = 0 AndAlso m.Position = start AndAlso (start = 0 OrElse Editor.Text(start - 1) = vbLf(0))) Then
+                If m.Position >= start + removed AndAlso Not (removed = 0 AndAlso m.Position = start AndAlso start + inserted < Editor.TextLength AndAlso (start = 0 OrElse Editor.Text(start - 1) = vbLf(0))) Then
                     m.Position += delta
                 ElseIf m.Position > start Then
                     m.Position = start
@@ -1047,7 +1047,7 @@ Namespace TXTextControl
         ''' <summary>Shows the font dialog, starting from the selection's format (with nothing selected, that of the text typed at the caret), and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), If(Editor.SelectionStart = _typedFormatAt, InputFormat, FormatAt(Editor.SelectionStart - If(Editor.SelectionStart = 0 OrElse Editor.Text(Editor.SelectionStart - 1) = vbLf(0), 0, 1))))
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), If(Editor.SelectionStart = _typedFormatAt, InputFormat, FormatAt(Editor.SelectionStart - If(Editor.SelectionStart = 0 OrElse Editor.Text(Editor.SelectionStart - 1) = vbLf(0) AndAlso Editor.SelectionStart < Editor.TextLength, 0, 1))))
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color

@@ -150,6 +150,23 @@ Public Class ReportTests
         Assert.Contains("zrow", IO.File.ReadAllText(saved))
     End Sub
 
+    ' Enter pressed at the end of a report's last line, then a character typed: with no text after it, the new line's
+    ' character keeps the last line's format.
+    <Fact>
+    Public Sub TypedOnANewLastLineKeepsTheLastLinesFormat()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Selection.FontSize = 200
+        output.textControl1.Selection.Text = "row"
+        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
+        For Each typed As Char In vbCr & "z"
+            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+            GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+        Next
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Matches("\\fs20[^}]*z", IO.File.ReadAllText(saved))
+    End Sub
+
     ' The output window's Edit menu offers its picture item (which opens the picture window on the
     ' selected picture) only while a picture is selected.
     <Fact>
