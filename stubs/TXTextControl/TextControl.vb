@@ -323,6 +323,7 @@ Namespace TXTextControl
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
             End If
+            If Editor.SelectionStart <> _typedFormatAt Then _typedFormatAt = -1
             _lastLength = Editor.TextLength
             MarkChanged()
         End Sub
