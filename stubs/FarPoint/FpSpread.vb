@@ -418,7 +418,7 @@ Namespace FarPoint.Win.Spread
         ''' and a pixel each, so now and then it scrolled a row more).
         ''' </summary>
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
-            ShowRow(0, Math.Max(0, GetViewportTopRow(0) - Math.Sign(e.Delta) * SystemInformation.MouseWheelScrollLines), VerticalPosition.Top)
+            ShowRow(0, Math.Min(MyBase.RowCount - 1, Math.Max(0, GetViewportTopRow(0) - Math.Sign(e.Delta) * SystemInformation.MouseWheelScrollLines)), VerticalPosition.Top)
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)

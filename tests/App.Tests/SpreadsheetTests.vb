@@ -249,6 +249,23 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' The wheel turned over a grid that shows two whole rows brings in the sheet's last row; it stopped short of it,
+    ' at the notch that would have gone past the end.
+    <Fact>
+    Public Sub WheelOverAGridShowingTwoRowsReachesTheLastRow()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            Dim grid As FarPoint.Win.Spread.FpSpread = sheet.FpSpread1
+            sheet.FpSpread1_Sheet1.RowCount = 21
+            grid.Dock = System.Windows.Forms.DockStyle.None
+            grid.Height = grid.ColumnHeadersHeight + 2 * grid.RowTemplate.Height + 5
+            System.Windows.Forms.Application.DoEvents()
+            For notch As Integer = 1 To 10
+                CallHidden(grid, "OnMouseWheel", New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.None, 0, 30, 30, -120))
+            Next
+            Assert.Equal(20, grid.GetViewportBottomRow(0))
+        End Using
+    End Sub
+
     ' A cell copied (Ctrl+C puts its text and a line break on the clipboard) and pasted with Ctrl+V into the cell below
     ' being edited (F2) gives that cell the same text; it kept the line break ("Group A" & vbCrLf).
     <Fact>
