@@ -95,11 +95,7 @@ Public Class ReportTests
                                      End Sub
             chooser.Start()
             output.ClickMenuItem5.PerformClick()
-            Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-            For Each typed As Char In "xy"
-                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
-                GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
-            Next
+            TypeIntoReport(output, "xy")
             choice = Nothing
             output.textControl1.InputPosition = New TXTextControl.InputPosition(1)
             output.ClickMenuItem5.PerformClick()
@@ -133,38 +129,36 @@ Public Class ReportTests
     End Sub
 
     ' A character typed at the start of a report's line takes that line's format, as the box shows it, not the format
-    ' of the bold title line before it.
+    ' of the bold title line before it; Enter at the end of the last line, then a character: with no text after it, the
+    ' new line's character keeps the last line's format.
     <Fact>
-    Public Sub TypedAtTheStartOfALineTakesTheLinesFormat()
+    Public Sub TypedAtALinesStartTakesThatLinesFormat()
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         output.textControl1.Selection.Bold = True
         output.textControl1.Selection.Text = "Title" & vbLf
         output.textControl1.Selection.Bold = False
         output.textControl1.Selection.Text = "row"
         output.textControl1.InputPosition = New TXTextControl.InputPosition(6)
-        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW("z"c)), IntPtr.Zero)
-        GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
+        TypeIntoReport(output, "z")
         Dim saved As String = IO.Path.Combine(folder, "report.rtf")
         output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
         Assert.Contains("zrow", IO.File.ReadAllText(saved))
+
+        Dim last As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        last.textControl1.Selection.FontSize = 200
+        last.textControl1.Selection.Text = "row"
+        TypeIntoReport(last, vbCr & "z")
+        last.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
+        Assert.Matches("\\fs20[^}]*z", IO.File.ReadAllText(saved))
     End Sub
 
-    ' Enter pressed at the end of a report's last line, then a character typed: with no text after it, the new line's
-    ' character keeps the last line's format.
-    <Fact>
-    Public Sub TypedOnANewLastLineKeepsTheLastLinesFormat()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.textControl1.Selection.FontSize = 200
-        output.textControl1.Selection.Text = "row"
+    ''' <summary>Types the characters into the report's text box at its caret, as the keyboard delivers them.</summary>
+    Private Shared Sub TypeIntoReport(ByVal output As OutputFrm, ByVal text As String)
         Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        For Each typed As Char In vbCr & "z"
+        For Each typed As Char In text
             Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
             GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
         Next
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.Matches("\\fs20[^}]*z", IO.File.ReadAllText(saved))
     End Sub
 
     ' Edit > Font (OK) with nothing selected after bold text sets the text typed there bold; typing over another place
@@ -179,11 +173,10 @@ Public Class ReportTests
         output.textControl1.InputPosition = New TXTextControl.InputPosition(2)
         ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK")
         Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        For Each typed As Char In "zy"
-            If typed = "z"c Then box.Select(0, 2) Else box.Select(2, 0)
-            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
-            GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
-        Next
+        box.Select(0, 2)
+        TypeIntoReport(output, "z")
+        box.Select(2, 0)
+        TypeIntoReport(output, "y")
         Assert.Equal("zcyde", output.textControl1.Text)
         Dim saved As String = IO.Path.Combine(folder, "report.rtf")
         output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
