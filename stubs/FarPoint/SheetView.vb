@@ -301,7 +301,8 @@ Namespace FarPoint.Win.Spread
             For r As Integer = range.Row To range.Row + range.RowCount - 1
                 For c As Integer = range.Column To range.Column + range.ColumnCount - 1
                     If c > range.Column Then text.Append(vbTab)
-                    Dim value As String = If(GetValue(r, c) Is Nothing, "", If(TypeOf GetValue(r, c) Is Double, CDbl(GetValue(r, c)).ToString("R"), CStr(GetValue(r, c))))
+                    Dim cell As Object = GetValue(r, c)
+                    Dim value As String = If(cell Is Nothing, "", If(TypeOf cell Is Double, CDbl(cell).ToString("R"), CStr(cell)))
                     text.Append(If(value.IndexOfAny({ChrW(9), ChrW(10), ChrW(13), """"c}) >= 0, """" & value.Replace("""", """""") & """", value))
                 Next
                 text.Append(vbCrLf)

@@ -1287,20 +1287,18 @@ Namespace TXTextControl
         End Function
 
         Protected Overrides Sub WndProc(ByRef m As Message)
-            ' The editing keys go to the control's own Undo, Redo, Cut, Copy and Paste, which keep its marks, its pictures and its history.
-            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then
-                Select Case CType(m.WParam.ToInt32() And &HFFFF, Keys)
-                    Case Keys.Z : _owner.Undo() : Return
-                    Case Keys.Y : _owner.Redo() : Return
-                    Case Keys.X : _owner.Cut() : Return
-                    Case Keys.C, Keys.Insert : _owner.Copy() : Return
-                    Case Keys.V : _owner.Paste() : Return
+            ' The editing keys go to the control's own Undo, Redo, Cut, Copy and Paste, which keep its marks, its pictures and its
+            ' history; so do Shift+Delete, Ctrl+Insert and Shift+Insert (Mono's box did them itself, keeping no step to undo, and
+            ' a picture went as its placeholder character).
+            If m.Msg = &H100 Then
+                Select Case Control.ModifierKeys Or CType(m.WParam.ToInt32() And &HFFFF, Keys)
+                    Case Keys.Control Or Keys.Z : _owner.Undo() : Return
+                    Case Keys.Control Or Keys.Y : _owner.Redo() : Return
+                    Case Keys.Control Or Keys.X, Keys.Shift Or Keys.Delete : _owner.Cut() : Return
+                    Case Keys.Control Or Keys.C, Keys.Control Or Keys.Insert : _owner.Copy() : Return
+                    Case Keys.Control Or Keys.V, Keys.Shift Or Keys.Insert : _owner.Paste() : Return
                 End Select
             End If
-            ' Shift+Insert pastes as Ctrl+V does, Shift+Delete cuts as Ctrl+X does (Mono's box did them itself, keeping no step
-            ' to undo, and a picture went as its placeholder character).
-            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Shift AndAlso CType(m.WParam.ToInt32() And &HFFFF, Keys) = Keys.Insert Then _owner.Paste() : Return
-            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Shift AndAlso CType(m.WParam.ToInt32() And &HFFFF, Keys) = Keys.Delete Then _owner.Cut() : Return
             MyBase.WndProc(m)
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()
@@ -1346,8 +1344,9 @@ Namespace TXTextControl
         ''' font, measures the range's first line again and takes its width for the text's, so its horizontal scroll bar hid
         ''' or stopped short of a wider line.</summary>
         Friend Sub MeasureWidth()
+            If _widthPending OrElse Not IsHandleCreated Then Return
             Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
-            If doc Is Nothing OrElse Not IsHandleCreated OrElse _widthPending Then Return
+            If doc Is Nothing Then Return
             _widthPending = True
             ' Lines already measured are not measured again (optimize), only their widths read.
             BeginInvoke(New MethodInvoker(Sub()
