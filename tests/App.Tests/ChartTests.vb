@@ -2438,47 +2438,43 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A border box plot of tied values (1, six 2s, 3: both quartiles 2, so an interquartile range of 0
-    ' puts every fence on 2, where the whiskers end) marks 1 and 3 as severe outliers and not the 2s of
-    ' the box, both ways.
+    ' Border box plots mark severe outliers outside the box, both ways. Tied values (1, six 2s, 3: both quartiles 2, so
+    ' an interquartile range of 0 puts every fence on 2, where the whiskers end) mark 1 and 3 and not the 2s of the box.
+    ' With the outer fence set below the inner one (0.5 and 1.5 times the interquartile range), a value past the outer
+    ' fence but inside the whisker is still marked: 1 of 1, 4 ... 6 (quartiles 3.25 and 5.625, outer fence 2.06,
+    ' whisker to 1).
     <Fact>
-    Public Sub BoxPlotOfTiedValuesMarksNoSevereOutlierOnTheBox()
+    Public Sub BoxPlotMarksSevereOutliersOutsideTheBox()
         For Each vertHort As Integer In {0, 1}
-            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
-            box.N = 8 : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
-            box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
-            ReDim symbols.Group(1)
-            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                ChartRenderer.DrawBoxPlot(box, meta, {0, 1, 2, 2, 2, 2, 2, 2, 3}, {0, 1, 2, 3, 4, 5, 6, 7, 8}, New Integer(8) {}, symbols, g)
+            Using bmp As Bitmap = DrawnSevereOutliers(vertHort, {0, 1, 2, 2, 2, 2, 2, 2, 3})
                 ' 3 stands at y 110 (x 70 lying), 2 at y 120 (x 60).
                 Assert.Equal(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 110), bmp.GetPixel(70, 28)).ToArgb)
                 Assert.NotEqual(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 120), bmp.GetPixel(59, 28)).ToArgb)
             End Using
-        Next
-    End Sub
-
-    ' With the outer fence set below the inner one (0.5 and 1.5 times the interquartile range), a
-    ' value past the outer fence but inside the whisker is still a severe outlier: 1 of 1, 4 ... 6
-    ' (quartiles 3.25 and 5.625, outer fence 2.06, whisker to 1), both ways.
-    <Fact>
-    Public Sub BoxPlotMarksSevereOutlierPastAnOuterFenceSetBelowTheInner()
-        For Each vertHort As Integer In {0, 1}
-            Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-            ChartRenderer.InitBoxPlotDefaults(vertHort, box)
-            box.N = 6 : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
-            box.MultInnerFence = 1.5 : box.MultOuterFence = 0.5
-            box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
-            ReDim symbols.Group(1)
-            Using bmp As New Bitmap(180, 180), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                ChartRenderer.DrawBoxPlot(box, meta, {0, 1, 4, 4.5, 5, 5.5, 6}, {0, 1, 2, 3, 4, 5, 6}, New Integer(6) {}, symbols, g)
+            Using bmp As Bitmap = DrawnSevereOutliers(vertHort, {0, 1, 4, 4.5, 5, 5.5, 6}, {1.5, 0.5})
                 ' 1 stands at y 130 (x 50 lying).
                 Assert.Equal(Color.Blue.ToArgb, If(vertHort = 0, bmp.GetPixel(28, 130), bmp.GetPixel(50, 28)).ToArgb)
             End Using
         Next
     End Sub
+
+    ''' <summary>A border box plot of one group, values(1 ...), its severe outliers marked blue, with the inner and outer
+    ''' fences' multipliers given or left at the defaults.</summary>
+    Private Shared Function DrawnSevereOutliers(ByVal vertHort As Integer, ByVal values() As Double, Optional ByVal fences() As Double = Nothing) As Bitmap
+        Dim box As Charting2.BorderBoxPlotType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        Dim n As Integer = values.Length - 1
+        ChartRenderer.InitBoxPlotDefaults(vertHort, box)
+        box.N = n : box.NumGroups = 1 : box.GroupType = 1 : box.XMin = 0 : box.XMax = 10 : box.BoxLeftOrTop = 20 : box.Bound1 = 40 : box.Bound2 = 140
+        If fences IsNot Nothing Then box.MultInnerFence = fences(0) : box.MultOuterFence = fences(1)
+        box.ShowOutliersSev = 1 : box.OutColorSev = Color.Blue.ToArgb : box.OutSizeSev = 4
+        ReDim symbols.Group(1)
+        Dim bmp As New Bitmap(180, 180)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.DrawBoxPlot(box, meta, values, Enumerable.Range(0, n + 1).ToArray(), New Integer(n) {}, symbols, g)
+        End Using
+        Return bmp
+    End Function
 
     ' A box plot's value on a fence written in decimals stays on its side, as the same value times
     ' ten does: 2.6 on the inner fence (1.4 + 1.5 * 0.8 came out 2.5999999999999996) ends the
