@@ -20,7 +20,7 @@ Public NotInheritable Class TickmarksFrm
         DrawTickmarksGraphic()
         ' Copied from the first preview before any edit, so this box keeps showing the tickmarks
         ' as they were when the dialog opened.
-        PicBox_Current.Image = ScreenLayoutHelper.ResizeImage(PicBox_New.Image, 1, True)
+        PicBox_Current.Image = ScreenLayoutHelper.ResizeImage(PicBox_New.Image, 1, False)
         ' Set only after the controls are filled and the first preview is drawn, so the Checked
         ' and Value changes made while loading are ignored by the guarded handlers.
         FormActive = True
@@ -116,7 +116,7 @@ Public NotInheritable Class TickmarksFrm
         ' Cloned so that rendering the preview cannot change the group's stored fill.
         AxisFill = CType(AppHelpers.DeepClone(_lineGroups.Group(z).Fill), Charting2.FillStructure)
         PlotHelpers.RenderGradientPreview(0, Color.Black, 0, PicBox_Hid, AxisFill, _lineGroups.Group(z).Transparency)
-        PicBox_Axis.Image = ScreenLayoutHelper.ResizeImage(PicBox_Hid.Image, 1, True)
+        PicBox_Axis.Image = ScreenLayoutHelper.ResizeImage(PicBox_Hid.Image, 1, False)
 
     End Sub
 

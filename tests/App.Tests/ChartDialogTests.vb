@@ -1923,8 +1923,9 @@ Public Class ChartDialogTests
     End Sub
 
     ' The tick mark dialog opened on a scaled screen (the start's 1.03 * 96 / 120) shows its axis
-    ' sample and its new and current previews, which its Load scales (ScreenLayoutHelper.ResizeImage)
-    ' from the bitmaps it draws.
+    ' sample and its new and current previews at the size it draws them in its scaled boxes: the
+    ' current preview as large as the new one, the axis sample as the hidden box drew it (scaled
+    ' once more, they were 27 pixels beside the new one's 33, and 15 for 18).
     <Fact>
     Public Sub ScaledTickmarkDialogShowsItsPreviews()
         Dim plot As Charting2.ScatterPlotType
@@ -1942,6 +1943,8 @@ Public Class ChartDialogTests
         End Try
         Assert.NotNull(previews)
         Assert.All(previews, Sub(preview) Assert.NotNull(preview))
+        Assert.Equal(previews(1).Size, previews(2).Size)
+        Assert.Equal(previews(3).Size, previews(0).Size)
     End Sub
 
     ' The tick mark dialog's preview of a tick with its own fill (Custom) shows the tick's transparency, which the
@@ -1968,13 +1971,14 @@ Public Class ChartDialogTests
     End Sub
 
     ' The tick mark dialog's axis sample and its new and current previews, as it shows them on the left axis's major
-    ' ticks of plot (PlotHelpers.EditTickmarks), read before a timer closes it.
+    ' ticks of plot (PlotHelpers.EditTickmarks), and the axis sample as drawn in its hidden box, read before a timer
+    ' closes it.
     Private Shared Function TickmarkDialogPreviews(ByRef plot As Charting2.ScatterPlotType) As Drawing.Image()
         Dim previews() As Drawing.Image = Nothing
         Using closer As New Timer With {.Interval = 200}
             AddHandler closer.Tick, Sub()
                                         For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TickmarksFrm)().ToList()
-                                            previews = {dialog.PicBox_Axis.Image, dialog.PicBox_New.Image, dialog.PicBox_Current.Image}
+                                            previews = {dialog.PicBox_Axis.Image, dialog.PicBox_New.Image, dialog.PicBox_Current.Image, dialog.PicBox_Hid.Image}
                                             dialog.Close()
                                         Next
                                     End Sub
