@@ -97,6 +97,8 @@ Partial Module HistogramLayout
         End If
         For groupIndex As Integer = startGroup To numGroups
             count = 0
+            ' A border trace (Wide -1) is scaled to its own group's peak.
+            If trace.Wide = -1 Then trace.MaxDensity = 0
             If groupIndex = 0 Then
                 count = n
                 For k As Integer = 1 To n

@@ -1979,6 +1979,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Each group's border density trace is scaled to its own peak, whichever group comes first: the sparse group
+    ' (7 and 8) reaches the band's outer side also after a denser group (2 to 3), as it does before one.
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub BorderDensityTraceOfAGroupReachesItsPeakAfterADenserGroup(ByVal sparseGroup As Integer)
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        trace.N = 7 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
+        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+        Dim dense As Integer = 3 - sparseGroup
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 2, 2, 2, 2, 3, 7, 8}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, dense, dense, dense, dense, dense, sparseGroup, sparseGroup}, symbols, g)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 35).ToArgb)
+        End Using
+    End Sub
+
     ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
     ' histogram's and box plot's bands do: a band below the plot fills the 5 pixels left of the data.
     <Fact>
