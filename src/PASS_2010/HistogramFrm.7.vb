@@ -472,8 +472,8 @@ Partial Public Class HistogramFrm
 					FillCommentList(Vec - 1)
 				End If
 			Case GetButton22().Name
-				' Rows 0 and 1 cannot move up. Exit Sub leaves before the OK check, so no redraw
-				' happens.
+				' Positions 0 (no row selected) and 1 (the first row) cannot move up. Exit Sub
+				' leaves before the OK check, so no redraw happens.
 				Vec = GetCheckedListBox13().SelectedIndex + 1
 				Select Case Vec
 					Case 0, 1 'Bottom Line can't be moved

@@ -340,8 +340,9 @@ Partial Public NotInheritable Class OutputFrm
             End If
         End If
 
-        ' A 10-tick step is 1% on either side of 1000, because UpdateZoomControls re-derives the
-        ' slider. For example, 1009 + 10 = 1019 gives 106%, which is written back as 1018.
+        ' A 10-tick step is 1% below 1000 and 3% above it: there 10 ticks are 3.33%, rounded to a
+        ' whole percent before UpdateZoomControls re-derives the slider. For example, 1009 (103%)
+        ' + 10 = 1019 gives 106%, which is written back as 1018.
         Do While ZoomIncr
             If zoomTrackBar.Value <= 1890 Then
                 zoomTrackBar.Value = zoomTrackBar.Value + 10

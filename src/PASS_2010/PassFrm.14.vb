@@ -371,7 +371,7 @@ Partial Public NotInheritable Class PassFrm
                     ' Growth happens when the next free index reaches the last slot, so that slot
                     ' is still empty at that moment. For example, after 1000 values the bounds go
                     ' from 0..1000 to 0..2001. The next growth comes at 2001 values and extends
-                    ' the bounds to 0..3003.
+                    ' the bounds to 0..3002.
                     If valueCount = allValues.Length - 1 Then
                         ' Preserve keeps the values already stored. Without it the earlier entries
                         ' would be lost on each growth.
