@@ -56,7 +56,7 @@ Module ConfidenceLimits
                 zSquared = zValue * zValue / values.Epsilon
                 ' Wilson score limits for the first marginal proportion are the roots of (1 +
                 ' z²/N)p² - (2·Cutoff + z²/N)p + Cutoff² = 0. zSquared already holds z²/N.
-                ' Example: Cutoff 0.5, N 100, z 1.96 give 0.4039 and 0.5961.
+                ' Example: Cutoff 0.5, N 100, z 1.96 give 0.4038 and 0.5962.
                 lowerGap1 = values.Cutoff
                 upperGap1 = values.Cutoff
                 quadA = 1 + zSquared

@@ -451,7 +451,7 @@ Partial Module PlotHelpers
             Index = 1
             P8.X1 = 5
             ' Example: a button 100 wide and 24 high gives a line from x 5 to x 69 at y 11, which
-            ' leaves the right 26 pixels clear.
+            ' ends 31 pixels short of the right edge (the inset of 5 plus 26).
             P8.Y1 = cmdLineColor.Height / 2 - 1
             P8.X2 = cmdLineColor.Width - (P8.X1) - 26
             P8.Y2 = P8.Y1

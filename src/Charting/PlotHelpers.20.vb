@@ -38,7 +38,7 @@ Public Sub RenderArrowImage(ByVal Height As Integer, ByVal Width As Integer, ByV
     ' A Height of 20 centres the line at Y1 = 9.
     pts.Y1 = Height / 2 - 1
     ' A 13 pixel margin on the left and 15 on the right leave room for the arrowheads. For
-    ' example, Width 100 gives X2 = 85. A Width below 15 puts X2 left of X1.
+    ' example, Width 100 gives X2 = 85. A Width below 28 puts X2 left of X1.
     pts.X2 = Width - pts.X1 - 2
     pts.Y2 = pts.Y1
     pts.BX1 = 0
