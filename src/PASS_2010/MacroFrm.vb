@@ -370,7 +370,10 @@ Public Class MacroFrm
 
         ' If this changes the text, TextChanged is raised again. The nested calls stop once a pass
         ' leaves the text the same.
+        ' The caret keeps its distance from the end, so typing goes on after a removed character.
+        Dim fromEnd As Integer = Me.TemplateNameBox.TextLength - Me.TemplateNameBox.SelectionStart
         Me.TemplateNameBox.Text = filename
+        Me.TemplateNameBox.SelectionStart = Math.Max(0, Me.TemplateNameBox.TextLength - fromEnd)
 
         AppGlobals.ColorSettings.Macro_Name = filename
 

@@ -198,6 +198,24 @@ Public Class MacroTests
         Assert.Equal("éσ中", AppGlobals.ColorSettings.Macro_Name)
     End Sub
 
+    ' A character the dialog removes from a macro name (hidden text 78944), typed in the middle of a name, leaves the caret
+    ' where the typing goes on: "cd" typed after it follows "ab". The box's text was set anew, which put the caret at its
+    ' start, so "cd" went before "ab".
+    <Fact>
+    Public Sub TypingGoesOnAfterACharacterTheMacroNameLoses()
+        AppGlobals.ColorSettings.MacroFolder = folder
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.TemplateNameBox.Text = ""
+            For Each typed As Char In "ab" & StringTable5.GetResourceId(78944) & "cd"
+                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(macros.TemplateNameBox.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(macros.TemplateNameBox, {message})
+            Next
+            Assert.StartsWith("ab", macros.TemplateNameBox.Text)
+            Assert.EndsWith("cd", macros.TemplateNameBox.Text)
+        End Using
+    End Sub
+
     ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
