@@ -154,7 +154,7 @@ Partial Public NotInheritable Class VarSelFrm
         ' count.
         Dim Ncol As Integer = Array.IndexOf(Me.RB, sender)
         ' For example, a 474-pixel client width with 3 columns gives a column width of 158.
-        ListBox_Vars.ColumnWidth = CInt((ListBox_Vars.ClientSize.Width / Ncol))
+        ListBox_Vars.ColumnWidth = ListBox_Vars.ClientSize.Width \ Ncol
         ' Stored so FormClosing saves it and SetRadioButtonArray checks the same button next time.
         AppGlobals.ProcessIndex = Ncol
 

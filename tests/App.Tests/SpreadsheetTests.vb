@@ -198,6 +198,18 @@ Public Class SpreadsheetTests
         Assert.Equal("Group", selected)
     End Sub
 
+    ' The variable dialog's column count lays the list out in that many whole columns: five columns of a
+    ' 474-pixel list are 94 pixels wide (95, rounded, ran past the list, which then scrolled its first column away).
+    <Fact>
+    Public Sub VariableDialogColumnsFitTheList()
+        AppGlobals.IsRunning = False
+        AppGlobals.ProcessIndex = 1
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), dialog As New PASS_2010.VarSelFrm("", False, "Data", "", sheet)
+            dialog.RB_5.PerformClick()
+            Assert.InRange(5 * dialog.ListBox_Vars.ColumnWidth, 1, dialog.ListBox_Vars.ClientSize.Width)
+        End Using
+    End Sub
+
     ' Edit > Add Rows/Cols (AddRowsColsFrm) adds the rows typed in its first box when the user moves on to the
     ' second box before pressing OK.
     <Fact>
