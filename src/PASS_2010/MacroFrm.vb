@@ -211,8 +211,8 @@ Public Class MacroFrm
 
             'open the macro file in the editor
             TrimName = StringTable5.GetResourceId(78874) & TrimName
-            ' Wait is False, so this returns at once. The preview is reloaded before any edits are
-            ' saved.
+            ' Wait is False, so this returns at once; the preview shows the edits once the dialog is
+            ' activated again.
             Shell(TrimName, AppWinStyle.NormalFocus, False, -1)
 
             TemplateNameBox_TextChanged(TemplateNameBox, New System.EventArgs())
@@ -509,9 +509,10 @@ Public Class MacroFrm
 #End Region
 
     Private Sub MacroFrm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Refills the list whenever the dialog is activated, so files changed while another window
-        ' had focus are shown.
+        ' Refills the list and the preview whenever the dialog is activated, so files changed while
+        ' another window had focus (the editor that Edit opens) are shown.
         MenuTool_Macro_Fill_ListBox()
+        LoadMacroPreview(AppGlobals.ColorSettings.Macro_Name)
     End Sub
 
 End Class

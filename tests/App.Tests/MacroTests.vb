@@ -198,6 +198,20 @@ Public Class MacroTests
         Assert.Equal("éσ中", AppGlobals.ColorSettings.Macro_Name)
     End Sub
 
+    ' Edit opens the macro's file in an editor; the steps saved there, the steps Play plays, show in the dialog's
+    ' preview once the dialog is activated again (as the window manager activates it when the user comes back).
+    <Fact>
+    Public Sub StepsSavedInTheEditorShowInThePreview()
+        AppGlobals.ColorSettings.MacroFolder = Path.Combine(folder, "macros")
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.TemplateNameBox.Text = "edited"
+            File.WriteAllLines(AppGlobals.ColorSettings.Macro_Path & StringTable5.GetResourceId(21941) & "edited" & StringTable5.GetResourceId(78242), {"8 x, 5"})
+            GetType(Windows.Forms.Form).GetMethod("OnActivated", HiddenMember).Invoke(macros, {EventArgs.Empty})
+            Assert.Equal("8 x, 5", macros.PreviewBox.Text)
+        End Using
+    End Sub
+
     ' A form's Help button opens the document its topic names through LabelFormatter.ApplyLabelTemplate and
     ' ShellHelper.OpenPath; the document here is a script that leaves a mark when it is opened.
     <Fact>
