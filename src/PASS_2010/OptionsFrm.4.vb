@@ -60,6 +60,7 @@ Partial Public Class OptionsFrm
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(88496), Charting.AppGlobals.TimeStamp.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(88517), Charting.AppGlobals.MinIndex.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(88530), Charting.AppGlobals.MaxIndex.ToString(), True)
+        Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(326748), Charting.AppGlobals.MaxValue.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(88541), Charting.AppGlobals.RowHeight.ToString(), True)
         ' CStr on an enum writes its numeric value, not its name.
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(22478), Charting.StringTable5.GetResourceId(88550), CStr(Charting.AppGlobals.ImportSettings), True)

@@ -25,6 +25,28 @@ Public Class OptionsTests
         Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Close()))
     End Sub
 
+    ' The precision set in the options dialog (MaxIndex) is the precision the distributions use at the next start, as
+    ' in the session that set it (MaxValue = 10 ^ MaxIndex).
+    <Fact>
+    Public Sub PrecisionSavedOnOkIsUsedAtTheNextStart()
+        Dim precision As Double = AppGlobals.MaxValue
+        AppGlobals.TimeStamp = 0
+        Try
+            Using options As PASS_2010.OptionsFrm = ShownOptions()
+                options.LimitSpinBox.Value = -9
+                Try
+                    options.Button2.PerformClick()
+                Catch ex As NullReferenceException
+                    ' Closing re-applies page settings to the output windows, which no test opens.
+                End Try
+            End Using
+            LicenseChecker.LoadSettings()
+            Assert.Equal(0.000000001, AppGlobals.MaxValue, 15)
+        Finally
+            AppGlobals.MaxValue = precision
+        End Try
+    End Sub
+
     ' The options dialog shows the data folder's path with its ampersand (the label took "&" for a mnemonic and hid it).
     <Fact>
     Public Sub DataFolderLabelShowsAnAmpersandInThePath()
