@@ -1250,7 +1250,9 @@ Module ScriptRunner
                     .Values = CType(.DefaultValues.Clone(), Object())
                 End If
                 If .ControlKind = 48 And sheet IsNot Nothing Then
+                    sheet.ResetSpread(True)
                     sheet._sheetData = StatTransferBridge.ParseSheetData(CStr(.Values(0)))
+                    sheet.ApplySheetState()
                 End If
             End With
         Next itemIndex

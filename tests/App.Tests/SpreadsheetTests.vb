@@ -210,6 +210,28 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' The panel's reset to defaults (its File menu's first item) takes its data sheet back to the default in the grid
+    ' too: the grid kept its columns, names and values while the sheet's names went back, so a column added after it
+    ' went in among the grid's columns (grid 8 columns, names 5; header "Dose", name "Variable 1").
+    <Fact>
+    Public Sub PanelResetTakesItsSheetBackInTheGrid()
+        AppGlobals.ErrorCount = 0
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 48
+        fields(1).DefaultValues = New Object() {""}
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet}
+            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1)
+            SetHidden(panel, "Records", fields)
+            StatTransferBridge.SetColumnLabel(1, sheet, "Dose")
+            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+            StatTransferBridge.InsertColumns(6, 3, sheet)
+            CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)
+            Assert.Equal(sheet._sheetData.LastIndex, sheet.FpSpread1_Sheet1.ColumnCount)
+            Assert.Equal(sheet._sheetData.ColumnNames(1), sheet.FpSpread1_Sheet1.Columns(0).Label)
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+        End Using
+    End Sub
+
     ' Edit > Add Rows/Cols (AddRowsColsFrm) adds the rows typed in its first box when the user moves on to the
     ' second box before pressing OK.
     <Fact>
