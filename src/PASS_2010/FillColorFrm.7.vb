@@ -256,7 +256,7 @@ Partial Public NotInheritable Class FillColorFrm
 			
 			
 			Dim myOrder() As Integer
-            Dim Position(_fill.Gradient.N) As Single
+            Dim Position(_fill.Gradient.N) As Double
             Dim ColorArray(_fill.Gradient.N) As System.Drawing.Color
             Dim buttons() As ButtonNC = CType(_colorButtons.Clone(), ButtonNC())
             Dim tabs() As Integer = Array.ConvertAll(buttons, Function(b) If(b Is Nothing, 0, b.TabIndex))
@@ -271,7 +271,7 @@ Partial Public NotInheritable Class FillColorFrm
 
             'update position and orders
 
-            Call SortRoutines.ArgSortSingles(_fill.Gradient.N, Position, myOrder)
+            Call SortRoutines.ArgSortDoubles(_fill.Gradient.N, Position, myOrder)
             ReDim _fill.Gradient.Position(_fill.Gradient.N)
             ReDim _fill.Gradient.Color(_fill.Gradient.N)
             'update color
@@ -300,7 +300,7 @@ Partial Public NotInheritable Class FillColorFrm
 
                 ' Copies every stop except the selected one into arrays one element shorter.
                 Dim NewN As Integer = _fill.Gradient.N - 1
-                Dim copyPosition(NewN) As Single
+                Dim copyPosition(NewN) As Double
                 Dim copyColor(NewN) As System.Drawing.Color
                 Dim i, j As Integer
                 Dim myOrder() As Integer
@@ -316,7 +316,7 @@ Partial Public NotInheritable Class FillColorFrm
                     _colorButtons(i).Dispose()
                 Next i
                 'update position and orders
-                Call SortRoutines.ArgSortSingles(NewN, copyPosition, myOrder)
+                Call SortRoutines.ArgSortDoubles(NewN, copyPosition, myOrder)
                 _fill.Gradient.N = NewN
                 ReDim _fill.Gradient.Position(_fill.Gradient.N), _fill.Gradient.Color(_fill.Gradient.N)
 

@@ -125,7 +125,7 @@ Partial Public NotInheritable Class FillColorFrm
     ''' The position is rounded to two decimals and then clamped to the range 0 to 1. For example,
     ''' 0.456 becomes 0.46, and -0.2 becomes 0.
     ''' </summary>
-    Public Function GetNewPosition(ByVal X As Single) As Single
+    Public Function GetNewPosition(ByVal X As Single) As Double
         GetNewPosition = SpecialFunctions.RoundToDecimalsSingle(X, 2)
         If GetNewPosition < 0 Then GetNewPosition = 0
         If GetNewPosition > 1 Then GetNewPosition = 1

@@ -605,6 +605,44 @@ Public Class ChartDialogTests
         Assert.Equal(0.333, CDbl(fill.Gradient.Position(1)), 4)
     End Sub
 
+    ' A gradient preset picked in the fill dialog, a stop selected and OK clicked, hands back the
+    ' preset's stops as they were (0.2, not 0.200000003 through a Single), so the recent gradients
+    ' find it and hold it once; a position typed (30) comes back as 0.3, and the stops left after
+    ' a stop is removed as they were.
+    <Fact>
+    Public Sub FillDialogKeepsStopPositionsAsTheyAre()
+        Dim savedLists = {AppHelpers.DeepClone(AppGlobals.PrintSettings.SecondaryFormats), AppHelpers.DeepClone(AppGlobals.PrintSettings.TertiaryFormats)}
+        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.RefreshTimer.Stop()
+                PickCell(dialog.ColorDropDownButton, 2)
+                CallHidden(dialog, "OnStopGotFocus", CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2), EventArgs.Empty)
+                dialog.ThirdButton.PerformClick()
+            End Sub))
+        Try
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+            Assert.Equal({0.2, 0.4}, {fill.Gradient.Position(2), fill.Gradient.Position(3)})
+            Assert.False(PlotHelpers.AreGradientsEqual(AppGlobals.PrintSettings.PrimaryFormats(2), AppGlobals.PrintSettings.SecondaryFormats(2)))
+            dialog = MyServices.Forms.GetFillColorForm()
+            AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+                Sub()
+                    dialog.RefreshTimer.Stop()
+                    CallHidden(dialog, "OnStopGotFocus", CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(2), EventArgs.Empty)
+                    dialog.SecondSpinBox.Value = 30
+                    CallHidden(dialog, "OnStopGotFocus", CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(4), EventArgs.Empty)
+                    dialog.SecondMenuItem.PerformClick()
+                    dialog.ThirdButton.PerformClick()
+                End Sub))
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+            Assert.Equal({0.3, 0.4, 0.8}, {fill.Gradient.Position(2), fill.Gradient.Position(3), fill.Gradient.Position(4)})
+        Finally
+            AppGlobals.PrintSettings.SecondaryFormats = savedLists(0)
+            AppGlobals.PrintSettings.TertiaryFormats = savedLists(1)
+        End Try
+    End Sub
+
     ' The fill dialog's gradient save (SaveGradientFrm) keeps the gradient in the first saved slot,
     ' which the gradient presets show in cell 31 (PlotHelpers' gradient grid: 31 to 50 saved, 51
     ' to 70 recent); picked there after another preset, it comes back as saved.
