@@ -36,13 +36,26 @@ Public Class AxisExtendFrm
         _extendBoxes(1).Value = sMetaChange.ExtendXRight
         _extendBoxes(2).Value = sMetaChange.ExtendYBottom
         _extendBoxes(3).Value = sMetaChange.ExtendYTop
+        For Each box As SpinBoxNC In _extendBoxes
+            AddHandler box.ValueChanged, AddressOf OnExtendChanged
+        Next
     End Sub
 
-    Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
+    ' A change shows at once in the chart editor that opened the dialog (nItem: 14 scatter plot, 9 histogram).
+    Private Sub OnExtendChanged(ByVal sender As Object, ByVal e As EventArgs)
+        TakeExtensions()
+        AxisTextDrawing.ApplyMetaType(True, nItem, sMetaChange)
+    End Sub
+
+    Private Sub TakeExtensions()
         sMetaChange.ExtendXLeft = CInt(_extendBoxes(0).Value)
         sMetaChange.ExtendXRight = CInt(_extendBoxes(1).Value)
         sMetaChange.ExtendYBottom = CInt(_extendBoxes(2).Value)
         sMetaChange.ExtendYTop = CInt(_extendBoxes(3).Value)
+    End Sub
+
+    Private Sub OnOkClick(ByVal sender As Object, ByVal e As EventArgs)
+        TakeExtensions()
         bCancel = False
         Me.DialogResult = DialogResult.OK
     End Sub

@@ -1083,6 +1083,33 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The axis-extension dialog as the chart editors open it (PlotHelpers.EditAxisExtension, edit code 219): an
+    ' extension changed in it shows in the editor's chart while it is open, as the other chart dialogs' changes do, and
+    ' Cancel takes it back.
+    <Theory>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "HandleOptionButtonClick", "ReadButton30", "_plot")>
+    <InlineData(GetType(PASS_2010.HistogramFrm), "OnSettingsButtonClick", "get_Button5", "_histogram")>
+    Public Sub AxisExtensionShowsWhileItsDialogIsOpen(ByVal editorType As Type, ByVal handler As String, ByVal button As String, ByVal settings As String)
+        Dim editor As Form = CType(CallByName(My.Forms, editorType.Name, CallType.Get), Form)
+        Try
+            GiveDefaultSettings(editor, editorType, settings)
+            If TypeOf editor Is PASS_2010.HistogramFrm Then SetUpHistogramEditor(editor, GetHidden(editor, settings))
+            Dim start As Integer = GetHidden(editor, settings).Meta.ExtendXLeft
+            Dim shown As Integer
+            Dim dialog As PASS_2010.AxisExtendFrm = My.Forms.AxisExtendFrm
+            AddHandler dialog.Shown, Sub()
+                                         dialog.Controls.OfType(Of Controls.SpinBoxNC)().First().Value += 9
+                                         shown = GetHidden(editor, settings).Meta.ExtendXLeft
+                                         dialog.CancelButton.PerformClick()
+                                     End Sub
+            CallHidden(editor, handler, CallHidden(editor, button), EventArgs.Empty)
+            Assert.Equal(start + 9, shown)
+            Assert.Equal(start, CInt(GetHidden(editor, settings).Meta.ExtendXLeft))
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor's horizontal axis button opens the tick dialog (ShowHistogramDialog),
     ' whose preview shows a bin label skip in the histogram while it is open; closed by its close
     ' box, the dialog leaves the histogram's skip as it was.
