@@ -325,6 +325,28 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' A panel's text field (type 0) drops from what is typed the texts 102634 and 137492 and writes the rest back into
+    ' the box; typing then goes on where it was: "cd" typed after a dropped character follows "ab" (the text set anew
+    ' put the caret at the start, so "cd" went before "ab").
+    <Fact>
+    Public Sub TypingGoesOnAfterACharacterAPanelFieldDrops()
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 0
+        fields(1).Values = New Object() {""}
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
+            ReDim panel.LayoutPanel1(1), panel.Label1(1), panel.Button1(1)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 0, 1, "Value", 10, 10, 0, 30, 100)
+            For Each typed As Char In "ab" & StringTable5.GetResourceId(102634) & "cd"
+                Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(panel.Textbox1(1).Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(panel.Textbox1(1), {message})
+            Next
+            Assert.StartsWith("ab", panel.Textbox1(1).Text)
+            Assert.EndsWith("cd", panel.Textbox1(1).Text)
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
