@@ -248,6 +248,8 @@ Namespace FarPoint.Win.Spread
                     .HorizontalAlignment = If(cell IsNot Nothing AndAlso cell.HorizontalAlignment <> CellHorizontalAlignment.General, cell.HorizontalAlignment, _sheet.DefaultStyle.HorizontalAlignment)}
                 Dim isSelected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
                 PaintType().PaintCell(e.Graphics, e.CellBounds, look, _sheet.GetValue(e.RowIndex, e.ColumnIndex), isSelected, [ReadOnly], 1.0F)
+                ' The active cell keeps a frame where no selection marks it (after the rename dialog cleared it), as the focus renderer draws it.
+                If Not isSelected AndAlso e.RowIndex = _sheet.ActiveRowIndex AndAlso e.ColumnIndex = _sheet.ActiveColumnIndex Then e.Graphics.DrawRectangle(Pens.Black, e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width - 2, e.CellBounds.Height - 2)
             Else
                 Return
             End If
