@@ -67,6 +67,8 @@ Namespace TXTextControl
             Editor.Dock = DockStyle.Fill
             Editor.HideSelection = False
             Editor.WordWrap = False
+            ' The Tab key puts a tab in the text, as in a word processor, rather than moving the focus on.
+            Editor.AcceptsTab = True
             Editor.BorderStyle = System.Windows.Forms.BorderStyle.None
             SetScrollStep()
             Controls.Add(Editor)
@@ -315,10 +317,16 @@ Namespace TXTextControl
                 _selectedBefore = New Point(Editor.SelectionStart, 0)
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
-                If Editor.SelectionStart - delta = _typedFormatAt Then
+                Dim at As Integer = Editor.SelectionStart - delta, all As String = If(_images.Items.Count > 0, Editor.Text, "")
+                If at = _typedFormatAt Then
                     _typedFormatAt = Editor.SelectionStart
                     ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
                     Editor.Select(_typedFormatAt, 0)
+                ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = If(at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at + delta = all.Length OrElse all(at + delta) = vbLf(0)), at - 2, at - 1)) Then
+                    ' Text typed after a picture, or on an empty line after it, takes the format before the picture, not its
+                    ' placeholder's picture-high size (the line break after the picture keeps that size, as the picture's line).
+                    ApplyFormat(at, delta, New TextFormat(FormatAt(all.LastIndexOf(ImageChar, at) - 1)))
+                    Editor.Select(at + delta, 0)
                 End If
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
