@@ -333,6 +333,8 @@ Namespace TXTextControl
             End If
             If Editor.SelectionStart <> _typedFormatAt Then _typedFormatAt = -1
             _lastLength = Editor.TextLength
+            ' Typed text keeps the horizontal scroll bar's range at the widest line's (the box took the typed line's width alone).
+            Editor.MeasureWidth()
             MarkChanged()
         End Sub
 
