@@ -679,8 +679,8 @@ Public Class ChartDialogTests
         Assert.Equal(2, listedAfterRemove)
     End Sub
 
-    ' A right click on a gradient stop selects it for the stop menu, and the dialog shows it as a
-    ' left click does: the stop list names it and the position box holds its position.
+    ' A right click on a gradient stop, here the focused one while the list shows another, selects it for the
+    ' stop menu, and the dialog shows it as a left click does: the list names it, the position box holds its position.
     <Fact>
     Public Sub RightClickedStopIsTheOneTheDialogShows()
         Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue})
@@ -689,6 +689,7 @@ Public Class ChartDialogTests
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
+                stops(2).Focus() : dialog.FirstComboBox.SelectedIndex = 2
                 CallHidden(dialog, "ButtonMouseUp", stops(2), New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
                 listed = dialog.FirstComboBox.SelectedIndex + 1
                 shown = dialog.SecondSpinBox.Value
