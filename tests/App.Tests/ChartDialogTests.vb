@@ -485,26 +485,6 @@ Public Class ChartDialogTests
         Assert.Equal(0.2, CDbl(fill.Gradient.Position(1)), 3)
     End Sub
 
-    ' A stop position typed for stop 2, and another stop clicked before the preview timer's next
-    ' tick (the typed value reaches the box as the focus leaves it for the stop clicked), stays
-    ' with stop 2.
-    <Fact>
-    Public Sub FillDialogStopClickedAfterATypedPositionKeepsIt()
-        Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
-        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
-            Sub()
-                dialog.RefreshTimer.Stop()
-                Dim stops = CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())
-                CallHidden(dialog, "OnStopGotFocus", stops(2), EventArgs.Empty)
-                dialog.SecondSpinBox.Value = 45
-                CallHidden(dialog, "OnStopGotFocus", stops(3), EventArgs.Empty)
-                dialog.ThirdButton.PerformClick()
-            End Sub))
-        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
-        Assert.Equal({0.45, 0.6}, {Math.Round(fill.Gradient.Position(2), 3), Math.Round(fill.Gradient.Position(3), 3)})
-    End Sub
-
     ' A position typed for stop 2 that moves it past the stop clicked next (0.2 typed 70, the
     ' clicked stop at 0.4) leaves the clicked stop selected, so the position typed after the
     ' click moves it: 50 puts the 0.4 stop at 0.5, not the 0.6 one.

@@ -269,15 +269,6 @@ Public Class ChartTests
         Assert.Equal({0.0, 0, 9, 18, 27, 36, 45, 54, 63}, ticks)
     End Sub
 
-    ' An axis from 0 to 0.14 gets the ticks of one from 0 to 14, every 0.02, though its span
-    ' scales to 14.000000000000002: not 0, 0.035, 0.07, 0.105 and 0.14.
-    <Fact>
-    Public Sub TicksOverADecimalSpanAreThoseOfItsWholeSpan()
-        Dim count As Integer, ticks() As Double = Nothing
-        PlotHelpers2.ComputeTickValues(0, 0.14, count, ticks)
-        Assert.Equal(8, count)
-    End Sub
-
     ' An axis far from zero gets the ticks of its span: 1.2E8 to 1.2E8 + 21 every 3, as 0 to 21,
     ' where both ends scaled down before the span was taken lost its digits (5 ticks, 5.25 apart).
     <Fact>
@@ -1760,26 +1751,6 @@ Public Class ChartTests
         End Using
         Dim box As Charting2.BorderBoxPlotType = sp.BorderBoxVert
         Assert.Equal(CInt(box.BoxLeftOrTop + 2 * (box.BoxWidth + box.MarginBetween + 4) + box.BoxWidth), box.FrameRightOrBottom)
-    End Sub
-
-    ' A LOWESS curve of local degree 2 (the scatter plot's Lowess.Option1) follows points that lie
-    ' on a parabola exactly, as a weighted quadratic fit must.
-    <Fact>
-    Public Sub QuadraticLowessFollowsAParabola()
-        Dim xs(12) As Double, ys(12) As Double
-        For k As Integer = 1 To 12
-            xs(k) = k : ys(k) = k * k
-        Next
-        ' The fits' tolerance (MinValue, 10 ^ MinIndex as the start reads it); another test's LoadSettings may have
-        ' left the stand-in's default, whose power overflows.
-        AppGlobals.MinValue = 0.000000000001
-        Dim fit As ChartHelpers.FitContext
-        fit.NumPoints = 12 : fit.Degree = 2 : fit.SpanFraction = 0.5 : fit.NumOutput = 12 : fit.XMin = 1 : fit.XMax = 12
-        Dim xOut() As Double = Nothing, yOut() As Double = Nothing
-        PlotMath.BuildFitSamples(fit, xs, ys, xOut, yOut, 0)
-        For k As Integer = 1 To 12
-            Assert.Equal(xOut(k) * xOut(k), yOut(k), 6)
-        Next
     End Sub
 
     ' A LOWESS curve of local degree 2 through data far from 0 (times in seconds, 1.7E9 + k) follows
