@@ -291,16 +291,22 @@ Partial Module HistogramLayout
                         ' on top of one another in every bin.
                         Case 1  'LINES
 
-                            For group = GroupStart To .NumGroupsActive
+                            For bin = 1 To .NumBins
 
+                                ' Overlaid bars are painted tallest first in each bin, as with
+                                ' interior lines off, so a shorter bar is not hidden behind a taller one.
+                                Dim Sort(.NumGroupsActive) As Integer, Index() As Integer
+                                For group = GroupStart To .NumGroupsActive
+                                    Sort(group) = If(.HistoType = 0, .Bins(group, bin).GroupCum * ddeltaY, -group)
+                                Next
+                                SortRoutines.ArgSortInts(1, .NumGroupsActive, Sort, Index)
+                                For sortedIndex As Integer = GroupStart To .NumGroupsActive
+                                group = Index(sortedIndex)
                                 Dim group2 As Integer = group
                                 ' With HistoType 2 every group takes its colours from symbol group
                                 ' 1.
                                 If .HistoType = 2 Then group2 = 1
 
-                                For bin = 1 To .NumBins
-
-                                    'for eachbin in each group do
 
                                     left = .LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Upper, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX
                                     right = .LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Lower, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX
@@ -384,9 +390,9 @@ Partial Module HistogramLayout
 
                                     End If
 
-                                Next 'bin
+                                Next 'group
 
-                            Next 'group
+                            Next 'bin
 
                     End Select
 

@@ -1162,15 +1162,18 @@ Public Class ChartTests
     ' Overlaid bars of several groups filled by group (FillColorSource 1) take each group's fill
     ' from the default record, which holds a symbol a group; in proportions they are painted
     ' tallest first, so a group's shorter bar stays in sight over a taller one (0.25 over 0.4; both
-    ' round to 0 as whole counts).
-    <Fact>
-    Public Sub OverlaidGroupsTakeTheirFillsAndShowTheShorterBar()
+    ' round to 0 as whole counts), with interior lines off as with them on (group 1's 0.6 was
+    ' hidden under group 2's 0.75).
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub OverlaidGroupsTakeTheirFillsAndShowTheShorterBar(ByVal interiorLines As Integer)
         Dim histogram As HistogramLayout.HistogramType, histo As HistogramLayout.HistoParmsType
         PlotParameterReader.ApplyDefaultStyles()
         HistogramLayout.ApplyHistogramDefaults(0, histogram)
         Dim symbols As Charting2.SymbolGroupsStructure = histogram.Symbols
         histo.N = 9 : histo.NumGroups = 2 : histo.HistoType = 0 : histo.BinType = 1 : histo.BinCountIn = 2
-        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1
+        histo.XMin = 0 : histo.XMax = 10 : histo.HistoScale = 1 : histo.FillColorSource = 1 : histo.Faces = 1 : histo.InteriorLines = interiorLines
         HistogramLayout.ComputeHistogramBins(histo, {0, 1, 1, 6, 7, 8, 2, 6, 7, 8}, Enumerable.Range(0, 10).ToArray, {0, 1, 1, 1, 1, 1, 2, 2, 2, 2})
         symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
         symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
@@ -1178,6 +1181,8 @@ Public Class ChartTests
         Using bmp As Bitmap = DrawnHistogram(histo, 1, symbols)
             Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 95).ToArgb)
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 80).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(85, 95).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(85, 42).ToArgb)
         End Using
     End Sub
 
