@@ -301,11 +301,11 @@ Partial Module HistogramLayout
                                 Next
                                 SortRoutines.ArgSortInts(1, .NumGroupsActive, Sort, Index)
                                 For sortedIndex As Integer = GroupStart To .NumGroupsActive
-                                group = Index(sortedIndex)
-                                Dim group2 As Integer = group
-                                ' With HistoType 2 every group takes its colours from symbol group
-                                ' 1.
-                                If .HistoType = 2 Then group2 = 1
+                                    group = Index(sortedIndex)
+                                    Dim group2 As Integer = group
+                                    ' With HistoType 2 every group takes its colours from symbol group
+                                    ' 1.
+                                    If .HistoType = 2 Then group2 = 1
 
 
                                     left = .LeftEdge + (GraphicsHelpers.ClampValue(.Bins(group, bin).Upper, meta.XMin, meta.XMax) - meta.XMin) * ddeltaX
