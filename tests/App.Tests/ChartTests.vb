@@ -1955,12 +1955,11 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' Each group's border density trace is scaled to its own peak, whichever group comes first: the sparse group
-    ' (7 and 8) reaches the band's outer side also after a denser group (2 to 3), as it does before one.
-    <Theory>
-    <InlineData(1)>
-    <InlineData(2)>
-    Public Sub BorderDensityTraceOfAGroupReachesItsPeakAfterADenserGroup(ByVal sparseGroup As Integer)
+    ' Each group's border density trace is scaled to its own peak: the sparse group 2 (7 and 8) reaches the band's
+    ' outer side after a denser group 1 (2 to 3), as it does before one.
+    <Fact>
+    Public Sub BorderDensityTraceOfAGroupReachesItsPeakAfterADenserGroup()
+        Dim sparseGroup As Integer = 2
         Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
         trace.N = 7 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
         trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
