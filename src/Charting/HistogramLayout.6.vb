@@ -364,9 +364,9 @@ Partial Module HistogramLayout
                                     End If
 
 
-                                    ' A bin with nothing above 0 (or above the foot) gets no outline, as the
-                                    ' outline pass above draws none along the base.
-                                    If .Histo.ActiveLine AndAlso .Bins(group, bin).GroupCum > Math.Max(0, meta.YMin) Then
+                                    ' A group with nothing in the bin above its foot (0, the stack below or the
+                                    ' axis minimum) gets no outline, as the outline pass above draws none along the base.
+                                    If .Histo.ActiveLine AndAlso .Bins(group, bin).GroupCum > Math.Max(.Bins(group, bin).GroupCumBefore, meta.YMin) Then
 
                                         Dim LineStyleID As Integer
                                         ' The frame side, chosen from orientation, position and

@@ -1215,6 +1215,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' Stacked bars with interior lines, outlined by group: a group with nothing in a bin draws no
+    ' line there, so the top of the bar below keeps its own group's colour.
+    <Fact>
+    Public Sub StackedBarTopKeepsItsGroupsLineOverAnEmptyGroup()
+        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
+        histo.N = 3 : histo.NumGroups = 2 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 2
+        histo.XMin = 0 : histo.XMax = 10 : histo.Faces = 1 : histo.InteriorLines = 1 : histo.LineColorSource = 1
+        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 2, 8}, {0, 1, 2, 3}, {0, 1, 1, 2})
+        ReDim symbols.Group(2), histo.Histo.Line.Group(0)
+        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+        symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
+        PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, histo.Histo.Line.Group(0))
+        histo.Histo.ActiveLine = 1
+        Using bmp As Bitmap = DrawnHistogram(histo, 4, symbols)
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(35, 60).ToArgb)
+        End Using
+    End Sub
+
     ' Pooled bars (type 2) filled and outlined by group take symbol group 1's colours, the
     ' symbol the editor shows, with interior lines off as with them on.
     <Fact>
