@@ -1307,6 +1307,13 @@ Namespace TXTextControl
                     Case Keys.Control Or Keys.X, Keys.Shift Or Keys.Delete : _owner.Cut() : Return
                     Case Keys.Control Or Keys.C, Keys.Control Or Keys.Insert : _owner.Copy() : Return
                     Case Keys.Control Or Keys.V, Keys.Shift Or Keys.Insert : _owner.Paste() : Return
+                    Case Keys.PageDown, Keys.PageUp
+                        ' Mono's box scrolled a page but left the caret, so what was typed next went in a page away; the caret
+                        ' now goes with the view, or to the end (start) where the view goes no further.
+                        Dim p As Point = GetPositionFromCharIndex(SelectionStart), top As Integer = FirstVisibleLine
+                        MyBase.WndProc(m)
+                        [Select](If(FirstVisibleLine <> top, GetCharIndexFromPosition(p), If(CInt(m.WParam) = Keys.PageDown, TextLength, 0)), 0)
+                        Return
                 End Select
             End If
             MyBase.WndProc(m)
