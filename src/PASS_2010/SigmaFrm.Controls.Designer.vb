@@ -223,6 +223,10 @@ Partial Class SigmaFrm
         Me.btnClose.Dock = DockStyle.Bottom
         Me.btnClose.Height = 28
         Me.splitContainer1.Panel2.Controls.Add(Me.btnClose)
+        ' The buttons docked at the top stand in the reverse of the order they were added; Tab takes them from the top down.
+        Me.PrimaryButton.TabIndex = 0
+        Me.SecondaryButton.TabIndex = 1
+        Me.TertiaryButton.TabIndex = 2
         AddHandler Me.btnClose.Click, AddressOf OnExitClick
         ' The grid comes before the reset button in the tab order: Tab from the grid goes to the button (ProcessCmdKey).
         PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)

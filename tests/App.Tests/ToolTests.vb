@@ -333,6 +333,19 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The SD estimator's side buttons, docked one under another, are taken by Tab from the top down (they went up).
+    <Fact>
+    Public Sub SdEstimatorTabsThroughItsSideButtonsFromTheTop()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            Dim buttons As Windows.Forms.Control() = {f.PrimaryButton, f.SecondaryButton, f.TertiaryButton, f.btnClose}
+            For index As Integer = 1 To buttons.Length - 1
+                Assert.True(buttons(index - 1).Top < buttons(index).Top)
+                Assert.Same(buttons(index), f.GetNextControl(buttons(index - 1), True))
+            Next
+        End Using
+    End Sub
+
     ' The SD estimator closed at a place, size and page of the user's opens there again: its closing
     ' writes them to the settings file (SaveWindowState) and its Load reads them (PlaceFormOnScreen).
     <Fact>
