@@ -664,7 +664,7 @@ Partial Class SurviveFrm
         Me.NextButton.Margin = New System.Windows.Forms.Padding(5)
         Me.NextButton.Name = "ButtonNC1"
         Me.NextButton.Size = New System.Drawing.Size(91, 35)
-        Me.NextButton.TabIndex = 4
+        Me.NextButton.TabIndex = 11
         Me.NextButton.Tag = "249"
         Me.NextButton.Text = "Save"
         Me.HelpToolTip.SetToolTip(Me.NextButton, "Save the selected item and close this form.")

@@ -598,6 +598,24 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The survival conversion's cost page is taken by Tab through its boxes, then its Save button below them (the
+    ' button shared the second box's tab index, so Tab went from the first box down to it and back up).
+    <Fact>
+    Public Sub SurvivalConversionsCostPageTabsToSaveAfterItsBoxes()
+        Using f As New PASS_2010.SurviveFrm
+            f.Show()
+            f.PageTabs.SelectedIndex = 1
+            Dim order As Windows.Forms.Control() = {f.TotalTextBox, f.DateTextBox, f.AmountTextBox, f.CodeTextBox2, f.NameTextBox2, f.NextButton}
+            For index As Integer = 1 To order.Length - 1
+                Dim c As Windows.Forms.Control = order(index - 1)
+                Do
+                    c = f.GetNextControl(c, True)
+                Loop Until c.TabStop AndAlso c.CanSelect
+                Assert.Same(order(index), c)
+            Next
+        End Using
+    End Sub
+
     ' A tool opened as the main window's buttons and lists open it (PanelModule.OpenSelectedForm), and the Tools menu's
     ' Play of a macro whose file is gone, run under the wait cursor; Mono keeps a cursor set through Cursor.Current over
     ' every window until it is set again, so each puts the default back when it is done.
