@@ -371,9 +371,12 @@ Public Class MacroFrm
         ' If this changes the text, TextChanged is raised again. The nested calls stop once a pass
         ' leaves the text the same.
         ' The caret keeps its distance from the end, so typing goes on after a removed character.
+        ' A name left as it is keeps its selection (the whole name, selected as the dialog opens).
         Dim fromEnd As Integer = Me.TemplateNameBox.TextLength - Me.TemplateNameBox.SelectionStart
-        Me.TemplateNameBox.Text = filename
-        Me.TemplateNameBox.SelectionStart = Math.Max(0, Me.TemplateNameBox.TextLength - fromEnd)
+        If filename <> Me.TemplateNameBox.Text Then
+            Me.TemplateNameBox.Text = filename
+            Me.TemplateNameBox.SelectionStart = Math.Max(0, Me.TemplateNameBox.TextLength - fromEnd)
+        End If
 
         AppGlobals.ColorSettings.Macro_Name = filename
 

@@ -216,6 +216,20 @@ Public Class MacroTests
         End Using
     End Sub
 
+    ' The dialog opens with the last macro's name selected, so a name typed then takes its place: "n" typed gives "n".
+    ' The caret kept for a removed character was set also where nothing was removed, which undid the selection.
+    <Fact>
+    Public Sub NameTypedAsTheDialogOpensReplacesTheLastName()
+        AppGlobals.ColorSettings.MacroFolder = folder
+        AppGlobals.ColorSettings.Macro_Name = "weekly"
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(macros.TemplateNameBox.Handle, &H102, New IntPtr(AscW("n"c)), IntPtr.Zero)
+            GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(macros.TemplateNameBox, {message})
+            Assert.Equal("n", macros.TemplateNameBox.Text)
+        End Using
+    End Sub
+
     ' Edit opens the macro's file in an editor; the steps saved there, the steps Play plays, show in the dialog's
     ' preview once the dialog is activated again (as the window manager activates it when the user comes back).
     <Fact>
