@@ -304,9 +304,12 @@ Partial Public Class PanelFrm
             FormattingHelpers.RemoveFirst(boxText, StringTable5.GetResourceId(102634))
             FormattingHelpers.RemoveFirst(boxText, StringTable5.GetResourceId(137492))
             ' The caret keeps its distance from the end, so typing goes on after a removed character.
+            ' A text left as it is keeps its selection (the whole value, selected as the field takes the focus).
             Dim fromEnd As Integer = Textbox1(i).TextLength - Textbox1(i).SelectionStart
-            Textbox1(i).Text = boxText
-            Textbox1(i).SelectionStart = Math.Max(0, Textbox1(i).TextLength - fromEnd)
+            If boxText <> Textbox1(i).Text Then
+                Textbox1(i).Text = boxText
+                Textbox1(i).SelectionStart = Math.Max(0, Textbox1(i).TextLength - fromEnd)
+            End If
             _suspendDepth = 0
             ' The cleaned text is stored before dispatching, so the handler behind code 5 sees the
             ' new value. Validation later overwrites it with a trimmed, upper-cased copy.

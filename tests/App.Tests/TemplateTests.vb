@@ -327,7 +327,7 @@ Public Class TemplateTests
 
     ' A panel's text field (type 0) drops from what is typed the texts 102634 and 137492 and writes the rest back into
     ' the box; typing then goes on where it was: "cd" typed after a dropped character follows "ab" (the text set anew
-    ' put the caret at the start, so "cd" went before "ab").
+    ' put the caret at the start, so "cd" went before "ab"). A text with nothing dropped keeps its selection.
     <Fact>
     Public Sub TypingGoesOnAfterACharacterAPanelFieldDrops()
         Dim fields(1) As PassStructures.WorksheetData
@@ -344,6 +344,16 @@ Public Class TemplateTests
             Next
             Assert.StartsWith("ab", panel.Textbox1(1).Text)
             Assert.EndsWith("cd", panel.Textbox1(1).Text)
+            ' A value put in the field, as DisplayFields does, is selected when the field takes the focus, so "n" typed replaces it.
+            panel.Textbox1(1).Text = "12"
+            Using host As New Windows.Forms.Form
+                host.Controls.Add(panel.LayoutPanel1(1))
+                host.Show()
+                panel.Textbox1(1).Focus()
+                Dim replacing As Windows.Forms.Message = Windows.Forms.Message.Create(panel.Textbox1(1).Handle, &H102, New IntPtr(AscW("n"c)), IntPtr.Zero)
+                GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(panel.Textbox1(1), {replacing})
+                Assert.Equal("n", panel.Textbox1(1).Text)
+            End Using
         End Using
     End Sub
 
