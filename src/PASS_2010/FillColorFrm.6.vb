@@ -159,7 +159,8 @@ Partial Public NotInheritable Class FillColorFrm
                 CircleShape.FillColor = _fill.Gradient.Color(_selectedIndex)
                 _isDirty = 1
         End Select
-
+        ' The focus stays on the selected stop, as after the Delete key, where removed or rebuilt stops took it along.
+        _colorButtons(_selectedIndex).Focus()
     End Sub
 
     Private Sub OnSizeItemClick(d As Object, e As System.EventArgs)

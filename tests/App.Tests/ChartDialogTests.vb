@@ -654,6 +654,26 @@ Public Class ChartDialogTests
 
     ' The Delete key on a gradient stop removes it as the Remove button does, keeping two stops: on
     ' a two-stop gradient it removes none (one stop more, and the next Delete stopped the dialog).
+    ' A stop removed or the stops spread evenly from a stop's menu leave the focus on the selected stop, as the
+    ' Delete key does, so the arrow keys and Delete go on from there.
+    <Fact>
+    Public Sub StopMenuLeavesTheFocusOnTheSelectedStop()
+        Dim focused As New List(Of Boolean)
+        For Each item As Func(Of PASS_2010.FillColorFrm, ToolStripMenuItem) In {Function(d As PASS_2010.FillColorFrm) d.SecondMenuItem, Function(d As PASS_2010.FillColorFrm) d.FileMenuItem}
+            Dim fill As Charting2.FillStructure = GradientFill({0, 0, 0.3, 0.6, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Lime, Drawing.Color.Blue, Drawing.Color.Yellow})
+            Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+            AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+                Sub()
+                    CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(3).Focus()
+                    item(dialog).PerformClick()
+                    focused.Add(CType(GetHidden(dialog, "_colorButtons"), Controls.ButtonNC())(CInt(GetHidden(dialog, "_selectedIndex"))).Focused)
+                    dialog.ThirdButton.PerformClick()
+                End Sub))
+            PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Next
+        Assert.Equal({True, True}, focused)
+    End Sub
+
     <Fact>
     Public Sub DeleteKeyKeepsTwoGradientStops()
         Dim fill As Charting2.FillStructure = GradientFill({0, 0, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
