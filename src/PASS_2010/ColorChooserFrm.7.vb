@@ -1019,7 +1019,9 @@ Partial Public NotInheritable Class ColorChooserFrm
 
                     Case Else
                         ' In every other area, including the swatch grids, Enter or Space accepts
-                        ' the selected color.
+                        ' the selected color as the OK button does, the focus going to it first, so
+                        ' that a number typed in a box is taken.
+                        ConfirmButton.Focus()
                         AcceptSelectedColor()
 
                 End Select

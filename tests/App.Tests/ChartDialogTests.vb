@@ -363,6 +363,24 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.FromArgb(255, 0, 1).ToArgb, chosen.ToArgb)
     End Sub
 
+    ' A hue typed in the colour chooser's first box (PlotHelpers.ChooseColor) and taken with Enter
+    ' (ProcessCmdKey) comes back as the OK button hands it back: the hue of (200, 100, 50) typed as
+    ' 85 gives (50, 200, 50).
+    <Fact>
+    Public Sub ColourChooserEnterTakesTheHueTypedInItsBox()
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
+            Sub()
+                chooser.TabControl1.SelectedIndex = 1
+                chooser.RedSpinBox.Focus()
+                chooser.RedSpinBox.Controls.OfType(Of TextBox)().First().Text = "85"
+                CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Enter)
+            End Sub))
+        Dim chosen As Drawing.Color = Drawing.Color.FromArgb(200, 100, 50)
+        PlotHelpers.ChooseColor(New Button, chosen, 0)
+        Assert.Equal(Drawing.Color.FromArgb(50, 200, 50).ToArgb, chosen.ToArgb)
+    End Sub
+
     ' The chooser opens in hue, saturation and luminosity with that option ticked, so Tab from the
     ' named-colour list (areas 22, 23, then the options, 6) focuses it and the mode stays.
     <Fact>
