@@ -318,14 +318,17 @@ Namespace TXTextControl
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
                 Dim at As Integer = Editor.SelectionStart - delta, all As String = If(_images.Items.Count > 0, Editor.Text, "")
+                ' Where a picture before the typed text stands: just before it, or before the line break ending its line
+                ' when the text is typed on an empty line after it.
+                Dim picture As Integer = If(all <> "" AndAlso at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at + delta = all.Length OrElse all(at + delta) = vbLf(0)), at - 2, at - 1)
                 If at = _typedFormatAt Then
                     _typedFormatAt = Editor.SelectionStart
                     ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
                     Editor.Select(_typedFormatAt, 0)
-                ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = If(at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at + delta = all.Length OrElse all(at + delta) = vbLf(0)), at - 2, at - 1)) Then
+                ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = picture) Then
                     ' Text typed after a picture, or on an empty line after it, takes the format before the picture, not its
                     ' placeholder's picture-high size (the line break after the picture keeps that size, as the picture's line).
-                    ApplyFormat(at, delta, New TextFormat(FormatAt(all.LastIndexOf(ImageChar, at) - 1)))
+                    ApplyFormat(at, delta, New TextFormat(FormatAt(picture - 1)))
                     Editor.Select(at + delta, 0)
                 End If
             ElseIf delta < 0 Then
