@@ -47,6 +47,30 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The options dialog's multi-line text box (NameTextBox, where Enter starts a new line as the dialog has no default
+    ' button) keeps all its lines at the next start, not only the first.
+    <Fact>
+    Public Sub TextBoxLinesSavedOnOkAreReadAtTheNextStart()
+        Dim before As String = AppGlobals.FontName, precision As Double = AppGlobals.MaxValue
+        AppGlobals.TimeStamp = 0
+        AppGlobals.FontName = "first" & vbCrLf & "second"
+        Try
+            Using options As PASS_2010.OptionsFrm = ShownOptions()
+                Try
+                    options.Button2.PerformClick()
+                Catch ex As NullReferenceException
+                    ' Closing re-applies page settings to the output windows, which no test opens.
+                End Try
+            End Using
+            AppGlobals.FontName = ""
+            LicenseChecker.LoadSettings()
+            Assert.Equal("first" & vbCrLf & "second", AppGlobals.FontName)
+        Finally
+            AppGlobals.FontName = before
+            AppGlobals.MaxValue = precision
+        End Try
+    End Sub
+
     ' The options dialog shows the data folder's path with its ampersand (the label took "&" for a mnemonic and hid it).
     <Fact>
     Public Sub DataFolderLabelShowsAnAmpersandInThePath()
