@@ -667,9 +667,9 @@ Partial Friend Module ChartRenderer
                                 End If
 
 
-                                ' A bin with nothing in it gets no frame, as the overlaid bars' outline
+                                ' A group with nothing in the bin gets no frame, as the overlaid bars' outline
                                 ' draws none along the base.
-                                If BorderHist.ShowHistoFrame AndAlso BinData(CntGroup, BinIdx).GroupCum > 0 Then
+                                If BorderHist.ShowHistoFrame AndAlso BinData(CntGroup, BinIdx).GroupCum > BinData(CntGroup, BinIdx).GroupCumBefore Then
                                     ' GetFrameSide picks the side code for DrawSymbolShape from
                                     ' orientation, position and facing.
                                     CalcLineStyle = GetFrameSide(BorderHist.VertHort, BorderHist.Position, BorderHist.Faces)
@@ -1048,7 +1048,7 @@ Partial Friend Module ChartRenderer
 
                                 End If
 
-                                If BorderHist.ShowHistoFrame AndAlso BinData(CntGroup, BinIdx).GroupCum > 0 Then
+                                If BorderHist.ShowHistoFrame AndAlso BinData(CntGroup, BinIdx).GroupCum > BinData(CntGroup, BinIdx).GroupCumBefore Then
 
                                     CalcLineStyle = GetFrameSide(BorderHist.VertHort, BorderHist.Position, BorderHist.Faces)
                                     Select Case BorderHist.LineColorSource

@@ -2321,6 +2321,30 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A stacked border histogram framed by group draws no frame for a group with nothing in a bin, so the bar below
+    ' keeps its own colour at its end (the empty group's frame lay over it in blue), in both orientations.
+    <Fact>
+    Public Sub StackedBorderHistogramBarEndKeepsItsGroupsFrameOverAnEmptyGroup()
+        PlotHelpers.InitializeSymbolTables()
+        For Each vertHort As Integer In {0, 1}
+            Dim h As Charting2.BorderHistoType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+            ChartRenderer.InitHistogramDefaults(vertHort, h)
+            h.N = 4 : h.NumGroups = 2 : h.HistoType = 1 : h.NumBars = "2" : h.XMin = 0 : h.XMax = 10
+            h.LeftOrTop = 20 : h.Width = 100 : h.Bound1 = 20 : h.Bound2 = 120
+            h.ShowPlotFill = 0 : h.ShowPlotFrame = 0 : h.ShowHistoFill = 0 : h.ShowHistoFrame = 1 : h.LineColorSource = 1
+            PlotHelpers.InitLineFormat(0, 0, 0, 1, 3, Color.Black, h.HistoFrame.Group(0))
+            ReDim symbols.Group(2)
+            symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
+            symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
+            Using bmp As New Bitmap(140, 140), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                ' Group 1 holds 1, 2 and 8, group 2 only 8: group 2 has nothing in the first bin (0 to 5).
+                ChartRenderer.DrawHistogram(h, meta, {0, 1, 2, 8, 8}, {0, 1, 2, 3, 4}, {0, 1, 1, 1, 2}, symbols, g)
+                Assert.Equal(Color.Red.ToArgb, If(vertHort = 0, bmp.GetPixel(113, 95), bmp.GetPixel(40, 113)).ToArgb)
+            End Using
+        Next
+    End Sub
+
     ' An overlaid border histogram (type 0) with its bar frame off (ShowHistoFrame 0, the border
     ' histogram dialog's frame box) draws no outline around its groups' bars, as the stacked and
     ' pooled ones draw none, in both orientations; here with the fill off, it draws nothing.
