@@ -278,7 +278,6 @@ Namespace TXTextControl
             Dim pictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + length).Select(Function(i) Tuple.Create(i.Position, FormatAt(i.Position).Size)).ToList()
             ApplyFormat(start, length, New TextFormat(InputFormat))
             For Each p In pictures
-                Editor.Select(p.Item1, 0)
                 ApplyFormat(p.Item1, 1, New TextFormat(InputFormat) With {.Size = p.Item2})
             Next
             Editor.Select(start, length)
