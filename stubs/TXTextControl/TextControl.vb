@@ -325,9 +325,9 @@ Namespace TXTextControl
                     ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
                     Editor.Select(_typedFormatAt, 0)
                 ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = picture) Then
-                    ' Text typed after a picture, or on an empty line after it, takes the format before the picture, not its
-                    ' placeholder's picture-high size (the line break after the picture keeps that size, as the picture's line).
-                    ApplyFormat(at, delta, New TextFormat(FormatAt(picture - 1)))
+                    ' Text typed after a picture (or pictures side by side), or on an empty line after it, takes the format before
+                    ' it, not its placeholder's picture-high size (the line break after the picture keeps that size, as its line).
+                    ApplyFormat(at, delta, New TextFormat(FormatAt(all.Substring(0, picture).TrimEnd(ImageChar).Length - 1)))
                     Editor.Select(at + delta, 0)
                 End If
             ElseIf delta < 0 Then
