@@ -1060,9 +1060,10 @@ Namespace TXTextControl
         ''' <summary>Shows the font dialog, starting from the selection's format (with nothing selected, that of the text typed at the caret), and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
-                ' After a picture (or on an empty line after it), text typed takes the format before the picture.
+                ' A picture's placeholder gives no format: a selection starts from its first text, and text typed after a picture (or
+                ' on an empty line after it) takes the format before the picture.
                 Dim at As Integer = Editor.SelectionStart, all As String = Editor.Text, picture As Integer = If(at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at = all.Length OrElse all(at) = vbLf(0)), at - 2, at - 1)
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(at), If(at = _typedFormatAt, InputFormat, FormatAt(If(_images.Items.Any(Function(i) i.Position = picture), all.Substring(0, picture).TrimEnd(ImageChar).Length - 1, at - If(at = 0 OrElse all(at - 1) = vbLf(0) AndAlso at < all.Length, 0, 1)))))
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(at + Editor.SelectedText.Length - Editor.SelectedText.TrimStart(ImageChar).Length), If(at = _typedFormatAt, InputFormat, FormatAt(If(_images.Items.Any(Function(i) i.Position = picture), all.Substring(0, picture).TrimEnd(ImageChar).Length - 1, at - If(at = 0 OrElse all(at - 1) = vbLf(0) AndAlso at < all.Length, 0, 1)))))
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color
