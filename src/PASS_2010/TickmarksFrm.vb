@@ -18,8 +18,8 @@ Public NotInheritable Class TickmarksFrm
         ScreenLayoutHelper.ScaleForm(Me)
         PopulateForm()
         DrawTickmarksGraphic()
-        ' Copied from the first preview before any edit, so this box keeps showing the tickmarks
-        ' as they were when the dialog opened.
+        ' The first preview's picture, before any edit (a redraw makes a new one), so this box keeps showing the
+        ' tickmarks as they were when the dialog opened.
         PicBox_Current.Image = ScreenLayoutHelper.ResizeImage(PicBox_New.Image, 1, False)
         ' Set only after the controls are filled and the first preview is drawn, so the Checked
         ' and Value changes made while loading are ignored by the guarded handlers.
