@@ -278,7 +278,6 @@ Namespace TXTextControl
             Dim pictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + length).Select(Function(i) Tuple.Create(i.Position, FormatAt(i.Position).Size)).ToList()
             ApplyFormat(start, length, New TextFormat(InputFormat))
             For Each p In pictures
-                Editor.Select(p.Item1, 0)
                 ApplyFormat(p.Item1, 1, New TextFormat(InputFormat) With {.Size = p.Item2})
             Next
             Editor.Select(start, length)
@@ -326,9 +325,9 @@ Namespace TXTextControl
                     ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
                     Editor.Select(_typedFormatAt, 0)
                 ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = picture) Then
-                    ' Text typed after a picture, or on an empty line after it, takes the format before the picture, not its
-                    ' placeholder's picture-high size (the line break after the picture keeps that size, as the picture's line).
-                    ApplyFormat(at, delta, New TextFormat(FormatAt(picture - 1)))
+                    ' Text typed after a picture (or pictures side by side), or on an empty line after it, takes the format before
+                    ' it, not its placeholder's picture-high size (the line break after the picture keeps that size, as its line).
+                    ApplyFormat(at, delta, New TextFormat(FormatAt(all.Substring(0, picture).TrimEnd(ImageChar).Length - 1)))
                     Editor.Select(at + delta, 0)
                 End If
             ElseIf delta < 0 Then
@@ -1061,7 +1060,10 @@ Namespace TXTextControl
         ''' <summary>Shows the font dialog, starting from the selection's format (with nothing selected, that of the text typed at the caret), and applies the font chosen to the selection and the text set next.</summary>
         Public Function FontDialog() As DialogResult
             Using dlg As New System.Windows.Forms.FontDialog()
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(Editor.SelectionStart), If(Editor.SelectionStart = _typedFormatAt, InputFormat, FormatAt(Editor.SelectionStart - If(Editor.SelectionStart = 0 OrElse Editor.Text(Editor.SelectionStart - 1) = vbLf(0) AndAlso Editor.SelectionStart < Editor.TextLength, 0, 1))))
+                ' A picture's placeholder gives no format: a selection starts from its first text, and text typed after a picture (or
+                ' on an empty line after it) takes the format before the picture.
+                Dim at As Integer = Editor.SelectionStart, all As String = Editor.Text, picture As Integer = If(at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at = all.Length OrElse all(at) = vbLf(0)), at - 2, at - 1)
+                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(at + Editor.SelectedText.Length - Editor.SelectedText.TrimStart(ImageChar).Length), If(at = _typedFormatAt, InputFormat, FormatAt(If(_images.Items.Any(Function(i) i.Position = picture), all.Substring(0, picture).TrimEnd(ImageChar).Length - 1, at - If(at = 0 OrElse all(at - 1) = vbLf(0) AndAlso at < all.Length, 0, 1)))))
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color
@@ -1316,6 +1318,12 @@ Namespace TXTextControl
                         Dim p As Point = GetPositionFromCharIndex(SelectionStart), top As Integer = FirstVisibleLine
                         MyBase.WndProc(m)
                         [Select](If(FirstVisibleLine <> top, GetCharIndexFromPosition(p), If(CInt(m.WParam) = Keys.PageDown, TextLength, 0)), 0)
+                        Return
+                    Case Keys.Shift Or Keys.PageDown, Keys.Shift Or Keys.PageUp
+                        ' Mono's box scrolled a page and selected nothing; the selection goes a page of lines, as Shift with the
+                        ' arrow keys takes it line by line.
+                        Dim arrow As Message = Message.Create(m.HWnd, m.Msg, New IntPtr(If(CInt(m.WParam) = Keys.PageDown, Keys.Down, Keys.Up)), m.LParam)
+                        For i As Integer = 1 To Math.Max(1, ClientSize.Height * 100 \ (Font.Height * _owner.ZoomFactor) - 1) : MyBase.WndProc(arrow) : Next
                         Return
                 End Select
             End If
