@@ -520,6 +520,8 @@ Namespace TXTextControl
                 Do While line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line + 1)) <= y
                     line += 1
                 Loop
+                ' A line begun on the page before is that page's (PageOf), so the page at y starts with the next line.
+                If line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line)) < Math.Floor((y + 0.5F) / PageTextHeight) * PageTextHeight Then line += 1
                 Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
                 Editor.Select(Editor.TextLength, 0)
                 Editor.ScrollToCaret()
