@@ -480,7 +480,8 @@ Namespace TXTextControl
                 If i Mod (8 * numberEvery) = 0 AndAlso i > 0 Then e.Graphics.DrawString(CStr(i \ 8), Font, SystemBrushes.ControlText, x - 4, 1)
             Next
             If Linked IsNot Nothing Then
-                For Each t As Integer In Linked.TabsAt(Linked.Editor.SelectionStart).Positions
+                ' A position of 0 holds no tab stop, as the page layout and the files take it.
+                For Each t As Integer In Linked.TabsAt(Linked.Editor.SelectionStart).Positions.Where(Function(p) p > 0)
                     Dim x As Single = left + t / 1440.0F * dpi
                     e.Graphics.FillRectangle(Brushes.Black, x - 1, Height - 8, 3, 8)
                 Next
