@@ -344,6 +344,8 @@ Namespace TXTextControl
         Friend Sub MarkChanged()
             _dirty = True
             Editor.Invalidate()
+            ' The paragraph at the caret may hold other tabs now (an Undo moves no caret that stands where it stood).
+            If _ruler IsNot Nothing Then _ruler.Invalidate()
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
