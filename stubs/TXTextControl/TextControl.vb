@@ -762,6 +762,7 @@ Namespace TXTextControl
         Private Shared _copiedText As String
         Private Shared _copiedFormats As List(Of FormatMark)
         Private Shared _copiedPictures As List(Of Image)
+        Private Shared _copiedTabs As List(Of TabMark)
 
         ''' <summary>Copies the selected text, or the selected picture as an image.</summary>
         Public Sub Copy()
@@ -778,6 +779,8 @@ Namespace TXTextControl
                 _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
                 _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
                 _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) i.CopyAt(i.Position - start)).ToList()
+                _copiedTabs = New List(Of TabMark) From {New TabMark With {.Positions = TabsAt(start).Positions, .Types = TabsAt(start).Types}}
+                _copiedTabs.AddRange(TabMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New TabMark With {.Position = m.Position - start, .Positions = m.Positions, .Types = m.Types}))
             End If
         End Sub
 
@@ -827,6 +830,12 @@ Namespace TXTextControl
                 img.LoadPicture()
                 _images.Items.Add(img)
             Next
+            ' Whole paragraphs pasted keep their tabs; the text after the last one keeps the tabs it had.
+            If _copiedText.Contains(vbLf) Then
+                Dim after As TabMark = TabsAt(at + _copiedText.Length)
+                TabMarks.AddRange(_copiedTabs.Select(Function(m) New TabMark With {.Position = at + m.Position, .Positions = m.Positions, .Types = m.Types}))
+                TabMarks.Add(New TabMark With {.Position = at + _copiedText.Length, .Positions = after.Positions, .Types = after.Types})
+            End If
             Editor.Select(at + _copiedText.Length, 0)
             Editor.Invalidate()
         End Sub
