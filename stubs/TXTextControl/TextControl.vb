@@ -763,6 +763,7 @@ Namespace TXTextControl
         Private Shared _copiedFormats As List(Of FormatMark)
         Private Shared _copiedPictures As List(Of Image)
         Private Shared _copiedTabs As List(Of TabMark)
+        Private Shared _copiedAligns As List(Of System.Windows.Forms.HorizontalAlignment)
 
         ''' <summary>Copies the selected text, or the selected picture as an image.</summary>
         Public Sub Copy()
@@ -781,6 +782,12 @@ Namespace TXTextControl
                 _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) i.CopyAt(i.Position - start)).ToList()
                 _copiedTabs = New List(Of TabMark) From {New TabMark With {.Positions = TabsAt(start).Positions, .Types = TabsAt(start).Types}}
                 _copiedTabs.AddRange(TabMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New TabMark With {.Position = m.Position - start, .Positions = m.Positions, .Types = m.Types}))
+                ' The alignments of the paragraphs whose line breaks are copied.
+                Dim all As String = Editor.Text
+                Reading = True
+                _copiedAligns = ReadAligns(all).Skip(all.Substring(0, start).Count(Function(c) c = vbLf(0))).Take(_copiedText.Count(Function(c) c = vbLf(0))).ToList()
+                Editor.Select(start, _copiedText.Length)
+                Reading = False
             End If
         End Sub
 
@@ -830,11 +837,17 @@ Namespace TXTextControl
                 img.LoadPicture()
                 _images.Items.Add(img)
             Next
-            ' Whole paragraphs pasted keep their tabs; the text after the last one keeps the tabs it had.
+            ' Whole paragraphs pasted keep their tabs and alignments; the text after the last one keeps the tabs it had.
             If _copiedText.Contains(vbLf) Then
                 Dim after As TabMark = TabsAt(at + _copiedText.Length)
                 TabMarks.AddRange(_copiedTabs.Select(Function(m) New TabMark With {.Position = at + m.Position, .Positions = m.Positions, .Types = m.Types}))
                 TabMarks.Add(New TabMark With {.Position = at + _copiedText.Length, .Positions = after.Positions, .Types = after.Types})
+                Dim k As Integer = -1
+                For Each a As System.Windows.Forms.HorizontalAlignment In _copiedAligns
+                    k = _copiedText.IndexOf(vbLf, k + 1)
+                    Editor.Select(at + k, 0)
+                    If Editor.SelectionAlignment <> a Then Editor.SelectionAlignment = a
+                Next
             End If
             Editor.Select(at + _copiedText.Length, 0)
             Editor.Invalidate()
