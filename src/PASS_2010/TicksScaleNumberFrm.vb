@@ -112,6 +112,9 @@ Public NotInheritable Class TicksScaleNumberFrm
         ' names.
         Select Case sendr
             Case OkButton.Name
+                ' The focus goes to OK first, so a value typed in a box is taken as it is when the
+                ' mouse clicks OK (its access key, Alt+O, clicks without moving the focus).
+                OkButton.Focus()
                 _dialogAccepted = False
                 Me.Close()
             Case CancelButton.Name

@@ -1233,6 +1233,30 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The axis scale dialog (PlotHelpers.EditAxisScale, the chart editors' left/right and the scatter
+    ' plot's top/bottom axis buttons) closed by its OK access key, Alt+O, which clicks OK without
+    ' moving the focus, takes the interval typed in its box as a mouse click on OK does: 2 over 10.
+    <Fact>
+    Public Sub AxisScaleDialogOkKeyTakesTheTypedInterval()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.AxisLeft.Ref.MajorUnitIn = 10
+        Dim dialog As PASS_2010.TicksScaleNumberFrm = My.Forms.TicksScaleNumberFrm
+        ' Untagged, the boxes show no notes: the notes box is looked up by a hidden name, and focus throws.
+        For Each control In Descendants(dialog)
+            control.Tag = Nothing
+        Next
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.MajorIntervalRadio.Checked = True
+                dialog.MajorIntervalCombo.Focus()
+                dialog.MajorIntervalCombo.Text = "2"
+                dialog.OkButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditAxisScale(plot.AxisLeft, plot.AxisRight, 1, 1, "", 0)
+        Assert.Equal(2.0, plot.AxisLeft.Ref.MajorUnitIn)
+    End Sub
+
     ' A fill picked from the histogram editor's background, frequency-polygon or legend fill button
     ' (OnSeriesSelected, the buttons' ButtonClicked as the init code binds them) becomes that part's
     ' fill in the histogram settings.
