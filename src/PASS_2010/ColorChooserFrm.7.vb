@@ -1011,11 +1011,11 @@ Partial Public NotInheritable Class ColorChooserFrm
                         DGResult2 = Charting.MyServices.DialogFactory.ColorDialog2().ShowDialog()
 
                         Charting.MyServices.DialogFactory.ColorDialog2().Dispose()
-                    Case 20
+                    Case 21
 
-                        ' In area 20, Enter copies the secondary preview's color into the main
-                        ' preview.
-                        MainPictureBox.BackColor = SecondaryPictureBox.BackColor
+                        ' In area 21, the Cancel button's, Enter cancels as the button does: the
+                        ' main preview takes back the secondary preview's color.
+                        OnCancelClick(CancelButton, EventArgs.Empty)
 
                     Case Else
                         ' In every other area, including the swatch grids, Enter or Space accepts

@@ -381,6 +381,30 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.FromArgb(50, 200, 50).ToArgb, chosen.ToArgb)
     End Sub
 
+    ' In the colour chooser (PlotHelpers.ChooseColor) Tab goes from a basic colour round the areas to
+    ' the OK button (8 presses) and on to Cancel (9); Enter there acts as a click on the focused
+    ' button: OK hands back the basic colour picked, Cancel the colour the chooser opened on.
+    <Fact>
+    Public Sub ColourChooserEnterOnItsFocusedButtonActsAsItsClick()
+        For Each presses In {8, 9}
+            Dim tabs As Integer = presses
+            Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+            AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
+                Sub()
+                    CallHidden(chooser, "OnBasicColorClick2", chooser.BasicColorsPB(30), EventArgs.Empty)
+                    For k = 1 To tabs
+                        CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab)
+                    Next
+                    CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Enter)
+                    If chooser.DialogResult = DialogResult.None Then chooser.Close()
+                End Sub))
+            Dim chosen As Drawing.Color = Drawing.Color.FromArgb(200, 100, 50)
+            PlotHelpers.ChooseColor(New Button, chosen, 0)
+            Dim expected = If(tabs = 8, ColorConversion.HslToColor(80, 255, 78), Drawing.Color.FromArgb(200, 100, 50))
+            Assert.Equal(expected.ToArgb, chosen.ToArgb)
+        Next
+    End Sub
+
     ' The chooser opens in hue, saturation and luminosity with that option ticked, so Tab from the
     ' named-colour list (areas 22, 23, then the options, 6) focuses it and the mode stays.
     <Fact>
