@@ -434,6 +434,10 @@ Partial Class LineFormatFrm
         PlaceControl(Me.Btn_Sym98, "Btn_Sym98", Me.LinePanel8, 324, 632, 100, 26)
         PlaceControl(Me.Btn_Sym99, "Btn_Sym99", Me.LinePanel8, 430, 632, 100, 26)
         PlaceControl(Me.Btn_Sym100, "Btn_Sym100", Me.LinePanel8, 6, 664, 100, 26)
+        ' Each group button's grid ends in the custom button that opens the group's line dialog (OnCustomGroupButtonClicked).
+        For Each groupButton As Controls.SplitButton In Me.LinePanel8.Controls.OfType(Of Controls.SplitButton)()
+            groupButton.CustomButtonShow = True
+        Next
         PlaceControl(Me.StartSpinBox, "StartSpinBox", Me.BottomPanel, 6, 8, 80, 24)
         PlaceControl(Me.EndSpinBox, "EndSpinBox", Me.BottomPanel, 92, 8, 80, 24)
         ' Line extensions run from -100 (shortened) to 100, as in the line-style dialog's boxes.

@@ -90,6 +90,37 @@ Public Class ChartDialogTests
         Assert.Equal(15.0, plot.MeanLineVert.LineAddEnds.AddToStart)
     End Sub
 
+    ' A group button of the line-format dialog (EditLineFormat) opens its line grid, whose custom button opens the
+    ' group's line dialog (OnCustomGroupButtonClicked): group 2's the line-detail dialog.
+    <Fact>
+    Public Sub LineFormatGroupButtonOpensTheGroupsLineDialog()
+        PlotParameterReader.InitializeMarkers()
+        PlotParameterReader.DrawLegend()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim opened As Boolean
+        Dim dialog As PASS_2010.LineFormatFrm = MyServices.Forms.GetLineFormatForm()
+        Dim detail As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
+        AddHandler detail.Shown, Sub()
+                                     opened = True
+                                     detail.Close()
+                                 End Sub
+        ' The dialog joins its group buttons when its timer first ticks after Load.
+        Dim afterLoad As New Timer With {.Interval = 300}
+        AddHandler afterLoad.Tick, Sub()
+                                       afterLoad.Stop()
+                                       dialog.Btn_Sym2.PerformClick()
+                                       ' A user can press only what the open grid shows.
+                                       Dim custom As Button = CType(GetHidden(dialog.Btn_Sym2.DDWT, "_customButton"), Button)
+                                       If custom.Parent IsNot Nothing Then custom.PerformClick()
+                                       dialog.Btn_Cancel.PerformClick()
+                                   End Sub
+        AddHandler dialog.Shown, Sub() afterLoad.Start()
+        PlotHelpers.EditLineFormat("", plot.RegLine.Line, plot.RegLine.LineAddEnds, plot.Symbols, 14)
+        afterLoad.Dispose()
+        Assert.True(opened)
+    End Sub
+
     ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
     ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
     <Fact>
