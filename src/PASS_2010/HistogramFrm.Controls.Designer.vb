@@ -3267,6 +3267,13 @@ Partial Class HistogramFrm
         Me.SpinBox23.Maximum = 1000
         ' The bin count starts at 1, as the border histogram holds its bars: the bins' code divides by it.
         Me.SpinBox62.Minimum = 1
+        ' Each fill and line button's grid ends in the custom button that opens the part's fill or line dialog
+        ' (OnSeriesFillButtonClick, ShowSelectedLine).
+        For Each partButton As Controls.SplitButton In {Me.SplitButton2, Me.SplitButton32, Me.SplitButton5, Me.SplitButton1Get, Me.SplitButton13Get, Me.SplitButtonSlot1, Me.SplitButton42Get, _
+                Me.DrawLineFrameBtn, Me.DTraceLineBtn, Me.FreqPolyBtn, Me.NormalBtn, Me.MeanLineHortBtn, Me.AxisLeftBtn, Me.AxisRightBtn, Me.AxisTopBtn, Me.AxisBottomBtn, Me.AxisLeftMinorBtn, _
+                Me.AxisRightMinorBtn, Me.Line1VertBtn, Me.Line2VertBtn, Me.AxisMajorMagBottomBtn, Me.AxisMinorMagBottomBtn, Me.Line1HortBtn, Me.Line2HortBtn, Me.BorderFrmBtn, Me.LegendFrmBtn, Me.LineSeriesBtn}
+            partButton.CustomButtonShow = True
+        Next
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "HistogramFrm"
         Me.ResumeLayout(False)

@@ -4142,10 +4142,11 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.MarkerPanel, "MarkerPanel", Me.TabPanel_10, 6, 2204, 350, 56)
         ' The symbol groups' buttons, 1 to 100 (NumSyms), 20 a panel in two rows of ten, the five panels
         ' one under another below the page's other controls: RefreshPlot files each split button of these
-        ' five panels under the number that ends its name.
+        ' five panels under the number that ends its name. Each grid ends in the custom button that opens the
+        ' symbol dialog (ApplySymbolImage).
         Dim symbolPanels() As Controls.PanelNC = {Me.AxisPanel, Me.OptionsPanel, Me.TitlePanel, Me.MarkerPanel, Me.SeriesPanel}
         For symbolNo As Integer = 1 To 100
-            PlaceControl(New Controls.SplitButton(), "SymbolButton" & symbolNo, symbolPanels((symbolNo - 1) \ 20), ((symbolNo - 1) Mod 10) * 34, (((symbolNo - 1) Mod 20) \ 10) * 28, 32, 24)
+            PlaceControl(New Controls.SplitButton() With {.CustomButtonShow = True}, "SymbolButton" & symbolNo, symbolPanels((symbolNo - 1) \ 20), ((symbolNo - 1) Mod 10) * 34, (((symbolNo - 1) Mod 20) \ 10) * 28, 32, 24)
         Next
         PlaceControl(Me.CurvedPanel, "CurvedPanel", Me.TabPanel_10, 6, 1998, 170, 24)
         PlaceControl(Me.ContentPanel2, "ContentPanel2", Me.TabPanel_10, 182, 1998, 170, 24)
@@ -4163,6 +4164,13 @@ Partial Class ScatterPlotFrm1
         ' The legend's symbol sizes are percents, up to the symbol dialog's 5000.
         For Each box As NumericUpDown In {Me.SpinBox12, Me.IntervalSpinBox, Me.SpinBox07, Me.SpinBox06}
             box.Maximum = 5000
+        Next
+        ' Each line, fill and extra-symbol button's grid ends in the custom button that opens the part's line, fill or
+        ' symbol dialog (ApplyLineFormat2, ApplyFillPicker, ApplySymbolImage).
+        For Each partButton As Controls.SplitButton In {Me.SplitButton1, Me.ExportSplitButton, Me.PrintSplitButton, Me.SplitButton2, Me.SplitButton6, _
+                Me.SplitButton5, Me.SplitButton4, Me.SplitButton3, Me.SplitButton10, Me.SplitButton9, Me.SplitButton8, Me.SplitButton7, Me.MainSplitButton, _
+                Me.SplitButton1Alt, Me.SplitButtonSlot19, Me.SplitButton111, Me.SplitButtonSlot7, Me.SplitButtonSlot6, Me.SplitButton23, Me.SplitButtonSlot81}
+            partButton.CustomButtonShow = True
         Next
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Name = "ScatterPlotFrm1"

@@ -121,6 +121,47 @@ Public Class ChartDialogTests
         Assert.True(opened)
     End Sub
 
+    ' The chart editors' line, fill and symbol buttons, as their set-up binds them (the histogram's
+    ' SetUpHistogramControls, the scatter editor's InitLineGroupsButton and InitSymbolButton), open
+    ' their grid, whose custom button opens the part's dialog (ShowSelectedLine, ApplyLineFormat2,
+    ' ApplySymbolImage): the histogram's line button, the scatter editor's left axis line and first
+    ' symbol group buttons.
+    <Fact>
+    Public Sub ChartEditorButtonGridsOpenThePartsDialog()
+        PlotParameterReader.PopulateSymbolTables()
+        Dim histogramEditor As New PASS_2010.HistogramFrm
+        Dim scatterEditor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(histogramEditor, histogram)
+            ' The scatter editor's Load files its symbol buttons and stops at hidden texts before it binds them.
+            Try
+                CallHidden(scatterEditor, "RefreshPlot", scatterEditor, EventArgs.Empty)
+            Catch ex As Reflection.TargetInvocationException
+            End Try
+            Dim plot As Charting2.ScatterPlotType = GetHidden(scatterEditor, "_plot")
+            Dim symbolButton As Controls.SplitButton = CType(GetHidden(scatterEditor, "SymbolButtons"), Controls.SplitButton())(1)
+            CallHidden(scatterEditor, "InitLineGroupsButton", scatterEditor.SplitButton1, plot.AxisLeft.Line)
+            CallHidden(scatterEditor, "InitSymbolButton", symbolButton, plot.Symbols.Group(1))
+            MakeScatterEditorReady(scatterEditor)
+            Dim unopened As New List(Of String)
+            For Each button As Controls.SplitButton In {histogramEditor.DrawLineFrameBtn, scatterEditor.SplitButton1, symbolButton}
+                Dim opened As Integer = ModalForms.CountClosedWhile(Sub()
+                                                                       Click(button)
+                                                                       ' A user can press only what the open grid shows.
+                                                                       Dim custom As Button = CType(GetHidden(button.DDWT, "_customButton"), Button)
+                                                                       If custom.Parent IsNot Nothing Then Click(custom)
+                                                                   End Sub)
+                If opened <> 1 Then unopened.Add(button.Name)
+            Next
+            Assert.Empty(unopened)
+        Finally
+            histogramEditor.Dispose()
+            scatterEditor.Dispose()
+        End Try
+    End Sub
+
     ' A line button's preset grid (PlotHelpers.ConfigureButtonMode) draws every line preset, and
     ' the presets use dash patterns up to 21 (PlotParameterReader.DrawLegend).
     <Fact>
