@@ -454,6 +454,31 @@ Public Class ChartDialogTests
         Assert.False(rgb)
     End Sub
 
+    ' The colour chooser (PlotHelpers.ChooseColor) on its second page, whose Tab walk (ProcessCmdKey) goes from the tab
+    ' strip to the named-colour list and round the options, channel boxes and swatch grids every page shows: Tab from
+    ' the strip focuses the list, and a luminosity typed in the blue box is taken when Tab leaves it.
+    <Fact>
+    Public Sub ColourChooserTabWalksTheControlsItsSecondPageShows()
+        Dim chooser As PASS_2010.ColorChooserFrm = MyServices.Forms.GetColorChooserForm()
+        Dim listFocused As Boolean
+        Dim expected, shown As Integer
+        AddHandler chooser.Shown, Sub() chooser.BeginInvoke(New MethodInvoker(
+            Sub()
+                chooser.TabControl1.SelectedIndex = 1
+                CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab)
+                listFocused = chooser.ListBoxNamedColors.Focused
+                For press As Integer = 1 To 4 : CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab) : Next
+                chooser.BlueSpinBox.Controls.OfType(Of TextBox)().First().Text = "200"
+                CallHidden(chooser, "ProcessCmdKey", New Message, Keys.Tab)
+                expected = ColorConversion.HslToColor(CDbl(chooser.RedSpinBox.Value), CDbl(chooser.GreenSpinBox.Value), 200).ToArgb
+                shown = chooser.MainPictureBox.BackColor.ToArgb
+                chooser.CancelButton.PerformClick()
+            End Sub))
+        PlotHelpers.ChooseColor(New Button, Drawing.Color.FromArgb(200, 100, 50), 0)
+        Assert.True(listFocused)
+        Assert.Equal(expected, shown)
+    End Sub
+
     ' The axis extension dialog (PlotHelpers.EditAxisExtension) takes a number typed in a box when
     ' the user moves on to the next box before pressing OK.
     <Fact>

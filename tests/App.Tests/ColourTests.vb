@@ -146,7 +146,7 @@ Public Class ColourTests
         Dim failure As Exception = Nothing
         WhenChooserShows(Sub(dialog)
                              Try
-                                 dialog.TabControl1.SelectedIndex = 1
+                                 dialog.TabControl1.SelectedIndex = 3
                                  For press As Integer = 1 To 20 : dialog.AlphaSpinBox.UpButton() : Next
                                  Dim save As PASS_2010.SaveSlicesFrm = My.Forms.SaveSlicesFrm
                                  AddHandler save.Shown, Sub() save.OKBtn.PerformClick()
@@ -179,9 +179,9 @@ Public Class ColourTests
             AppGlobals.AnalysisData.ScaleFactorX = 0.824
             AppGlobals.AnalysisData.ScaleFactorY = 0.824
             WhenChooserShows(Sub(dialog)
-                                 Dim page As TabPage = dialog.TabPage2
-                                 dialog.TabControl1.SelectedTab = page
                                  For Each box As Control In {dialog.RedSpinBox, dialog.GreenSpinBox, dialog.BlueSpinBox, dialog.SpinBox1, dialog.SpinBox3, dialog.SpinBox2, dialog.AlphaSpinBox}
+                                     Dim page As ScrollableControl = CType(box.Parent, ScrollableControl)
+                                     If TypeOf page Is TabPage Then dialog.TabControl1.SelectedTab = CType(page, TabPage)
                                      page.ScrollControlIntoView(box)
                                      Dim middle As Point = page.PointToClient(box.PointToScreen(New Point(box.Width \ 2, box.Height \ 2)))
                                      If page.GetChildAtPoint(middle) IsNot box Then unreachable.Add(box.Name)
