@@ -332,13 +332,11 @@ Partial Public NotInheritable Class PassFrm
     Private Sub OnSearchRecentClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.HandleNodeSelection(CStr(31))
         Me.Tree.SelectedNode = Nothing
-        Me.ExportMenu.Text = "Recently Accessed PASS Searches"
     End Sub
 
     Private Sub OnSearchFavoritesClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.HandleNodeSelection(CStr(32))
         Me.Tree.SelectedNode = Nothing
-        Me.ExportMenu.Text = "Recently Accessed PASS Searches"
     End Sub
 
     Private Sub ApplyToolbarState()

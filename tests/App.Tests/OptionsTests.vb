@@ -375,6 +375,23 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The search row's Recent button shows node 31; its procedure buttons' context item adds to the favourites, and
+    ' keeps the add caption FillListBoxfromNode gives it in every node but the Favorites node.
+    <Fact>
+    Public Sub RecentListContextItemKeepsItsAddCaption()
+        Dim recent() As Integer = AppGlobals.IndexD
+        Try
+            AppGlobals.IndexD = {1, 3}
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Click(main.CatRecent)
+            Assert.Equal(StringTable5.GetResourceId(143187), main.ExportMenu.Text)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+            AppGlobals.IndexD = recent
+        End Try
+    End Sub
+
     ' Two list clicks that wait while the main window is busy (Recent, then Favorites) leave the list last clicked:
     ' the first fill lets the second through as it shows its wait cursor (PassFrm.HandleNodeSelection).
     <Fact>
