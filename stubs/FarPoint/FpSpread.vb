@@ -510,6 +510,8 @@ Namespace FarPoint.Win.Spread
             If actionKey Is Nothing Then Return False
             Dim target As Object = If(TypeOf actionKey Is Action OrElse TypeOf actionKey Is UndoAction, actionKey, _actionMap.Find(actionKey))
             If target Is Nothing Then Return False
+            ' A read-only sheet's cells are not changed by a key (the table of means binds Delete to its clear on its result grid too).
+            If TypeOf target Is UndoAction AndAlso _sheet.OperationMode = OperationMode.ReadOnly Then Return True
             If editing Then EndCellEdit(True)
             If TypeOf target Is Action Then
                 CType(target, Action).PerformAction(Me)

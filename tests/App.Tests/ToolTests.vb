@@ -474,6 +474,24 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The table of means' result grid is read-only: Delete there leaves its cells. It cleared the cell (the first
+    ' residual, 0.5 for 1 3 / 5 9): the program binds Delete to its clear on both of the table's grids.
+    <Fact>
+    Public Sub MeansTableResultsStayOnDelete()
+        For i As Integer = 0 To 16
+            AppGlobals.LabelsB(i) = "0.000000"
+        Next
+        Using f As New PASS_2010.Means2SmFrm
+            f.Show()
+            For Each cell In {({1, 1, 1}), ({1, 2, 3}), ({2, 1, 5}), ({2, 2, 9})}
+                StatTransferBridge.SetCellValue(f.DataSheetView, cell(0), cell(1), cell(2))
+            Next
+            f.Sheet.SetActiveCell(0, 0, True)
+            CallHidden(f.Spread, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete)
+            Assert.Equal("0.500000", f.Sheet.GetValue(0, 0))
+        End Using
+    End Sub
+
     ' On a scaled screen the table of means' Reset keeps the data grid's columns as wide as its Load made them; the
     ' width was set before the sheet's Reset, which put the columns back to their unscaled default (49 became 60).
     <Fact>
