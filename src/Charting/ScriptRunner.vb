@@ -1261,7 +1261,9 @@ Module ScriptRunner
     ''' <summary>
     ''' Shows each entry's Values(0) in its control: text boxes and text combos take the text, list
     ''' combos (types 1, 40 and 42) the 0-based index, and check boxes 0 or 1. The controls' change
-    ''' handlers then store the value back and apply the entry's data set.
+    ''' handlers then store the value back. Each entry's data set is applied from the value shown, as
+    ''' its control's handler applies it, also where no change event comes (a value the control
+    ''' already showed, or a control on a page not shown, which its handler passes by).
     ''' </summary>
     Public Sub DisplayFields(ByRef data() As PassStructures.WorksheetData, ByRef itemCount As Integer, ByRef panel As PASS_2010.PanelFrm)
         Dim itemIndex, listIndex As Integer
@@ -1286,6 +1288,13 @@ Module ScriptRunner
                     .Checkbox1(itemIndex).CheckState = If(Val(CStr(value)) <> 0, CheckState.Checked, CheckState.Unchecked)
                 End If
             End With
+            If data(itemIndex).NumBlocks > 0 Then
+                Select Case data(itemIndex).ControlKind
+                    Case 1, 2, 14, 21, 38, 40, 42 : PanelModule.DispatchPanelState(2, CShort(itemIndex), data, panel)
+                    Case 4, 41, 43, 44, 45 : PanelModule.DispatchPanelState(1, CShort(itemIndex), data, panel)
+                    Case Else : PanelModule.DispatchPanelState(5, CShort(itemIndex), data, panel)
+                End Select
+            End If
         Next itemIndex
     End Sub
 

@@ -357,6 +357,40 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' A check box (field 1) whose data set enables field 9 while unticked and field 2 while ticked. Reset from the File
+    ' menu shows the box unticked, so field 2 goes off, as ticking and unticking the box leaves it: the box already
+    ' unticked raised no change, and field 2 stayed on. So too from a page not shown, where the box's own handler passes
+    ' a change by (its control reads as disabled there): the ticked box went back to unticked with field 2 still on.
+    <Fact>
+    Public Sub ResetChoiceGovernsItsFieldsAlsoWithoutAChange()
+        AppGlobals.ErrorCount = 0
+        Dim fields(9) As PassStructures.WorksheetData
+        fields(1).ControlKind = 2
+        fields(1).DefaultValues = New Object() {0}
+        fields(2).ControlKind = 0
+        fields(2).DefaultValues = New Object() {"1"}
+        For index As Integer = 3 To 9
+            fields(index).ControlKind = -1
+        Next
+        PanelModule.LoadDataSet("9" & Left(StringTable5.GetResourceId(55867), 1) & "2", 1, fields)
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(9)
+            ReDim panel.LayoutPanel1(1), panel.Label1(9), panel.Button1(9)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 2, 1, "Known", 10, 10, 0, 20, 100)
+            CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 40, 10, 0, 20, 100)
+
+            CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)
+            Assert.False(panel.Textbox1(2).Enabled)
+            Click(panel.Checkbox1(1))
+            Assert.True(panel.Textbox1(2).Enabled)
+            panel.LayoutPanel1(1).Enabled = False
+            CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)
+            Assert.False(panel.Checkbox1(1).Checked)
+            Assert.Equal(0, fields(2).IsEnabled)
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
