@@ -8,8 +8,8 @@ Public Class TextFormatFrm
     Friend _textLine As Charting2.TextLineStructure
     Friend _defaultColor As Integer
     ''' <summary>
-    ''' Only the OK path clears this, so closing by Cancel, the title-bar button or Esc leaves it
-    ''' True.
+    ''' Only the OK path clears this, so closing by Cancel or the title-bar button leaves it True.
+    ''' The form sets no cancel button, so Esc leaves the dialog open.
     ''' </summary>
     Public Cancelled As Boolean = True
     Friend _formTitle As String
