@@ -23,6 +23,12 @@ Partial Public NotInheritable Class BorderBoxFrm
                 NcSpinBox5.TabIndex = 10
                 NcSpinBox6.TabIndex = 9
         End Select
+        ' A plot on the right or at the top takes the two the other way round, so the box on the left is the margin on
+        ' that side of the plot, as in the other border dialogs.
+        If PlotType.Position <> PlotType.VertHort Then
+            Dim x As Integer = NcSpinBox5.Left : NcSpinBox5.Left = NcSpinBox6.Left : NcSpinBox6.Left = x
+            Dim t As Integer = NcSpinBox5.TabIndex : NcSpinBox5.TabIndex = NcSpinBox6.TabIndex : NcSpinBox6.TabIndex = t
+        End If
 
     End Sub
 

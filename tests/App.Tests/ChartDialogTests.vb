@@ -311,6 +311,25 @@ Public Class ChartDialogTests
         Assert.Equal(start, plot.BorderBoxVert.OutColor)
     End Sub
 
+    ' The box-plot dialog's two margin boxes follow the side the plot is moved to, as in the other
+    ' border dialogs: a lying box plot moved to the top has its outside margin (above it) in the left box.
+    <Fact>
+    Public Sub BoxPlotDialogMarginBoxesFollowThePosition()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.BorderBoxHort.VertHort = 1
+        plot.BorderBoxHort.Position = 1
+        Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+        Dim outsideLeft As Boolean
+        AddHandler dialog.Shown, Sub()
+                                     dialog.DropDownPosition.SelectedIndex = 0
+                                     outsideLeft = dialog.NcSpinBox5.Left < dialog.NcSpinBox6.Left
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderBoxPlot("", New Button, plot.BorderBoxHort, 0)
+        Assert.True(outsideLeft)
+    End Sub
+
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
     ' there shows in the dot plot's settings while the fill dialog is open, and the fill dialog's
     ' Cancel puts the fill back.
