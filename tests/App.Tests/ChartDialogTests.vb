@@ -1556,6 +1556,28 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor set up as its Load does: a comment's or a line's boxes and button grey with the panel that the
+    ' item's tick in the comment or line list enables (the default comment and line are off), and come back with the tick.
+    <Fact>
+    Public Sub HistogramEditorCommentAndLineBoxesGreyWithTheirListTick()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            Dim boxes() As Control = {editor.TextBoxSlot2, editor.TextBox5, editor.TextBoxSlot1, editor.SpinBoxSlot2, editor.SpinBox13, editor.SpinBoxSlot1, editor.ButtonSlot1, editor.TextBox4, editor.TextBox3, editor.TextBox22, editor.TextBox14, editor.LineSeriesBtn}
+            For Each ticked As Boolean In {False, True}
+                editor.CheckedList2.SetItemChecked(0, ticked)
+                editor.CheckedList1Get.SetItemChecked(0, ticked)
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The histogram editor set up as its Load does: the bin count and its range boxes serve only bins by count, the
     ' interval start only bins by width, and they grey with the panels the bin type enables for them.
     <Fact>
