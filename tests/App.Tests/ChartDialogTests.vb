@@ -1033,6 +1033,31 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor: a comment's, a line's or an extra symbol's boxes and button grey with the panel that the
+    ' item's tick in the comment, line or extra-symbol list enables (OnLegendItemCheck), and come back with the tick.
+    <Fact>
+    Public Sub ScatterEditorListItemBoxesGreyWithTheirTick()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            Dim boxes() As Control = {editor.TextBoxNcSlot45, editor.TextBoxNcSlot49, editor.TextBoxNcSlot47, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.SpinBoxNcSlot57, editor.ButtonNcSlot43, editor.TextBoxNcSlot17, editor.TextBoxNcSlot9, editor.TextBoxNcSlot13, editor.TextBoxNcSlot5, editor.SplitButtonSlot19, editor.TextBoxNcSlot73, editor.TextBoxNcSlot69, editor.SplitButtonSlot81}
+            For Each ticked As Boolean In {False, True}
+                Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox7, change)
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, change)
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox6, change)
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
     ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
     ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
