@@ -1052,6 +1052,31 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor: a comment's, a line's or an extra symbol's boxes and button grey with the panel that the
+    ' item's tick in the comment, line or extra-symbol list enables (OnLegendItemCheck), and come back with the tick.
+    <Fact>
+    Public Sub ScatterEditorListItemBoxesGreyWithTheirTick()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            Dim boxes() As Control = {editor.TextBoxNcSlot45, editor.TextBoxNcSlot49, editor.TextBoxNcSlot47, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.SpinBoxNcSlot57, editor.ButtonNcSlot43, editor.TextBoxNcSlot17, editor.TextBoxNcSlot9, editor.TextBoxNcSlot13, editor.TextBoxNcSlot5, editor.SplitButtonSlot19, editor.TextBoxNcSlot73, editor.TextBoxNcSlot69, editor.SplitButtonSlot81}
+            For Each ticked As Boolean In {False, True}
+                Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox7, change)
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, change)
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox6, change)
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
     ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
     ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
@@ -1568,6 +1593,28 @@ Public Class ChartDialogTests
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
                     Assert.True(ticked = boxes(k).Enabled, boxes(k).Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does: a comment's or a line's boxes and button grey with the panel that the
+    ' item's tick in the comment or line list enables (the default comment and line are off), and come back with the tick.
+    <Fact>
+    Public Sub HistogramEditorCommentAndLineBoxesGreyWithTheirListTick()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            Dim boxes() As Control = {editor.TextBoxSlot2, editor.TextBox5, editor.TextBoxSlot1, editor.SpinBoxSlot2, editor.SpinBox13, editor.SpinBoxSlot1, editor.ButtonSlot1, editor.TextBox4, editor.TextBox3, editor.TextBox22, editor.TextBox14, editor.LineSeriesBtn}
+            For Each ticked As Boolean In {False, True}
+                editor.CheckedList2.SetItemChecked(0, ticked)
+                editor.CheckedList1Get.SetItemChecked(0, ticked)
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
                 Next
             Next
         Finally
