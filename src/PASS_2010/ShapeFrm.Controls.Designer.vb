@@ -601,6 +601,9 @@ Partial Class ShapeFrm
         For index As Integer = 0 To 5
             Me.UnitComboBox.Items.Add(index)
         Next
+        ' The code reads only their SelectedIndex (OK writes it to the symbol), so they take no typed text.
+        Me.ScaleComboBox.DropDownStyle = ComboBoxStyle.DropDownList
+        Me.UnitComboBox.DropDownStyle = ComboBoxStyle.DropDownList
         PlaceControl(Me.ColorComboBox, "ColorComboBox", Me.InputsPanel, 6, 54, 170, 24)
         PlaceControl(Me.ShapeComboBox, "ShapeComboBox", Me.InputsPanel, 182, 54, 170, 24)
         PlaceControl(Me.NotesTextBox, "NotesTextBox", Me.InputsPanel, 6, 84, 170, 24)

@@ -279,6 +279,26 @@ Public Class ChartDialogTests
         Assert.Equal({True, True, True, True}, shown)
     End Sub
 
+    ' Keys typed in the symbol dialog's character-set box pick a set: OK writes the box's SelectedIndex to
+    ' the symbol, which typed text not among the sets left at -1 (the box then showed nothing on reopening).
+    <Fact>
+    Public Sub ShapeDialogCharacterSetTakesNoTypedText()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shape = plot.Symbols.Group(1).Shape
+        shape.ShapeType = 1 : shape.CharacterSet = 2
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     For Each typed As Char In "7x"
+                                         Dim message As Message = Message.Create(dialog.ScaleComboBox.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                                         GetType(ComboBox).GetMethod("WndProc", HiddenMember).Invoke(dialog.ScaleComboBox, {message})
+                                     Next
+                                     dialog.Btn_OK.PerformClick()
+                                 End Sub
+        PlotHelpers.EditShape(New Button, shape, "", 16)
+        Assert.InRange(shape.CharacterSet, 0, 10)
+    End Sub
+
     ' The symbol dialog opened from the histogram editor (HistogramFrm.OnSymbolSelected: edit code
     ' 47, the symbol's number, AxisTextDrawing.EditSymbol with the editor's number 9) shows a
     ' change in the editor's chart while it is open, as it does in the scatter-plot editor (14).
