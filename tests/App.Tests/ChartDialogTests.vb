@@ -2227,4 +2227,25 @@ Public Class ChartDialogTests
         Next
     End Sub
 
+    ' The chart editors' pages hold no button, box or list that their code never reaches: under these names the
+    ' code's accessors return another control (GetSplitButton19 the line series button, GetCheckBox15 the legend's
+    ' group tick) or only store into the field (SetButtonNC67, SetSplitButtonSlot20, SetListBox37), so a control
+    ' placed under one of them would stand on a page with no handler, doing nothing when clicked.
+    <Fact>
+    Public Sub ChartEditorsPlaceNoControlTheirCodeNeverReaches()
+        Dim unreached As New Dictionary(Of Type, String) From {
+            {GetType(PASS_2010.HistogramFrm), "SplitButton19 CheckBox15 CheckBox83 CheckBox73 CheckBox63 CheckBox52 CheckBox44 CheckBox32 CheckBox72 CheckBox45 CheckBox35 CheckBox26 " & _
+                "CheckBox53 CheckBoxNC28 CheckBox46 CheckBox16 CheckBox22 CheckBox33 NcCheckBox2 NcCheckBox3 NcCheckBox1 NcCheckBox4 CheckBoxSeven CheckBoxFour " & _
+                "CheckBoxSix CheckBox7 CheckBoxFive CheckBoxThree CheckBoxTwo CheckBoxOne CheckBox82 CheckBox64 CheckBox55 CheckBox27 CheckBox13 CheckBox23 " & _
+                "CheckBox14 CheckBoxNC78 CheckBoxNC68 CheckBoxNC88 CheckBoxNC56 CheckBoxNC50 CheckBox8 SplitButton54 CheckBox37 CheckBox17 CheckBox42 CheckBox25 " & _
+                "CheckBox34 CheckBox54 SplitButton15 SplitButton24 ButtonNC67 ButtonNC77"},
+            {GetType(PASS_2010.ScatterPlotFrm1), "SplitButtonSlot20 CheckBox44 CheckBox18 Button122 ButtonNcSlot44 ListBox37 ListBox51"}}
+        For Each editorType In unreached.Keys
+            Using editor = CType(Activator.CreateInstance(editorType), Form)
+                Dim placed = Descendants(editor).Select(Function(c) c.Name).Intersect(unreached(editorType).Split(" "c))
+                Assert.Empty(placed)
+            End Using
+        Next
+    End Sub
+
 End Class
