@@ -80,6 +80,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         plot = CType(e.Argument(0), Charting2.ScatterPlotType)
         plotIn = CType(e.Argument(1), Charting2.ScatterPlotInType)
         AxisTextDrawing.DrawScatterPlot(plotIn, plot, Worker)
+        e.Result = plot
     End Sub
 
     Private Sub OnPlotCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
@@ -91,6 +92,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 Call LoadMetaFilePreview()
             End If
             _refreshCount = _refreshCount + 1
+            ' The axes' ranges the drawing worked out are kept, as a line added spans them.
+            If e.Error Is Nothing Then
+                Dim drawn As Charting2.ScatterPlotType = CType(e.Result, Charting2.ScatterPlotType)
+                _plot.AxisTop.Ref.Minimum = drawn.AxisTop.Ref.Minimum : _plot.AxisTop.Ref.Maximum = drawn.AxisTop.Ref.Maximum
+                _plot.AxisLeft.Ref.Minimum = drawn.AxisLeft.Ref.Minimum : _plot.AxisLeft.Ref.Maximum = drawn.AxisLeft.Ref.Maximum
+            End If
         End If
 
         ' default value.

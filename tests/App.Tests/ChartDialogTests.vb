@@ -920,6 +920,31 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A line added with the scatter-plot editor's add-line button spans the axes' ranges its preview's drawing worked out
+    ' (the drawn record handed to OnPlotCompleted), not 0 to 0.
+    <Fact>
+    Public Sub ScatterEditorAddedLineSpansTheDrawnAxes()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            editor.WindowState = FormWindowState.Minimized
+            Dim drawn As Charting2.ScatterPlotType = plot
+            drawn.AxisTop.Ref.Minimum = 2 : drawn.AxisTop.Ref.Maximum = 8
+            drawn.AxisLeft.Ref.Minimum = 1 : drawn.AxisLeft.Ref.Maximum = 5
+            CallHidden(editor, "OnPlotCompleted", editor.Worker, New System.ComponentModel.RunWorkerCompletedEventArgs(drawn, Nothing, False))
+            SetHidden(editor, "_busyState", 1)
+            CallHidden(editor, "HandleOptionButtonClick", editor.ButtonNcSlot21, EventArgs.Empty)
+            plot = GetHidden(editor, "_plot")
+            Dim added As Charting2.ActiveLineStructure = plot.Line(plot.NumLines)
+            Assert.Equal({"2", "8", "1", "5"}, {added.X1, added.X2, added.Y1, added.Y2})
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's legend ticks for a label's vertical space and own title (group, text, value and symbol
     ' labels) and own line width and sample length (text and value labels), ticked off through their change handler,
     ' grey the boxes the legend reads only while the tick is on, and ticked on again, enable them.
