@@ -3803,7 +3803,8 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Panel052, "Panel052", Me.TabPanel_6, 182, 24, 170, 88)
         PlaceControl(Me.CheckBox07, "CheckBox07", Me.TabPanel_6, 358, 24, 170, 22)
         PlaceControl(Me.Panel062, "Panel062", Me.TabPanel_6, 6, 118, 548, 82)
-        PlaceControl(Me.CheckBoxNc15, "CheckBoxNc15", Me.Panel062, 6, 24, 170, 22)
+        ' The legend's own tick has no dependent panel (this_CheckedChanged), so it stands on the page, not in the second label's.
+        PlaceControl(Me.CheckBoxNc15, "CheckBoxNc15", Me.TabPanel_6, 6, 52, 170, 22)
         PlaceControl(Me.CheckBoxNC1, "CheckBoxNC1", Me.TabPanel_6, 6, 206, 170, 22)
         PlaceControl(Me.PanelNC72, "PanelNC72", Me.TabPanel_6, 182, 206, 170, 24)
         PlaceControl(Me.CheckBoxNC2, "CheckBoxNC2", Me.TabPanel_6, 358, 206, 170, 22)

@@ -2196,6 +2196,25 @@ Public Class ChartDialogTests
     ' would: the scatter-plot editor's ready flag, with a redraw marked as running (none starts);
     ' the histogram editor on the given settings (by reference: Mono refuses value arguments of their size), its
     ' controls set up (SetUpHistogramControls) and its ready flags.
+    ' The scatter editor's legend tick (CheckBoxNc15, Legend.Active) stays usable when the second legend label's tick
+    ' (CheckBox07) turns that label's panel off.
+    <Fact>
+    Public Sub ScatterEditorLegendTickStaysUsableWithTheSecondLabelOff()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            editor.CheckBox07.Checked = False
+            CallHidden(editor, "this_CheckedChanged", editor.CheckBox07, EventArgs.Empty)
+            Assert.False(editor.Panel062.Enabled)
+            Assert.True(editor.CheckBoxNc15.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     Private Shared Sub MakeScatterEditorReady(ByVal editor As PASS_2010.ScatterPlotFrm1)
         SetHidden(editor, "AutoFit", True)
         SetHidden(editor, "_busyState", 1)
