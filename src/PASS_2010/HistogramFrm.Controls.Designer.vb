@@ -2150,10 +2150,10 @@ Partial Class HistogramFrm
         Me.SplitButton13 = Me.SplitButton13Get
         Me.CheckBox562 = New Controls.CheckBoxNC()
         Me.PictureBox52 = New Controls.PictureBoxNC()
-        Me.Button142 = New Controls.ButtonNC()
-        Me.ButtonFour = New Controls.ButtonNC()
-        Me.Button11 = New Controls.ButtonNC()
-        Me.ButtonTwo = New Controls.ButtonNC()
+        Me.Button142 = Me.Button142Get
+        Me.ButtonFour = Me.ButtonFourGet
+        Me.Button11 = Me.Button11Get
+        Me.ButtonTwo = Me.ButtonTwoGet
         Me.CheckedList1 = Me.CheckedList1Get
         Me.ComboBox7A = New Controls.ComboBoxNC()
         Me.ComboBox6A = New Controls.ComboBoxNC()
@@ -3143,10 +3143,6 @@ Partial Class HistogramFrm
         PlaceControl(Me.Line1VertBtn, "Line1VertBtn", Me.Line1Vert_Panel, 0, 0, 100, 24)
         PlaceControl(Me.Line2VertBtn, "Line2VertBtn", Me.Line2Vert_Panel, 0, 0, 100, 24)
         PlaceControl(Me.CheckBox562, "CheckBox562", Me.TabPanel_13, 6, 2296, 170, 22)
-        PlaceControl(Me.Button142, "Button142", Me.TabPanel_13, 182, 2296, 100, 26)
-        PlaceControl(Me.ButtonFour, "ButtonFour", Me.TabPanel_13, 288, 2296, 100, 26)
-        PlaceControl(Me.Button11, "Button11", Me.TabPanel_13, 394, 2296, 100, 26)
-        PlaceControl(Me.ButtonTwo, "ButtonTwo", Me.TabPanel_13, 6, 2328, 100, 26)
         PlaceControl(Me.fraFillColor, "fraFillColor", Me.TabPanel_13, 318, 2328, 170, 24)
         PlaceControl(Me.LineColorSourceCheck, "LineColorSourceCheck", Me.TabPanel_13, 358, 2424, 170, 22)
         PlaceControl(Me.HistoActiveCheck, "HistoActiveCheck", Me.TabPanel_13, 6, 2454, 170, 22)

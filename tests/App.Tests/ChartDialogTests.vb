@@ -1382,6 +1382,24 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor greys its horizontal-axis minor button (the one that opens the tick
+    ' dialog) while no top or bottom minor tick or grid is on, and enables it when one is ticked.
+    <Fact>
+    Public Sub HistogramMinorAxisButtonFollowsTheMinorTicks()
+        Dim editor As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.AxisTop.Ref.MajorUnitType = 0 : histogram.AxisTop.Ref.MajorUnitIn = 0
+            SetUpHistogramEditor(editor, histogram)
+            Assert.False(editor.Button11Get.Enabled)
+            editor.AxisBottom_TickMinor_ShowCheck.Checked = True
+            Assert.True(editor.Button11Get.Enabled)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' A reference point typed in the histogram's tick dialog under an interval between points is
     ' left out once Auto is picked, as the dialog disables its box: the bottom axis kept stretching
     ' the data box to it (data 1 to 5, point 20: 20 for 5.5).
