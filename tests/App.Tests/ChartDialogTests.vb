@@ -1650,6 +1650,9 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             SetUpHistogramEditor(editor, histogram)
+            ' A value label to edit: line 1 ticked in the line list, its label ticked in the value-label list.
+            editor.CheckedList1Get.SetItemChecked(0, True)
+            editor.CheckedListBox12.SetItemChecked(0, True)
             Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck}
             Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1}
             For Each ticked As Boolean In {False, True}
@@ -1676,6 +1679,29 @@ Public Class ChartDialogTests
             For Each ticked As Boolean In {False, True}
                 editor.CheckedList2.SetItemChecked(0, ticked)
                 editor.CheckedList1Get.SetItemChecked(0, ticked)
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' The histogram editor set up as its Load does, a line ticked in the line list so the value-label list shows its label:
+    ' the label's text box and ticks grey with the panel that its tick in the value-label list enables, and come back with it.
+    <Fact>
+    Public Sub HistogramEditorValueLabelBoxesGreyWithTheirListTick()
+        Dim editor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(editor, histogram)
+            editor.CheckedList1Get.SetItemChecked(0, True)
+            Dim boxes() As Control = {editor.TextBox25, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsNewColumnCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck}
+            For Each ticked As Boolean In {False, True}
+                editor.CheckedListBox12.SetItemChecked(0, Not ticked)
+                editor.CheckedListBox12.SetItemChecked(0, ticked)
                 For Each box As Control In boxes
                     Assert.True(ticked = box.Enabled, box.Name)
                 Next
@@ -2010,6 +2036,7 @@ Public Class ChartDialogTests
         histogram.HP.Histo.ActiveFill = 0 : histogram.HP.Histo.ActiveLine = 0 : histogram.DTraceLine.ActiveLine = 1
         histogram.Legend.TLab(2).CustomWidth = 1
         histogram.Legend.VLab(2).CustomWidth = 1
+        histogram.Legend.VLab(2).Show = 1
         editor = New PASS_2010.HistogramFrm
         Try
             SetUpHistogramEditor(editor, histogram)
