@@ -1122,6 +1122,29 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor, a line ticked in the line list so the value-label list shows its label: the label's text box and
+    ' ticks grey with the panel that its tick in the value-label list enables (OnLegendItemCheck), and come back with it.
+    <Fact>
+    Public Sub ScatterEditorValueLabelBoxesGreyWithTheirTick()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, New ItemCheckEventArgs(0, CheckState.Checked, CheckState.Unchecked))
+            Dim boxes() As Control = {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt}
+            For Each ticked As Boolean In {False, True}
+                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox3, New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked)))
+                For Each box As Control In boxes
+                    Assert.True(ticked = box.Enabled, box.Name)
+                Next
+            Next
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's Load (RefreshPlot) files the symbol groups' split buttons by the
     ' number that ends their names (SymbolButtons, 1 to NumSyms) before it stops at hidden texts;
     ' a preset picked on group 5's button (ApplyExtraSymbolImage, as InitSymbolButton binds it)
