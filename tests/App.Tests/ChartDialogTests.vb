@@ -1122,10 +1122,11 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The scatter-plot editor, a line ticked in the line list so the value-label list shows its label: the label's text box and
-    ' ticks grey with the panel that its tick in the value-label list enables (OnLegendItemCheck), and come back with it.
+    ' The scatter-plot editor, a line and an extra symbol ticked so the value- and symbol-label lists show their labels: a
+    ' value, group or symbol label's text box, size box and ticks grey with the panel that its tick in the value-, group- or
+    ' symbol-label list enables (OnLegendItemCheck), and come back with it.
     <Fact>
-    Public Sub ScatterEditorValueLabelBoxesGreyWithTheirTick()
+    Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirListTick()
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim plot As Charting2.ScatterPlotType
@@ -1133,9 +1134,15 @@ Public Class ChartDialogTests
             SetHidden(editor, "_plot", plot)
             MakeScatterEditorReady(editor)
             CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, New ItemCheckEventArgs(0, CheckState.Checked, CheckState.Unchecked))
-            Dim boxes() As Control = {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt}
+            CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox6, New ItemCheckEventArgs(0, CheckState.Checked, CheckState.Unchecked))
+            Dim boxes() As Control = {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
+                editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.CheckBox26, editor.CheckBox15, editor.CheckBox32, editor.CheckBox7Alt, editor.CheckBox01, editor.CheckBox35,
+                editor.TextBox22, editor.SpinBox06, editor.CheckBox27, editor.CheckBox14, editor.CheckBox24, editor.CheckBox05, editor.CheckBox62}
             For Each ticked As Boolean In {False, True}
-                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox3, New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked)))
+                Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
+                For Each list As CheckedListBox In {editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2}
+                    CallHidden(editor, "OnLegendItemCheck", list, change)
+                Next
                 For Each box As Control In boxes
                     Assert.True(ticked = box.Enabled, box.Name)
                 Next
