@@ -3815,7 +3815,8 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.CheckBox06, "CheckBox06", Me.Panel74, 6, 24, 170, 22)
         PlaceControl(Me.CheckBox25, "CheckBox25", Me.Panel74, 182, 24, 170, 22)
         PlaceControl(Me.CheckBox02, "CheckBox02", Me.Panel74, 358, 24, 170, 22)
-        PlaceControl(Me.CheckBox03, "CheckBox03", Me.Panel74, 6, 52, 170, 22)
+        ' The simplified mode cuts this panel to 47 high (Load), so this tick stands above the row, not below it.
+        PlaceControl(Me.CheckBox03, "CheckBox03", Me.Panel74, 6, 0, 170, 22)
         PlaceControl(Me.CheckBox35, "CheckBox35", Me.TabPanel_6, 6, 354, 170, 22)
         PlaceControl(Me.Panel210, "Panel210", Me.TabPanel_6, 182, 354, 170, 24)
         PlaceControl(Me.CheckBox4Alt, "CheckBox4Alt", Me.TabPanel_6, 358, 354, 170, 22)

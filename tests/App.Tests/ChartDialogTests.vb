@@ -2233,6 +2233,25 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' In the simplified mode the start switches on (ModeSwitch), the scatter editor's Load cuts the legend panel
+    ' Panel74 to 47 high; its series-label new-column tick (CheckBox03) stays inside it, where the user can press it.
+    <Fact>
+    Public Sub ScatterEditorSimplifiedModeKeepsTheNewColumnTickInItsPanel()
+        Dim mode As AppGlobals.SwitchState = AppGlobals.ModeSwitch
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            AppGlobals.ModeSwitch = AppGlobals.SwitchState.On
+            Try
+                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
+            Catch ex As Reflection.TargetInvocationException
+            End Try
+            Assert.True(editor.Panel74.ClientRectangle.Contains(editor.CheckBox03.Bounds), editor.Panel74.Size.ToString() & editor.CheckBox03.Bounds.ToString())
+        Finally
+            AppGlobals.ModeSwitch = mode
+            editor.Dispose()
+        End Try
+    End Sub
+
     Private Shared Sub MakeScatterEditorReady(ByVal editor As PASS_2010.ScatterPlotFrm1)
         SetHidden(editor, "AutoFit", True)
         SetHidden(editor, "_busyState", 1)
