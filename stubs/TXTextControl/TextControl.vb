@@ -299,6 +299,22 @@ Namespace TXTextControl
             Return found
         End Function
 
+        ''' <summary>
+        ''' The place of a picture that text put between <paramref name="at"/> and <paramref name="after"/> follows: just before
+        ''' it, or before the line break ending its line when the text stands on an empty line after it; -1 where no picture stands.
+        ''' </summary>
+        Private Function PictureBefore(ByVal at As Integer, ByVal after As Integer) As Integer
+            If _images.Items.Count = 0 OrElse at = 0 Then Return -1
+            Dim all As String = Editor.Text
+            Dim picture As Integer = If(all(at - 1) = vbLf(0) AndAlso (after = all.Length OrElse all(after) = vbLf(0)), at - 2, at - 1)
+            Return If(_images.Items.Any(Function(i) i.Position = picture), picture, -1)
+        End Function
+
+        ''' <summary>The format of the text before the picture (or pictures side by side) at <paramref name="picture"/>.</summary>
+        Private Function FormatBefore(ByVal picture As Integer) As TextFormat
+            Return FormatAt(Editor.Text.Substring(0, picture).TrimEnd(ImageChar).Length - 1)
+        End Function
+
         ''' <summary>The format of text that no mark reaches.</summary>
         Private ReadOnly Property DefaultFormat As TextFormat
             Get
@@ -316,18 +332,15 @@ Namespace TXTextControl
                 _selectedBefore = New Point(Editor.SelectionStart, 0)
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
-                Dim at As Integer = Editor.SelectionStart - delta, all As String = If(_images.Items.Count > 0, Editor.Text, "")
-                ' Where a picture before the typed text stands: just before it, or before the line break ending its line
-                ' when the text is typed on an empty line after it.
-                Dim picture As Integer = If(all <> "" AndAlso at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at + delta = all.Length OrElse all(at + delta) = vbLf(0)), at - 2, at - 1)
+                Dim at As Integer = Editor.SelectionStart - delta, picture As Integer = PictureBefore(at, at + delta)
                 If at = _typedFormatAt Then
                     _typedFormatAt = Editor.SelectionStart
                     ApplyFormat(_typedFormatAt - delta, delta, New TextFormat(InputFormat))
                     Editor.Select(_typedFormatAt, 0)
-                ElseIf all <> "" AndAlso all(at) <> vbLf(0) AndAlso _images.Items.Any(Function(i) i.Position = picture) Then
+                ElseIf picture >= 0 AndAlso Editor.Text(at) <> vbLf(0) Then
                     ' Text typed after a picture (or pictures side by side), or on an empty line after it, takes the format before
                     ' it, not its placeholder's picture-high size (the line break after the picture keeps that size, as its line).
-                    ApplyFormat(at, delta, New TextFormat(FormatAt(all.Substring(0, picture).TrimEnd(ImageChar).Length - 1)))
+                    ApplyFormat(at, delta, New TextFormat(FormatBefore(picture)))
                     Editor.Select(at + delta, 0)
                 End If
             ElseIf delta < 0 Then
@@ -1088,8 +1101,17 @@ Namespace TXTextControl
             Using dlg As New System.Windows.Forms.FontDialog()
                 ' A picture's placeholder gives no format: a selection starts from its first text, and text typed after a picture (or
                 ' on an empty line after it) takes the format before the picture.
-                Dim at As Integer = Editor.SelectionStart, all As String = Editor.Text, picture As Integer = If(at > 0 AndAlso all(at - 1) = vbLf(0) AndAlso (at = all.Length OrElse all(at) = vbLf(0)), at - 2, at - 1)
-                Dim current As TextFormat = If(Editor.SelectionLength > 0, FormatAt(at + Editor.SelectedText.Length - Editor.SelectedText.TrimStart(ImageChar).Length), If(at = _typedFormatAt, InputFormat, FormatAt(If(_images.Items.Any(Function(i) i.Position = picture), all.Substring(0, picture).TrimEnd(ImageChar).Length - 1, at - If(at = 0 OrElse all(at - 1) = vbLf(0) AndAlso at < all.Length, 0, 1)))))
+                Dim at As Integer = Editor.SelectionStart, picture As Integer = PictureBefore(at, at), current As TextFormat
+                If Editor.SelectionLength > 0 Then
+                    current = FormatAt(at + Editor.SelectedText.Length - Editor.SelectedText.TrimStart(ImageChar).Length)
+                ElseIf at = _typedFormatAt Then
+                    current = InputFormat
+                ElseIf picture >= 0 Then
+                    current = FormatBefore(picture)
+                Else
+                    Dim all As String = Editor.Text
+                    current = FormatAt(at - If(at = 0 OrElse all(at - 1) = vbLf(0) AndAlso at < all.Length, 0, 1))
+                End If
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color
