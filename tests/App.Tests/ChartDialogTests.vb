@@ -1097,8 +1097,10 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The scatter-plot editor: a comment's, a line's or an extra symbol's boxes and button grey with the panel that the
-    ' item's tick in the comment, line or extra-symbol list enables (OnLegendItemCheck), and come back with the tick.
+    ' The scatter-plot editor: a comment's, a line's or an extra symbol's boxes and button, and then, with a line and an
+    ' extra symbol ticked so the value- and symbol-label lists show their labels, a value, group or symbol label's text
+    ' box, size box and ticks grey with the panel that the item's tick in its list enables (OnLegendItemCheck), and come
+    ' back with the tick.
     <Fact>
     Public Sub ScatterEditorListItemBoxesGreyWithTheirTick()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -1107,46 +1109,25 @@ Public Class ChartDialogTests
             PlotHelpers.ApplyDefaults(plot)
             SetHidden(editor, "_plot", plot)
             MakeScatterEditorReady(editor)
-            Dim boxes() As Control = {editor.TextBoxNcSlot45, editor.TextBoxNcSlot49, editor.TextBoxNcSlot47, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.SpinBoxNcSlot57, editor.ButtonNcSlot43, editor.TextBoxNcSlot17, editor.TextBoxNcSlot9, editor.TextBoxNcSlot13, editor.TextBoxNcSlot5, editor.SplitButtonSlot19, editor.TextBoxNcSlot73, editor.TextBoxNcSlot69, editor.SplitButtonSlot81}
-            For Each ticked As Boolean In {False, True}
-                Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
-                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox7, change)
-                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, change)
-                CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox6, change)
-                For Each box As Control In boxes
-                    Assert.True(ticked = box.Enabled, box.Name)
-                Next
-            Next
-        Finally
-            editor.Dispose()
-        End Try
-    End Sub
-
-    ' The scatter-plot editor, a line and an extra symbol ticked so the value- and symbol-label lists show their labels: a
-    ' value, group or symbol label's text box, size box and ticks grey with the panel that its tick in the value-, group- or
-    ' symbol-label list enables (OnLegendItemCheck), and come back with it.
-    <Fact>
-    Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirListTick()
-        Dim editor As New PASS_2010.ScatterPlotFrm1
-        Try
-            Dim plot As Charting2.ScatterPlotType
-            PlotHelpers.ApplyDefaults(plot)
-            SetHidden(editor, "_plot", plot)
-            MakeScatterEditorReady(editor)
-            CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox5, New ItemCheckEventArgs(0, CheckState.Checked, CheckState.Unchecked))
-            CallHidden(editor, "OnLegendItemCheck", editor.CheckedListBox6, New ItemCheckEventArgs(0, CheckState.Checked, CheckState.Unchecked))
-            Dim boxes() As Control = {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
+            Dim tickAndCheck = Sub(lists() As CheckedListBox, boxes() As Control)
+                                   For Each ticked As Boolean In {False, True}
+                                       Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
+                                       For Each list As CheckedListBox In lists
+                                           CallHidden(editor, "OnLegendItemCheck", list, change)
+                                       Next
+                                       For Each box As Control In boxes
+                                           Assert.True(ticked = box.Enabled, box.Name)
+                                       Next
+                                   Next
+                               End Sub
+            ' The comment, line and extra-symbol lists, left ticked.
+            tickAndCheck({editor.CheckedListBox7, editor.CheckedListBox5, editor.CheckedListBox6},
+                {editor.TextBoxNcSlot45, editor.TextBoxNcSlot49, editor.TextBoxNcSlot47, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.SpinBoxNcSlot57, editor.ButtonNcSlot43, editor.TextBoxNcSlot17, editor.TextBoxNcSlot9, editor.TextBoxNcSlot13, editor.TextBoxNcSlot5, editor.SplitButtonSlot19, editor.TextBoxNcSlot73, editor.TextBoxNcSlot69, editor.SplitButtonSlot81})
+            ' The value-, group- and symbol-label lists.
+            tickAndCheck({editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2},
+                {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
                 editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.CheckBox26, editor.CheckBox15, editor.CheckBox32, editor.CheckBox7Alt, editor.CheckBox01, editor.CheckBox35,
-                editor.TextBox22, editor.SpinBox06, editor.CheckBox27, editor.CheckBox14, editor.CheckBox24, editor.CheckBox05, editor.CheckBox62}
-            For Each ticked As Boolean In {False, True}
-                Dim change As New ItemCheckEventArgs(0, If(ticked, CheckState.Checked, CheckState.Unchecked), If(ticked, CheckState.Unchecked, CheckState.Checked))
-                For Each list As CheckedListBox In {editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2}
-                    CallHidden(editor, "OnLegendItemCheck", list, change)
-                Next
-                For Each box As Control In boxes
-                    Assert.True(ticked = box.Enabled, box.Name)
-                Next
-            Next
+                editor.TextBox22, editor.SpinBox06, editor.CheckBox27, editor.CheckBox14, editor.CheckBox24, editor.CheckBox05, editor.CheckBox62})
         Finally
             editor.Dispose()
         End Try
@@ -1696,8 +1677,9 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The histogram editor set up as its Load does: a comment's or a line's boxes and button grey with the panel that the
-    ' item's tick in the comment or line list enables (the default comment and line are off), and come back with the tick.
+    ' The histogram editor set up as its Load does: a comment's or a line's boxes and button (the default comment and line
+    ' are off), and then, with the line ticked so the value-label list shows its label, the label's text box and ticks grey
+    ' with the panel that the item's tick in its list enables, and come back with the tick.
     <Fact>
     Public Sub HistogramEditorCommentAndLineBoxesGreyWithTheirListTick()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1705,37 +1687,21 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             SetUpHistogramEditor(editor, histogram)
-            Dim boxes() As Control = {editor.TextBoxSlot2, editor.TextBox5, editor.TextBoxSlot1, editor.SpinBoxSlot2, editor.SpinBox13, editor.SpinBoxSlot1, editor.ButtonSlot1, editor.TextBox4, editor.TextBox3, editor.TextBox22, editor.TextBox14, editor.LineSeriesBtn}
-            For Each ticked As Boolean In {False, True}
-                editor.CheckedList2.SetItemChecked(0, ticked)
-                editor.CheckedList1Get.SetItemChecked(0, ticked)
-                For Each box As Control In boxes
-                    Assert.True(ticked = box.Enabled, box.Name)
-                Next
-            Next
-        Finally
-            editor.Dispose()
-        End Try
-    End Sub
-
-    ' The histogram editor set up as its Load does, a line ticked in the line list so the value-label list shows its label:
-    ' the label's text box and ticks grey with the panel that its tick in the value-label list enables, and come back with it.
-    <Fact>
-    Public Sub HistogramEditorValueLabelBoxesGreyWithTheirListTick()
-        Dim editor As New PASS_2010.HistogramFrm
-        Try
-            Dim histogram As HistogramLayout.HistogramType
-            HistogramLayout.ApplyHistogramDefaults(1, histogram)
-            SetUpHistogramEditor(editor, histogram)
-            editor.CheckedList1Get.SetItemChecked(0, True)
-            Dim boxes() As Control = {editor.TextBox25, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsNewColumnCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck}
-            For Each ticked As Boolean In {False, True}
-                editor.CheckedListBox12.SetItemChecked(0, Not ticked)
-                editor.CheckedListBox12.SetItemChecked(0, ticked)
-                For Each box As Control In boxes
-                    Assert.True(ticked = box.Enabled, box.Name)
-                Next
-            Next
+            Dim tickAndCheck = Sub(lists() As CheckedListBox, boxes() As Control)
+                                   For Each ticked As Boolean In {False, True}
+                                       For Each list As CheckedListBox In lists
+                                           list.SetItemChecked(0, Not ticked)
+                                           list.SetItemChecked(0, ticked)
+                                       Next
+                                       For Each box As Control In boxes
+                                           Assert.True(ticked = box.Enabled, box.Name)
+                                       Next
+                                   Next
+                               End Sub
+            ' The comment and line lists, left ticked.
+            tickAndCheck({editor.CheckedList2, editor.CheckedList1Get}, {editor.TextBoxSlot2, editor.TextBox5, editor.TextBoxSlot1, editor.SpinBoxSlot2, editor.SpinBox13, editor.SpinBoxSlot1, editor.ButtonSlot1, editor.TextBox4, editor.TextBox3, editor.TextBox22, editor.TextBox14, editor.LineSeriesBtn})
+            ' The value-label list.
+            tickAndCheck({editor.CheckedListBox12}, {editor.TextBox25, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsNewColumnCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck})
         Finally
             editor.Dispose()
         End Try

@@ -26,11 +26,13 @@ Public Class OptionsTests
     End Sub
 
     ' The precision set in the options dialog (MaxIndex) is the precision the distributions use at the next start, as
-    ' in the session that set it (MaxValue = 10 ^ MaxIndex).
+    ' in the session that set it (MaxValue = 10 ^ MaxIndex); its multi-line text box (NameTextBox, where Enter starts a
+    ' new line as the dialog has no default button) keeps all its lines at the next start, not only the first.
     <Fact>
-    Public Sub PrecisionSavedOnOkIsUsedAtTheNextStart()
-        Dim precision As Double = AppGlobals.MaxValue
+    Public Sub SettingsSavedOnOkAreReadAtTheNextStart()
+        Dim before As String = AppGlobals.FontName, precision As Double = AppGlobals.MaxValue
         AppGlobals.TimeStamp = 0
+        AppGlobals.FontName = "first" & vbCrLf & "second"
         Try
             Using options As PASS_2010.OptionsFrm = ShownOptions()
                 options.LimitSpinBox.Value = -9
@@ -40,30 +42,9 @@ Public Class OptionsTests
                     ' Closing re-applies page settings to the output windows, which no test opens.
                 End Try
             End Using
-            LicenseChecker.LoadSettings()
-            Assert.Equal(0.000000001, AppGlobals.MaxValue, 15)
-        Finally
-            AppGlobals.MaxValue = precision
-        End Try
-    End Sub
-
-    ' The options dialog's multi-line text box (NameTextBox, where Enter starts a new line as the dialog has no default
-    ' button) keeps all its lines at the next start, not only the first.
-    <Fact>
-    Public Sub TextBoxLinesSavedOnOkAreReadAtTheNextStart()
-        Dim before As String = AppGlobals.FontName, precision As Double = AppGlobals.MaxValue
-        AppGlobals.TimeStamp = 0
-        AppGlobals.FontName = "first" & vbCrLf & "second"
-        Try
-            Using options As PASS_2010.OptionsFrm = ShownOptions()
-                Try
-                    options.Button2.PerformClick()
-                Catch ex As NullReferenceException
-                    ' Closing re-applies page settings to the output windows, which no test opens.
-                End Try
-            End Using
             AppGlobals.FontName = ""
             LicenseChecker.LoadSettings()
+            Assert.Equal(0.000000001, AppGlobals.MaxValue, 15)
             Assert.Equal("first" & vbCrLf & "second", AppGlobals.FontName)
         Finally
             AppGlobals.FontName = before

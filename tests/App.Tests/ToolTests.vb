@@ -455,18 +455,24 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The table of means shown with six decimals and the table 1 3 / 5 9 typed in.
+    Private Shared Function ShownMeansTableOf1359() As PASS_2010.Means2SmFrm
+        For i As Integer = 0 To 16
+            AppGlobals.LabelsB(i) = "0.000000"
+        Next
+        Dim f As New PASS_2010.Means2SmFrm
+        f.Show()
+        For Each cell In {({1, 1, 1}), ({1, 2, 3}), ({2, 1, 5}), ({2, 2, 9})}
+            StatTransferBridge.SetCellValue(f.DataSheetView, cell(0), cell(1), cell(2))
+        Next
+        Return f
+    End Function
+
     ' The table of means cleared whole (its menu's Clear over the selected cells) leaves its three SDs blank, as Reset
     ' does; they kept the values worked out as the cells emptied one by one (2.25 each for 1 3 / 5 9).
     <Fact>
     Public Sub MeansTableClearedLeavesItsSdsBlank()
-        For i As Integer = 0 To 16
-            AppGlobals.LabelsB(i) = "0.000000"
-        Next
-        Using f As New PASS_2010.Means2SmFrm
-            f.Show()
-            For Each cell In {({1, 1, 1}), ({1, 2, 3}), ({2, 1, 5}), ({2, 2, 9})}
-                StatTransferBridge.SetCellValue(f.DataSheetView, cell(0), cell(1), cell(2))
-            Next
+        Using f As PASS_2010.Means2SmFrm = ShownMeansTableOf1359()
             f.DataSheetView.Models.Selection.SetSelection(0, 0, 2, 2)
             f.HelpMenuItem.PerformClick()
             Assert.Equal(0, f.DataSheetView.NonEmptyRowCount)
@@ -478,14 +484,7 @@ Public Class ToolTests
     ' residual, 0.5 for 1 3 / 5 9): the program binds Delete to its clear on both of the table's grids.
     <Fact>
     Public Sub MeansTableResultsStayOnDelete()
-        For i As Integer = 0 To 16
-            AppGlobals.LabelsB(i) = "0.000000"
-        Next
-        Using f As New PASS_2010.Means2SmFrm
-            f.Show()
-            For Each cell In {({1, 1, 1}), ({1, 2, 3}), ({2, 1, 5}), ({2, 2, 9})}
-                StatTransferBridge.SetCellValue(f.DataSheetView, cell(0), cell(1), cell(2))
-            Next
+        Using f As PASS_2010.Means2SmFrm = ShownMeansTableOf1359()
             f.Sheet.SetActiveCell(0, 0, True)
             CallHidden(f.Spread, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete)
             Assert.Equal("0.500000", f.Sheet.GetValue(0, 0))
