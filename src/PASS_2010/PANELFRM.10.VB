@@ -53,8 +53,9 @@ Namespace PASS_2010
                         Me.Combobox1(Index).Text = ""
                     Else
                         'Remove the "%" as validation.
-                        FormattingHelpers.RemoveFirst(EntryText, "%")
-                        Me.Combobox1(Index).Text = EntryText
+                        Dim VarText As String = EntryText
+                        FormattingHelpers.RemoveFirst(VarText, "%")
+                        Me.Combobox1(Index).Text = VarText
                     End If
 
                     LabelText = Me.Label1(Index).Text

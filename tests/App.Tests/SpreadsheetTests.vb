@@ -198,6 +198,43 @@ Public Class SpreadsheetTests
         Assert.Equal("Group", selected)
     End Sub
 
+    ' A panel's variable field that takes a value or "%" and column names (type 44) opens the variable dialog on the
+    ' names; with the selection cleared there and OK pressed, the field keeps what it held, as Cancel keeps it (it
+    ' came back without its "%", the bare name "Group").
+    <Fact>
+    Public Sub VariableFieldClearedInTheDialogKeepsItsMark()
+        AppGlobals.IsRunning = False
+        AppGlobals.ProcessIndex = 1
+        AppGlobals.ErrorCount = 0
+        Dim labels() As String = AppGlobals.LabelList
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 44
+        fields(1).Values = New Object() {""}
+        Try
+            AppGlobals.LabelList = {""}
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet}, picker As New System.Windows.Forms.Timer With {.Interval = 300}
+                ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1), panel.Label1(1), panel.Button1(1), panel.LayoutPanel1(1)
+                panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+                SetHidden(panel, "Records", fields)
+                CallHidden(panel, "AddRowControls", 1, 44, 1, "Value", 10, 10, 0, 30, 100)
+                StatTransferBridge.SetColumnLabel(1, sheet, "Group")
+                panel.Combobox1(1).Text = "%Group"
+                AddHandler picker.Tick, Sub()
+                                            Dim dialog As PASS_2010.VarSelFrm = System.Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.VarSelFrm)().FirstOrDefault()
+                                            If dialog Is Nothing Then Exit Sub
+                                            picker.Stop()
+                                            dialog.Btn_Clear.PerformClick()
+                                            dialog.Btn_OK.PerformClick()
+                                        End Sub
+                picker.Start()
+                CallHidden(panel, "OnFieldEdit", panel.Combobox1(1), EventArgs.Empty)
+                Assert.Equal("%Group", panel.Combobox1(1).Text)
+            End Using
+        Finally
+            AppGlobals.LabelList = labels
+        End Try
+    End Sub
+
     ' The variable dialog's column count lays the list out in that many whole columns: five columns of a
     ' 474-pixel list are 94 pixels wide (95, rounded, ran past the list, which then scrolled its first column away).
     <Fact>
