@@ -44,8 +44,9 @@ Namespace FarPoint.Win.Spread
             Reset()
         End Sub
 
-        ''' <summary>Empties the sheet and sets every setting back to its default.</summary>
+        ''' <summary>Empties the sheet and sets every setting back to its default; a cell being edited is left unchanged.</summary>
         Public Sub Reset()
+            If View IsNot Nothing Then View.EndCellEdit(False)
             _cells = New Cells(Me, True)
             _columns = New Columns(Me, False)
             _rows = New Rows(Me)
