@@ -44,7 +44,7 @@ Namespace FarPoint.Win.Spread
             Reset()
         End Sub
 
-        ''' <summary>Empties the sheet and sets every setting back to its default; a cell being edited is left unchanged.</summary>
+        ''' <summary>Empties the sheet and sets every setting back to its default; an edit under way ends without being kept.</summary>
         Public Sub Reset()
             If View IsNot Nothing Then View.EndCellEdit(False)
             _cells = New Cells(Me, True)

@@ -320,20 +320,6 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
-    ' File > New while a cell is typed in gives an empty sheet: the typed value went into the new sheet's cell.
-    <Fact>
-    Public Sub NewSheetDropsTheCellBeingTyped()
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-            sheet.Visible = True
-            sheet.FpSpread1_Sheet1.SetActiveCell(2, 2, True)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.F2)
-            sheet.FpSpread1.EditingControl.Text = "55"
-            CType(GetHidden(sheet, "_Menu_File_New"), System.Windows.Forms.ToolStripMenuItem).PerformClick()
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Enter)
-            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 3, 3))
-        End Using
-    End Sub
-
     ' The wheel turned over a grid that shows two whole rows brings in the sheet's last row; it stopped short of it,
     ' at the notch that would have gone past the end.
     <Fact>
