@@ -9,7 +9,6 @@ Partial Public Class ScatterPlotFrm1
     Private Sub OpenDataFile(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 
         Dim DialogOpen As New OpenFileDialog
-        Dim FileReader As StreamReader
 
 
         Dim Sin As String, Sin2 As String
@@ -22,16 +21,14 @@ Partial Public Class ScatterPlotFrm1
 
         If DialogOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             AppGlobals.UserName = FileUtilities.GetParentPath(DialogOpen.FileName)
-            FileReader = New StreamReader(DialogOpen.FileName)
-
-            Sin = FileReader.ReadToEnd
+            ' Read whole and closed at once, so a file whose settings stop the reading can be saved over.
+            Sin = File.ReadAllText(DialogOpen.FileName)
             ' Files hold wrapped text, so it is unwrapped before parsing, matching the Wrap call
             ' used when saving.
             Sin2 = TextCodec.Unwrap(Sin)
             PlotParameterReader.ReadScatterPlotSettings(Sin2, _plot)
             ' Refreshes the controls so they show the settings just loaded into _plot.
             InitializeForm()
-            FileReader.Close()
         End If
 
     End Sub

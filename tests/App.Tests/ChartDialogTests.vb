@@ -2203,6 +2203,49 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter editor's Open (OpenDataFile) of the file its Save wrote stops with the overflow of the
+    ' records written at hidden separators; Save over that file afterwards, its overwrite question
+    ' answered OK, writes the editor's settings there (the file Open read isn't held open).
+    <Fact>
+    Public Sub ScatterEditorSavesOverTheFileItsOpenStoppedOn()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Dim file As String = IO.Path.Combine(folder, "settings.txt")
+        AppGlobals.UserName = folder
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            ClickNamingFile(editor.Btn_Save, file)
+            Assert.ThrowsAny(Of Exception)(Sub() ClickNamingFile(editor.Btn_Open, file))
+            ClickNamingFile(editor.Btn_Save, file)
+            Assert.Equal(TextCodec.Wrap(PlotParameterReader.DescribeScatterPlot(GetHidden(editor, "_plot"))), IO.File.ReadAllText(file))
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    ' Clicks a button while a timer names file in the file dialog it shows and answers OK to a question.
+    Private Shared Sub ClickNamingFile(ByVal button As Control, ByVal file As String)
+        Using namer As New Timer With {.Interval = 200}
+            AddHandler namer.Tick, Sub()
+                                       For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                           Dim answer = Descendants(dialog).OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+                                           Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
+                                           If nameBox IsNot Nothing AndAlso nameBox.Text <> file Then
+                                               nameBox.Text = file
+                                               answer = CType(dialog.AcceptButton, Button)
+                                           ElseIf nameBox IsNot Nothing OrElse answer Is Nothing Then
+                                               Continue For
+                                           End If
+                                           dialog.BeginInvoke(New MethodInvoker(AddressOf answer.PerformClick))
+                                           Exit For
+                                       Next
+                                   End Sub
+            namer.Start()
+            Click(button)
+        End Using
+    End Sub
+
     ' A chart editor's drawing (DrawScatterPlot) records the chart into the file the editor names
     ' (PlotMath.NextUniqueName: <InputPath>\TXFiles\<name>), where its preview and Close look for it.
     <Fact>
