@@ -3601,6 +3601,10 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.ScaleComboBox, "ScaleComboBox", Me.DetailPanel, 0, 0, 170, 24)
         PlaceControl(Me.ButtonNC1, "ButtonNC1", Me.PanelNC12, 0, 30, 100, 26)
         PlaceControl(Me.ResetButton, "ResetButton", Me.PanelNC12, 0, 62, 140, 28)
+        ' The two orange layout buttons carry an icon, which the Load resizes on a scaled screen (RefreshPlot); the first
+        ' commit names none, so each carries a blank one.
+        Me.CancelButton.Image = New System.Drawing.Bitmap(16, 16)
+        Me.ResetButton.Image = New System.Drawing.Bitmap(16, 16)
         PlaceControl(Me.HelpButtonAlt, "HelpButtonAlt", Me.Panel1, 0, 0, 100, 26)
         PlaceControl(Me.RedoButton, "RedoButton", Me.PreviewPanel, 0, 30, 100, 26)
         PlaceControl(Me.UndoButtonAlt, "UndoButtonAlt", Me.PreviewPanel, 0, 62, 100, 26)

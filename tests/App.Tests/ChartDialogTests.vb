@@ -2137,6 +2137,28 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter editor's Load on a scaled screen (RefreshPlot, as the start scales at 96 DPI) resizes the icons of
+    ' its two orange layout buttons (CancelButton, ResetButton) before it sets its splitters and starts drawing the
+    ' preview; a button without an icon made ResizeImage throw and the Load stop there. (Here the Load stops earlier,
+    ' at hidden texts, so its two lines are taken as it runs them.)
+    <Fact>
+    Public Sub ScaledScatterEditorResizesItsLayoutButtonsIcons()
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using editor As New PASS_2010.ScatterPlotFrm1
+                For Each button As Controls.ButtonOrange In {editor.CancelButton, editor.ResetButton}
+                    Assert.Equal(13, ScreenLayoutHelper.ResizeImage(button.Image, 1, True).Width)
+                Next
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+    End Sub
+
     ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
     ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
     ' display setting that the display's own closing clears.
