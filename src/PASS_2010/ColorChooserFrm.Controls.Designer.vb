@@ -499,13 +499,14 @@ Partial Class ColorChooserFrm
         PlaceControl(Me.PreviewPictureBox, "PreviewPictureBox", Me.TabPage2, 240, 9, 256, 256)
         ' The boxes that the Load lines up 3 pixels right of a label stand in rows beside it: red, green
         ' and blue (hue, saturation, luminosity) beside TitleLabel, HexLabel and RgbLabel (OnFormLoad), the
-        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons).
+        ' wheel's three beside Label4 and the segments box beside ValueLabel, before ResetButton (LayoutButtons). The
+        ' Load widens the channel boxes by the screen's scale, so they leave room before the shades at 220.
         PlaceControl(Me.SpinBox1, "SpinBox1", Me.TabPage3, 443, 6, 80, 24)
         PlaceControl(Me.SpinBox3, "SpinBox3", Me.TabPage3, 443, 32, 80, 24)
         PlaceControl(Me.SpinBox2, "SpinBox2", Me.TabPage3, 443, 58, 80, 24)
-        PlaceControl(Me.BlueSpinBox, "BlueSpinBox", Me, 129, 408, 80, 24)
-        PlaceControl(Me.RedSpinBox, "RedSpinBox", Me, 129, 356, 80, 24)
-        PlaceControl(Me.GreenSpinBox, "GreenSpinBox", Me, 129, 382, 80, 24)
+        PlaceControl(Me.BlueSpinBox, "BlueSpinBox", Me, 129, 408, 64, 24)
+        PlaceControl(Me.RedSpinBox, "RedSpinBox", Me, 129, 356, 64, 24)
+        PlaceControl(Me.GreenSpinBox, "GreenSpinBox", Me, 129, 382, 64, 24)
         PlaceControl(Me.RgbLabel, "RgbLabel", Me, 6, 408, 120, 20)
         PlaceControl(Me.SolidRadioButton, "SolidRadioButton", Me, 6, 328, 170, 22)
         PlaceControl(Me.TransparentRadioButton, "TransparentRadioButton", Me, 6, 306, 170, 22)

@@ -201,6 +201,33 @@ Public Class ColourTests
         Assert.Equal(5, cancelGap)
     End Sub
 
+    ' The colour chooser on a screen of 144 DPI, which the program scales by 1.236: the Load widens its red, green and
+    ' blue boxes by that scale from where they stand beside their labels (LayoutButtons), and each still leaves the
+    ' shades, the recent colours and their labels beside it whole.
+    <Fact>
+    Public Sub ChooserChannelBoxesLeaveTheShadesWholeOnALargerScale()
+        SetUpChooserTables()
+        Dim scaling As Boolean = AppGlobals.AnalysisData.ScalingActive
+        Dim scaleX As Single = AppGlobals.AnalysisData.ScaleFactorX, scaleY As Single = AppGlobals.AnalysisData.ScaleFactorY
+        Dim covered As New List(Of String)
+        Try
+            AppGlobals.AnalysisData.ScalingActive = True
+            AppGlobals.AnalysisData.ScaleFactorX = 1.236
+            AppGlobals.AnalysisData.ScaleFactorY = 1.236
+            WhenChooserShows(Sub(dialog)
+                                 For Each box As Control In {dialog.RedSpinBox, dialog.GreenSpinBox, dialog.BlueSpinBox}
+                                     covered.AddRange(box.Parent.Controls.Cast(Of Control)().Where(Function(c) c.Visible AndAlso Not TypeOf c Is NumericUpDown AndAlso c.Bounds.IntersectsWith(box.Bounds)).Select(Function(c) box.Name & "/" & c.Name))
+                                 Next
+                                 dialog.CancelButton.PerformClick()
+                             End Sub, Color.Blue)
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = scaling
+            AppGlobals.AnalysisData.ScaleFactorX = scaleX
+            AppGlobals.AnalysisData.ScaleFactorY = scaleY
+        End Try
+        Assert.Empty(covered)
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it: after a click on a basic colour, Down frames
     ' the colour below it and Right the one beside it, as ProcessCmdKey numbers the 88 basic colours down
     ' 11 columns of 8 (each column one hue, light to dark); after a click on a shade, Down frames the one
