@@ -22,13 +22,18 @@ Namespace Controls
 
         ' An auto-sized panel takes the size its controls need, those anchored to its right or bottom edge included, as
         ' the framework counts them; Mono leaves those out, so a docked strip of right-anchored buttons shrank to nothing.
+        ' A control anchored to the far edge alone keeps its distance from that edge, as the framework's anchoring does:
+        ' counted by its margin instead, the strip shrank (or grew) by the difference at each layout once a scaled form's
+        ' gap no longer matched the unscaled margin, and its buttons ran off its top.
         Public Overrides Function GetPreferredSize(ByVal proposedSize As Size) As Size
             Dim preferred As Size = MyBase.GetPreferredSize(proposedSize)
             If Not AutoSize Then Return preferred
             For Each child As Control In Controls
                 If (child.Anchor And (AnchorStyles.Left Or AnchorStyles.Top)) = (AnchorStyles.Left Or AnchorStyles.Top) Then Continue For
                 If Visible AndAlso Not child.Visible Then Continue For
-                preferred = New Size(Math.Max(preferred.Width, child.Right + child.Margin.Right + Padding.Right), Math.Max(preferred.Height, child.Bottom + child.Margin.Bottom + Padding.Bottom))
+                Dim keepsRight As Boolean = (child.Anchor And (AnchorStyles.Left Or AnchorStyles.Right)) = AnchorStyles.Right
+                Dim keepsBottom As Boolean = (child.Anchor And (AnchorStyles.Top Or AnchorStyles.Bottom)) = AnchorStyles.Bottom
+                preferred = New Size(Math.Max(preferred.Width, If(keepsRight, Width, child.Right + child.Margin.Right + Padding.Right)), Math.Max(preferred.Height, If(keepsBottom, Height, child.Bottom + child.Margin.Bottom + Padding.Bottom)))
             Next
             Return preferred
         End Function
