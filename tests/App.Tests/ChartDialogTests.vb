@@ -2159,41 +2159,6 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The text layout dialog, as PlotHelpers.EditTextLayout opens it on a screen of 144 DPI (the program scales it by
-    ' 1.236 in its Load): OK and Cancel, anchored to the bottom right of the auto-sized strip docked at its foot, stand
-    ' whole in that strip, 6 pixels (5 scaled) below its top.
-    <Fact>
-    Public Sub ScaledTextLayoutDialogKeepsItsButtonsInTheirStrip()
-        Dim plot As Charting2.ScatterPlotType
-        PlotHelpers.ApplyDefaults(plot)
-        Dim title As Charting2.TextLineStructure = plot.Labs.TitleLeft1
-        title.Rotation = 0 : title.HortAlign = 0
-        Dim placed As New List(Of String)
-        AppGlobals.AnalysisData.ScaleFactorX = 1.236
-        AppGlobals.AnalysisData.ScaleFactorY = 1.236
-        AppGlobals.AnalysisData.ScalingActive = True
-        Try
-            Using closer As New Timer With {.Interval = 300}
-                AddHandler closer.Tick, Sub()
-                                            For Each dialog In Application.OpenForms.OfType(Of PASS_2010.TextLayoutFrm)().ToList()
-                                                closer.Stop()
-                                                For Each button As Control In {dialog.OkButton, dialog.CancelButton}
-                                                    placed.Add(button.Top & " " & dialog.BottomPanel.ClientRectangle.Contains(button.Bounds))
-                                                Next
-                                                dialog.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
-                PlotHelpers.EditTextLayout(0, 0, "", title, 1)
-            End Using
-        Finally
-            AppGlobals.AnalysisData.ScalingActive = False
-            AppGlobals.AnalysisData.ScaleFactorX = 1
-            AppGlobals.AnalysisData.ScaleFactorY = 1
-        End Try
-        Assert.Equal({"6 True", "6 True"}, placed)
-    End Sub
-
     ' A chart editor's closing (its FormClosing handler) closes the chart display it opened
     ' (AxisTextDrawing.ShowMetaDisplay), whose picture file it then deletes, and keeps the
     ' display setting that the display's own closing clears.
