@@ -115,6 +115,7 @@ Partial Public Class PanelFrm
                         AppGlobals.WarningCount = 0
                         ScriptRunner.LoadRecords(tfilename, NumFields, ProcIdNum, Records)
                         ScriptRunner.DisplayFields(Records, NumFields, Me)
+                        ShowSheetOfRecord()
                         RichTextFormatter.SetFormattedText(RichTextBox_Notes, StringTable5.GetResourceId(135857) & FormattingHelpers.QuoteText(tfilename, False) & StringTable5.GetResourceId(135876))
                         ' TempID is cleared on open; a later save copies it into the temp-file
                         ' settings.
@@ -182,6 +183,7 @@ Partial Public Class PanelFrm
                 If ExampleFrm.ShowDialog() = 1 Then
                     ScriptRunner.LoadRecords(ExampleFrm._chosenTemplatePath, NumFields, ProcIdNum, Records)
                     ScriptRunner.DisplayFields(Records, NumFields, Me)
+                    ShowSheetOfRecord()
                     RichTextFormatter.SetFormattedText(RichTextBox_Notes, StringTable5.GetResourceId(137274) & ExampleFrm._selectedTemplate)
                 End If
                 ' The example form is disposed on every path, after its chosen path and name have
@@ -191,6 +193,16 @@ Partial Public Class PanelFrm
             Case WindowMenuItem.Name
                 LicenseChecker.CloseAllWindows()
         End Select
+    End Sub
+    ''' <summary>
+    ''' Puts the data sheet of an opened template or example into the panel's grid, which holds the sheet
+    ''' between saves, as a reset does with the default sheet.
+    ''' </summary>
+    Private Sub ShowSheetOfRecord()
+        If Spreadsheet Is Nothing Then Exit Sub
+        Spreadsheet.ResetSpread(True)
+        Spreadsheet._sheetData = StatTransferBridge.ParseSheetData(CStr(Records(CurrentIndex).Values(0)))
+        Spreadsheet.ApplySheetState()
     End Sub
     Private Sub OnRunProcedureClick(ByVal sender As Object, ByVal e As System.EventArgs)
         RunProcedure()

@@ -213,8 +213,10 @@ Public Class SpreadsheetTests
     ' The panel's reset to defaults (its File menu's first item) takes its data sheet back to the default in the grid
     ' too: the grid kept its columns, names and values while the sheet's names went back, so a column added after it
     ' went in among the grid's columns (grid 8 columns, names 5; header "Dose", name "Variable 1").
+    ' An example opened (File > Load Example) shows its sheet in the grid as well: the grid kept the values typed
+    ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid).
     <Fact>
-    Public Sub PanelResetTakesItsSheetBackInTheGrid()
+    Public Sub PanelResetAndExampleShowTheirSheetInTheGrid()
         AppGlobals.ErrorCount = 0
         Dim fields(1) As PassStructures.WorksheetData
         fields(1).ControlKind = 48
@@ -228,6 +230,23 @@ Public Class SpreadsheetTests
             CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)
             Assert.Equal(sheet._sheetData.LastIndex, sheet.FpSpread1_Sheet1.ColumnCount)
             Assert.Equal(sheet._sheetData.ColumnNames(1), sheet.FpSpread1_Sheet1.Columns(0).Label)
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+
+            Dim saved As Integer
+            AppGlobals.ReportTitle = folder
+            File.WriteAllLines(Path.Combine(folder, "ExampleTemplates_0"), {"First, one"})
+            ScriptRunner.SendChunks(saved, 0, Path.Combine(folder, "FirstExampleTemplates_0"), 1, fields, 0)
+            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+            Using picker As New System.Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            Dim dialog As PASS_2010.ExampleTemplatesFrm = System.Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.ExampleTemplatesFrm)().FirstOrDefault()
+                                            If dialog Is Nothing Then Exit Sub
+                                            picker.Stop()
+                                            dialog.OkButton.PerformClick()
+                                        End Sub
+                picker.Start()
+                CallHidden(panel, "HandleFileMenuClick", panel.SecondMenuItem, EventArgs.Empty)
+            End Using
             Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
         End Using
     End Sub
