@@ -214,9 +214,11 @@ Public Class SpreadsheetTests
     ' too: the grid kept its columns, names and values while the sheet's names went back, so a column added after it
     ' went in among the grid's columns (grid 8 columns, names 5; header "Dose", name "Variable 1").
     ' An example opened (File > Load Example) shows its sheet in the grid as well: the grid kept the values typed
-    ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid).
+    ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid). A macro's
+    ' template save (step 36) takes the grid into the sheet field first, as the File menu's save does (the file held
+    ' the field's sheet as last saved or opened, without the value typed since).
     <Fact>
-    Public Sub PanelResetAndExampleShowTheirSheetInTheGrid()
+    Public Sub PanelSheetGridFollowsResetExampleAndMacroSave()
         AppGlobals.ErrorCount = 0
         Dim fields(1) As PassStructures.WorksheetData
         fields(1).ControlKind = 48
@@ -248,6 +250,15 @@ Public Class SpreadsheetTests
                 CallHidden(panel, "HandleFileMenuClick", panel.SecondMenuItem, EventArgs.Empty)
             End Using
             Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+
+            StatTransferBridge.WriteCellValue("typed", 1, 1, sheet)
+            panel.SpreadsheetEnabled = True
+            panel.CurrentIndex = 1
+            AppGlobals.ColorSettings.OpenPath = folder
+            AppGlobals.ColorSettings.ProjectName = "macro-template"
+            panel.MacroSaveTemplate()
+            ScriptRunner.LoadRecords(Path.Combine(folder, "macro-template"), 1, 0, fields)
+            Assert.Contains("typed", CStr(fields(1).Values(0)))
         End Using
     End Sub
 
