@@ -46,7 +46,7 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>Empties the sheet and sets every setting back to its default; an edit under way ends without being kept.</summary>
         Public Sub Reset()
-            If View IsNot Nothing Then View.EndCellEdit(False)
+            If View IsNot Nothing Then View.EndCellEdit(False, False)
             _cells = New Cells(Me, True)
             _columns = New Columns(Me, False)
             _rows = New Rows(Me)
