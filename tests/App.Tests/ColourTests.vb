@@ -202,7 +202,7 @@ Public Class ColourTests
     End Sub
 
     ' The colour chooser on a screen of 144 DPI, which the program scales by 1.236: the Load widens its red, green and
-    ' blue boxes by that scale from where they stand beside their labels (LayoutButtons), and each still leaves the
+    ' blue boxes by that scale from where they stand beside their labels (OnFormLoad), and each still leaves the
     ' shades, the recent colours and their labels beside it whole.
     <Fact>
     Public Sub ChooserChannelBoxesLeaveTheShadesWholeOnALargerScale()
