@@ -57,18 +57,12 @@ Public Class MacroTests
     End Sub
 
     ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names, in
-    ' any case, 49 reads a cell of a column given by number back into a variable.
+    ' any case, 49 reads a cell of a column given by number back into a variable; a number written keeps its value
+    ' under a culture with a decimal comma.
     <Fact>
     Public Sub SheetStepsWriteAndReadTheDataSpreadsheet()
-        Assert.Equal(7.5, PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""DOSE"", 3, 3, 9", "49 73, 2, 3, dose"}))
+        Assert.Equal(7.5, PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "33 73, ""DOSE"", 3, 3, 9", "49 73, 2, 3, dose"}, "de-DE"))
         Assert.Equal(9.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
-    End Sub
-
-    ' A number that a step writes into the sheet keeps its value under a culture with a decimal comma.
-    <Fact>
-    Public Sub SheetStepWritesANumberUnderADecimalCommaCulture()
-        PlayOnTheSheet({"33 73, ""Dose"", 2, 3, 7.5", "49 73, 2, 3, dose"}, "de-DE")
-        Assert.Equal(7.5, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("dose")).Args(1).Value)
     End Sub
 
     ' Plays the lines with the data spreadsheet's column 2 labelled Dose, then closes the sheet, which writes its place
