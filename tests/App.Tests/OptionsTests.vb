@@ -12,12 +12,6 @@ Public Class OptionsTests
         EmptyHelpTables()
     End Sub
 
-    <Fact>
-    Public Sub OptionSavedOnOkIsReadAtTheNextStart()
-        StatTransferBridge.InitialColumnCapacity = 12
-        Assert.Equal(37, OptionReadAfterClosing(Sub(options) options.Button2.PerformClick()))
-    End Sub
-
     ' The options dialog closed by its close box, not OK, saves nothing: the changed option isn't
     ' read at the next start.
     <Fact>
@@ -25,7 +19,8 @@ Public Class OptionsTests
         Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Close()))
     End Sub
 
-    ' The precision set in the options dialog (MaxIndex) is the precision the distributions use at the next start, as
+    ' Options changed and closed with OK are read at the next start: a number box's value (SpinBox4, the sheet's
+    ' columns); the precision (MaxIndex) is the precision the distributions use, as
     ' in the session that set it (MaxValue = 10 ^ MaxIndex); its multi-line text box (NameTextBox, where Enter starts a
     ' new line as the dialog has no default button) keeps all its lines at the next start, not only the first.
     <Fact>
@@ -36,6 +31,7 @@ Public Class OptionsTests
         Try
             Using options As PASS_2010.OptionsFrm = ShownOptions()
                 options.LimitSpinBox.Value = -9
+                options.SpinBox4.Value = 37
                 Try
                     options.Button2.PerformClick()
                 Catch ex As NullReferenceException
@@ -43,7 +39,9 @@ Public Class OptionsTests
                 End Try
             End Using
             AppGlobals.FontName = ""
+            StatTransferBridge.InitialColumnCapacity = 0
             LicenseChecker.LoadSettings()
+            Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
             Assert.Equal(0.000000001, AppGlobals.MaxValue, 15)
             Assert.Equal("first" & vbCrLf & "second", AppGlobals.FontName)
         Finally
