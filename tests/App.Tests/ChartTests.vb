@@ -1269,49 +1269,34 @@ Public Class ChartTests
     End Sub
 
     ' A bar rises on the left axis's scale from a typed minimum at the box's foot: a count of 2 on
-    ' an axis from 1 to 2 reaches the box top, not twice the box's height, with interior lines off
-    ' and on.
+    ' an axis from 1 to 2 reaches the box top, not twice the box's height. Under a left axis from
+    ' below 0 a bar stands on 0, where the axis puts a count of 0: on an axis from -2 to 2 a count
+    ' of 2 fills 0 to 2 and an empty bin draws no bar. So with interior lines off and on.
     <Fact>
-    Public Sub HistogramBarsRiseFromATypedAxisMinimum()
-        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 1 : histo.Faces = 1
-        histo.XMin = 0 : histo.XMax = 10
-        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 8}, {0, 1, 2}, {0, 1, 1})
-        histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
-        Dim meta As Charting2.MetaType = PlotBox(10, 2)
-        meta.YMin = 1
-        For lines As Integer = 0 To 1
-            histo.InteriorLines = lines
-            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
-                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 15).ToArgb)
-                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 5).ToArgb)
-            End Using
-        Next
-    End Sub
-
-    ' Under a left axis from below 0 a bar stands on 0, where the axis puts a count of 0: on an
-    ' axis from -2 to 2 a count of 2 fills 0 to 2 and an empty bin draws no bar, with interior
-    ' lines off as with them on.
-    <Fact>
-    Public Sub HistogramBarsStandOnZeroAboveANegativeAxisMinimum()
+    Public Sub HistogramBarsStandOnTheLeftAxisScale()
         Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
         histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
         histo.XMin = 0 : histo.XMax = 10
         HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
         histo.Histo.ActiveFill = 1 : histo.Histo.Fill.BrushType = 1 : histo.Histo.Fill.SolidColor = Color.Blue
-        Dim meta As Charting2.MetaType = PlotBox(10, 2)
-        meta.YMin = -2
-        For lines As Integer = 0 To 1
-            histo.InteriorLines = lines
-            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
-                Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 35).ToArgb)
-                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(35, 85).ToArgb)
-                Assert.Equal(Color.White.ToArgb, bmp.GetPixel(85, 85).ToArgb)
-            End Using
+        For Each axisMin As Double In {1, -2}
+            Dim meta As Charting2.MetaType = PlotBox(10, 2)
+            meta.YMin = axisMin
+            For lines As Integer = 0 To 1
+                histo.InteriorLines = lines
+                Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
+                    If axisMin = 1 Then
+                        Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 15).ToArgb)
+                        Assert.Equal(Color.White.ToArgb, bmp.GetPixel(35, 5).ToArgb)
+                    Else
+                        Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(35, 35).ToArgb)
+                        Assert.Equal(Color.White.ToArgb, bmp.GetPixel(35, 85).ToArgb)
+                    End If
+                    Assert.Equal(Color.White.ToArgb, bmp.GetPixel(85, 85).ToArgb)
+                End Using
+            Next
         Next
     End Sub
 
