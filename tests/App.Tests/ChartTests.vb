@@ -1177,27 +1177,10 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' Stacked bars (type 1) without interior lines stand on one another as with them: counts of 3
-    ' and 5 in a bin reach 8, the top of the left axis the stacks set, not 5.
-    <Fact>
-    Public Sub StackedBarsWithoutInteriorLinesReachTheStacksTop()
-        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
-        histo.N = 8 : histo.NumGroups = 2 : histo.HistoType = 1 : histo.BinType = 1 : histo.BinCountIn = 1
-        histo.XMin = 0 : histo.XMax = 10 : histo.FillColorSource = 1 : histo.Faces = 1
-        HistogramLayout.ComputeHistogramBins(histo, {0, 1, 2, 3, 4, 5, 6, 7, 8}, Enumerable.Range(0, 9).ToArray, {0, 1, 1, 1, 2, 2, 2, 2, 2})
-        ReDim symbols.Group(2)
-        symbols.Group(1).Fill.BrushType = 1 : symbols.Group(1).Fill.SolidColor = Color.Red
-        symbols.Group(2).Fill.BrushType = 1 : symbols.Group(2).Fill.SolidColor = Color.Blue
-        histo.Histo.ActiveFill = 1
-        Using bmp As Bitmap = DrawnHistogram(histo, 8, symbols)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(60, 15).ToArgb)
-            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(60, 100).ToArgb)
-        End Using
-    End Sub
-
-    ' Stacked bars without interior lines keep each group's colour on its own part of the stack next to a
-    ' group with nothing in the bin, also for more than 16 groups (the sort's ties then fall either way):
-    ' 20 groups, the odd ones one point each; group 9's part was drawn in group 10's fill.
+    ' Stacked bars (type 1) without interior lines stand on one another as with them, up to the top of the
+    ' left axis the stacks set (each stood on the axis to its own count), and keep each group's colour on its
+    ' own part of the stack next to a group with nothing in the bin, also for more than 16 groups (the sort's
+    ' ties then fall either way): 20 groups, the odd ones one point each; group 9's part was drawn in group 10's fill.
     <Fact>
     Public Sub StackedBarsWithoutInteriorLinesKeepEachGroupsColour()
         Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
