@@ -937,28 +937,6 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.Lime, fill.Gradient.Color(3))
     End Sub
 
-    ' The scatter-plot editor's box for the bottom axis's reference line (CheckBox7) sets that
-    ' setting and enables its panel (HeaderPanel, as the editor's init binds them). The editor's
-    ' Load stops at hidden texts before it is ready, so the test sets its ready flag, marks a
-    ' redraw as running (none starts) and calls the box's change handler as the wired event does.
-    <Fact>
-    Public Sub ScatterEditorReferenceLineBoxSetsItsSetting()
-        Dim editor As New PASS_2010.ScatterPlotFrm1
-        Try
-            MakeScatterEditorReady(editor)
-            editor.CheckBox7.Checked = False
-            CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
-            Assert.False(editor.HeaderPanel.Enabled)
-            editor.CheckBox7.Checked = True
-            CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
-            Assert.True(editor.HeaderPanel.Enabled)
-            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
-            Assert.Equal(1, plot.AxisBottom.Ref.Active)
-        Finally
-            editor.Dispose()
-        End Try
-    End Sub
-
     ' A line added with the scatter-plot editor's add-line button spans the axes' ranges its preview's drawing worked out
     ' (the drawn record handed to OnPlotCompleted), not 0 to 0.
     <Fact>
@@ -1017,7 +995,9 @@ Public Class ChartDialogTests
     ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line and the left
     ' axis's labels, ticked off through their change handler as the editor's init binds them to their panels, disable
     ' those parts' own controls only: the first top title's font and layout buttons and the left axis's reference-line
-    ' button and box stay enabled.
+    ' button and box stay enabled. The bottom reference line's box (CheckBox7) ticked on again sets that setting and
+    ' enables its panel (HeaderPanel). The editor's Load stops at hidden texts before it is ready, so the test sets its
+    ' ready flag, marks a redraw as running (none starts) and calls the box's change handler as the wired event does.
     <Fact>
     Public Sub ScatterEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -1028,6 +1008,12 @@ Public Class ChartDialogTests
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
             AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1})
+            Assert.False(editor.HeaderPanel.Enabled)
+            editor.CheckBox7.Checked = True
+            CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
+            Assert.True(editor.HeaderPanel.Enabled)
+            Dim plot As Charting2.ScatterPlotType = GetHidden(editor, "_plot")
+            Assert.Equal(1, plot.AxisBottom.Ref.Active)
         Finally
             editor.Dispose()
         End Try
