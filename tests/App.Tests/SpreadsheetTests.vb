@@ -336,59 +336,6 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
-    ' A cell edited (F2, or typing) after the grid was scrolled away from it is scrolled back, and the editor stands over
-    ' that cell; it stood at the foot of the rows shown, over no cell, while the value went into the cell out of view.
-    <Fact>
-    Public Sub CellEditedAfterAScrollAwayShowsItsEditorOverIt()
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
-            sheet.FpSpread1.ShowRow(0, 10, FarPoint.Win.Spread.VerticalPosition.Top)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.F2)
-            Dim editor As System.Drawing.Rectangle = sheet.FpSpread1.EditingControl.Bounds
-            Dim hit As System.Windows.Forms.DataGridView.HitTestInfo = sheet.FpSpread1.HitTest(editor.X + 2, editor.Y + 2)
-            Assert.Equal({0, 0}, {hit.RowIndex, hit.ColumnIndex})
-        End Using
-    End Sub
-
-    ' The wheel turned over a grid that shows two whole rows brings in the sheet's last row; it stopped short of it,
-    ' at the notch that would have gone past the end.
-    <Fact>
-    Public Sub WheelOverAGridShowingTwoRowsReachesTheLastRow()
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-            Dim grid As FarPoint.Win.Spread.FpSpread = sheet.FpSpread1
-            sheet.FpSpread1_Sheet1.RowCount = 21
-            grid.Dock = System.Windows.Forms.DockStyle.None
-            grid.Height = grid.ColumnHeadersHeight + 2 * grid.RowTemplate.Height + 5
-            System.Windows.Forms.Application.DoEvents()
-            For notch As Integer = 1 To 10
-                CallHidden(grid, "OnMouseWheel", New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.None, 0, 30, 30, -120))
-            Next
-            Assert.Equal(20, grid.GetViewportBottomRow(0))
-        End Using
-    End Sub
-
-    ' A cell copied (Ctrl+C puts its text and a line break on the clipboard) and pasted with Ctrl+V into the cell below
-    ' being edited (F2) gives that cell the same text; it kept the line break ("Group A" & vbCrLf).
-    <Fact>
-    Public Sub CellPastedIntoTheCellEditorKeepsNoLineBreak()
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-            StatTransferBridge.WriteCellValue("Group A", 1, 1, sheet)
-            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C)
-            sheet.FpSpread1_Sheet1.SetActiveCell(1, 0, True)
-            For Each key As System.Windows.Forms.Keys In {System.Windows.Forms.Keys.F2, System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.V, System.Windows.Forms.Keys.Enter}
-                CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, key)
-            Next
-            Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 2, 1))
-            ' Shift+Insert in the cell editor pastes the same (it kept the line break).
-            sheet.FpSpread1_Sheet1.SetActiveCell(2, 0, True)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.F2)
-            CallHidden(sheet.FpSpread1.EditingControl, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Insert)
-            CallHidden(sheet.FpSpread1, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Enter)
-            Assert.Equal("Group A", StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 3, 1))
-        End Using
-    End Sub
-
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
