@@ -127,6 +127,8 @@ Partial Public NotInheritable Class PanelFrm
         ScreenLayoutHelper.WriteIniValue(ScreenLayoutHelper.SettingsFile.Fallback, Me.Name, StringTable5.GetResourceId(101152), _isClosing.ToString(), True)
 
         If Spreadsheet IsNot Nothing Then
+            ' The grid is captured first, as the File menu's save does: a macro step may have written it while hidden.
+            Spreadsheet.CaptureSheetState()
             ' Set before Close so the sheet's own closing check lets it go.
             Spreadsheet._allowClose = True
             Spreadsheet.Close()

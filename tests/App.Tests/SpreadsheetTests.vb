@@ -299,6 +299,24 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Closing the panel keeps what a macro's step 33 wrote in the hidden grid (the auto-save wrote the sheet as last
+    ' captured, without it).
+    <Fact>
+    Public Sub PanelSheetKeepsMacroStepsThroughTheClose()
+        AppGlobals.ErrorCount = 0
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 48
+        fields(1).Values = New Object() {""}
+        Dim sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+        Using panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet, .SpreadsheetEnabled = True, .CurrentIndex = 1}
+            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1)
+            SetHidden(panel, "Records", fields)
+            StatTransferBridge.WriteCellValue("typed", 1, 1, sheet)
+            CallHidden(panel, "OnPanelClosing", panel, New System.Windows.Forms.FormClosingEventArgs(System.Windows.Forms.CloseReason.UserClosing, False))
+            Assert.Contains("typed", CStr(fields(1).Values(0)))
+        End Using
+    End Sub
+
     ' Edit > Add Rows/Cols (AddRowsColsFrm) adds the rows typed in its first box when the user moves on to the
     ' second box before pressing OK.
     <Fact>
