@@ -168,6 +168,8 @@ Partial Public Class PanelFrm
             Records(tI).Values(tJ - 1) = AppGlobals.ColorSettings.OptionButton(tJ)
         Next
         Call ScriptRunner.DisplayFields(Records, NumFields, Me)
+        ' A data sheet set by the step is shown in the grid, which the saves and the close take back into the field.
+        If tI = CurrentIndex Then ShowSheetOfRecord()
     End Sub
 End Class
 End Namespace

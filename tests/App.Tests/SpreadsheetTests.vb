@@ -299,8 +299,10 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
-    ' Closing the panel keeps what a macro's step 33 wrote in the hidden grid (the auto-save wrote the sheet as last
-    ' captured, without it).
+    ' A macro's step 14 that sets the data-sheet field shows that sheet in the panel's grid, which the saves and the
+    ' close take back into the field (the grid kept its old values, which step 49 read and the next save wrote over the
+    ' field). Closing the panel keeps what a macro's step 33 wrote in the hidden grid (the auto-save wrote the sheet as
+    ' last captured, without it).
     <Fact>
     Public Sub PanelSheetKeepsMacroStepsThroughTheClose()
         AppGlobals.ErrorCount = 0
@@ -311,6 +313,13 @@ Public Class SpreadsheetTests
         Using panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet, .SpreadsheetEnabled = True, .CurrentIndex = 1}
             ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1)
             SetHidden(panel, "Records", fields)
+            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+            AppGlobals.ColorSettings.CurrentField = 1
+            AppGlobals.ColorSettings.NumOptions = 1
+            AppGlobals.ColorSettings.OptionButton = New String() {"", ""}
+            panel.MacroOptionUpdate()
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+
             StatTransferBridge.WriteCellValue("typed", 1, 1, sheet)
             CallHidden(panel, "OnPanelClosing", panel, New System.Windows.Forms.FormClosingEventArgs(System.Windows.Forms.CloseReason.UserClosing, False))
             Assert.Contains("typed", CStr(fields(1).Values(0)))
