@@ -422,6 +422,30 @@ Public Class ChartDialogTests
         Assert.True(outsideLeft)
     End Sub
 
+    ' The border histogram dialog's Load gives its right-hand caption a text longer than its place,
+    ' reaching over the margin box ArrangeControls puts at 295: a point in that box is the box's.
+    <Fact>
+    Public Sub BorderHistoRightMarginBoxIsNotUnderItsCaption()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.BorderHistoVert.VertHort = 0
+        ' The position list holds one item (hidden text), so the Load runs with position 0.
+        plot.BorderHistoVert.Position = 0
+        Dim dialog As PASS_2010.BorderHistoFrm = My.Forms.BorderHistoFrm
+        ' Untagged, the boxes show no notes: the notes box is looked up by a hidden name, and focus throws.
+        For Each control In Descendants(dialog)
+            control.Tag = Nothing
+        Next
+        Dim atBox As Control = Nothing
+        AddHandler dialog.Shown, Sub()
+                                     Dim box = dialog.SpinBoxNc1
+                                     atBox = dialog.PanelNc11.GetChildAtPoint(New Drawing.Point(box.Left + box.Width \ 2, box.Top + box.Height \ 2))
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderHisto("", New Button, plot.BorderHistoVert, 0)
+        Assert.Same(dialog.SpinBoxNc1, atBox)
+    End Sub
+
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
     ' there shows in the dot plot's settings while the fill dialog is open, and the fill dialog's
     ' Cancel puts the fill back.
