@@ -942,7 +942,7 @@ Partial Public NotInheritable Class PanelFrm
                         .BackColor = Color.FromArgb(&H8000000F)
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
-                    AddHandler .TextChanged, AddressOf OnTextboxEventIgnored2
+                    AddHandler .TextChanged, AddressOf OnTextboxChanged
                     AddHandler .DoubleClick, AddressOf OnTextboxEventIgnored3
 
                 End With

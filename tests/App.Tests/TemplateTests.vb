@@ -357,6 +357,25 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' What is typed in a panel's multi-line field of type 33 is its value, which a template save writes: the field kept
+    ' the value shown when it was filled, so a save and the close wrote the old text over what the box showed.
+    <Fact>
+    Public Sub TypedTextOfAType33FieldIsItsValue()
+        Dim fields(1) As PassStructures.WorksheetData
+        fields(1).ControlKind = 33
+        fields(1).Values = New Object() {"k"}
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
+            ReDim panel.LayoutPanel1(1), panel.Label1(1)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 33, 1, "Text", 30, 10, 0, 60, 200)
+            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(panel.Textbox1(1).Handle, &H102, New IntPtr(AscW("7"c)), IntPtr.Zero)
+            GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(panel.Textbox1(1), {message})
+            Assert.Equal("7", panel.Textbox1(1).Text)
+            Assert.Equal("7", CType(GetHidden(panel, "Records"), PassStructures.WorksheetData())(1).Values(0))
+        End Using
+    End Sub
+
     ' A check box (field 1) whose data set enables field 9 while unticked and field 2 while ticked. Reset from the File
     ' menu shows the box unticked, so field 2 goes off, as ticking and unticking the box leaves it: the box already
     ' unticked raised no change, and field 2 stayed on. So too from a page not shown, where the box's own handler passes
