@@ -36,8 +36,9 @@ Partial Public NotInheritable Class BorderHistoFrm
                 LabelNc1.Text = "Width of bar levels"
                 CaptionLabel.Text = "Width of plotted data series"
         End Select
-        ' The caption is longer than its designer place, so it stays behind the margin box it runs into.
+        ' The captions are longer than their designer places, so they stay behind the margin boxes they run into.
         CaptionLabel.SendToBack()
+        LabelNc1.SendToBack()
 
         Me.Text = _histogramTitle
         ' These values are set before the ValueChanged handlers are attached, so loading them does

@@ -422,10 +422,10 @@ Public Class ChartDialogTests
         Assert.True(outsideLeft)
     End Sub
 
-    ' The border histogram dialog's Load gives its right-hand caption a text longer than its place,
-    ' reaching over the margin box ArrangeControls puts at 295: a point in that box is the box's.
+    ' The border histogram dialog's Load gives its two captions texts longer than their places, reaching
+    ' over the margin boxes ArrangeControls puts at 175/187 and 295/299: a point in either box is the box's.
     <Fact>
-    Public Sub BorderHistoRightMarginBoxIsNotUnderItsCaption()
+    Public Sub BorderHistoMarginBoxesAreNotUnderTheirCaptions()
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         plot.BorderHistoVert.VertHort = 0
@@ -436,14 +436,16 @@ Public Class ChartDialogTests
         For Each control In Descendants(dialog)
             control.Tag = Nothing
         Next
-        Dim atBox As Control = Nothing
+        Dim atRight As Control = Nothing, atLeft As Control = Nothing
         AddHandler dialog.Shown, Sub()
-                                     Dim box = dialog.SpinBoxNc1
-                                     atBox = dialog.PanelNc11.GetChildAtPoint(New Drawing.Point(box.Left + box.Width \ 2, box.Top + box.Height \ 2))
+                                     Dim right = dialog.SpinBoxNc1, left = dialog.SpinBoxNc2
+                                     atRight = dialog.PanelNc11.GetChildAtPoint(New Drawing.Point(right.Left + right.Width \ 2, right.Top + right.Height \ 2))
+                                     atLeft = dialog.PanelNc11.GetChildAtPoint(New Drawing.Point(left.Left + left.Width \ 2, left.Top + left.Height \ 2))
                                      dialog.BeginInvoke(New MethodInvoker(Sub() dialog.Close()))
                                  End Sub
         PlotHelpers.EditBorderHisto("", New Button, plot.BorderHistoVert, 0)
-        Assert.Same(dialog.SpinBoxNc1, atBox)
+        Assert.Same(dialog.SpinBoxNc1, atRight)
+        Assert.Same(dialog.SpinBoxNc2, atLeft)
     End Sub
 
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
