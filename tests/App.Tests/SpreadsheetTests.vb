@@ -251,7 +251,8 @@ Public Class SpreadsheetTests
     ' too: the grid kept its columns, names and values while the sheet's names went back, so a column added after it
     ' went in among the grid's columns (grid 8 columns, names 5; header "Dose", name "Variable 1").
     ' An example opened (File > Load Example) shows its sheet in the grid as well: the grid kept the values typed
-    ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid). A macro's
+    ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid); one whose
+    ' file is missing loads nothing and leaves the grid as it was (1.5 dropped). A macro's
     ' template save (step 36) takes the grid into the sheet field first, as the File menu's save does (the file held
     ' the field's sheet as last saved or opened, without the value typed since).
     <Fact>
@@ -260,7 +261,7 @@ Public Class SpreadsheetTests
         Dim fields(1) As PassStructures.WorksheetData
         fields(1).ControlKind = 48
         fields(1).DefaultValues = New Object() {""}
-        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet}
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet, .SpreadsheetEnabled = True, .CurrentIndex = 1}
             ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1)
             SetHidden(panel, "Records", fields)
             StatTransferBridge.SetColumnLabel(1, sheet, "Dose")
@@ -273,24 +274,25 @@ Public Class SpreadsheetTests
 
             Dim saved As Integer
             AppGlobals.ReportTitle = folder
-            File.WriteAllLines(Path.Combine(folder, "ExampleTemplates_0"), {"First, one"})
             ScriptRunner.SendChunks(saved, 0, Path.Combine(folder, "FirstExampleTemplates_0"), 1, fields, 0)
-            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
-            Using picker As New System.Windows.Forms.Timer With {.Interval = 300}
-                AddHandler picker.Tick, Sub()
-                                            Dim dialog As PASS_2010.ExampleTemplatesFrm = System.Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.ExampleTemplatesFrm)().FirstOrDefault()
-                                            If dialog Is Nothing Then Exit Sub
-                                            picker.Stop()
-                                            dialog.OkButton.PerformClick()
-                                        End Sub
-                picker.Start()
-                CallHidden(panel, "HandleFileMenuClick", panel.SecondMenuItem, EventArgs.Empty)
-            End Using
-            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            ' An example whose file is missing loads nothing and leaves the grid as it was (its values were dropped).
+            For Each example In {"First", "Gone"}
+                File.WriteAllLines(Path.Combine(folder, "ExampleTemplates_0"), {example & ", one"})
+                StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+                Using picker As New System.Windows.Forms.Timer With {.Interval = 300}
+                    AddHandler picker.Tick, Sub()
+                                                Dim dialog As PASS_2010.ExampleTemplatesFrm = System.Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.ExampleTemplatesFrm)().FirstOrDefault()
+                                                If dialog Is Nothing Then Exit Sub
+                                                picker.Stop()
+                                                dialog.OkButton.PerformClick()
+                                            End Sub
+                    picker.Start()
+                    CallHidden(panel, "HandleFileMenuClick", panel.SecondMenuItem, EventArgs.Empty)
+                End Using
+                Assert.Equal(If(example = "First", Nothing, CObj(1.5)), StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            Next
 
             StatTransferBridge.WriteCellValue("typed", 1, 1, sheet)
-            panel.SpreadsheetEnabled = True
-            panel.CurrentIndex = 1
             AppGlobals.ColorSettings.OpenPath = folder
             AppGlobals.ColorSettings.ProjectName = "macro-template"
             panel.MacroSaveTemplate()
