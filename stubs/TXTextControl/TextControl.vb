@@ -797,7 +797,7 @@ Namespace TXTextControl
                 ' The alignments of the paragraphs whose line breaks are copied. Reading them moves the selection; Mono's box
                 ' gets its caret and anchor back too, so Shift with an arrow key moves the same end of the selection as before.
                 Dim all As String = Editor.Text
-                Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Editor)
+                Dim doc As Object = Editor.Document
                 Dim kept = If(doc Is Nothing, New String() {}, {"caret", "selection_anchor", "selection_end_anchor"}).Select(Function(n) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).Select(Function(f) Tuple.Create(f, f.GetValue(doc))).ToList()
                 Reading = True
                 _copiedAligns = ReadAligns(all).Skip(all.Substring(0, start).Count(Function(c) c = vbLf(0))).Take(_copiedText.Count(Function(c) c = vbLf(0))).ToList()
@@ -1412,6 +1412,13 @@ Namespace TXTextControl
             End Get
         End Property
 
+        ''' <summary>Mono's text document behind the box (private to it); Nothing where there is none.</summary>
+        Friend ReadOnly Property Document As Object
+            Get
+                Return GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
+            End Get
+        End Property
+
         ''' <summary>How far the box is scrolled to the right, in pixels (Mono keeps its hidden bar's value, so only a shown bar counts).</summary>
         Friend ReadOnly Property HorizontalOffset As Integer
             Get
@@ -1425,7 +1432,7 @@ Namespace TXTextControl
         ''' or stopped short of a wider line.</summary>
         Friend Sub MeasureWidth()
             If _widthPending OrElse Not IsHandleCreated Then Return
-            Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
+            Dim doc As Object = Document
             If doc Is Nothing Then Return
             _widthPending = True
             ' Lines already measured are not measured again (optimize), only their widths read.
