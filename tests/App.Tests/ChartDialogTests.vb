@@ -2150,7 +2150,7 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter editor's Load on a scaled screen (RefreshPlot, as the start scales at 96 DPI) resizes the icons of
-    ' its two orange layout buttons (CancelButton, ResetButton) before it sets its splitters and starts drawing the
+    ' its two orange layout buttons (CancelButton, ResetButton) before it turns on redrawing and starts drawing the
     ' preview; a button without an icon made ResizeImage throw and the Load stop there. (Here the Load stops earlier,
     ' at hidden texts, so its two lines are taken as it runs them.)
     <Fact>
@@ -2382,19 +2382,7 @@ Public Class ChartDialogTests
         Dim name As String = "settings.txt"
         IO.Directory.CreateDirectory(folder)
         AppGlobals.UserName = folder
-        Using namer As New Timer With {.Interval = 200}
-            AddHandler namer.Tick, Sub()
-                                       For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                           Dim nameBox = Descendants(dialog).OfType(Of ComboBox).FirstOrDefault(Function(box) box.Focused)
-                                           If nameBox Is Nothing Then Continue For
-                                           namer.Stop()
-                                           nameBox.Text = name
-                                           CType(dialog.AcceptButton, Button).PerformClick()
-                                       Next
-                                   End Sub
-            namer.Start()
-            Click(saveButton)
-        End Using
+        ClickNamingFile(saveButton, name)
         Try
             Return IO.File.ReadAllText(IO.Path.Combine(folder, name))
         Finally
