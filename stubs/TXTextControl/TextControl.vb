@@ -214,11 +214,12 @@ Namespace TXTextControl
         Private Sub ShowFormats()
             Dim all As String = Editor.Text
             If all = "" Then Return
-            Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength
+            Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength, backward As Boolean = Editor.Backward
             Reading = True
             _ownEdit = True
             ShowText(all, ReadAligns(all))
             Editor.Select(keepStart, keepLength)
+            Editor.Backward = backward
             _ownEdit = False
             Reading = False
         End Sub
@@ -272,8 +273,8 @@ Namespace TXTextControl
         ''' <summary>Applies the input format to selected text (a format set on an empty selection waits for the next text).</summary>
         Friend Sub FormatSelection()
             If Editor.SelectionLength = 0 Then Return
+            Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength, backward As Boolean = Editor.Backward
             SaveUndo()
-            Dim start As Integer = Editor.SelectionStart, length As Integer = Editor.SelectionLength
             ' A picture's placeholder keeps its size, which makes its line as tall as the picture.
             Dim pictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + length).Select(Function(i) Tuple.Create(i.Position, FormatAt(i.Position).Size)).ToList()
             ApplyFormat(start, length, New TextFormat(InputFormat))
@@ -281,6 +282,7 @@ Namespace TXTextControl
                 ApplyFormat(p.Item1, 1, New TextFormat(InputFormat) With {.Size = p.Item2})
             Next
             Editor.Select(start, length)
+            Editor.Backward = backward
             MarkChanged()
         End Sub
 
@@ -1417,6 +1419,24 @@ Namespace TXTextControl
             Get
                 Return GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
             End Get
+        End Property
+
+        ''' <summary>Whether the selection was made backwards (Shift with Left or Up), so that Shift with an arrow key moves its
+        ''' start: Mono's box then keeps its anchor at the end. Set after Select (which anchors at the start), it puts the
+        ''' caret at the start and the anchor at the end, where Shift with Left leaves them.</summary>
+        Friend Property Backward As Boolean
+            Get
+                Dim doc As Object = Document
+                Return doc IsNot Nothing AndAlso CBool(doc.GetType().GetField("selection_end_anchor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(doc))
+            End Get
+            Set(ByVal value As Boolean)
+                Dim doc As Object = Document
+                If Not value OrElse doc Is Nothing Then Return
+                Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                field("caret").SetValue(doc, field("selection_start").GetValue(doc))
+                field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
+                field("selection_end_anchor").SetValue(doc, True)
+            End Set
         End Property
 
         ''' <summary>How far the box is scrolled to the right, in pixels (Mono keeps its hidden bar's value, so only a shown bar counts).</summary>
