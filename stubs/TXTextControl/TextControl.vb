@@ -798,13 +798,11 @@ Namespace TXTextControl
                 _copiedTabs.AddRange(TabMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New TabMark With {.Position = m.Position - start, .Positions = m.Positions, .Types = m.Types}))
                 ' The alignments of the paragraphs whose line breaks are copied. Reading them moves the selection; Mono's box
                 ' gets its caret and anchor back too, so Shift with an arrow key moves the same end of the selection as before.
-                Dim all As String = Editor.Text
-                Dim doc As Object = Editor.Document
-                Dim kept = If(doc Is Nothing, New String() {}, {"caret", "selection_anchor", "selection_end_anchor"}).Select(Function(n) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).Select(Function(f) Tuple.Create(f, f.GetValue(doc))).ToList()
+                Dim all As String = Editor.Text, backward As Boolean = Editor.Backward
                 Reading = True
                 _copiedAligns = ReadAligns(all).Skip(all.Substring(0, start).Count(Function(c) c = vbLf(0))).Take(_copiedText.Count(Function(c) c = vbLf(0))).ToList()
                 Editor.Select(start, _copiedText.Length)
-                kept.ForEach(Sub(k) k.Item1.SetValue(doc, k.Item2))
+                Editor.Backward = backward
                 Reading = False
             End If
         End Sub
