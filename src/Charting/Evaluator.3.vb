@@ -42,6 +42,8 @@ NextStep:
                             nav.Groups(nav.CurrentGroup).ItemValue, nav.FocusBackColor, nav.DefaultBackColor, fields, panel)
                 Else
                     skip = 1
+                    ' Stepping back onto a field disabled since it was visited goes on along its own back-link.
+                    If direction = 2 Then nav.CurrentGroup = nav.Groups(nav.CurrentGroup).PreviousStep - 1
                 End If
             Case 2
                 skip = 1

@@ -209,6 +209,31 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' Guide Me's Back after a field already walked past has been disabled (a data set turned it off): Back passes
+    ' it and lands on the field before it, where it had stayed on the current field at every press.
+    <Fact>
+    Public Sub GuideMeBackPassesAFieldDisabledSinceItWasVisited()
+        Dim fields(3) As PassStructures.WorksheetData
+        Dim walk As PassStructures.ColorSet
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(3)
+            For index As Integer = 1 To 3
+                panel.Textbox1(index) = New Global.Controls.TextBoxNC With {.BackColor = System.Drawing.Color.White}
+                fields(index).IsEnabled = 1
+            Next
+            SetHidden(panel, "Records", fields)
+            walk.FocusBackColor = System.Drawing.Color.Yellow
+            SetHidden(panel, "_macroState", walk)
+
+            CallHidden(panel, "UpdateGuideMeButtons", "SHOW")
+            CallHidden(panel, "UpdateGuideMeButtons", "NEXT")
+            CallHidden(panel, "UpdateGuideMeButtons", "NEXT")
+            fields(2).IsEnabled = 0
+            CallHidden(panel, "UpdateGuideMeButtons", "PREVIOUS")
+            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
+            Assert.Equal(System.Drawing.Color.White, panel.Textbox1(3).BackColor)
+        End Using
+    End Sub
+
     ' Guide Me on a multi-line text field (kind 15), which the panel builds as a text box with a back-space button:
     ' the walk focuses that text box and highlights it.
     <Fact>
