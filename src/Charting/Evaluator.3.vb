@@ -125,7 +125,7 @@ NextStep:
             Select Case fields(index).ControlKind
                 Case 0, 30
                     .Textbox1(index).Focus()
-                Case 1, 42
+                Case 1, 40, 42
                     .Combobox1(index).Focus()
                 Case 2
                     .Checkbox1(index).Focus()
@@ -133,16 +133,16 @@ NextStep:
                     .Textbox1(index).Focus()
                 Case 33
                     .Textbox1(index).Focus()
-                Case 4, 43, 44, 45
+                Case 4, 41, 43, 44, 45
                     .Combobox1(index).Focus()
-                Case 5, 13, 15, 31
+                Case 5, 13, 15, 31, 49
                     .Textbox1(index).Focus()
                 Case 6
                 Case 7
                     .Textbox1(index).Focus()
                 Case 8, 9, 10, 11, 12
                     .Textbox1(index).Focus()
-                Case 14, 21
+                Case 14, 21, 38
                     .Checkbox1(index).Focus()
                 Case 16
                     .Picturebox1(index).Focus()
@@ -157,7 +157,7 @@ NextStep:
                 Case 23
                     .Picturebox1(index).Focus()
                 Case 24, 25, 26, 27, 28, 29
-                Case 34, 35, 36, 37, 38, 39, 40, 41
+                Case 34, 35, 36, 37, 39
             End Select
         End With
     End Sub

@@ -252,6 +252,34 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' Guide Me's step onto a list field (kinds 40 and 41), a text field of kind 49 or a check box of kind 38 puts the
+    ' keyboard on the field it highlights; it had stayed on the field before, which took what was typed next.
+    <Fact>
+    Public Sub GuideMeFocusesTheFieldItHighlights()
+        For Each kind As Integer In {40, 41, 49, 38}
+            Dim fields(1) As PassStructures.WorksheetData
+            Dim walk As PassStructures.ColorSet
+            Using panel As PASS_2010.PanelFrm = GuideMePanel(1), host As New Windows.Forms.Form
+                Dim field As Windows.Forms.Control
+                Select Case kind
+                    Case 40, 41 : panel.Combobox1(1) = New Global.Controls.ComboBoxNC : field = panel.Combobox1(1)
+                    Case 49 : panel.Textbox1(1) = New Global.Controls.TextBoxNC : field = panel.Textbox1(1)
+                    Case Else : panel.Checkbox1(1) = New Global.Controls.CheckBoxNC : field = panel.Checkbox1(1)
+                End Select
+                Dim fieldBefore As New Windows.Forms.TextBox
+                host.Controls.AddRange({fieldBefore, field})
+                host.Show()
+                fieldBefore.Focus()
+                fields(1).ControlKind = kind
+                fields(1).IsEnabled = 1
+
+                Evaluator.LoadPanelItems(panel, walk)
+                Evaluator.NavigateFields(1, walk, fields, panel)
+                Assert.True(host.ActiveControl Is field, "kind " & kind)
+            End Using
+        Next
+    End Sub
+
     ' Guide Me as the panel runs it (its menu items are joined after the Load's stop, so the routine is called by
     ' name): once the walk passes its last field, that field gets its own colour back.
     <Fact>
