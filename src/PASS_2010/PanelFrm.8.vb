@@ -138,6 +138,7 @@ Partial Public Class PanelFrm
                 AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, Me, OptionsFrm)
                 Dim dresults As DialogResult = OptionsFrm.ShowDialog()
                 OptionsFrm.Dispose()
+                UpdateViewModeMenu()
 
             Case ViewMenuItem.Name
                 Dim SaveFileDialog1 As New SaveFileDialog()

@@ -179,6 +179,45 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' File > Options in a procedure window: the side panel's option (CheckBox2, AppGlobals.StatusCode) unticked and
+    ' closed with OK hides the side panel in that window at once, and its View item offers to show it
+    ' (PanelFrm.UpdateViewModeMenu), as its own View toggle does; the window kept the panel and the item to hide it, so
+    ' the item's first click showed it again.
+    <Fact>
+    Public Sub ProcedureWindowFollowsTheSidePanelOption()
+        Dim status As Integer = AppGlobals.StatusCode, names() As String = AppGlobals.NameList
+        Dim output As PASS_2010.OutputFrm = AppGlobals.OutputForm, activeOutput As PASS_2010.OutputFrm = AppGlobals.ActiveOutputForm
+        Try
+            AppGlobals.TimeStamp = 0
+            AppGlobals.StatusCode = 1
+            ReDim AppGlobals.NameList(99999)
+            ' Closing the dialog re-applies the page settings to the two output windows.
+            AppGlobals.OutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            Using panel As New PASS_2010.PanelFrm, picker As New Windows.Forms.Timer With {.Interval = 300}
+                ' As the window's Load leaves it with the side panel shown.
+                CallHidden(panel, "UpdateViewModeMenu")
+                AddHandler picker.Tick, Sub()
+                                            picker.Stop()
+                                            Dim options As PASS_2010.OptionsFrm = Windows.Forms.Application.OpenForms.OfType(Of PASS_2010.OptionsFrm).First()
+                                            options.CheckBox2.Checked = False
+                                            options.Button2.PerformClick()
+                                        End Sub
+                picker.Start()
+                CallHidden(panel, "HandleFileMenuClick", panel.ToolsMenuItem, EventArgs.Empty)
+                Assert.Equal(0, AppGlobals.StatusCode)
+                Assert.Equal(StringTable5.GetResourceId(137426), panel.SixthMenuItem.Text)
+            End Using
+        Finally
+            AppGlobals.OutputForm.Dispose()
+            AppGlobals.ActiveOutputForm.Dispose()
+            AppGlobals.OutputForm = output
+            AppGlobals.ActiveOutputForm = activeOutput
+            AppGlobals.NameList = names
+            AppGlobals.StatusCode = status
+        End Try
+    End Sub
+
     ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
     ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
     <Fact>
