@@ -1292,7 +1292,7 @@ Module ScriptRunner
                 Select Case data(itemIndex).ControlKind
                     Case 1, 2, 14, 21, 38, 40, 42 : PanelModule.DispatchPanelState(2, CShort(itemIndex), data, panel)
                     Case 4, 41, 43, 44, 45 : PanelModule.DispatchPanelState(1, CShort(itemIndex), data, panel)
-                    Case 0, 3, 5, 8 To 13, 15, 30 To 32, 49 : PanelModule.DispatchPanelState(5, CShort(itemIndex), data, panel)
+                    Case 0, 3, 5, 8 To 13, 15, 30 To 33, 49 : PanelModule.DispatchPanelState(5, CShort(itemIndex), data, panel)
                 End Select
             End If
         Next itemIndex

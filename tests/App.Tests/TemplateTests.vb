@@ -410,6 +410,39 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ' A multi-line text field (type 33, field 1) whose data set enables field 2 while it holds text. Blanked, it turns
+    ' field 2 off; reset from a page not shown puts its text back and field 2 on, as typing the text does: the reset
+    ' applied the data sets of the other text fields but passed this kind by, so field 2 stayed off beside the text.
+    <Fact>
+    Public Sub ResetTextOfAType33FieldGovernsItsFields()
+        AppGlobals.ErrorCount = 0
+        Dim fields(9) As PassStructures.WorksheetData
+        fields(1).ControlKind = 33
+        fields(1).DefaultValues = New Object() {"k"}
+        fields(1).Values = New Object() {"k"}
+        fields(2).ControlKind = 0
+        fields(2).DefaultValues = New Object() {"1"}
+        fields(2).Values = New Object() {"1"}
+        For index As Integer = 3 To 9
+            fields(index).ControlKind = -1
+        Next
+        PanelModule.LoadDataSet("9" & Left(StringTable5.GetResourceId(55867), 1) & "2", 1, fields)
+        Using panel As PASS_2010.PanelFrm = GuideMePanel(9)
+            ReDim panel.LayoutPanel1(1), panel.Label1(9), panel.Button1(9)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 33, 1, "Text", 30, 10, 0, 60, 200)
+            CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 100, 10, 0, 20, 100)
+            panel.Textbox1(1).Text = "k"
+            panel.Textbox1(1).Text = ""
+            Assert.False(panel.Textbox1(2).Enabled)
+            panel.LayoutPanel1(1).Enabled = False
+            CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)
+            Assert.Equal("k", panel.Textbox1(1).Text)
+            Assert.Equal(1, fields(2).IsEnabled)
+        End Using
+    End Sub
+
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
         Dim panel As New PASS_2010.PanelFrm
