@@ -242,7 +242,6 @@ Partial Public NotInheritable Class HistogramFrm
 
    Private Sub OnOpenFileClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-      Dim mFlStream_Reader As StreamReader
       Dim mEntStr As String
       Dim mfoundStr As String
 
@@ -258,9 +257,8 @@ Partial Public NotInheritable Class HistogramFrm
             ' Stores the chosen file's folder so the next dialog opens there.
             Charting.AppGlobals.UserName = GetParentPath(.FileName)
 
-            mFlStream_Reader = New StreamReader(.FileName)
-
-            mEntStr = mFlStream_Reader.ReadToEnd()
+            ' Read whole and closed at once, so a file whose settings stop the reading can be saved over.
+            mEntStr = File.ReadAllText(.FileName)
 
             ' The stored text is unwrapped before it is parsed into _histogram.
             mfoundStr = Charting.TextCodec.Unwrap(mEntStr)
@@ -269,8 +267,6 @@ Partial Public NotInheritable Class HistogramFrm
 
             ' The controls are refreshed so they show the loaded settings.
             SetUpHistogramControls()
-
-            mFlStream_Reader.Close()
 
          End If
 
