@@ -105,10 +105,11 @@ Namespace Controls
         ' edge, at least a font's height high, and draws it through TextRenderer with its alignment's flags. A button
         ' that shows an image is left as Mono draws it: the only ones whose caption Mono drops are the shape dialog's
         ' symbol buttons, whose caption is the designer code's placeholder name, and it covered the symbols. A wholly
-        ' transparent image (the scatter editor's blank layout icons) shows nothing, so it counts as none.
+        ' transparent image narrower than the button (the scatter editor's blank layout icons) shows nothing, so it counts
+        ' as none; the symbols fill their buttons, the empty one too.
         Friend Sub DrawButtonCaption(ByVal button As ButtonBase, ByVal g As Graphics)
             Dim shown As Bitmap = TryCast(button.Image, Bitmap)
-            If button.Image IsNot Nothing AndAlso Not (shown IsNot Nothing AndAlso Linq.Enumerable.Range(0, shown.Width * shown.Height).All(Function(i) shown.GetPixel(i Mod shown.Width, i \ shown.Width).A = 0)) Then Return
+            If button.Image IsNot Nothing AndAlso Not (shown IsNot Nothing AndAlso shown.Width < button.ClientSize.Width AndAlso Linq.Enumerable.Range(0, shown.Width * shown.Height).All(Function(i) shown.GetPixel(i Mod shown.Width, i \ shown.Width).A = 0)) Then Return
             Dim p As Padding = button.Padding
             Dim layout As Rectangle = GrownLayout(button, g, New Rectangle(p.Left + 4, p.Top + 4, button.ClientSize.Width - p.Horizontal - 8, Math.Max(button.ClientSize.Height - p.Vertical - 8, button.Font.Height)), button.TextAlign)
             If layout.IsEmpty Then Return
