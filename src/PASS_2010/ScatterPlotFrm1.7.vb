@@ -521,6 +521,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' given _maxValue, _step, _selectedIndex and _currentPage and may change the
                 ' symbols.
                 symbolsBackup = AppHelpers.DeepClone(_plot.Symbols)
+                _currentPage = 0
                 PlotHelpers.EditEstimation(11, _maxValue, _step, _selectedIndex, _currentPage, 0.0, SymbolColor)
                 ' When _currentPage comes back 0, the four values are set to 100, 1, 0 and 0, and
                 ' the kept symbol groups are assigned back.

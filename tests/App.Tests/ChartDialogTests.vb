@@ -1295,6 +1295,58 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's symbol estimation dialog (Button132, LineEstimationFrm mode 11) sets every symbol group's
+    ' size while it is open; closed with its CANCEL button (the field OkButton) after an earlier OK (the field
+    ' CancelButton) had set a size, it gives the groups back the size they had before it opened.
+    <Fact>
+    Public Sub ScatterEditorSymbolEstimationCancelRestoresTheSymbolsAfterAnEarlierOk()
+        Dim editor As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+        Dim timer As New Timer With {.Interval = 50}
+        ' Untagged, the boxes show no notes: the notes box is looked up by a hidden name, and focus throws. The dialog is
+        ' made inside the editor's handler, so its tags are cleared as Mono's forms list takes it, before its first focus.
+        Dim formAdded As Reflection.FieldInfo = GetType(Application).GetField("FormAdded", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim untag As EventHandler = Sub(sender, e)
+                                        If TypeOf sender Is PASS_2010.LineEstimationFrm Then
+                                            For Each control In Descendants(CType(sender, Form))
+                                                control.Tag = Nothing
+                                            Next
+                                        End If
+                                    End Sub
+        formAdded.SetValue(Nothing, [Delegate].Combine(CType(formAdded.GetValue(Nothing), [Delegate]), untag))
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            SetHidden(editor, "_plot", plot)
+            MakeScatterEditorReady(editor)
+            Dim buttons(100) As Controls.SplitButton
+            For k As Integer = 1 To 100
+                buttons(k) = New Controls.SplitButton With {.Image = New Drawing.Bitmap(16, 16)}
+            Next
+            SetHidden(editor, "SymbolButtons", buttons)
+            Dim size As Integer = 50
+            Dim closeWith As Func(Of PASS_2010.LineEstimationFrm, Button) = Function(d) d.CancelButton
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog = Application.OpenForms.OfType(Of PASS_2010.LineEstimationFrm)().FirstOrDefault()
+                                       If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                                       timer.Stop()
+                                       dialog.SymbolSizeSpin.Value = size
+                                       closeWith(dialog).PerformClick()
+                                   End Sub
+            timer.Start()
+            CallHidden(editor, "HandleOptionButtonClick", editor.Button132, EventArgs.Empty)
+            Assert.Equal(50, CType(GetHidden(editor, "_plot"), Charting2.ScatterPlotType).Symbols.Group(2).PcntSize)
+            size = 150
+            closeWith = Function(d) d.OkButton
+            timer.Start()
+            CallHidden(editor, "HandleOptionButtonClick", editor.Button132, EventArgs.Empty)
+            Assert.Equal(50, CType(GetHidden(editor, "_plot"), Charting2.ScatterPlotType).Symbols.Group(2).PcntSize)
+        Finally
+            formAdded.SetValue(Nothing, [Delegate].Remove(CType(formAdded.GetValue(Nothing), [Delegate]), untag))
+            timer.Dispose()
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' Gives a chart editor's default instance the default chart of its kind, ready for its handlers, with the legend
     ' laid out as the editor's Load lays it out.
     Private Shared Sub GiveDefaultSettings(ByVal editor As Form, ByVal editorType As Type, ByVal settings As String)
