@@ -70,7 +70,7 @@ Partial Public Class PassFrm
             End If
 
         Next
-        strMsg = VB.Left(strMsg, Len(strMsg) - 1)
+        strMsg = VB.Left(strMsg, Len(strMsg) - 2)
     End Sub
 
     Private Sub BuildSummaryText(ByRef strMsg As String)

@@ -410,6 +410,20 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The search row's All button shows node 32, every procedure with a name (PassFrm.BuildIndexList joins them with
+    ' ": " and drops the last separator whole).
+    <Fact>
+    Public Sub AllListShowsTheNamedProcedures()
+        Try
+            AppGlobals.RegionRecords(3).Name = "Proc3"
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            Click(main.CatAll)
+            Assert.Equal("Proc3", main.ContentPanel.Controls.OfType(Of Windows.Forms.Button)().Single().Text)
+        Finally
+            AppGlobals.RegionRecords(3).Name = Nothing
+        End Try
+    End Sub
+
     ' Two list clicks that wait while the main window is busy (Recent, then Favorites) leave the list last clicked:
     ' the first fill lets the second through as it shows its wait cursor (PassFrm.HandleNodeSelection).
     <Fact>
