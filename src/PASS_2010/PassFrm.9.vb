@@ -305,10 +305,10 @@ Partial Public NotInheritable Class PassFrm
         SelectedFormID = _configPath
 
         ' A tag that starts with the three-character prefix from the string table names a
-        ' category. The rest of the tag is its number. Any other tag must parse as a node number,
+        ' category. Its number follows the tag's space. Any other tag must parse as a node number,
         ' or CInt throws.
         If Microsoft.VisualBasic.Left(SelectedFormID, 3) = StringTable5.GetResourceId(147550) Then
-            SelectedFormID = Microsoft.VisualBasic.Right(SelectedFormID, SelectedFormID.Length - 3)
+            SelectedFormID = Mid(SelectedFormID, InStr(SelectedFormID, " ") + 1)
             LoadCategory(CInt(SelectedFormID))
         Else  '(It must be a node)
             FillListBoxfromNode(CInt(SelectedFormID))
