@@ -747,6 +747,8 @@ Namespace TXTextControl
         Public Sub ResetContents()
             SaveUndo()
             _ownEdit = True
+            ' Mono's box empties its text with the selection's ends left on the old lines, and a scroll bar that goes then reads them.
+            Editor.Select(0, 0)
             Editor.Clear()
             _ownEdit = False
             _targets.Items.Clear()

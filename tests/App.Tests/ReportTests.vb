@@ -627,6 +627,29 @@ Public Class ReportTests
         Assert.Contains("Power" & lineEnd & StringTable5.GetResourceId(101395) & "Sample Size", AppGlobals.ActiveOutputForm.textControl1.Text)
     End Sub
 
+    ' File > Clear with text selected at the end of a report longer than the window empties it (Mono's box, emptied with the
+    ' selection still on the old lines, threw as its scroll bar went, and the report stayed).
+    <Fact>
+    Public Sub ClearWithTextSelectedInALongReportEmptiesIt()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Using host As New Windows.Forms.Form With {.Width = 400, .Height = 300}
+            output.textControl1.Dock = Windows.Forms.DockStyle.Fill
+            host.Controls.Add(output.textControl1)
+            host.Show()
+            output.textControl1.Text = String.Join(vbLf, Enumerable.Range(1, 100).Select(Function(i) "Power 0.8 row " & i))
+            Windows.Forms.Application.DoEvents()
+            output.textControl1.Select(output.textControl1.Text.Length - 50, 50)
+            Windows.Forms.Application.DoEvents()
+            Try
+                output.ClickMenuItem3.PerformClick()
+            Catch ex As MissingMemberException
+                ' Clear ends at the window list's hidden member names, after the report is emptied.
+            End Try
+            Assert.Equal("", output.textControl1.Text)
+        End Using
+        output.Dispose()
+    End Sub
+
     ' Lines pasted into the report from another program (Edit > Paste), one wider than the output window's text,
     ' stay within reach of its horizontal scroll bar: scrolled to the bar's end, the wide line's last character is in
     ' view (the box took the text's width from the first line alone and hid the bar).
