@@ -49,6 +49,10 @@ Partial Module PanelModule
         Case FormCode.Means2Sm
             AppGlobals.RegionRecords(ProcNum).Entered = 1
             AppHelpers.RestoreAndShow(My.Forms.Means2SmFrm)
+        Case FormCode.Intro
+            My.Forms.ProcedureWindow.ShowWindow()
+        Case FormCode.Panel
+            StatTransferBridge.ShowMainForm()
 
         Case Else
             ' The flag is set before the panel is built because the DoEvents calls below can run

@@ -393,6 +393,41 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' Procedures 62 and 73 open their own windows from their buttons (PassFrm.SelectProcedure). Added in Customize
+    ' Favorites, the main window's Favorites list's items (MenuCommands.WindowTagMenuClicked, which opens by number
+    ' through PanelModule.OpenSelectedForm) open the same windows; they built a procedure panel, which stopped in its
+    ' Panel_Init and left the procedure counted as open.
+    <Fact>
+    Public Sub FavouriteProcedureWindowAndSpreadsheetOpenAsFromTheirButtons()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Try
+            ReDim AppGlobals.IndexC(0)
+            AppGlobals.RegionRecords(62).Name = "Proc62"
+            AppGlobals.RegionRecords(73).Name = "Proc73"
+            OnFavouritesDialog(Sub(dialog)
+                                   For Each name As String In {"Proc62", "Proc73"}
+                                       dialog.ProcedureListBox.SelectedItem = name
+                                       dialog.AddtoFavsBtn.PerformClick()
+                                   Next
+                                   dialog.OKButton.PerformClick()
+                               End Sub)
+            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+            main.FavoritesList.Items(0).PerformClick()
+            main.FavoritesList.Items(1).PerformClick()
+            Assert.True(My.Forms.ProcedureWindow.Visible)
+            Assert.True(MyServices.Forms.GetSpreadsheetForm().Visible)
+            Assert.Equal(0, AppGlobals.RegionRecords(62).Entered + AppGlobals.RegionRecords(73).Entered)
+        Finally
+            For Each proc As Integer In {62, 73}
+                AppGlobals.RegionRecords(proc).Name = Nothing
+                AppGlobals.RegionRecords(proc).Entered = 0
+            Next
+            My.Forms.ProcedureWindow.Close()
+            MyServices.Forms.GetSpreadsheetForm().Hide()
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' The search row's Recent button shows node 31; its procedure buttons' context item adds to the favourites, and
     ' keeps the add caption FillListBoxfromNode gives it in every node but the Favorites node.
     <Fact>
