@@ -101,6 +101,8 @@ Partial Public NotInheritable Class PassFrm
         Text = Trim(AppGlobals.LastMessage & " " & AppGlobals.PageLayoutSettings.Version)
 
         _isLoaded = True
+        ' Set up: closing the window now asks the exit question (OnFormClosing).
+        IsInitialized = True
         ResumeLayout()
 
     End Sub

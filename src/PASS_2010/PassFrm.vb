@@ -310,7 +310,7 @@ Partial Public NotInheritable Class PassFrm
     Dim _configPath As String
     ''' <summary>
     ''' IsInitialized is Friend, so any code in the assembly can read or change it. It is False
-    ''' until something sets it.
+    ''' until the window's Load has run to its end.
     ''' </summary>
     Friend IsInitialized As Boolean
 
