@@ -23,8 +23,8 @@ Partial Module PanelModule
         '  Process parameters for known screens
         ShowWaitCursor()
         ' The limit only blocks new problems. A form whose Entered flag is already set can be
-        ' reopened even when six are open.
-        If SumFlags() >= 6 And AppGlobals.RegionRecords(ProcNum).Entered = 0 Then
+        ' reopened even when six are open, and so can the procedure window and the spreadsheet, which no flag counts.
+        If SumFlags() >= 6 And AppGlobals.RegionRecords(ProcNum).Entered = 0 And ProcNum <> FormCode.Intro And ProcNum <> FormCode.Panel Then
             Cursor.Current = Cursors.Default
             Response = MsgBox("PASS can simultaneously analyze a maximum of 6 problems.", MsgBoxStyle.Exclamation, "PASS")
             Exit Sub

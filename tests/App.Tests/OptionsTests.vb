@@ -428,6 +428,40 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' With six problems open (the six calculators, from the Tools menu), the Favorites list still opens procedure 73's
+    ' data spreadsheet, as its button does: the spreadsheet is no problem, and nothing counts it open.
+    <Fact>
+    Public Sub FavouriteSpreadsheetOpensWithSixProblemsOpen()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Dim tools() As Windows.Forms.ToolStripMenuItem = {main.Menu_Tools_ProbCalculator, main.Menu_Tools_SDEstimator, main.Menu_Tools_ChiSquare, main.Menu_Tools_ORProp, main.Menu_Tools_SurvivalConversion, main.Menu_Tools_Means2Sm}
+        Try
+            ReDim AppGlobals.IndexC(0)
+            AppGlobals.RegionRecords(73).Name = "Proc73"
+            OnFavouritesDialog(Sub(dialog)
+                                   dialog.ProcedureListBox.SelectedItem = "Proc73"
+                                   dialog.AddtoFavsBtn.PerformClick()
+                                   dialog.OKButton.PerformClick()
+                               End Sub)
+            For Each item In tools
+                MenuCommands.ToolsMenuClicked(item, EventArgs.Empty)
+            Next
+            Assert.Equal(6, PanelModule.SumFlags())
+            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() main.FavoritesList.Items(0).PerformClick()))
+            Assert.True(MyServices.Forms.GetSpreadsheetForm().Visible)
+        Finally
+            For Each proc As Integer In {72, 75, 137, 138, 144, 305}
+                AppGlobals.RegionRecords(proc).Entered = 0
+            Next
+            For Each f As Windows.Forms.Form In {My.Forms.ProbCalcFrm, My.Forms.SigmaFrm, My.Forms.ChiSquareFrm, My.Forms.OddsRatioFrm, My.Forms.SurviveFrm, My.Forms.Means2SmFrm}
+                f.Close()
+            Next
+            AppGlobals.RegionRecords(73).Name = Nothing
+            MyServices.Forms.GetSpreadsheetForm().Hide()
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' The search row's Recent button shows node 31; its procedure buttons' context item adds to the favourites, and
     ' keeps the add caption FillListBoxfromNode gives it in every node but the Favorites node.
     <Fact>
