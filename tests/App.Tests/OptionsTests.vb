@@ -393,13 +393,16 @@ Public Class OptionsTests
         End Try
     End Sub
 
-    ' Procedures 62 and 73 open their own windows from their buttons (PassFrm.SelectProcedure). Added in Customize
-    ' Favorites, the main window's Favorites list's items (MenuCommands.WindowTagMenuClicked, which opens by number
-    ' through PanelModule.OpenSelectedForm) open the same windows; they built a procedure panel, which stopped in its
-    ' Panel_Init and left the procedure counted as open.
+    ' Procedures 62 and 73 open their own windows from their buttons (PassFrm.SelectProcedure), whatever else is open.
+    ' Added in Customize Favorites, the main window's Favorites list's items (MenuCommands.WindowTagMenuClicked, which
+    ' opens by number through PanelModule.OpenSelectedForm) open the same windows, also with six problems open (the six
+    ' calculators, from the Tools menu): they built a procedure panel, which stopped in its Panel_Init and left the
+    ' procedure counted as open, and the six-problem limit refused them.
     <Fact>
     Public Sub FavouriteProcedureWindowAndSpreadsheetOpenAsFromTheirButtons()
         Dim favourites() As Integer = AppGlobals.IndexC
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Dim tools() As Windows.Forms.ToolStripMenuItem = {main.Menu_Tools_ProbCalculator, main.Menu_Tools_SDEstimator, main.Menu_Tools_ChiSquare, main.Menu_Tools_ORProp, main.Menu_Tools_SurvivalConversion, main.Menu_Tools_Means2Sm}
         Try
             ReDim AppGlobals.IndexC(0)
             AppGlobals.RegionRecords(62).Name = "Proc62"
@@ -411,52 +414,27 @@ Public Class OptionsTests
                                    Next
                                    dialog.OKButton.PerformClick()
                                End Sub)
-            Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-            main.FavoritesList.Items(0).PerformClick()
-            main.FavoritesList.Items(1).PerformClick()
-            Assert.True(My.Forms.ProcedureWindow.Visible)
-            Assert.True(MyServices.Forms.GetSpreadsheetForm().Visible)
-            Assert.Equal(0, AppGlobals.RegionRecords(62).Entered + AppGlobals.RegionRecords(73).Entered)
-        Finally
-            For Each proc As Integer In {62, 73}
-                AppGlobals.RegionRecords(proc).Name = Nothing
-                AppGlobals.RegionRecords(proc).Entered = 0
-            Next
-            My.Forms.ProcedureWindow.Close()
-            MyServices.Forms.GetSpreadsheetForm().Hide()
-            AppGlobals.IndexC = favourites
-        End Try
-    End Sub
-
-    ' With six problems open (the six calculators, from the Tools menu), the Favorites list still opens procedure 73's
-    ' data spreadsheet, as its button does: the spreadsheet is no problem, and nothing counts it open.
-    <Fact>
-    Public Sub FavouriteSpreadsheetOpensWithSixProblemsOpen()
-        Dim favourites() As Integer = AppGlobals.IndexC
-        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
-        Dim tools() As Windows.Forms.ToolStripMenuItem = {main.Menu_Tools_ProbCalculator, main.Menu_Tools_SDEstimator, main.Menu_Tools_ChiSquare, main.Menu_Tools_ORProp, main.Menu_Tools_SurvivalConversion, main.Menu_Tools_Means2Sm}
-        Try
-            ReDim AppGlobals.IndexC(0)
-            AppGlobals.RegionRecords(73).Name = "Proc73"
-            OnFavouritesDialog(Sub(dialog)
-                                   dialog.ProcedureListBox.SelectedItem = "Proc73"
-                                   dialog.AddtoFavsBtn.PerformClick()
-                                   dialog.OKButton.PerformClick()
-                               End Sub)
             For Each item In tools
                 MenuCommands.ToolsMenuClicked(item, EventArgs.Empty)
             Next
             Assert.Equal(6, PanelModule.SumFlags())
-            Assert.Equal(0, ModalForms.CountClosedWhile(Sub() main.FavoritesList.Items(0).PerformClick()))
+            Assert.Equal(0, ModalForms.CountClosedWhile(Sub()
+                                                            main.FavoritesList.Items(0).PerformClick()
+                                                            main.FavoritesList.Items(1).PerformClick()
+                                                        End Sub))
+            Assert.True(My.Forms.ProcedureWindow.Visible)
             Assert.True(MyServices.Forms.GetSpreadsheetForm().Visible)
+            Assert.Equal(0, AppGlobals.RegionRecords(62).Entered + AppGlobals.RegionRecords(73).Entered)
         Finally
-            For Each proc As Integer In {72, 75, 137, 138, 144, 305}
+            For Each proc As Integer In {62, 73, 72, 75, 137, 138, 144, 305}
                 AppGlobals.RegionRecords(proc).Entered = 0
             Next
             For Each f As Windows.Forms.Form In {My.Forms.ProbCalcFrm, My.Forms.SigmaFrm, My.Forms.ChiSquareFrm, My.Forms.OddsRatioFrm, My.Forms.SurviveFrm, My.Forms.Means2SmFrm}
                 f.Close()
             Next
+            AppGlobals.RegionRecords(62).Name = Nothing
             AppGlobals.RegionRecords(73).Name = Nothing
+            My.Forms.ProcedureWindow.Close()
             MyServices.Forms.GetSpreadsheetForm().Hide()
             AppGlobals.IndexC = favourites
         End Try
