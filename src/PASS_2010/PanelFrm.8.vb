@@ -156,10 +156,7 @@ Partial Public Class PanelFrm
                         AppGlobals.WarningCount = 1
                         ' The grid is captured into Values(0) of the current record before
                         ' SendChunks, so the saved file includes any unsaved spreadsheet edits.
-                        If SpreadsheetEnabled = True Then
-                            Spreadsheet.CaptureSheetState()
-                            Records(CurrentIndex).Values(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
-                        End If
+                        TakeSheetIntoRecord()
                         Dim FW As Integer
                         ScriptRunner.SendChunks(FW, 0, tfilename, NumFields, Records, ProcIdNum)
                         ' Only FW = 1 counts as success; any other value, including the default 0,
@@ -195,6 +192,15 @@ Partial Public Class PanelFrm
             Case WindowMenuItem.Name
                 LicenseChecker.CloseAllWindows()
         End Select
+    End Sub
+    ''' <summary>
+    ''' Takes the panel's grid into the data-sheet field of the current record, so a save writes what the grid shows.
+    ''' </summary>
+    Private Sub TakeSheetIntoRecord()
+        If SpreadsheetEnabled = True Then
+            Spreadsheet.CaptureSheetState()
+            Records(CurrentIndex).Values(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
+        End If
     End Sub
     ''' <summary>
     ''' Puts the data sheet of an opened template or example into the panel's grid, which holds the sheet

@@ -123,10 +123,7 @@ Partial Public Class PanelFrm
         AppGlobals.WarningCount = 1
         tfilename = System.IO.Path.Combine(AppGlobals.ColorSettings.OpenPath, Trim(AppGlobals.ColorSettings.ProjectName))
         ' The grid is captured into its field first, as the File menu's save does.
-        If SpreadsheetEnabled = True Then
-            Spreadsheet.CaptureSheetState()
-            Records(CurrentIndex).Values(0) = StatTransferBridge.BuildSheetText(Spreadsheet._sheetData)
-        End If
+        TakeSheetIntoRecord()
         ScriptRunner.SendChunks(tI0, 2, tfilename, NumFields, Records, ProcIdNum)
         ' Only a status of 1 counts as saved. tI0 starts at 0, so anything SendChunks does not set
         ' to 1 reports failure.
