@@ -181,8 +181,9 @@ Partial Public Class PanelFrm
                 If ExampleFrm.ShowDialog() = 1 Then
                     ScriptRunner.LoadRecords(ExampleFrm._chosenTemplatePath, NumFields, ProcIdNum, Records)
                     ScriptRunner.DisplayFields(Records, NumFields, Me)
-                    ' Only a file LoadRecords read has a sheet to show; a missing one leaves the grid as it was.
-                    If FileUtilities.FileExists(ExampleFrm._chosenTemplatePath) <> 0 Then ShowSheetOfRecord()
+                    ' Only a file LoadRecords read has a sheet to show: it clears the name of a missing one, which
+                    ' leaves the grid as it was.
+                    If ExampleFrm._chosenTemplatePath <> "" Then ShowSheetOfRecord()
                     RichTextFormatter.SetFormattedText(RichTextBox_Notes, StringTable5.GetResourceId(137274) & ExampleFrm._selectedTemplate)
                 End If
                 ' The example form is disposed on every path, after its chosen path and name have
