@@ -97,7 +97,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Menu_Window_Last4 = NewMenuItem("Menu_Window_Last4")
         Me.Menu_Window_Last5 = NewMenuItem("Menu_Window_Last5")
         Me.Menu_Window_Last6 = NewMenuItem("Menu_Window_Last6")
-        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.SeparatorFive, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.Menu_Window_Separator2, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.WindowSeparator, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.ToolStripSeparator51, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
+        Me.WindowMenu.DropDownItems.AddRange(New ToolStripItem() {Me.Menu_Window_PASSHome, Me.SeparatorFive, Me.Menu_Window_Output, Me.Menu_Window_OutputGallery, Me.Menu_Window_OutputSpreadsheet, Me.WindowSeparator, Me.Menu_Window_Recent, Me.Menu_Window_Favorites, Me.Menu_Window_Separator2, Me.Menu_Window_OutputSaved1, Me.Menu_Window_OutputSaved2, Me.Menu_Window_OutputSaved3, Me.Menu_Window_OutputSaved4, Me.Menu_Window_OutputSaved5, Me.ToolStripSeparator51, Me.Menu_Window_Last1, Me.Menu_Window_Last2, Me.Menu_Window_Last3, Me.Menu_Window_Last4, Me.Menu_Window_Last5, Me.Menu_Window_Last6})
 
         Me.Menu_Help_PASSHomeHelp = NewMenuItem("Menu_Help_PASSHomeHelp")
         Me.Menu_Help_ViewPDF = NewMenuItem("Menu_Help_ViewPDF")

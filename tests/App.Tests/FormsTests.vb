@@ -62,6 +62,27 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' The main window's Window menu sets the numbered output windows apart with Menu_Window_Separator2, which
+    ' PanelLayout.SetFormProperties shows only while one is open, as in the panel and output windows: with
+    ' none open no two separators stand together, with one the separator stands right above it. (The window
+    ' list reaches the items by hidden member names, so the test sets them as it does.)
+    <Fact>
+    Public Sub MainWindowMenuSetsNumberedOutputWindowsApart()
+        Using main As New PASS_2010.PassFrm
+            Dim items As ToolStripItemCollection = main.WindowMenu.DropDownItems
+            For Each open As Boolean In {False, True}
+                For Each item As ToolStripItem In {main.Menu_Window_OutputSaved1, main.Menu_Window_OutputSaved2, main.Menu_Window_OutputSaved3, main.Menu_Window_OutputSaved4, main.Menu_Window_OutputSaved5}
+                    item.Available = False
+                Next
+                main.Menu_Window_Separator2.Available = open
+                main.Menu_Window_OutputSaved1.Available = open
+                Dim shown As List(Of ToolStripItem) = items.Cast(Of ToolStripItem)().Where(Function(i) i.Available).ToList()
+                Assert.DoesNotContain(Enumerable.Range(1, shown.Count - 1), Function(k) TypeOf shown(k) Is ToolStripSeparator AndAlso TypeOf shown(k - 1) Is ToolStripSeparator)
+                If open Then Assert.Same(main.Menu_Window_Separator2, shown(shown.IndexOf(main.Menu_Window_OutputSaved1) - 1))
+            Next
+        End Using
+    End Sub
+
     ' Help > Contact Us in a procedure panel and in the output window opens the contact window, as the
     ' main window's item does: MenuCommands.HelpMenuClicked serves their Help items under the main
     ' window's item names.
