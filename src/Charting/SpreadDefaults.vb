@@ -104,7 +104,7 @@ Module SpreadDefaults
                         Do
                             FormatString = StringTable5.GetResourceId(310741) & CStr(11 - i)
                             ' Width of text (includes "-" if neg, and "." if decimals > 0
-                            txt = Format(value)   ' (decimals)
+                            txt = Format(value, FormatString)   ' (decimals)
                             size = g.MeasureString(txt, appearance.Font)
                             len = size.Width
                             i += 1

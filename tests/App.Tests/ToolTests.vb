@@ -491,6 +491,21 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The calculators' grids paint a number in the general format with the most decimals whose text fits the cell,
+    ' trying the decimal formats from eleven down. The painter measured the number's unformatted text, so it kept
+    ' the eleven-decimal format however wide its text: with stand-in formats a 3 typed into a 60-pixel column showed
+    ' as "00000000", the end of "3.00000000000".
+    <Fact>
+    Public Sub GridNumberIsPaintedInAFormatThatFitsTheCell()
+        Dim cell As New SpreadDefaults.FormattedGeneralCellType(StringTable5.GetResourceId(320802))
+        Dim look As New FarPoint.Win.Spread.Appearance With {.Font = Drawing.SystemFonts.DefaultFont}
+        Using picture As New Drawing.Bitmap(300, 30), g As Drawing.Graphics = Drawing.Graphics.FromImage(picture)
+            Dim elevenDecimals As Single = g.MeasureString(Format(2.5, StringTable5.GetResourceId(310741) & "11"), look.Font).Width
+            cell.PaintCell(g, New Drawing.Rectangle(0, 0, CInt(elevenDecimals) - 2, 22), look, 2.5, False, False, 1)
+            Assert.True(g.MeasureString(Format(2.5, cell.FormatString), look.Font).Width < elevenDecimals - 2)
+        End Using
+    End Sub
+
     ' On a scaled screen the table of means' Reset keeps the data grid's columns as wide as its Load made them; the
     ' width was set before the sheet's Reset, which put the columns back to their unscaled default (49 became 60).
     <Fact>
