@@ -109,8 +109,8 @@ Module SpreadDefaults
                             len = size.Width
                             i += 1
                         Loop Until len < w Or i > 11   ' cell width
-                        ' i passes 11 only after the zero-decimal attempt has run.
-                        If i > 11 Then
+                        ' The fill stands only when even the zero-decimal text is too wide.
+                        If len >= w Then
                             SpreadHelpers.FillTextToWidth(StringTable5.GetResourceId(311314), w, value, g, appearance)
                         End If
                     Else

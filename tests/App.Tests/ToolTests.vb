@@ -492,17 +492,25 @@ Public Class ToolTests
     End Sub
 
     ' The calculators' grids paint a number in the general format with the most decimals whose text fits the cell,
-    ' trying the decimal formats from eleven down. The painter measured the number's unformatted text, so it kept
-    ' the eleven-decimal format however wide its text: with stand-in formats a 3 typed into a 60-pixel column showed
-    ' as "00000000", the end of "3.00000000000".
+    ' trying the decimal formats from eleven down, and draw the fill (centred) only when even no decimals are too
+    ' wide. The painter measured the number's unformatted text, so it kept the eleven-decimal format however wide its
+    ' text, and it drew the fill whenever it got to no decimals, even when that text fitted. With stand-in formats a
+    ' 3 typed into the SD estimator's 58-pixel weight column showed as "00000000", the end of "3.00000000000", and
+    ' 1234567.891 there as the fill.
     <Fact>
     Public Sub GridNumberIsPaintedInAFormatThatFitsTheCell()
         Dim cell As New SpreadDefaults.FormattedGeneralCellType(StringTable5.GetResourceId(320802))
         Dim look As New FarPoint.Win.Spread.Appearance With {.Font = Drawing.SystemFonts.DefaultFont}
+        Dim decimals As String = StringTable5.GetResourceId(310741)
         Using picture As New Drawing.Bitmap(300, 30), g As Drawing.Graphics = Drawing.Graphics.FromImage(picture)
-            Dim elevenDecimals As Single = g.MeasureString(Format(2.5, StringTable5.GetResourceId(310741) & "11"), look.Font).Width
+            Dim elevenDecimals As Single = g.MeasureString(Format(2.5, decimals & "11"), look.Font).Width
             cell.PaintCell(g, New Drawing.Rectangle(0, 0, CInt(elevenDecimals) - 2, 22), look, 2.5, False, False, 1)
             Assert.True(g.MeasureString(Format(2.5, cell.FormatString), look.Font).Width < elevenDecimals - 2)
+            ' The digits of these formats make 123 narrower with no decimals than with one.
+            Dim between As Single = (g.MeasureString(Format(123.0, decimals & "0"), look.Font).Width + g.MeasureString(Format(123.0, decimals & "1"), look.Font).Width) / 2
+            cell.PaintCell(g, New Drawing.Rectangle(0, 0, CInt(between), 22), look, 123.0, False, False, 1)
+            Assert.Equal(decimals & "0", cell.FormatString)
+            Assert.NotEqual(FarPoint.Win.Spread.CellHorizontalAlignment.Center, look.HorizontalAlignment)
         End Using
     End Sub
 
