@@ -104,13 +104,13 @@ Module SpreadDefaults
                         Do
                             FormatString = StringTable5.GetResourceId(310741) & CStr(11 - i)
                             ' Width of text (includes "-" if neg, and "." if decimals > 0
-                            txt = Format(value)   ' (decimals)
+                            txt = Format(value, FormatString)   ' (decimals)
                             size = g.MeasureString(txt, appearance.Font)
                             len = size.Width
                             i += 1
                         Loop Until len < w Or i > 11   ' cell width
-                        ' i passes 11 only after the zero-decimal attempt has run.
-                        If i > 11 Then
+                        ' The fill stands only when even the zero-decimal text is too wide.
+                        If len >= w Then
                             SpreadHelpers.FillTextToWidth(StringTable5.GetResourceId(311314), w, value, g, appearance)
                         End If
                     Else
