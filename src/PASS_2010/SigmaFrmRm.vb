@@ -203,10 +203,10 @@ Partial Public NotInheritable Class SigmaFrm
                                             p = msBetween / msWithin : p = groupSize * (p - 1) / (1 + p / (groupSize - 1)) : p = p / 2 : ReDim values(13)
                                             values(1) = groupSize : values(2) = p
                                             ' The root is searched in (-0.999999, 0.999999) with
-                                            ' tolerance 1e-8, and values(3) is read after the
-                                            ' call.
+                                            ' tolerance 1e-8. The SD takes the sum p the root is
+                                            ' sought for, so it stands also where none exists.
                                             rho = ExactOddsMath.BrentRootWithLogging(20, 0, -0.999999, 0.999999, 0.00000001, values, 100, Me)
-                                            v2 = 1 - 2 * values(3) / groupSize / (groupSize - 1)
+                                            v2 = 1 - 2 * p / groupSize / (groupSize - 1)
 
                                             If v2 > 0 Then
                                                 v2 = msWithin / v2 : NoteTextBox.Text = Math.Sqrt(Math.Abs(v2))

@@ -378,6 +378,14 @@ Public Class ToolTests
             f.AltOptionRadioButton.Checked = True
             Assert.False(f.OptionRadioButton.Checked)
             Assert.Equal(0.6367820132143127, CDbl(f.InputTextBox.Text), 6)
+            ' MSB 0.2, MSW 1, groups of 3: the mean correlation -4/11 lies below any 2r + r^2 can give over 3, so no
+            ' root is found; the SD is still the first option's, Sqrt(1 / (1 + 4/11)) (it showed 866.03, taken from the
+            ' search's end at 0.999999).
+            f.PathTextBox.Text = "0.2"
+            f.ReferenceTextBox.Text = "1"
+            f.ValueTextBox.Text = "3"
+            Assert.Equal(Math.Sqrt(11 / 15), CDbl(f.NoteTextBox.Text), 9)
+            Assert.Equal("", f.InputTextBox.Text)
         End Using
     End Sub
 
