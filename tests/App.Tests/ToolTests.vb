@@ -223,6 +223,26 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' S distribution (type 16), median 0, rate 1, G 1, H 2, the logistic: Pr(X <= 11) = 0.9999833; x = 12 lies above
+    ' the 0.99999 quantile (11.51), where ComputePowerLawIntegral holds, so the root search has no bracket and the boxes
+    ' stay empty (they showed its no-result value, -1.7E+308 and 1.7E+308).
+    <Fact>
+    Public Sub ProbabilityCalculatorsSDistributionPastItsSearchShowsNoResult()
+        AppGlobals.ProbIndex = 16
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "0"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC8.Text = "1"
+            f.TextBoxNC9.Text = "2"
+            f.TextBoxNC6.Text = "11"
+            Assert.Equal(0.9999833, CDbl(f.InputTextBox.Text), 7)
+            f.TextBoxNC6.Text = "12"
+            Assert.Equal("", f.InputTextBox.Text)
+            Assert.Equal("", f.ValueTextBox.Text)
+        End Using
+    End Sub
+
     ' Studentized range inverse (type 14), 5 degrees of freedom and 20 groups: Pr(Q <= q) = 0.999 at q = 19.50. The
     ' search starts from AS 190.2's first guess, whose degrees-of-freedom term is (t^3 + t) / (4 df).
     <Fact>
