@@ -223,6 +223,26 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' S distribution (type 16), median 0, rate 1, G 1, H 2, the logistic: Pr(X <= 11) = 0.9999833; x = 12 lies above
+    ' the 0.99999 quantile (11.51), where ComputePowerLawIntegral holds, so the root search has no bracket and the boxes
+    ' stay empty (they showed its no-result value, -1.7E+308 and 1.7E+308).
+    <Fact>
+    Public Sub ProbabilityCalculatorsSDistributionPastItsSearchShowsNoResult()
+        AppGlobals.ProbIndex = 16
+        Using f As New PASS_2010.ProbCalcFrm
+            f.Show()
+            f.TextBoxNC7.Text = "0"
+            f.TextBoxNC10.Text = "1"
+            f.TextBoxNC8.Text = "1"
+            f.TextBoxNC9.Text = "2"
+            f.TextBoxNC6.Text = "11"
+            Assert.Equal(0.9999833, CDbl(f.InputTextBox.Text), 7)
+            f.TextBoxNC6.Text = "12"
+            Assert.Equal("", f.InputTextBox.Text)
+            Assert.Equal("", f.ValueTextBox.Text)
+        End Using
+    End Sub
+
     ' Studentized range inverse (type 14), 5 degrees of freedom and 20 groups: Pr(Q <= q) = 0.999 at q = 19.50. The
     ' search starts from AS 190.2's first guess, whose degrees-of-freedom term is (t^3 + t) / (4 df).
     <Fact>
@@ -378,6 +398,14 @@ Public Class ToolTests
             f.AltOptionRadioButton.Checked = True
             Assert.False(f.OptionRadioButton.Checked)
             Assert.Equal(0.6367820132143127, CDbl(f.InputTextBox.Text), 6)
+            ' MSB 0.2, MSW 1, groups of 3: the mean correlation -4/11 lies below any 2r + r^2 can give over 3, so no
+            ' root is found; the SD is still the first option's, Sqrt(1 / (1 + 4/11)) (it showed 866.03, taken from the
+            ' search's end at 0.999999).
+            f.PathTextBox.Text = "0.2"
+            f.ReferenceTextBox.Text = "1"
+            f.ValueTextBox.Text = "3"
+            Assert.Equal(Math.Sqrt(11 / 15), CDbl(f.NoteTextBox.Text), 9)
+            Assert.Equal("", f.InputTextBox.Text)
         End Using
     End Sub
 
