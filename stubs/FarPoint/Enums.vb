@@ -8,7 +8,6 @@ Namespace FarPoint.Win.Spread
     End Enum
 
     Public Enum CellVerticalAlignment
-        General
         Center
     End Enum
 

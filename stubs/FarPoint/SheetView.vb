@@ -540,11 +540,9 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly _sheet As SheetView
         Private _items As New Dictionary(Of Integer, Column)
         Private ReadOnly _default As Column
-        Friend ReadOnly IsRowHeader As Boolean
 
         Friend Sub New(ByVal sheet As SheetView, ByVal isRowHeader As Boolean)
             _sheet = sheet
-            Me.IsRowHeader = isRowHeader
             _default = New Column(sheet, Me, -1) With {.Width = If(isRowHeader, 40, 60)}
         End Sub
 

@@ -20,10 +20,7 @@ Namespace FarPoint.Win.Spread
 
     Public Class NamedStyle
         Inherits StyleInfo
-        Public Property Name As String
-
         Public Sub New(ByVal name As String)
-            Me.Name = name
         End Sub
     End Class
 

@@ -709,7 +709,7 @@ Namespace TXTextControl
                 Return
             End If
             Editor.Select(img.Position, 1)
-            If e.Button = MouseButtons.Right Then RaiseEvent ImageRightClicked(Me, New ImageEventArgs(img))
+            If e.Button = MouseButtons.Right Then RaiseEvent ImageRightClicked(Me, New ImageEventArgs)
         End Sub
 
         ''' <summary>A click on the text of a link to a target of this document raises DocumentLinkClicked.</summary>

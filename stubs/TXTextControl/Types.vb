@@ -493,11 +493,6 @@ Namespace TXTextControl
 
     Public Class ImageEventArgs
         Inherits EventArgs
-        Friend ReadOnly Image As Image
-
-        Friend Sub New(ByVal image As Image)
-            Me.Image = image
-        End Sub
     End Class
 
     Public Delegate Sub ImageEventHandler(ByVal sender As Object, ByVal e As ImageEventArgs)
