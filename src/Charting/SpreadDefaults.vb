@@ -104,7 +104,8 @@ Module SpreadDefaults
                         Do
                             FormatString = StringTable5.GetResourceId(310741) & CStr(11 - i)
                             ' Width of text (includes "-" if neg, and "." if decimals > 0
-                            txt = Format(value, FormatString)   ' (decimals)
+                            ' A number held as text is painted as it stands, so its own text is measured.
+                            txt = If(TypeOf value Is String, CStr(value), Format(value, FormatString))   ' (decimals)
                             size = g.MeasureString(txt, appearance.Font)
                             len = size.Width
                             i += 1

@@ -539,6 +539,11 @@ Public Class ToolTests
             cell.PaintCell(g, New Drawing.Rectangle(0, 0, CInt(between), 22), look, 123.0, False, False, 1)
             Assert.Equal(decimals & "0", cell.FormatString)
             Assert.NotEqual(FarPoint.Win.Spread.CellHorizontalAlignment.Center, look.HorizontalAlignment)
+            ' A number held as text (the table of means' results) is painted as it stands, so the fill stands when that
+            ' text is too wide; the format's own text was measured, and the number's end was shown.
+            Dim held As String = "-1234567.25"
+            cell.PaintCell(g, New Drawing.Rectangle(0, 0, CInt(g.MeasureString(held, look.Font).Width) - 4, 22), look, held, False, False, 1)
+            Assert.Equal(FarPoint.Win.Spread.CellHorizontalAlignment.Center, look.HorizontalAlignment)
         End Using
     End Sub
 
