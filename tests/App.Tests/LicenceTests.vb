@@ -48,22 +48,31 @@ Public Class LicenceTests
         Assert.Equal(today, Layout(290210, 324658))
         Assert.Equal(today, Layout(290210, 326109))
 
-        ' In that state a calculation is refused: the licence message, then the registration
-        ' dialog, each closed here by a timer that runs in their modal loops.
+        ' In that state a calculation chosen from a procedure window's Run menu is refused: the
+        ' licence message, then the registration dialog, each closed here by a timer that runs in
+        ' their modal loops. The window is the one the second opening shows, whose Load joins the
+        ' Run menu before it stops (its error messages closed).
         AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         AppGlobals.ActiveOutputForm.ProcNotRunning = True
         Dim dialogs As New List(Of Windows.Forms.Form)
-        Using panel As New PASS_2010.PanelFrm, closer As New Windows.Forms.Timer With {.Interval = 300}
-            AddHandler closer.Tick, Sub()
-                                        For Each open As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
-                                            If open.Modal AndAlso Not dialogs.Contains(open) Then dialogs.Add(open) : open.Close()
-                                        Next
-                                    End Sub
-            Dim foreColor As Drawing.Color = panel.GreenButton.ForeColor
-            closer.Start()
-            panel.RunProcedure()
-            Assert.Equal(foreColor, panel.GreenButton.ForeColor)
-        End Using
+        InProcedureWindow5(Sub()
+                               ModalForms.CountClosedWhile(Sub() PanelModule.OpenSelectedForm(5))
+                               Dim panel As PASS_2010.PanelFrm = AppGlobals.PanelForms(5)
+                               Using closer As New Windows.Forms.Timer With {.Interval = 300}
+                                   AddHandler closer.Tick, Sub()
+                                                               For Each open As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                                                   If open.Modal AndAlso Not dialogs.Contains(open) Then dialogs.Add(open) : open.Close()
+                                                               Next
+                                                           End Sub
+                                   Dim foreColor As Drawing.Color = panel.GreenButton.ForeColor
+                                   closer.Start()
+                                   ' The messages the opening left run first, as the window's message loop runs them
+                                   ' before a click; left queued, Mono's licence message is gone before the first tick.
+                                   Windows.Forms.Application.DoEvents()
+                                   panel.PrintMenuItem.PerformClick()
+                                   Assert.Equal(foreColor, panel.GreenButton.ForeColor)
+                               End Using
+                           End Sub)
         Assert.True(AppGlobals.ActiveOutputForm.ProcNotRunning)
         Assert.Equal(2, dialogs.Count)
         Assert.Equal(AppGlobals.LastMessage & StringTable5.GetResourceId(136677), dialogs(0).Text)
