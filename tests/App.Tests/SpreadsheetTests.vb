@@ -254,9 +254,12 @@ Public Class SpreadsheetTests
     ' before, which the next save or close then wrote over the example's sheet (value 1.5 left in the grid); one whose
     ' file is missing loads nothing and leaves the grid as it was (1.5 dropped). A macro's
     ' template save (step 36) takes the grid into the sheet field first, as the File menu's save does (the file held
-    ' the field's sheet as last saved or opened, without the value typed since).
+    ' the field's sheet as last saved or opened, without the value typed since). A macro's step 14 that sets the field
+    ' shows that sheet in the grid (the grid kept its old values, which step 49 read and the next save wrote over the
+    ' field). Closing the panel keeps what was written in the hidden grid, as a macro's step 33 writes (the auto-save
+    ' wrote the sheet as last captured, without it).
     <Fact>
-    Public Sub PanelSheetGridFollowsResetExampleAndMacroSave()
+    Public Sub PanelSheetGridFollowsResetExampleMacroStepsAndClose()
         AppGlobals.ErrorCount = 0
         Dim fields(1) As PassStructures.WorksheetData
         fields(1).ControlKind = 48
@@ -298,33 +301,15 @@ Public Class SpreadsheetTests
             panel.MacroSaveTemplate()
             ScriptRunner.LoadRecords(Path.Combine(folder, "macro-template"), 1, 0, fields)
             Assert.Contains("typed", CStr(fields(1).Values(0)))
-        End Using
-    End Sub
 
-    ' A macro's step 14 that sets the data-sheet field shows that sheet in the panel's grid, which the saves and the
-    ' close take back into the field (the grid kept its old values, which step 49 read and the next save wrote over the
-    ' field). Closing the panel keeps what a macro's step 33 wrote in the hidden grid (the auto-save wrote the sheet as
-    ' last captured, without it).
-    <Fact>
-    Public Sub PanelSheetKeepsMacroStepsThroughTheClose()
-        AppGlobals.ErrorCount = 0
-        Dim fields(1) As PassStructures.WorksheetData
-        fields(1).ControlKind = 48
-        fields(1).Values = New Object() {""}
-        Dim sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-        Using panel As New PASS_2010.PanelFrm With {.NumFields = 1, .Spreadsheet = sheet, .SpreadsheetEnabled = True, .CurrentIndex = 1}
-            ReDim panel.Textbox1(1), panel.Combobox1(1), panel.Checkbox1(1)
-            SetHidden(panel, "Records", fields)
-            StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
             AppGlobals.ColorSettings.CurrentField = 1
             AppGlobals.ColorSettings.NumOptions = 1
             AppGlobals.ColorSettings.OptionButton = New String() {"", ""}
             panel.MacroOptionUpdate()
             Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
-
-            StatTransferBridge.WriteCellValue("typed", 1, 1, sheet)
+            StatTransferBridge.WriteCellValue("written", 1, 1, sheet)
             CallHidden(panel, "OnPanelClosing", panel, New System.Windows.Forms.FormClosingEventArgs(System.Windows.Forms.CloseReason.UserClosing, False))
-            Assert.Contains("typed", CStr(fields(1).Values(0)))
+            Assert.Contains("written", CStr(fields(1).Values(0)))
         End Using
     End Sub
 

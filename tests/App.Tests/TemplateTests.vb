@@ -234,36 +234,21 @@ Public Class TemplateTests
         End Using
     End Sub
 
-    ' Guide Me on a multi-line text field (kind 15), which the panel builds as a text box with a back-space button:
-    ' the walk focuses that text box and highlights it.
-    <Fact>
-    Public Sub GuideMeReachesAMultiLineTextField()
-        Dim walk As PassStructures.ColorSet
-        Dim fields(1) As PassStructures.WorksheetData
-        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
-            panel.Textbox1(1) = New Global.Controls.TextBoxNC
-            fields(1).ControlKind = 15
-            fields(1).IsEnabled = 1
-            walk.FocusBackColor = System.Drawing.Color.Yellow
-
-            Evaluator.LoadPanelItems(panel, walk)
-            Evaluator.NavigateFields(1, walk, fields, panel)
-            Assert.Equal(System.Drawing.Color.Yellow, panel.Textbox1(1).BackColor)
-        End Using
-    End Sub
-
     ' Guide Me's step onto a list field (kinds 40 and 41), a text field of kind 49 or a check box of kind 38 puts the
-    ' keyboard on the field it highlights; it had stayed on the field before, which took what was typed next.
+    ' keyboard on the field it highlights; it had stayed on the field before, which took what was typed next. A
+    ' multi-line text field (kind 15), which the panel builds as a text box with a back-space button, is focused and
+    ' highlighted through its text box (the walk stopped, reaching it as a picture box).
     <Fact>
     Public Sub GuideMeFocusesTheFieldItHighlights()
-        For Each kind As Integer In {40, 41, 49, 38}
+        For Each kind As Integer In {40, 41, 49, 38, 15}
             Dim fields(1) As PassStructures.WorksheetData
             Dim walk As PassStructures.ColorSet
+            walk.FocusBackColor = System.Drawing.Color.Yellow
             Using panel As PASS_2010.PanelFrm = GuideMePanel(1), host As New Windows.Forms.Form
                 Dim field As Windows.Forms.Control
                 Select Case kind
                     Case 40, 41 : panel.Combobox1(1) = New Global.Controls.ComboBoxNC : field = panel.Combobox1(1)
-                    Case 49 : panel.Textbox1(1) = New Global.Controls.TextBoxNC : field = panel.Textbox1(1)
+                    Case 49, 15 : panel.Textbox1(1) = New Global.Controls.TextBoxNC : field = panel.Textbox1(1)
                     Case Else : panel.Checkbox1(1) = New Global.Controls.CheckBoxNC : field = panel.Checkbox1(1)
                 End Select
                 Dim fieldBefore As New Windows.Forms.TextBox
@@ -276,6 +261,7 @@ Public Class TemplateTests
                 Evaluator.LoadPanelItems(panel, walk)
                 Evaluator.NavigateFields(1, walk, fields, panel)
                 Assert.True(host.ActiveControl Is field, "kind " & kind)
+                Assert.Equal(System.Drawing.Color.Yellow, field.BackColor)
             End Using
         Next
     End Sub
@@ -410,25 +396,6 @@ Public Class TemplateTests
         End Using
     End Sub
 
-    ' What is typed in a panel's multi-line field of type 33 is its value, which a template save writes: the field kept
-    ' the value shown when it was filled, so a save and the close wrote the old text over what the box showed.
-    <Fact>
-    Public Sub TypedTextOfAType33FieldIsItsValue()
-        Dim fields(1) As PassStructures.WorksheetData
-        fields(1).ControlKind = 33
-        fields(1).Values = New Object() {"k"}
-        Using panel As PASS_2010.PanelFrm = GuideMePanel(1)
-            ReDim panel.LayoutPanel1(1), panel.Label1(1)
-            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
-            SetHidden(panel, "Records", fields)
-            CallHidden(panel, "AddRowControls", 1, 33, 1, "Text", 30, 10, 0, 60, 200)
-            Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(panel.Textbox1(1).Handle, &H102, New IntPtr(AscW("7"c)), IntPtr.Zero)
-            GetType(Windows.Forms.TextBox).GetMethod("WndProc", HiddenMember).Invoke(panel.Textbox1(1), {message})
-            Assert.Equal("7", panel.Textbox1(1).Text)
-            Assert.Equal("7", CType(GetHidden(panel, "Records"), PassStructures.WorksheetData())(1).Values(0))
-        End Using
-    End Sub
-
     ' A check box (field 1) whose data set enables field 9 while unticked and field 2 while ticked. Reset from the File
     ' menu shows the box unticked, so field 2 goes off, as ticking and unticking the box leaves it: the box already
     ' unticked raised no change, and field 2 stayed on. So too from a page not shown, where the box's own handler passes
@@ -463,9 +430,10 @@ Public Class TemplateTests
         End Using
     End Sub
 
-    ' A multi-line text field (type 33, field 1) whose data set enables field 2 while it holds text. Blanked, it turns
-    ' field 2 off; reset from a page not shown puts its text back and field 2 on, as typing the text does: the reset
-    ' applied the data sets of the other text fields but passed this kind by, so field 2 stayed off beside the text.
+    ' A multi-line text field (type 33, field 1) whose data set enables field 2 while it holds text. What is typed in it
+    ' is its value, which a template save writes (it kept the value it was filled with); blanked, it turns field 2 off.
+    ' Reset from a page not shown puts its text back and field 2 on, as typing the text does: the reset applied the
+    ' data sets of the other text fields but passed this kind by, so field 2 stayed off beside the text.
     <Fact>
     Public Sub ResetTextOfAType33FieldGovernsItsFields()
         AppGlobals.ErrorCount = 0
@@ -488,6 +456,7 @@ Public Class TemplateTests
             CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 100, 10, 0, 20, 100)
             panel.Textbox1(1).Text = "k"
             panel.Textbox1(1).Text = ""
+            Assert.Equal("", fields(1).Values(0))
             Assert.False(panel.Textbox1(2).Enabled)
             panel.LayoutPanel1(1).Enabled = False
             CallHidden(panel, "HandleFileMenuClick", panel.HelpMenuItem2, EventArgs.Empty)

@@ -207,10 +207,13 @@ Public Class ToolTests
         Assert.True(IsNumeric(shown), shown)
     End Sub
 
-    ' S distribution (type 16), median 0, rate 1, G 1.5, H 3: below the median, with G above 1 the lower tail is
-    ' unbounded, and Pr(X <= -2) = 0.20230314856 (the integral of dx/dF = 1 / (F^1.5 - F^3) from F = 0.5).
+    ' S distribution (type 16), median 0, rate 1. G 1.5, H 3: below the median, with G above 1 the lower tail is
+    ' unbounded, and Pr(X <= -2) = 0.20230314856 (the integral of dx/dF = 1 / (F^1.5 - F^3) from F = 0.5). G 1, H 2,
+    ' the logistic: Pr(X <= 11) = 0.9999833; x = 12 lies above the 0.99999 quantile (11.51), where
+    ' ComputePowerLawIntegral holds, so the root search has no bracket and the boxes stay empty (they showed its
+    ' no-result value, -1.7E+308 and 1.7E+308).
     <Fact>
-    Public Sub ProbabilityCalculatorsSDistributionBelowTheMedian()
+    Public Sub ProbabilityCalculatorsSDistribution()
         AppGlobals.ProbIndex = 16
         Using f As New PASS_2010.ProbCalcFrm
             f.Show()
@@ -220,19 +223,6 @@ Public Class ToolTests
             f.TextBoxNC9.Text = "3"
             f.TextBoxNC6.Text = "-2"
             Assert.Equal(0.20230314856, CDbl(f.InputTextBox.Text), 8)
-        End Using
-    End Sub
-
-    ' S distribution (type 16), median 0, rate 1, G 1, H 2, the logistic: Pr(X <= 11) = 0.9999833; x = 12 lies above
-    ' the 0.99999 quantile (11.51), where ComputePowerLawIntegral holds, so the root search has no bracket and the boxes
-    ' stay empty (they showed its no-result value, -1.7E+308 and 1.7E+308).
-    <Fact>
-    Public Sub ProbabilityCalculatorsSDistributionPastItsSearchShowsNoResult()
-        AppGlobals.ProbIndex = 16
-        Using f As New PASS_2010.ProbCalcFrm
-            f.Show()
-            f.TextBoxNC7.Text = "0"
-            f.TextBoxNC10.Text = "1"
             f.TextBoxNC8.Text = "1"
             f.TextBoxNC9.Text = "2"
             f.TextBoxNC6.Text = "11"
