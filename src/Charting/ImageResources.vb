@@ -7,7 +7,7 @@ Friend Module ImageResources
 
     ' A screen resolution is given, as an image read from a resource carries one: under Mono a new
     ' bitmap has none, and the forms' image scaling copies it to the scaled bitmap.
-    Private Function BlankImage() As Bitmap
+    Friend Function BlankImage() As Bitmap
         Dim image As New Bitmap(16, 16)
         image.SetResolution(96, 96)
         Return image

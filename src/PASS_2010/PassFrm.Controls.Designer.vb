@@ -576,9 +576,9 @@ Partial Public NotInheritable Class PassFrm
         Me.Label19 = New Global.Controls.LabelNC()
         Me.PanelNC6 = New Global.Controls.PanelNC()
         Me.ButtonNine = NewButton("ButtonNine", 0, Nothing)
-        Me.ButtonThree = NewButton("ButtonThree", 0, Nothing)
-        Me.ButtonFour = NewButton("ButtonFour", 0, Nothing)
-        Me.ButtonFive = NewButton("ButtonFive", 0, Nothing)
+        Me.ButtonThree = NewButton("ButtonThree", 0, Charting.ImageResources.BlankImage())
+        Me.ButtonFour = NewButton("ButtonFour", 0, Charting.ImageResources.BlankImage())
+        Me.ButtonFive = NewButton("ButtonFive", 0, Charting.ImageResources.BlankImage())
         Me.ButtonNine.Visible = False
         Me.Label19.Name = "Label19"
         Me.Label19.Text = "Label19"
