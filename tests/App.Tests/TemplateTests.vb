@@ -408,14 +408,7 @@ Public Class TemplateTests
         fields(1).DefaultValues = New Object() {0}
         fields(2).ControlKind = 0
         fields(2).DefaultValues = New Object() {"1"}
-        For index As Integer = 3 To 9
-            fields(index).ControlKind = -1
-        Next
-        PanelModule.LoadDataSet("9" & Left(StringTable5.GetResourceId(55867), 1) & "2", 1, fields)
-        Using panel As PASS_2010.PanelFrm = GuideMePanel(9)
-            ReDim panel.LayoutPanel1(1), panel.Label1(9), panel.Button1(9)
-            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
-            SetHidden(panel, "Records", fields)
+        Using panel As PASS_2010.PanelFrm = DataSetPanel(fields)
             CallHidden(panel, "AddRowControls", 1, 2, 1, "Known", 10, 10, 0, 20, 100)
             CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 40, 10, 0, 20, 100)
 
@@ -444,14 +437,7 @@ Public Class TemplateTests
         fields(2).ControlKind = 0
         fields(2).DefaultValues = New Object() {"1"}
         fields(2).Values = New Object() {"1"}
-        For index As Integer = 3 To 9
-            fields(index).ControlKind = -1
-        Next
-        PanelModule.LoadDataSet("9" & Left(StringTable5.GetResourceId(55867), 1) & "2", 1, fields)
-        Using panel As PASS_2010.PanelFrm = GuideMePanel(9)
-            ReDim panel.LayoutPanel1(1), panel.Label1(9), panel.Button1(9)
-            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
-            SetHidden(panel, "Records", fields)
+        Using panel As PASS_2010.PanelFrm = DataSetPanel(fields)
             CallHidden(panel, "AddRowControls", 1, 33, 1, "Text", 30, 10, 0, 60, 200)
             CallHidden(panel, "AddRowControls", 1, 0, 2, "Value", 100, 10, 0, 20, 100)
             panel.Textbox1(1).Text = "k"
@@ -464,6 +450,20 @@ Public Class TemplateTests
             Assert.Equal(1, fields(2).IsEnabled)
         End Using
     End Sub
+
+    ' A panel of nine fields whose field 1 has the data set "9<separator>2" (it governs field 2), fields 3-9 having no
+    ' control, its first page built and the records in place: the two fields' rows are left to the test to add.
+    Private Shared Function DataSetPanel(ByVal fields() As PassStructures.WorksheetData) As PASS_2010.PanelFrm
+        For index As Integer = 3 To 9
+            fields(index).ControlKind = -1
+        Next
+        PanelModule.LoadDataSet("9" & Left(StringTable5.GetResourceId(55867), 1) & "2", 1, fields)
+        Dim panel As PASS_2010.PanelFrm = GuideMePanel(9)
+        ReDim panel.LayoutPanel1(1), panel.Label1(9), panel.Button1(9)
+        panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+        SetHidden(panel, "Records", fields)
+        Return panel
+    End Function
 
     ' A procedure panel (id 5) of fieldCount fields with no input controls yet, open as Guide Me finds it.
     Private Shared Function GuideMePanel(ByVal fieldCount As Integer) As PASS_2010.PanelFrm
