@@ -136,8 +136,6 @@ Partial Friend Module MenuCommands
             Dim g As String = CType(d, ToolStripMenuItem).Name
             Select Case g
                 Case My.Forms.GetPassForm().Menu_Tools_Simulator.Name
-                    ' These are form numbers for OpenSelectedForm, not the icon indexes set in
-                    ' InitializeMainMenu.
                     PanelModule.OpenSelectedForm(199)
                 Case My.Forms.GetPassForm().Menu_Tools_ChiSquare.Name
                     PanelModule.OpenSelectedForm(138)

@@ -17,11 +17,11 @@ Friend Module MenuCommands
             Next
 
             MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Simulator, ToolStripMenuItem), 199)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ChiSquare, ToolStripMenuItem), 72)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ChiSquare, ToolStripMenuItem), 138)
             MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Means2Sm, ToolStripMenuItem), 75)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ORProp, ToolStripMenuItem), 137)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SDEstimator, ToolStripMenuItem), 138)
-            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SurvivalConversion, ToolStripMenuItem), 144)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_ORProp, ToolStripMenuItem), 144)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SDEstimator, ToolStripMenuItem), 137)
+            MenuIcons.SetIconByIndex(CType(d.Menu_Tools_SurvivalConversion, ToolStripMenuItem), 305)
             MenuIcons.SetIconByIndex(CType(d.Menu_Tools_Macros_Play, ToolStripMenuItem), 305)
             MacroRunner.UpdateMenuItem(CType(d.Menu_Tools, ToolStripMenuItem))
 
