@@ -87,6 +87,7 @@ Partial Public NotInheritable Class HistogramFrm
         Dim Worker As BackgroundWorker = GetWorker()
         HistogramLayout.RenderHistogram(Plot, Hist, Worker)
         SetWorker(Worker)
+        e.Result = Hist
     End Sub
 
     Private Sub OnBackgroundWorkCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
@@ -103,6 +104,12 @@ Partial Public NotInheritable Class HistogramFrm
                 End If
             End If
             CompletedCount += 1
+            ' The axes' ranges the drawing worked out are kept, as a line added spans them.
+            If e.Error Is Nothing Then
+                Dim Drawn As HistogramLayout.HistogramType = CType(e.Result, HistogramLayout.HistogramType)
+                _histogram.AxisTop.Ref.Minimum = Drawn.AxisTop.Ref.Minimum : _histogram.AxisTop.Ref.Maximum = Drawn.AxisTop.Ref.Maximum
+                _histogram.AxisLeft.Ref.Minimum = Drawn.AxisLeft.Ref.Minimum : _histogram.AxisLeft.Ref.Maximum = Drawn.AxisLeft.Ref.Maximum
+            End If
         End If
 
         ' WorkerState must return to 0 before the RunPhase check below, or the restarted render

@@ -963,10 +963,10 @@ Public Class ChartDialogTests
         Assert.Equal(Drawing.Color.Lime, fill.Gradient.Color(3))
     End Sub
 
-    ' A line added with the scatter-plot editor's add-line button spans the axes' ranges its preview's drawing worked out
-    ' (the drawn record handed to OnPlotCompleted), not 0 to 0.
+    ' A line added with the scatter-plot or histogram editor's add-line button spans the axes' ranges its preview's
+    ' drawing worked out (the drawn record handed to OnPlotCompleted or OnBackgroundWorkCompleted), not 0 to 0.
     <Fact>
-    Public Sub ScatterEditorAddedLineSpansTheDrawnAxes()
+    Public Sub ChartEditorsAddedLineSpansTheDrawnAxes()
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim plot As Charting2.ScatterPlotType
@@ -985,6 +985,24 @@ Public Class ChartDialogTests
             Assert.Equal({"2", "8", "1", "5"}, {added.X1, added.X2, added.Y1, added.Y2})
         Finally
             editor.Dispose()
+        End Try
+        Dim histogramEditor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            SetUpHistogramEditor(histogramEditor, histogram)
+            histogramEditor.WindowState = FormWindowState.Minimized
+            Dim drawn As HistogramLayout.HistogramType = histogram
+            drawn.AxisTop.Ref.Minimum = 2 : drawn.AxisTop.Ref.Maximum = 8
+            drawn.AxisLeft.Ref.Minimum = 1 : drawn.AxisLeft.Ref.Maximum = 5
+            CallHidden(histogramEditor, "OnBackgroundWorkCompleted", histogramEditor.Worker, New System.ComponentModel.RunWorkerCompletedEventArgs(drawn, Nothing, False))
+            SetHidden(histogramEditor, "WorkerState", 1)
+            CallHidden(histogramEditor, "OnSettingsButtonClick", histogramEditor.Button33, EventArgs.Empty)
+            histogram = GetHidden(histogramEditor, "_histogram")
+            Dim added As Charting2.ActiveLineStructure = histogram.Line(histogram.NumLines)
+            Assert.Equal({"2", "8", "1", "5"}, {added.X1, added.X2, added.Y1, added.Y2})
+        Finally
+            histogramEditor.Dispose()
         End Try
     End Sub
 
