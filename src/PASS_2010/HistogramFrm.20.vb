@@ -88,6 +88,8 @@ Partial Public NotInheritable Class HistogramFrm
         HistogramLayout.RenderHistogram(Plot, Hist, Worker)
         SetWorker(Worker)
         e.Result = Hist
+        ' A drawing stopped by CancelAsync (the editor closing) ends as cancelled.
+        e.Cancel = Worker.CancellationPending
     End Sub
 
     Private Sub OnBackgroundWorkCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)

@@ -81,6 +81,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         plotIn = CType(e.Argument(1), Charting2.ScatterPlotInType)
         AxisTextDrawing.DrawScatterPlot(plotIn, plot, Worker)
         e.Result = plot
+        ' A drawing stopped by CancelAsync (the editor closing) ends as cancelled.
+        e.Cancel = Worker.CancellationPending
     End Sub
 
     Private Sub OnPlotCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)

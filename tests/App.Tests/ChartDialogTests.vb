@@ -2370,6 +2370,40 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' A chart editor's preview drawing stopped by CancelAsync (the editor's closing) ends as cancelled, so that its
+    ' completion neither loads the picture nor shows the data view again after the editor has closed.
+    <Fact>
+    Public Sub ChartEditorsDrawingStoppedByTheCloseEndsCancelled()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = IO.Path.Combine(folder, "work")
+        IO.Directory.CreateDirectory(IO.Path.Combine(AppGlobals.InputPath, "TXFiles"))
+        Dim scatter As New PASS_2010.ScatterPlotFrm1
+        Dim histogramEditor As New PASS_2010.HistogramFrm
+        Try
+            Dim plotIn As Charting2.ScatterPlotInType, plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+            plotIn.SPL.MetaFileName = PlotMath.NextUniqueName("Chart")
+            ReDim plotIn.XYData(5)
+            For k As Integer = 1 To 5
+                plotIn.XYData(k).X = CStr(k) : plotIn.XYData(k).Y = CStr(k) : plotIn.XYData(k).Group = 1
+            Next
+            scatter.Worker.CancelAsync()
+            Dim scatterWork As New System.ComponentModel.DoWorkEventArgs(New Object() {plot, plotIn})
+            CallHidden(scatter, "OnPlotDoWork", scatter.Worker, scatterWork)
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogramEditor.Worker.CancelAsync()
+            Dim histogramWork As New System.ComponentModel.DoWorkEventArgs(New Object() {histogram, plotIn})
+            CallHidden(histogramEditor, "OnBackgroundDoWork", histogramEditor.Worker, histogramWork)
+            Assert.Equal({True, True}, {scatterWork.Cancel, histogramWork.Cancel})
+        Finally
+            AppGlobals.InputPath = savedInput
+            scatter.Dispose()
+            histogramEditor.Dispose()
+        End Try
+    End Sub
+
     ' A pick in a drop-down button's grid (cell numbers from 1), and the grid's selected index set
     ' as a pick leaves it (from 0).
     Private Shared Sub PickCell(ByVal button As Controls.PopupGridButton, ByVal cell As Integer)
