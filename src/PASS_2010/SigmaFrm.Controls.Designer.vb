@@ -228,6 +228,8 @@ Partial Class SigmaFrm
         Me.SecondaryButton.TabIndex = 1
         Me.TertiaryButton.TabIndex = 2
         AddHandler Me.btnClose.Click, AddressOf OnExitClick
+        ' Escape closes the window through its close button, as in the other calculators' windows.
+        Me.CancelButton = Me.btnClose
         ' The grid comes before the reset button in the tab order: Tab from the grid goes to the button (ProcessCmdKey).
         PlaceControl(Me.fpSpread1, "fpSpread1", Me.tabPage1, 6, 56, 300, 420)
         PlaceControl(Me.btnDataResetTable, "btnDataResetTable", Me.tabPage1, 6, 24, 100, 26)

@@ -410,7 +410,8 @@ Public Class ToolTests
     End Sub
 
     ' The close button beside the side buttons closes the window, which then no longer counts as open
-    ' (its record, 137); closing writes the window's place into the settings file.
+    ' (its record, 137); closing writes the window's place into the settings file. Escape closes it
+    ' through that button, as it closes the other calculators' windows.
     <Fact>
     Public Sub SdEstimatorsCloseButtonClosesIt()
         Using f As New PASS_2010.SigmaFrm
@@ -418,6 +419,11 @@ Public Class ToolTests
             f.btnClose.PerformClick()
             Assert.True(f.IsDisposed)
             Assert.Equal(0, AppGlobals.RegionRecords(137).Entered)
+        End Using
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            CallHidden(f, "ProcessDialogKey", Windows.Forms.Keys.Escape)
+            Assert.True(f.IsDisposed)
         End Using
     End Sub
 
