@@ -103,16 +103,16 @@ Friend Module CodeTables
         ''' -1 comes last, after 30.
         ''' </summary>
         Minus1 = -1
-        Box = 0
-        Border = 1
-        Axis_Top = 2
-        Axis_Line = 3
-        Axis_Major_Tick_Marks = 4
-        Axis_Major_Grid_Lines = 5
-        Axis_Left = 6
+        Box = 30
+        Border = 29
+        Axis_Top = 5
+        Axis_Line = 4
+        Axis_Major_Tick_Marks = 6
+        Axis_Major_Grid_Lines = 2
+        Axis_Left = 8
         Axis_Left_Line = 7
-        Axis_Left_Major_Tick_Marks = 8
-        Axis_Left_Major_Grid_Lines = 9
+        Axis_Left_Major_Tick_Marks = 9
+        Axis_Left_Major_Grid_Lines = 3
         Lines = 10
         External_Positions = 11
         Poly_Data_Point = 12
@@ -131,9 +131,9 @@ Friend Module CodeTables
         SPLINE = 25
         Connect_Points = 26
         SUN_GRAPH = 27
-        Graph_Frame = 28
-        Axis_Annotation_Text = 29
-        Text_Comment = 30
+        Graph_Frame = 0
+        Axis_Annotation_Text = 1
+        Text_Comment = 28
     End Enum
     Public Enum CodeSet14
         Value0 = 0

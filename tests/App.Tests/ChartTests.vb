@@ -2546,4 +2546,27 @@ Public Class ChartTests
         Return bmp
     End Function
 
+    ' In the simplified mode the start switches on (ModeSwitch), the default drawing order of a scatter plot draws
+    ' the axis titles, puts the grid lines under the axis lines and the legend over the rest, as the histogram's
+    ' steps of the same numbers do (the axis titles were left out, a grid line was drawn over the bottom axis line
+    ' and the legend under the grid and the points).
+    <Fact>
+    Public Sub SimplifiedScatterPlotDrawsAxisTitlesWithGridsUnderAxesAndLegendLast()
+        Dim mode As AppGlobals.SwitchState = AppGlobals.ModeSwitch
+        Try
+            AppGlobals.ModeSwitch = AppGlobals.SwitchState.On
+            Dim sp As Charting2.ScatterPlotType, last As Integer, indexes() As Integer = Nothing
+            PlotHelpers.InitializeSymbolTables()
+            PlotParameterReader.ApplyDefaultStyles()
+            PlotHelpers.ApplyDefaults(sp)
+            AxisTextDrawing.SelectIndexes(last, indexes)
+            Dim steps As List(Of Integer) = sp.Order.Select(Function(o) indexes(o)).ToList()
+            Assert.Contains(CInt(TotalFunctions.Axis_Annotation_Text), steps)
+            Assert.True(steps.IndexOf(TotalFunctions.Axis_Left_Major_Grid_Lines) < steps.IndexOf(TotalFunctions.Axis_Line))
+            Assert.Equal(CInt(TotalFunctions.Box), steps.Last())
+        Finally
+            AppGlobals.ModeSwitch = mode
+        End Try
+    End Sub
+
 End Class
