@@ -118,7 +118,8 @@ Partial Public NotInheritable Class HistogramFrm
         ' would find the worker busy and only queue itself again.
         WorkerState = 0
 
-        If RunPhase = 1 Then
+        ' A drawing stopped by the editor's closing starts no queued one.
+        If RunPhase = 1 And Test = False Then
             StartBackgroundWork()
         End If
 

@@ -104,8 +104,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         ' default value.
         _busyState = 0
-        ' When _activeStage is 1, drawing starts again as soon as this run ends.
-        If _activeStage = 1 Then
+        ' When _activeStage is 1, drawing starts again as soon as this run ends, unless the editor's
+        ' closing stopped it.
+        If _activeStage = 1 AndAlso e.Cancelled = False Then
             Call StartBackgroundWork()
         End If
 

@@ -2371,7 +2371,8 @@ Public Class ChartDialogTests
     End Sub
 
     ' A chart editor's preview drawing stopped by CancelAsync (the editor's closing) ends as cancelled, so that its
-    ' completion neither loads the picture nor shows the data view again after the editor has closed.
+    ' completion neither loads the picture nor shows the data view again after the editor has closed, nor starts a
+    ' queued redraw that would.
     <Fact>
     Public Sub ChartEditorsDrawingStoppedByTheCloseEndsCancelled()
         Dim savedInput As String = AppGlobals.InputPath
@@ -2397,6 +2398,12 @@ Public Class ChartDialogTests
             Dim histogramWork As New System.ComponentModel.DoWorkEventArgs(New Object() {histogram, plotIn})
             CallHidden(histogramEditor, "OnBackgroundDoWork", histogramEditor.Worker, histogramWork)
             Assert.Equal({True, True}, {scatterWork.Cancel, histogramWork.Cancel})
+            ' Nor does its end start a redraw queued before the close.
+            SetHidden(scatter, "AutoFit", True) : SetHidden(scatter, "_busyState", 1) : SetHidden(scatter, "_activeStage", 1)
+            CallHidden(scatter, "OnPlotCompleted", scatter.Worker, New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, Nothing, True))
+            SetHidden(histogramEditor, "_isReady", True) : SetHidden(histogramEditor, "WorkerState", 1) : SetHidden(histogramEditor, "RunPhase", 1)
+            CallHidden(histogramEditor, "OnBackgroundWorkCompleted", histogramEditor.Worker, New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, Nothing, True))
+            Assert.Equal({0, 0}, {CInt(GetHidden(scatter, "_busyState")), CInt(GetHidden(histogramEditor, "WorkerState"))})
         Finally
             AppGlobals.InputPath = savedInput
             scatter.Dispose()
