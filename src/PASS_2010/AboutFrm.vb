@@ -7,6 +7,7 @@ Public Class AboutFrm
         Dim info = My.Application.Info
         Me.Text = info.Title
         Me.ClientSize = New Size(300, 90)
+        Me.StartPosition = FormStartPosition.CenterParent
         Me.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = info.Title & vbNewLine & info.Version.ToString & vbNewLine & info.Copyright})
         Me.ShowDialog()
         Me.Dispose()

@@ -16,6 +16,7 @@ Public Class AxisExtendFrm
 
     Public Sub New()
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.StartPosition = FormStartPosition.CenterParent
         Me.ClientSize = New Size(200, 160)
         For i As Integer = 0 To 3
             _extendBoxes(i) = New SpinBoxNC With {.Minimum = -1000, .Maximum = 1000, .Location = New Point(10, 10 + 28 * i)}

@@ -5,6 +5,7 @@ Public Class ContactUsFrm
 
     Friend Sub ShowContactUs()
         Me.ClientSize = New Size(300, 60)
+        Me.StartPosition = FormStartPosition.CenterParent
         Me.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = My.Application.Info.CompanyName})
         Me.ShowDialog()
         Me.Dispose()

@@ -104,6 +104,33 @@ Public Class FormsTests
         Assert.Equal(2, opened.Count)
     End Sub
 
+    ' The axis-extension dialog (PlotHelpers.EditAxisExtension) and the Help menu's About and Contact windows
+    ' (MenuCommands.HelpMenuClicked) open centred over the window they are opened from, as the chart editors' other
+    ' dialogs and the Help menu's citation dialog do; they opened at the screen's top-left corner. With no window
+    ' manager here the centring itself is not done, so the dialogs' start position is what is checked as they open.
+    <Theory>
+    <InlineData("axis")>
+    <InlineData("about")>
+    <InlineData("contact")>
+    Public Sub WrittenDialogsOpenOverTheirWindow(ByVal dialog As String)
+        Dim start As FormStartPosition = FormStartPosition.Manual
+        Using closer As New Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each modal As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            closer.Stop()
+                                            start = modal.StartPosition : modal.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            Select Case dialog
+                Case "axis" : Charting.PlotHelpers.EditAxisExtension(New Charting.Charting2.MetaType, "", 9)
+                Case "about" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().Menu_Help_About, EventArgs.Empty)
+                Case "contact" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().ContactUsMenuItem, EventArgs.Empty)
+            End Select
+        End Using
+        Assert.Equal(FormStartPosition.CenterParent, start)
+    End Sub
+
     ' Help > Serial Number and Help > Citation in the main window open the registration and citation dialogs
     ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by a timer that
     ' runs in its modal loop. The registration dialog re-checks the licence of a first start as it loads.
