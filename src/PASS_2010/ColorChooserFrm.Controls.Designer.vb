@@ -552,6 +552,7 @@ Partial Class ColorChooserFrm
         Me.AlphaSpinBox.Minimum = 1
         Me.AlphaSpinBox.Maximum = 20
         Me.ClientSize = New System.Drawing.Size(600, 520)
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Name = "ColorChooserFrm"
         Me.ResumeLayout(False)
     End Sub

@@ -444,6 +444,7 @@ Partial Class LineFormatFrm
         Me.StartSpinBox.Minimum = -100
         Me.EndSpinBox.Minimum = -100
         Me.ClientSize = New System.Drawing.Size(760, 560)
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Name = "LineFormatFrm"
         Me.ResumeLayout(False)
     End Sub

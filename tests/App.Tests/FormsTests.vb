@@ -104,12 +104,15 @@ Public Class FormsTests
         Assert.Equal(2, opened.Count)
     End Sub
 
-    ' The axis-extension dialog (PlotHelpers.EditAxisExtension) and the Help menu's About and Contact windows
-    ' (MenuCommands.HelpMenuClicked) open centred over the window they are opened from, as the chart editors' other
-    ' dialogs and the Help menu's citation dialog do; they opened at the screen's top-left corner. With no window
+    ' The axis-extension, colour and line-format dialogs (PlotHelpers.EditAxisExtension, ChooseColor, EditLineFormat)
+    ' and the Help menu's About and Contact windows (MenuCommands.HelpMenuClicked) open centred over the window they
+    ' are opened from, as the chart editors' other dialogs and the Help menu's citation dialog do; they opened at the
+    ' screen's top-left corner. With no window
     ' manager here the centring itself is not done, so the dialogs' start position is what is checked as they open.
     <Theory>
     <InlineData("axis")>
+    <InlineData("colour")>
+    <InlineData("line")>
     <InlineData("about")>
     <InlineData("contact")>
     Public Sub WrittenDialogsOpenOverTheirWindow(ByVal dialog As String)
@@ -124,6 +127,8 @@ Public Class FormsTests
             closer.Start()
             Select Case dialog
                 Case "axis" : Charting.PlotHelpers.EditAxisExtension(New Charting.Charting2.MetaType, "", 9)
+                Case "colour" : Charting.PlotHelpers.ChooseColor(New Button, Drawing.Color.Red, 0)
+                Case "line" : Charting.PlotHelpers.EditLineFormat("", New Charting.Charting2.LineGroupsStructure, New Charting.Charting2.LineAddEndsType, New Charting.Charting2.SymbolGroupsStructure, 0)
                 Case "about" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().Menu_Help_About, EventArgs.Empty)
                 Case "contact" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().ContactUsMenuItem, EventArgs.Empty)
             End Select
