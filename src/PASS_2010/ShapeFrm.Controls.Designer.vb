@@ -623,6 +623,7 @@ Partial Class ShapeFrm
         PlaceControl(Me.Btn_OK, "Btn_OK", Me.ContentPanel, 6, 520, 90, 26)
         PlaceControl(Me.Btn_Cancel, "Btn_Cancel", Me.ContentPanel, 6, 552, 90, 26)
         Me.ClientSize = New System.Drawing.Size(640, 620)
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Name = "ShapeFrm"
         Me.ResumeLayout(False)
     End Sub

@@ -104,8 +104,8 @@ Public Class FormsTests
         Assert.Equal(2, opened.Count)
     End Sub
 
-    ' The axis-extension, colour and line-format dialogs (PlotHelpers.EditAxisExtension, ChooseColor, EditLineFormat)
-    ' and the Help menu's About and Contact windows (MenuCommands.HelpMenuClicked) open centred over the window they
+    ' The axis-extension, colour, line-format and shape dialogs (PlotHelpers.EditAxisExtension, ChooseColor,
+    ' EditLineFormat, EditShape) and the Help menu's About and Contact windows (MenuCommands.HelpMenuClicked) open centred over the window they
     ' are opened from, as the chart editors' other dialogs and the Help menu's citation dialog do; they opened at the
     ' screen's top-left corner. With no window
     ' manager here the centring itself is not done, so the dialogs' start position is what is checked as they open.
@@ -113,6 +113,7 @@ Public Class FormsTests
     <InlineData("axis")>
     <InlineData("colour")>
     <InlineData("line")>
+    <InlineData("shape")>
     <InlineData("about")>
     <InlineData("contact")>
     Public Sub WrittenDialogsOpenOverTheirWindow(ByVal dialog As String)
@@ -128,6 +129,12 @@ Public Class FormsTests
             Select Case dialog
                 Case "axis" : Charting.PlotHelpers.EditAxisExtension(New Charting.Charting2.MetaType, "", 9)
                 Case "colour" : Charting.PlotHelpers.ChooseColor(New Button, Drawing.Color.Red, 0)
+                Case "shape"
+                    Charting.LicenseChecker.InitializeTables() : Charting.PlotHelpers.InitializeSymbolTables()
+                    Charting.PlotParameterReader.InitializeFills() : Charting.PlotParameterReader.InitializeGradients() : Charting.PlotParameterReader.ApplyDefaultStyles()
+                    Dim plot As Charting.Charting2.ScatterPlotType
+                    Charting.PlotHelpers.ApplyDefaults(plot)
+                    Charting.PlotHelpers.EditShape(New Button, plot.Symbols.Group(1).Shape, "", 16)
                 Case "line" : Charting.PlotHelpers.EditLineFormat("", New Charting.Charting2.LineGroupsStructure, New Charting.Charting2.LineAddEndsType, New Charting.Charting2.SymbolGroupsStructure, 0)
                 Case "about" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().Menu_Help_About, EventArgs.Empty)
                 Case "contact" : Charting.MenuCommands.HelpMenuClicked(Charting.MyServices.Forms.GetPassForm().ContactUsMenuItem, EventArgs.Empty)
