@@ -46,7 +46,9 @@ Partial Module PlotHelpers
     ''' where the axis lies, Begin to EndPt along it and Level1 across (at its crossing value of
     ''' the other axis, now that meta's slopes are set; the layout ran before them), and Level2,
     ''' where its reference labels go (PlotLayoutHelpers.DrawAxisLabels), past the outside tick
-    ''' marks and the half of the axis line's width that lies outside, as the layout leaves them room.
+    ''' marks, the half of the axis line's width that lies outside and the labels' margin on the
+    ''' axis's side, as the layout leaves them room: MarginBelow above and left of the box,
+    ''' MarginAbove below and right of it (LayoutTextLine puts MarginAbove above or left of a text).
     ''' </summary>
     Public Sub DrawAxisPart(ByVal part As Integer, ByRef axis As ChartStructures.AxisParmsType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByVal meta As ChartStructures.MetaType, ByRef gr As Drawing.Graphics)
         Dim horizontal As Boolean = axis.WhichAxis = CodeTables.Axis.TOP Or axis.WhichAxis = CodeTables.Axis.BOTTOM
@@ -64,7 +66,7 @@ Partial Module PlotHelpers
                 Else
                     axis.Begin = meta.AxisLineTop : axis.EndPt = meta.AxisLineBottom
                 End If
-                axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0) + 2)
+                axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0) + CInt(If(outward < 0, axis.Ref.Label.MarginBelow, axis.Ref.Label.MarginAbove)))
             Case AxisTextDrawing.FT.Axis_Line, AxisTextDrawing.FT.Axis_Left_Line
                 If horizontal Then
                     PlotHelpers2.DrawLineWithEnds(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, axis.LineAddEnds, symbols, gr)

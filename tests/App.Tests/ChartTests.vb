@@ -781,12 +781,14 @@ Public Class ChartTests
 
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
-    ' the outer half of its line (12 wide) as the layout leaves them room, not under it.
+    ' the outer half of its line (12 wide) and their margin above (4) as the layout leaves them
+    ' room, not under it; a top axis's labels stand past their margin below (9).
     <Fact>
     Public Sub AnAxisCrossesAtItsValueOfTheOtherAxis()
         Dim axis As Charting2.AxisParmsType, meta As Charting2.MetaType
         axis.WhichAxis = CodeTables.Axis.BOTTOM : axis.ScaleOpposite = 1
         axis.Line.Active = 1 : ReDim axis.Line.Group(0) : axis.Line.Group(0).Style.Width = 12
+        axis.Ref.Label.MarginAbove = 4 : axis.Ref.Label.MarginBelow = 9
         meta.AxisLineTop = 43 : meta.AxisLineBottom = 543
         PlotLayoutHelpers.ComputeLinearFit(10, 40, 543, 43, meta.InterceptY, meta.SlopeY)
         Dim crossings() As String = {"15", "99", "-50", ""}, levels() As Integer = {460, 43, 543, 543}
@@ -794,8 +796,11 @@ Public Class ChartTests
             axis.CrossesAxis = crossings(k)
             PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
             Assert.Equal(levels(k), axis.Level1)
-            Assert.Equal(levels(k) + 8, axis.Level2)
+            Assert.Equal(levels(k) + 10, axis.Level2)
         Next
+        axis.WhichAxis = CodeTables.Axis.TOP : axis.CrossesAxis = ""
+        PlotHelpers.DrawAxisPart(-1, axis, Nothing, meta, Nothing)
+        Assert.Equal(43 - 15, axis.Level2)
     End Sub
 
     ' Tick labels turned to 85 degrees (the angle box of their layout dialog) on the right and left axes stand clear of
