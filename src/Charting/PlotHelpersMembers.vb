@@ -95,16 +95,19 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
-    ''' One tick mark at value: Length long, Width wide; Position 0 outside the axis line, 1 inside,
-    ''' 2 across it. AxisFill 0 (the dialog's Auto) takes the axis line's fill and transparency, as
-    ''' the tick mark dialog's preview (PlotHelpers.5) does; other values the tick's own fill.
+    ''' One tick mark at value: Length long past the half of the axis line's width on its side (the
+    ''' layout keeps the outside ticks' room past it), Width wide; Position 0 outside the axis line,
+    ''' 1 inside, 2 across it. AxisFill 0 (the dialog's Auto) takes the axis line's fill and
+    ''' transparency, as the tick mark dialog's preview (PlotHelpers.5) does; other values the
+    ''' tick's own fill.
     ''' </summary>
     Private Sub DrawTick(ByVal axis As ChartStructures.AxisParmsType, ByVal tick As ChartStructures.TickmarkStructure, ByVal value As Double, ByVal horizontal As Boolean, ByVal outward As Integer, ByRef gr As Drawing.Graphics)
         If tick.Active = 0 Then Exit Sub
         Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
         If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
-        Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length))
-        Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length))
+        Dim halfLine As Integer = If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0)
+        Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length) + halfLine)
+        Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length) + halfLine)
         Dim fill As ChartStructures.FillStructure = tick.TickFill
         If tick.AxisFill = 0 Then fill = axis.Line.Group(0).Fill : tick.Transparency = axis.Line.Group(0).Transparency
         Dim halfWidth As Integer = Math.Max(tick.Width, 1) \ 2

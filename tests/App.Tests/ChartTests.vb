@@ -749,7 +749,8 @@ Public Class ChartTests
     End Sub
 
     ' A tick mark 6 long outside the bottom axis reaches 6 pixels below the axis line, as one on the
-    ' left axis reaches 6 to its left: those of the bottom and right axes fell a pixel short.
+    ' left axis reaches 6 to its left: those of the bottom and right axes fell a pixel short. Under an
+    ' axis line 10 wide it reaches 6 past the line's outer half (5), where the layout keeps its room.
     <Fact>
     Public Sub TickMarksBelowTheAxisReachTheirFullLength()
         Dim axis As Charting2.AxisParmsType
@@ -760,6 +761,9 @@ Public Class ChartTests
             g.Clear(Color.White)
             PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, Nothing, Nothing, g)
             Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 56).ToArgb)
+            axis.Line.Active = 1 : ReDim axis.Line.Group(0) : axis.Line.Group(0).Style.Width = 10
+            PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, Nothing, Nothing, g)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 61).ToArgb)
         End Using
     End Sub
 
