@@ -66,7 +66,7 @@ Partial Module PlotHelpers
                 Else
                     axis.Begin = meta.AxisLineTop : axis.EndPt = meta.AxisLineBottom
                 End If
-                axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0) + CInt(If(outward < 0, axis.Ref.Label.MarginBelow, axis.Ref.Label.MarginAbove)))
+                axis.Level2 = axis.Level1 + outward * (Math.Max(GraphicsHelpers.GetTickmarkLength(axis.TickMajor), GraphicsHelpers.GetTickmarkLength(axis.TickMinor)) + HalfLineWidth(axis) + CInt(If(outward < 0, axis.Ref.Label.MarginBelow, axis.Ref.Label.MarginAbove)))
             Case AxisTextDrawing.FT.Axis_Line, AxisTextDrawing.FT.Axis_Left_Line
                 If horizontal Then
                     PlotHelpers2.DrawLineWithEnds(2, axis.Begin, axis.Level1, axis.EndPt, axis.Level1, axis.Line, axis.LineAddEnds, symbols, gr)
@@ -95,6 +95,14 @@ Partial Module PlotHelpers
     End Sub
 
     ''' <summary>
+    ''' The half of a shown axis line's width that lies on either side of its middle: the labels' position and the
+    ''' ticks' length both count it.
+    ''' </summary>
+    Private Function HalfLineWidth(ByVal axis As ChartStructures.AxisParmsType) As Integer
+        Return If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0)
+    End Function
+
+    ''' <summary>
     ''' One tick mark at value: Length long past the half of the axis line's width on its side (the
     ''' layout keeps the outside ticks' room past it), Width wide; Position 0 outside the axis line,
     ''' 1 inside, 2 across it. AxisFill 0 (the dialog's Auto) takes the axis line's fill and
@@ -105,7 +113,7 @@ Partial Module PlotHelpers
         If tick.Active = 0 Then Exit Sub
         Dim along As Integer = CInt(value * axis.Slope + axis.Intercept)
         If Not AxisTextDrawing.IsWithinBounds(along, axis.Begin, axis.EndPt) Then Exit Sub
-        Dim halfLine As Integer = If(axis.Line.Active <> 0, axis.Line.Group(0).Style.Width \ 2, 0)
+        Dim halfLine As Integer = HalfLineWidth(axis)
         Dim outside As Integer = If(tick.Position = 1, 0, CInt(tick.Length) + halfLine)
         Dim inside As Integer = If(tick.Position = 0, 0, CInt(tick.Length) + halfLine)
         Dim fill As ChartStructures.FillStructure = tick.TickFill
