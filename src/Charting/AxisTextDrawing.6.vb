@@ -249,10 +249,10 @@ Partial Module AxisTextDrawing
                 Select Case lines(index).LineDirection
                     Case 3  'Left Vertical
 
-                        ' A vertical line spans the full vertical axis, from Minimum to Maximum
-                        ' (already in axis units), mapped to pixels.
-                        yStart = CInt(vertAxis.Ref.Minimum * meta.SlopeY + meta.InterceptY)
-                        yEnd = CInt(vertAxis.Ref.Maximum * meta.SlopeY + meta.InterceptY)
+                        ' A vertical line spans the full vertical axis, the range the data box is laid out on
+                        ' (meta's, in axis units; tick set-ups may move the axis record's ends), mapped to pixels.
+                        yStart = CInt(meta.YMin * meta.SlopeY + meta.InterceptY)
+                        yEnd = CInt(meta.YMax * meta.SlopeY + meta.InterceptY)
                         yStart = yStart + meta.ExtendYTop + lineEnds(index).AddToStart  'correct for rounding = extend lines
                         yEnd = yEnd - meta.ExtendYBottom - lineEnds(index).AddToEnd  'correct for rounding = extend lines
                         xPos = CInt(ConvertToScaledValue(lines(index).Value, horzAxis.Scale, horzAxis.LogBaseId) * meta.SlopeX + meta.InterceptX)
@@ -271,8 +271,8 @@ Partial Module AxisTextDrawing
 
                     Case 5 'Top Horiz
                         yPos = CInt(ConvertToScaledValue(lines(index).Value, vertAxis.Scale, vertAxis.LogBaseId) * meta.SlopeY + meta.InterceptY)
-                        xStart = CInt(horzAxis.Ref.Minimum * meta.SlopeX + meta.InterceptX)
-                        xEnd = CInt(horzAxis.Ref.Maximum * meta.SlopeX + meta.InterceptX)
+                        xStart = CInt(meta.XMin * meta.SlopeX + meta.InterceptX)
+                        xEnd = CInt(meta.XMax * meta.SlopeX + meta.InterceptX)
 
                         ' Horizontal lines are stretched outward at both ends by the plot
                         ' extension plus the per-line extra.

@@ -904,7 +904,7 @@ Public Class ChartTests
         meta.AxisLineLeft = 5 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110 : meta.ExtendXLeft = 5
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 10, 110, meta.InterceptX, meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 2, 110, 10, meta.InterceptY, meta.SlopeY)
-        axis.Scale = 2 : axis.LogBaseId = 8 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 2
+        axis.Scale = 2 : axis.LogBaseId = 8 : meta.XMax = 2 : meta.YMax = 2
         Dim lines(1) As Charting2.ExtraLineStructure, ends(1) As Charting2.LineAddEndsType
         lines(1).Active = 1 : lines(1).LineDirection = 5 : lines(1).Value = 10
         ReDim lines(1).Line.Group(0)
@@ -926,7 +926,7 @@ Public Class ChartTests
         meta.AxisLineLeft = 10 : meta.AxisLineRight = 110 : meta.AxisLineTop = 10 : meta.AxisLineBottom = 110
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, meta.InterceptX, meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, meta.InterceptY, meta.SlopeY)
-        axis.Scale = 1 : axis.Ref.Minimum = 0 : axis.Ref.Maximum = 10
+        axis.Scale = 1 : meta.XMax = 10 : meta.YMax = 10
         Dim lines(1) As Charting2.ExtraLineStructure, ends(1) As Charting2.LineAddEndsType
         lines(1).Active = 1 : lines(1).LineDirection = 3 : lines(1).Value = 5
         ReDim lines(1).Line.Group(0)
@@ -1502,6 +1502,38 @@ Public Class ChartTests
                 g.Clear(Color.White)
                 HistogramLayout.DrawHistogramBorders(histogram, plotIn.XYData, g)
                 Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(histogram.Meta.InterceptX + histogram.Meta.SlopeX * 1), CInt(histogram.BorderDotHort.LeftOrTop + histogram.BorderDotHort.Width / 2)).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
+    ' A histogram's reference line spans the axis the bars are drawn on: a Likert scale (1 2 2 4 5)
+    ' with bottom-axis minimum and maximum lines at 0 and 7 puts the axis from 0 to 7, while the
+    ' ticks' set-up leaves the axis record at 0.5 to 5.5, where a line across at 2 began and ended.
+    <Fact>
+    Public Sub HistogramReferenceLineSpansTheAxis()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(5)
+        For k As Integer = 1 To 5
+            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
+        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
+        histogram.Line1Vert.Active = 1 : histogram.Line1Vert.Txt = "2"
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.RightEdge, histogram.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                AxisTextDrawing.DrawExtraLines(5, histogram.Meta, histogram.NumExtraLines, histogram.ExtraLines, histogram.ExtraLineAddEnds, histogram.AxisLeft, histogram.AxisTop, histogram.Symbols, g)
+                Dim row As Integer = CInt(histogram.Meta.InterceptY + histogram.Meta.SlopeY * 2)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(histogram.Meta.AxisLeft + 5, row).ToArgb)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(histogram.Meta.AxisRight - 5, row).ToArgb)
             End Using
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
