@@ -19,7 +19,7 @@ Partial Module LicenseChecker
             .Macro_MenuAnnotation = ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(78891), "", 500)
             AppGlobals.LeftMargin = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(326148), StringTable5.GetResourceId(1949), 500))
             AppGlobals.TopMargin = Val(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(326173), StringTable5.GetResourceId(1949), 500))
-            AppGlobals.FontName = Trim(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(88332), "", 500)).Replace(vbTab, vbCrLf)
+            AppGlobals.FontName = Trim(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(88332), "", 500)).Replace(vbTab, vbCrLf).Replace(vbVerticalTab, vbTab)
             AppGlobals.FontStyleName = Trim(ScreenLayoutHelper.ReadIniValue(ScreenLayoutHelper.SettingsFile.Main, StringTable5.GetResourceId(67102), StringTable5.GetResourceId(88205), StringTable5.GetResourceId(20285), 500))
             ' LineStructure is derived from FontStyleName, so this must stay after the line that
             ' reads FontStyleName.
