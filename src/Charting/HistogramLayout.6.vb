@@ -288,7 +288,7 @@ Partial Module HistogramLayout
                             Next 'lastGroup
 
                         ' Each bin box spans from GroupCumBefore to GroupCum, so the groups stack
-                        ' on top of one another in every bin.
+                        ' on top of one another in every bin for types 1 and 2.
                         Case 1  'LINES
 
                             For bin = 1 To .NumBins

@@ -373,8 +373,8 @@ Namespace Charting
 
                     End Select
 
-                    ' Entry must already exist here; only LayoutGroupEntries creates it when it is
-                    ' Nothing. Once EntryId passes the upper bound, the array grows to EntryId +
+                    ' Entry must already exist here; the callers (DrawEntries, DrawLegendEntries) create
+                    ' it when it is Nothing. Once EntryId passes the upper bound, the array grows to EntryId +
                     ' 10 and keeps the earlier values. It is therefore resized once per eleven new
                     ' entries.
                     lastEntry = legend.Entry.Count - 1
