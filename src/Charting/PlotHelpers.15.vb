@@ -21,8 +21,8 @@ Partial Module PlotHelpers
 
                 px = CInt((ii * Meta.SlopeX) + Meta.InterceptX)
 
-                p1 = CInt((Axis.Ref.Minimum * Meta.SlopeY) + Meta.InterceptY)
-                p2 = CInt((Axis.Ref.Maximum * Meta.SlopeY) + Meta.InterceptY)
+                p1 = CInt((Meta.YMin * Meta.SlopeY) + Meta.InterceptY)
+                p2 = CInt((Meta.YMax * Meta.SlopeY) + Meta.InterceptY)
                 ' p1 grows and p2 shrinks, which lengthens the line only when SlopeY maps Minimum
                 ' below Maximum on screen.
                 p1 = p1 + Meta.ExtendYTop + Line.LineAddEnds.AddToStart
@@ -38,9 +38,9 @@ Partial Module PlotHelpers
                 End If
                 px = CInt(ii * Meta.SlopeY + Meta.InterceptY)
 
-                p1 = CInt(Axis.Ref.Minimum * Meta.SlopeX + Meta.InterceptX)
+                p1 = CInt(Meta.XMin * Meta.SlopeX + Meta.InterceptX)
 
-                p2 = CInt(Axis.Ref.Maximum * Meta.SlopeX + Meta.InterceptX)
+                p2 = CInt(Meta.XMax * Meta.SlopeX + Meta.InterceptX)
 
                 ' Signs are opposite to the vertical case; the line lengthens when SlopeX maps
                 ' Minimum left of Maximum.

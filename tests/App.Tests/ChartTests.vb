@@ -1695,6 +1695,34 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A scatter plot's mean line spans the axis the points are drawn on: a left axis ticked at listed
+    ' values (MajorType 3) with a maximum line at 9 runs from 2 to 9, while the ticks' set-up leaves
+    ' the axis record's maximum at the data's 8, where a vertical mean line ended.
+    <Fact>
+    Public Sub ScatterMeanLineSpansTheAxis()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisLeft.Ref.MajorType = 3 : sp.AxisLeft.Ref.MajorList = "5" : sp.AxisLeft.Ref.MaxLineStr = "9" : sp.AxisRight.Ref.MaxLineStr = "9"
+        sp.MeanLineVert.Active = 1
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 2 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(2)
+        plotIn.XYData(1).X = "2" : plotIn.XYData(1).Y = "2" : plotIn.XYData(1).Group = 1
+        plotIn.XYData(2).X = "8" : plotIn.XYData(2).Y = "8" : plotIn.XYData(2).Group = 1
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, plotIn.XYData, sp, g, Nothing)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(sp.Meta.InterceptX + sp.Meta.SlopeX * 5), sp.Meta.AxisTop + 5).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border box plot's whiskers with an end arrow point out to their fences, the lower one down as
     ' the upper one up (the lower one was turned to run up, its arrow at the box).
     <Fact>
@@ -2545,6 +2573,7 @@ Public Class ChartTests
         sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        sp.Meta.XMax = 10 : sp.Meta.YMax = 10
     End Sub
 
     ' The data box of the drawing tests: 10 to 110 pixels both ways, over 0 to xMax on the bottom axis and 0 to yMax
