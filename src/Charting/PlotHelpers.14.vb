@@ -180,7 +180,7 @@ Partial Module PlotHelpers
         Dim fitY As Double
 
         'boundaries of independent axis
-        stepX = (plot.AxisTop.Ref.Maximum - plot.AxisTop.Ref.Minimum) / numCalcs
+        stepX = (plot.Meta.XMax - plot.Meta.XMin) / numCalcs
         If stepX <= 0.0# Then Exit Sub
 
         'Plot the confidence limits
@@ -189,7 +189,7 @@ Partial Module PlotHelpers
         'Calculate dependent variables
         For index As Integer = 0 To numCalcs
 
-            xValues(index) = plot.AxisTop.Ref.Minimum + index * stepX
+            xValues(index) = plot.Meta.XMin + index * stepX
             fitY = stats.Intercept + stats.Slope * xValues(index)
 
             If plot.PD.PlotType <> ChartStructures.Def.PlotType.DiabeticEye Then

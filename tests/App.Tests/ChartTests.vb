@@ -1723,6 +1723,36 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A scatter plot's confidence band spans the axis the points are drawn on: a bottom axis ticked at
+    ' listed values with a maximum line at 9 runs from 2 to 9, while the ticks' set-up leaves the axis
+    ' record's maximum at the data's 8, where the band ended.
+    <Fact>
+    Public Sub ScatterConfidenceBandSpansTheAxis()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisTop.Ref.MajorType = 3 : sp.AxisTop.Ref.MajorList = "5" : sp.AxisTop.Ref.MaxLineStr = "9"
+        sp.AxisLeft.Ref.MinLineStr = "0" : sp.AxisLeft.Ref.MaxLineStr = "10"
+        sp.CLInd.Active = 1 : sp.CLInd.NumCalcs = 50 : sp.CLInd.Alpha = 0.05
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 4 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(4)
+        For k As Integer = 1 To 4
+            plotIn.XYData(k).X = {"", "2", "4", "6", "8"}(k) : plotIn.XYData(k).Y = {"", "5", "5.2", "4.8", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Class_Individual, plotIn.XYData, sp, g, Nothing)
+                Assert.True(Enumerable.Range(sp.Meta.AxisTop, sp.Meta.AxisBottom - sp.Meta.AxisTop).Any(Function(y) bmp.GetPixel(sp.Meta.AxisRight - 5, y).ToArgb <> Color.White.ToArgb))
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border box plot's whiskers with an end arrow point out to their fences, the lower one down as
     ' the upper one up (the lower one was turned to run up, its arrow at the box).
     <Fact>
