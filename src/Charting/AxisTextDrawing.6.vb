@@ -319,13 +319,13 @@ Partial Module AxisTextDrawing
                 xValue = ConvertToScaledValue(CDbl(textLine.LocationH), horzAxis.Scale, horzAxis.LogBaseId)
             Else
                 ' Text typed as non-numeric is centred on the axis midpoint.
-                xValue = (horzAxis.Ref.Minimum + horzAxis.Ref.Maximum) / 2
+                xValue = (meta.XMin + meta.XMax) / 2
             End If
 
             If IsNumeric(textLine.LocationV) Then
                 yValue = ConvertToScaledValue(CDbl(textLine.LocationV), vertAxis.Scale, vertAxis.LogBaseId)
             Else
-                yValue = (vertAxis.Ref.Minimum + vertAxis.Ref.Maximum) / 2
+                yValue = (meta.YMin + meta.YMax) / 2
             End If
 
 

@@ -1540,6 +1540,39 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A histogram comment with no place typed (as the editor adds one) starts at the middle of the axis
+    ' the bars are drawn on: a Likert scale (1 2 2 4 5) with bottom-axis minimum and maximum lines at 0
+    ' and 7 puts the axis from 0 to 7, while the ticks' set-up leaves the axis record at 0.5 to 5.5,
+    ' whose middle, 3, the comment took.
+    <Fact>
+    Public Sub HistogramCommentWithoutPlaceStartsAtTheAxisMiddle()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(5)
+        For k As Integer = 1 To 5
+            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
+        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
+        histogram.Labs.Comments(1).Active = 1 : histogram.Labs.Comments(1).Text = "MM" : histogram.Labs.Comments(1).LocationH = "" : histogram.Labs.Comments(1).LocationV = ""
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.RightEdge, histogram.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                AxisTextDrawing.DrawTextLine(histogram.Labs.Comments(1), histogram.AxisLeft, histogram.AxisBottom, histogram.Meta, 1, g)
+                Dim middle As Integer = (histogram.Meta.AxisLeft + histogram.Meta.AxisRight) \ 2
+                Assert.False(Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(middle - 5, y).ToArgb <> Color.White.ToArgb))
+                Assert.True(Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(middle + 5, y).ToArgb <> Color.White.ToArgb))
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border dot plot's frame is drawn on its band's edges, half of it each side, so a wide
     ' frame on a top band keeps the inside margin to the axis, as a band at the bottom keeps it
     ' (the whole frame width was laid out after the band: toward the axis on top, outward below).
