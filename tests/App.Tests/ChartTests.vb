@@ -1540,6 +1540,39 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' A histogram comment with no place typed (as the editor adds one) starts at the middle of the axis
+    ' the bars are drawn on: a Likert scale (1 2 2 4 5) with bottom-axis minimum and maximum lines at 0
+    ' and 7 puts the axis from 0 to 7, while the ticks' set-up leaves the axis record at 0.5 to 5.5,
+    ' whose middle, 3, the comment took.
+    <Fact>
+    Public Sub HistogramCommentWithoutPlaceStartsAtTheAxisMiddle()
+        Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(5)
+        For k As Integer = 1 To 5
+            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
+        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
+        histogram.Labs.Comments(1).Active = 1 : histogram.Labs.Comments(1).Text = "MM" : histogram.Labs.Comments(1).LocationH = "" : histogram.Labs.Comments(1).LocationV = ""
+        Try
+            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(histogram.Meta.RightEdge, histogram.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                AxisTextDrawing.DrawTextLine(histogram.Labs.Comments(1), histogram.AxisLeft, histogram.AxisBottom, histogram.Meta, 1, g)
+                Dim middle As Integer = (histogram.Meta.AxisLeft + histogram.Meta.AxisRight) \ 2
+                Assert.False(Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(middle - 5, y).ToArgb <> Color.White.ToArgb))
+                Assert.True(Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(middle + 5, y).ToArgb <> Color.White.ToArgb))
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
     ' A border dot plot's frame is drawn on its band's edges, half of it each side, so a wide
     ' frame on a top band keeps the inside margin to the axis, as a band at the bottom keeps it
     ' (the whole frame width was laid out after the band: toward the axis on top, outward below).
@@ -1689,6 +1722,64 @@ Public Class ChartTests
                 g.Clear(Color.White)
                 ChartRenderer.DrawScatterPlot(sp, plotIn.XYData, g)
                 Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(sp.BorderDotVert.LeftOrTop + sp.BorderDotVert.Width / 2), CInt(sp.Meta.InterceptY + sp.Meta.SlopeY * 8)).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
+    ' A scatter plot's mean line spans the axis the points are drawn on: a left axis ticked at listed
+    ' values (MajorType 3) with a maximum line at 9 runs from 2 to 9, while the ticks' set-up leaves
+    ' the axis record's maximum at the data's 8, where a vertical mean line ended.
+    <Fact>
+    Public Sub ScatterMeanLineSpansTheAxis()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisLeft.Ref.MajorType = 3 : sp.AxisLeft.Ref.MajorList = "5" : sp.AxisLeft.Ref.MaxLineStr = "9" : sp.AxisRight.Ref.MaxLineStr = "9"
+        sp.MeanLineVert.Active = 1
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 2 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(2)
+        plotIn.XYData(1).X = "2" : plotIn.XYData(1).Y = "2" : plotIn.XYData(1).Group = 1
+        plotIn.XYData(2).X = "8" : plotIn.XYData(2).Y = "8" : plotIn.XYData(2).Group = 1
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Mean_Line_Vertical, plotIn.XYData, sp, g, Nothing)
+                Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(CInt(sp.Meta.InterceptX + sp.Meta.SlopeX * 5), sp.Meta.AxisTop + 5).ToArgb)
+            End Using
+        Finally
+            IO.File.Delete(plotIn.SPL.MetaFileName)
+        End Try
+    End Sub
+
+    ' A scatter plot's confidence band spans the axis the points are drawn on: a bottom axis ticked at
+    ' listed values with a maximum line at 9 runs from 2 to 9, while the ticks' set-up leaves the axis
+    ' record's maximum at the data's 8, where the band ended.
+    <Fact>
+    Public Sub ScatterConfidenceBandSpansTheAxis()
+        PlotHelpers.InitializeSymbolTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim plotIn As Charting2.ScatterPlotInType, sp As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(sp)
+        sp.AxisTop.Ref.MajorType = 3 : sp.AxisTop.Ref.MajorList = "5" : sp.AxisTop.Ref.MaxLineStr = "9"
+        sp.AxisLeft.Ref.MinLineStr = "0" : sp.AxisLeft.Ref.MaxLineStr = "10"
+        sp.CLInd.Active = 1 : sp.CLInd.NumCalcs = 50 : sp.CLInd.Alpha = 0.05
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 4 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "scatter-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(4)
+        For k As Integer = 1 To 4
+            plotIn.XYData(k).X = {"", "2", "4", "6", "8"}(k) : plotIn.XYData(k).Y = {"", "5", "5.2", "4.8", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        Try
+            AxisTextDrawing.DrawScatterPlot(plotIn, sp, New ComponentModel.BackgroundWorker)
+            Using bmp As New Bitmap(sp.Meta.RightEdge, sp.Meta.Bottom), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                PlotHelpers.Render(TotalFunctions.Class_Individual, plotIn.XYData, sp, g, Nothing)
+                Assert.True(Enumerable.Range(sp.Meta.AxisTop, sp.Meta.AxisBottom - sp.Meta.AxisTop).Any(Function(y) bmp.GetPixel(sp.Meta.AxisRight - 5, y).ToArgb <> Color.White.ToArgb))
             End Using
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
@@ -2545,6 +2636,7 @@ Public Class ChartTests
         sp.Meta.AxisLeft = 10 : sp.Meta.AxisRight = 110 : sp.Meta.AxisTop = 10 : sp.Meta.AxisBottom = 110
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 10, 110, sp.Meta.InterceptX, sp.Meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 110, 10, sp.Meta.InterceptY, sp.Meta.SlopeY)
+        sp.Meta.XMax = 10 : sp.Meta.YMax = 10
     End Sub
 
     ' The data box of the drawing tests: 10 to 110 pixels both ways, over 0 to xMax on the bottom axis and 0 to yMax
