@@ -1334,6 +1334,20 @@ Namespace TXTextControl
 
         Friend Sub New(ByVal owner As TextControl)
             _owner = owner
+            ' The box measures a picture's line by its placeholder character alone; each time it measures the text anew,
+            ' the text's width is widened to the pictures' right edges, so the horizontal scroll bar reaches a wide picture.
+            Dim doc As Object = Document
+            If doc IsNot Nothing Then doc.GetType().GetEvent("WidthChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetAddMethod(True).Invoke(doc, {New EventHandler(Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf WidenToPictures)))})
+        End Sub
+
+        ''' <summary>Takes the text's width as at least the right edge of its widest picture.</summary>
+        Private Sub WidenToPictures()
+            Dim doc As Object = Document, flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            If IsDisposed OrElse doc Is Nothing Then Return
+            Dim right As Integer = _owner.Images.Items.Select(Function(i) ImageBounds(i).Right + HorizontalOffset).DefaultIfEmpty(0).Max()
+            If right <= CInt(doc.GetType().GetField("document_x", flags).GetValue(doc)) Then Return
+            doc.GetType().GetField("document_x", flags).SetValue(doc, right)
+            GetType(TextBoxBase).GetMethod("CalculateScrollBars", flags).Invoke(Me, Nothing)
         End Sub
 
         ''' <summary>The selection's length in characters of Text (Mono's box counts each line break in it twice).</summary>
@@ -1462,6 +1476,7 @@ Namespace TXTextControl
                                               Using g As Graphics = CreateGraphics()
                                                   doc.GetType().GetMethod("RecalculateDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance, Nothing, {GetType(Graphics), GetType(Integer), GetType(Integer), GetType(Boolean)}, Nothing).Invoke(doc, {g, 1, Integer.MaxValue, True})
                                               End Using
+                                              WidenToPictures()
                                           End Sub))
         End Sub
         Private _widthPending As Boolean
