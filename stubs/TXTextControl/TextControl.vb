@@ -1345,8 +1345,9 @@ Namespace TXTextControl
             Dim doc As Object = Document, flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             If IsDisposed OrElse doc Is Nothing Then Return
             Dim right As Integer = _owner.Images.Items.Select(Function(i) ImageBounds(i).Right + HorizontalOffset).DefaultIfEmpty(0).Max()
-            If right <= CInt(doc.GetType().GetField("document_x", flags).GetValue(doc)) Then Return
-            doc.GetType().GetField("document_x", flags).SetValue(doc, right)
+            Dim width As Reflection.FieldInfo = doc.GetType().GetField("document_x", flags)
+            If right <= CInt(width.GetValue(doc)) Then Return
+            width.SetValue(doc, right)
             GetType(TextBoxBase).GetMethod("CalculateScrollBars", flags).Invoke(Me, Nothing)
         End Sub
 
