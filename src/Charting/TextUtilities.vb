@@ -641,7 +641,8 @@ Public Function ParseClampedValues(intAction As Integer, _
 					' Each item is expanded here, with values stored from index 1. Example: start
 					' 8, end 15, step 2 and an upper limit of 10 give 8 and 10, since the end is
 					' clamped before expansion. A sum a rounding error past the end (2.22 + 4 =
-					' 6.2200000000000006), within a billionth of the step, is kept as the end.
+					' 6.2200000000000006), within a billionth of the step, is kept as the end, and
+					' each value is taken at 15 digits, as typed out (2.22 + 2 is 4.22).
 					For datValue = datA To datZ + datStep * 0.000000001 Step datStep
 						intY = intY + 1
 						' The array grows in blocks of 100 while it stays within
@@ -656,7 +657,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								Error 32007
 							End If
 						End If
-						dblArray(intY) = Math.Min(datValue, datZ)
+						dblArray(intY) = Math.Min(CDbl(CStr(datValue)), datZ)
 					Next datValue
 				End If
 			End If

@@ -174,6 +174,20 @@ Public Class ChartTests
         Assert.Equal(6.22, axis.Ref.XMajor(5))
     End Sub
 
+    ' The same tick list on an axis typed to end at 4.22 keeps its tick on the end, 2.22 to 4.22: the steps
+    ' came to 4.2200000000000006, past the typed maximum, which dropped it (two ticks).
+    <Fact>
+    Public Sub TickListTypedAsARangeKeepsATickOnATypedAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.MajorType = 3 : axis.Ref.DataMaxNice = 1 : axis.Ref.MinorList = ""
+        axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        axis.Ref.MinPlot = 2.22 : axis.Ref.MaxPlot = 4.22
+        axis.Ref.MajorList = "2.22 " & Left(StringTable5.GetResourceId(78953), 1) & " 6.22"
+        PlotHelpers.ComputeAxisLimits(axis)
+        PlotHelpers2.SetupDataAxis(axis, "")
+        Assert.Equal({2.22, 3.22, 4.22}, axis.Ref.RefValue.Skip(1).Take(axis.Ref.MajorCount))
+    End Sub
+
     ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
     ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
     <Fact>
