@@ -1171,10 +1171,10 @@ Module PlotHelpers2
 
     ''' <summary>
     ''' Spreads MajorCount ticks evenly from Bottom to Top, with at least two. Only ticks inside
-    ''' Minimum..Maximum are kept.
+    ''' Minimum..Maximum, or within a billionth of a step of them, are kept.
     ''' </summary>
     Public Sub SetupRefPointAxis(ByRef axis As AxisParmsType, ByVal labelFormat As String)
-        Dim Top, Bottom As Double
+        Dim Top, Bottom, Ep As Double
         Dim Xnum As Double
         Dim i, j As Integer
         Dim dataBounds As MetaRefNumbersType
@@ -1219,6 +1219,9 @@ Module PlotHelpers2
 
                 ' set values for labels
                 i = 0
+                ' Ep keeps an inner tick a rounding error past Minimum or Maximum (-1 + 0.8 * 3 / 4 =
+                ' -0.39999999999999991 on an axis ending at -0.4) from being dropped.
+                Ep = (Top - Bottom) / (axis.Ref.MajorCount - 1) * 0.000000001
 
                 For j = 1 To axis.Ref.MajorCount
                     If j = 1 Then
@@ -1234,7 +1237,7 @@ Module PlotHelpers2
                         End If
                     End If
 
-                    If axis.Ref.Minimum <= Xnum And Xnum <= axis.Ref.Maximum Then
+                    If axis.Ref.Minimum - Ep <= Xnum And Xnum <= axis.Ref.Maximum + Ep Then
                         i = i + 1
                         dataBounds.X(i) = Xnum
                     End If

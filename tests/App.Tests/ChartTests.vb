@@ -238,6 +238,17 @@ Public Class ChartTests
         Assert.Equal(6, StepAxis(120000000, 120000001, 0.2).Ref.MajorCount)
     End Sub
 
+    ' Five ticks between reference points -1 and -0.2 on an axis typed -1 to -0.4 keep the tick on
+    ' the axis end, -1 to -0.4, as -10 to -2 on -10 to -4 does (the fourth came out
+    ' -0.39999999999999991, past the end, and was dropped: three ticks).
+    <Fact>
+    Public Sub TicksBetweenReferencePointsKeepATickOnTheAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = -1 : axis.Ref.Maximum = -0.4 : axis.Ref.MinRefPt = -1 : axis.Ref.MaxRefPt = -0.2 : axis.Ref.MajorCount = 5
+        PlotHelpers2.SetupRefPointAxis(axis, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
+    End Sub
+
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
     ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
     ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
