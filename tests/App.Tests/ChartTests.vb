@@ -174,6 +174,20 @@ Public Class ChartTests
         Assert.Equal(6.22, axis.Ref.XMajor(5))
     End Sub
 
+    ' The same tick list on an axis typed to end at 4.22 keeps its tick on the end, 2.22 to 4.22: the steps
+    ' came to 4.2200000000000006, past the typed maximum, which dropped it (two ticks).
+    <Fact>
+    Public Sub TickListTypedAsARangeKeepsATickOnATypedAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.MajorType = 3 : axis.Ref.DataMaxNice = 1 : axis.Ref.MinorList = ""
+        axis.Ref.MinLine = -1.7E+308 : axis.Ref.MaxLine = -1.7E+308 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = -1.7E+308
+        axis.Ref.MinPlot = 2.22 : axis.Ref.MaxPlot = 4.22
+        axis.Ref.MajorList = "2.22 " & Left(StringTable5.GetResourceId(78953), 1) & " 6.22"
+        PlotHelpers.ComputeAxisLimits(axis)
+        PlotHelpers2.SetupDataAxis(axis, "")
+        Assert.Equal({2.22, 3.22, 4.22}, axis.Ref.RefValue.Skip(1).Take(axis.Ref.MajorCount))
+    End Sub
+
     ' A log axis that a reference line moved off a whole exponent (a line at 5000 ends it at
     ' 10^3.699) keeps its major ticks inside it: 1 to 1000, with no 10000 past its end.
     <Fact>
@@ -222,6 +236,17 @@ Public Class ChartTests
     Public Sub TicksByMajorUnitReachTheAxisMaximum()
         Assert.Equal(4, StepAxis(0, 0.3, 0.1).Ref.MajorCount)
         Assert.Equal(6, StepAxis(120000000, 120000001, 0.2).Ref.MajorCount)
+    End Sub
+
+    ' Five ticks between reference points -1 and -0.2 on an axis typed -1 to -0.4 keep the tick on
+    ' the axis end, -1 to -0.4, as -10 to -2 on -10 to -4 does (the fourth came out
+    ' -0.39999999999999991, past the end, and was dropped: three ticks).
+    <Fact>
+    Public Sub TicksBetweenReferencePointsKeepATickOnTheAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = -1 : axis.Ref.Maximum = -0.4 : axis.Ref.MinRefPt = -1 : axis.Ref.MaxRefPt = -0.2 : axis.Ref.MajorCount = 5
+        PlotHelpers2.SetupRefPointAxis(axis, "")
+        Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
