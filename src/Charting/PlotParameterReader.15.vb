@@ -27,7 +27,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(6), -3, &HFFB8B1FF)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(7), -3, &HFFE1B1FF)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(8), -3, &HFFFFB1F3)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(9), -3, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(9), -3, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(10), -3, &HFFFFFFFF)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(11), -3, &HFFFF0000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(12), -3, &HFFFE8300)
@@ -37,7 +37,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(16), -3, &HFF1800FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(17), -3, &HFF9B00FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(18), -3, &HFFFE00D7)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(19), -3, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(19), -3, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(20), -3, &HFFB4B4B4)
 
             ' From slot 21 on, each block of ten shares one marker value and repeats the same ten
@@ -51,7 +51,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(26), -4, &HFF1800FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(27), -4, &HFF9B00FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(28), -4, &HFFFE00D7)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(29), -4, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(29), -4, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(30), -4, &HFFB4B4B4)
 
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(31), -5, &HFFFF0000)
@@ -62,7 +62,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(36), -5, &HFF1800FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(37), -5, &HFF9B00FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(38), -5, &HFFFE00D7)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(39), -5, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(39), -5, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(40), -5, &HFFB4B4B4)
 
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(41), -6, &HFFFF0000)
@@ -73,7 +73,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(46), -6, &HFF1800FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(47), -6, &HFF9B00FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(48), -6, &HFFFE00D7)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(49), -6, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(49), -6, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(50), -6, &HFFB4B4B4)
 
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(51), 9999, &HFFFF0000)
@@ -84,7 +84,7 @@ Namespace Charting
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(56), 9999, &HFF1800FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(57), 9999, &HFF9B00FE)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(58), 9999, &HFFFE00D7)
-            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(59), 9999, 0)
+            PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(59), 9999, &HFF000000)
             PlotHelpers.InitSymbolDefaults(AppGlobals.ReportSettings.PrimaryFormats(60), 9999, &HFFB4B4B4)
 
             ' Both loops run from 1 to count, matching the 1-based fill of the main table. The two

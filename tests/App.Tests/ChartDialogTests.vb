@@ -673,6 +673,25 @@ Public Class ChartDialogTests
         Assert.Equal(50, fill.Center.Y, 2)
     End Sub
 
+    ' The fill dialog opened on the fill of symbol preset 59 (black shading to white, as the symbol is drawn) shows its
+    ' colour bar starting opaque black, not transparent.
+    <Fact>
+    Public Sub FillDialogShowsTheBlackSymbolPresetOpaque()
+        PlotParameterReader.PopulateSymbolTables()
+        Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ReportSettings.PrimaryFormats(59).Fill), Charting2.FillStructure)
+        Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
+        Dim barStart As Drawing.Color
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                CallHidden(dialog, "OnPositionValueChanged", dialog.RefreshTimer, EventArgs.Empty)
+                barStart = CType(dialog.ColorPictureBox.Image, Drawing.Bitmap).GetPixel(3, dialog.ColorPictureBox.Image.Height \ 2)
+                dialog.FourthButton.PerformClick()
+            End Sub))
+        PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
+        Assert.Equal(255, CInt(barStart.A))
+        Assert.InRange(CInt(barStart.R), 0, 20)
+    End Sub
+
     ' A stop position typed in the fill dialog and OK clicked before the preview timer's next tick
     ' (80 ms) comes back with the fill.
     <Fact>
