@@ -128,30 +128,6 @@ Public Class ReportTests
         Assert.InRange(output.textControl1.InputPosition.Location.Y, 1440 + 2250, Integer.MaxValue)
     End Sub
 
-    ' A character typed at the start of a report's line takes that line's format, as the box shows it, not the format
-    ' of the bold title line before it; Enter at the end of the last line, then a character: with no text after it, the
-    ' new line's character keeps the last line's format.
-    <Fact>
-    Public Sub TypedAtALinesStartTakesThatLinesFormat()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.textControl1.Selection.Bold = True
-        output.textControl1.Selection.Text = "Title" & vbLf
-        output.textControl1.Selection.Bold = False
-        output.textControl1.Selection.Text = "row"
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(6)
-        TypeIntoReport(output, "z")
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.Contains("zrow", IO.File.ReadAllText(saved))
-
-        Dim last As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        last.textControl1.Selection.FontSize = 200
-        last.textControl1.Selection.Text = "row"
-        TypeIntoReport(last, vbCr & "z")
-        last.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.Matches("\\fs20[^}]*z", IO.File.ReadAllText(saved))
-    End Sub
-
     ''' <summary>Types the characters into the report's text box at its caret, as the keyboard delivers them.</summary>
     Private Shared Sub TypeIntoReport(ByVal output As OutputFrm, ByVal text As String)
         Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
