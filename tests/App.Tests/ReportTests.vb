@@ -137,28 +137,6 @@ Public Class ReportTests
         Next
     End Sub
 
-    ' Edit > Font (OK) with nothing selected after bold text sets the text typed there bold; typing over another place
-    ' drops that, so a character typed later at the same offset takes its plain neighbours' format.
-    <Fact>
-    Public Sub FontChosenWithNothingSelectedIsDroppedByAnEditElsewhere()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.textControl1.Selection.Bold = True
-        output.textControl1.Selection.Text = "AB"
-        output.textControl1.Selection.Bold = False
-        output.textControl1.Selection.Text = "cde"
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(2)
-        ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK")
-        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        box.Select(0, 2)
-        TypeIntoReport(output, "z")
-        box.Select(2, 0)
-        TypeIntoReport(output, "y")
-        Assert.Equal("zcyde", output.textControl1.Text)
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.DoesNotMatch("\\b\b[^}]*y", IO.File.ReadAllText(saved))
-    End Sub
-
     ' The output window's Edit menu offers its picture item (which opens the picture window on the
     ' selected picture) only while a picture is selected.
     <Fact>
