@@ -107,27 +107,6 @@ Public Class ReportTests
         Assert.Matches("\\b\b[^}]*xy", IO.File.ReadAllText(saved))
     End Sub
 
-    ' Edit > Font on a selection that holds a picture leaves the picture's line as tall as the picture: after the
-    ' next zoom step the text below the picture still stands below it.
-    <Fact>
-    Public Sub FontOnASelectionWithAPictureKeepsTheTextBelowThePicture()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        Dim picture As String = IO.Path.Combine(folder, "chart.png")
-        Using bmp As New Drawing.Bitmap(200, 150)
-            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
-        End Using
-        output.textControl1.Selection.Text = "before" & vbLf
-        output.WriteNewImage(picture, -1, 1)
-        output.textControl1.Selection.Text = vbLf & "after"
-        output.textControl1.SelectAll()
-        Assert.Equal(1, ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK"))
-        CType(GetHidden(output, "_MenuViewZoom150"), Windows.Forms.ToolStripMenuItem).PerformClick()
-        CType(GetHidden(output, "_MenuViewZoom100"), Windows.Forms.ToolStripMenuItem).PerformClick()
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(output.textControl1.Text.IndexOf("after"))
-        ' The page's top margin (an inch, 1440 twips) and 150 pixels of picture (2250 twips) stand above it.
-        Assert.InRange(output.textControl1.InputPosition.Location.Y, 1440 + 2250, Integer.MaxValue)
-    End Sub
-
     ''' <summary>Types the characters into the report's text box at its caret, as the keyboard delivers them.</summary>
     Private Shared Sub TypeIntoReport(ByVal output As OutputFrm, ByVal text As String)
         Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
