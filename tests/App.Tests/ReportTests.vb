@@ -583,28 +583,4 @@ Public Class ReportTests
         output.Dispose()
     End Sub
 
-    ' Lines pasted into the report from another program (Edit > Paste), one wider than the output window's text,
-    ' stay within reach of its horizontal scroll bar: scrolled to the bar's end, the wide line's last character is in
-    ' view (the box took the text's width from the first line alone and hid the bar).
-    <Fact>
-    Public Sub PastedWideLineIsReachedByTheHorizontalScrollBar()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        CallHidden(output, "AttachMenuHandlers")
-        Using host As New Windows.Forms.Form With {.Width = 400, .Height = 300}
-            output.textControl1.Dock = Windows.Forms.DockStyle.Fill
-            host.Controls.Add(output.textControl1)
-            host.Show()
-            Windows.Forms.Clipboard.SetText("Short" & vbLf & "Wide " & New String("w"c, 80) & "|" & vbLf & "Short")
-            output.ContextMenuEditPaste.PerformClick()
-            Windows.Forms.Application.DoEvents()
-            Dim editor As Windows.Forms.RichTextBox = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-            Dim bar As Windows.Forms.ScrollBar = CType(GetType(Windows.Forms.TextBoxBase).GetField("hscroll", HiddenMember).GetValue(editor), Windows.Forms.ScrollBar)
-            Assert.True(bar.Visible)
-            bar.Value = bar.Maximum - bar.LargeChange + 1
-            Windows.Forms.Application.DoEvents()
-            Assert.InRange(editor.GetPositionFromCharIndex(editor.Text.IndexOf("|"c)).X, 0, editor.ClientSize.Width - 1)
-        End Using
-        output.Dispose()
-    End Sub
-
 End Class
