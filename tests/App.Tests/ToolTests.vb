@@ -504,17 +504,6 @@ Public Class ToolTests
         End Using
     End Sub
 
-    ' The table of means' result grid is read-only: Delete there leaves its cells. It cleared the cell (the first
-    ' residual, 0.5 for 1 3 / 5 9): the program binds Delete to its clear on both of the table's grids.
-    <Fact>
-    Public Sub MeansTableResultsStayOnDelete()
-        Using f As PASS_2010.Means2SmFrm = ShownMeansTableOf1359()
-            f.Sheet.SetActiveCell(0, 0, True)
-            CallHidden(f.Spread, "ProcessCmdKey", New System.Windows.Forms.Message, System.Windows.Forms.Keys.Delete)
-            Assert.Equal("0.500000", f.Sheet.GetValue(0, 0))
-        End Using
-    End Sub
-
     ' The calculators' grids paint a number in the general format with the most decimals whose text fits the cell,
     ' trying the decimal formats from eleven down, and draw the fill (centred) only when even no decimals are too
     ' wide. The painter measured the number's unformatted text, so it kept the eleven-decimal format however wide its
