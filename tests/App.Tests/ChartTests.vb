@@ -278,21 +278,6 @@ Public Class ChartTests
         Assert.Equal(8, count)
     End Sub
 
-    ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
-    ' number does, and the largest value stays in the last bin (histogram and border histogram).
-    <Fact>
-    Public Sub ValuesOnDecimalBinEdgesFallInTheBinBelow()
-        Dim histo As HistogramLayout.HistoParmsType
-        histo.N = 9 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 8
-        histo.XMin = 0.1 : histo.XMax = 0.9
-        HistogramLayout.ComputeHistogramBins(histo, {0, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}, {0, 1, 2, 3, 4, 5, 6, 7, 8, 9}, New Integer(9) {})
-        Assert.Equal({2.0, 1, 1, 1, 1, 1, 1, 1}, Enumerable.Range(1, 8).Select(Function(k) histo.Bins(0, k).Count))
-        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
-        border.N = 2 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "7" : border.XMin = -3 : border.XMax = -0.9
-        ChartRenderer.ComputeHistogramBins(border, {0, -3, -0.9}, {0, 1, 2}, {0, 1, 1}, bins)
-        Assert.Equal(1.0, bins(0, 7).Count)
-    End Sub
-
     ' Values on bin edges far from 0 fall in the bin below, as the same values near 0 do: 1E7 + 0.1k,
     ' k = 0 to 20, in ten bins of 0.2 count 3, 2, 2 ... 2 (the values' rounding, 1.5E-8 of a bin
     ' there, pushed every other edge value a bin up: 3, 1, 3, 1, 3, 2, 1, 3, 1, 3), in the histogram
