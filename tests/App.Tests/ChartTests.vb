@@ -224,20 +224,15 @@ Public Class ChartTests
         Assert.Equal(6, StepAxis(120000000, 120000001, 0.2).Ref.MajorCount)
     End Sub
 
-    ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
-    ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
-    ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
-    <Fact>
-    Public Sub MajorUnitOfHalfADecimalSpanIsKept()
-        Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
-    End Sub
-
     ' A major unit shifted by powers of ten stops at the 2 to 20 steps a typed unit is kept for:
     ' on 0 to 1, 5 gives the unit 0.5 that 0.5 gives (not 0.05), and 0.005 the 0.05 that 0.05 gives (not 0.5).
+    ' A unit the span holds twice is kept: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the
+    ' span came out 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
     <Fact>
     Public Sub MajorUnitShiftedByPowersOfTenStopsAtTwoToTwentySteps()
         Assert.Equal(0.5, StepAxis(0, 1, 5, 1).Ref.MajorUnit, 9)
         Assert.Equal(0.05, StepAxis(0, 1, 0.005, 1).Ref.MajorUnit, 9)
+        Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
     End Sub
 
     ' Minor ticks extended past the majors stop before the axis end also when their steps add up
