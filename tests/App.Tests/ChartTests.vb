@@ -423,24 +423,15 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A bin width that may shift by powers of ten (unit type 1, the default) is kept when the
-    ' axis holds twenty bins of it: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in
-    ' bins of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
-    <Fact>
-    Public Sub BinWidthOfATwentiethOfADecimalSpanIsKept()
-        Dim histo As HistogramLayout.HistoParmsType
-        histo.XMin = 100.2 : histo.XMax = 100.4 : histo.BinUnitIn = 0.01 : histo.BinUnitType = 1
-        HistogramLayout.ComputeBins(histo)
-        Assert.Equal(20, histo.NumBins)
-    End Sub
-
     ' A bin width shifted by powers of ten stops at the 2 to 20 bins a typed width is kept for: on 0 to 10,
     ' 0.05 gives the 20 bins of 0.5 that 0.5 gives (not 2 of 5), and 50 the 2 bins of 5 that 5 gives (not 20 of 0.5).
+    ' A width the axis holds twenty times is kept: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in bins
+    ' of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
     <Fact>
     Public Sub BinWidthShiftedByPowersOfTenStopsAtTwoToTwentyBins()
-        For Each typed() As Double In {New Double() {0.05, 20}, New Double() {50, 2}}
+        For Each typed() As Double In {New Double() {0.05, 20, 0, 10}, New Double() {50, 2, 0, 10}, New Double() {0.01, 20, 100.2, 100.4}}
             Dim histo As HistogramLayout.HistoParmsType
-            histo.XMin = 0 : histo.XMax = 10 : histo.BinUnitIn = typed(0) : histo.BinUnitType = 1
+            histo.XMin = typed(2) : histo.XMax = typed(3) : histo.BinUnitIn = typed(0) : histo.BinUnitType = 1
             HistogramLayout.ComputeBins(histo)
             Assert.Equal(CInt(typed(1)), histo.NumBins)
         Next
