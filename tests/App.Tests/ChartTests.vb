@@ -101,25 +101,20 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' The nice range of data in decimals is that of the data times ten: 4.1 to 4.2 gives 4.1 to
-    ' 4.2 (4.1 / 0.01 came out 409.99999999999994 and the axis started at 4.09), and 5.6 to 16.1
-    ' gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is as near 1 as 2).
-    <Fact>
-    Public Sub NiceRangeOfDecimalDataIsThatOfTheDataTimesTen()
-        Dim lower, upper As Double
-        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
-        Assert.Equal({4.1, 4.2}, {lower, upper})
-        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
-        Assert.Equal({5.0, 17}, {lower, upper})
-    End Sub
-
     ' Data near 1E8 with a spread of 0.5 (populations) get their nice range: the step counts,
-    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt.
+    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt. The nice range of data in decimals is
+    ' that of the data times ten: 4.1 to 4.2 gives 4.1 to 4.2 (4.1 / 0.01 came out 409.99999999999994 and the
+    ' axis started at 4.09), and 5.6 to 16.1 gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is
+    ' as near 1 as 2).
     <Fact>
     Public Sub NiceRangeOfDataFarFromZeroWithASmallSpreadIsWorkedOut()
         Dim lower, upper As Double
         PlotMath.ComputeNiceScale(120000000, 120000000.5, lower, upper)
         Assert.Equal({120000000, 120000000.5}, {lower, upper})
+        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
+        Assert.Equal({4.1, 4.2}, {lower, upper})
+        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
+        Assert.Equal({5.0, 17}, {lower, upper})
     End Sub
 
     ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
