@@ -355,26 +355,12 @@ Public Class ChartTests
         Assert.Equal(1000.1, axis.Ref.RefValue(1), 9)
     End Sub
 
-    ' Bin-midpoint ticks (those of a Likert scale) under a bottom-axis minimum typed inside the
-    ' first bin start at that bin: a scale of 101 to 105 (bins 100.5 to 105.5) with the axis
-    ' from 101 gets ticks 101 to 105, not 106 ticks from 0.5 (an unset start of 0).
-    <Fact>
-    Public Sub MidpointTicksStartAtTheFirstBinUnderATypedMinimum()
-        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 100.5 : histo.XMax = 105.5
-        HistogramLayout.ComputeHistogramBins(histo, {0, 101, 105}, {0, 1, 2}, {0, 1, 1})
-        axis.Ref.MinPlot = 101 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMaxNice = 105.5
-        axis.Ref.MajorType = 5 : axis.Ref.DecimalsIn = 1
-        HistogramLayout.ComputeAxisTicks(axis, histo, "")
-        Assert.Equal(5, axis.Ref.MajorCount)
-        Assert.Equal(101.0, axis.Ref.RefValue(1), 9)
-    End Sub
-
     ' Bin-boundary and midpoint ticks under a bottom-axis minimum typed inside the first bin
     ' start at the first tick within the axis: bins of 10 from 10 with the axis from 15 get
     ' boundary ticks from 20, and with the axis from 17 midpoints from 25; the tick below the
     ' axis start was left out by the tick marks, while its label stood left of the axis, under
-    ' the left axis's labels.
+    ' the left axis's labels. Midpoint ticks (those of a Likert scale) start at the first bin: a scale of 101 to 105
+    ' (bins 100.5 to 105.5) with the axis from 101 gets ticks 101 to 105, not 106 ticks from 0.5 (an unset start of 0).
     <Fact>
     Public Sub BinTicksUnderATypedMinimumStartWithinTheAxis()
         For Each test() As Double In {New Double() {4, 15, 20, 8}, New Double() {5, 17, 25, 7}}
@@ -387,6 +373,14 @@ Public Class ChartTests
             Assert.Equal(test(2), axis.Ref.RefValue(1), 9)
             Assert.Equal(CInt(test(3)), axis.Ref.MajorCount)
         Next
+        Dim likert As HistogramLayout.HistoParmsType, likertAxis As Charting2.AxisParmsType
+        likert.N = 2 : likert.NumGroups = 1 : likert.HistoType = 2 : likert.BinType = 1 : likert.BinCountIn = 5 : likert.XMin = 100.5 : likert.XMax = 105.5
+        HistogramLayout.ComputeHistogramBins(likert, {0, 101, 105}, {0, 1, 2}, {0, 1, 1})
+        likertAxis.Ref.MinPlot = 101 : likertAxis.Ref.MaxPlot = -1.7E+308 : likertAxis.Ref.DataMaxNice = 105.5
+        likertAxis.Ref.MajorType = 5 : likertAxis.Ref.DecimalsIn = 1
+        HistogramLayout.ComputeAxisTicks(likertAxis, likert, "")
+        Assert.Equal(5, likertAxis.Ref.MajorCount)
+        Assert.Equal(101.0, likertAxis.Ref.RefValue(1), 9)
     End Sub
 
     ' A midpoint tick on a typed axis maximum is kept also when it comes out a rounding error
