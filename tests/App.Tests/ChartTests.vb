@@ -2018,36 +2018,28 @@ Public Class ChartTests
     End Sub
 
     ' A group with no points in the plot (all its rows outside the typed axis limits) draws no
-    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there.
+    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there. Each group's trace is
+    ' scaled to its own peak: the sparse group 2 (7 and 8) reaches the band's outer side after a denser group 1 (2 to
+    ' 3), as it does before one.
     <Fact>
-    Public Sub BorderDensityTraceOfAnEmptyGroupIsFlat()
-        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-        trace.N = 5 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
-        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
-        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
-            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
-        End Using
-    End Sub
-
-    ' Each group's border density trace is scaled to its own peak: the sparse group 2 (7 and 8) reaches the band's
-    ' outer side after a denser group 1 (2 to 3), as it does before one.
-    <Fact>
-    Public Sub BorderDensityTraceOfAGroupReachesItsPeakAfterADenserGroup()
-        Dim sparseGroup As Integer = 2
-        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-        trace.N = 7 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
-        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
-        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
-        Dim dense As Integer = 3 - sparseGroup
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            ChartRenderer.PlotDTrace(trace, meta, {0, 2, 2, 2, 2, 3, 7, 8}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, dense, dense, dense, dense, dense, sparseGroup, sparseGroup}, symbols, g)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 35).ToArgb)
-        End Using
+    Public Sub BorderDensityTraceOfAGroupFollowsItsOwnPoints()
+        For Each sparseAfterDense As Boolean In {False, True}
+            Dim trace As Charting2.BorderDTraceType = Nothing, meta As Charting2.MetaType = Nothing, symbols As Charting2.SymbolGroupsStructure = Nothing
+            trace.N = If(sparseAfterDense, 7, 5) : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
+            trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+            trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                If sparseAfterDense Then
+                    ChartRenderer.PlotDTrace(trace, meta, {0, 2, 2, 2, 2, 3, 7, 8}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, 1, 1, 1, 1, 1, 2, 2}, symbols, g)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 35).ToArgb)
+                Else
+                    ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+                    Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
+                End If
+            End Using
+        Next
     End Sub
 
     ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
