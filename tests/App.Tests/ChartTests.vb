@@ -727,22 +727,6 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' A data tick 6 long on the top edge reaches 6 pixels into the plot below the edge, as one on the
-    ' bottom edge reaches 6 above it: those of the top and left edges fell a pixel short.
-    <Fact>
-    Public Sub DataTicksOnTheTopEdgeReachTheirFullLength()
-        Dim sp As Charting2.ScatterPlotType
-        SetUpSmallScatterPlot(sp)
-        PlotHelpers.SetTickmark(1, 1, 6, 0, Color.Black, sp.DataTickTop) : sp.DataTickTop.AxisFill = 1
-        Dim points(1) As Charting2.PlotArrayType
-        points(1).X = "5" : points(1).Y = "5" : points(1).Group = 1
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            PlotHelpers.Render(TotalFunctions.Data_Tick, points, sp, g, Nothing)
-            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 16).ToArgb)
-        End Using
-    End Sub
-
     ' An axis typed to cross at a value of the other axis is placed at that value, kept between
     ' the two axis lines; other text leaves it on its own axis line. Its labels go with it, below
     ' the outer half of its line (12 wide) and their margin above (4) as the layout leaves them
@@ -2117,7 +2101,9 @@ Public Class ChartTests
     End Sub
 
     ' A data tick set to Auto (AxisFill 0, the default) takes the fill of its axis's line, as the
-    ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own.
+    ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own. A data tick 6 long on
+    ' the top edge reaches 6 pixels into the plot below the edge, as one on the bottom edge reaches 6 above it: those
+    ' of the top and left edges fell a pixel short.
     <Fact>
     Public Sub AutoDataTicksTakeTheirAxisLinesFill()
         Dim sp As Charting2.ScatterPlotType
@@ -2135,6 +2121,15 @@ Public Class ChartTests
                 Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 105).ToArgb)
             End Using
         Next
+        Dim topSp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(topSp)
+        PlotHelpers.SetTickmark(1, 1, 6, 0, Color.Black, topSp.DataTickTop) : topSp.DataTickTop.AxisFill = 1
+        points(1).Y = "5"
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Tick, points, topSp, g, Nothing)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 16).ToArgb)
+        End Using
     End Sub
 
     ' Mean lines, drop lines to the axes, residual lines and axis lines are stretched by their
