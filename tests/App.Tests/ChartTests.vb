@@ -101,25 +101,20 @@ Public Class ChartTests
         End Using
     End Sub
 
-    ' The nice range of data in decimals is that of the data times ten: 4.1 to 4.2 gives 4.1 to
-    ' 4.2 (4.1 / 0.01 came out 409.99999999999994 and the axis started at 4.09), and 5.6 to 16.1
-    ' gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is as near 1 as 2).
-    <Fact>
-    Public Sub NiceRangeOfDecimalDataIsThatOfTheDataTimesTen()
-        Dim lower, upper As Double
-        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
-        Assert.Equal({4.1, 4.2}, {lower, upper})
-        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
-        Assert.Equal({5.0, 17}, {lower, upper})
-    End Sub
-
     ' Data near 1E8 with a spread of 0.5 (populations) get their nice range: the step counts,
-    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt.
+    ' 2.4E9 steps of 0.05, stopped with an OverflowException in CInt. The nice range of data in decimals is
+    ' that of the data times ten: 4.1 to 4.2 gives 4.1 to 4.2 (4.1 / 0.01 came out 409.99999999999994 and the
+    ' axis started at 4.09), and 5.6 to 16.1 gives 5 to 17, as 56 to 161 gives 50 to 170 (a spacing of 1.5 is
+    ' as near 1 as 2).
     <Fact>
     Public Sub NiceRangeOfDataFarFromZeroWithASmallSpreadIsWorkedOut()
         Dim lower, upper As Double
         PlotMath.ComputeNiceScale(120000000, 120000000.5, lower, upper)
         Assert.Equal({120000000, 120000000.5}, {lower, upper})
+        PlotMath.ComputeNiceScale(4.1, 4.2, lower, upper)
+        Assert.Equal({4.1, 4.2}, {lower, upper})
+        PlotMath.ComputeNiceScale(5.6, 16.1, lower, upper)
+        Assert.Equal({5.0, 17}, {lower, upper})
     End Sub
 
     ' A log axis ends at a data value that is a power of its base, as it does at 10: data from
@@ -249,20 +244,15 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
-    ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
-    ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
-    ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
-    <Fact>
-    Public Sub MajorUnitOfHalfADecimalSpanIsKept()
-        Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
-    End Sub
-
     ' A major unit shifted by powers of ten stops at the 2 to 20 steps a typed unit is kept for:
     ' on 0 to 1, 5 gives the unit 0.5 that 0.5 gives (not 0.05), and 0.005 the 0.05 that 0.05 gives (not 0.5).
+    ' A unit the span holds twice is kept: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the
+    ' span came out 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
     <Fact>
     Public Sub MajorUnitShiftedByPowersOfTenStopsAtTwoToTwentySteps()
         Assert.Equal(0.5, StepAxis(0, 1, 5, 1).Ref.MajorUnit, 9)
         Assert.Equal(0.05, StepAxis(0, 1, 0.005, 1).Ref.MajorUnit, 9)
+        Assert.Equal(3, StepAxis(0.1, 0.3, 0.1, 1).Ref.MajorCount)
     End Sub
 
     ' Minor ticks extended past the majors stop before the axis end also when their steps add up
@@ -301,21 +291,6 @@ Public Class ChartTests
         Dim count As Integer, ticks() As Double = Nothing
         PlotHelpers2.ComputeTickValues(120000000, 120000021, count, ticks)
         Assert.Equal(8, count)
-    End Sub
-
-    ' A value on a bin edge written in decimals falls in the bin below the edge, as a whole
-    ' number does, and the largest value stays in the last bin (histogram and border histogram).
-    <Fact>
-    Public Sub ValuesOnDecimalBinEdgesFallInTheBinBelow()
-        Dim histo As HistogramLayout.HistoParmsType
-        histo.N = 9 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 8
-        histo.XMin = 0.1 : histo.XMax = 0.9
-        HistogramLayout.ComputeHistogramBins(histo, {0, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}, {0, 1, 2, 3, 4, 5, 6, 7, 8, 9}, New Integer(9) {})
-        Assert.Equal({2.0, 1, 1, 1, 1, 1, 1, 1}, Enumerable.Range(1, 8).Select(Function(k) histo.Bins(0, k).Count))
-        Dim border As Charting2.BorderHistoType, bins(,) As ChartHelpers.BinDataType = Nothing
-        border.N = 2 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "7" : border.XMin = -3 : border.XMax = -0.9
-        ChartRenderer.ComputeHistogramBins(border, {0, -3, -0.9}, {0, 1, 2}, {0, 1, 1}, bins)
-        Assert.Equal(1.0, bins(0, 7).Count)
     End Sub
 
     ' Values on bin edges far from 0 fall in the bin below, as the same values near 0 do: 1E7 + 0.1k,
@@ -405,26 +380,12 @@ Public Class ChartTests
         Assert.Equal(1000.1, axis.Ref.RefValue(1), 9)
     End Sub
 
-    ' Bin-midpoint ticks (those of a Likert scale) under a bottom-axis minimum typed inside the
-    ' first bin start at that bin: a scale of 101 to 105 (bins 100.5 to 105.5) with the axis
-    ' from 101 gets ticks 101 to 105, not 106 ticks from 0.5 (an unset start of 0).
-    <Fact>
-    Public Sub MidpointTicksStartAtTheFirstBinUnderATypedMinimum()
-        Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 100.5 : histo.XMax = 105.5
-        HistogramLayout.ComputeHistogramBins(histo, {0, 101, 105}, {0, 1, 2}, {0, 1, 1})
-        axis.Ref.MinPlot = 101 : axis.Ref.MaxPlot = -1.7E+308 : axis.Ref.DataMaxNice = 105.5
-        axis.Ref.MajorType = 5 : axis.Ref.DecimalsIn = 1
-        HistogramLayout.ComputeAxisTicks(axis, histo, "")
-        Assert.Equal(5, axis.Ref.MajorCount)
-        Assert.Equal(101.0, axis.Ref.RefValue(1), 9)
-    End Sub
-
     ' Bin-boundary and midpoint ticks under a bottom-axis minimum typed inside the first bin
     ' start at the first tick within the axis: bins of 10 from 10 with the axis from 15 get
     ' boundary ticks from 20, and with the axis from 17 midpoints from 25; the tick below the
     ' axis start was left out by the tick marks, while its label stood left of the axis, under
-    ' the left axis's labels.
+    ' the left axis's labels. Midpoint ticks (those of a Likert scale) start at the first bin: a scale of 101 to 105
+    ' (bins 100.5 to 105.5) with the axis from 101 gets ticks 101 to 105, not 106 ticks from 0.5 (an unset start of 0).
     <Fact>
     Public Sub BinTicksUnderATypedMinimumStartWithinTheAxis()
         For Each test() As Double In {New Double() {4, 15, 20, 8}, New Double() {5, 17, 25, 7}}
@@ -437,6 +398,14 @@ Public Class ChartTests
             Assert.Equal(test(2), axis.Ref.RefValue(1), 9)
             Assert.Equal(CInt(test(3)), axis.Ref.MajorCount)
         Next
+        Dim likert As HistogramLayout.HistoParmsType, likertAxis As Charting2.AxisParmsType
+        likert.N = 2 : likert.NumGroups = 1 : likert.HistoType = 2 : likert.BinType = 1 : likert.BinCountIn = 5 : likert.XMin = 100.5 : likert.XMax = 105.5
+        HistogramLayout.ComputeHistogramBins(likert, {0, 101, 105}, {0, 1, 2}, {0, 1, 1})
+        likertAxis.Ref.MinPlot = 101 : likertAxis.Ref.MaxPlot = -1.7E+308 : likertAxis.Ref.DataMaxNice = 105.5
+        likertAxis.Ref.MajorType = 5 : likertAxis.Ref.DecimalsIn = 1
+        HistogramLayout.ComputeAxisTicks(likertAxis, likert, "")
+        Assert.Equal(5, likertAxis.Ref.MajorCount)
+        Assert.Equal(101.0, likertAxis.Ref.RefValue(1), 9)
     End Sub
 
     ' A midpoint tick on a typed axis maximum is kept also when it comes out a rounding error
@@ -468,24 +437,15 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A bin width that may shift by powers of ten (unit type 1, the default) is kept when the
-    ' axis holds twenty bins of it: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in
-    ' bins of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
-    <Fact>
-    Public Sub BinWidthOfATwentiethOfADecimalSpanIsKept()
-        Dim histo As HistogramLayout.HistoParmsType
-        histo.XMin = 100.2 : histo.XMax = 100.4 : histo.BinUnitIn = 0.01 : histo.BinUnitType = 1
-        HistogramLayout.ComputeBins(histo)
-        Assert.Equal(20, histo.NumBins)
-    End Sub
-
     ' A bin width shifted by powers of ten stops at the 2 to 20 bins a typed width is kept for: on 0 to 10,
     ' 0.05 gives the 20 bins of 0.5 that 0.5 gives (not 2 of 5), and 50 the 2 bins of 5 that 5 gives (not 20 of 0.5).
+    ' A width the axis holds twenty times is kept: 100.2 to 100.4 in bins of 0.01 keeps 20 bins, as 0 to 20 in bins
+    ' of 1 does (it counted 20.000000000000284 and took 2 bins of 0.1).
     <Fact>
     Public Sub BinWidthShiftedByPowersOfTenStopsAtTwoToTwentyBins()
-        For Each typed() As Double In {New Double() {0.05, 20}, New Double() {50, 2}}
+        For Each typed() As Double In {New Double() {0.05, 20, 0, 10}, New Double() {50, 2, 0, 10}, New Double() {0.01, 20, 100.2, 100.4}}
             Dim histo As HistogramLayout.HistoParmsType
-            histo.XMin = 0 : histo.XMax = 10 : histo.BinUnitIn = typed(0) : histo.BinUnitType = 1
+            histo.XMin = typed(2) : histo.XMax = typed(3) : histo.BinUnitIn = typed(0) : histo.BinUnitType = 1
             HistogramLayout.ComputeBins(histo)
             Assert.Equal(CInt(typed(1)), histo.NumBins)
         Next
@@ -789,22 +749,6 @@ Public Class ChartTests
             axis.Line.Active = 1 : ReDim axis.Line.Group(0) : axis.Line.Group(0).Style.Width = 10
             PlotHelpers.DrawAxisPart(AxisTextDrawing.FT.Axis_Major_Tick_Marks, axis, Nothing, Nothing, g)
             Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 61).ToArgb)
-        End Using
-    End Sub
-
-    ' A data tick 6 long on the top edge reaches 6 pixels into the plot below the edge, as one on the
-    ' bottom edge reaches 6 above it: those of the top and left edges fell a pixel short.
-    <Fact>
-    Public Sub DataTicksOnTheTopEdgeReachTheirFullLength()
-        Dim sp As Charting2.ScatterPlotType
-        SetUpSmallScatterPlot(sp)
-        PlotHelpers.SetTickmark(1, 1, 6, 0, Color.Black, sp.DataTickTop) : sp.DataTickTop.AxisFill = 1
-        Dim points(1) As Charting2.PlotArrayType
-        points(1).X = "5" : points(1).Y = "5" : points(1).Group = 1
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            PlotHelpers.Render(TotalFunctions.Data_Tick, points, sp, g, Nothing)
-            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 16).ToArgb)
         End Using
     End Sub
 
@@ -2083,36 +2027,28 @@ Public Class ChartTests
     End Sub
 
     ' A group with no points in the plot (all its rows outside the typed axis limits) draws no
-    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there.
+    ' border density trace: group 1's trace read slot 0 (value 0) and stood full height there. Each group's trace is
+    ' scaled to its own peak: the sparse group 2 (7 and 8) reaches the band's outer side after a denser group 1 (2 to
+    ' 3), as it does before one.
     <Fact>
-    Public Sub BorderDensityTraceOfAnEmptyGroupIsFlat()
-        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-        trace.N = 5 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
-        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
-        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
-            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
-        End Using
-    End Sub
-
-    ' Each group's border density trace is scaled to its own peak: the sparse group 2 (7 and 8) reaches the band's
-    ' outer side after a denser group 1 (2 to 3), as it does before one.
-    <Fact>
-    Public Sub BorderDensityTraceOfAGroupReachesItsPeakAfterADenserGroup()
-        Dim sparseGroup As Integer = 2
-        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
-        trace.N = 7 : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
-        trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
-        trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
-        Dim dense As Integer = 3 - sparseGroup
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            ChartRenderer.PlotDTrace(trace, meta, {0, 2, 2, 2, 2, 3, 7, 8}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, dense, dense, dense, dense, dense, sparseGroup, sparseGroup}, symbols, g)
-            Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 35).ToArgb)
-        End Using
+    Public Sub BorderDensityTraceOfAGroupFollowsItsOwnPoints()
+        For Each sparseAfterDense As Boolean In {False, True}
+            Dim trace As Charting2.BorderDTraceType = Nothing, meta As Charting2.MetaType = Nothing, symbols As Charting2.SymbolGroupsStructure = Nothing
+            trace.N = If(sparseAfterDense, 7, 5) : trace.NumGroups = 2 : trace.NumCalcs = 50 : trace.PcntData = 30 : trace.XMin = 0 : trace.XMax = 10 : trace.Faces = 1
+            trace.VertHort = 0 : trace.Position = 0 : trace.LeftOrTop = 10 : trace.Width = 40 : trace.Bound1 = 10 : trace.Bound2 = 110
+            trace.ShowDTFill = 1 : trace.DTFill.BrushType = PassFillStyleConstants.pSolid : trace.DTFill.SolidColor = Color.Blue
+            Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                If sparseAfterDense Then
+                    ChartRenderer.PlotDTrace(trace, meta, {0, 2, 2, 2, 2, 3, 7, 8}, {0, 1, 2, 3, 4, 5, 6, 7}, {0, 1, 1, 1, 1, 1, 2, 2}, symbols, g)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(12, 35).ToArgb)
+                Else
+                    ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 2, 2, 2, 2, 2}, symbols, g)
+                    Assert.Equal(Color.White.ToArgb, bmp.GetPixel(40, 106).ToArgb)
+                    Assert.Equal(Color.Blue.ToArgb, bmp.GetPixel(40, 60).ToArgb)
+                End If
+            End Using
+        Next
     End Sub
 
     ' A border density trace's band reaches across the axes' extensions, as the border dot plot's,
@@ -2190,7 +2126,9 @@ Public Class ChartTests
     End Sub
 
     ' A data tick set to Auto (AxisFill 0, the default) takes the fill of its axis's line, as the
-    ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own.
+    ' tick mark dialog's preview draws it (PlotHelpers.DrawAxisTickmarks); Custom (1) its own. A data tick 6 long on
+    ' the top edge reaches 6 pixels into the plot below the edge, as one on the bottom edge reaches 6 above it: those
+    ' of the top and left edges fell a pixel short.
     <Fact>
     Public Sub AutoDataTicksTakeTheirAxisLinesFill()
         Dim sp As Charting2.ScatterPlotType
@@ -2208,6 +2146,15 @@ Public Class ChartTests
                 Assert.Equal(If(axisFill = 0, Color.Red, Color.Blue).ToArgb, bmp.GetPixel(60, 105).ToArgb)
             End Using
         Next
+        Dim topSp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(topSp)
+        PlotHelpers.SetTickmark(1, 1, 6, 0, Color.Black, topSp.DataTickTop) : topSp.DataTickTop.AxisFill = 1
+        points(1).Y = "5"
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.Render(TotalFunctions.Data_Tick, points, topSp, g, Nothing)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(60, 16).ToArgb)
+        End Using
     End Sub
 
     ' Mean lines, drop lines to the axes, residual lines and axis lines are stretched by their

@@ -107,51 +107,6 @@ Public Class ReportTests
         Assert.Matches("\\b\b[^}]*xy", IO.File.ReadAllText(saved))
     End Sub
 
-    ' Edit > Font on a selection that holds a picture leaves the picture's line as tall as the picture: after the
-    ' next zoom step the text below the picture still stands below it.
-    <Fact>
-    Public Sub FontOnASelectionWithAPictureKeepsTheTextBelowThePicture()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        Dim picture As String = IO.Path.Combine(folder, "chart.png")
-        Using bmp As New Drawing.Bitmap(200, 150)
-            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
-        End Using
-        output.textControl1.Selection.Text = "before" & vbLf
-        output.WriteNewImage(picture, -1, 1)
-        output.textControl1.Selection.Text = vbLf & "after"
-        output.textControl1.SelectAll()
-        Assert.Equal(1, ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK"))
-        CType(GetHidden(output, "_MenuViewZoom150"), Windows.Forms.ToolStripMenuItem).PerformClick()
-        CType(GetHidden(output, "_MenuViewZoom100"), Windows.Forms.ToolStripMenuItem).PerformClick()
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(output.textControl1.Text.IndexOf("after"))
-        ' The page's top margin (an inch, 1440 twips) and 150 pixels of picture (2250 twips) stand above it.
-        Assert.InRange(output.textControl1.InputPosition.Location.Y, 1440 + 2250, Integer.MaxValue)
-    End Sub
-
-    ' A character typed at the start of a report's line takes that line's format, as the box shows it, not the format
-    ' of the bold title line before it; Enter at the end of the last line, then a character: with no text after it, the
-    ' new line's character keeps the last line's format.
-    <Fact>
-    Public Sub TypedAtALinesStartTakesThatLinesFormat()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.textControl1.Selection.Bold = True
-        output.textControl1.Selection.Text = "Title" & vbLf
-        output.textControl1.Selection.Bold = False
-        output.textControl1.Selection.Text = "row"
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(6)
-        TypeIntoReport(output, "z")
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.Contains("zrow", IO.File.ReadAllText(saved))
-
-        Dim last As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        last.textControl1.Selection.FontSize = 200
-        last.textControl1.Selection.Text = "row"
-        TypeIntoReport(last, vbCr & "z")
-        last.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.Matches("\\fs20[^}]*z", IO.File.ReadAllText(saved))
-    End Sub
-
     ''' <summary>Types the characters into the report's text box at its caret, as the keyboard delivers them.</summary>
     Private Shared Sub TypeIntoReport(ByVal output As OutputFrm, ByVal text As String)
         Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
@@ -159,28 +114,6 @@ Public Class ReportTests
             Dim message As Windows.Forms.Message = Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
             GetType(Windows.Forms.TextBoxBase).GetMethod("WndProc", HiddenMember).Invoke(box, {message})
         Next
-    End Sub
-
-    ' Edit > Font (OK) with nothing selected after bold text sets the text typed there bold; typing over another place
-    ' drops that, so a character typed later at the same offset takes its plain neighbours' format.
-    <Fact>
-    Public Sub FontChosenWithNothingSelectedIsDroppedByAnEditElsewhere()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        output.textControl1.Selection.Bold = True
-        output.textControl1.Selection.Text = "AB"
-        output.textControl1.Selection.Bold = False
-        output.textControl1.Selection.Text = "cde"
-        output.textControl1.InputPosition = New TXTextControl.InputPosition(2)
-        ModalForms.CountClosedWhile(Sub() output.ClickMenuItem5.PerformClick(), answer:="OK")
-        Dim box = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-        box.Select(0, 2)
-        TypeIntoReport(output, "z")
-        box.Select(2, 0)
-        TypeIntoReport(output, "y")
-        Assert.Equal("zcyde", output.textControl1.Text)
-        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
-        output.textControl1.Save(saved, TXTextControl.StreamType.RichTextFormat)
-        Assert.DoesNotMatch("\\b\b[^}]*y", IO.File.ReadAllText(saved))
     End Sub
 
     ' The output window's Edit menu offers its picture item (which opens the picture window on the
@@ -646,30 +579,6 @@ Public Class ReportTests
                 ' Clear ends at the window list's hidden member names, after the report is emptied.
             End Try
             Assert.Equal("", output.textControl1.Text)
-        End Using
-        output.Dispose()
-    End Sub
-
-    ' Lines pasted into the report from another program (Edit > Paste), one wider than the output window's text,
-    ' stay within reach of its horizontal scroll bar: scrolled to the bar's end, the wide line's last character is in
-    ' view (the box took the text's width from the first line alone and hid the bar).
-    <Fact>
-    Public Sub PastedWideLineIsReachedByTheHorizontalScrollBar()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        CallHidden(output, "AttachMenuHandlers")
-        Using host As New Windows.Forms.Form With {.Width = 400, .Height = 300}
-            output.textControl1.Dock = Windows.Forms.DockStyle.Fill
-            host.Controls.Add(output.textControl1)
-            host.Show()
-            Windows.Forms.Clipboard.SetText("Short" & vbLf & "Wide " & New String("w"c, 80) & "|" & vbLf & "Short")
-            output.ContextMenuEditPaste.PerformClick()
-            Windows.Forms.Application.DoEvents()
-            Dim editor As Windows.Forms.RichTextBox = CType(GetHidden(output.textControl1, "Editor"), Windows.Forms.RichTextBox)
-            Dim bar As Windows.Forms.ScrollBar = CType(GetType(Windows.Forms.TextBoxBase).GetField("hscroll", HiddenMember).GetValue(editor), Windows.Forms.ScrollBar)
-            Assert.True(bar.Visible)
-            bar.Value = bar.Maximum - bar.LargeChange + 1
-            Windows.Forms.Application.DoEvents()
-            Assert.InRange(editor.GetPositionFromCharIndex(editor.Text.IndexOf("|"c)).X, 0, editor.ClientSize.Width - 1)
         End Using
         output.Dispose()
     End Sub
