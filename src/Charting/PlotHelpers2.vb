@@ -1221,7 +1221,7 @@ Module PlotHelpers2
                 i = 0
                 ' Ep keeps an inner tick a rounding error past Minimum or Maximum (-1 + 0.8 * 3 / 4 =
                 ' -0.39999999999999991 on an axis ending at -0.4) from being dropped.
-                Ep = (Top - Bottom) / (axis.Ref.MajorCount - 1) * 0.000000001
+                Ep = Math.Abs(Top - Bottom) / (axis.Ref.MajorCount - 1) * 0.000000001
 
                 For j = 1 To axis.Ref.MajorCount
                     If j = 1 Then

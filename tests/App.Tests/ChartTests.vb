@@ -249,6 +249,16 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' A reference point typed below an axis typed 5 to 10 (the other left blank) keeps the one tick
+    ' on the axis, at 5, on the way from 5 down to 4 (the allowance came out negative and dropped it).
+    <Fact>
+    Public Sub TicksTowardAReferencePointOffTheAxisKeepTheAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 5 : axis.Ref.Maximum = 10 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = 4 : axis.Ref.MajorCount = 5
+        PlotHelpers2.SetupRefPointAxis(axis, "")
+        Assert.Equal({5.0}, axis.Ref.RefValue.Skip(1).Take(axis.Ref.MajorCount))
+    End Sub
+
     ' A major unit that its unit type may shift by powers of ten is kept when the span holds two
     ' of it: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the span came out
     ' 1.9999999999999998 units, and the unit became 0.01, with 21 ticks).
