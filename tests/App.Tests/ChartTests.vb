@@ -244,6 +244,16 @@ Public Class ChartTests
         Assert.Equal(4, axis.Ref.MajorCount)
     End Sub
 
+    ' A reference point typed below an axis typed 5 to 10 (the other left blank) keeps the one tick
+    ' on the axis, at 5, on the way from 5 down to 4 (the allowance came out negative and dropped it).
+    <Fact>
+    Public Sub TicksTowardAReferencePointOffTheAxisKeepTheAxisEnd()
+        Dim axis As Charting2.AxisParmsType
+        axis.Scale = 1 : axis.Ref.Minimum = 5 : axis.Ref.Maximum = 10 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = 4 : axis.Ref.MajorCount = 5
+        PlotHelpers2.SetupRefPointAxis(axis, "")
+        Assert.Equal({5.0}, axis.Ref.RefValue.Skip(1).Take(axis.Ref.MajorCount))
+    End Sub
+
     ' A major unit shifted by powers of ten stops at the 2 to 20 steps a typed unit is kept for:
     ' on 0 to 1, 5 gives the unit 0.5 that 0.5 gives (not 0.05), and 0.005 the 0.05 that 0.05 gives (not 0.5).
     ' A unit the span holds twice is kept: 0.1 to 0.3 by 0.1 keeps 0.1 and three ticks, as 1 to 3 by 1 does (the
