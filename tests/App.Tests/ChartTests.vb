@@ -306,7 +306,8 @@ Public Class ChartTests
     ' Values on bin edges far from 0 fall in the bin below, as the same values near 0 do: 1E7 + 0.1k,
     ' k = 0 to 20, in ten bins of 0.2 count 3, 2, 2 ... 2 (the values' rounding, 1.5E-8 of a bin
     ' there, pushed every other edge value a bin up: 3, 1, 3, 1, 3, 2, 1, 3, 1, 3), in the histogram
-    ' and in a border histogram.
+    ' and in a border histogram. Near 0, 0 to 0.7 in seven bins count 2, 1 ... 1 (edge values a rounding
+    ' error over whole widths of 0.09999999999999999 went a bin up: 1, 1, 2, 0, 2, 1, 1).
     <Fact>
     Public Sub ValuesOnBinEdgesFarFromZeroFallInTheBinBelow()
         Dim data() As Double = Enumerable.Range(-1, 22).Select(Function(k) CDbl(10000000D + 0.1D * k)).ToArray()
@@ -319,6 +320,13 @@ Public Class ChartTests
         border.N = 21 : border.NumGroups = 1 : border.HistoType = 2 : border.NumBars = "10" : border.XMin = data(1) : border.XMax = data(21)
         ChartRenderer.ComputeHistogramBins(border, data, order, New Integer(21) {}, bins)
         Assert.Equal(expected, Enumerable.Range(1, 10).Select(Function(k) bins(0, k).Count))
+        Dim tenths() As Double = {0, 0, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7}, nearBins(,) As ChartHelpers.BinDataType = Nothing
+        histo.N = 8 : histo.BinCountIn = 7 : histo.XMin = 0 : histo.XMax = 0.7
+        HistogramLayout.ComputeHistogramBins(histo, tenths, order, New Integer(8) {})
+        Assert.Equal(New Double() {2, 1, 1, 1, 1, 1, 1}, Enumerable.Range(1, 7).Select(Function(k) histo.Bins(0, k).Count))
+        border.N = 8 : border.NumBars = "7" : border.XMin = 0 : border.XMax = 0.7
+        ChartRenderer.ComputeHistogramBins(border, tenths, order, New Integer(8) {}, nearBins)
+        Assert.Equal(New Double() {2, 1, 1, 1, 1, 1, 1}, Enumerable.Range(1, 7).Select(Function(k) nearBins(0, k).Count))
         ' A value 2 microseconds past an edge at 1.7E9 is not on it: on bins of 0.001 from 1.7E9,
         ' 1.7E9 + 0.001002 falls in the second bin (1 and 2 counted, not 2 and 1).
         Dim times() As Double = {0, 1700000000.0, 1700000000.001002, 1700000000.002}
