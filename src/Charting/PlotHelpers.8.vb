@@ -225,12 +225,12 @@ Partial Module PlotHelpers
                 n = n + 1 : .Code(n) = i
             Next
 
-            For i = 145 To 148
-                n = n + 1 : .Code(n) = i
-            Next
-
-            n = n + 1 : .Code(n) = 150
-            n = n + 1 : .Code(n) = 152
+            n = n + 1 : .Code(n) = 8216
+            n = n + 1 : .Code(n) = 8217
+            n = n + 1 : .Code(n) = 8220
+            n = n + 1 : .Code(n) = 8221
+            n = n + 1 : .Code(n) = 8211
+            n = n + 1 : .Code(n) = 732
             n = n + 1 : .Code(n) = 169
             n = n + 1 : .Code(n) = 174
             n = n + 1 : .Code(n) = 176

@@ -212,4 +212,14 @@ Public Class ShapesTests
         PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
     End Sub
 
+    ' The symbol dialog's text symbols, character set 8 (punctuation in the chosen font, each button drawn as ChrW of
+    ' its code): no button shows a control character, which the font draws as a box of hex digits.
+    <Fact>
+    Public Sub PunctuationSymbolButtonsShowNoControlCharacter()
+        Dim buttons = Enumerable.Range(0, 256).Select(Function(i) New Button).ToArray()
+        PlotHelpers.ConfigureSymbolButtons(1, 8, SystemFonts.DefaultFont.Name, 0, buttons)
+        Dim shown = buttons.Where(Function(b) b.Visible).Select(Function(b) CInt(b.Tag)).ToList()
+        Assert.Equal(48, shown.Count)
+        Assert.DoesNotContain(shown, Function(code) Char.IsControl(ChrW(code)))
+    End Sub
 End Class
