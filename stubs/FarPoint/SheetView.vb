@@ -343,16 +343,16 @@ Namespace FarPoint.Win.Spread
         End Function
 
         ''' <summary>
-        ''' Tab-separated lines to values; numeric text becomes a Double, an empty field or line Nothing, so a copied
+        ''' Tab-separated lines (ended by CR LF, LF or CR) to values; numeric text becomes a Double, an empty field or line Nothing, so a copied
         ''' block's empty last rows are pasted too; the break ending the last line starts no row. No text (the
         ''' clipboard holding none) gives Nothing.
         ''' </summary>
         Friend Shared Function ParseText(ByVal text As String) As Object(,)
             If String.IsNullOrEmpty(text) Then Return Nothing
-            If text.EndsWith(vbLf) Then text = text.Substring(0, text.Length - If(text.EndsWith(vbCrLf), 2, 1))
+            If text.EndsWith(vbLf) OrElse text.EndsWith(vbCr) Then text = text.Substring(0, text.Length - If(text.EndsWith(vbCrLf), 2, 1))
             ' A field in quotes may hold tabs, line breaks and doubled quotes, as ClipboardCopy writes them.
             Dim lines As New List(Of List(Of String)) From {New List(Of String)}
-            For Each field As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, "(?<=^|\t|\n)(?:""((?:[^""]|"""")*)""|[^\t\n]*?)(?=\t|\r?\n|$)")
+            For Each field As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, "(?<=^|\t|\n|\r(?!\n))(?:""((?:[^""]|"""")*)""|[^\t\r\n]*?)(?=\t|\r|\n|$)")
                 lines(lines.Count - 1).Add(If(field.Groups(1).Success, field.Groups(1).Value.Replace("""""", """"), field.Value))
                 If text.Length > field.Index + field.Length AndAlso text(field.Index + field.Length) <> vbTab Then lines.Add(New List(Of String))
             Next
