@@ -305,6 +305,13 @@ Namespace Controls
 
     Public Class TextBoxNC
         Inherits TextBox
+
+        ' A paste by Ctrl+V or Shift+Insert is a user's edit by the time its TextChanged comes, as in the framework (Mono
+        ' sets Modified only after, so the handlers that take only user edits dropped the pasted text).
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If keyData = (Keys.Control Or Keys.V) OrElse keyData = (Keys.Shift Or Keys.Insert) Then Modified = True
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
     End Class
 
     Public Class ListBoxNC
