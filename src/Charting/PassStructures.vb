@@ -667,37 +667,17 @@ Namespace Charting
         End Structure
 
         Public Structure PlotRange
-            Public ScaleFactorX As Single
-            Public ScaleFactorY As Single
-            Public DpiX As Single
-            Public DpiY As Single
-            Public PrimaryScale As Double
-            Public SecondaryScale As Double
+            Public X1 As Single
+            Public Y1 As Single
+            Public X2 As Single
+            Public Y2 As Single
+            Public MinValue As Double
+            Public MaxValue As Double
             ''' <summary>
-            ''' ScalingActive starts False in a new PlotRange. ScaleFactorX through DpiY are Single,
-            ''' holding about seven significant digits, while PrimaryScale and SecondaryScale are Double.
+            ''' AutoScale starts False in a new PlotRange. X1 through Y2 are Single, holding about
+            ''' seven significant digits, while MinValue and MaxValue are Double.
             ''' </summary>
-            Public ScalingActive As Boolean
-            Public Width As Single
-            Public Height As Single
-            Public HiddenScale_X As Double
-            Public HiddenScale_Y As Double
-            Public HiddenScaleReset As Boolean
-            Public ScaledPageWidth As Double
-            Public UseScaling As Boolean
-            Public UseScaledImages As Boolean
-            Public ScaleToScreen As Boolean
-            Public ScaleToDpi As Boolean
-            Public ScaleIcons As Boolean
-            Public ScaleEnabled As Boolean
-            Public ScreenPixelsPerInch As Single
-            Public ScreenHeight As Integer
-            Public DocumentHeight As Integer
-            Public DoubleSized As Boolean
-            Public DoResize As Boolean
-            Public MdiChildMaximize As Boolean
-            Public IsVista As Boolean
-            Public Statusbar As Boolean
+            Public AutoScale As Boolean
         End Structure
 
         Public Structure Dimensions
@@ -898,9 +878,9 @@ Namespace Charting
         End Structure
 
         Public Structure BoundsPair
-            Public Intercept As Double
-            Public Slope As Double
-            Public UsePrevious As Int32
+            Public Lower As Double
+            Public Upper As Double
+            Public Kind As Int32
         End Structure
 
         Public Structure FileInfo2
@@ -1551,24 +1531,18 @@ Namespace Charting
         End Structure
 
         Public Structure SummaryStats
-            Public UnitFactor As Double
-            Public CursorPosition As Int32
-            Public PageLimit As Int32
-            Public Increment As Int32
+            Public Mean As Double
+            Public Count As Int32
+            Public Valid As Int32
+            Public Missing As Int32
             ''' <summary>
-            ''' PageNumber, TabColumn and TabRow are Int32 while UnitFactor is Double. A fractional value
+            ''' Minimum, Maximum and Range are Int32 while Mean is Double. A fractional value
             ''' assigned to them rounds to the nearest even integer, so 2.5 becomes 2 and 3.5
             ''' becomes 4.
             ''' </summary>
-            Public PageNumber As Int32
-            Public TabColumn As Int32
-            Public TabRow As Int32
-            Public PageRow As Int32
-            Public PageColumn As Int32
-            Public Start As Int32
-            Public PageBreakFlag As Int32
-            Public MarkStart As Int32
-            Public MarkEnd As Int32
+            Public Minimum As Int32
+            Public Maximum As Int32
+            Public Range As Int32
         End Structure
 #End Region
 
