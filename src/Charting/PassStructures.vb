@@ -839,17 +839,6 @@ Namespace Charting
             Public Seed As Int32
             Public Design(,) As Int32
             Public Blocks() As Int32
-            ''' <summary>
-            ''' The colour palette's entries (KeepState 1 or 2 marks a kept colour) and group counts.
-            ''' </summary>
-            Public EntryCount As Int32
-            Public Items() As PaletteEntry
-            Public GroupCount As Int32
-            Public UsedGroupCount As Int32
-        End Structure
-
-        Public Structure PaletteEntry
-            Public KeepState As Int32
         End Structure
 
         Public Structure CovariateSet
