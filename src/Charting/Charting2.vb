@@ -1163,7 +1163,6 @@ Public Module Charting2
         Dim VertAlign As Integer
         Dim TextHold As String
         Dim VertPosition As Integer
-        Dim HortPosition As Integer
     End Structure
 
     <Serializable()> Public Structure TextSymbolStructure
