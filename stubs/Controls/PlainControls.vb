@@ -306,12 +306,18 @@ Namespace Controls
     Public Class TextBoxNC
         Inherits TextBox
 
-        ' A paste by Ctrl+V or Shift+Insert is a user's edit by the time its TextChanged comes, as in the framework (Mono
-        ' sets Modified only after, so the handlers that take only user edits dropped the pasted text).
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            If keyData = (Keys.Control Or Keys.V) OrElse keyData = (Keys.Shift Or Keys.Insert) Then Modified = True
-            Return MyBase.ProcessCmdKey(msg, keyData)
-        End Function
+        ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
+        ' TextChanged comes, as in the framework (Mono, which makes them through SelectedText, sets Modified only after a
+        ' paste and not at all for Delete, so the handlers that take only user edits dropped them).
+        Public Overrides Property SelectedText As String
+            Get
+                Return MyBase.SelectedText
+            End Get
+            Set(ByVal value As String)
+                Modified = True
+                MyBase.SelectedText = value
+            End Set
+        End Property
     End Class
 
     Public Class ListBoxNC
