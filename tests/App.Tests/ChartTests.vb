@@ -1501,17 +1501,7 @@ Public Class ChartTests
     <Fact>
     Public Sub HistogramReferenceLineSpansTheAxis()
         Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
-        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
-        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
-        ReDim plotIn.XYData(5)
-        For k As Integer = 1 To 5
-            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
-        Next
-        PlotParameterReader.ApplyDefaultStyles()
-        HistogramLayout.ApplyHistogramDefaults(0, histogram)
-        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
-        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
-        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
+        SetUpLikertHistogramWithLinesAtZeroAndSeven(plotIn, histogram)
         histogram.Line1Vert.Active = 1 : histogram.Line1Vert.Txt = "2"
         Try
             HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
@@ -1534,17 +1524,7 @@ Public Class ChartTests
     <Fact>
     Public Sub HistogramCommentWithoutPlaceStartsAtTheAxisMiddle()
         Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
-        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
-        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
-        ReDim plotIn.XYData(5)
-        For k As Integer = 1 To 5
-            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
-        Next
-        PlotParameterReader.ApplyDefaultStyles()
-        HistogramLayout.ApplyHistogramDefaults(0, histogram)
-        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
-        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
-        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
+        SetUpLikertHistogramWithLinesAtZeroAndSeven(plotIn, histogram)
         histogram.Labs.Comments(1).Active = 1 : histogram.Labs.Comments(1).Text = "MM" : histogram.Labs.Comments(1).LocationH = "" : histogram.Labs.Comments(1).LocationV = ""
         Try
             HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
@@ -2614,6 +2594,22 @@ Public Class ChartTests
             ChartRenderer.ComputeFiveNumberSummary(box, values, Enumerable.Range(0, values.Length).ToArray(), New Integer(box.N) {}, summary)
             If box.N = 11 Then Assert.Equal(2.6, summary(0).UpperAdjacent) Else Assert.True(0.4 <= summary(0).LowerSevere)
         Next
+    End Sub
+
+    ' A one-group histogram of the Likert scale 1 2 2 4 5 with the default styles and bottom-axis minimum and maximum
+    ' lines at 0 and 7, which put the axis from 0 to 7 while the ticks' set-up leaves the axis record at 0.5 to 5.5.
+    Private Shared Sub SetUpLikertHistogramWithLinesAtZeroAndSeven(ByRef plotIn As Charting2.ScatterPlotInType, ByRef histogram As HistogramLayout.HistogramType)
+        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
+        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
+        ReDim plotIn.XYData(5)
+        For k As Integer = 1 To 5
+            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
+        Next
+        PlotParameterReader.ApplyDefaultStyles()
+        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
+        histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
+        histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
     End Sub
 
     ' A one-group scatter plot with the default styles whose axes map 0 to 10 onto pixels 10 to 110 both ways (the
