@@ -109,8 +109,10 @@ Partial Public NotInheritable Class ColorChooserFrm
         SyncNumericBoxes()
         PositionIndicators()
         PositionValueIndicator()
-        ' A pick from the wheel belongs to no swatch, so the index is set to -1.
+        ' A pick from the wheel belongs to no swatch, so the index is set to -1, and the keyboard
+        ' area is the wheel's page (10), as the quad and bar presses take theirs.
         _selectedIndex = -1
+        _activeArea = 10
         ApplySelectedColor()
     End Sub
     Private Sub OnColorWheelMouseMove(ByVal d As Object, ByVal e As MouseEventArgs)

@@ -255,6 +255,28 @@ Public Class ColourTests
         Assert.Equal({"Down: 0,1", "Right: 1,0", "Down: 0,1"}, moves)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it, on its wheel page: after a click on a recent colour, a
+    ' press on the wheel (its colour, no swatch's) leaves the recent grid, so an arrow key then moves no frame there.
+    <Fact>
+    Public Sub ChooserArrowKeyAfterAWheelPressLeavesTheSwatchGrids()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim handled As Object = Nothing
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedIndex = 3
+                             Click(dialog.RecentColorsPB(1))
+                             Dim centre As Integer = dialog.PreviewBox.Width \ 2
+                             CallHidden(dialog.PreviewBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, centre + 20, centre, 0))
+                             Try
+                                 handled = CallHidden(dialog, "ProcessCmdKey", New Message, Keys.Right)
+                             Catch ex As Exception
+                                 handled = If(ex.InnerException, ex).GetType().Name
+                             End Try
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.Equal(False, handled)
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
