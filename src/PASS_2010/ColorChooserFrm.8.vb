@@ -103,6 +103,8 @@ Partial Public NotInheritable Class ColorChooserFrm
         SyncNumericBoxes()
         PositionIndicators()
         PositionValueIndicator()
+        ' A named colour belongs to no swatch, so the index is set to -1, as a pick from the wheel.
+        _selectedIndex = -1
         ' This calls the parameterless overload, not this handler again.
         ApplySelectedColor()
 

@@ -277,6 +277,24 @@ Public Class ColourTests
         Assert.Equal(False, handled)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: after a click on a recent colour, a pick from the named
+    ' colours (no swatch's colour) leaves the recent grid, so the mouse passing over that swatch brings back no frame.
+    <Fact>
+    Public Sub ChooserNamedColourPickLeavesNoFrameOnTheRecentColourClickedBefore()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim framed As Boolean = True
+        WhenChooserShows(Sub(dialog)
+                             Click(dialog.RecentColorsPB(2))
+                             dialog.TabControl1.SelectedIndex = 1
+                             dialog.ListBoxNamedColors.SelectedIndex = 0
+                             CallHidden(dialog.RecentColorsPB(2), "OnMouseLeave", EventArgs.Empty)
+                             framed = CType(dialog.RecentColorsPB(2).Image, Bitmap).GetPixel(1, 1).A > 0
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.False(framed)
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
