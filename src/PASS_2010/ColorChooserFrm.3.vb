@@ -283,6 +283,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		' IndexOf returns -1 when the sender is not in the array and 0 for the unused slot; both
 		' are rejected.
 		If Index < LowerBoundBasic Then Exit Sub
+		Dim res As Boolean = BasicColorsPB(Index).Focus()
 		SelectBasicColor(Index)
 		Pgraphic = New System.Drawing.Bitmap(BasicColorsPB(1).Width, BasicColorsPB(1).Height)
 		NewPicture = System.Drawing.Graphics.FromImage(Pgraphic)
@@ -292,7 +293,6 @@ Partial Public NotInheritable Class ColorChooserFrm
 		' Basic swatches keep their plain index in _selectedIndex; area 2 marks the basic group.
 		_activeArea = 2
 		BasicColorsPB(Index).Image = Pgraphic
-		Dim res As Boolean = BasicColorsPB(Index).Focus()
 	End Sub
 	Private Sub OnBasicColorDoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		AcceptSelectedColor()
@@ -308,6 +308,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		RefreshDisplay()
 		Index = Array.IndexOf(PicBox, eventSender)
 		If Index < LowerBoundBasic Then Exit Sub
+		Dim res As Boolean = PicBox(Index).Focus()
 		SelectShadeColor(Index)
 		Pgraphic = New System.Drawing.Bitmap(PicBox(1).Width, PicBox(1).Height)
 		NewPicture = System.Drawing.Graphics.FromImage(Pgraphic)
@@ -318,7 +319,6 @@ Partial Public NotInheritable Class ColorChooserFrm
 		_selectedIndex = Index + 88
 		_activeArea = 17
 		PicBox(Index).Image = Pgraphic
-		Dim res As Boolean = PicBox(Index).Focus()
 	End Sub
 	Private Sub OnShadeDoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		AcceptSelectedColor()
@@ -334,6 +334,7 @@ Partial Public NotInheritable Class ColorChooserFrm
 		RefreshDisplay()
 		Index = Array.IndexOf(RecentColorsPB, eventSender)
 		If Index < LowerBoundBasic Then Exit Sub
+		Dim res As Boolean = RecentColorsPB(Index).Focus()
 		SelectRecentColor(Index)
 		' Sized from PicBox(1), so CreateShadeBoxes must have run; recent and shade swatches are
 		' taken to be the same size.
@@ -344,7 +345,6 @@ Partial Public NotInheritable Class ColorChooserFrm
 		_selectedIndex = Index + 108
 		_activeArea = 18
 		RecentColorsPB(Index).Image = Pgraphic
-		Dim res As Boolean = RecentColorsPB(Index).Focus()
 	End Sub
 	Private Sub OnRecentColorDoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		AcceptSelectedColor()

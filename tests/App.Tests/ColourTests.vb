@@ -295,6 +295,26 @@ Public Class ColourTests
         Assert.False(framed)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a click on a basic, shade or recent colour while a channel
+    ' box has the keyboard focus chooses the colour of the swatch clicked (the box's values it sets are no typing).
+    <Fact>
+    Public Sub ChooserSwatchClickWithAChannelBoxFocusedChoosesTheSwatchColour()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim wrong As New List(Of String)
+        WhenChooserShows(Sub(dialog)
+                             For Each swatch As Control In {dialog.BasicColorsPB(5), dialog.PicBox(1), dialog.RecentColorsPB(1)}
+                                 Click(dialog.BasicColorsPB(20))
+                                 dialog.RedSpinBox.Focus()
+                                 Click(swatch)
+                                 Dim chosen As Color = dialog.MainPictureBox.BackColor
+                                 If Color.FromArgb(chosen.R, chosen.G, chosen.B) <> Color.FromArgb(swatch.BackColor.R, swatch.BackColor.G, swatch.BackColor.B) Then wrong.Add(swatch.Name & ": " & chosen.ToString())
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.Empty(wrong)
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
