@@ -294,8 +294,8 @@ Partial Public NotInheritable Class ColorChooserFrm
         SamplePictureBox.BackColor = Color.Black
         HuePickerBox.BackColor = Color.Black
         SaturationPickerBox.BackColor = Color.Black
-        UpdateFromQuadCursor()
         PreviewPictureBox.Focus()
+        UpdateFromQuadCursor()
     End Sub
     Private Sub OnQuadMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PreviewPictureBox.MouseMove
         If MouseIsDownQuad Then

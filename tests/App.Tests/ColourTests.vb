@@ -315,6 +315,27 @@ Public Class ColourTests
         Assert.Empty(wrong)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it, on its quad page: a press on the hue and saturation quad
+    ' chooses the same colour whether or not a channel box had the keyboard focus before it.
+    <Fact>
+    Public Sub ChooserQuadPressWithAChannelBoxFocusedChoosesThePointsColour()
+        SetUpChooserTables()
+        Dim chosen As New List(Of Color)
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedIndex = 2
+                             Cursor.Position = dialog.PreviewPictureBox.PointToScreen(New Point(40, 60))
+                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
+                                 Click(dialog.BasicColorsPB(20))
+                                 box.Focus()
+                                 CallHidden(dialog.PreviewPictureBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 40, 60, 0))
+                                 CallHidden(dialog.PreviewPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 60, 0))
+                                 chosen.Add(dialog.MainPictureBox.BackColor)
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.Equal(chosen(0), chosen(1))
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
