@@ -222,6 +222,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         _activeArea = 5
         MouseIsDown = True
         PaintRightArrowButton()
+        SwatchPictureBox.Focus()
         UpdateFromSpectrumCursor()
     End Sub
     Private Sub OnSpectrumMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles SwatchPictureBox.MouseMove

@@ -336,6 +336,28 @@ Public Class ColourTests
         Assert.Equal(chosen(0), chosen(1))
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it, in RGB mode on its quad page: a press on the luminosity
+    ' bar chooses the same colour whether or not a channel box had the keyboard focus before it.
+    <Fact>
+    Public Sub ChooserLuminosityBarPressWithAChannelBoxFocusedChoosesThePointsColour()
+        SetUpChooserTables()
+        Dim chosen As New List(Of Color)
+        WhenChooserShows(Sub(dialog)
+                             dialog.SolidRadioButton.Checked = True
+                             dialog.TabControl1.SelectedIndex = 2
+                             Cursor.Position = dialog.SwatchPictureBox.PointToScreen(New Point(5, 40))
+                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
+                                 Click(dialog.BasicColorsPB(5))
+                                 box.Focus()
+                                 CallHidden(dialog.SwatchPictureBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 40, 0))
+                                 CallHidden(dialog.SwatchPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 40, 0))
+                                 chosen.Add(dialog.MainPictureBox.BackColor)
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.Equal(chosen(0), chosen(1))
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
