@@ -97,6 +97,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' accepted. Points outside the circle are ignored, which also keeps GetPixel inside the
         ' bitmap.
         If CycleRadius >= PreviewBox.Width / 2 Then Exit Sub
+        PreviewBox.Focus()
         Dim col As Color = CType(PreviewBox.Image, Bitmap).GetPixel(e.X, e.Y)
         Dim tmp As New Charting.ColorConversion.HslValue
         tmp = Charting.ColorConversion.RgbToHsl(col.R, col.G, col.B)

@@ -358,6 +358,27 @@ Public Class ColourTests
         Assert.Equal(chosen(0), chosen(1))
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it, in RGB mode on its wheel page: a press on the wheel
+    ' chooses the same colour whether or not a channel box had the keyboard focus before it.
+    <Fact>
+    Public Sub ChooserWheelPressWithAChannelBoxFocusedChoosesThePointsColour()
+        SetUpChooserTables()
+        Dim chosen As New List(Of Color)
+        WhenChooserShows(Sub(dialog)
+                             dialog.SolidRadioButton.Checked = True
+                             dialog.TabControl1.SelectedIndex = 3
+                             Dim centre As Integer = dialog.PreviewBox.Width \ 2
+                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
+                                 Click(dialog.BasicColorsPB(20))
+                                 box.Focus()
+                                 CallHidden(dialog.PreviewBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, centre + 60, centre, 0))
+                                 chosen.Add(dialog.MainPictureBox.BackColor)
+                             Next
+                             dialog.CancelButton.PerformClick()
+                         End Sub, Color.Blue)
+        Assert.Equal(chosen(0), chosen(1))
+    End Sub
+
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
     ' button, the tab strip and then the first basic colour, rather than staying on the tab strip.
     <Fact>
