@@ -315,68 +315,34 @@ Public Class ColourTests
         Assert.Empty(wrong)
     End Sub
 
-    ' The colour chooser, as PlotHelpers.ChooseColor opens it, on its quad page: a press on the hue and saturation quad
-    ' chooses the same colour whether or not a channel box had the keyboard focus before it.
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a press on the hue and saturation quad, on the luminosity
+    ' bar (RGB mode) and on the wheel (RGB mode) chooses the same colour whether or not a channel box had the keyboard
+    ' focus before it.
     <Fact>
-    Public Sub ChooserQuadPressWithAChannelBoxFocusedChoosesThePointsColour()
+    Public Sub ChooserPressWithAChannelBoxFocusedChoosesThePointsColour()
         SetUpChooserTables()
-        Dim chosen As New List(Of Color)
+        Dim differ As New List(Of Integer)
         WhenChooserShows(Sub(dialog)
-                             dialog.TabControl1.SelectedIndex = 2
-                             Cursor.Position = dialog.PreviewPictureBox.PointToScreen(New Point(40, 60))
-                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
-                                 Click(dialog.BasicColorsPB(20))
-                                 box.Focus()
-                                 CallHidden(dialog.PreviewPictureBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 40, 60, 0))
-                                 CallHidden(dialog.PreviewPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 60, 0))
-                                 chosen.Add(dialog.MainPictureBox.BackColor)
-                             Next
-                             dialog.CancelButton.PerformClick()
-                         End Sub, Color.Blue)
-        Assert.Equal(chosen(0), chosen(1))
-    End Sub
-
-    ' The colour chooser, as PlotHelpers.ChooseColor opens it, in RGB mode on its quad page: a press on the luminosity
-    ' bar chooses the same colour whether or not a channel box had the keyboard focus before it.
-    <Fact>
-    Public Sub ChooserLuminosityBarPressWithAChannelBoxFocusedChoosesThePointsColour()
-        SetUpChooserTables()
-        Dim chosen As New List(Of Color)
-        WhenChooserShows(Sub(dialog)
-                             dialog.SolidRadioButton.Checked = True
-                             dialog.TabControl1.SelectedIndex = 2
-                             Cursor.Position = dialog.SwatchPictureBox.PointToScreen(New Point(5, 40))
-                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
-                                 Click(dialog.BasicColorsPB(5))
-                                 box.Focus()
-                                 CallHidden(dialog.SwatchPictureBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 40, 0))
-                                 CallHidden(dialog.SwatchPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 40, 0))
-                                 chosen.Add(dialog.MainPictureBox.BackColor)
-                             Next
-                             dialog.CancelButton.PerformClick()
-                         End Sub, Color.Blue)
-        Assert.Equal(chosen(0), chosen(1))
-    End Sub
-
-    ' The colour chooser, as PlotHelpers.ChooseColor opens it, in RGB mode on its wheel page: a press on the wheel
-    ' chooses the same colour whether or not a channel box had the keyboard focus before it.
-    <Fact>
-    Public Sub ChooserWheelPressWithAChannelBoxFocusedChoosesThePointsColour()
-        SetUpChooserTables()
-        Dim chosen As New List(Of Color)
-        WhenChooserShows(Sub(dialog)
-                             dialog.SolidRadioButton.Checked = True
-                             dialog.TabControl1.SelectedIndex = 3
                              Dim centre As Integer = dialog.PreviewBox.Width \ 2
-                             For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
-                                 Click(dialog.BasicColorsPB(20))
-                                 box.Focus()
-                                 CallHidden(dialog.PreviewBox, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, centre + 60, centre, 0))
-                                 chosen.Add(dialog.MainPictureBox.BackColor)
+                             Dim targets() As Control = {dialog.PreviewPictureBox, dialog.SwatchPictureBox, dialog.PreviewBox}
+                             Dim points() As Point = {New Point(40, 60), New Point(5, 40), New Point(centre + 60, centre)}
+                             For i As Integer = 0 To 2
+                                 dialog.SolidRadioButton.Checked = i > 0
+                                 dialog.TabControl1.SelectedIndex = If(i < 2, 2, 3)
+                                 Cursor.Position = targets(i).PointToScreen(points(i))
+                                 Dim chosen As New List(Of Color)
+                                 For Each box As Control In {dialog.ConfirmButton, dialog.RedSpinBox}
+                                     Click(dialog.BasicColorsPB(If(i = 1, 5, 20)))
+                                     box.Focus()
+                                     CallHidden(targets(i), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, points(i).X, points(i).Y, 0))
+                                     CallHidden(targets(i), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, points(i).X, points(i).Y, 0))
+                                     chosen.Add(dialog.MainPictureBox.BackColor)
+                                 Next
+                                 If chosen(0) <> chosen(1) Then differ.Add(i)
                              Next
                              dialog.CancelButton.PerformClick()
                          End Sub, Color.Blue)
-        Assert.Equal(chosen(0), chosen(1))
+        Assert.Empty(differ)
     End Sub
 
     ' The colour chooser, as PlotHelpers.ChooseColor opens it on its first page: Tab walks its areas on to the Cancel
