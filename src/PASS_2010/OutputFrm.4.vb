@@ -270,6 +270,11 @@ Partial Public NotInheritable Class OutputFrm
                 ' unsaved.
                 _fileHandler.DocumentFileName = shownDocument
                 If result = Windows.Forms.DialogResult.No Then _fileHandler.DocumentDirty = True
+                ' A Yes that saved the report (OK), perhaps as a file named there, shows its file and saved state, as Save does.
+                If result = Windows.Forms.DialogResult.OK Then
+                    UpdateSaveState()
+                    UpdateWindowTitle()
+                End If
             End If
         End If
     End Function

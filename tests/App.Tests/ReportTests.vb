@@ -507,6 +507,43 @@ Public Class ReportTests
         Assert.Equal(own, output._fileHandler.DocumentFileName)
     End Sub
 
+    ' Open in a numbered output window whose report has no file yet, answered Yes at the save-changes question and saved
+    ' there as a file, that then opens nothing (its dialog cancelled): the window shows the report under the file it was
+    ' saved as, with nothing left to save, as after Save As.
+    <Fact>
+    Public Sub OpenAfterSavingAsThatOpensNothingShowsTheSavedFile()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        AppGlobals.LanguageCode = folder
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        output._fileHandler.TextControl = output.textControl1
+        output.textControl1.Text = "Power"
+        output._fileHandler.DocumentDirty = True
+        ' The question answered Yes, the Save As dialog given the file's name, the open dialog cancelled.
+        Using answers As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler answers.Tick, Sub()
+                                         For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                             Dim controls As New List(Of Windows.Forms.Control)
+                                             Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
+                                                                                                controls.Add(c)
+                                                                                                For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
+                                                                                            End Sub
+                                             walk(modal)
+                                             If modal.Text = "Open Document" Then modal.Close() : Continue For
+                                             If modal.Text = "Save Document As" Then controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = "report.rtf"
+                                             controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "Yes" OrElse b.Text = "Save").PerformClick()
+                                         Next
+                                     End Sub
+            answers.Start()
+            Assert.False(output.FileOpen(""))
+        End Using
+        Assert.Equal(IO.Path.Combine(folder, "report.rtf"), output._fileHandler.DocumentFileName)
+        Assert.False(output.FirstButton.Enabled)
+        Dim shown As String = output.Text
+        output.UpdateWindowTitle()
+        Assert.Equal(output.Text, shown)
+    End Sub
+
     ' Exit (File > Exit, the main window's close) asks about every output window's unsaved changes before it closes
     ' any; answered No at one window and Cancel at a later one, it ends with every window open, and the one answered
     ' No still holds its changes unsaved, so closing it, or the next exit, asks again.
