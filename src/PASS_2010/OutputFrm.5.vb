@@ -23,6 +23,7 @@ Partial Public NotInheritable Class OutputFrm
             Case MenuViewStatusBar.Name
                 ToggleButtons()
             Case ThirdMenuItem.Name
+                textControl1.Focus()
                 ToggleTreeView()
             Case MenuViewHorizontalRuler.Name
                 ToggleStatusBar()
@@ -34,8 +35,10 @@ Partial Public NotInheritable Class OutputFrm
             Case PrintMenuItem.Name
                 SetPageFitState(_PageFit.Normal, True)
             Case SaveMenuItem2.Name
+                textControl1.Focus()
                 SetPageFitState(_PageFit.FitToWidth, True)
             Case ExitMenuItem.Name
+                textControl1.Focus()
                 SetPageFitState(_PageFit.FitToWindow, True)
 
             ' The page number is held at 1 or above, so on the first page this moves the caret to

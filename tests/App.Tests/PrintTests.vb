@@ -167,6 +167,24 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' View > Fit to Window, Fit to Width and the tree pane, chosen while the zoom slider keeps the focus, keep the fit
+    ' mode: the zoom they set on the slider was taken for the user's own, which leaves the fit modes.
+    <Fact>
+    Public Sub FitCommandsWithTheZoomSliderFocusedKeepTheFitMode()
+        Using output As New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            AppGlobals.AnalysisData.DpiX = 96
+            ReportWriter.GetPageScale(0, output.WidthDivide, output.HeightDivide)
+            ModalForms.CountClosedWhile(Sub() output.Show())
+            Dim modes As New List(Of PASS_2010.OutputFrm._PageFit)
+            For Each item As ToolStripMenuItem In {output.ExitMenuItem, output.SaveMenuItem2, output.ThirdMenuItem}
+                output.zoomTrackBar.Focus()
+                item.PerformClick()
+                modes.Add(output.PageFit)
+            Next
+            Assert.Equal(New PASS_2010.OutputFrm._PageFit() {PASS_2010.OutputFrm._PageFit.FitToWindow, PASS_2010.OutputFrm._PageFit.FitToWidth, PASS_2010.OutputFrm._PageFit.FitToWidth}, modes.ToArray())
+        End Using
+    End Sub
+
     ' On a 144-dpi screen the start scales by 1.03 * 144 / 120; the output window scales itself as it is made
     ' (InitializeWindow) and its Load fits the tool bar to its buttons' height plus 3 (ArrangeToolbarButtons).
     ' The tool bar's buttons and the tree pane's buttons stand whole in their strips.
