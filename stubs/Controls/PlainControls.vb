@@ -252,6 +252,12 @@ Namespace Controls
             MyBase.DownButton()
         End Sub
 
+        ' Page Up and Page Down leave the box's text as it is, as in the framework (see TextBoxNC).
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown Then e.Handled = True
+        End Sub
+
         ' The wheel steps the value only without Shift or Alt held, as in the framework's box (Mono's stepped with them).
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             If (ModifierKeys And (Keys.Shift Or Keys.Alt)) = Keys.None Then MyBase.OnMouseWheel(e)
@@ -318,6 +324,13 @@ Namespace Controls
                 MyBase.SelectedText = value
             End Set
         End Property
+
+        ' Page Up and Page Down leave a one-line box as it is, as in the framework (Mono's put the caret past the end of
+        ' a one-character text, so the next key typed or Backspace threw, and the program ended).
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If Not Multiline AndAlso (e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown) Then e.Handled = True
+        End Sub
     End Class
 
     Public Class ListBoxNC
