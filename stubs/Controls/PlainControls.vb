@@ -325,11 +325,11 @@ Namespace Controls
             End Set
         End Property
 
-        ' Page Up and Page Down leave a one-line box as it is, as in the framework (Mono's put the caret past the end of
-        ' a one-character text, so the next key typed or Backspace threw, and the program ended).
+        ' Page Up and Page Down leave a one-line box, or a text of one line, as it is, as in the framework (Mono's put the
+        ' caret past the end of a one-character text, so the next key typed or Backspace threw, and the program ended).
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
-            If Not Multiline AndAlso (e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown) Then e.Handled = True
+            If (Not Multiline OrElse Lines.Length < 2) AndAlso (e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown) Then e.Handled = True
         End Sub
     End Class
 

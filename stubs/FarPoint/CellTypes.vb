@@ -111,5 +111,12 @@ Namespace FarPoint.Win.Spread.CellType
             If keyData = (Keys.Shift Or Keys.Insert) Then Paste() : Return True
             Return MyBase.ProcessCmdKey(msg, keyData)
         End Function
+
+        ' Page Up and Page Down leave the editor's text as it is, as the framework's one-line box does (Mono's put the caret
+        ' past the end of a one-character text, so the next key typed or Backspace threw, and the program ended).
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown Then e.Handled = True
+        End Sub
     End Class
 End Namespace
