@@ -331,6 +331,13 @@ Namespace Controls
             MyBase.OnKeyDown(e)
             If (Not Multiline OrElse Lines.Length < 2) AndAlso (e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown) Then e.Handled = True
         End Sub
+
+        ' After a key with Ctrl the caret stands where the box reports it (Mono's word and page moves left it after a line's
+        ' break on that line, so a following Delete threw, and the program ended).
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            MyBase.WndProc(m)
+            If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys = Keys.Control Then [Select](SelectionStart, SelectionLength)
+        End Sub
     End Class
 
     Public Class ListBoxNC

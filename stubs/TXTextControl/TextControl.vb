@@ -1397,6 +1397,8 @@ Namespace TXTextControl
                 End Select
             End If
             MyBase.WndProc(m)
+            ' After a key with Ctrl the caret stands where the box reports it (see the text box stand-in's WndProc).
+            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then [Select](SelectionStart, SelectionLength)
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()
                     DrawImages(g)
