@@ -1424,14 +1424,7 @@ Public Class ChartTests
     <Fact>
     Public Sub HistogramBorderPlotsLeaveOutMissingValues()
         Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
-        plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
-        plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
-        ReDim plotIn.XYData(5)
-        For k As Integer = 1 To 5
-            plotIn.XYData(k).X = {"", "1", "-1.7E+308", "12", "3", "5"}(k) : plotIn.XYData(k).Group = 1
-        Next
-        PlotParameterReader.ApplyDefaultStyles()
-        HistogramLayout.ApplyHistogramDefaults(0, histogram)
+        SetUpOneGroupHistogram(plotIn, histogram, {"", "1", "-1.7E+308", "12", "3", "5"})
         histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 4 : histogram.AxisLeft.Ref.MinHold = ""
         histogram.AxisTop.Ref.MaxHold = "9" : histogram.AxisBottom.Ref.MaxHold = "9"
         histogram.BorderDotHort.Active = 1 : histogram.BorderBoxHort.Active = 1
@@ -2596,17 +2589,22 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' A one-group histogram of the Likert scale 1 2 2 4 5 with the default styles and bottom-axis minimum and maximum
-    ' lines at 0 and 7, which put the axis from 0 to 7 while the ticks' set-up leaves the axis record at 0.5 to 5.5.
-    Private Shared Sub SetUpLikertHistogramWithLinesAtZeroAndSeven(ByRef plotIn As Charting2.ScatterPlotInType, ByRef histogram As HistogramLayout.HistogramType)
+    ' A one-group histogram of five rows (values(1) to values(5)) with the default styles and histogram defaults.
+    Private Shared Sub SetUpOneGroupHistogram(ByRef plotIn As Charting2.ScatterPlotInType, ByRef histogram As HistogramLayout.HistogramType, ByVal values() As String)
         plotIn.SPL.NumGroups = 1 : plotIn.SPL.NumRows = 5 : plotIn.SPL.GroupName = {"", "a"}
         plotIn.SPL.MetaFileName = IO.Path.Combine(IO.Path.GetTempPath(), "histogram-" & Guid.NewGuid().ToString("N") & ".emf")
         ReDim plotIn.XYData(5)
         For k As Integer = 1 To 5
-            plotIn.XYData(k).X = {"", "1", "2", "2", "4", "5"}(k) : plotIn.XYData(k).Group = 1
+            plotIn.XYData(k).X = values(k) : plotIn.XYData(k).Group = 1
         Next
         PlotParameterReader.ApplyDefaultStyles()
         HistogramLayout.ApplyHistogramDefaults(0, histogram)
+    End Sub
+
+    ' A one-group histogram of the Likert scale 1 2 2 4 5 with the default styles and bottom-axis minimum and maximum
+    ' lines at 0 and 7, which put the axis from 0 to 7 while the ticks' set-up leaves the axis record at 0.5 to 5.5.
+    Private Shared Sub SetUpLikertHistogramWithLinesAtZeroAndSeven(ByRef plotIn As Charting2.ScatterPlotInType, ByRef histogram As HistogramLayout.HistogramType)
+        SetUpOneGroupHistogram(plotIn, histogram, {"", "1", "2", "2", "4", "5"})
         histogram.HP.HistoScale = 0 : histogram.AxisLeft.Ref.MinHold = ""
         histogram.AxisBottom.Ref.MinLineStr = "0" : histogram.AxisTop.Ref.MinLineStr = "0"
         histogram.AxisBottom.Ref.MaxLineStr = "7" : histogram.AxisTop.Ref.MaxLineStr = "7"
