@@ -307,6 +307,12 @@ Namespace Controls
 
     Public Class ComboBoxNC
         Inherits ComboBox
+
+        ' Escape with the list dropped down closes the list, as in the framework (Mono's went on to the window's Cancel
+        ' button, so the text layout dialog closed and dropped its changes).
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return (DroppedDown AndAlso keyData = Keys.Escape) OrElse MyBase.IsInputKey(keyData)
+        End Function
     End Class
 
     Public Class TextBoxNC
