@@ -357,6 +357,9 @@ Namespace FarPoint.Win.Spread
             If Not Focused Then Focus()
             If e.Button = MouseButtons.Right Then Return
             _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
+            ' A double click's second press on a header takes its column, as the program renames the active one: at the
+            ' header's right edge Mono tells no click of the first (it sizes the column there).
+            If e.Clicks = 2 AndAlso HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(HitTest(e.X, e.Y).ColumnIndex, -1, e.X, e.Y, e))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
