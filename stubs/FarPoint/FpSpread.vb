@@ -347,7 +347,7 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>
-        ''' A shift click extends the selection from the active cell, which stays the active one. A right click
+        ''' A shift click extends the selection from the active cell, which stays the active one. A right or middle click
         ''' leaves the active cell and the selection to the menu that acts on them (Mono's grid selects the cell).
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
@@ -355,7 +355,7 @@ Namespace FarPoint.Win.Spread
             EndCellEdit(True)
             ' A press takes the focus, as the framework's grid does: Mono's leaves it where it was, nowhere once a dialog closed.
             If Not Focused Then Focus()
-            If e.Button = MouseButtons.Right Then Return
+            If e.Button <> MouseButtons.Left Then Return
             _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
             ' A double click's second press on a header takes its column, as the program renames the active one: at the
             ' header's right edge Mono tells no click of the first (it sizes the column there).
@@ -441,11 +441,17 @@ Namespace FarPoint.Win.Spread
             If Not args.Cancel AndAlso e.ColumnIndex >= 0 Then BeginCellEdit(Nothing)
         End Sub
 
+        ''' <summary>A double click with another button than the left is none, as its press takes no cell (Mono's grid edits the active cell).</summary>
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            If TypeOf e Is MouseEventArgs AndAlso CType(e, MouseEventArgs).Button <> MouseButtons.Left Then Return
+            MyBase.OnDoubleClick(e)
+        End Sub
+
         ''' <summary>A double click on a column header (Mono's grid tells OnCellDoubleClick of cells only).</summary>
         Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
             e = AtPixel(e)
             MyBase.OnMouseDoubleClick(e)
-            If HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(True))
+            If e.Button = MouseButtons.Left AndAlso HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(True))
         End Sub
 
         ''' <summary>
