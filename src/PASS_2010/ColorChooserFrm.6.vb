@@ -116,7 +116,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         _activeArea = 10
         ApplySelectedColor()
     End Sub
-    Private Sub OnColorWheelMouseMove(ByVal d As Object, ByVal e As MouseEventArgs)
+    Private Sub OnColorWheelMouseMove(ByVal d As Object, ByVal e As MouseEventArgs) Handles PreviewBox.MouseDoubleClick
         'kleinster kreis auf bild: Radius zwischen mittelpunkt und mausposition
         Dim CycleRadius As Double = Math.Sqrt((e.X - PreviewBox.Width / 2) * (e.X - PreviewBox.Width / 2) + (e.Y - PreviewBox.Width / 2) * (e.Y - PreviewBox.Width / 2))
         If CycleRadius >= PreviewBox.Width / 2 Then Exit Sub

@@ -460,6 +460,26 @@ Public Class ColourTests
     End Sub
 
     ' The fill tables the chooser's Load reads, and the help tables that its tagged controls look up.
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a double-click on the wheel takes the colour under the
+    ' pointer and hands it back, as a double-click on a swatch does.
+    <Fact>
+    Public Sub ChooserWheelDoubleClickHandsBackItsColour()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim chosen As Color = Color.FromArgb(200, 100, 50)
+        Dim expected As Integer
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedIndex = 3
+                             Dim wheel As PictureBox = dialog.PreviewBox
+                             Dim press As New MouseEventArgs(MouseButtons.Left, 2, wheel.Width * 7 \ 8, wheel.Height \ 2, 0)
+                             expected = CType(wheel.Image, Bitmap).GetPixel(press.X, press.Y).ToArgb
+                             CallHidden(wheel, "OnMouseDown", press)
+                             CallHidden(wheel, "OnMouseDoubleClick", press)
+                             If dialog.Cancelled Then dialog.CancelButton.PerformClick()
+                         End Sub, chosen)
+        Assert.Equal(expected, chosen.ToArgb)
+    End Sub
+
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()
         EmptyHelpTables()
