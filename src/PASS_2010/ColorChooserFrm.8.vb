@@ -118,7 +118,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         _activeArea = 23
     End Sub
 
-    Private Sub HandleNavigateNext(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub HandleNavigateNext(ByVal d As Object, ByVal e As System.EventArgs) Handles ListBoxNamedColors.DoubleClick
         AcceptSelectedColor()
     End Sub
 

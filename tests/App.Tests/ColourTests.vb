@@ -480,6 +480,22 @@ Public Class ColourTests
         Assert.Equal(expected, chosen.ToArgb)
     End Sub
 
+    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a double-click on a named colour hands it back, as a
+    ' double-click on a swatch does.
+    <Fact>
+    Public Sub ChooserNamedColourDoubleClickHandsItBack()
+        SetUpChooserTables()
+        PlotParameterReader.ApplyDefaultStyles()
+        Dim chosen As Color = Color.FromArgb(200, 100, 50)
+        WhenChooserShows(Sub(dialog)
+                             dialog.TabControl1.SelectedIndex = 1
+                             dialog.ListBoxNamedColors.SelectedIndex = dialog.ListBoxNamedColors.Items.IndexOf("Aquamarine")
+                             CallHidden(dialog.ListBoxNamedColors, "OnDoubleClick", EventArgs.Empty)
+                             If dialog.Cancelled Then dialog.CancelButton.PerformClick()
+                         End Sub, chosen)
+        Assert.Equal(Color.Aquamarine.ToArgb, chosen.ToArgb)
+    End Sub
+
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()
         EmptyHelpTables()
