@@ -459,11 +459,10 @@ Public Class ColourTests
         Assert.Equal({"chooser", "symbols", "estimator"}, disposed)
     End Sub
 
-    ' The fill tables the chooser's Load reads, and the help tables that its tagged controls look up.
     ' The colour chooser, as PlotHelpers.ChooseColor opens it: a double-click on the wheel takes the colour under the
-    ' pointer and hands it back, as a double-click on a swatch does.
+    ' pointer and hands it back, and one on a named colour hands that back, as a double-click on a swatch does.
     <Fact>
-    Public Sub ChooserWheelDoubleClickHandsBackItsColour()
+    Public Sub ChooserDoubleClicksOnTheWheelAndANamedColourHandItBack()
         SetUpChooserTables()
         PlotParameterReader.ApplyDefaultStyles()
         Dim chosen As Color = Color.FromArgb(200, 100, 50)
@@ -478,15 +477,6 @@ Public Class ColourTests
                              If dialog.Cancelled Then dialog.CancelButton.PerformClick()
                          End Sub, chosen)
         Assert.Equal(expected, chosen.ToArgb)
-    End Sub
-
-    ' The colour chooser, as PlotHelpers.ChooseColor opens it: a double-click on a named colour hands it back, as a
-    ' double-click on a swatch does.
-    <Fact>
-    Public Sub ChooserNamedColourDoubleClickHandsItBack()
-        SetUpChooserTables()
-        PlotParameterReader.ApplyDefaultStyles()
-        Dim chosen As Color = Color.FromArgb(200, 100, 50)
         WhenChooserShows(Sub(dialog)
                              dialog.TabControl1.SelectedIndex = 1
                              dialog.ListBoxNamedColors.SelectedIndex = dialog.ListBoxNamedColors.Items.IndexOf("Aquamarine")
@@ -496,6 +486,7 @@ Public Class ColourTests
         Assert.Equal(Color.Aquamarine.ToArgb, chosen.ToArgb)
     End Sub
 
+    ' The fill tables the chooser's Load reads, and the help tables that its tagged controls look up.
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()
         EmptyHelpTables()
