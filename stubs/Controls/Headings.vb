@@ -167,6 +167,12 @@ Namespace Controls
             MyBase.ScaleControl(factor, specified)
         End Sub
 
+        ' The wheel scrolls as a PanelNC's does (Mono scrolled a page a notch, also when a focused spin, combo or list
+        ' box in the panel had just stepped on the same notch).
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            If Not PanelNC.ScrollByWheel(Me, VScroll, e) Then MyBase.OnMouseWheel(e)
+        End Sub
+
         Public Property LabelText As String
             Get
                 Return _labelText

@@ -63,17 +63,20 @@ Namespace Controls
         ' control in it takes the notch itself (Mono scrolled 200 pixels a notch, and also when a spin, combo or list box
         ' in the panel had just stepped on the same notch, so the page moved away from under the value being wheeled).
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
-            If Not VScroll Then
-                MyBase.OnMouseWheel(e)
-                Return
-            End If
-            Dim focused As Control = FindForm()?.ActiveControl
+            If Not ScrollByWheel(Me, VScroll, e) Then MyBase.OnMouseWheel(e)
+        End Sub
+
+        ' The wheel's handling above for any panel; False where the panel doesn't scroll vertically.
+        Friend Shared Function ScrollByWheel(ByVal panel As ScrollableControl, ByVal scrolls As Boolean, ByVal e As MouseEventArgs) As Boolean
+            If Not scrolls Then Return False
+            Dim focused As Control = panel.FindForm()?.ActiveControl
             While TypeOf focused Is ContainerControl AndAlso Not TypeOf focused Is UpDownBase AndAlso CType(focused, ContainerControl).ActiveControl IsNot Nothing
                 focused = CType(focused, ContainerControl).ActiveControl
             End While
-            If focused IsNot Me AndAlso Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return
-            AutoScrollPosition = New Point(-AutoScrollPosition.X, -AutoScrollPosition.Y - e.Delta)
-        End Sub
+            If focused IsNot panel AndAlso panel.Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return True
+            panel.AutoScrollPosition = New Point(-panel.AutoScrollPosition.X, -panel.AutoScrollPosition.Y - e.Delta)
+            Return True
+        End Function
     End Class
 
     ' Mono lays a button's or label's caption out with StringFormatFlags.LineLimit, and libgdiplus then draws no line that
