@@ -363,11 +363,10 @@ Namespace FarPoint.Win.Spread
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
-            Dim selected As New List(Of DataGridViewCell)(SelectedCells.Cast(Of DataGridViewCell)())
+            ' Mono's grid selects from the cell last clicked without Shift, not from one reached by keys or Ctrl+click.
+            Dim clicked As DataGridViewCell = CurrentCell
             CurrentCell = anchor
-            For Each cell In selected
-                cell.Selected = True
-            Next
+            _sheet.Models.Selection.ExtendSelection(clicked.RowIndex, clicked.ColumnIndex)
         End Sub
 
         ''' <summary>
