@@ -557,7 +557,7 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Private Function ExtendByKey(ByVal keyData As Keys) As Boolean
             If _sheet Is Nothing OrElse EditMode Then Return False
-            Dim range As Model.CellRange = If(_sheet.GetSelection(0), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
+            Dim range As Model.CellRange = If(_sheet.GetSelection(_sheet.SelectionCount - 1), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
             Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1)
             Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1)
             Dim page As Integer = Math.Max(1, DisplayedRowCount(False))

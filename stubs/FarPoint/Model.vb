@@ -78,6 +78,9 @@ Namespace FarPoint.Win.Spread.Model
                         i = j + 1
                     End While
                 Next
+                ' The range that holds the active cell comes last, as the one made last, which Shift and Ctrl+Shift with an arrow extend.
+                Dim current As CellRange = found.Find(Function(r) r.Row <= _sheet.ActiveRowIndex AndAlso _sheet.ActiveRowIndex < r.Row + r.RowCount AndAlso r.Column <= _sheet.ActiveColumnIndex AndAlso _sheet.ActiveColumnIndex < r.Column + r.ColumnCount)
+                If current IsNot Nothing Then found.Remove(current) : found.Add(current)
                 ' The active cell alone is no selection.
                 If found.Count = 1 AndAlso found(0).RowCount = 1 AndAlso found(0).ColumnCount = 1 AndAlso
                         found(0).Row = _sheet.ActiveRowIndex AndAlso found(0).Column = _sheet.ActiveColumnIndex Then found.Clear()
