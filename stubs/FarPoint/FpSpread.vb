@@ -362,7 +362,7 @@ Namespace FarPoint.Win.Spread
             If e.Clicks = 2 AndAlso HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(HitTest(e.X, e.Y).ColumnIndex, -1, e.X, e.Y, e))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
-            If anchor Is Nothing OrElse CurrentCell Is anchor OrElse _sheet Is Nothing Then Return
+            If anchor Is Nothing OrElse Not _dragTo.HasValue OrElse _sheet Is Nothing Then Return
             ' Mono's grid selects from the cell last clicked without Shift, not from one reached by keys or Ctrl+click.
             Dim clicked As DataGridViewCell = CurrentCell
             CurrentCell = anchor
