@@ -356,11 +356,12 @@ Namespace FarPoint.Win.Spread
             ' A press takes the focus, as the framework's grid does: Mono's leaves it where it was, nowhere once a dialog closed.
             If Not Focused Then Focus()
             If e.Button <> MouseButtons.Left Then Return
-            _dragTo = If(HitTest(e.X, e.Y).Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            _dragTo = If(hit.Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
             ' A double click's second press on a header takes its column, as the program renames the active one: at the
             ' header's right edge Mono tells no click of the first (it sizes the column there).
-            If e.Clicks = 2 AndAlso HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(HitTest(e.X, e.Y).ColumnIndex, -1, e.X, e.Y, e))
-            Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0 AndAlso e.Button = MouseButtons.Left, CurrentCell, Nothing)
+            If e.Clicks = 2 AndAlso hit.Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(hit.ColumnIndex, -1, e.X, e.Y, e))
+            Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
             If anchor Is Nothing OrElse Not _dragTo.HasValue OrElse _sheet Is Nothing Then Return
             ' Mono's grid selects from the cell last clicked without Shift, not from one reached by keys or Ctrl+click.
