@@ -791,8 +791,9 @@ Namespace TXTextControl
                 Editor.Copy()
                 Dim start As Integer = Editor.SelectionStart
                 _copiedText = Editor.SelectedText
-                ' Other windows and programs get the text without the pictures' placeholders, as a plain-text save writes it.
-                If _copiedText.Contains(ImageChar) Then Clipboard.SetText(_copiedText.Replace(ImageChar, ""))
+                ' Other windows and programs get the text without the pictures' placeholders, as a plain-text save writes it; pictures
+                ' alone keep them (the clipboard takes no empty text), and that text too pastes back here.
+                If _copiedText.Contains(ImageChar) AndAlso _copiedText.Trim(ImageChar) <> "" Then Clipboard.SetText(_copiedText.Replace(ImageChar, ""))
                 _copiedFormats = New List(Of FormatMark) From {New FormatMark With {.Format = FormatAt(start)}}
                 _copiedFormats.AddRange(FormatMarks.Where(Function(m) m.Position > start AndAlso m.Position < start + _copiedText.Length).Select(Function(m) New FormatMark With {.Position = m.Position - start, .Format = m.Format}))
                 _copiedPictures = _images.Items.Where(Function(i) i.Position >= start AndAlso i.Position < start + _copiedText.Length).Select(Function(i) i.CopyAt(i.Position - start)).ToList()
@@ -812,7 +813,7 @@ Namespace TXTextControl
         Public Sub Paste()
             If Clipboard.ContainsText() Then
                 Dim pasted As String = Clipboard.GetText().Replace(vbCrLf, vbLf)
-                If pasted = Strings.Replace(_copiedText, ImageChar, "") Then
+                If pasted = Strings.Replace(_copiedText, ImageChar, "") OrElse pasted = _copiedText Then
                     AsOneEdit(Sub() PasteCopiedText())
                 Else
                     ' A picture's placeholder character in copied text comes without its picture.
