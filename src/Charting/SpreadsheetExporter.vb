@@ -90,6 +90,7 @@ Friend NotInheritable Class SpreadsheetExporter
         Dim FieldLength, StringStart, SkipStringStart, StrSize, FormatStrSize,
             CellCount3, EndRow, ParamResult As Integer
         Dim throwaway As Integer
+        Dim ColumnIndex As Integer
         Try
 
             EndRow = StatTransferBridge.GetNonEmptyRowCount(_spreadsheet)

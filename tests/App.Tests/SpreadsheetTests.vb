@@ -71,6 +71,26 @@ Public Class SpreadsheetTests
         End Try
     End Sub
 
+    ' File > Export leaves the output window's mark of its own copied picture (AppGlobals.ColumnIndex, which Paste
+    ' reads) as the last Cut or Copy set it; the export's column loop ran on it and left it at the column count + 1.
+    <Fact>
+    Public Sub ExportLeavesTheCopiedPictureMark()
+        Dim fileName As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim mark As Integer = AppGlobals.ColumnIndex
+        Try
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+                StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
+                StatTransferBridge.WriteCellValue(2.5, 1, 2, sheet)
+                AppGlobals.ColumnIndex = 1
+                Assert.False(RunFileStep(New SpreadsheetExporter(sheet), "ExportFile", fileName))
+            End Using
+            Assert.Equal(1, AppGlobals.ColumnIndex)
+        Finally
+            AppGlobals.ColumnIndex = mark
+            File.Delete(fileName)
+        End Try
+    End Sub
+
     ' A procedure's variable field may name a column in any letter case (VarSelFrm writes the names).
     <Fact>
     Public Sub ColumnNamedInAnyCaseIsFound()
