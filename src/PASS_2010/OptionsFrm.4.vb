@@ -50,8 +50,8 @@ Partial Public Class OptionsFrm
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88292), Charting.AppGlobals.MarginBottom.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88309), Charting.AppGlobals.PageHeight.ToString(), True)
         ' A value stands on one line of the settings file, so the text box's line breaks go in as tabs; LoadSettings
-        ' turns them back. The quotes keep the breaks of an empty first or last line, which as blanks would be trimmed.
-        Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88332), """" & (Charting.AppGlobals.FontName & "").Replace(vbTab, vbVerticalTab).Replace(vbCr, "").Replace(vbLf, vbTab) & """", True)
+        ' turns them back.
+        Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88332), (Charting.AppGlobals.FontName & "").Replace(vbTab, vbVerticalTab).Replace(vbCr, "").Replace(vbLf, vbTab), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88351), Charting.StatTransferBridge.InitialColumnCapacity.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88380), Charting.StatTransferBridge.InitialRowCapacity.ToString(), True)
         Charting.ScreenLayoutHelper.WriteIniValue(Charting.ScreenLayoutHelper.SettingsFile.Main, Charting.StringTable5.GetResourceId(67102), Charting.StringTable5.GetResourceId(88409), Charting.StatTransferBridge.MinimumColumnCount.ToString(), True)

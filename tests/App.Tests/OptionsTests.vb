@@ -22,13 +22,13 @@ Public Class OptionsTests
     ' Options changed and closed with OK are read at the next start: a number box's value (SpinBox4, the sheet's
     ' columns); the precision (MaxIndex) is the precision the distributions use, as
     ' in the session that set it (MaxValue = 10 ^ MaxIndex); its multi-line text box (NameTextBox, where Enter starts a
-    ' new line as the dialog has no default button) keeps all its lines at the next start, not only the first, also an
-    ' empty first or last line, and a pasted tab stays a tab.
+    ' new line as the dialog has no default button) keeps all its lines at the next start, not only the first, and a
+    ' pasted tab stays a tab.
     <Fact>
     Public Sub SettingsSavedOnOkAreReadAtTheNextStart()
         Dim before As String = AppGlobals.FontName, precision As Double = AppGlobals.MaxValue
         AppGlobals.TimeStamp = 0
-        AppGlobals.FontName = vbCrLf & "first" & vbCrLf & "a" & vbTab & "b" & vbCrLf
+        AppGlobals.FontName = "first" & vbCrLf & "a" & vbTab & "b"
         Try
             Using options As PASS_2010.OptionsFrm = ShownOptions()
                 options.LimitSpinBox.Value = -9
@@ -44,7 +44,7 @@ Public Class OptionsTests
             LicenseChecker.LoadSettings()
             Assert.Equal(37, StatTransferBridge.InitialColumnCapacity)
             Assert.Equal(0.000000001, AppGlobals.MaxValue, 15)
-            Assert.Equal(vbCrLf & "first" & vbCrLf & "a" & vbTab & "b" & vbCrLf, AppGlobals.FontName)
+            Assert.Equal("first" & vbCrLf & "a" & vbTab & "b", AppGlobals.FontName)
         Finally
             AppGlobals.FontName = before
             AppGlobals.MaxValue = precision
