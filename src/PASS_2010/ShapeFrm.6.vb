@@ -272,6 +272,8 @@ Partial Public NotInheritable Class ShapeFrm
                     .Dock = DockStyle.Top
                     .Height = 26
                     .TextAlign = ContentAlignment.MiddleLeft
+                    ' Only the selected type is a tab stop, as OnButtonMouseDown keeps it.
+                    .TabStop = False
                     Select Case X
                         Case 0
                             .Text = StringTable5.GetResourceId(289941)

@@ -144,6 +144,26 @@ Public Class ShapesTests
         Assert.Equal(2, shape.ShapeType)
     End Sub
 
+    ' The symbol dialog's side buttons, made as it loads (BuildShapeButtons), are out of the tab order but the
+    ' selected one, as choosing a type leaves them: Tab from the selected type went on to the types not yet chosen,
+    ' which no key chooses.
+    <Fact>
+    Public Sub SymbolDialogSideButtonsTabStopAtTheSelectedTypeOnly()
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.CharacterSet = 10
+        shape.FontName = "Arial"
+        Dim stops() As Boolean = Nothing
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     stops = CType(GetHidden(dialog, "Buttons"), Controls.ButtonOrange()).Select(Function(b) b.TabStop).ToArray()
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Equal({False, True, False, False}, stops)
+    End Sub
+
     ' Opens the symbol dialog as PlotHelpers.EditShape does, with the pointer off the symbol grid: a symbol's tool
     ' tip is a hidden text followed by the symbol's number, which the tip formatter reads as a help-table id out of
     ' range.
