@@ -270,11 +270,6 @@ Partial Public NotInheritable Class OutputFrm
                 ' unsaved.
                 _fileHandler.DocumentFileName = shownDocument
                 If result = Windows.Forms.DialogResult.No Then _fileHandler.DocumentDirty = True
-                ' A Yes that saved the report (OK), perhaps as a file named there, shows its file and saved state, as Save does.
-                If result = Windows.Forms.DialogResult.OK Then
-                    UpdateSaveState()
-                    UpdateWindowTitle()
-                End If
             End If
         End If
     End Function
@@ -302,6 +297,8 @@ Partial Public NotInheritable Class OutputFrm
                 Case Is = DialogResult.Yes
                     PromptForSave =
                         _fileHandler.FileSave(False)
+                    ' A report saved there, perhaps as a file named there, shows its file and saved state, as Save does.
+                    If PromptForSave = DialogResult.OK Then UpdateSaveState() : UpdateWindowTitle()
                 Case Is = DialogResult.No
                     _fileHandler.DocumentDirty = False
             End Select

@@ -569,6 +569,56 @@ Public Class ReportTests
         End Try
     End Sub
 
+    ' Exit answered Yes at a numbered output window whose report has no file yet, saved there as a file, and Cancel at a
+    ' later window: the first window stays titled with the file it was saved as, with nothing left to save, as after Save As.
+    <Fact>
+    Public Sub ExitCancelledAfterASaveShowsTheSavedFile()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        AppGlobals.LanguageCode = folder
+        Dim before() As Object = {AppGlobals.OutputForm, AppGlobals.FileIndex, AppGlobals.OutputForms}
+        Try
+            AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+            AppGlobals.FileIndex = 2
+            ReDim AppGlobals.OutputForms(2)
+            For window As Integer = 1 To 2
+                AppGlobals.OutputForms(window) = New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, window)
+                AppGlobals.OutputForms(window)._fileHandler.TextControl = AppGlobals.OutputForms(window).textControl1
+                AppGlobals.OutputForms(window).textControl1.Text = "Power"
+                AppGlobals.OutputForms(window)._fileHandler.DocumentDirty = True
+            Next
+            ' The first question answered Yes, the Save As dialog given the file's name, the second question Cancel.
+            Dim questions As Integer = 0
+            Using answers As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler answers.Tick, Sub()
+                                             For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                                 Dim controls As New List(Of Windows.Forms.Control)
+                                                 Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
+                                                                                                    controls.Add(c)
+                                                                                                    For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
+                                                                                                End Sub
+                                                 walk(modal)
+                                                 Dim caption As String = If(modal.Text = "Save Document As", "Save", If(questions = 0, "Yes", "Cancel"))
+                                                 If caption = "Save" Then controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = "report.rtf" Else questions += 1
+                                                 controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
+                                             Next
+                                         End Sub
+                answers.Start()
+                LicenseChecker.CloseAllWindows()
+            End Using
+            Dim saved As OutputFrm = AppGlobals.OutputForms(1)
+            Assert.Equal(IO.Path.Combine(folder, "report.rtf"), saved._fileHandler.DocumentFileName)
+            Assert.False(saved.FirstButton.Enabled)
+            Dim shown As String = saved.Text
+            saved.UpdateWindowTitle()
+            Assert.Equal(saved.Text, shown)
+        Finally
+            AppGlobals.OutputForm = CType(before(0), OutputFrm)
+            AppGlobals.FileIndex = CInt(before(1))
+            AppGlobals.OutputForms = CType(before(2), OutputFrm())
+        End Try
+    End Sub
+
     ' A report that reaches its page limit starts the next page with a page break before the page's
     ' header (WriteReport and the other callers of FlushPageBreak set the flags that it reads).
     <Fact>
