@@ -745,7 +745,7 @@ Namespace TXTextControl
             If Editor.SelectionLength > 0 Then ReplaceRange(Editor.SelectionStart, Editor.SelectionLength, "")
         End Sub
 
-        ''' <summary>Empties the document and its targets, pictures, tabs and headers.</summary>
+        ''' <summary>Empties the document and its targets, pictures, tabs and headers; the empty document, as at creation, holds no change.</summary>
         Public Sub ResetContents()
             SaveUndo()
             _ownEdit = True
@@ -763,6 +763,7 @@ Namespace TXTextControl
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
             Editor.SelectionAlignment = System.Windows.Forms.HorizontalAlignment.Left
             MarkChanged()
+            _dirty = False
         End Sub
 
         Public Sub Cut()
