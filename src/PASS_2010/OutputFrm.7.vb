@@ -555,6 +555,8 @@ Partial Public NotInheritable Class OutputFrm
                 CloseButton.Enabled = True
 
         End Select
+        ' The page label shows the page only in page layout, as a scroll or a change shows it.
+        VerticalScrollEvents()
         Me.textControl1.Focus()
     End Sub
 

@@ -452,6 +452,19 @@ Public Class ReportTests
         output.Dispose()
     End Sub
 
+    ' View > Normal shows the status bar's text for the continuous view, and View > Page Layout the page again, as a
+    ' scroll in that view would.
+    <Fact>
+    Public Sub ViewModeItemsShowTheirViewsPageText()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            output.textControl1.Text = "Power"
+            output.Menu_View.DropDownItems("HelpMenu").PerformClick()
+            Assert.Equal(StringTable5.GetResourceId(102292), output.Label.Text)
+            output.Menu_View.DropDownItems("MenuViewPageLayout").PerformClick()
+            Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & "1", output.Label.Text)
+        End Using
+    End Sub
+
     ' A scroll and a caret move re-arm the window's timers; a closed window's Dispose stops them,
     ' so neither ticks on the gone window.
     <Fact>
