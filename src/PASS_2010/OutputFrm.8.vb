@@ -328,8 +328,6 @@ Partial Public Class OutputFrm
     Private Sub OnPageFormatChanged(ByVal sender As Object, ByVal e As EventArgs) Handles textControl1.PageFormatChanged
         ' Changes raised before _initialized is set are not recorded.
         If _initialized Then PageFormatChanged = True
-        ' The page label counts the pages of the new format, as a scroll or a change counts them.
-        Call VerticalScrollEvents()
     End Sub
 
 

@@ -465,26 +465,6 @@ Public Class ReportTests
         End Using
     End Sub
 
-    ' A page format set in page setup (landscape here) shows its page count in the status bar at once.
-    <Fact>
-    Public Sub PageSetupShowsTheNewPageCount()
-        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-        Using host As New Windows.Forms.Form With {.Width = 800, .Height = 600}
-            host.Controls.Add(output.textControl1)
-            host.Show()
-            output.textControl1.Text = String.Join(vbLf, Enumerable.Range(1, 300))
-            output.textControl1.InputPosition = New TXTextControl.InputPosition(0)
-            output.textControl1.ScrollLocation = New Drawing.Point(0, 0)
-            Windows.Forms.Application.DoEvents()
-            output.VerticalScrollEvents()
-            Dim portrait As Integer = output.textControl1.Pages
-            output.textControl1.Landscape = True
-            Assert.NotEqual(portrait, output.textControl1.Pages)
-            Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & output.textControl1.Pages, output.Label.Text)
-        End Using
-        output.Dispose()
-    End Sub
-
     ' A scroll and a caret move re-arm the window's timers; a closed window's Dispose stops them,
     ' so neither ticks on the gone window.
     <Fact>
