@@ -49,7 +49,7 @@ Namespace TXTextControl
             Dim hasHeader As Boolean = False
             Dim pageW As Integer = tc.PageSize.Width * 144 \ 10, pageH As Integer = tc.PageSize.Height * 144 \ 10
             Dim mar As Integer() = {tc.PageMargins.Left * 144 \ 10, tc.PageMargins.Top * 144 \ 10, tc.PageMargins.Right * 144 \ 10, tc.PageMargins.Bottom * 144 \ 10}
-            Dim landscape As Boolean = tc.Landscape
+            Dim landscape As Boolean = False ' a file without \landscape (or a wide paper) is portrait, as RTF has it
             Dim align As System.Windows.Forms.HorizontalAlignment = System.Windows.Forms.HorizontalAlignment.Left
             Dim tabPos As New List(Of Integer), tabTypes As New List(Of TabType), nextTab As TabType = TabType.LeftTab
             Dim st As New State(), stack As New Stack(Of State)
