@@ -10,6 +10,8 @@ Namespace TXTextControl
         Friend Y As Single
         Friend Width As Single
         Friend Height As Single
+        ''' <summary>A text's height above its baseline, in points.</summary>
+        Friend Ascent As Single
         Friend Text As String
         Friend Format As TextFormat
         Friend Image As Image
@@ -72,10 +74,12 @@ Namespace TXTextControl
                                 y = top
                             End If
                             Dim shift As Single = If(p.Alignment = System.Windows.Forms.HorizontalAlignment.Center, Math.Max(0, (width - x) / 2), If(p.Alignment = System.Windows.Forms.HorizontalAlignment.Right, Math.Max(0, width - x), 0))
+                            ' Texts of several sizes on a line share one baseline; pictures stand on the line's foot.
+                            Dim below As Single = line.Where(Function(i) i.Image Is Nothing).Select(Function(i) i.Height - i.Ascent).DefaultIfEmpty(0).Max()
                             For Each it In line
                                 it.Page = page
                                 it.X += left + shift
-                                it.Y = y + lineHeight - it.Height
+                                it.Y = If(it.Image Is Nothing, y + lineHeight - below - it.Ascent, y + lineHeight - it.Height)
                                 doc.Items.Add(it)
                             Next
                             y += lineHeight
@@ -104,7 +108,7 @@ Namespace TXTextControl
                             place(New PlacedItem With {.Image = r.Image, .Width = s.Width * scale, .Height = s.Height * scale})
                         ElseIf r.Format IsNot Nothing Then
                             Using f As Font = r.Format.ToFont(GraphicsUnit.World)
-                                Dim h As Single = r.Format.Size * 1.2F
+                                Dim h As Single = r.Format.Size * 1.2F, a As Single = r.Format.Size * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetEmHeight(f.Style)
                                 For Each piece As String In SplitWords(r.Text)
                                     If piece = vbTab Then
                                         settleRight()
@@ -133,10 +137,10 @@ Namespace TXTextControl
                                         Do While rest.Length > 1 AndAlso measureOf(rest.TrimEnd()) > width
                                             n = 1
                                             Do While n < rest.Length - 1 AndAlso measureOf(rest.Substring(0, n + 1)) <= width : n += 1 : Loop
-                                            place(New PlacedItem With {.Text = rest.Substring(0, n), .Format = r.Format, .Width = measureOf(rest.Substring(0, n)), .Height = h})
+                                            place(New PlacedItem With {.Text = rest.Substring(0, n), .Format = r.Format, .Width = measureOf(rest.Substring(0, n)), .Height = h, .Ascent = a})
                                             rest = rest.Substring(n)
                                         Loop
-                                        place(New PlacedItem With {.Text = rest, .Format = r.Format, .Width = measureOf(rest), .Height = h})
+                                        place(New PlacedItem With {.Text = rest, .Format = r.Format, .Width = measureOf(rest), .Height = h, .Ascent = a})
                                     End If
                                 Next
                             End Using
