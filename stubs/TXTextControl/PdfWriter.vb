@@ -70,10 +70,10 @@ Namespace TXTextControl
                     For Each k As String In If(italic, {slanted & "Italic", slanted & "Oblique", name & If(bold, "bi", "i")}, {})
                         If _files.ContainsKey(k) Then Return New FontResolverInfo(k)
                     Next
-                    Dim keys As String() = If(bold, {name & "Bold", name & "bd", name & "b"}, {name, name & "Regular"})
-                    ' A family without a slanted face is slanted by the PDF writer.
-                    For Each k As String In keys
-                        If _files.ContainsKey(k) Then Return New FontResolverInfo(k, False, italic)
+                    Dim keys As String() = {name & "Bold", name & "bd", name & "b", name, name & "Regular"}
+                    ' A family without a slanted or bold face is slanted or made bold by the PDF writer.
+                    For i As Integer = If(bold, 0, 3) To keys.Length - 1
+                        If _files.ContainsKey(keys(i)) Then Return New FontResolverInfo(keys(i), bold AndAlso i >= 3, italic)
                     Next
                 Next
                 If _files.Count = 0 Then Return Nothing
