@@ -520,6 +520,35 @@ Public Class ReportTests
         Assert.Equal(own, output._fileHandler.DocumentFileName)
     End Sub
 
+    ' Runs the routine while a timer answers, every 200 ms, each modal window it shows: a Save As dialog is given the
+    ' name report.rtf and saved, an open dialog is cancelled, and the questions are clicked with the answers in turn.
+    Private Shared Sub SaveAsReportWhile(ByVal routine As Action, ParamArray answers() As String)
+        Dim questions As Integer = 0
+        Using timer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                           Dim controls As New List(Of Windows.Forms.Control)
+                                           Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
+                                                                                              controls.Add(c)
+                                                                                              For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
+                                                                                          End Sub
+                                           walk(modal)
+                                           If modal.Text = "Open Document" Then modal.Close() : Continue For
+                                           Dim caption As String = "Save"
+                                           If modal.Text = "Save Document As" Then
+                                               controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = "report.rtf"
+                                           Else
+                                               caption = answers(questions)
+                                               questions += 1
+                                           End If
+                                           controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
+                                       Next
+                                   End Sub
+            timer.Start()
+            routine()
+        End Using
+    End Sub
+
     ' Open in a numbered output window whose report has no file yet, answered Yes at the save-changes question and saved
     ' there as a file, that then opens nothing (its dialog cancelled): the window shows the report under the file it was
     ' saved as, with nothing left to save, as after Save As.
@@ -533,23 +562,7 @@ Public Class ReportTests
         output.textControl1.Text = "Power"
         output._fileHandler.DocumentDirty = True
         ' The question answered Yes, the Save As dialog given the file's name, the open dialog cancelled.
-        Using answers As New Windows.Forms.Timer With {.Interval = 200}
-            AddHandler answers.Tick, Sub()
-                                         For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                             Dim controls As New List(Of Windows.Forms.Control)
-                                             Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
-                                                                                                controls.Add(c)
-                                                                                                For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
-                                                                                            End Sub
-                                             walk(modal)
-                                             If modal.Text = "Open Document" Then modal.Close() : Continue For
-                                             If modal.Text = "Save Document As" Then controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = "report.rtf"
-                                             controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "Yes" OrElse b.Text = "Save").PerformClick()
-                                         Next
-                                     End Sub
-            answers.Start()
-            Assert.False(output.FileOpen(""))
-        End Using
+        SaveAsReportWhile(Sub() Assert.False(output.FileOpen("")), "Yes")
         Assert.Equal(IO.Path.Combine(folder, "report.rtf"), output._fileHandler.DocumentFileName)
         Assert.False(output.FirstButton.Enabled)
         Dim shown As String = output.Text
@@ -601,24 +614,7 @@ Public Class ReportTests
                 AppGlobals.OutputForms(window)._fileHandler.DocumentDirty = True
             Next
             ' The first question answered Yes, the Save As dialog given the file's name, the second question Cancel.
-            Dim questions As Integer = 0
-            Using answers As New Windows.Forms.Timer With {.Interval = 200}
-                AddHandler answers.Tick, Sub()
-                                             For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                                 Dim controls As New List(Of Windows.Forms.Control)
-                                                 Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
-                                                                                                    controls.Add(c)
-                                                                                                    For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
-                                                                                                End Sub
-                                                 walk(modal)
-                                                 Dim caption As String = If(modal.Text = "Save Document As", "Save", If(questions = 0, "Yes", "Cancel"))
-                                                 If caption = "Save" Then controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = "report.rtf" Else questions += 1
-                                                 controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
-                                             Next
-                                         End Sub
-                answers.Start()
-                LicenseChecker.CloseAllWindows()
-            End Using
+            SaveAsReportWhile(Sub() LicenseChecker.CloseAllWindows(), "Yes", "Cancel")
             Dim saved As OutputFrm = AppGlobals.OutputForms(1)
             Assert.Equal(IO.Path.Combine(folder, "report.rtf"), saved._fileHandler.DocumentFileName)
             Assert.False(saved.FirstButton.Enabled)
