@@ -95,7 +95,8 @@ Namespace TXTextControl
                     Case ChrW(12) : sb.Append("\page ")
                     Case Else
                         If AscW(ch) > 126 Then
-                            sb.Append("\u").Append(CShort(If(AscW(ch) > 32767, AscW(ch) - 65536, AscW(ch)))).Append("?")
+                            ' The fallback "?" as an escape: some readers run a literal "?" and the letters after it into the \u word.
+                            sb.Append("\u").Append(CShort(If(AscW(ch) > 32767, AscW(ch) - 65536, AscW(ch)))).Append("\'3f")
                         ElseIf AscW(ch) >= 32 Then
                             sb.Append(ch)
                         End If
