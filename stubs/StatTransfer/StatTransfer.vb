@@ -243,9 +243,9 @@ Public Module StatTransfer
 
     Private Sub WriteFields(ByVal env As Environment, ByVal fields As IList(Of String))
         Dim parts As New List(Of String)
-        ' A text line of one field has no tab and is read back split at blanks, so a blank or a quote in it is quoted;
-        ' in a line of tabs, a tab or a quote is.
-        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c}, New Char() {ControlChars.Tab, """"c}))
+        ' A text line of one field is read back split at blanks, so a blank or a quote in it is quoted, and a tab,
+        ' at which other programs split it; in a line of tabs, a tab or a quote is.
+        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c, ControlChars.Tab}, New Char() {ControlChars.Tab, """"c}))
         For Each value As String In fields
             value = If(value, "")
             If value.IndexOfAny(quotedChars) >= 0 Then
