@@ -32,7 +32,7 @@ Namespace TXTextControl
     Friend Module PageRenderer
 
         ''' <summary>Lays out the document: words wrap at the margins, tabs go to the paragraph's stops, pages break when full or at a page break character.</summary>
-        Friend Function Layout(ByVal tc As TextControl, Optional ByVal measure As Func(Of String, TextFormat, Single) = Nothing) As LaidOutDocument
+        Friend Function Layout(ByVal tc As TextControl, Optional ByVal measure As Func(Of String, TextFormat, Single) = Nothing, Optional ByVal ascentOf As Func(Of TextFormat, Single) = Nothing) As LaidOutDocument
             Dim size As Size = tc.PrintedPageSize, m As PageMargins = tc.PageMargins
             Dim doc As New LaidOutDocument With {.PageWidth = size.Width * 0.72F, .PageHeight = size.Height * 0.72F,
                 .Header = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header), .Left = m.Left * 0.72F,
@@ -108,7 +108,13 @@ Namespace TXTextControl
                             place(New PlacedItem With {.Image = r.Image, .Width = s.Width * scale, .Height = s.Height * scale})
                         ElseIf r.Format IsNot Nothing Then
                             Using f As Font = r.Format.ToFont(GraphicsUnit.World)
-                                Dim h As Single = r.Format.Size * 1.2F, a As Single = r.Format.Size * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetEmHeight(f.Style)
+                                ' The height above the baseline is where the text is drawn: in print the foot of an H, as libgdiplus
+                                ' draws by a font's hhea ascent, not by the Windows ascent that GetCellAscent gives.
+                                Dim h As Single = r.Format.Size * 1.2F, a As Single
+                                Using path As New Drawing2D.GraphicsPath()
+                                    path.AddString("H", f.FontFamily, f.Style, 1000, PointF.Empty, fmt)
+                                    a = If(ascentOf Is Nothing, r.Format.Size * path.GetBounds().Bottom / 1000, ascentOf(r.Format))
+                                End Using
                                 For Each piece As String In SplitWords(r.Text)
                                     If piece = vbTab Then
                                         settleRight()

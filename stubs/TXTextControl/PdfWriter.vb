@@ -11,7 +11,9 @@ Namespace TXTextControl
         Friend Sub Write(ByVal tc As TextControl, ByVal fileName As String)
             If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New FontFileResolver()
             Dim measurer As XGraphics = XGraphics.CreateMeasureContext(New XSize(2000, 2000), XGraphicsUnit.Point, XPageDirection.Downwards)
-            Dim laid As LaidOutDocument = PageRenderer.Layout(tc, Function(s, f) CSng(measurer.MeasureString(s, PdfFont(f)).Width))
+            ' The PDF draws a text from its top by the ascent of its own face (perhaps another than the printed one).
+            Dim laid As LaidOutDocument = PageRenderer.Layout(tc, Function(s, f) CSng(measurer.MeasureString(s, PdfFont(f)).Width),
+                                                              Function(f) CSng(PdfFont(f).GetHeight() * PdfFont(f).CellAscent / PdfFont(f).CellSpace))
             Using pdf As New PdfDocument()
                 For n As Integer = 1 To laid.PageCount
                     Dim page As PdfPage = pdf.AddPage()
