@@ -255,8 +255,8 @@ Namespace TXTextControl
                                     tabPos.Add(param)
                                     tabTypes.Add(nextTab)
                                     nextTab = TabType.LeftTab
-                                Case "par", "line" : If Not inPict Then emit(vbLf)
-                                Case "tab" : emit(vbTab)
+                                Case "par", "line", "row", "sect" : If Not inPict Then emit(vbLf)
+                                Case "tab", "cell", "nestcell" : emit(vbTab)
                                 Case "page" : emit(ChrW(12))
                                 Case "emdash" : emit(ChrW(&H2014))
                                 Case "endash" : emit(ChrW(&H2013))
