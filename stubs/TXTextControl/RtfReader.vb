@@ -15,6 +15,7 @@ Namespace TXTextControl
             Picture
             FieldInstruction
             Bookmark
+            Footnote
         End Enum
 
         Private Class State
@@ -70,7 +71,7 @@ Namespace TXTextControl
                         If s = "" Then Return
                     End If
                     Select Case st.Dest
-                        Case Dest.Main
+                        Case Dest.Main, Dest.Footnote
                             If st.SkipResult Then Return
                             Dim f As New TextFormat(If(fonts.ContainsKey(st.Font), fonts(st.Font), tc.Font.Name), st.HalfPoints / 2.0F, st.Bold,
                                                     If(st.ColorIndex > 0 AndAlso st.ColorIndex < colors.Count, colors(st.ColorIndex), Color.Black)) With {.Styles = st.Styles}
@@ -223,6 +224,8 @@ Namespace TXTextControl
                                 Case "fldrslt"
                                 Case "stylesheet", "info", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "object", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
                                     st.Dest = Dest.Skip
+                                ' A footnote's text stays in the text, its paragraph formatting apart.
+                                Case "footnote" : st.Dest = Dest.Footnote
                                 Case "red" : red = param
                                 Case "green" : green = param
                                 Case "blue" : blue = param
