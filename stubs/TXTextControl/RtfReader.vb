@@ -214,7 +214,7 @@ Namespace TXTextControl
                                 Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
-                                Case "header", "headerl", "headerr", "headerf"
+                                Case "header", "headerr"
                                     If takePageFormat Then
                                         st.Dest = Dest.Header
                                         hasHeader = True
@@ -222,7 +222,7 @@ Namespace TXTextControl
                                         st.Dest = Dest.Skip
                                     End If
                                 Case "fldrslt"
-                                Case "stylesheet", "info", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "object", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
+                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "object", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
                                     st.Dest = Dest.Skip
                                 ' A footnote's text stays in the text, its paragraph formatting apart.
                                 Case "footnote" : st.Dest = Dest.Footnote
