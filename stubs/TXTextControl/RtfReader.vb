@@ -222,7 +222,7 @@ Namespace TXTextControl
                                         st.Dest = Dest.Skip
                                     End If
                                 Case "fldrslt"
-                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "object", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
+                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "objdata", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
                                     st.Dest = Dest.Skip
                                 ' A footnote's text stays in the text, its paragraph formatting apart.
                                 Case "footnote" : st.Dest = Dest.Footnote
