@@ -158,8 +158,8 @@ Namespace TXTextControl
                             Dim ins As String = instr.ToString().Trim()
                             instr.Clear()
                             If ins.StartsWith("PAGE", StringComparison.OrdinalIgnoreCase) AndAlso Not ins.StartsWith("PAGEREF", StringComparison.OrdinalIgnoreCase) Then
-                                If st.Dest = Dest.Header Then headerText.Append(HeaderFooter.PageNumberMark)
-                                st.SkipResult = True
+                                ' In the header the page number stands for the result; elsewhere the result shows.
+                                If st.Dest = Dest.Header Then headerText.Append(HeaderFooter.PageNumberMark) : st.SkipResult = True
                             ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
                                 Dim q As String() = ins.Split(""""c)
                                 Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
