@@ -60,6 +60,20 @@ Namespace TXTextControl
             Dim instr As New StringBuilder(), bookmark As New StringBuilder()
             Dim skipChars As Integer = 0
             Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
+            ' Bytes are read in the code page of the font in use (its \fcharset) or of the document (\ansicpg); a double-byte
+            ' character's two bytes make one.
+            Dim ansiCp As Integer = 1252, fontCps As New Dictionary(Of Integer, Integer), decoder As Decoder = Nothing, decoderCp As Integer = 0
+            Dim charsetCps As New Dictionary(Of Integer, Integer) From {{0, 1252}, {128, 932}, {129, 949}, {134, 936}, {136, 950}, {161, 1253}, {162, 1254}, {163, 1258}, {177, 1255}, {178, 1256}, {186, 1257}, {204, 1251}, {222, 874}, {238, 1250}}
+            Dim known As New HashSet(Of Integer)(Encoding.GetEncodings().Select(Function(e) e.CodePage))
+            Dim decode As Func(Of Byte(), String) =
+                Function(bytes As Byte()) As String
+                    Dim font As Integer = If(st.Dest = Dest.FontTable, fontNumber, st.Font)
+                    Dim cp As Integer = If(fontCps.ContainsKey(font), fontCps(font), ansiCp)
+                    If Not known.Contains(cp) Then cp = 1252
+                    If cp <> decoderCp Then decoder = Encoding.GetEncoding(cp).GetDecoder() : decoderCp = cp
+                    Dim chars(bytes.Length) As Char
+                    Return New String(chars, 0, decoder.GetChars(bytes, 0, bytes.Length, chars, 0))
+                End Function
 
             ' Adds text to where the current group's text goes.
             Dim emit As Action(Of String) =
@@ -269,6 +283,8 @@ Namespace TXTextControl
                                 Case "ldblquote" : emit(ChrW(&H201C))
                                 Case "rdblquote" : emit(ChrW(&H201D))
                                 Case "uc" : st.UcSkip = param
+                                Case "ansicpg" : ansiCp = param
+                                Case "fcharset" : If st.Dest = Dest.FontTable AndAlso charsetCps.ContainsKey(param) Then fontCps(fontNumber) = charsetCps(param)
                                 Case "u"
                                     emit(ChrW(If(param < 0, param + 65536, param)))
                                     skipChars = st.UcSkip
@@ -287,7 +303,8 @@ Namespace TXTextControl
                         ElseIf n = "'"c AndAlso i + 2 < rtf.Length Then
                             Dim code As Byte = Convert.ToByte(rtf.Substring(i + 1, 2), 16)
                             i += 3
-                            emit(cp1252.GetString(New Byte() {code}))
+                            ' A \u character's fallback counts bytes, so a double-byte character's two are skipped as two.
+                            If skipChars > 0 Then skipChars -= 1 Else emit(decode({code}))
                         ElseIf n = "*"c Then
                             ' An ignorable destination: skipped unless its word is one read above.
                             i += 1
@@ -314,7 +331,7 @@ Namespace TXTextControl
                         Do While i < rtf.Length AndAlso rtf(i) <> "\"c AndAlso rtf(i) <> "{"c AndAlso rtf(i) <> "}"c AndAlso rtf(i) <> vbCr AndAlso rtf(i) <> vbLf
                             i += 1
                         Loop
-                        If st.Dest <> Dest.Skip Then emit(rtf.Substring(w, i - w))
+                        If st.Dest <> Dest.Skip Then emit(decode(cp1252.GetBytes(rtf.Substring(w, i - w))))
                 End Select
             Loop
 

@@ -1279,7 +1279,8 @@ Namespace TXTextControl
         End Sub
 
         ''' <summary>The text of an RTF file; a file that doesn't start as RTF does is refused, as a rich-text box refuses it.
-        ''' Its bytes are read in code page 1252, as its \'xx escapes are (not in Encoding.Default, which is UTF-8 under Mono).</summary>
+        ''' Its bytes are read in code page 1252, one character a byte (not in Encoding.Default, which is UTF-8 under Mono), for the
+        ''' reader to decode in the file's code pages as it decodes its \'xx escapes.</summary>
         Private Shared Function ReadRtf(ByVal fileName As String) As String
             Dim rtf As String = IO.File.ReadAllText(fileName, System.Text.Encoding.GetEncoding(1252))
             If Not rtf.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal) Then Throw New ArgumentException("The file is not in the RTF format: " & fileName)
