@@ -225,7 +225,8 @@ Namespace TXTextControl
                             Select Case word
                                 Case "fonttbl" : st.Dest = Dest.FontTable
                                 Case "colortbl" : st.Dest = Dest.ColorTable
-                                Case "pict" : st.Dest = Dest.Picture : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
+                                ' A picture in the header is not kept: the header holds text.
+                                Case "pict" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Picture) : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
                                 Case "header", "headerr"
