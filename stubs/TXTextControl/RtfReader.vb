@@ -237,10 +237,10 @@ Namespace TXTextControl
                                         st.Dest = Dest.Skip
                                     End If
                                 Case "fldrslt"
-                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "objdata", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
+                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "objdata", "sp", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
                                     st.Dest = Dest.Skip
-                                ' A footnote's text stays in the text, its paragraph formatting apart.
-                                Case "footnote" : st.Dest = Dest.Footnote
+                                ' A footnote's or text box's text stays in the text, its paragraph formatting apart (a text box in the header is left out).
+                                Case "footnote", "shptxt" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Footnote)
                                 Case "red" : red = param
                                 Case "green" : green = param
                                 Case "blue" : blue = param
@@ -315,7 +315,7 @@ Namespace TXTextControl
                                 k += 1
                             Loop
                             Dim word As String = If(i < rtf.Length AndAlso rtf(i) = "\"c, rtf.Substring(w, k - w), "")
-                            If word <> "fldinst" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" Then st.Dest = Dest.Skip
+                            If word <> "fldinst" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" AndAlso word <> "shpinst" Then st.Dest = Dest.Skip
                         Else
                             i += 1
                             Select Case n
