@@ -58,7 +58,7 @@ Namespace TXTextControl
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
             Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}
             Dim instr As New StringBuilder(), bookmark As New StringBuilder()
-            Dim skipChars As Integer = 0
+            Dim skipChars As Integer = 0, defaultFont As Integer = 0
             Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
             ' Bytes are read in the code page of the font in use (its \fcharset) or of the document (\ansicpg); a double-byte
             ' character's two bytes make one.
@@ -258,7 +258,8 @@ Namespace TXTextControl
                                 Case "ulnone" : st.Styles = st.Styles And Not FontStyle.Underline
                                 Case "strike" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Strikeout, st.Styles And Not FontStyle.Strikeout)
                                 Case "cf" : st.ColorIndex = param
-                                Case "plain" : st.Font = 0 : st.HalfPoints = 24 : st.Bold = False : st.Styles = FontStyle.Regular : st.ColorIndex = 0
+                                Case "deff" : st.Font = param : defaultFont = param
+                                Case "plain" : st.Font = defaultFont : st.HalfPoints = 24 : st.Bold = False : st.Styles = FontStyle.Regular : st.ColorIndex = 0
                                 Case "pard"
                                     If Not inMain Then Exit Select
                                     align = System.Windows.Forms.HorizontalAlignment.Left
