@@ -229,15 +229,17 @@ Namespace TXTextControl
                                 Case "pict" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Picture) : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
-                                Case "header", "headerr"
-                                    If takePageFormat Then
+                                Case "header", "headerl", "headerr", "headerf"
+                                    ' The running header (\header, \headerr) is the header; a left-page or first-page one only where there is none.
+                                    If takePageFormat AndAlso (Not hasHeader OrElse word = "header" OrElse word = "headerr") Then
                                         st.Dest = Dest.Header
+                                        If hasHeader Then headerText.Clear()
                                         hasHeader = True
                                     Else
                                         st.Dest = Dest.Skip
                                     End If
                                 Case "fldrslt"
-                                Case "stylesheet", "info", "headerl", "headerf", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "objdata", "sp", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
+                                Case "stylesheet", "info", "footer", "footerl", "footerr", "footerf", "nonshppict", "listtable", "listoverridetable", "bkmkend", "objdata", "sp", "pn", "xe", "tc", "txe", "rxe", "filetbl", "revtbl"
                                     st.Dest = Dest.Skip
                                 ' A footnote's or text box's text stays in the text, its paragraph formatting apart (a text box in the header is left out).
                                 Case "footnote", "shptxt" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Footnote)
