@@ -321,7 +321,7 @@ Namespace TXTextControl
                                 k += 1
                             Loop
                             Dim word As String = If(i < rtf.Length AndAlso rtf(i) = "\"c, rtf.Substring(w, k - w), "")
-                            If word <> "fldinst" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" AndAlso word <> "shpinst" Then st.Dest = Dest.Skip
+                            If word <> "fldinst" AndAlso word <> "fldrslt" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" AndAlso word <> "shpinst" Then st.Dest = Dest.Skip
                         Else
                             i += 1
                             Select Case n
