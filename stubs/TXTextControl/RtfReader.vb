@@ -16,6 +16,7 @@ Namespace TXTextControl
             FieldInstruction
             Bookmark
             Footnote
+            Shape
         End Enum
 
         Private Class State
@@ -321,7 +322,12 @@ Namespace TXTextControl
                                 k += 1
                             Loop
                             Dim word As String = If(i < rtf.Length AndAlso rtf(i) = "\"c, rtf.Substring(w, k - w), "")
-                            If word <> "fldinst" AndAlso word <> "fldrslt" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" AndAlso word <> "shpinst" Then st.Dest = Dest.Skip
+                            ' A shape in the text is read for its text box (\shptxt) alone.
+                            If word = "shpinst" AndAlso st.Dest = Dest.Main Then
+                                st.Dest = Dest.Shape
+                            ElseIf word <> "fldinst" AndAlso word <> "fldrslt" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" Then
+                                st.Dest = Dest.Skip
+                            End If
                         Else
                             i += 1
                             Select Case n
