@@ -325,7 +325,7 @@ Namespace TXTextControl
                             ' A shape in the text is read for its text box (\shptxt) alone.
                             If word = "shpinst" AndAlso st.Dest = Dest.Main Then
                                 st.Dest = Dest.Shape
-                            ElseIf word <> "fldinst" AndAlso word <> "fldrslt" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" Then
+                            ElseIf word <> "fldinst" AndAlso word <> "fldrslt" AndAlso word <> "footnote" AndAlso word <> "bkmkstart" AndAlso word <> "shppict" AndAlso word <> "bkmkend" Then
                                 st.Dest = Dest.Skip
                             End If
                         Else
