@@ -59,7 +59,7 @@ Namespace TXTextControl
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
             Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}
             Dim instr As New StringBuilder(), bookmark As New StringBuilder()
-            Dim skipChars As Integer = 0, defaultFont As Integer = 0
+            Dim skipChars As Integer = 0, defaultFont As Integer = 0, sections As Integer = 0
             Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
             ' Bytes are read in the code page of the font in use (its \fcharset) or of the document (\ansicpg); a double-byte
             ' character's two bytes make one.
@@ -277,7 +277,8 @@ Namespace TXTextControl
                                     tabPos.Add(param)
                                     tabTypes.Add(nextTab)
                                     nextTab = TabType.LeftTab
-                                Case "par", "line", "row", "sect" : If Not inPict Then emit(vbLf)
+                                Case "par", "line", "row" : If Not inPict Then emit(vbLf)
+                                Case "sect" : emit(vbLf) : sections += 1
                                 Case "tab", "cell", "nestcell" : emit(vbTab)
                                 Case "page" : emit(ChrW(12))
                                 Case "emdash" : emit(ChrW(&H2014))
@@ -300,13 +301,14 @@ Namespace TXTextControl
                                 Case "pichgoal" : If inPict Then pictGoal(1) = param
                                 Case "picscalex" : pictScale(0) = param
                                 Case "picscaley" : pictScale(1) = param
-                                Case "paperw" : pageW = param
-                                Case "paperh" : pageH = param
-                                Case "margl" : mar(0) = param
-                                Case "margt" : mar(1) = param
-                                Case "margr" : mar(2) = param
-                                Case "margb" : mar(3) = param
-                                Case "landscape" : landscape = True
+                                ' The page is the document's, or its first section's where that gives its own.
+                                Case "paperw", "pgwsxn" : If sections = 0 Then pageW = param
+                                Case "paperh", "pghsxn" : If sections = 0 Then pageH = param
+                                Case "margl", "marglsxn" : If sections = 0 Then mar(0) = param
+                                Case "margt", "margtsxn" : If sections = 0 Then mar(1) = param
+                                Case "margr", "margrsxn" : If sections = 0 Then mar(2) = param
+                                Case "margb", "margbsxn" : If sections = 0 Then mar(3) = param
+                                Case "landscape", "lndscpsxn" : If sections = 0 Then landscape = True
                             End Select
                         ElseIf n = "'"c AndAlso i + 2 < rtf.Length Then
                             Dim code As Byte = Convert.ToByte(rtf.Substring(i + 1, 2), 16)
