@@ -57,7 +57,7 @@ Namespace TXTextControl
             Dim st As New State(), stack As New Stack(Of State)
             Dim fontName As New StringBuilder(), fontNumber As Integer = 0
             Dim red As Integer = 0, green As Integer = 0, blue As Integer = 0
-            Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}
+            Dim pictHex As New StringBuilder(), pictScale As Integer() = {100, 100}, pictGoal As Integer() = {0, 0}, pictDib As Boolean = False
             Dim instr As New StringBuilder(), bookmark As New StringBuilder()
             Dim skipChars As Integer = 0, defaultFont As Integer = 0, sections As Integer = 0
             Dim cp1252 As Encoding = Encoding.GetEncoding(1252)
@@ -167,6 +167,13 @@ Namespace TXTextControl
                                 bytes(b) = Convert.ToByte(hex.Substring(b * 2, 2), 16)
                             Next
                             pictHex.Clear()
+                            ' A device-independent bitmap is a BMP file without the file's header, which goes before it; its pixels
+                            ' follow the bitmap header, the colour table and (after a 40-byte header) the colour masks.
+                            If pictDib AndAlso bytes.Length > 40 Then
+                                Dim bits As Integer = BitConverter.ToInt16(bytes, 14), used As Integer = BitConverter.ToInt32(bytes, 32)
+                                Dim offset As Integer = 14 + BitConverter.ToInt32(bytes, 0) + 4 * If(used > 0, used, If(bits <= 8, 1 << bits, 0)) + If(BitConverter.ToInt32(bytes, 0) = 40 AndAlso BitConverter.ToInt32(bytes, 16) = 3, 12, 0)
+                                bytes = New Byte() {&H42, &H4D}.Concat(BitConverter.GetBytes(bytes.Length + 14)).Concat(New Byte(3) {}).Concat(BitConverter.GetBytes(offset)).Concat(bytes).ToArray()
+                            End If
                             If bytes.Length > 0 Then addPicture(bytes)
                             pictGoal = New Integer() {0, 0}
                         ElseIf closing.Dest = Dest.FieldInstruction AndAlso st.Dest <> Dest.FieldInstruction Then
@@ -227,7 +234,7 @@ Namespace TXTextControl
                                 Case "fonttbl" : st.Dest = Dest.FontTable
                                 Case "colortbl" : st.Dest = Dest.ColorTable
                                 ' A picture in the header is not kept: the header holds text.
-                                Case "pict" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Picture) : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0}
+                                Case "pict" : st.Dest = If(st.Dest = Dest.Header, Dest.Skip, Dest.Picture) : pictScale = New Integer() {100, 100} : pictGoal = New Integer() {0, 0} : pictDib = False
                                 Case "fldinst" : st.Dest = Dest.FieldInstruction
                                 Case "bkmkstart" : st.Dest = Dest.Bookmark
                                 Case "header", "headerl", "headerr", "headerf"
@@ -297,6 +304,7 @@ Namespace TXTextControl
                                 Case "u"
                                     emit(ChrW(If(param < 0, param + 65536, param)))
                                     skipChars = st.UcSkip
+                                Case "dibitmap" : pictDib = inPict
                                 Case "picwgoal" : If inPict Then pictGoal(0) = param
                                 Case "pichgoal" : If inPict Then pictGoal(1) = param
                                 Case "picscalex" : pictScale(0) = param
