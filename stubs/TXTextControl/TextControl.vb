@@ -761,6 +761,8 @@ Namespace TXTextControl
             _headers.Clear()
             _lastLength = 0
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
+            ' A font chosen at the caret of the old document is not the format of text typed in the new one.
+            _typedFormatAt = -1
             Editor.SelectionAlignment = System.Windows.Forms.HorizontalAlignment.Left
             MarkChanged()
             _dirty = False
