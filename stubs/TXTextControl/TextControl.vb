@@ -213,7 +213,8 @@ Namespace TXTextControl
         ''' <summary>Shows the text in the fonts of its format marks at the zoom, with its paragraph alignments; the text and its marks stay.</summary>
         Private Sub ShowFormats()
             Dim all As String = Editor.Text
-            If all = "" Then Return
+            ' An empty box shows the text typed next at the zoom (its own font is unzoomed).
+            If all = "" Then Editor.SelectionFont = ShownFont(InputFormat) : Return
             Dim keepStart As Integer = Editor.SelectionStart, keepLength As Integer = Editor.SelectionLength, backward As Boolean = Editor.Backward
             Reading = True
             _ownEdit = True
@@ -763,6 +764,8 @@ Namespace TXTextControl
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
             ' A font chosen at the caret of the old document is not the format of text typed in the new one.
             _typedFormatAt = -1
+            ' Text typed in the emptied box is shown at the zoom, as the text before was.
+            ShowFormats()
             Editor.SelectionAlignment = System.Windows.Forms.HorizontalAlignment.Left
             MarkChanged()
             _dirty = False
