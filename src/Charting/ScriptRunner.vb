@@ -264,6 +264,8 @@ Module ScriptRunner
                             Next slot
                     End Select
                 Next itemIndex
+                ' Closed before success is set: the last bytes reach the file as it closes, and a refusal there fails the save.
+                dataFile.Close()
                 success = 1
             Else
                 ' With an empty file name nothing is opened or written and success stays 0. The

@@ -50,6 +50,28 @@ Public Class TemplateTests
         Assert.Equal(2, fields(2).State)
     End Sub
 
+    ' A template whose bytes the disk refuses as the file is closed (a link in the test's folder to the device that
+    ' is always full) is not counted as saved: the save shows its failure message and reports failure, as a write
+    ' refused as the file is opened does.
+    <Fact>
+    Public Sub TemplateTheDiskRefusesShowsTheMessageAndIsNotSaved()
+        Dim fields() As PassStructures.WorksheetData = PanelFields()
+        Dim folder As String = IO.Directory.CreateDirectory(TemplatePath()).FullName
+        Dim path As String = IO.Path.Combine(folder, "full")
+        Process.Start("ln", "-s /dev/full """ & path & """").WaitForExit()
+        Dim saved As Integer = -1
+        Dim texts As New List(Of String)
+        ScriptRunner.InitializeRecords(fields, 3, Nothing)
+        Try
+            Dim shown As Integer = ModalForms.CountClosedWhile(Sub() ScriptRunner.SendChunks(saved, 0, path, 3, fields, 0), texts)
+            Assert.Equal(1, shown)
+            Assert.Equal({StringTable5.GetResourceId(328290)}, texts)
+            Assert.Equal(0, saved)
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' A file that is no template (plain text here) is refused with the program's message (328178), and the
     ' fields keep their values.
     <Fact>
