@@ -368,6 +368,12 @@ Namespace Controls
             Dim found As Integer = FindString(e.KeyChar, SelectedIndex)
             If found <> -1 Then SelectedIndex = found
         End Sub
+
+        ' An arrow key with Shift or Ctrl is the list's, as the plain one is and as in the framework (Mono's list asks
+        ' with the modifiers, so the dialog took it: in the colour chooser Shift+Down moved the focus to the tab control).
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return MyBase.IsInputKey(keyData And Not (Keys.Shift Or Keys.Control))
+        End Function
     End Class
 
     Public Class TabControlNC
