@@ -15,6 +15,8 @@ Namespace TXTextControl
         Friend Tabs As TabMark
         ''' <summary>False for the last paragraph when the text does not end with a line break.</summary>
         Friend HasBreak As Boolean
+        ''' <summary>The line break's format: word processors size an empty paragraph by it.</summary>
+        Friend BreakFormat As TextFormat
 
         ''' <summary>Tab stops in twips, ascending, with their types.</summary>
         Friend Function TabStops() As List(Of KeyValuePair(Of Integer, TabType))
@@ -63,6 +65,7 @@ Namespace TXTextControl
                 Dim ch As Char = text(i)
                 If ch = vbLf Then
                     para.HasBreak = True
+                    para.BreakFormat = tc.FormatAt(i)
                     para = Nothing
                 ElseIf ch = TextControl.ImageChar AndAlso images.ContainsKey(i) Then
                     para.Runs.Add(New DocRun With {.Image = images(i), .Format = tc.FormatAt(i)})

@@ -16,6 +16,7 @@ Namespace TXTextControl
                     If Not fonts.Contains(r.Format.FontName) Then fonts.Add(r.Format.FontName)
                     If Not colors.Contains(r.Format.Color.ToArgb()) Then colors.Add(r.Format.Color.ToArgb())
                 Next
+                If p.HasBreak AndAlso Not fonts.Contains(p.BreakFormat.FontName) Then fonts.Add(p.BreakFormat.FontName)
             Next
             ' The header is written in the control's font, as the page layout draws it.
             Dim header As HeaderFooter = tc.HeadersAndFooters.GetItem(HeaderFooterType.Header)
@@ -37,6 +38,8 @@ Namespace TXTextControl
             sb.Append("\margl").Append(Twips(m.Left)).Append("\margr").Append(Twips(m.Right))
             sb.Append("\margt").Append(Twips(m.Top)).Append("\margb").Append(Twips(m.Bottom))
             If tc.Landscape Then sb.Append("\landscape")
+            ' The header stands a third of the top margin down, as printed.
+            sb.Append("\headery").Append(Twips(m.Top) \ 3)
             sb.Append(vbCrLf)
             If header IsNot Nothing Then
                 sb.Append("{\header\pard\plain\f").Append(fonts.IndexOf(tc.Font.Name)).Append("\fs").Append(CInt(tc.Font.SizeInPoints * 2)).Append(" ")
@@ -70,7 +73,7 @@ Namespace TXTextControl
                         sb.Append(Escape(r.Text)).Append("}")
                     End If
                 Next
-                If p.HasBreak Then sb.Append("\par").Append(vbCrLf)
+                If p.HasBreak Then sb.Append("\f").Append(fonts.IndexOf(p.BreakFormat.FontName)).Append("\fs").Append(CInt(p.BreakFormat.Size * 2)).Append("\par").Append(vbCrLf)
             Next
             sb.Append("}")
             Return sb.ToString()

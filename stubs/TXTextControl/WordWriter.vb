@@ -25,6 +25,7 @@ Namespace TXTextControl
                     End If
                     If p.Alignment = System.Windows.Forms.HorizontalAlignment.Center Then props.Append(New Justification With {.Val = JustificationValues.Center})
                     If p.Alignment = System.Windows.Forms.HorizontalAlignment.Right Then props.Append(New Justification With {.Val = JustificationValues.Right})
+                    If p.HasBreak Then props.Append(New ParagraphMarkRunProperties(New RunFonts With {.Ascii = p.BreakFormat.FontName, .HighAnsi = p.BreakFormat.FontName}, New FontSize With {.Val = CStr(CInt(p.BreakFormat.Size * 2))}))
                     para.Append(props)
                     For Each r As DocRun In p.Runs
                         If r.Target IsNot Nothing Then
@@ -65,7 +66,7 @@ Namespace TXTextControl
                 Dim pageSize As New PageSize With {.Width = CUInt(size.Width * 14.4), .Height = CUInt(size.Height * 14.4)}
                 If size.Width > size.Height Then pageSize.Orient = PageOrientationValues.Landscape
                 section.Append(pageSize)
-                section.Append(New PageMargin With {.Left = CUInt(m.Left * 14.4), .Right = CUInt(m.Right * 14.4), .Top = CInt(m.Top * 14.4), .Bottom = CInt(m.Bottom * 14.4), .Header = 720UI, .Footer = 720UI, .Gutter = 0UI})
+                section.Append(New PageMargin With {.Left = CUInt(m.Left * 14.4), .Right = CUInt(m.Right * 14.4), .Top = CInt(m.Top * 14.4), .Bottom = CInt(m.Bottom * 14.4), .Header = CUInt(m.Top * 4.8), .Footer = 720UI, .Gutter = 0UI})
                 body.Append(section)
                 main.Document.Save()
             End Using
