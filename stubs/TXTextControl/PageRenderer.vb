@@ -68,7 +68,7 @@ Namespace TXTextControl
                     Dim flush As Action =
                         Sub()
                             settleRight()
-                            If lineHeight = 0 Then lineHeight = p.Runs.Where(Function(r) r.Format IsNot Nothing).Select(Function(r) r.Format.Size * 1.2F).DefaultIfEmpty(tc.Font.SizeInPoints * 1.2F).First()
+                            If lineHeight = 0 Then lineHeight = p.Runs.Where(Function(r) r.Format IsNot Nothing).Select(Function(r) r.Format.Size * 1.2F).DefaultIfEmpty(If(p.HasBreak, p.BreakFormat.Size, tc.Font.SizeInPoints) * 1.2F).First()
                             If y + lineHeight > bottom AndAlso y > top Then
                                 page += 1
                                 y = top
