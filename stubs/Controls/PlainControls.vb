@@ -178,13 +178,15 @@ Namespace Controls
             Captions.DrawButtonCaption(Me, e.Graphics)
         End Sub
 
-        ' An arrow key moves to the next or previous control among the button's siblings, as the framework's
-        ' containers move it (Mono's split container sent it to the other pane, the procedure panel's notes).
+        ' An arrow key, also with Shift, moves to the next or previous control among the button's siblings, as the
+        ' framework's containers move it (Mono's split container sent it to the other pane, the procedure panel's notes;
+        ' with Shift, Mono's panels left the focus where it was).
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
             Return MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
         End Function
 
         Friend Shared Function MoveAmongSiblings(ByVal control As Control, ByVal keyData As Keys) As Boolean
+            keyData = keyData And Not Keys.Shift
             Select Case keyData
                 Case Keys.Up, Keys.Left, Keys.Down, Keys.Right
                     Return control.Parent IsNot Nothing AndAlso control.Parent.SelectNextControl(control, keyData = Keys.Down OrElse keyData = Keys.Right, False, False, True)
@@ -296,10 +298,11 @@ Namespace Controls
     Public Class RadioButtonNC
         Inherits RadioButton
 
-        ' An arrow key moves to the next or previous control of the same container and, on an option button, chooses it,
-        ' as the framework's buttons do (Mono's arrow keys leave the focus and the choice where they were).
+        ' An arrow key, also with Shift, moves to the next or previous control of the same container and, on an option
+        ' button, chooses it, as the framework's buttons do (Mono's arrow keys leave the focus and the choice where they were).
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-            If Parent Is Nothing OrElse (keyData <> Keys.Up AndAlso keyData <> Keys.Down AndAlso keyData <> Keys.Left AndAlso keyData <> Keys.Right) Then Return MyBase.ProcessDialogKey(keyData)
+            Dim key As Keys = keyData And Not Keys.Shift
+            If Parent Is Nothing OrElse (key <> Keys.Up AndAlso key <> Keys.Down AndAlso key <> Keys.Left AndAlso key <> Keys.Right) Then Return MyBase.ProcessDialogKey(keyData)
             ButtonNC.MoveAmongSiblings(Me, keyData)
             For Each sibling As Control In Parent.Controls
                 If sibling.Focused AndAlso TypeOf sibling Is RadioButton AndAlso CType(sibling, RadioButton).AutoCheck Then CType(sibling, RadioButton).PerformClick()
