@@ -19,6 +19,12 @@ Namespace Controls
         Public Event ButtonClicked As EventHandler
         Public Event CustomButtonClicked As EventHandler
 
+        ' An arrow key, also with Shift, moves among the button's siblings, as ButtonNC's (Mono's form moved nothing
+        ' inside a panel).
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            Return ButtonNC.MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
+        End Function
+
         ''' <summary>The 0-based index of the last cell picked in the grid; -1 before any pick.</summary>
         Public ReadOnly Property SelectedIndex As Integer
             Get
