@@ -228,7 +228,7 @@ Namespace TXTextControl
                             Dim inMain As Boolean = st.Dest = Dest.Main
                             ' Binary data (\binN) is a picture's bytes or skipped, wherever it stands.
                             If word = "bin" AndAlso inPict Then pictHex.Append(BitConverter.ToString(cp1252.GetBytes(rtf.Substring(i, param))).Replace("-", ""))
-                            If word = "bin" Then i += param
+                            If word = "bin" Then i += Math.Max(0, param)
                             If st.Dest = Dest.Skip Then word = ""
                             Select Case word
                                 Case "fonttbl" : st.Dest = Dest.FontTable
