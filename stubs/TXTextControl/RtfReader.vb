@@ -185,8 +185,8 @@ Namespace TXTextControl
                             ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
                                 Dim q As String() = ins.Split(""""c)
                                 Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
-                                ' The linked file stands for the picture kept as the field's result; without it, the result shows.
-                                If IO.File.Exists(path) Then
+                                ' The linked file stands for the picture kept as the field's result; without it, the result shows (a picture in the header is left out).
+                                If IO.File.Exists(path) AndAlso st.Dest <> Dest.Header Then
                                     addPicture(IO.File.ReadAllBytes(path))
                                     images(images.Count - 1).FileName = path
                                     st.SkipResult = True
