@@ -132,8 +132,9 @@ Namespace TXTextControl
                     End Try
                     ' The size the picture is shown at (twips) comes before the picture's own resolution.
                     Dim natural As SizeF = img.SizeInPoints
-                    img.HorizontalScaling = If(pictGoal(0) > 0, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0))
-                    img.VerticalScaling = If(pictGoal(1) > 0, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1))
+                    ' A scale below 1 % is read as 1 % (the writers size a picture by dividing by its scale).
+                    img.HorizontalScaling = Math.Max(1, If(pictGoal(0) > 0, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0)))
+                    img.VerticalScaling = Math.Max(1, If(pictGoal(1) > 0, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1)))
                     img.Position = text.Length
                     images.Add(img)
                     Dim keep As Integer = st.HalfPoints
