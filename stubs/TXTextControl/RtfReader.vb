@@ -262,7 +262,8 @@ Namespace TXTextControl
                                     Else
                                         st.Font = param
                                     End If
-                                Case "fs" : st.HalfPoints = If(hasParam, param, 24)
+                                ' A size is read as one the control takes, up to the 1500 points of a picture's line (a size of 0 or less can't be drawn).
+                                Case "fs" : st.HalfPoints = If(hasParam, Math.Max(1, Math.Min(3000, param)), 24)
                                 Case "b" : st.Bold = Not hasParam OrElse param <> 0
                                 Case "i" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Italic, st.Styles And Not FontStyle.Italic)
                                 Case "ul" : st.Styles = If(Not hasParam OrElse param <> 0, st.Styles Or FontStyle.Underline, st.Styles And Not FontStyle.Underline)
