@@ -437,7 +437,9 @@ Namespace TXTextControl
                     Dim w As Integer = pageW : pageW = pageH : pageH = w
                 End If
                 tc.Landscape = landscape
-                tc.SetPageFormat(New Size(CInt(pageW / 14.4), CInt(pageH / 14.4)), New PageMargins(CInt(mar(0) / 14.4), CInt(mar(1) / 14.4), CInt(mar(2) / 14.4), CInt(mar(3) / 14.4)))
+                ' Sizes and margins are read as ones the control holds: none below 0, none whose twips overflow its sums (a long digit run).
+                Dim held As Func(Of Integer, Integer) = Function(t) Math.Min(Integer.MaxValue \ 144, CInt(Math.Max(0, t) / 14.4))
+                tc.SetPageFormat(New Size(held(pageW), held(pageH)), New PageMargins(held(mar(0)), held(mar(1)), held(mar(2)), held(mar(3))))
                 If hasHeader Then
                     tc.HeadersAndFooters.Add(HeaderFooterType.Header)
                     tc.HeadersAndFooters.GetItem(HeaderFooterType.Header).Content = headerText.ToString()
