@@ -11,7 +11,8 @@ Namespace TXTextControl
     Friend Module WordWriter
 
         Friend Sub Write(ByVal tc As TextControl, ByVal fileName As String)
-            Using docx As WordprocessingDocument = WordprocessingDocument.Create(fileName, WordprocessingDocumentType.Document)
+            ' The file is the writer's own stream, so it is closed even when the package's closing save fails (a character XML refuses).
+            Using stream As New IO.FileStream(fileName, IO.FileMode.Create), docx As WordprocessingDocument = WordprocessingDocument.Create(stream, WordprocessingDocumentType.Document)
                 Dim main As MainDocumentPart = docx.AddMainDocumentPart()
                 Dim body As New Body()
                 main.Document = New Document(body)
