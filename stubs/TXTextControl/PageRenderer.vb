@@ -111,10 +111,14 @@ Namespace TXTextControl
                                 ' The height above the baseline is where the text is drawn: in print the foot of an H, as libgdiplus
                                 ' draws by a font's hhea ascent, not by the Windows ascent that GetCellAscent gives.
                                 Dim h As Single = r.Format.Size * 1.2F, a As Single
-                                Using path As New Drawing2D.GraphicsPath()
-                                    path.AddString("H", f.FontFamily, f.Style, 1000, PointF.Empty, fmt)
-                                    a = If(ascentOf Is Nothing, r.Format.Size * path.GetBounds().Bottom / 1000, ascentOf(r.Format))
-                                End Using
+                                If ascentOf IsNot Nothing Then
+                                    a = ascentOf(r.Format)
+                                Else
+                                    Using path As New Drawing2D.GraphicsPath()
+                                        path.AddString("H", f.FontFamily, f.Style, 1000, PointF.Empty, fmt)
+                                        a = r.Format.Size * path.GetBounds().Bottom / 1000
+                                    End Using
+                                End If
                                 For Each piece As String In SplitWords(r.Text)
                                     If piece = vbTab Then
                                         settleRight()

@@ -13,7 +13,10 @@ Namespace TXTextControl
             Dim measurer As XGraphics = XGraphics.CreateMeasureContext(New XSize(2000, 2000), XGraphicsUnit.Point, XPageDirection.Downwards)
             ' The PDF draws a text from its top by the ascent of its own face (perhaps another than the printed one).
             Dim laid As LaidOutDocument = PageRenderer.Layout(tc, Function(s, f) CSng(measurer.MeasureString(s, PdfFont(f)).Width),
-                                                              Function(f) CSng(PdfFont(f).GetHeight() * PdfFont(f).CellAscent / PdfFont(f).CellSpace))
+                                                              Function(f)
+                                                                  Dim font As XFont = PdfFont(f)
+                                                                  Return CSng(font.GetHeight() * font.CellAscent / font.CellSpace)
+                                                              End Function)
             Using pdf As New PdfDocument()
                 For n As Integer = 1 To laid.PageCount
                     Dim page As PdfPage = pdf.AddPage()
