@@ -171,8 +171,8 @@ Namespace TXTextControl
                             ' A device-independent bitmap is a BMP file without the file's header, which goes before it; its pixels
                             ' follow the bitmap header, the colour table and (after a 40-byte header) the colour masks.
                             If pictDib AndAlso bytes.Length > 40 Then
-                                Dim bits As Integer = BitConverter.ToInt16(bytes, 14), used As Integer = BitConverter.ToInt32(bytes, 32)
-                                Dim offset As Integer = 14 + BitConverter.ToInt32(bytes, 0) + 4 * If(used > 0, used, If(bits <= 8, 1 << bits, 0)) + If(BitConverter.ToInt32(bytes, 0) = 40 AndAlso BitConverter.ToInt32(bytes, 16) = 3, 12, 0)
+                                Dim headerSize As Integer = BitConverter.ToInt32(bytes, 0), bits As Integer = BitConverter.ToInt16(bytes, 14), used As Integer = BitConverter.ToInt32(bytes, 32)
+                                Dim offset As Integer = 14 + headerSize + 4 * If(used > 0, used, If(bits <= 8, 1 << bits, 0)) + If(headerSize = 40 AndAlso BitConverter.ToInt32(bytes, 16) = 3, 12, 0)
                                 bytes = New Byte() {&H42, &H4D}.Concat(BitConverter.GetBytes(bytes.Length + 14)).Concat(New Byte(3) {}).Concat(BitConverter.GetBytes(offset)).Concat(bytes).ToArray()
                             End If
                             If bytes.Length > 0 Then addPicture(bytes)
