@@ -23,4 +23,9 @@ Friend Module ModalForms
         Return closed
     End Function
 
+    ' Every control inside the parent, at any depth.
+    Function Descendants(ByVal parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return parent.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(child) {child}.Concat(Descendants(child)))
+    End Function
+
 End Module

@@ -527,12 +527,7 @@ Public Class ReportTests
         Using timer As New Windows.Forms.Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                           Dim controls As New List(Of Windows.Forms.Control)
-                                           Dim walk As Action(Of Windows.Forms.Control) = Sub(c)
-                                                                                              controls.Add(c)
-                                                                                              For Each child As Windows.Forms.Control In c.Controls : walk(child) : Next
-                                                                                          End Sub
-                                           walk(modal)
+                                           Dim controls = ModalForms.Descendants(modal)
                                            If modal.Text = "Open Document" Then modal.Close() : Continue For
                                            Dim caption As String = "Save"
                                            If modal.Text = "Save Document As" Then
