@@ -1128,9 +1128,13 @@ Namespace TXTextControl
                 dlg.ShowColor = True
                 dlg.Font = current.ToFont()
                 dlg.Color = current.Color
+                ' Mono's dialog shows a font by the face that stands for it and in whole sizes (Arial at 10.5 points as Nimbus Sans
+                ' at 10, 1 point as 10): a face or size left as shown keeps the text's own name and size.
+                Dim shown As Font = dlg.Font
                 Dim result As DialogResult = dlg.ShowDialog(Me)
                 If result = DialogResult.OK Then
-                    InputFormat = New TextFormat(dlg.Font.Name, dlg.Font.SizeInPoints, dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
+                    InputFormat = New TextFormat(If(dlg.Font.Name = shown.Name, current.FontName, dlg.Font.Name), If(dlg.Font.SizeInPoints = shown.SizeInPoints, current.Size, dlg.Font.SizeInPoints),
+                                                 dlg.Font.Bold, dlg.Color) With {.Styles = dlg.Font.Style And Not FontStyle.Bold}
                     FormatSelection()
                     _typedFormatAt = If(Editor.SelectionLength > 0, -1, Editor.SelectionStart)
                 End If
