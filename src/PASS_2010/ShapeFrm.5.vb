@@ -33,14 +33,16 @@ Partial Public NotInheritable Class ShapeFrm
 
         Call BuildShapeButtons()
 
+        ' Each name once and in order, as the framework lists them (Mono lists a family once for each of its
+        ' fontconfig patterns, in fontconfig's order).
         Dim FontsInstalled As New System.Drawing.Text.InstalledFontCollection
-        Dim MyFontArray As FontFamily() = FontsInstalled.Families
+        Dim MyFontArray As String() = FontsInstalled.Families.Select(Function(f) f.Name).Distinct().OrderBy(Function(n) n).ToArray()
         Dim JJ As Integer
 
         For JJ = 0 To MyFontArray.Length - 1
-            i = ShapeComboBox.Items.Add(MyFontArray(JJ).Name)
-            j = ColorComboBox.Items.Add(MyFontArray(JJ).Name)
-            Dim k As Integer = StyleComboBox.Items.Add(MyFontArray(JJ).Name)
+            i = ShapeComboBox.Items.Add(MyFontArray(JJ))
+            j = ColorComboBox.Items.Add(MyFontArray(JJ))
+            Dim k As Integer = StyleComboBox.Items.Add(MyFontArray(JJ))
         Next
         ' FontName must be at least four characters long, or Substring throws.
         Dim First4Characters As String = Symbol.Shape.FontName.Substring(0, 4)

@@ -191,12 +191,14 @@ Public Class TextFormatFrm
 
 
             'Add all the fontfamilies
+            ' Each name once and in order, as the framework lists them (Mono lists a family once for each of its
+            ' fontconfig patterns, in fontconfig's order).
             Dim installedFonts As New Drawing.Text.InstalledFontCollection
-            Dim FontFamilies() As Drawing.FontFamily = installedFonts.Families
+            Dim FontFamilies() As String = installedFonts.Families.Select(Function(f) f.Name).Distinct().OrderBy(Function(n) n).ToArray()
 
             Dim myCount As Integer
             For myCount = 0 To FontFamilies.Length - 1
-                FontComboBox.Items.Add(FontFamilies(myCount).Name)
+                FontComboBox.Items.Add(FontFamilies(myCount))
             Next
 
             'Wire up SplitButtons

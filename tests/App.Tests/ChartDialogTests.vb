@@ -1660,6 +1660,37 @@ Public Class ChartDialogTests
         Assert.Equal(plain, shown)
     End Sub
 
+    ' The text-format dialog (PlotHelpers.EditTextLine) and the shape dialog (PlotHelpers.EditShape) list the installed
+    ' font families each once and in order, as the framework's collection gives them: Mono's lists a family once for
+    ' each of its fontconfig patterns (DejaVu Sans three times), in fontconfig's order.
+    <Fact>
+    Public Sub FontListsShowEachFamilyOnceInOrder()
+        Dim title As Charting2.TextLineStructure
+        PlotParameterReader.ParseTextLine("", title)
+        Dim lists As New List(Of String())
+        Dim textDialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
+        AddHandler textDialog.Shown, Sub()
+                                         lists.Add(textDialog.FontComboBox.Items.Cast(Of String)().ToArray())
+                                         textDialog.CancelButton.PerformClick()
+                                     End Sub
+        PlotHelpers.EditTextLine(New Button, title, "Title", 0)
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim shapeDialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler shapeDialog.Shown, Sub()
+                                          For Each box As ComboBox In {shapeDialog.ShapeComboBox, shapeDialog.ColorComboBox, shapeDialog.StyleComboBox}
+                                              lists.Add(box.Items.Cast(Of String)().ToArray())
+                                          Next
+                                          shapeDialog.Btn_Cancel.PerformClick()
+                                      End Sub
+        PlotHelpers.EditShape(New Button, plot.Symbols.Group(1).Shape, "", 16)
+        Dim families() As String = New Drawing.Text.InstalledFontCollection().Families.Select(Function(f) f.Name).Distinct().OrderBy(Function(n) n).ToArray()
+        Assert.Equal(4, lists.Count)
+        For Each names As String() In lists
+            Assert.Equal(families, names)
+        Next
+    End Sub
+
     ' The text-format dialog as the chart editors open it (PlotHelpers.EditTextLine): a colour picked from its palette
     ' grid leads the recent colours, and the start reads them so (RenderHelpers.InitColorTables); only the colour
     ' chooser's OK wrote them, so the pick was gone at the next start.
