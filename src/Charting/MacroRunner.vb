@@ -253,7 +253,7 @@ Friend Module MacroRunner
         result.ArgCount = parts.Count
         ReDim result.Args(result.ArgCount)
         For k As Integer = 1 To result.ArgCount
-            result.Args(k) = ParseToken(Trim(parts(k - 1)))
+            result.Args(k) = ParseToken(parts(k - 1).Trim())
             If result.Args(k).TokenType >= 3 AndAlso FindActionIndex(result.Args(k).Name) = 0 Then
                 Dim count As Integer = UBound(AppGlobals.ColorSettings.ActionList) + 1
                 ReDim Preserve AppGlobals.ColorSettings.ActionList(count)

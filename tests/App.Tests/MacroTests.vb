@@ -56,6 +56,14 @@ Public Class MacroTests
         Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
     End Sub
 
+    ' Tabs an editor leaves around a step's arguments (after a comma, at the line's end) are blanks: the variables
+    ' are read, where each was taken as text worth 0.
+    <Fact>
+    Public Sub TabsAroundArgumentsAreBlanks()
+        Play({"8 count, 2", "9 total," & vbTab & "count, 312105, count" & vbTab})
+        Assert.Equal(4.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+    End Sub
+
     ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names, in
     ' any case, 49 reads a cell of a column given by number back into a variable; a number written keeps its value
     ' under a culture with a decimal comma.
