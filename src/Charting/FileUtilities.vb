@@ -641,7 +641,7 @@ Partial Module FileUtilities
       Exit Sub
     End Try
     For Each line As String In lines
-      name = Trim(Split(line, ",")(0)).Trim(""""c).Trim()
+      name = Split(line, ",")(0).Trim().Trim(""""c).Trim()
       If Len(name) > 0 Then
         count = count + 1
         ReDim Preserve names(count)

@@ -144,8 +144,8 @@ Public Class TemplateTests
     End Sub
 
     ' Load Example: the dialog lists the templates named in ReportTitle/ExampleTemplates_<id>, one
-    ' a line with the name in its first comma-separated field; the one chosen opens like a saved
-    ' template.
+    ' a line with the name in its first comma-separated field, its quotes and the blanks and tabs
+    ' around it left out; the one chosen opens like a saved template.
     <Fact>
     Public Sub ChosenExampleTemplateOpens()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "examples-" & Guid.NewGuid().ToString("N"))
@@ -155,7 +155,7 @@ Public Class TemplateTests
         IO.Directory.CreateDirectory(folder)
         Try
             AppGlobals.ReportTitle = folder
-            IO.File.WriteAllLines(IO.Path.Combine(folder, "ExampleTemplates_5"), {"""First"", one", "Second, two"})
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "ExampleTemplates_5"), {"""First""" & vbTab & ", one", "Second, two"})
             ScriptRunner.InitializeRecords(fields, 3, Nothing)
             fields(1).Values(0) = "5 6 7"
             ScriptRunner.SendChunks(saved, 0, IO.Path.Combine(folder, "SecondExampleTemplates_5"), 3, fields, 5)
