@@ -205,6 +205,8 @@ Namespace TXTextControl
                             fontName.Clear()
                         End If
                         i += 1
+                        ' The document ends with its outermost group, as word processors read it: text after it is not part of it.
+                        If stack.Count = 0 Then Exit Do
                     Case "\"c
                         i += 1
                         If i >= rtf.Length Then Exit Do
