@@ -460,6 +460,12 @@ Namespace Controls
 
     Public Class ButtonGreen
         Inherits Button
+
+        ' An arrow key, also with Shift, moves among the button's siblings, as ButtonNC's (Mono's split container sent it to
+        ' the other pane, the procedure panel's notes).
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            Return ButtonNC.MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
+        End Function
     End Class
 
     Public Class ButtonRed
