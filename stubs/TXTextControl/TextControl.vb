@@ -358,6 +358,8 @@ Namespace TXTextControl
 
         Friend Sub MarkChanged()
             _dirty = True
+            ' An emptied box types in its own font, unzoomed: the text typed takes the default format, so it shows that at the zoom.
+            If Editor.TextLength = 0 Then Editor.SelectionFont = ShownFont(DefaultFormat)
             Editor.Invalidate()
             ' The paragraph at the caret may hold other tabs now (an Undo moves no caret that stands where it stood).
             If _ruler IsNot Nothing Then _ruler.Invalidate()
