@@ -332,6 +332,7 @@ Namespace TXTextControl
             Dim delta As Integer = Editor.TextLength - _lastLength
             If _selectedBefore.Y > 0 AndAlso _selectedBefore.X + _selectedBefore.Y <= _lastLength AndAlso Editor.SelectionStart = _selectedBefore.X + _selectedBefore.Y + delta Then
                 ShiftAnchors(_selectedBefore.X, _selectedBefore.Y, Math.Max(0, _selectedBefore.Y + delta))
+                If Editor.SelectionStart > _selectedBefore.X AndAlso Editor.SelectionStart = Editor.TextLength Then ShowTyped(_selectedBefore.X, Editor.SelectionStart - _selectedBefore.X)
                 _selectedBefore = New Point(Editor.SelectionStart, 0)
             ElseIf delta > 0 Then
                 ShiftAnchors(Editor.SelectionStart - delta, 0, delta)
@@ -345,6 +346,8 @@ Namespace TXTextControl
                     ' it, not its placeholder's picture-high size (the line break after the picture keeps that size, as its line).
                     ApplyFormat(at, delta, New TextFormat(FormatBefore(picture)))
                     Editor.Select(at + delta, 0)
+                ElseIf at + delta = Editor.TextLength Then
+                    ShowTyped(at, delta)
                 End If
             ElseIf delta < 0 Then
                 ShiftAnchors(Editor.SelectionStart, -delta, 0)
@@ -354,6 +357,16 @@ Namespace TXTextControl
             ' Typed text keeps the horizontal scroll bar's range at the widest line's (the box took the typed line's width alone).
             Editor.MeasureWidth()
             MarkChanged()
+        End Sub
+
+        ''' <summary>Shows characters just typed in the format they take: at the end of a text the box showed anew (after a zoom change), typed
+        ''' there or over a selection reaching it, Mono's box shows them in its own font, unzoomed.</summary>
+        Private Sub ShowTyped(ByVal start As Integer, ByVal length As Integer)
+            Dim f As TextFormat = FormatAt(start)
+            Editor.Select(start, length)
+            Editor.SelectionFont = ShownFont(f)
+            Editor.SelectionColor = f.Color
+            Editor.Select(start + length, 0)
         End Sub
 
         Friend Sub MarkChanged()
