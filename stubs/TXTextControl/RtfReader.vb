@@ -186,11 +186,12 @@ Namespace TXTextControl
                             ElseIf ins.StartsWith("INCLUDEPICTURE", StringComparison.OrdinalIgnoreCase) Then
                                 Dim q As String() = ins.Split(""""c)
                                 Dim path As String = If(q.Length > 1, q(1).Replace("\\", "\"), "")
-                                ' The linked file stands for the picture kept as the field's result; without it, the result shows (a picture in the header is left out).
+                                ' The linked file stands for the picture kept as the field's result; without it, or where it is no picture
+                                ' that can be read (cut short, empty), the result shows (a picture in the header is left out).
                                 If IO.File.Exists(path) AndAlso st.Dest <> Dest.Header Then
+                                    Dim taken As Integer = images.Count
                                     addPicture(IO.File.ReadAllBytes(path))
-                                    images(images.Count - 1).FileName = path
-                                    st.SkipResult = True
+                                    If images.Count > taken Then images(images.Count - 1).FileName = path : st.SkipResult = True
                                 End If
                             ElseIf ins.StartsWith("HYPERLINK", StringComparison.OrdinalIgnoreCase) AndAlso ins.Contains("\l") AndAlso ins.Split(""""c).Length > 2 Then
                                 links.Add(New LinkMark With {.TargetName = ins.Split(""""c)(1), .Position = text.Length})
