@@ -525,9 +525,11 @@ Namespace TXTextControl
         Private Function PositionOf(ByVal page As Integer, ByVal line As Integer, ByVal column As Integer) As Integer
             Dim top As Single = (Math.Max(1, page) - 1) * PageTextHeight
             Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
-            Dim first As Integer = 0
-            Do While first < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(first)) < top
-                first += 1
+            ' Searched by halves, as the box finds a line's place by walking its lines from the top.
+            Dim first As Integer = 0, last As Integer = count - 1
+            Do While first < last
+                Dim middle As Integer = (first + last) \ 2
+                If DocumentY(Editor.GetFirstCharIndexFromLine(middle)) < top Then first = middle + 1 Else last = middle
             Loop
             Dim n As Integer = Math.Min(count - 1, first + Math.Max(1, line) - 1)
             Return Math.Min(Editor.TextLength, Editor.GetFirstCharIndexFromLine(n) + column)
@@ -548,9 +550,11 @@ Namespace TXTextControl
             Set(ByVal value As Point)
                 Dim y As Single = TextY(Math.Max(0, value.Y)) / TwipsPerPixel
                 Dim count As Integer = Editor.GetLineFromCharIndex(Editor.TextLength) + 1
-                Dim line As Integer = 0
-                Do While line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line + 1)) <= y
-                    line += 1
+                ' Searched by halves, as in PositionOf (a click on a section of a 230-page report held the window 4.5 s).
+                Dim line As Integer = 0, last As Integer = count - 1
+                Do While line < last
+                    Dim middle As Integer = (line + last + 1) \ 2
+                    If DocumentY(Editor.GetFirstCharIndexFromLine(middle)) <= y Then line = middle Else last = middle - 1
                 Loop
                 ' A line begun on the page before is that page's (PageOf), so the page at y starts with the next line.
                 If line < count - 1 AndAlso DocumentY(Editor.GetFirstCharIndexFromLine(line)) < Math.Floor((y + 0.5F) / PageTextHeight) * PageTextHeight Then line += 1

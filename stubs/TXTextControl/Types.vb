@@ -379,8 +379,7 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ' The count and the text's length are read once for a whole walk: Mono's box counts its text at each read, so
-        ' a walk of a long report (the output window's caret timer) held the window for seconds.
+        ' The count and the text's length are read once: Mono's box counts its text at each read.
         Private Function GetLine(ByVal number As Integer, ByVal count As Integer, ByVal length As Integer) As Line
             If number < 1 OrElse number > count Then Throw New ArgumentOutOfRangeException(NameOf(number))
             Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
@@ -388,12 +387,16 @@ Namespace TXTextControl
             Return New Line(start + 1, [next] - start)
         End Function
 
+        ' The box doesn't wrap, so each line ends at its line break: the walk reads the text once, as Mono's box finds
+        ' a line's first character by walking its lines from the top (a caret move in a 230-page report took 22 s).
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Dim all As New List(Of Line)
-            Dim lineCount As Integer = Count, length As Integer = _editor.TextLength
-            For i As Integer = 1 To lineCount
-                all.Add(GetLine(i, lineCount, length))
-            Next
+            Dim text As String = _editor.Text, start As Integer = 0, [next] As Integer = text.IndexOf(vbLf) + 1
+            Do While [next] > 0
+                all.Add(New Line(start + 1, [next] - start))
+                start = [next] : [next] = text.IndexOf(vbLf, start) + 1
+            Loop
+            all.Add(New Line(start + 1, text.Length - start))
             Return all.GetEnumerator()
         End Function
     End Class
