@@ -355,19 +355,18 @@ Namespace Controls
     Public Class ListBoxNC
         Inherits ListBox
 
-        ' A keypad key looks the items up by the character it types, as the main keys do (Mono's list box reads the key's
-        ' code as the character, so the keypad's 4, the code of "d", picked an item beginning with d).
-        Private _padKey As Boolean
-
+        ' A key looks the items up by the character it types, as in the framework. Mono's list box reads the key's code as the
+        ' character when the key goes down, so the keypad's 4, the code of "d", picked an item beginning with d, the Russian
+        ' layout's "а" one beginning with F, the French "é" one beginning with 2, and a letter made with a dead key one
+        ' beginning with ü; its look-up is left out, and the character is looked up as it comes.
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
-            _padKey = e.KeyCode >= Keys.NumPad0 AndAlso e.KeyCode <= Keys.Divide
-            If _padKey Then e.Handled = True
+            If Not e.Control AndAlso Not e.Alt AndAlso Char.IsLetterOrDigit(ChrW(e.KeyCode)) Then e.Handled = True
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             MyBase.OnKeyPress(e)
-            If Not _padKey OrElse Not Char.IsLetterOrDigit(e.KeyChar) Then Return
+            If Char.IsControl(e.KeyChar) Then Return
             Dim found As Integer = FindString(e.KeyChar, SelectedIndex)
             If found <> -1 Then SelectedIndex = found
         End Sub
