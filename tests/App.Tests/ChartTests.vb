@@ -235,21 +235,16 @@ Public Class ChartTests
 
     ' Five ticks between reference points -1 and -0.2 on an axis typed -1 to -0.4 keep the tick on
     ' the axis end, -1 to -0.4, as -10 to -2 on -10 to -4 does (the fourth came out
-    ' -0.39999999999999991, past the end, and was dropped: three ticks).
+    ' -0.39999999999999991, past the end, and was dropped: three ticks). A reference point typed
+    ' below an axis typed 5 to 10 (the other left blank) keeps the one tick on the axis, at 5, on
+    ' the way from 5 down to 4 (the allowance came out negative and dropped it).
     <Fact>
     Public Sub TicksBetweenReferencePointsKeepATickOnTheAxisEnd()
         Dim axis As Charting2.AxisParmsType
         axis.Scale = 1 : axis.Ref.Minimum = -1 : axis.Ref.Maximum = -0.4 : axis.Ref.MinRefPt = -1 : axis.Ref.MaxRefPt = -0.2 : axis.Ref.MajorCount = 5
         PlotHelpers2.SetupRefPointAxis(axis, "")
         Assert.Equal(4, axis.Ref.MajorCount)
-    End Sub
-
-    ' A reference point typed below an axis typed 5 to 10 (the other left blank) keeps the one tick
-    ' on the axis, at 5, on the way from 5 down to 4 (the allowance came out negative and dropped it).
-    <Fact>
-    Public Sub TicksTowardAReferencePointOffTheAxisKeepTheAxisEnd()
-        Dim axis As Charting2.AxisParmsType
-        axis.Scale = 1 : axis.Ref.Minimum = 5 : axis.Ref.Maximum = 10 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = 4 : axis.Ref.MajorCount = 5
+        axis = Nothing : axis.Scale = 1 : axis.Ref.Minimum = 5 : axis.Ref.Maximum = 10 : axis.Ref.MinRefPt = -1.7E+308 : axis.Ref.MaxRefPt = 4 : axis.Ref.MajorCount = 5
         PlotHelpers2.SetupRefPointAxis(axis, "")
         Assert.Equal({5.0}, axis.Ref.RefValue.Skip(1).Take(axis.Ref.MajorCount))
     End Sub

@@ -33,11 +33,14 @@ Public Class MacroTests
     End Sub
 
     ' A variable may be named as the words a number parser also takes (NaN, Infinity): an unquoted word is a variable,
-    ' matched without case, so NaN is the variable nan.
+    ' matched without case, so NaN is the variable nan. Tabs an editor leaves around a step's arguments (after a comma,
+    ' at the line's end) are blanks: the variables are read, where each was taken as text worth 0.
     <Fact>
-    Public Sub WordsANumberParserTakesAreVariables()
+    Public Sub WordsANumberParserTakesAndWordsBesideTabsAreVariables()
         Play({"8 nan, 5", "8 infinity, 2", "9 total, NaN, 312105, Infinity"})
         Assert.Equal(7.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+        Play({"8 count, 2", "9 total," & vbTab & "count, 312105, count" & vbTab})
+        Assert.Equal(4.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
     End Sub
 
     ' A conditional step jumps back to its label while it holds and falls through once it fails; the operators are
@@ -54,14 +57,6 @@ Public Class MacroTests
     Public Sub ConditionalJumpToAWordLabelKeepsTheVariables()
         Play({"' recorded", "8 count, 0", "1 top", "9 total, total, 312105, count", "9 count, count, 312105, 1", "5 count, 78956, 3, top"})
         Assert.Equal(3.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
-    End Sub
-
-    ' Tabs an editor leaves around a step's arguments (after a comma, at the line's end) are blanks: the variables
-    ' are read, where each was taken as text worth 0.
-    <Fact>
-    Public Sub TabsAroundArgumentsAreBlanks()
-        Play({"8 count, 2", "9 total," & vbTab & "count, 312105, count" & vbTab})
-        Assert.Equal(4.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
     End Sub
 
     ' Steps on the data spreadsheet (procedure 73): 33 writes a value into rows of the column that its label names, in

@@ -21,11 +21,15 @@ Public Class SpreadsheetTests
         Return CBool(args(1))
     End Function
 
+    ' Exported columns come back on import, and the export leaves the output window's mark of its own copied picture
+    ' (AppGlobals.ColumnIndex, which Paste reads) as the last Cut or Copy set it; the export's column loop ran on it and
+    ' left it at the column count + 1.
     <Theory>
     <InlineData(".csv")>
     <InlineData(".txt")>
-    Public Sub ExportedColumnsComeBackOnImport(ByVal extension As String)
+    Public Sub ExportedColumnsComeBackOnImportAndLeaveTheCopiedPictureMark(ByVal extension As String)
         Dim fileName As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & extension)
+        Dim mark As Integer = AppGlobals.ColumnIndex
         Try
             Using source As PASS_2010.SpreadsheetFrm = NewSheet()
                 StatTransferBridge.SetColumnLabel(1, source, "Dose")
@@ -34,8 +38,10 @@ Public Class SpreadsheetTests
                 StatTransferBridge.WriteCellValue(2.25, 2, 1, source)
                 StatTransferBridge.WriteCellValue("a, b", 1, 2, source)
                 StatTransferBridge.WriteCellValue("c", 2, 2, source)
+                AppGlobals.ColumnIndex = 1
                 Assert.False(RunFileStep(New SpreadsheetExporter(source), "ExportFile", fileName))
             End Using
+            Assert.Equal(1, AppGlobals.ColumnIndex)
 
             Using target As PASS_2010.SpreadsheetFrm = NewSheet()
                 Assert.False(RunFileStep(New SpreadsheetImporter(target), "ImportFile", fileName))
@@ -48,6 +54,7 @@ Public Class SpreadsheetTests
                 Assert.Equal(2, StatTransferBridge.GetNonEmptyRowCount(target))
             End Using
         Finally
+            AppGlobals.ColumnIndex = mark
             File.Delete(fileName)
         End Try
     End Sub
@@ -68,26 +75,6 @@ Public Class SpreadsheetTests
         Finally
             File.Delete(source)
             File.Delete(target)
-        End Try
-    End Sub
-
-    ' File > Export leaves the output window's mark of its own copied picture (AppGlobals.ColumnIndex, which Paste
-    ' reads) as the last Cut or Copy set it; the export's column loop ran on it and left it at the column count + 1.
-    <Fact>
-    Public Sub ExportLeavesTheCopiedPictureMark()
-        Dim fileName As String = Path.Combine(Path.GetTempPath(), "sheet-" & Guid.NewGuid().ToString("N") & ".txt")
-        Dim mark As Integer = AppGlobals.ColumnIndex
-        Try
-            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
-                StatTransferBridge.WriteCellValue(1.5, 1, 1, sheet)
-                StatTransferBridge.WriteCellValue(2.5, 1, 2, sheet)
-                AppGlobals.ColumnIndex = 1
-                Assert.False(RunFileStep(New SpreadsheetExporter(sheet), "ExportFile", fileName))
-            End Using
-            Assert.Equal(1, AppGlobals.ColumnIndex)
-        Finally
-            AppGlobals.ColumnIndex = mark
-            File.Delete(fileName)
         End Try
     End Sub
 
