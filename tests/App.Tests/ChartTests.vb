@@ -304,7 +304,7 @@ Public Class ChartTests
     ' and in a border histogram. Near 0, 0 to 0.7 in seven bins count 2, 1 ... 1 (edge values a rounding
     ' error over whole widths of 0.09999999999999999 went a bin up: 1, 1, 2, 0, 2, 1, 1).
     <Fact>
-    Public Sub ValuesOnBinEdgesFarFromZeroFallInTheBinBelow()
+    Public Sub ValuesOnBinEdgesNearAndFarFromZeroFallInTheBinBelow()
         Dim data() As Double = Enumerable.Range(-1, 22).Select(Function(k) CDbl(10000000D + 0.1D * k)).ToArray()
         Dim order() As Integer = Enumerable.Range(0, 22).ToArray(), expected() As Double = {3, 2, 2, 2, 2, 2, 2, 2, 2, 2}
         Dim histo As HistogramLayout.HistoParmsType

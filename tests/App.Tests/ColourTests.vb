@@ -322,6 +322,7 @@ Public Class ColourTests
     Public Sub ChooserPressWithAChannelBoxFocusedChoosesThePointsColour()
         SetUpChooserTables()
         Dim differ As New List(Of Integer)
+        Dim savedPointer As Point = Cursor.Position
         WhenChooserShows(Sub(dialog)
                              Dim centre As Integer = dialog.PreviewBox.Width \ 2
                              Dim targets() As Control = {dialog.PreviewPictureBox, dialog.SwatchPictureBox, dialog.PreviewBox}
@@ -342,6 +343,7 @@ Public Class ColourTests
                              Next
                              dialog.CancelButton.PerformClick()
                          End Sub, Color.Blue)
+        Cursor.Position = savedPointer
         Assert.Empty(differ)
     End Sub
 
