@@ -120,10 +120,12 @@ Namespace TXTextControl
                 data = img.ToPng()
                 kind = "pngblip"
             End If
-            Dim natural As SizeF = New SizeF(img.SizeInPoints.Width * 100 / img.HorizontalScaling, img.SizeInPoints.Height * 100 / img.VerticalScaling)
+            ' The HTML converter takes no scale above 100 %, so for it the shown size is written as the goal, at 100 %.
+            Dim scaleX As Integer = If(pngOnly, 100, img.HorizontalScaling), scaleY As Integer = If(pngOnly, 100, img.VerticalScaling)
+            Dim natural As SizeF = New SizeF(img.SizeInPoints.Width * 100 / scaleX, img.SizeInPoints.Height * 100 / scaleY)
             sb.Append("{\pict\").Append(kind).Append("\picw").Append(img.Picture.Width).Append("\pich").Append(img.Picture.Height)
             sb.Append("\picwgoal").Append(CInt(natural.Width * 20)).Append("\pichgoal").Append(CInt(natural.Height * 20))
-            sb.Append("\picscalex").Append(img.HorizontalScaling).Append("\picscaley").Append(img.VerticalScaling).Append(vbCrLf)
+            sb.Append("\picscalex").Append(scaleX).Append("\picscaley").Append(scaleY).Append(vbCrLf)
             For i As Integer = 0 To data.Length - 1
                 sb.Append(data(i).ToString("x2"))
                 If i Mod 64 = 63 Then sb.Append(vbCrLf)
