@@ -961,7 +961,9 @@ Namespace TXTextControl
                 starts.Add(p)
                 p = all.IndexOf(vbLf, p) + 1
             Loop While p > 0
-            Dim xs As List(Of Integer) = starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList()
+            ' Mono's box finds a character's place by walking its lines from the top, so the places are read from its lines in
+            ' one pass where it has them (saving a 230-page report, or keeping a step of Undo in it, read them for seconds).
+            Dim xs As List(Of Integer) = If(Editor.LineStartXs(starts.Count), starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList())
             Dim leftX As Integer = xs.Min()
             Editor.Select(starts(xs.IndexOf(leftX)), 0)
             Dim readAll As Boolean = Editor.SelectionAlignment <> System.Windows.Forms.HorizontalAlignment.Left
@@ -1461,6 +1463,22 @@ Namespace TXTextControl
                 Return TryCast(GetType(TextBoxBase).GetField("vscroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), ScrollBar)
             End Get
         End Property
+
+        ''' <summary>The place across of each line's first character, as GetPositionFromCharIndex gives it, read from the lines of
+        ''' Mono's document (one a paragraph, as the box doesn't wrap); Nothing where there is none or it holds another count of lines.</summary>
+        Friend Function LineStartXs(ByVal count As Integer) As List(Of Integer)
+            Dim doc As Object = Document, flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+            If doc Is Nothing OrElse CInt(doc.GetType().GetProperty("Lines", flags).GetValue(doc)) <> count Then Return Nothing
+            Dim getLine As Reflection.MethodInfo = doc.GetType().GetMethod("GetLine", flags, Nothing, {GetType(Integer)}, Nothing)
+            Dim viewX As Single = CInt(doc.GetType().GetField("viewport_x", flags).GetValue(doc))
+            Dim xs As New List(Of Integer)
+            For n As Integer = 1 To count
+                Dim line As Object = getLine.Invoke(doc, {n})
+                Dim x As Single = CType(line.GetType().GetField("widths", flags).GetValue(line), Single())(0) + CSng(CInt(line.GetType().GetProperty("X", flags).GetValue(line))) + viewX
+                xs.Add(CInt(Fix(x)))
+            Next
+            Return xs
+        End Function
 
         ''' <summary>Mono's text document behind the box (private to it); Nothing where there is none.</summary>
         Friend ReadOnly Property Document As Object
