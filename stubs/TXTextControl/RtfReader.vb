@@ -130,11 +130,13 @@ Namespace TXTextControl
                     Catch ex As ArgumentException
                         Return
                     End Try
-                    ' The size the picture is shown at (twips) comes before the picture's own resolution.
+                    ' The size the picture is shown at (twips) comes before the picture's own resolution, where it differs from the
+                    ' picture's own size by more than that size's rounding to whole twips (the writer's goal); a scale taken from the
+                    ' rounding moved a little at each save and open.
                     Dim natural As SizeF = img.SizeInPoints
                     ' A scale below 1 % is read as 1 % (the writers size a picture by dividing by its scale).
-                    img.HorizontalScaling = Math.Max(1, If(pictGoal(0) > 0, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0)))
-                    img.VerticalScaling = Math.Max(1, If(pictGoal(1) > 0, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1)))
+                    img.HorizontalScaling = Math.Max(1, If(pictGoal(0) > 0 AndAlso Math.Abs(pictGoal(0) - natural.Width * 20) > 1, CInt(pictGoal(0) / 20.0F / natural.Width * pictScale(0)), pictScale(0)))
+                    img.VerticalScaling = Math.Max(1, If(pictGoal(1) > 0 AndAlso Math.Abs(pictGoal(1) - natural.Height * 20) > 1, CInt(pictGoal(1) / 20.0F / natural.Height * pictScale(1)), pictScale(1)))
                     img.Position = text.Length
                     images.Add(img)
                     Dim keep As Integer = st.HalfPoints
