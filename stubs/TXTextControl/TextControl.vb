@@ -951,7 +951,8 @@ Namespace TXTextControl
 
         ''' <summary>
         ''' The alignment of each paragraph of the text shown. Reading one means selecting it, which is slow; so only the
-        ''' paragraphs that start right of the leftmost start are read, unless that one is not left-aligned itself.
+        ''' paragraphs that start right of the leftmost start, or whose line the box holds as not left-aligned, are read, unless
+        ''' that one is not left-aligned itself.
         ''' </summary>
         Friend Function ReadAligns(ByVal all As String) As List(Of System.Windows.Forms.HorizontalAlignment)
             Dim aligns As New List(Of System.Windows.Forms.HorizontalAlignment)
@@ -963,12 +964,14 @@ Namespace TXTextControl
             Loop While p > 0
             ' Mono's box finds a character's place by walking its lines from the top, so the places are read from its lines in
             ' one pass where it has them (saving a 230-page report, or keeping a step of Undo in it, read them for seconds).
-            Dim xs As List(Of Integer) = If(Editor.LineStartXs(starts.Count), starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList())
+            Dim notLeft As New List(Of Boolean)
+            Dim xs As List(Of Integer) = If(Editor.LineStartXs(starts.Count, notLeft), starts.Select(Function(i) Editor.GetPositionFromCharIndex(i).X).ToList())
             Dim leftX As Integer = xs.Min()
             Editor.Select(starts(xs.IndexOf(leftX)), 0)
             Dim readAll As Boolean = Editor.SelectionAlignment <> System.Windows.Forms.HorizontalAlignment.Left
             For k As Integer = 0 To starts.Count - 1
-                If readAll OrElse xs(k) > leftX Then
+                ' A centred or right-aligned line as wide as the box, and every line of a box not laid out yet, starts at the left edge too.
+                If readAll OrElse xs(k) > leftX OrElse (notLeft.Count > k AndAlso notLeft(k)) Then
                     Editor.Select(starts(k), 0)
                     aligns.Add(Editor.SelectionAlignment)
                 Else
@@ -1465,8 +1468,9 @@ Namespace TXTextControl
         End Property
 
         ''' <summary>The place across of each line's first character, as GetPositionFromCharIndex gives it, read from the lines of
-        ''' Mono's document (one a paragraph, as the box doesn't wrap); Nothing where there is none or it holds another count of lines.</summary>
-        Friend Function LineStartXs(ByVal count As Integer) As List(Of Integer)
+        ''' Mono's document (one a paragraph, as the box doesn't wrap), and whether each line is other than left-aligned; Nothing
+        ''' where there is none or it holds another count of lines.</summary>
+        Friend Function LineStartXs(ByVal count As Integer, ByVal notLeft As List(Of Boolean)) As List(Of Integer)
             Dim doc As Object = Document, flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
             If doc Is Nothing OrElse CInt(doc.GetType().GetProperty("Lines", flags).GetValue(doc)) <> count Then Return Nothing
             Dim getLine As Reflection.MethodInfo = doc.GetType().GetMethod("GetLine", flags, Nothing, {GetType(Integer)}, Nothing)
@@ -1476,6 +1480,7 @@ Namespace TXTextControl
                 Dim line As Object = getLine.Invoke(doc, {n})
                 Dim x As Single = CType(line.GetType().GetField("widths", flags).GetValue(line), Single())(0) + CSng(CInt(line.GetType().GetProperty("X", flags).GetValue(line))) + viewX
                 xs.Add(CInt(Fix(x)))
+                notLeft.Add(CInt(line.GetType().GetField("alignment", flags).GetValue(line)) <> System.Windows.Forms.HorizontalAlignment.Left)
             Next
             Return xs
         End Function
