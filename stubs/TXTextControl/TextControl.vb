@@ -1016,6 +1016,9 @@ Namespace TXTextControl
                 Case Keys.Back, Keys.Delete
                     ' Backspace at the start or Delete at the end takes nothing out, and keeps no step.
                     If Editor.SelectionLength > 0 OrElse If(e.KeyCode = Keys.Back, Editor.SelectionStart > 0, Editor.SelectionStart < Editor.TextLength) Then SaveUndo()
+                Case Keys.Tab
+                    ' Mono's box puts the tab in before it tells of the key, so the step is kept here.
+                    SaveUndo()
                 Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
                     _typing = False
             End Select
