@@ -1470,7 +1470,8 @@ Namespace TXTextControl
             End Get
         End Property
 
-        ''' <summary>The place across of each line's first character, as GetPositionFromCharIndex gives it, read from the lines of
+        ''' <summary>The place across of each line's first character, as GetPositionFromCharIndex gives it (under a horizontal scroll
+        ''' all are shifted alike, by twice the scroll, which leaves their order as it is), read from the lines of
         ''' Mono's document (one a paragraph, as the box doesn't wrap), and whether each line is other than left-aligned; Nothing
         ''' where there is none or it holds another count of lines.</summary>
         Friend Function LineStartXs(ByVal count As Integer, ByVal notLeft As List(Of Boolean)) As List(Of Integer)
