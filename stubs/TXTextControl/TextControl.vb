@@ -199,10 +199,15 @@ Namespace TXTextControl
         End Function
 
         Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
+            ShowFormat(start, length, format)
+            MarkFormat(start, length, format)
+        End Sub
+
+        ''' <summary>Shows a range of the box in a format at the zoom; the range is left selected and its marks stay.</summary>
+        Private Sub ShowFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
             Editor.Select(start, length)
             Editor.SelectionFont = ShownFont(format)
             Editor.SelectionColor = format.Color
-            MarkFormat(start, length, format)
         End Sub
 
         ''' <summary>The font a format is shown in at the zoom (the box under Mono does not zoom its text itself), in whole points as DisplayRtf gives them.</summary>
@@ -248,9 +253,7 @@ Namespace TXTextControl
                 For Each r In runs
                     ' Mono's box throws when a font is set on a range selected straight after another; the caret goes to its start first.
                     Editor.Select(r.Item1, 0)
-                    Editor.Select(r.Item1, r.Item2 - r.Item1)
-                    Editor.SelectionFont = ShownFont(r.Item3)
-                    Editor.SelectionColor = r.Item3.Color
+                    ShowFormat(r.Item1, r.Item2 - r.Item1, r.Item3)
                 Next
                 Dim p As Integer = 0
                 For Each a As System.Windows.Forms.HorizontalAlignment In aligns
@@ -362,10 +365,7 @@ Namespace TXTextControl
         ''' <summary>Shows characters just typed in the format they take: at the end of a text the box showed anew (after a zoom change), typed
         ''' there or over a selection reaching it, Mono's box shows them in its own font, unzoomed.</summary>
         Private Sub ShowTyped(ByVal start As Integer, ByVal length As Integer)
-            Dim f As TextFormat = FormatAt(start)
-            Editor.Select(start, length)
-            Editor.SelectionFont = ShownFont(f)
-            Editor.SelectionColor = f.Color
+            ShowFormat(start, length, FormatAt(start))
             Editor.Select(start + length, 0)
         End Sub
 

@@ -375,17 +375,14 @@ Namespace TXTextControl
 
         Default Public ReadOnly Property Item(ByVal number As Integer) As Line
             Get
-                Return GetLine(number, Count, _editor.TextLength)
+                ' The count and the text's length are read once: Mono's box counts its text at each read.
+                Dim lineCount As Integer = Count, length As Integer = _editor.TextLength
+                If number < 1 OrElse number > lineCount Then Throw New ArgumentOutOfRangeException(NameOf(number))
+                Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
+                Dim [next] As Integer = If(number = lineCount, length, _editor.GetFirstCharIndexFromLine(number))
+                Return New Line(start + 1, [next] - start)
             End Get
         End Property
-
-        ' The count and the text's length are read once: Mono's box counts its text at each read.
-        Private Function GetLine(ByVal number As Integer, ByVal count As Integer, ByVal length As Integer) As Line
-            If number < 1 OrElse number > count Then Throw New ArgumentOutOfRangeException(NameOf(number))
-            Dim start As Integer = _editor.GetFirstCharIndexFromLine(number - 1)
-            Dim [next] As Integer = If(number = count, length, _editor.GetFirstCharIndexFromLine(number))
-            Return New Line(start + 1, [next] - start)
-        End Function
 
         ' The box doesn't wrap, so each line ends at its line break: the walk reads the text once, as Mono's box finds
         ' a line's first character by walking its lines from the top (a caret move in a 230-page report took 22 s).
