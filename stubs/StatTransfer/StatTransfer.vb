@@ -66,7 +66,9 @@ Public Module StatTransfer
         Dim env As Environment = _environments(handle)
         If kind <> CsvFile And kind <> DelimitedTextFile Then Return -1
         Try
-            env.Reader = New StreamReader(fileName, Encoding.Default, True)
+            ' UTF-8 unless a byte-order mark says otherwise, as the export writes it: Mono's default encoding follows the
+            ' locale, which is ASCII under LANG=C and turns other letters into "?".
+            env.Reader = New StreamReader(fileName, Encoding.UTF8, True)
         Catch ex As Exception
             env.ErrorMessage = ex.Message
             Return -1
@@ -134,7 +136,7 @@ Public Module StatTransfer
         Dim env As Environment = _environments(handle)
         If kind <> CsvFile And kind <> DelimitedTextFile Then env.ErrorMessage = "" : Return -1
         Try
-            env.Writer = New StreamWriter(fileName, False, Encoding.Default)
+            env.Writer = New StreamWriter(fileName, False, Encoding.UTF8)
         Catch ex As Exception
             env.ErrorMessage = ex.Message
             Return -1
