@@ -59,7 +59,7 @@ Namespace TXTextControl
             Friend Sub New()
                 Dim home As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
                 For Each dir As String In {Environment.GetFolderPath(Environment.SpecialFolder.Fonts), "/usr/share/fonts", "/usr/local/share/fonts",
-                                            System.IO.Path.Combine(home, ".fonts"), System.IO.Path.Combine(home, ".local/share/fonts")}
+                                            System.IO.Path.Combine(home, ".fonts"), System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "fonts")}
                     If String.IsNullOrEmpty(dir) OrElse Not System.IO.Directory.Exists(dir) Then Continue For
                     For Each f As String In System.IO.Directory.GetFiles(dir, "*", System.IO.SearchOption.AllDirectories).Where(Function(p) p.EndsWith(".ttf", StringComparison.OrdinalIgnoreCase))
                         Dim key As String = System.IO.Path.GetFileNameWithoutExtension(f).Replace("-", "").Replace("_", "")
