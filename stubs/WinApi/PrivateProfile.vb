@@ -15,7 +15,9 @@ Public Module PrivateProfile
         Dim value As String = If(defaultValue, "").TrimEnd(" "c)
         Dim lines As List(Of String)
         Try
-            lines = ReadLines(fileName)
+            Using file As FileStream = OpenWhole(fileName, FileMode.Open)
+                lines = ReadLines(file)
+            End Using
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
             lines = New List(Of String)
         End Try
@@ -40,9 +42,12 @@ Public Module PrivateProfile
     Public Function WritePrivateProfileString(ByVal section As String, ByVal key As String, ByVal value As String, ByVal fileName As String) As Integer
         If String.IsNullOrEmpty(fileName) OrElse section Is Nothing Then Return 0
         Dim lines As List(Of String)
+        Dim file As FileStream = Nothing
         Try
-            lines = ReadLines(fileName)
+            file = OpenWhole(fileName, FileMode.OpenOrCreate)
+            lines = ReadLines(file)
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            If file IsNot Nothing Then file.Dispose()
             Return 0
         End Try
         Dim start As Integer = FindSection(lines, section)
@@ -66,16 +71,54 @@ Public Module PrivateProfile
             End If
         End If
         Try
-            File.WriteAllLines(fileName, lines.ToArray(), New UTF8Encoding(False))
+            file.SetLength(0)
+            Using writer As New StreamWriter(file, New UTF8Encoding(False), 1024, True)
+                For Each line As String In lines
+                    writer.WriteLine(line)
+                Next
+            End Using
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
             Return 0
+        Finally
+            file.Dispose()
         End Try
         Return 1
     End Function
 
-    Private Function ReadLines(ByVal fileName As String) As List(Of String)
-        If String.IsNullOrEmpty(fileName) OrElse Not File.Exists(fileName) Then Return New List(Of String)
-        Return New List(Of String)(File.ReadAllLines(fileName))
+    ' Opens the file to be read or written whole, waiting (up to about two seconds) while another process, such as a
+    ' second copy of the program, holds it for the same, so that neither reads the file while the other writes it
+    ' and one write doesn't undo the other's. A missing file (or no name) gives no lines to read; a file that may
+    ' only be read is read without waiting.
+    Private Function OpenWhole(ByVal fileName As String, ByVal mode As FileMode) As FileStream
+        If String.IsNullOrEmpty(fileName) Then Throw New FileNotFoundException()
+        Dim stream As FileStream
+        Try
+            stream = New FileStream(fileName, mode, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Catch ex As UnauthorizedAccessException When mode = FileMode.Open
+            Return New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+        End Try
+        For tries As Integer = 1 To 2000
+            Try
+                stream.Lock(0, 1)
+                Return stream
+            Catch ex As IOException
+                Threading.Thread.Sleep(1)
+            End Try
+        Next
+        stream.Dispose()
+        Throw New IOException("The file is in use: " & fileName)
+    End Function
+
+    Private Function ReadLines(ByVal file As FileStream) As List(Of String)
+        Dim lines As New List(Of String)
+        Using reader As New StreamReader(file, Encoding.UTF8, True, 1024, True)
+            Dim line As String = reader.ReadLine()
+            Do While line IsNot Nothing
+                lines.Add(line)
+                line = reader.ReadLine()
+            Loop
+        End Using
+        Return lines
     End Function
 
     ' Index of the "[section]" line, or -1.
