@@ -137,8 +137,8 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Private Shared Function Held(ByVal shown As Integer, ByRef reach As Integer, ByVal holding As Integer, ByVal total As Integer) As Integer
             If shown > holding Then shown = Math.Max(shown, 2 * holding)
-            reach = Math.Max(reach, shown)
-            Return Math.Min(total, reach)
+            reach = Math.Min(total, Math.Max(reach, shown))
+            Return reach
         End Function
 
         Private Function RowsHeld() As Integer
