@@ -592,7 +592,7 @@ Namespace FarPoint.Win.Spread
             _sheet.SetActiveCell(row, column)
         End Sub
 
-        ''' <summary>Moves to (or selects up to) the last cell with data: of the sheet, or of the active row.</summary>
+        ''' <summary>Moves to (or selects up to, scrolling it into view as Shift and an arrow do) the last cell with data: of the sheet, or of the active row.</summary>
         Friend Sub MoveToLastData(ByVal wholeSheet As Boolean, ByVal extend As Boolean)
             Dim row As Integer = If(wholeSheet, Math.Max(0, _sheet.NonEmptyRowCount - 1), _sheet.ActiveRowIndex)
             Dim column As Integer = Math.Max(0, _sheet.NonEmptyColumnCount - 1)
@@ -601,7 +601,7 @@ Namespace FarPoint.Win.Spread
                     column -= 1
                 End While
             End If
-            If extend Then _sheet.Models.Selection.ExtendSelection(row, column) Else _sheet.SetActiveCell(row, column)
+            If extend Then _sheet.Models.Selection.ExtendSelection(row, column) : ScrollInto(row, column) Else _sheet.SetActiveCell(row, column)
         End Sub
 #End Region
 
