@@ -37,7 +37,7 @@ Namespace TXTextControl
         ''' <summary>Reads the control's text into paragraphs of runs, keeping its selection.</summary>
         Friend Function Read(ByVal tc As TextControl) As List(Of DocParagraph)
             Dim ed = tc.Editor
-            Dim keepStart As Integer = ed.SelectionStart, keepLength As Integer = ed.SelectionLength
+            Dim keepStart As Integer = ed.SelectionStart, keepLength As Integer = ed.SelectionLength, backward As Boolean = ed.Backward
             tc.Reading = True
             Dim text As String = ed.Text
             Dim targets = tc.DocumentTargets.Items.OrderBy(Function(t) t.Position).ToList()
@@ -83,6 +83,7 @@ Namespace TXTextControl
             For Each kv In texts : kv.Key.Text = kv.Value.ToString() : Next
             If para IsNot Nothing AndAlso para.Runs.Count = 0 AndAlso result.Count > 1 Then result.Remove(para)
             ed.Select(keepStart, keepLength)
+            ed.Backward = backward
             tc.Reading = False
             Return result
         End Function
