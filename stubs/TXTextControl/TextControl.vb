@@ -1436,8 +1436,13 @@ Namespace TXTextControl
                 End Select
             End If
             MyBase.WndProc(m)
-            ' After a key with Ctrl the caret stands where the box reports it (see the text box stand-in's WndProc).
-            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then [Select](SelectionStart, SelectionLength)
+            ' After a key with Ctrl the caret stands where the box reports it (see the text box stand-in's WndProc), and a
+            ' selection made backwards stays so (Ctrl pressed alone gave its other end to the next Shift with an arrow key).
+            If m.Msg = &H100 AndAlso Control.ModifierKeys = Keys.Control Then
+                Dim wasBackward As Boolean = Backward
+                [Select](SelectionStart, SelectionLength)
+                Backward = wasBackward
+            End If
             If m.Msg = &HF AndAlso _owner.Images.Items.Count > 0 Then
                 Using g As Graphics = CreateGraphics()
                     DrawImages(g)
