@@ -483,7 +483,8 @@ Namespace TXTextControl
                 Dim parts As String() = all.Substring(r.Item1, r.Item2 - r.Item1).Split(ChrW(10))
                 For k As Integer = 0 To parts.Length - 1
                     If k > 0 Then
-                        sb.Append("\par").Append(vbCrLf)
+                        ' The line break is shown in its own format, which sizes an empty line.
+                        sb.Append(head).Append("\par}").Append(vbCrLf)
                         para += 1
                         startPara()
                     End If
