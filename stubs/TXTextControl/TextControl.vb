@@ -1428,10 +1428,10 @@ Namespace TXTextControl
                         [Select](If(FirstVisibleLine <> top, GetCharIndexFromPosition(p), If(CInt(m.WParam) = Keys.PageDown, TextLength, 0)), 0)
                         Return
                     Case Keys.Shift Or Keys.PageDown, Keys.Shift Or Keys.PageUp
-                        ' Mono's box scrolled a page and selected nothing; the selection goes a page of lines, as Shift with the
-                        ' arrow keys takes it line by line.
+                        ' Mono's box scrolled a page and selected nothing; the selection goes a page of lines (as many as the view
+                        ' shows, as PageDown moves the caret), as Shift with the arrow keys takes it line by line.
                         Dim arrow As Message = Message.Create(m.HWnd, m.Msg, New IntPtr(If(CInt(m.WParam) = Keys.PageDown, Keys.Down, Keys.Up)), m.LParam)
-                        For i As Integer = 1 To Math.Max(1, ClientSize.Height * 100 \ (Font.Height * _owner.ZoomFactor) - 1) : MyBase.WndProc(arrow) : Next
+                        For i As Integer = 1 To Math.Max(1, GetLineFromCharIndex(GetCharIndexFromPosition(New Point(0, ClientSize.Height - 1))) - FirstVisibleLine) : MyBase.WndProc(arrow) : Next
                         Return
                 End Select
             End If
