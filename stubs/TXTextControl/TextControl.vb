@@ -70,7 +70,6 @@ Namespace TXTextControl
             ' The Tab key puts a tab in the text, as in a word processor, rather than moving the focus on.
             Editor.AcceptsTab = True
             Editor.BorderStyle = System.Windows.Forms.BorderStyle.None
-            SetScrollStep()
             Controls.Add(Editor)
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
             _selection = New Selection(Me)
@@ -590,17 +589,9 @@ Namespace TXTextControl
             ' The text is put in anew, which scrolled the box to its top; the line at the top stays there.
             Dim topLine As Integer = Editor.FirstVisibleLine
             ShowFormats()
-            SetScrollStep()
             Editor.ScrollToLine(topLine)
             Editor.Invalidate()
             If _ruler IsNot Nothing Then _ruler.Invalidate()
-        End Sub
-
-        ' Mono's box steps its scroll bar's arrows by one pixel, so a held arrow crept 16 pixels a second; the framework's
-        ' box steps them by a line.
-        Private Sub SetScrollStep()
-            Dim bar As ScrollBar = Editor.VerticalBar
-            If bar IsNot Nothing Then bar.SmallChange = Math.Max(1, Editor.Font.Height * _zoom \ 100)
         End Sub
 
         Public Property ViewMode As ViewMode
@@ -1373,10 +1364,21 @@ Namespace TXTextControl
 
         Friend Sub New(ByVal owner As TextControl)
             _owner = owner
+            If VerticalBar IsNot Nothing Then AddHandler VerticalBar.Scroll, AddressOf OnArrowScroll
             ' The box measures a picture's line by its placeholder character alone; each time it measures the text anew,
             ' the text's width is widened to the pictures' right edges, so the horizontal scroll bar reaches a wide picture.
             Dim doc As Object = Document
             If doc IsNot Nothing Then doc.GetType().GetEvent("WidthChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetAddMethod(True).Invoke(doc, {New EventHandler(Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf WidenToPictures)))})
+        End Sub
+
+        ''' <summary>The scroll bar's arrows move the text a line of the text as shown, as the framework's box does (Mono's
+        ''' box steps them by one pixel).</summary>
+        Private Sub OnArrowScroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
+            If e.Type <> ScrollEventType.SmallIncrement AndAlso e.Type <> ScrollEventType.SmallDecrement Then Return
+            Dim bar As ScrollBar = VerticalBar, line As Integer = FirstVisibleLine
+            If e.Type = ScrollEventType.SmallIncrement Then line += 1 Else If GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y >= 0 Then line -= 1
+            line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
+            e.NewValue = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, bar.Value + GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y))
         End Sub
 
         ''' <summary>Takes the text's width as at least the right edge of its widest picture.</summary>
