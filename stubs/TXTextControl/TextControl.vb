@@ -161,7 +161,6 @@ Namespace TXTextControl
             MarkChanged()
         End Sub
 
-        ''' <summary>Gives a range its format: on screen, and as format marks (the box shows formats but cannot tell them back quickly).</summary>
         ''' <summary>
         ''' Inserts RTF through the box's own reader, which is quick; True when the box then holds the
         ''' expected text there, otherwise the insertion is taken out again.
@@ -197,6 +196,7 @@ Namespace TXTextControl
             Return ok
         End Function
 
+        ''' <summary>Gives a range its format: on screen, and as format marks (the box shows formats but cannot tell them back quickly).</summary>
         Friend Sub ApplyFormat(ByVal start As Integer, ByVal length As Integer, ByVal format As TextFormat)
             ShowFormat(start, length, format)
             MarkFormat(start, length, format)
@@ -1267,7 +1267,7 @@ Namespace TXTextControl
             ' A document read from a file starts a new history of Undo.
             _undoHold += 1
             Try
-                ' A file that can't be read in the format asked for, or whose RTF doesn't parse, leaves the document as it was.
+                ' An RTF file that can't be read, or whose RTF doesn't parse, leaves the document as it was; plain text empties it first.
                 If streamType = StreamType.RichTextFormat Then
                     RtfReader.Read(Me, ReadRtf(fileName), True, AddressOf ResetContents)
                 Else
