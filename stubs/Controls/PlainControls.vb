@@ -345,10 +345,21 @@ Namespace Controls
         End Sub
 
         ' After a key with Ctrl the caret stands where the box reports it (Mono's word and page moves left it after a line's
-        ' break on that line, so a following Delete threw, and the program ended).
+        ' break on that line, so a following Delete threw, and the program ended), and a selection made backwards stays so
+        ' (Select anchors it at its start, so Ctrl pressed alone gave its other end to the next Shift with an arrow key).
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
-            If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys = Keys.Control Then [Select](SelectionStart, SelectionLength)
+            If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys = Keys.Control Then
+                Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
+                Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc))
+                [Select](SelectionStart, SelectionLength)
+                If backward Then
+                    field("caret").SetValue(doc, field("selection_start").GetValue(doc))
+                    field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
+                    field("selection_end_anchor").SetValue(doc, True)
+                End If
+            End If
         End Sub
     End Class
 
