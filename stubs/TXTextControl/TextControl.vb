@@ -1376,6 +1376,8 @@ Namespace TXTextControl
         Private Sub OnArrowScroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
             If e.Type <> ScrollEventType.SmallIncrement AndAlso e.Type <> ScrollEventType.SmallDecrement Then Return
             Dim bar As ScrollBar = VerticalBar, line As Integer = FirstVisibleLine
+            ' A picture's line at the top is the line shown there (FirstVisibleLine gives the one below it).
+            If line > 0 AndAlso GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y > 0 Then line -= 1
             If e.Type = ScrollEventType.SmallIncrement Then line += 1 Else If GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y >= 0 Then line -= 1
             line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
             e.NewValue = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, bar.Value + GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y))
