@@ -1380,7 +1380,9 @@ Namespace TXTextControl
             If line > 0 AndAlso GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y > 0 Then line -= 1
             If e.Type = ScrollEventType.SmallIncrement Then line += 1 Else If GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y >= 0 Then line -= 1
             line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
-            e.NewValue = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, bar.Value + GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y))
+            ' A line taller than the view (a large picture) is passed a view at a time, so none of it is skipped.
+            Dim stepBy As Integer = Math.Max(-bar.LargeChange, Math.Min(bar.LargeChange, GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y))
+            e.NewValue = Math.Max(bar.Minimum, Math.Min(bar.Maximum - bar.LargeChange + 1, bar.Value + stepBy))
         End Sub
 
         ''' <summary>Takes the text's width as at least the right edge of its widest picture.</summary>
