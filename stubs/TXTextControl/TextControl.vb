@@ -1376,8 +1376,6 @@ Namespace TXTextControl
         Private Sub OnArrowScroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
             If e.Type <> ScrollEventType.SmallIncrement AndAlso e.Type <> ScrollEventType.SmallDecrement Then Return
             Dim bar As ScrollBar = VerticalBar, line As Integer = FirstVisibleLine
-            ' A picture's line at the top is the line shown there (FirstVisibleLine gives the one below it).
-            If line > 0 AndAlso GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y > 0 Then line -= 1
             If e.Type = ScrollEventType.SmallIncrement Then line += 1 Else If GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y >= 0 Then line -= 1
             line = Math.Max(0, Math.Min(GetLineFromCharIndex(TextLength), line))
             ' A line taller than the view (a large picture) is passed a view at a time, so none of it is skipped.
@@ -1468,9 +1466,13 @@ Namespace TXTextControl
             ScrollToLine(FirstVisibleLine - lines)
         End Sub
 
+        ''' <summary>The line at the view's top; a picture's line there too (the box finds the line below it, as its
+        ''' placeholder character has no width).</summary>
         Friend ReadOnly Property FirstVisibleLine As Integer
             Get
-                Return GetLineFromCharIndex(GetCharIndexFromPosition(Point.Empty))
+                Dim line As Integer = GetLineFromCharIndex(GetCharIndexFromPosition(Point.Empty))
+                If line > 0 AndAlso GetPositionFromCharIndex(GetFirstCharIndexFromLine(line)).Y > 0 Then line -= 1
+                Return line
             End Get
         End Property
 
