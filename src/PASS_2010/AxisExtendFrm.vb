@@ -3,7 +3,7 @@ Imports Charting
 Namespace PASS_2010
 ''' <summary>
 ''' Edits how far the axes of a plot extend (sMetaChange.ExtendXLeft/ExtendXRight/ExtendYBottom/ExtendYTop). The
-''' caller hands in its copy, the item number nItem and the custom text sCustom, and reads bCancel after the dialog.
+''' caller hands in its copy, the item number nItem and the caption sCustom, and reads bCancel after the dialog.
 ''' </summary>
 Public Class AxisExtendFrm
     Inherits System.Windows.Forms.Form
@@ -33,6 +33,7 @@ Public Class AxisExtendFrm
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
+        Me.Text = sCustom
         _extendBoxes(0).Value = sMetaChange.ExtendXLeft
         _extendBoxes(1).Value = sMetaChange.ExtendXRight
         _extendBoxes(2).Value = sMetaChange.ExtendYBottom

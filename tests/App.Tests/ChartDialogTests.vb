@@ -1462,9 +1462,9 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
-    ' The axis-extension dialog as the chart editors open it (PlotHelpers.EditAxisExtension, edit code 219): an
-    ' extension changed in it shows in the editor's chart while it is open, as the other chart dialogs' changes do, and
-    ' Cancel takes it back.
+    ' The axis-extension dialog as the chart editors open it (PlotHelpers.EditAxisExtension, edit code 219): it wears
+    ' the caption the editor hands it, as the axis scale dialog does; an extension changed in it shows in the editor's
+    ' chart while it is open, as the other chart dialogs' changes do, and Cancel takes it back.
     <Theory>
     <InlineData(GetType(PASS_2010.ScatterPlotFrm1), "HandleOptionButtonClick", "ReadButton30", "_plot")>
     <InlineData(GetType(PASS_2010.HistogramFrm), "OnSettingsButtonClick", "get_Button5", "_histogram")>
@@ -1475,13 +1475,16 @@ Public Class ChartDialogTests
             If TypeOf editor Is PASS_2010.HistogramFrm Then SetUpHistogramEditor(editor, GetHidden(editor, settings))
             Dim start As Integer = GetHidden(editor, settings).Meta.ExtendXLeft
             Dim shown As Integer
+            Dim caption As String = Nothing
             Dim dialog As PASS_2010.AxisExtendFrm = My.Forms.AxisExtendFrm
             AddHandler dialog.Shown, Sub()
+                                         caption = dialog.Text
                                          dialog.Controls.OfType(Of Controls.SpinBoxNC)().First().Value += 9
                                          shown = GetHidden(editor, settings).Meta.ExtendXLeft
                                          dialog.CancelButton.PerformClick()
                                      End Sub
             CallHidden(editor, handler, CallHidden(editor, button), EventArgs.Empty)
+            Assert.Equal(StringTable5.GetResourceId(65609), caption)
             Assert.Equal(start + 9, shown)
             Assert.Equal(start, CInt(GetHidden(editor, settings).Meta.ExtendXLeft))
         Finally
