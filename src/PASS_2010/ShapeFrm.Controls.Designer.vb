@@ -307,7 +307,9 @@ Partial Class ShapeFrm
         Me.MainSplitContainer.Panel2.Controls.Add(Me.TitlePanel)
         Me.InputsPanel.Name = "InputsPanel"
         Me.InputsPanel.Location = New System.Drawing.Point(6, 24)
-        Me.InputsPanel.Size = New System.Drawing.Size(500, 110)
+        ' Down to the symbol grid's panel: the code page's row fits below the other two also at the start's 0.824 scale,
+        ' where the boxes keep their height.
+        Me.InputsPanel.Size = New System.Drawing.Size(500, 116)
         Me.TitlePanel.Controls.Add(Me.InputsPanel)
         Me.SymbolsPanel.Name = "SymbolsPanel"
         Me.SymbolsPanel.Location = New System.Drawing.Point(6, 140)
@@ -318,8 +320,8 @@ Partial Class ShapeFrm
         Me.ReadPanel.Size = New System.Drawing.Size(490, 430)
         Me.SymbolsPanel.Controls.Add(Me.ReadPanel)
         Me.ReadSpinBox.Name = "ReadSpinBox"
-        ' The code page's row, above the rows RefreshPanels places (label at 5, box at 107).
-        Me.ReadSpinBox.Location = New System.Drawing.Point(107, 6)
+        ' The code page's row, below the rows RefreshPanels places (label at 5, box at 107).
+        Me.ReadSpinBox.Location = New System.Drawing.Point(107, 91)
         Me.ReadSpinBox.Maximum = 65535
         AddHandler Me.ReadSpinBox.ValueChanged, AddressOf OnNumericValueChanged
         Me.InputsPanel.Controls.Add(Me.ReadSpinBox)
@@ -609,7 +611,7 @@ Partial Class ShapeFrm
         PlaceControl(Me.NotesTextBox, "NotesTextBox", Me.InputsPanel, 6, 84, 170, 24)
         PlaceControl(Me.CaptionLabel, "CaptionLabel", Me.InputsPanel, 182, 84, 170, 20)
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.InputsPanel, 6, 114, 170, 20)
-        PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 5, 9, 100, 20)
+        PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 5, 93, 100, 20)
         PlaceControl(Me.Button20, "Button20", Me.InputsPanel, 358, 114, 100, 26)
         ' The before and after previews stand right of the symbol grid, in front of its panel, so they show with
         ' every shape type (type 0 hides InputsPanel, type 3 SymbolsPanel).
@@ -617,8 +619,9 @@ Partial Class ShapeFrm
         PlaceControl(Me.PictureBox02, "PictureBox02", Me.TitlePanel, 196, 296, 200, 150)
         Me.PictureBox01.BringToFront()
         Me.PictureBox02.BringToFront()
-        PlaceControl(Me.TitleUnderline, "TitleUnderline", Me.InputsPanel, 6, 302, 560, 8)
-        PlaceControl(Me.SectionUnderline, "SectionUnderline", Me.InputsPanel, 6, 316, 560, 8)
+        ' The headings whose texts RefreshPanels sets head the inputs' panel and the symbol grid (left of the previews).
+        PlaceControl(Me.TitleUnderline, "TitleUnderline", Me.InputsPanel, 6, 0, 390, 21)
+        PlaceControl(Me.SectionUnderline, "SectionUnderline", Me.SymbolsPanel, 6, 0, 184, 21)
         PlaceControl(Me._orangeButton, "_orangeButton", Me.InputsPanel, 6, 330, 140, 28)
         PlaceControl(Me.Btn_OK, "Btn_OK", Me.ContentPanel, 6, 520, 90, 26)
         PlaceControl(Me.Btn_Cancel, "Btn_Cancel", Me.ContentPanel, 6, 552, 90, 26)

@@ -118,6 +118,29 @@ Public Class ShapesTests
         Assert.Empty(outside)
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol, shows the headings whose
+    ' texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside its window, over the
+    ' code page's row.
+    <Fact>
+    Public Sub SymbolDialogShowsItsHeadingsInsideItsWindow()
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.CharacterSet = 10
+        shape.FontName = "Arial"
+        Dim whole As New List(Of String)
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     For Each heading In {dialog.TitleUnderline, dialog.SectionUnderline}
+                                         If heading.Visible AndAlso InsideWindow(heading) AndAlso heading.Height >= heading.Font.Height AndAlso
+                                             Not heading.Parent.RectangleToScreen(heading.Bounds).IntersectsWith(dialog.InputsPanel.RectangleToScreen(dialog.ReadSpinBox.Bounds)) Then whole.Add(heading.LabelText)
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Equal({"289975", "290020"}, whole)
+    End Sub
+
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it: Up and Down are left to the focused control,
     ' such as the code page's box, and move the selection among the side buttons only while the selected one has
     ' focus (ProcessCmdKey); the shape type reached that way comes back on OK.
