@@ -612,7 +612,15 @@ Partial Class ShapeFrm
         PlaceControl(Me.CaptionLabel, "CaptionLabel", Me.InputsPanel, 182, 84, 170, 20)
         PlaceControl(Me.ValueLabel, "ValueLabel", Me.InputsPanel, 6, 114, 170, 20)
         PlaceControl(Me.Label01, "Label01", Me.InputsPanel, 5, 93, 100, 20)
-        PlaceControl(Me.Button20, "Button20", Me.InputsPanel, 358, 114, 100, 26)
+        ' Tab takes the rows from the top: each type's box in the first row RefreshPanels places, then the second's,
+        ' then the code page's.
+        For Each box As Control In {Me.ScaleComboBox, Me.UnitComboBox, Me.NotesTextBox}
+            box.TabIndex = 0
+        Next
+        For Each box As Control In {Me.ShapeComboBox, Me.StyleComboBox, Me.ColorComboBox}
+            box.TabIndex = 1
+        Next
+        Me.ReadSpinBox.TabIndex = 2
         ' The before and after previews stand right of the symbol grid, in front of its panel, so they show with
         ' every shape type (type 0 hides InputsPanel, type 3 SymbolsPanel).
         PlaceControl(Me.PictureBox01, "PictureBox01", Me.TitlePanel, 196, 140, 200, 150)
@@ -622,7 +630,8 @@ Partial Class ShapeFrm
         ' The headings whose texts RefreshPanels sets head the inputs' panel and the symbol grid (left of the previews).
         PlaceControl(Me.TitleUnderline, "TitleUnderline", Me.InputsPanel, 6, 0, 390, 21)
         PlaceControl(Me.SectionUnderline, "SectionUnderline", Me.SymbolsPanel, 6, 0, 184, 21)
-        PlaceControl(Me._orangeButton, "_orangeButton", Me.InputsPanel, 6, 330, 140, 28)
+        ' Button20, whose text alone the code sets, and _orangeButton, which BuildShapeButtons points at the selected
+        ' type's button, stand on no panel: placed below InputsPanel's foot, Tab went to them out of sight.
         PlaceControl(Me.Btn_OK, "Btn_OK", Me.ContentPanel, 6, 520, 90, 26)
         PlaceControl(Me.Btn_Cancel, "Btn_Cancel", Me.ContentPanel, 6, 552, 90, 26)
         Me.ClientSize = New System.Drawing.Size(640, 620)

@@ -141,6 +141,39 @@ Public Class ShapesTests
         Assert.Equal({"289975", "290020"}, whole)
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page (10):
+    ' with each type that shows inputs, Tab from the selected type walks them from the top down as RefreshPanels lays
+    ' out their rows (the code page's row last), each in sight, and then leaves the inputs.
+    <Fact>
+    Public Sub SymbolDialogTabWalksTheInputsInSightFromTheTop()
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.CharacterSet = 10
+        shape.FontName = "Arial"
+        Dim walks As New List(Of String)
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     Dim buttons = CType(GetHidden(dialog, "Buttons"), Controls.ButtonOrange())
+                                     For Each typeButton In {buttons(2), buttons(3), buttons(1)}
+                                         CallHidden(dialog, "OnButtonMouseDown", typeButton, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+                                         Dim walked As New List(Of String)
+                                         Dim current As Control = typeButton
+                                         Do
+                                             dialog.SelectNextControl(current, True, True, True, True)
+                                             current = Descendants(dialog).First(Function(c) c.Focused)
+                                             If Not dialog.InputsPanel.Contains(current) OrElse walked.Count = 5 Then Exit Do
+                                             Dim input As Control = If(TypeOf current.Parent Is UpDownBase, current.Parent, current)
+                                             walked.Add(input.Name & If(InsideWindow(input), "", " (out of sight)"))
+                                         Loop
+                                         walks.Add(String.Join(" ", walked))
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Equal({"UnitComboBox StyleComboBox", "NotesTextBox ColorComboBox", "ScaleComboBox ShapeComboBox ReadSpinBox"}, walks)
+    End Sub
+
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it: Up and Down are left to the focused control,
     ' such as the code page's box, and move the selection among the side buttons only while the selected one has
     ' focus (ProcessCmdKey); the shape type reached that way comes back on OK.
