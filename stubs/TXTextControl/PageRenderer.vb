@@ -147,6 +147,8 @@ Namespace TXTextControl
                                         Do While rest.Length > 1 AndAlso measureOf(rest.TrimEnd()) > width
                                             n = 1
                                             Do While n < rest.Length - 1 AndAlso measureOf(rest.Substring(0, n + 1)) <= width : n += 1 : Loop
+                                            ' A character outside the basic plane (two UTF-16 units) is not parted.
+                                            If n > 1 AndAlso Char.IsSurrogatePair(rest(n - 1), rest(n)) Then n -= 1
                                             place(New PlacedItem With {.Text = rest.Substring(0, n), .Format = r.Format, .Width = measureOf(rest.Substring(0, n)), .Height = h, .Ascent = a})
                                             rest = rest.Substring(n)
                                         Loop
