@@ -165,6 +165,18 @@ Namespace TXTextControl
             Return doc
         End Function
 
+        ''' <summary>The pieces of a header's text between its tabs, each with its place in points from the left margin: a tab goes on to
+        ''' the next half inch, as in a paragraph without tab stops (the header keeps none).</summary>
+        Friend Function HeaderPieces(ByVal text As String, ByVal measure As Func(Of String, Single)) As List(Of KeyValuePair(Of Single, String))
+            Dim pieces As New List(Of KeyValuePair(Of Single, String)), x As Single = 0
+            For Each piece As String In text.Split(ControlChars.Tab)
+                If pieces.Count > 0 Then x = (Math.Floor(x / 36) + 1) * 36
+                pieces.Add(New KeyValuePair(Of Single, String)(x, piece))
+                x += measure(piece)
+            Next
+            Return pieces
+        End Function
+
         ''' <summary>Words with their trailing spaces, and tabs and page breaks on their own.</summary>
         Private Function SplitWords(ByVal s As String) As List(Of String)
             Dim result As New List(Of String)
@@ -213,7 +225,9 @@ Namespace TXTextControl
                     g.PageUnit = If(k = 1, GraphicsUnit.Point, GraphicsUnit.Display)
                     If laid.Header IsNot Nothing Then
                         Using f As Font = laid.HeaderFormat.ToFont(GraphicsUnit.World, k)
-                            g.DrawString(laid.Header.TextForPage(page), f, Brushes.Black, laid.Left * k, laid.HeaderY * k)
+                            For Each piece In HeaderPieces(laid.Header.TextForPage(page), Function(t) g.MeasureString(t, f, PointF.Empty, StringFormat.GenericTypographic).Width / k)
+                                g.DrawString(piece.Value, f, Brushes.Black, (laid.Left + piece.Key) * k, laid.HeaderY * k)
+                            Next
                         End Using
                     End If
                     For Each it In laid.Items.Where(Function(i) i.Page = page)

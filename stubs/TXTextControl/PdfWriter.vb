@@ -23,7 +23,11 @@ Namespace TXTextControl
                     page.Width = XUnit.FromPoint(laid.PageWidth)
                     page.Height = XUnit.FromPoint(laid.PageHeight)
                     Using g As XGraphics = XGraphics.FromPdfPage(page)
-                        If laid.Header IsNot Nothing Then DrawText(g, laid.Header.TextForPage(n), laid.HeaderFormat, laid.Left, laid.HeaderY)
+                        If laid.Header IsNot Nothing Then
+                            For Each piece In PageRenderer.HeaderPieces(laid.Header.TextForPage(n), Function(t) CSng(g.MeasureString(t, PdfFont(laid.HeaderFormat)).Width))
+                                DrawText(g, piece.Value, laid.HeaderFormat, laid.Left + piece.Key, laid.HeaderY)
+                            Next
+                        End If
                         Dim pageNumber As Integer = n
                         For Each it In laid.Items.Where(Function(i) i.Page = pageNumber)
                             If it.Image IsNot Nothing Then
