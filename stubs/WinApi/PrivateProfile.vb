@@ -72,7 +72,8 @@ Public Module PrivateProfile
         End If
         Try
             file.SetLength(0)
-            Using writer As New StreamWriter(file, New UTF8Encoding(False), 1024, True)
+            ' The writer closes the file here, so a close whose last bytes a full disk refuses returns 0 too.
+            Using writer As New StreamWriter(file, New UTF8Encoding(False), 1024, False)
                 For Each line As String In lines
                     writer.WriteLine(line)
                 Next
