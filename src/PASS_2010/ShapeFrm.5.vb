@@ -85,6 +85,9 @@ Partial Public NotInheritable Class ShapeFrm
             Me.Height = 624
             If AppGlobals.AnalysisData.ScalingActive = True Then
                 ScreenLayoutHelper.ScaleForm(Me)
+                ' RefreshPanels placed the rows at scaled places above, which the form's scaling scaled again.
+                RefreshPanels()
+                LoadState = 0
                 Dim Y_Point, X_Point As Integer
                 Dim Shift As Boolean
                 Y_Point = _symbolButtons(0).Top

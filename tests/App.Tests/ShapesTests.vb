@@ -118,6 +118,39 @@ Public Class ShapesTests
         Assert.Empty(outside)
     End Sub
 
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page
+    ' (10) on a screen the start scales (144 DPI: 1.03 * 144 / 120), shows its three rows of boxes apart and inside
+    ' its window, as RefreshPanels places them for the scaled form.
+    <Fact>
+    Public Sub ScaledSymbolDialogOpensWithItsRowsApart()
+        Dim shape As Charting2.ShapeStructure
+        shape.ShapeType = 1
+        shape.CharacterSet = 10
+        shape.FontName = "Arial"
+        Dim overlaps As New List(Of String)
+        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+        AddHandler dialog.Shown, Sub()
+                                     Dim boxes As Control() = {dialog.ScaleComboBox, dialog.ShapeComboBox, dialog.ReadSpinBox}
+                                     For Each box In boxes
+                                         If Not box.Visible OrElse Not InsideWindow(box) Then overlaps.Add(box.Name)
+                                         overlaps.AddRange(boxes.Where(Function(other) other IsNot box AndAlso other.Bounds.IntersectsWith(box.Bounds)).Select(Function(other) box.Name & "/" & other.Name))
+                                     Next
+                                     dialog.Btn_Cancel.PerformClick()
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
+                                 End Sub
+        AppGlobals.AnalysisData.ScaleFactorX = 1.236
+        AppGlobals.AnalysisData.ScaleFactorY = 1.236
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            EditShapeWithThePointerOffTheGrid(shape)
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+        Assert.Empty(overlaps)
+    End Sub
+
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol, shows the headings whose
     ' texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside its window, over the
     ' code page's row.
