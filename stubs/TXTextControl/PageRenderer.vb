@@ -224,8 +224,10 @@ Namespace TXTextControl
                     If doc.PrintController IsNot Nothing AndAlso doc.PrintController.IsPreview Then k = 100 / 72.0F
                     g.PageUnit = If(k = 1, GraphicsUnit.Point, GraphicsUnit.Display)
                     If laid.Header IsNot Nothing Then
-                        Using f As Font = laid.HeaderFormat.ToFont(GraphicsUnit.World, k)
-                            For Each piece In HeaderPieces(laid.Header.TextForPage(page), Function(t) g.MeasureString(t, f, PointF.Empty, StringFormat.GenericTypographic).Width / k)
+                        Using f As Font = laid.HeaderFormat.ToFont(GraphicsUnit.World, k), fmt As New StringFormat(StringFormat.GenericTypographic)
+                            ' A piece's blanks before its tab count, as in the body's layout and the PDF.
+                            fmt.FormatFlags = fmt.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+                            For Each piece In HeaderPieces(laid.Header.TextForPage(page), Function(t) g.MeasureString(t, f, PointF.Empty, fmt).Width / k)
                                 g.DrawString(piece.Value, f, Brushes.Black, (laid.Left + piece.Key) * k, laid.HeaderY * k)
                             Next
                         End Using
