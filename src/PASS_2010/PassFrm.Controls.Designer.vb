@@ -639,6 +639,10 @@ Partial Public NotInheritable Class PassFrm
         Me.MainSplitContainer.FixedPanel = FixedPanel.Panel1
         Me.MainSplitContainer.Panel1.Controls.AddRange(New Control() {Me.Tree, Me.panelHelp, Me.PanelTwo, Me.PanelNC2, Me.Panel26})
         Me.MainSplitContainer.Panel2.Controls.AddRange(New Control() {Me.ContentPanel, Me.PanelTitle, Me.ButtonOrange1, Me.ProcButtonMediumBase, Me.SelectedButton})
+        ' The column's strips docked at the top stand in the reverse of the order they were added; Tab takes its rows from
+        ' the top down (the search box the Load focuses first, the help row at the foot last).
+        Dim column() As Control = {Me.Panel26, Me.PanelNC2, Me.PanelTwo, Me.Tree, Me.panelHelp}
+        For i As Integer = 0 To column.Length - 1 : column(i).TabIndex = i : Next
 
         ' The drop-down lists behind the Recent, Favorites and Current buttons; the program fills them.
         Me.RecentList = New System.Windows.Forms.ContextMenuStrip()

@@ -48,6 +48,33 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' The main window's procedure column, docked strips above and below its tree: Tab from the search box (which the
+    ' Load focuses) walks its rows from the top down, the tree after the buttons above it and the help row at its foot
+    ' last. (The Load stops at hidden texts, so the split view is shown in a window of its size.)
+    <Fact>
+    Public Sub MainWindowColumnTabWalksItsRowsFromTheTop()
+        Dim rows As New List(Of String)
+        Using main As New PASS_2010.PassFrm, host As New Form With {.ClientSize = main.ClientSize}
+            host.Controls.Add(main.MainSplitContainer)
+            AddHandler host.Shown, Sub()
+                                       Dim current As Control = main.ComboBox
+                                       Do
+                                           host.SelectNextControl(current, True, True, True, True)
+                                           current = host.ActiveControl
+                                           While TypeOf current Is ContainerControl AndAlso CType(current, ContainerControl).ActiveControl IsNot Nothing
+                                               current = CType(current, ContainerControl).ActiveControl
+                                           End While
+                                           If Not main.MainSplitContainer.Panel1.Contains(current) OrElse rows.Count = 9 Then Exit Do
+                                           Dim row As String = If(current Is main.Tree, current.Name, current.Parent.Name)
+                                           If rows.LastOrDefault() <> row Then rows.Add(row)
+                                       Loop
+                                       host.Close()
+                                   End Sub
+            host.ShowDialog()
+        End Using
+        Assert.Equal({"Panel26", "PanelNC2", "PanelTwo", "Tree", "panelHelp"}, rows)
+    End Sub
+
     ' The main window's procedure column keeps the width its Load gives it (SplitterDistance ScaleX(300),
     ' then PlaceFormOnScreen) when the window is placed at the least size the code keeps (710 by 520), so
     ' the category buttons above the tree stand whole in it.
