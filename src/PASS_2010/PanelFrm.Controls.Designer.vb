@@ -597,6 +597,9 @@ Partial Public NotInheritable Class PanelFrm
         Me.Controls.Add(Me.MainPanel)
         Me.Controls.Add(Me.PanelMenuStrip)
         Me.Controls.Add(Me.StatusStrip1)
+        ' Tab takes the strips docked at the top from the top down, then the tab column and the fields and notes beside it.
+        Dim strips() As Control = {Me.PanelMenuStrip, Me.MainPanel, Me.BottomPanel, Me.SidePanel, Me.Panel_TabSectionBack, Me.panel_SplitContainer1}
+        For i As Integer = 0 To strips.Length - 1 : strips(i).TabIndex = i : Next
         Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "PanelFrm"
         Me.panel_SplitContainer1.ResumeLayout(False)

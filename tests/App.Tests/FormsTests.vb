@@ -75,6 +75,34 @@ Public Class FormsTests
         Assert.Equal({"Panel26", "PanelNC2", "PanelTwo", "Tree", "panelHelp"}, rows)
     End Sub
 
+    ' A procedure window's strips docked at the top (the menu bar with its tool bar toggle, the tool bar, the side row with
+    ' Close and help): Tab from the run button at the foot of the fields goes through them from the top down. (The Load
+    ' stops at hidden texts, so they are shown in a window of its size.)
+    <Fact>
+    Public Sub ProcedureWindowTabWalksItsStripsFromTheTop()
+        Dim strips As New List(Of String)
+        Using panel As New PASS_2010.PanelFrm, host As New Form With {.ClientSize = panel.ClientSize}
+            host.Controls.AddRange(panel.Controls.Cast(Of Control)().ToArray())
+            AddHandler host.Shown, Sub()
+                                       Dim current As Control = panel.GreenButton
+                                       Do
+                                           host.SelectNextControl(current, True, True, True, True)
+                                           current = host.ActiveControl
+                                           While TypeOf current Is ContainerControl AndAlso CType(current, ContainerControl).ActiveControl IsNot Nothing
+                                               current = CType(current, ContainerControl).ActiveControl
+                                           End While
+                                           Dim strip As Control = current
+                                           While strip.Parent IsNot host : strip = strip.Parent : End While
+                                           If strip Is panel.panel_SplitContainer1 OrElse strips.Count = 9 Then Exit Do
+                                           If strips.LastOrDefault() <> strip.Name Then strips.Add(strip.Name)
+                                       Loop
+                                       host.Close()
+                                   End Sub
+            host.ShowDialog()
+        End Using
+        Assert.Equal({"PanelMenuStrip", "MainPanel", "SidePanel"}, strips)
+    End Sub
+
     ' The main window's procedure column keeps the width its Load gives it (SplitterDistance ScaleX(300),
     ' then PlaceFormOnScreen) when the window is placed at the least size the code keeps (710 by 520), so
     ' the category buttons above the tree stand whole in it.
