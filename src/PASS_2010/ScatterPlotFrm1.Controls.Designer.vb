@@ -3538,6 +3538,8 @@ Partial Class ScatterPlotFrm1
         Me.Btn_PDF.Size = New System.Drawing.Size(26, 26)
         AddHandler Me.Btn_PDF.Click, AddressOf ShowMessage
         Me.Panel_Buttons.Controls.Add(Me.Btn_PDF)
+        ' The PDF button stands left of Help: Tab takes it first, as in the chi-square window's help pair.
+        Me.Btn_PDF.TabIndex = 2 : Me.Btn_Help.TabIndex = 3
         ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
         For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
         ' The settings file's open and save buttons stand at the strip's left.

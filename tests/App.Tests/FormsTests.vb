@@ -224,6 +224,28 @@ Public Class FormsTests
         Assert.Equal({GetType(PASS_2010.RegistrationFrm), GetType(PASS_2010.CitationFrm)}, opened)
     End Sub
 
+    ' The scatter-plot editor's button strip: Tab from Cancel takes its help pair as it stands, the PDF button left of
+    ' Help first, as in the chi-square window's pair. (The Load stops at hidden texts, so the strip is shown in a window
+    ' of its size.)
+    <Fact>
+    Public Sub ScatterEditorTabTakesItsHelpPairFromTheLeft()
+        Dim walked As New List(Of String)
+        Using editor As New PASS_2010.ScatterPlotFrm1, host As New Form With {.ClientSize = editor.Panel_Buttons.Size}
+            host.Controls.Add(editor.Panel_Buttons)
+            AddHandler host.Shown, Sub()
+                                       Dim current As Control = editor.Btn_Cancel
+                                       For Each press In {1, 2}
+                                           host.SelectNextControl(current, True, True, True, True)
+                                           current = host.ActiveControl
+                                           walked.Add(current.Name)
+                                       Next
+                                       host.Close()
+                                   End Sub
+            host.ShowDialog()
+        End Using
+        Assert.Equal({"Btn_PDF", "Btn_Help"}, walked)
+    End Sub
+
     ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
     ' LabelFormatter.ApplyLabelTemplate) and the document ShowMessage names, each through
     ' ShellHelper.OpenPath, which names a missing document in a message under title 486. The
