@@ -133,7 +133,7 @@ Namespace TXTextControl
                                                 x = stopAt.Key / 20.0F
                                             End If
                                         Else
-                                            x = (Math.Floor(x / 36) + 1) * 36
+                                            x = NextDefaultStop(x)
                                         End If
                                         lineHeight = Math.Max(lineHeight, h)
                                     ElseIf piece = ChrW(12) Then
@@ -170,11 +170,16 @@ Namespace TXTextControl
         Friend Function HeaderPieces(ByVal text As String, ByVal measure As Func(Of String, Single)) As List(Of KeyValuePair(Of Single, String))
             Dim pieces As New List(Of KeyValuePair(Of Single, String)), x As Single = 0
             For Each piece As String In text.Split(ControlChars.Tab)
-                If pieces.Count > 0 Then x = (Math.Floor(x / 36) + 1) * 36
+                If pieces.Count > 0 Then x = NextDefaultStop(x)
                 pieces.Add(New KeyValuePair(Of Single, String)(x, piece))
                 x += measure(piece)
             Next
             Return pieces
+        End Function
+
+        ''' <summary>Where a tab goes from x (points from the left margin) where no tab stop is set: the next half inch.</summary>
+        Private Function NextDefaultStop(ByVal x As Single) As Single
+            Return CSng((Math.Floor(x / 36) + 1) * 36)
         End Function
 
         ''' <summary>Words with their trailing spaces, and tabs and page breaks on their own.</summary>
