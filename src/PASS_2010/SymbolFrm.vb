@@ -203,6 +203,8 @@ Public Class SymbolFrm
                 Case Btn_Shape0.Name
                     _symbol.Shape.Value = AppGlobals.LayoutSettings.Codes(b)
                     prev_Symbol.Shape.Value = AppGlobals.LayoutSettings.Codes(b)
+                    ' The grid's shapes are of the shape dialog's first type, as the symbol presets' are.
+                    prev_Symbol.Shape.ShapeType = 0
                     PlotHelpers.ConfigureSymbolButton(Sb, prev_Symbol)
                     ' _symbol takes the shape as ConfigureSymbolButton leaves it in prev_Symbol,
                     ' keeping both copies equal.

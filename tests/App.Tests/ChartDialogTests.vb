@@ -257,6 +257,31 @@ Public Class ChartDialogTests
         Assert.NotEqual(-999, start)
     End Sub
 
+    ' The symbol dialog (AxisTextDrawing.EditSymbol) on a text symbol: a shape picked from its shape button's grid
+    ' is of the shape dialog's first type, as the shape dialog's own picks and the symbol presets are, so the shape
+    ' dialog opened then on it and closed with OK unchanged hands the picked shape back (it opened on the text type,
+    ' which turned the symbol back into the text).
+    <Fact>
+    Public Sub SymbolGridShapeStaysThroughTheShapeDialog()
+        PlotParameterReader.BuildCharacterMap()
+        PlotParameterReader.PopulateSymbolTables()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim symbol As Charting2.SymbolStructure = plot.Symbols.Group(1)
+        symbol.Shape.ShapeType = 3 : symbol.Shape.Value = -999 : symbol.Shape.Text = "A"
+        symbol.Shape.FontName = New Drawing.Text.InstalledFontCollection().Families(0).Name
+        Dim dialog As PASS_2010.SymbolFrm = MyServices.Forms.SymbolFrm
+        AddHandler dialog.Shown, Sub()
+                                     PickCell(dialog.Btn_Shape0, 2)
+                                     Dim shapeDialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
+                                     AddHandler shapeDialog.Shown, Sub() shapeDialog.Btn_OK.PerformClick()
+                                     GetType(Controls.PopupGridButton).GetMethod("OnCustomPicked", HiddenMember).Invoke(dialog.Btn_Shape0, Nothing)
+                                     dialog.OkBtn.PerformClick()
+                                 End Sub
+        AxisTextDrawing.EditSymbol(symbol, "", 16)
+        Assert.Equal(AppGlobals.LayoutSettings.Codes(2), symbol.Shape.Value)
+    End Sub
+
     ' The shape dialog as the symbol dialog opens it (PlotHelpers.EditShape) shows its after preview, which each pick
     ' draws into (HandleSymbolClick, the text box), within its panel with each of its four shape types: type 0 hides
     ' the inputs' panel and type 3 the symbol grid's.
