@@ -2690,6 +2690,10 @@ Partial Class HistogramFrm
         Me.Btn_Cancel.Size = New System.Drawing.Size(100, 26)
         AddHandler Me.Btn_Cancel.Click, AddressOf OnCancelClick
         Me.Panel_Buttons.Controls.Add(Me.Btn_Cancel)
+        ' The help panel, declared with the PDF and Help buttons it holds as in the chi-square window, stands left of OK
+        ' as the scatter editor's pair does; Tab takes PDF, then Help.
+        Me.PanelHelp = New Controls.PanelNC()
+        PlaceControl(Me.PanelHelp, "PanelHelp", Me.Panel_Buttons, 722, 4, 52, 28)
         ' The code places the window narrower than this layout (957 by default, 618 at least): the buttons keep to its right edge.
         For Each button As Control In Me.Panel_Buttons.Controls : button.Anchor = AnchorStyles.Top Or AnchorStyles.Right : Next
         ' The settings file's open and save buttons stand at the strip's left.
@@ -3191,11 +3195,12 @@ Partial Class HistogramFrm
         PlaceControl(Me.Line1Vert_Panel, "Line1Vert_Panel", Me.TabPanel_13, 6, 3034, 170, 24)
         PlaceControl(Me.Line2Vert_Panel, "Line2Vert_Panel", Me.TabPanel_12, 6, 754, 170, 24)
         PlaceControl(Me.Panel42, "Panel42", Me.TabPanel_13, 182, 3064, 170, 24)
-        PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.TabPanel_13, 358, 3064, 140, 28)
-        PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.TabPanel_13, 6, 3098, 140, 28)
-        ' The help and PDF buttons show their icons, which the Load scales on a scaled screen (ResizeImage).
+        PlaceControl(Me.ButtonPdf, "ButtonPdf", Me.PanelHelp, 0, 1, 26, 26)
+        PlaceControl(Me.ButtonHelp, "ButtonHelp", Me.PanelHelp, 26, 1, 26, 26)
+        ' The help and PDF buttons show their icons, which the Load scales on a scaled screen (ResizeImage), and no caption.
         Me.ButtonHelp.Image = Global.Charting.ImageResources.Help_Small
         Me.ButtonPdf.Image = Global.Charting.ImageResources.HelpPDF_Small
+        Me.ButtonHelp.Text = "" : Me.ButtonPdf.Text = ""
         PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 3098, 140, 28)
         ' Beyond 0..100: the plot area (500 by 500 by default) and the comment and legend shifts in
         ' the text-layout dialog's pixel range, the comment angle in its -90..90, and the density

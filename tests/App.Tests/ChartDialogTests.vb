@@ -2273,6 +2273,31 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
+    ' The histogram editor's help and PDF buttons stand in the window the Load places (PlaceFormOnScreen: 957 wide by
+    ' default, 618 at least), without scrolling: in their help panel in the foot strip, not at the foot of a page.
+    <Fact>
+    Public Sub HistogramEditorHelpPairStandsInTheWindow()
+        Using editor As New PASS_2010.HistogramFrm
+            Dim outside As Func(Of String) = Function()
+                                                 Dim names As New List(Of String)
+                                                 For Each button As Control In {editor.ButtonPdf, editor.ButtonHelp}
+                                                     Dim place As Drawing.Rectangle = button.Bounds
+                                                     Dim holder As Control = button.Parent
+                                                     While holder IsNot editor
+                                                         place.Offset(holder.Location)
+                                                         holder = holder.Parent
+                                                     End While
+                                                     If Not editor.ClientRectangle.Contains(place) Then names.Add(button.Name)
+                                                 Next
+                                                 Return String.Join(",", names)
+                                             End Function
+            ScreenLayoutHelper.PlaceFormOnScreen(editor, 957, 770, 618, 770, "")
+            Assert.Equal("", outside())
+            editor.Width = ScreenLayoutHelper.ScaleX(618)
+            Assert.Equal("", outside())
+        End Using
+    End Sub
+
     ' The histogram editor's Load on a scaled screen (as the start scales at 96 DPI: 1.03 * 96 / 120)
     ' scales its help and PDF buttons' icons and sets the largest-unique-values box just right of its
     ' label (SpinBox53 beside Label52, which the bin-type options enable together), where no other
