@@ -3201,7 +3201,6 @@ Partial Class HistogramFrm
         Me.ButtonHelp.Image = Global.Charting.ImageResources.Help_Small
         Me.ButtonPdf.Image = Global.Charting.ImageResources.HelpPDF_Small
         Me.ButtonHelp.Text = "" : Me.ButtonPdf.Text = ""
-        PlaceControl(Me._btnOrange1, "_btnOrange1", Me.TabPanel_13, 328, 3098, 140, 28)
         ' Beyond 0..100: the plot area (500 by 500 by default) and the comment and legend shifts in
         ' the text-layout dialog's pixel range, the comment angle in its -90..90, and the density
         ' trace's and normal curve's points up to the density-trace dialog's 1000.

@@ -2273,6 +2273,20 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
+    ' The histogram editor's first selected side button (_btnOrange1, which the Load's WireUpButtons hands on to side
+    ' button 5 and deselects) is a placeholder that stands on no page: a button captioned with its own name, doing
+    ' nothing, stood at the foot of TabPanel_13.
+    <Fact>
+    Public Sub HistogramEditorPlaceholderSideButtonStandsOnNoPage()
+        Using editor As New PASS_2010.HistogramFrm
+            Dim placeholder As Control = CType(GetHidden(editor, "_btnOrange1"), Control)
+            SetHidden(editor, "WorkerState", 1)
+            CallHidden(editor, "HandleFormLoad", editor, EventArgs.Empty)
+            Assert.NotSame(placeholder, GetHidden(editor, "_btnOrange1"))
+            Assert.Null(placeholder.Parent)
+        End Using
+    End Sub
+
     ' The histogram editor's help and PDF buttons stand in the window the Load places (PlaceFormOnScreen: 957 wide by
     ' default, 618 at least), without scrolling: in their help panel in the foot strip, not at the foot of a page.
     <Fact>
