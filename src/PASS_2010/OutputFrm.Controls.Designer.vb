@@ -389,10 +389,10 @@ Partial Public NotInheritable Class OutputFrm
         Me.BackButton = NewToolbarButton("BackButton", 0, Global.Charting.ImageResources.Help_Small)
         Me.HomeButton = NewToolbarButton("HomeButton", 0, Global.Charting.ImageResources.HelpPDF_Small)
         Me.TenthButton.Bounds = New Rectangle(0, 4, 30, 30)
-        Me.BackButton.Bounds = New Rectangle(0, 38, 30, 30)
-        Me.HomeButton.Bounds = New Rectangle(0, 72, 30, 30)
-        Me.LogoPictureBox = New System.Windows.Forms.PictureBox() With {.Name = "LogoPictureBox", .Bounds = New Rectangle(0, 110, 30, 30), .BackgroundImage = Global.Charting.ImageResources.OutputIcon.ToBitmap(), .BackgroundImageLayout = ImageLayout.Zoom}
-        Me.ButtonPanel.Controls.AddRange(New Control() {Me.TenthButton, Me.BackButton, Me.HomeButton, Me.LogoPictureBox})
+        Me.LogoPictureBox = New System.Windows.Forms.PictureBox() With {.Name = "LogoPictureBox", .Bounds = New Rectangle(0, 38, 30, 30), .BackgroundImage = Global.Charting.ImageResources.OutputIcon.ToBitmap(), .BackgroundImageLayout = ImageLayout.Zoom}
+        ' The strip holds only the two controls SetTreeViewVisible hides as it narrows the strip to 10 pixels; the
+        ' help and PDF twins of the tool bar's NinthButton and EighthButton stand on no container.
+        Me.ButtonPanel.Controls.AddRange(New Control() {Me.TenthButton, Me.LogoPictureBox})
         Me.FilterPanel = New Global.Controls.PanelNC() With {.Name = "FilterPanel", .Dock = DockStyle.Fill, .BackColor = Color.Gray}
         Me.TextRuler = New Global.TXTextControl.RulerBar() With {.Name = "TextRuler", .Dock = DockStyle.Top}
         Me.textControl1 = New Global.TXTextControl.TextControl() With {.Name = "textControl1", .Dock = DockStyle.Fill, .ContextMenuStrip = Me.ContextMenuEdit}

@@ -143,6 +143,20 @@ Public Class ReportTests
         Assert.Equal("Power", Windows.Forms.Clipboard.GetText())
     End Sub
 
+    ' The tree button beside the report (shown while the navigation tree is hidden) shows the tree and narrows its strip
+    ' to 10 pixels, leaving none of the strip's controls cut there; the help and PDF buttons stayed in it as slivers.
+    <Fact>
+    Public Sub TreeShownLeavesNoControlCutInTheStripBesideTheReport()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), host As New Windows.Forms.Form
+            host.Controls.Add(output.MainSplitContainer)
+            host.Show()
+            Click(output.TenthButton)
+            Dim strip As Windows.Forms.Control = output.ButtonPanel
+            Assert.Equal(10, strip.Width)
+            Assert.Empty(strip.Controls.Cast(Of Windows.Forms.Control)().Where(Function(c) c.Visible AndAlso c.Right > strip.ClientSize.Width).Select(Function(c) c.Name))
+        End Using
+    End Sub
+
     ' When the picture window can't be opened on the selected picture (its picture data holds no
     ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
     ' temporary file that the attempt wrote.
