@@ -2258,14 +2258,16 @@ Public Class ChartDialogTests
 
     ' A chart editor placed as its Load places it (PlaceFormOnScreen: 957 wide by default, no stored
     ' size), and narrowed to the least width the code keeps (618), shows the buttons of its foot strip
-    ' (OK, Cancel; the scatter editor's help and PDF) whole in the strip.
+    ' (OK, Cancel, the PDF and help pair; the histogram editor's pair in its help panel, not at the foot of a
+    ' page) whole in the strip.
     <Theory>
-    <InlineData(GetType(PASS_2010.HistogramFrm), 770)>
-    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), 790)>
-    Public Sub ChartEditorFootButtonsStayInsideTheWindow(ByVal editorType As Type, ByVal height As Integer)
+    <InlineData(GetType(PASS_2010.HistogramFrm), 770, "ButtonPdf", "ButtonHelp")>
+    <InlineData(GetType(PASS_2010.ScatterPlotFrm1), 790, "Btn_PDF", "Btn_Help")>
+    Public Sub ChartEditorFootButtonsStayInsideTheWindow(ByVal editorType As Type, ByVal height As Integer, ByVal pdfButton As String, ByVal helpButton As String)
         Using editor As Form = CType(Activator.CreateInstance(editorType), Form)
             Dim strip As Control = editor.Controls("Panel_Buttons")
-            Dim cut As Func(Of String) = Function() String.Join(",", strip.Controls.Cast(Of Control)().Where(Function(b) Not strip.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
+            Dim pair = {pdfButton, helpButton}.Select(Function(name) editor.Controls.Find(name, True).First())
+            Dim cut As Func(Of String) = Function() String.Join(",", strip.Controls.Cast(Of Control)().Concat(pair).Where(Function(b) Not strip.Contains(b) OrElse Not b.Parent.ClientRectangle.Contains(b.Bounds)).Select(Function(b) b.Name))
             ScreenLayoutHelper.PlaceFormOnScreen(editor, 957, height, 618, height, "")
             Assert.Equal("", cut())
             editor.Width = ScreenLayoutHelper.ScaleX(618)
@@ -2273,61 +2275,27 @@ Public Class ChartDialogTests
         End Using
     End Sub
 
-    ' The histogram editor's first selected side button (_btnOrange1, which the Load's WireUpButtons hands on to side
-    ' button 5 and deselects) is a placeholder that stands on no page: a button captioned with its own name, doing
-    ' nothing, stood at the foot of TabPanel_13.
-    <Fact>
-    Public Sub HistogramEditorPlaceholderSideButtonStandsOnNoPage()
-        Using editor As New PASS_2010.HistogramFrm
-            Dim placeholder As Control = CType(GetHidden(editor, "_btnOrange1"), Control)
-            SetHidden(editor, "WorkerState", 1)
-            CallHidden(editor, "HandleFormLoad", editor, EventArgs.Empty)
-            Assert.NotSame(placeholder, GetHidden(editor, "_btnOrange1"))
-            Assert.Null(placeholder.Parent)
-        End Using
-    End Sub
-
-    ' The histogram editor's help and PDF buttons stand in the window the Load places (PlaceFormOnScreen: 957 wide by
-    ' default, 618 at least), without scrolling: in their help panel in the foot strip, not at the foot of a page.
-    <Fact>
-    Public Sub HistogramEditorHelpPairStandsInTheWindow()
-        Using editor As New PASS_2010.HistogramFrm
-            Dim outside As Func(Of String) = Function()
-                                                 Dim names As New List(Of String)
-                                                 For Each button As Control In {editor.ButtonPdf, editor.ButtonHelp}
-                                                     Dim place As Drawing.Rectangle = button.Bounds
-                                                     Dim holder As Control = button.Parent
-                                                     While holder IsNot editor
-                                                         place.Offset(holder.Location)
-                                                         holder = holder.Parent
-                                                     End While
-                                                     If Not editor.ClientRectangle.Contains(place) Then names.Add(button.Name)
-                                                 Next
-                                                 Return String.Join(",", names)
-                                             End Function
-            ScreenLayoutHelper.PlaceFormOnScreen(editor, 957, 770, 618, 770, "")
-            Assert.Equal("", outside())
-            editor.Width = ScreenLayoutHelper.ScaleX(618)
-            Assert.Equal("", outside())
-        End Using
-    End Sub
-
     ' The histogram editor's Load on a scaled screen (as the start scales at 96 DPI: 1.03 * 96 / 120)
     ' scales its help and PDF buttons' icons and sets the largest-unique-values box just right of its
     ' label (SpinBox53 beside Label52, which the bin-type options enable together), where no other
-    ' control of the page covers it. (The chart is not drawn.)
+    ' control of the page covers it; its first selected side button (_btnOrange1, which the Load's WireUpButtons
+    ' hands on to side button 5 and deselects) is a placeholder that stands on no page: a button captioned with its
+    ' own name, doing nothing, stood at the foot of TabPanel_13. (The chart is not drawn.)
     <Fact>
-    Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabel()
+    Public Sub ScaledHistogramEditorLoadsWithItsUniqueValuesBoxBesideItsLabelAndItsPlaceholderOnNoPage()
         AppGlobals.AnalysisData.ScaleFactorX = 0.824
         AppGlobals.AnalysisData.ScaleFactorY = 0.824
         AppGlobals.AnalysisData.ScalingActive = True
         Try
             Using editor As New PASS_2010.HistogramFrm
+                Dim placeholder As Control = CType(GetHidden(editor, "_btnOrange1"), Control)
                 SetHidden(editor, "WorkerState", 1)
                 CallHidden(editor, "HandleFormLoad", editor, EventArgs.Empty)
                 Dim box As Control = editor.SpinBox53, label As Control = editor.Label52Get
                 Assert.Same(label.Parent, box.Parent)
                 Assert.Empty(box.Parent.Controls.Cast(Of Control)().Where(Function(c) c IsNot box AndAlso c.Visible AndAlso c.Bounds.IntersectsWith(box.Bounds)).Select(Function(c) c.Name))
+                Assert.NotSame(placeholder, GetHidden(editor, "_btnOrange1"))
+                Assert.Null(placeholder.Parent)
             End Using
         Finally
             AppGlobals.AnalysisData.ScalingActive = False

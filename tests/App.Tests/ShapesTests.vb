@@ -151,41 +151,25 @@ Public Class ShapesTests
         Assert.Empty(overlaps)
     End Sub
 
-    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol, shows the headings whose
-    ' texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside its window, over the
-    ' code page's row.
+    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page (10),
+    ' shows the headings whose texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside
+    ' its window, over the code page's row; with each type that shows inputs, Tab from the selected type walks them
+    ' from the top down as RefreshPanels lays out their rows (the code page's row last), each in sight, and then leaves
+    ' the inputs.
     <Fact>
-    Public Sub SymbolDialogShowsItsHeadingsInsideItsWindow()
+    Public Sub SymbolDialogShowsItsHeadingsAndTabWalksTheInputsInSightFromTheTop()
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
         shape.CharacterSet = 10
         shape.FontName = "Arial"
         Dim whole As New List(Of String)
+        Dim walks As New List(Of String)
         Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
         AddHandler dialog.Shown, Sub()
                                      For Each heading In {dialog.TitleUnderline, dialog.SectionUnderline}
                                          If heading.Visible AndAlso InsideWindow(heading) AndAlso heading.Height >= heading.Font.Height AndAlso
                                              Not heading.Parent.RectangleToScreen(heading.Bounds).IntersectsWith(dialog.InputsPanel.RectangleToScreen(dialog.ReadSpinBox.Bounds)) Then whole.Add(heading.LabelText)
                                      Next
-                                     dialog.Btn_Cancel.PerformClick()
-                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
-                                 End Sub
-        EditShapeWithThePointerOffTheGrid(shape)
-        Assert.Equal({"289975", "290020"}, whole)
-    End Sub
-
-    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page (10):
-    ' with each type that shows inputs, Tab from the selected type walks them from the top down as RefreshPanels lays
-    ' out their rows (the code page's row last), each in sight, and then leaves the inputs.
-    <Fact>
-    Public Sub SymbolDialogTabWalksTheInputsInSightFromTheTop()
-        Dim shape As Charting2.ShapeStructure
-        shape.ShapeType = 1
-        shape.CharacterSet = 10
-        shape.FontName = "Arial"
-        Dim walks As New List(Of String)
-        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
-        AddHandler dialog.Shown, Sub()
                                      Dim buttons = CType(GetHidden(dialog, "Buttons"), Controls.ButtonOrange())
                                      For Each typeButton In {buttons(2), buttons(3), buttons(1)}
                                          CallHidden(dialog, "OnButtonMouseDown", typeButton, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
@@ -204,6 +188,7 @@ Public Class ShapesTests
                                      dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
                                  End Sub
         EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Equal({"289975", "290020"}, whole)
         Assert.Equal({"UnitComboBox StyleComboBox", "NotesTextBox ColorComboBox", "ScaleComboBox ShapeComboBox ReadSpinBox"}, walks)
     End Sub
 
