@@ -59,11 +59,7 @@ Public Class FormsTests
             AddHandler host.Shown, Sub()
                                        Dim current As Control = main.ComboBox
                                        Do
-                                           host.SelectNextControl(current, True, True, True, True)
-                                           current = host.ActiveControl
-                                           While TypeOf current Is ContainerControl AndAlso CType(current, ContainerControl).ActiveControl IsNot Nothing
-                                               current = CType(current, ContainerControl).ActiveControl
-                                           End While
+                                           current = TabFrom(host, current)
                                            If Not main.MainSplitContainer.Panel1.Contains(current) OrElse rows.Count = 9 Then Exit Do
                                            Dim row As String = If(current Is main.Tree, current.Name, current.Parent.Name)
                                            If rows.LastOrDefault() <> row Then rows.Add(row)
@@ -86,11 +82,7 @@ Public Class FormsTests
             AddHandler host.Shown, Sub()
                                        Dim current As Control = panel.GreenButton
                                        Do
-                                           host.SelectNextControl(current, True, True, True, True)
-                                           current = host.ActiveControl
-                                           While TypeOf current Is ContainerControl AndAlso CType(current, ContainerControl).ActiveControl IsNot Nothing
-                                               current = CType(current, ContainerControl).ActiveControl
-                                           End While
+                                           current = TabFrom(host, current)
                                            Dim strip As Control = current
                                            While strip.Parent IsNot host : strip = strip.Parent : End While
                                            If strip Is panel.panel_SplitContainer1 OrElse strips.Count = 9 Then Exit Do
@@ -102,6 +94,17 @@ Public Class FormsTests
         End Using
         Assert.Equal({"PanelMenuStrip", "MainPanel", "SidePanel"}, strips)
     End Sub
+
+    ' The control that Tab from current reaches in the window shown (SelectNextControl, as the Tab key does), inside any
+    ' container it enters (the host window is not focused under Xvfb, so no control reports Focused).
+    Private Shared Function TabFrom(ByVal host As Form, ByVal current As Control) As Control
+        host.SelectNextControl(current, True, True, True, True)
+        current = host.ActiveControl
+        While TypeOf current Is ContainerControl AndAlso CType(current, ContainerControl).ActiveControl IsNot Nothing
+            current = CType(current, ContainerControl).ActiveControl
+        End While
+        Return current
+    End Function
 
     ' The main window's procedure column keeps the width its Load gives it (SplitterDistance ScaleX(300),
     ' then PlaceFormOnScreen) when the window is placed at the least size the code keeps (710 by 520), so
@@ -205,6 +208,7 @@ Public Class FormsTests
     Public Sub SerialNumberAndCitationItemsOpenTheirDialogs()
         Charting.AppGlobals.PageLayoutSettings = New Charting.Codes.PageLayout2
         ' The registration dialog writes the serial to the licence settings file as it closes.
+        Dim layoutFileBefore As String = Charting.AppGlobals.StatusText
         Charting.AppGlobals.StatusText = IO.Path.Combine(IO.Path.GetTempPath(), "registration-" & Guid.NewGuid().ToString("N") & ".ini")
         Dim opened As New List(Of Type)
         Dim main As PASS_2010.PassFrm = Charting.MyServices.Forms.GetPassForm()
@@ -221,6 +225,7 @@ Public Class FormsTests
             Next
         End Using
         IO.File.Delete(Charting.AppGlobals.StatusText)
+        Charting.AppGlobals.StatusText = layoutFileBefore
         Assert.Equal({GetType(PASS_2010.RegistrationFrm), GetType(PASS_2010.CitationFrm)}, opened)
     End Sub
 
@@ -235,8 +240,7 @@ Public Class FormsTests
             AddHandler host.Shown, Sub()
                                        Dim current As Control = editor.Btn_Cancel
                                        For Each press In {1, 2}
-                                           host.SelectNextControl(current, True, True, True, True)
-                                           current = host.ActiveControl
+                                           current = TabFrom(host, current)
                                            walked.Add(current.Name)
                                        Next
                                        host.Close()

@@ -3,12 +3,16 @@ Imports Charting
 Public Class LicenceTests
     Implements IDisposable
 
-    ' Each test's settings folder, deleted after it with the licence settings file named in it.
+    ' Each test's settings folder, deleted after it with the licence settings file named in it; the files named before
+    ' are named again after the test.
     Private ReadOnly folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly layoutFileBefore As String = AppGlobals.StatusText
+    Private ReadOnly settingsBefore() As String = {AppGlobals.SourceName, AppGlobals.TargetName}
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AppGlobals.StatusText = layoutFileBefore
+        AppGlobals.SourceName = settingsBefore(0)
+        AppGlobals.TargetName = settingsBefore(1)
         IO.Directory.Delete(folder, True)
     End Sub
 
