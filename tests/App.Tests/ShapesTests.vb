@@ -94,30 +94,6 @@ Public Class ShapesTests
         Assert.Equal(CInt(picked), shape.Value)
     End Sub
 
-    ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with
-    ' a code page (10), shows the characters of the set (RenderSymbolGrid) and the code page's box and
-    ' label (RefreshPanels) inside its window, where each can be reached.
-    <Fact>
-    Public Sub SymbolDialogShowsEveryCharacterInsideItsWindow()
-        Dim shape As Charting2.ShapeStructure
-        shape.ShapeType = 1
-        shape.CharacterSet = 10
-        shape.FontName = "Arial"
-        Dim shown, outside As New List(Of String)
-        Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
-        AddHandler dialog.Shown, Sub()
-                                     For Each symbol As Control In dialog.ReadPanel.Controls.Cast(Of Control)().Concat(New Control() {dialog.ReadSpinBox, dialog.Label01}).Where(Function(b) b.Visible)
-                                         shown.Add(symbol.Name)
-                                         If Not InsideWindow(symbol) Then outside.Add(symbol.Name)
-                                     Next
-                                     dialog.Btn_Cancel.PerformClick()
-                                     dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
-                                 End Sub
-        EditShapeWithThePointerOffTheGrid(shape)
-        Assert.Contains("Label01", shown)
-        Assert.Empty(outside)
-    End Sub
-
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page
     ' (10) on a screen the start scales (144 DPI: 1.03 * 144 / 120), shows its three rows of boxes apart and inside
     ' its window, as RefreshPanels places them for the scaled form.
@@ -152,20 +128,26 @@ Public Class ShapesTests
     End Sub
 
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page (10),
-    ' shows the headings whose texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside
+    ' shows the characters of the set (RenderSymbolGrid) and the code page's box and label (RefreshPanels) inside its
+    ' window, where each can be reached, and the headings whose texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside
     ' its window, over the code page's row; with each type that shows inputs, Tab from the selected type walks them
     ' from the top down as RefreshPanels lays out their rows (the code page's row last), each in sight, and then leaves
     ' the inputs.
     <Fact>
-    Public Sub SymbolDialogShowsItsHeadingsAndTabWalksTheInputsInSightFromTheTop()
+    Public Sub SymbolDialogShowsItsCharactersAndHeadingsAndTabWalksTheInputsInSightFromTheTop()
         Dim shape As Charting2.ShapeStructure
         shape.ShapeType = 1
         shape.CharacterSet = 10
         shape.FontName = "Arial"
         Dim whole As New List(Of String)
         Dim walks As New List(Of String)
+        Dim shown, outside As New List(Of String)
         Dim dialog As PASS_2010.ShapeFrm = My.Forms.ShapeFrm
         AddHandler dialog.Shown, Sub()
+                                     For Each symbol As Control In dialog.ReadPanel.Controls.Cast(Of Control)().Concat(New Control() {dialog.ReadSpinBox, dialog.Label01}).Where(Function(b) b.Visible)
+                                         shown.Add(symbol.Name)
+                                         If Not InsideWindow(symbol) Then outside.Add(symbol.Name)
+                                     Next
                                      For Each heading In {dialog.TitleUnderline, dialog.SectionUnderline}
                                          If heading.Visible AndAlso InsideWindow(heading) AndAlso heading.Height >= heading.Font.Height AndAlso
                                              Not heading.Parent.RectangleToScreen(heading.Bounds).IntersectsWith(dialog.InputsPanel.RectangleToScreen(dialog.ReadSpinBox.Bounds)) Then whole.Add(heading.LabelText)
@@ -188,6 +170,8 @@ Public Class ShapesTests
                                      dialog.BeginInvoke(New MethodInvoker(Sub() If dialog.Visible Then dialog.Close()))
                                  End Sub
         EditShapeWithThePointerOffTheGrid(shape)
+        Assert.Contains("Label01", shown)
+        Assert.Empty(outside)
         Assert.Equal({"289975", "290020"}, whole)
         Assert.Equal({"UnitComboBox StyleComboBox", "NotesTextBox ColorComboBox", "ScaleComboBox ShapeComboBox ReadSpinBox"}, walks)
     End Sub
