@@ -129,10 +129,10 @@ Public Class ShapesTests
 
     ' The symbol dialog, opened as PlotHelpers.EditShape opens it on a character symbol of the set with a code page (10),
     ' shows the characters of the set (RenderSymbolGrid) and the code page's box and label (RefreshPanels) inside its
-    ' window, where each can be reached, and the headings whose texts RefreshPanels sets for the type (the inputs' and the symbol grid's) whole inside
-    ' its window, over the code page's row; with each type that shows inputs, Tab from the selected type walks them
-    ' from the top down as RefreshPanels lays out their rows (the code page's row last), each in sight, and then leaves
-    ' the inputs.
+    ' window, where each can be reached, and the headings whose texts RefreshPanels sets for the type (the inputs' and
+    ' the symbol grid's) whole inside its window, over the code page's row; with each type that shows inputs, Tab from
+    ' the selected type walks them from the top down as RefreshPanels lays out their rows (the code page's row last),
+    ' each in sight, and then leaves the inputs.
     <Fact>
     Public Sub SymbolDialogShowsItsCharactersAndHeadingsAndTabWalksTheInputsInSightFromTheTop()
         Dim shape As Charting2.ShapeStructure
