@@ -173,6 +173,17 @@ Namespace Controls
             If Not PanelNC.ScrollByWheel(Me, VScroll, e) Then MyBase.OnMouseWheel(e)
         End Sub
 
+        ' A control of a scrolling heading panel is scrolled into view as it takes the focus, as a PanelNC's is (Mono left
+        ' the chart editors' long pages where they were, so Tab went on to boxes below the shown part of the page).
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            AddHandler e.Control.Enter, AddressOf ScrollIntoView
+        End Sub
+
+        Private Sub ScrollIntoView(sender As Object, e As EventArgs)
+            If AutoScroll Then ScrollControlIntoView(CType(sender, Control))
+        End Sub
+
         Public Property LabelText As String
             Get
                 Return _labelText
