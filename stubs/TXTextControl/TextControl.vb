@@ -1368,8 +1368,20 @@ Namespace TXTextControl
             ' The box measures a picture's line by its placeholder character alone; each time it measures the text anew,
             ' the text's width is widened to the pictures' right edges, so the horizontal scroll bar reaches a wide picture.
             Dim doc As Object = Document
-            If doc IsNot Nothing Then doc.GetType().GetEvent("WidthChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetAddMethod(True).Invoke(doc, {New EventHandler(Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf WidenToPictures)))})
+            If doc IsNot Nothing Then doc.GetType().GetEvent("WidthChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetAddMethod(True).Invoke(doc, {New EventHandler(AddressOf QueueWidenToPictures)})
         End Sub
+
+        ''' <summary>Widens the text to its pictures once the window is free, once for all the width changes made till then
+        ''' (a long report written row by row changes the width at each write).</summary>
+        Private Sub QueueWidenToPictures(ByVal sender As Object, ByVal e As EventArgs)
+            If _widenPending OrElse Not IsHandleCreated Then Return
+            _widenPending = True
+            BeginInvoke(New MethodInvoker(Sub()
+                                              _widenPending = False
+                                              WidenToPictures()
+                                          End Sub))
+        End Sub
+        Private _widenPending As Boolean
 
         ''' <summary>The scroll bar's arrows move the text a line of the text as shown, as the framework's box does (Mono's
         ''' box steps them by one pixel).</summary>
