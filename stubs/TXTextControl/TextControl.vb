@@ -71,6 +71,8 @@ Namespace TXTextControl
             Editor.AcceptsTab = True
             Editor.BorderStyle = System.Windows.Forms.BorderStyle.None
             Controls.Add(Editor)
+            ' The box inside takes the focus; the control itself is no tab stop, so Ctrl+Shift+Tab from the box leaves it.
+            TabStop = False
             InputFormat = New TextFormat(Font.Name, Font.SizeInPoints, False, Color.Black)
             _selection = New Selection(Me)
             _targets = New DocumentTargetCollection(Me)
