@@ -4053,7 +4053,6 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.SplitButton9, "SplitButton9", Me.Panel222, 0, 0, 100, 24)
         PlaceControl(Me.SplitButton8, "SplitButton8", Me.Panel252, 0, 0, 100, 24)
         PlaceControl(Me.SplitButton7, "SplitButton7", Me.Panel28, 0, 0, 100, 24)
-        PlaceControl(Me.NavButton, "NavButton", Me.TabPanel_9, 330, 350, 100, 26)
         PlaceControl(Me.CheckedListBox7, "CheckedListBox7", Me.TabPanel_2, 12, 362, 200, 86)
         PlaceControl(Me.CheckedListBox2, "CheckedListBox2", Me.TabPanel_7, 12, 1506, 200, 90)
         PlaceControl(Me.CheckedListBox4, "CheckedListBox4", Me.TabPanel_7, 12, 1230, 200, 90)
@@ -4120,6 +4119,8 @@ Partial Class ScatterPlotFrm1
         PlaceControl(Me.Button422, "Button422", Me.TabPanel_2, 218, 394, 100, 26)
         PlaceControl(Me.ButtonNcSlot61, "ButtonNcSlot61", Me.TabPanel_3, 212, 60, 100, 26)
         PlaceControl(Me.Button40, "Button40", Me.TabPanel_3, 212, 92, 100, 26)
+        ' The panel toggle stands before Button20, on the page of the panel it folds: the code's Tab from it goes to Button20.
+        PlaceControl(Me.NavButton, "NavButton", Me.TabPanel_10, 6, 1738, 100, 26)
         PlaceControl(Me.Button20, "Button20", Me.TabPanel_10, 112, 1738, 100, 26)
         PlaceControl(Me.LinearRadio, "LinearRadio", Me.TabPanel_10, 218, 1738, 170, 22)
         PlaceControl(Me.LogRadio, "LogRadio", Me.TabPanel_10, 6, 1770, 170, 22)

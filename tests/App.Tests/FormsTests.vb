@@ -250,6 +250,32 @@ Public Class FormsTests
         Assert.Equal({"Btn_PDF", "Btn_Help"}, walked)
     End Sub
 
+    ' The scatter-plot editor's Tab from its panel toggle (NavButton) while the panel is folded (PointCount 0) goes to
+    ' Button20 (ProcessCmdKey); the side button's selection leaves every page but the toggle's disabled, so Button20
+    ' stands on that page, or the key was taken and the focus stayed on the toggle. (The Load stops at hidden texts,
+    ' so the pages are shown in a window as the selection leaves them.)
+    <Fact>
+    Public Sub ScatterEditorTabFromThePanelToggleReachesButton20()
+        Dim pointCount As Integer = Charting.AppGlobals.PointCount
+        Dim reached As Control = Nothing
+        Using editor As New PASS_2010.ScatterPlotFrm1, host As New Form With {.ClientSize = New Drawing.Size(600, 600)}
+            For Each page As Control In {editor.NavButton.Parent, editor.Button20.Parent}.Distinct().ToList()
+                page.Enabled = page Is editor.NavButton.Parent
+                host.Controls.Add(page)
+            Next
+            Charting.AppGlobals.PointCount = 0
+            AddHandler host.Shown, Sub()
+                                       editor.NavButton.Focus()
+                                       CallHidden(editor, "ProcessCmdKey", New Message, Keys.Tab)
+                                       reached = host.ActiveControl
+                                       host.Close()
+                                   End Sub
+            host.ShowDialog()
+        End Using
+        Charting.AppGlobals.PointCount = pointCount
+        Assert.Equal("Button20", reached?.Name)
+    End Sub
+
     ' The scatter-plot editor's Help and PDF buttons open the topic ShowHelp names (through
     ' LabelFormatter.ApplyLabelTemplate) and the document ShowMessage names, each through
     ' ShellHelper.OpenPath, which names a missing document in a message under title 486. The
