@@ -100,10 +100,10 @@ Partial Friend Module MenuCommands
               My.Forms.GetPanelForm().Menu_Window_OutputSaved3.Name,
               My.Forms.GetPanelForm().Menu_Window_OutputSaved4.Name,
               My.Forms.GetPanelForm().Menu_Window_OutputSaved5.Name
-                ' Saved output is matched by caption, starting at slot 1, so OutputForms(0) is
-                ' never shown from here. The first window with that caption wins.
+                ' Saved output is matched by caption (listed with its ampersands doubled), starting at slot 1, so
+                ' OutputForms(0) is never shown from here. The first window with that caption wins.
                 For m = 1 To AppGlobals.OutputForms.Length - 1
-                    If Not AppGlobals.OutputForms(m) Is Nothing AndAlso AppGlobals.OutputForms(m).Text = CType(d, ToolStripMenuItem).Text Then
+                    If Not AppGlobals.OutputForms(m) Is Nothing AndAlso Replace(AppGlobals.OutputForms(m).Text, "&", "&&") = CType(d, ToolStripMenuItem).Text Then
                         AppHelpers.RestoreAndShow(AppGlobals.OutputForms(m))
                         Exit For
                     End If

@@ -189,7 +189,8 @@ Partial Module PanelLayout
             If Not AppGlobals.OutputForms(i) Is Nothing Then
                 oneControl = CallByName(OneForm, ResourceStrings.GetString(321304), CallType.Get, ll)
                 Call CallByName(oneControl, ResourceStrings.GetString(321323), CallType.Let, True)
-                Call CallByName(oneControl, ResourceStrings.GetString(278100), CallType.Let, AppGlobals.OutputForms(i).Text)
+                ' The window's title with an ampersand doubled, as the menu would take it for a mnemonic.
+                Call CallByName(oneControl, ResourceStrings.GetString(278100), CallType.Let, Replace(AppGlobals.OutputForms(i).Text, "&", "&&"))
                 oneControl = Nothing
                 ' This control is shown only if at least one output form is open.
                 Call CallByName(CallByName(OneForm, ResourceStrings.GetString(98778), CallType.Get), ResourceStrings.GetString(321323), CallType.Let, True)

@@ -224,16 +224,16 @@ Public Class ReportTests
 
     ' Window > (a numbered output window's item) shows the window of that title, also after a
     ' numbered window before it was closed and its slot emptied (SetFormProperties lists the open
-    ' windows from the first item on).
+    ' windows from the first item on), and with an ampersand in its title, which the item shows doubled.
     <Fact>
-    Public Sub WindowItemShowsItsOutputWindowAfterAnEarlierOneClosed()
+    Public Sub WindowItemShowsItsOutputWindowAfterAnEarlierOneClosedAndWithAnAmpersandInItsTitle()
         AppGlobals.FileIndex = 5
         ReDim AppGlobals.OutputForms(AppGlobals.FileIndex)
         Dim shown As Boolean
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 2) With {.Text = "Output 2"}
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 2) With {.Text = "Output 2 for R&D.rtf"}
             AppGlobals.OutputForms(2) = output
             AddHandler output.HandleCreated, Sub() shown = True
-            output.Menu_Window_OutputSaved1.Text = output.Text
+            output.Menu_Window_OutputSaved1.Text = "Output 2 for R&&D.rtf"
             ' Its Load stops at the window menu's hidden names; the error messages are closed.
             ModalForms.CountClosedWhile(Sub() MenuCommands.WindowMenuItemClicked(output.Menu_Window_OutputSaved1, EventArgs.Empty))
         End Using
