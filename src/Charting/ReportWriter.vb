@@ -258,6 +258,8 @@ Namespace Charting
                     AppGlobals.ActiveOutputForm.textControl1.SelectAll()
                     AppGlobals.ActiveOutputForm.textControl1.Clear()
                     AppGlobals.ActiveOutputForm.NavigationTree.Nodes.Clear()
+                    ' The emptied tree's target names go too, so the report's own names are the window's known targets.
+                    AppGlobals.ActiveOutputForm.PreviousTargets = Nothing
                     AppGlobals.ActiveOutputForm.textControl1.SendToBack()
                     AppGlobals.ActiveOutputForm.FilterPanel.Dock = DockStyle.Fill
                 Case Else

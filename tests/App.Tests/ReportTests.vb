@@ -688,4 +688,31 @@ Public Class ReportTests
         output.Dispose()
     End Sub
 
+    ' A second report written into the output window keeps the tree the report writer built when the report is then
+    ' edited: the window still knew the first report's target names, so the first key typed rebuilt the tree.
+    <Fact>
+    Public Sub SecondReportsTreeStaysAsWrittenWhenTheReportIsEdited()
+        AppGlobals.ColumnWidth = 1
+        AppGlobals.PageLayoutSettings.ViewMode = 1
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.LabelText = "Black"
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+        Dim output As OutputFrm = AppGlobals.ActiveOutputForm
+        For Each title As String In {"Sample Size", "Power"}
+            AppGlobals.ProcessData.CursorPosition = 0 ' as each run's page settings set it
+            Dim layout As PassStructures.PlotLayout
+            ReportWriter.PrepareFramesForUpdate(layout)
+            layout.PageTitle.Title = title
+            ReportWriter.SetRulerTabs(layout.Ruler, 2, 0.5, 3.0, 0, 1)
+            ReportWriter.WriteReport(layout)
+            ReportWriter.AppendTextAndReset("Results", 0, layout)
+        Next
+        output.ProcNotRunning = True
+        output.textControl1.Selection.Text = "x"
+        Assert.StartsWith("Power", output.NavigationTree.Nodes(0).Text)
+        Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
+    End Sub
+
 End Class
