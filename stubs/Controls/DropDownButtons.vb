@@ -269,6 +269,8 @@ Namespace Controls
         Private ReadOnly _cells As New List(Of Button)
         Private _onPick As Action(Of Integer)
         Private _onCustom As Action
+        ' The cell the keys are on (from 1; ButtonCount + 1 is the custom button), 0 before the first key.
+        Private _current As Integer
 
         ''' <summary>The number of grid buttons. B grows to hold B(0) ... B(ButtonCount + 1): the
         ''' line-style menus fill one image past their count.</summary>
@@ -326,11 +328,42 @@ Namespace Controls
                 host.Margin = Padding.Empty
                 host.Padding = Padding.Empty
                 _popup = New GridDropDown()
+                _popup.KeyHandler = AddressOf OnKey
                 _popup.Padding = Padding.Empty
                 _popup.Items.Add(host)
             End If
             Layout(owner.Font)
+            MarkCurrent(0)
             _popup.Show(owner, New Point(0, owner.Height))
+        End Sub
+
+        ' The arrow keys go from cell to cell (Up and Down a row, past the last row to the custom button), and Enter picks
+        ' the cell they are on, as a drop-down's items take them: the cells stand in one hosted panel, which holds no
+        ' focus, so no key reached them.
+        Private Function OnKey(keyData As Keys) As Boolean
+            Dim columns As Integer = Math.Max(1, ColumnCount)
+            Select Case keyData
+                Case Keys.Left, Keys.Right, Keys.Up, Keys.Down
+                    Dim last As Integer = _buttonCount + If(CustomButtonShow, 1, 0)
+                    Dim target As Integer = _current + If(keyData = Keys.Left, -1, If(keyData = Keys.Right, 1, If(keyData = Keys.Up, -columns, columns)))
+                    If _current = 0 Then target = 1
+                    If target > _buttonCount Then target = last
+                    If target >= 1 Then MarkCurrent(target)
+                Case Keys.Enter
+                    If _current > _buttonCount Then PickCustom() Else If _current > 0 Then Pick(_current)
+                Case Else
+                    Return False
+            End Select
+            Return True
+        End Function
+
+        Private Sub MarkCurrent(index As Integer)
+            For i As Integer = 1 To _buttonCount + 1
+                Dim b As Button = If(i > _buttonCount, _customButton, Cell(i))
+                b.FlatAppearance.BorderColor = If(i = index, SystemColors.Highlight, If(i > _buttonCount, Color.Empty, SystemColors.ControlLight))
+                b.FlatAppearance.BorderSize = If(i = index, 2, 1)
+            Next
+            _current = index
         End Sub
 
         Private Sub Layout(ownerFont As Font)
@@ -426,6 +459,12 @@ Namespace Controls
     ' the user clicked into the dialog again.
     Friend Class GridDropDown
         Inherits ToolStripDropDown
+
+        Friend KeyHandler As Func(Of Keys, Boolean)
+
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Return KeyHandler(keyData) OrElse MyBase.ProcessCmdKey(msg, keyData)
+        End Function
 
         Friend Sub ClosePicked()
             Close(ToolStripDropDownCloseReason.ItemClicked)
