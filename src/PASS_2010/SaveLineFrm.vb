@@ -26,6 +26,8 @@ Public Class SaveLineFrm
         LoadDialogControls()
 
         _selectedIndex = 1
+        ' The keys start on the grid (CtlRowColno 1), so the focus does too.
+        Me.ActiveControl = _pictureBoxes(_selectedIndex)
 
         ' This is set only after the first LoadDialogControls, so any later call skips adding the
         ' handlers a second time.

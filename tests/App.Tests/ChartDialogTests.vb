@@ -375,6 +375,23 @@ Public Class ChartDialogTests
         Assert.Equal(start + 1, lines.Group(0).Style.Width)
     End Sub
 
+    ' The line save dialog (SaveLineFrm, the default-line dialog's Save this style) opens with the keyboard on its
+    ' grid's selected slot, where its keys start (Tab from there goes to OK): it opened on OK, so the first Tab stayed.
+    <Fact>
+    Public Sub LineSaveDialogOpensWithTheKeysOnItsGrid()
+        PlotParameterReader.DrawLegend()
+        Dim focused As String = Nothing
+        Using dialog As New PASS_2010.SaveLineFrm
+            dialog._lineFormat = AppGlobals.ColumnSettings.TertiaryFormats(1)
+            AddHandler dialog.Shown, Sub()
+                                         focused = dialog.ActiveControl.Name
+                                         dialog.Close()
+                                     End Sub
+            dialog.ShowDialog()
+        End Using
+        Assert.Equal("PicBox1", focused)
+    End Sub
+
     ' The line-detail dialog (PlotHelpers.EditLineDetail, as the line-format dialog opens it for a
     ' group): after a preset is picked its transparency box shows the preset's transparency, so a
     ' step up from there hands back the preset's value plus one, not the old value plus one.
