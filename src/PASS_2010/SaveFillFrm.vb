@@ -22,6 +22,8 @@ Public Class SaveFillFrm
       Me.BackColor = AppGlobals.GridSettings.BackgroundColor
       SaveColor()                                        'Array with Pic boes
       _selectedIndex = 1
+      ' The keys start on the grid (LTD_SC 1), so the focus does too.
+      Me.ActiveControl = _pictureBoxes(_selectedIndex)
 
       ' Must stay after SaveColor, or the squares would get no mouse handlers.
       LTDirection = True

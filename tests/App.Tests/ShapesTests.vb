@@ -261,7 +261,8 @@ Public Class ShapesTests
         Assert.Equal(1, fill.BrushType)
     End Sub
 
-    ' The fill dialog's save button opens SaveFillFrm on the dialog's fill; its OK keeps the fill in the
+    ' The fill dialog's save button opens SaveFillFrm on the dialog's fill, with the keyboard on its grid's selected
+    ' square, where its keys start (it opened on OK, so the first Tab stayed there); its OK keeps the fill in the
     ' first saved-fill slot, in the list that the settings file writes and the fill presets offer.
     <Fact>
     Public Sub SavedFillGoesToTheSavedFillList()
@@ -270,8 +271,13 @@ Public Class ShapesTests
             dialog._fill = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(41)), Charting2.FillStructure)
             dialog.Show()
             Dim saveDialog As PASS_2010.SaveFillFrm = MyServices.DialogFactory.GetSaveFillFrm()
-            AddHandler saveDialog.Shown, Sub() saveDialog.OKBtn.PerformClick()
+            Dim focused As String = Nothing
+            AddHandler saveDialog.Shown, Sub()
+                                             focused = saveDialog.ActiveControl.Name
+                                             saveDialog.OKBtn.PerformClick()
+                                         End Sub
             dialog.CancelButton.PerformClick()
+            Assert.Equal("SavedColor1", focused)
             Assert.Equal(PlotParameterReader.SerializeFill(dialog._fill), PlotParameterReader.SerializeFill(AppGlobals.ChartSettings.ExtraFills(1)))
         Finally
             dialog.Dispose()
