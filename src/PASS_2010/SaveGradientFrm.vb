@@ -38,6 +38,8 @@ Public NotInheritable Class SaveGradientFrm
         ' LoadPictureBoxes has already drawn slot 1 as selected, so this has to stay 1 to agree
         ' with it.
         _selectedIndex = 1
+        ' The keys start on the grid (OKlick 1), so the focus does too.
+        Me.ActiveControl = _savedColorSwatches(_selectedIndex)
 
         Loaded = True
 

@@ -715,6 +715,22 @@ Public Class ChartDialogTests
         Assert.Equal(50, fill.Center.Y, 2)
     End Sub
 
+    ' The gradient save dialog (SaveGradientFrm, opened from the fill dialog's gradient page) opens with the keyboard on
+    ' its grid's selected swatch, where its keys start (Tab from there goes to Add): it opened on Add, so the first Tab stayed.
+    <Fact>
+    Public Sub GradientSaveDialogOpensWithTheKeysOnItsGrid()
+        Dim focused As String = Nothing
+        Using dialog As New PASS_2010.SaveGradientFrm
+            dialog._fillStructure = GradientFill({0, 0, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
+            AddHandler dialog.Shown, Sub()
+                                         focused = dialog.ActiveControl.Name
+                                         dialog.Close()
+                                     End Sub
+            dialog.ShowDialog()
+        End Using
+        Assert.Equal("SavedColor1", focused)
+    End Sub
+
     ' The fill dialog opened on the fill of symbol preset 59 (black shading to white, as the symbol is drawn) shows its
     ' colour bar starting opaque black, not transparent.
     <Fact>
