@@ -17,6 +17,8 @@ Public Class SaveSymbolFrm
         LoadSaveColorPB()
         ' This matches slot 1, which LoadSaveColorPB has just drawn as selected.
         _selectedIndex = 1
+        ' The keys start on the grid (whichOptKeyorClick 1), so the focus does too.
+        Me.ActiveControl = _savedColorBoxes(_selectedIndex)
         formLoaded = True
     End Sub
     ''' <summary>

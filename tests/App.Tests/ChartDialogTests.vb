@@ -173,7 +173,8 @@ Public Class ChartDialogTests
         Assert.NotNull(button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount).Image)
     End Sub
 
-    ' The symbol dialog's save button opens SaveSymbolFrm on the dialog's symbol; its OK keeps the
+    ' The symbol dialog's save button opens SaveSymbolFrm on the dialog's symbol, with the keyboard on its grid's
+    ' selected slot, where its keys start (it opened on OK, so the first Tab stayed there); its OK keeps the
     ' symbol in the first saved-symbol slot, the one the settings file writes and the symbol
     ' presets offer after the built-in ones (PlotHelpers.ApplySymbolStyle 61).
     <Fact>
@@ -187,8 +188,13 @@ Public Class ChartDialogTests
             dialog._symbol.FillTransparency = 37
             dialog.Show()
             Dim saveDialog As PASS_2010.SaveSymbolFrm = My.Forms.SaveSymbolFrm
-            AddHandler saveDialog.Shown, Sub() saveDialog.OkButton.PerformClick()
+            Dim focused As String = Nothing
+            AddHandler saveDialog.Shown, Sub()
+                                             focused = saveDialog.ActiveControl.Name
+                                             saveDialog.OkButton.PerformClick()
+                                         End Sub
             dialog.Btn_Save.PerformClick()
+            Assert.Equal("SavedColor1", focused)
             Dim saved As Charting2.SymbolStructure
             PlotHelpers.ApplySymbolStyle(61, saved)
             Assert.Equal(37, saved.FillTransparency)
