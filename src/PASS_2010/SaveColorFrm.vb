@@ -31,6 +31,8 @@ Public Class SaveColorFrm
         Me.BackColor = AppGlobals.GridSettings.BackgroundColor
         init_Pic_box()
         SelectedIndex = 1
+        ' The keys start on the palette (savedcolorindex 1), so the focus does too.
+        Me.ActiveControl = PictureSlots(SelectedIndex)
         pictureSlotsInitialized = True
 
     End Sub

@@ -737,6 +737,21 @@ Public Class ChartDialogTests
         Assert.Equal("SavedColor1", focused)
     End Sub
 
+    ' The colour save dialog (SaveColorFrm, the colour chooser's define button) opens with the keyboard on its palette's
+    ' selected slot, where its keys start (Tab from there goes to OK): it opened on OK, so the first Tab stayed.
+    <Fact>
+    Public Sub ColourSaveDialogOpensWithTheKeysOnItsPalette()
+        Dim focused As String = Nothing
+        Using dialog As New PASS_2010.SaveColorFrm
+            AddHandler dialog.Shown, Sub()
+                                         focused = dialog.ActiveControl.Name
+                                         dialog.Close()
+                                     End Sub
+            dialog.ShowDialog()
+        End Using
+        Assert.Equal("SavedColor1", focused)
+    End Sub
+
     ' The fill dialog opened on the fill of symbol preset 59 (black shading to white, as the symbol is drawn) shows its
     ' colour bar starting opaque black, not transparent.
     <Fact>
