@@ -26,6 +26,8 @@ Public NotInheritable Class SaveSlicesFrm
         ' _sliceCount.
         _firstSlice = 1
         _lastSlice = _sliceCount
+        ' The keys start on the slice boxes (UpDown 1), so the focus does too.
+        Me.ActiveControl = _sliceBoxes(_firstSlice)
         Editing = True
     End Sub
 

@@ -752,6 +752,21 @@ Public Class ChartDialogTests
         Assert.Equal("SavedColor1", focused)
     End Sub
 
+    ' The palette save dialog (SaveSlicesFrm, the colour chooser's palette button) opens with the keyboard on its first
+    ' slice box, where its keys start (Tab from there goes to Save): it opened on Save, so the first Tab stayed.
+    <Fact>
+    Public Sub PaletteSaveDialogOpensWithTheKeysOnItsSlices()
+        Dim focused As String = Nothing
+        Using dialog As New PASS_2010.SaveSlicesFrm
+            AddHandler dialog.Shown, Sub()
+                                         focused = dialog.ActiveControl.Name
+                                         dialog.Close()
+                                     End Sub
+            dialog.ShowDialog()
+        End Using
+        Assert.Equal("SavedColor1", focused)
+    End Sub
+
     ' The fill dialog opened on the fill of symbol preset 59 (black shading to white, as the symbol is drawn) shows its
     ' colour bar starting opaque black, not transparent.
     <Fact>
