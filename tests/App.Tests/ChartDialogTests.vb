@@ -386,16 +386,10 @@ Public Class ChartDialogTests
     <Fact>
     Public Sub LineSaveDialogOpensWithTheKeysOnItsGrid()
         PlotParameterReader.DrawLegend()
-        Dim focused As String = Nothing
         Using dialog As New PASS_2010.SaveLineFrm
             dialog._lineFormat = AppGlobals.ColumnSettings.TertiaryFormats(1)
-            AddHandler dialog.Shown, Sub()
-                                         focused = dialog.ActiveControl.Name
-                                         dialog.Close()
-                                     End Sub
-            dialog.ShowDialog()
+            Assert.Equal("PicBox1", FocusedAsShown(dialog))
         End Using
-        Assert.Equal("PicBox1", focused)
     End Sub
 
     ' The line-detail dialog (PlotHelpers.EditLineDetail, as the line-format dialog opens it for a
@@ -725,47 +719,40 @@ Public Class ChartDialogTests
     ' its grid's selected swatch, where its keys start (Tab from there goes to Add): it opened on Add, so the first Tab stayed.
     <Fact>
     Public Sub GradientSaveDialogOpensWithTheKeysOnItsGrid()
-        Dim focused As String = Nothing
         Using dialog As New PASS_2010.SaveGradientFrm
             dialog._fillStructure = GradientFill({0, 0, 1}, {Drawing.Color.Empty, Drawing.Color.Red, Drawing.Color.Blue})
-            AddHandler dialog.Shown, Sub()
-                                         focused = dialog.ActiveControl.Name
-                                         dialog.Close()
-                                     End Sub
-            dialog.ShowDialog()
+            Assert.Equal("SavedColor1", FocusedAsShown(dialog))
         End Using
-        Assert.Equal("SavedColor1", focused)
     End Sub
 
     ' The colour save dialog (SaveColorFrm, the colour chooser's define button) opens with the keyboard on its palette's
     ' selected slot, where its keys start (Tab from there goes to OK): it opened on OK, so the first Tab stayed.
     <Fact>
     Public Sub ColourSaveDialogOpensWithTheKeysOnItsPalette()
-        Dim focused As String = Nothing
         Using dialog As New PASS_2010.SaveColorFrm
-            AddHandler dialog.Shown, Sub()
-                                         focused = dialog.ActiveControl.Name
-                                         dialog.Close()
-                                     End Sub
-            dialog.ShowDialog()
+            Assert.Equal("SavedColor1", FocusedAsShown(dialog))
         End Using
-        Assert.Equal("SavedColor1", focused)
     End Sub
 
     ' The palette save dialog (SaveSlicesFrm, the colour chooser's palette button) opens with the keyboard on its first
     ' slice box, where its keys start (Tab from there goes to Save): it opened on Save, so the first Tab stayed.
     <Fact>
     Public Sub PaletteSaveDialogOpensWithTheKeysOnItsSlices()
-        Dim focused As String = Nothing
         Using dialog As New PASS_2010.SaveSlicesFrm
-            AddHandler dialog.Shown, Sub()
-                                         focused = dialog.ActiveControl.Name
-                                         dialog.Close()
-                                     End Sub
-            dialog.ShowDialog()
+            Assert.Equal("SavedColor1", FocusedAsShown(dialog))
         End Using
-        Assert.Equal("SavedColor1", focused)
     End Sub
+
+    ' The name of the control a dialog shown modally has focused as it shows; the dialog is then closed.
+    Private Shared Function FocusedAsShown(ByVal dialog As Windows.Forms.Form) As String
+        Dim focused As String = Nothing
+        AddHandler dialog.Shown, Sub()
+                                     focused = dialog.ActiveControl.Name
+                                     dialog.Close()
+                                 End Sub
+        dialog.ShowDialog()
+        Return focused
+    End Function
 
     ' The fill dialog opened on the fill of symbol preset 59 (black shading to white, as the symbol is drawn) shows its
     ' colour bar starting opaque black, not transparent.
