@@ -125,6 +125,8 @@ Partial Public NotInheritable Class VarSelFrm
     Private Sub VarSelFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If TooLong = False Then
             ScreenLayoutHelper.ScaleForm(Me)
+            ' The column width was set for the unscaled list; it is set again for the scaled one.
+            SetRadioButtonChecked(RB(AppGlobals.ProcessIndex), EventArgs.Empty)
             TooLong = True
         End If
         ' Construction is done, so from here user edits in either control update the other.

@@ -254,6 +254,27 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' On a screen the start scales (0.824 at 96 DPI) the variable dialog's Load lays the chosen columns out in the
+    ' scaled list: three columns stayed 158 pixels wide, set for the unscaled list, and ran past its 391 pixels.
+    <Fact>
+    Public Sub ScaledVariableDialogColumnsFitTheList()
+        AppGlobals.IsRunning = False
+        AppGlobals.ProcessIndex = 3
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), dialog As New PASS_2010.VarSelFrm("", False, "Data", "", sheet)
+                CallHidden(dialog, "VarSelFrm_Load", dialog, EventArgs.Empty)
+                Assert.InRange(3 * dialog.ListBox_Vars.ColumnWidth, dialog.ListBox_Vars.ClientSize.Width - 2, dialog.ListBox_Vars.ClientSize.Width)
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+    End Sub
+
     ' The panel's reset to defaults (its File menu's first item) takes its data sheet back to the default in the grid
     ' too: the grid kept its columns, names and values while the sheet's names went back, so a column added after it
     ' went in among the grid's columns (grid 8 columns, names 5; header "Dose", name "Variable 1").
