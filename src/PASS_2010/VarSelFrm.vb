@@ -124,7 +124,10 @@ Partial Public NotInheritable Class VarSelFrm
 
     Private Sub VarSelFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If TooLong = False Then
+            ' The caller placed the unscaled form; the scaled one keeps its centre.
+            Dim centre As New Point(Left + Width \ 2, Top + Height \ 2)
             ScreenLayoutHelper.ScaleForm(Me)
+            Location = New Point(centre.X - Width \ 2, centre.Y - Height \ 2)
             ' The column width was set for the unscaled list; it is set again for the scaled one.
             SetRadioButtonChecked(RB(AppGlobals.ProcessIndex), EventArgs.Empty)
             TooLong = True

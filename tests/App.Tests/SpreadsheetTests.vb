@@ -254,18 +254,22 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
-    ' On a screen the start scales (0.824 at 96 DPI) the variable dialog's Load lays the chosen columns out in the
-    ' scaled list: three columns stayed 158 pixels wide, set for the unscaled list, and ran past its 391 pixels.
+    ' On a screen the start scales (0.824 at 96 DPI) the variable dialog's Load keeps it centred on the panel it was
+    ' centred on unscaled (its centre moved 46 pixels left and 50 up) and lays the chosen columns out in the scaled
+    ' list: three columns stayed 158 pixels wide, set for the unscaled list, and ran past its 391 pixels.
     <Fact>
-    Public Sub ScaledVariableDialogColumnsFitTheList()
+    Public Sub ScaledVariableDialogStaysCentredAndItsColumnsFitTheList()
         AppGlobals.IsRunning = False
         AppGlobals.ProcessIndex = 3
         AppGlobals.AnalysisData.ScaleFactorX = 0.824
         AppGlobals.AnalysisData.ScaleFactorY = 0.824
         AppGlobals.AnalysisData.ScalingActive = True
         Try
-            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), dialog As New PASS_2010.VarSelFrm("", False, "Data", "", sheet)
+            Using sheet As PASS_2010.SpreadsheetFrm = NewSheet(), panel As New PASS_2010.PanelFrm With {.Bounds = New System.Drawing.Rectangle(100, 100, 1000, 800)}, dialog As New PASS_2010.VarSelFrm("", False, "Data", "", sheet)
+                AppHelpers.PositionForm(AppHelpers.FormPlacement.CenterParent, panel, dialog)
                 CallHidden(dialog, "VarSelFrm_Load", dialog, EventArgs.Empty)
+                Assert.InRange(dialog.Left + dialog.Width \ 2, 599, 601)
+                Assert.InRange(dialog.Top + dialog.Height \ 2, 499, 501)
                 Assert.InRange(3 * dialog.ListBox_Vars.ColumnWidth, dialog.ListBox_Vars.ClientSize.Width - 2, dialog.ListBox_Vars.ClientSize.Width)
             End Using
         Finally
