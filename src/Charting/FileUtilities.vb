@@ -641,7 +641,13 @@ Partial Module FileUtilities
       Exit Sub
     End Try
     For Each line As String In lines
-      name = Split(line, ",")(0).Trim().Trim(""""c).Trim()
+      name = line.Trim()
+      ' A name in quotes runs to its closing quote, commas and all.
+      If Left(name, 1) = """" AndAlso InStr(2, name, """") > 0 Then
+        name = Mid(name, 2, InStr(2, name, """") - 2).Trim()
+      Else
+        name = Split(name, ",")(0).Trim().Trim(""""c).Trim()
+      End If
       If Len(name) > 0 Then
         count = count + 1
         ReDim Preserve names(count)

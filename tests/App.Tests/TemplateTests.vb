@@ -145,7 +145,7 @@ Public Class TemplateTests
 
     ' Load Example: the dialog lists the templates named in ReportTitle/ExampleTemplates_<id>, one
     ' a line with the name in its first comma-separated field, its quotes and the blanks and tabs
-    ' around it left out; the one chosen opens like a saved template.
+    ' around it left out (a name in quotes keeps its commas); the one chosen opens like a saved template.
     <Fact>
     Public Sub ChosenExampleTemplateOpens()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "examples-" & Guid.NewGuid().ToString("N"))
@@ -155,10 +155,10 @@ Public Class TemplateTests
         IO.Directory.CreateDirectory(folder)
         Try
             AppGlobals.ReportTitle = folder
-            IO.File.WriteAllLines(IO.Path.Combine(folder, "ExampleTemplates_5"), {"""First""" & vbTab & ", one", "Second, two"})
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "ExampleTemplates_5"), {"""First""" & vbTab & ", one", """Second, revised"", two"})
             ScriptRunner.InitializeRecords(fields, 3, Nothing)
             fields(1).Values(0) = "5 6 7"
-            ScriptRunner.SendChunks(saved, 0, IO.Path.Combine(folder, "SecondExampleTemplates_5"), 3, fields, 5)
+            ScriptRunner.SendChunks(saved, 0, IO.Path.Combine(folder, "Second, revisedExampleTemplates_5"), 3, fields, 5)
             ScriptRunner.InitializeRecords(fields, 3, Nothing)
 
             Using dialog As New PASS_2010.ExampleTemplatesFrm(5), picker As New Windows.Forms.Timer With {.Interval = 300}
@@ -172,7 +172,7 @@ Public Class TemplateTests
                 Assert.Equal(Windows.Forms.DialogResult.OK, dialog.ShowDialog())
                 ScriptRunner.LoadRecords(dialog._chosenTemplatePath, 3, 5, fields)
             End Using
-            Assert.Equal("First;Second", listed)
+            Assert.Equal("First;Second, revised", listed)
             Assert.Equal("5 6 7", fields(1).Values(0))
         Finally
             IO.Directory.Delete(folder, True)
