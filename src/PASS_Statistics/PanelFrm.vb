@@ -128,9 +128,9 @@ Partial Public Class PanelFrm
         ' Only a status of 1 counts as saved. tI0 starts at 0, so anything SendChunks does not set
         ' to 1 reports failure.
         If (tI0 = 1) Then
-            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "saved as " + "portion of file name")
+            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "saved as " + System.IO.Path.GetFileName(tfilename))
         Else
-            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "The file " + "given file name" + " could not be saved (it may be open)")
+            RichTextFormatter.SetFormattedText(RichTextBox_Notes, "The file " + tfilename + " could not be saved (it may be open)")
         End If
     End Sub
 

@@ -179,6 +179,23 @@ Public Class TemplateTests
         End Try
     End Sub
 
+    ' A macro's template save (step 36) notes the name it saved under; the notes read "saved as portion of file name".
+    <Fact>
+    Public Sub MacroTemplateSaveNotesTheNameItSavedUnder()
+        Dim folder As String = IO.Directory.CreateDirectory(TemplatePath()).FullName
+        Try
+            AppGlobals.ColorSettings.OpenPath = folder
+            AppGlobals.ColorSettings.ProjectName = "R&D, v2.tpl"
+            Using panel As PASS_2010.PanelFrm = GuideMePanel(0)
+                panel.MacroSaveTemplate()
+                Assert.True(IO.File.Exists(IO.Path.Combine(folder, "R&D, v2.tpl")))
+                Assert.EndsWith("saved as R&D, v2.tpl", panel.RichTextBox_Notes.Text)
+            End Using
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' A list that can't be read (here held by another writer) leaves the dialog with no templates and its
     ' message, as a missing list does.
     <Fact>
