@@ -38,6 +38,8 @@ Namespace FarPoint.Win.Spread
         Private _columnReach As Integer
         ''' <summary>The cell a drag from a cell last reached; Nothing when the button was not pressed on a cell.</summary>
         Private _dragTo As Point?
+        ''' <summary>The header last pressed with the left button off its dividers, where a drag to another header of its kind starts.</summary>
+        Private _headerPress As HitTestInfo = HitTestInfo.Nowhere
         ''' <summary>Repeats a drag held past an edge of the cells shown, as the framework's grid scrolls on while the pointer rests there.</summary>
         Private WithEvents _dragTimer As New Timer With {.Interval = 100}
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
@@ -191,13 +193,14 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>
         ''' A click on a column header selects the whole column, one on a row header the whole row; with Shift, the
-        ''' columns (or rows) from the active cell's to the one clicked, and the active cell stays.
+        ''' columns (or rows) from the active cell's to the one clicked, and the active cell stays. A drag across
+        ''' headers takes those from the one pressed, which the active cell goes to, to the one released on.
         ''' </summary>
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
             ' A drag from a cell that ends on the header is no click on it.
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.ColumnIndex < 0 OrElse _dragTo.HasValue Then Return
-            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(0, e.ColumnIndex)
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(0, If(_headerPress.Type = DataGridViewHitTestType.ColumnHeader, _headerPress.ColumnIndex, e.ColumnIndex))
             Dim active As Integer = _sheet.ActiveColumnIndex
             _sheet.Models.Selection.SetSelection(0, Math.Min(active, e.ColumnIndex), _sheet.RowCount, Math.Abs(e.ColumnIndex - active) + 1)
         End Sub
@@ -208,7 +211,7 @@ Namespace FarPoint.Win.Spread
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue Then Return
-            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(hit.RowIndex, 0)
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(If(_headerPress.Type = DataGridViewHitTestType.RowHeader, _headerPress.RowIndex, hit.RowIndex), 0)
             Dim active As Integer = _sheet.ActiveRowIndex
             _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
         End Sub
@@ -358,6 +361,8 @@ Namespace FarPoint.Win.Spread
             If e.Button <> MouseButtons.Left Then Return
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
             _dragTo = If(hit.Type = DataGridViewHitTestType.Cell, New Point(-1, -1), CType(Nothing, Point?))
+            ' Over a divider Mono shows the split cursor, and the press sizes the row or column.
+            _headerPress = If(Cursor = Cursors.Default, hit, HitTestInfo.Nowhere)
             ' A double click's second press on a header takes its column, as the program renames the active one: at the
             ' header's right edge Mono tells no click of the first (it sizes the column there).
             If e.Clicks = 2 AndAlso hit.Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(hit.ColumnIndex, -1, e.X, e.Y, e))
