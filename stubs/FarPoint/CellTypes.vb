@@ -106,10 +106,12 @@ Namespace FarPoint.Win.Spread.CellType
             If Clipboard.ContainsText() Then SelectedText = Clipboard.GetText().Split({ControlChars.Cr, ControlChars.Lf})(0)
         End Sub
 
-        ' Shift+Insert pastes so too (Mono's box pasted the breaks).
+        ' Shift+Insert pastes so too, and Ctrl+V where no menu of the program takes it (the SD estimator's grid): Mono's box pasted the breaks.
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             If keyData = (Keys.Shift Or Keys.Insert) Then Paste() : Return True
-            Return MyBase.ProcessCmdKey(msg, keyData)
+            If MyBase.ProcessCmdKey(msg, keyData) Then Return True
+            If keyData = (Keys.Control Or Keys.V) Then Paste() : Return True
+            Return False
         End Function
 
         ' Page Up and Page Down leave the editor's text as it is, as the framework's one-line box does (Mono's put the caret
