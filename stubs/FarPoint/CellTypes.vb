@@ -99,6 +99,9 @@ Namespace FarPoint.Win.Spread.CellType
         Public Sub New()
             ' Mono's text box brings its own menu, which would open instead of the program's.
             ContextMenu = Nothing
+            ' Mono holds a one-line box to its font's height, too low for the foot of g, j, p, q and y; a box of lines takes the height set.
+            Multiline = True
+            WordWrap = False
         End Sub
 
         ''' <summary>Pastes the clipboard's text up to its first line break, as a one-line text box does (Mono's pastes the breaks too).</summary>
@@ -113,6 +116,12 @@ Namespace FarPoint.Win.Spread.CellType
             If keyData = (Keys.Control Or Keys.V) Then Paste() : Return True
             Return False
         End Function
+
+        ' A line break typed (Ctrl+Enter, Ctrl+M) breaks no line, as in a one-line box.
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            e.Handled = e.KeyChar = ControlChars.Cr OrElse e.KeyChar = ControlChars.Lf
+            MyBase.OnKeyPress(e)
+        End Sub
 
         ' Page Up and Page Down leave the editor's text as it is, as the framework's one-line box does (Mono's put the caret
         ' past the end of a one-character text, so the next key typed or Backspace threw, and the program ended).

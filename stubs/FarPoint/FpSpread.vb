@@ -297,8 +297,11 @@ Namespace FarPoint.Win.Spread
             ' A cell scrolled out of view is brought back, so that the editor stands over it.
             ScrollInto(_editRow, _editColumn)
             Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
-            _editor.SetBounds(bounds.X + 1, bounds.Y + 1, Math.Max(bounds.Width - 2, 8), Math.Max(bounds.Height - 2, 8))
             _editor.Font = Font
+            ' The editor's text stands where the cell draws it: a line and the pixels Mono's box draws around it, centred as the
+            ' cell centres its text, and past the cell's margin and padding (the box has no margin of its own).
+            Dim high As Integer = Math.Min(_editor.Font.Height + 3, bounds.Height - 2)
+            _editor.SetBounds(bounds.X + 3, bounds.Y + 1 + (bounds.Height - 2 - high) \ 2, Math.Max(bounds.Width - 4, 8), Math.Max(high, 8))
             Dim editType As GeneralCellType = Me.EditType()
             editType.EditorControl = _editor
             editType.SetEditorValue(_sheet.GetValue(_editRow, _editColumn))
