@@ -178,34 +178,8 @@ Namespace Controls
         ' part of the page, or, on a page narrowed by its splitter, to a row's buttons right of it).
         Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
             MyBase.OnControlAdded(e)
-            ScrollIntoViewOnEnter(e.Control)
+            PanelNC.ScrollIntoViewOnEnter(Me, e.Control)
         End Sub
-
-        Private Sub ScrollIntoViewOnEnter(control As Control)
-            AddHandler control.Enter, AddressOf ScrollIntoView
-            AddHandler control.ControlAdded, Sub(s, e) ScrollIntoViewOnEnter(e.Control)
-            For Each child As Control In control.Controls
-                ScrollIntoViewOnEnter(child)
-            Next
-        End Sub
-
-        ' The control that takes the focus is scrolled into view by as little as it takes, as the framework scrolls, not the
-        ' panel that holds it (the rows' panels, as wide as the page, moved it sideways); Mono's ScrollControlIntoView reads
-        ' a control's place in its own parent, so it left a control inside a row's panel out of sight.
-        Private Sub ScrollIntoView(sender As Object, e As EventArgs)
-            Dim control As Control = CType(sender, Control)
-            If Not AutoScroll OrElse Not control.CanSelect OrElse Not Contains(control) Then Return
-            Dim r As Rectangle = RectangleToClient(control.Parent.RectangleToScreen(control.Bounds))
-            Dim view As Size = ClientSize - New Size(If(VerticalScroll.Visible, SystemInformation.VerticalScrollBarWidth, 0), If(HorizontalScroll.Visible, SystemInformation.HorizontalScrollBarHeight, 0))
-            AutoScrollPosition = New Point(IntoView(r.Left, r.Right, view.Width) - AutoScrollPosition.X, IntoView(r.Top, r.Bottom, view.Height) - AutoScrollPosition.Y)
-        End Sub
-
-        ' How far to scroll for the span from first to last to stand in a view of the given length: to its start where it
-        ' starts before the view or is longer than it, to its end where it ends past the view.
-        Private Shared Function IntoView(first As Integer, last As Integer, view As Integer) As Integer
-            If first < 0 OrElse last - first > view Then Return first
-            Return Math.Max(0, last - view)
-        End Function
 
         Public Property LabelText As String
             Get

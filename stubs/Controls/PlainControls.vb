@@ -38,17 +38,43 @@ Namespace Controls
             Return preferred
         End Function
 
-        ' A control of a scrolling panel is scrolled into view as it takes the focus, as the framework's scrolling
-        ' containers do (Mono left it where it was, so Tab reached the fields below the shown part of a procedure
-        ' panel's tab and the typing went into a field out of sight).
+        ' A control of a scrolling panel, also one inside a panel on it, is scrolled into view as it takes the focus, as the
+        ' framework's scrolling containers do (Mono left it where it was, so Tab reached the fields below the shown part of a
+        ' procedure panel's tab, or of a tool's page inside its scrolling panel, and the typing went into a field out of sight).
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
             MyBase.OnControlAdded(e)
-            AddHandler e.Control.Enter, AddressOf ScrollIntoView
+            ScrollIntoViewOnEnter(Me, e.Control)
         End Sub
 
-        Private Sub ScrollIntoView(ByVal sender As Object, ByVal e As EventArgs)
-            If AutoScroll Then ScrollControlIntoView(CType(sender, Control))
+        Friend Shared Sub ScrollIntoViewOnEnter(ByVal panel As ScrollableControl, ByVal control As Control)
+            AddHandler control.Enter, Sub(s, e) If panel.IsHandleCreated Then panel.BeginInvoke(New MethodInvoker(Sub() ScrollIntoView(panel, CType(s, Control))))
+            AddHandler control.ControlAdded, Sub(s, e) ScrollIntoViewOnEnter(panel, e.Control)
+            For Each child As Control In control.Controls
+                ScrollIntoViewOnEnter(panel, child)
+            Next
         End Sub
+
+        ' The control that takes the focus is scrolled into view by as little as it takes, as the framework scrolls, not the
+        ' panel that holds it (the rows' panels, as wide as the page, moved it sideways); Mono's ScrollControlIntoView reads
+        ' a control's place in its own parent, so it left a control inside a row's panel out of sight. The scroll is read
+        ' from the bars: Mono's AutoScrollPosition is the display rectangle's place, its padding and heading included.
+        Private Shared Sub ScrollIntoView(ByVal panel As ScrollableControl, ByVal control As Control)
+            If panel.IsDisposed OrElse Not panel.AutoScroll OrElse Not control.CanSelect OrElse Not panel.Contains(control) Then Return
+            ' A container the focus went on into (a tab control) is left to the control in it that took the focus: the scroll
+            ' waits for the focus to be placed, as a container enters before the control in it.
+            Dim focused As Control = FocusedIn(panel)
+            If focused IsNot control AndAlso control.Contains(focused) Then Return
+            Dim r As Rectangle = panel.RectangleToClient(control.Parent.RectangleToScreen(control.Bounds))
+            Dim view As Size = panel.ClientSize - New Size(If(panel.VerticalScroll.Visible, SystemInformation.VerticalScrollBarWidth, 0), If(panel.HorizontalScroll.Visible, SystemInformation.HorizontalScrollBarHeight, 0))
+            panel.AutoScrollPosition = New Point(panel.HorizontalScroll.Value + IntoView(r.Left, r.Right, view.Width), panel.VerticalScroll.Value + IntoView(r.Top, r.Bottom, view.Height))
+        End Sub
+
+        ' How far to scroll for the span from first to last to stand in a view of the given length: to its start where it
+        ' starts before the view or is longer than it, to its end where it ends past the view.
+        Private Shared Function IntoView(ByVal first As Integer, ByVal last As Integer, ByVal view As Integer) As Integer
+            If first < 0 OrElse last - first > view Then Return first
+            Return Math.Max(0, last - view)
+        End Function
 
         ' A scroll bar that a layout hides goes back to 0 with the content, as the framework's does: Mono put the content
         ' back at the top but kept the hidden bar's value, and counted it into the scroll range when the bar came back, so
@@ -69,13 +95,19 @@ Namespace Controls
         ' The wheel's handling above for any panel; False where the panel doesn't scroll vertically.
         Friend Shared Function ScrollByWheel(ByVal panel As ScrollableControl, ByVal scrolls As Boolean, ByVal e As MouseEventArgs) As Boolean
             If Not scrolls Then Return False
+            Dim focused As Control = FocusedIn(panel)
+            If focused IsNot panel AndAlso panel.Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return True
+            panel.AutoScrollPosition = New Point(-panel.AutoScrollPosition.X, -panel.AutoScrollPosition.Y - e.Delta)
+            Return True
+        End Function
+
+        ' The control that has the focus in the panel's form, a spin box's own box taken as the spin box.
+        Private Shared Function FocusedIn(ByVal panel As Control) As Control
             Dim focused As Control = panel.FindForm()?.ActiveControl
             While TypeOf focused Is ContainerControl AndAlso Not TypeOf focused Is UpDownBase AndAlso CType(focused, ContainerControl).ActiveControl IsNot Nothing
                 focused = CType(focused, ContainerControl).ActiveControl
             End While
-            If focused IsNot panel AndAlso panel.Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return True
-            panel.AutoScrollPosition = New Point(-panel.AutoScrollPosition.X, -panel.AutoScrollPosition.Y - e.Delta)
-            Return True
+            Return focused
         End Function
     End Class
 
