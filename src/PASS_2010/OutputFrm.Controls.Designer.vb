@@ -309,8 +309,9 @@ Partial Public NotInheritable Class OutputFrm
         Me.ThirdButton2 = NewToolbarButton("ThirdButton2", 520, Global.Charting.ImageResources.Window_Output)
         Me.OutputButton = NewToolbarButton("OutputButton", 560, Global.Charting.ImageResources.Window_Gallery)
         Me.SidePanel = New Global.Controls.PanelNC() With {.Name = "SidePanel", .Dock = DockStyle.Right, .Width = 4}
-        Me.NinthButton = NewToolbarButton("NinthButton", 916, Global.Charting.ImageResources.Help_Small)
-        Me.EighthButton = NewToolbarButton("EighthButton", 956, Global.Charting.ImageResources.HelpPDF_Small)
+        ' The PDF button stands left of the help button: ArrangeControls keeps the shown tool-bar controls clear of it.
+        Me.NinthButton = NewToolbarButton("NinthButton", 956, Global.Charting.ImageResources.Help_Small)
+        Me.EighthButton = NewToolbarButton("EighthButton", 916, Global.Charting.ImageResources.HelpPDF_Small)
         Me.NinthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.EighthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.PrimaryPanel.Controls.AddRange(New Control() {Me.FirstButton, Me.SecondButton2, Me.SixthButton, Me.ThirdButton, Me.ContentPanel, Me.SecondButton, Me.CheckBox, Me.SeventhButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.ThirdButton2, Me.OutputButton, Me.SidePanel, Me.NinthButton, Me.EighthButton})

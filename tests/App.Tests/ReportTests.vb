@@ -157,6 +157,19 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' The output window narrowed (570 wide, its Resize handler ArrangeControls) shows no tool-bar control over the
+    ' help and PDF pair at its right end; the drop-down button before them covered the help button.
+    <Fact>
+    Public Sub NarrowedOutputWindowShowsNoToolBarButtonOverTheHelpPair()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), host As New Windows.Forms.Form With {.ClientSize = New Drawing.Size(570, 100)}
+            host.Controls.Add(output.PrimaryPanel)
+            host.Show()
+            CallHidden(output, "ArrangeControls", output, EventArgs.Empty)
+            Dim pair() As Windows.Forms.Control = {output.EighthButton, output.NinthButton}
+            Assert.Empty(output.PrimaryPanel.Controls.Cast(Of Windows.Forms.Control)().Where(Function(c) c.Visible AndAlso Not pair.Contains(c) AndAlso pair.Any(Function(b) b.Bounds.IntersectsWith(c.Bounds))).Select(Function(c) c.Name))
+        End Using
+    End Sub
+
     ' When the picture window can't be opened on the selected picture (its picture data holds no
     ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
     ' temporary file that the attempt wrote.
