@@ -309,6 +309,8 @@ Namespace FarPoint.Win.Spread
                 _editor.Text = typed
                 _editor.SelectionStart = _editor.TextLength
             End If
+            ' Each cell's edit starts with no undo history, as the framework's editor does (Mono's box kept the earlier cells' typing).
+            _editor.ClearUndo()
             _editType = editType
             _editor.Visible = True
             _editor.Focus()
