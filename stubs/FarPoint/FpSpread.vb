@@ -97,6 +97,7 @@ Namespace FarPoint.Win.Spread
             _syncing = True
             Try
                 Dim columnCount As Integer = ColumnsHeld(), rowCount As Integer = RowsHeld()
+                Dim rowsBefore As Integer = MyBase.RowCount, columnsBefore As Integer = Columns.Count
                 ' Each column taken out is taken out of every row: the rows go first, and come back below.
                 If Columns.Count > columnCount Then MyBase.RowCount = 0
                 While Columns.Count > columnCount
@@ -126,6 +127,7 @@ Namespace FarPoint.Win.Spread
                 RowHeadersWidth = Math.Max(4, CInt(_sheet.RowHeader.Columns(0).Width))
                 BackgroundColor = _sheet.GrayAreaBackColor
                 [ReadOnly] = _sheet.OperationMode = OperationMode.ReadOnly
+                If rowCount > rowsBefore OrElse columnCount > columnsBefore Then _sheet.Models.Selection.SelectHeld(rowsBefore, columnsBefore)
                 Invalidate()
             Finally
                 _syncing = False

@@ -78,6 +78,10 @@ Namespace FarPoint.Win.Spread.Model
                         i = j + 1
                     End While
                 Next
+                ' The range last set stands whole where the grid holds only a part of it (see SetSelection).
+                For i As Integer = 0 To found.Count - 1
+                    If _stored.Count = 1 AndAlso IsHeldPart(found(i), view.RowCount, view.ColumnCount) Then found(i) = _stored(0)
+                Next
                 ' The range that holds the active cell comes last, as the one made last, which Shift and Ctrl+Shift with an arrow extend.
                 Dim current As CellRange = found.Find(Function(r) r.Row <= _sheet.ActiveRowIndex AndAlso _sheet.ActiveRowIndex < r.Row + r.RowCount AndAlso r.Column <= _sheet.ActiveColumnIndex AndAlso _sheet.ActiveColumnIndex < r.Column + r.ColumnCount)
                 If current IsNot Nothing Then found.Remove(current) : found.Add(current)
@@ -98,10 +102,39 @@ Namespace FarPoint.Win.Spread.Model
             _stored.Add(New CellRange(row, column, rowCount, columnCount))
             Dim view As SpreadView = _sheet.View
             If view Is Nothing Then Return
-            view.Reach(row + rowCount - 1, column + columnCount - 1)
+            ' The grid is not made to hold the whole range (a whole column or row of a large sheet would have it lay out the
+            ' sheet): it selects the cells it holds, and those it comes to hold (SelectHeld); Ranges gives the range whole.
+            view.Reach(Math.Max(row, 0), Math.Max(column, 0))
             view.ClearSelection()
             For r As Integer = Math.Max(row, 0) To Math.Min(row + rowCount, view.RowCount) - 1
                 For c As Integer = Math.Max(column, 0) To Math.Min(column + columnCount, view.ColumnCount) - 1
+                    view(c, r).Selected = True
+                Next
+            Next
+        End Sub
+
+        ''' <summary>True when a block of the grid's selection is the part it holds (the given rows and columns) of the range last set.</summary>
+        Private Function IsHeldPart(ByVal range As CellRange, ByVal rows As Integer, ByVal columns As Integer) As Boolean
+            Dim stored As CellRange = _stored(0)
+            Return range.Row = stored.Row AndAlso range.Column = stored.Column AndAlso range.RowCount = Math.Min(stored.Row + stored.RowCount, rows) - stored.Row AndAlso
+                range.ColumnCount = Math.Min(stored.Column + stored.ColumnCount, columns) - stored.Column
+        End Function
+
+        ''' <summary>
+        ''' Selects the cells of the range last set that the grid has come to hold past the given rows and columns, while
+        ''' the part of it that the grid held is still selected.
+        ''' </summary>
+        Friend Sub SelectHeld(ByVal rows As Integer, ByVal columns As Integer)
+            Dim view As SpreadView = _sheet.View
+            If _stored.Count <> 1 OrElse view Is Nothing Then Return
+            Dim range As CellRange = _stored(0), top As Integer = Math.Max(range.Row, 0), left As Integer = Math.Max(range.Column, 0)
+            For r As Integer = top To Math.Min(range.Row + range.RowCount, rows) - 1
+                For c As Integer = left To Math.Min(range.Column + range.ColumnCount, columns) - 1
+                    If Not view(c, r).Selected Then Return
+                Next
+            Next
+            For r As Integer = top To Math.Min(range.Row + range.RowCount, view.RowCount) - 1
+                For c As Integer = If(r < rows, Math.Max(left, columns), left) To Math.Min(range.Column + range.ColumnCount, view.ColumnCount) - 1
                     view(c, r).Selected = True
                 Next
             Next
