@@ -248,6 +248,18 @@ Namespace Controls
 
     Public Class PictureBoxNC
         Inherits PictureBox
+
+        ' As Dock goes to None, Mono takes back the bounds last set on the box without resizing its window, and a later
+        ' setting of that size changes nothing: the box takes its window's bounds and sets those it holds again, so a
+        ' picture shown at its size (the chart display's Exact Size) isn't left in a window the size of the view.
+        Protected Overrides Sub OnDockChanged(ByVal e As EventArgs)
+            If Dock = DockStyle.None AndAlso IsHandleCreated Then
+                Dim held As Rectangle = Bounds
+                UpdateBounds()
+                SetBoundsCore(held.X, held.Y, held.Width, held.Height, BoundsSpecified.None)
+            End If
+            MyBase.OnDockChanged(e)
+        End Sub
     End Class
 
     Public Class SpinBoxNC
