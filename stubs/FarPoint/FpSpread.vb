@@ -418,6 +418,16 @@ Namespace FarPoint.Win.Spread
             Return New MouseEventArgs(e.Button, e.Clicks, x, y, e.Delta)
         End Function
 
+        ''' <summary>
+        ''' A drag ends when the grid is hidden or shown (Escape hides a panel's sheet): Mono misses a release made while
+        ''' it is hidden and tells the grid of its showing only, so the drag went on selecting and scrolling once it was shown.
+        ''' </summary>
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            _dragTo = Nothing
+            _dragTimer.Stop()
+        End Sub
+
         Private Sub OnDragTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _dragTimer.Tick
             If IsDisposed OrElse MouseButtons <> MouseButtons.Left Then _dragTimer.Stop() : Return
             Dim p As Point = PointToClient(MousePosition)
