@@ -78,10 +78,14 @@ Namespace FarPoint.Win.Spread.Model
                         i = j + 1
                     End While
                 Next
-                ' The range last set stands whole where the grid holds only a part of it (see SetSelection).
-                For i As Integer = 0 To found.Count - 1
-                    If _stored.Count = 1 AndAlso IsHeldPart(found(i), view.RowCount, view.ColumnCount) Then found(i) = _stored(0)
-                Next
+                ' The range last set stands whole where the grid holds only a part of it (see SetSelection): while that part is
+                ' selected, a block of it that reaches an edge of the cells held goes on to the range's edge (a Ctrl+click beside
+                ' the range splits it into such blocks).
+                If _stored.Count = 1 AndAlso HeldPartSelected(view.RowCount, view.ColumnCount) Then
+                    For i As Integer = 0 To found.Count - 1
+                        found(i) = Unheld(found(i), view.RowCount, view.ColumnCount)
+                    Next
+                End If
                 ' The range that holds the active cell comes last, as the one made last, which Shift and Ctrl+Shift with an arrow extend.
                 Dim current As CellRange = found.Find(Function(r) r.Row <= _sheet.ActiveRowIndex AndAlso _sheet.ActiveRowIndex < r.Row + r.RowCount AndAlso r.Column <= _sheet.ActiveColumnIndex AndAlso _sheet.ActiveColumnIndex < r.Column + r.ColumnCount)
                 If current IsNot Nothing Then found.Remove(current) : found.Add(current)
@@ -113,11 +117,24 @@ Namespace FarPoint.Win.Spread.Model
             Next
         End Sub
 
-        ''' <summary>True when a block of the grid's selection is the part it holds (the given rows and columns) of the range last set.</summary>
-        Private Function IsHeldPart(ByVal range As CellRange, ByVal rows As Integer, ByVal columns As Integer) As Boolean
+        ''' <summary>A block of the part of the range last set that the grid holds (the given rows and columns), taken on to the range's far edges where it reaches those of the part.</summary>
+        Private Function Unheld(ByVal range As CellRange, ByVal rows As Integer, ByVal columns As Integer) As CellRange
             Dim stored As CellRange = _stored(0)
-            Return range.Row = stored.Row AndAlso range.Column = stored.Column AndAlso range.RowCount = Math.Min(stored.Row + stored.RowCount, rows) - stored.Row AndAlso
-                range.ColumnCount = Math.Min(stored.Column + stored.ColumnCount, columns) - stored.Column
+            Dim bottom As Integer = Math.Min(stored.Row + stored.RowCount, rows), right As Integer = Math.Min(stored.Column + stored.ColumnCount, columns)
+            If range.Row < stored.Row OrElse range.Column < stored.Column OrElse range.Row + range.RowCount > bottom OrElse range.Column + range.ColumnCount > right Then Return range
+            Return New CellRange(range.Row, range.Column, If(range.Row + range.RowCount = bottom, stored.Row + stored.RowCount - range.Row, range.RowCount),
+                                 If(range.Column + range.ColumnCount = right, stored.Column + stored.ColumnCount - range.Column, range.ColumnCount))
+        End Function
+
+        ''' <summary>True while the part of the range last set that the grid holds (the given rows and columns) is all selected.</summary>
+        Private Function HeldPartSelected(ByVal rows As Integer, ByVal columns As Integer) As Boolean
+            Dim range As CellRange = _stored(0)
+            For r As Integer = Math.Max(range.Row, 0) To Math.Min(range.Row + range.RowCount, rows) - 1
+                For c As Integer = Math.Max(range.Column, 0) To Math.Min(range.Column + range.ColumnCount, columns) - 1
+                    If Not _sheet.View(c, r).Selected Then Return False
+                Next
+            Next
+            Return True
         End Function
 
         ''' <summary>
@@ -128,11 +145,7 @@ Namespace FarPoint.Win.Spread.Model
             Dim view As SpreadView = _sheet.View
             If _stored.Count <> 1 OrElse view Is Nothing Then Return
             Dim range As CellRange = _stored(0), top As Integer = Math.Max(range.Row, 0), left As Integer = Math.Max(range.Column, 0)
-            For r As Integer = top To Math.Min(range.Row + range.RowCount, rows) - 1
-                For c As Integer = left To Math.Min(range.Column + range.ColumnCount, columns) - 1
-                    If Not view(c, r).Selected Then Return
-                Next
-            Next
+            If Not HeldPartSelected(rows, columns) Then Return
             For r As Integer = top To Math.Min(range.Row + range.RowCount, view.RowCount) - 1
                 For c As Integer = If(r < rows, Math.Max(left, columns), left) To Math.Min(range.Column + range.ColumnCount, view.ColumnCount) - 1
                     view(c, r).Selected = True
