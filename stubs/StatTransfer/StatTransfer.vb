@@ -69,13 +69,14 @@ Public Module StatTransfer
             ' UTF-8 unless a byte-order mark says otherwise, as the export writes it: Mono's default encoding follows the
             ' locale, which is ASCII under LANG=C and turns other letters into "?". A file that isn't UTF-8 is read in the
             ' culture's ANSI code page, in which Windows programs save text (a spreadsheet program's CSV).
+            Dim bytes() As Byte = File.ReadAllBytes(fileName)
             Dim textEncoding As Encoding = Encoding.UTF8
             Try
-                Dim charCount As Integer = New UTF8Encoding(False, True).GetCharCount(File.ReadAllBytes(fileName))
+                Call New UTF8Encoding(False, True).GetCharCount(bytes)
             Catch ex As DecoderFallbackException
                 textEncoding = Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)
             End Try
-            env.Reader = New StreamReader(fileName, textEncoding, True)
+            env.Reader = New StreamReader(New MemoryStream(bytes), textEncoding, True)
         Catch ex As Exception
             env.ErrorMessage = ex.Message
             Return -1
