@@ -162,28 +162,30 @@ Namespace FarPoint.Win.Spread.Model
 End Namespace
 
 Namespace FarPoint.Win.Spread
-    ''' <summary>The values of a range, taken so that they can be pasted back.</summary>
+    ''' <summary>The values of a range, taken so that they can be pasted back: its size and the cells that hold a value, as a
+    ''' whole sheet's range (Ctrl+A, then Delete) has far more cells than memory holds.</summary>
     <Serializable()> Public Class CellInfoRange
-        Friend Values As Object(,)
+        Private _rowCount As Integer, _columnCount As Integer
+        Private ReadOnly _filled As New List(Of Tuple(Of Integer, Integer, Object))
 
         Public Shared Function FromCellRange(ByVal sheet As SheetView, ByVal range As CellRange, ByVal rowInfo As RowClipInfoRange, ByVal columnInfo As ColumnClipInfoRange) As CellInfoRange
-            Dim info As New CellInfoRange
-            ReDim info.Values(range.RowCount - 1, range.ColumnCount - 1)
-            For r As Integer = 0 To range.RowCount - 1
-                For c As Integer = 0 To range.ColumnCount - 1
-                    info.Values(r, c) = sheet.GetValue(range.Row + r, range.Column + c)
-                Next
+            Dim info As New CellInfoRange With {._rowCount = range.RowCount, ._columnCount = range.ColumnCount}
+            For Each key In sheet.Cells.KeysIn(range.Row, range.Column, range.RowCount, range.ColumnCount)
+                Dim cell As Cell = sheet.Cells.ByKey(key)
+                If cell.Value IsNot Nothing Then info._filled.Add(Tuple.Create(cell.Row - range.Row, cell.Column - range.Column, cell.Value))
             Next
             Return info
         End Function
 
-        Friend Sub PasteInto(ByVal sheet As SheetView, ByVal row As Integer, ByVal column As Integer)
-            For r As Integer = 0 To Values.GetLength(0) - 1
-                For c As Integer = 0 To Values.GetLength(1) - 1
-                    sheet.SetValue(row + r, column + c, Values(r, c))
-                Next
+        ''' <summary>Puts the values back with the range's top left cell at the given one, as far as the sheet reaches; returns the range written.</summary>
+        Friend Function PasteInto(ByVal sheet As SheetView, ByVal row As Integer, ByVal column As Integer) As CellRange
+            Dim rows As Integer = Math.Min(_rowCount, sheet.RowCount - row), columns As Integer = Math.Min(_columnCount, sheet.ColumnCount - column)
+            sheet.ClearRange(row, column, rows, columns, True)
+            For Each cell In _filled
+                If cell.Item1 < rows AndAlso cell.Item2 < columns Then sheet.SetValue(row + cell.Item1, column + cell.Item2, cell.Item3)
             Next
-        End Sub
+            Return New CellRange(row, column, rows, columns)
+        End Function
     End Class
 
     ''' <summary>Row settings saved with a range; the program passes none.</summary>

@@ -327,7 +327,7 @@ Namespace FarPoint.Win.Spread
             Dim values As Object(,) = Nothing
             If data Is Nothing Then Return Nothing
             If data.GetDataPresent(GetType(CellInfoRange)) Then
-                values = CType(data.GetData(GetType(CellInfoRange)), CellInfoRange).Values
+                Return CType(data.GetData(GetType(CellInfoRange)), CellInfoRange).PasteInto(Me, ActiveRowIndex, ActiveColumnIndex)
             ElseIf data.GetDataPresent(DataFormats.UnicodeText) OrElse data.GetDataPresent(DataFormats.Text) Then
                 values = ParseText(CStr(If(data.GetData(DataFormats.UnicodeText), data.GetData(DataFormats.Text))))
             End If
