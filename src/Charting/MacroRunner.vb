@@ -275,8 +275,8 @@ Friend Module MacroRunner
             token.TokenType = 2
             token.Text = Replace(Mid(text, 2, Len(text) - 2), AppGlobals.Quote & AppGlobals.Quote, AppGlobals.Quote)
             token.Name = token.Text
-        ElseIf text Like "[A-Za-z]*" AndAlso Not Mid(text, 2) Like "*[!A-Za-z0-9_$]*" Then
-            ' A word is a variable, also one the number parser takes (NaN, Infinity).
+        ElseIf Len(text) > 0 AndAlso Char.IsLetter(text, 0) AndAlso Mid(text, 2).All(Function(c) Char.IsLetterOrDigit(c) Or c = "_"c Or c = "$"c) Then
+            ' A word is a variable, also one the number parser takes (NaN, Infinity) or one with letters outside ASCII.
             token.TokenType = If(Right(text, 1) = "$", 4, 3)
         ElseIf Double.TryParse(text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, token.Value) Then
             ' A number in the file has a decimal point under every culture, as a comma separates the arguments.

@@ -33,11 +33,14 @@ Public Class MacroTests
     End Sub
 
     ' A variable may be named as the words a number parser also takes (NaN, Infinity): an unquoted word is a variable,
-    ' matched without case, so NaN is the variable nan. Tabs an editor leaves around a step's arguments (after a comma,
-    ' at the line's end) are blanks: the variables are read, where each was taken as text worth 0.
+    ' matched without case, so NaN is the variable nan; so is a word with letters outside ASCII (größe), which was taken
+    ' as text. Tabs an editor leaves around a step's arguments (after a comma, at the line's end) are blanks: the
+    ' variables are read, where each was taken as text worth 0.
     <Fact>
-    Public Sub WordsANumberParserTakesAndWordsBesideTabsAreVariables()
+    Public Sub NumberWordsNonAsciiWordsAndWordsBesideTabsAreVariables()
         Play({"8 nan, 5", "8 infinity, 2", "9 total, NaN, 312105, Infinity"})
+        Assert.Equal(7.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
+        Play({"8 größe, 5", "9 total, größe, 312105, 2"})
         Assert.Equal(7.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
         Play({"8 count, 2", "9 total," & vbTab & "count, 312105, count" & vbTab})
         Assert.Equal(4.0, AppGlobals.ColorSettings.ActionList(MacroRunner.FindActionIndex("total")).Args(1).Value)
