@@ -375,6 +375,8 @@ Namespace FarPoint.Win.Spread
             If e.Clicks = 2 AndAlso hit.Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(hit.ColumnIndex, -1, e.X, e.Y, e))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0, CurrentCell, Nothing)
             MyBase.OnMouseDown(e)
+            ' Mono's grid takes a Ctrl+clicked cell out of the selection; the rest of a range it holds in part stays selected.
+            If (ModifierKeys And Keys.Control) <> 0 AndAlso hit.Type = DataGridViewHitTestType.Cell AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.ClickedOff(hit.RowIndex, hit.ColumnIndex)
             If anchor Is Nothing OrElse Not _dragTo.HasValue OrElse _sheet Is Nothing Then Return
             ' Mono's grid selects from the cell last clicked without Shift, not from one reached by keys or Ctrl+click.
             Dim clicked As DataGridViewCell = CurrentCell

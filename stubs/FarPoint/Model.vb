@@ -42,6 +42,8 @@ Namespace FarPoint.Win.Spread.Model
     Public Class SelectionModel
         Private ReadOnly _sheet As SheetView
         Private ReadOnly _stored As New List(Of CellRange)
+        ''' <summary>Cells of the range last set that a Ctrl+click took out of the grid's selection; the rest of the range stays selected.</summary>
+        Private ReadOnly _clickedOff As New HashSet(Of Point)
 
         Friend Sub New(ByVal sheet As SheetView)
             _sheet = sheet
@@ -98,11 +100,13 @@ Namespace FarPoint.Win.Spread.Model
 
         Public Sub ClearSelection()
             _stored.Clear()
+            _clickedOff.Clear()
             If _sheet.View IsNot Nothing Then _sheet.View.ClearSelection()
         End Sub
 
         Public Sub SetSelection(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer)
             _stored.Clear()
+            _clickedOff.Clear()
             _stored.Add(New CellRange(row, column, rowCount, columnCount))
             Dim view As SpreadView = _sheet.View
             If view Is Nothing Then Return
@@ -126,12 +130,17 @@ Namespace FarPoint.Win.Spread.Model
                                  If(range.Column + range.ColumnCount = right, stored.Column + stored.ColumnCount - range.Column, range.ColumnCount))
         End Function
 
-        ''' <summary>True while the part of the range last set that the grid holds (the given rows and columns) is all selected.</summary>
+        ''' <summary>Notes a cell that a Ctrl+click took out of the grid's selection.</summary>
+        Friend Sub ClickedOff(ByVal row As Integer, ByVal column As Integer)
+            If Not _sheet.View(column, row).Selected Then _clickedOff.Add(New Point(column, row))
+        End Sub
+
+        ''' <summary>True while the part of the range last set that the grid holds (the given rows and columns) is all selected, but for cells a Ctrl+click took out.</summary>
         Private Function HeldPartSelected(ByVal rows As Integer, ByVal columns As Integer) As Boolean
             Dim range As CellRange = _stored(0)
             For r As Integer = Math.Max(range.Row, 0) To Math.Min(range.Row + range.RowCount, rows) - 1
                 For c As Integer = Math.Max(range.Column, 0) To Math.Min(range.Column + range.ColumnCount, columns) - 1
-                    If Not _sheet.View(c, r).Selected Then Return False
+                    If Not _sheet.View(c, r).Selected AndAlso Not _clickedOff.Contains(New Point(c, r)) Then Return False
                 Next
             Next
             Return True
