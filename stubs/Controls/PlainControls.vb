@@ -87,8 +87,9 @@ Namespace Controls
 
         ' A notch of the wheel scrolls the panel by its delta in pixels, as the framework's panel does, unless the focused
         ' control in it takes the notch itself (Mono scrolled 200 pixels a notch, and also when a spin, combo or list box
-        ' in the panel had just stepped on the same notch, so the page moved away from under the value being wheeled). The
-        ' scroll is read from the bars, not from Mono's AutoScrollPosition, which holds the padding (see ScrollIntoView).
+        ' in the panel had just stepped on the same notch, so the page moved away from under the value being wheeled); a grid
+        ' takes it also while its cell editor has the focus. The scroll is read from the bars, not from Mono's
+        ' AutoScrollPosition, which holds the padding (see ScrollIntoView).
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             If Not ScrollByWheel(Me, VScroll, e) Then MyBase.OnMouseWheel(e)
         End Sub
@@ -97,7 +98,7 @@ Namespace Controls
         Friend Shared Function ScrollByWheel(ByVal panel As ScrollableControl, ByVal scrolls As Boolean, ByVal e As MouseEventArgs) As Boolean
             If Not scrolls Then Return False
             Dim focused As Control = FocusedIn(panel)
-            If focused IsNot panel AndAlso panel.Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return True
+            If focused IsNot panel AndAlso panel.Contains(focused) AndAlso (TypeOf focused Is UpDownBase OrElse TypeOf focused Is ListControl OrElse TypeOf focused Is TreeView OrElse TypeOf focused Is DataGridView OrElse TypeOf focused.Parent Is DataGridView OrElse TypeOf focused Is TrackBar) Then Return True
             panel.AutoScrollPosition = New Point(panel.HorizontalScroll.Value, panel.VerticalScroll.Value - e.Delta)
             Return True
         End Function
