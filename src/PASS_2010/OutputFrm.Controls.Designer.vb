@@ -322,7 +322,8 @@ Partial Public NotInheritable Class OutputFrm
         Next
 
         ' The page and zoom bar, shown and hidden with TopPanel and BottomPanel. PanelNcB holds
-        ' the page buttons, which only the page view shows.
+        ' the page buttons, which only the page view shows; Panel_Fit the fit buttons, so ArrangeControls
+        ' leaves Fit to Window as SetViewMode sets it.
         Me.TopPanel = New Global.Controls.PanelNC() With {.Name = "TopPanel", .Dock = DockStyle.Top, .Height = 2}
         Me.SecondaryPanel = New Global.Controls.PanelNC() With {.Name = "SecondaryPanel", .Dock = DockStyle.Top, .Height = 34}
         Me.BottomPanel = New Global.Controls.PanelNC() With {.Name = "BottomPanel", .Dock = DockStyle.Bottom, .Height = 4}
@@ -335,9 +336,11 @@ Partial Public NotInheritable Class OutputFrm
         Me.PanelNcB.Controls.AddRange(New Control() {Me.FifthButton2, Me.FourthButton})
         Me.MinimizeButton = NewToolbarButton("MinimizeButton", 256, Global.Charting.ImageResources.Quick_Fills)
         Me.CloseButton = NewToolbarButton("CloseButton", 292, Global.Charting.ImageResources.File_PrintPreview)
-        Me.ButtonOrange = NewToolbarButton("ButtonOrange", 340, Global.Charting.ImageResources.Quick_Lines)
-        Me.FourteenthButton = NewToolbarButton("FourteenthButton", 376, Global.Charting.ImageResources.Panel_Expand_Dark)
-        Me.FifthButton = NewToolbarButton("FifthButton", 412, Global.Charting.ImageResources.Panel_Collapse_Dark)
+        Me.ButtonOrange = NewToolbarButton("ButtonOrange", 0, Global.Charting.ImageResources.Quick_Lines)
+        Me.FourteenthButton = NewToolbarButton("FourteenthButton", 36, Global.Charting.ImageResources.Panel_Expand_Dark)
+        Me.FifthButton = NewToolbarButton("FifthButton", 72, Global.Charting.ImageResources.Panel_Collapse_Dark)
+        Me.Panel_Fit = New Global.Controls.PanelNC() With {.Name = "Panel_Fit", .Location = New Point(340, 0), .Size = New Size(104, 34)}
+        Me.Panel_Fit.Controls.AddRange(New Control() {Me.ButtonOrange, Me.FourteenthButton, Me.FifthButton})
         For Each b As Global.Controls.ButtonOrange In New Global.Controls.ButtonOrange() {Me.MinimizeButton, Me.CloseButton, Me.ButtonOrange, Me.FourteenthButton, Me.FifthButton}
             b.Size = New Size(32, 28)
         Next
@@ -360,7 +363,7 @@ Partial Public NotInheritable Class OutputFrm
         AddHandler Me.zoomTrackBar.ValueChanged, AddressOf Me.ZoomSpinLeave
         AddHandler Me.ComboBox.KeyPress, AddressOf Me.ZoomComboKeyPress
         AddHandler Me.ComboBox.Enter, AddressOf Me.ZoomComboFocusChanged
-        Me.SecondaryPanel.Controls.AddRange(New Control() {Me.Label, Me.PanelNcB, Me.MinimizeButton, Me.CloseButton, Me.ButtonOrange, Me.FourteenthButton, Me.FifthButton, Me.FirstNcButton, Me.zoomTrackBar, Me.SecondNcButton, Me.ComboBox})
+        Me.SecondaryPanel.Controls.AddRange(New Control() {Me.Label, Me.PanelNcB, Me.MinimizeButton, Me.CloseButton, Me.Panel_Fit, Me.FirstNcButton, Me.zoomTrackBar, Me.SecondNcButton, Me.ComboBox})
 
         ' The navigation tree on the left, under its heading with the tree buttons; the ruler and
         ' the text control on the right, beside ButtonPanel, the strip that shows the tree button

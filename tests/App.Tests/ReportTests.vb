@@ -170,6 +170,19 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' View > Normal (the continuous view) hides the Fit to Window button, as its menu item; the window resized after it
+    ' (ArrangeControls) keeps the button hidden, which it showed again among the zoom controls.
+    <Fact>
+    Public Sub ResizedContinuousViewKeepsFitToWindowHidden()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), host As New Windows.Forms.Form
+            host.Controls.Add(output.SecondaryPanel)
+            host.Show()
+            output.Menu_View.DropDownItems("HelpMenu").PerformClick()
+            CallHidden(output, "ArrangeControls", output, EventArgs.Empty)
+            Assert.False(output.FifthButton.Visible)
+        End Using
+    End Sub
+
     ' When the picture window can't be opened on the selected picture (its picture data holds no
     ' chart after the PNG's end), the report still saves the picture as data, not as a link to the
     ' temporary file that the attempt wrote.
