@@ -600,7 +600,9 @@ Namespace FarPoint.Win.Spread
             row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
             column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
             _sheet.Models.Selection.ExtendSelection(row, column)
-            ScrollInto(row, column)
+            ' The rows (or columns) of a selection that spans them whole before and after (a header's row, Ctrl+A) stay as shown: their far edge is no cell moved to.
+            ScrollInto(If(range.RowCount = _sheet.RowCount AndAlso Math.Abs(row - _sheet.ActiveRowIndex) + 1 = _sheet.RowCount, GetViewportTopRow(0), row),
+                       If(range.ColumnCount = _sheet.ColumnCount AndAlso Math.Abs(column - _sheet.ActiveColumnIndex) + 1 = _sheet.ColumnCount, GetViewportLeftColumn(0), column))
             Return True
         End Function
 
