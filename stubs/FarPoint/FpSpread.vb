@@ -454,6 +454,10 @@ Namespace FarPoint.Win.Spread
             EndCellEdit(True)
             MyBase.OnScroll(e)
             HoldMore()
+            ' Mono scrolls a current cell moved to the last row (column) to its bar's Maximum, past the end, where a move back
+            ' scrolled nothing until it passed that end: the bar goes back to where the last ones fill the view.
+            If VerticalScrollBar.Value > VerticalScrollBar.Maximum - VerticalScrollBar.LargeChange + 1 Then ShowRow(0, GetViewportTopRow(0), VerticalPosition.Top)
+            If HorizontalScrollBar.Value > HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1 Then ShowColumn(0, GetViewportLeftColumn(0), HorizontalPosition.Left)
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
