@@ -667,8 +667,13 @@ Namespace TXTextControl
             Using dlg As New PageSetupDialog()
                 dlg.PageSettings = New Drawing.Printing.PageSettings()
                 Dim w As Integer = _pageSize.Width, h As Integer = _pageSize.Height
-                dlg.PageSettings.PaperSize = If(dlg.PageSettings.PrinterSettings.PaperSizes.Cast(Of Drawing.Printing.PaperSize)().FirstOrDefault(Function(p) Math.Abs(p.Width - w) <= 5 AndAlso Math.Abs(p.Height - h) <= 5),
-                                                New Drawing.Printing.PaperSize("Custom", w, h))
+                Try
+                    dlg.PageSettings.PaperSize = If(dlg.PageSettings.PrinterSettings.PaperSizes.Cast(Of Drawing.Printing.PaperSize)().FirstOrDefault(Function(p) Math.Abs(p.Width - w) <= 5 AndAlso Math.Abs(p.Height - h) <= 5),
+                                                    New Drawing.Printing.PaperSize("Custom", w, h))
+                Catch ex As Drawing.Printing.InvalidPrinterException
+                    MessageBox.Show(Me, ex.Message)
+                    Return
+                End Try
                 dlg.PageSettings.Margins = New Drawing.Printing.Margins(_pageMargins.Left, _pageMargins.Right, _pageMargins.Top, _pageMargins.Bottom)
                 dlg.PageSettings.Landscape = _landscape
                 If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
