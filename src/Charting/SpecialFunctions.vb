@@ -111,8 +111,8 @@ Module SpecialFunctions
         Dim position As Integer
         Dim shift As Integer
 
-        'take the DBL and turn it into a string
-        mantissa = Format(value, "")
+        'take the DBL and turn it into a string, with a decimal point whatever the culture
+        mantissa = value.ToString(Globalization.CultureInfo.InvariantCulture)
         'find the exponent
         position = InStr(mantissa, "E")
         Select Case position

@@ -200,11 +200,23 @@ Public Class ChartTests
 
     ' Tick values below 1 on an axis that crosses zero, and values above 2^31, are worked with,
     ' and so are axis ends past the Decimal range (1E+29 stopped in ComputeScaleFactor's CDec).
+    ' Under a decimal-comma culture the inner ticks of -0.000003 to 0.000034 are those of any other culture; AddExact
+    ' looked for a point in the number written with a comma, so they came out as -1.15E-06 and -2.25E-07.
     <Fact>
     Public Sub TickValuesBelowOneAndAboveTwoToThe31AreWorkedWith()
         Assert.Equal(-0.25, SpecialFunctions.AddExact(-0.4, 0.15), 10)
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeDecimals(0, 2, {0, 3000000000.0, 4000000000.0})))
         Assert.Null(Record.Exception(Sub() PlotHelpers2.ComputeTickValues(1.0E+29, 2.0E+29, 0, Nothing)))
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim count As Integer, ticks() As Double = Nothing
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            PlotHelpers2.ComputeTickValues(-0.000003, 0.000034, count, ticks)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(0.0000155, ticks(3), 15)
+        Assert.Equal(0.00002475, ticks(4), 15)
     End Sub
 
     ' Whole tick values are labelled without decimals, and ticks with fractions (0.1 to 0.3 in
