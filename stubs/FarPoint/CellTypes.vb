@@ -117,6 +117,12 @@ Namespace FarPoint.Win.Spread.CellType
             Return False
         End Function
 
+        ''' <summary>Types a character as its key does: Mono's box undoes typing, not text set by code.</summary>
+        Friend Sub TypeKey(ByVal key As Char)
+            Dim m As Message = Message.Create(Handle, &H102, New IntPtr(AscW(key)), IntPtr.Zero)
+            WndProc(m)
+        End Sub
+
         ' A line break typed (Ctrl+Enter, Ctrl+M) breaks no line, as in a one-line box.
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             e.Handled = e.KeyChar = ControlChars.Cr OrElse e.KeyChar = ControlChars.Lf

@@ -307,12 +307,14 @@ Namespace FarPoint.Win.Spread
             Dim editType As GeneralCellType = Me.EditType()
             editType.EditorControl = _editor
             editType.SetEditorValue(_sheet.GetValue(_editRow, _editColumn))
-            If typed IsNot Nothing Then
-                _editor.Text = typed
-                _editor.SelectionStart = _editor.TextLength
-            End If
             ' Each cell's edit starts with no undo history, as the framework's editor does (Mono's box kept the earlier cells' typing).
             _editor.ClearUndo()
+            ' The key typed replaces the value as a key typed into the box does, so that Undo Typing takes it out with the rest.
+            If typed IsNot Nothing Then
+                _editor.SelectAll()
+                _editor.TypeKey(typed(0))
+                _editor.SelectionStart = _editor.TextLength
+            End If
             _editType = editType
             _editor.Visible = True
             _editor.Focus()
