@@ -592,6 +592,7 @@ Namespace FarPoint.Win.Spread
             Dim range As Model.CellRange = If(_sheet.GetSelection(_sheet.SelectionCount - 1), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
             Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1)
             Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1)
+            Dim corner As New Point(column, row)
             Dim page As Integer = Math.Max(1, DisplayedRowCount(False))
             Select Case keyData
                 Case Keys.Shift Or Keys.Down : row += 1
@@ -607,9 +608,10 @@ Namespace FarPoint.Win.Spread
             row = Math.Max(0, Math.Min(_sheet.RowCount - 1, row))
             column = Math.Max(0, Math.Min(_sheet.ColumnCount - 1, column))
             _sheet.Models.Selection.ExtendSelection(row, column)
-            ' The rows (or columns) of a selection that spans them whole before and after (a header's row, Ctrl+A) stay as shown: their far edge is no cell moved to.
-            ScrollInto(If(range.RowCount = _sheet.RowCount AndAlso Math.Abs(row - _sheet.ActiveRowIndex) + 1 = _sheet.RowCount, GetViewportTopRow(0), row),
-                       If(range.ColumnCount = _sheet.ColumnCount AndAlso Math.Abs(column - _sheet.ActiveColumnIndex) + 1 = _sheet.ColumnCount, GetViewportLeftColumn(0), column))
+            ' The rows (or columns) a selection spans whole after a key that leaves their far edge where it was (a header's row, Ctrl+A,
+            ' also with a Ctrl+clicked cell of it taken out) stay as shown: that edge is no cell moved to.
+            ScrollInto(If(row = corner.Y AndAlso Math.Abs(row - _sheet.ActiveRowIndex) + 1 = _sheet.RowCount, GetViewportTopRow(0), row),
+                       If(column = corner.X AndAlso Math.Abs(column - _sheet.ActiveColumnIndex) + 1 = _sheet.ColumnCount, GetViewportLeftColumn(0), column))
             Return True
         End Function
 
