@@ -250,6 +250,33 @@ Public Class FormsTests
         Assert.Equal({"Btn_PDF", "Btn_Help"}, walked)
     End Sub
 
+    ' The histogram editor's part panels are walked by Tab down the panel, as their controls stand: a comment's boxes
+    ' before its text button, the frequency polygon's transparency box before its fill button, a legend label's text
+    ' before its layout and font buttons.
+    <Fact>
+    Public Sub HistogramEditorPanelsTabDownwards()
+        Using editor As New PASS_2010.HistogramFrm
+            AssertPanelsTabDownwards(editor.Panel6Get, editor.FreqPolyActive_Fill_Panel, editor.Legend_Label_Active_Panel, editor.Legend_Label_2_Active_Panel)
+        End Using
+    End Sub
+
+    ' The scatter-plot editor's part panels likewise: a comment's boxes before its text button, an extra line's style
+    ' button before its label box.
+    <Fact>
+    Public Sub ScatterEditorPanelsTabDownwards()
+        Using editor As New PASS_2010.ScatterPlotFrm1
+            AssertPanelsTabDownwards(editor.PanelNcSlot41, editor.Panel27, editor.Panel26, editor.Panel252, editor.Panel28)
+        End Using
+    End Sub
+
+    ' Each control that Tab reaches in a panel ends no higher than the one before it.
+    Private Shared Sub AssertPanelsTabDownwards(ByVal ParamArray panels() As Control)
+        For Each panel As Control In panels
+            Dim bottoms As List(Of Integer) = panel.Controls.Cast(Of Control)().OrderBy(Function(c) c.TabIndex).Select(Function(c) c.Bottom).ToList()
+            Assert.Equal(bottoms.OrderBy(Function(b) b), bottoms)
+        Next
+    End Sub
+
     ' The scatter-plot editor's Tab from its panel toggle (NavButton) while the panel is folded (PointCount 0) goes to
     ' Button20 (ProcessCmdKey); the side button's selection leaves every page but the toggle's disabled, so Button20
     ' stands on that page, or the key was taken and the focus stayed on the toggle. (The Load stops at hidden texts,
