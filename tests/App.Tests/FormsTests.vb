@@ -269,6 +269,23 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' The histogram editor's bin, axis and legend-label pages and its value-label panel are walked by Tab row by row, as
+    ' their controls stand: the bin boxes' panels after the bin type, the bottom reference line's and top major ticks'
+    ' panels in their rows, the line-label panel, the second vertical line's panel and the lists' buttons where they
+    ' stand, the value-label panel below its list, and in it the first row's text box before the rows below.
+    <Fact>
+    Public Sub HistogramEditorPagesTabRowByRow()
+        Using editor As New PASS_2010.HistogramFrm
+            For Each page As Control In {editor.TabPanel_2, editor.TabPanel_9, editor.TabPanel_12, editor.Panel33}
+                Dim walk As List(Of Control) = page.Controls.Cast(Of Control)().Where(Function(c) c.TabStop OrElse c.HasChildren).OrderBy(Function(c) c.TabIndex).ToList()
+                For i As Integer = 1 To walk.Count - 1
+                    Dim sameRow As Boolean = Math.Abs(walk(i).Top - walk(i - 1).Top) <= 4
+                    Assert.True(If(sameRow, walk(i).Left > walk(i - 1).Left, walk(i).Top > walk(i - 1).Top), walk(i - 1).Name & " before " & walk(i).Name)
+                Next
+            Next
+        End Using
+    End Sub
+
     ' Each control that Tab reaches in a panel ends no higher than the one before it.
     Private Shared Sub AssertPanelsTabDownwards(ByVal ParamArray panels() As Control)
         For Each panel As Control In panels
