@@ -250,47 +250,33 @@ Public Class FormsTests
         Assert.Equal({"Btn_PDF", "Btn_Help"}, walked)
     End Sub
 
-    ' The histogram editor's part panels are walked by Tab down the panel, as their controls stand: a comment's boxes
-    ' before its text button, the frequency polygon's transparency box before its fill button, a legend label's text
-    ' before its layout and font buttons.
-    <Fact>
-    Public Sub HistogramEditorPanelsTabDownwards()
-        Using editor As New PASS_2010.HistogramFrm
-            AssertPanelsTabDownwards(editor.Panel6Get, editor.FreqPolyActive_Fill_Panel, editor.Legend_Label_Active_Panel, editor.Legend_Label_2_Active_Panel)
-        End Using
-    End Sub
-
-    ' The scatter-plot editor's part panels likewise: a comment's boxes before its text button, an extra line's style
-    ' button before its label box.
-    <Fact>
-    Public Sub ScatterEditorPanelsTabDownwards()
-        Using editor As New PASS_2010.ScatterPlotFrm1
-            AssertPanelsTabDownwards(editor.PanelNcSlot41, editor.Panel27, editor.Panel26, editor.Panel252, editor.Panel28)
-        End Using
-    End Sub
-
-    ' The histogram editor's bin, axis and legend-label pages and its value-label panel are walked by Tab row by row, as
-    ' their controls stand: the bin boxes' panels after the bin type, the bottom reference line's and top major ticks'
-    ' panels in their rows, the line-label panel, the second vertical line's panel and the lists' buttons where they
-    ' stand, the value-label panel below its list, and in it the first row's text box before the rows below.
+    ' The histogram editor's pages that hold the parts' panels are walked by Tab row by row as their controls stand, and
+    ' so is each panel on them: a control moved onto a page or into a part's panel is reached where it stands.
     <Fact>
     Public Sub HistogramEditorPagesTabRowByRow()
         Using editor As New PASS_2010.HistogramFrm
-            For Each page As Control In {editor.TabPanel_2, editor.TabPanel_9, editor.TabPanel_12, editor.Panel33}
-                Dim walk As List(Of Control) = page.Controls.Cast(Of Control)().Where(Function(c) c.TabStop OrElse c.HasChildren).OrderBy(Function(c) c.TabIndex).ToList()
-                For i As Integer = 1 To walk.Count - 1
-                    Dim sameRow As Boolean = Math.Abs(walk(i).Top - walk(i - 1).Top) <= 4
-                    Assert.True(If(sameRow, walk(i).Left > walk(i - 1).Left, walk(i).Top > walk(i - 1).Top), walk(i - 1).Name & " before " & walk(i).Name)
-                Next
-            Next
+            AssertTabFollowsRows(editor.TabPanel_2, editor.TabPanel_5, editor.TabPanel_9, editor.TabPanel_10, editor.TabPanel_11, editor.TabPanel_12)
         End Using
     End Sub
 
-    ' Each control that Tab reaches in a panel ends no higher than the one before it.
-    Private Shared Sub AssertPanelsTabDownwards(ByVal ParamArray panels() As Control)
-        For Each panel As Control In panels
-            Dim bottoms As List(Of Integer) = panel.Controls.Cast(Of Control)().OrderBy(Function(c) c.TabIndex).Select(Function(c) c.Bottom).ToList()
-            Assert.Equal(bottoms.OrderBy(Function(b) b), bottoms)
+    ' The scatter-plot editor's pages likewise.
+    <Fact>
+    Public Sub ScatterEditorPagesTabRowByRow()
+        Using editor As New PASS_2010.ScatterPlotFrm1
+            AssertTabFollowsRows(editor.TabPanel_2, editor.TabPanel_3, editor.TabPanel_6, editor.TabPanel_7, editor.TabPanel_8, editor.TabPanel_9, editor.TabPanel_10)
+        End Using
+    End Sub
+
+    ' In each container and the panels in it, each control that Tab reaches stands below the one before it, or right of
+    ' it in the same row.
+    Private Shared Sub AssertTabFollowsRows(ByVal ParamArray containers() As Control)
+        For Each container As Control In containers
+            Dim walk As List(Of Control) = container.Controls.Cast(Of Control)().Where(Function(c) c.TabStop OrElse c.HasChildren).OrderBy(Function(c) c.TabIndex).ToList()
+            For i As Integer = 1 To walk.Count - 1
+                Dim sameRow As Boolean = Math.Abs(walk(i).Top - walk(i - 1).Top) <= 4
+                Assert.True(If(sameRow, walk(i).Left > walk(i - 1).Left, walk(i).Top > walk(i - 1).Top), walk(i - 1).Name & " before " & walk(i).Name)
+            Next
+            AssertTabFollowsRows(walk.Where(Function(c) TypeOf c Is Panel).ToArray())
         Next
     End Sub
 
