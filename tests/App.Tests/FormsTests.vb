@@ -255,7 +255,7 @@ Public Class FormsTests
     <Fact>
     Public Sub HistogramEditorPagesTabRowByRow()
         Using editor As New PASS_2010.HistogramFrm
-            AssertTabFollowsRows(editor.TabPanel_2, editor.TabPanel_5, editor.TabPanel_9, editor.TabPanel_10, editor.TabPanel_11, editor.TabPanel_12)
+            AssertTabFollowsRows(editor.TabPanel_2, editor.TabPanel_5, editor.TabPanel_9, editor.TabPanel_10, editor.TabPanel_11, editor.TabPanel_12, editor.TabPanel_13)
         End Using
     End Sub
 
