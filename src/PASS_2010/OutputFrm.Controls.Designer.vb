@@ -314,7 +314,7 @@ Partial Public NotInheritable Class OutputFrm
         Me.EighthButton = NewToolbarButton("EighthButton", 916, Global.Charting.ImageResources.HelpPDF_Small)
         Me.NinthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.EighthButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        Me.PrimaryPanel.Controls.AddRange(New Control() {Me.FirstButton, Me.SecondButton2, Me.SixthButton, Me.ThirdButton, Me.ContentPanel, Me.SecondButton, Me.CheckBox, Me.SeventhButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.ThirdButton2, Me.OutputButton, Me.SidePanel, Me.NinthButton, Me.EighthButton})
+        Me.PrimaryPanel.Controls.AddRange(New Control() {Me.FirstButton, Me.SecondButton2, Me.SixthButton, Me.ThirdButton, Me.ContentPanel, Me.SecondButton, Me.CheckBox, Me.SeventhButton, Me.RecentButton, Me.FavoritesButton, Me.CurrentButton, Me.ThirdButton2, Me.OutputButton, Me.SidePanel, Me.EighthButton, Me.NinthButton})
         ' The scaled Load makes the bar 3 pixels higher than its buttons (ArrangeToolbarButtons), so its row
         ' stands 2 pixels from the top.
         For Each c As Control In Me.PrimaryPanel.Controls
@@ -426,6 +426,11 @@ Partial Public NotInheritable Class OutputFrm
         Me.Controls.Add(Me.NavPanel)
         Me.Controls.Add(Me.PrimaryPanel)
         Me.Controls.Add(Me.Panel8)
+        ' After the text (the window's first stop), Tab takes the strips docked at the top from the top down (the tool bar
+        ' toggle in the menu bar, the tool bar, the page and zoom bar), and the tree's heading before the tree.
+        For Each strips As Control() In {New Control() {Me.MainSplitContainer, Me.Panel8, Me.PrimaryPanel, Me.SecondaryPanel}, New Control() {Me.PanelNavPane, Me.NavigationTree}}
+            For i As Integer = 0 To strips.Length - 1 : strips(i).TabIndex = i : Next
+        Next
         Me.MainMenuStrip = Me.menuStrip1
         Me.Name = "OutputFrm"
         Me.MainSplitContainer.ResumeLayout(False)

@@ -95,6 +95,18 @@ Public Class FormsTests
         Assert.Equal({"PanelMenuStrip", "MainPanel", "SidePanel"}, strips)
     End Sub
 
+    ' The output window's text stays its first stop; after it Tab takes the strips docked at the top from the top down
+    ' (the menu bar with its tool bar toggle, the tool bar with its PDF button before Help, the page and zoom bar), and
+    ' the tree's heading with its buttons before the tree.
+    <Fact>
+    Public Sub OutputWindowTabWalksItsStripsFromTheTop()
+        Using output As New PASS_2010.OutputFrm(Charting.ScreenLayoutHelper.DpiMode.Unaware, 0)
+            For Each pair As Control() In {New Control() {output.MainSplitContainer, output.Panel8}, New Control() {output.Panel8, output.PrimaryPanel}, New Control() {output.PrimaryPanel, output.SecondaryPanel}, New Control() {output.EighthButton, output.NinthButton}, New Control() {output.PanelNavPane, output.NavigationTree}}
+                Assert.True(pair(0).TabIndex < pair(1).TabIndex, pair(0).Name & " after " & pair(1).Name)
+            Next
+        End Using
+    End Sub
+
     ' The control that Tab from current reaches in the window shown (SelectNextControl, as the Tab key does), inside any
     ' container it enters (the host window is not focused under Xvfb, so no control reports Focused).
     Private Shared Function TabFrom(ByVal host As Form, ByVal current As Control) As Control
