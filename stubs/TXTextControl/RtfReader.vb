@@ -388,6 +388,7 @@ Namespace TXTextControl
                 For Each r In runs
                     tc.MarkFormat(at + r.Item1, r.Item2 - r.Item1, r.Item3)
                 Next
+                tc.ShowPicturesBeforePictures(at, all, runs)
             Else
                 ' The box did not take the text as given: it goes in run by run.
                 tc.Editor.Select(at, 0)

@@ -271,6 +271,16 @@ Namespace TXTextControl
                     p = all.IndexOf(vbLf, p) + 1
                 Next
             End If
+            ShowPicturesBeforePictures(0, all, runs)
+        End Sub
+
+        ''' <summary>Shows again the placeholders of pictures standing just before another picture in text the box took as RTF: Mono's
+        ''' reader gives each the format before it, so pictures side by side made their line only as tall as the last of them.</summary>
+        Friend Sub ShowPicturesBeforePictures(ByVal at As Integer, ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)))
+            For Each r In runs.Where(Function(x) x.Item2 - x.Item1 = 1 AndAlso x.Item2 < all.Length AndAlso all(x.Item1) = ImageChar AndAlso all(x.Item2) = ImageChar)
+                Editor.Select(at + r.Item1, 0)
+                ShowFormat(at + r.Item1, 1, r.Item3)
+            Next
         End Sub
 
         ''' <summary>Records the format of a range in the format marks.</summary>
