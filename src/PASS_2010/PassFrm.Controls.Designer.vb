@@ -643,6 +643,9 @@ Partial Public NotInheritable Class PassFrm
         ' the top down (the search box the Load focuses first, the help row at the foot last).
         Dim column() As Control = {Me.Panel26, Me.PanelNC2, Me.PanelTwo, Me.Tree, Me.panelHelp}
         For i As Integer = 0 To column.Length - 1 : column(i).TabIndex = i : Next
+        ' Beside it the title row with the display-mode buttons, docked above the procedure buttons, comes before them.
+        Me.PanelTitle.TabIndex = 0
+        Me.ContentPanel.TabIndex = 1
 
         ' The drop-down lists behind the Recent, Favorites and Current buttons; the program fills them.
         Me.RecentList = New System.Windows.Forms.ContextMenuStrip()

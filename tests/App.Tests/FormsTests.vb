@@ -50,17 +50,22 @@ Public Class FormsTests
 
     ' The main window's procedure column, docked strips above and below its tree: Tab from the search box (which the
     ' Load focuses) walks its rows from the top down, the tree after the buttons above it and the help row at its foot
-    ' last. (The Load stops at hidden texts, so the split view is shown in a window of its size.)
+    ' last; the procedure area beside it likewise, the title row's display-mode buttons before the procedure buttons
+    ' below them. (The Load stops at hidden texts, so the split view is shown in a window of its size, with a procedure
+    ' button added as the lists add theirs.)
     <Fact>
-    Public Sub MainWindowColumnTabWalksItsRowsFromTheTop()
+    Public Sub MainWindowPanesTabWalkTheirRowsFromTheTop()
+        EmptyHelpTables()
         Dim rows As New List(Of String)
         Using main As New PASS_2010.PassFrm, host As New Form With {.ClientSize = main.ClientSize}
             host.Controls.Add(main.MainSplitContainer)
+            ReDim main.ButtonCats(0)
+            CallHidden(main, "AddProcButton", "procedure", 1)
             AddHandler host.Shown, Sub()
                                        Dim current As Control = main.ComboBox
                                        Do
                                            current = TabFrom(host, current)
-                                           If Not main.MainSplitContainer.Panel1.Contains(current) OrElse rows.Count = 9 Then Exit Do
+                                           If current Is main.ComboBox OrElse rows.Count = 9 Then Exit Do
                                            Dim row As String = If(current Is main.Tree, current.Name, current.Parent.Name)
                                            If rows.LastOrDefault() <> row Then rows.Add(row)
                                        Loop
@@ -68,7 +73,7 @@ Public Class FormsTests
                                    End Sub
             host.ShowDialog()
         End Using
-        Assert.Equal({"Panel26", "PanelNC2", "PanelTwo", "Tree", "panelHelp"}, rows)
+        Assert.Equal({"Panel26", "PanelNC2", "PanelTwo", "Tree", "panelHelp", "PanelNC6", "ContentPanel"}, rows)
     End Sub
 
     ' A procedure window's strips docked at the top (the menu bar with its tool bar toggle, the tool bar, the side row with
