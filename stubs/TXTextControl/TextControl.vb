@@ -212,9 +212,13 @@ Namespace TXTextControl
             ' Mono's box, formatting text at the end of the text, gives the one character before it, where that has a format of
             ' its own (a picture's placeholder), the format before that, and the picture's line shrank to a line of text. Before
             ' a line break or another picture the placeholder is shown again; before other text Mono's box then measures the line wrongly.
+            ' The box measures only a range's first line again (the lines after where its height changes), so the text after the
+            ' line break, put in in the picture's font, is given its colour again: measured in that font, it scrolled the box sideways.
             If _images.Items.Any(Function(i) i.Position = start - 1) AndAlso start + length = Editor.TextLength AndAlso (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1)) Then
                 Editor.Select(start - 1, 0)
                 ShowFormat(start - 1, 1, FormatAt(start - 1))
+                Editor.Select(start + 1, length - 1)
+                Editor.SelectionColor = format.Color
                 Editor.Select(start, length)
             End If
         End Sub
