@@ -569,10 +569,11 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary>
         ''' A shortcut of the grid's own context menu clicks its item; Mono's own search takes the first menu that
-        ''' holds the keys, which on a form with two grids may be the other grid's.
+        ''' holds the keys, which on a form with two grids may be the other grid's. A key Mono names None (the menu
+        ''' key) is no shortcut, and matches no item that has none.
         ''' </summary>
         Private Function ProcessMenuShortcut(ByVal keyData As Keys) As Boolean
-            If ContextMenuStrip Is Nothing Then Return False
+            If ContextMenuStrip Is Nothing OrElse keyData = Keys.None Then Return False
             For Each item As ToolStripItem In ContextMenuStrip.Items
                 If TypeOf item Is ToolStripMenuItem AndAlso CType(item, ToolStripMenuItem).ShortcutKeys = keyData AndAlso item.Enabled Then
                     item.PerformClick()
