@@ -502,6 +502,11 @@ Namespace FarPoint.Win.Spread
                     Case Keys.Control Or Keys.A
                         ' The whole sheet: Mono's grid would select the cells it holds.
                         If _sheet IsNot Nothing Then _sheet.Models.Selection.SetSelection(0, 0, _sheet.RowCount, _sheet.ColumnCount)
+                    Case Keys.Control Or Keys.Z
+                        ' The grid's own undo and redo keys, where no enabled item of its menu holds them.
+                        Undos.Undo()
+                    Case Keys.Control Or Keys.Y
+                        Undos.Redo()
                     Case Else
                         Return False
                 End Select
