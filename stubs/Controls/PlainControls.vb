@@ -370,6 +370,28 @@ Namespace Controls
     Public Class TextBoxNC
         Inherits TextBox
 
+        ' The box's own right-click menu takes the focus to the box, and Escape while it is shown closes the menu alone, as the
+        ' framework's box does (Mono's menu left the focus where it was and let the key go on to the window's Cancel button,
+        ' so the SD estimator closed and dropped the values typed in it).
+        Private _menuShown As Boolean
+
+        Public Sub New()
+            Dim field As Reflection.FieldInfo = GetType(TextBox).GetField("menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim menu As ContextMenu = If(field Is Nothing, Nothing, TryCast(field.GetValue(Me), ContextMenu))
+            If menu Is Nothing Then Return
+            AddHandler menu.Popup, Sub() _menuShown = True
+            AddHandler menu.Collapse, Sub() _menuShown = False
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If e.Button = MouseButtons.Right AndAlso ContextMenuStrip Is Nothing AndAlso ContextMenu Is Nothing AndAlso Not Focused Then Focus()
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return (_menuShown AndAlso keyData = Keys.Escape) OrElse MyBase.IsInputKey(keyData)
+        End Function
+
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
         ' TextChanged comes, as in the framework (Mono, which makes them through SelectedText, sets Modified only after a
         ' paste and not at all for Delete, so the handlers that take only user edits dropped them).
