@@ -185,6 +185,17 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
             MyBase.OnSizeChanged(e)
             HoldMore()
+            ' Mono's grid, made larger while scrolled to its end, sets its bar back to where the last rows (columns) fill the view,
+            ' or hides it where they all fit, but keeps them where they stood, a grey strip past them and the wheel scrolling
+            ' nothing (rows before them out of reach without a bar): it goes with its bar.
+            If Not Visible OrElse VerticalScrollingOffset + HorizontalScrollingOffset = 0 Then Return
+            GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
+            For Each bar As ScrollBar In {VerticalScrollBar, HorizontalScrollBar}
+                Dim shown As Integer = If(bar.Visible, bar.Value, 0)
+                If If(bar Is VerticalScrollBar, VerticalScrollingOffset, HorizontalScrollingOffset) <= shown Then Continue For
+                bar.Value = shown
+                GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, shown)})
+            Next
         End Sub
 
         ''' <summary>A width the user drags is kept in the sheet.</summary>
