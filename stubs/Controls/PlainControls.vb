@@ -384,7 +384,13 @@ Namespace Controls
         End Sub
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            If e.Button = MouseButtons.Right AndAlso ContextMenuStrip Is Nothing AndAlso ContextMenu Is Nothing AndAlso Not Focused Then Focus()
+            If e.Button = MouseButtons.Right AndAlso ContextMenuStrip Is Nothing AndAlso ContextMenu Is Nothing AndAlso Not Focused Then
+                ' With its selection as it was: Mono selects the whole text as a box first takes the focus, the framework not at
+                ' a click. It is set again only where the focus changed it, as setting it scrolls the box to its caret.
+                Dim start As Integer = SelectionStart, length As Integer = SelectionLength
+                Focus()
+                If SelectionStart <> start OrElse SelectionLength <> length Then [Select](start, length)
+            End If
             MyBase.OnMouseDown(e)
         End Sub
 
