@@ -99,7 +99,7 @@ Namespace FarPoint.Win.Spread
                 Dim columnCount As Integer = ColumnsHeld(), rowCount As Integer = RowsHeld()
                 Dim rowsBefore As Integer = MyBase.RowCount, columnsBefore As Integer = Columns.Count
                 ' Each column taken out is taken out of every row: the rows go first, and come back below.
-                If Columns.Count > columnCount Then MyBase.RowCount = 0
+                If Columns.Count > columnCount Then HoldRows(0)
                 While Columns.Count > columnCount
                     Columns.RemoveAt(Columns.Count - 1)
                 End While
@@ -113,9 +113,9 @@ Namespace FarPoint.Win.Spread
                 Dim height As Integer = Math.Max(2, CInt(_sheet.Rows.Default.Height))
                 If RowTemplate.Height <> height Then
                     RowTemplate.Height = height
-                    MyBase.RowCount = 0
+                    HoldRows(0)
                 End If
-                If MyBase.RowCount <> rowCount Then MyBase.RowCount = rowCount
+                If MyBase.RowCount <> rowCount Then HoldRows(rowCount)
                 For i As Integer = 0 To columnCount - 1
                     Dim column As Column = _sheet.Columns.Find(i)
                     Dim width As Integer = Math.Max(2, CInt(If(column, _sheet.Columns.Default).Width))
@@ -132,6 +132,20 @@ Namespace FarPoint.Win.Spread
             Finally
                 _syncing = False
             End Try
+        End Sub
+
+        ''' <summary>
+        ''' Makes the grid hold that many rows. Mono takes rows out one by one and moves the current cell up a row for
+        ''' each one taken out under it, each move walking every cell held to clear the selection; the current cell
+        ''' is put aside while they go and then goes where those moves end. With every row gone Mono shows the first
+        ''' row again but leaves its bar, which the scroll is read from, where it was: the bar goes back to the top.
+        ''' </summary>
+        Private Sub HoldRows(ByVal count As Integer)
+            Dim column As Integer = -1
+            If CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex >= count Then column = CurrentCell.ColumnIndex : CurrentCell = Nothing
+            MyBase.RowCount = count
+            If column >= 0 AndAlso count > 0 Then CurrentCell = Me(column, count - 1)
+            If count = 0 Then ScrollTo(VerticalScrollBar, 0)
         End Sub
 
         ''' <summary>
