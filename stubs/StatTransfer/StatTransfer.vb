@@ -1,8 +1,9 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
 ' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
-' quotes is read without them and may hold tabs; a file whose names line has no tabs is split at blanks,
-' and a field in quotes may hold blanks). The first line holds the variable names; each further line is one record.
+' quotes is read without them and may hold tabs; a file whose names line has commas and no tabs is read
+' as CSV; one whose names line has neither is split at blanks, and a field in quotes may hold blanks).
+' The first line holds the variable names; each further line is one record.
 ' Other file kinds are refused.
 Imports System.IO
 Imports System.Text
@@ -16,6 +17,8 @@ Public Module StatTransfer
         Public Kind As Integer
         ' Set when a text file's names line holds tabs: then each of its records is split at tabs.
         Public Tabbed As Boolean
+        ' Set when a text file's names line holds commas and no tabs: then its records are read as CSV.
+        Public Comma As Boolean
         Public Names As New List(Of String)
         Public Values() As String = New String() {}
         Public Reader As StreamReader
@@ -202,8 +205,8 @@ Public Module StatTransfer
         Dim line As String = env.Reader.ReadLine()
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
-        If env.Kind = DelimitedTextFile Then
-            If env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab)
+        If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And line.Contains(",")
+        If env.Kind = DelimitedTextFile And Not env.Comma Then
             If env.Tabbed Then
                 ' A field in quotes may hold tabs; a doubled quote inside stands for one.
                 For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, "(?<=^|\t)(?:""((?:[^""]|"""")*)""(?=\t|$)|[^\t]*)")
