@@ -1,9 +1,9 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
 ' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
-' quotes is read without them and may hold tabs; a file whose names line has commas and no tabs is read
+' quotes is read without them and may hold tabs and line breaks; a file whose names line has commas and no tabs is read
 ' as CSV; one whose names line has neither is split at blanks, and a field in quotes may hold blanks).
-' The first line holds the variable names; each further line is one record.
+' The first line holds the variable names; each further line is one record (a quoted line break goes on).
 ' Other file kinds are refused.
 Imports System.IO
 Imports System.Text
@@ -207,6 +207,19 @@ Public Module StatTransfer
         Dim fields As New List(Of String)
         If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And line.Contains(",")
         If env.Kind = DelimitedTextFile And Not env.Comma Then
+            ' A field in quotes may hold line breaks: a line where a field opens a quote and leaves it open goes on up to
+            ' the quote that closes it (one not doubled), and on again where a later field opens another.
+            Dim openField As String = If(env.Tabbed, "(?<=^|\t)", "(?<=^| )") & """(?:[^""]|"""")*$"
+            Dim leftOpen As Boolean = RegularExpressions.Regex.IsMatch(line, openField)
+            Dim joined As New StringBuilder(line)
+            Do While leftOpen
+                Dim nextLine As String = env.Reader.ReadLine()
+                If nextLine Is Nothing Then Exit Do
+                joined.Append(vbCrLf).Append(nextLine)
+                Dim closing As RegularExpressions.Match = RegularExpressions.Regex.Match(nextLine, "^(?:[^""]|"""")*""(?!"")")
+                leftOpen = Not closing.Success OrElse RegularExpressions.Regex.IsMatch(nextLine.Substring(closing.Length), openField)
+            Loop
+            line = joined.ToString()
             If env.Tabbed Then
                 ' A field in quotes may hold tabs; a doubled quote inside stands for one.
                 For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, "(?<=^|\t)(?:""((?:[^""]|"""")*)""(?=\t|$)|[^\t]*)")
@@ -257,8 +270,8 @@ Public Module StatTransfer
     Private Sub WriteFields(ByVal env As Environment, ByVal fields As IList(Of String))
         Dim parts As New List(Of String)
         ' A text line of one field is read back split at blanks, so a blank or a quote in it is quoted, and a tab,
-        ' at which other programs split it; in a line of tabs, a tab or a quote is.
-        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c, ControlChars.Tab}, New Char() {ControlChars.Tab, """"c}))
+        ' at which other programs split it; in a line of tabs, a tab or a quote is; a line break in either.
+        Dim quotedChars() As Char = If(env.Kind = CsvFile, New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}, If(fields.Count = 1, New Char() {" "c, """"c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, New Char() {ControlChars.Tab, """"c, ControlChars.Cr, ControlChars.Lf}))
         For Each value As String In fields
             value = If(value, "")
             If value.IndexOfAny(quotedChars) >= 0 Then
