@@ -411,6 +411,19 @@ Namespace Controls
             End Set
         End Property
 
+        ' Text set by the program starts the box's undo anew, as in the framework (Mono kept the steps typed before, which
+        ' then undid at places the new text no longer had: a value typed over a survival conversion box's result came back
+        ' cut, so its recalculation took a wrong number).
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+                ClearUndo()
+            End Set
+        End Property
+
         ' Page Up and Page Down leave a one-line box, or a text of one line, as it is, as in the framework (Mono's put the
         ' caret past the end of a one-character text, so the next key typed or Backspace threw, and the program ended).
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
