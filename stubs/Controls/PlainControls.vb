@@ -413,14 +413,15 @@ Namespace Controls
 
         ' Text set by the program starts the box's undo anew, as in the framework (Mono kept the steps typed before, which
         ' then undid at places the new text no longer had: a value typed over a survival conversion box's result came back
-        ' cut, so its recalculation took a wrong number).
+        ' cut, so its recalculation took a wrong number); the text the box holds set again keeps them, as there.
         Public Overrides Property Text As String
             Get
                 Return MyBase.Text
             End Get
             Set(ByVal value As String)
+                Dim changed As Boolean = value <> MyBase.Text
                 MyBase.Text = value
-                ClearUndo()
+                If changed Then ClearUndo()
             End Set
         End Property
 
