@@ -372,7 +372,8 @@ Namespace Controls
 
         ' The box's own right-click menu takes the focus to the box, and Escape while it is shown closes the menu alone, as the
         ' framework's box does (Mono's menu left the focus where it was and let the key go on to the window's Cancel button,
-        ' so the SD estimator closed and dropped the values typed in it).
+        ' so the SD estimator closed and dropped the values typed in it); Enter there picks the item alone (Mono's went on to
+        ' the default button, so the variable dialog closed with OK).
         Private _menuShown As Boolean
 
         Public Sub New()
@@ -395,7 +396,7 @@ Namespace Controls
         End Sub
 
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
-            Return (_menuShown AndAlso keyData = Keys.Escape) OrElse MyBase.IsInputKey(keyData)
+            Return (_menuShown AndAlso (keyData = Keys.Escape OrElse keyData = Keys.Enter)) OrElse MyBase.IsInputKey(keyData)
         End Function
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
