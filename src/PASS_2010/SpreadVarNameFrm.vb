@@ -4,7 +4,7 @@ Public Class SpreadVarNameFrm
     Inherits System.Windows.Forms.Form
 
     Private ReadOnly _sheet As SpreadsheetFrm
-    Private ReadOnly _nameBox As New TextBox With {.Location = New Point(10, 10), .Width = 200}
+    Private ReadOnly _nameBox As New TextBoxNC With {.Location = New Point(10, 10), .Width = 200}
 
     Public Sub New(ByVal sheet As SpreadsheetFrm)
         _sheet = sheet
