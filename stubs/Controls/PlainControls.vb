@@ -309,6 +309,22 @@ Namespace Controls
             If e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown Then e.Handled = True
         End Sub
 
+        ' Escape or Enter while the right-click menu of the box's text is shown closes or picks on that menu alone, as in
+        ' TextBoxNC (Mono's went on to the window's Cancel or OK button, so the add rows/columns dialog closed).
+        Private _menuShown As Boolean
+
+        Public Sub New()
+            Dim field As Reflection.FieldInfo = GetType(TextBox).GetField("menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim menu As ContextMenu = If(field Is Nothing OrElse Controls.Count < 2, Nothing, TryCast(field.GetValue(Controls(1)), ContextMenu))
+            If menu Is Nothing Then Return
+            AddHandler menu.Popup, Sub() _menuShown = True
+            AddHandler menu.Collapse, Sub() _menuShown = False
+        End Sub
+
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Return MyBase.ProcessCmdKey(msg, keyData) OrElse (_menuShown AndAlso (keyData = Keys.Escape OrElse keyData = Keys.Enter))
+        End Function
+
         ' The wheel steps the value only without Shift or Alt held, as in the framework's box (Mono's stepped with them).
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             If (ModifierKeys And (Keys.Shift Or Keys.Alt)) = Keys.None Then MyBase.OnMouseWheel(e)
