@@ -36,6 +36,7 @@ Namespace FarPoint.Win.Spread
         Private _editColumn As Integer
         Private _rowReach As Integer
         Private _columnReach As Integer
+        Private _resizing As Boolean
         ''' <summary>The cell a drag from a cell last reached; Nothing when the button was not pressed on a cell.</summary>
         Private _dragTo As Point?
         ''' <summary>The header last pressed with the left button off its dividers, where a drag to another header of its kind starts.</summary>
@@ -197,7 +198,10 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            ' Mono's grid, resized, tells a scroll to where its bars stand, which moves no cell: an edit goes on.
+            _resizing = True
             MyBase.OnSizeChanged(e)
+            _resizing = False
             HoldMore()
             ' Mono's grid, made larger while scrolled to its end, sets its bar back to where the last rows (columns) fill the view,
             ' or hides it where they all fit, but keeps them where they stood, a grey strip past them and the wheel scrolling
@@ -478,7 +482,7 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
-            EndCellEdit(True)
+            If Not _resizing Then EndCellEdit(True)
             MyBase.OnScroll(e)
             HoldMore()
             ' Mono scrolls a current cell moved to the last row (column) to its bar's Maximum, past the end, where a move back
