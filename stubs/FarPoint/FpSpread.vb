@@ -236,12 +236,12 @@ Namespace FarPoint.Win.Spread
             _sheet.Models.Selection.SetSelection(0, Math.Min(active, e.ColumnIndex), _sheet.RowCount, Math.Abs(e.ColumnIndex - active) + 1)
         End Sub
 
-        ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it).</summary>
+        ''' <summary>A row header's click is told by the hit test (Mono's grid tells none of it); a press on a divider sizes the row and is none.</summary>
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
             e = AtPixel(e)
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
-            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue Then Return
+            If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue OrElse _headerPress.Type <> DataGridViewHitTestType.RowHeader Then Return
             If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(If(_headerPress.Type = DataGridViewHitTestType.RowHeader, _headerPress.RowIndex, hit.RowIndex), 0)
             Dim active As Integer = _sheet.ActiveRowIndex
             _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
