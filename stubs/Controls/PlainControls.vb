@@ -311,18 +311,14 @@ Namespace Controls
 
         ' Escape or Enter while the right-click menu of the box's text is shown closes or picks on that menu alone, as in
         ' TextBoxNC (Mono's went on to the window's Cancel or OK button, so the add rows/columns dialog closed).
-        Private _menuShown As Boolean
+        Private ReadOnly _menu As OwnMenuWatch
 
         Public Sub New()
-            Dim field As Reflection.FieldInfo = GetType(TextBox).GetField("menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            Dim menu As ContextMenu = If(field Is Nothing OrElse Controls.Count < 2, Nothing, TryCast(field.GetValue(Controls(1)), ContextMenu))
-            If menu Is Nothing Then Return
-            AddHandler menu.Popup, Sub() _menuShown = True
-            AddHandler menu.Collapse, Sub() _menuShown = False
+            _menu = New OwnMenuWatch(If(Controls.Count < 2, Nothing, Controls(1)))
         End Sub
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Return MyBase.ProcessCmdKey(msg, keyData) OrElse (_menuShown AndAlso (keyData = Keys.Escape OrElse keyData = Keys.Enter))
+            Return MyBase.ProcessCmdKey(msg, keyData) OrElse _menu.Takes(keyData)
         End Function
 
         ' The wheel steps the value only without Shift or Alt held, as in the framework's box (Mono's stepped with them).
@@ -383,6 +379,27 @@ Namespace Controls
         End Function
     End Class
 
+    ''' <summary>
+    ''' Mono's own right-click menu of a text box (a private field of its TextBox), watched: while it is shown, Escape and
+    ''' Enter are its keys, which Mono let go on to the window's Cancel or OK button after the menu had them.
+    ''' </summary>
+    Friend Class OwnMenuWatch
+        Private _shown As Boolean
+
+        Public Sub New(ByVal box As Control)
+            Dim field As Reflection.FieldInfo = GetType(TextBox).GetField("menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim menu As ContextMenu = If(field Is Nothing OrElse box Is Nothing, Nothing, TryCast(field.GetValue(box), ContextMenu))
+            If menu Is Nothing Then Return
+            AddHandler menu.Popup, Sub() _shown = True
+            AddHandler menu.Collapse, Sub() _shown = False
+        End Sub
+
+        ''' <summary>Whether the menu is shown and the key is one it takes.</summary>
+        Public Function Takes(ByVal keyData As Keys) As Boolean
+            Return _shown AndAlso (keyData = Keys.Escape OrElse keyData = Keys.Enter)
+        End Function
+    End Class
+
     Public Class TextBoxNC
         Inherits TextBox
 
@@ -390,14 +407,10 @@ Namespace Controls
         ' framework's box does (Mono's menu left the focus where it was and let the key go on to the window's Cancel button,
         ' so the SD estimator closed and dropped the values typed in it); Enter there picks the item alone (Mono's went on to
         ' the default button, so the variable dialog closed with OK).
-        Private _menuShown As Boolean
+        Private ReadOnly _menu As OwnMenuWatch
 
         Public Sub New()
-            Dim field As Reflection.FieldInfo = GetType(TextBox).GetField("menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            Dim menu As ContextMenu = If(field Is Nothing, Nothing, TryCast(field.GetValue(Me), ContextMenu))
-            If menu Is Nothing Then Return
-            AddHandler menu.Popup, Sub() _menuShown = True
-            AddHandler menu.Collapse, Sub() _menuShown = False
+            _menu = New OwnMenuWatch(Me)
         End Sub
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
@@ -412,7 +425,7 @@ Namespace Controls
         End Sub
 
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
-            Return (_menuShown AndAlso (keyData = Keys.Escape OrElse keyData = Keys.Enter)) OrElse MyBase.IsInputKey(keyData)
+            Return _menu.Takes(keyData) OrElse MyBase.IsInputKey(keyData)
         End Function
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its

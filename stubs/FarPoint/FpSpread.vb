@@ -182,6 +182,11 @@ Namespace FarPoint.Win.Spread
             _columnReach = Math.Max(_columnReach, column + 1)
             SyncLayout()
             ' Mono's grid sets its scroll bars' range as it paints; a row or column shown at once is scrolled within the new one.
+            RefreshBars()
+        End Sub
+
+        ''' <summary>Has Mono's grid set its scroll bars' range and visibility now, as it does when it paints.</summary>
+        Private Sub RefreshBars()
             GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
         End Sub
 
@@ -207,12 +212,10 @@ Namespace FarPoint.Win.Spread
             ' or hides it where they all fit, but keeps them where they stood, a grey strip past them and the wheel scrolling
             ' nothing (rows before them out of reach without a bar): it goes with its bar.
             If Not Visible OrElse VerticalScrollingOffset + HorizontalScrollingOffset = 0 Then Return
-            GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
+            RefreshBars()
             For Each bar As ScrollBar In {VerticalScrollBar, HorizontalScrollBar}
                 Dim shown As Integer = If(bar.Visible, bar.Value, 0)
-                If If(bar Is VerticalScrollBar, VerticalScrollingOffset, HorizontalScrollingOffset) <= shown Then Continue For
-                bar.Value = shown
-                GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, shown)})
+                If If(bar Is VerticalScrollBar, VerticalScrollingOffset, HorizontalScrollingOffset) > shown Then ScrollWith(bar, shown)
             Next
         End Sub
 
@@ -760,7 +763,11 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Private Shared Sub ScrollTo(ByVal bar As ScrollBar, ByVal offset As Integer)
             offset = Math.Max(bar.Minimum, Math.Min(Math.Max(bar.Minimum, bar.Maximum - bar.LargeChange + 1), offset))
-            If offset = bar.Value Then Return
+            If offset <> bar.Value Then ScrollWith(bar, offset)
+        End Sub
+
+        ''' <summary>Sets a scroll bar and has the grid scroll with it, through the bar's Scroll event.</summary>
+        Private Shared Sub ScrollWith(ByVal bar As ScrollBar, ByVal offset As Integer)
             bar.Value = offset
             GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, offset)})
         End Sub
