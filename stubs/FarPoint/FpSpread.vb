@@ -245,7 +245,7 @@ Namespace FarPoint.Win.Spread
             MyBase.OnMouseClick(e)
             Dim hit As HitTestInfo = HitTest(e.X, e.Y)
             If _sheet Is Nothing OrElse e.Button <> MouseButtons.Left OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse _dragTo.HasValue OrElse _headerPress.Type <> DataGridViewHitTestType.RowHeader Then Return
-            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(If(_headerPress.Type = DataGridViewHitTestType.RowHeader, _headerPress.RowIndex, hit.RowIndex), 0)
+            If (ModifierKeys And Keys.Shift) = 0 Then _sheet.SetActiveCell(_headerPress.RowIndex, 0)
             Dim active As Integer = _sheet.ActiveRowIndex
             _sheet.Models.Selection.SetSelection(Math.Min(active, hit.RowIndex), 0, Math.Abs(hit.RowIndex - active) + 1, _sheet.ColumnCount)
         End Sub
