@@ -4,18 +4,21 @@ Public Class AddRowsColsFrm
     Inherits System.Windows.Forms.Form
 
     Private ReadOnly _sheet As SpreadsheetFrm
-    Private ReadOnly _rowsBox As New SpinBoxNC With {.Maximum = 100000, .Location = New Point(10, 10)}
-    Private ReadOnly _columnsBox As New SpinBoxNC With {.Maximum = 10000, .Location = New Point(10, 40)}
+    Private ReadOnly _rowsBox As New SpinBoxNC With {.Maximum = 100000, .Location = New Point(90, 10)}
+    Private ReadOnly _columnsBox As New SpinBoxNC With {.Maximum = 10000, .Location = New Point(90, 40)}
 
     Public Sub New(ByVal sheet As SpreadsheetFrm)
         _sheet = sheet
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.Manual
         Me.ClientSize = New Size(220, 110)
+        Me.Text = "Add Rows/Columns"
         Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 75)}
         Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(110, 75), .DialogResult = DialogResult.Cancel}
         AddHandler okButton.Click, AddressOf OnOkClick
-        Me.Controls.AddRange(New Control() {_rowsBox, _columnsBox, okButton, cancelButton})
+        Me.Controls.AddRange(New Control() {_rowsBox, _columnsBox, okButton, cancelButton,
+                                            New Label With {.Text = "Rows:", .Location = New Point(10, 13), .AutoSize = True},
+                                            New Label With {.Text = "Columns:", .Location = New Point(10, 43), .AutoSize = True}})
         Me.AcceptButton = okButton
         Me.CancelButton = cancelButton
     End Sub

@@ -11,6 +11,7 @@ Public Class SpreadVarNameFrm
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.Manual
         Me.ClientSize = New Size(220, 80)
+        Me.Text = "Rename Column"
         Dim okButton As New Button With {.Text = "OK", .Location = New Point(10, 45)}
         Dim cancelButton As New Button With {.Text = "Cancel", .Location = New Point(110, 45), .DialogResult = DialogResult.Cancel}
         AddHandler okButton.Click, AddressOf OnOkClick
