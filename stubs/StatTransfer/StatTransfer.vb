@@ -1,7 +1,7 @@
 ' Stand-in for the data-file conversion library STATRN32.dll, whose functions the program declared
 ' from that DLL to import and export the data spreadsheet. It reads and writes the two kinds of file
 ' the program asks for: kind 54, comma-separated values, and kind 7, tab-delimited text (a field in
-' quotes is read without them and may hold tabs and line breaks; a file whose names line has commas and no tabs is read
+' quotes is read without them and may hold tabs and line breaks; a file whose names line has commas outside quotes and no tabs is read
 ' as CSV; one whose names line has neither is split at blanks, and a field in quotes may hold blanks).
 ' The first line holds the variable names; each further line is one record (a quoted line break goes on).
 ' Other file kinds are refused.
@@ -17,7 +17,7 @@ Public Module StatTransfer
         Public Kind As Integer
         ' Set when a text file's names line holds tabs: then each of its records is split at tabs.
         Public Tabbed As Boolean
-        ' Set when a text file's names line holds commas and no tabs: then its records are read as CSV.
+        ' Set when a text file's names line holds commas outside quotes and no tabs: then its records are read as CSV.
         Public Comma As Boolean
         Public Names As New List(Of String)
         Public Values() As String = New String() {}
@@ -205,7 +205,7 @@ Public Module StatTransfer
         Dim line As String = env.Reader.ReadLine()
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
-        If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And line.Contains(",")
+        If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And RegularExpressions.Regex.Replace(line, """(?:[^""]|"""")*""", "").Contains(",")
         If env.Kind = DelimitedTextFile And Not env.Comma Then
             ' A field in quotes may hold line breaks: a line where a field opens a quote and leaves it open goes on up to
             ' the quote that closes it (one not doubled), and on again where a later field opens another.
