@@ -19,6 +19,8 @@ Public Module StatTransfer
         Public Tabbed As Boolean
         ' Set when a text file's names line holds commas outside quotes and no tabs: then its records are read as CSV.
         Public Comma As Boolean
+        ' Lines a text file's quote left open to the end of the file took; they are read again as records.
+        Public Taken As New Queue(Of String)
         Public Names As New List(Of String)
         Public Values() As String = New String() {}
         Public Reader As StreamReader
@@ -202,7 +204,7 @@ Public Module StatTransfer
     ' Reads one line of fields, or Nothing at the end of the file. A quoted CSV field may hold
     ' commas, doubled quotes and line breaks; a quote after other characters of a field is one of them.
     Private Function ReadFields(ByVal env As Environment) As List(Of String)
-        Dim line As String = env.Reader.ReadLine()
+        Dim line As String = If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
         If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And RegularExpressions.Regex.Replace(line, """(?:[^""]|"""")*""", "").Contains(",")
@@ -212,14 +214,21 @@ Public Module StatTransfer
             Dim openField As String = If(env.Tabbed, "(?<=^|\t)", "(?<=^| )") & """(?:[^""]|"""")*$"
             Dim leftOpen As Boolean = RegularExpressions.Regex.IsMatch(line, openField)
             Dim joined As New StringBuilder(line)
+            Dim taken As New Queue(Of String)
+            Dim kept As Integer = line.Length
             Do While leftOpen
-                Dim nextLine As String = env.Reader.ReadLine()
+                Dim nextLine As String = If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
                 If nextLine Is Nothing Then Exit Do
+                taken.Enqueue(nextLine)
                 joined.Append(vbCrLf).Append(nextLine)
                 Dim closing As RegularExpressions.Match = RegularExpressions.Regex.Match(nextLine, "^(?:[^""]|"""")*""(?!"")")
                 leftOpen = Not closing.Success OrElse RegularExpressions.Regex.IsMatch(nextLine.Substring(closing.Length), openField)
+                If closing.Success Then taken.Clear() : kept = joined.Length
             Loop
-            line = joined.ToString()
+            ' A quote that no later line closes is a character, as the writer closes each it opens: the lines after it
+            ' are read again as records.
+            If leftOpen Then env.Taken = taken
+            line = joined.ToString(0, kept)
             If env.Tabbed Then
                 ' A field in quotes may hold tabs; a doubled quote inside stands for one.
                 For Each match As RegularExpressions.Match In RegularExpressions.Regex.Matches(line, "(?<=^|\t)(?:""((?:[^""]|"""")*)""(?=\t|$)|[^\t]*)")
