@@ -207,7 +207,7 @@ Public Module StatTransfer
         Dim line As String = If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
-        If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And RegularExpressions.Regex.Replace(line, """(?:[^""]|"""")*""", "").Contains(",")
+        If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And RegularExpressions.Regex.Replace(line, "(?<=^|[ ,])""(?:[^""]|"""")*""", "").Contains(",")
         If env.Kind = DelimitedTextFile And Not env.Comma Then
             ' A field in quotes may hold line breaks: a line where a field opens a quote and leaves it open goes on up to
             ' the quote that closes it (one not doubled), and on again where a later field opens another.
