@@ -275,9 +275,14 @@ Namespace Controls
             MyBase.OnTextChanged(e)
         End Sub
 
+        ' A number shown anew starts the undo of the box's text anew, as the framework's box empties its undo at a set text
+        ' (Mono's kept the steps typed before: Ctrl+Z after an arrow emptied the box, and the next brought back a number
+        ' typed over, or one never typed, which the box then took).
         Protected Overrides Sub UpdateEditText()
+            Dim shown As String = Text
             MyBase.UpdateEditText()
             _typed = False
+            If Text <> shown Then CType(Controls(1), TextBox).ClearUndo()
         End Sub
 
         ' A typed number is taken at the decimals the box shows, as it shows it (the framework's box shows 2.5 typed in a
