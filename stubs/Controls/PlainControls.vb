@@ -315,11 +315,14 @@ Namespace Controls
         End Sub
 
         ' Escape or Enter while the right-click menu of the box's text is shown closes or picks on that menu alone, as in
-        ' TextBoxNC (Mono's went on to the window's Cancel or OK button, so the add rows/columns dialog closed).
+        ' TextBoxNC (Mono's went on to the window's Cancel or OK button, so the add rows/columns dialog closed). A right click
+        ' on the text takes the focus to the box first, where no menu of the program's is set, as TextBoxNC's does (Mono's left
+        ' it in another box, which took the keys, so Escape on the menu closed the axis-extension dialog).
         Private ReadOnly _menu As OwnMenuWatch
 
         Public Sub New()
             _menu = New OwnMenuWatch(If(Controls.Count < 2, Nothing, Controls(1)))
+            If Controls.Count = 2 Then AddHandler Controls(1).MouseDown, Sub(s, e) If e.Button = MouseButtons.Right AndAlso ContextMenuStrip Is Nothing AndAlso ContextMenu Is Nothing AndAlso Not ContainsFocus Then Focus()
         End Sub
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
@@ -332,14 +335,15 @@ Namespace Controls
         End Sub
 
         ' The first focus that comes without a mouse press selects the number, so typing replaces it, as the framework's
-        ' box does (Mono's box never focuses its text box, which would select it, so a 5 typed over 0 gave 50).
+        ' box does (Mono's box never focuses its text box, which would select it, so a 5 typed over 0 gave 50); so does one
+        ' that a right press gives, as the framework's box takes the focus for its menu once the button is up.
         Private _selectionSet As Boolean
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
             If _selectionSet Then Return
             _selectionSet = True
-            If MouseButtons = MouseButtons.None Then [Select](0, Text.Length)
+            If MouseButtons = MouseButtons.None OrElse MouseButtons = MouseButtons.Right Then [Select](0, Text.Length)
         End Sub
 
         ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
