@@ -208,9 +208,15 @@ Namespace FarPoint.Win.Spread
             MyBase.OnSizeChanged(e)
             _resizing = False
             HoldMore()
-            ' Mono's grid, made larger while scrolled to its end, sets its bar back to where the last rows (columns) fill the view,
-            ' or hides it where they all fit, but keeps them where they stood, a grey strip past them and the wheel scrolling
-            ' nothing (rows before them out of reach without a bar): it goes with its bar.
+            GoWithBars()
+        End Sub
+
+        ''' <summary>
+        ''' Mono's grid, made larger while scrolled to its end, sets its bar back to where the last rows (columns) fill the view,
+        ''' or hides it where they all fit, but keeps them where they stood, a grey strip past them and the wheel scrolling
+        ''' nothing (rows before them out of reach without a bar): it goes with its bar, also when shown after a resize hidden (a tab page).
+        ''' </summary>
+        Private Sub GoWithBars()
             If Not Visible OrElse VerticalScrollingOffset + HorizontalScrollingOffset = 0 Then Return
             RefreshBars()
             For Each bar As ScrollBar In {VerticalScrollBar, HorizontalScrollBar}
@@ -462,6 +468,9 @@ Namespace FarPoint.Win.Spread
             MyBase.OnVisibleChanged(e)
             _dragTo = Nothing
             _dragTimer.Stop()
+            ' Mono lays out only the bars it sees shown, none while the grid is hidden: they are laid out as it is shown.
+            If Visible Then PerformLayout()
+            GoWithBars()
         End Sub
 
         Private Sub OnDragTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _dragTimer.Tick
