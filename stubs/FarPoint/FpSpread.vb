@@ -203,12 +203,16 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
-            ' Mono's grid, resized, tells a scroll to where its bars stand, which moves no cell: an edit goes on.
+            ' Mono's grid, resized, tells a scroll to where its bars stand, which moves no cell: an edit goes on, also where the
+            ' grid goes with its bars, its editor moved with its cell.
             _resizing = True
             MyBase.OnSizeChanged(e)
-            _resizing = False
             HoldMore()
             GoWithBars()
+            _resizing = False
+            If Not EditMode Then Return
+            Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
+            If Not bounds.IsEmpty Then _editor.Location = New Point(bounds.X + 3, bounds.Y + 1 + (bounds.Height - 2 - _editor.Height) \ 2)
         End Sub
 
         ''' <summary>
