@@ -71,6 +71,10 @@ Namespace FarPoint.Win.Spread
             RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing
             DefaultCellStyle.SelectionBackColor = Color.FromArgb(201, 222, 245)
             DefaultCellStyle.SelectionForeColor = SystemColors.WindowText
+            ' Mono's scroll bars take the focus when clicked, so that characters typed next went to the bar; the framework's take none.
+            For Each bar As ScrollBar In {VerticalScrollBar, HorizontalScrollBar}
+                GetType(Control).GetMethod("SetStyle", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {ControlStyles.Selectable, False})
+            Next
         End Sub
 
         Public Function GetSheetView() As SheetView
