@@ -511,6 +511,15 @@ Namespace FarPoint.Win.Spread
             If HorizontalScrollBar.Value > HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1 Then ShowColumn(0, GetViewportLeftColumn(0), HorizontalPosition.Left)
         End Sub
 
+        ''' <summary>
+        ''' Mono sets its bars as it paints, the vertical bar's step a row's height and a pixel, and shows the row its offset falls in,
+        ''' so that now and then a click on the bar's arrows skipped a row: the step is a row's height.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If _sheet IsNot Nothing Then VerticalScrollBar.SmallChange = Math.Max(2, CInt(_sheet.Rows.Default.Height))
+        End Sub
+
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
             ' A header's double click is told by OnMouseDoubleClick.
