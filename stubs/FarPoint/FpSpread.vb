@@ -370,6 +370,10 @@ Namespace FarPoint.Win.Spread
                 _editor = New GeneralEditor With {.Visible = False, .BorderStyle = BorderStyle.None}
                 AddHandler _editor.TextChanged, AddressOf EditorTextChanged
                 AddHandler _editor.Validating, Sub(sender, e) EndCellEdit(True, False)
+                ' The focus gone to another window (File > Export's dialog) sets the value too: Mono tells no Validating then; and
+                ' given back to the editor so closed (the window active again), it goes on to the grid.
+                AddHandler _editor.LostFocus, Sub(sender, e) EndCellEdit(True, False)
+                AddHandler _editor.GotFocus, Sub(sender, e) If Not EditMode Then Focus()
                 Controls.Add(_editor)
             End If
             _editRow = CurrentCell.RowIndex
