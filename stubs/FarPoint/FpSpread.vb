@@ -687,9 +687,10 @@ Namespace FarPoint.Win.Spread
         ''' page, Shift+Home to the first column, Ctrl+Shift+Home to the first cell; the active cell stays.
         ''' </summary>
         Private Function ExtendByKey(ByVal keyData As Keys) As Boolean
-            ' The selection is read for Shift with an arrow, Home, Page Up or Down alone: reading it walks every cell the grid holds.
+            ' The selection is read, once, for Shift with an arrow, Home, Page Up or Down alone: reading it walks every cell the grid holds.
             If _sheet Is Nothing OrElse EditMode OrElse (keyData And Keys.Shift) = 0 OrElse (keyData And Keys.KeyCode) < Keys.PageUp OrElse (keyData And Keys.KeyCode) > Keys.Down Then Return False
-            Dim range As Model.CellRange = If(_sheet.GetSelection(_sheet.SelectionCount - 1), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
+            Dim ranges As List(Of Model.CellRange) = _sheet.Models.Selection.Ranges
+            Dim range As Model.CellRange = If(ranges.Count > 0, ranges(ranges.Count - 1), New Model.CellRange(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex, 1, 1))
             Dim row As Integer = If(range.Row < _sheet.ActiveRowIndex, range.Row, range.Row + range.RowCount - 1)
             Dim column As Integer = If(range.Column < _sheet.ActiveColumnIndex, range.Column, range.Column + range.ColumnCount - 1)
             Dim corner As New Point(column, row)

@@ -55,8 +55,9 @@ Namespace FarPoint.Win.Spread.Model
                 If view Is Nothing Then Return _stored
                 Dim runs As New SortedDictionary(Of Integer, List(Of Integer))
                 For Each cell As DataGridViewCell In view.SelectedCells
-                    If Not runs.ContainsKey(cell.ColumnIndex) Then runs(cell.ColumnIndex) = New List(Of Integer)
-                    runs(cell.ColumnIndex).Add(cell.RowIndex)
+                    Dim column As List(Of Integer) = Nothing
+                    If Not runs.TryGetValue(cell.ColumnIndex, column) Then column = New List(Of Integer) : runs(cell.ColumnIndex) = column
+                    column.Add(cell.RowIndex)
                 Next
                 Dim found As New List(Of CellRange)
                 Dim open As New Dictionary(Of String, Integer)
@@ -113,7 +114,11 @@ Namespace FarPoint.Win.Spread.Model
             ' The grid is not made to hold the whole range (a whole column or row of a large sheet would have it lay out the
             ' sheet): it selects the cells it holds, and those it comes to hold (SelectHeld); Ranges gives the range whole.
             view.Reach(Math.Max(row, 0), Math.Max(column, 0))
-            view.ClearSelection()
+            ' Only the cells outside the range are taken out, and those in it selected: Mono repaints the whole grid for each cell whose
+            ' selection changes (its ClearSelection too), so a key moving the edge of a selection of the whole sheet held took 2 s.
+            For Each cell As DataGridViewCell In view.SelectedCells
+                If cell.RowIndex < Math.Max(row, 0) OrElse cell.RowIndex >= row + rowCount OrElse cell.ColumnIndex < Math.Max(column, 0) OrElse cell.ColumnIndex >= column + columnCount Then cell.Selected = False
+            Next
             For r As Integer = Math.Max(row, 0) To Math.Min(row + rowCount, view.RowCount) - 1
                 For c As Integer = Math.Max(column, 0) To Math.Min(column + columnCount, view.ColumnCount) - 1
                     view(c, r).Selected = True
