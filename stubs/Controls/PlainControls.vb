@@ -354,6 +354,14 @@ Namespace Controls
             MyBase.OnLeave(e)
         End Sub
 
+        ' So when the focus goes to another window, as the framework's box takes it at its lost focus (Mono's takes it there
+        ' only after a change its UserEdit counts, which misses the first after a number taken as typed: 3 typed over the
+        ' chi-square calculator's 2 and a click on another window left its df stale).
+        Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+            If _typed Then ValidateEditText()
+            MyBase.OnLostFocus(e)
+        End Sub
+
         ' The number ends where the arrows begin (Mono lays its box under them, so a right-aligned
         ' number was hidden).
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
