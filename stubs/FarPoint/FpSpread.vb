@@ -840,6 +840,18 @@ Namespace FarPoint.Win.Spread
             ShowRow(0, _sheet.ActiveRowIndex, vertical)
             ShowColumn(0, _sheet.ActiveColumnIndex, horizontal)
         End Sub
+
+        ''' <summary>
+        ''' Mono's move to a cell (keys, Enter), in a grid showing no whole row (column), scrolls from the row before the first
+        ''' shown, at the first row from none, which threw at each key, else a row past the cell; a move up to a row lands on it:
+        ''' the grid first shows the row after the cell at the top (the column after it at the left).
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
+            If Not throughMouseClick AndAlso rowIndex > 0 AndAlso DisplayedRowCount(False) = 0 Then ShowRow(0, rowIndex + 1, VerticalPosition.Top)
+            If Not throughMouseClick AndAlso columnIndex > 0 AndAlso DisplayedColumnCount(False) = 0 Then ShowColumn(0, columnIndex + 1, HorizontalPosition.Left)
+            Return True
+        End Function
 #End Region
     End Class
 
