@@ -349,9 +349,22 @@ Namespace Controls
         ' A typed number is taken when the focus leaves the box, as the framework's box takes it (Mono takes it only
         ' at Enter or when the form validates its active control, so a number typed before clicking another box was lost).
         ' An untouched box keeps its value, as there: one the code set finer than the box shows stays as set.
+        ' A press elsewhere has Mono raise Leave before the focus moves, where the framework's box has lost the focus by then:
+        ' so the box reads as unfocused while it takes the number and raises Leave (the colour chooser, which reads Focused
+        ' to tell a user's change, wrapped a hue of 256 typed to 0 at a click, where its Leave clamps it to 255, as after Tab).
+        Private _pressedAway As Boolean
+
+        Public Overrides ReadOnly Property Focused As Boolean
+            Get
+                Return MyBase.Focused AndAlso Not _pressedAway
+            End Get
+        End Property
+
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            _pressedAway = MouseButtons <> MouseButtons.None
             If _typed Then ValidateEditText()
             MyBase.OnLeave(e)
+            _pressedAway = False
         End Sub
 
         ' So when the focus goes to another window, as the framework's box takes it at its lost focus (Mono's takes it there
