@@ -116,10 +116,11 @@ Namespace FarPoint.Win.Spread
                     ' The new columns of a selection spanning most rows held come selected (see MarkTemplates), its other rows taken out.
                     Dim range As Model.CellRange = If(MyBase.RowCount = rowsBefore, _sheet.Models.Selection.Growing(rowsBefore, columnsBefore), Nothing)
                     Dim top As Integer = If(range Is Nothing, 0, Math.Max(range.Row, 0)), bottom As Integer = If(range Is Nothing, 0, Math.Min(range.Row + range.RowCount, rowsBefore))
-                    MarkTemplates(added, Columns.Count, If(2 * (bottom - top) > rowsBefore, range, Nothing))
+                    If 2 * (bottom - top) <= rowsBefore Then range = Nothing
+                    MarkTemplates(added, Columns.Count, range)
                     Columns.AddRange(added)
                     MarkTemplates(added, 0, Nothing)
-                    For r As Integer = 0 To If(2 * (bottom - top) > rowsBefore, rowsBefore, 0) - 1
+                    For r As Integer = 0 To If(range Is Nothing, 0, rowsBefore) - 1
                         If r >= top AndAlso r < bottom Then Continue For
                         For c As Integer = Math.Max(range.Column, columnsBefore) To Math.Min(range.Column + range.ColumnCount, Columns.Count) - 1
                             Me(c, r).Selected = False
@@ -248,7 +249,7 @@ Namespace FarPoint.Win.Spread
             _resizing = False
             If Not EditMode Then Return
             Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
-            If Not bounds.IsEmpty Then _editor.Location = New Point(bounds.X + 3, bounds.Y + 1 + (bounds.Height - 2 - _editor.Height) \ 2)
+            If Not bounds.IsEmpty Then PlaceEditor(bounds)
         End Sub
 
         ''' <summary>
@@ -361,6 +362,16 @@ Namespace FarPoint.Win.Spread
         End Property
 
         ''' <summary>
+        ''' Sets the editor over the cell of the given bounds: its text stands where the cell draws it, a line and the pixels
+        ''' Mono's box draws around it, centred as the cell centres its text, and past the cell's margin and padding (the box
+        ''' has no margin of its own).
+        ''' </summary>
+        Private Sub PlaceEditor(ByVal bounds As Rectangle)
+            Dim high As Integer = Math.Min(_editor.Font.Height + 3, bounds.Height - 2)
+            _editor.SetBounds(bounds.X + 3, bounds.Y + 1 + (bounds.Height - 2 - high) \ 2, Math.Max(bounds.Width - 4, 8), Math.Max(high, 8))
+        End Sub
+
+        ''' <summary>
         ''' Opens the editor over the active cell with the cell's value, handed over by the editor cell type;
         ''' typed text, if given, replaces it.
         ''' </summary>
@@ -380,12 +391,8 @@ Namespace FarPoint.Win.Spread
             _editColumn = CurrentCell.ColumnIndex
             ' A cell scrolled out of view is brought back, so that the editor stands over it.
             ScrollInto(_editRow, _editColumn)
-            Dim bounds As Rectangle = GetCellDisplayRectangle(_editColumn, _editRow, False)
             _editor.Font = Font
-            ' The editor's text stands where the cell draws it: a line and the pixels Mono's box draws around it, centred as the
-            ' cell centres its text, and past the cell's margin and padding (the box has no margin of its own).
-            Dim high As Integer = Math.Min(_editor.Font.Height + 3, bounds.Height - 2)
-            _editor.SetBounds(bounds.X + 3, bounds.Y + 1 + (bounds.Height - 2 - high) \ 2, Math.Max(bounds.Width - 4, 8), Math.Max(high, 8))
+            PlaceEditor(GetCellDisplayRectangle(_editColumn, _editRow, False))
             Dim editType As GeneralCellType = Me.EditType()
             editType.EditorControl = _editor
             editType.SetEditorValue(_sheet.GetValue(_editRow, _editColumn))

@@ -201,10 +201,15 @@ Public Module StatTransfer
     Public Sub ST_SetDictVarToString(ByVal handle As Integer, ByVal index As Integer, ByVal width As Integer)
     End Sub
 
+    ' The file's next line: first those a quote left open to the end of the file took; Nothing at its end.
+    Private Function FollowingLine(ByVal env As Environment) As String
+        Return If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
+    End Function
+
     ' Reads one line of fields, or Nothing at the end of the file. A quoted CSV field may hold
     ' commas, doubled quotes and line breaks; a quote after other characters of a field is one of them.
     Private Function ReadFields(ByVal env As Environment) As List(Of String)
-        Dim line As String = If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
+        Dim line As String = FollowingLine(env)
         If line Is Nothing Then Return Nothing
         Dim fields As New List(Of String)
         If env.Kind = DelimitedTextFile And env.Names.Count = 0 Then env.Tabbed = line.Contains(vbTab) : env.Comma = Not env.Tabbed And RegularExpressions.Regex.Replace(line, "(?<=^|[ ,])""(?:[^""]|"""")*""", "").Contains(",")
@@ -217,7 +222,7 @@ Public Module StatTransfer
             Dim taken As New Queue(Of String)
             Dim kept As Integer = line.Length
             Do While leftOpen
-                Dim nextLine As String = If(env.Taken.Count > 0, env.Taken.Dequeue(), env.Reader.ReadLine())
+                Dim nextLine As String = FollowingLine(env)
                 If nextLine Is Nothing Then Exit Do
                 taken.Enqueue(nextLine)
                 joined.Append(vbCrLf).Append(nextLine)
