@@ -460,13 +460,15 @@ Namespace Controls
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
         ' TextChanged comes, as in the framework (Mono, which makes them through SelectedText, sets Modified only after a
-        ' paste and not at all for Delete, so the handlers that take only user edits dropped them).
+        ' paste and not at all for Delete, so the handlers that take only user edits dropped them). A one-line box takes a
+        ' pasted text up to its first line break, as the framework's does (Mono's took the breaks too).
         Public Overrides Property SelectedText As String
             Get
                 Return MyBase.SelectedText
             End Get
             Set(ByVal value As String)
                 Modified = True
+                If Not Multiline AndAlso value IsNot Nothing Then value = value.Split({ControlChars.Cr, ControlChars.Lf})(0)
                 MyBase.SelectedText = value
             End Set
         End Property
