@@ -431,6 +431,18 @@ Namespace FarPoint.Win.Spread
             RaiseEvent EditModeOff(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>
+        ''' The grid left with no mouse button down for its container itself takes the focus back (a press elsewhere keeps it). Mono's
+        ''' activation of a window sets its active control anew from the top, which leaves the grid and clears the active control of the
+        ''' containers between: where the grid stands in two (the table of means' split containers), the inner one kept the focus and
+        ''' the keys typed were lost.
+        ''' </summary>
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            MyBase.OnLeave(e)
+            Dim container As Control = CType(GetContainerControl(), Control)
+            If MouseButtons = MouseButtons.None Then BeginInvoke(New MethodInvoker(Sub() If Not IsDisposed AndAlso container.Focused Then Focus()))
+        End Sub
+
         Private Sub EditorTextChanged(ByVal sender As Object, ByVal e As EventArgs)
             If EditMode Then RaiseEvent EditChange(Me, New EditorNotifyEventArgs)
         End Sub
