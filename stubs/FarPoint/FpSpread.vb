@@ -225,6 +225,21 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Has Mono's grid set its scroll bars' range and visibility now, as it does when it paints.</summary>
         Private Sub RefreshBars()
             GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.Invoke(Me, Nothing)
+            EndBar()
+        End Sub
+
+        ''' <summary>
+        ''' Mono draws whole columns from the one its offset falls in, and its horizontal bar ends a row header's width and a pixel
+        ''' past where the last columns would fill the view, a column before those it draws at the end or past them: the bar ends
+        ''' where the last whole columns start, and the grid goes with it where it stood past that (a column narrowed there).
+        ''' </summary>
+        Private Sub EndBar()
+            If Columns.Count = 0 OrElse Not HorizontalScrollBar.Visible Then Return
+            Dim room As Integer = ClientSize.Width - RowHeadersWidth - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0)
+            Dim last As Integer = BandOffset(AddressOf ColumnWidth, FirstBandEndingWith(AddressOf ColumnWidth, Columns.Count - 1, room))
+            HorizontalScrollBar.Maximum = last + HorizontalScrollBar.LargeChange - 1
+            ' Mono's range, set first, moved the bar back within it: it stands where the grid is, and that within the bar.
+            If HorizontalScrollingOffset > last Then ScrollWith(HorizontalScrollBar, last) Else HorizontalScrollBar.Value = HorizontalScrollingOffset
         End Sub
 
         ''' <summary>Adds rows and columns as the grid scrolls, or grows, towards the end of those it holds; with resync, takes in a change of the sheet's layout (rows or columns added keep those shown).</summary>
@@ -560,6 +575,7 @@ Namespace FarPoint.Win.Spread
             If Not _resizing Then EndCellEdit(True)
             MyBase.OnScroll(e)
             HoldMore()
+            EndBar()
             ' Mono scrolls a current cell moved to the last row (column) to its bar's Maximum, past the end, where a move back
             ' scrolled nothing until it passed that end: the bar goes back to where the last ones fill the view.
             If VerticalScrollBar.Value > VerticalScrollBar.Maximum - VerticalScrollBar.LargeChange + 1 Then ShowRow(0, GetViewportTopRow(0), VerticalPosition.Top)
@@ -573,6 +589,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             If _sheet IsNot Nothing Then VerticalScrollBar.SmallChange = Math.Max(2, CInt(_sheet.Rows.Default.Height))
+            EndBar()
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
