@@ -75,6 +75,13 @@ Namespace FarPoint.Win.Spread
             For Each bar As ScrollBar In {VerticalScrollBar, HorizontalScrollBar}
                 GetType(Control).GetMethod("SetStyle", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {ControlStyles.Selectable, False})
             Next
+            ' The horizontal bar's arrows step a column (StepColumn) before Mono's grid scrolls to where the bar stepped.
+            Dim monoScroll As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnHScrollBarScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If monoScroll Is Nothing Then Return
+            Dim scrolled As ScrollEventHandler = CType([Delegate].CreateDelegate(GetType(ScrollEventHandler), Me, monoScroll), ScrollEventHandler)
+            RemoveHandler HorizontalScrollBar.Scroll, scrolled
+            AddHandler HorizontalScrollBar.Scroll, AddressOf StepColumn
+            AddHandler HorizontalScrollBar.Scroll, scrolled
         End Sub
 
         Public Function GetSheetView() As SheetView
@@ -590,6 +597,16 @@ Namespace FarPoint.Win.Spread
             MyBase.OnPaint(e)
             If _sheet IsNot Nothing Then VerticalScrollBar.SmallChange = Math.Max(2, CInt(_sheet.Rows.Default.Height))
             EndBar()
+        End Sub
+
+        ''' <summary>
+        ''' A click on the horizontal bar's arrows scrolls one column from the first shown, as the framework's grid does: Mono's bar
+        ''' steps by that column's width, so that a click back from a column wider than the one before it skipped that one.
+        ''' </summary>
+        Private Sub StepColumn(ByVal sender As Object, ByVal e As ScrollEventArgs)
+            If e.Type <> ScrollEventType.SmallIncrement AndAlso e.Type <> ScrollEventType.SmallDecrement Then Return
+            Dim column As Integer = Math.Max(0, GetViewportLeftColumn(0) + If(e.Type = ScrollEventType.SmallIncrement, 1, -1))
+            e.NewValue = Math.Min(HorizontalScrollBar.Maximum - HorizontalScrollBar.LargeChange + 1, BandOffset(AddressOf ColumnWidth, column))
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(ByVal e As DataGridViewCellEventArgs)
