@@ -582,7 +582,8 @@ Namespace FarPoint.Win.Spread
             If Not _resizing Then EndCellEdit(True)
             MyBase.OnScroll(e)
             HoldMore()
-            EndBar()
+            ' Within a resize Mono's scroll goes on setting its first column after this: the grid goes with the bar after it (GoWithBars).
+            If Not _resizing Then EndBar()
             ' Mono scrolls a current cell moved to the last row (column) to its bar's Maximum, past the end, where a move back
             ' scrolled nothing until it passed that end: the bar goes back to where the last ones fill the view.
             If VerticalScrollBar.Value > VerticalScrollBar.Maximum - VerticalScrollBar.LargeChange + 1 Then ShowRow(0, GetViewportTopRow(0), VerticalPosition.Top)
