@@ -323,6 +323,7 @@ Namespace Controls
         Public Sub New()
             _menu = New OwnMenuWatch(If(Controls.Count < 2, Nothing, Controls(1)))
             If Controls.Count = 2 Then AddHandler Controls(1).MouseDown, Sub(s, e) If e.Button = MouseButtons.Right AndAlso ContextMenuStrip Is Nothing AndAlso ContextMenu Is Nothing AndAlso Not ContainsFocus Then Focus()
+            If Controls.Count = 2 Then AddHandler Controls(1).MouseUp, Sub(s, e) TextBoxNC.KeepSelectionInText(CType(s, TextBox))
         End Sub
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
@@ -457,6 +458,19 @@ Namespace Controls
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
             Return _menu.Takes(keyData) OrElse MyBase.IsInputKey(keyData)
         End Function
+
+        ' A click or a drag that ends on the pixel just past the text's end leaves the caret or the selection one character
+        ' past it (Mono's own box does so, also a plain one), so the next key typed, Backspace or Delete threw and the program
+        ' ended (a spin box's number was never taken): the selection is brought back within the text, to its end.
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            KeepSelectionInText(Me)
+        End Sub
+
+        Friend Shared Sub KeepSelectionInText(ByVal box As TextBox)
+            Dim start As Integer = Math.Min(box.SelectionStart, box.TextLength)
+            If box.SelectionStart + box.SelectionLength > box.TextLength Then box.Select(start, box.TextLength - start)
+        End Sub
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
         ' TextChanged comes, as in the framework (Mono, which makes them through SelectedText, sets Modified only after a
