@@ -361,11 +361,16 @@ Namespace Controls
             End Get
         End Property
 
+        ' Left with no mouse button down for its own container, the box takes the focus back, as the grid does: Mono's activation
+        ' of a window sets its active control anew from the top, and where the box stands in two split containers (the table of
+        ' means) the inner one kept the focus and the keys typed were lost.
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
             _pressedAway = MouseButtons <> MouseButtons.None
             If _typed Then ValidateEditText()
             MyBase.OnLeave(e)
             _pressedAway = False
+            Dim container As Control = If(Parent Is Nothing, Nothing, CType(Parent.GetContainerControl(), Control))
+            If MouseButtons = MouseButtons.None AndAlso container IsNot Nothing Then BeginInvoke(New MethodInvoker(Sub() If Not IsDisposed AndAlso container.Focused Then Focus()))
         End Sub
 
         ' So when the focus goes to another window, as the framework's box takes it at its lost focus (Mono's takes it there
