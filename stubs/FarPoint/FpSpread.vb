@@ -46,6 +46,7 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly _inputMaps As New Dictionary(Of InputMapMode, InputMap)
         Private ReadOnly _actionMap As New ActionMap
         Private Shared ReadOnly DefaultCellType As New GeneralCellType
+        Private Shared ReadOnly WindowField As Reflection.FieldInfo = GetType(Control).GetField("window", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Friend ReadOnly SheetList As SheetViewCollection
         Friend ReadOnly Undos As UndoManager
         Public Property AllowUndo As Boolean = True
@@ -191,6 +192,22 @@ Namespace FarPoint.Win.Spread
             For i As Integer = 0 To columns.Count - 1
                 CType(columns(i), DataGridViewColumn).CellTemplate.Selected = range IsNot Nothing AndAlso first + i >= range.Column AndAlso first + i < range.Column + range.ColumnCount
             Next
+        End Sub
+
+        ''' <summary>
+        ''' Changes the selection of many cells with one repaint after: Mono repaints the whole grid for each cell whose selection
+        ''' changes (its ClearSelection too), so letting go of a selection of millions of cells took seconds. Mono repaints only a
+        ''' grid that has its window (handle), which the grid is without while they change.
+        ''' </summary>
+        Friend Sub ChangeSelection(ByVal change As System.Action)
+            Dim window As Object = WindowField.GetValue(Me)
+            WindowField.SetValue(Me, Nothing)
+            Try
+                change()
+            Finally
+                WindowField.SetValue(Me, window)
+            End Try
+            Invalidate()
         End Sub
 
         ''' <summary>
@@ -499,6 +516,8 @@ Namespace FarPoint.Win.Spread
             ' header's right edge Mono tells no click of the first (it sizes the column there).
             If e.Clicks = 2 AndAlso hit.Type = DataGridViewHitTestType.ColumnHeader Then OnColumnHeaderMouseClick(New DataGridViewCellMouseEventArgs(hit.ColumnIndex, -1, e.X, e.Y, e))
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0, CurrentCell, Nothing)
+            ' A click on a cell without Ctrl keeps none of the selection (a Shift+click selects anew below): the range set goes first.
+            If _dragTo.HasValue AndAlso (ModifierKeys And Keys.Control) = 0 AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.LetGo()
             MyBase.OnMouseDown(e)
             ' Mono's grid takes a Ctrl+clicked cell out of the selection; the rest of a range it holds in part stays selected.
             If (ModifierKeys And Keys.Control) <> 0 AndAlso hit.Type = DataGridViewHitTestType.Cell AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.ClickedOff(hit.RowIndex, hit.ColumnIndex)
@@ -902,6 +921,8 @@ Namespace FarPoint.Win.Spread
         ''' </summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
             If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
+            ' Mono's move by a key or CurrentCell (not a click) clears the selection next, unless Shift extends it: the range set goes first.
+            If setAnchorCellAddress AndAlso Not throughMouseClick AndAlso (ModifierKeys And Keys.Shift) = 0 AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.LetGo()
             If Not throughMouseClick AndAlso rowIndex > 0 AndAlso DisplayedRowCount(False) = 0 Then ShowRow(0, rowIndex + 1, VerticalPosition.Top)
             If Not throughMouseClick AndAlso columnIndex > 0 AndAlso DisplayedColumnCount(False) = 0 Then ShowColumn(0, columnIndex + 1, HorizontalPosition.Left)
             Return True

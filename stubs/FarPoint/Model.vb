@@ -100,9 +100,27 @@ Namespace FarPoint.Win.Spread.Model
         End Property
 
         Public Sub ClearSelection()
+            LetGo()
+            If _sheet.View IsNot Nothing Then _sheet.View.ClearSelection()
+        End Sub
+
+        ''' <summary>
+        ''' Forgets the range last set, its cells that the grid holds taken out of the selection with one repaint (see ChangeSelection),
+        ''' before Mono's ClearSelection takes out the rest, cell by cell.
+        ''' </summary>
+        Friend Sub LetGo()
+            Dim view As SpreadView = _sheet.View
+            Dim range As CellRange = If(_stored.Count = 1 AndAlso view IsNot Nothing, _stored(0), Nothing)
             _stored.Clear()
             _clickedOff.Clear()
-            If _sheet.View IsNot Nothing Then _sheet.View.ClearSelection()
+            If range Is Nothing Then Return
+            view.ChangeSelection(Sub()
+                                     For r As Integer = Math.Max(range.Row, 0) To Math.Min(range.Row + range.RowCount, view.RowCount) - 1
+                                         For c As Integer = Math.Max(range.Column, 0) To Math.Min(range.Column + range.ColumnCount, view.ColumnCount) - 1
+                                             view(c, r).Selected = False
+                                         Next
+                                     Next
+                                 End Sub)
         End Sub
 
         Public Sub SetSelection(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer)
@@ -116,14 +134,20 @@ Namespace FarPoint.Win.Spread.Model
             view.Reach(Math.Max(row, 0), Math.Max(column, 0))
             ' Only the cells outside the range are taken out, and those in it selected: Mono repaints the whole grid for each cell whose
             ' selection changes (its ClearSelection too), so a key moving the edge of a selection of the whole sheet held took 2 s.
-            For Each cell As DataGridViewCell In view.SelectedCells
-                If cell.RowIndex < Math.Max(row, 0) OrElse cell.RowIndex >= row + rowCount OrElse cell.ColumnIndex < Math.Max(column, 0) OrElse cell.ColumnIndex >= column + columnCount Then cell.Selected = False
-            Next
-            For r As Integer = Math.Max(row, 0) To Math.Min(row + rowCount, view.RowCount) - 1
-                For c As Integer = Math.Max(column, 0) To Math.Min(column + columnCount, view.ColumnCount) - 1
-                    view(c, r).Selected = True
-                Next
-            Next
+            Dim bottom As Integer = Math.Min(row + rowCount, view.RowCount), right As Integer = Math.Min(column + columnCount, view.ColumnCount)
+            view.ChangeSelection(Sub()
+                                     Dim inside As Long = 0
+                                     For Each cell As DataGridViewCell In view.SelectedCells
+                                         If cell.RowIndex < Math.Max(row, 0) OrElse cell.RowIndex >= row + rowCount OrElse cell.ColumnIndex < Math.Max(column, 0) OrElse cell.ColumnIndex >= column + columnCount Then cell.Selected = False Else inside += 1
+                                     Next
+                                     ' A range whose cells held are all selected already (a Shift key shrinking it, Ctrl+A again) sets none again.
+                                     If inside = CLng(bottom - Math.Max(row, 0)) * (right - Math.Max(column, 0)) Then Return
+                                     For r As Integer = Math.Max(row, 0) To bottom - 1
+                                         For c As Integer = Math.Max(column, 0) To right - 1
+                                             view(c, r).Selected = True
+                                         Next
+                                     Next
+                                 End Sub)
         End Sub
 
         ''' <summary>A block of the part of the range last set that the grid holds (the given rows and columns), taken on to the range's far edges where it reaches those of the part.</summary>
