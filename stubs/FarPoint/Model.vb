@@ -53,7 +53,7 @@ Namespace FarPoint.Win.Spread.Model
             Get
                 Dim view As SpreadView = _sheet.View
                 If view Is Nothing Then Return _stored
-                Dim runs As New SortedDictionary(Of Integer, List(Of Integer))
+                Dim runs As New Dictionary(Of Integer, List(Of Integer))
                 For Each cell As DataGridViewCell In view.SelectedCells
                     Dim column As List(Of Integer) = Nothing
                     If Not runs.TryGetValue(cell.ColumnIndex, column) Then column = New List(Of Integer) : runs(cell.ColumnIndex) = column
@@ -61,7 +61,7 @@ Namespace FarPoint.Win.Spread.Model
                 Next
                 Dim found As New List(Of CellRange)
                 Dim open As New Dictionary(Of String, Integer)
-                For Each pair In runs
+                For Each pair In runs.OrderBy(Function(p) p.Key)
                     pair.Value.Sort()
                     Dim i As Integer = 0
                     While i < pair.Value.Count
