@@ -330,9 +330,13 @@ Namespace Controls
             Return MyBase.ProcessCmdKey(msg, keyData) OrElse _menu.Takes(keyData)
         End Function
 
-        ' The wheel steps the value only without Shift or Alt held, as in the framework's box (Mono's stepped with them).
+        ' The wheel steps the value only without Shift or Alt held, and the system's wheel lines a notch, as in the framework's
+        ' box (Mono's stepped with them, and once a notch: the tick mark dialog's width 1 went to 2 where the framework's gives 4).
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
-            If (ModifierKeys And (Keys.Shift Or Keys.Alt)) = Keys.None Then MyBase.OnMouseWheel(e)
+            If (ModifierKeys And (Keys.Shift Or Keys.Alt)) <> Keys.None Then Return
+            For i As Integer = 1 To SystemInformation.MouseWheelScrollLines * Math.Abs(e.Delta) \ 120
+                MyBase.OnMouseWheel(e)
+            Next
         End Sub
 
         ' The first focus that comes without a mouse press selects the number, so typing replaces it, as the framework's
