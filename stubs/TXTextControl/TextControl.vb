@@ -211,14 +211,19 @@ Namespace TXTextControl
             Editor.SelectionColor = format.Color
             ' Mono's box, formatting text at the end of the text, gives the one character before it, where that has a format of
             ' its own (a picture's placeholder), the format before that, and the picture's line shrank to a line of text. Before
-            ' a line break or another picture the placeholder is shown again; before other text Mono's box then measures the line wrongly.
+            ' a line break or another picture, and before other text written (not typed) on its line, the placeholder is shown
+            ' again; before typed text Mono's box then measures the line wrongly and types on in the picture's font.
             ' The box measures only a range's first line again (the lines after where its height changes), so the text after the
             ' line break, put in in the picture's font, is given its colour again: measured in that font, it scrolled the box sideways.
-            If _images.Items.Any(Function(i) i.Position = start - 1) AndAlso start + length = Editor.TextLength AndAlso (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1)) Then
+            If _images.Items.Any(Function(i) i.Position = start - 1) AndAlso start + length = Editor.TextLength Then
+                Dim textAfter As Boolean = Not (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1))
+                If textAfter AndAlso _typing Then Return
                 Editor.Select(start - 1, 0)
                 ShowFormat(start - 1, 1, FormatAt(start - 1))
-                Editor.Select(start + 1, length - 1)
-                Editor.SelectionColor = format.Color
+                If Not textAfter Then
+                    Editor.Select(start + 1, length - 1)
+                    Editor.SelectionColor = format.Color
+                End If
                 Editor.Select(start, length)
             End If
         End Sub
@@ -278,10 +283,11 @@ Namespace TXTextControl
             ShowPicturesBeforePictures(0, all, runs)
         End Sub
 
-        ''' <summary>Shows again the placeholders of pictures standing just before another picture in text the box took as RTF: Mono's
-        ''' reader gives each the format before it, so pictures side by side made their line only as tall as the last of them.</summary>
+        ''' <summary>Shows again the placeholders of pictures standing just before another picture or other text on their line in text
+        ''' the box took as RTF: Mono's reader gives each the format before it, so pictures side by side made their line only as tall
+        ''' as the last of them, and a picture with text after it as a line of text.</summary>
         Friend Sub ShowPicturesBeforePictures(ByVal at As Integer, ByVal all As String, ByVal runs As List(Of Tuple(Of Integer, Integer, TextFormat)))
-            For Each r In runs.Where(Function(x) x.Item2 - x.Item1 = 1 AndAlso x.Item2 < all.Length AndAlso all(x.Item1) = ImageChar AndAlso all(x.Item2) = ImageChar)
+            For Each r In runs.Where(Function(x) x.Item2 - x.Item1 = 1 AndAlso x.Item2 < all.Length AndAlso all(x.Item1) = ImageChar AndAlso all(x.Item2) <> vbLf(0))
                 Editor.Select(at + r.Item1, 0)
                 ShowFormat(at + r.Item1, 1, r.Item3)
             Next
