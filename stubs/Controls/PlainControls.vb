@@ -295,15 +295,17 @@ Namespace Controls
 
         ' A press on the arrows takes the focus, as the code reads Focused to tell a user's change
         ' (Mono leaves it where it was), and steps from a number typed in the box, as the framework's
-        ' box does (Mono stepped from the value before the typing).
+        ' box does (Mono stepped from the value before the typing). The arrow keys and the wheel step a focused box without
+        ' taking the focus anew, as there: the focus taken again had the typed number taken while the box read as unfocused
+        ' (the colour chooser's hue box, 256 typed and Up, stayed at 256 with the hue unchanged, where the framework's gives 1).
         Public Overrides Sub UpButton()
-            Focus()
+            If MouseButtons <> MouseButtons.None Then Focus()
             If _typed Then ValidateEditText()
             MyBase.UpButton()
         End Sub
 
         Public Overrides Sub DownButton()
-            Focus()
+            If MouseButtons <> MouseButtons.None Then Focus()
             If _typed Then ValidateEditText()
             MyBase.DownButton()
         End Sub
