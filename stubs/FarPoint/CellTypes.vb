@@ -40,6 +40,9 @@ Namespace FarPoint.Win.Spread.CellType
         Public Overridable Sub PaintCell(ByVal g As Graphics, ByVal r As Rectangle, ByVal appearance As Appearance, ByVal value As Object, ByVal isSelected As Boolean, ByVal isLocked As Boolean, ByVal zoomFactor As Single)
             Dim text As String = FormatValue(value)
             If text = "" Then Return
+            ' Of a text with more characters than the cell has pixels only as many are measured and drawn: no fewer fill the cell, and
+            ' Mono lays out the whole text at every measure and draw (a cell of 20,000 lines kept the grid painting for minutes).
+            If text.Length > r.Width Then text = text.Substring(0, r.Width)
             Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix Or TextFormatFlags.EndEllipsis
             Select Case appearance.HorizontalAlignment
                 Case CellHorizontalAlignment.Center, CellHorizontalAlignment.Justify
