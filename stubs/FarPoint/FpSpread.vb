@@ -121,36 +121,14 @@ Namespace FarPoint.Win.Spread
                     For i As Integer = 0 To added.Length - 1
                         added(i) = New DataGridViewTextBoxColumn With {.SortMode = DataGridViewColumnSortMode.NotSortable, .FillWeight = 1}
                     Next
-                    ' The new columns of a selection spanning most rows held come selected (see MarkTemplates), its other rows taken out.
-                    Dim range As Model.CellRange = If(MyBase.RowCount = rowsBefore, _sheet.Models.Selection.Growing(rowsBefore, columnsBefore), Nothing)
-                    Dim top As Integer = If(range Is Nothing, 0, Math.Max(range.Row, 0)), bottom As Integer = If(range Is Nothing, 0, Math.Min(range.Row + range.RowCount, rowsBefore))
-                    If 2 * (bottom - top) <= rowsBefore Then range = Nothing
-                    MarkTemplates(added, Columns.Count, range)
                     Columns.AddRange(added)
-                    MarkTemplates(added, 0, Nothing)
-                    For r As Integer = 0 To If(range Is Nothing, 0, rowsBefore) - 1
-                        If r >= top AndAlso r < bottom Then Continue For
-                        For c As Integer = Math.Max(range.Column, columnsBefore) To Math.Min(range.Column + range.ColumnCount, Columns.Count) - 1
-                            Me(c, r).Selected = False
-                        Next
-                    Next
                 End If
                 Dim height As Integer = Math.Max(2, CInt(_sheet.Rows.Default.Height))
                 If RowTemplate.Height <> height Then
                     RowTemplate.Height = height
                     HoldRows(0)
                 End If
-                If MyBase.RowCount <> rowCount Then
-                    ' The rows a selection takes in come selected in its columns: they are added on their own.
-                    Dim range As Model.CellRange = If(rowCount > rowsBefore AndAlso MyBase.RowCount = rowsBefore, _sheet.Models.Selection.Growing(rowsBefore, columnsBefore), Nothing)
-                    If range IsNot Nothing Then
-                        MyBase.RowCount = Math.Max(MyBase.RowCount, Math.Min(rowCount, range.Row))
-                        MarkTemplates(Columns, 0, range)
-                        MyBase.RowCount = Math.Max(MyBase.RowCount, Math.Min(rowCount, range.Row + range.RowCount))
-                        MarkTemplates(Columns, 0, Nothing)
-                    End If
-                    HoldRows(rowCount)
-                End If
+                If MyBase.RowCount <> rowCount Then HoldRows(rowCount)
                 For i As Integer = 0 To columnCount - 1
                     Dim column As Column = _sheet.Columns.Find(i)
                     Dim width As Integer = Math.Max(2, CInt(If(column, _sheet.Columns.Default).Width))
@@ -181,17 +159,6 @@ Namespace FarPoint.Win.Spread
             MyBase.RowCount = count
             If column >= 0 AndAlso count > 0 Then CurrentCell = Me(column, count - 1)
             If count = 0 Then ScrollTo(VerticalScrollBar, 0)
-        End Sub
-
-        ''' <summary>
-        ''' Marks the cell templates of the columns (the first at index first) that a range spans selected, the others (all, with Nothing)
-        ''' not. Mono copies a column's template's selection into each cell it makes for it, where each cell selected after (SelectHeld)
-        ''' repaints the whole grid: a range's millions of cells, reached by Ctrl+Shift and an arrow, took 9 s and more.
-        ''' </summary>
-        Private Shared Sub MarkTemplates(ByVal columns As IList, ByVal first As Integer, ByVal range As Model.CellRange)
-            For i As Integer = 0 To columns.Count - 1
-                CType(columns(i), DataGridViewColumn).CellTemplate.Selected = range IsNot Nothing AndAlso first + i >= range.Column AndAlso first + i < range.Column + range.ColumnCount
-            Next
         End Sub
 
         ''' <summary>

@@ -177,25 +177,20 @@ Namespace FarPoint.Win.Spread.Model
 
         ''' <summary>
         ''' Selects the cells of the range last set that the grid has come to hold past the given rows and columns, while
-        ''' the part of it that the grid held is still selected.
+        ''' the part of it that the grid held is still selected, with one repaint after (see ChangeSelection).
         ''' </summary>
         Friend Sub SelectHeld(ByVal rows As Integer, ByVal columns As Integer)
             Dim view As SpreadView = _sheet.View
-            Dim range As CellRange = Growing(rows, columns)
-            If range Is Nothing Then Return
-            Dim top As Integer = Math.Max(range.Row, 0), left As Integer = Math.Max(range.Column, 0)
-            For r As Integer = top To Math.Min(range.Row + range.RowCount, view.RowCount) - 1
-                For c As Integer = If(r < rows, Math.Max(left, columns), left) To Math.Min(range.Column + range.ColumnCount, view.ColumnCount) - 1
-                    view(c, r).Selected = True
-                Next
-            Next
+            If _stored.Count <> 1 OrElse view Is Nothing OrElse Not HeldPartSelected(rows, columns) Then Return
+            Dim range As CellRange = _stored(0), top As Integer = Math.Max(range.Row, 0), left As Integer = Math.Max(range.Column, 0)
+            view.ChangeSelection(Sub()
+                                     For r As Integer = top To Math.Min(range.Row + range.RowCount, view.RowCount) - 1
+                                         For c As Integer = If(r < rows, Math.Max(left, columns), left) To Math.Min(range.Column + range.ColumnCount, view.ColumnCount) - 1
+                                             view(c, r).Selected = True
+                                         Next
+                                     Next
+                                 End Sub)
         End Sub
-
-        ''' <summary>The range last set, while the part of it that the grid holds (the given rows and columns) is selected: the cells of it the grid comes to hold are selected with it.</summary>
-        Friend Function Growing(ByVal rows As Integer, ByVal columns As Integer) As CellRange
-            If _stored.Count <> 1 OrElse _sheet.View Is Nothing OrElse Not HeldPartSelected(rows, columns) Then Return Nothing
-            Return _stored(0)
-        End Function
 
         ''' <summary>Selects the block from the active cell to the given cell.</summary>
         Public Sub ExtendSelection(ByVal row As Integer, ByVal column As Integer)
