@@ -211,19 +211,22 @@ Namespace TXTextControl
             Editor.SelectionColor = format.Color
             ' Mono's box, formatting text at the end of the text, gives the one character before it, where that has a format of
             ' its own (a picture's placeholder), the format before that, and the picture's line shrank to a line of text. Before
-            ' a line break or another picture, and before other text written (not typed) on its line, the placeholder is shown
-            ' again; before typed text Mono's box then measures the line wrongly and types on in the picture's font.
+            ' a line break, another picture or other text on its line, the placeholder is shown again.
             ' The box measures only a range's first line again (the lines after where its height changes), so the text after the
             ' line break, put in in the picture's font, is given its colour again: measured in that font, it scrolled the box sideways.
             If _images.Items.Any(Function(i) i.Position = start - 1) AndAlso start + length = Editor.TextLength Then
                 Dim textAfter As Boolean = Not (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1))
-                If textAfter AndAlso _typing Then Return
                 Editor.Select(start - 1, 0)
                 ShowFormat(start - 1, 1, FormatAt(start - 1))
                 If Not textAfter Then
                     Editor.Select(start + 1, length - 1)
                     Editor.SelectionColor = format.Color
                 End If
+                Editor.Select(start, length)
+            ElseIf start > 1 AndAlso _images.Items.Any(Function(i) i.Position = start - 2) AndAlso start + length = Editor.TextLength AndAlso Not (vbLf & ImageChar).Contains(Editor.Text(start - 1)) Then
+                ' A lone character after a picture is shown again too: Mono's box types on after it in the format before it, the picture's.
+                Editor.Select(start - 1, 0)
+                ShowFormat(start - 1, 1, FormatAt(start - 1))
                 Editor.Select(start, length)
             End If
         End Sub
