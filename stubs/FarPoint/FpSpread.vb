@@ -485,13 +485,14 @@ Namespace FarPoint.Win.Spread
             Dim anchor As DataGridViewCell = If((ModifierKeys And Keys.Shift) <> 0, CurrentCell, Nothing)
             ' A click on a cell without Ctrl keeps none of the selection (a Shift+click selects anew below): the range set goes first.
             If _dragTo.HasValue AndAlso (ModifierKeys And Keys.Control) = 0 AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.LetGo()
-            MyBase.OnMouseDown(e)
+            ' With Shift Mono selects from its own anchor cell by cell, and clears at CurrentCell below: with one repaint each (ChangeSelection).
+            If anchor IsNot Nothing AndAlso _dragTo.HasValue Then ChangeSelection(Sub() MyBase.OnMouseDown(e)) Else MyBase.OnMouseDown(e)
             ' Mono's grid takes a Ctrl+clicked cell out of the selection; the rest of a range it holds in part stays selected.
             If (ModifierKeys And Keys.Control) <> 0 AndAlso hit.Type = DataGridViewHitTestType.Cell AndAlso _sheet IsNot Nothing Then _sheet.Models.Selection.ClickedOff(hit.RowIndex, hit.ColumnIndex)
             If anchor Is Nothing OrElse Not _dragTo.HasValue OrElse _sheet Is Nothing Then Return
             ' Mono's grid selects from the cell last clicked without Shift, not from one reached by keys or Ctrl+click.
             Dim clicked As DataGridViewCell = CurrentCell
-            CurrentCell = anchor
+            ChangeSelection(Sub() CurrentCell = anchor)
             _sheet.Models.Selection.ExtendSelection(clicked.RowIndex, clicked.ColumnIndex)
         End Sub
 
