@@ -481,6 +481,20 @@ Namespace Controls
         Friend Shared Sub KeepSelectionInText(ByVal box As TextBox)
             Dim start As Integer = Math.Min(box.SelectionStart, box.TextLength)
             If box.SelectionStart + box.SelectionLength > box.TextLength Then box.Select(start, box.TextLength - start)
+            ' In a multi-line box the same pixel at the end of an earlier line of one character leaves the end past the line's
+            ' break (a character typed went to the next line's start, Backspace took the break) or between its CR and LF (a
+            ' character typed went between them): the end is brought back to that line's end.
+            If Not box.Multiline Then Return
+            Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
+            Dim member = Function(o As Object, n As String) o.GetType().GetMember(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)(0)
+            Dim atLine = Function(n As String) As Integer
+                             Dim mark As Object = CType(member(doc, n), Reflection.FieldInfo).GetValue(doc)
+                             Dim line As Object = CType(member(mark, "line"), Reflection.FieldInfo).GetValue(mark)
+                             Dim pos As Integer = Math.Min(CInt(CType(member(mark, "pos"), Reflection.FieldInfo).GetValue(mark)), CInt(CType(member(line, "TextLengthWithoutEnding"), Reflection.MethodInfo).Invoke(line, Nothing)))
+                             Return CInt(CType(member(doc, "LineTagToCharIndex"), Reflection.MethodInfo).Invoke(doc, {line, pos}))
+                         End Function
+            Dim first As Integer = atLine("selection_start"), last As Integer = atLine("selection_end")
+            If first <> box.SelectionStart OrElse last - first <> box.SelectionLength Then box.Select(first, last - first)
         End Sub
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
