@@ -480,21 +480,25 @@ Namespace Controls
 
         Friend Shared Sub KeepSelectionInText(ByVal box As TextBox)
             Dim start As Integer = Math.Min(box.SelectionStart, box.TextLength)
-            If box.SelectionStart + box.SelectionLength > box.TextLength Then box.Select(start, box.TextLength - start)
-            ' In a multi-line box the same pixel at the end of an earlier line of one character leaves the end past the line's
-            ' break (a character typed went to the next line's start, Backspace took the break) or between its CR and LF (a
-            ' character typed went between them): the end is brought back to that line's end.
+            If Not box.Multiline AndAlso box.SelectionStart + box.SelectionLength > box.TextLength Then box.Select(start, box.TextLength - start)
+            ' In a multi-line box the same pixel at the end of an earlier line of one character, or Up or Down onto such a line
+            ' from where its character ends, leaves the caret past the line's break (a character typed went to the next line's
+            ' start, Backspace took the break) or between its CR and LF (a character typed went between them, or was lost): the
+            ' caret and the selection's ends are brought back to their line's end, the last line's the text's end, the
+            ' selection's direction kept. (Mono counts 2 more in its SelectionLength for each line break selected, so a drag
+            ' over lines ending near the text's end was taken as running past it, and the selection was stretched to the end.)
             If Not box.Multiline Then Return
-            Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
-            Dim member = Function(o As Object, n As String) o.GetType().GetMember(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)(0)
-            Dim atLine = Function(n As String) As Integer
-                             Dim mark As Object = CType(member(doc, n), Reflection.FieldInfo).GetValue(doc)
-                             Dim line As Object = CType(member(mark, "line"), Reflection.FieldInfo).GetValue(mark)
-                             Dim pos As Integer = Math.Min(CInt(CType(member(mark, "pos"), Reflection.FieldInfo).GetValue(mark)), CInt(CType(member(line, "TextLengthWithoutEnding"), Reflection.MethodInfo).Invoke(line, Nothing)))
-                             Return CInt(CType(member(doc, "LineTagToCharIndex"), Reflection.MethodInfo).Invoke(doc, {line, pos}))
-                         End Function
-            Dim first As Integer = atLine("selection_start"), last As Integer = atLine("selection_end")
-            If first <> box.SelectionStart OrElse last - first <> box.SelectionLength Then box.Select(first, last - first)
+            Const Members As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+            Dim doc As Object = GetType(TextBoxBase).GetField("document", Members).GetValue(box)
+            For Each name As String In {"caret", "selection_start", "selection_end", "selection_anchor"}
+                Dim mark As ValueType = CType(doc.GetType().GetField(name, Members).GetValue(doc), ValueType)
+                Dim line As Object = mark.GetType().GetField("line", Members).GetValue(mark)
+                If line Is Nothing Then Continue For
+                Dim lineEnd As Integer = CInt(line.GetType().GetMethod("TextLengthWithoutEnding", Members).Invoke(line, Nothing))
+                If CInt(mark.GetType().GetField("pos", Members).GetValue(mark)) <= lineEnd Then Continue For
+                mark.GetType().GetField("pos", Members).SetValue(mark, lineEnd)
+                doc.GetType().GetField(name, Members).SetValue(doc, mark)
+            Next
         End Sub
 
         ' A paste (Ctrl+V, Shift+Insert, the right-click Paste) or the right-click Delete is a user's edit by the time its
@@ -538,6 +542,7 @@ Namespace Controls
         ' (Select anchors it at its start, so Ctrl pressed alone gave its other end to the next Shift with an arrow key).
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
+            If m.Msg = &H100 AndAlso Multiline Then KeepSelectionInText(Me)
             If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys = Keys.Control Then
                 Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
                 Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
