@@ -539,15 +539,17 @@ Namespace Controls
 
         ' After a key with Ctrl the caret stands where the box reports it (Mono's word and page moves left it after a line's
         ' break on that line, so a following Delete threw, and the program ended), and a selection made backwards stays so
-        ' (Select anchors it at its start, so Ctrl pressed alone gave its other end to the next Shift with an arrow key).
+        ' (Select anchors it at its start, so Ctrl pressed alone gave its other end to the next Shift with an arrow key). It is
+        ' made again as long as its text: Mono's SelectionLength counts 2 more for each line break in it, so Ctrl+X or Ctrl+C
+        ' over lines took 2 characters more for each break, and so did a character typed over the selection after Ctrl.
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
-            If m.Msg = &H100 AndAlso Multiline Then KeepSelectionInText(Me)
+            If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys <> Keys.Control Then KeepSelectionInText(Me)
             If m.Msg = &H100 AndAlso Multiline AndAlso ModifierKeys = Keys.Control Then
                 Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
                 Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc))
-                [Select](SelectionStart, SelectionLength)
+                [Select](SelectionStart, SelectedText.Length)
                 If backward Then
                     field("caret").SetValue(doc, field("selection_start").GetValue(doc))
                     field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
