@@ -223,8 +223,8 @@ Namespace TXTextControl
                     Editor.SelectionColor = format.Color
                 End If
                 Editor.Select(start, length)
-            ElseIf start > 1 AndAlso _images.Items.Any(Function(i) i.Position = start - 2) AndAlso start + length = Editor.TextLength AndAlso Not (vbLf & ImageChar).Contains(Editor.Text(start - 1)) Then
-                ' A lone character after a picture is shown again too: Mono's box types on after it in the format before it, the picture's.
+            ElseIf start > 1 AndAlso start + length = Editor.TextLength AndAlso Not FormatAt(start - 2).SameAs(FormatAt(start - 1)) AndAlso Not (vbLf & ImageChar).Contains(Editor.Text(start - 1)) Then
+                ' So is a lone character in a format of its own (after a picture, or given one by the user): Mono's box types on after it in the format before it.
                 Editor.Select(start - 1, 0)
                 ShowFormat(start - 1, 1, FormatAt(start - 1))
                 Editor.Select(start, length)
