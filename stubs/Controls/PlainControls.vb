@@ -544,17 +544,16 @@ Namespace Controls
         ' over lines took 2 characters more for each break, and so did a character typed over the selection after Ctrl.
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
-            If m.Msg = &H100 AndAlso Multiline AndAlso (ModifierKeys And Keys.Control) = 0 Then KeepSelectionInText(Me)
-            If m.Msg = &H100 AndAlso Multiline AndAlso (ModifierKeys And Keys.Control) <> 0 Then
-                Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
-                Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc))
-                [Select](SelectionStart, SelectedText.Length)
-                If backward Then
-                    field("caret").SetValue(doc, field("selection_start").GetValue(doc))
-                    field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
-                    field("selection_end_anchor").SetValue(doc, True)
-                End If
+            If m.Msg <> &H100 OrElse Not Multiline Then Return
+            If (ModifierKeys And Keys.Control) = 0 Then KeepSelectionInText(Me) : Return
+            Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
+            Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc))
+            [Select](SelectionStart, SelectedText.Length)
+            If backward Then
+                field("caret").SetValue(doc, field("selection_start").GetValue(doc))
+                field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
+                field("selection_end_anchor").SetValue(doc, True)
             End If
         End Sub
     End Class

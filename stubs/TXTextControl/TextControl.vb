@@ -211,22 +211,19 @@ Namespace TXTextControl
             Editor.SelectionColor = format.Color
             ' Mono's box, formatting text at the end of the text, gives the one character before it, where that has a format of
             ' its own (a picture's placeholder), the format before that, and the picture's line shrank to a line of text. Before
-            ' a line break, another picture or other text on its line, the placeholder is shown again.
+            ' a line break, another picture or other text on its line, the placeholder is shown again; so is a lone character in a
+            ' format of its own (after a picture, or given one by the user): Mono's box types on after it in the format before it.
             ' The box measures only a range's first line again (the lines after where its height changes), so the text after the
             ' line break, put in in the picture's font, is given its colour again: measured in that font, it scrolled the box sideways.
-            If _images.Items.Any(Function(i) i.Position = start - 1) AndAlso start + length = Editor.TextLength Then
-                Dim textAfter As Boolean = Not (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1))
+            Dim picture As Boolean = _images.Items.Any(Function(i) i.Position = start - 1)
+            If start + length = Editor.TextLength AndAlso (picture OrElse start > 1 AndAlso Not FormatAt(start - 2).SameAs(FormatAt(start - 1)) AndAlso Not (vbLf & ImageChar).Contains(Editor.Text(start - 1))) Then
+                Dim breakAfter As Boolean = picture AndAlso (vbLf & ImageChar).Contains(Strings.Left(Editor.SelectedText, 1))
                 Editor.Select(start - 1, 0)
                 ShowFormat(start - 1, 1, FormatAt(start - 1))
-                If Not textAfter Then
+                If breakAfter Then
                     Editor.Select(start + 1, length - 1)
                     Editor.SelectionColor = format.Color
                 End If
-                Editor.Select(start, length)
-            ElseIf start > 1 AndAlso start + length = Editor.TextLength AndAlso Not FormatAt(start - 2).SameAs(FormatAt(start - 1)) AndAlso Not (vbLf & ImageChar).Contains(Editor.Text(start - 1)) Then
-                ' So is a lone character in a format of its own (after a picture, or given one by the user): Mono's box types on after it in the format before it.
-                Editor.Select(start - 1, 0)
-                ShowFormat(start - 1, 1, FormatAt(start - 1))
                 Editor.Select(start, length)
             End If
         End Sub
