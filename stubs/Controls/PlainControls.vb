@@ -541,15 +541,19 @@ Namespace Controls
         ' break on that line, so a following Delete threw, and the program ended), and a selection made backwards stays so
         ' (Select anchors it at its start, so Ctrl pressed alone gave its other end to the next Shift with an arrow key). It is
         ' made again as long as its text: Mono's SelectionLength counts 2 more for each line break in it, so Ctrl+X or Ctrl+C
-        ' over lines took 2 characters more for each break, and so did a character typed over the selection after Ctrl.
+        ' over lines took 2 characters more for each break, and so did a character typed over the selection after Ctrl. Mono's
+        ' Select first sets the end from the new start and the length it set last, and an end then set on that end's line at the
+        ' start's column drops the selection: the length is let go first (SelectionLength 0), as after Shift+Up from the last
+        ' line, Ctrl+C and Shift+Down a second Ctrl+C copied nothing and left nothing selected.
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
             If m.Msg <> &H100 OrElse Not Multiline Then Return
             If (ModifierKeys And Keys.Control) = 0 Then KeepSelectionInText(Me) : Return
             Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
             Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc))
-            [Select](SelectionStart, SelectedText.Length)
+            Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc)), start As Integer = SelectionStart, length As Integer = SelectedText.Length
+            SelectionLength = 0
+            [Select](start, length)
             If backward Then
                 field("caret").SetValue(doc, field("selection_start").GetValue(doc))
                 field("selection_anchor").SetValue(doc, field("selection_end").GetValue(doc))
