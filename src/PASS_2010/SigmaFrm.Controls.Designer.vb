@@ -145,6 +145,7 @@ Partial Class SigmaFrm
         Me.FooterPanel.Name = "FooterPanel"
         Me.FooterPanel.Dock = DockStyle.Fill
         Me.FooterPanel.Padding = New Padding(10, 8, 10, 8)
+        Me.FooterPanel.AutoScroll = True
         Me.splitContainer1.Panel1.Controls.Add(Me.FooterPanel)
         Me.tabControlNC1.Name = "tabControlNC1"
         Me.tabControlNC1.Dock = DockStyle.Fill

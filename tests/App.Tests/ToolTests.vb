@@ -449,6 +449,8 @@ Public Class ToolTests
     ' The SD estimator placed as its Load places it (848 wide, no stored size) and narrowed to the least
     ' width the code keeps (619) shows its pages whole: the code keeps the pages' panel at its designer
     ' width (OnResizeLayout; the tab control at least 578 wide) and the side buttons' panel gives way.
+    ' Made smaller still (nothing stops a drag there), the pages' panel scrolls to them, as the
+    ' chi-square window's does.
     <Fact>
     Public Sub SdEstimatorShowsItsPagesWholeAtItsLeastWidth()
         Using f As New PASS_2010.SigmaFrm
@@ -456,6 +458,8 @@ Public Class ToolTests
             f.Width = ScreenLayoutHelper.ScaleX(619)
             Dim pages As Drawing.Rectangle = f.RectangleToClient(f.MainTabControl.RectangleToScreen(f.MainTabControl.ClientRectangle))
             Assert.True(f.ClientRectangle.Contains(pages), pages.ToString())
+            f.Size = New Drawing.Size(400, 400)
+            Assert.True(f.FooterPanel.HorizontalScroll.Visible And f.FooterPanel.VerticalScroll.Visible)
         End Using
     End Sub
 
