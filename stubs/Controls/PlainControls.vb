@@ -419,6 +419,12 @@ Namespace Controls
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
             Return (DroppedDown AndAlso keyData = Keys.Escape) OrElse MyBase.IsInputKey(keyData)
         End Function
+
+        ' F4 drops the list down, or closes it, as in the framework (Mono's combo box leaves the key alone).
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            If e.KeyData = Keys.F4 Then DroppedDown = Not DroppedDown : e.Handled = True
+            MyBase.OnKeyDown(e)
+        End Sub
     End Class
 
     ''' <summary>
