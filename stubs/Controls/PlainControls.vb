@@ -557,12 +557,12 @@ Namespace Controls
             If (ModifierKeys And Keys.Control) = 0 Then KeepSelectionInText(Me) : Return
             Dim doc As Object = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Me)
             Dim field = Function(n As String) doc.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            ' Ctrl+Left from a wrapped line's start puts the caret at the end of the line before, the same place in the text, so
-            ' the step below took it back there and it could not get past: the key is taken once more, as the framework's box
-            ' moves on to the word before.
+            ' Ctrl+Left from a line's start puts the caret at the end of the line before (after its break; for a wrapped line the
+            ' same place in the text), so the step below took it back there and it could not get past: the key is taken once
+            ' more, as the framework's box moves on to the word before (past an empty line it is left as it was).
             Dim member = Function(o As Object, n As String) o.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o)
             Dim caret As Object = field("caret").GetValue(doc), line As Object = member(caret, "line")
-            If m.WParam.ToInt32() = Keys.Left AndAlso CInt(member(line, "ending")) = 1 AndAlso CInt(member(caret, "pos")) = member(line, "text").Length Then GetType(TextBoxBase).GetMethod("ProcessKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Me, {Keys.Left Or ModifierKeys})
+            If m.WParam.ToInt32() = Keys.Left AndAlso member(line, "text").ToString().Trim(ControlChars.Cr, ControlChars.Lf) <> "" AndAlso CInt(member(caret, "pos")) = member(line, "text").Length Then GetType(TextBoxBase).GetMethod("ProcessKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Me, {Keys.Left Or ModifierKeys})
             Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc)), start As Integer = SelectionStart, length As Integer = SelectedText.Length
             SelectionLength = 0
             [Select](start, length)
