@@ -562,8 +562,11 @@ Namespace Controls
             ' more, as the framework's box moves on to the word before (past an empty line it is left as it was), from before the
             ' break, as a space before it was taken for the word's start.
             Dim member = Function(o As Object, n As String) o.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o)
-            Dim caret As Object = field("caret").GetValue(doc), line As Object = member(caret, "line")
-            If m.WParam.ToInt32() = Keys.Left AndAlso member(line, "text").ToString().Trim(ControlChars.Cr, ControlChars.Lf) <> "" AndAlso CInt(member(caret, "pos")) = member(line, "text").Length Then KeepSelectionInText(Me) : GetType(TextBoxBase).GetMethod("ProcessKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Me, {Keys.Left Or ModifierKeys})
+            Dim caret As Object = member(doc, "caret"), lineText As String = member(member(caret, "line"), "text").ToString()
+            If m.WParam.ToInt32() = Keys.Left AndAlso lineText.Trim(ControlChars.Cr, ControlChars.Lf) <> "" AndAlso CInt(member(caret, "pos")) = lineText.Length Then
+                KeepSelectionInText(Me)
+                GetType(TextBoxBase).GetMethod("ProcessKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Me, {Keys.Left Or ModifierKeys})
+            End If
             Dim backward As Boolean = CBool(field("selection_end_anchor").GetValue(doc)), start As Integer = SelectionStart, length As Integer = SelectedText.Length
             SelectionLength = 0
             [Select](start, length)
