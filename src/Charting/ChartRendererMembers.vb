@@ -55,18 +55,18 @@ Partial Friend Module ChartRenderer
             If BorderDT.ShowDTFrame <> 0 Then
                 Dim frame As LineGroupsStructure = BorderDT.DTFrame
                 If BorderDT.LineColorSource = 1 Then frame.Group = CType(frame.Group.Clone(), LineFormatStructure()) : frame.Group(0).Fill = Symbols.Group(colorGroup).Fill
-                If BorderDT.ShowFrameBaseOnly <> 0 Then
-                    HistogramLayout.DrawLineSegment(points(0).X, points(0).Y, points(trace.NumDensities + 1).X, points(trace.NumDensities + 1).Y, frame, g)
-                Else
-                    Dim run(trace.NumDensities - 1) As Point
-                    Array.Copy(points, 1, run, 0, trace.NumDensities)
-                    HistogramLayout.DrawPolyline(run, frame, g)
-                End If
+                Dim run(trace.NumDensities - 1) As Point
+                Array.Copy(points, 1, run, 0, trace.NumDensities)
+                HistogramLayout.DrawPolyline(run, frame, g)
             End If
         Next
         ' The band's frame is drawn after the traces so it stays on top of them, as the other border plots' frames.
         If BorderDT.ShowPlotFrame <> 0 Then
-            If vertical Then
+            ' Base only (ShowFrameBaseOnly, ticked beside the band's frame) draws the band's side the traces rise from, as
+            ' the border histogram's base-only frame does.
+            If BorderDT.ShowFrameBaseOnly <> 0 Then
+                If vertical Then HistogramLayout.DrawLineSegment(baseLine, bandStart, baseLine, bandEnd, BorderDT.PlotFrame, g) Else HistogramLayout.DrawLineSegment(bandStart, baseLine, bandEnd, baseLine, BorderDT.PlotFrame, g)
+            ElseIf vertical Then
                 PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, inner, outer, bandStart, bandEnd, g)
             Else
                 PlotLayoutHelpers.DrawRectangleOutline(BorderDT.PlotFrame.Group(0).Transparency, BorderDT.PlotFrame, bandStart, bandEnd, inner, outer, g)

@@ -2081,6 +2081,24 @@ Public Class ChartTests
         End Using
     End Sub
 
+    ' A border density trace's base-only frame (ticked beside the band's frame in its dialog) draws the band's side the
+    ' traces rise from, as the border histogram's does, and leaves the traces' line as it is: it drew the whole band frame
+    ' and each trace's line as a straight line along that side.
+    <Fact>
+    Public Sub BorderDensityTraceBaseOnlyFrameKeepsTheTracesLine()
+        Dim trace As Charting2.BorderDTraceType, meta As Charting2.MetaType, symbols As Charting2.SymbolGroupsStructure
+        ChartRenderer.InitDensityTraceDefaults(1, trace)
+        trace.N = 5 : trace.XMin = 0 : trace.XMax = 10 : trace.LeftOrTop = 60 : trace.Width = 40 : trace.Bound1 = 15 : trace.Bound2 = 110
+        trace.LineColorSource = 0 : trace.ShowDTFill = 0 : trace.ShowPlotFill = 0 : trace.ShowFrameBaseOnly = 1
+        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            ChartRenderer.PlotDTrace(trace, meta, {0, 4, 5, 5, 5, 6}, {0, 1, 2, 3, 4, 5}, {0, 0, 0, 0, 0, 0}, symbols, g)
+            Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(50, 60).ToArgb)
+            Assert.Equal(Color.White.ToArgb, bmp.GetPixel(50, 100).ToArgb)
+            Assert.True((From x In Enumerable.Range(0, 120) From y In Enumerable.Range(63, 35) Where bmp.GetPixel(x, y).R < 128).Any())
+        End Using
+    End Sub
+
     ' A border density trace's line drawn dashed shows its dashes: fewer of its pixels are dark than when drawn solid.
     <Fact>
     Public Sub DashedBorderDensityTraceShowsItsDashes()
