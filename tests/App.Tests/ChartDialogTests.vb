@@ -490,6 +490,30 @@ Public Class ChartDialogTests
         Assert.Same(dialog.SpinBoxNc2, atLeft)
     End Sub
 
+    ' The border dot dialog's Load gives its offset and position captions texts longer than their places,
+    ' reaching over the margin boxes PositionChange puts at 175 and 288: the outside box's middle and the
+    ' inside box's left edge are the boxes'.
+    <Fact>
+    Public Sub BorderDotMarginBoxesAreNotUnderTheirCaptions()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.BorderDotVert.DotStyle = 0 : plot.BorderDotVert.Position = 0 : plot.BorderDotVert.GroupType = 0
+        Dim dialog As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
+        For Each control In Descendants(dialog)
+            control.Tag = Nothing
+        Next
+        Dim atOutside As Control = Nothing, atInside As Control = Nothing
+        AddHandler dialog.Shown, Sub()
+                                     Dim outside = dialog.Spin_MarginOutside, inside = dialog.Spin_MarginInside
+                                     atOutside = dialog.PanelNC7.GetChildAtPoint(New Drawing.Point(outside.Left + outside.Width \ 2, outside.Top + outside.Height \ 2))
+                                     atInside = dialog.PanelNC7.GetChildAtPoint(New Drawing.Point(inside.Left, inside.Top + inside.Height \ 2))
+                                     dialog.BeginInvoke(New MethodInvoker(Sub() dialog.Close()))
+                                 End Sub
+        PlotHelpers.EditBorderDotPlot("", New Button, plot.BorderDotVert, 0)
+        Assert.Same(dialog.Spin_MarginOutside, atOutside)
+        Assert.Same(dialog.Spin_MarginInside, atInside)
+    End Sub
+
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
     ' there shows in the dot plot's settings while the fill dialog is open, and the fill dialog's
     ' Cancel puts the fill back.
