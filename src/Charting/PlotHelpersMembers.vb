@@ -19,24 +19,27 @@ Partial Module PlotHelpers
 
     ''' <summary>
     ''' Joins the points (xValues(k), yValues(k)), k = 0 To count, given in axis units, with the
-    ''' line format of group. Segments with an end outside the axis box are left out. A curve is drawn as one line over
+    ''' line format of group. A segment reaching out of the axis box is cut at its edge (ClipSegmentIntersections), as the
+    ''' regression line is (DrawRegressionLine). A curve is drawn as one line over
     ''' each stretch within the box (HistogramLayout.DrawPolyline), so its dashes run on past its points and its arrows
     ''' stand at the stretch's ends; byPiece draws each segment with arrows of its own.
     ''' </summary>
     Public Sub DrawConfidenceLine(ByVal symbolCode As Integer, ByVal count As Integer, ByVal group As Integer, ByVal xValues() As Double, ByVal yValues() As Double, ByVal lines As ChartStructures.LineGroupsStructure, ByVal meta As ChartStructures.MetaType, ByVal symbols As ChartStructures.SymbolGroupsStructure, ByRef graphics As Drawing.Graphics, Optional ByVal byPiece As Boolean = False)
-        Dim x1, y1, x2, y2 As Integer, run As New List(Of Drawing.Point)
+        Dim x1, y1, x2, y2, visible, clipX1, clipY1, clipX2, clipY2 As Integer, run As New List(Of Drawing.Point)
         lines.Grp = group
         For k As Integer = 1 To count
             x1 = CInt(xValues(k - 1) * meta.SlopeX + meta.InterceptX) : y1 = CInt(yValues(k - 1) * meta.SlopeY + meta.InterceptY)
             x2 = CInt(xValues(k) * meta.SlopeX + meta.InterceptX) : y2 = CInt(yValues(k) * meta.SlopeY + meta.InterceptY)
-            Dim within As Boolean = AxisTextDrawing.IsWithinBounds(y1, meta.AxisTop, meta.AxisBottom) And AxisTextDrawing.IsWithinBounds(y2, meta.AxisTop, meta.AxisBottom)
+            PlotHelpers.ClipSegmentIntersections(x1, y1, x2, y2, meta.AxisLeft, meta.AxisTop, meta.AxisRight, meta.AxisBottom, visible, clipX1, clipY1, clipX2, clipY2)
+            Dim within As Boolean = visible = 1
             If within And byPiece Then
-                PlotHelpers2.DrawLineSegment(If(symbolCode = 0, 2, symbolCode), x1, y1, x2, y2, lines, symbols, graphics)
+                PlotHelpers2.DrawLineSegment(If(symbolCode = 0, 2, symbolCode), clipX1, clipY1, clipX2, clipY2, lines, symbols, graphics)
             ElseIf within Then
-                If run.Count = 0 Then run.Add(New Drawing.Point(x1, y1))
-                run.Add(New Drawing.Point(x2, y2))
+                If run.Count = 0 Then run.Add(New Drawing.Point(clipX1, clipY1))
+                run.Add(New Drawing.Point(clipX2, clipY2))
             End If
-            If run.Count > 0 And (Not within Or k = count) Then HistogramLayout.DrawPolyline(run.ToArray(), lines, graphics, symbols) : run.Clear()
+            ' A stretch ends where the curve leaves the box.
+            If run.Count > 0 And (Not within Or k = count Or clipX2 <> x2 Or clipY2 <> y2) Then HistogramLayout.DrawPolyline(run.ToArray(), lines, graphics, symbols) : run.Clear()
         Next
     End Sub
 

@@ -1049,7 +1049,7 @@ Public Class ChartTests
     Public Sub SteepAndFlatGradientLinesWithArrowsAreDrawn()
         Dim sp As Charting2.ScatterPlotType
         SetUpSmallScatterPlot(sp)
-        sp.Meta.AxisTop = 100 : sp.Meta.AxisBottom = 600
+        sp.Meta.AxisTop = 100 : sp.Meta.AxisBottom = 600 : sp.Meta.AxisLeft = 100 : sp.Meta.AxisRight = 600
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 100, 600, sp.Meta.InterceptX, sp.Meta.SlopeX)
         PlotLayoutHelpers.ComputeLinearFit(0, 10, 600, 100, sp.Meta.InterceptY, sp.Meta.SlopeY)
         With sp.ConnLine.Line.Group(1)
@@ -1751,6 +1751,20 @@ Public Class ChartTests
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
+    End Sub
+
+    ' A confidence band (or fitted curve) leaving the axis box is cut at its edge, as the regression line is: the piece
+    ' from (5, 1) to (6, -1) was left out, so the band stopped 10 pixels above the bottom axis.
+    <Fact>
+    Public Sub ConfidenceBandLeavingTheBoxReachesItsEdge()
+        Dim sp As Charting2.ScatterPlotType
+        SetUpSmallScatterPlot(sp)
+        Using bmp As New Bitmap(120, 130), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            PlotHelpers.DrawConfidenceLine(0, 2, 1, {4, 5, 6}, {3, 1, -1}, sp.CLMean.Line, sp.Meta, sp.Symbols, g)
+            Assert.True(Enumerable.Range(58, 10).Any(Function(x) bmp.GetPixel(x, 106).ToArgb <> Color.White.ToArgb))
+            Assert.True(Enumerable.Range(0, 120).All(Function(x) bmp.GetPixel(x, 115).ToArgb = Color.White.ToArgb))
+        End Using
     End Sub
 
     ' A border box plot's whiskers with an end arrow point out to their fences, the lower one down as
