@@ -420,10 +420,12 @@ Namespace Controls
             Return (DroppedDown AndAlso keyData = Keys.Escape) OrElse MyBase.IsInputKey(keyData)
         End Function
 
-        ' F4 drops the list down, or closes it, as in the framework (Mono's combo box leaves the key alone).
+        ' F4, Alt+Down and Alt+Up drop the list down, or close it, as in the framework (Mono's combo box leaves F4 alone,
+        ' takes Alt+Up for Up and drops the list again at Alt+Down, so neither closed it: its own handler is left out there).
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            If e.KeyData = Keys.F4 Then DroppedDown = Not DroppedDown : e.Handled = True
-            MyBase.OnKeyDown(e)
+            Dim altArrow As Boolean = e.KeyData = (Keys.Alt Or Keys.Up) OrElse e.KeyData = (Keys.Alt Or Keys.Down)
+            If e.KeyData = Keys.F4 OrElse altArrow Then DroppedDown = Not DroppedDown : e.Handled = True
+            If Not altArrow Then MyBase.OnKeyDown(e)
         End Sub
     End Class
 
