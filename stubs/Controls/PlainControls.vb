@@ -422,8 +422,16 @@ Namespace Controls
 
         ' F4, Alt+Down and Alt+Up drop the list down, or close it, as in the framework (Mono's combo box leaves F4 alone,
         ' takes Alt+Up for Up and drops the list again at Alt+Down, so neither closed it: its own handler is left out there).
+        ' Enter with the list dropped takes the item the pointer highlights in it, as the framework's list does (Mono's closed
+        ' the list on the item chosen before).
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             Dim altArrow As Boolean = e.KeyData = (Keys.Alt Or Keys.Up) OrElse e.KeyData = (Keys.Alt Or Keys.Down)
+            If e.KeyData = Keys.Enter AndAlso DroppedDown Then
+                Const Members As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+                Dim list As Object = GetType(ComboBox).GetField("listbox_ctrl", Members).GetValue(Me)
+                Dim highlighted As Integer = CInt(list.GetType().GetProperty("HighlightedIndex", Members).GetValue(list))
+                If highlighted >= 0 Then SelectedIndex = highlighted
+            End If
             If e.KeyData = Keys.F4 OrElse altArrow Then DroppedDown = Not DroppedDown : e.Handled = True
             If Not altArrow Then MyBase.OnKeyDown(e)
         End Sub
