@@ -14,6 +14,7 @@ Namespace Controls
         Public ReadOnly DDWT As New DDWTWindow()
         Public popupHelper As Object
         Private _selectedIndex As Integer = -1
+        Private _pressClosedGrid As Boolean
 
         Public Event GetWindowReady As EventHandler
         Public Event ButtonClicked As EventHandler
@@ -95,8 +96,22 @@ Namespace Controls
             End Set
         End Property
 
+        ' A press on the button while its grid is open closes the grid, as a drop-down's button does: Mono closes the grid
+        ' before the press reaches the button, whose click opened it again.
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            _pressClosedGrid = DDWT.ClosedOnOwner
+            DDWT.ClosedOnOwner = False
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            _pressClosedGrid = False
+        End Sub
+
         Protected Overrides Sub OnClick(e As EventArgs)
             MyBase.OnClick(e)
+            If _pressClosedGrid Then Exit Sub
             RaiseEvent GetWindowReady(Me, EventArgs.Empty)
             DDWT.Open(Me, AddressOf OnCellPicked, AddressOf OnCustomPicked)
         End Sub
@@ -271,6 +286,8 @@ Namespace Controls
         Private _onCustom As Action
         ' The cell the keys are on (from 1; ButtonCount + 1 is the custom button), 0 before the first key.
         Private _current As Integer
+        ' Closed by a press on the button that opened it.
+        Friend ClosedOnOwner As Boolean
 
         ''' <summary>The number of grid buttons. B grows to hold B(0) ... B(ButtonCount + 1): the
         ''' line-style menus fill one image past their count.</summary>
@@ -331,6 +348,7 @@ Namespace Controls
                 _popup.KeyHandler = AddressOf OnKey
                 _popup.Padding = Padding.Empty
                 _popup.Items.Add(host)
+                AddHandler _popup.Closed, Sub(sender, e) ClosedOnOwner = e.CloseReason = ToolStripDropDownCloseReason.AppClicked AndAlso owner.RectangleToScreen(owner.ClientRectangle).Contains(Control.MousePosition)
             End If
             Layout(owner.Font)
             MarkCurrent(0)
