@@ -21,8 +21,9 @@ Namespace Controls
         Public Event CustomButtonClicked As EventHandler
 
         ' An arrow key, also with Shift, moves among the button's siblings, as ButtonNC's (Mono's form moved nothing
-        ' inside a panel).
+        ' inside a panel); F4 opens the grid, as it drops a drop-down's list down.
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If keyData = Keys.F4 Then PerformClick() : Return True
             Return ButtonNC.MoveAmongSiblings(Me, keyData) OrElse MyBase.ProcessDialogKey(keyData)
         End Function
 
@@ -355,20 +356,23 @@ Namespace Controls
             _popup.Show(owner, New Point(0, owner.Height))
         End Sub
 
-        ' The arrow keys go from cell to cell (Up and Down a row, past the last row to the custom button), and Enter picks
-        ' the cell they are on, as a drop-down's items take them: the cells stand in one hosted panel, which holds no
-        ' focus, so no key reached them.
+        ' The arrow keys go from cell to cell (Up and Down a row, past the last row to the custom button), Home and End to
+        ' the first and the last, and Enter picks the cell they are on, as a drop-down's items take them: the cells stand
+        ' in one hosted panel, which holds no focus, so no key reached them. F4 closes the grid.
         Private Function OnKey(keyData As Keys) As Boolean
             Dim columns As Integer = Math.Max(1, ColumnCount)
             Select Case keyData
-                Case Keys.Left, Keys.Right, Keys.Up, Keys.Down
+                Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End
                     Dim last As Integer = _buttonCount + If(CustomButtonShow, 1, 0)
                     Dim target As Integer = _current + If(keyData = Keys.Left, -1, If(keyData = Keys.Right, 1, If(keyData = Keys.Up, -columns, columns)))
-                    If _current = 0 Then target = 1
+                    If _current = 0 OrElse keyData = Keys.Home Then target = 1
+                    If keyData = Keys.End Then target = last
                     If target > _buttonCount Then target = last
                     If target >= 1 Then MarkCurrent(target)
                 Case Keys.Enter
                     If _current > _buttonCount Then PickCustom() Else If _current > 0 Then Pick(_current)
+                Case Keys.F4
+                    Close()
                 Case Else
                     Return False
             End Select
