@@ -358,9 +358,11 @@ Namespace Controls
 
         ' The arrow keys go from cell to cell (Up and Down a row, past the last row to the custom button), Home and End to
         ' the first and the last, and Enter picks the cell they are on, as a drop-down's items take them: the cells stand
-        ' in one hosted panel, which holds no focus, so no key reached them. F4 closes the grid.
+        ' in one hosted panel, which holds no focus, so no key reached them. Tab and Shift+Tab go to the next and previous
+        ' cell, as they go from item to item in a drop-down; F4 closes the grid.
         Private Function OnKey(keyData As Keys) As Boolean
             Dim columns As Integer = Math.Max(1, ColumnCount)
+            If keyData = Keys.Tab Then keyData = Keys.Right Else If keyData = (Keys.Shift Or Keys.Tab) Then keyData = Keys.Left
             Select Case keyData
                 Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End
                     Dim last As Integer = _buttonCount + If(CustomButtonShow, 1, 0)
