@@ -31,7 +31,8 @@ Partial Module PlotHelpers
             x1 = CInt(xValues(k - 1) * meta.SlopeX + meta.InterceptX) : y1 = CInt(yValues(k - 1) * meta.SlopeY + meta.InterceptY)
             x2 = CInt(xValues(k) * meta.SlopeX + meta.InterceptX) : y2 = CInt(yValues(k) * meta.SlopeY + meta.InterceptY)
             PlotHelpers.ClipSegmentIntersections(x1, y1, x2, y2, meta.AxisLeft, meta.AxisTop, meta.AxisRight, meta.AxisBottom, visible, clipX1, clipY1, clipX2, clipY2)
-            Dim within As Boolean = visible = 1
+            ' A piece cut down to a point (the curve touching the edge from outside) adds nothing.
+            Dim within As Boolean = visible = 1 And (clipX1 <> clipX2 Or clipY1 <> clipY2 Or (x1 = x2 And y1 = y2))
             If within And byPiece Then
                 PlotHelpers2.DrawLineSegment(If(symbolCode = 0, 2, symbolCode), clipX1, clipY1, clipX2, clipY2, lines, symbols, graphics)
             ElseIf within Then

@@ -1754,7 +1754,9 @@ Public Class ChartTests
     End Sub
 
     ' A confidence band (or fitted curve) leaving the axis box is cut at its edge, as the regression line is: the piece
-    ' from (5, 1) to (6, -1) was left out, so the band stopped 10 pixels above the bottom axis.
+    ' from (5, 1) to (6, -1) was left out, so the band stopped 10 pixels above the bottom axis. A curve outside but for
+    ' touching the top edge at (5, 10) draws nothing there: its pieces, cut to that point, stood as a stretch of no
+    ' length with two arrowheads.
     <Fact>
     Public Sub ConfidenceBandLeavingTheBoxReachesItsEdge()
         Dim sp As Charting2.ScatterPlotType
@@ -1764,6 +1766,10 @@ Public Class ChartTests
             PlotHelpers.DrawConfidenceLine(0, 2, 1, {4, 5, 6}, {3, 1, -1}, sp.CLMean.Line, sp.Meta, sp.Symbols, g)
             Assert.True(Enumerable.Range(58, 10).Any(Function(x) bmp.GetPixel(x, 106).ToArgb <> Color.White.ToArgb))
             Assert.True(Enumerable.Range(0, 120).All(Function(x) bmp.GetPixel(x, 115).ToArgb = Color.White.ToArgb))
+            g.Clear(Color.White)
+            sp.CLMean.Line.Group(0).Style.BeginArrow = 1 : sp.CLMean.Line.Group(0).Style.EndArrow = 1 : sp.CLMean.Line.Group(0).Style.Width = 2
+            PlotHelpers.DrawConfidenceLine(0, 2, 1, {4, 5, 6}, {11, 10, 11}, sp.CLMean.Line, sp.Meta, sp.Symbols, g)
+            Assert.True((From x In Enumerable.Range(0, 120) From y In Enumerable.Range(0, 130) Where bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb).Count() = 0)
         End Using
     End Sub
 
