@@ -243,7 +243,23 @@ Namespace TXTextControl
                         Else
                             ' Text prints opaque whatever its colour's alpha, as the box and the PDF show it.
                             Using f As Font = it.Format.ToFont(GraphicsUnit.World, k), b As New SolidBrush(Color.FromArgb(255, it.Format.Color))
-                                g.DrawString(it.Text, f, b, it.X * k, it.Y * k, StringFormat.GenericTypographic)
+                                If k = 1 OrElse it.Text.Any(Function(c) AscW(c) >= &H300) Then
+                                    g.DrawString(it.Text, f, b, it.X * k, it.Y * k, StringFormat.GenericTypographic)
+                                Else
+                                    ' libgdiplus rounds glyph widths by the font's pixel size, so at a preview's 100 dpi a text came out up to a
+                                    ' tenth wider or narrower than laid out, over the text or picture after it: its characters are spread over
+                                    ' the width laid out, as the printed page has them (text holding a character from the combining marks on,
+                                    ' which may join, combine, run right to left or pair, is drawn whole).
+                                    Using fmt As New StringFormat(StringFormat.GenericTypographic)
+                                        fmt.FormatFlags = fmt.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+                                        Dim widths = it.Text.Select(Function(c) g.MeasureString(c, f, PointF.Empty, fmt).Width).ToArray(), x As Single = it.X * k
+                                        Dim spread As Single = it.Width * k / Math.Max(1, widths.Sum())
+                                        For i As Integer = 0 To it.Text.Length - 1
+                                            g.DrawString(it.Text(i), f, b, x, it.Y * k, StringFormat.GenericTypographic)
+                                            x += widths(i) * spread
+                                        Next
+                                    End Using
+                                End If
                             End Using
                         End If
                     Next
