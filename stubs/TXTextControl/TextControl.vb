@@ -1371,6 +1371,9 @@ Namespace TXTextControl
                     End Using
                 Catch ex As Drawing.Printing.InvalidPrinterException
                     MessageBox.Show(Me, ex.Message, docName)
+                Catch ex As Exception When doc.PrinterSettings.PrintToFile AndAlso String.IsNullOrEmpty(doc.PrinterSettings.PrintFileName)
+                    ' With Print to file ticked, Cancel in the file name dialog throws (Mono's print controller, as the framework's
+                    ' spooler does): nothing prints.
                 End Try
             End Using
         End Sub
