@@ -115,7 +115,7 @@ Namespace TXTextControl
                                     a = ascentOf(r.Format)
                                 Else
                                     Using path As New Drawing2D.GraphicsPath()
-                                        path.AddString("H", f.FontFamily, f.Style, 1000, PointF.Empty, fmt)
+                                        path.AddString("H", f.FontFamily, f.Style And Not FontStyle.Underline, 1000, PointF.Empty, fmt)
                                         a = r.Format.Size * path.GetBounds().Bottom / 1000
                                     End Using
                                 End If
