@@ -54,6 +54,9 @@ Partial Public NotInheritable Class SurviveFrm
                 PrintButton.Image = ScreenLayoutHelper.ResizeImage(PrintButton.Image, 1, True)
                 CancelButton.Image = ScreenLayoutHelper.ResizeImage(CancelButton.Image, 1, True)
             End If
+            ' Scaled, two captions run past their places, so they stay behind the boxes they run into.
+            SubtitleLabel.SendToBack()
+            UnitLabel.SendToBack()
             ' The Submit image is shrunk to 0.9 even when screen scaling is off.
             SubmitButton.Image = ScreenLayoutHelper.ResizeImage(SubmitButton.Image, 0.9, True)
 

@@ -678,6 +678,28 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' At the start's 96-DPI scale (0.824) two captions of the survival conversion, at the font's width, run into the
+    ' box at their row's end (the occupation code box and the cost page's total box): the code box's left edge and the
+    ' total box's middle, where their numbers stand, are the boxes'.
+    <Fact>
+    Public Sub ScaledSurvivalConversionsBoxesAreNotUnderTheirCaptions()
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
+        Try
+            Using f As New PASS_2010.SurviveFrm
+                f.Show()
+                Dim code As Windows.Forms.Control = f.NameTextBox, total As Windows.Forms.Control = f.TotalTextBox
+                Assert.Same(code, code.Parent.GetChildAtPoint(New Drawing.Point(code.Left + 2, code.Top + code.Height \ 2)))
+                Assert.Same(total, total.Parent.GetChildAtPoint(New Drawing.Point(total.Left + total.Width \ 2, total.Top + total.Height \ 2)))
+            End Using
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+    End Sub
+
     ' A tool opened as the main window's buttons and lists open it (PanelModule.OpenSelectedForm), and the Tools menu's
     ' Play of a macro whose file is gone, run under the wait cursor; Mono keeps a cursor set through Cursor.Current over
     ' every window until it is set again, so each puts the default back when it is done.
