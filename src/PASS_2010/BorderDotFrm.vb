@@ -54,9 +54,10 @@ Public NotInheritable Class BorderDotFrm
                 Label6.Text = "Position:"
 
         End Select
-        ' The captions are longer than their designer places, so they stay behind the margin boxes they run into.
+        ' The captions are longer than their designer places, so they stay behind the boxes they run into.
         Label2.SendToBack()
         Label6.SendToBack()
+        Label124.SendToBack()
 
         Select Case _plotSettings.GroupType
             Case 1

@@ -492,9 +492,13 @@ Public Class ChartDialogTests
 
     ' The border dot dialog's Load gives its offset and position captions texts longer than their places,
     ' reaching over the margin boxes PositionChange puts at 175 and 288: the outside box's middle and the
-    ' inside box's left edge are the boxes'.
+    ' inside box's left edge are the boxes'; at the start's 96-DPI scale (0.824) the width box's caption, in
+    ' Mono's wider font, runs over the box's left edge too.
     <Fact>
     Public Sub BorderDotMarginBoxesAreNotUnderTheirCaptions()
+        AppGlobals.AnalysisData.ScaleFactorX = 0.824
+        AppGlobals.AnalysisData.ScaleFactorY = 0.824
+        AppGlobals.AnalysisData.ScalingActive = True
         Dim plot As Charting2.ScatterPlotType
         PlotHelpers.ApplyDefaults(plot)
         plot.BorderDotVert.DotStyle = 0 : plot.BorderDotVert.Position = 0 : plot.BorderDotVert.GroupType = 0
@@ -502,16 +506,24 @@ Public Class ChartDialogTests
         For Each control In Descendants(dialog)
             control.Tag = Nothing
         Next
-        Dim atOutside As Control = Nothing, atInside As Control = Nothing
+        Dim atOutside As Control = Nothing, atInside As Control = Nothing, atWidth As Control = Nothing
         AddHandler dialog.Shown, Sub()
-                                     Dim outside = dialog.Spin_MarginOutside, inside = dialog.Spin_MarginInside
+                                     Dim outside = dialog.Spin_MarginOutside, inside = dialog.Spin_MarginInside, width = dialog.Spin_Width
                                      atOutside = dialog.PanelNC7.GetChildAtPoint(New Drawing.Point(outside.Left + outside.Width \ 2, outside.Top + outside.Height \ 2))
                                      atInside = dialog.PanelNC7.GetChildAtPoint(New Drawing.Point(inside.Left, inside.Top + inside.Height \ 2))
+                                     atWidth = dialog.PanelNC7.GetChildAtPoint(New Drawing.Point(width.Left + 2, width.Top + width.Height \ 2))
                                      dialog.BeginInvoke(New MethodInvoker(Sub() dialog.Close()))
                                  End Sub
-        PlotHelpers.EditBorderDotPlot("", New Button, plot.BorderDotVert, 0)
+        Try
+            PlotHelpers.EditBorderDotPlot("", New Button, plot.BorderDotVert, 0)
+        Finally
+            AppGlobals.AnalysisData.ScalingActive = False
+            AppGlobals.AnalysisData.ScaleFactorX = 1
+            AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
         Assert.Same(dialog.Spin_MarginOutside, atOutside)
         Assert.Same(dialog.Spin_MarginInside, atInside)
+        Assert.Same(dialog.Spin_Width, atWidth)
     End Sub
 
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
