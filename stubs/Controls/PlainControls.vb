@@ -647,10 +647,36 @@ Namespace Controls
 
     ' The tip goes with the window whose controls it serves: Windows destroys a tip's window with the form that owns it,
     ' while Mono keeps it, and through it the closed form, so each window so opened stayed in memory. Once every
-    ' control given a tip here is disposed, the tip is disposed too.
+    ' control given a tip here is disposed, the tip is disposed too. A tip shown is hidden once the pointer is off its
+    ' control, as Windows' tip checks while it shows; Mono hid it only when the control saw the pointer leave, which a
+    ' dialog opened over it (from the keyboard) kept it from seeing, so the tip stayed over the dialog and after it.
     Public Class ToolTipNC
         Inherits ToolTip
         Private ReadOnly _tipped As New HashSet(Of Control)
+        Private WithEvents _watch As New Timer With {.Interval = 100}
+        Private _shownFor As Control
+
+        Public Sub New()
+            AddHandler Popup, AddressOf OnTipPopup
+        End Sub
+
+        Private Sub OnTipPopup(ByVal sender As Object, ByVal e As PopupEventArgs)
+            _shownFor = e.AssociatedControl
+            RemoveHandler _shownFor.MouseLeave, AddressOf OnShownLeave
+            AddHandler _shownFor.MouseLeave, AddressOf OnShownLeave
+            _watch.Start()
+        End Sub
+
+        ' The control saw the pointer leave, so Mono hides the tip itself (a Hide now would stop the next control's tip).
+        Private Sub OnShownLeave(ByVal sender As Object, ByVal e As EventArgs)
+            _watch.Stop()
+        End Sub
+
+        Private Sub OnWatchTick(ByVal sender As Object, ByVal e As EventArgs) Handles _watch.Tick
+            If _shownFor.RectangleToScreen(_shownFor.ClientRectangle).Contains(Control.MousePosition) Then Exit Sub
+            _watch.Stop()
+            Hide(_shownFor)
+        End Sub
 
         Public Shadows Sub SetToolTip(ByVal control As Control, ByVal caption As String)
             MyBase.SetToolTip(control, caption)
@@ -660,6 +686,11 @@ Namespace Controls
         Private Sub OnTippedDisposed(ByVal sender As Object, ByVal e As EventArgs)
             _tipped.Remove(CType(sender, Control))
             If _tipped.Count = 0 Then Dispose()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then _watch.Dispose()
+            MyBase.Dispose(disposing)
         End Sub
     End Class
 
