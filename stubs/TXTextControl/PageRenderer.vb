@@ -254,7 +254,7 @@ Namespace TXTextControl
                                         fmt.FormatFlags = fmt.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
                                         Dim widths = it.Text.Select(Function(c) g.MeasureString(c, f, PointF.Empty, fmt).Width).ToArray(), x As Single = it.X * k
                                         Dim spread As Single = it.Width * k / Math.Max(1, widths.Sum())
-                                        For i As Integer = 0 To it.Text.Length - 1
+                                        For i As Integer = 0 To it.Text.TrimEnd(" "c).Length - 1
                                             g.DrawString(it.Text(i), f, b, x, it.Y * k, StringFormat.GenericTypographic)
                                             x += widths(i) * spread
                                         Next
