@@ -22,6 +22,8 @@ Public NotInheritable Class RegistrationFrm
 
         SetLicenseStatusText()
         Label1.Text = AppGlobals.LastMessage & vbCrLf & "جهت ارتباط با مراکز خدمات پس از فروش لطفا شماره سریال فوق را یادداشت نمایید"
+        ' The two-line text runs over the serial number box, so the label stays behind the box.
+        Label1.SendToBack()
 
         FormLoadCompleted = True
 

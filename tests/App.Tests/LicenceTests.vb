@@ -120,6 +120,18 @@ Public Class LicenceTests
                            End Sub)
     End Sub
 
+    ' The registration dialog's Load gives the serial number's caption a two-line text, which reaches over the serial
+    ' number box beside it: the box's middle is the box's.
+    <Fact>
+    Public Sub SerialNumberBoxIsNotUnderItsCaption()
+        FreshLayoutFile()
+        Using registration As New PASS_2010.RegistrationFrm
+            registration.Show()
+            Dim box As Windows.Forms.Control = registration.SerialNumberTextBox
+            Assert.Same(box, box.Parent.GetChildAtPoint(New Drawing.Point(box.Left + box.Width \ 2, box.Top + box.Height \ 2)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub WindingTheClockBackDoesNotReopenAnExpiredTrial()
         FreshLayoutFile()
