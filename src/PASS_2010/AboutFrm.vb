@@ -9,6 +9,10 @@ Public Class AboutFrm
         Me.ClientSize = New Size(300, 90)
         Me.StartPosition = FormStartPosition.CenterParent
         Me.Controls.Add(New Label With {.Dock = DockStyle.Fill, .Text = info.Title & vbNewLine & info.Version.ToString & vbNewLine & info.Copyright})
+        ' Escape closes the window through its Close button, as Enter does on it.
+        Dim closeButton As New Button With {.Text = "Close", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.Cancel}
+        Me.Controls.Add(closeButton)
+        Me.CancelButton = closeButton
         Me.ShowDialog()
         Me.Dispose()
     End Sub

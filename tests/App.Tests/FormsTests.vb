@@ -218,6 +218,26 @@ Public Class FormsTests
         Assert.Equal(FormStartPosition.CenterParent, start)
     End Sub
 
+    ' Escape closes Help > About and Help > Contact Us (MenuCommands.HelpMenuClicked), as Enter does on their Close button.
+    <Fact>
+    Public Sub AboutAndContactWindowsCloseAtEscape()
+        Dim results As New List(Of DialogResult)
+        Using closer As New Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each modal As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                            closer.Stop()
+                                            CallHidden(modal, "ProcessDialogKey", Keys.Escape)
+                                            results.Add(modal.DialogResult) : modal.Close()
+                                        Next
+                                    End Sub
+            For Each item As ToolStripMenuItem In {Charting.MyServices.Forms.GetPassForm().Menu_Help_About, Charting.MyServices.Forms.GetPassForm().ContactUsMenuItem}
+                closer.Start()
+                Charting.MenuCommands.HelpMenuClicked(item, EventArgs.Empty)
+            Next
+        End Using
+        Assert.Equal({DialogResult.Cancel, DialogResult.Cancel}, results.ToArray())
+    End Sub
+
     ' Help > Serial Number and Help > Citation in the main window open the registration and citation dialogs
     ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by a timer that
     ' runs in its modal loop. The registration dialog re-checks the licence of a first start as it loads.
