@@ -1143,7 +1143,8 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter-plot editor's legend ticks for a label's vertical space and own title (group, text, value and symbol
-    ' labels) and own line width and sample length (text and value labels), ticked off through their change handler,
+    ' labels), own line width and sample length (text and value labels), own text (group labels) and own symbol size
+    ' (group and symbol labels), ticked off through their change handler,
     ' grey the boxes the legend reads only while the tick is on, and ticked on again, enable them.
     <Fact>
     Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirTicks()
@@ -1155,8 +1156,8 @@ Public Class ChartDialogTests
             SetHidden(editor, "_plot", plot)
             SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
             SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
-            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt}
-            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1}
+            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox15, editor.CheckBox01, editor.CheckBox05}
+            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1, editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.SpinBox06}
             For Each ticked As Boolean In {False, True}
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
