@@ -1143,8 +1143,8 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter-plot editor's legend ticks for a label's vertical space and own title (group, text, value and symbol
-    ' labels), own line width and sample length (text and value labels), own text (group labels) and own symbol size
-    ' (group and symbol labels), ticked off through their change handler,
+    ' labels), own line width and sample length (text and value labels), own text (group labels), own symbol size
+    ' (group and symbol labels) and own font and layout (their buttons), ticked off through their change handler,
     ' grey the boxes the legend reads only while the tick is on, and ticked on again, enable them.
     <Fact>
     Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirTicks()
@@ -1156,8 +1156,10 @@ Public Class ChartDialogTests
             SetHidden(editor, "_plot", plot)
             SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
             SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
-            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox15, editor.CheckBox01, editor.CheckBox05}
-            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1, editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.SpinBox06}
+            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox15, editor.CheckBox01, editor.CheckBox05,
+                editor.CheckBox26, editor.CheckBox32, editor.CheckBox52, editor.CheckBox43, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox27, editor.CheckBox14}
+            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1, editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.SpinBox06,
+                editor.ApplyButton2, editor.Button23, editor.Button73, editor.Button64, editor.Button63, editor.Button52, editor.Button25, editor.Button111}
             For Each ticked As Boolean In {False, True}
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
@@ -1905,8 +1907,8 @@ Public Class ChartDialogTests
     End Sub
 
     ' The histogram editor set up as its Load does: the legend's boxes for a text or value label's vertical space, own
-    ' line width, own sample length and own title, which the legend reads only while their tick is on (off by default),
-    ' grey with the panels the ticks enable.
+    ' line width, own sample length and own title, and its buttons for their own font and layout, which the legend reads
+    ' only while their tick is on (off by default), grey with the panels the ticks enable.
     <Fact>
     Public Sub HistogramEditorLegendLabelBoxesGreyWithTheirTicks()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1917,8 +1919,9 @@ Public Class ChartDialogTests
             ' A value label to edit: line 1 ticked in the line list, its label ticked in the value-label list.
             editor.CheckedList1Get.SetItemChecked(0, True)
             editor.CheckedListBox12.SetItemChecked(0, True)
-            Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck}
-            Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1}
+            Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck,
+                editor.Legend_Labels_T_LabelsCustomFontCheck, editor.Legend_Labels_T_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck}
+            Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1, editor.Button45, editor.Button35, editor.Button62, editor.Button52}
             For Each ticked As Boolean In {False, True}
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
