@@ -569,7 +569,7 @@ Partial Public NotInheritable Class PassFrm
         Me.Tree.HideSelection = False
         AddHandler Me.Tree.AfterSelect, AddressOf OnTreeNodeSelected
 
-        ' Right of the splitter: the title, the view buttons and ButtonNine (shown with the recent list) over
+        ' Right of the splitter: the title, the view buttons and ButtonNine (shown with the favourites list) over
         ' the procedure buttons. AddProcButton puts the buttons in ContentPanel and takes their look from the
         ' hidden base buttons.
         Me.PanelTitle = New Global.Controls.PanelCurvedNC()
