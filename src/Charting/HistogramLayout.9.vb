@@ -566,6 +566,8 @@ Namespace Charting
                                                 Case 1
                                                     boxHeight = SpecialFunctions.Maximum(textHeight, hist.Legend.TLab(labelIndex).LineWidth * widthFactor)
                                             End Select
+                                            ' The entry list grows for this group's entry, as a single entry's does above.
+                                            If hist.Legend.Entry.Count - 1 < hist.Legend.EntryId Then ReDim Preserve hist.Legend.Entry(hist.Legend.EntryId + 10)
                                             Select Case stage
                                                 Case 1
                                                     ' The extra vertical space goes only on the last
@@ -927,6 +929,7 @@ Namespace Charting
                                             End Select
                                             Dim halfSymbolHeight As Single
                                             halfSymbolHeight = CSng(symbolBoxHeight * 0.5)
+                                            If hist.Legend.Entry.Count - 1 < hist.Legend.EntryId Then ReDim Preserve hist.Legend.Entry(hist.Legend.EntryId + 10)
                                             Select Case stage
                                                 Case 1
                                                     Dim lineSpan, symbolSpan As Single

@@ -518,20 +518,24 @@ Public Class ChartTests
 
     ' A histogram legend entry shown by groups (the editor's show-by-groups box) makes an entry
     ' for each group: the default legend holds a label for each group, and each entry's sample
-    ' takes the overlay line's group 0, the only group it holds.
+    ' takes the overlay line's group 0, the only group it holds; with the vertical space after the
+    ' last group (the show-vertical-space box), with and without the groups' symbols.
     <Fact>
     Public Sub HistogramLegendEntryByGroupsIsLaidOut()
-        Dim histogram As HistogramLayout.HistogramType
         PlotParameterReader.ApplyDefaultStyles()
-        HistogramLayout.ApplyHistogramDefaults(0, histogram)
-        histogram.PD.NumGroups = 2 : histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLab(1).ShowByGroups = 1
-        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
-            LegendLayout.LayoutLabels(1, histogram.Legend, g)
-            HistogramLayout.DrawLegendEntries(1, histogram, g)
-            histogram.Legend.Entry = New Charting2.LegendEntryStructure(histogram.Legend.NumEntries + 10) {}
-            HistogramLayout.DrawLegendEntries(2, histogram, g)
-        End Using
-        Assert.Equal(2, histogram.Legend.NumEntries)
+        For symbols = 0 To 1
+            Dim histogram As HistogramLayout.HistogramType = Nothing
+            HistogramLayout.ApplyHistogramDefaults(0, histogram)
+            histogram.PD.NumGroups = 2 : histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLab(1).ShowByGroups = 1
+            histogram.Legend.TLab(1).ShowVertSpace = 1 : histogram.Legend.TLab(1).ShowSymbols = symbols
+            Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+                LegendLayout.LayoutLabels(1, histogram.Legend, g)
+                HistogramLayout.DrawLegendEntries(1, histogram, g)
+                histogram.Legend.Entry = New Charting2.LegendEntryStructure(histogram.Legend.NumEntries + 10) {}
+                HistogramLayout.DrawLegendEntries(2, histogram, g)
+            End Using
+            Assert.Equal(2, histogram.Legend.NumEntries)
+        Next
     End Sub
 
     ' A legend label coloured by its line's or symbol's gradient takes the middle stop: the
