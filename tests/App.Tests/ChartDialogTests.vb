@@ -1911,8 +1911,9 @@ Public Class ChartDialogTests
     End Sub
 
     ' The histogram editor set up as its Load does: the legend's boxes for a text or value label's vertical space, own
-    ' line width, own sample length and own title, and its buttons for their own font and layout, which the legend reads
-    ' only while their tick is on (off by default), grey with the panels the ticks enable.
+    ' line width, own sample length and own title, its buttons for their own font and layout and for the title's, and a
+    ' text label's by-group lists and combining text, which the legend reads only while their tick is on (off by
+    ' default), grey with the panels the ticks enable.
     <Fact>
     Public Sub HistogramEditorLegendLabelBoxesGreyWithTheirTicks()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1924,8 +1925,11 @@ Public Class ChartDialogTests
             editor.CheckedList1Get.SetItemChecked(0, True)
             editor.CheckedListBox12.SetItemChecked(0, True)
             Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck,
-                editor.Legend_Labels_T_LabelsCustomFontCheck, editor.Legend_Labels_T_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck}
-            Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1, editor.Button45, editor.Button35, editor.Button62, editor.Button52}
+                editor.Legend_Labels_T_LabelsCustomFontCheck, editor.Legend_Labels_T_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck,
+                editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck,
+                editor.Legend_Labels_T_LabelsShowByGroupsCheck, editor.Legend_Labels_T_LabelsShowByGroupsCheck, editor.Legend_Labels_T_LabelsShowByGroupsCheck}
+            Dim boxes() As Control = {editor.SpinBox14, editor.SpinBox1Get, editor.SpinBox33, editor.SpinBox27, editor.SpinBox32, editor.SpinBox24, editor.TextBox2, editor.TextBox1, editor.Button45, editor.Button35, editor.Button62, editor.Button52,
+                editor.Button27, editor.Button1Get, editor.Button42, editor.Button3Get, editor.ComboBox16, editor.ComboBox25, editor.TextBox13}
             For Each ticked As Boolean In {False, True}
                 For k As Integer = 0 To ticks.Length - 1
                     ticks(k).Checked = ticked
