@@ -1863,10 +1863,10 @@ Public Class ChartDialogTests
 
     ' The histogram editor set up as its Load does: a part's tick box enables that part's own controls and no other
     ' part's (SetPanelEnabled on the part's panel): the first top title's font and layout buttons, the left axis's
-    ' major tick button, the first horizontal line's and the histogram's line buttons, the left axis's label box and the
-    ' interior fill's button and transparency stay enabled while the second right title, the bottom axis's minor ticks,
-    ' the second horizontal line, the normal curve's line, the density trace's fill, the background fill and the legend's
-    ' fill are ticked off, and those parts' own controls are disabled.
+    ' major tick button, the first horizontal line's and the histogram's line buttons, the first horizontal line's
+    ' positions box, the left axis's label box and the interior fill's button and transparency stay enabled while the
+    ' second right title, the bottom axis's minor ticks, the second horizontal line, the normal curve's line, the density
+    ' trace's fill, the background fill and the legend's fill are ticked off, and those parts' own controls are disabled.
     <Fact>
     Public Sub HistogramEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1886,8 +1886,8 @@ Public Class ChartDialogTests
                 pair(1).Checked = True
                 pair(1).Checked = False
             Next
-            AssertOnlyTickedOffDisabled({editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4, editor.SplitButtonSlot1, editor.SpinBoxSlot3},
-                {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2, editor.SplitButton13Get, editor.SpinBoxSlot4, editor.SpinBoxNC46})
+            AssertOnlyTickedOffDisabled({editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4, editor.SplitButtonSlot1, editor.SpinBoxSlot3, editor.ComboBox27},
+                {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2, editor.SplitButton13Get, editor.SpinBoxSlot4, editor.SpinBoxNC46, editor.ComboBox13})
         Finally
             editor.Dispose()
         End Try
