@@ -1848,6 +1848,8 @@ Namespace Charting
                                                     groupBoxHeight = SpecialFunctions.Maximum(textHeight, plot.Legend.TLab(lab).LineWidth * widthFactor)
                                             End Select
 
+                                            ' The entry list grows for this group's entry, as a single fit line's does above.
+                                            If plot.Legend.Entry.Count - 1 < plot.Legend.EntryId Then ReDim Preserve plot.Legend.Entry(plot.Legend.EntryId + 10)
                                             Select Case pass
                                                 ' VerticalSpace is attached to the last shown group
                                                 ' only, which keeps the groups of one fit line
@@ -2175,6 +2177,7 @@ Namespace Charting
 
                                             halfSymbolHeight = symbolBoxHeight * 0.5
 
+                                            If plot.Legend.Entry.Count - 1 < plot.Legend.EntryId Then ReDim Preserve plot.Legend.Entry(plot.Legend.EntryId + 10)
                                             Select Case pass
                                                 Case 1
                                                     If plot.Legend.TLab(lab).ShowVertSpace <> 0 Then

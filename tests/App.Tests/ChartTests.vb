@@ -604,17 +604,21 @@ Public Class ChartTests
     End Sub
 
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
-    ' list) lays out the regression line's label and the group's.
+    ' list) lays out the regression line's label and the group's; also with the fit label shown by
+    ' groups with its vertical space, with and without the groups' symbols.
     <Fact>
     Public Sub LegendWithFitLinesFirstLaysOutItsEntries()
-        Dim sp As Charting2.ScatterPlotType
-        SetUpSmallScatterPlot(sp)
-        sp.RegLine.Active = 1 : sp.Legend.TLab(1).Show = 1 : sp.Legend.EntryOrder = {1, 0, 2, 3}
-        Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
-            LegendLayout.LayoutLabels(1, sp.Legend, g)
-            LegendLayout.DrawEntries(1, sp, g)
-        End Using
-        Assert.Equal(2, sp.Legend.NumEntries)
+        For byGroups = 0 To 2
+            Dim sp As Charting2.ScatterPlotType = Nothing
+            SetUpSmallScatterPlot(sp)
+            sp.RegLine.Active = 1 : sp.Legend.TLab(1).Show = 1 : sp.Legend.EntryOrder = {1, 0, 2, 3}
+            sp.Legend.TLab(1).ShowByGroups = Math.Min(byGroups, 1) : sp.Legend.TLab(1).ShowVertSpace = 1 : sp.Legend.TLab(1).ShowSymbols = byGroups \ 2
+            Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+                LegendLayout.LayoutLabels(1, sp.Legend, g)
+                LegendLayout.DrawEntries(1, sp, g)
+            End Using
+            Assert.Equal(2, sp.Legend.NumEntries)
+        Next
     End Sub
 
     ' A group's text symbol (the shape dialog's text, shape -999) gets a legend slot as wide as its
