@@ -1925,9 +1925,10 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             SetUpHistogramEditor(editor, histogram)
-            ' A value label to edit: line 1 ticked in the line list, its label ticked in the value-label list.
+            ' A value label to edit: line 1 ticked in the line list, its label ticked in the value-label list; the bars' text label ticked.
             editor.CheckedList1Get.SetItemChecked(0, True)
             editor.CheckedListBox12.SetItemChecked(0, True)
+            editor.CheckedListBox1.SetItemChecked(0, True)
             Dim ticks() As CheckBox = {editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck,
                 editor.Legend_Labels_T_LabelsCustomFontCheck, editor.Legend_Labels_T_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck,
                 editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck,
@@ -1947,7 +1948,7 @@ Public Class ChartDialogTests
 
     ' The histogram editor set up as its Load does: a comment's or a line's boxes and button (the default comment and line
     ' are off), and then, with the line ticked so the value-label list shows its label, the label's text box and ticks grey
-    ' with the panel that the item's tick in its list enables, and come back with the tick.
+    ' with the panel that the item's tick in its list enables, and come back with the tick; the bars' text label's likewise.
     <Fact>
     Public Sub HistogramEditorCommentAndLineBoxesGreyWithTheirListTick()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1970,6 +1971,8 @@ Public Class ChartDialogTests
             tickAndCheck({editor.CheckedList2, editor.CheckedList1Get}, {editor.TextBoxSlot2, editor.TextBox5, editor.TextBoxSlot1, editor.SpinBoxSlot2, editor.SpinBox13, editor.SpinBoxSlot1, editor.ButtonSlot1, editor.TextBox4, editor.TextBox3, editor.TextBox22, editor.TextBox14, editor.LineSeriesBtn})
             ' The value-label list.
             tickAndCheck({editor.CheckedListBox12}, {editor.TextBox25, editor.Legend_Labels_V_LabelsCustomFontCheck, editor.Legend_Labels_V_LabelsCustomCheck, editor.Legend_Labels_V_LabelsCustomTitleCheck, editor.Legend_Labels_V_LabelsCustomWidthCheck, editor.Legend_Labels_V_LabelsCustomLengthCheck, editor.Legend_Labels_V_LabelsNewColumnCheck, editor.Legend_Labels_V_LabelsShowVertSpaceCheck})
+            ' The text-label list (the bars' label).
+            tickAndCheck({editor.CheckedListBox1}, {editor.ComboBox36, editor.Legend_Labels_T_LabelsCustomFontCheck, editor.Legend_Labels_T_LabelsCustomCheck, editor.Legend_Labels_T_LabelsCustomTitleCheck, editor.Legend_Labels_T_LabelsCustomWidthCheck, editor.Legend_Labels_T_LabelsCustomLengthCheck, editor.Legend_Labels_T_LabelsNewColumnCheck, editor.Legend_Labels_T_LabelsShowVertSpaceCheck, editor.Legend_Labels_T_LabelsShowByGroupsCheck})
         Finally
             editor.Dispose()
         End Try
@@ -2299,6 +2302,7 @@ Public Class ChartDialogTests
         End Try
         histogram.HP.Histo.ActiveFill = 0 : histogram.HP.Histo.ActiveLine = 0 : histogram.DTraceLine.ActiveLine = 1
         histogram.Legend.TLab(2).CustomWidth = 1
+        histogram.Legend.TLab(2).Show = 1
         histogram.Legend.VLab(2).CustomWidth = 1
         histogram.Legend.VLab(2).Show = 1
         editor = New PASS_2010.HistogramFrm
