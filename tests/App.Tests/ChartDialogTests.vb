@@ -1179,9 +1179,10 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line, the left
-    ' axis's labels, the regression line and the running median, ticked off through their change handler as the editor's
-    ' init binds them to their panels, disable those parts' own controls only (the regression's options button and the
-    ' running median's line button too): the first top title's font and layout buttons and the left axis's
+    ' axis's labels, the regression line, the running median, the background and interior fills and the legend's frame
+    ' and fill, ticked off through their change handler as the editor's init binds them to their panels, disable those
+    ' parts' own controls only (the regression's options button, the running median's line button and the fills'
+    ' transparency boxes too): the first top title's font and layout buttons and the left axis's
     ' reference-line button and box stay enabled. The bottom reference line's box (CheckBox7) ticked on again sets that setting and
     ' enables its panel (HeaderPanel). The editor's Load stops at hidden texts before it is ready, so the test sets its
     ' ready flag, marks a redraw as running (none starts) and calls the box's change handler as the wired event does.
@@ -1190,11 +1191,13 @@ Public Class ChartDialogTests
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             MakeScatterEditorReady(editor)
-            For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7, editor.CheckBoxNC5, editor.CheckBoxNc02, editor.CheckBoxNc05}
+            For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7, editor.CheckBoxNC5, editor.CheckBoxNc02, editor.CheckBoxNc05, _
+                    editor.AutoScaleCheckBox, editor.EnableCheckBox, editor.CheckBoxNC1, editor.CheckBoxNC2}
                 box.Checked = False
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
-            AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1, editor.button1, editor.button10})
+            AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1, editor.button1, editor.button10, _
+                    editor.SpinBoxNC2, editor.SpinBoxNC1, editor.SplitButton1Alt, editor.SpinBoxNC3})
             Assert.False(editor.HeaderPanel.Enabled)
             editor.CheckBox7.Checked = True
             CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
