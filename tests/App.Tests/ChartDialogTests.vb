@@ -1274,9 +1274,9 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter-plot editor: a comment's, a line's or an extra symbol's boxes and button, and then, with a line and an
-    ' extra symbol ticked so the value- and symbol-label lists show their labels, a value, group or symbol label's text
-    ' box, size box and ticks grey with the panel that the item's tick in its list enables (OnLegendItemCheck), and come
-    ' back with the tick.
+    ' extra symbol ticked so the value- and symbol-label lists show their labels and the text-label list's first row
+    ' standing for the regression's label, a text, value, group or symbol label's text box, size box and ticks grey with
+    ' the panels that the item's tick in its list enables (OnLegendItemCheck), and come back with the tick.
     <Fact>
     Public Sub ScatterEditorListItemBoxesGreyWithTheirTick()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -1299,9 +1299,10 @@ Public Class ChartDialogTests
             ' The comment, line and extra-symbol lists, left ticked.
             tickAndCheck({editor.CheckedListBox7, editor.CheckedListBox5, editor.CheckedListBox6},
                 {editor.TextBoxNcSlot45, editor.TextBoxNcSlot49, editor.TextBoxNcSlot47, editor.SpinBoxNcSlot51, editor.SpinBoxNcSlot55, editor.SpinBoxNcSlot57, editor.ButtonNcSlot43, editor.TextBoxNcSlot17, editor.TextBoxNcSlot9, editor.TextBoxNcSlot13, editor.TextBoxNcSlot5, editor.SplitButtonSlot19, editor.TextBoxNcSlot73, editor.TextBoxNcSlot69, editor.SplitButtonSlot81})
-            ' The value-, group- and symbol-label lists.
-            tickAndCheck({editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2},
-                {editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
+            ' The text-, value-, group- and symbol-label lists.
+            CType(GetHidden(editor, "_indexesA"), Integer())(1) = 1
+            tickAndCheck({editor.CheckedListBox1, editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2},
+                {editor.ComboBox5, editor.CheckBox52, editor.CheckBox43, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox34, editor.CheckBox4Alt, editor.CheckBox8Alt, editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
                 editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.CheckBox26, editor.CheckBox15, editor.CheckBox32, editor.CheckBox7Alt, editor.CheckBox01, editor.CheckBox35,
                 editor.TextBox22, editor.SpinBox06, editor.CheckBox27, editor.CheckBox14, editor.CheckBox24, editor.CheckBox05, editor.CheckBox62})
         Finally
