@@ -1302,7 +1302,7 @@ Public Class ChartDialogTests
             ' The text-, value-, group- and symbol-label lists.
             CType(GetHidden(editor, "_indexesA"), Integer())(1) = 1
             tickAndCheck({editor.CheckedListBox1, editor.CheckedListBox3, editor.CheckedListBox4, editor.CheckedListBox2},
-                {editor.ComboBox5, editor.CheckBox52, editor.CheckBox43, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox34, editor.CheckBox4Alt, editor.CheckBox8Alt, editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
+                {editor.ComboBox5, editor.CheckBox52, editor.CheckBox43, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox34, editor.CheckBox4Alt, editor.CheckBox8Alt, editor.CheckBox25, editor.CheckBox02, editor.CheckBox03, editor.TextBox13, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox9Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox5Alt,
                 editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.CheckBox26, editor.CheckBox15, editor.CheckBox32, editor.CheckBox7Alt, editor.CheckBox01, editor.CheckBox35,
                 editor.TextBox22, editor.SpinBox06, editor.CheckBox27, editor.CheckBox14, editor.CheckBox24, editor.CheckBox05, editor.CheckBox62})
         Finally
@@ -2646,7 +2646,7 @@ Public Class ChartDialogTests
     End Sub
 
     ' In the simplified mode the start switches on (ModeSwitch), the scatter editor's Load cuts the legend panel
-    ' Panel74 to 47 high; its series-label new-column tick (CheckBox03) stays inside it, where the user can press it.
+    ' Panel74 to 47 high; its group-label new-column tick (CheckBox06) stays inside it, where the user can press it.
     <Fact>
     Public Sub ScatterEditorSimplifiedModeKeepsTheNewColumnTickInItsPanel()
         Dim mode As AppGlobals.SwitchState = AppGlobals.ModeSwitch
@@ -2657,7 +2657,7 @@ Public Class ChartDialogTests
                 CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
             Catch ex As Reflection.TargetInvocationException
             End Try
-            Assert.True(editor.Panel74.ClientRectangle.Contains(editor.CheckBox03.Bounds), editor.Panel74.Size.ToString() & editor.CheckBox03.Bounds.ToString())
+            Assert.True(editor.Panel74.ClientRectangle.Contains(editor.CheckBox06.Bounds), editor.Panel74.Size.ToString() & editor.CheckBox06.Bounds.ToString())
         Finally
             AppGlobals.ModeSwitch = mode
             editor.Dispose()
