@@ -1983,7 +1983,7 @@ Public Class ChartDialogTests
     End Sub
 
     ' The histogram editor set up as its Load does: the bin count and its range boxes serve only bins by count, the
-    ' interval start only bins by width, and they grey with the panels the bin type enables for them.
+    ' interval start, bin unit type and width only bins by width, and they grey with the panels the bin type enables for them.
     <Fact>
     Public Sub HistogramEditorBinBoxesGreyWithTheirBinType()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1994,6 +1994,8 @@ Public Class ChartDialogTests
             editor.RadioButton2.Checked = True
             Assert.False(editor.SpinBox62.Enabled)
             Assert.True(editor.TextBox32.Enabled)
+            editor.RadioButton3.Checked = True
+            Assert.False(editor.ComboBox23.Enabled OrElse editor.ComboBox14.Enabled)
         Finally
             editor.Dispose()
         End Try
