@@ -1179,10 +1179,11 @@ Public Class ChartDialogTests
     End Sub
 
     ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line, the left
-    ' axis's labels, the regression line, the running median, the background and interior fills and the legend's frame
-    ' and fill, ticked off through their change handler as the editor's init binds them to their panels, disable those
-    ' parts' own controls only (the regression's options button, the running median's line button and the fills'
-    ' transparency boxes too): the first top title's font and layout buttons and the left axis's
+    ' axis's labels, the regression line, the running median, the background and interior fills, the legend's frame
+    ' and fill and its group labels, ticked off through their change handler as the editor's init binds them to their
+    ' panels, disable those parts' own controls only (the regression's options button, the running median's line
+    ' button, the fills' transparency boxes and the group labels' colour-source box and shared font and layout buttons
+    ' too): the first top title's font and layout buttons and the left axis's
     ' reference-line button and box stay enabled. The bottom reference line's box (CheckBox7) ticked on again sets that setting and
     ' enables its panel (HeaderPanel). The editor's Load stops at hidden texts before it is ready, so the test sets its
     ' ready flag, marks a redraw as running (none starts) and calls the box's change handler as the wired event does.
@@ -1192,12 +1193,12 @@ Public Class ChartDialogTests
         Try
             MakeScatterEditorReady(editor)
             For Each box As CheckBox In {editor.LegendCheckBox, editor.CheckBox7, editor.CheckBoxNC5, editor.CheckBoxNc02, editor.CheckBoxNc05, _
-                    editor.AutoScaleCheckBox, editor.EnableCheckBox, editor.CheckBoxNC1, editor.CheckBoxNC2}
+                    editor.AutoScaleCheckBox, editor.EnableCheckBox, editor.CheckBoxNC1, editor.CheckBoxNC2, editor.CheckBox04}
                 box.Checked = False
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
             AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1, editor.button1, editor.button10, _
-                    editor.SpinBoxNC2, editor.SpinBoxNC1, editor.SplitButton1Alt, editor.SpinBoxNC3})
+                    editor.SpinBoxNC2, editor.SpinBoxNC1, editor.SplitButton1Alt, editor.SpinBoxNC3, editor.ComboBox13, editor.Button14Alt, editor.Button35})
             Assert.False(editor.HeaderPanel.Enabled)
             editor.CheckBox7.Checked = True
             CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
