@@ -3901,7 +3901,7 @@ Partial Class ScatterPlotFrm1
         ' A group label's and a symbol label's text box, size box and ticks (with their panels) stand in the panel its tick in the group or symbol label list (above them) enables.
         PlaceControl(Me.CheckBox26, "CheckBox26", Me.Panel112, 0, 0, 170, 22)
         PlaceControl(Me.Panel45, "Panel45", Me.Panel112, 176, 0, 170, 24)
-        PlaceControl(Me.TextBoxNcSlot89, "TextBoxNcSlot89", Me.Panel54, 0, 0, 170, 24)
+        PlaceControl(Me.TextBoxNcSlot89, "TextBoxNcSlot89", Me.Panel112, 352, 0, 170, 24)
         PlaceControl(Me.CheckBox15, "CheckBox15", Me.Panel112, 0, 30, 170, 22)
         PlaceControl(Me.Panel54, "Panel54", Me.Panel112, 176, 30, 170, 24)
         PlaceControl(Me.CheckBox32, "CheckBox32", Me.Panel112, 0, 60, 170, 22)

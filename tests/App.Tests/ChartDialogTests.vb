@@ -1144,9 +1144,10 @@ Public Class ChartDialogTests
 
     ' The scatter-plot editor's legend ticks for a label's vertical space and own title (group, text, value and symbol
     ' labels, with the title's font and layout buttons), own line width and sample length (text and value labels), own
-    ' text (group labels), own symbol size (group and symbol labels), own font and layout (their buttons) and entries by
-    ' group (text labels: the show-symbols and label-order lists, the combining text), ticked off through their change handler,
-    ' grey the boxes the legend reads only while the tick is on, and ticked on again, enable them.
+    ' symbol size (group and symbol labels), own font and layout (their buttons) and entries by group (text labels: the
+    ' show-symbols and label-order lists, the combining text), ticked off through their change handler, grey the boxes
+    ' the legend reads only while the tick is on, and ticked on again, enable them. A group label's own text, which a fit
+    ' line's by-group entries take whatever its custom-label tick, stays enabled with that tick off.
     <Fact>
     Public Sub ScatterEditorLegendLabelBoxesGreyWithTheirTicks()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -1157,10 +1158,10 @@ Public Class ChartDialogTests
             SetHidden(editor, "_plot", plot)
             SetHidden(editor, "SymbolIndexMap", New Integer(1) {})
             SetHidden(editor, "ExtraSymbolIndexMap", New Integer(1) {})
-            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox15, editor.CheckBox01, editor.CheckBox05,
+            Dim ticks() As CheckBox = {editor.CheckBox35, editor.CheckBox4Alt, editor.CheckBox5Alt, editor.CheckBox62, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox72, editor.CheckBox6Alt, editor.CheckBox2Alt, editor.CheckBox13Alt, editor.CheckBox01, editor.CheckBox05,
                 editor.CheckBox26, editor.CheckBox32, editor.CheckBox52, editor.CheckBox43, editor.CheckBox42, editor.CheckBox3Alt, editor.CheckBox27, editor.CheckBox14,
                 editor.CheckBox7Alt, editor.CheckBox7Alt, editor.CheckBox8Alt, editor.CheckBox8Alt, editor.CheckBox9Alt, editor.CheckBox9Alt, editor.CheckBox24, editor.CheckBox24, editor.CheckBox34, editor.CheckBox34, editor.CheckBox34}
-            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1, editor.TextBoxNcSlot89, editor.IntervalSpinBox, editor.SpinBox06,
+            Dim boxes() As Control = {editor.SpinBox13, editor.SpinBox24, editor.SpinBox32, editor.SpinBox42, editor.TextBox12, editor.TextBox2, editor.TextBox3, editor.TextBox1, editor.SpinBox23, editor.SpinBox35, editor.SpinBox22, editor.SpinBox1, editor.IntervalSpinBox, editor.SpinBox06,
                 editor.ApplyButton2, editor.Button23, editor.Button73, editor.Button64, editor.Button63, editor.Button52, editor.Button25, editor.Button111,
                 editor.Button44, editor.Button36, editor.Button65, editor.Button5Alt, editor.Button8Alt, editor.Button7Alt, editor.Button27, editor.Button110, editor.ComboBox06, editor.ComboBox07, editor.TextBox01}
             For Each ticked As Boolean In {False, True}
@@ -1173,6 +1174,9 @@ Public Class ChartDialogTests
                     Assert.True(ticked = box.Enabled, box.Name)
                 Next
             Next
+            editor.CheckBox15.Checked = False
+            CallHidden(editor, "this_CheckedChanged", editor.CheckBox15, EventArgs.Empty)
+            Assert.True(editor.TextBoxNcSlot89.Enabled)
         Finally
             editor.Dispose()
         End Try
