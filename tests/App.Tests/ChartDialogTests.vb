@@ -1188,7 +1188,8 @@ Public Class ChartDialogTests
     ' panels, disable those parts' own controls only (the regression's options button, the running median's line
     ' button, the fills' transparency boxes and the group labels' colour-source box and shared font and layout buttons
     ' too): the first top title's font and layout buttons and the left axis's
-    ' reference-line button and box stay enabled. The bottom reference line's box (CheckBox7) ticked on again sets that setting and
+    ' reference-line button and box stay enabled; the two scale lists set to linear grey their axes' log format and base
+    ' boxes with the panels ApplyAxisScale enables for a log scale. The bottom reference line's box (CheckBox7) ticked on again sets that setting and
     ' enables its panel (HeaderPanel). The editor's Load stops at hidden texts before it is ready, so the test sets its
     ' ready flag, marks a redraw as running (none starts) and calls the box's change handler as the wired event does.
     <Fact>
@@ -1201,8 +1202,13 @@ Public Class ChartDialogTests
                 box.Checked = False
                 CallHidden(editor, "this_CheckedChanged", box, EventArgs.Empty)
             Next
+            For Each scaleList As ComboBox In {editor.ComboBox52, editor.ComboBox76Alt}
+                scaleList.Items.AddRange({"1", "2"})
+                scaleList.SelectedIndex = 0
+                CallHidden(editor, "OnLegendOptionChanged", scaleList, EventArgs.Empty)
+            Next
             AssertOnlyTickedOffDisabled({editor.ButtonNc04, editor.PrintButtonAlt, editor.ButtonNC7, editor.ComboBoxNC3}, {editor.ClearButton, editor.ButtonNC8, editor.ComboBoxNC1, editor.button1, editor.button10, _
-                    editor.SpinBoxNC2, editor.SpinBoxNC1, editor.SplitButton1Alt, editor.SpinBoxNC3, editor.ComboBox13, editor.Button14Alt, editor.Button35})
+                    editor.SpinBoxNC2, editor.SpinBoxNC1, editor.SplitButton1Alt, editor.SpinBoxNC3, editor.ComboBox13, editor.Button14Alt, editor.Button35, editor.ComboBox60, editor.ComboBox58, editor.ComboBox84Alt, editor.ComboBox82Alt})
             Assert.False(editor.HeaderPanel.Enabled)
             editor.CheckBox7.Checked = True
             CallHidden(editor, "this_CheckedChanged", editor.CheckBox7, EventArgs.Empty)
