@@ -436,18 +436,18 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         BindCheckToPanels(Me.CheckBox04, Me.Panel02, Me.Panel74, _plot.Legend.ShowGroups)
 
         ' The NewColumn, ShowVertSpace and CustomTitle settings for all four legend label kinds
-        ' are read from entry 1.
-        BindCheckToValue(Me.CheckBox06, _plot.Legend.GLab(1).NewColumn)
+        ' are read from entry 1, for group labels from the group in the list's selected first row.
+        BindCheckToValue(Me.CheckBox06, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).NewColumn)
         BindCheckToValue(Me.CheckBox25, _plot.Legend.TLab(1).NewColumn)
         BindCheckToValue(Me.CheckBox02, _plot.Legend.VLab(1).NewColumn)
         BindCheckToValue(Me.CheckBox03, _plot.Legend.SLab(1).NewColumn)
 
-        BindCheckToPanel(Me.CheckBox35, Me.Panel210, _plot.Legend.GLab(1).ShowVertSpace)
+        BindCheckToPanel(Me.CheckBox35, Me.Panel210, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).ShowVertSpace)
         BindCheckToPanel(Me.CheckBox4Alt, Me.Panel35, _plot.Legend.TLab(1).ShowVertSpace)
         BindCheckToPanel(Me.CheckBox5Alt, Me.Panel43, _plot.Legend.VLab(1).ShowVertSpace)
         BindCheckToPanel(Me.CheckBox62, Me.Panel53, _plot.Legend.SLab(1).ShowVertSpace)
 
-        BindCheckToPanel(Me.CheckBox7Alt, Me.Panel83, _plot.Legend.GLab(1).CustomTitle)
+        BindCheckToPanel(Me.CheckBox7Alt, Me.Panel83, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomTitle)
         BindCheckToPanel(Me.CheckBox8Alt, Me.Panel92, _plot.Legend.TLab(1).CustomTitle)
         BindCheckToPanel(Me.CheckBox9Alt, Me.Panel10, _plot.Legend.VLab(1).CustomTitle)
         BindCheckToPanel(Me.CheckBox24, Me.Panel110, _plot.Legend.SLab(1).CustomTitle)
@@ -586,7 +586,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         '  Vertical Space
         '------------
-        SetSpinBoxValue(Me.SpinBox13, _plot.Legend.GLab(1).VerticalSpace)
+        SetSpinBoxValue(Me.SpinBox13, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).VerticalSpace)
         SetSpinBoxValue(Me.SpinBox24, _plot.Legend.TLab(1).VerticalSpace)
         SetSpinBoxValue(Me.SpinBox32, _plot.Legend.VLab(1).VerticalSpace)
         SetSpinBoxValue(Me.SpinBox42, _plot.Legend.SLab(1).VerticalSpace)
@@ -594,7 +594,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         '  Symbol Size
         '------------
         SetSpinBoxValue(Me.SpinBox12, _plot.Legend.GLab(0).SymbolSize)
-        SetSpinBoxValue(Me.IntervalSpinBox, _plot.Legend.GLab(1).SymbolSize)
+        SetSpinBoxValue(Me.IntervalSpinBox, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).SymbolSize)
         SetSpinBoxValue(Me.SpinBox07, _plot.Legend.SLab(0).SymbolSize)
         SetSpinBoxValue(Me.SpinBox06, _plot.Legend.SLab(1).SymbolSize)
 
@@ -612,14 +612,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         '   Titles
         '------------
-        SetTextBoxValue(1, Me.TextBox12, _plot.Legend.GLab(1).Title.Text)
+        SetTextBoxValue(1, Me.TextBox12, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).Title.Text)
         SetTextBoxValue(1, Me.TextBox2, _plot.Legend.TLab(1).Title.Text)
         SetTextBoxValue(1, Me.TextBox3, _plot.Legend.VLab(1).Title.Text)
         SetTextBoxValue(1, Me.TextBox1, _plot.Legend.SLab(1).Title.Text)
 
         '   Text
         '------------
-        SetTextBoxValue(1, Me.TextBoxNcSlot89, _plot.Legend.GLab(1).TxT.Text)
+        SetTextBoxValue(1, Me.TextBoxNcSlot89, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).TxT.Text)
 
         ' The title text list also depends on the mode switch, with On and Off choosing different
         ' resources.
@@ -638,10 +638,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         '   Group Tab
         '------------
-        BindCheckToPanel(Me.CheckBox26, Me.Panel45, _plot.Legend.GLab(1).CustomFont)
-        BindCheckToPanel(Me.CheckBox15, Me.Panel54, _plot.Legend.GLab(1).CustomLabel)
-        BindCheckToPanel(Me.CheckBox32, Me.Panel3, _plot.Legend.GLab(1).CustomLayout)
-        BindCheckToPanel(Me.CheckBox01, Me.Panel01, _plot.Legend.GLab(1).CustomSize)
+        BindCheckToPanel(Me.CheckBox26, Me.Panel45, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomFont)
+        BindCheckToPanel(Me.CheckBox15, Me.Panel54, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomLabel)
+        BindCheckToPanel(Me.CheckBox32, Me.Panel3, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomLayout)
+        BindCheckToPanel(Me.CheckBox01, Me.Panel01, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomSize)
 
         '   Title Tab
         '-----------------

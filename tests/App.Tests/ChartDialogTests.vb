@@ -1182,6 +1182,36 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The scatter-plot editor's set-up shows the group label of the row it selects first in the group-label list: with
+    ' the legend order moved so group 2 stands first (the order buttons swap GroupOrder), that row shows group 2's own
+    ' font tick and text, not group 1's. The Load passes its log base lists (hidden texts) on a base index they hold
+    ' and its plot-order list with the drawing steps' names (gs_*, hidden texts) standing in as their own names; a
+    ' redraw is marked as running, so none starts.
+    <Fact>
+    Public Sub ScatterEditorSetUpShowsTheGroupLabelOfTheListsFirstRow()
+        Dim editor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plot.AxisTop.LogBaseId = 0 : plot.AxisLeft.LogBaseId = 0
+            plot.Legend.GroupOrder(1) = 2 : plot.Legend.GroupOrder(2) = 1
+            plot.Legend.GLab(2).CustomFont = 1 : plot.Legend.GLab(2).TxT.Text = "Arm B"
+            SetHidden(editor, "_plot", plot)
+            editor._plotInput.SPL.GraphicsInitType = 3
+            SetHidden(editor, "_busyState", 1)
+            Dim names = GetType(AxisTextDrawing).GetFields().Where(Function(f) f.Name.StartsWith("gs_"))
+            For Each name In names : name.SetValue(Nothing, name.Name) : Next
+            Try
+                CallHidden(editor, "RefreshPlot", editor, EventArgs.Empty)
+            Finally
+                For Each name In names : name.SetValue(Nothing, Nothing) : Next
+            End Try
+            Assert.Equal({"Symbol2", "True", "Arm B"}, {CStr(editor.CheckedListBox4.SelectedItem), CStr(editor.CheckBox26.Checked), editor.TextBoxNcSlot89.Text})
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
     ' The scatter-plot editor's tick boxes for the second right title, the bottom axis's reference line, the left
     ' axis's labels, the regression line, the running median, the background and interior fills, the legend's frame
     ' and fill and its group labels, ticked off through their change handler as the editor's init binds them to their
