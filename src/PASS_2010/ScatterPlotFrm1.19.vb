@@ -436,20 +436,20 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         BindCheckToPanels(Me.CheckBox04, Me.Panel02, Me.Panel74, _plot.Legend.ShowGroups)
 
         ' The NewColumn, ShowVertSpace and CustomTitle settings for all four legend label kinds
-        ' are read from entry 1, for group labels from the group in the list's selected first row.
+        ' are read from entry 1, for group and value labels from the label of their list's selected first row.
         BindCheckToValue(Me.CheckBox06, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).NewColumn)
         BindCheckToValue(Me.CheckBox25, _plot.Legend.TLab(1).NewColumn)
-        BindCheckToValue(Me.CheckBox02, _plot.Legend.VLab(1).NewColumn)
+        BindCheckToValue(Me.CheckBox02, _plot.Legend.VLab(SymbolIndexMap(1)).NewColumn)
         BindCheckToValue(Me.CheckBox03, _plot.Legend.SLab(1).NewColumn)
 
         BindCheckToPanel(Me.CheckBox35, Me.Panel210, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).ShowVertSpace)
         BindCheckToPanel(Me.CheckBox4Alt, Me.Panel35, _plot.Legend.TLab(1).ShowVertSpace)
-        BindCheckToPanel(Me.CheckBox5Alt, Me.Panel43, _plot.Legend.VLab(1).ShowVertSpace)
+        BindCheckToPanel(Me.CheckBox5Alt, Me.Panel43, _plot.Legend.VLab(SymbolIndexMap(1)).ShowVertSpace)
         BindCheckToPanel(Me.CheckBox62, Me.Panel53, _plot.Legend.SLab(1).ShowVertSpace)
 
         BindCheckToPanel(Me.CheckBox7Alt, Me.Panel83, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).CustomTitle)
         BindCheckToPanel(Me.CheckBox8Alt, Me.Panel92, _plot.Legend.TLab(1).CustomTitle)
-        BindCheckToPanel(Me.CheckBox9Alt, Me.Panel10, _plot.Legend.VLab(1).CustomTitle)
+        BindCheckToPanel(Me.CheckBox9Alt, Me.Panel10, _plot.Legend.VLab(SymbolIndexMap(1)).CustomTitle)
         BindCheckToPanel(Me.CheckBox24, Me.Panel110, _plot.Legend.SLab(1).CustomTitle)
 
         '   Label
@@ -588,7 +588,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         '------------
         SetSpinBoxValue(Me.SpinBox13, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).VerticalSpace)
         SetSpinBoxValue(Me.SpinBox24, _plot.Legend.TLab(1).VerticalSpace)
-        SetSpinBoxValue(Me.SpinBox32, _plot.Legend.VLab(1).VerticalSpace)
+        SetSpinBoxValue(Me.SpinBox32, _plot.Legend.VLab(SymbolIndexMap(1)).VerticalSpace)
         SetSpinBoxValue(Me.SpinBox42, _plot.Legend.SLab(1).VerticalSpace)
 
         '  Symbol Size
@@ -607,14 +607,14 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         '-----Value Tab
         SetSpinBoxValue(Me.SpinBox3, _plot.Legend.VLab(0).Width)
         SetSpinBoxValue(Me.SpinBox25, _plot.Legend.VLab(0).Length)
-        SetSpinBoxValue(Me.SpinBox22, _plot.Legend.VLab(1).Width)
-        SetSpinBoxValue(Me.SpinBox1, _plot.Legend.VLab(1).Length)
+        SetSpinBoxValue(Me.SpinBox22, _plot.Legend.VLab(SymbolIndexMap(1)).Width)
+        SetSpinBoxValue(Me.SpinBox1, _plot.Legend.VLab(SymbolIndexMap(1)).Length)
 
         '   Titles
         '------------
         SetTextBoxValue(1, Me.TextBox12, _plot.Legend.GLab(_plot.Legend.GroupOrder(1)).Title.Text)
         SetTextBoxValue(1, Me.TextBox2, _plot.Legend.TLab(1).Title.Text)
-        SetTextBoxValue(1, Me.TextBox3, _plot.Legend.VLab(1).Title.Text)
+        SetTextBoxValue(1, Me.TextBox3, _plot.Legend.VLab(SymbolIndexMap(1)).Title.Text)
         SetTextBoxValue(1, Me.TextBox1, _plot.Legend.SLab(1).Title.Text)
 
         '   Text
@@ -633,7 +633,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' The title text uses a combo, while the group, value and symbol texts use plain text
         ' boxes.
         SetComboBoxText(Me.ComboBox5, titleTextList, _plot.Legend.TLab(1).TxT.Text)
-        SetTextBoxValue(1, Me.TextBox13, _plot.Legend.VLab(1).TxT.Text)
+        SetTextBoxValue(1, Me.TextBox13, _plot.Legend.VLab(SymbolIndexMap(1)).TxT.Text)
         SetTextBoxValue(1, Me.TextBox22, _plot.Legend.SLab(1).TxT.Text)
 
         '   Group Tab
@@ -653,10 +653,10 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         '   Value Tab
         '------------
-        BindCheckToPanel(Me.CheckBox42, Me.Panel192, _plot.Legend.VLab(1).CustomFont)
-        BindCheckToPanel(Me.CheckBox3Alt, Me.Panel182, _plot.Legend.VLab(1).CustomLayout)
-        BindCheckToPanel(Me.CheckBox2Alt, Me.Panel17, _plot.Legend.VLab(1).CustomWidth)
-        BindCheckToPanel(Me.CheckBox13Alt, Me.Panel162, _plot.Legend.VLab(1).CustomLength)
+        BindCheckToPanel(Me.CheckBox42, Me.Panel192, _plot.Legend.VLab(SymbolIndexMap(1)).CustomFont)
+        BindCheckToPanel(Me.CheckBox3Alt, Me.Panel182, _plot.Legend.VLab(SymbolIndexMap(1)).CustomLayout)
+        BindCheckToPanel(Me.CheckBox2Alt, Me.Panel17, _plot.Legend.VLab(SymbolIndexMap(1)).CustomWidth)
+        BindCheckToPanel(Me.CheckBox13Alt, Me.Panel162, _plot.Legend.VLab(SymbolIndexMap(1)).CustomLength)
 
         '  Symbol Tab
         '------------

@@ -1184,11 +1184,12 @@ Public Class ChartDialogTests
 
     ' The scatter-plot editor's set-up shows the group label of the row it selects first in the group-label list: with
     ' the legend order moved so group 2 stands first (the order buttons swap GroupOrder), that row shows group 2's own
-    ' font tick and text, not group 1's. The Load passes its log base lists (hidden texts) on a base index they hold
-    ' and its plot-order list with the drawing steps' names (gs_*, hidden texts) standing in as their own names; a
-    ' redraw is marked as running, so none starts.
+    ' font tick and text, not group 1's; and the value label of the value-label list's first row, with the data line
+    ' off and a reference line at 6, that line's label's font tick, not the data line's. The Load passes its log base
+    ' lists (hidden texts) on a base index they hold and its plot-order list with the drawing steps' names (gs_*, hidden
+    ' texts) standing in as their own names; a redraw is marked as running, so none starts.
     <Fact>
-    Public Sub ScatterEditorSetUpShowsTheGroupLabelOfTheListsFirstRow()
+    Public Sub ScatterEditorSetUpShowsTheLabelsOfTheListsFirstRows()
         Dim editor As New PASS_2010.ScatterPlotFrm1
         Try
             Dim plot As Charting2.ScatterPlotType
@@ -1196,6 +1197,8 @@ Public Class ChartDialogTests
             plot.AxisTop.LogBaseId = 0 : plot.AxisLeft.LogBaseId = 0
             plot.Legend.GroupOrder(1) = 2 : plot.Legend.GroupOrder(2) = 1
             plot.Legend.GLab(2).CustomFont = 1 : plot.Legend.GLab(2).TxT.Text = "Arm B"
+            plot.Line1Hort.Active = 1 : plot.Line1Hort.Txt = "6" : plot.Legend.NumVLab = 2 : ReDim Preserve plot.Legend.VLab(2)
+            plot.Legend.VLab(2).RefLineLabel = StringTable5.GetResourceId(323613) & "6" : plot.Legend.VLab(2).CustomFont = 1
             SetHidden(editor, "_plot", plot)
             editor._plotInput.SPL.GraphicsInitType = 3
             SetHidden(editor, "_busyState", 1)
@@ -1206,7 +1209,7 @@ Public Class ChartDialogTests
             Finally
                 For Each name In names : name.SetValue(Nothing, Nothing) : Next
             End Try
-            Assert.Equal({"Symbol2", "True", "Arm B"}, {CStr(editor.CheckedListBox4.SelectedItem), CStr(editor.CheckBox26.Checked), editor.TextBoxNcSlot89.Text})
+            Assert.Equal({"Symbol2", "True", "Arm B", "True"}, {CStr(editor.CheckedListBox4.SelectedItem), CStr(editor.CheckBox26.Checked), editor.TextBoxNcSlot89.Text, CStr(editor.CheckBox42.Checked)})
         Finally
             editor.Dispose()
         End Try
