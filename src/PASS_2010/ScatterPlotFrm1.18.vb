@@ -69,6 +69,15 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
             If .TLab(lp).NewColumn = 0 Then GetCheckBox25().Checked = False Else GetCheckBox25().Checked = True
             If .TLab(lp).ShowVertSpace = 0 Then GetCheckBox4().Checked = False Else GetCheckBox4().Checked = True
+            ' The ticks' panels follow them here as well: the set-up selects the first row before their change handler
+            ' works, having bound the panels to label 1's ticks.
+            GetPanel04().Enabled = GetCheckBox34().Checked
+            GetPanel9().Enabled = GetCheckBox52().Checked
+            GetPanel8().Enabled = GetCheckBox43().Checked
+            GetPanel92().Enabled = GetCheckBox8().Checked
+            GetPanel76().Enabled = GetCheckBox72().Checked
+            GetPanel62().Enabled = GetCheckBox6().Checked
+            GetPanel35().Enabled = GetCheckBox4().Checked
             GetTextBox2().Text = .TLab(lp).Title.Text
             GetComboBox5().Text = .TLab(lp).TxT.Text
             GetSpinBox23().Value = .TLab(lp).Width
@@ -145,6 +154,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
             If .SLab(lp).NewColumn = 0 Then GetCheckBox03().Checked = False Else GetCheckBox03().Checked = True
             If .SLab(lp).ShowVertSpace = 0 Then GetCheckBox62().Checked = False Else GetCheckBox62().Checked = True
+            ' As for the text labels, the ticks' panels follow them here as well.
+            GetPanel42().Enabled = GetCheckBox27().Checked
+            GetPanel33().Enabled = GetCheckBox14().Checked
+            GetPanel110().Enabled = GetCheckBox24().Checked
+            GetPanel032().Enabled = GetCheckBox05().Checked
+            GetPanel53().Enabled = GetCheckBox62().Checked
             GetSpinBox42().Value = .SLab(lp).VerticalSpace
         End With
 

@@ -1185,9 +1185,10 @@ Public Class ChartDialogTests
     ' The scatter-plot editor's set-up shows the group label of the row it selects first in the group-label list: with
     ' the legend order moved so group 2 stands first (the order buttons swap GroupOrder), that row shows group 2's own
     ' font tick and text, not group 1's; and the value label of the value-label list's first row, with the data line
-    ' off and a reference line at 6, that line's label's font tick, not the data line's. The Load passes its log base
-    ' lists (hidden texts) on a base index they hold and its plot-order list with the drawing steps' names (gs_*, hidden
-    ' texts) standing in as their own names; a redraw is marked as running, so none starts.
+    ' off and a reference line at 6, that line's label's font tick, not the data line's; and for the text-label list's
+    ' first row (with the connecting lines on alone, their label's) the panel of its own font tick, not of the regression
+    ' label's, as for the symbol-label list's (the second extra symbol's) its own title tick's. The Load passes its log base lists (hidden texts) on a base index they hold and its plot-order list with
+    ' the drawing steps' names (gs_*, hidden texts) standing in as their own names; a redraw is marked as running.
     <Fact>
     Public Sub ScatterEditorSetUpShowsTheLabelsOfTheListsFirstRows()
         Dim editor As New PASS_2010.ScatterPlotFrm1
@@ -1199,6 +1200,9 @@ Public Class ChartDialogTests
             plot.Legend.GLab(2).CustomFont = 1 : plot.Legend.GLab(2).TxT.Text = "Arm B"
             plot.Line1Hort.Active = 1 : plot.Line1Hort.Txt = "6" : plot.Legend.NumVLab = 2 : ReDim Preserve plot.Legend.VLab(2)
             plot.Legend.VLab(2).RefLineLabel = StringTable5.GetResourceId(323613) & "6" : plot.Legend.VLab(2).CustomFont = 1
+            plot.ConnLine.Active = 1 : plot.Legend.TLab(9).Show = 1 : plot.Legend.TLab(9).CustomFont = 1
+            plot.ExtraSymbols.NumRefs = 2 : ReDim Preserve plot.ExtraSymbols.Ref(2) : plot.ExtraSymbols.Ref(2).Active = 1
+            ReDim Preserve plot.Legend.SLab(2) : plot.Legend.SLab(2).Show = 1 : plot.Legend.SLab(2).CustomTitle = 1
             SetHidden(editor, "_plot", plot)
             editor._plotInput.SPL.GraphicsInitType = 3
             SetHidden(editor, "_busyState", 1)
@@ -1209,7 +1213,7 @@ Public Class ChartDialogTests
             Finally
                 For Each name In names : name.SetValue(Nothing, Nothing) : Next
             End Try
-            Assert.Equal({"Symbol2", "True", "Arm B", "True"}, {CStr(editor.CheckedListBox4.SelectedItem), CStr(editor.CheckBox26.Checked), editor.TextBoxNcSlot89.Text, CStr(editor.CheckBox42.Checked)})
+            Assert.Equal({"Symbol2", "True", "Arm B", "True", "True", "True"}, {CStr(editor.CheckedListBox4.SelectedItem), CStr(editor.CheckBox26.Checked), editor.TextBoxNcSlot89.Text, CStr(editor.CheckBox42.Checked), CStr(editor.Panel9.Enabled), CStr(editor.Panel110.Enabled)})
         Finally
             editor.Dispose()
         End Try
