@@ -150,23 +150,31 @@ Partial Class SigmaFrm
         Me.tabControlNC1.Name = "tabControlNC1"
         Me.tabControlNC1.Dock = DockStyle.Fill
         Me.FooterPanel.Controls.Add(Me.tabControlNC1)
+        Me.contextEditData.SuspendLayout()
         Me.contextEditData.Items.AddRange(New ToolStripItem() {Me.dataMenuUndo, Me.dataMenuRedo, Me.dataMenuSeparator1, Me.dataMenuCut, Me.dataMenuCopy, Me.dataMenuPaste, Me.dataMenuSeparator2, Me.dataMenuDelete, Me.dataMenuReset})
         AddHandler Me.contextEditData.Opening, AddressOf frmPass11_FormClosing
         Me.fpSpread1.ContextMenuStrip = Me.contextEditData
         Me.dataMenuUndo.Name = "dataMenuUndo"
         Me.dataMenuUndo.Text = "dataMenuUndo"
+        ' The grid menu's keys, set while its layout is suspended, as on the chi-square and table-of-means grids (Mono takes the
+        ' keys of items that stand laid out in a menu for the whole window, so Ctrl+C in a box on another page ran the grid's Copy).
+        Me.dataMenuUndo.ShortcutKeys = Keys.Control Or Keys.Z
         AddHandler Me.dataMenuUndo.Click, AddressOf HandleEditMenuClick
         Me.dataMenuRedo.Name = "dataMenuRedo"
         Me.dataMenuRedo.Text = "dataMenuRedo"
+        Me.dataMenuRedo.ShortcutKeys = Keys.Control Or Keys.Y
         AddHandler Me.dataMenuRedo.Click, AddressOf HandleEditMenuClick
         Me.dataMenuCut.Name = "dataMenuCut"
         Me.dataMenuCut.Text = "dataMenuCut"
+        Me.dataMenuCut.ShortcutKeys = Keys.Control Or Keys.X
         AddHandler Me.dataMenuCut.Click, AddressOf HandleEditMenuClick
         Me.dataMenuCopy.Name = "dataMenuCopy"
         Me.dataMenuCopy.Text = "dataMenuCopy"
+        Me.dataMenuCopy.ShortcutKeys = Keys.Control Or Keys.C
         AddHandler Me.dataMenuCopy.Click, AddressOf HandleEditMenuClick
         Me.dataMenuPaste.Name = "dataMenuPaste"
         Me.dataMenuPaste.Text = "dataMenuPaste"
+        Me.dataMenuPaste.ShortcutKeys = Keys.Control Or Keys.V
         AddHandler Me.dataMenuPaste.Click, AddressOf HandleEditMenuClick
         Me.dataMenuDelete.Name = "dataMenuDelete"
         Me.dataMenuDelete.Text = "dataMenuDelete"
@@ -175,6 +183,7 @@ Partial Class SigmaFrm
         Me.dataMenuReset.Text = "dataMenuReset"
         AddHandler Me.dataMenuReset.Click, AddressOf HandleEditMenuClick
         Me.dataMenuSeparator2.Name = "dataMenuSeparator2"
+        Me.contextEditData.ResumeLayout(False)
         Me.tabPage1.Name = "tabPage1"
         Me.tabPage1.AutoScroll = True
         Me.tabControlNC1.TabPages.Add(Me.tabPage1)

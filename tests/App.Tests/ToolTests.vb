@@ -409,6 +409,27 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Ctrl+C and Ctrl+V on the SD estimator's grid copy and paste through its data menu, as the other calculators'
+    ' grids do (its items had no keys), while Ctrl+C in a box on another page is the box's, not the grid menu's.
+    <Fact>
+    Public Sub SdEstimatorsGridTakesTheCopyAndPasteKeys()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            StatTransferBridge.SetCellValue(f.DataSheet, 1, 1, 5)
+            f.DataSheet.SetActiveCell(0, 0)
+            Windows.Forms.Clipboard.SetText("before")
+            CallHidden(f.DataSpread, "ProcessCmdKey", New Windows.Forms.Message, Windows.Forms.Keys.Control Or Windows.Forms.Keys.C)
+            Assert.Equal("5" & vbCrLf, Windows.Forms.Clipboard.GetText())
+            f.DataSheet.SetActiveCell(1, 0)
+            CallHidden(f.DataSpread, "ProcessCmdKey", New Windows.Forms.Message, Windows.Forms.Keys.Control Or Windows.Forms.Keys.V)
+            Assert.Equal("5", CStr(StatTransferBridge.GetCellValue(f.DataSheet, 2, 1)))
+            Windows.Forms.Clipboard.SetText("before")
+            Dim key As Windows.Forms.Message = Windows.Forms.Message.Create(f.PathTextBox.Handle, &H100, IntPtr.Zero, IntPtr.Zero)
+            CallHidden(f.PathTextBox, "ProcessCmdKey", key, Windows.Forms.Keys.Control Or Windows.Forms.Keys.C)
+            Assert.Equal("before", Windows.Forms.Clipboard.GetText())
+        End Using
+    End Sub
+
     ' The close button beside the side buttons closes the window, which then no longer counts as open
     ' (its record, 137); closing writes the window's place into the settings file. Escape closes it
     ' through that button, as it closes the other calculators' windows.
