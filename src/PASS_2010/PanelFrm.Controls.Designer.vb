@@ -583,7 +583,8 @@ Partial Public NotInheritable Class PanelFrm
         Me.PanelCurvedNCFour.Controls.AddRange(New Control() {Me.PanelNCEleven, Me.PanelNC3, Me.Panel_RunButton})
         Me.panel_SplitContainer1.Panel1.Controls.Add(Me.PanelCurvedNCFour)
         Me.Panel_NotesBack = New Global.Controls.PanelCurvedNC() With {.Name = "Panel_NotesBack", .Dock = DockStyle.Fill, .Padding = New Padding(6)}
-        Me.RichTextBox_Notes = New System.Windows.Forms.RichTextBox() With {.Name = "RichTextBox_Notes", .Dock = DockStyle.Fill, .ReadOnly = True, .BorderStyle = BorderStyle.None, .BackColor = Color.White}
+        ' Read-only and out of the tab order, as the chi-square window's notes are.
+        Me.RichTextBox_Notes = New System.Windows.Forms.RichTextBox() With {.Name = "RichTextBox_Notes", .Dock = DockStyle.Fill, .ReadOnly = True, .TabStop = False, .BorderStyle = BorderStyle.None, .BackColor = Color.White}
         Me.Panel_NotesBack.Controls.Add(Me.RichTextBox_Notes)
         Me.panel_SplitContainer1.Panel2.Controls.Add(Me.Panel_NotesBack)
 

@@ -77,11 +77,13 @@ Public Class FormsTests
     End Sub
 
     ' A procedure window's strips docked at the top (the menu bar with its tool bar toggle, the tool bar, the side row with
-    ' Close and help): Tab from the run button at the foot of the fields goes through them from the top down. (The Load
-    ' stops at hidden texts, so they are shown in a window of its size.)
+    ' Close and help): Tab from the run button at the foot of the fields goes through them from the top down, and on to the
+    ' fields, past the read-only notes (no tab stop, as the chi-square window's notes). (The Load stops at hidden texts,
+    ' so they are shown in a window of its size.)
     <Fact>
     Public Sub ProcedureWindowTabWalksItsStripsFromTheTop()
         Dim strips As New List(Of String)
+        Dim reached As Control = Nothing
         Using panel As New PASS_2010.PanelFrm, host As New Form With {.ClientSize = panel.ClientSize}
             host.Controls.AddRange(panel.Controls.Cast(Of Control)().ToArray())
             AddHandler host.Shown, Sub()
@@ -90,7 +92,7 @@ Public Class FormsTests
                                            current = TabFrom(host, current)
                                            Dim strip As Control = current
                                            While strip.Parent IsNot host : strip = strip.Parent : End While
-                                           If strip Is panel.panel_SplitContainer1 OrElse strips.Count = 9 Then Exit Do
+                                           If strip Is panel.panel_SplitContainer1 OrElse strips.Count = 9 Then reached = current : Exit Do
                                            If strips.LastOrDefault() <> strip.Name Then strips.Add(strip.Name)
                                        Loop
                                        host.Close()
@@ -98,6 +100,7 @@ Public Class FormsTests
             host.ShowDialog()
         End Using
         Assert.Equal({"PanelMenuStrip", "MainPanel", "SidePanel"}, strips)
+        Assert.Equal("GreenButton", reached.Name)
     End Sub
 
     ' The output window's text stays its first stop; after it Tab takes the strips docked at the top from the top down
