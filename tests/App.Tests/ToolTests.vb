@@ -405,6 +405,9 @@ Public Class ToolTests
     Public Sub SdEstimatorsTabLeavesTheGridAndItsButton()
         Using f As New PASS_2010.SigmaFrm
             f.Show()
+            f.DataSpread.Focus()
+            CallHidden(f, "ProcessCmdKey", New Windows.Forms.Message, Windows.Forms.Keys.Tab)
+            Assert.True(f.SaveButton.Focused)
             Assert.NotSame(f.DataSpread, f.GetNextControl(f.SaveButton, True))
         End Using
     End Sub
