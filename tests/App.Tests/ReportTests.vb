@@ -37,6 +37,7 @@ Public Class ReportTests
         ReportWriter.WriteImage(picture, -1, 0.5)
 
         Assert.Contains("Power", output.textControl1.Text)
+        Assert.Contains("0.8", output.textControl1.Text)
         Assert.Equal(1, output.NavigationTree.Nodes.Count)
         Assert.StartsWith("Sample Size", output.NavigationTree.Nodes(0).Text)
         Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
@@ -122,10 +123,19 @@ Public Class ReportTests
     Public Sub EditMenuOffersThePictureItemOnlyWithAPictureSelected()
         Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
         output.textControl1.Text = "Power 0.8"
+        Dim picture As String = IO.Path.Combine(folder, "chart.png")
+        Using bmp As New Drawing.Bitmap(40, 20)
+            bmp.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
         output.Menu_Edit.ShowDropDown()
-        Dim offered = output.Menu_Edit.DropDownItems.Cast(Of Windows.Forms.ToolStripItem)().Where(Function(i) i.Available)
+        Dim offered = output.Menu_Edit.DropDownItems.Cast(Of Windows.Forms.ToolStripItem)().Where(Function(i) i.Available).ToList()
         Assert.DoesNotContain(output.ClickMenuItem7, offered)
         Assert.DoesNotContain(output.HelpMenuItem, offered)
+        output.Menu_Edit.HideDropDown()
+        output.textControl1.Images.Add(New TXTextControl.Image With {.FileName = picture}, 0)
+        output.textControl1.Select(0, 1)
+        output.Menu_Edit.ShowDropDown()
+        Assert.True(output.ClickMenuItem7.Available)
         output.Menu_Edit.HideDropDown()
     End Sub
 
@@ -652,6 +662,7 @@ Public Class ReportTests
             SaveAsReportWhile(Sub() LicenseChecker.CloseAllWindows(), "Yes", "Cancel")
             Dim saved As OutputFrm = AppGlobals.OutputForms(1)
             Assert.Equal(IO.Path.Combine(folder, "report.rtf"), saved._fileHandler.DocumentFileName)
+            Assert.False(saved._fileHandler.DocumentDirty)
             Assert.False(saved.FirstButton.Enabled)
             Dim shown As String = saved.Text
             saved.UpdateWindowTitle()
