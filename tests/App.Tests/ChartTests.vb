@@ -374,12 +374,12 @@ Public Class ChartTests
     End Sub
 
     ' Bin-boundary ticks reach the last boundary also when their steps add up a rounding error
-    ' past it: three bins from 10000.1 to 10000.4 get four ticks (the last comes out
-    ' 10000.400000000001), as three bins from 1 to 4 do, and so do three from 100 to 100.00003,
-    ' and three from 1.2E8 to 1.2E8 + 0.6 (the summed steps ended a rounding error of 1.2E8 past).
+    ' past it: three bins from 0.2 to 0.6 get four ticks (the last comes out 0.6000000000000001),
+    ' as three bins from 1 to 4 do, and so do three from 100 to 100.00003, and three from 1.2E8 to
+    ' 1.2E8 + 0.6 (the summed steps ended a rounding error of 1.2E8 past).
     <Fact>
     Public Sub BinBoundaryTicksReachTheLastBoundary()
-        For Each ends() As Double In {New Double() {10000.1, 10000.4}, New Double() {100, 100.00003}, New Double() {120000000, 120000000.6}}
+        For Each ends() As Double In {New Double() {0.2, 0.6}, New Double() {100, 100.00003}, New Double() {120000000, 120000000.6}}
             Dim histo As HistogramLayout.HistoParmsType, axis As Charting2.AxisParmsType
             histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 3 : histo.XMin = ends(0) : histo.XMax = ends(1)
             HistogramLayout.ComputeHistogramBins(histo, {0, ends(0), ends(1)}, {0, 1, 2}, {0, 1, 1})
@@ -502,18 +502,28 @@ Public Class ChartTests
     End Sub
 
     ' A histogram legend entry whose text takes its line's colour (TLabColorSource 1) reads the
-    ' overlay's line, which holds group 0 only, and the legend is laid out.
+    ' overlay's line, which holds group 0 only, and its label, right of the green bar sample, is drawn
+    ' in the line's red, laid out and drawn as RenderHistogram does.
     <Fact>
     Public Sub HistogramLegendTextTakesItsLinesColour()
         Dim histogram As HistogramLayout.HistogramType
         PlotParameterReader.ApplyDefaultStyles()
         HistogramLayout.ApplyHistogramDefaults(0, histogram)
-        histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLabColorSource = 1
+        histogram.Legend.TLab(1).Show = 1 : histogram.Legend.TLabColorSource = 1 : histogram.Legend.ShowLegend = 1
+        histogram.HP.Histo.Fill.BrushType = 1 : histogram.HP.Histo.Fill.SolidColor = Color.Lime
+        histogram.HP.Histo.Line.Group(0).Fill.BrushType = 1 : histogram.HP.Histo.Line.Group(0).Fill.SolidColor = Color.Red
         Using bmp As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
             LegendLayout.LayoutLabels(1, histogram.Legend, g)
-            HistogramLayout.DrawLegend(1, 0, histogram, g)
+            HistogramLayout.DrawLegendEntries(1, histogram, g)
+            histogram.Legend.Entry = New Charting2.LegendEntryStructure(histogram.Legend.NumEntries + 10) {}
+            HistogramLayout.DrawLegendEntries(2, histogram, g)
+            LegendLayout.LayoutLegend(200, 200, histogram.Legend)
+            HistogramLayout.DrawLegend(histogram, g)
+            Dim pixels = Enumerable.Range(0, 200 * 200).Select(Function(i) bmp.GetPixel(i Mod 200, i \ 200)).ToList()
+            Dim sampleRight As Integer = Enumerable.Range(0, 200 * 200).Where(Function(i) pixels(i).G > 200 AndAlso pixels(i).R < 80).Max(Function(i) i Mod 200)
+            Assert.Contains(Enumerable.Range(0, 200 * 200), Function(i) i Mod 200 > sampleRight + 4 AndAlso pixels(i).R > 150 AndAlso pixels(i).G < 100)
         End Using
-        Assert.Equal(1, histogram.Legend.NumEntries)
     End Sub
 
     ' A histogram legend entry shown by groups (the editor's show-by-groups box) makes an entry
@@ -604,8 +614,8 @@ Public Class ChartTests
     End Sub
 
     ' A legend whose entry order puts the fit lines before the groups (the editor's legend order
-    ' list) lays out the regression line's label and the group's; also with the fit label shown by
-    ' groups with its vertical space, with and without the groups' symbols.
+    ' list) lays out the regression line's label first (its vertical space stands on entry 1), then the
+    ' group's; also with the fit label shown by groups, with and without the groups' symbols.
     <Fact>
     Public Sub LegendWithFitLinesFirstLaysOutItsEntries()
         For byGroups = 0 To 2
@@ -618,6 +628,7 @@ Public Class ChartTests
                 LegendLayout.DrawEntries(1, sp, g)
             End Using
             Assert.Equal(2, sp.Legend.NumEntries)
+            Assert.NotEqual(0.0, sp.Legend.Entry(1).VerticalSpace)
         Next
     End Sub
 
