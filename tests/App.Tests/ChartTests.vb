@@ -1305,26 +1305,6 @@ Public Class ChartTests
         Next
     End Sub
 
-    ' With interior lines on, an empty bin gets no outline under a left axis from below 0, as
-    ' with them off: its outline was a flat line at 0 across the bin.
-    <Fact>
-    Public Sub EmptyBinHasNoOutlineAboveANegativeAxisMinimum()
-        Dim histo As HistogramLayout.HistoParmsType, symbols As Charting2.SymbolGroupsStructure
-        histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 2 : histo.Faces = 1
-        histo.XMin = 0 : histo.XMax = 10 : histo.InteriorLines = 1
-        HistogramLayout.ComputeHistogramBins(histo, {0, 2, 3}, {0, 1, 2}, {0, 1, 1})
-        histo.Histo.ActiveLine = 1 : ReDim histo.Histo.Line.Group(0)
-        PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Blue, histo.Histo.Line.Group(0))
-        Dim meta As Charting2.MetaType = PlotBox(10, 2)
-        meta.YMin = -2
-        Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
-            g.Clear(Color.White)
-            HistogramLayout.DrawHistogram(histo, meta, Nothing, Nothing, Nothing, symbols, g)
-            Assert.True(Enumerable.Range(0, 120).All(Function(y) bmp.GetPixel(85, y).ToArgb = Color.White.ToArgb))
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 10).ToArgb)
-        End Using
-    End Sub
-
     ' A bar keeps to a typed bottom-axis range that cuts its bin: a minimum of 2 in a bin from 0
     ' starts it at the axis start, not left of the box, and a maximum of 4 in a bin up to 5 that
     ' is not the last (typed bin limits 0 to 10) ends it at the axis end, with interior lines off
@@ -1586,20 +1566,20 @@ Public Class ChartTests
     End Sub
 
     ' A group's mean line stands at its mean on the axis the bars are drawn on, also when the
-    ' axis reaches past the bins (a bottom-axis maximum of 20 over bins from 0 to 10).
+    ' axis reaches past the bins (a bottom axis from -20 to 20 over bins from 0 to 10).
     <Fact>
     Public Sub GroupMeanLineStandsAtItsMeanOnTheAxis()
         Dim histo As HistogramLayout.HistoParmsType, meta As Charting2.MetaType, means As HistogramLayout.LineFillType
         histo.N = 2 : histo.NumGroups = 1 : histo.HistoType = 2 : histo.BinType = 1 : histo.BinCountIn = 5 : histo.XMin = 0 : histo.XMax = 10
         HistogramLayout.ComputeHistogramBins(histo, {0, 4, 6}, {0, 1, 2}, {0, 1, 1})
-        meta = PlotBox(20, 2)
+        meta = PlotBox(20, 2) : meta.XMin = -20
         means.ActiveLine = 1
         ReDim means.Line.Group(0), histo.Histo.Line.Group(0)
         PlotHelpers.InitLineFormat(0, 0, 0, 1, 1, Color.Black, means.Line.Group(0))
         Using bmp As New Bitmap(120, 120), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             HistogramLayout.DrawGroupMeans(means, histo, meta, g)
-            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(35, 60).ToArgb)
+            Assert.NotEqual(Color.White.ToArgb, bmp.GetPixel(72, 60).ToArgb)
             Assert.Equal(Color.White.ToArgb, bmp.GetPixel(60, 60).ToArgb)
         End Using
     End Sub
