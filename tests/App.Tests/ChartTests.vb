@@ -738,19 +738,20 @@ Public Class ChartTests
         Assert.Equal(50, legend.Width)
     End Sub
 
-    ' A legend in two columns of titled entries is as tall as its columns: the second column's height
-    ' leaves out the title of the first column's last entry.
+    ' A legend in two columns of titled entries is as tall as its columns, each entry with its own
+    ' title (the first's 30 high, the others' 15): the second column's height leaves out the title of
+    ' the first column's last entry, and the first column's takes its first entry's title.
     <Fact>
     Public Sub LegendColumnsOfTitledEntriesFitTheirHeight()
         Dim legend As Charting2.LegendType, temp As Charting2.LegendTempType
         legend.NumEntries = 4 : legend.SectionCount = {4} : legend.NumColumns = 2
         ReDim legend.Entry(4)
         For entry As Integer = 1 To 4
-            legend.Entry(entry).Height = 20 : legend.Entry(entry).TitleHeight = 15
+            legend.Entry(entry).Height = 20 : legend.Entry(entry).TitleHeight = If(entry = 1, 30, 15)
         Next
         LegendLayout.ApplyColumnLayout(0, legend, temp)
         Assert.Equal(35.0, legend.Entry(4).Vert)
-        Assert.Equal(70, legend.Height)
+        Assert.Equal(85, legend.Height)
     End Sub
 
     ' An inside legend in a corner of the plot stands where it does whether the corner is picked
@@ -1443,7 +1444,8 @@ Public Class ChartTests
     End Sub
 
     ' The histogram's border box plot pools its groups whatever group type its dialog holds, so
-    ' its band is one box wide, not one box per group with the pooled box in the first.
+    ' its band is one box wide, not one box per group with the pooled box in the first, above the
+    ' plot as below it.
     <Fact>
     Public Sub HistogramBorderBoxBandHoldsOneBox()
         Dim plotIn As Charting2.ScatterPlotInType, histogram As HistogramLayout.HistogramType
@@ -1458,8 +1460,11 @@ Public Class ChartTests
         histogram.HP.BinType = 1 : histogram.HP.BinCountIn = 3 : histogram.AxisLeft.Ref.MinHold = ""
         histogram.BorderBoxHort.Active = 1 : histogram.BorderBoxHort.GroupType = 0
         Try
-            HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
-            Assert.Equal(histogram.BorderBoxHort.BoxWidth, histogram.BorderBoxHort.FrameRightOrBottom - histogram.BorderBoxHort.FrameLeftOrTop)
+            For Each position As Integer In {0, 1}
+                histogram.BorderBoxHort.Position = position
+                HistogramLayout.RenderHistogram(plotIn, histogram, New ComponentModel.BackgroundWorker)
+                Assert.Equal(histogram.BorderBoxHort.BoxWidth, histogram.BorderBoxHort.FrameRightOrBottom - histogram.BorderBoxHort.FrameLeftOrTop)
+            Next
         Finally
             IO.File.Delete(plotIn.SPL.MetaFileName)
         End Try
