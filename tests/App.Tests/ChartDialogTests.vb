@@ -706,7 +706,8 @@ Public Class ChartDialogTests
 
     ' The fill dialog opened on a path gradient of another gradient type than 0, turned (Angle 20)
     ' and off centre, as a fill read from the chart settings comes (no AngleLast): OK without
-    ' change hands back the same centre; showing the angle on Load does not turn it.
+    ' change hands back the same centre; showing the angle on Load does not turn it, and the angle
+    ' stepped up and back turns it from the loaded angle, so back where it was.
     <Fact>
     Public Sub FillDialogOkWithoutChangeKeepsTheGradientCentre()
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
@@ -718,7 +719,12 @@ Public Class ChartDialogTests
         fill.Angle = 20
         fill.AngleLast = 0
         Dim dialog As PASS_2010.FillColorFrm = MyServices.Forms.GetFillColorForm()
-        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(Sub() dialog.ThirdButton.PerformClick()))
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
+            Sub()
+                dialog.FirstSpinBox.Value += 1
+                dialog.FirstSpinBox.Value -= 1
+                dialog.ThirdButton.PerformClick()
+            End Sub))
         PlotHelpers.EditFill(New Controls.SplitButton, fill, 0)
         Assert.Equal(30, fill.Center.X, 2)
         Assert.Equal(60, fill.Center.Y, 2)
@@ -1484,7 +1490,7 @@ Public Class ChartDialogTests
 
     ' The scatter-plot editor's legend frame button (SplitButton1Alt, whose CustomButtonClicked the
     ' init code binds to ApplyLineFormat2) opens the line-style dialog on the legend frame, and a
-    ' width set there reaches the frame.
+    ' width set there reaches the frame, not the background frame.
     <Fact>
     Public Sub ScatterEditorLegendFrameButtonEditsTheFrame()
         Dim editor As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
@@ -1499,9 +1505,11 @@ Public Class ChartDialogTests
                                          dialog.WidthSpin.Value = 7
                                          dialog.OkButton.PerformClick()
                                      End Sub
+            Dim background As Integer = plot.PD.BackgroundFrame.Group(plot.PD.BackgroundFrame.Grp).Style.Width
             CallHidden(editor, "ApplyLineFormat2", editor.SplitButton1Alt, EventArgs.Empty)
             plot = GetHidden(editor, "_plot")
             Assert.Equal(7, plot.Legend.Frame.Group(plot.Legend.Frame.Grp).Style.Width)
+            Assert.Equal(background, plot.PD.BackgroundFrame.Group(plot.PD.BackgroundFrame.Grp).Style.Width)
         Finally
             dialog.Dispose()
             editor.Dispose()
@@ -1918,7 +1926,8 @@ Public Class ChartDialogTests
     ' major tick button, the first horizontal line's and the histogram's line buttons, the first horizontal line's
     ' positions box, the left axis's label box and the interior fill's button and transparency stay enabled while the
     ' second right title, the bottom axis's minor ticks, the second horizontal line, the normal curve's line, the density
-    ' trace's fill, the background fill and the legend's fill are ticked off, and those parts' own controls are disabled.
+    ' trace's fill, the background fill and the legend's fill are ticked off, and those parts' own controls are disabled;
+    ' those parts ticked on again enable them.
     <Fact>
     Public Sub HistogramEditorPartTickEnablesOnlyItsOwnButtons()
         Dim editor As New PASS_2010.HistogramFrm
@@ -1926,20 +1935,25 @@ Public Class ChartDialogTests
             Dim histogram As HistogramLayout.HistogramType
             HistogramLayout.ApplyHistogramDefaults(1, histogram)
             SetUpHistogramEditor(editor, histogram)
-            For Each pair As CheckBox() In {New CheckBox() {editor.TitleTop1Check, editor.TitleRight2Check},
+            Dim pairs As CheckBox()() = {New CheckBox() {editor.TitleTop1Check, editor.TitleRight2Check},
                     New CheckBox() {editor.AxisLeft_TickMajor_ShowCheck, editor.AxisBottom_TickMinor_ShowCheck},
                     New CheckBox() {editor.Line1HortCheck, editor.Line2HortCheck},
                     New CheckBox() {editor.HistoActiveLineCheck, editor.NormalActiveLineCheck},
                     New CheckBox() {editor.AxisLeft_Label_ActiveCheck, editor.DensityActiveFillCheck},
                     New CheckBox() {editor.ShowInteriorFillCheck, editor.ShowBackgroundFillCheck},
                     New CheckBox() {editor.Legend_ShowFrameCheck, editor.Legend_ShowFillCheck}}
+            For Each pair As CheckBox() In pairs
                 pair(0).Checked = False
                 pair(0).Checked = True
                 pair(1).Checked = True
                 pair(1).Checked = False
             Next
-            AssertOnlyTickedOffDisabled({editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4, editor.SplitButtonSlot1, editor.SpinBoxSlot3, editor.ComboBox27},
-                {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2, editor.SplitButton13Get, editor.SpinBoxSlot4, editor.SpinBoxNC46, editor.ComboBox13})
+            Dim off() As Control = {editor.NcButton1, editor.Button122, editor.Line2HortBtn, editor.NormalBtn, editor.SpinBox2, editor.SplitButton13Get, editor.SpinBoxSlot4, editor.SpinBoxNC46, editor.ComboBox13}
+            AssertOnlyTickedOffDisabled({editor.Button4Get, editor.Button32, editor.ButtonTen, editor.Line1HortBtn, editor.DrawLineFrameBtn, editor.ComboBox4, editor.SplitButtonSlot1, editor.SpinBoxSlot3, editor.ComboBox27}, off)
+            For Each pair As CheckBox() In pairs
+                pair(1).Checked = True
+            Next
+            AssertOnlyTickedOffDisabled(off, {})
         Finally
             editor.Dispose()
         End Try
