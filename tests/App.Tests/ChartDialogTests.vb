@@ -2473,7 +2473,7 @@ Public Class ChartDialogTests
                 CallHidden(editor, "HandleFormLoad", editor, EventArgs.Empty)
                 Dim box As Control = editor.SpinBox53, label As Control = editor.Label52Get
                 Assert.Same(label.Parent, box.Parent)
-                Assert.Empty(box.Parent.Controls.Cast(Of Control)().Where(Function(c) c IsNot box AndAlso c.Visible AndAlso c.Bounds.IntersectsWith(box.Bounds)).Select(Function(c) c.Name))
+                Assert.Empty(box.Parent.Controls.Cast(Of Control)().Where(Function(c) c IsNot box AndAlso c.Bounds.IntersectsWith(box.Bounds)).Select(Function(c) c.Name))
                 Assert.NotSame(placeholder, GetHidden(editor, "_btnOrange1"))
                 Assert.Null(placeholder.Parent)
             End Using
