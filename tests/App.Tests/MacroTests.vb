@@ -213,6 +213,7 @@ Public Class MacroTests
             Next
             Assert.StartsWith("ab", macros.TemplateNameBox.Text)
             Assert.EndsWith("cd", macros.TemplateNameBox.Text)
+            Assert.DoesNotContain(StringTable5.GetResourceId(78944), macros.TemplateNameBox.Text)
         End Using
     End Sub
 

@@ -27,7 +27,8 @@ Public Class TemplateTests
         Dim fields() As PassStructures.WorksheetData = PanelFields()
         Dim path As String = TemplatePath()
         Dim saved As Integer
-        Dim longText As String = New String("x"c, 25000) & "end"
+        ' Random hex digits, which the packing can't shrink below three pieces.
+        Dim longText As String = String.Concat(Enumerable.Range(0, 1000).Select(Function(i) Guid.NewGuid().ToString("N")))
         ScriptRunner.InitializeRecords(fields, 3, Nothing)
         fields(1).Values(0) = "0.01 0.05"
         fields(2).Values(0) = 1
@@ -422,6 +423,7 @@ Public Class TemplateTests
             Next
             Assert.StartsWith("ab", panel.Textbox1(1).Text)
             Assert.EndsWith("cd", panel.Textbox1(1).Text)
+            Assert.DoesNotContain(StringTable5.GetResourceId(102634), panel.Textbox1(1).Text)
             ' A value put in the field, as DisplayFields does, is selected when the field takes the focus, so "n" typed replaces it.
             panel.Textbox1(1).Text = "12"
             Using host As New Windows.Forms.Form
