@@ -195,8 +195,11 @@ Public Class OptionsTests
             ' Closing the dialog re-applies the page settings to the two output windows.
             AppGlobals.OutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
             AppGlobals.ActiveOutputForm = New PASS_2010.OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
-            Using panel As New PASS_2010.PanelFrm, picker As New Windows.Forms.Timer With {.Interval = 300}
-                ' As the window's Load leaves it with the side panel shown.
+            Using panel As New PASS_2010.PanelFrm, host As New Windows.Forms.Form, picker As New Windows.Forms.Timer With {.Interval = 300}
+                ' As the window's Load leaves it with the side panel shown (the Load stops at hidden texts, so the panel is
+                ' shown in a window of its own).
+                host.Controls.Add(panel.SidePanel)
+                host.Show()
                 CallHidden(panel, "UpdateViewModeMenu")
                 AddHandler picker.Tick, Sub()
                                             picker.Stop()
@@ -208,6 +211,7 @@ Public Class OptionsTests
                 CallHidden(panel, "HandleFileMenuClick", panel.ToolsMenuItem, EventArgs.Empty)
                 Assert.Equal(0, AppGlobals.StatusCode)
                 Assert.Equal(StringTable5.GetResourceId(137426), panel.SixthMenuItem.Text)
+                Assert.False(panel.SidePanel.Visible)
             End Using
         Finally
             AppGlobals.OutputForm.Dispose()
