@@ -209,7 +209,8 @@ Public Class TemplateTests
             AppGlobals.ReportTitle = folder
             IO.File.WriteAllLines(list, {"First, one"})
             Using writer As New IO.FileStream(list, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None), dialog As New PASS_2010.ExampleTemplatesFrm(5)
-                ModalForms.CountClosedWhile(Sub() result = dialog.ShowDialog())
+                ' The message is closed with the dialog it stands over.
+                Assert.Equal(2, ModalForms.CountClosedWhile(Sub() result = dialog.ShowDialog()))
                 Assert.Equal(Windows.Forms.DialogResult.Cancel, result)
                 Assert.Equal(0, dialog.TemplatesListBox.Items.Count)
             End Using
