@@ -2686,10 +2686,6 @@ Public Class ChartDialogTests
         GetType(Controls.PopupGridButton).GetField("_selectedIndex", HiddenMember).SetValue(button, index)
     End Sub
 
-    ' The editors' Load stops at hidden texts before it makes them ready, so a test does what it
-    ' would: the scatter-plot editor's ready flag, with a redraw marked as running (none starts);
-    ' the histogram editor on the given settings (by reference: Mono refuses value arguments of their size), its
-    ' controls set up (SetUpHistogramControls) and its ready flags.
     ' The scatter editor's legend tick (CheckBoxNc15, Legend.Active) stays usable when the second legend label's tick
     ' (CheckBox07) turns that label's panel off.
     <Fact>
@@ -2728,6 +2724,10 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The editors' Load stops at hidden texts before it makes them ready, so a test does what it
+    ' would: the scatter-plot editor's ready flag, with a redraw marked as running (none starts);
+    ' the histogram editor on the given settings (by reference: Mono refuses value arguments of their size), its
+    ' controls set up (SetUpHistogramControls) and its ready flags.
     Private Shared Sub MakeScatterEditorReady(ByVal editor As PASS_2010.ScatterPlotFrm1)
         SetHidden(editor, "AutoFit", True)
         SetHidden(editor, "_busyState", 1)
@@ -2740,9 +2740,6 @@ Public Class ChartDialogTests
         SetHidden(editor, "WorkerState", 1)
     End Sub
 
-    ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
-    ' folder AppGlobals.UserName, here a new empty folder: Mono's dialog fails to draw a list of
-    ' thousands of files) and accepts it; returns what was written there.
     ' A gradient fill (brush type 2) of the stops given from slot 1, slot 0 unused, on a copy of fill 1.
     Private Shared Function GradientFill(ByVal positions() As Double, ByVal colors() As Drawing.Color) As Charting2.FillStructure
         Dim fill As Charting2.FillStructure = CType(AppHelpers.DeepClone(AppGlobals.ChartSettings.Fills(1)), Charting2.FillStructure)
@@ -2753,6 +2750,9 @@ Public Class ChartDialogTests
         Return fill
     End Function
 
+    ' Clicks a Save button, names a new file in the save dialog it shows (which opens in the
+    ' folder AppGlobals.UserName, here a new empty folder: Mono's dialog fails to draw a list of
+    ' thousands of files) and accepts it; returns what was written there.
     Private Shared Function SaveThrough(ByVal saveButton As Control) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "chart-settings-" & Guid.NewGuid().ToString("N"))
         Dim name As String = "settings.txt"
