@@ -526,6 +526,59 @@ Public Class ChartDialogTests
         Assert.Same(dialog.Spin_Width, atWidth)
     End Sub
 
+    ' The border density trace dialog, as the scatter-plot editor's border trace buttons open it
+    ' (PlotHelpers.EditBorderDTrace), hands a width changed in it back to the trace's settings on OK (ButtonNC1).
+    <Fact>
+    Public Sub BorderDTraceDialogHandsTheChangeBackOnOk()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim dialog As PASS_2010.BorderDTraceFrm = My.Forms.BorderDTraceFrm
+        Dim width As Integer = plot.BorderDTraceVert.Width + 1
+        PressOkOnShown(dialog, Sub() dialog.SpinBoxNC7.Value = width, dialog.ButtonNC1)
+        PlotHelpers.EditBorderDTrace("", New Button, plot.BorderDTraceVert, 0)
+        Assert.Equal(width, plot.BorderDTraceVert.Width)
+    End Sub
+
+    ' The data bar dialog, as the scatter-plot editor's data bar buttons open it (PlotHelpers.EditBar), hands a width
+    ' changed in it back to the bar's settings on OK.
+    <Fact>
+    Public Sub BarDialogHandsTheChangeBackOnOk()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim dialog As PASS_2010.BarsFrm = MyServices.Forms.GetBarsForm()
+        Dim width As Integer = plot.DataBarLeft.Width + 1
+        PressOkOnShown(dialog, Sub() dialog.Spin_Width.Value = width, dialog.OkBtn)
+        PlotHelpers.EditBar(0, New Button, plot.DataBarLeft, "", 0)
+        Assert.Equal(width, plot.DataBarLeft.Width)
+    End Sub
+
+    ' The text layout dialog, as the chart editors' title and label layout buttons open it (PlotHelpers.EditTextLayout),
+    ' hands a margin changed in it back to the title's settings on OK.
+    <Fact>
+    Public Sub TextLayoutDialogHandsTheChangeBackOnOk()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        ' The alignment list holds one item (hidden text), so the Load runs with alignment 0.
+        plot.Labs.TitleTop1.HortAlign = 0
+        Dim dialog As PASS_2010.TextLayoutFrm = My.Forms.TextLayoutFrm
+        Dim margin As Integer = plot.Labs.TitleTop1.MarginAbove + 1
+        PressOkOnShown(dialog, Sub() dialog.MarginAboveSpinBox.Value = margin, dialog.OkButton)
+        PlotHelpers.EditTextLayout(2, 0, "", plot.Labs.TitleTop1, 0)
+        Assert.Equal(margin, plot.Labs.TitleTop1.MarginAbove)
+    End Sub
+
+    ' Has the dialog make the change once it shows and press its OK button; its controls are untagged, as the notes box
+    ' that a tagged control's focus looks up has a hidden name.
+    Private Shared Sub PressOkOnShown(ByVal dialog As Form, ByVal change As Action, ByVal ok As Button)
+        For Each control In Descendants(dialog)
+            control.Tag = Nothing
+        Next
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(Sub()
+                                                               change()
+                                                               ok.PerformClick()
+                                                           End Sub)
+    End Sub
+
     ' The dot-plot dialog's fill button opens the fill dialog (PlotHelpers.EditFill); a fill picked
     ' there shows in the dot plot's settings while the fill dialog is open, and the fill dialog's
     ' Cancel puts the fill back.

@@ -7,7 +7,8 @@ Public Class PrintTests
     Inherits WithOwnFolder
 
     ' The picture window's Print button opens the print window on the picture of its slot
-    ' (BigPicFrm.PrintButton_Click hands the slot on through LineCount; PrintingFrm loads that slot's file).
+    ' (BigPicFrm.PrintButton_Click hands the slot on through LineCount; PrintingFrm loads that slot's file), which
+    ' its page shows.
     <Fact>
     Public Sub PrintButtonOpensThePrintWindowOnTheSlotsPicture()
         Dim savedInput As String = AppGlobals.InputPath
@@ -21,7 +22,7 @@ Public Class PrintTests
             ' Runs inside the print window's modal loop.
             picture.BeginInvoke(Sub()
                                     Dim printWindow = Application.OpenForms.OfType(Of PASS_2010.PrintingFrm)().FirstOrDefault()
-                                    opened = printWindow IsNot Nothing AndAlso printWindow.Visible
+                                    opened = printWindow IsNot Nothing AndAlso printWindow.Visible AndAlso printWindow.textControl1.Text = ChrW(&HFFFC)
                                     If printWindow IsNot Nothing Then printWindow.Close()
                                 End Sub)
             picture.PrintButton.PerformClick()
@@ -32,8 +33,41 @@ Public Class PrintTests
         End Try
     End Sub
 
+    ' The print window's File > Print to PDF writes its page, the slot's picture, to a PDF file of the name given.
+    <Fact>
+    Public Sub PrintWindowPrintsToAPdfFileOfTheNameGiven()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = folder
+        AppGlobals.LanguageCode = folder
+        AppGlobals.AnalysisData.DpiX = 96
+        Using bmp As New Bitmap(40, 30)
+            bmp.Save(Path.Combine(folder, "Temp7.bmp"), Imaging.ImageFormat.Bmp)
+        End Using
+        AppGlobals.LineCount = 7
+        Dim printWindow As PASS_2010.PrintingFrm = My.Forms.PrintingFrm
+        Using namer As New Timer With {.Interval = 200}
+            AddHandler namer.Tick, Sub()
+                                       For Each dialog In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f IsNot printWindow).ToList()
+                                           dialog.ActiveControl.Text = "chart"
+                                           CType(dialog.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            AddHandler printWindow.Shown, Sub() printWindow.BeginInvoke(Sub()
+                                                                           namer.Start()
+                                                                           printWindow.Menu_File_PrintToPDF.PerformClick()
+                                                                           printWindow.Close()
+                                                                       End Sub)
+            Try
+                printWindow.ShowDialog()
+            Finally
+                AppGlobals.InputPath = savedInput
+            End Try
+        End Using
+        Assert.StartsWith("%PDF", File.ReadAllText(Path.Combine(folder, "chart.pdf")))
+    End Sub
+
     ' The picture window shows the size its picture is drawn at: a wide picture in a square box
-    ' fills the width.
+    ' fills the width, and the whole box with its keep-proportions tick off.
     <Fact>
     Public Sub PictureWindowShowsTheDrawnWidthThenHeight()
         Using picture As New PASS_2010.BigPicFrm
@@ -43,6 +77,10 @@ Public Class PrintTests
             picture.PictureBox1.Tag = 1
             picture.HeightandWidth()
             Assert.Equal("Width: 600 - Height: 400", picture.Label1.Text)
+            ' Its keep-proportions tick off, the picture is stretched over the box.
+            picture.CheckBox1.Checked = False
+            Assert.Equal(ImageLayout.Stretch, picture.PictureBox1.BackgroundImageLayout)
+            Assert.Equal("Width: 600 - Height: 600", picture.Label1.Text)
         End Using
     End Sub
 

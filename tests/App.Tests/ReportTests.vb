@@ -279,6 +279,30 @@ Public Class ReportTests
         Assert.Equal(Windows.Forms.Cursors.Default, Windows.Forms.Cursor.Current)
     End Sub
 
+    ' File > New Window makes a numbered output window in the first free slot (its Load stops at the window menu's
+    ' hidden names, and New Window ends at ResetPanels's hidden member; their error messages are closed).
+    <Fact>
+    Public Sub NewWindowItemMakesANumberedWindowInTheFirstFreeSlot()
+        Dim before() As Object = {AppGlobals.FileIndex, AppGlobals.OutputForms}
+        AppGlobals.FileIndex = 2
+        ReDim AppGlobals.OutputForms(2)
+        Try
+            Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+                ModalForms.CountClosedWhile(Sub()
+                                                Try
+                                                    output.ClickMenuItem6.PerformClick()
+                                                Catch ex As MissingMemberException
+                                                End Try
+                                            End Sub)
+            End Using
+            Assert.NotNull(AppGlobals.OutputForms(1))
+        Finally
+            If AppGlobals.OutputForms(1) IsNot Nothing Then AppGlobals.OutputForms(1).Dispose()
+            AppGlobals.FileIndex = CInt(before(0))
+            AppGlobals.OutputForms = CType(before(1), OutputFrm())
+        End Try
+    End Sub
+
     ' An output window that opened the report file of the given name and RTF text as the recent files menu opens it
     ' (the recent files list started empty), with the number of message boxes the open showed.
     Private Function OpenedReport(ByVal name As String, ByVal rtf As String, Optional ByRef messages As Integer = 0, Optional ByRef opened As Boolean = False) As OutputFrm
@@ -367,6 +391,40 @@ Public Class ReportTests
         Assert.Equal("Section B" & vbLf & "Results B" & vbLf & "Power 0.9" & vbLf, output.textControl1.Text)
         output.Undo()
         Assert.Equal(written, output.textControl1.Text)
+    End Sub
+
+    ' The tree's right-click menu on a section: Go To puts the caret on the section's title line, Copy copies the
+    ' section's lines, and Cut takes them out onto the clipboard.
+    <Fact>
+    Public Sub TreeGoToCopyAndCutReachTheSelectedSection()
+        Dim output As OutputFrm = TwoSectionReport()
+        output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(1)
+        output.SixthMenuItem.PerformClick()
+        Assert.Equal(4, output.textControl1.InputPosition.Line)
+        output.NavigationTree.SelectedNode = output.NavigationTree.Nodes(0)
+        Windows.Forms.Clipboard.SetText("before")
+        output.SeventhMenuItem.PerformClick()
+        Assert.StartsWith("Section A", Windows.Forms.Clipboard.GetText())
+        Windows.Forms.Clipboard.SetText("before")
+        output.NinthMenuItem.PerformClick()
+        Assert.StartsWith("Section A", Windows.Forms.Clipboard.GetText())
+        Assert.StartsWith("Section B", output.textControl1.Text)
+    End Sub
+
+    ' Collapse All and Expand All, in the View menu and in the tree's right-click menu, fold and unfold every section.
+    <Fact>
+    Public Sub TreeCollapseAndExpandAllFoldAndUnfoldEverySection()
+        Dim output As OutputFrm = TwoSectionReport()
+        Dim sections = output.NavigationTree.Nodes.Cast(Of Windows.Forms.TreeNode)()
+        output.NavigationTree.ExpandAll()
+        Dim fold = Sub(collapse As Windows.Forms.ToolStripItem, expand As Windows.Forms.ToolStripItem)
+                       collapse.PerformClick()
+                       Assert.True(sections.All(Function(n) Not n.IsExpanded))
+                       expand.PerformClick()
+                       Assert.True(sections.All(Function(n) n.IsExpanded))
+                   End Sub
+        fold(output.WindowMenuItemD, output.WindowMenuItemC)
+        fold(output.PrintMenuItem2, output.ZoomMenuItem)
     End Sub
 
     ' With the caret at the end of the report, the tree lights the last section (or its last
@@ -502,6 +560,21 @@ Public Class ReportTests
         output.Dispose()
     End Sub
 
+    ' View > Next Page and Previous Page put the caret on the next and the previous page of a report of several pages.
+    <Fact>
+    Public Sub NextAndPreviousPageItemsMoveTheCaretAPage()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), host As New Windows.Forms.Form With {.Width = 800, .Height = 600}
+            host.Controls.Add(output.textControl1)
+            host.Show()
+            output.textControl1.Text = String.Join(vbLf, Enumerable.Range(1, 300))
+            output.textControl1.Select(0, 0)
+            PrivateItem(output, "SecondMenuItem").PerformClick()
+            Assert.Equal(2, output.textControl1.InputPosition.Page)
+            PrivateItem(output, "MenuItem2").PerformClick()
+            Assert.Equal(1, output.textControl1.InputPosition.Page)
+        End Using
+    End Sub
+
     ' View > Normal shows the status bar's text for the continuous view, and View > Page Layout the page again, as a
     ' scroll in that view would.
     <Fact>
@@ -512,6 +585,25 @@ Public Class ReportTests
             Assert.Equal(StringTable5.GetResourceId(102292), output.Label.Text)
             output.Menu_View.DropDownItems("MenuViewPageLayout").PerformClick()
             Assert.Equal(StringTable5.GetResourceId(101130) & "1" & StringTable5.GetResourceId(101143) & "1", output.Label.Text)
+        End Using
+    End Sub
+
+    ' View > Preview, Buttons and Ruler show and hide the tool bar, the button panels and the ruler: the first click shows
+    ' each (the Load that would set their states stops before), the second hides it.
+    <Fact>
+    Public Sub ViewItemsShowAndHideTheirPanes()
+        EmptyHelpTables()
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            ModalForms.CountClosedWhile(Sub() output.Show())
+            Dim toggle = Sub(item As Windows.Forms.ToolStripItem, pane As Windows.Forms.Control)
+                             item.PerformClick()
+                             Assert.True(pane.Visible)
+                             item.PerformClick()
+                             Assert.False(pane.Visible)
+                         End Sub
+            toggle(output.FileMenuItem, output.PrimaryPanel)
+            toggle(PrivateItem(output, "MenuViewStatusBar"), output.TopPanel)
+            toggle(PrivateItem(output, "MenuViewHorizontalRuler"), output.TextRuler)
         End Using
     End Sub
 
@@ -536,6 +628,54 @@ Public Class ReportTests
         output.Menu_Edit_Delete.PerformClick()
         Assert.Equal("Power", output.textControl1.Text)
     End Sub
+
+    ' The Edit menu's Cut takes the selected text out of the report onto the clipboard.
+    <Fact>
+    Public Sub EditMenuCutMovesTheSelectionToTheClipboard()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.textControl1.Select(5, 4)
+        PrivateItem(output, "ExportMenuItem").PerformClick()
+        Assert.Equal("Power", output.textControl1.Text)
+        Assert.Equal(" 0.8", Windows.Forms.Clipboard.GetText())
+    End Sub
+
+    ' The Edit menu's Undo takes back the last change to the report, and its Redo makes it again.
+    <Fact>
+    Public Sub EditMenuUndoAndRedoTakeBackAndRedoTheLastChange()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.textControl1.Select(5, 4)
+        output.Menu_Edit_Delete.PerformClick()
+        PrivateItem(output, "FavoritesAddItem").PerformClick()
+        Assert.Equal("Power 0.8", output.textControl1.Text)
+        PrivateItem(output, "FavoritesRemoveItem").PerformClick()
+        Assert.Equal("Power", output.textControl1.Text)
+    End Sub
+
+    ' The Edit menu's Select All selects the whole report.
+    <Fact>
+    Public Sub EditMenuSelectAllSelectsTheWholeReport()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        PrivateItem(output, "PrintPreviewItem").PerformClick()
+        Assert.Equal("Power 0.8", output.textControl1.Selection.Text)
+    End Sub
+
+    ' The Edit menu's Page Break writes the page-break text (hidden, as its digits) at the caret.
+    <Fact>
+    Public Sub EditMenuPageBreakIsWrittenAtTheCaret()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        output.textControl1.Select(5, 0)
+        output.FourthMenuItem.PerformClick()
+        Assert.Equal("Power" & StringTable5.GetResourceId(101395) & " 0.8", output.textControl1.Text)
+    End Sub
+
+    ' The window's menu item of the given name, which the window keeps private.
+    Private Shared Function PrivateItem(ByVal output As OutputFrm, ByVal name As String) As Windows.Forms.ToolStripMenuItem
+        Return CType(output.GetType().GetProperty(name, HiddenMember).GetValue(output), Windows.Forms.ToolStripMenuItem)
+    End Function
 
     ' Clear in a numbered output window with unsaved changes asks whether to save them (PromptForSave):
     ' answered Cancel (the question closed), the report stays as it was and still counts as unsaved.
@@ -613,6 +753,25 @@ Public Class ReportTests
         Dim shown As String = output.Text
         output.UpdateWindowTitle()
         Assert.Equal(output.Text, shown)
+    End Sub
+
+    ' File > Save As in a numbered output window writes its report under the name given, and File > Save then writes a
+    ' later change to that file (each ends at ResetPanels's hidden member, whose error message is answered OK).
+    <Fact>
+    Public Sub SaveAsThenSaveItemsWriteTheReportToTheFileNamed()
+        AppGlobals.RecentFiles = New Specialized.StringCollection
+        AppGlobals.FileCount = 8
+        AppGlobals.LanguageCode = folder
+        Dim saved As String = IO.Path.Combine(folder, "report.rtf")
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        output._fileHandler.TextControl = output.textControl1
+        output.textControl1.Text = "Power 0.8"
+        SaveAsReportWhile(Sub() PrivateItem(output, "FavoritesMenuItem").PerformClick(), "OK")
+        Assert.Contains("Power 0.8", IO.File.ReadAllText(saved))
+        output.textControl1.Text = "Power 0.9"
+        SaveAsReportWhile(Sub() PrivateItem(output, "RecentFilesClearItem").PerformClick(), "OK")
+        Assert.Contains("Power 0.9", IO.File.ReadAllText(saved))
+        Assert.False(output._fileHandler.DocumentDirty)
     End Sub
 
     ' Exit (File > Exit, the main window's close) asks about every output window's unsaved changes before it closes
