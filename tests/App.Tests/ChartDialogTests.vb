@@ -539,6 +539,29 @@ Public Class ChartDialogTests
         Assert.Equal(width, plot.BorderDTraceVert.Width)
     End Sub
 
+    ' The border box plot, dot plot and histogram dialogs, as the scatter-plot editor's border buttons open them
+    ' (PlotHelpers.EditBorderBoxPlot, EditBorderDotPlot, EditBorderHisto), hand a width changed in them back to the
+    ' border plot's settings on OK (their lists of one item, hidden texts, set as their other tests set them).
+    <Fact>
+    Public Sub BorderBoxDotAndHistogramDialogsHandTheChangeBackOnOk()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        plot.BorderBoxHort.VertHort = 1 : plot.BorderBoxHort.Position = 1
+        plot.BorderDotVert.DotStyle = 0 : plot.BorderDotVert.Position = 0 : plot.BorderDotVert.GroupType = 0
+        plot.BorderHistoVert.VertHort = 0 : plot.BorderHistoVert.Position = 0
+        Dim widths() As Integer = {plot.BorderBoxHort.BoxWidth + 1, plot.BorderDotVert.Width + 1, plot.BorderHistoVert.Width + 1}
+        Dim box As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+        PressOkOnShown(box, Sub() box.NcSpinBox1.Value = widths(0), box.NcButton1)
+        PlotHelpers.EditBorderBoxPlot("", New Button, plot.BorderBoxHort, 0)
+        Dim dots As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
+        PressOkOnShown(dots, Sub() dots.Spin_Width.Value = widths(1), dots.OkBtn)
+        PlotHelpers.EditBorderDotPlot("", New Button, plot.BorderDotVert, 0)
+        Dim histogram As PASS_2010.BorderHistoFrm = My.Forms.BorderHistoFrm
+        PressOkOnShown(histogram, Sub() histogram.SpinBoxNc4.Value = widths(2), histogram.ButtonNc1)
+        PlotHelpers.EditBorderHisto("", New Button, plot.BorderHistoVert, 0)
+        Assert.Equal(widths, {plot.BorderBoxHort.BoxWidth, plot.BorderDotVert.Width, plot.BorderHistoVert.Width})
+    End Sub
+
     ' The data bar dialog, as the scatter-plot editor's data bar buttons open it (PlotHelpers.EditBar), hands a width
     ' changed in it back to the bar's settings on OK.
     <Fact>
@@ -717,10 +740,10 @@ Public Class ChartDialogTests
     End Sub
 
     ' The axis extension dialog (PlotHelpers.EditAxisExtension) takes a number typed in a box when
-    ' the user moves on to the next box before pressing OK.
+    ' the user moves on to the next box before pressing OK, and hands it back to the chart's settings.
     <Fact>
     Public Sub AxisExtensionDialogTakesANumberTypedBeforeMovingOn()
-        Dim dialog As New PASS_2010.AxisExtendFrm
+        Dim dialog As PASS_2010.AxisExtendFrm = My.Forms.AxisExtendFrm
         AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New MethodInvoker(
             Sub()
                 dialog.Controls(0).Focus()
@@ -728,8 +751,9 @@ Public Class ChartDialogTests
                 dialog.Controls(1).Focus()
                 CType(dialog.Controls(4), Button).PerformClick()
             End Sub))
-        dialog.ShowDialog()
-        Assert.Equal(5, dialog.sMetaChange.ExtendXLeft)
+        Dim meta As Charting2.MetaType
+        PlotHelpers.EditAxisExtension(meta, "", 0)
+        Assert.Equal(5, meta.ExtendXLeft)
     End Sub
 
     ' The fill dialog as PlotHelpers.EditFill opens it: a saved fill picked from its style presets
@@ -1932,8 +1956,8 @@ Public Class ChartDialogTests
     End Sub
 
     ' The text-format dialog as the chart editors open it (PlotHelpers.EditTextLine): a colour picked from its palette
-    ' grid leads the recent colours, and the start reads them so (RenderHelpers.InitColorTables); only the colour
-    ' chooser's OK wrote them, so the pick was gone at the next start.
+    ' grid colours the title on OK and leads the recent colours, and the start reads them so (RenderHelpers.InitColorTables);
+    ' only the colour chooser's OK wrote them, so the pick was gone at the next start.
     <Fact>
     Public Sub PaletteColourPickIsInTheRecentColoursAtTheNextStart()
         Dim title As Charting2.TextLineStructure
@@ -1945,6 +1969,7 @@ Public Class ChartDialogTests
                 dialog.OkButton.PerformClick()
             End Sub))
         PlotHelpers.EditTextLine(New Button, title, "Title", 0)
+        Assert.Equal(AppGlobals.GridSettings.ArgbColors(11), title.Color)
         RenderHelpers.InitColorTables()
         Assert.Equal(AppGlobals.GridSettings.ArgbColors(11), AppGlobals.GridSettings.SecondaryFormats(1))
     End Sub
@@ -2854,6 +2879,19 @@ Public Class ChartDialogTests
         Assert.All(previews, Sub(preview) Assert.NotNull(preview))
         Assert.Equal(previews(1).Size, previews(2).Size)
         Assert.Equal(previews(3).Size, previews(0).Size)
+    End Sub
+
+    ' The tick mark dialog, as the chart editors' tick buttons open it (PlotHelpers.EditTickmarks), hands a length
+    ' changed in it back to the ticks' settings on OK.
+    <Fact>
+    Public Sub TickmarkDialogHandsTheChangeBackOnOk()
+        Dim plot As Charting2.ScatterPlotType
+        PlotHelpers.ApplyDefaults(plot)
+        Dim dialog As PASS_2010.TickmarksFrm = My.Forms.TickmarksFrm
+        Dim length As Integer = plot.AxisLeft.TickMajor.Length + 1
+        PressOkOnShown(dialog, Sub() dialog.Spin_Length.Value = length, dialog.OkBtn)
+        PlotHelpers.EditTickmarks(0, New Button, plot.AxisLeft.Line, plot.AxisLeft.TickMajor, "", 0, 0)
+        Assert.Equal(length, plot.AxisLeft.TickMajor.Length)
     End Sub
 
     ' The tick mark dialog's preview of a tick with its own fill (Custom) shows the tick's transparency, which the
