@@ -629,6 +629,28 @@ Public Class ReportTests
         Assert.Equal("Power", output.textControl1.Text)
     End Sub
 
+    ' File > Print opens the print dialog on the report, and File > Print Preview the print preview window (with no
+    ' printer here, a message follows the preview).
+    <Fact>
+    Public Sub PrintAndPrintPreviewItemsOpenTheirWindows()
+        Dim shown As New List(Of String)
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), closer As New Windows.Forms.Timer With {.Interval = 300}
+            output.textControl1.Text = "Power 0.8"
+            AddHandler closer.Tick, Sub()
+                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            shown.Add(If(TypeOf modal Is Windows.Forms.PrintPreviewDialog, "Preview", modal.Text))
+                                            modal.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            PrivateItem(output, "CurrentsSaveItem").PerformClick()
+            Assert.Equal({"Print"}, shown)
+            shown.Clear()
+            PrivateItem(output, "CurrentsClearItem").PerformClick()
+        End Using
+        Assert.Equal("Preview", shown.FirstOrDefault())
+    End Sub
+
     ' The Edit menu's Cut takes the selected text out of the report onto the clipboard.
     <Fact>
     Public Sub EditMenuCutMovesTheSelectionToTheClipboard()
