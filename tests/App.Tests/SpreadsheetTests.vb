@@ -382,6 +382,85 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' Cut empties the selected cell, Undo brings its value back and Redo empties it again, each through the sheet's undo
+    ' manager; Clear empties it too (the grid's menu, whose items share the Edit menu's handler).
+    <Fact>
+    Public Sub EditMenuCutUndoRedoAndClearActOnTheSelectedCell()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            StatTransferBridge.WriteCellValue(4.5, 1, 1, sheet)
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0, True)
+            sheet.Data_Menu_Cut.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            sheet.Data_Menu_Undo.PerformClick()
+            Assert.Equal(4.5, StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            sheet.Data_Menu_Redo.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            sheet.Data_Menu_Undo.PerformClick()
+            sheet.Data_Menu_Clear.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+        End Using
+    End Sub
+
+    ' Edit > Reset, File > New and the Reset button each take the sheet back to a new one: the value written is gone.
+    <Fact>
+    Public Sub ResetItemsAndButtonEmptyTheSheet()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            For Each reset As Action In {Sub() sheet.Menu_Edit_Reset.PerformClick(), Sub() CType(GetHidden(sheet, "_Menu_File_New"), System.Windows.Forms.ToolStripMenuItem).PerformClick(), Sub() sheet.Btn_DataResetTable.PerformClick()}
+                StatTransferBridge.WriteCellValue(4.5, 1, 1, sheet)
+                reset()
+                Assert.Null(StatTransferBridge.GetCellValue(sheet.FpSpread1_Sheet1, 1, 1))
+            Next
+        End Using
+    End Sub
+
+    ' While a cell is typed in, the Edit menu offers only what acts on the cell's text: its whole-sheet items (Rename and
+    ' Reset among them) are hidden, and come back when the typing ends.
+    <Fact>
+    Public Sub TypingInACellHidesTheWholeSheetItems()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            sheet.FpSpread1_Sheet1.SetActiveCell(0, 0)
+            Dim items() As System.Windows.Forms.ToolStripItem = {sheet.Menu_Edit_Rename, sheet.Menu_Edit_Reset}
+            CallHidden(sheet.FpSpread1, "OnKeyPress", New System.Windows.Forms.KeyPressEventArgs("7"c))
+            Assert.True(sheet.FpSpread1.EditMode)
+            Assert.All(items, Sub(item) Assert.False(item.Available))
+            CallHidden(sheet.FpSpread1, "EndCellEdit", True, True)
+            Assert.All(items, Sub(item) Assert.True(item.Available))
+        End Using
+    End Sub
+
+    ' Tab from the grid goes to the Reset button and Shift+Tab to the Close button (the form's ProcessCmdKey), rather
+    ' than from cell to cell.
+    <Fact>
+    Public Sub TabLeavesTheGridForItsButtons()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            For Each key In {System.Windows.Forms.Keys.Tab, System.Windows.Forms.Keys.Tab Or System.Windows.Forms.Keys.Shift}
+                sheet.FpSpread1.Focus()
+                Assert.True(CBool(CallHidden(sheet, "ProcessCmdKey", New System.Windows.Forms.Message, key)))
+                Assert.True(If(key = System.Windows.Forms.Keys.Tab, sheet.Btn_DataResetTable, sheet.Btn_Close).Focused)
+            Next
+        End Using
+    End Sub
+
+    ' The Close button hides a procedure's input sheet, which keeps its data for the procedure.
+    <Fact>
+    Public Sub CloseButtonHidesTheInputSheet()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            sheet.Btn_Close.PerformClick()
+            Assert.False(sheet.Visible)
+            Assert.False(sheet.IsDisposed)
+        End Using
+    End Sub
+
+    ' A double-click on a column header opens the rename dialog for that column, not the header's own editing.
+    <Fact>
+    Public Sub DoubleClickOnAColumnHeaderOpensTheRenameDialog()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            Dim args As FarPoint.Win.Spread.CellClickEventArgs = CType(Activator.CreateInstance(GetType(FarPoint.Win.Spread.CellClickEventArgs), HiddenMember, Nothing, {True}, Nothing), FarPoint.Win.Spread.CellClickEventArgs)
+            Assert.Equal(1, ModalForms.CountClosedWhile(Sub() CallHidden(sheet, "Context_Menu_Cell_Click", sheet.FpSpread1, args)))
+            Assert.True(args.Cancel)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportOfAMissingFileFails()
         Using target As PASS_2010.SpreadsheetFrm = NewSheet()
