@@ -31,6 +31,39 @@ Public Class FormsTests
         End Using
     End Sub
 
+    ' File > Exit closes the program's windows (LicenseChecker.CloseAllWindows), first asking to save the report with
+    ' changes; answered Cancel there, nothing closes.
+    <Fact>
+    Public Sub ExitItemAsksToSaveTheChangedReport()
+        Dim output As PASS_2010.OutputFrm = Charting.AppGlobals.OutputForm, index As Integer = Charting.AppGlobals.FileIndex
+        Using main As New PASS_2010.PassFrm, report As New PASS_2010.OutputFrm(Charting.ScreenLayoutHelper.DpiMode.SystemAware, 0)
+            Try
+                Charting.AppGlobals.OutputForm = report
+                Charting.AppGlobals.FileIndex = 0
+                report._fileHandler.DocumentDirty = True
+                Assert.Equal(1, ModalForms.CountClosedWhile(Sub() main.menuHomeExit.PerformClick(), answer:="Cancel"))
+                Assert.True(report._fileHandler.DocumentDirty)
+            Finally
+                Charting.AppGlobals.OutputForm = output
+                Charting.AppGlobals.FileIndex = index
+            End Try
+        End Using
+    End Sub
+
+    ' View > Expand All opens every category of the main window's tree, View > Collapse All closes them all.
+    <Fact>
+    Public Sub ViewItemsExpandAndCollapseTheWholeTree()
+        Using main As New PASS_2010.PassFrm
+            GetType(PASS_2010.PassFrm).GetMethod("BuildTreeNodes", HiddenMember, Nothing, Type.EmptyTypes, Nothing).Invoke(main, Nothing)
+            Dim categories = main.Tree.Nodes.Cast(Of TreeNode)().Where(Function(n) n.Nodes.Count > 0).ToList()
+            Assert.NotEmpty(categories)
+            main.MenuItemTwo.PerformClick()
+            Assert.True(categories.All(Function(n) n.IsExpanded))
+            main.MenuItemThree.PerformClick()
+            Assert.True(categories.All(Function(n) Not n.IsExpanded))
+        End Using
+    End Sub
+
     ' The main window's tool bar keeps its show/hide toggle (Button01, OnToggleToolbarClick) as the window is
     ' sized: OnFormResize hides only what stands within 10 pixels of PrintButton or SaveButton. (The window's
     ' Load stops at hidden texts, so its tool bar is shown in a window of its size and the handler is called

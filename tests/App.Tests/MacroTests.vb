@@ -142,6 +142,22 @@ Public Class MacroTests
         Assert.Equal({"2 5", "3 5"}, File.ReadAllLines(saved).Skip(1))
     End Sub
 
+    ' Cancel Recording stops the recording and shows the whole dialog again in place of the recording bar.
+    <Fact>
+    Public Sub CancelledRecordingShowsTheDialogAgain()
+        AppGlobals.ColorSettings.MacroFolder = folder
+        MacroRunner.InitializeCounters()
+        Using macros As New PASS_2010.MacroFrm
+            macros.Show()
+            macros.TemplateNameBox.Text = "dropped"
+            macros.RecordButton.PerformClick()
+            MacroRunner.WriteLogEntry(5)
+            macros.CancelRecordingButton.PerformClick()
+            Assert.True(macros.CloseButton.Visible)
+            Assert.False(macros.CancelRecordingButton.Visible)
+        End Using
+    End Sub
+
     ' Save Macro Set: the macro it names is the one Tools > Macros > Play runs, in the main window's menu and in each
     ' open procedure window's menu.
     <Fact>

@@ -334,6 +334,34 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' The favourites dialog's Move Up, Move Down and Remove move and take off the chosen favourite, and OK keeps the
+    ' list as it then stands: 3 4 5 with 5 moved up, 3 moved down and the last removed is 5 3.
+    <Fact>
+    Public Sub FavouritesMovedAndRemovedAreKeptOnOk()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Try
+            AppGlobals.IndexC = {3, 3, 4, 5}
+            For proc As Integer = 3 To 5
+                AppGlobals.RegionRecords(proc).Name = "Proc" & proc
+            Next
+            OnFavouritesDialog(Sub(dialog)
+                                   dialog.FavoritesListBox.SelectedIndex = 2
+                                   dialog.MoveUpButton.PerformClick()
+                                   dialog.FavoritesListBox.SelectedIndex = 0
+                                   dialog.MoveDownButton.PerformClick()
+                                   dialog.FavoritesListBox.SelectedIndex = 2
+                                   dialog.RemoveButton.PerformClick()
+                                   dialog.OKButton.PerformClick()
+                               End Sub)
+            Assert.Equal({2, 5, 3}, AppGlobals.IndexC)
+        Finally
+            For proc As Integer = 3 To 5
+                AppGlobals.RegionRecords(proc).Name = Nothing
+            Next
+            AppGlobals.IndexC = favourites
+        End Try
+    End Sub
+
     ' Customize Favorites: a procedure added in the favourites dialog is in the main window's
     ' Favorites list, its tool bar's Favorites drop-down and its Favorites node (30), and in the
     ' dialog's list when it opens again.
@@ -395,6 +423,31 @@ Public Class OptionsTests
             AppGlobals.RegionRecords(3).Name = Nothing
             AppGlobals.IndexC = favourites
             AppGlobals.IndexD = recent
+        End Try
+    End Sub
+
+    ' A procedure button's context items: Load opens its procedure as the button does (73, the data spreadsheet, here),
+    ' and PDF opens the procedure's document through ShellHelper.OpenPath. (A list holding 73 stops at hidden texts, so
+    ' the button is pressed as the lists make it.)
+    <Fact>
+    Public Sub ButtonContextItemsOpenTheProcedureAndItsDocument()
+        Dim mark As String = Path.Combine(folder, "opened")
+        Dim main As PASS_2010.PassFrm = MyServices.Forms.GetPassForm()
+        Try
+            AppGlobals.RegionRecords(73).Name = "Proc73"
+            AppGlobals.RegionRecords(73).DocumentName = "Proc73"
+            AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+            MarkingDocument.Write(AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & "Proc73" & StringTable5.GetResourceId(310787), mark)
+            MyServices.Forms.GetSpreadsheetForm().Hide()
+            CallHidden(main, "OnProcButtonMouseDown", New Global.Controls.ButtonOrange With {.Text = "Proc73"}, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 5, 5, 0))
+            CallHidden(main, "OnMenuItemClick", main.ViewMenu, EventArgs.Empty)
+            Assert.True(MyServices.Forms.GetSpreadsheetForm().Visible)
+            CallHidden(main, "OnMenuItemClick", main.DoeGroup, EventArgs.Empty)
+            Assert.True(MarkingDocument.WasOpened(mark))
+        Finally
+            MyServices.Forms.GetSpreadsheetForm().Hide()
+            AppGlobals.RegionRecords(73).Name = Nothing
+            AppGlobals.RegionRecords(73).DocumentName = Nothing
         End Try
     End Sub
 

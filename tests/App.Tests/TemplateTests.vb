@@ -146,7 +146,7 @@ Public Class TemplateTests
 
     ' Load Example: the dialog lists the templates named in ReportTitle/ExampleTemplates_<id>, one
     ' a line with the name in its first comma-separated field, its quotes and the blanks and tabs
-    ' around it left out (a name in quotes keeps its commas); the one chosen opens like a saved template.
+    ' around it left out (a name in quotes keeps its commas); the one double-clicked opens like a saved template.
     <Fact>
     Public Sub ChosenExampleTemplateOpens()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "examples-" & Guid.NewGuid().ToString("N"))
@@ -167,7 +167,8 @@ Public Class TemplateTests
                                             picker.Stop()
                                             listed = String.Join(";", dialog.TemplatesListBox.Items.Cast(Of String)())
                                             dialog.TemplatesListBox.SelectedIndex = 1
-                                            dialog.OkButton.PerformClick()
+                                            CallHidden(dialog.TemplatesListBox, "OnDoubleClick", EventArgs.Empty)
+                                            If dialog.DialogResult <> Windows.Forms.DialogResult.OK Then dialog.CancelButton.PerformClick()
                                         End Sub
                 picker.Start()
                 Assert.Equal(Windows.Forms.DialogResult.OK, dialog.ShowDialog())
