@@ -648,10 +648,36 @@ Public Class ToolTests
             Assert.Equal("1", f.ExpectedTextBox.Text)
             Assert.Equal(0.3729985, CDbl(f.SampleTextBox.Text), 6)
             Assert.Equal(Math.Sqrt(0.7936507936507936 / 100), CDbl(f.ResultTextBox.Text), 9)
+            ' Its copy button puts the result on the clipboard.
+            f.ButtonOne.PerformClick()
+            Assert.Equal(f.ResultTextBox.Text.Trim(), Windows.Forms.Clipboard.GetText())
             ' Counts that are not numbers leave a table of one row, which has no test: the results are blank.
             StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 1, "x")
             StatTransferBridge.SetCellValue(f.ActiveSheet, 2, 2, "x")
             Assert.Equal("", f.SampleTextBox.Text)
+            ' Its reset button empties the table.
+            f.CalculateButton.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(f.ActiveSheet, 1, 1))
+        End Using
+    End Sub
+
+    ' Goodness of fit: counts 10 20 30 against equal weights expect 20 each, chi-square 10 on 2 df, p = exp(-5). Its copy
+    ' button puts the result on the clipboard, its reset button empties the table.
+    <Fact>
+    Public Sub ChiSquareGoodnessOfFitAgainstEqualWeights()
+        Using f As New PASS_2010.ChiSquareFrm
+            f.Show()
+            f.MainTabs.SelectedIndex = 1
+            For row As Integer = 1 To 3
+                StatTransferBridge.SetCellValue(f.SheetView, row, 1, 10 * row)
+                StatTransferBridge.SetCellValue(f.SheetView, row, 2, 1)
+            Next
+            Assert.Equal("2", f.TextBoxFive.Text)
+            Assert.Equal(Math.Exp(-5), CDbl(f.TextBoxThree.Text), 9)
+            f.ButtonThree.PerformClick()
+            Assert.Equal(f.TextBoxFour.Text.Trim(), Windows.Forms.Clipboard.GetText())
+            f.ButtonTwo.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(f.SheetView, 1, 1))
         End Using
     End Sub
 
@@ -669,6 +695,23 @@ Public Class ToolTests
             ' A value that is not a number changes nothing.
             f.CodeTextBox.Text = "abc"
             Assert.Equal(hazard, CDbl(f.FilterTextBox.Text), 12)
+            ' Its reset button puts the survival of 0.5 back.
+            f.BackButton.PerformClick()
+            Assert.Equal(0.5, CDbl(f.CodeTextBox.Text))
+        End Using
+    End Sub
+
+    ' The cost page: a cost of 6 for the main unit is 0.5 for each of its 12 sub-units; the page's reset button puts
+    ' the main unit's cost of 1 back.
+    <Fact>
+    Public Sub SurvivalConversionsCostPageSharesTheCostOverTheSubUnits()
+        Using f As New PASS_2010.SurviveFrm
+            f.Show()
+            f.PageTabs.SelectedIndex = 1
+            f.CodeTextBox2.Text = "6"
+            Assert.Equal(0.5, CDbl(f.NameTextBox2.Text), 12)
+            f.NextButton.PerformClick()
+            Assert.Equal(1.0, CDbl(f.CodeTextBox2.Text))
         End Using
     End Sub
 
@@ -721,6 +764,26 @@ Public Class ToolTests
             AppGlobals.AnalysisData.ScalingActive = False
             AppGlobals.AnalysisData.ScaleFactorX = 1
             AppGlobals.AnalysisData.ScaleFactorY = 1
+        End Try
+    End Sub
+
+    ' Each calculator's Add to Favorites button puts the calculator's number on the favourites, once however often it is
+    ' pressed: the probability calculator 72, the table of means 75, the SD estimator 137, the chi-square 138, the odds
+    ' ratio 144 and the survival conversion 305.
+    <Fact>
+    Public Sub CalculatorsAddThemselvesToTheFavouritesOnce()
+        Dim favourites() As Integer = AppGlobals.IndexC
+        Try
+            ReDim AppGlobals.IndexC(0)
+            Using probability As New PASS_2010.ProbCalcFrm, means As New PASS_2010.Means2SmFrm, sd As New PASS_2010.SigmaFrm, chiSquare As New PASS_2010.ChiSquareFrm, odds As New PASS_2010.OddsRatioFrm, survival As New PASS_2010.SurviveFrm
+                For Each button As Windows.Forms.Control In {probability.OrangeButton, means.OrangeButtonThree, sd.PrimaryButton, chiSquare.Btn_AddtoFav, odds.AddToFavButton, survival.SubmitButton}
+                    Click(button)
+                    Click(button)
+                Next
+            End Using
+            Assert.Equal({6, 72, 75, 137, 138, 144, 305}, AppGlobals.IndexC)
+        Finally
+            AppGlobals.IndexC = favourites
         End Try
     End Sub
 
