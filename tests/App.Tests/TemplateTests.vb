@@ -359,6 +359,12 @@ Public Class TemplateTests
 
             Assert.Equal(1, panel.CurrentIndex)
             Assert.True(panel.SpreadsheetEnabled)
+            ' Tools > Spreadsheet shows the sheet the Load would create.
+            Using sheet As New PASS_2010.SpreadsheetFrm(PASS_2010.SpreadsheetDataType.Input)
+                panel.Spreadsheet = sheet
+                panel.Menu_Tools_Spreadsheet.PerformClick()
+                Assert.True(sheet.Visible)
+            End Using
         End Using
     End Sub
 

@@ -409,6 +409,10 @@ Public Class ToolTests
             CallHidden(f, "ProcessCmdKey", New Windows.Forms.Message, Windows.Forms.Keys.Tab)
             Assert.True(f.SaveButton.Focused)
             Assert.NotSame(f.DataSpread, f.GetNextControl(f.SaveButton, True))
+            ' The button empties the grid.
+            StatTransferBridge.SetCellValue(f.DataSheet, 1, 1, 3)
+            f.SaveButton.PerformClick()
+            Assert.Null(StatTransferBridge.GetCellValue(f.DataSheet, 1, 1))
         End Using
     End Sub
 
@@ -504,6 +508,11 @@ Public Class ToolTests
             Assert.Equal(2.5, CDbl(f.NameTextBox.Text), 6)
             Assert.Equal(1.5, CDbl(f.RemarkTextBox.Text), 6)
             Assert.Equal(0.5, CDbl(f.CodeTextBox.Text), 6)
+            ' The copy button beside the rows' SD puts it on the clipboard; Reset empties the table.
+            f.SaveButton.PerformClick()
+            Assert.Equal(f.NameTextBox.Text.Trim(), Windows.Forms.Clipboard.GetText())
+            f.CancelButton.PerformClick()
+            Assert.Equal(0, f.DataSheetView.NonEmptyRowCount)
         End Using
     End Sub
 
@@ -594,6 +603,21 @@ Public Class ToolTests
             f.SecondTextBox.Text = "1.5"
             Assert.Equal(-1.7E+308, OddsRatioField(f, "_oddsRatio"))
             Assert.Equal("", f.InputTextBox.Text)
+            ' The reset button beside the two boxes puts their defaults back.
+            f.Button1.PerformClick()
+            Assert.Equal(StringTable5.GetResourceId(30058), f.SecondTextBox.Text)
+        End Using
+    End Sub
+
+    ' Proportion 0.2 and odds ratio 4 (the first option): the second proportion is 4 * 0.2 / (0.8 + 4 * 0.2) = 0.5.
+    <Fact>
+    Public Sub OddsRatioGivesTheSecondProportionFromTheFirstAndTheRatio()
+        Using f As New PASS_2010.OddsRatioFrm
+            f.Show()
+            f.FirstRadioButton.Checked = True
+            f.SecondTextBox.Text = "0.2"
+            f.ValueTextBox.Text = "4"
+            Assert.Equal(0.5, OddsRatioField(f, "_orInput2Value"), 10)
         End Using
     End Sub
 
@@ -623,11 +647,15 @@ Public Class ToolTests
     Public Sub OddsRatioWithARatioOfZeroLeavesTheFirstBlank()
         Using f As New PASS_2010.OddsRatioFrm
             f.Show()
+            f.OptionsTabs.SelectedIndex = 1
             f.RadioButton8.Checked = True
             f.TextBox3.Text = "0"
             f.TextBox4.Text = "0"
             Assert.Equal("", f.TextBox2.Text)
             Assert.Equal("", f.TextBox1.Text)
+            ' The reset button beside the two boxes puts their defaults back: the second proportion and the ratio.
+            f.Button2.PerformClick()
+            Assert.Equal(StringTable5.GetResourceId(83599), f.TextBox4.Text)
         End Using
     End Sub
 
