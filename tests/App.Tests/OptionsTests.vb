@@ -12,11 +12,12 @@ Public Class OptionsTests
         EmptyHelpTables()
     End Sub
 
-    ' The options dialog closed by its close box, not OK, saves nothing: the changed option isn't
-    ' read at the next start.
+    ' The options dialog closed by its close box or its Cancel button, not OK, saves nothing: the changed
+    ' option isn't read at the next start.
     <Fact>
     Public Sub OptionChangedAndClosedIsNotSaved()
         Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Close()))
+        Assert.NotEqual(37, OptionReadAfterClosing(Sub(options) options.Button1.PerformClick()))
     End Sub
 
     ' Options changed and closed with OK are read at the next start: a number box's value (SpinBox4, the sheet's

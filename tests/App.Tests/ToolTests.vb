@@ -455,6 +455,20 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' The close button of each of the other calculators closes its window too.
+    <Fact>
+    Public Sub CalculatorsCloseButtonsCloseThem()
+        Dim probability As New PASS_2010.ProbCalcFrm, means As New PASS_2010.Means2SmFrm, chiSquare As New PASS_2010.ChiSquareFrm, odds As New PASS_2010.OddsRatioFrm, survival As New PASS_2010.SurviveFrm
+        Dim forms() As Windows.Forms.Form = {probability, means, chiSquare, odds, survival}
+        Dim buttons() As Windows.Forms.Button = {probability.ActionButton, means.ConfirmButton, chiSquare.RunButton, odds.ActionButton, survival.ActionButton}
+        For k As Integer = 0 To forms.Length - 1
+            forms(k).Show()
+            buttons(k).PerformClick()
+            Assert.True(forms(k).IsDisposed, forms(k).Name)
+            forms(k).Dispose()
+        Next
+    End Sub
+
     ' The probability calculator placed as its Load places it (580 by 738, no stored size) shows its foot
     ' strip's close button where the user can press it: the Load sizes its inner page (PanelNC2) to the
     ' scrolling panel around it (PanelNC1), which keeps clear of the foot strip.
