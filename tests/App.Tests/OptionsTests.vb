@@ -224,6 +224,69 @@ Public Class OptionsTests
         End Try
     End Sub
 
+    ' View > the side panel item of a procedure window (SixthMenuItem, PanelFrm.ToggleViewMode) hides the side panel,
+    ' offers to show it, and the choice is read at the next start; its next click shows the panel again. View > the pin
+    ' item (FifthMenuItem, ToggleEditPanel) turns the main panel and the bottom one in turn, its caption following.
+    <Fact>
+    Public Sub ProcedureWindowViewItemsToggleTheirPanels()
+        Dim status As Integer = AppGlobals.StatusCode
+        Try
+            AppGlobals.StatusCode = 1
+            Using panel As New PASS_2010.PanelFrm, host As New Windows.Forms.Form
+                ' The window's Load stops at hidden texts, so the side panel is shown in a window of its own.
+                host.Controls.Add(panel.SidePanel)
+                host.Show()
+                panel.SixthMenuItem.PerformClick()
+                Assert.False(panel.SidePanel.Visible)
+                Assert.Equal(StringTable5.GetResourceId(137426), panel.SixthMenuItem.Text)
+                AppGlobals.StatusCode = 1
+                LicenseChecker.LoadSettings()
+                Assert.Equal(0, AppGlobals.StatusCode)
+                panel.SixthMenuItem.PerformClick()
+                Assert.True(panel.SidePanel.Visible)
+                panel.FifthMenuItem.PerformClick()
+                Assert.Equal(StringTable5.GetResourceId(93049), panel.FifthMenuItem.Text)
+                panel.FifthMenuItem.PerformClick()
+                Assert.Equal(StringTable5.GetResourceId(137467), panel.FifthMenuItem.Text)
+            End Using
+        Finally
+            AppGlobals.StatusCode = status
+        End Try
+    End Sub
+
+    ' The options dialog's font button (OkButton) opens the text-format dialog under its title (87850,
+    ' PlotHelpers.EditTextFormat); the data and temporary folders' Set buttons open a folder dialog showing their
+    ' descriptions (87873, 87942; FileUtilities.BrowseForFolder). A timer closes each, as its close box does.
+    <Fact>
+    Public Sub FontAndFolderButtonsOpenTheirDialogs()
+        Dim shown As New List(Of String()), names() As String = AppGlobals.NameList
+        AppGlobals.TimeStamp = 0
+        ' With the help texts' table the dialog's Load runs to its end, where the buttons start to answer.
+        ReDim AppGlobals.NameList(99999)
+        ' The text-format dialog draws its buttons from the fill patterns, which the start sets.
+        PlotParameterReader.InitializeFills()
+        Using options As PASS_2010.OptionsFrm = ShownOptions(), closer As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler closer.Tick, Sub()
+                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            closer.Stop()
+                                            shown.Add({modal.Text}.Concat(Descendants(modal).Select(Function(c) c.Text)).ToArray())
+                                            modal.Close()
+                                        Next
+                                    End Sub
+            For Each button As Windows.Forms.Button In {options.OkButton, options.ChangeUserDataDirButton, options.ChangeTempDataDirButton}
+                closer.Start()
+                ' Raised as the mouse raises it: the folder buttons' tab isn't the one shown.
+                Click(button)
+            Next
+        End Using
+        AppGlobals.NameList = names
+        Assert.Equal(3, shown.Count)
+        Assert.Equal(StringTable5.GetResourceId(87850), shown(0)(0))
+        Assert.Contains(StringTable5.GetResourceId(87873), shown(1))
+        Assert.Contains(StringTable5.GetResourceId(87942), shown(2))
+    End Sub
+
+
     ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
     ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
     <Fact>
