@@ -275,8 +275,9 @@ Public Class FormsTests
     End Sub
 
     ' Help > Serial Number and Help > Citation in the main window open the registration and citation dialogs
-    ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by a timer that
-    ' runs in its modal loop. The registration dialog re-checks the licence of a first start as it loads.
+    ' (MenuCommands.HelpMenuClicked, ShowDialogAndDispose and ShowAndDispose), each closed here by its Close button
+    ' from a timer that runs in its modal loop; one the button left open is seen again and closed by its close box. The
+    ' registration dialog re-checks the licence of a first start as it loads.
     <Fact>
     Public Sub SerialNumberAndCitationItemsOpenTheirDialogs()
         Charting.AppGlobals.PageLayoutSettings = New Charting.Codes.PageLayout2
@@ -288,8 +289,8 @@ Public Class FormsTests
         Using closer As New Timer With {.Interval = 300}
             AddHandler closer.Tick, Sub()
                                         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                            closer.Stop()
-                                            opened.Add(dialog.GetType()) : dialog.Close()
+                                            If opened.LastOrDefault() Is dialog.GetType() Then dialog.Close() Else Click(Descendants(dialog).First(Function(c) c.Name = "Btn_Close"))
+                                            opened.Add(dialog.GetType())
                                         Next
                                     End Sub
             For Each item As ToolStripMenuItem In {main.Menu_Help_SerialNumber, main.Menu_Help_Citation}
@@ -300,6 +301,38 @@ Public Class FormsTests
         IO.File.Delete(Charting.AppGlobals.StatusText)
         Charting.AppGlobals.StatusText = layoutFileBefore
         Assert.Equal({GetType(PASS_2010.RegistrationFrm), GetType(PASS_2010.CitationFrm)}, opened)
+    End Sub
+
+    ' The registration dialog's link (LinkLabel1) and its title bar's help button open their documents through
+    ' ShellHelper.OpenPath, which names a missing document in a message under title 486; the link is then marked
+    ' visited. The dialog's Load re-checks the licence, so the link's and button's events are raised on it as built.
+    <Fact>
+    Public Sub RegistrationLinkAndHelpButtonReachTheirDocuments()
+        Dim titles() As String = Charting.AppGlobals.TitleList
+        Dim shown As New List(Of String)
+        Dim dialog As New PASS_2010.RegistrationFrm
+        Try
+            ReDim Charting.AppGlobals.TitleList(486)
+            Charting.AppGlobals.TitleList(486) = "help-" & Guid.NewGuid().ToString("N")
+            Charting.AppGlobals.ReportSubtitle = IO.Path.Combine(IO.Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
+            Using closer As New Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If open.Modal Then shown.Add(open.Text) : open.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                GetType(LinkLabel).GetMethod("OnLinkClicked", HiddenMember).Invoke(dialog.LinkLabel1, {New LinkLabelLinkClickedEventArgs(New LinkLabel.Link())})
+                closer.Start()
+                GetType(Form).GetMethod("OnHelpButtonClicked", HiddenMember).Invoke(dialog, {New System.ComponentModel.CancelEventArgs()})
+            End Using
+            Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown)
+            Assert.True(dialog.LinkLabel1.LinkVisited)
+        Finally
+            dialog.Dispose()
+            Charting.AppGlobals.TitleList = titles
+        End Try
     End Sub
 
     ' The scatter-plot editor's button strip: Tab from Cancel takes its help pair as it stands, the PDF button left of
