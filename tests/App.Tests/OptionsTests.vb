@@ -286,7 +286,6 @@ Public Class OptionsTests
         Assert.Contains(StringTable5.GetResourceId(87942), shown(2))
     End Sub
 
-
     ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
     ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
     <Fact>
