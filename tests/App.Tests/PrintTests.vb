@@ -33,6 +33,39 @@ Public Class PrintTests
         End Try
     End Sub
 
+    ' The print window's own Print button opens the print dialog on its page, and its Preview button the print preview
+    ' window (with no printer here, a message follows the preview).
+    <Fact>
+    Public Sub PrintWindowsPrintAndPreviewButtonsOpenTheirWindows()
+        Dim savedInput As String = AppGlobals.InputPath
+        AppGlobals.InputPath = folder
+        AppGlobals.AnalysisData.DpiX = 96
+        Dim shown As New List(Of String)
+        Using picture As New PASS_2010.BigPicFrm, closer As New Timer With {.Interval = 300}
+            ShowSlotSevenPicture(picture)
+            AddHandler closer.Tick, Sub()
+                                        For Each modal In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso TypeOf f IsNot PASS_2010.PrintingFrm).ToList()
+                                            shown.Add(If(TypeOf modal Is PrintPreviewDialog, "Preview", modal.Text))
+                                            modal.Close()
+                                        Next
+                                    End Sub
+            ' Runs inside the print window's modal loop.
+            picture.BeginInvoke(Sub()
+                                    Dim printWindow = Application.OpenForms.OfType(Of PASS_2010.PrintingFrm)().First()
+                                    closer.Start()
+                                    printWindow.PrintButton.PerformClick()
+                                    printWindow.PreviewButton.PerformClick()
+                                    printWindow.Close()
+                                End Sub)
+            Try
+                picture.PrintButton.PerformClick()
+            Finally
+                AppGlobals.InputPath = savedInput
+            End Try
+        End Using
+        Assert.Equal({"Print", "Preview"}, shown.Take(2))
+    End Sub
+
     ' The print window's File > Print to PDF writes its page, the slot's picture, to a PDF file of the name given.
     <Fact>
     Public Sub PrintWindowPrintsToAPdfFileOfTheNameGiven()

@@ -699,6 +699,15 @@ Public Class ReportTests
         Return CType(output.GetType().GetProperty(name, HiddenMember).GetValue(output), Windows.Forms.ToolStripMenuItem)
     End Function
 
+    ' File > Close closes a numbered output window. (Shown, its Load would stop at the window menu's hidden names, and
+    ' the error closes every window; not shown, it is closed without its closing's events.)
+    <Fact>
+    Public Sub CloseItemClosesANumberedWindow()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.PerMonitorAware, 1)
+        output.ClickMenuItem4.PerformClick()
+        Assert.True(output.IsDisposed)
+    End Sub
+
     ' Clear in a numbered output window with unsaved changes asks whether to save them (PromptForSave):
     ' answered Cancel (the question closed), the report stays as it was and still counts as unsaved.
     <Fact>

@@ -451,6 +451,22 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' The Help button opens the sheet's help document and the PDF button its user guide, through the Help menu's items
+    ' and ShellHelper.OpenPath; the documents here are scripts that leave a mark when they are opened.
+    <Fact>
+    Public Sub HelpAndPdfButtonsOpenTheirDocuments()
+        AppGlobals.ReportSubtitle = Path.Combine(folder, "docs")
+        For Each document In {"Spreadsheet", "Spreadsheet.pdf"}
+            MarkingDocument.Write(AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & document & StringTable5.GetResourceId(310787), Path.Combine(folder, document))
+        Next
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            sheet.Btn_Help.PerformClick()
+            Assert.True(MarkingDocument.WasOpened(Path.Combine(folder, "Spreadsheet")))
+            sheet.Btn_PDF.PerformClick()
+            Assert.True(MarkingDocument.WasOpened(Path.Combine(folder, "Spreadsheet.pdf")))
+        End Using
+    End Sub
+
     ' A double-click on a column header opens the rename dialog for that column, not the header's own editing.
     <Fact>
     Public Sub DoubleClickOnAColumnHeaderOpensTheRenameDialog()

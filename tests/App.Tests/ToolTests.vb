@@ -829,6 +829,25 @@ Public Class ToolTests
         End Try
     End Sub
 
+    ' Each calculator's PDF and Help buttons open their documents through ShellHelper.OpenPath (the Help buttons through
+    ' LabelFormatter.ApplyLabelTemplate); the documents here are scripts that leave a mark when they are opened. The
+    ' survival conversion's two buttons both name the document of no name.
+    <Fact>
+    Public Sub CalculatorsPdfAndHelpButtonsOpenTheirDocuments()
+        AppGlobals.ReportSubtitle = IO.Path.Combine(folder, "docs")
+        Dim mark As String = IO.Path.Combine(folder, "opened")
+        Using probability As New PASS_2010.ProbCalcFrm, means As New PASS_2010.Means2SmFrm, sd As New PASS_2010.SigmaFrm, chiSquare As New PASS_2010.ChiSquareFrm, odds As New PASS_2010.OddsRatioFrm, survival As New PASS_2010.SurviveFrm
+            Dim buttons() As Windows.Forms.Control = {probability.ButtonOrange_HelpPDF, probability.ButtonOrange_Help, means.OrangeButtonOne, means.OrangeButtonTwo, sd.SecondaryButton, sd.TertiaryButton, chiSquare.Btn_PDF, chiSquare.Btn_Help, odds.PdfButton, odds.HelpButton, survival.CancelButton, survival.PrintButton}
+            Dim documents() As Integer = {268341, 268512, 80298, 80281, 136390, 295864, 15404, 15469, 83512, 83641, 0, 0}
+            For k As Integer = 0 To buttons.Length - 1
+                MarkingDocument.Write(AppGlobals.ReportSubtitle & StringTable5.GetResourceId(21941) & If(documents(k) = 0, "", StringTable5.GetResourceId(documents(k))) & StringTable5.GetResourceId(310787), mark)
+                Click(buttons(k))
+                Assert.True(MarkingDocument.WasOpened(mark), buttons(k).Name)
+                IO.File.Delete(mark)
+            Next
+        End Using
+    End Sub
+
     ' A tool opened as the main window's buttons and lists open it (PanelModule.OpenSelectedForm), and the Tools menu's
     ' Play of a macro whose file is gone, run under the wait cursor; Mono keeps a cursor set through Cursor.Current over
     ' every window until it is set again, so each puts the default back when it is done.
