@@ -309,25 +309,17 @@ Public Class FormsTests
     <Fact>
     Public Sub RegistrationLinkAndHelpButtonReachTheirDocuments()
         Dim titles() As String = Charting.AppGlobals.TitleList
-        Dim shown As New List(Of String)
+        Dim shown As New List(Of Form)
         Dim dialog As New PASS_2010.RegistrationFrm
         Try
             ReDim Charting.AppGlobals.TitleList(486)
             Charting.AppGlobals.TitleList(486) = "help-" & Guid.NewGuid().ToString("N")
             Charting.AppGlobals.ReportSubtitle = IO.Path.Combine(IO.Path.GetTempPath(), "help-" & Guid.NewGuid().ToString("N"))
-            Using closer As New Timer With {.Interval = 300}
-                AddHandler closer.Tick, Sub()
-                                            closer.Stop()
-                                            For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                                If open.Modal Then shown.Add(open.Text) : open.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
-                GetType(LinkLabel).GetMethod("OnLinkClicked", HiddenMember).Invoke(dialog.LinkLabel1, {New LinkLabelLinkClickedEventArgs(New LinkLabel.Link())})
-                closer.Start()
-                GetType(Form).GetMethod("OnHelpButtonClicked", HiddenMember).Invoke(dialog, {New System.ComponentModel.CancelEventArgs()})
-            End Using
-            Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown)
+            ModalForms.CountClosedWhile(Sub()
+                                            GetType(LinkLabel).GetMethod("OnLinkClicked", HiddenMember).Invoke(dialog.LinkLabel1, {New LinkLabelLinkClickedEventArgs(New LinkLabel.Link())})
+                                            GetType(Form).GetMethod("OnHelpButtonClicked", HiddenMember).Invoke(dialog, {New System.ComponentModel.CancelEventArgs()})
+                                        End Sub, closedWindows:=shown)
+            Assert.Equal({Charting.AppGlobals.TitleList(486), Charting.AppGlobals.TitleList(486)}, shown.Select(Function(w) w.Text))
             Assert.True(dialog.LinkLabel1.LinkVisited)
         Finally
             dialog.Dispose()

@@ -633,22 +633,15 @@ Public Class ReportTests
     ' printer here, a message follows the preview).
     <Fact>
     Public Sub PrintAndPrintPreviewItemsOpenTheirWindows()
-        Dim shown As New List(Of String)
-        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0), closer As New Windows.Forms.Timer With {.Interval = 300}
+        Dim shown As New List(Of Windows.Forms.Form)
+        Using output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
             output.textControl1.Text = "Power 0.8"
-            AddHandler closer.Tick, Sub()
-                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                            shown.Add(If(TypeOf modal Is Windows.Forms.PrintPreviewDialog, "Preview", modal.Text))
-                                            modal.Close()
-                                        Next
-                                    End Sub
-            closer.Start()
-            PrivateItem(output, "CurrentsSaveItem").PerformClick()
-            Assert.Equal({"Print"}, shown)
+            ModalForms.CountClosedWhile(Sub() PrivateItem(output, "CurrentsSaveItem").PerformClick(), closedWindows:=shown)
+            Assert.Equal({"Print"}, shown.Select(Function(w) w.Text))
             shown.Clear()
-            PrivateItem(output, "CurrentsClearItem").PerformClick()
+            ModalForms.CountClosedWhile(Sub() PrivateItem(output, "CurrentsClearItem").PerformClick(), closedWindows:=shown)
         End Using
-        Assert.Equal("Preview", shown.FirstOrDefault())
+        Assert.IsType(Of Windows.Forms.PrintPreviewDialog)(shown.FirstOrDefault())
     End Sub
 
     ' The Edit menu's Cut takes the selected text out of the report onto the clipboard.
@@ -696,7 +689,7 @@ Public Class ReportTests
 
     ' The window's menu item of the given name, which the window keeps private.
     Private Shared Function PrivateItem(ByVal output As OutputFrm, ByVal name As String) As Windows.Forms.ToolStripMenuItem
-        Return CType(output.GetType().GetProperty(name, HiddenMember).GetValue(output), Windows.Forms.ToolStripMenuItem)
+        Return CType(GetHidden(output, "_" & name), Windows.Forms.ToolStripMenuItem)
     End Function
 
     ' File > Close closes a numbered output window. (Shown, its Load would stop at the window menu's hidden names, and
