@@ -286,6 +286,48 @@ Public Class OptionsTests
         Assert.Contains(StringTable5.GetResourceId(87942), shown(2))
     End Sub
 
+    ' The data and temporary folders' Set buttons (OptionsFrm.HandleButtonClick, FileUtilities.BrowseForFolder): a folder
+    ' chosen in the folder dialog and taken with OK shows in the folder's label. The dialog's tree is opened as a user
+    ' opens it, from the desktop through My Computer (MyComputer://) and the disk down to the folder, each node known
+    ' by its path (RealPath).
+    <Fact>
+    Public Sub FolderChosenInTheFolderDialogShowsInItsLabel()
+        Dim names() As String = AppGlobals.NameList, steps As New List(Of String) From {Directory.CreateDirectory(Path.Combine(folder, "chosen")).FullName}
+        Do While Path.GetDirectoryName(steps(0)) IsNot Nothing
+            steps.Insert(0, Path.GetDirectoryName(steps(0)))
+        Loop
+        steps.Insert(0, "MyComputer://")
+        AppGlobals.TimeStamp = 0
+        ' With the help texts' table the dialog's Load runs to its end, where the buttons start to answer.
+        ReDim AppGlobals.NameList(99999)
+        Try
+            Using options As PASS_2010.OptionsFrm = ShownOptions(), picker As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler picker.Tick, Sub()
+                                            For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                                picker.Stop()
+                                                Dim tree As Windows.Forms.TreeView = Descendants(modal).OfType(Of Windows.Forms.TreeView)().Single()
+                                                Dim node As Windows.Forms.TreeNode = tree.Nodes(0)
+                                                For Each stepPath As String In steps
+                                                    node.Expand()
+                                                    node = node.Nodes.Cast(Of Object)().First(Function(n) n.RealPath = stepPath)
+                                                Next
+                                                tree.SelectedNode = node
+                                                modal.AcceptButton.PerformClick()
+                                            Next
+                                        End Sub
+                Dim buttons() As Windows.Forms.Button = {options.ChangeUserDataDirButton, options.ChangeTempDataDirButton}
+                Dim labels() As Windows.Forms.Label = {options.UserDataDirectoryLabel, options.TempDirectoryLabel}
+                For i As Integer = 0 To 1
+                    picker.Start()
+                    Click(buttons(i))
+                    Assert.Equal(steps.Last(), labels(i).Text)
+                Next
+            End Using
+        Finally
+            AppGlobals.NameList = names
+        End Try
+    End Sub
+
     ' View > the tiles view (ButtonState.Standard): the main window's procedure buttons take their
     ' look from the hidden tile template, ProcButtonMediumBase (PassFrm.ApplyButtonStyle).
     <Fact>
