@@ -687,6 +687,28 @@ Public Class ReportTests
         Assert.Equal("Power" & StringTable5.GetResourceId(101395) & " 0.8", output.textControl1.Text)
     End Sub
 
+    ' Edit > Find asks for a text and selects it in the report, and Edit > Replace asks for a text and its replacement
+    ' and replaces it there (EditMenuItemClick's Find and Replace cases); a timer types each answer and clicks OK.
+    <Fact>
+    Public Sub FindAndReplaceItemsSelectAndReplaceTheTextAsked()
+        Dim output As New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        output.textControl1.Text = "Power 0.8"
+        Dim answers As New Queue(Of String)({"0.8", "0.8", "0.9"})
+        Using typist As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler typist.Tick, Sub()
+                                        For Each prompt In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                            ModalForms.Descendants(prompt).OfType(Of Windows.Forms.TextBox)().Single().Text = answers.Dequeue()
+                                            prompt.AcceptButton.PerformClick()
+                                        Next
+                                    End Sub
+            typist.Start()
+            PrivateItem(output, "ViewMenuItem").PerformClick()
+            Assert.Equal("0.8", output.textControl1.Selection.Text)
+            PrivateItem(output, "ViewZoomItem").PerformClick()
+        End Using
+        Assert.Equal("Power 0.9", output.textControl1.Text)
+    End Sub
+
     ' The window's menu item of the given name, which the window keeps private.
     Private Shared Function PrivateItem(ByVal output As OutputFrm, ByVal name As String) As Windows.Forms.ToolStripMenuItem
         Return CType(GetHidden(output, "_" & name), Windows.Forms.ToolStripMenuItem)
