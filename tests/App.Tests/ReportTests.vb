@@ -709,6 +709,25 @@ Public Class ReportTests
         Assert.Equal("Power 0.9", output.textControl1.Text)
     End Sub
 
+    ' File > Options (OnMenuItemClick's options case) opens the options dialog; a timer closes it. With the help texts'
+    ' table the dialog's Load runs to its end; its closing re-applies the page settings to the two output windows.
+    <Fact>
+    Public Sub OptionsItemOpensTheOptionsDialog()
+        Dim before() As Object = {AppGlobals.NameList, AppGlobals.OutputForm, AppGlobals.ActiveOutputForm}, shown As New List(Of Windows.Forms.Form)
+        AppGlobals.TimeStamp = 0 ' an index the dialog's list holds (LoadSettings may have left another)
+        ReDim AppGlobals.NameList(99999)
+        Try
+            AppGlobals.OutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.SystemAware, 0)
+            AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+            ModalForms.CountClosedWhile(Sub() PrivateItem(AppGlobals.ActiveOutputForm, "CurrentsMenuItem").PerformClick(), closedWindows:=shown)
+        Finally
+            AppGlobals.NameList = CType(before(0), String())
+            AppGlobals.OutputForm = CType(before(1), OutputFrm)
+            AppGlobals.ActiveOutputForm = CType(before(2), OutputFrm)
+        End Try
+        Assert.IsType(Of PASS_2010.OptionsFrm)(shown.Single())
+    End Sub
+
     ' The window's menu item of the given name, which the window keeps private.
     Private Shared Function PrivateItem(ByVal output As OutputFrm, ByVal name As String) As Windows.Forms.ToolStripMenuItem
         Return CType(GetHidden(output, "_" & name), Windows.Forms.ToolStripMenuItem)
