@@ -265,21 +265,24 @@ Public Class OptionsTests
         ReDim AppGlobals.NameList(99999)
         ' The text-format dialog draws its buttons from the fill patterns, which the start sets.
         PlotParameterReader.InitializeFills()
-        Using options As PASS_2010.OptionsFrm = ShownOptions(), closer As New Windows.Forms.Timer With {.Interval = 300}
-            AddHandler closer.Tick, Sub()
-                                        For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
-                                            closer.Stop()
-                                            shown.Add({modal.Text}.Concat(Descendants(modal).Select(Function(c) c.Text)).ToArray())
-                                            modal.Close()
-                                        Next
-                                    End Sub
-            For Each button As Windows.Forms.Button In {options.OkButton, options.ChangeUserDataDirButton, options.ChangeTempDataDirButton}
-                closer.Start()
-                ' Raised as the mouse raises it: the folder buttons' tab isn't the one shown.
-                Click(button)
-            Next
-        End Using
-        AppGlobals.NameList = names
+        Try
+            Using options As PASS_2010.OptionsFrm = ShownOptions(), closer As New Windows.Forms.Timer With {.Interval = 300}
+                AddHandler closer.Tick, Sub()
+                                            For Each modal In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList()
+                                                closer.Stop()
+                                                shown.Add({modal.Text}.Concat(Descendants(modal).Select(Function(c) c.Text)).ToArray())
+                                                modal.Close()
+                                            Next
+                                        End Sub
+                For Each button As Windows.Forms.Button In {options.OkButton, options.ChangeUserDataDirButton, options.ChangeTempDataDirButton}
+                    closer.Start()
+                    ' Raised as the mouse raises it: the folder buttons' tab isn't the one shown.
+                    Click(button)
+                Next
+            End Using
+        Finally
+            AppGlobals.NameList = names
+        End Try
         Assert.Equal(3, shown.Count)
         Assert.Equal(StringTable5.GetResourceId(87850), shown(0)(0))
         Assert.Contains(StringTable5.GetResourceId(87873), shown(1))
