@@ -680,7 +680,7 @@ Module AppHelpers
                     oaDays = dateValue.ToOADate
                     ' Assigning ToOADate to an Integer rounds to the nearest whole day, halves to
                     ' even, so a time after noon moves the result to the next day.
-                    ParseDateToJulian = oaDays + 2415020
+                    ParseDateToJulian = oaDays + 2415019
                 ElseIf IsNumeric(dateText) = True Then
                     numericValue = dateText
                     SpecialFunctions.ToDoubleOrZero(numericValue, parsedNumber, parseStatus)
@@ -689,9 +689,9 @@ Module AppHelpers
                     ' Only numbers strictly between 0 and 1234325 are converted as a date. Other
                     ' numbers, and texts that are neither dates nor numbers, give 0.
                     If parsedNumber < 1234325 And parsedNumber > 0 Then
-                        dateValue = dateText
+                        dateValue = Date.FromOADate(parsedNumber)
                         oaDays = dateValue.ToOADate
-                        ParseDateToJulian = oaDays + 2415020
+                        ParseDateToJulian = oaDays + 2415019
                     Else
                         ParseDateToJulian = 0
                     End If
