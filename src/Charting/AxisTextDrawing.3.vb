@@ -108,6 +108,7 @@ Partial Module AxisTextDrawing
             Select Case formType
                 Case 14 'Reg
                     With MyServices.Forms.ScatterPlotFrm1()
+                        ._borderWidth = 0
                         ._symbolData = AppHelpers.DeepClone(settings)
                         .GhostReset()
                     End With
@@ -205,10 +206,9 @@ Partial Module AxisTextDrawing
             If result < lowValue Then result = result + 1
             If result > highValue Then result = result - 1
         Else
-            ' The span is an absolute value, so when highValue is below lowValue the result counts
-            ' up from lowValue rather than toward highValue. Limits 10 and 4 give values from 10
-            ' upward within a span of 6.
-            result = lowValue + range * MersenneRandom.NextDouble
+            ' The span is an absolute value, so the result counts up from the smaller limit.
+            ' Limits 10 and 4 give values from 4 upward within a span of 6.
+            result = Math.Min(lowValue, highValue) + range * MersenneRandom.NextDouble
         End If
         Return result
     End Function
