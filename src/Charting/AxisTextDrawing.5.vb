@@ -144,7 +144,7 @@ Partial Module AxisTextDrawing
                 PlotHelpers.ApplyLabelSubstitutions(sp.Legend.Label, spIn.SPL)
                 PlotHelpers.ApplyLabelSubstitutions(sp.Legend.Label2, spIn.SPL)
 
-                If worker.CancellationPending Then Exit Sub
+                If worker.CancellationPending Then GoTo RestoreLabels
 
                 PlotHelpers.ComputeAxisLimits(sp.AxisLeft)
                 PlotHelpers.ComputeAxisLimits(sp.AxisRight)
@@ -181,7 +181,7 @@ Partial Module AxisTextDrawing
                 ' the Meta edges used for drawing.
                 LegendLayout.LayoutLegend(sp.PD.DataWidth, sp.PD.DataHeight, sp.Legend)
 
-                If worker.CancellationPending Then Exit Sub
+                If worker.CancellationPending Then GoTo RestoreLabels
 
                 PlotLayoutHelpers.LayoutPlotArea(sp, canvas)
 
@@ -218,7 +218,7 @@ Partial Module AxisTextDrawing
                 sp.AxisRight.Intercept = sp.Meta.InterceptY
                 sp.AxisRight.Slope = sp.Meta.SlopeY
 
-                If worker.CancellationPending Then Exit Sub
+                If worker.CancellationPending Then GoTo RestoreLabels
 
                 ' This runs after the slopes and intercepts are set, because DrawAxisPart reads
                 ' the axis and Meta values filled in above.
@@ -238,7 +238,7 @@ Partial Module AxisTextDrawing
 
                     ' Checked before every step, so a cancel stops between overlays. Whatever was
                     ' already drawn stays in the metafile.
-                    If worker.CancellationPending Then Exit Sub
+                    If worker.CancellationPending Then GoTo RestoreLabels
 
                     funcIndex = indexes(sp.Order(order))
 
@@ -293,7 +293,7 @@ Partial Module AxisTextDrawing
                             If sp.AxisBottom.TickMajor.Active <> 0 Then active = True
                             If sp.AxisBottom.TickMinor.Active <> 0 Then active = True
 
-                            PlotHelpers.DrawAxisPart(FT.Axis_Major_Tick_Marks, sp.AxisBottom, sp.Symbols, sp.Meta, canvas)
+                            If active = True Then PlotHelpers.DrawAxisPart(FT.Axis_Major_Tick_Marks, sp.AxisBottom, sp.Symbols, sp.Meta, canvas)
 
                         Case TotalFunctions.Axis_Major_Grid_Lines
 
@@ -483,9 +483,10 @@ Partial Module AxisTextDrawing
             End Using
         End Using
 
-        ' These restores run only after the drawing loop completes. Each earlier Exit Sub returns
-        ' before reaching them, so labels changed by ApplyLabelSubstitutions keep their
-        ' substituted text on those paths.
+        ' These restores run after the drawing loop completes. A cancel after the substitutions
+        ' branches here as well, so labels changed by ApplyLabelSubstitutions are restored on
+        ' those paths too.
+RestoreLabels:
         PlotHelpers.RestoreText(sp.AxisTop.Label)
         PlotHelpers.RestoreText(sp.AxisBottom.Label)
         PlotHelpers.RestoreText(sp.AxisLeft.Label)

@@ -383,7 +383,7 @@ StringTable5.GetResourceId(322274)
 
 							If (worker.CancellationPending = True) Then
 
-								Exit Sub
+								GoTo RestoreLabels
 
 							Else
 
@@ -419,7 +419,7 @@ hist.PD.DataHeight, hist.Legend)
 
 								If (worker.CancellationPending = True) Then
 
-									Exit Sub
+									GoTo RestoreLabels
 
 								Else
 
@@ -489,7 +489,7 @@ XLeft, XRight, YTop, YBottom, g1)
 
 									If (worker.CancellationPending = True) Then
 
-										Exit Sub
+										GoTo RestoreLabels
 
 									Else
 
@@ -520,7 +520,7 @@ hist.AxisBottom, hist.Symbols, hist.Meta, g1)
 											' drawing between layers. Whatever was already drawn
 											' stays in the metafile.
 											If worker.CancellationPending Then
-												Exit Sub
+												GoTo RestoreLabels
 											End If
 
 											Select Case hist.Order(ItemNum)
@@ -918,7 +918,9 @@ hist.AxisLeft, hist.AxisBottom, hist.Meta, 1, g1)
 				End Using
 			End Using
 
-			' Labels are restored after the metafile has been closed.
+			' Labels are restored after the metafile has been closed, also when a cancel after the
+			' substitutions branches here.
+RestoreLabels:
 			PlotHelpers.RestoreText(hist.AxisTop.Label)
 			PlotHelpers.RestoreText(hist.AxisBottom.Label)
 			PlotHelpers.RestoreText(hist.AxisLeft.Label)
