@@ -33,13 +33,13 @@ Partial Module AxisTextDrawing
         Try
             G.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-            Dim P As New System.Drawing.Pen(System.Drawing.Color.Green, 1)
-            Dim Px As New System.Drawing.Pen(System.Drawing.Color.Blue, 1)
+            Using P As New System.Drawing.Pen(System.Drawing.Color.Green, 1), Px As New System.Drawing.Pen(System.Drawing.Color.Blue, 1)
 
             G.DrawEllipse(P, 0, 0, 100, 100) 'Top circle
 
             G.DrawEllipse(Px, 25, 25, 50, 50)
             G.FillEllipse(System.Drawing.Brushes.Red, 27, 27, 47, 47)
+            End Using
         Finally
             If Not G Is Nothing Then
                 G.Dispose()
@@ -207,12 +207,15 @@ Partial Module AxisTextDrawing
         Dim g As Graphics = MetaDisplayFrm.CreateGraphics
         Dim HD As IntPtr = g.GetHdc
 
-        Dim WithinMeta As Metafile = New Metafile(PicFile, HD)
+        Dim WithinMeta As Metafile
+        Try
+            WithinMeta = New Metafile(PicFile, HD)
+        Finally
+            ' The device context from GetHdc must be released before the Graphics is disposed.
+            g.ReleaseHdc(HD)
 
-        ' The device context from GetHdc must be released before the Graphics is disposed.
-        g.ReleaseHdc(HD)
-
-        g.Dispose()
+            g.Dispose()
+        End Try
         LoadMetafile = WithinMeta
     End Function
     Sub ApplyAxisSettings(ByVal CalledGhost As Boolean, ByVal what01x As Integer, ByVal what02ax As AxisParmsType, ByVal WHAT02DX As AxisParmsType)
