@@ -221,8 +221,11 @@ Partial Module BlendCalculator
 
                 If h.SumSquares = 1 Then
                     e.Param36 = 1
-                ElseIf h.M4 > 0 And h.SumCubes > 0 Then
-                    e.Param36 = h.M2 * h.SumProducts / (h.M4 * h.SumCubes)
+                Else
+                    ProportionIntervals.UpdateQuadraticRoots(h)
+                    If h.M4 > 0 And h.SumCubes > 0 Then
+                        e.Param36 = h.M2 * h.SumProducts / (h.M4 * h.SumCubes)
+                    End If
                 End If
 
 
