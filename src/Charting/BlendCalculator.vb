@@ -277,8 +277,8 @@ Partial Module BlendCalculator
             iteration = iteration + 1
             If iteration > 151 Then Exit Do
         Loop
-        ' After this swap, lowerLimit holds the limit of smaller magnitude.
-        If System.Math.Abs(lowerLimit) > System.Math.Abs(upperLimit) Then
+        ' After this swap, lowerLimit holds the smaller limit.
+        If lowerLimit > upperLimit Then
             SpecialFunctions.SwapDoubleValues(lowerLimit, upperLimit)
         End If
 
