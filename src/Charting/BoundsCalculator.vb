@@ -178,7 +178,7 @@ Module BoundsCalculator
                             Message = "Kappa allows only one replication per claim in " & TermStr(i) & "."
                             Exit Function
                         End If
-                    ElseIf (Foo >= TermMin) Or (Foo <= TermMax) Then
+                    ElseIf (Foo < TermMin) Or (Foo > TermMax) Then
                         Call StatTransferBridge.ShowPanel(frm, "")
                         Message = "Entry " & Foo & " in " & TermStr(i) & " is not allowed."
                         Exit Function
@@ -229,7 +229,7 @@ Module BoundsCalculator
             For i = 1 To CK.Term.NumItems
                 If i <= CK.Term.NumItems Then
                     'Check validity of entries
-                    If (CK.Term.Item(i) >= TermMin) Or (CK.Term.Item(i) <= TermMax) Then
+                    If (CK.Term.Item(i) < TermMin) Or (CK.Term.Item(i) > TermMax) Then
                         ' An invalid typed entry sets Message but does not stop the loop, and a
                         ' later message can replace it.
                         Message = "Entry " & CK.Term.Item(i) & " is not allowed."
