@@ -451,7 +451,7 @@ Namespace Charting
       If ValidCount = 2 Then
         Call ComputeTwoSidedZ(Alpha, ZAlpha, LogRankType)
         Dim ZBeta As Double
-        ZBeta = SpecialFunctions2.NormalQuantileIterative(1.0 - TargetPower)
+        ZBeta = SpecialFunctions2.NormalQuantileIterative(TargetPower)
         ' With k = 1, HR = 0.5 and ZAlpha + ZBeta = 2.8, this gives (2.8 × 1.5 / 0.5)² = 70.56
         ' events.
         Events = (ZAlpha + ZBeta) * (1.0 + AllocationRatio * HazardRatio) / (1.0 - HazardRatio)
@@ -576,7 +576,7 @@ Namespace Charting
           ZValue = Abs(LogOdds) * Sqrt(Abs(N * P1 * (1.0 - P1))) - ZAlpha
         End If
 
-        Power = 1.0 - SpecialFunctions2.NormalCdf(ZValue)
+        Power = SpecialFunctions2.NormalCdf(ZValue)
       End If
 
       ReportedPower = Power
