@@ -55,7 +55,7 @@ Module CellRangeParser
 
         ' Remove any spaces around numeric entry
         Dim TempRowColNumericString As String = Trim(RowColNumericString)
-        Dim StringLen As Integer = Len(RowColNumericString)
+        Dim StringLen As Integer = Len(TempRowColNumericString)
 
         ' An empty input returns here. At that point StringReturn holds the default label and
         ' intIntColumn is zero, while intIntRow and IntReturn keep whatever the caller passed in.
