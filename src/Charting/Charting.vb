@@ -251,8 +251,8 @@ Module LegendPlotter
           TmpStr = FormattingHelpers.FormatNumeric(HeatMap.X100, Formt)
         Else
           ' CInt rounds halves to even, so 2.5 becomes 2. For example, tick 3 of 5 with 10 steps
-          ' gives 0.6 * 10 = 6, which reads X(6).
-          TickIndex = CInt(((IndexL) / (HeatMap.NumLegendTicks)) * HeatMap.NumSteps)
+          ' gives 0.5 * 10 = 5, which reads X(5).
+          TickIndex = CInt(((IndexL - 1) / (HeatMap.NumLegendTicks - 1)) * HeatMap.NumSteps)
           TmpStr = FormattingHelpers.FormatNumeric(HeatMap.X(TickIndex), Formt)
         End If
         AxisTextDrawing.DrawTextLine(TruePos, TmpStr, BoxLeft, BoxTop, HeatMap.LegendRef.Label.Color, HeatMap.LegendFont, 0, 0)
