@@ -589,6 +589,7 @@ Module ConfidenceLimits
             End If
 
             .ComponentDist5.Spread = .Baseline.Psi
+            lowerScale = 0
             ComputeScoreBounds(.Baseline, -.ComponentDist5.Skew, .ComponentDist5.Offset, lowerScale)
             If lowerScale > 0 Then
                 .ComponentDist5.Shape = 1 - SpecialFunctions2.NormalCdf(.ComponentDist5.Offset)
@@ -603,6 +604,7 @@ Module ConfidenceLimits
                 .ComponentDist5.Shape = -1.7E+308
             End If
             .ComponentDist6.Spread = .Baseline.Psi
+            upperScale = 0
             ComputeScoreBounds(.Baseline, .ComponentDist6.Skew, .ComponentDist6.Offset, upperScale)
             If upperScale > 0 Then
                 .ComponentDist6.Shape = SpecialFunctions2.NormalCdf(.ComponentDist6.Offset)
