@@ -1144,7 +1144,7 @@ Done:
 					' larger subgroup is tried while the simulated statistic is above it.
 					If PowerSim > ccType.Power Then
 						If Pow > MaxN Then Count = 2
-						Pow = Pow + Pow
+						If Count = 0 Then Pow = Pow + Pow
 					Else
 						If v = 1 Then
 							tn = CInt(Pow / 2)
@@ -2044,7 +2044,7 @@ Done:
 					ComputeRSStatistics(ti, ccType, CCSimParm, PowerSim, PowerSimLo, PowerSimHi)
 					If PowerSim > ccType.Power Then
 						If Pow > MaxN Then Count = 2
-						Pow = Pow + Pow
+						If Count = 0 Then Pow = Pow + Pow
 					Else
 						If v = 1 Then
 							tn = CInt(Pow / 2)
