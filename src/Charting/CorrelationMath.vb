@@ -63,6 +63,7 @@ Module CorrelationMath
                 DF1 = PassForm.N1 - 1.0
                 DF2 = PassForm.N2 - 1.0
             Else
+                NEst = PassForm.N1
                 DF1 = NEst - 1.0 - 7.0 * PassForm.Phi * PassForm.Phi
                 DF1 = DF1 / (1.0 - PassForm.Phi * PassForm.Phi)
                 DF2 = DF1
