@@ -109,7 +109,7 @@ Module CriticalValueTables
 
         ' Assigning to an Integer rounds a fractional G * (N - 1) to the nearest whole number. It
         ' does not truncate.
-        D = (T.G * (T.N - 1.0))
+        D = CInt(Math.Min(T.G * (T.N - 1.0), Integer.MaxValue))
         ' Below 5 degrees of freedom the power is forced to 0. The searches then treat such an N
         ' as too small.
         If D < 5 Then   'the case 5 works in all cases. to make cut-off higher than 5 change this value to 8
@@ -174,7 +174,7 @@ TooLittlePower:
 
                 ' N is rounded to a whole number, so the interval shrinks until it reaches the 0
                 ' or 1 gaps tested above.
-                T.N = CInt((Min + Max) / 2)
+                T.N = Math.Round((Min + Max) / 2)
                 ComputePower(T)
                 If T.Power >= T1.Power Then
                     Max = T.N
