@@ -34,7 +34,8 @@ Sub ComputeEstimate(ByRef n As Integer, ByRef aa(,) As Double, ByRef p As Double
 		p = sum * sum / n / m
 	Else
 		p = 1
-		' Returns before s is set, so s keeps the caller's value.
+		' No nonzero eigenvalues, so s is zero, as the loop below would give.
+		s = 0
 		Exit Sub
 	End If
 	bh = sum / m
