@@ -185,8 +185,8 @@ Partial Module Estimator
                 If seriesCount > 0 Then
                     valueCounter = 0
                     For k = 1 To target.PointCount
-                        If Len(values(k)) > 0 Then
-                            If IsNumeric(values(k)) Then
+                        If Len(values(Math.Min(k, seriesCount))) > 0 Then
+                            If IsNumeric(values(Math.Min(k, seriesCount))) Then
                                 valueCounter = valueCounter + 1
                                 If valueCounter > seriesCount Then
                                     valueCounter = seriesCount
@@ -330,9 +330,10 @@ Partial Module Estimator
                         startValue = startValue + stepValue
                     Next
                 End If
+                isValid = 0
             End If
             If partCount = 1 Then
-                SpecialFunctions.ToDoubleOrZero(text, sigma, status)
+                SpecialFunctions.ToDoubleOrZero(parts(1), sigma, status)
                 sigma = Math.Abs(sigma)
 
             Else
@@ -370,7 +371,7 @@ Partial Module Estimator
 
 
             ' Rejects a zero or near-zero result, such as a single zero or a list of equal values.
-            If sigma < 0.000000000001 Then
+            If Not (sigma >= 0.000000000001) Then
 
                 message = StringTable5.GetResourceId(1424014)
                 Exit Sub
