@@ -73,17 +73,18 @@ Namespace Charting
 								line = UCase(Trim(line))
 								itemCount = TextUtilities.NormalizeAndSplit(line, items)
 								' Starting at 1 means token 1 is never read as a condition. The
-								' loop stops only when itemNo equals itemCount exactly.
+								' loop stops once itemNo reaches itemCount.
 								itemNo = 1
 								connector = 0
 								condNo = 1
-								Do
+								Do While itemNo < itemCount
 									itemNo = itemNo + 1
 									item = items(itemNo)
 									item = Trim(item)
-									If item = "SKIP" Then
-										' SKIP consumes the next token as well. A SKIP with no
-										' token after it runs past the last token.
+									If item = "SKIP" And itemNo >= itemCount Then
+										' A SKIP with no token after it is ignored.
+									ElseIf item = "SKIP" Then
+										' SKIP consumes the next token as well.
 										itemNo = itemNo + 1
 										item = items(itemNo)
 										item = Trim(item)
@@ -198,7 +199,7 @@ Namespace Charting
 											End If
 										End If
 									End If
-								Loop Until itemNo = itemCount
+								Loop
 						End Select
 					Next
 					' Loaded is set only when lines exist and parsing finishes without an
