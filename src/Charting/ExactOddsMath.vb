@@ -1041,7 +1041,7 @@ Partial Module ExactOddsMath
         Else
             pAnchor = pOdds.OddsRatio
             For j = 1 To 10
-                pTry = pAnchor / 10
+                pTry = pAnchor / 10 ^ j
                 pOdds.OddsRatio = pTry
                 Call ComputeConditionalProbability(pOdds)
                 If pOdds.Prob < pHalf Then Exit For
@@ -1068,12 +1068,12 @@ Partial Module ExactOddsMath
             If pOdds.Prob > pHalf Then
                 pAnchor = pLogOR
             Else
-                pAnchor = pEstHigh
+                pAnchor = pEstLow
             End If
         Else
             pAnchor = pOdds.OddsRatio
             For j = 1 To 10
-                pTry = pAnchor * 10
+                pTry = pAnchor * 10 ^ j
                 pOdds.OddsRatio = pTry
                 Call ComputeConditionalProbability(pOdds)
                 If pOdds.Prob < pHalf Then Exit For
