@@ -88,8 +88,8 @@ Module FisherMath
         Alpha = Arr(3, J)
         Beta = Arr(4, J)
         N1 = Arr(5, J)
-        If N1 < 1.0 Then
-            N1 = 1.0
+        If N1 <= 3.0 Then
+            N1 = 4.0
         End If
         If PropForm.UseR = 0 Then
             N2 = Arr(6, J)
@@ -98,8 +98,8 @@ Module FisherMath
             ' gives 31.
             N2 = Math.Abs(Int(-N1 * Arr(6, J)))
         End If
-        If N2 < 1.0 Then
-            N2 = 1.0
+        If N2 <= 3.0 Then
+            N2 = 4.0
         End If
         ' Needs both sizes above 3; N1 = N2 = 28 give sqrt(2 / 25), about 0.283.
         SigmaZ = Math.Sqrt(1.0 / (N1 - 3.0) + 1.0 / (N2 - 3.0))
