@@ -330,9 +330,10 @@ Module FormattingHelpers
             apcVarTxt1 = deVar1
             Do
                 apcVarTxtX = ReplaceWithCompareMode(0, apcVarTxt1, deVar2, deVar3)
-                ' The loop stops only after a pass that changes nothing. Repeated passes catch
+                ' The loop stops after a pass that changes nothing, or after one pass when deVar3
+                ' contains deVar2. Repeated passes catch
                 ' matches that appear once earlier replacements join neighbouring text.
-                If (apcVarTxt1 = apcVarTxtX) Then
+                If (apcVarTxt1 = apcVarTxtX) OrElse (Len(deVar2) > 0 AndAlso InStr(deVar3, deVar2) > 0) Then
                     apcVarFlag = 1
                 Else
                     apcVarFlag = 0
