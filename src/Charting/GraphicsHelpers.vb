@@ -59,6 +59,7 @@ Module GraphicsHelpers
                 MyPath = New GraphicsPath(FillMode.Alternate)
                 MyPath.AddPolygon(PolyPoints)
                 Dim ShapeRegion As New Region(MyPath)
+                MyPath.Dispose()
                 Return ShapeRegion
             Case 1
                 ReDim Pnts(5)
@@ -72,6 +73,7 @@ Module GraphicsHelpers
                 MyPath = New GraphicsPath(FillMode.Alternate)
                 MyPath.AddPolygon(PolyPoints)
                 Dim ShapeRegion As New Region(MyPath)
+                MyPath.Dispose()
                 Return ShapeRegion
 
 
@@ -1432,9 +1434,9 @@ skipx:
             Case 1 To 9
                 IndexToString = Chr(index + 48)
             Case 10 To 35
-                IndexToString = Chr(index + 64)
+                IndexToString = Chr(index + 55)
             Case 36 To 61
-                IndexToString = Chr(index + 96)
+                IndexToString = Chr(index + 61)
             ' Zero, negatives and values above 61 fall back to their decimal text.
             Case Else
                 IndexToString = CStr(index)
