@@ -8,9 +8,9 @@ Partial Module HistogramLayout
         Dim count, index As Integer
         parts = New String() {StringTable5.GetResourceId(2779)}
         count = TextUtilities.SplitByString(text, StringTable5.GetResourceId(322408), parts)
-        ' A text with 10 or fewer fields is not read at all, and the whole structure falls back to
+        ' A text with 13 or fewer fields is not read at all, and the whole structure falls back to
         ' defaults.
-        If count <= 10 Then
+        If count <= 13 Then
             SetLineFillDefaults(lineFill)
             Exit Sub
         End If
