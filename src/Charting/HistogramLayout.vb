@@ -169,7 +169,7 @@ Partial Module HistogramLayout
 				hist.XMax = primaryAxis.Ref.DataMaxNice
 				ComputeBins(hist)
 				If hist.BinIntMin <> -1.7E+308 Then
-					intBinEnd = hist.BinIntMin + hist.BinWidth * hist.NumBins
+					intBinEnd = hist.XMin + hist.BinWidth * hist.NumBins
 					If intBinEnd > primaryAxis.Ref.DataMax Then
 						primaryAxis.Ref.DataMaxNice = intBinEnd
 						secondaryAxis.Ref.DataMaxNice = intBinEnd
