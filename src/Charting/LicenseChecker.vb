@@ -5,8 +5,10 @@ Partial Module LicenseChecker
         AppGlobals.PageLayoutSettings.ProductTitle = StringTable5.GetResourceId(324394)
         AppGlobals.AnalysisData.Width = 120
         AppGlobals.AnalysisData.Height = 120
-        AppGlobals.AnalysisData.DpiX = My.Forms.PanelFrm.CreateGraphics.DpiX
-        AppGlobals.AnalysisData.DpiY = My.Forms.PanelFrm.CreateGraphics.DpiY
+        Using gPanel As System.Drawing.Graphics = My.Forms.PanelFrm.CreateGraphics()
+            AppGlobals.AnalysisData.DpiX = gPanel.DpiX
+            AppGlobals.AnalysisData.DpiY = gPanel.DpiY
+        End Using
         ' Scale factors are the screen DPI over the 120 reference, times 1.03. At 96 DPI this is
         ' 1.03 * 96 / 120 = 0.824, and at 120 DPI it is 1.03.
         AppGlobals.AnalysisData.ScaleFactorX = 1.03 * AppGlobals.AnalysisData.DpiX / AppGlobals.AnalysisData.Width
