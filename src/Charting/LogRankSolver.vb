@@ -124,10 +124,10 @@ HasFormula: 'Try std reading of an array
             count = 0
             spec = Trim(UCase(formula))
             If formula = "" Then errorMessage = label & Chr(13) & Chr(10) & "You must enter an array value formula." : Exit Sub
-            ' A GRID[ prefix sets status 2 and an ASCII vector prefix sets status 4. Either
-            ' empties spec, so the parsing below runs on an empty string.
+            ' A GRID[ prefix sets status 2, a binary vector prefix status 3 and an ASCII vector
+            ' prefix status 4. Each empties spec, so the parsing below runs on an empty string.
             If Left(spec, 5) = "GRID[" Then status = 2 : spec = ""
-            If Left(spec, 17) = "FILE.BINARYVECTOR(" Then status = 3 : spec = ""
+            If Left(spec, 18) = "FILE.BINARYVECTOR(" Then status = 3 : spec = ""
             If Left(spec, 17) = "FILE.ASCIIVECTOR(" Then status = 4 : spec = ""
             If UCase(Left(spec, 1)) = "[" Then
                 bracket = "["
@@ -619,10 +619,10 @@ HasArgs:
                                 ' 0.7.
                                 If calc.SearchLower = 1 Then
                                     options.AltHypo = 2
-                                    If calc.A(2).ColFlag = 1 Then calc.Mort2 = calc.A(1).X(0) / 2 Else calc.Mort2 = calc.Mort1 / 2
+                                    If calc.A(1).ColFlag = 1 Then calc.Mort2 = calc.A(1).X(0) / 2 Else calc.Mort2 = calc.Mort1 / 2
                                 Else
                                     options.AltHypo = 1
-                                    If calc.A(2).ColFlag = 1 Then calc.Mort2 = calc.A(1).X(0) + (1 - calc.A(1).X(0)) / 2 Else calc.Mort2 = calc.Mort1 + (1 - calc.Mort1) / 2
+                                    If calc.A(1).ColFlag = 1 Then calc.Mort2 = calc.A(1).X(0) + (1 - calc.A(1).X(0)) / 2 Else calc.Mort2 = calc.Mort1 + (1 - calc.Mort1) / 2
                                 End If
                             End If
                         Case 5
