@@ -1379,7 +1379,7 @@ Module MatrixOps
                             h = h + a(i, k) * a(i, k)
                         Next k
                         f = a(i, l)
-                        sgn = Sign(g)
+                        sgn = Sign(f)
                         If sgn = 0.0# Then sgn = 1.0#
                         g = -Sqrt(h) * sgn
                         offDiag(i) = scale * g
