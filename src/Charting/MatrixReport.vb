@@ -482,13 +482,12 @@ Namespace Charting
                             ' reads groupsB, so every scenario prints both sets.
                             Do
                                 ' Each positive Grps entry is a block of consecutive groups. The
-                                ' start advances by the size of the preceding entry, and only for
-                                ' printed blocks. Grps(0) is the offset before the first block.
+                                ' start advances by the size of the preceding entry, also past an
+                                ' entry of 0. Grps(0) is the offset before the first block.
                                 ' Example: Grps(0)=0, Grps(1)=2, Grps(2)=3 gives groups 1-2 and
-                                ' then 3-5. Positive entries are taken to follow one another with
-                                ' no zero entries between them.
+                                ' then 3-5.
+                                groupStart = groupStart + sim.Grps(groupIndex - 1)
                                 If sim.Grps(groupIndex) > 0 Then
-                                    groupStart = groupStart + sim.Grps(groupIndex - 1)
                                     groupEnd = groupStart + sim.Grps(groupIndex) - 1
                                     If pageStarted = 0 Then
                                         'Set ruler
@@ -843,10 +842,10 @@ Namespace Charting
                         current = index
                         testType = sim.TestType
 
-                        ' These two shares divide by Pairs(3) directly. Unlike the rates below,
-                        ' they have no zero check.
-                        cells(3) = FormattingHelpers.FormatNumeric(simResults(current).H.Sim.Pwr(testType).Cnt(0, 1) / simResults(current).H.Sim.Pwr(testType).Pairs(3), AppGlobals.LabelsB(2))
-                        cells(4) = FormattingHelpers.FormatNumeric(simResults(current).H.Sim.Pwr(testType).Cnt(1, 0) / simResults(current).H.Sim.Pwr(testType).Pairs(3), AppGlobals.LabelsB(2))
+                        ' These two shares divide by Pairs(3) directly. Like the rates below,
+                        ' a zero denominator prints 0.
+                        cells(3) = FormattingHelpers.FormatNumeric(If(simResults(current).H.Sim.Pwr(testType).Pairs(3) <> 0, simResults(current).H.Sim.Pwr(testType).Cnt(0, 1) / simResults(current).H.Sim.Pwr(testType).Pairs(3), 0), AppGlobals.LabelsB(2))
+                        cells(4) = FormattingHelpers.FormatNumeric(If(simResults(current).H.Sim.Pwr(testType).Pairs(3) <> 0, simResults(current).H.Sim.Pwr(testType).Cnt(1, 0) / simResults(current).H.Sim.Pwr(testType).Pairs(3), 0), AppGlobals.LabelsB(2))
                         rowTotal0 = simResults(current).H.Sim.Pwr(testType).Cnt(0, 0) + simResults(current).H.Sim.Pwr(testType).Cnt(0, 1)
                         rowTotal1 = simResults(current).H.Sim.Pwr(testType).Cnt(1, 0) + simResults(current).H.Sim.Pwr(testType).Cnt(1, 1)
                         colTotal1 = simResults(current).H.Sim.Pwr(testType).Cnt(0, 1) + simResults(current).H.Sim.Pwr(testType).Cnt(1, 1)
@@ -1015,8 +1014,8 @@ Namespace Charting
                         ' Both cells share the numerator Cnt(1,1)+Cnt(0,1). The first divides by
                         ' Pairs(3), the second by the sum of all four counts. Example: with counts
                         ' 50, 10, 5 and 35, the second cell is 45/100 = 0.45.
-                        cells(3) = FormattingHelpers.FormatNumeric((simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / simResults(current).H.Sim.Al(testType).Pairs(3), AppGlobals.LabelsB(sim.DecimalRptProbs))
-                        cells(4) = FormattingHelpers.FormatNumeric((simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / (simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)), AppGlobals.LabelsB(sim.DecimalRptProbs))
+                        cells(3) = FormattingHelpers.FormatNumeric(If(simResults(current).H.Sim.Al(testType).Pairs(3) <> 0, (simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / simResults(current).H.Sim.Al(testType).Pairs(3), 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
+                        cells(4) = FormattingHelpers.FormatNumeric(If((simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)) <> 0, (simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / (simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)), 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                         'Size
                         cells(5) = FormattingHelpers.FormatNumeric(simResults(index).H.AlphaTrial(sim.TestType, 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                         ' Nominal alpha of the scenario, shown beside the simulated size in the
