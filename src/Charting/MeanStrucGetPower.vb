@@ -663,7 +663,7 @@ Namespace Charting
                 End If
                 lowerLimit = -Math.Abs(table(4, column))
 
-                If settings.Pct(5) = 1 Then
+                If settings.Pct(4) = 1 Then
                     lowerLimit = -Math.Abs(lowerLimit / 100.0 * referenceMean)
                 End If
             End If
