@@ -125,8 +125,7 @@ Partial Friend Module MenuCommands
     End Sub
 
     ''' <summary>
-    ''' Any exception while opening a tool is caught and dropped, so a failure shows nothing to the
-    ''' user.
+    ''' Any exception while opening a tool is caught and its message is shown to the user.
     ''' </summary>
     Public Sub ToolsMenuClicked(ByVal d As Object, ByVal e As System.EventArgs)
         Try
@@ -159,6 +158,8 @@ Partial Friend Module MenuCommands
             End Select
 
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MsgBox(ex.Message)
 
         End Try
         Cursor.Current = Cursors.Default
@@ -209,6 +210,7 @@ Partial Friend Module MenuCommands
 
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
