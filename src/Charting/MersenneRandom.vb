@@ -60,7 +60,7 @@ Module MersenneRandom
         XX(1) = MATRIX_A
 
         If d > 0 Then
-            SeedState(d)
+            SeedState(-d)
         End If
 
         initialized = True
@@ -382,9 +382,9 @@ Module MersenneRandom
         End If
 
         'Randomize the stream
-        Call NextVbRandom(CSng(-l0))
-        ' Rnd gets -l0 and the twister gets l0, so both are seeded from the same number with
-        ' opposite signs.
+        Call NextVbRandom(CSng(-Math.Abs(l0)))
+        ' Rnd gets a negative argument, which reseeds it, and the twister gets l0, so both are
+        ' seeded from the same number.
         Call SeedSingleFromTimer(CSng(l0))
 
     End Sub
