@@ -200,7 +200,7 @@ Module ModelBuilder
              varname = "="
              ' Strips the leading "=" so the rest names the sample-size columns.
              Call FormattingHelpers.RemoveFirst(cn, varname)
-             If (StatTransferBridge.GetNonEmptyColumnCount(Sheet.Spreadsheet) <> 0) Then
+             If (StatTransferBridge.GetNonEmptyColumnCount(Sheet.Spreadsheet) = 0) Then
                 Call StatTransferBridge.ShowPanel(Sheet, "")
                 d.FormError = "Need to specify group sizes for each row of the design."
                 Exit Sub
