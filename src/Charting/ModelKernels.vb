@@ -392,6 +392,8 @@ Module ModelKernels
                                         VMult = 1
                                         SetParameterDetail(Index_Int_Grp, iGrp_Type, NumCorr, VMult, RHolder, Corr_value, .ViiDetails(j, jj))
                                         ComputeDerivatives(.ViiDetails(j, jj))
+                                        'Symmetric Matrix
+                                        .ViiDetails(jj, j) = .ViiDetails(j, jj)
                                     Next jj
                                 Next j
                             Else
