@@ -437,7 +437,7 @@ Namespace Charting
             Mx.MR.Design.NumXVars = Mx.MR.NumNotConstVarsP
             Mx.MR.FirstNonConstVar = 1
             Mx.MR.LastNonConstVar = Mx.MR.NumNotConstVarsP
-            ReDim Mx.MR.Design.VLab(Mx.MR.NumNotConstVarsP)
+            ReDim Preserve Mx.MR.Design.VLab(Mx.MR.NumNotConstVarsP)
             Mx.MR.Design.VLab(0) = "Constant"
             Mx.Fixed.Mdl = ""
             Mx.Fixed.Intercept = 1
