@@ -19,7 +19,7 @@ Module ModelTextParser
             End If
         Else
             If Kx > 0 Then
-                I.Mdl = Trim(ni(Jx).Values(0) & ResourceStrings.Translate1(80413) & ni(Kx).Values(0))
+                I.Mdl = Trim(ni(Kx).Values(0))
             Else
                 IMESS = 1
                 MESS = ResourceStrings.Translate1(1056019)
@@ -110,7 +110,7 @@ Module ModelTextParser
         Sampler.ParseDistributionSpec(X, I, IMESS, MESS)
         If IMESS <> 0 Then Return
         I.Mdl2 = UCase(I.Mdl2)
-        I.Mdl1 = FormattingHelpers.ReplaceWithCompareMode(0, I.Mdl1, ResourceStrings.Translate1(1056172), ResourceStrings.Translate1(1056177))
+        I.Mdl1 = FormattingHelpers.ReplaceWithCompareMode(0, I.Mdl2, ResourceStrings.Translate1(1056172), ResourceStrings.Translate1(1056177))
     End Sub
 
 End Module
