@@ -200,8 +200,8 @@ Module NumericalRoutines
             upperTerms(point) = (1.0# - SpecialFunctions2.NormalCdf((upperScaled(look) - gridPoint) / stdDev)) * density(point)
             lowerTerms(point) = SpecialFunctions2.NormalCdf((lowerScaled(look) - gridPoint) / stdDev) * density(point)
         Next point
-        SumTrapezoid(stopTerms, gridCounts(look - 1), width, stopSum)
         stopSum = 0.0#
+        SumTrapezoid(stopTerms, gridCounts(look - 1), width, stopSum)
         SumTrapezoid(upperTerms, gridCounts(look - 1), width, upperSum)
         SumTrapezoid(lowerTerms, gridCounts(look - 1), width, lowerSum)
         stopProb = stopSum
