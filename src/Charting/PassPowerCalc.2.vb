@@ -152,7 +152,11 @@ TheEnd:
                 If index <= lastWeight Then sumSq = sumSq + deviation * deviation * weights(index)
             Next
             ' Weighted population standard deviation: sqrt(sum w (m - mean)^2 / sum w).
-            ComputeContrastStatistic = Math.Sqrt(sumSq / weightSum)
+            If weightSum > 0.0# Then
+                ComputeContrastStatistic = Math.Sqrt(sumSq / weightSum)
+            Else
+                ComputeContrastStatistic = 0.0#
+            End If
         Else
             sumSq = 0.0#
             denominator = 0.0#
