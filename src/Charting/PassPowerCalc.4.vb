@@ -144,6 +144,7 @@ Partial Module PassPowerCalc
             stepSize = stepSize / 2.0#
             rightPoint = center + stepSize
             leftPoint = center - stepSize
+            If rightPoint = center AndAlso leftPoint = center Then Exit Do
 
             '1.Test the center value
             table(5, column) = (1.0# - center) * table(9, column) * startBeta / ((total - table(9, column)) * (1.0# - startBeta))

@@ -359,6 +359,7 @@ Partial Module PassPowerCalc
             stepSize = stepSize / 2.0#
             rightPoint = center + stepSize
             leftPoint = center - stepSize
+            If rightPoint = center AndAlso leftPoint = center Then Exit Do
 
             '1.Test the center value
             table(4, column) = (1.0# - center) * table(7, column) * startBeta / ((total - table(7, column)) * (1.0# - startBeta))
@@ -388,8 +389,9 @@ Partial Module PassPowerCalc
             End If
             '4.Test the power converg, if <,  end
             Call RichTextFormatter.SetFormattedText(panel.RichTextBox_Notes, StringTable5.GetResourceId(1434939) & 1.0# - achieved)
-            ' This is the only exit, and it tests the right point. The achieved value shown just
-            ' above comes from the left point, which is evaluated last.
+            ' Apart from the exit once the step no longer moves the points, this is the only exit,
+            ' and it tests the right point. The achieved value shown just above comes from the left
+            ' point, which is evaluated last.
             If System.Math.Abs(rightError) < settings.PowConverge Then Exit Do
         Loop
 
