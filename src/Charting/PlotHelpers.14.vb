@@ -35,7 +35,8 @@ Partial Module PlotHelpers
                     stats.Slope = stats.SumXY / stats.SumXX
                     If stats.SumYY > 1.0E-150 Then _
                         stats.RSquared = stats.SumXY / stats.SumXX * stats.SumXY / stats.SumYY
-                    stats.Intercept = stats.SumY / stats.Count - stats.Slope * stats.SumX / stats.Count
+                    ' The line goes through (OriginX, OriginY), the point the sums are taken about.
+                    stats.Intercept = stats.OriginY - stats.Slope * stats.OriginX
                 End If
             Case ChartStructures.Def.Lines.Normal
                 ' These are centred sums, from sums taken about (OriginX, OriginY). For example, x =
