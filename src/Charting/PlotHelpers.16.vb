@@ -175,6 +175,7 @@ Partial Module PlotHelpers
         resultBrush = DirectCast(PBrush.Clone, Brush)
 
         PBrush.Dispose()
+        gradientPath.Dispose()
 
     End Sub
 
@@ -266,6 +267,7 @@ Partial Module PlotHelpers
         resultBrush = DirectCast(PBrush.Clone, Brush)
 
         PBrush.Dispose()
+        gradientPath.Dispose()
 
     End Sub
 
