@@ -264,6 +264,7 @@ Namespace Charting
                         labelFont = New Font(StringTable5.GetResourceId(261), fontSize)
                         gfx.DrawString(StringTable5.GetResourceId(323453), labelFont, Brushes.Black, textLeft, upperTop)
                         gfx.DrawString(StringTable5.GetResourceId(8713), labelFont, Brushes.Black, textLeft, lowerTop)
+                        labelFont.Dispose()
                     Case Else
                         gfx.FillRectangle(fillBrush, fill.Bounds)
                 End Select
@@ -344,6 +345,7 @@ Namespace Charting
                         labelFont = New Font(StringTable5.GetResourceId(261), fontSize)
                         gfx.DrawString(StringTable5.GetResourceId(323453), labelFont, Brushes.Black, textLeft, upperTop)
                         gfx.DrawString(StringTable5.GetResourceId(8713), labelFont, Brushes.Black, textLeft, lowerTop)
+                        labelFont.Dispose()
                     Case Else
                         Dim savedCenterFlag As Integer
                         Dim fillBrush As Brush
