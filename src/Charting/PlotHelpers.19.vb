@@ -474,8 +474,9 @@ Partial Module PlotHelpers
             ' The Graphics was disposed in the Finally above, so drawing is finished before the
             ' button takes the bitmap.
             cmdLineColor.Image = TempImage
-            Pen1.Dispose()
         Catch
+        Finally
+            Pen1.Dispose()
         End Try
     End Sub
 
@@ -540,8 +541,9 @@ Partial Module PlotHelpers
                 If Not TempG Is Nothing Then TempG.Dispose()
             End Try
             cmdLineColor.Image = TempImage
-            Pen1.Dispose()
         Catch
+        Finally
+            Pen1.Dispose()
         End Try
     End Sub
 
