@@ -180,6 +180,8 @@ Partial Module PlotHelpers
 				lineEnd = 16
 		End Select
 		g.DrawLine(pen, 1, 11, lineEnd, 11)
+		g.Dispose()
+		pen.Dispose()
 		image = bmp
 	End Sub
 
@@ -227,6 +229,8 @@ Partial Module PlotHelpers
 		' For example, compact at width 36 with the default offset 4 draws from x = 11 to x = 16.
 		' Non-compact draws from x = 5 to x = 26.
 		g.DrawLine(pen, startX, lineY, endX - offset, lineY)
+		g.Dispose()
+		pen.Dispose()
 		image = bmp
 	End Sub
 
@@ -282,6 +286,7 @@ Partial Module PlotHelpers
 		' The line runs from x = 15 to 30 px short of the right edge. For example, width 100 gives
 		' 15 to 70.
 		g.DrawLine(pen, 15.0F, middle, CSng(button.Width - 30), middle)
+		g.Dispose()
 		button.Image = bmp
 		pen.Dispose()
 	End Sub
@@ -298,6 +303,7 @@ Partial Module PlotHelpers
 		g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
 		' This leaves 20 px on the right, against 30 for the split button.
 		g.DrawLine(pen, 15.0F, middle, CSng(button.Width - 20), middle)
+		g.Dispose()
 		button.Image = bmp
 		pen.Dispose()
 	End Sub
@@ -313,6 +319,7 @@ Partial Module PlotHelpers
 		g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
 		' The line spans x = 10 to 140 on row 10 of a fixed 150 × 22 bitmap.
 		g.DrawLine(pen, 10, 10, 140, 10)
+		g.Dispose()
 		image = bmp
 		pen.Dispose()
 	End Sub
