@@ -184,6 +184,8 @@ Public Sub InitGroupsWithArgb(ByVal groupMode As Integer, ByVal orientation As I
 
         lnGroups.Group(grp).WidthType = 1
 
+        lnGroups.Group(grp).TransparencyType = 1
+
         lnGroups.Group(grp).Fill = CType(AppHelpers.DeepClone(lnGroups.Group(0).Fill), ChartStructures.FillStructure)
 
         lnGroups.Group(grp).Style = CType(AppHelpers.DeepClone(lnGroups.Group(0).Style), ChartStructures.LineStyleStructure)
