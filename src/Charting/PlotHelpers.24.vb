@@ -99,7 +99,9 @@ Public Sub DrawButtonImage(ByVal LineGroupIndex As Integer, ByRef ImagePanel As 
     ' again.
     Dim Buffer As Bitmap = New Bitmap(ImagePanel.Width, ImagePanel.Height)
     DrawAxisTickmarks(LineGroupIndex, ImagePanel.Width, ImagePanel.Height, LineGroups, Tickmark, Buffer)
+    Dim OldImage As Image = ImagePanel.Image
     ImagePanel.Image = Buffer
+    If OldImage IsNot Nothing Then OldImage.Dispose()
 End Sub
 
 Public Sub SetTickmark(ByVal Active As Integer, _
