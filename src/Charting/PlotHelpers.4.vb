@@ -216,6 +216,8 @@ Partial Module PlotHelpers
                 AdjSt = 2
         End Select
         Grap.DrawLine(Pen, AdjSt + Cntr, midy, wid, midy)
+        Grap.Dispose()
+        Pen.Dispose()
         Image1 = Bmp
 
     End Sub
@@ -250,6 +252,8 @@ Partial Module PlotHelpers
                 AdjSt = 2
         End Select
         Grap.DrawLine(Pen, AdjSt + Pensize, 11, 17 + Pensize, 11)
+        Grap.Dispose()
+        Pen.Dispose()
         Image1 = Bmp
 
     End Sub
