@@ -76,8 +76,8 @@ Partial Module PlotParameterReader
 
         i = TextUtilities.SplitByString(s, SEP, symlist)
 
-        ' Only a count of 1 or less resets the whole record to defaults.
-        If (i <= 1) Then
+        ' A count of 14 or less resets the whole record to defaults.
+        If (i <= 14) Then
             v.Version = 0
             v.Active = 0
             v.Color = 0
