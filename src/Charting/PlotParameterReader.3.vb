@@ -330,9 +330,9 @@ Partial Module PlotParameterReader
         Dim N As Integer
         Dim SA() As String = {StringTable5.GetResourceId(2779)}
         N = TextUtilities.SplitByString(Line, bpv_delimit, SA)
-        ' With 8 or fewer pieces, every field is reset, including the nested bar width, both fills
+        ' With 9 or fewer pieces, every field is reset, including the nested bar width, both fills
         ' and both symbol structures.
-        If N <= 8 Then
+        If N <= 9 Then
             S.Version = 0
             S.Active = 0
             DeserializeBarWidth(bi_clear, S.BarWidth)
@@ -363,7 +363,7 @@ Partial Module PlotParameterReader
         Dim N As Integer
         Dim SA() As String = {StringTable5.GetResourceId(2779)}
         N = TextUtilities.SplitByString(Line, bpv_delimit, SA)
-        If N <= 8 Then
+        If N <= 9 Then
             ' In the fallback, the whole bar style comes from ApplyBarStyle, with a fill from blue
             ' to white. Its arguments are positional, so their order must match that method's
             ' parameter list.
