@@ -14,9 +14,9 @@ Partial Friend Module PlotParameterReader
         CountIn = TextUtilities.SplitByString(TextIn, StringTable5.GetResourceId(1449036), Values)
 
         Select Case CountIn
-            ' A block of 19 or fewer values is not read at all. The axis gets defaults instead:
+            ' A block of 25 or fewer values is not read at all. The axis gets defaults instead:
             ' range 0 to 1, and ten reference points valued 1 to 10 with blank labels.
-            Case Is <= 19
+            Case Is <= 25
                 Axis.Version = 0
                 Axis.Active = 0
                 Axis.Characters = 8
@@ -205,7 +205,7 @@ Partial Friend Module PlotParameterReader
     End Sub
 
     ''' <summary>
-    ''' Reads sunflower bin settings. A block of six or fewer values gets fixed defaults instead: 10
+    ''' Reads sunflower bin settings. A block of seven or fewer values gets fixed defaults instead: 10
     ''' x 10 x 90 bins and at most 40 petals.
     ''' </summary>
     Public Sub ReadSunFlowerSettings(ByRef TextIn As String, ByRef Sun As Charting2.SunFlowerStructure)
@@ -217,7 +217,7 @@ Partial Friend Module PlotParameterReader
         CountIn = TextUtilities.SplitByString(TextIn, StringTable5.GetResourceId(1449052), Values)
 
         Select Case CountIn
-            Case Is <= 6
+            Case Is <= 7
                 Sun.Version = 0
                 Sun.Active = 0
                 Sun.MaxPetals = 40

@@ -39,7 +39,7 @@ Partial Module PlotParameterReader
             ' unlike the bordering plots. Each scalar is set to zero, and each nested setting is
             ' parsed from one fixed resource string. A setting added to the Else branch needs a
             ' matching reset here, or it keeps whatever value the ByRef argument already held.
-            Case Is <= 32
+            Case Is <= 36
                 plot.Version = 0
                 plot.Active = 0
                 ' In the default branch, nested settings are parsed from a fixed resource string
@@ -190,7 +190,7 @@ Partial Module PlotParameterReader
 
             ' A short line, including an empty split, resets the whole structure through the
             ' shared defaults routine. No individual fields are reset here.
-            Case Is <= 17
+            Case Is <= 40
                 ChartRenderer.InitBoxPlotDefaults(1, plot)
 
             Case Else
@@ -303,7 +303,7 @@ Partial Module PlotParameterReader
 
             ' A short or empty split resets the plot through the shared dot plot defaults, and no
             ' value from the line is used.
-            Case Is <= 17
+            Case Is <= 19
                 ChartRenderer.InitDotPlotDefaults(1, plot)
 
             Case Else
@@ -370,9 +370,9 @@ Partial Module PlotParameterReader
 
         Select Case count
 
-            ' The cutoff here is 20, not the 17 used by the bordering box and dot plots. A count
-            ' of 18 to 20 falls back to defaults only for this plot type.
-            Case Is <= 20
+            ' The cutoff here is 26, one less than the 27 fields read, just as the bordering box
+            ' and dot plots use 40 and 19. A line too short for every field falls back to defaults.
+            Case Is <= 26
                 ChartRenderer.InitDensityTraceDefaults(1, plot)
 
             Case Else

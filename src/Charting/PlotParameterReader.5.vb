@@ -17,9 +17,9 @@ Partial Module PlotParameterReader
 		Dim tagName As String = "BorderHisto"
 		Dim separator As String = "<" & tagName & ">"
 		count = TextUtilities.SplitByString(text, separator, parts)
-		' Twenty parts or fewer means the text is too short; the whole record is reset through
+		' Twenty-four parts or fewer means the text is too short; the whole record is reset through
 		' InitHistogramDefaults and nothing is read from it.
-		If count <= 20 Then
+		If count <= 24 Then
 			Call ChartRenderer.InitHistogramDefaults(1, value)
 			Exit Sub
 		End If
@@ -244,7 +244,7 @@ Partial Module PlotParameterReader
 		Dim tagName As String = "DotPlot"
 		Dim separator As String = "<" & tagName & ">"
 		count = TextUtilities.SplitByString(text, separator, parts)
-		If count <= 21 Then
+		If count <= 22 Then
 			value.Version = 0
 			value.Active = 0
 			' Nested records get their defaults from their own readers, each given the same
@@ -382,9 +382,9 @@ Partial Module PlotParameterReader
 		Dim tagName As String = "Font"
 		Dim separator As String = "<" & tagName & ">"
 		count = TextUtilities.SplitByString(text, separator, parts)
-		' Only a second part is needed to leave the defaults. The reads below then assume all nine
+		' All nine fields are needed to leave the defaults. The reads below then assume all nine
 		' fields are present.
-		If count <= 1 Then
+		If count <= 8 Then
 			value.Version = 0
 			value.Angle = 0
 			value.Bold = 0

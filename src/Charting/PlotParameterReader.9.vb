@@ -332,9 +332,9 @@ Partial Module PlotParameterReader
         fieldCount = TextUtilities.SplitByString(source, StringTable5.GetResourceId(1449029), fields)
 
         Select Case fieldCount
-            ' This type uses a higher cutoff than the other readers. Records with 23 fields or
+            ' This type uses a higher cutoff than the other readers. Records with 31 fields or
             ' fewer are reset to defaults.
-            Case Is <= 23
+            Case Is <= 31
                 position = 0
                 meta.Version = 0
                 meta.AxisTop = 0
