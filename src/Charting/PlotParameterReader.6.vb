@@ -2,8 +2,8 @@ Namespace Charting
 Partial Module PlotParameterReader
 
     ''' <summary>
-    ''' Fills gp from one saved grid-line setting. A string with at most one token gets fixed
-    ''' defaults; otherwise fields are read by position.
+    ''' Fills gp from one saved grid-line setting. A string with fewer than the seven tokens read
+    ''' gets fixed defaults; otherwise fields are read by position.
     ''' </summary>
     Public Sub ParseGridParms(ByRef TokenIn As String, ByRef gp As Charting2.GridParmsType)
 
@@ -17,9 +17,9 @@ Partial Module PlotParameterReader
         NTokens = TextUtilities.SplitByString(TokenIn, StringTable5.GetResourceId(1448943), token)
 
         Select Case NTokens
-            ' Zero or one token means there are no stored fields, so defaults are written instead
-            ' of reading token(1) onward.
-            Case Is <= 1
+            ' Six tokens or fewer cannot hold the seven stored fields, so defaults are written
+            ' instead of reading token(1) onward.
+            Case Is <= 6
                 gp.Version = 0
 
                 'Line 
@@ -28,6 +28,7 @@ Partial Module PlotParameterReader
                 gp.LineAddEnds.AddToStart = 0
                 gp.LineAddEnds.AddToEnd = 0
 
+                gp.Color = 0
                 gp.Pattern = 0
                 gp.Active = 1
                 gp.Width = 1
@@ -76,7 +77,7 @@ Partial Module PlotParameterReader
         NTokens = TextUtilities.SplitByString(TokenIn, StringTable5.GetResourceId(1448950), token)
 
         Select Case NTokens
-            Case Is <= 1
+            Case Is <= 26
                 i = 0
                 hto.Version = 0
                 ' Nested records are defaulted by parsing the same default resource string that
@@ -139,7 +140,7 @@ Partial Module PlotParameterReader
                 hto.MaxBinCount = RenderHelpers.ParseDoubleOrZero(token(i))
                 i += 1  ' MaxHold
                 ' MaxHold and MinHold keep the raw token text without numeric parsing, matching
-                ' the string defaults set in the single-token branch.
+                ' the string defaults set in the short-text branch.
                 hto.MaxHold = token(i)
                 i += 1  ' Mean
                 hto.Mean = RenderHelpers.ParseDoubleOrZero(token(i))
