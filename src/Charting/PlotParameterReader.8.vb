@@ -4,7 +4,7 @@ Namespace Charting
 Partial Module PlotParameterReader
 	''' <summary>
 	''' Reads the version, active flag, group count and display orientation, then one line format
-	''' field per group. With one field or fewer, the whole structure falls back to light gray
+	''' field per group. With three fields or fewer, the whole structure falls back to light gray
 	''' defaults.
 	''' </summary>
 	Public Sub ParseLineGroups(ByRef data As String, ByRef target As LineGroupsStructure)
@@ -17,7 +17,7 @@ Partial Module PlotParameterReader
 		separators(0) = ","
 		parts = separators
 		count = TextUtilities.SplitByString(data, "LineGroups,", parts)
-		If count <= 1 Then
+		If count <= 3 Then
 			PlotHelpers.InitGroupsWithColor(100, 2, 0, 0, 0, 1, System.Drawing.Color.LightGray, target)
 			Exit Sub
 		End If
@@ -222,7 +222,7 @@ Partial Module PlotParameterReader
 		separators(0) = ","
 		parts = separators
 		count = TextUtilities.SplitByString(data, "LineType,", parts)
-		If count <= 8 Then
+		If count <= 14 Then
 			target.Version = 0
 			target.Active = 0
 			ParseLineGroups("", target.Line)
@@ -296,7 +296,7 @@ Partial Module PlotParameterReader
 		separators(0) = ","
 		parts = separators
 		count = TextUtilities.SplitByString(data, "Line1Type,", parts)
-		If count <= 3 Then
+		If count <= 4 Then
 			target.Version = 0
 			target.Active = 0
 			ParseLineGroups("", target.Line)
