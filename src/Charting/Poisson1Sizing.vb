@@ -723,7 +723,8 @@ Module PassLogRegSolver
 
         Dim logOdds As Double, lamda00 As Double, lamda10 As Double, k1 As Double
         Dim zAlpha As Double
-        zAlpha = SpecialFunctions2.NormalQuantileIterative(1 - alpha)
+        ' Same alpha quantile as ComputeSampleSize: 1 - alpha/2 when two-sided.
+        Call LogisticModule.ComputeHalfAdjustedValue(alpha, altHypo, zAlpha)
         logOdds = System.Math.Log(oddsRatio)
 
         lamda00 = ModelAnalysis.ComputeDistributionSpread(0, _
@@ -741,19 +742,15 @@ Module PassLogRegSolver
                     probability * _
                     logOdds * logOdds * (1 - r2) / phi))
 
-        k1 -= zAlpha * lamda10
-        ' A non-positive lamda00 sets k1 to 50, which makes the power effectively 0.
-        If (lamda00 > 0) Then
-            k1 /= lamda00
+        k1 -= zAlpha * lamda00
+        ' A non-positive lamda10 sets k1 to -50, which makes the power effectively 0.
+        If (lamda10 > 0) Then
+            k1 /= lamda10
         Else
-            k1 = 50
+            k1 = -50
         End If
 
-        power = 1 - SpecialFunctions2.NormalCdf(k1)
-
-        If (altHypo <> 0) Then
-            power *= 2.0#
-        End If
+        power = SpecialFunctions2.NormalCdf(k1)
 
     End Sub
 
