@@ -16,7 +16,7 @@ Partial Module PolynomialRootFinder
         End If
 
         If value <= -1.0# Then
-            result = 4.71238898038467
+            result = -1.57079632679489
             GoTo L004f
         End If
 

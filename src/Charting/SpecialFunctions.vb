@@ -900,8 +900,8 @@ Module SpecialFunctions
                 'max is Pi/2 radians
                 ArcSineFull = 1.57079632679489
             Case Is <= -1
-                'at or below -1, 3*Pi/2 radians
-                ArcSineFull = 4.71238898038467
+                'at or below -1, -Pi/2 radians
+                ArcSineFull = -1.57079632679489
             Case 0
                 ArcSineFull = 0
             Case Is > 0
