@@ -451,7 +451,7 @@ Module PowerCalculations
                     End If
                     PowerFunctions.ComputeZStatistics(i, j, LnR, LnS, pP2, pPC)
 
-                    For k As Integer = 0 To pPC.NumTests
+                    For k As Integer = 1 To pPC.NumTests
                         ' A test whose statistic is the sentinel for this table adds nothing.
                         If pPC.T(k).ZCalc <> -1.7E+308 And pPC.T(k).Active Then
                             Dim yy As Integer = 0
@@ -484,7 +484,7 @@ Module PowerCalculations
             Next i
 
             For k As Integer = 1 To pPC.NumTests
-                If pPC.T(k).Active And pPC.T(k).ZCalc <> -1.7E+308 Then
+                If pPC.T(k).Active Then
                     pPC.T(k).BetaTrial = 1 - pPC.T(k).PowerTrial
                     ' Actual alpha is capped at 1 against rounding in the many summed terms.
                     If pPC.T(k).ActAlpha > 1 Then pPC.T(k).ActAlpha = 1
@@ -884,7 +884,7 @@ Module PowerCalculations
                     For k = 1 To NumIntervals
                         ' In modes 0 and 1 intervals are rounded up to whole numbers; 3.2 becomes
                         ' 4.
-                        Intervals(k) = Abs(Fix(-Intervals(k)))
+                        Intervals(k) = Abs(Int(-Intervals(k)))
                     Next
                 End If
 
