@@ -21,15 +21,15 @@ Module PowerCalculations2
 				Dim Dsampfac As Double
 				Select Case equiv.DesignType
 					Case 0
-						Dsampfac = 0.5
-					Case Else
 						Dsampfac = 1
+					Case Else
+						Dsampfac = 0.5
 				End Select
 				' Ns(1) and Ns(2) must be filled by DistributeAmount before the standard error
 				' reads them.
 				SpecialFunctions.DistributeAmount(equiv.NumNs, equiv.N, equiv.Ns)
-				' DesignType 0 halves the variance factor: sigma 1 with groups of 12 and 12 gives
-				' sqrt(0.5 * (1/12 + 1/12)) = 0.2887.
+				' DesignType 0 (parallel) keeps the full variance factor and the others halve it:
+				' sigma 1 with groups of 12 and 12 gives sqrt(0.5 * (1/12 + 1/12)) = 0.2887.
 				Dim DSigmaXbar As Double = equiv.Sigma * System.Math.Sqrt(Dsampfac * (1 / equiv.Ns(1) + 1 / equiv.Ns(2)))
 				Dim DDeltaHigh As Double = (equiv.TMean - equiv.RMean - equiv.ThetaL) / DSigmaXbar
 				Dim DDeltaLow As Double = (equiv.TMean - equiv.RMean - equiv.ThetaU) / DSigmaXbar
@@ -74,11 +74,11 @@ Module PowerCalculations2
 				End Select
 				Dim Dybc2 As Double = 1 - equiv.Alpha
 				Dim DZb1BetaOver2 As Double = SpecialFunctions2.StudentTQuantile(Dybc2, DVarconst)
-				Dim DMeanU As Double = (equiv.ThetaU - equiv.TMean) / equiv.Sigma
+				Dim DMeanU As Double = (equiv.ThetaU - (equiv.TMean - equiv.RMean)) / equiv.Sigma
 				DMeanU = DMeanU / System.Math.Sqrt(System.Math.Abs(C1 / DNhat))
 				Dim DybcU As Double = DMeanU - DZb1BetaOver2
 				Dim DPowerU As Double = SpecialFunctions2.IncompleteBetaProbability(DybcU, DVarconst)
-				Dim DMeanL As Double = (equiv.TMean - equiv.ThetaL) / equiv.Sigma
+				Dim DMeanL As Double = (equiv.TMean - equiv.RMean - equiv.ThetaL) / equiv.Sigma
 				DMeanL = DMeanL / System.Math.Sqrt(System.Math.Abs(C1 / DNhat))
 				Dim DybcL As Double = DZb1BetaOver2 - DMeanL
 				Dim DPowerL As Double = SpecialFunctions2.IncompleteBetaProbability(DybcL, DVarconst)
