@@ -366,13 +366,13 @@ Module PowerCalculator
         End If
         mw.Z = (mw.SumRanks(Choose) - mw.Wnmean(Choose)) / mw.wnsigma
         ' SumRanks(Choose) belongs to the smaller group. When that group is M1, the difference
-        ' points the other way, so the +0.5 and -0.5 corrections swap.
+        ' points the other way, so it is negated to keep group 1's direction.
         If (Choose = 1) Then
             mw.zcc.Lower = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) + 0.5) / mw.wnsigma
             mw.zcc.Upper = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) - 0.5) / mw.wnsigma
         Else
-            mw.zcc.Lower = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) - 0.5) / mw.wnsigma
-            mw.zcc.Upper = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) + 0.5) / mw.wnsigma
+            mw.zcc.Lower = ((mw.Wnmean(Choose) - mw.SumRanks(Choose)) + 0.5) / mw.wnsigma
+            mw.zcc.Upper = ((mw.Wnmean(Choose) - mw.SumRanks(Choose)) - 0.5) / mw.wnsigma
         End If
         ' Both is |d| reduced by 0.5, then made nonnegative, so for |d| >= 0.5 it equals (|d| -
         ' 0.5) / sigma. Example: d = 3 and sigma = 4.79 give 0.52.
@@ -992,16 +992,16 @@ CentralMoment:
             mw.zcc.Lower = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) + 0.5) / mw.wnsigma
             mw.zcc.Upper = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) - 0.5) / mw.wnsigma
         Else
-            mw.zcc.Lower = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) - 0.5) / mw.wnsigma
-            mw.zcc.Upper = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) + 0.5) / mw.wnsigma
+            mw.zcc.Lower = ((mw.Wnmean(Choose) - mw.SumRanks(Choose)) + 0.5) / mw.wnsigma
+            mw.zcc.Upper = ((mw.Wnmean(Choose) - mw.SumRanks(Choose)) - 0.5) / mw.wnsigma
         End If
-        ' Unlike MannWhitneyTest, the two-sided value keeps its sign, with d moved 0.5 toward
-        ' zero. Example: d = -3 gives -2.5 / sigma and d = 3 gives 2.5 / sigma. d = 0 gives -0.5 /
-        ' sigma.
-        If (mw.SumRanks(Choose) - mw.Wnmean(Choose)) < 0 Then
-            mw.zcc.Both = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) + 0.5) / mw.wnsigma
+        ' Unlike MannWhitneyTest, the two-sided value keeps its sign (group 1's direction), with d
+        ' moved 0.5 toward zero. Example: d = -3 gives -2.5 / sigma and d = 3 gives 2.5 / sigma.
+        ' d = 0 gives -0.5 / sigma.
+        If (mw.zcc.Lower + mw.zcc.Upper) < 0 Then
+            mw.zcc.Both = mw.zcc.Lower
         Else
-            mw.zcc.Both = ((mw.SumRanks(Choose) - mw.Wnmean(Choose)) - 0.5) / mw.wnsigma
+            mw.zcc.Both = mw.zcc.Upper
         End If
         Select Case AltHypo
             Case 2
