@@ -404,7 +404,7 @@ Partial Module PowerCalculator2
             Else
                 scaleB = 1.0
             End If
-            spread = Sqrt(Abs(stats.EffectStep + stats.Variance - stats.AlphaValue) / stats.Threshold)
+            spread = Sqrt(Abs(stats.EffectStep + stats.Variance - stats.AlphaValue * stats.AlphaValue) / stats.Threshold)
             upperZ = (stats.BetaValue - stats.AlphaValue) / spread - stats.Weight / scaleB
             lowerZ = (-stats.BetaValue - stats.AlphaValue) / spread + stats.Weight / scaleA
             ' An empty or inverted interval leaves no acceptance region, so power is 1.
