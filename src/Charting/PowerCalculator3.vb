@@ -251,7 +251,7 @@ Namespace Charting
                             End If
                         Next count2
                     Next count1
-                    If tests.T(tests.WhichTest).Active And tests.T(tests.WhichTest).ZCalc <> -1.7E+308 Then
+                    If tests.T(tests.WhichTest).Active Then
                         tests.T(tests.WhichTest).BetaTrial = 1 - tests.T(tests.WhichTest).PowerTrial
                         ' Attained alpha is capped at 1.
                         If tests.T(tests.WhichTest).ActAlpha > 1 Then tests.T(tests.WhichTest).ActAlpha = 1
