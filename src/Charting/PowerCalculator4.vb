@@ -47,7 +47,7 @@ Module PowerCalculator4
 		'set up variables
 		Dim subCalc As SampleSizeTypes.Sens1SubType
 		subCalc.AltHypo = settings.AltHypo
-		subCalc.PopN = 0
+		subCalc.PopN = settings.PopN
 		subCalc.WhichTest = 0
 		subCalc.NumTests = 0
 		subCalc.Alpha = params.Alpha
