@@ -62,9 +62,9 @@ Module PowerCalculator5
 				lowerValue = lowerCrit / sqrtDf
 				If equiv.DesignType = 0 Then
 					'Parallel
-					designFactor = 0.5
-				Else
 					designFactor = 1
+				Else
+					designFactor = 0.5
 				End If
 				SpecialFunctions.DistributeAmount(equiv.NumNs, equiv.N, equiv.Ns)
 				' Ns(1) and Ns(2) must both be nonzero here.
