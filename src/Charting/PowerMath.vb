@@ -337,9 +337,9 @@ Friend Module PowerMath
             For groupIndex = 1 To design.NGroups
                 value = value + altGroups(groupIndex).Mean * design.Con.Values(contrastIndex, groupIndex)
             Next groupIndex
-            ' Only a contrast of alternative means strictly above MinDiff is a true effect; a
-            ' value at or below MinDiff, including any negative one, leaves Status at 0.
-            If value > design.MinDiff Then sim.H.Status(contrastIndex) = 1
+            ' Only a contrast of alternative means whose size is strictly above MinDiff is a true
+            ' effect; a value whose size is at or below MinDiff leaves Status at 0.
+            If Math.Abs(value) > design.MinDiff Then sim.H.Status(contrastIndex) = 1
         Next contrastIndex
 
 
