@@ -261,7 +261,7 @@ Module PowerPlotHelpers
         MxM.SolveFor = 3
         MxM.P(pn).PowerId = 3
         NLevels(MxM.HortAxis) = MxM.Mdl.NumNArrays
-        NLevels(MxM.Grouping) = MxM.Mdl.NumTerms
+        NLevels(MxM.Grouping) = MxM.Mdl.NumTermsUsed
         NLevels(MxM.SolveFor) = 1
         NLevels(4) = MxM.NumAlphas
         Trans.LeadFlag = 0
