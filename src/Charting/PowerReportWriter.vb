@@ -274,10 +274,14 @@ summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index),
 summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index), StringTable5.GetResourceId(1167733), CStr(simResults(index).N(0)), StringTable5.GetResourceId(984866))
 summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index), StringTable5.GetResourceId(1048488), settings.H0Dist, StringTable5.GetResourceId(984866))
 summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index), StringTable5.GetResourceId(1048497), settings.H1Dist, StringTable5.GetResourceId(984866))
-' Nothing here guards against Pairs(3) = 0. VB's / operator does not throw on a zero divisor; it
-' yields infinity or NaN, and that value is then written into the text.
+' With Pairs(3) = 0 both ratios are written as 0, as the power table's Pairs ratios are.
+If simResults(index).H.Sim.Pwr(settings.TestType).Pairs(3) > 0 Then
 lowerRatio = simResults(index).H.Sim.Pwr(settings.TestType).Pairs(0) / simResults(index).H.Sim.Pwr(settings.TestType).Pairs(3)
 upperRatio = simResults(index).H.Sim.Pwr(settings.TestType).Pairs(1) / simResults(index).H.Sim.Pwr(settings.TestType).Pairs(3)
+Else
+lowerRatio = 0
+upperRatio = 0
+End If
 summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index), StringTable5.GetResourceId(988278), CStr(lowerRatio), StringTable5.GetResourceId(984866))
 summaryLines(index) = FormattingHelpers.ReplaceWithFallback(summaryLines(index), StringTable5.GetResourceId(1167708), CStr(upperRatio), StringTable5.GetResourceId(984866))
 ' cells(4), cells(5) and cells(8) are read here as the caller or an earlier step left them. This
@@ -342,11 +346,11 @@ headerDone = 0
 For dataSet = 0 To 1
 firstGroup = 1
 For groupIdx = 1 To 9
-If settings.Grps(groupIdx) > 0 Then
 ' firstGroup is 1 plus the sizes of all earlier entries, Grps(0) included. Example: Grps(0)=0,
 ' Grps(1)=2, Grps(2)=3 gives groups 1–2 for the first block and 3–5 for the second. Entries of 0
 ' add nothing and print no row.
 firstGroup = firstGroup + settings.Grps(groupIdx - 1)
+If settings.Grps(groupIdx) > 0 Then
 lastGroup = firstGroup + settings.Grps(groupIdx) - 1
 If headerDone = 0 Then
 AppGlobals.ProcessData.Increment = 8 + settings.NGroups + settings.ShowDefs * 12
@@ -637,10 +641,15 @@ Next groupRow
 cells(2) = FormattingHelpers.FormatNumeric(notSigCount, AppGlobals.LabelsB(0)) & StringTable5.GetResourceId(78944) & FormattingHelpers.FormatNumeric(sigCount, AppGlobals.LabelsB(0))
 resIdx = index
 typeIdx = settings.TestType
-' These two divide by Pairs(3) without a zero check. The later Pairs ratios do check it and print
-' 0.
+' These two divide by Pairs(3) and print 0 when it is 0, as the later Pairs ratios do.
+If simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3) > 0 Then
 cells(3) = FormattingHelpers.FormatNumeric(simResults(resIdx).H.Sim.Pwr(typeIdx).Cnt(0, 1) / simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3), AppGlobals.LabelsB(2))
 cells(4) = FormattingHelpers.FormatNumeric(simResults(resIdx).H.Sim.Pwr(typeIdx).Cnt(1, 0) / simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3), AppGlobals.LabelsB(2))
+Else
+ratio = 0
+cells(3) = FormattingHelpers.FormatNumeric(ratio, AppGlobals.LabelsB(2))
+cells(4) = FormattingHelpers.FormatNumeric(ratio, AppGlobals.LabelsB(2))
+End If
 ' In Cnt, the first index separates nullTotal from altTotal and the second separates acceptTotal
 ' from rejectTotal. Example: Cnt(0,0)=80, Cnt(0,1)=5, Cnt(1,0)=3, Cnt(1,1)=12 gives null 85, alt
 ' 15, reject 17, accept 83.
@@ -802,9 +811,10 @@ cells(2) = FormattingHelpers.FormatNumeric(notSigCount, AppGlobals.LabelsB(0))
 resIdx = index
 typeIdx = settings.TestType
 ' The numerator is Cnt(1,1) + Cnt(0,1), the second-index-1 column. Example: 12 + 5 = 17 over 100
-' total counts gives 0.17 in the next cell. Neither division is checked for zero.
-cells(3) = FormattingHelpers.FormatNumeric((simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1)) / simResults(resIdx).H.Sim.Al(typeIdx).Pairs(3), AppGlobals.LabelsB(settings.DecimalRptProbs))
-cells(4) = FormattingHelpers.FormatNumeric((simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1)) / (simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 0) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 0) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1)), AppGlobals.LabelsB(settings.DecimalRptProbs))
+' total counts gives 0.17 in the next cell. A zero divisor prints 0.
+pairTotal = simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 0) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 0) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1)
+cells(3) = FormattingHelpers.FormatNumeric(If(simResults(resIdx).H.Sim.Al(typeIdx).Pairs(3) > 0, (simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1)) / simResults(resIdx).H.Sim.Al(typeIdx).Pairs(3), 0), AppGlobals.LabelsB(settings.DecimalRptProbs))
+cells(4) = FormattingHelpers.FormatNumeric(If(pairTotal > 0, (simResults(resIdx).H.Sim.Al(typeIdx).Cnt(1, 1) + simResults(resIdx).H.Sim.Al(typeIdx).Cnt(0, 1)) / pairTotal, 0), AppGlobals.LabelsB(settings.DecimalRptProbs))
 cells(5) = FormattingHelpers.FormatNumeric(simResults(index).H.AlphaTrial(settings.TestType, 0, 0), AppGlobals.LabelsB(settings.DecimalRptProbs))
 cells(6) = FormattingHelpers.FormatNumeric(simResults(index).Alpha, AppGlobals.LabelsB(settings.DecimalRptProbs))
 resIdx = index
