@@ -770,7 +770,7 @@ Module PowerSimulation
         ' PnX is the complement of the proportion read from row 4.
         PnX = 1 - Px
         Beta = ResultArray(5, k)
-        If Beta < 1 Then
+        If Beta > 1 Then
             Beta = 1
         End If
         ParmIn = -1.7E+308
