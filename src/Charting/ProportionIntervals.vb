@@ -499,6 +499,7 @@ Module ProportionIntervals
         qb = n1 * stats.Psi + n2 - events * (stats.Psi - 1)
         Dim qc As Double = -events
         SolveQuadratic(qa, qb, qc, root1, root2)
+        If qa = 0 Then root2 = root1
 
         Dim p1Restricted As Double
         If root2 = -1.7E+308 Then
@@ -910,7 +911,7 @@ Module ProportionIntervals
                     diff = 1 / (invRatio * invRatio * varSum)
                     sdRoot = Math.Sqrt(Math.Abs(diff))
                     scale = (events2 - n2 * pB) / q2
-                    stat = scale / Math.Sqrt(sdRoot)
+                    stat = scale / (invRatio * sdRoot)
                 Else
                     stat = -1.7E+308
                 End If
