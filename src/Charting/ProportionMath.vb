@@ -73,6 +73,9 @@ Module ProportionMath
 
 				' SET MINIMUM SAMPLE SIZE TO 1
 
+				If (adjustedN1 < 0) Then
+					adjustedN1 = 0
+				End If
 				adjustedN1 = Abs(Int(-adjustedN1 * adjustedN1 / sampleSize))
 				If (adjustedN1 < 1) Then
 					adjustedN1 = 1
