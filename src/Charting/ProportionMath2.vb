@@ -168,7 +168,7 @@ Namespace Charting
             Else
                 'Effect from baseline and proportion
                 If baseline = -1.7E+308 Or proportion = -1.7E+308 Then
-                    baseline = -1.7E+308
+                    effect = -1.7E+308
                     Exit Sub
                 End If
                 Select Case effectType
