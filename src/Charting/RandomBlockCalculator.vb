@@ -176,7 +176,7 @@ Module RandomBlockCalculator
                 If NumValues > 0 Then
                     Index = 0
                     For J = 1 To D.NTm
-                        If Len(Values(J)) > 0 AndAlso IsNumeric(Values(J)) Then
+                        If J > NumValues OrElse (Len(Values(J)) > 0 AndAlso IsNumeric(Values(J))) Then
                             Index = Index + 1
                             If Index > NumValues Then
                                 Index = NumValues
@@ -773,14 +773,14 @@ Module RandomBlockCalculator
                         End If
                     Next I
                 Else
+                    If TermNum = 4 Then
+                        D.Levels(4) = D.Levels(1) * D.Levels(3)
+                    End If
                     Span = D.Levels(TermNum) - 1.0
                     If Span > 0.0 Then
                         Increment = (High - Low) / Span
                     Else
                         Increment = 0.0
-                    End If
-                    If TermNum = 4 Then
-                        D.Levels(4) = D.Levels(1) * D.Levels(3)
                     End If
                     ReDim D.Term(TermNum).Means(D.Levels(TermNum))
                     For I = 1 To D.Levels(TermNum)
@@ -804,14 +804,14 @@ Module RandomBlockCalculator
                 Exit Sub
             End If
             If RangeType = 1 Then
+                If TermNum = 4 Then
+                    D.Levels(4) = D.Levels(1) * D.Levels(3)
+                End If
                 Span = D.Levels(TermNum) - 1.0
                 If Span > 0.0 Then
                     Increment = (High - Low) / Span
                 Else
                     Increment = 0.0
-                End If
-                If TermNum = 4 Then
-                    D.Levels(4) = D.Levels(1) * D.Levels(3)
                 End If
                 ReDim D.Term(TermNum).Means(D.Levels(TermNum))
                 For I = 1 To D.Levels(TermNum)
