@@ -19,11 +19,16 @@ Namespace Charting
             existingKey = regKey
             If existingKey Is Nothing Then
                 Dim createdKey As Microsoft.Win32.RegistryKey = rootKey.CreateSubKey(keyPath)
+                If createdKey IsNot Nothing Then createdKey.Close()
                 ' Reopens the new key with write access, so SetValue below always runs on a
                 ' writable handle.
                 regKey = rootKey.OpenSubKey(keyPath, True)
             End If
-            regKey.SetValue(valueName, value, Microsoft.Win32.RegistryValueKind.String)
+            Try
+                regKey.SetValue(valueName, value, Microsoft.Win32.RegistryValueKind.String)
+            Finally
+                If regKey IsNot Nothing Then regKey.Close()
+            End Try
         End Sub
         ''' <summary>
         ''' Hives 0 and 2 read from the current user, and 1 and 3 from the local machine. Hives 4
@@ -49,7 +54,11 @@ Namespace Charting
             ' A missing key returns "" rather than defaultValue. A missing value inside an
             ' existing key returns defaultValue, trimmed, so " abc " gives "abc".
             If regKey IsNot Nothing Then
-                Return Trim(CStr(regKey.GetValue(valueName, defaultValue)))
+                Try
+                    Return Trim(CStr(regKey.GetValue(valueName, defaultValue)))
+                Finally
+                    regKey.Close()
+                End Try
             Else
                 Return ""
             End If
