@@ -258,7 +258,7 @@ Module ReportUtilities
             Case Else 'points to variable
                 Select Case selected
                     Case Is = 2 : labels(1) = "est" : labels(2) = "std err" : labels(3) = "t-value" : labels(4) = "confid" : labels(5) = "l confid" : labels(6) = "u confid" : labels(7) = "critical" : labels(8) = "adj p-value" : labels(9) = "corr-var" : labels(10) = "satterwait dof"
-                    Case Else : labels(1) = "est" : labels(2) = "t-value" : labels(3) = "confid" : labels(4) = "l confid" : labels(5) = "u confid" : labels(6) = "critical" : labels(7) = "adj p-value" : labels(8) = "corr-var" : labels(9) = "satterwait dof" : labels(10) = "est"
+                    Case Else : labels(1) = "est" : labels(2) = "t-value" : labels(3) = "confid" : labels(4) = "l confid" : labels(5) = "u confid" : labels(6) = "critical" : labels(7) = "adj p-value" : labels(8) = "corr-var" : labels(9) = "satterwait dof" : labels(10) = "std err"
                 End Select
         End Select
     End Sub
