@@ -4,6 +4,8 @@ Imports TXTextControl
 Namespace Charting
 Partial Module ReportWriter
 
+    Private targetNameCounter As Integer = 0
+
 
     ''' <summary>
     ''' Writes a section title and, when HeaderTargetMode is 1, adds a document target for it as a
@@ -38,9 +40,10 @@ Partial Module ReportWriter
 
             Case 1
 
-                ' The timestamp keeps target names distinct when several sections share the same
-                ' title. The trimmed title alone becomes the visible name.
-                Dim targetName As String = StringTable5.GetResourceId(10672) + trimmed + stamp
+                ' The timestamp and a running count keep target names distinct when several sections
+                ' share the same title. The trimmed title alone becomes the visible name.
+                targetNameCounter += 1
+                Dim targetName As String = StringTable5.GetResourceId(10672) + trimmed + stamp + targetNameCounter.ToString()
 
                 Dim before As InputPosition, target As DocumentTarget = _
               New DocumentTarget(targetName)
@@ -266,7 +269,8 @@ Partial Module ReportWriter
         Select Case layout.FieldTargetMode
 
             Case 1
-                Dim targetName As String = StringTable5.GetResourceId(11463) + trimmed + stamp
+                targetNameCounter += 1
+                Dim targetName As String = StringTable5.GetResourceId(11463) + trimmed + stamp + targetNameCounter.ToString()
 
                 Dim before As InputPosition, target As DocumentTarget = _
               New DocumentTarget(targetName)
