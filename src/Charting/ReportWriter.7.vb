@@ -20,7 +20,9 @@ Partial Module ReportWriter
 
         '---- setup for metafile print
         TempPrint.reportline = printlines(1)
-        ScaleImageToPage(TempPrint)
+        If FileUtilities.FileExists(TempPrint.reportline) <> 0 Then
+            ScaleImageToPage(TempPrint)
+        End If
         ' The loop's page-fit checks compare against this value, taken once from the first line's
         ' scaled height plus 4 before any line is drawn.
         AppGlobals.ProcessData.Increment = CInt(TempPrint.rptheight * AppGlobals.ProcessData.UnitFactor + 4)
