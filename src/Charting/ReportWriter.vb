@@ -187,6 +187,7 @@ Namespace Charting
                         ' CInt rounds to the nearest integer, with halves going to even, after 1
                         ' is subtracted.
                         AppGlobals.ProcessData.PageLimit = CInt(scln * AppGlobals.ProcessData.UnitFactor - 1)
+                        fsz.Dispose()
                     End If
                     AppGlobals.ProcessData.CursorPosition = 0
                 End If
@@ -335,6 +336,7 @@ Namespace Charting
                 Dim g As System.Drawing.Graphics = AppGlobals.ActiveOutputForm.CreateGraphics
                 ' The measured width is scaled by 11, e.g. 40 pixels gives 440.
                 MeasureTextWidth = CInt(g.MeasureString(strText, AppGlobals.ActiveOutputForm.textControl1.Font).Width * 11)
+                g.Dispose()
             Else
                 MeasureTextWidth = 0
             End If
