@@ -285,15 +285,15 @@ Module CoexistenceSolver
         bx = SpecialFunctions3.ComputeSwitchedRoot(bs, bv, j, y, [as], br, bt, bu)
         by = SpecialFunctions3.ComputeSwitchedRoot(bs, bw, j, y, [as], br, bt, bu)
 
-        ' Result is 1 when the deviation is unusable, the two mapped values coincide, or the
-        ' second deviation is not positive.
-        If bx <= 0.0# Or bv = bw Then
+        ' Result is 1 when the null deviation is unusable, the two mapped values coincide, or the
+        ' alternative deviation is not positive.
+        If by <= 0.0# Or bv = bw Then
             r = 1.0#
-        ElseIf by > 0.0# Then
+        ElseIf bx > 0.0# Then
             ' Standardized distance: the gap scaled by Sqrt(g), less the critical value times the
             ' null deviation, over the alternative deviation.
-            bv = Math.Abs(bv - bw) * Math.Sqrt(g) - (bz * bx)
-            bv = bv / by
+            bv = Math.Abs(bv - bw) * Math.Sqrt(g) - (bz * by)
+            bv = bv / bx
 
             r = 1.0# - SpecialFunctions2.NormalCdf(bv)
         Else

@@ -89,9 +89,8 @@ Module RocMath
 
 		Dim segment1, segment0, root1, root0, statistic, zAlpha As Double
 
-		' This is a one-tailed critical value; the two-sided branch below doubles the tail
-		' probability instead.
-		zAlpha = SpecialFunctions2.NormalQuantileIterative(1 - alpha)
+		' One-sided for AltHypo 1 and two-sided otherwise, as in SolveRocSearch.
+		zAlpha = CoexistenceSolver.ComputeComplement(alpha, settings.AltHypo)
 
 		segment1 = SpecialFunctions3.MapQuantileToSegment(area1, settings.FPR1, settings.FPR2)
 
@@ -102,7 +101,7 @@ Module RocMath
 		root0 = SpecialFunctions3.ComputeSwitchedRoot(settings.DataType, segment0, ratio, settings.B, settings.FPR1, settings.FPR2, settings.MaxIters, panel)
 
 		If root0 <= 0 Or segment1 = segment0 Then
-			alpha = 1
+			beta = 1
 		Else
 			' root0 scales the critical value and root1 scales the observed spread.
 			statistic = ((Math.Abs(segment1 - segment0) * Math.Sqrt(sampleSize)) - (zAlpha * root0))
@@ -110,12 +109,7 @@ Module RocMath
 			If root1 > 0 Then
 				statistic = statistic / root1
 
-				Select Case settings.AltHypo
-					Case 1
-						beta = 1 - SpecialFunctions2.NormalCdf(statistic)
-					Case Else
-						beta = 2 * (1 - SpecialFunctions2.NormalCdf(statistic))
-				End Select
+				beta = 1 - SpecialFunctions2.NormalCdf(statistic)
 
 			Else
 				' A non-positive root1 leaves no usable spread, so power is taken as zero.
@@ -158,7 +152,7 @@ Module RocMath
 
 				zBeta = SpecialFunctions2.NormalQuantileIterative(powerTarget)
 
-				n1 = (zAlpha * root1 + zBeta * root0) / (segment1 - segment0)
+				n1 = (zAlpha * root0 + zBeta * root1) / (segment1 - segment0)
 
 				' The value is squared and truncated, so 4.5 gives 20.25 and n1 = 20. n2 is
 				' truncated as well.
