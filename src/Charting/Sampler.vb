@@ -205,6 +205,7 @@ Module Sampler
                                         dist
                                     ).Parms(j).D) * j / total)
                                 Next j
+                                values(dist) = data.Comp(comp).Dist(dist).Coef * values(dist)
 
                             Case Else '...multiplicative output
 
@@ -665,7 +666,7 @@ GammaDone:
             ' The Prob values must sum to 1 (see NormalizeWeights), because one uniform draw is
             ' compared with their running total.
             cumulative = cumulative + data.Comp(comp).Prob
-            Select Case (cumulative > u Or dist = data.NComps)
+            Select Case (cumulative > u Or comp = data.NComps)
                 Case True
                     nDist = data.Comp(comp).NDist
                     ReDim values(nDist)
