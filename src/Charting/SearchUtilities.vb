@@ -47,7 +47,8 @@ Module SearchUtilities
     End Function
 
     ''' <summary>
-    ''' Expects e(1..d) in descending order. A g above e(1) gives 1 and a g below e(d) gives d.
+    ''' Despite its name, expects e(1..d) in ascending order, as PanelModule passes its sorted
+    ''' unique values. A g at or below e(1) gives 1 and a g at or above e(d) gives d.
     ''' </summary>
     Public Function FindIndexDescending(ByRef d As Integer, ByRef e() As Double, ByRef g As Double) As Integer
         Dim d1 As Integer, j As Integer, k As Integer, k1 As Integer, l As Integer, m As Integer, n As Integer
