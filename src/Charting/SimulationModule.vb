@@ -219,7 +219,6 @@ Module SimulationModule
             lowerValues(k) = SpecialFunctions2.NormalCdf((lowerBounds(look) - gridPoint) / sd) * gridValues(k)
         Next
         Call ApproximateIntegral(continueValues, gridCounts(look - 1), cellWidth, continueSum)
-        continueSum = 0.0!
         Call ApproximateIntegral(upperValues, gridCounts(look - 1), cellWidth, upperSum)
         Call ApproximateIntegral(lowerValues, gridCounts(look - 1), cellWidth, lowerSum)
 
