@@ -102,6 +102,7 @@ Module SimulationReporter
                         ' The left margin is zeroed only for WriteReport and is put back before
                         ' the headings that follow.
                         savedLeft = AppGlobals.MarginLeft
+                        savedTop = AppGlobals.MarginTop
                         AppGlobals.MarginLeft = 0
                         AppGlobals.MarginTop = 0
                         ReportWriter.WriteReport(layout)
@@ -206,6 +207,7 @@ Module SimulationReporter
                         AppGlobals.ProcessData.Increment = 8 + sim.NGroups + sim.ShowDefs * 12
 
                         savedLeft = AppGlobals.MarginLeft
+                        savedTop = AppGlobals.MarginTop
                         AppGlobals.MarginLeft = 0
                         AppGlobals.MarginTop = 0
                         ReportWriter.WriteReport(layout)
@@ -354,13 +356,13 @@ Keepgoing:
                     groupStart = 1
 
                     For setIdx = 1 To 9
+                        ' Sets are laid out back to back. Each start is the previous start
+                        ' plus the size of the previous set, and Grps(0) is added to the
+                        ' first. Example: Grps(0) = 0, Grps(1) = 2 and Grps(2) = 3 give set 1
+                        ' = groups 1..2 and set 2 = groups 3..5.
+                        groupStart = groupStart + sim.Grps(setIdx - 1)
                         If sim.Grps(setIdx) > 0 Then
 
-                            ' Sets are laid out back to back. Each start is the previous start
-                            ' plus the size of the previous set, and Grps(0) is added to the
-                            ' first. Example: Grps(0) = 0, Grps(1) = 2 and Grps(2) = 3 give set 1
-                            ' = groups 1..2 and set 2 = groups 3..5.
-                            groupStart = groupStart + sim.Grps(setIdx - 1)
                             ' groupEnd is inclusive, so a one-group set has groupEnd = groupStart.
                             ' Because Grps(setIdx) > 0 here, the SdT average below always divides
                             ' by at least 1.
@@ -659,8 +661,8 @@ Keepgoing:
                     pwrIdx = simIndex : testType = sim.TestType
                     ' Both shares divide by Pairs(3) and use format LabelsB(2) rather than
                     ' DecimalRptProbs. Example: Cnt(0, 1) = 5 with Pairs(3) = 100 gives 0.05.
-                    cells(3) = FormattingHelpers.FormatNumeric(results(pwrIdx).H.Sim.Pwr(testType).Cnt(0, 1) / results(pwrIdx).H.Sim.Pwr(testType).Pairs(3), AppGlobals.LabelsB(2))
-                    cells(4) = FormattingHelpers.FormatNumeric(results(pwrIdx).H.Sim.Pwr(testType).Cnt(1, 0) / results(pwrIdx).H.Sim.Pwr(testType).Pairs(3), AppGlobals.LabelsB(2))
+                    cells(3) = FormattingHelpers.FormatNumeric(If(results(pwrIdx).H.Sim.Pwr(testType).Pairs(3) > 0, results(pwrIdx).H.Sim.Pwr(testType).Cnt(0, 1) / results(pwrIdx).H.Sim.Pwr(testType).Pairs(3), 0), AppGlobals.LabelsB(2))
+                    cells(4) = FormattingHelpers.FormatNumeric(If(results(pwrIdx).H.Sim.Pwr(testType).Pairs(3) > 0, results(pwrIdx).H.Sim.Pwr(testType).Cnt(1, 0) / results(pwrIdx).H.Sim.Pwr(testType).Pairs(3), 0), AppGlobals.LabelsB(2))
 
                     ' Cnt is read as a 2x2 table indexed 0 and 1. Example: Cnt(0,0) = 80, Cnt(0,1)
                     ' = 5, Cnt(1,0) = 10 and Cnt(1,1) = 5 give a total of 100. Cells 5 to 9 then
@@ -807,8 +809,9 @@ x1:
                     ' This is the column 1 sum of the alpha table over Pairs(3). cells(4) divides
                     ' the same sum by the table total instead. Example: Cnt(0,1) = 5 and Cnt(1,1)
                     ' = 5 with a total of 100 give 0.10.
-                    cells(3) = FormattingHelpers.FormatNumeric((results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1)) / results(alphaIdx).H.Sim.Al(sim.TestType).Pairs(3), AppGlobals.LabelsB(sim.DecimalRptProbs))
-                    cells(4) = FormattingHelpers.FormatNumeric((results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1)) / (results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 0) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 0) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1)), AppGlobals.LabelsB(sim.DecimalRptProbs))
+                    cells(3) = FormattingHelpers.FormatNumeric(If(results(alphaIdx).H.Sim.Al(sim.TestType).Pairs(3) > 0, (results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1)) / results(alphaIdx).H.Sim.Al(sim.TestType).Pairs(3), 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
+                    totalCount = results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 0) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 0) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1)
+                    cells(4) = FormattingHelpers.FormatNumeric(If(totalCount > 0, (results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(1, 1) + results(alphaIdx).H.Sim.Al(sim.TestType).Cnt(0, 1)) / totalCount, 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                     cells(5) = FormattingHelpers.FormatNumeric(results(simIndex).H.AlphaTrial(sim.TestType, 0, 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                     cells(6) = FormattingHelpers.FormatNumeric(results(simIndex).Alpha, AppGlobals.LabelsB(sim.DecimalRptProbs))
 
