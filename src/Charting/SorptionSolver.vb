@@ -503,10 +503,6 @@ Module SorptionSolver
                                 ' candidate size.
                                 lowerCrit = SpecialFunctions2.PoissonQuantile(0, alpha / 2.0, lambda1)
                                 upperCrit = SpecialFunctions2.PoissonQuantile(1, alpha / 2.0, lambda1)
-                                If upperCrit > candidate Then
-                                    ' The upper critical count is held at the candidate size.
-                                    upperCrit = candidate
-                                End If
                                 actualAlpha = SpecialFunctions2.PoissonCdf(0, lowerCrit, lambda1) + SpecialFunctions2.PoissonCdf(1, upperCrit, lambda1)
                                 If actualAlpha < alpha Then
                                     powerLower = SpecialFunctions2.PoissonCdf(0, lowerCrit, lambda2)
@@ -1269,7 +1265,7 @@ Module SorptionSolver
                                 ' midpoint bound is at most the target, or until the count has
                                 ' gone below zero.
                                 Do
-                                    tailLower = 1.0 - SpecialFunctions2.PoissonCdf(1, lowerCrit, lambda)
+                                    tailLower = SpecialFunctions2.PoissonCdf(0, lowerCrit, lambda)
                                     actualBeta = tailUpper - tailLower
                                     lambdaLower = RankTests.ComputeProbabilityBound(0, lowerCrit, alpha / 2.0)
                                     rootLambda = (lambdaLower + lambdaUpper) / 2.0
