@@ -90,14 +90,14 @@ Module SortRoutines
         ReDim i(e)
 
         For j = 1 To e
-            ' Characters are sorted by their Asc code and written back into d in place.
-            i(j) = Asc(Mid(d, j, 1))
+            ' Characters are sorted by their Unicode code and written back into d in place.
+            i(j) = AscW(Mid(d, j, 1))
         Next j
 
         ArgSortInts(0, e, i, g)
 
         For j = 1 To e
-            Mid(d, j, 1) = Chr(i(g(j)))
+            Mid(d, j, 1) = ChrW(i(g(j)))
         Next j
 
         Array.Clear(g, 0, g.Length)
