@@ -162,6 +162,8 @@ Partial Module SpecialFunctions2
                     End If
                 Else
                     deltaSquared = 0
+                    logEven = Double.NegativeInfinity
+                    logOdd = Double.NegativeInfinity
                     poissonEven = 0.5 * Math.Exp(0)
                     poissonOdd = 0
                 End If
