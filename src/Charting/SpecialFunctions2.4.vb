@@ -736,7 +736,7 @@ Namespace Charting
         Public Function SelectDistributionMethod(ByRef method As Integer, ByRef value As Double, ByRef param1 As Double, _
                 ByRef param2 As Double, ByRef param3 As Double) As Double
             Dim result As Double
-            If value = -1.7E+308 Then result = 1.0
+            If value = -1.7E+308 Then Return 1.0
 
             ' Method 0 takes the asymptotic term; any other value takes the integral.
             If method = 0 Then
