@@ -17,7 +17,7 @@ Partial Module SpecialFunctions2
             GoTo Label0700
         End If
 
-        If count < 30# Then
+        If count >= 30# Then
             result = ComputeAsymptoticTerm(threshold, count, scale, shift)
             GoTo Label0700
         End If
@@ -53,7 +53,7 @@ Partial Module SpecialFunctions2
         total /= 1# - Math.Exp(-count * shift / scale)
 
         ' Out-of-range sums fall back to the normal approximation, stored as 1 minus it. The
-        ' complement below then returns exactly ComputeAsymptoticTerm, the same as the count < 30
+        ' complement below then returns exactly ComputeAsymptoticTerm, the same as the count >= 30
         ' branch.
         If total < 0# Or total > 1# Then
             total = 1# - ComputeAsymptoticTerm(threshold, count, scale, shift)
@@ -550,7 +550,7 @@ Label1650:
         End If
 
         If result > 1 Then
-            result = 0#
+            result = 1#
         End If
         Return result
     End Function
