@@ -85,6 +85,8 @@ Module SpreadHelpers
             measureGraphics = measureLabel.CreateGraphics
             ' Four scaled pixels are added as margin; storing in Int32 rounds to whole pixels.
             measuredWidth = measureGraphics.MeasureString(rowCountText, spread.Font).Width + ScreenLayoutHelper.ScaleX(4)
+            measureGraphics.Dispose()
+            measureLabel.Dispose()
             MeasureTextWidth = measuredWidth
 
         Catch ex As Exception
@@ -475,7 +477,7 @@ Module SpreadHelpers
                             settings.Rules(ruleIndex).SecondOperator = ComparisonOperator.NotEqualTo
                             settings.Rules(ruleIndex).FirstOperator = ComparisonOperator.NotEqualTo
                         ElseIf (InStr(tokens(tokenIndex), "==") <> 0) Then
-                            settings.Rules(ruleIndex).SecondValue = CDbl(Right(tokens(tokenIndex), (Len(tokens(tokenIndex)) - 1)))
+                            settings.Rules(ruleIndex).SecondValue = CDbl(Right(tokens(tokenIndex), (Len(tokens(tokenIndex)) - 2)))
                             settings.Rules(ruleIndex).FirstValue = settings.Rules(ruleIndex).SecondValue
                             settings.Rules(ruleIndex).SecondOperator = ComparisonOperator.EqualTo
                             settings.Rules(ruleIndex).FirstOperator = ComparisonOperator.EqualTo
