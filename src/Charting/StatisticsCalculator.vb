@@ -753,7 +753,7 @@ Namespace Charting
                 Call TextUtilities.ParseSegments(ItemCount, Arg, Items)
                 For I = 1 To ItemCount
                     ' Items that are not numeric leave that group's mean at 0.
-                    If IsNumeric(Items(I)) Then
+                    If I <= P.GroupCount AndAlso IsNumeric(Items(I)) Then
                         Call SpecialFunctions.ToDoubleOrZero(Items(I), P.Means(I), Status)
                     End If
                 Next I
@@ -857,8 +857,8 @@ Namespace Charting
                             If Count > 0 Then
                                 K = 0
                                 For I = 1 To P.GroupCount
-                                    If Len(MeanList(I)) > 0 Then
-                                        If IsNumeric(MeanList(I)) Then
+                                    If Len(MeanList(Math.Min(I, Count))) > 0 Then
+                                        If IsNumeric(MeanList(Math.Min(I, Count))) Then
                                             K = K + 1
                                             ' When the list is shorter than the groups, later
                                             ' groups reuse its last value.
