@@ -744,7 +744,7 @@ Partial Module SurvivalSimulation
                         SofarH.HazardColVals(L1) = -Log(0.5) / Col(1).X(L1)
                     Next
                 Else
-                    SofarH.HazardVal = VArray(1, CurrentRow)
+                    SofarH.HazardVal = -Log(0.5) / VArray(1, CurrentRow)
                     For L1 = 1 To FirstHazard
                         SofarH.HazardColVals(L1) = -Log(0.5) / VArray(1, CurrentRow)
                     Next
@@ -768,7 +768,7 @@ Partial Module SurvivalSimulation
                         SofarH.HazardColVals(L1) = -Log(1 - Col(1).X(L1))
                     Next
                 Else
-                    SofarH.HazardVal = VArray(1, CurrentRow)
+                    SofarH.HazardVal = -Log(1 - VArray(1, CurrentRow)) / MedianSurv1
                     For L1 = 1 To FirstHazard
                         SofarH.HazardColVals(L1) = -Log(1 - VArray(1, CurrentRow)) / MedianSurv1
                     Next
