@@ -200,7 +200,7 @@ RcProbs:
             ' Without a usable standard error, IterCount jumps to MaxIter, so the loop ends after
             ' one more pass; Gap keeps its previous value for this step.
             If Se0 <> -1.7E+308 And Se1 <> -1.7E+308 Then
-                Term1 = (Se0 * ZAlpha / Se1 + ZPower) ^ 2
+                Term1 = (ZPower - Se0 * ZAlpha / Se1) ^ 2
                 Term2 = (Diff / Se1) ^ 2
                 Gap = Term1 - Term2
             Else
