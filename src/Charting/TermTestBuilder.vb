@@ -969,6 +969,10 @@ Module TermTestBuilder
 							iOff = iOff + 1
 							If Std.MdlR(iRandom).DegreesOfFreedom(k).NumVars = 0 Then
 								Xrow(iCol) = 1
+								NumZ = NumZ + 1
+								Zrow.Rows(iRandom).ZValues(NumZ) = 1
+								Zrow.Rows(iRandom).RowIndices(NumZ) = iOff
+								Zrow.Rows(iRandom).N = NumZ
 							Else
 								For iv = 1 To Std.MdlR(iRandom).DegreesOfFreedom(k).NumVars
 									iVar = Std.MdlR(iRandom).DegreesOfFreedom(k).VarId(iv)
