@@ -5,7 +5,7 @@ Module TestPlanner
     ''' <summary>
     ''' Thresholds depend only on N and Alpha. Tests 2, 4 and 6 have fitted or tabulated values only
     ''' for an Alpha within 0.00001 of 0.05 or 0.1, so any other Alpha leaves them inactive. A test
-    ''' is active only when NMin &lt;= N &lt;= Top.
+    ''' is active only when NMin &lt;= N &lt;= NMax.
     ''' </summary>
     Public Sub PopulateTestPlan(ByRef N As Int32, ByRef Alpha As Double)
 
@@ -112,11 +112,11 @@ Module TestPlanner
         With AppGlobals.NormalityTests(0).NTest(6)
             .NMin = 3
             ' LookupCriticalValues tabulates N only up to 1000. The activation check below
-            ' compares N with Top, not with this NMax.
+            ' compares N with this NMax.
             .NMax = 1000
             .Alpha = Alpha
             .Active = 0
-            If N >= .NMin And N <= Top Then
+            If N >= .NMin And N <= .NMax Then
                 If Math.Abs(.Alpha - 0.05) < 0.00001 Then
                     ' The table columns are used as follows. At 0.05 the outer pair applies:
                     ' column one is the lower bound and column four the upper. At 0.1 the inner
@@ -831,7 +831,7 @@ Module TestPlanner
         Next
         ComputeStatistic(U, N, Dummy1, Dummy2, CvM, Watson, AStat, IFault)
         ' The size factor for N = 20 is 1 + 0.0375 + 0.005625 = 1.043125.
-        AStat = AStat * (1 + 0.75 / N + 2.25 / (N * N))
+        AStat = AStat * (1 + 0.75 / N + 2.25 / (CDbl(N) * N))
         Prob = ComputeProbability(AStat)
     End Sub
     Public Sub ComputeExactStatistic(ByRef N As Integer, ByRef X() As Double, ByRef W As Double, ByRef PW As Double,
@@ -1100,7 +1100,7 @@ Module TestPlanner
             For I = 1 To N
                 Cdf = SpecialFunctions2.NormalCdf((Sorted(I) - Res.Mean) / Res.StdDev)
                 Frac = I / Res.Count
-                Diff = Math.Abs(Frac - Cdf)
+                Diff = Math.Max(Math.Abs(Frac - Cdf), Cdf - (I - 1) / Res.Count)
                 If Diff > Res.KSStat Then Res.KSStat = Diff
             Next
         End If
