@@ -297,7 +297,13 @@ Friend Module TextCodec
                 ' from the start.
                 buffer.Position = 0
                 plainBytes = New Byte(plainLength - 1) {}
-                zipStream.Read(plainBytes, 0, plainLength)
+                Dim totalRead As Integer = 0
+                Dim chunk As Integer
+                Do While totalRead < plainLength
+                    chunk = zipStream.Read(plainBytes, totalRead, plainLength - totalRead)
+                    If chunk = 0 Then Exit Do
+                    totalRead += chunk
+                Loop
                 zipStream.Dispose()
                 buffer.Dispose()
                 result = _textEncoding.GetString(plainBytes)
@@ -349,7 +355,12 @@ Friend Module TextCodec
                 ' Decrypted output is never longer than the ciphertext, so data.Length + 1 bytes
                 ' is enough. readCount then trims the array to the real length.
                 Dim decrypted(data.Length) As Byte
-                readCount = cryptor.Read(decrypted, 0, data.Length)
+                readCount = 0
+                Dim chunk As Integer
+                Do
+                    chunk = cryptor.Read(decrypted, readCount, data.Length - readCount)
+                    readCount += chunk
+                Loop While chunk > 0 AndAlso readCount < data.Length
                 cryptor.Close()
                 buffer.Close()
                 cryptor.Dispose()
