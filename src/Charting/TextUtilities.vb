@@ -287,7 +287,7 @@ Public Sub ParseRangeHeader(ByRef strFullRange As String, _
 			Exit Sub
 		End If
 		
-	ElseIf Left(strFullRange, 4) = StringTable5.GetResourceId(318582) Then
+	ElseIf Left(strTmp, 4) = StringTable5.GetResourceId(318582) Then
 		intJ = Len(strTmp)
 		' This form sets intFlag 2 even with nothing after the prefix. Missing or non-numeric
 		' parts fall back to 0 for the value and 1 for dblConfidence.
@@ -751,7 +751,7 @@ Public Sub SplitAtDelimiter(ByRef strInp As String, _
 	End If
 	
 	intLen = intLen - intPos
-	If intLen >= 1 Then
+	If intPos > 0 And intLen >= 1 Then
 		strRest = RTrim(Mid(strInp, intPos + 1, intLen))
 	Else
 		strRest = ""
