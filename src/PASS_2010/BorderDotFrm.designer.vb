@@ -571,7 +571,7 @@ Partial Class BorderDotFrm
         Me.Label124.Name = "Label124"
         Me.Label124.Size = New System.Drawing.Size(74, 16)
         Me.Label124.TabIndex = 1206
-        Me.Label124.Text = "Transparency:"
+        Me.Label124.Text = "Width:"
         '
         'Spin_MarginInside
         '
