@@ -19,6 +19,8 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' at the end, so later runs skip them.
         If _isBusy = False Then
 
+            InitializeComponent()
+
             ToolTipStyler.ConfigureToolTip(Me.ToolTip1, Me)
 
             Me.ListBoxNamedColors.AddKnownColors()
@@ -47,7 +49,6 @@ Partial Public NotInheritable Class ColorChooserFrm
         _selectedColor.Luminosity = MyTempHSL.Luminosity
 
         TryNoOp()
-        InitializeComponent()
         CreateRecentColorBoxes()
         CreateShadeBoxes()
         With Me
