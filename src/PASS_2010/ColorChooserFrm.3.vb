@@ -255,18 +255,22 @@ Partial Public NotInheritable Class ColorChooserFrm
 					For i = 1 To d
 						BrushColorTemp(i) = New System.Drawing.SolidBrush(Shades(i))
 						.FillPie(BrushColorTemp(i), 0, 0, PreviewBox.Width, PreviewBox.Height, Angle(i), Segment + 1)
+						BrushColorTemp(i).Dispose()
 					Next i
 				Else
 					For i = 1 To d
 						BrushColorTemp(i) = New System.Drawing.SolidBrush(Shades(i))
 						.FillPie(BrushColorTemp(i), 0, 0, PreviewBox.Width, PreviewBox.Height, Angle(i), Segment)
+						BrushColorTemp(i).Dispose()
 					Next i
 				End If
 				' A white disc and then the base color inset by 2 pixels. Width is used for both
 				' axes, so both are centred only when PreviewBox is square.
 				.FillEllipse(BrushCenter, CInt(PreviewBox.Width / 4), CInt(PreviewBox.Width / 4), CInt(PreviewBox.Width / 2), CInt(PreviewBox.Width / 2))
+				BrushCenter.Dispose()
 				Dim BrushEmblem As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(BaseColor)
 				.FillEllipse(BrushEmblem, CInt(PreviewBox.Width / 4) + 2, CInt(PreviewBox.Width / 4) + 2, CInt(PreviewBox.Width / 2) - 4, CInt(PreviewBox.Width / 2) - 4)
+				BrushEmblem.Dispose()
 			End With
 		End Using
 		PreviewBox.Image = PgraphicOut
@@ -289,6 +293,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 		NewPicture = System.Drawing.Graphics.FromImage(Pgraphic)
 		ThickPen = New System.Drawing.Pen(System.Drawing.Color.Black, 3)
 		NewPicture.DrawRectangle(ThickPen, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
+		ThickPen.Dispose()
+		NewPicture.Dispose()
 		_selectedIndex = Index
 		' Basic swatches keep their plain index in _selectedIndex; area 2 marks the basic group.
 		_activeArea = 2
@@ -314,6 +320,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 		NewPicture = System.Drawing.Graphics.FromImage(Pgraphic)
 		ThickPen = New System.Drawing.Pen(System.Drawing.Color.Black, 3)
 		NewPicture.DrawRectangle(ThickPen, 0, 0, PicBox(1).Width - 1, PicBox(1).Height - 1)
+		ThickPen.Dispose()
+		NewPicture.Dispose()
 		' The offset keeps one index space across groups: basic uses its own index, shades map to
 		' 89-108 and recent colors to 109-128. For example, shade 3 becomes 91.
 		_selectedIndex = Index + 88
@@ -342,6 +350,8 @@ Partial Public NotInheritable Class ColorChooserFrm
 		NewPicture = System.Drawing.Graphics.FromImage(Pgraphic)
 		ThickPen = New System.Drawing.Pen(System.Drawing.Color.Black, 3)
 		NewPicture.DrawRectangle(ThickPen, 0, 0, PicBox(1).Width - 1, PicBox(1).Height - 1)
+		ThickPen.Dispose()
+		NewPicture.Dispose()
 		_selectedIndex = Index + 108
 		_activeArea = 18
 		RecentColorsPB(Index).Image = Pgraphic
