@@ -198,8 +198,9 @@ Partial Class ColorChooserFrm
 
         Dim bmp_color As New Bitmap(BasicColorsPB(1).Width, BasicColorsPB(1).Height)
         Using g As Graphics = Graphics.FromImage(bmp_color)
-            Dim p As New Pen(Color.Black, 1)
-            g.DrawRectangle(p, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
+            Using p As New Pen(Color.Black, 1)
+                g.DrawRectangle(p, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
+            End Using
         End Using
 
         For i As Integer = 73 To 80
