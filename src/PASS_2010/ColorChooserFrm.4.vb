@@ -68,6 +68,10 @@ Partial Public NotInheritable Class ColorChooserFrm
                 If LastPB = _selectedIndex Then
                     g.DrawRectangle(BlackPenBorder, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
                 End If
+                WhitePen.Dispose()
+                GrayPen.Dispose()
+                BlackPen.Dispose()
+                BlackPenBorder.Dispose()
 
             End Using
 
@@ -104,8 +108,11 @@ Partial Public NotInheritable Class ColorChooserFrm
                     g.DrawRectangle(BlackPenLarge, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
                     BasicColorsPB(LastPB).Image = b
                 End If
+                BlackPen.Dispose()
+                BlackPenLarge.Dispose()
 
             End Using
+            If BasicColorsPB(LastPB).Image IsNot b Then b.Dispose()
 
         End If
     End Sub
@@ -131,9 +138,13 @@ Partial Public NotInheritable Class ColorChooserFrm
                 If LastPB = _selectedIndex - 88 Then
                     g.DrawRectangle(BlackPenLarge, 0, 0, PicBox(1).Width - 1, PicBox(1).Height - 1)
                 End If
+                BlackPen.Dispose()
+                BlackPenLarge.Dispose()
             End Using
 
+            Dim OldImage As Image = PicBox(LastPB).Image
             PicBox(LastPB).Image = b
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         End If
     End Sub
     Private Sub PaintPicBoxHighlight(ByVal sender As Object, ByVal e As EventArgs)
@@ -156,9 +167,13 @@ Partial Public NotInheritable Class ColorChooserFrm
                 If LastPB = _selectedIndex - 88 Then
                     g.DrawRectangle(BlackPenLarge, 0, 0, PicBox(1).Width - 1, PicBox(1).Height - 1)
                 End If
+                GrayPen.Dispose()
+                BlackPenLarge.Dispose()
             End Using
 
+            Dim OldImage As Image = PicBox(LastPB).Image
             PicBox(LastPB).Image = b
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         End If
     End Sub
     Private Sub PaintRecentSelected(ByVal sender As Object, ByVal e As EventArgs)
@@ -181,9 +196,13 @@ Partial Public NotInheritable Class ColorChooserFrm
                 If LastPB = _selectedIndex - 108 Then
                     g.DrawRectangle(BlackPenLarge, 0, 0, RecentColorsPB(1).Width - 1, RecentColorsPB(1).Height - 1)
                 End If
+                BlackPen.Dispose()
+                BlackPenLarge.Dispose()
             End Using
 
+            Dim OldImage As Image = RecentColorsPB(LastPB).Image
             RecentColorsPB(LastPB).Image = b
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         End If
     End Sub
     Private Sub PaintRecentHighlight(ByVal sender As Object, ByVal e As EventArgs)
@@ -206,9 +225,13 @@ Partial Public NotInheritable Class ColorChooserFrm
                 If LastPB = _selectedIndex - 108 Then
                     g.DrawRectangle(BlackPenLarge, 0, 0, RecentColorsPB(1).Width - 1, RecentColorsPB(1).Height - 1)
                 End If
+                GrayPen.Dispose()
+                BlackPenLarge.Dispose()
             End Using
 
+            Dim OldImage As Image = RecentColorsPB(LastPB).Image
             RecentColorsPB(LastPB).Image = b
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         End If
     End Sub
 #End Region
