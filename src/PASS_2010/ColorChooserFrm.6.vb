@@ -161,6 +161,19 @@ Partial Public NotInheritable Class ColorChooserFrm
         grImage4.DrawRectangle(PenWhite, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
         grImage1.DrawRectangle(PenBlack, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
 
+        tmpgrImage1.Dispose()
+        tmpgrImage2.Dispose()
+        grImage1.Dispose()
+        grImage2.Dispose()
+        grImage3.Dispose()
+        grImage4.Dispose()
+        PenWhite.Dispose()
+        PenGray.Dispose()
+        PenBlack.Dispose()
+        PenBlackThick.Dispose()
+        tmpbmImage1.Dispose()
+        tmpbmImage2.Dispose()
+
 
         ' All basic frames are cleared first so that only the default and active frames remain.
         For ActiveCol = 1 To 88
