@@ -40,7 +40,7 @@ Partial Public NotInheritable Class ColorChooserFrm
         ' Width-1 by Height-1. So every swatch in a grid is expected to share that size.
         dr = New Drawing.Bitmap(BasicColorsPB(1).Width, BasicColorsPB(1).Height)
         grfx = Drawing.Graphics.FromImage(dr)
-        dr2 = New Drawing.Bitmap(RecentColorsPB(1).Width, BasicColorsPB(1).Height)
+        dr2 = New Drawing.Bitmap(RecentColorsPB(1).Width, RecentColorsPB(1).Height)
         grfx2 = Drawing.Graphics.FromImage(dr2)
         dr4 = New Drawing.Bitmap(BasicColorsPB(1).Width, BasicColorsPB(1).Height)
         grfx4 = Drawing.Graphics.FromImage(dr4)
@@ -60,6 +60,16 @@ Partial Public NotInheritable Class ColorChooserFrm
         grfx3.DrawRectangle(pn3blk, 0, 0, RecentColorsPB(1).Width - 1, RecentColorsPB(1).Height - 1)
         grfxb7.DrawRectangle(pn3lgy, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
         grfxc7.DrawRectangle(pn1slp, 0, 0, BasicColorsPB(1).Width - 1, BasicColorsPB(1).Height - 1)
+        grfx.Dispose()
+        grfx2.Dispose()
+        grfx4.Dispose()
+        grfx3.Dispose()
+        grfxb7.Dispose()
+        grfxc7.Dispose()
+        pn1slp.Dispose()
+        pn3lgy.Dispose()
+        pn3blk.Dispose()
+        pn10blk.Dispose()
 
         ' keyData includes modifier bits, so Shift+Tab arrives as its own value. Any other
         ' modified key, such as Shift+arrow, falls to Case Else and is not handled.
