@@ -20,10 +20,13 @@ Public NotInheritable Class EmbedderUtilities_PN
             Exit Sub
 
         End If
+        Dim embedInPngOrBoth As IO.FileStream = Nothing
+        Dim basepngfile As IO.FileStream = Nothing
+        Dim EMFsFile As IO.FileStream = Nothing
         Try
-            Dim embedInPngOrBoth As New IO.FileStream(embededimage, FileMode.Create, FileAccess.ReadWrite)
-            Dim basepngfile As New IO.FileStream(baseimage, FileMode.Open, FileAccess.Read)
-            Dim EMFsFile As New IO.FileStream(emfimage, FileMode.Open, FileAccess.Read)
+            embedInPngOrBoth = New IO.FileStream(embededimage, FileMode.Create, FileAccess.ReadWrite)
+            basepngfile = New IO.FileStream(baseimage, FileMode.Open, FileAccess.Read)
+            EMFsFile = New IO.FileStream(emfimage, FileMode.Open, FileAccess.Read)
             'BINARY WRITE
             'conversion of emf-wmf file information into bytes stored in memory. the same applies for the base png file.
             Dim basepngbytes(CType(basepngfile.Length - 1, Integer)) As Byte
@@ -49,6 +52,10 @@ Public NotInheritable Class EmbedderUtilities_PN
             basepngfile.Close()
         Catch ex As Exception
             MsgBox(My.Resources.EmbedEmf & ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If embedInPngOrBoth IsNot Nothing Then embedInPngOrBoth.Close()
+            If EMFsFile IsNot Nothing Then EMFsFile.Close()
+            If basepngfile IsNot Nothing Then basepngfile.Close()
         End Try
 
     End Sub
@@ -62,7 +69,7 @@ Public NotInheritable Class EmbedderUtilities_PN
             Exit Sub
         End If
         Dim embeddedfile As New IO.FileStream(embededimage, FileMode.Open, FileAccess.Read)
-        Dim extractedEMFfile As New IO.FileStream(emfimage, FileMode.Create, FileAccess.Write)
+        Dim extractedEMFfile As IO.FileStream = Nothing
         'IEND DELIMITER OF THE PNG FILE !!!!!!!!!!!!!!
         Dim delimiterEnd As Byte() = {73, 69, 78, 68, 174, 66, 96, 130}
         ' Extract1stMatch checks exactly eight delimiter bytes, so this array must stay eight
@@ -70,6 +77,7 @@ Public NotInheritable Class EmbedderUtilities_PN
         Dim embeddedfilebyte(CType(embeddedfile.Length - 1, Integer)) As Byte
 
         Try
+            extractedEMFfile = New IO.FileStream(emfimage, FileMode.Create, FileAccess.Write)
             'read from the file and get the length of array
             Dim reccount As Integer = embeddedfile.Read(embeddedfilebyte, 0, embeddedfile.Length)
             'Search for the delimiter
@@ -89,7 +97,7 @@ Public NotInheritable Class EmbedderUtilities_PN
         Finally
 
             'close the files
-            extractedEMFfile.Close()
+            If extractedEMFfile IsNot Nothing Then extractedEMFfile.Close()
             extractedEMFfile = Nothing
             embeddedfile.Close()
             embeddedfile = Nothing
