@@ -44,7 +44,7 @@ Partial Public NotInheritable Class HistogramFrm
                     Case get_TextBoxSlot2().Name
                         _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).Text = get_TextBoxSlot2().Text
                         ' Keeps the list caption in step with the comment text.
-                        GetCheckedList2().Items(GetCheckedList2().SelectedIndex) = get_TextBoxSlot2().Text
+                        If GetCheckedList2().SelectedIndex >= 0 Then GetCheckedList2().Items(GetCheckedList2().SelectedIndex) = get_TextBoxSlot2().Text
 
                     Case GetTextBox5().Name
                         _histogram.Labs.Comments(GetCheckedList2().SelectedIndex + 1).LocationV = GetTextBox5().Text

@@ -257,7 +257,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 					_plot.Labs.Comments(GetCheckedListBox7().SelectedIndex + 1).Text = GetTextBoxNcSlot45().Text
 
 					' Keeps the list caption in step with the comment text just stored.
-					GetCheckedListBox7().Items.Item(GetCheckedListBox7().SelectedIndex) = GetTextBoxNcSlot45().Text
+					If GetCheckedListBox7().SelectedIndex >= 0 Then GetCheckedListBox7().Items.Item(GetCheckedListBox7().SelectedIndex) = GetTextBoxNcSlot45().Text
 
 				Case GetTextBoxNcSlot49().Name
 
