@@ -86,7 +86,9 @@ Partial Public NotInheritable Class HistogramFrm
         Dim tp As TabPage
         Dim c As Control
         For Each tp In Me.GetMainTabControl().TabPages
-            For Each c In tp.Controls
+            Dim pageControls(tp.Controls.Count - 1) As Control
+            tp.Controls.CopyTo(pageControls, 0)
+            For Each c In pageControls
                 Me.GetBlueBorderPanel2().Controls.Add(c)
             Next
         Next
