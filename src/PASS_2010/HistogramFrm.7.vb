@@ -440,7 +440,7 @@ Partial Public Class HistogramFrm
 				Vec = GetCheckedList1().SelectedIndex + 1
 				' At least one line is always kept. The same position is removed from both the
 				' lines and the legend's vertical labels, so the two stay aligned.
-				If _histogram.NumLines > 1 And Vec >= 0 Then
+				If _histogram.NumLines > 1 And Vec >= 1 Then
 					Call AxisTextDrawing.RemoveAt(_histogram.NumLines, Vec, _histogram.Line)
 					Call AxisTextDrawing.RemoveAt(_histogram.Legend.NumVLab, Vec, _histogram.Legend.VLab)
 					PopulateLinesList(_histogram.NumLines - 1)
@@ -466,7 +466,7 @@ Partial Public Class HistogramFrm
 			Case GetButton43().Name
 				Vec = GetCheckedList2().SelectedIndex + 1
 				' At least one comment is always kept.
-				If _histogram.Labs.NumComments > 1 And Vec >= 0 Then
+				If _histogram.Labs.NumComments > 1 And Vec >= 1 Then
 					Call AxisTextDrawing.RemoveAt(_histogram.Labs.NumComments, Vec, _histogram.Labs.Comments)
 					' The list is refilled with the removed comment's zero-based row selected.
 					FillCommentList(Vec - 1)
