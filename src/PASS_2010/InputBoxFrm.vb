@@ -24,6 +24,7 @@ Public NotInheritable Class InputBoxFrm
         If res = DialogResult.OK Then
             Input = dialog.textBox1.Text
         End If
+        dialog.Dispose()
 
         Return res = DialogResult.OK
     End Function
