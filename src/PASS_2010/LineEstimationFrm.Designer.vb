@@ -582,7 +582,7 @@ Partial Class LineEstimationFrm
         Me.PolyCaption.Name = "Label2"
         Me.PolyCaption.Size = New System.Drawing.Size(111, 16)
         Me.PolyCaption.TabIndex = 1
-        Me.PolyCaption.Text = "Percentage Of Data Range"
+        Me.PolyCaption.Text = "Polynomial Order:"
         '
         'PolyNoteLabel
         '
