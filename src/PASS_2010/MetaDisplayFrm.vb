@@ -51,9 +51,11 @@ Public NotInheritable Class MetaDisplayFrm
 
     Private Sub RestoreMetafileToDisplay()
         PreviewBox.SizeMode = AppGlobals.PictureSizeModeAlt
-        Dim inStream As New IO.FileStream(Parameters.MetaFileName, IO.FileMode.Open)
+        ' The bytes are held in memory so the image keeps a readable stream and no file handle stays open.
+        Dim inStream As New IO.MemoryStream(IO.File.ReadAllBytes(Parameters.MetaFileName))
+        Dim oldImage As Image = PreviewBox.Image
         PreviewBox.Image = Image.FromStream(inStream)
-        inStream.Close()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' The size only takes effect when Dock is None, letting ImagePanel scroll the picture at
         ' actual size.
         PreviewBox.Size = PreviewBox.Image.Size
