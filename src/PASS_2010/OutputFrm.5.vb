@@ -225,9 +225,9 @@ Partial Public NotInheritable Class OutputFrm
         imageObject.SaveMode = CType(2, ImageSaveMode)
 
         textControl1.Save((AppGlobals.InputPath & StringTable5.GetResourceId(101765)), CType(8, StreamType))
-        Dim s As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(101794), FileMode.Open)
-        Clipboard.SetImage(System.Drawing.Image.FromStream(s))
-        s.Close()
+        Using s As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(101794), FileMode.Open)
+            Clipboard.SetImage(System.Drawing.Image.FromStream(s))
+        End Using
 
         ' The clipboard image is measured as PNG because Paste measures it the same way, so the
         ' two lengths can be compared.
@@ -238,6 +238,7 @@ Partial Public NotInheritable Class OutputFrm
         objImage.Save(objMemory, System.Drawing.Imaging.ImageFormat.Png)
         lSize = objMemory.Length
         objMemory.Close()
+        objImage.Dispose()
 
         AppGlobals.FileSize = lSize
         AppGlobals.ColumnIndex = 1
@@ -264,9 +265,9 @@ Partial Public NotInheritable Class OutputFrm
         imageObject.SaveMode = CType(2, ImageSaveMode)
 
         textControl1.Save((AppGlobals.InputPath & StringTable5.GetResourceId(101765)), CType(8, StreamType))
-        Dim s As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(101794), FileMode.Open)
-        Clipboard.SetImage(System.Drawing.Image.FromStream(s))
-        s.Close()
+        Using s As New FileStream(AppGlobals.InputPath & StringTable5.GetResourceId(101794), FileMode.Open)
+            Clipboard.SetImage(System.Drawing.Image.FromStream(s))
+        End Using
 
         Dim objImage As System.Drawing.Image
         Dim objMemory As MemoryStream = New MemoryStream
@@ -275,6 +276,7 @@ Partial Public NotInheritable Class OutputFrm
         objImage.Save(objMemory, System.Drawing.Imaging.ImageFormat.Png)
         lSize = objMemory.Length
         objMemory.Close()
+        objImage.Dispose()
 
         AppGlobals.FileSize = lSize
         AppGlobals.ColumnIndex = 1
@@ -298,6 +300,8 @@ Partial Public NotInheritable Class OutputFrm
                     objImage = System.Windows.Forms.Clipboard.GetImage
                     objImage.Save(objMemory, System.Drawing.Imaging.ImageFormat.Png)
                     lSize = objMemory.Length
+                    objMemory.Close()
+                    objImage.Dispose()
 
                     If lSize = AppGlobals.FileSize Then
                         Dim ImageObject As New TXTextControl.Image
