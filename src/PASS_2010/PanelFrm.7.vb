@@ -38,6 +38,7 @@ Partial Public NotInheritable Class PanelFrm
             ' A second call that arrives while a calculation is running finds StopFlag already
             ' set. It only sets ErrorCount to 2 and skips the run, then falls through to the
             ' button restore below.
+            Try
             If StopFlag Then
                 AppGlobals.ErrorCount = 2
             Else
@@ -83,9 +84,10 @@ Partial Public NotInheritable Class PanelFrm
                     MacroRunner.WriteLogEntry(ProcIdNum)
                     PanelLayout.RebuildLayout(ProcIdNum)
 
-                    ' There is no Try block around the dispatch. An exception from a handler skips
-                    ' the unlock loop, which leaves the other forms disabled, ErrorCount at 1 and
-                    ' StopFlag set.
+                    ' The dispatch sits in a Try block. An exception from a handler still runs the
+                    ' unlock loop and resets ErrorCount, and the buttons and StopFlag are restored
+                    ' before the exception propagates.
+                    Try
                     Select Case ProcIdNum
                         Case 1 : StepOneHandler.Run(ProcIdNum, Records, Me)
                         Case 2 : StepTwoHandler.Run(ProcIdNum, Records, Me)
@@ -249,6 +251,7 @@ Partial Public NotInheritable Class PanelFrm
                         Case 296 : TadBoundsAltModule.Run(ProcIdNum, Records, Me)
                         Case Else
                     End Select
+                    Finally
 
                     ' This mirrors the disabling loop, so it enables exactly the forms disabled
                     ' above. Any active form outside the excluded IDs other than this one ends up
@@ -269,8 +272,10 @@ Partial Public NotInheritable Class PanelFrm
                     ' ErrorCount is reset only after the forms are unlocked, so a new run cannot
                     ' start while forms are still disabled.
                     AppGlobals.ErrorCount = 0
+                    End Try
                 End If
             End If
+            Finally
 
             ' These lines run on both the normal and the re-entrant path and always leave StopFlag
             ' cleared.
@@ -279,6 +284,7 @@ Partial Public NotInheritable Class PanelFrm
             PrintMenuItem.Visible = True
             FirstMenuItem.Visible = False
             StopFlag = False
+            End Try
         Else
             ' Statuses not listed here show no message, but the registration dialog still opens.
             Select Case AppGlobals.PageLayoutSettings.LicenseStage
