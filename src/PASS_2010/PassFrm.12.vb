@@ -37,7 +37,7 @@ Partial Public NotInheritable Class PassFrm
         FillProcedureData(_categories(2), StringTable5.GetResourceId(152111), 7, 1, 1, StringTable5.GetResourceId(152184))
         FillProcedureData(_categories(87), StringTable5.GetResourceId(152215), 7, 1, 2, StringTable5.GetResourceId(43320))
         FillProcedureData(_categories(3), StringTable5.GetResourceId(152294), 7, 1, 3, StringTable5.GetResourceId(55444))
-        FillProcedureData(_categories(4), StringTable5.GetResourceId(152363), 1, 1, 4, StringTable5.GetResourceId(152440))
+        FillProcedureData(_categories(4), StringTable5.GetResourceId(152363), 7, 1, 4, StringTable5.GetResourceId(152440))
         FillProcedureData(_categories(5), StringTable5.GetResourceId(152447), 7, 1, 5, StringTable5.GetResourceId(152506))
         FillProcedureData(_categories(6), StringTable5.GetResourceId(152513), 7, 2, 0, StringTable5.GetResourceId(152554))
         FillProcedureData(_categories(7), StringTable5.GetResourceId(152593), 7, 4, 0, StringTable5.GetResourceId(152652))
