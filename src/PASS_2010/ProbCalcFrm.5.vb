@@ -50,8 +50,8 @@ Partial Public Class ProbCalcFrm
             AppGlobals.ProbCount = 1
             r.Close()
             r.Dispose()
+            tstream.Dispose()
         End If
-        tstream.Dispose()
 
     End Sub
 
