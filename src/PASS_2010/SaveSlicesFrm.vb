@@ -450,6 +450,7 @@ Public NotInheritable Class SaveSlicesFrm
                 gr.DrawString(label, fnt, Brushes.White, 1.0F, 1.0F)
             End If
         End Using
+        fnt.Dispose()
     End Sub
 
 End Class
