@@ -280,13 +280,13 @@ Partial Public NotInheritable Class HistogramFrm
     End Sub
 
     Private Sub LoadPictureBox()
-        Dim file As FileStream
-
         PictureBox52.SizeMode = AppGlobals.PictureSizeMode
-        ' FileMode.Open throws if the chart file does not exist.
-        file = New FileStream(ChartData.SPL.MetaFileName, FileMode.Open)
-        PictureBox52.Image = Image.FromStream(file)
-        file.Close()
+        ' ReadAllBytes throws if the chart file does not exist. The bytes are held in memory, as the
+        ' image needs its stream open and the file is not kept locked.
+        Dim bytes As New MemoryStream(File.ReadAllBytes(ChartData.SPL.MetaFileName))
+        Dim oldImage As Image = PictureBox52.Image
+        PictureBox52.Image = Image.FromStream(bytes)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' The box is the image size plus the panel's right and bottom padding, placed at the left
         ' and top padding. For example, a 400x300 image with padding 10 gives 410x310 at (10,10).
         PictureBox52.Size = New Size(PictureBox52.Image.Width + Panel50.Padding.Right, PictureBox52.Image.Height + Panel50.Padding.Bottom)

@@ -50,7 +50,7 @@ Partial Public NotInheritable Class HistogramFrm
 
         ' Setting SelectedIndex on an empty list would throw.
         If k > 0 Then
-            GetCheckedListBox12().SelectedIndex = 0
+            GetCheckedListBox12().SelectedIndex = SpecialFunctions.Maximum(SpecialFunctions.Minimum(d, k - 1), 0)
         End If
 
 

@@ -188,11 +188,12 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
         GetPreviewBox().SizeMode = AppGlobals.PictureSizeMode
 
-        Dim fs1 As New System.IO.FileStream(_plotInput.SPL.MetaFileName, System.IO.FileMode.Open)
+        ' The bytes are held in memory, as the image needs its stream open and the file is not kept locked.
+        Dim fs1 As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(_plotInput.SPL.MetaFileName))
 
+        Dim oldImage As System.Drawing.Image = GetPreviewBox().Image
         GetPreviewBox().Image = System.Drawing.Image.FromStream(fs1)
-
-        fs1.Close()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         ' The box is the image size plus the panel's right and bottom padding. For example, a
         ' 400x300 image with 10 px padding gives a 410x310 box placed at (10, 10).
@@ -277,7 +278,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
         ' selection.
         If Id = 0 Then Exit Sub
 
-        GetCheckedListBox3().SelectedIndex = 0
+        GetCheckedListBox3().SelectedIndex = SpecialFunctions.Maximum(SpecialFunctions.Minimum(SelectIndex, Id - 1), 0)
 
     End Sub
 
