@@ -97,9 +97,9 @@ Partial Public NotInheritable Class HistogramFrm
 
         Test = e.Cancelled
 
-        ' A cancelled render neither loads the picture nor counts as completed. The picture is
+        ' A cancelled or failed render neither loads the picture nor counts as completed. The picture is
         ' also skipped until the form is ready, and while it is minimized.
-        If Test = False Then
+        If Test = False AndAlso e.Error Is Nothing Then
             If _isReady = True Then
                 If WindowState <> FormWindowState.Minimized Then
                     LoadPictureBox()

@@ -87,8 +87,8 @@ Partial Public NotInheritable Class ScatterPlotFrm1
 
     Private Sub OnPlotCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
 
-        ' A cancelled run neither reloads the preview nor counts as a refresh.
-        If e.Cancelled = False Then
+        ' A cancelled or failed run neither reloads the preview nor counts as a refresh.
+        If e.Cancelled = False AndAlso e.Error Is Nothing Then
             ' The preview is reloaded only when AutoFit is on and the form is not minimized.
             If AutoFit = True AndAlso WindowState <> FormWindowState.Minimized Then
                 Call LoadMetaFilePreview()
