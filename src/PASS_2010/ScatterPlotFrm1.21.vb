@@ -213,7 +213,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
     Private Sub WireButtonEvents()
         Dim Ctl As Control
         For Each TPage As TabPage In GetMainTabControl().TabPages
-            For Each Ctl In TPage.Controls
+            Dim PageCtls(TPage.Controls.Count - 1) As Control
+            TPage.Controls.CopyTo(PageCtls, 0)
+            For Each Ctl In PageCtls
                 ' The tab pages' controls become the option panels that the side buttons switch
                 ' between.
                 GetAltBlueBorderPanel().Controls.Add(Ctl)
