@@ -315,7 +315,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 SelectedSymbolKind = 41
                 sLabTitleNo = ExtraSymbolIndexMap(GetCheckedListBox2().SelectedIndex + 1)
                 buttonTemp = GetButton8()
-                PlotHelpers.EditTextLine(buttonTemp, _plot.Legend.SLab(sLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
+                PlotHelpers.EditTextLine(GetButton27(), _plot.Legend.SLab(sLabTitleNo).Title, StringTable5.GetResourceId(64959), SymbolColor)
                 SetButton8(CType(buttonTemp, ButtonNC))
             Case GetButton110().Name
                 SelectedSymbolKind = 42
@@ -590,7 +590,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 ' Removal needs more than one line, so at least one line always remains. The
                 ' line's vertical legend entry is removed at the same index so the two stay
                 ' aligned.
-                If (_plot.NumLines > 1) And (lineIndex >= 0) Then
+                If (_plot.NumLines > 1) And (lineIndex > 0) Then
                     AxisTextDrawing.RemoveAt(_plot.NumLines, lineIndex, _plot.Line)
                     AxisTextDrawing.RemoveAt(_plot.Legend.NumVLab, lineIndex, _plot.Legend.VLab)
                     FillLineList(_plot.NumLines - 1)
@@ -616,7 +616,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case GetButton422().Name
                 commentIndex = GetCheckedListBox7().SelectedIndex + 1
                 ' At least one comment always remains.
-                If (_plot.Labs.NumComments > 1) And (commentIndex >= 0) Then
+                If (_plot.Labs.NumComments > 1) And (commentIndex > 0) Then
                     AxisTextDrawing.RemoveAt(_plot.Labs.NumComments, commentIndex, _plot.Labs.Comments)
                     FillCommentList(commentIndex - 1)
                 End If
@@ -654,7 +654,7 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 End If
                 ' At least one extra symbol group always remains. NumSLab is matched to NumRefs
                 ' before removal so Group, Ref, Value and SLab all lose the same index.
-                If (numGroups > 1) And (removeIndex >= 0) Then
+                If (numGroups > 1) And (removeIndex > 0) Then
                     _plot.Legend.NumSLab = _plot.ExtraSymbols.NumRefs
                     AxisTextDrawing.RemoveAt(_plot.ExtraSymbols.NumGroups, removeIndex, _plot.ExtraSymbols.Group)
                     AxisTextDrawing.RemoveAt(_plot.ExtraSymbols.NumRefs, removeIndex, _plot.ExtraSymbols.Ref)
@@ -683,8 +683,9 @@ Partial Public NotInheritable Class ScatterPlotFrm1
                 numSyms = _plot.NumSyms
                 downPos = GetCheckedListBox4().SelectedIndex + 1
                 Select Case downPos
-                    ' The last position, NumSyms, cannot move down and clears redraw.
-                    Case numSyms
+                    ' Position 0 (no selection) or the last position, NumSyms, cannot move down and
+                    ' clears redraw.
+                    Case 0, numSyms
                         redraw = False
                     Case Else
                         SpecialFunctions.SwapIntValues(_plot.Legend.GroupOrder(downPos), _plot.Legend.GroupOrder(downPos + 1))
