@@ -85,7 +85,7 @@ Partial Public NotInheritable Class SigmaFrm
                 End If
                 If IsNumeric(nStr) Then divisor = CDbl(nStr) Else divisor = 0
                 If divisor <= 0 Then Exit Sub
-                If IsNumeric(rangeStr) Then rangeVal = Math.Abs(CDbl(rangeStr)) Else rangeVal = 0
+                If IsNumeric(rangeStr) Then rangeVal = Math.Abs(CDbl(rangeStr)) Else Exit Sub
                 If RadioButtonNc2.Checked Then
                     ' The count is capped at 10000 before CInt, and fewer than 2 leaves the output
                     ' blank.
