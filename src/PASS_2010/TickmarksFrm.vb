@@ -35,7 +35,10 @@ Public NotInheritable Class TickmarksFrm
     Private Sub DrawTickmarksGraphic()
         Dim GraphicBox As New Bitmap(PicBox_New.Width, PicBox_New.Height)
         PlotHelpers.DrawAxisTickmarks(_tickCount, PicBox_New.Width, PicBox_New.Height, _lineGroups, _tickmark, GraphicBox)
+        Dim OldImage As Image = PicBox_New.Image
         PicBox_New.Image = GraphicBox
+        ' The first picture stays on as the current preview, so only later ones are disposed.
+        If OldImage IsNot Nothing AndAlso OldImage IsNot PicBox_Current.Image Then OldImage.Dispose()
         ' FormActive is passed on, so the draw made during Load reaches ApplyTickmark with False.
         Call AxisTextDrawing.ApplyTickmark(FormActive, _pageNumber, _tickmark)
     End Sub
