@@ -98,8 +98,8 @@ Partial Public NotInheritable Class VarSelFrm
             Dim DialogResultA As DialogResult = FormA.ShowDialog()
             ' SelStrA changes only on OK.
             If DialogResultA = DialogResult.OK Then SelStrA = FormA.TextBox_SelVars.Text
-            FormA.Dispose()
         End If
+        FormA.Dispose()
     End Sub
 
     ''' <summary>
@@ -118,8 +118,8 @@ Partial Public NotInheritable Class VarSelFrm
         If FormA.NumVars > 0 Then
             Dim DialogResultA As DialogResult = FormA.ShowDialog()
             If DialogResultA = DialogResult.OK Then SelStrA = FormA.TextBox_SelVars.Text
-            FormA.Dispose()
         End If
+        FormA.Dispose()
     End Sub
 
     Private Sub VarSelFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -342,7 +342,7 @@ Partial Public NotInheritable Class VarSelFrm
                 Case 1
                     ' A number is a 1-based column number; a name is matched case-insensitively.
                     If IsNumeric(Vars(1)) = True Then
-                        FirstCode = CType(Vars(1), Integer)
+                        FirstCode = CInt(Math.Max(Math.Min(CDbl(Vars(1)), Integer.MaxValue), Integer.MinValue))
                     Else
                         FirstCode = NumVars
                         Call TextUtilities.FindIndexOf(_upperNames, FirstCode, UCase(Vars(1)))
@@ -352,7 +352,7 @@ Partial Public NotInheritable Class VarSelFrm
 
                 Case 2
                     If IsNumeric(Vars(1)) = True Then
-                        FirstCode = CType(Vars(1), Integer)
+                        FirstCode = CInt(Math.Max(Math.Min(CDbl(Vars(1)), Integer.MaxValue), Integer.MinValue))
                     Else
                         FirstCode = NumVars
                         Call TextUtilities.FindIndexOf(_upperNames, FirstCode, UCase(Vars(1)))
@@ -360,7 +360,7 @@ Partial Public NotInheritable Class VarSelFrm
                     End If
 
                     If IsNumeric(Vars(2)) = True Then
-                        LastCode = CType(Vars(2), Integer)
+                        LastCode = CInt(Math.Max(Math.Min(CDbl(Vars(2)), Integer.MaxValue), Integer.MinValue))
                     Else
                         LastCode = NumVars
                         Call TextUtilities.FindIndexOf(_upperNames, LastCode, UCase(Vars(2)))
