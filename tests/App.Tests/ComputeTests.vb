@@ -54,11 +54,46 @@ Public Class ComputeTests
         Assert.Equal(0.0, SpecialFunctions2.OwenT(150.0, 1.0), 15)
     End Sub
 
+    ' Odds-ratio score at psi = 1: the restricted probabilities are both the pooled 19/60, so for
+    ' 12 of 30 against 7 of 30 the statistic is the pooled z, (0.4 - 0.2333) / 0.12011 = 1.38764.
+    <Fact>
+    Public Sub OddsRatioScoreAtOneIsThePooledZ()
+        Dim stats As LinearModelTypes.TermStatistics
+        stats.Parameters.Kappa = 12
+        stats.Parameters.Nu = 18
+        stats.Parameters.Lambda = 7
+        stats.Parameters.Xi = 23
+        stats.Psi = 1
+        stats.Count = 0
+        ProportionIntervals.ComputeBetaNode(stats)
+        Assert.Equal(1.38764028885197, stats.Tau, 9)
+    End Sub
+
+    ' With noncentrality 0 the noncentral t is the central t: P(T ≤ 2) with 10 df is
+    ' 1 − I(10/14; 5, 1/2) / 2 = 0.963305982614630 (mpmath).
+    <Fact>
+    Public Sub NoncentralTWithZeroShiftIsTheCentralT()
+        Assert.Equal(0.96330598261463, SpecialFunctions2.InterpolateTabulated(2.0, 10.0, 0.0), 9)
+    End Sub
+
     ' Partial binormal area: the integral of phi(x) Phi(0.5 + 1.5 x) between the normal quantiles of
     ' 0.1 and 0.9 is 0.506558032313999 (Simpson's rule, 200000 steps).
     <Fact>
     Public Sub BoundaryRootIntegratesThePartialBinormalArea()
         Assert.Equal(0.506558032313999, SpecialFunctions3.EstimateBoundaryRoot(0.5, 1.5, 0.1, 0.9), 9)
+    End Sub
+
+    ' Rank-sum z with group 1 (10, 11, 12) above group 2 (1, 2): group 1 holds ranks 3 to 5, so its rank
+    ' sum 12 is 3 above its mean 9, with sigma = sqrt(3 * 2 * 6 / 12) = sqrt(3). The upper z is
+    ' (3 - 0.5) / sqrt(3) in group 1's direction, also when group 2 is the smaller one that is ranked.
+    <Fact>
+    Public Sub RankSumZFollowsGroupOneWhenGroupTwoIsSmaller()
+        Dim m0() As Double = {0, 10, 11, 12}, m1() As Double = {0, 1, 2}
+        Dim n1 As Integer = 3, n2 As Integer = 2, shift As Double = 0, upper As Integer = 2, z As Double
+        PowerCalculator.MannWhitneyTest(n1, n2, shift, m0, m1, upper, z)
+        Assert.Equal(2.5 / Math.Sqrt(3), z, 12)
+        PowerCalculator.MannWhitneyTestAlt(n1, n2, shift, m0, m1, upper, z)
+        Assert.Equal(2.5 / Math.Sqrt(3), z, 12)
     End Sub
 
 End Class
