@@ -976,4 +976,27 @@ Public Class ReportTests
         Assert.StartsWith("Results", output.NavigationTree.Nodes(0).Nodes(0).Text)
     End Sub
 
+    ' A section of charts (RenderSectionRuler, as the group-sequential reports write them) whose first chart file is
+    ' missing writes its heading and passes the chart by, as it passes a later missing one: the first chart's file was
+    ' opened to size the section before that check, and the whole section threw.
+    <Fact>
+    Public Sub ChartSectionWhoseFirstChartIsMissingStillWritesItsHeading()
+        AppGlobals.ErrorCount = 0
+        AppGlobals.ColumnWidth = 1
+        AppGlobals.PageLayoutSettings.ViewMode = 1
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.LabelText = "Black"
+        AppGlobals.ProcessData = New ReportPosition With {.PageLimit = 50, .Increment = 10}
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim layout As PassStructures.PlotLayout
+        layout.PageTitle.Title = "Sample Size"
+        Dim rulers(1) As PassStructures.RulerType
+        ReportWriter.SetRulerTabs(rulers(1), 2, 0.5, 3.0, 0, 1)
+        Dim sections(0) As PassStructures.SectionListType
+        Dim charts() As String = {"", IO.Path.Combine(folder, "chart1.emf")}
+        ReportWriter.RenderSectionRuler(1, "Boundaries", 4, 4, 1, charts, 0, Nothing, rulers, sections, layout)
+        Assert.Contains("Boundaries", AppGlobals.ActiveOutputForm.textControl1.Text)
+    End Sub
+
 End Class
