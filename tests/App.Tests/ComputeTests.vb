@@ -96,4 +96,39 @@ Public Class ComputeTests
         Assert.Equal(2.5 / Math.Sqrt(3), z, 12)
     End Sub
 
+    ' Log-rank sample size (Freedman): S1 = 0.5 and S2 = √0.5 give HR = 0.5; equal groups, two-sided alpha 0.05
+    ' and power 0.8 need (1.95996 + 0.84162)² × (1.5 / 0.5)² = 70.64 events, divided by the mean event
+    ' probability (0.5 + 0.29289) / 2 that is N = 178.2, rounded up to 179, whose power is 0.80179.
+    <Fact>
+    Public Sub LogRankSampleSizeReachesThePower()
+        Dim logRank As New SampleSizeTypes.PASSLogRankType
+        Dim n, events, hazardRatio, actualBeta, actualPower As Double
+        SampleSizeCalculator.ComputeSampleSize(n, events, 0.5, Math.Sqrt(0.5), 0.5, 0.05, hazardRatio, 0.8, actualBeta, actualPower, logRank)
+        Assert.Equal(179.0, n)
+        Assert.Equal(0.80179, actualPower, 5)
+    End Sub
+
+    ' Exact conditional limits of the odds ratio for the table 1, 1, 1, 1 at alpha 0.01: P(X ≥ 1) =
+    ' (4ψ + ψ²) / (1 + 4ψ + ψ²) = 0.005 gives ψ = 0.00125588709 and, by symmetry, the upper limit 1 / ψ =
+    ' 796.24992. Both lie more than ten times beyond the Woolf starting limits.
+    <Fact>
+    Public Sub ExactOddsRatioLimitsAreFoundBeyondATenfoldStep()
+        Dim lower, upper As Double
+        ExactOddsMath.ComputeOddsRatioLimits(0.01, 1.0, 1.0, 1.0, 1.0, lower, upper)
+        Assert.Equal(0.00125588709, lower, 9)
+        Assert.Equal(796.2499, upper, 3)
+    End Sub
+
+    ' Williams-type sample size for a small effect: Delta 0.0002, Sigma 1, 3 groups, power 0.9 need
+    ' N = 2 × ((1.71686 + 1.28155) / 0.0002)² = 449523366, where the degrees of freedom 3 (N - 1) pass the
+    ' Integer range while the search brackets N.
+    <Fact>
+    Public Sub WilliamsSampleSizeSearchPassesTheIntegerRange()
+        Dim t As PassStructures.WilliamsStructure
+        t.Delta = 0.0002 : t.Sigma = 1 : t.G = 3 : t.Power = 0.9 : t.AlphaType = CriticalValueTables.AlphaRule.AlphaRuleNone
+        CriticalValueTables.SearchSampleSize(t)
+        Assert.InRange(t.N, 449523366.0, 449523400.0)
+        Assert.True(t.Power >= 0.9)
+    End Sub
+
 End Class
