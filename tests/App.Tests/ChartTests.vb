@@ -64,6 +64,19 @@ Public Class ChartTests
         Assert.False(sp.AxisBottom.DataBar.Sym.Text)
     End Sub
 
+    ' A text line record cut short (the saved font option is one, or an older settings file) reads as its defaults, as does a
+    ' short font record; both stopped the read with an IndexOutOfRangeException past their last field.
+    <Fact>
+    Public Sub ShortTextLineAndFontRecordsReadAsTheirDefaults()
+        Dim title As Charting2.TextLineStructure
+        PlotParameterReader.ParseTextLine("1|1|255|1<Font>0<Font>0<Font>Arial", title)
+        Assert.Equal("", title.Text)
+        Assert.Equal(10, title.Font.Size)
+        Dim font As Charting2.FontType
+        PlotParameterReader.ReadFontSettings("1<Font>0<Font>1<Font>Arial", font)
+        Assert.Equal(10, font.Size)
+    End Sub
+
     ' A record written under a culture with a decimal comma (ToString writes 1,5) is read back with its fractions.
     <Fact>
     Public Sub RecordKeepsItsFractionsUnderADecimalCommaCulture()
