@@ -302,6 +302,20 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Range method: a range of 20 over a divisor of 4 gives SD = 5; with the range cleared the estimate is left blank,
+    ' as with any input that is not a number (it showed an SD of 0).
+    <Fact>
+    Public Sub SdEstimatorLeavesTheRangeEstimateBlankWithoutARange()
+        Using f As New PASS_2010.SigmaFrm
+            f.Show()
+            f.TextBoxNc3.Text = "20"
+            f.TextBoxNc2.Text = "4"
+            Assert.Equal(5, CDbl(f.TextBoxNc1.Text), 9)
+            f.TextBoxNc3.Text = ""
+            Assert.Equal("", f.TextBoxNc1.Text)
+        End Using
+    End Sub
+
     ' Range method, the count option: a range of 100 over 10000 values gives SD = 100 / 7.6616, the median range of
     ' 10000 normal values (10000 df), which the studentized range's outer sum reaches only past its first 15 passes
     ' either side of ln(10000)/2: with 15 the median was 7.839 (Pr(Q <= 7.839) = 0.657) and the SD 12.757.
