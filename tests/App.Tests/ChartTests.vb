@@ -2748,4 +2748,13 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ' Sample data drawn between two limits (AxisTextDrawing.ComputeAxisStep, as BuildScatterPlotData draws the
+    ' editor's points) stays between them also when the first limit is the larger one.
+    <Fact>
+    Public Sub SampleValueStaysBetweenLimitsGivenLargerFirst()
+        For k As Integer = 1 To 20
+            Assert.InRange(CDbl(AxisTextDrawing.ComputeAxisStep(10, 4, False)), 4.0, 10.0)
+        Next
+    End Sub
+
 End Class
