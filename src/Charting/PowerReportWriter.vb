@@ -646,9 +646,8 @@ If simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3) > 0 Then
 cells(3) = FormattingHelpers.FormatNumeric(simResults(resIdx).H.Sim.Pwr(typeIdx).Cnt(0, 1) / simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3), AppGlobals.LabelsB(2))
 cells(4) = FormattingHelpers.FormatNumeric(simResults(resIdx).H.Sim.Pwr(typeIdx).Cnt(1, 0) / simResults(resIdx).H.Sim.Pwr(typeIdx).Pairs(3), AppGlobals.LabelsB(2))
 Else
-ratio = 0
-cells(3) = FormattingHelpers.FormatNumeric(ratio, AppGlobals.LabelsB(2))
-cells(4) = FormattingHelpers.FormatNumeric(ratio, AppGlobals.LabelsB(2))
+cells(3) = FormattingHelpers.FormatNumeric(0, AppGlobals.LabelsB(2))
+cells(4) = FormattingHelpers.FormatNumeric(0, AppGlobals.LabelsB(2))
 End If
 ' In Cnt, the first index separates nullTotal from altTotal and the second separates acceptTotal
 ' from rejectTotal. Example: Cnt(0,0)=80, Cnt(0,1)=5, Cnt(1,0)=3, Cnt(1,1)=12 gives null 85, alt
