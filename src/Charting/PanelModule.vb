@@ -427,7 +427,7 @@ Partial Module PanelModule
                     .Entries(ItemNum).Group = 1
                 Next
                 For ItemNum = 1 To ItemCount
-                    IntVal = SearchUtilities.FindIndexDescending(UniqueCount, UniqueVals, Val(Items(ItemNum)))
+                    IntVal = SearchUtilities.FindIndexAscendingInclusive(UniqueCount, UniqueVals, Val(Items(ItemNum)))
                     .Entries(IntVal).Group = 0
                 Next
             End With

@@ -47,46 +47,47 @@ Module SearchUtilities
     End Function
 
     ''' <summary>
-    ''' Despite its name, expects e(1..d) in ascending order, as PanelModule passes its sorted
-    ''' unique values. A g at or below e(1) gives 1 and a g at or above e(d) gives d.
+    ''' Expects values(1..count) in ascending order, as PanelModule passes its sorted unique
+    ''' values. A target at or below values(1) gives 1 and a target at or above values(count) gives
+    ''' count.
     ''' </summary>
-    Public Function FindIndexDescending(ByRef d As Integer, ByRef e() As Double, ByRef g As Double) As Integer
-        Dim d1 As Integer, j As Integer, k As Integer, k1 As Integer, l As Integer, m As Integer, n As Integer
-        If d >= 2 Then GoTo 10
-        d1 = 1
+    Public Function FindIndexAscendingInclusive(ByRef count As Integer, ByRef values() As Double, ByRef target As Double) As Integer
+        Dim result As Integer, low As Integer, passCount As Integer, nextPassCount As Integer, probe As Integer, done As Integer, high As Integer
+        If count >= 2 Then GoTo 10
+        result = 1
         GoTo 60
-10:     If g > e(1) Then GoTo 20
-        d1 = 1
+10:     If target > values(1) Then GoTo 20
+        result = 1
         GoTo 60
-20:     If g < e(d) Then GoTo 30
-        d1 = d
+20:     If target < values(count) Then GoTo 30
+        result = count
         GoTo 60
-30:     j = 1
-        n = d
-        m = 0
-        k = 0
-40:     k1 = k + 1
-        k = k1
-        If n - j > 1 Then GoTo 45
-        l = j
-        m = 1
+30:     low = 1
+        high = count
+        done = 0
+        passCount = 0
+40:     nextPassCount = passCount + 1
+        passCount = nextPassCount
+        If high - low > 1 Then GoTo 45
+        probe = low
+        done = 1
         GoTo 56
-45:     If n <> j + 1 Then GoTo 50
-        l = j
-        m = 1
+45:     If high <> low + 1 Then GoTo 50
+        probe = low
+        done = 1
         GoTo 56
-50:     l = CInt((j + n) / 2)
-        If l <= d Then GoTo 51
-        l = d
-51:     If l >= 1 Then GoTo 54
-        l = 1
-54:     If g >= e(l) Then GoTo 55
-        n = l
+50:     probe = CInt((low + high) / 2)
+        If probe <= count Then GoTo 51
+        probe = count
+51:     If probe >= 1 Then GoTo 54
+        probe = 1
+54:     If target >= values(probe) Then GoTo 55
+        high = probe
         GoTo 56
-55:     j = l
-56:     If Not (m = 1 Or k > 100) Then GoTo 40
-        d1 = l
-60:     FindIndexDescending = d1
+55:     low = probe
+56:     If Not (done = 1 Or passCount > 100) Then GoTo 40
+        result = probe
+60:     FindIndexAscendingInclusive = result
     End Function
 
 
