@@ -272,32 +272,32 @@ Module CoexistenceSolver
     End Function
 
 
-    Public Sub EvaluateSearchLimit(ByRef d As Double, ByRef e As Double, ByRef g As Double, ByRef i As Double, ByRef j As Double, ByRef o As Double, ByRef r As Double,
-    ByRef x As Integer, ByRef y As Double, ByRef [as] As Double, ByRef br As Double, ByRef bs As Integer, ByRef bt As Integer, _
-    ByRef bu As PASS_2010.PanelFrm)
-        Dim bv, bw, bx, by, bz As Double
-        bz = ComputeComplement(o, x)
+    Public Sub EvaluateSearchLimit(ByRef area1 As Double, ByRef area0 As Double, ByRef n1 As Double, ByRef n2 As Double, ByRef ratio As Double, ByRef alpha As Double, ByRef beta As Double,
+    ByRef altHypo As Integer, ByRef binormalB As Double, ByRef fpr1 As Double, ByRef fpr2 As Double, ByRef dataType As Integer, ByRef maxIters As Integer, _
+    ByRef panel As PASS_2010.PanelFrm)
+        Dim segment1, segment0, root1, root0, zAlpha As Double
+        zAlpha = ComputeComplement(alpha, altHypo)
 
-        bv = SpecialFunctions3.MapQuantileToSegment(d, [as], br)
+        segment1 = SpecialFunctions3.MapQuantileToSegment(area1, fpr1, fpr2)
 
-        bw = SpecialFunctions3.MapQuantileToSegment(e, [as], br)
+        segment0 = SpecialFunctions3.MapQuantileToSegment(area0, fpr1, fpr2)
 
-        bx = SpecialFunctions3.ComputeSwitchedRoot(bs, bv, j, y, [as], br, bt, bu)
-        by = SpecialFunctions3.ComputeSwitchedRoot(bs, bw, j, y, [as], br, bt, bu)
+        root1 = SpecialFunctions3.ComputeSwitchedRoot(dataType, segment1, ratio, binormalB, fpr1, fpr2, maxIters, panel)
+        root0 = SpecialFunctions3.ComputeSwitchedRoot(dataType, segment0, ratio, binormalB, fpr1, fpr2, maxIters, panel)
 
         ' Result is 1 when the null deviation is unusable, the two mapped values coincide, or the
         ' alternative deviation is not positive.
-        If by <= 0.0# Or bv = bw Then
-            r = 1.0#
-        ElseIf bx > 0.0# Then
-            ' Standardized distance: the gap scaled by Sqrt(g), less the critical value times the
-            ' null deviation, over the alternative deviation.
-            bv = Math.Abs(bv - bw) * Math.Sqrt(g) - (bz * by)
-            bv = bv / bx
+        If root0 <= 0.0# Or segment1 = segment0 Then
+            beta = 1.0#
+        ElseIf root1 > 0.0# Then
+            ' Standardized distance: the gap scaled by Sqrt(n1), less the critical value times
+            ' the null deviation, over the alternative deviation.
+            segment1 = Math.Abs(segment1 - segment0) * Math.Sqrt(n1) - (zAlpha * root0)
+            segment1 = segment1 / root1
 
-            r = 1.0# - SpecialFunctions2.NormalCdf(bv)
+            beta = 1.0# - SpecialFunctions2.NormalCdf(segment1)
         Else
-            r = 1.0#
+            beta = 1.0#
         End If
 
 
