@@ -2,108 +2,109 @@ Namespace Charting
 Module CoexistenceSolver
 
     ''' <summary>
-    ''' Leaves x and y unchanged when the table total or r is zero. Otherwise x is the first score
-    ''' limit and y the second, and y is -1.7E+308 when e is not 2.
+    ''' Leaves firstScore and secondScore unchanged when the table total or margin is zero.
+    ''' Otherwise firstScore is the first score limit and secondScore the second, and secondScore is
+    ''' -1.7E+308 when altHypo is not 2.
     ''' </summary>
-    Public Sub SolveCoexistenceBounds(ByRef d As Integer, ByRef e As Integer, ByRef g As Integer, ByRef i As Integer, ByRef j As Integer, ByRef o As Integer, ByRef r As Double, ByRef x As Double, ByRef y As Double)
+    Public Sub SolveCoexistenceBounds(ByRef method As Integer, ByRef altHypo As Integer, ByRef count11 As Integer, ByRef count12 As Integer, ByRef count21 As Integer, ByRef count22 As Integer, ByRef margin As Double, ByRef firstScore As Double, ByRef secondScore As Double)
 
-        Dim at, f, h, l, m, p As Double
-        Dim n, q, s, t, u, v, w, aa, ab, ac, ad, ae, af As Double
+        Dim at, propDiff, h, l, m, p As Double
+        Dim col2Prop, q, total, prop11, prop12, inverseMargin, inverseMarginSq, marginSq, ab, row2Prop, prop21, ae, af As Double
         Dim b As Integer
 
-        ' s is the table total, and every proportion below is divided by it.
-        s = CDbl(g + i + j + o)
+        ' total is the table total, and every proportion below is divided by it.
+        total = CDbl(count11 + count12 + count21 + count22)
 
-        If (s = 0.0# Or r = 0.0#) Then
+        If (total = 0.0# Or margin = 0.0#) Then
             Exit Sub
         End If
 
 
         ' With both off-diagonal counts zero, the fixed pair 100 and -100 is returned in place of
         ' a score.
-        If ((j = 0) And (i = 0)) Then
-            x = 100.0#
-            y = -100.0#
+        If ((count21 = 0) And (count12 = 0)) Then
+            firstScore = 100.0#
+            secondScore = -100.0#
 
             Exit Sub
         End If
 
 
-        If ((i = 0) And (j = b)) Then
-            If (e = 2) Then
-                x = 0.0#
-                y = 0.0#
+        If ((count12 = 0) And (count21 = b)) Then
+            If (altHypo = 2) Then
+                firstScore = 0.0#
+                secondScore = 0.0#
             Else
-                x = 100.0#
-                y = -100.0#
+                firstScore = 100.0#
+                secondScore = -100.0#
             End If
 
             Exit Sub
         End If
 
 
-        If ((j = 0) And (i = b)) Then
-            x = 0.0#
-            y = 0.0#
+        If ((count21 = 0) And (count12 = b)) Then
+            firstScore = 0.0#
+            secondScore = 0.0#
 
             Exit Sub
         End If
 
 
-        ' r is nonzero here because of the exit above, so 1/r is finite.
-        v = 1.0# / r
-        w = v * v
-        aa = r * r
+        ' margin is nonzero here because of the exit above, so 1/margin is finite.
+        inverseMargin = 1.0# / margin
+        inverseMarginSq = inverseMargin * inverseMargin
+        marginSq = margin * margin
 
         '
         '        SET STARTING VALUES
         '
-        t = g / s
-        ad = j / s
+        prop11 = count11 / total
+        prop21 = count21 / total
 
-        u = i / s
+        prop12 = count12 / total
 
-        ac = (j + o) / s
-        n = (i + o) / s
+        row2Prop = (count21 + count22) / total
+        col2Prop = (count12 + count22) / total
 
-        If d = 0 Then
+        If method = 0 Then
 
-            f = ad - u
-            q = -f * (1.0# - CDbl(r)) - 2.0# * (u + r)
-            m = -f * (1.0# + CDbl(r)) - 2.0# * (u - r)
-            af = CDbl(r) * (1.0# + CDbl(r)) * u
-            ae = -CDbl(r) * (1.0# - CDbl(r)) * u
+            propDiff = prop21 - prop12
+            q = -propDiff * (1.0# - CDbl(margin)) - 2.0# * (prop12 + margin)
+            m = -propDiff * (1.0# + CDbl(margin)) - 2.0# * (prop12 - margin)
+            af = CDbl(margin) * (1.0# + CDbl(margin)) * prop12
+            ae = -CDbl(margin) * (1.0# - CDbl(margin)) * prop12
             ' Math.Abs keeps Sqrt defined when rounding makes the discriminant slightly negative.
             ab = ((-q + Math.Sqrt(Math.Abs((q * q) - (8.0# * af)))) / 4.0#)
 
-            at = ab - r
+            at = ab - margin
             p = ((-m + Math.Sqrt(Math.Abs((m * m) - (8.0# * ae)))) / 4.0#)
 
-            l = p + r
+            l = p + margin
 
-            h = (ab + at - aa) / s
-            ae = p + l - aa
-            ae = ae / s
+            h = (ab + at - marginSq) / total
+            ae = p + l - marginSq
+            ae = ae / total
 
             If h > 0.0# Then
 
-                x = (f + CDbl(r)) / Math.Sqrt(h)
+                firstScore = (propDiff + CDbl(margin)) / Math.Sqrt(h)
 
             Else
 
-                x = 0.0#
+                firstScore = 0.0#
 
             End If
 
 
-            If e = 2 Then
+            If altHypo = 2 Then
                 If ae > 0.0# Then
 
-                    y = (f - CDbl(r)) / Math.Sqrt(ae)
+                    secondScore = (propDiff - CDbl(margin)) / Math.Sqrt(ae)
 
                 Else
 
-                    y = 0.0#
+                    secondScore = 0.0#
 
                     Exit Sub
                 End If
@@ -112,7 +113,7 @@ Module CoexistenceSolver
             Else
 
                 ' -1.7E+308, near the most negative Double, marks a limit that was not computed.
-                y = -1.7E+308
+                secondScore = -1.7E+308
 
                 Exit Sub
 
@@ -122,44 +123,44 @@ Module CoexistenceSolver
         Else
 
             ' Math.Abs again keeps the root real if the discriminant rounds below zero.
-            q = -ac + aa * (n + ad + ad) + Math.Sqrt(Math.Abs((ac - aa * n) ^ 2 + 4.0# * aa * ad * u))
-            q = q / (2.0# * CDbl(r) * (CDbl(r) + 1.0#))
-            ab = (CDbl(r) * q) - ((CDbl(r) - 1.0#) * (1.0# - t))
+            q = -row2Prop + marginSq * (col2Prop + prop21 + prop21) + Math.Sqrt(Math.Abs((row2Prop - marginSq * col2Prop) ^ 2 + 4.0# * marginSq * prop21 * prop12))
+            q = q / (2.0# * CDbl(margin) * (CDbl(margin) + 1.0#))
+            ab = (CDbl(margin) * q) - ((CDbl(margin) - 1.0#) * (1.0# - prop11))
 
-            x = Math.Sqrt(Math.Abs((CDbl(r) * (q + ab))))
+            firstScore = Math.Sqrt(Math.Abs((CDbl(margin) * (q + ab))))
 
-            If x > 0.0# Then
+            If firstScore > 0.0# Then
 
-                x = (Math.Sqrt(s) * (ac - (CDbl(r) * n))) / x
+                firstScore = (Math.Sqrt(total) * (row2Prop - (CDbl(margin) * col2Prop))) / firstScore
 
             Else
 
-                x = -1.7E+308
+                firstScore = -1.7E+308
 
             End If
 
 
-            If e = 2 Then
-                m = -ac + w * (n + ad + ad) + Math.Sqrt(Math.Abs((ac - w * n) ^ 2 + 4.0# * w * ad * u))
-                m = m / (2.0# * v * (v + 1.0#))
-                af = (v * m) - ((v - 1.0#) * (1.0# - t))
+            If altHypo = 2 Then
+                m = -row2Prop + inverseMarginSq * (col2Prop + prop21 + prop21) + Math.Sqrt(Math.Abs((row2Prop - inverseMarginSq * col2Prop) ^ 2 + 4.0# * inverseMarginSq * prop21 * prop12))
+                m = m / (2.0# * inverseMargin * (inverseMargin + 1.0#))
+                af = (inverseMargin * m) - ((inverseMargin - 1.0#) * (1.0# - prop11))
 
-                y = Math.Sqrt(Math.Abs((v * (m + af))))
+                secondScore = Math.Sqrt(Math.Abs((inverseMargin * (m + af))))
 
-                If y > 0.0# Then
+                If secondScore > 0.0# Then
 
-                    y = (Math.Sqrt(s) * (ac - (v * n))) / y
+                    secondScore = (Math.Sqrt(total) * (row2Prop - (inverseMargin * col2Prop))) / secondScore
 
                 Else
 
-                    y = -1.7E+308
+                    secondScore = -1.7E+308
 
                 End If
 
 
             Else
 
-                y = -1.7E+308
+                secondScore = -1.7E+308
 
             End If
 
@@ -170,82 +171,84 @@ Module CoexistenceSolver
 
 
     ''' <summary>
-    ''' Enumerates every split of by = CInt(r) into four cell counts and sums the probability of the
-    ''' outcomes that reject. For by = 10 that is 286 outcomes.
+    ''' Enumerates every split of totalCount = CInt(sampleSize) into four cell counts and sums the
+    ''' probability of the outcomes that reject. For totalCount = 10 that is 286 outcomes.
     ''' </summary>
-    Public Sub IntegrateAndReport(ByRef d As Integer, ByRef e As Integer, ByRef g As Double, ByRef i As Double, ByRef j As Double, ByRef o As Double, ByRef r As Double, ByRef x As Double, ByRef y As Double, ByRef [as] As Double, ByRef br As Double, ByRef bs As PASS_2010.PanelFrm)
-        Dim ch, ci As Double
-        Dim bt, bu, bv, bw, bx As Double
-        Dim by As Integer = CInt(r)
-        ' The log table must cover by before it is indexed in the inner loop.
-        ExactOddsMath.EnsureLogTable(by)
+    Public Sub IntegrateAndReport(ByRef method As Integer, ByRef altHypo As Integer, ByRef prob11 As Double, ByRef prob12 As Double, ByRef prob21 As Double, ByRef prob22 As Double, ByRef sampleSize As Double, ByRef margin As Double, ByRef alpha As Double, ByRef [as] As Double, ByRef br As Double, ByRef panel As PASS_2010.PanelFrm)
+        Dim firstScore, secondScore As Double
+        Dim logProb11, logProb12, logProb21, logProb22, logTerm As Double
+        Dim totalCount As Integer = CInt(sampleSize)
+        ' The log table must cover totalCount before it is indexed in the inner loop.
+        ExactOddsMath.EnsureLogTable(totalCount)
         ' Cell probabilities must be positive. Log(0) is negative infinity, and a zero count would
         ' then turn the term into NaN.
-        bw = Math.Log(o)
-        bv = Math.Log(j)
-        bu = Math.Log(i)
-        bt = Math.Log(g)
-        Dim bz, ca, cb, cc, cd, ce, cf As Integer
-        ' cg is the critical value. Abs makes it the same for y and 1 - y.
-        Dim cg As Double = Math.Abs(SpecialFunctions2.NormalQuantileIterative(y))
+        logProb22 = Math.Log(prob22)
+        logProb21 = Math.Log(prob21)
+        logProb12 = Math.Log(prob12)
+        logProb11 = Math.Log(prob11)
+        Dim bz, ca, count11, count12, count21, count22, rejected As Integer
+        ' Abs makes the critical value the same for alpha and 1 - alpha.
+        Dim criticalValue As Double = Math.Abs(SpecialFunctions2.NormalQuantileIterative(alpha))
         [as] = 0.0#
 
-        For ce = 0 To by
-            bz = by - ce
-            ' A progress note is written on every second value of ce only, to limit panel redraws.
-            If ce Mod 2 = 0 Then
-                RichTextFormatter.SetFormattedText(bs.RichTextBox_Notes, StringTable5.GetResourceId(1281481) & CStr(by) & StringTable5.GetResourceId(1281490) & CStr(ce))
+        For count22 = 0 To totalCount
+            bz = totalCount - count22
+            ' A progress note is written on every second value of count22 only, to limit panel
+            ' redraws.
+            If count22 Mod 2 = 0 Then
+                RichTextFormatter.SetFormattedText(panel.RichTextBox_Notes, StringTable5.GetResourceId(1281481) & CStr(totalCount) & StringTable5.GetResourceId(1281490) & CStr(count22))
             End If
 
-            For cc = 0 To bz
-                ca = bz - cc
+            For count12 = 0 To bz
+                ca = bz - count12
 
-                For cd = 0 To ca
-                    cb = ca - cd
-                    ' The counts go in as g, i, j, o = cb, cc, cd, ce. The limits come back in ch
-                    ' and ci.
-                    SolveCoexistenceBounds(d, e, cb, cc, cd, ce, x, ch, ci)
-                    cf = 0
+                For count21 = 0 To ca
+                    count11 = ca - count21
+                    ' The counts go in as count11, count12, count21, count22. The limits come back
+                    ' in firstScore and secondScore.
+                    SolveCoexistenceBounds(method, altHypo, count11, count12, count21, count22, margin, firstScore, secondScore)
+                    rejected = 0
 
-                    If e = 1 Then
-                        If d = 0 Then
-                            If ch < cg Then
-                                cf = 1
+                    If altHypo = 1 Then
+                        If method = 0 Then
+                            If firstScore < criticalValue Then
+                                rejected = 1
                             End If
                         Else
-                            If ch > cg Then
-                                cf = 1
+                            If firstScore > criticalValue Then
+                                rejected = 1
                             End If
                         End If
                     Else
-                        ' A two-sided outcome rejects only when the two limits lie beyond cg on
-                        ' opposite sides. Which limit must be positive depends on the sign of ch.
-                        If ch > 0.0# Then
-                            If ch >= cg And ci <= -cg Then
-                                cf = 1
+                        ' A two-sided outcome rejects only when the two limits lie beyond
+                        ' criticalValue on opposite sides. Which limit must be positive depends on
+                        ' the sign of firstScore.
+                        If firstScore > 0.0# Then
+                            If firstScore >= criticalValue And secondScore <= -criticalValue Then
+                                rejected = 1
                             End If
                         Else
-                            If ci >= cg And ch <= -cg Then
-                                cf = 1
+                            If secondScore >= criticalValue And firstScore <= -criticalValue Then
+                                rejected = 1
                             End If
                         End If
                     End If
 
-                    If cf = 1 Then
-                        ' Multinomial log-probability: the table term for by minus those for each
-                        ' count, plus each count times its log cell probability.
-                        bx = AppGlobals.ReferenceValues(by) - AppGlobals.ReferenceValues(ce) - AppGlobals.ReferenceValues(cd) - AppGlobals.ReferenceValues(cc) - AppGlobals.ReferenceValues(cb)
-                        bx = bx + bw * ce + bv * cd + bu * cc + bt * cb
-                        [as] = [as] + Math.Exp(bx)
+                    If rejected = 1 Then
+                        ' Multinomial log-probability: the table term for totalCount minus those for
+                        ' each count, plus each count times its log cell probability.
+                        logTerm = AppGlobals.ReferenceValues(totalCount) - AppGlobals.ReferenceValues(count22) - AppGlobals.ReferenceValues(count21) - AppGlobals.ReferenceValues(count12) - AppGlobals.ReferenceValues(count11)
+                        logTerm = logTerm + logProb22 * count22 + logProb21 * count21 + logProb12 * count12 + logProb11 * count11
+                        [as] = [as] + Math.Exp(logTerm)
                     End If
                 Next
             Next
         Next
 
         ' br and [as] end as a complementary pair. Which of them holds the summed rejection
-        ' probability depends on d and e.
-        If d = 0 Then
-            If e = 1 Then
+        ' probability depends on method and altHypo.
+        If method = 0 Then
+            If altHypo = 1 Then
                 br = 1.0# - [as]
             Else
                 br = [as]
@@ -259,16 +262,16 @@ Module CoexistenceSolver
     End Sub
 
 
-    Public Function ComputeComplement(ByRef d As Double, ByRef e As Integer) As Double
-        Dim g As Double
-        If e = 1 Then
-            ' One-sided uses 1 - d and two-sided uses 1 - d/2. For d = 0.05 that is the quantile
-            ' of 0.95 versus 0.975.
-            g = SpecialFunctions2.NormalQuantileIterative(1.0# - d)
+    Public Function ComputeComplement(ByRef alpha As Double, ByRef altHypo As Integer) As Double
+        Dim zAlpha As Double
+        If altHypo = 1 Then
+            ' One-sided uses 1 - alpha and two-sided uses 1 - alpha/2. For alpha = 0.05 that is the
+            ' quantile of 0.95 versus 0.975.
+            zAlpha = SpecialFunctions2.NormalQuantileIterative(1.0# - alpha)
         Else
-            g = SpecialFunctions2.NormalQuantileIterative(1.0# - d / 2.0#)
+            zAlpha = SpecialFunctions2.NormalQuantileIterative(1.0# - alpha / 2.0#)
         End If
-        Return g
+        Return zAlpha
     End Function
 
 
