@@ -52,7 +52,7 @@ Partial Module PlotHelpers
         frm._pageNumber = pageNumber
         Dim dlgResult As DialogResult
         dlgResult = frm.ShowDialog
-        If frm._accepted = True Then
+        If frm._cancelled = True Then
             tickmark = CType(AppHelpers.DeepClone(original), Charting2.TickmarkStructure)
         Else
             tickmark = CType(AppHelpers.DeepClone(frm._tickmark), Charting2.TickmarkStructure)

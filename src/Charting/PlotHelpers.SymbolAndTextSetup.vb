@@ -210,7 +210,7 @@ Public Sub EditTickmarks(ByRef TickmarkLabel As String, ByVal LineGroupIndex As 
     End With
 
     My.Forms.TickmarksFrm.ShowDialog()
-    If Not My.Forms.TickmarksFrm._accepted Then
+    If Not My.Forms.TickmarksFrm._cancelled Then
         With My.Forms.TickmarksFrm
             Tickmark = CType(AppHelpers.DeepClone(._tickmark), TickmarkStructure)
             DrawButtonImage(LineGroupIndex, ImagePanel, LineGroups, Tickmark)

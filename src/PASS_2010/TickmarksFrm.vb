@@ -4,7 +4,7 @@ Namespace PASS_2010
 Public NotInheritable Class TickmarksFrm
 
     Dim FormActive As Boolean = False
-    Friend _accepted As Boolean = True
+    Friend _cancelled As Boolean = True
     Friend _tickCount As Integer
     Friend _lineGroups As Charting2.LineGroupsStructure
     Friend _tickmark As Charting2.TickmarkStructure
@@ -125,7 +125,7 @@ Public NotInheritable Class TickmarksFrm
 
     Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Select Case CType(sender, Button).Name
-            Case OkBtn.Name : _accepted = False : Me.Close()
+            Case OkBtn.Name : _cancelled = False : Me.Close()
             Case CancelBtn.Name : Me.Close()
         End Select
     End Sub
