@@ -18,7 +18,7 @@ Partial Module AxisTextDrawing
         ' Modal, so the copy-back below runs only after the user closes the dialog.
         SymbolFrm.ShowDialog()
 
-        If SymbolFrm._accepted Then
+        If SymbolFrm._cancelled Then
             Parms = AppHelpers.DeepClone(OrigParms)
         Else
             Parms = AppHelpers.DeepClone(SymbolFrm._symbol)

@@ -10,7 +10,7 @@ Public Class SymbolFrm
     Friend _defaultBorderArgb As Integer
     Friend _shape As ShapeStructure
     Dim prev_Symbol As SymbolStructure
-    Friend _accepted As Boolean = True
+    Friend _cancelled As Boolean = True
     Dim SymbolFormLoaded As Boolean = False
     Friend _historyIndex As Integer
     Dim IconSize As Integer = 16
@@ -136,7 +136,7 @@ Public Class SymbolFrm
         ' dialog closes.
         RenderHelpers.SortSymbols(_symbol)
         ' OK sets this to False. Cancel and any other close leave it True.
-        _accepted = False
+        _cancelled = False
         Me.Close()
     End Sub
 
