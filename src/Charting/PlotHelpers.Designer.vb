@@ -14,7 +14,7 @@ Namespace Charting
                 ._barIndex = tabIndex
                 Dim MyDialogResult As DialogResult
                 MyDialogResult = .ShowDialog
-                If ._dialogAccepted Then
+                If ._dialogCancelled Then
                     bar = CType(AppHelpers.DeepClone(savedBar), Charting2.BarType)
                 Else
                     bar = CType(AppHelpers.DeepClone(._editedBar), Charting2.BarType)

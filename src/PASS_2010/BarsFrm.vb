@@ -11,7 +11,7 @@ Public Class BarsFrm
     ''' </summary>
     Private DataWindowFree As Boolean = False
 
-    Friend _dialogAccepted As Boolean = True
+    Friend _dialogCancelled As Boolean = True
 
     Friend _dialogTitle As String
     Friend _editedBar As Charting2.BarType
@@ -152,7 +152,7 @@ Public Class BarsFrm
 
         Select Case DirectCast(sender, Button).Name
             Case OkBtn.Name
-                _dialogAccepted = False
+                _dialogCancelled = False
                 Me.Close()
             Case CancelBtn.Name
                 Me.Close()
