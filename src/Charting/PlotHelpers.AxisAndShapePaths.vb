@@ -84,7 +84,7 @@ Partial Module PlotHelpers
         frm._axisIndex = axisIndex
         Dim dlgResult As DialogResult
         dlgResult = frm.ShowDialog
-        If frm._dialogAccepted = True Then
+        If frm._dialogCancelled = True Then
             axisParms = CType(AppHelpers.DeepClone(originalAxis), Charting2.AxisParmsType)
             targetAxisParms = CType(AppHelpers.DeepClone(originalTarget), Charting2.AxisParmsType)
         Else

@@ -5,7 +5,7 @@ Imports Charting
 Namespace PASS_2010
 Public NotInheritable Class TicksScaleNumberFrm
     Private loadingform As Boolean = False
-    Friend _dialogAccepted As Boolean = True
+    Friend _dialogCancelled As Boolean = True
     Friend _targetAxisParms As Charting2.AxisParmsType
     Friend _axisParms As Charting2.AxisParmsType
     Friend _caption As String
@@ -115,7 +115,7 @@ Public NotInheritable Class TicksScaleNumberFrm
                 ' The focus goes to OK first, so a value typed in a box is taken as it is when the
                 ' mouse clicks OK (its access key, Alt+O, clicks without moving the focus).
                 OkButton.Focus()
-                _dialogAccepted = False
+                _dialogCancelled = False
                 Me.Close()
             Case CancelButton.Name
                 Me.Close()
