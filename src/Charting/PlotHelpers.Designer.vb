@@ -81,7 +81,7 @@ Namespace Charting
                 Dim MyDialogResult As DialogResult
                 MyDialogResult = MyColorForm.ShowDialog
 
-                If .DialogConfirmed Then
+                If .DialogCancelled Then
                     fill = CType(AppHelpers.DeepClone(savedFill), Charting2.FillStructure)
                 Else
                     fill = CType(AppHelpers.DeepClone(._fill), Charting2.FillStructure)

@@ -118,8 +118,8 @@ Module PlotHelpers2
         Dim result As DialogResult = My.Forms.FillColorFrm.ShowDialog()
 
         ' take the fill held by the form
-        If Not My.Forms.FillColorFrm.DialogConfirmed Then
-            ' The caller's fill is replaced only when DialogConfirmed is False. Otherwise it keeps
+        If Not My.Forms.FillColorFrm.DialogCancelled Then
+            ' The caller's fill is replaced only when DialogCancelled is False. Otherwise it keeps
             ' the value passed in.
             With My.Forms.FillColorFrm
                 fill = AppHelpers.DeepClone(._fill)

@@ -72,7 +72,7 @@ Partial Public NotInheritable Class FillColorFrm
         _fill.Angle = CSng(FirstSpinBox.Value)
         Call RenderHelpers.SortGradients(_fill.Gradient)
         Call RenderHelpers.SortFills(_fill)
-        DialogConfirmed = False
+        DialogCancelled = False
         Me.Close()
     End Sub
     'Drawing circle

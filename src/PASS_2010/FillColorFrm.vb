@@ -132,9 +132,9 @@ Partial Public NotInheritable Class FillColorFrm
 
     ''' <summary>
     ''' This starts True, so any path that closes the form without assigning it reports the dialog
-    ''' as confirmed.
+    ''' as cancelled.
     ''' </summary>
-    Friend DialogConfirmed As Boolean = True
+    Friend DialogCancelled As Boolean = True
     ''' <summary>
     ''' These arrays are Nothing until code allocates them, so indexing or reading Length before
     ''' that throws NullReferenceException.
