@@ -186,7 +186,7 @@ Partial Module PlotHelpers
         fBorder.TraceOptions = CType(AppHelpers.DeepClone(g00), BorderDTraceType)
         fBorder._savedIndex = N
         Dim Ok = fBorder.ShowDialog()
-        If Not fBorder._accepted Then
+        If Not fBorder._cancelled Then
             g00 = CType(AppHelpers.DeepClone(fBorder.TraceOptions), BorderDTraceType)
         Else
             g00 = CType(AppHelpers.DeepClone(g1), BorderDTraceType)

@@ -32,7 +32,7 @@ Partial Public NotInheritable Class BorderDTraceFrm
     End Sub
 
     ''' <summary>
-    ''' ButtonNC1 clears _accepted before closing. ButtonNC2 closes and leaves _accepted as it was.
+    ''' ButtonNC1 clears _cancelled before closing. ButtonNC2 closes and leaves _cancelled as it was.
     ''' </summary>
     Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         Dim name As String = CType(eventSender, System.Windows.Forms.Button).Name
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class BorderDTraceFrm
         Select Case name
 
             Case ButtonNC1.Name
-                _accepted = False
+                _cancelled = False
                 Me.Close()
 
             Case ButtonNC2.Name

@@ -57,9 +57,9 @@ Partial Public NotInheritable Class BorderDTraceFrm
 
     Private _isInitialized As Boolean = False
     ''' <summary>
-    ''' This starts as True, so the dialog reads as confirmed unless some code sets it to False.
+    ''' This starts as True, so the dialog reads as cancelled unless some code sets it to False.
     ''' </summary>
-    Friend _accepted As Boolean = True
+    Friend _cancelled As Boolean = True
     Friend _traceName As String
     Friend TraceOptions As Global.Charting.Charting2.BorderDTraceType
     Friend _savedIndex As Integer
