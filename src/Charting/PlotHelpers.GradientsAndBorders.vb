@@ -144,7 +144,7 @@ Partial Module PlotHelpers
         fBorder.PlotType = CType(AppHelpers.DeepClone(g00), BorderBoxPlotType)
         fBorder.StateIndex = n
         Dim Ok = fBorder.ShowDialog()
-        If Not fBorder.Accepted Then
+        If Not fBorder.Cancelled Then
             g00 = CType(AppHelpers.DeepClone(fBorder.PlotType), BorderBoxPlotType)
         Else
             g00 = CType(AppHelpers.DeepClone(g1), BorderBoxPlotType)

@@ -67,8 +67,8 @@ Partial Public NotInheritable Class BorderBoxFrm
         Select Case CType(sender, Button).Name
 
             Case NcButton1.Name
-                ' Only this button clears Accepted. NcButton2 closes and leaves it as it was.
-                Accepted = False
+                ' Only this button clears Cancelled. NcButton2 closes and leaves it as it was.
+                Cancelled = False
                 Close()
             Case NcButton2.Name
                 Close()

@@ -98,7 +98,7 @@ Partial Public NotInheritable Class BorderBoxFrm
     Private _isInitialized As Boolean = False
 
     ' Properties
-    Friend Accepted As Boolean = True
+    Friend Cancelled As Boolean = True
     Friend FormTitle As String
     Friend PlotType As Charting.Charting2.BorderBoxPlotType
     Friend StateIndex As Integer
