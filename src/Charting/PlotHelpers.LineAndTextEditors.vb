@@ -22,10 +22,10 @@ Namespace Charting
                 ._symbolGroups = CType(AppHelpers.DeepClone(SymbolGroup), ChartStructures.SymbolGroupsStructure)
 
                 .ShowDialog()
-                ' The edited copy is kept only when _accepted is False. Any other result copies
+                ' The edited copy is kept only when _cancelled is False. Any other result copies
                 ' the snapshot from before the dialog back, so the caller's group always leaves in
                 ' one known state.
-                If ._accepted = False Then
+                If ._cancelled = False Then
                     LineGroup = CType(AppHelpers.DeepClone(._lineGroups), ChartStructures.LineGroupsStructure)
                     ' The cast requires TextButton to be a SplitButton. A plain Button throws
                     ' InvalidCastException here.

@@ -104,13 +104,13 @@ Partial Public NotInheritable Class LineDetailFrm
         Select Case CType(sender, Button).Name
             Case Button2.Name
                 ' Lets the caller tell Cancel from OK once the form has closed.
-                _accepted = False
+                _cancelled = False
                 Dim TempLineGroup As New Charting2.LineFormatStructure()
                 GraphicsHelpers.ResolveLineFormat(_lineGroups, _symbolGroups, TempLineGroup)
                 RenderHelpers.SortLineFormats(TempLineGroup)
                 Me.Close()
             Case Button.Name
-                _accepted = True
+                _cancelled = True
                 Me.Close()
         End Select
     End Sub

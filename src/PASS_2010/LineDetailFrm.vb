@@ -57,7 +57,7 @@ Partial Public NotInheritable Class LineDetailFrm
     ''' <summary>
     ''' This starts True and stays True unless some code sets it to False.
     ''' </summary>
-    Friend _accepted As Boolean = True
+    Friend _cancelled As Boolean = True
 
     Friend _lineGroups As Charting.Charting2.LineGroupsStructure
     Friend _fill As Charting.Charting2.FillStructure
