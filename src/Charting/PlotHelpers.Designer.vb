@@ -115,7 +115,7 @@ Namespace Charting
                 ._alphaValue = alphaValue
                 Dim MyDialogResult As DialogResult
                 MyDialogResult = .ShowDialog
-                If Not (._dialogAccepted) Then
+                If Not (._dialogCancelled) Then
                     modeCode = ._modeCode
                     primaryIndex = ._primaryIndex
                     secondaryIndex = ._secondaryIndex

@@ -11,10 +11,10 @@ Public NotInheritable Class LineEstimationFrm
     Friend _sharedTag As Object
     Friend _lineDetail As Charting2.LineDetailStructure
     ''' <summary>
-    ''' Starts True and only the Cancel handler clears it, so closing by OK or the title bar both
-    ''' count as accepted.
+    ''' Starts True and only the button labelled OK (the field CancelButton) clears it, so closing
+    ''' by the button labelled CANCEL (the field OkButton) or the title bar both count as cancelled.
     ''' </summary>
-    Friend _dialogAccepted As Boolean = True
+    Friend _dialogCancelled As Boolean = True
     Friend _primaryIndex As Integer
     Friend _secondaryIndex As Integer
     Friend _tertiaryIndex As Integer
@@ -295,8 +295,9 @@ Public NotInheritable Class LineEstimationFrm
 #End Region
 
     Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
-        ' Cleared before Close so the caller sees the rejection once the dialog returns.
-        _dialogAccepted = False
+        ' This is the button labelled OK. Cleared before Close so the caller sees the OK once the
+        ' dialog returns.
+        _dialogCancelled = False
         Me.Close()
     End Sub
 
