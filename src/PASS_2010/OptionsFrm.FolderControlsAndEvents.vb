@@ -36,7 +36,7 @@ Partial Public NotInheritable Class OptionsFrm
         ' The tab index is stored as a string along with the window state.
         Charting.ScreenLayoutHelper.SaveWindowState(Me, CStr(MainTabControl.SelectedIndex))
         _isFormReady = False
-        If Not _dialogAccepted Then
+        If Not _dialogCancelled Then
             SaveSettings()
         End If
         ' Page settings are reapplied only to documents with no unsaved changes, so edited output

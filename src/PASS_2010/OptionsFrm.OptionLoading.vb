@@ -59,7 +59,7 @@ Partial Public NotInheritable Class OptionsFrm
 	Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button2.Click
 		' The OK button (Button2): clearing the flag makes the closing save the settings, which
 		' Cancel (Button1) and the close box leave as they were.
-		_dialogAccepted = False
+		_dialogCancelled = False
 		Me.Close()
 	End Sub
 	
@@ -67,7 +67,7 @@ Partial Public NotInheritable Class OptionsFrm
 		
 		' The flag is set before Close so the caller sees the result once the form closes. Closing
 		' the form any other way leaves the flag unchanged.
-		_dialogAccepted = True
+		_dialogCancelled = True
 		Me.Close()
 	End Sub
 	

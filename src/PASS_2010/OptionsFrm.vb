@@ -92,7 +92,7 @@ Partial Public NotInheritable Class OptionsFrm
     ''' <summary>
     ''' Starts True, so any code that reads it sees True unless something has set it to False.
     ''' </summary>
-    Friend _dialogAccepted As Boolean = True
+    Friend _dialogCancelled As Boolean = True
 #End Region
 
     ''' <summary>
