@@ -165,7 +165,7 @@ Partial Module PlotHelpers
         fBorder._plotSettings = CType(AppHelpers.DeepClone(g00), BorderDotPlotType)
         fBorder._savedState = N
         Dim Ok = fBorder.ShowDialog()
-        If Not fBorder._okPressed Then
+        If Not fBorder._cancelled Then
             g00 = CType(AppHelpers.DeepClone(fBorder._plotSettings), BorderDotPlotType)
         Else
             g00 = CType(AppHelpers.DeepClone(g1), BorderDotPlotType)

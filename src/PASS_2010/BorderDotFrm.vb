@@ -16,7 +16,7 @@ Public NotInheritable Class BorderDotFrm
 
     Private SpinEventsAdded As Boolean = False
 #Region "Properties"
-    Friend _okPressed As Boolean = True
+    Friend _cancelled As Boolean = True
     Friend _captionText As String
     Friend _plotSettings As BorderDotPlotType
     Friend _unusedWidth As Integer
@@ -234,9 +234,9 @@ Public NotInheritable Class BorderDotFrm
         Select Case CType(sender, Button).Name
 
             Case OkBtn.Name
-                ' Only the save button changes _okPressed, and it sets it to False. Closing any
+                ' Only the save button changes _cancelled, and it sets it to False. Closing any
                 ' other way leaves the initial True.
-                _okPressed = False
+                _cancelled = False
                 Me.Close()
 
             Case CancelBtn.Name
