@@ -503,9 +503,9 @@ Partial Module HistogramLayout
 
             .ShowDialog()
 
-            ' Edited values are copied back only when ShouldApply is False. When it is True the
+            ' Edited values are copied back only when Cancelled is False. When it is True the
             ' snapshots are restored instead, cHS's too, which the dialog's preview writes into.
-            If Not .ShouldApply Then
+            If Not .Cancelled Then
 
                 caAxisParms = CType(AppHelpers.DeepClone(.CurrentAxisParms), Charting2.AxisParmsType)
                 cccAxisParms = CType(AppHelpers.DeepClone(.EditAxisParms), Charting2.AxisParmsType)

@@ -13,7 +13,7 @@ Public Class TicksHistoFrm
     ''' during init are never written back to the axis parameters.
     ''' </summary>
     Dim loading As Boolean = False
-    Friend ShouldApply As Boolean = True
+    Friend Cancelled As Boolean = True
     ''' <summary>
     ''' Set by the caller before the form is shown, together with the mode fields below, which Load
     ''' and init read.
@@ -177,9 +177,9 @@ Public Class TicksHistoFrm
     Private Sub ButtonHandler(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Select Case DirectCast(sender, Button).Name
             Case OkBtn.Name
-                ' The Close button (OkBtn) clears ShouldApply before closing. CancelBtn closes and
-                ' leaves ShouldApply unchanged.
-                ShouldApply = False
+                ' The Close button (OkBtn) clears Cancelled before closing. CancelBtn closes and
+                ' leaves Cancelled unchanged.
+                Cancelled = False
                 Me.Close()
             Case CancelBtn.Name
                 Me.Close()
