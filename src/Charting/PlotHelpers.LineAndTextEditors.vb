@@ -125,7 +125,7 @@ Namespace Charting
                 ._formTitle = caption
                 ._pageMode = Left
                 .ShowDialog()
-                If ._shouldApply = False Then
+                If ._cancelled = False Then
                     TextLine = CType(AppHelpers.DeepClone(._textLine), ChartStructures.TextLineStructure)
                 Else
                     TextLine = CType(AppHelpers.DeepClone(OriginalTextLine), ChartStructures.TextLineStructure)

@@ -6,7 +6,7 @@ Public NotInheritable Class TextLayoutFrm
     ''' <summary>
     ''' Only the OK handler clears this. Cancel, Escape and closing the window leave it True.
     ''' </summary>
-    Friend _shouldApply As Boolean = True
+    Friend _cancelled As Boolean = True
 
     Friend _updateIndex As Integer
     Friend _layoutMode As Integer
@@ -142,7 +142,7 @@ Public NotInheritable Class TextLayoutFrm
     End Sub
 
     Private Sub Button_OK_Click(ByVal E_Sender As Object, ByVal E_Args As System.EventArgs) Handles OkButton.Click
-        _shouldApply = False
+        _cancelled = False
         Me.Close()
     End Sub
 
