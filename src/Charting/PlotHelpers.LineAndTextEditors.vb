@@ -59,8 +59,8 @@ Namespace Charting
                 .StSymbolGroups = CType(AppHelpers.DeepClone(SymbolGroup), ChartStructures.SymbolGroupsStructure)
                 ._selectedIndex = Index
                 .ShowDialog()
-                ' Same rule with _useDefaults. Only False keeps the edited group and ends.
-                If ._useDefaults = False Then
+                ' Same rule with _cancelled. Only False keeps the edited group and ends.
+                If ._cancelled = False Then
                     LineGroup = CType(AppHelpers.DeepClone(._lineGroups), ChartStructures.LineGroupsStructure)
                     AddEnds = CType(AppHelpers.DeepClone(._lineAddEnds), ChartStructures.LineAddEndsType)
                     Dim PreviewButton As Controls.SplitButton = CType(TextButton, Controls.SplitButton)

@@ -8,7 +8,7 @@ Public NotInheritable Class LineDefaultStyleFrm
     Friend _lineGroups As Charting2.LineGroupsStructure
     Friend _lineAddEnds As Charting2.LineAddEndsType
     Friend _fillStyle As Charting2.FillStructure
-    Friend _useDefaults As Boolean = True
+    Friend _cancelled As Boolean = True
     Friend _selectedIndex As Integer
     Dim PreviousControl As Integer = 11
     Dim DecVal As Integer
@@ -93,11 +93,11 @@ Public NotInheritable Class LineDefaultStyleFrm
         Application.DoEvents()
         Select Case CType(d, Button).Name
             Case OkButton.Name
-                _useDefaults = False
+                _cancelled = False
                 RenderHelpers.SortLineGroups(_lineGroups)
             Case CancelButton.Name
-                ' Cancel leaves _useDefaults True; only OK clears it.
-                _useDefaults = True
+                ' Cancel leaves _cancelled True; only OK clears it.
+                _cancelled = True
         End Select
         Me.Close()
     End Sub
