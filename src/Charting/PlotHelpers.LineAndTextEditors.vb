@@ -99,8 +99,8 @@ Namespace Charting
             End With
 
             My.Forms.ShapeFrm.ShowDialog()
-            ' Edits are kept only when ShapeDirty is False.
-            If My.Forms.ShapeFrm.ShapeDirty = False Then
+            ' Edits are kept only when Cancelled is False.
+            If My.Forms.ShapeFrm.Cancelled = False Then
                 With My.Forms.ShapeFrm
                     Shape = CType(AppHelpers.DeepClone(.Symbol.Shape), ChartStructures.ShapeStructure)
                 End With

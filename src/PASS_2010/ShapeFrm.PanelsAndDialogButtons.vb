@@ -205,7 +205,7 @@ Partial Public NotInheritable Class ShapeFrm
     End Sub
 
     Private Sub OnOkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Btn_OK.Click
-        ShapeDirty = False
+        Cancelled = False
         ' Only the field that belongs to the chosen type is taken from the controls. The others
         ' are zeroed, so a symbol never carries stale values from another type.
         Symbol.Shape.ShapeType = ShapeType

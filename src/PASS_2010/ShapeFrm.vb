@@ -304,7 +304,7 @@ Partial Public NotInheritable Class ShapeFrm
     ''' Friend, so code outside the form can read or clear this flag. It starts True and only OK
     ''' clears it, so Cancel or closing the dialog hands back the shape as it was.
     ''' </summary>
-    Friend ShapeDirty As Boolean = True
+    Friend Cancelled As Boolean = True
 
     Private _codePage As Integer 'Current Code Page
 
