@@ -207,7 +207,7 @@ Partial Module PlotHelpers
         fBorder.BorderHistoSettings = CType(AppHelpers.DeepClone(g00), BorderHistoType)
         fBorder._numBars = N
         Dim Ok = fBorder.ShowDialog()
-        If Not fBorder._isActive Then
+        If Not fBorder._cancelled Then
             g00 = CType(AppHelpers.DeepClone(fBorder.BorderHistoSettings), BorderHistoType)
         Else
             g00 = CType(AppHelpers.DeepClone(g1), BorderHistoType)

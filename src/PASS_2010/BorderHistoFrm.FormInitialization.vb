@@ -249,7 +249,7 @@ Partial Public NotInheritable Class BorderHistoFrm
 
 
     ''' <summary>
-    ''' Both buttons close the form; only ButtonNc1 clears _isActive first.
+    ''' Both buttons close the form; only ButtonNc1 clears _cancelled first.
     ''' </summary>
     Private Sub OnDialogButtonClick(ByVal sender As Object, _
                                     ByVal e As System.EventArgs)
@@ -257,7 +257,7 @@ Partial Public NotInheritable Class BorderHistoFrm
         Dim meas_name As String = sndr.Name
         Select Case meas_name
             Case ButtonNc1.Name
-                _isActive = False
+                _cancelled = False
                 Me.Close()
             Case ButtonNc2.Name
                 Me.Close()

@@ -41,7 +41,7 @@ Partial Public NotInheritable Class BorderHistoFrm
     Friend WithEvents RichTextBox_Notes As RichTextBox
 
     Private _isInitializing As Boolean = False
-    Friend _isActive As Boolean = True
+    Friend _cancelled As Boolean = True
     Friend _histogramTitle As String
     Friend BorderHistoSettings As Charting2.BorderHistoType
     Friend _numBars As Integer
