@@ -56,14 +56,14 @@ Partial Public NotInheritable Class OptionsFrm
 		
 	End Function
 	
-	Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button2.Click
+	Private Sub OnOkClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button2.Click
 		' The OK button (Button2): clearing the flag makes the closing save the settings, which
 		' Cancel (Button1) and the close box leave as they were.
 		_dialogCancelled = False
 		Me.Close()
 	End Sub
 	
-	Private Sub OnOkClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
+	Private Sub OnCancelClicked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
 		
 		' The flag is set before Close so the caller sees the result once the form closes. Closing
 		' the form any other way leaves the flag unchanged.
