@@ -149,7 +149,7 @@ Namespace Charting
                 .ActiveTabIndex = tabIndex
                 Dim MyDialogResult As DialogResult
                 MyDialogResult = MyLineFrm.ShowDialog
-                If .IsInitialized Then
+                If .Accepted Then
                     lineGroups = CType(AppHelpers.DeepClone(.LineGroups), Charting2.LineGroupsStructure)
                     lineAddEnds = CType(AppHelpers.DeepClone(.LineAddEnds), Charting2.LineAddEndsType)
                 Else

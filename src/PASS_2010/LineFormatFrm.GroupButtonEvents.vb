@@ -140,14 +140,14 @@ Partial Public NotInheritable Class LineFormatFrm
     End Sub
 
     Private Sub OnOkClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' IsInitialized tells whether the dialog was confirmed; Cancel clears it.
-        IsInitialized = True
+        ' Accepted tells whether the dialog was confirmed; Cancel clears it.
+        Accepted = True
         Close()
 
 
     End Sub
     Private Sub OnCancelClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        IsInitialized = False
+        Accepted = False
         Close()
 
 

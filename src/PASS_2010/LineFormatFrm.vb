@@ -184,10 +184,10 @@ Partial Public NotInheritable Class LineFormatFrm
 #Region " Variables"
 
     ''' <summary>
-    ''' Starts as False, like any Boolean field, so any check of it reads as not initialized until
-    ''' code sets it.
+    ''' Starts as False, like any Boolean field. OK sets it True and Cancel clears it, so closing the
+    ''' form any other way reads as not confirmed.
     ''' </summary>
-    Friend IsInitialized As Boolean
+    Friend Accepted As Boolean
     Friend LineGroups As LineGroupsStructure
     Friend LineAddEnds As LineAddEndsType
     Friend PreviousLineGroups As LineGroupsStructure
