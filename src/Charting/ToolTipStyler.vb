@@ -19,9 +19,9 @@ Partial Module ToolTipStyler
     ''' </summary>
     Dim textAreaWidth As Integer = maxTipWidth - ScreenLayoutHelper.ScaleX(30)
 
-    Friend Sub ConfigureToolTip(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control)
+    Friend Sub ConfigureToolTip(ByRef toolTip As System.Windows.Forms.ToolTip, ByRef form As System.Windows.Forms.Control)
 
-        With d
+        With toolTip
             ' Without OwnerDraw the Draw handler never runs and the default look is shown.
             .OwnerDraw = True
             .IsBalloon = False
@@ -32,11 +32,11 @@ Partial Module ToolTipStyler
             AddHandler .Popup, AddressOf OnPopup
             AddHandler .Draw, AddressOf OnDrawToolTip
         End With
-        ApplyToChildControls(d, e)
+        ApplyToChildControls(toolTip, form)
 
     End Sub
 
-    Friend Sub OnDrawToolTip(ByVal d As Object, ByVal e As System.Windows.Forms.DrawToolTipEventArgs)
+    Friend Sub OnDrawToolTip(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawToolTipEventArgs)
 
         Using bg = New LinearGradientBrush(e.Bounds, gradientTopColor, gradientBottomColor, LinearGradientMode.Vertical)
             e.Graphics.FillRectangle(bg, e.Bounds)
@@ -52,62 +52,62 @@ Partial Module ToolTipStyler
 
     End Sub
 
-    Friend Sub OnPopup(ByVal d As Object, ByVal e As System.Windows.Forms.PopupEventArgs)
+    Friend Sub OnPopup(ByVal sender As Object, ByVal e As System.Windows.Forms.PopupEventArgs)
 
-        LoadBuffer(currentBuffer, DirectCast(d, System.Windows.Forms.ToolTip).GetToolTip(e.AssociatedControl))
+        LoadBuffer(currentBuffer, DirectCast(sender, System.Windows.Forms.ToolTip).GetToolTip(e.AssociatedControl))
         e.ToolTipSize = currentBuffer.PageSize
 
     End Sub
 
-    Private Sub LoadBuffer(ByRef d As RichTextFormatter.FormatBuffer, ByRef e As System.String)
+    Private Sub LoadBuffer(ByRef buffer As RichTextFormatter.FormatBuffer, ByRef tipText As System.String)
 
-        RichTextFormatter.Reset(d)
-        If IsNumeric(e) Then
-            d.Source = AppGlobals.UnitList(e)
+        RichTextFormatter.Reset(buffer)
+        If IsNumeric(tipText) Then
+            buffer.Source = AppGlobals.UnitList(tipText)
         Else
-            d.Source = e
+            buffer.Source = tipText
         End If
 
-        RichTextFormatter.ParseSegments(d, False)
-        MeasureSegments(d)
+        RichTextFormatter.ParseSegments(buffer, False)
+        MeasureSegments(buffer)
 
     End Sub
 
-    Private Sub ApplyToChildControls(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control)
+    Private Sub ApplyToChildControls(ByRef toolTip As System.Windows.Forms.ToolTip, ByRef container As System.Windows.Forms.Control)
 
-        For Each c1 As System.Windows.Forms.Control In e.Controls
+        For Each c1 As System.Windows.Forms.Control In container.Controls
             ' Nested containers are only recursed into and never get a tip of their own.
-            If RichTextFormatter.IsNestedContainer(c1) Then ApplyToChildControls(d, c1) : Continue For
-            Dim tx As String = d.GetToolTip(c1)
+            If RichTextFormatter.IsNestedContainer(c1) Then ApplyToChildControls(toolTip, c1) : Continue For
+            Dim tx As String = toolTip.GetToolTip(c1)
             If Len(tx) <= 0 Then Continue For
             FormatTipText(tx)
-            d.SetToolTip(c1, tx)
+            toolTip.SetToolTip(c1, tx)
         Next
 
     End Sub
 
-    Friend Sub SetTipTextSafely(ByRef d As System.Windows.Forms.ToolTip, ByRef e As System.Windows.Forms.Control, ByVal g As System.String)
-        FormatTipText(g)
-        d.Active = False
-        d.SetToolTip(e, g)
-        d.Active = True
+    Friend Sub SetTipTextSafely(ByRef toolTip As System.Windows.Forms.ToolTip, ByRef control As System.Windows.Forms.Control, ByVal tipText As System.String)
+        FormatTipText(tipText)
+        toolTip.Active = False
+        toolTip.SetToolTip(control, tipText)
+        toolTip.Active = True
     End Sub
 
-    Public Sub FormatTipText(ByRef d As System.String)
+    Public Sub FormatTipText(ByRef tipText As System.String)
 
         ' Empty text is left unchanged.
-        If Len(d) <= 0 Then Exit Sub
-        Dim d1 As RichTextFormatter.FormatBuffer
-        d1.Source = d : d = ""
-        If IsNumeric(d1.Source) Then d1.Source = AppGlobals.UnitList(d1.Source)
-        RichTextFormatter.ParseSegments(d1, True)
-        MeasureSegments(d1)
+        If Len(tipText) <= 0 Then Exit Sub
+        Dim buffer As RichTextFormatter.FormatBuffer
+        buffer.Source = tipText : tipText = ""
+        If IsNumeric(buffer.Source) Then buffer.Source = AppGlobals.UnitList(buffer.Source)
+        RichTextFormatter.ParseSegments(buffer, True)
+        MeasureSegments(buffer)
 
-        For ii As Integer = 1 To d1.LastSegment
+        For ii As Integer = 1 To buffer.LastSegment
             ' Each trimmed segment is followed by Chr(8), and Chr(27) ends the whole string.
-            d = d & Trim(d1.Segments(ii).Text) & Chr(8)
+            tipText = tipText & Trim(buffer.Segments(ii).Text) & Chr(8)
         Next
-        d = d & Chr(27)
+        tipText = tipText & Chr(27)
 
     End Sub
 
