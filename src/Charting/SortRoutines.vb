@@ -1,545 +1,545 @@
 Namespace Charting
 Module SortRoutines
 
-    Public Sub SortDoubles(ByVal d As Integer, ByRef e As Double())
+    Public Sub SortDoubles(ByVal count As Integer, ByRef values As Double())
 
-        ' Only e(1) to e(d) are sorted; e(0) is never moved.
-        If d > 0 Then
-            Array.Sort(e, 1, d)
+        ' Only values(1) to values(count) are sorted; values(0) is never moved.
+        If count > 0 Then
+            Array.Sort(values, 1, count)
         End If
 
     End Sub
 
-    Public Sub ArgSortDoubles(ByVal d As Integer, ByVal e As Double(), ByRef g As Integer())
+    Public Sub ArgSortDoubles(ByVal count As Integer, ByVal values As Double(), ByRef order As Integer())
 
         Dim i As Integer
-        ReDim g(d)
-        Dim j() As Double = New Double(0) {}
+        ReDim order(count)
+        Dim sortedCopy() As Double = New Double(0) {}
 
-        ' A copy is sorted so the caller's e keeps its order.
-        j = CType(e.Clone(), Double())
+        ' A copy is sorted so the caller's values keeps its order.
+        sortedCopy = CType(values.Clone(), Double())
 
-        ' g(1..d) lists the positions of e in ascending order of value: e(1..3) = 3, 1, 2 gives
-        ' g(1..3) = 2, 3, 1. Ties may come out in any order, e(0) is ignored and g(0) stays 0.
-        For i = 1 To d
-            g(i) = i
+        ' order(1..count) lists the positions of values in ascending order of value: values(1..3) = 3, 1, 2 gives
+        ' order(1..3) = 2, 3, 1. Ties may come out in any order, values(0) is ignored and order(0) stays 0.
+        For i = 1 To count
+            order(i) = i
         Next i
 
-        Array.Sort(j, g, 1, d)
-        Array.Clear(j, 0, j.Length)
+        Array.Sort(sortedCopy, order, 1, count)
+        Array.Clear(sortedCopy, 0, sortedCopy.Length)
 
     End Sub
 
-    Public Sub ArgSortSingles(ByVal d As Integer, ByRef e As Single(), ByRef g As Integer())
+    Public Sub ArgSortSingles(ByVal count As Integer, ByRef values As Single(), ByRef order As Integer())
 
         Dim i As Integer
-        ReDim g(d)
-        Dim j() As Single = New Single(0) {}
+        ReDim order(count)
+        Dim sortedCopy() As Single = New Single(0) {}
 
-        j = CType(e.Clone(), Single())
+        sortedCopy = CType(values.Clone(), Single())
 
-        For i = 1 To d
-            g(i) = i
+        For i = 1 To count
+            order(i) = i
         Next i
 
-        Array.Sort(j, g, 1, d)
-        Array.Clear(j, 0, j.Length)
+        Array.Sort(sortedCopy, order, 1, count)
+        Array.Clear(sortedCopy, 0, sortedCopy.Length)
 
     End Sub
 
-    Public Sub ArgSortInts(ByRef d As Integer, ByVal e As Integer, ByRef g As Integer(), ByRef i As Integer())
+    Public Sub ArgSortInts(ByRef descending As Integer, ByVal count As Integer, ByRef values As Integer(), ByRef order As Integer())
 
         Dim j As Integer
-        ReDim i(e)
-        Dim k() As Integer = New Integer(0) {}
+        ReDim order(count)
+        Dim sortedCopy() As Integer = New Integer(0) {}
 
-        k = CType(g.Clone(), Integer())
+        sortedCopy = CType(values.Clone(), Integer())
 
-        For j = 1 To e
-            i(j) = j
+        For j = 1 To count
+            order(j) = j
         Next j
 
-        Array.Sort(k, i, 1, e)
+        Array.Sort(sortedCopy, order, 1, count)
 
-        ' d = 1 reverses the index list into descending order.
-        If d = 1 Then
-            Dim l() As Integer
-            ReDim l(e)
+        ' descending = 1 reverses the index list into descending order.
+        If descending = 1 Then
+            Dim reversed() As Integer
+            ReDim reversed(count)
 
-            For j = 1 To e
-                l(j) = i(e - j + 1)
+            For j = 1 To count
+                reversed(j) = order(count - j + 1)
             Next j
 
-            i = CType(l.Clone(), Integer())
-            Array.Clear(l, 0, l.Length)
+            order = CType(reversed.Clone(), Integer())
+            Array.Clear(reversed, 0, reversed.Length)
 
         End If
 
-        Array.Clear(k, 0, k.Length)
+        Array.Clear(sortedCopy, 0, sortedCopy.Length)
 
     End Sub
 
-    Public Sub SortStringCharacters(ByRef d As String)
+    Public Sub SortStringCharacters(ByRef text As String)
 
-        Dim e As Integer
-        Dim g() As Integer
-        Dim i() As Integer
+        Dim length As Integer
+        Dim order() As Integer
+        Dim codes() As Integer
         Dim j As Integer
-        e = Len(d)
-        ReDim g(e)
-        ReDim i(e)
+        length = Len(text)
+        ReDim order(length)
+        ReDim codes(length)
 
-        For j = 1 To e
-            ' Characters are sorted by their Unicode code and written back into d in place.
-            i(j) = AscW(Mid(d, j, 1))
+        For j = 1 To length
+            ' Characters are sorted by their Unicode code and written back into text in place.
+            codes(j) = AscW(Mid(text, j, 1))
         Next j
 
-        ArgSortInts(0, e, i, g)
+        ArgSortInts(0, length, codes, order)
 
-        For j = 1 To e
-            Mid(d, j, 1) = ChrW(i(g(j)))
+        For j = 1 To length
+            Mid(text, j, 1) = ChrW(codes(order(j)))
         Next j
 
-        Array.Clear(g, 0, g.Length)
-        Array.Clear(i, 0, i.Length)
+        Array.Clear(order, 0, order.Length)
+        Array.Clear(codes, 0, codes.Length)
 
     End Sub
 
-    Public Sub SortStringsOrdinal(ByRef d As Integer, ByRef e As String())
+    Public Sub SortStringsOrdinal(ByRef count As Integer, ByRef values As String())
 
-        Array.Sort(e, 1, d, New PASS_2010.OrdinalComparer())
+        Array.Sort(values, 1, count, New PASS_2010.OrdinalComparer())
 
     End Sub
 
-    Public Sub ArgSortMixedStrings(ByRef d As Integer, ByRef e As Integer, ByRef g As String(), ByRef i As Integer())
+    Public Sub ArgSortMixedStrings(ByRef textCompare As Integer, ByRef count As Integer, ByRef values As String(), ByRef order As Integer())
 
+        Dim numberCount As Integer
+        ReDim order(count)
+
+        Dim textPositions() As Integer
+        Dim numberPositions() As Integer
+        Dim blankPositions() As Integer
+        Dim blankCount As Integer
+
+        ReDim textPositions(count)
+        ReDim numberPositions(count)
+        ReDim blankPositions(count)
+
+        Dim texts() As String
+        Dim numbers() As Double
+
+        ReDim texts(count)
+        ReDim numbers(count)
+
+        Dim i As Integer
+        Dim textCount As Integer
+        Dim filled As Integer
         Dim j As Integer
-        ReDim i(e)
-
-        Dim k() As Integer
-        Dim l() As Integer
-        Dim m() As Integer
-        Dim n As Integer
-
-        ReDim k(e)
-        ReDim l(e)
-        ReDim m(e)
-
-        Dim o() As String
-        Dim p() As Double
-
-        ReDim o(e)
-        ReDim p(e)
-
-        Dim q As Integer
-        Dim r As Integer
-        Dim s As Integer
-        Dim t As Integer
 
         ' Each cell goes to one of three groups: blank or Nothing, numeric, or other text.
-        For q = 1 To e
+        For i = 1 To count
 
-            If g(q) IsNot Nothing Then
+            If values(i) IsNot Nothing Then
 
-                If IsNumeric(g(q)) Then
-                    j += 1
-                    p(j) = CDbl(g(q))
-                    l(j) = q
-                ElseIf g(q) = "" Then
-                    n += 1
-                    m(n) = q
+                If IsNumeric(values(i)) Then
+                    numberCount += 1
+                    numbers(numberCount) = CDbl(values(i))
+                    numberPositions(numberCount) = i
+                ElseIf values(i) = "" Then
+                    blankCount += 1
+                    blankPositions(blankCount) = i
                 Else
-                    r += 1
-                    o(r) = g(q)
-                    k(r) = q
+                    textCount += 1
+                    texts(textCount) = values(i)
+                    textPositions(textCount) = i
                 End If
 
             Else
-                n += 1
-                m(n) = q
+                blankCount += 1
+                blankPositions(blankCount) = i
             End If
 
-        Next q
-
-        ' Output order is blanks in input order, then numbers ascending, then text.
-        s = 0
-
-        For t = 1 To n
-            s += 1
-            i(s) = m(t)
-        Next t
-
-        If j > 0 Then
-
-            Array.Sort(p, l, 1, j)
-
-            For t = 1 To j
-                s += 1
-                i(s) = l(t)
-            Next t
-
-        End If
-
-        If r > 0 Then
-
-            ' d = 0 sorts text with PASS_2010.OrdinalComparer; any other value uses the default
-            ' comparer, which is culture-aware for strings.
-            If d = 0 Then
-                Array.Sort(o, k, 1, r, New PASS_2010.OrdinalComparer())
-            Else
-                Array.Sort(o, k, 1, r)
-            End If
-
-            For t = 1 To r
-                s += 1
-                i(s) = k(t)
-            Next t
-
-        End If
-
-        Array.Clear(k, 0, k.Length)
-        Array.Clear(l, 0, l.Length)
-        Array.Clear(m, 0, m.Length)
-        Array.Clear(o, 0, o.Length)
-        Array.Clear(p, 0, p.Length)
-
-    End Sub
-
-    Public Sub ReorderObjects(ByVal d As SpreadDefaults.ValueKind, ByRef e As Integer, ByRef g() As Object)
-
-        Dim i As Integer
-        Dim j() As Integer = New Integer(e) {}
-
-        Dim k() As Object = New Object(0) {}
-
-        k = CType(g.Clone(), Object())
-
-        ' Text is always compared with PASS_2010.OrdinalComparer here.
-        ArgSortVariants(0, e, k, j)
-
-        For i = 1 To e
-            g(i) = k(j(i))
         Next i
 
-        Array.Clear(j, 0, j.Length)
-        Array.Clear(k, 0, k.Length)
+        ' Output order is blanks in input order, then numbers ascending, then text.
+        filled = 0
+
+        For j = 1 To blankCount
+            filled += 1
+            order(filled) = blankPositions(j)
+        Next j
+
+        If numberCount > 0 Then
+
+            Array.Sort(numbers, numberPositions, 1, numberCount)
+
+            For j = 1 To numberCount
+                filled += 1
+                order(filled) = numberPositions(j)
+            Next j
+
+        End If
+
+        If textCount > 0 Then
+
+            ' textCompare = 0 sorts text with PASS_2010.OrdinalComparer; any other value uses the default
+            ' comparer, which is culture-aware for strings.
+            If textCompare = 0 Then
+                Array.Sort(texts, textPositions, 1, textCount, New PASS_2010.OrdinalComparer())
+            Else
+                Array.Sort(texts, textPositions, 1, textCount)
+            End If
+
+            For j = 1 To textCount
+                filled += 1
+                order(filled) = textPositions(j)
+            Next j
+
+        End If
+
+        Array.Clear(textPositions, 0, textPositions.Length)
+        Array.Clear(numberPositions, 0, numberPositions.Length)
+        Array.Clear(blankPositions, 0, blankPositions.Length)
+        Array.Clear(texts, 0, texts.Length)
+        Array.Clear(numbers, 0, numbers.Length)
 
     End Sub
 
-    Public Sub ArgSortObjectsWrapper(ByRef d As SpreadDefaults.ValueKind, ByRef e As Integer, ByRef g() As Object, ByRef i() As Integer)
+    Public Sub ReorderObjects(ByVal valueKind As SpreadDefaults.ValueKind, ByRef count As Integer, ByRef values() As Object)
 
-        ArgSortVariants(0, e, g, i)
+        Dim i As Integer
+        Dim order() As Integer = New Integer(count) {}
+
+        Dim sortedCopy() As Object = New Object(0) {}
+
+        sortedCopy = CType(values.Clone(), Object())
+
+        ' Text is always compared with PASS_2010.OrdinalComparer here.
+        ArgSortVariants(0, count, sortedCopy, order)
+
+        For i = 1 To count
+            values(i) = sortedCopy(order(i))
+        Next i
+
+        Array.Clear(order, 0, order.Length)
+        Array.Clear(sortedCopy, 0, sortedCopy.Length)
 
     End Sub
 
-    Public Sub ArgSortVariants(ByRef d As Integer, ByRef e As Integer, ByRef g() As Object, ByRef i() As Integer)
+    Public Sub ArgSortObjectsWrapper(ByRef valueKind As SpreadDefaults.ValueKind, ByRef count As Integer, ByRef values() As Object, ByRef order() As Integer)
 
-        Dim j, n As Integer
-        Dim k() As Integer
-        Dim l() As Integer
-        Dim m() As Integer
-        ReDim i(e)
-        ReDim k(e)
-        ReDim l(e)
-        ReDim m(e)
+        ArgSortVariants(0, count, values, order)
 
-        Dim o() As String
-        Dim p() As Double
+    End Sub
 
-        ReDim o(e)
-        ReDim p(e)
+    Public Sub ArgSortVariants(ByRef textCompare As Integer, ByRef count As Integer, ByRef values() As Object, ByRef order() As Integer)
 
-        Dim q As Integer
-        Dim r As Integer
-        Dim s As Integer
-        Dim t As Integer
+        Dim numberCount, textCount As Integer
+        Dim textPositions() As Integer
+        Dim numberPositions() As Integer
+        Dim blankPositions() As Integer
+        ReDim order(count)
+        ReDim textPositions(count)
+        ReDim numberPositions(count)
+        ReDim blankPositions(count)
 
-        For q = 1 To e
+        Dim texts() As String
+        Dim numbers() As Double
 
-            If g(q) IsNot Nothing Then
+        ReDim texts(count)
+        ReDim numbers(count)
+
+        Dim i As Integer
+        Dim filled As Integer
+        Dim blankCount As Integer
+        Dim j As Integer
+
+        For i = 1 To count
+
+            If values(i) IsNot Nothing Then
 
                 ' Dates sort among the numbers by their OLE Automation value and numeric strings
                 ' join the numbers; empty strings and any other type land with the blanks.
-                Select Case VarType(g(q))
+                Select Case VarType(values(i))
                     Case VariantType.Currency, VariantType.Double, VariantType.Integer, VariantType.Short, VariantType.Single
-                        j += 1
-                        p(j) = CDbl(g(q))
-                        l(j) = q
+                        numberCount += 1
+                        numbers(numberCount) = CDbl(values(i))
+                        numberPositions(numberCount) = i
                     Case VariantType.String
-                        If IsNumeric(g(q)) Then
-                            j += 1
-                            p(j) = CDbl(g(q))
-                            l(j) = q
+                        If IsNumeric(values(i)) Then
+                            numberCount += 1
+                            numbers(numberCount) = CDbl(values(i))
+                            numberPositions(numberCount) = i
                         Else
 
-                            If g(q) <> "" Then
-                                n += 1
-                                o(n) = CStr(g(q))
-                                k(n) = q
+                            If values(i) <> "" Then
+                                textCount += 1
+                                texts(textCount) = CStr(values(i))
+                                textPositions(textCount) = i
                             Else
-                                s += 1
-                                m(s) = q
+                                blankCount += 1
+                                blankPositions(blankCount) = i
                             End If
 
                         End If
 
                     Case VariantType.Date
-                        j += 1
-                        p(j) = CDate(g(q)).ToOADate()
-                        l(j) = q
+                        numberCount += 1
+                        numbers(numberCount) = CDate(values(i)).ToOADate()
+                        numberPositions(numberCount) = i
                     Case Else
-                        s += 1
-                        m(s) = q
+                        blankCount += 1
+                        blankPositions(blankCount) = i
                 End Select
 
             Else
-                s += 1
-                m(s) = q
+                blankCount += 1
+                blankPositions(blankCount) = i
             End If
 
-        Next q
+        Next i
 
         ' Blanks first in input order, then numbers ascending, then text.
-        r = 0
+        filled = 0
 
-        For t = 1 To s
-            r += 1
-            i(r) = m(t)
-        Next t
+        For j = 1 To blankCount
+            filled += 1
+            order(filled) = blankPositions(j)
+        Next j
 
-        If j > 0 Then
+        If numberCount > 0 Then
 
-            Array.Sort(p, l, 1, j)
+            Array.Sort(numbers, numberPositions, 1, numberCount)
 
-            For t = 1 To j
-                r += 1
-                i(r) = l(t)
-            Next t
+            For j = 1 To numberCount
+                filled += 1
+                order(filled) = numberPositions(j)
+            Next j
 
         End If
 
-        If n > 0 Then
+        If textCount > 0 Then
 
-            If d = 0 Then
-                Array.Sort(o, k, 1, n, New PASS_2010.OrdinalComparer())
+            If textCompare = 0 Then
+                Array.Sort(texts, textPositions, 1, textCount, New PASS_2010.OrdinalComparer())
             Else
-                Array.Sort(o, k, 1, n)
+                Array.Sort(texts, textPositions, 1, textCount)
             End If
 
-            For t = 1 To n
-                r += 1
-                i(r) = k(t)
-            Next t
+            For j = 1 To textCount
+                filled += 1
+                order(filled) = textPositions(j)
+            Next j
 
         End If
 
-        Array.Clear(k, 0, k.Length)
-        Array.Clear(l, 0, l.Length)
-        Array.Clear(m, 0, m.Length)
-        Array.Clear(o, 0, o.Length)
-        Array.Clear(p, 0, p.Length)
+        Array.Clear(textPositions, 0, textPositions.Length)
+        Array.Clear(numberPositions, 0, numberPositions.Length)
+        Array.Clear(blankPositions, 0, blankPositions.Length)
+        Array.Clear(texts, 0, texts.Length)
+        Array.Clear(numbers, 0, numbers.Length)
 
     End Sub
 
-    Public Sub SortDoublePairs(ByRef d As Integer, ByRef e As Double(), ByRef g As Double(), ByRef i As Integer())
+    Public Sub SortDoublePairs(ByRef count As Integer, ByRef primary As Double(), ByRef secondary As Double(), ByRef order As Integer())
 
-        ' For d below 1 the caller's i is left as it was.
-        If d < 1 Then
+        ' For count below 1 the caller's order is left as it was.
+        If count < 1 Then
             Return
         End If
 
-        ReDim i(d)
+        ReDim order(count)
 
-        Dim l() As Integer
-        Dim m() As Integer
-        Dim n As Integer
-        Dim o() As Double
-        Dim r As Integer
-        Dim v As Double
-        Dim w As Integer
-        Dim x As Integer
-        Dim y As Integer
+        Dim runOrder() As Integer
+        Dim reordered() As Integer
+        Dim runLength As Integer
+        Dim runKeys() As Double
+        Dim i As Integer
+        Dim runValue As Double
+        Dim runStart As Integer
+        Dim runEnd As Integer
+        Dim j As Integer
 
-        ReDim o(d)
-        ReDim l(1)
+        ReDim runKeys(count)
+        ReDim runOrder(1)
 
-        If d = 1 Then
-            i(1) = 1
+        If count = 1 Then
+            order(1) = 1
             Return
         End If
 
-        ArgSortDoubles(d, e, i)
+        ArgSortDoubles(count, primary, order)
 
-        ' Walks the primary order, keeping the current run of equal e values at positions w to x
-        ' and their g values in o(1..n), then reorders each finished run by g. Example: e = (2, 1,
-        ' 2) and g = (5, 0, 3) give i = (2, 3, 1).
-        For r = 1 To d
+        ' Walks the primary order, keeping the current run of equal primary values at positions runStart to runEnd
+        ' and their secondary values in runKeys(1..runLength), then reorders each finished run by secondary. Example: primary = (2, 1,
+        ' 2) and secondary = (5, 0, 3) give order = (2, 3, 1).
+        For i = 1 To count
 
-            If r = 1 Then
-                v = e(i(r))
-                w = 1
-                x = 1
-                o(1) = g(i(r))
-            ElseIf e(i(r)) = v Then
-                x = r
-                o(x - w + 1) = g(i(r))
+            If i = 1 Then
+                runValue = primary(order(i))
+                runStart = 1
+                runEnd = 1
+                runKeys(1) = secondary(order(i))
+            ElseIf primary(order(i)) = runValue Then
+                runEnd = i
+                runKeys(runEnd - runStart + 1) = secondary(order(i))
             Else
-                n = x - w + 1
+                runLength = runEnd - runStart + 1
 
-                If n > 1 Then
-                    ArgSortDoubles(n, o, l)
-                    ReDim m(n)
+                If runLength > 1 Then
+                    ArgSortDoubles(runLength, runKeys, runOrder)
+                    ReDim reordered(runLength)
 
-                    For y = 1 To n
-                        m(y) = i(w + l(y) - 1)
-                    Next y
+                    For j = 1 To runLength
+                        reordered(j) = order(runStart + runOrder(j) - 1)
+                    Next j
 
-                    For y = w To x
-                        i(y) = m(y - w + 1)
-                    Next y
+                    For j = runStart To runEnd
+                        order(j) = reordered(j - runStart + 1)
+                    Next j
                 End If
 
-                w = r
-                x = r
-                v = e(i(r))
-                o(1) = g(i(r))
+                runStart = i
+                runEnd = i
+                runValue = primary(order(i))
+                runKeys(1) = secondary(order(i))
             End If
 
             ' The last run has no following value to end it, so it is sorted here.
-            If r = d Then
-                n = x - w + 1
+            If i = count Then
+                runLength = runEnd - runStart + 1
 
-                If n > 1 Then
-                    ArgSortDoubles(n, o, l)
-                    ReDim m(n)
+                If runLength > 1 Then
+                    ArgSortDoubles(runLength, runKeys, runOrder)
+                    ReDim reordered(runLength)
 
-                    For y = 1 To n
-                        m(y) = i(w + l(y) - 1)
-                    Next y
+                    For j = 1 To runLength
+                        reordered(j) = order(runStart + runOrder(j) - 1)
+                    Next j
 
-                    For y = w To x
-                        i(y) = m(y - w + 1)
-                    Next y
+                    For j = runStart To runEnd
+                        order(j) = reordered(j - runStart + 1)
+                    Next j
                 End If
             End If
-        Next r
+        Next i
 
     End Sub
 
-    Public Sub ArgSortLateBound(ByVal d As Long, ByRef e As Object, ByRef g() As Long)
+    Public Sub ArgSortLateBound(ByVal lastIndex As Long, ByRef values As Object, ByRef order() As Long)
 
-        Dim i As Object
+        Dim sortedCopy As Object
         Dim j As Long
 
-        ReDim g(d)
-        i = e.Clone()
+        ReDim order(lastIndex)
+        sortedCopy = values.Clone()
 
-        For j = 0 To d
-            g(j) = j
+        For j = 0 To lastIndex
+            order(j) = j
         Next j
 
-        ' Zero-based: d is the last index, so d + 1 elements are sorted and g ends as the original
+        ' Zero-based: lastIndex is the last index, so lastIndex + 1 elements are sorted and order ends as the original
         ' positions in sorted order.
-        Array.Sort(CType(i, Array), g, 0, CInt(d + 1))
+        Array.Sort(CType(sortedCopy, Array), order, 0, CInt(lastIndex + 1))
 
     End Sub
 
-    Public Sub SortLateBoundMultiArray(ByVal d As Long, ByVal e As Long, ByRef g As Object, ByRef i() As Long)
+    Public Sub SortLateBoundMultiArray(ByVal lastRow As Long, ByVal lastColumn As Long, ByRef matrix As Object, ByRef order() As Long)
 
-        Dim k() As Object
-        Dim l() As PASS_2010.MultiArray
-        Dim m As Object
-        Dim n As Long
-        Dim p As Long
+        Dim row() As Object
+        Dim rows() As PASS_2010.MultiArray
+        Dim copy As Object
+        Dim i As Long
+        Dim j As Long
 
-        ReDim i(d)
-        ReDim k(e)
-        ReDim l(d)
-        m = g.Clone()
+        ReDim order(lastRow)
+        ReDim row(lastColumn)
+        ReDim rows(lastRow)
+        copy = matrix.Clone()
 
-        For n = 0 To d
-            i(n) = n
-        Next n
+        For i = 0 To lastRow
+            order(i) = i
+        Next i
 
-        For n = 0 To d
+        For i = 0 To lastRow
 
-            For p = 0 To e
-                k(p) = g(n, p)
-            Next p
+            For j = 0 To lastColumn
+                row(j) = matrix(i, j)
+            Next j
 
-            ' Each row becomes one MultiArray, so whole rows are sorted together and i records the
+            ' Each row becomes one MultiArray, so whole rows are sorted together and order records the
             ' resulting row order.
-            l(n) = New PASS_2010.MultiArray(k, e)
-        Next n
+            rows(i) = New PASS_2010.MultiArray(row, lastColumn)
+        Next i
 
-        Array.Sort(l, i)
-
-    End Sub
-
-    Public Sub SortLateBoundMatrix(ByVal d As Long, ByVal e As Long, ByRef g As Object)
-
-        Dim i() As Long
-        Dim j() As Object
-        Dim k() As PASS_2010.MultiArray
-        Dim l As Object
-        Dim m As Long
-        Dim n As Long
-
-        ReDim i(d)
-        ReDim j(e)
-        ReDim k(d)
-        ' l keeps the original rows to read from, because g is overwritten row by row below.
-        l = g.Clone()
-
-        For m = 0 To d
-            i(m) = m
-        Next m
-
-        For m = 0 To d
-
-            For n = 0 To e
-                j(n) = g(m, n)
-            Next n
-
-            k(m) = New PASS_2010.MultiArray(j, e)
-        Next m
-
-        Array.Sort(k, i)
-
-        ' Row m of the result is the original row i(m).
-        For m = 0 To d
-
-            For n = 0 To e
-                g(m, n) = l(i(m), n)
-            Next n
-        Next m
+        Array.Sort(rows, order)
 
     End Sub
 
-    Public Sub SortLateBoundArray(ByVal d As Long, ByRef e As Object)
+    Public Sub SortLateBoundMatrix(ByVal lastRow As Long, ByVal lastColumn As Long, ByRef matrix As Object)
 
-        Array.Sort(CType(e, Array), 0, CInt(d + 1))
+        Dim order() As Long
+        Dim row() As Object
+        Dim rows() As PASS_2010.MultiArray
+        Dim original As Object
+        Dim i As Long
+        Dim j As Long
+
+        ReDim order(lastRow)
+        ReDim row(lastColumn)
+        ReDim rows(lastRow)
+        ' original keeps the original rows to read from, because matrix is overwritten row by row below.
+        original = matrix.Clone()
+
+        For i = 0 To lastRow
+            order(i) = i
+        Next i
+
+        For i = 0 To lastRow
+
+            For j = 0 To lastColumn
+                row(j) = matrix(i, j)
+            Next j
+
+            rows(i) = New PASS_2010.MultiArray(row, lastColumn)
+        Next i
+
+        Array.Sort(rows, order)
+
+        ' Row i of the result is the original row order(i).
+        For i = 0 To lastRow
+
+            For j = 0 To lastColumn
+                matrix(i, j) = original(order(i), j)
+            Next j
+        Next i
 
     End Sub
 
-    Public Sub ArgSortDoubleRange(ByVal d As Integer, ByVal e As Integer, ByRef g As Double(), ByRef i As Integer())
+    Public Sub SortLateBoundArray(ByVal lastIndex As Long, ByRef values As Object)
+
+        Array.Sort(CType(values, Array), 0, CInt(lastIndex + 1))
+
+    End Sub
+
+    Public Sub ArgSortDoubleRange(ByVal first As Integer, ByVal last As Integer, ByRef values As Double(), ByRef order As Integer())
 
         Dim j As Integer
-        Dim k() As Double
+        Dim sortedCopy() As Double
 
-        ReDim i(e)
-        k = AppHelpers.DeepClone(g)
+        ReDim order(last)
+        sortedCopy = AppHelpers.DeepClone(values)
 
-        ' Only i(d) to i(e) are filled and sorted; entries below d stay 0.
-        For j = d To e
-            i(j) = j
+        ' Only order(first) to order(last) are filled and sorted; entries below first stay 0.
+        For j = first To last
+            order(j) = j
         Next j
 
-        Array.Sort(k, i, d, e - d + 1)
+        Array.Sort(sortedCopy, order, first, last - first + 1)
 
     End Sub
 
-    Public Sub QuickSortIndices(ByRef d As Integer, ByRef e As Double(), ByRef g As Integer())
+    Public Sub QuickSortIndices(ByRef count As Integer, ByRef values As Double(), ByRef order As Integer())
 
         Dim i As Integer
         Dim j As Integer
@@ -547,97 +547,97 @@ Module SortRoutines
         Dim l As Integer
         Dim m As Integer
         Dim n As Integer
-        Dim o() As Integer
-        Dim p() As Integer
-        Dim q As Integer
+        Dim lowStack() As Integer
+        Dim highStack() As Integer
+        Dim stackTop As Integer
         Dim r As Integer
         Dim s As Integer
 
-        ' Stack of pending subranges, with lower bounds in o and upper bounds in p.
-        ReDim o(1600)
-        ReDim p(1600)
-        ReDim g(d)
+        ' Stack of pending subranges, with lower bounds in lowStack and upper bounds in highStack.
+        ReDim lowStack(1600)
+        ReDim highStack(1600)
+        ReDim order(count)
 
-        For j = 1 To d
-            g(j) = j
+        For j = 1 To count
+            order(j) = j
         Next j
 
         j = 1
-        q = 1
+        stackTop = 1
         i = j
-        l = d
+        l = count
 
 20:     If i >= l Then GoTo 130
 
 30:     m = i
         k = CInt((l + i) / 2)
-        s = g(k)
+        s = order(k)
 
-        ' Median of three: afterwards e(g(i)) <= pivot <= e(g(l)), which stops the inward scans
+        ' Median of three: afterwards values(order(i)) <= pivot <= values(order(l)), which stops the inward scans
         ' before they leave the range.
-        If e(g(i)) > e(s) Then
-            g(k) = g(i)
-            g(i) = s
-            s = g(k)
+        If values(order(i)) > values(s) Then
+            order(k) = order(i)
+            order(i) = s
+            s = order(k)
         End If
 
         n = l
 
-        If e(g(l)) < e(s) Then
-            g(k) = g(l)
-            g(l) = s
-            s = g(k)
+        If values(order(l)) < values(s) Then
+            order(k) = order(l)
+            order(l) = s
+            s = order(k)
 
-            If e(g(i)) > e(s) Then
-                g(k) = g(i)
-                g(i) = s
-                s = g(k)
+            If values(order(i)) > values(s) Then
+                order(k) = order(i)
+                order(i) = s
+                s = order(k)
             End If
 
         End If
 
 60:     Do
             n -= 1
-        Loop While e(g(n)) > e(s)
+        Loop While values(order(n)) > values(s)
 
-        r = g(n)
+        r = order(n)
 
         Do
             m += 1
-        Loop While e(g(m)) < e(s)
+        Loop While values(order(m)) < values(s)
 
         If m < n Then
-            g(n) = g(m)
-            g(m) = r
+            order(n) = order(m)
+            order(m) = r
             GoTo 60
         End If
 
         ' The larger part is pushed and the smaller one is sorted next, which keeps the stack
-        ' depth logarithmic in d.
+        ' depth logarithmic in count.
         If n - i > l - m Then
 
-            o(q) = i
-            p(q) = n
+            lowStack(stackTop) = i
+            highStack(stackTop) = n
             i = m
-            q += 1
+            stackTop += 1
             GoTo 150
 
         End If
 
-        o(q) = m
-        p(q) = l
+        lowStack(stackTop) = m
+        highStack(stackTop) = l
         l = n
-        q += 1
+        stackTop += 1
         GoTo 150
 
-130:    q -= 1
+130:    stackTop -= 1
 
-        If q = 0 Then
+        If stackTop = 0 Then
             Return
         End If
 
-        i = o(q)
-        l = p(q)
+        i = lowStack(stackTop)
+        l = highStack(stackTop)
 
 150:    If l - i >= j Then GoTo 30
 
@@ -650,68 +650,68 @@ Module SortRoutines
 
             If i = l Then GoTo 130
 
-            s = g(i + 1)
+            s = order(i + 1)
 
-            If e(g(i)) > e(s) Then
+            If values(order(i)) > values(s) Then
                 m = i
 
                 Do
-                    g(m + 1) = g(m)
+                    order(m + 1) = order(m)
                     m -= 1
-                Loop While e(s) < e(g(m))
+                Loop While values(s) < values(order(m))
 
-                g(m + 1) = s
+                order(m + 1) = s
             End If
         Loop
 
     End Sub
 
-    Public Sub BuildTestPermutation(ByRef d As Integer, ByRef e As Integer, ByRef g As Integer())
+    Public Sub BuildTestPermutation(ByRef kind As Integer, ByRef count As Integer, ByRef permutation As Integer())
 
         Dim i As Integer
 
-        ReDim g(e)
+        ReDim permutation(count)
 
-        Select Case d
+        Select Case kind
             Case 1
-                Dim h() As Double
-                ReDim h(e)
+                Dim keys() As Double
+                ReDim keys(count)
 
-                ' Two independent random orders are built: g is the permutation itself, and j is a
+                ' Two independent random orders are built: permutation is the permutation itself, and searchOrder is a
                 ' random order in which to search for swap partners.
-                For i = 1 To e
-                    h(i) = MersenneRandom.NextDouble()
+                For i = 1 To count
+                    keys(i) = MersenneRandom.NextDouble()
                 Next i
 
-                ArgSortDoubles(e, h, g)
+                ArgSortDoubles(count, keys, permutation)
 
-                Dim j() As Integer
-                ReDim j(e)
+                Dim searchOrder() As Integer
+                ReDim searchOrder(count)
 
-                For i = 1 To e
-                    h(i) = MersenneRandom.NextDouble()
+                For i = 1 To count
+                    keys(i) = MersenneRandom.NextDouble()
                 Next i
 
-                ArgSortDoubles(e, h, j)
+                ArgSortDoubles(count, keys, searchOrder)
 
-                For i = 1 To e
+                For i = 1 To count
 
                     ' A value still at its own position is a fixed point. Swapping it with another
-                    ' fixed point clears both, so the result has no fixed points whenever e is at
+                    ' fixed point clears both, so the result has no fixed points whenever count is at
                     ' least 2.
-                    If i = g(i) Then
-                        Dim n As Integer = 0
+                    If i = permutation(i) Then
+                        Dim swapped As Integer = 0
                         Dim l As Integer
 
-                        For l = 1 To e
-                            Dim m As Integer = j(l)
+                        For l = 1 To count
+                            Dim partner As Integer = searchOrder(l)
 
-                            If m <> i AndAlso m = g(m) Then
-                                SpecialFunctions.SwapIntValues(g(i), g(m))
+                            If partner <> i AndAlso partner = permutation(partner) Then
+                                SpecialFunctions.SwapIntValues(permutation(i), permutation(partner))
                                 ' Setting i to 0 restarts the outer scan from position 1 after the
                                 ' swap.
                                 i = 0
-                                n = 1
+                                swapped = 1
 
                                 Exit For
 
@@ -719,16 +719,16 @@ Module SortRoutines
 
                         Next l
 
-                        If n = 0 Then
+                        If swapped = 0 Then
 
                             ' With no second fixed point left, swapping with any other position
-                            ' still clears both, because g(p) cannot equal i while g(i) already
+                            ' still clears both, because permutation(partner) cannot equal i while permutation(i) already
                             ' holds i.
-                            For l = 1 To e
-                                Dim p As Integer = j(l)
+                            For l = 1 To count
+                                Dim partner As Integer = searchOrder(l)
 
-                                If p <> i Then
-                                    SpecialFunctions.SwapIntValues(g(i), g(p))
+                                If partner <> i Then
+                                    SpecialFunctions.SwapIntValues(permutation(i), permutation(partner))
                                     Exit For
                                 End If
                             Next l
@@ -736,32 +736,32 @@ Module SortRoutines
                     End If
                 Next i
             Case 2
-                Dim u As Integer
+                Dim offset As Integer
 
-                ' u falls in 1 to e-1, so every element moves by the same offset; for e = 4 and u
+                ' offset falls in 1 to count-1, so every element moves by the same offset; for count = 4 and offset
                 ' = 1 the result is 2, 3, 4, 1.
-                u = CInt(Int(MersenneRandom.NextDouble() * (e - 1)) + 1)
+                offset = CInt(Int(MersenneRandom.NextDouble() * (count - 1)) + 1)
 
-                For i = 1 To e
+                For i = 1 To count
 
-                    Dim w As Integer = i + u
+                    Dim target As Integer = i + offset
 
-                    If w > e Then
-                        w = w - e
+                    If target > count Then
+                        target = target - count
                     End If
 
-                    g(i) = w
+                    permutation(i) = target
                 Next i
             Case Else
-                ' Sorting uniform random keys gives a random permutation of 1 to e.
-                Dim h() As Double
-                ReDim h(e)
+                ' Sorting uniform random keys gives a random permutation of 1 to count.
+                Dim keys() As Double
+                ReDim keys(count)
 
-                For i = 1 To e
-                    h(i) = MersenneRandom.NextDouble()
+                For i = 1 To count
+                    keys(i) = MersenneRandom.NextDouble()
                 Next i
 
-                ArgSortDoubles(e, h, g)
+                ArgSortDoubles(count, keys, permutation)
         End Select
 
     End Sub
