@@ -3,28 +3,28 @@ Option Explicit On
 
 Namespace Charting
 Partial Module SpecialFunctions2
-    Public Function WilcoxonSignedRankProbability(ByRef d As Integer, ByRef e As Integer, ByRef g As Double) As Double
+    Public Function WilcoxonSignedRankProbability(ByRef tail As Integer, ByRef n As Integer, ByRef w As Double) As Double
         Dim res As Double
         Dim total As Double
         Dim j As Integer
-        Dim ge As Double = g
+        Dim ge As Double = w
         Dim maxRank As Integer
         Dim ga As Single
         Dim k As Integer
         WilcoxonSignedRankProbability = -1.7E+308
-        ' Only e <= 38 is evaluated; larger e returns the -1.7E+308 marker.
-        If e <= 38 Then
-            total = e * (e + 1) / 2
+        ' Only n <= 38 is evaluated; larger n returns the -1.7E+308 marker.
+        If n <= 38 Then
+            total = n * (n + 1) / 2
             maxRank = CInt(total)
-            If d = 0 Then
-                res = WilcoxonCumulative(0, e, g)
+            If tail = 0 Then
+                res = WilcoxonCumulative(0, n, w)
             Else
                 ge -= 1.0#
                 If ge < 0 Then
                     res = 1.0#
                 Else
                     ' Uses rank-sum symmetry: when the mirrored index is smaller, it evaluates
-                    ' there and complements. Example: e = 10, g = 40 gives maxRank 55 and ge 39,
+                    ' there and complements. Example: n = 10, w = 40 gives maxRank 55 and ge 39,
                     ' so j = 15 and the result equals WilcoxonCumulative(0, 10, 15).
                     j = CInt(maxRank - ge)
                     If j < ge Then
@@ -37,7 +37,7 @@ Partial Module SpecialFunctions2
                     ' A negative mirrored index skips the call, and res keeps its default of 0.
                     If j >= 0 Then
                         ' ga is Single, so this result carries only single precision.
-                        ga = CSng(WilcoxonCumulative(0, e, j))
+                        ga = CSng(WilcoxonCumulative(0, n, j))
                         If k = -1 Then
                             ga = 1.0F - ga
                         End If
@@ -530,38 +530,38 @@ Partial Module SpecialFunctions2
         End If
         SqrtComplement = res
     End Function
-    Public Function TransformDeviate(ByRef d As Integer, ByRef e As Double, ByRef g As Double) As Double
+    Public Function TransformDeviate(ByRef kind As Integer, ByRef prob As Double, ByRef shape As Double) As Double
         Dim tr, q, r As Double
-        Select Case d
+        Select Case kind
             Case 1
-                r = NormalQuantileIterative(e)
+                r = NormalQuantileIterative(prob)
             Case 2
-                r = LogLogLink(e)
+                r = LogLogLink(prob)
             Case 3
-                r = e
+                r = prob
             Case 4
-                If e = 0.0# Then
+                If prob = 0.0# Then
                     r = 0.0#
-                ElseIf e < 1.0# Then
-                    r = -Math.Log(1.0# - e)
+                ElseIf prob < 1.0# Then
+                    r = -Math.Log(1.0# - prob)
                 Else
-                    ' e >= 1 is capped at -ln(1e-8), about 18.42, to keep the log finite.
+                    ' prob >= 1 is capped at -ln(1e-8), about 18.42, to keep the log finite.
                     r = -Math.Log(1.0E-08)
                 End If
             Case 5
-                r = GammaQuantile(e, g)
+                r = GammaQuantile(prob, shape)
                 r = r ^ 0.333333333333333
             Case 6
-                r = GammaQuantile(e, g)
+                r = GammaQuantile(prob, shape)
                 ' Doubles the gamma quantile before the cube root, unlike case 5.
                 r += r
                 r = r ^ 0.333333333333333
             Case 7
-                q = e / 2.0# + 0.5
+                q = prob / 2.0# + 0.5
                 r = NormalQuantileIterative(q)
-            ' Unrecognised d returns e unchanged.
+            ' Unrecognised kind returns prob unchanged.
             Case Else
-                r = e
+                r = prob
         End Select
         tr = r
         TransformDeviate = tr
