@@ -180,7 +180,7 @@ Module AppHelpers
         Dim validValues(count) As Double
         validCount = 0
         For index = 1 To count
-            If values(index) <> -1.7E+308 Then
+            If values(index) <> AppGlobals.MinDoubleLimit Then
                 validCount = validCount + 1
                 validValues(validCount) = values(index)
             End If
@@ -543,7 +543,7 @@ Module AppHelpers
         validCount = 0
         total = 0
         For index = 1 To count
-            If xValues(index) <> -1.7E+308 Then
+            If xValues(index) <> AppGlobals.MinDoubleLimit Then
                 validCount = validCount + 1
                 validX(validCount) = xValues(index)
                 ' weights is read at the same 1-based indexes as xValues.
@@ -989,7 +989,7 @@ Module AppHelpers
                     Case VariantType.Short, VariantType.Integer, VariantType.Single, VariantType.Double, VariantType.Currency, VariantType.Date
                 End Select
                 candidate.fAlphaValue(factorIndex) = current.fAlphaValue(factorIndex)
-                If current.fAlphaValue(factorIndex) = -1.7E+308 Then
+                If current.fAlphaValue(factorIndex) = AppGlobals.MinDoubleLimit Then
                     Return foundLevel
                 End If
             End If

@@ -17,9 +17,9 @@ Partial Module AxisTextDrawing
                 result = value
                 ' A linear value passes unless it is the missing marker; zero and negatives are
                 ' allowed.
-                If result <> -1.7E+308 Then 'number
-                    If maxValue = -1.7E+308 Then 'no max
-                        If minValue = -1.7E+308 Then 'no min
+                If result <> AppGlobals.MinDoubleLimit Then 'number
+                    If maxValue = AppGlobals.MinDoubleLimit Then 'no max
+                        If minValue = AppGlobals.MinDoubleLimit Then 'no min
                             inRange = True
                             Exit Select
                         Else
@@ -30,7 +30,7 @@ Partial Module AxisTextDrawing
                         End If
                     Else
                         If result <= maxValue Then       'x <= max
-                            If minValue = -1.7E+308 Then 'no min
+                            If minValue = AppGlobals.MinDoubleLimit Then 'no min
                                 inRange = True
                                 Exit Select
                             Else
@@ -47,8 +47,8 @@ Partial Module AxisTextDrawing
                 ' Only positive values can be shown on a log axis. This test also rejects the
                 ' missing marker, because the marker is negative.
                 If result > 0 Then
-                    If maxValue = -1.7E+308 Then 'no max
-                        If minValue = -1.7E+308 Then 'no min
+                    If maxValue = AppGlobals.MinDoubleLimit Then 'no max
+                        If minValue = AppGlobals.MinDoubleLimit Then 'no min
                             inRange = True
                             Exit Select
                         Else
@@ -59,7 +59,7 @@ Partial Module AxisTextDrawing
                         End If
                     Else
                         If result <= maxValue Then       'x <= max
-                            If minValue = -1.7E+308 Then 'no min
+                            If minValue = AppGlobals.MinDoubleLimit Then 'no min
                                 inRange = True
                                 Exit Select
                             Else
@@ -109,7 +109,7 @@ Partial Module AxisTextDrawing
                     End If
                     oppositeAxis.Ref.MaxLine = axis.Ref.MaxLine
                 Else
-                    axis.Ref.MaxLine = -1.7E+308 : oppositeAxis.Ref.MaxLine = -1.7E+308
+                    axis.Ref.MaxLine = AppGlobals.MinDoubleLimit : oppositeAxis.Ref.MaxLine = AppGlobals.MinDoubleLimit
                 End If
 
                 If axis.Ref.MinLine > 0 Then
@@ -120,11 +120,11 @@ Partial Module AxisTextDrawing
                     End If
                     oppositeAxis.Ref.MinLine = axis.Ref.MinLine
                 Else
-                    axis.Ref.MinLine = -1.7E+308 : oppositeAxis.Ref.MinLine = -1.7E+308
+                    axis.Ref.MinLine = AppGlobals.MinDoubleLimit : oppositeAxis.Ref.MinLine = AppGlobals.MinDoubleLimit
                 End If
                 ' Reference points (the tick dialog's) are converted the same way.
-                If axis.Ref.MaxRefPt > 0 Then axis.Ref.MaxRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MaxRefPt, axis.LogBaseId + 2) Else axis.Ref.MaxRefPt = -1.7E+308
-                If axis.Ref.MinRefPt > 0 Then axis.Ref.MinRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MinRefPt, axis.LogBaseId + 2) Else axis.Ref.MinRefPt = -1.7E+308
+                If axis.Ref.MaxRefPt > 0 Then axis.Ref.MaxRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MaxRefPt, axis.LogBaseId + 2) Else axis.Ref.MaxRefPt = AppGlobals.MinDoubleLimit
+                If axis.Ref.MinRefPt > 0 Then axis.Ref.MinRefPt = SpecialFunctions.SafeLogBase(axis.Ref.MinRefPt, axis.LogBaseId + 2) Else axis.Ref.MinRefPt = AppGlobals.MinDoubleLimit
                 oppositeAxis.Ref.MaxRefPt = axis.Ref.MaxRefPt : oppositeAxis.Ref.MinRefPt = axis.Ref.MinRefPt
 
                 ' Only LogFormat 1 forces alignment 0 on both axes; other formats keep their
@@ -163,8 +163,8 @@ Partial Module AxisTextDrawing
     ''' </summary>
     Public Sub ComputeAxisBounds(ByVal dataMin As Double, ByVal dataMax As Double, ByRef axisMin As Double, ByRef axisMax As Double)
 
-        If dataMin = -1.7E+308 Then 'array was empty
-            If dataMax = -1.7E+308 Then
+        If dataMin = AppGlobals.MinDoubleLimit Then 'array was empty
+            If dataMax = AppGlobals.MinDoubleLimit Then
                 axisMin = 0
                 axisMax = 1
             Else
@@ -173,7 +173,7 @@ Partial Module AxisTextDrawing
             End If
         Else
 
-            If dataMax = -1.7E+308 Then
+            If dataMax = AppGlobals.MinDoubleLimit Then
                 axisMin = dataMin
                 axisMax = dataMin + 1
             Else
@@ -190,7 +190,7 @@ Partial Module AxisTextDrawing
     ''' </summary>
     Public Function ConvertToScaledValue(ByVal value As Object, ByVal scale As Integer, ByVal logBaseId As Integer) As Double
 
-        Const MissingValue As Double = -1.7E+308
+        Const MissingValue As Double = AppGlobals.MinDoubleLimit
         Dim scaled As Double
 
         scaled = MissingValue
@@ -207,7 +207,7 @@ Partial Module AxisTextDrawing
                     If value > 0 Then 'this can happen!!! Sending 0 in as a coordinate
                         scaled = SpecialFunctions.SafeLogBase(value, logBaseId + 2)
 
-                    ElseIf value = -1.7E+308 Then
+                    ElseIf value = AppGlobals.MinDoubleLimit Then
                         scaled = MissingValue
 
                     Else
@@ -377,7 +377,7 @@ Partial Module AxisTextDrawing
         ReDim lineEnds(capacity)
         '--------------------------------------
 
-        TextUtilities.ProcessRangeRequest(line1.Txt, StringTable5.GetResourceId(317740), -1.7E+308, 1.7E+308, pointCount, vertValues1, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
+        TextUtilities.ProcessRangeRequest(line1.Txt, StringTable5.GetResourceId(317740), AppGlobals.MinDoubleLimit, 1.7E+308, pointCount, vertValues1, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
 
         For index = 1 To pointCount
 
@@ -409,7 +409,7 @@ Partial Module AxisTextDrawing
         Next
 
         '------------------
-        TextUtilities.ProcessRangeRequest(line2.Txt, StringTable5.GetResourceId(317740), -1.7E+308, 1.7E+308, pointCount, vertValues2, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
+        TextUtilities.ProcessRangeRequest(line2.Txt, StringTable5.GetResourceId(317740), AppGlobals.MinDoubleLimit, 1.7E+308, pointCount, vertValues2, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
 
         For index = 1 To pointCount
 
@@ -436,7 +436,7 @@ Partial Module AxisTextDrawing
         Next
 
         '-----------------
-        TextUtilities.ProcessRangeRequest(line3.Txt, StringTable5.GetResourceId(317740), -1.7E+308, 1.7E+308, pointCount, horzValues1, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
+        TextUtilities.ProcessRangeRequest(line3.Txt, StringTable5.GetResourceId(317740), AppGlobals.MinDoubleLimit, 1.7E+308, pointCount, horzValues1, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
 
         For index = 1 To pointCount
 
@@ -465,7 +465,7 @@ Partial Module AxisTextDrawing
         Next
 
         '-----------
-        TextUtilities.ProcessRangeRequest(line4.Txt, StringTable5.GetResourceId(317740), -1.7E+308, 1.7E+308, pointCount, horzValues2, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
+        TextUtilities.ProcessRangeRequest(line4.Txt, StringTable5.GetResourceId(317740), AppGlobals.MinDoubleLimit, 1.7E+308, pointCount, horzValues2, rangeText) 'find position of separate points on each tickmarking/grouping of x axis, between xmin and xmax
 
         For index = 1 To pointCount
 

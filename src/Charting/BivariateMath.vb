@@ -78,7 +78,7 @@ Module BivariateMath
         Dim logStep As Double
 
         ' -1.7E+308 marks invalid input for the caller.
-        ComputeExactProbability = -1.7E+308
+        ComputeExactProbability = AppGlobals.MinDoubleLimit
         IUpper = CInt(n)
 
         Select Case sides
@@ -245,8 +245,8 @@ Module BivariateMath
         ' discarded.
         ComputeParameterSet(BDone.WhichParms, R1new(1, column), R1new(2, column), prop1, prop2, s1, p1, Boundtemp)
 
-        value1 = -1.7E+308
-        value2 = -1.7E+308
+        value1 = AppGlobals.MinDoubleLimit
+        value2 = AppGlobals.MinDoubleLimit
 
     End Sub
 
@@ -267,26 +267,26 @@ Module BivariateMath
                 p1 = input1
                 p2 = input2
                 ' -1.7E+308 means missing, and it carries through to every derived value.
-                If input1 <> -1.7E+308 And input2 <> -1.7E+308 Then
+                If input1 <> AppGlobals.MinDoubleLimit And input2 <> AppGlobals.MinDoubleLimit Then
                     pDiff = p1 - p2
                     If p2 > 0 Then
                         pRatio = p1 / p2
                         pSum = p1 + p2
                     Else
-                        pRatio = -1.7E+308
-                        pDiff = -1.7E+308
-                        pSum = -1.7E+308
+                        pRatio = AppGlobals.MinDoubleLimit
+                        pDiff = AppGlobals.MinDoubleLimit
+                        pSum = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    pDiff = -1.7E+308
-                    pRatio = -1.7E+308
-                    pSum = -1.7E+308
+                    pDiff = AppGlobals.MinDoubleLimit
+                    pRatio = AppGlobals.MinDoubleLimit
+                    pSum = AppGlobals.MinDoubleLimit
                 End If
 
             Case 1
                 pDiff = input1
                 pSum = input2
-                If input1 <> -1.7E+308 And input2 <> -1.7E+308 Then
+                If input1 <> AppGlobals.MinDoubleLimit And input2 <> AppGlobals.MinDoubleLimit Then
                     ' Difference and sum. For example, d = 0.1 and s = 0.3 give p1 = 0.2 and p2 =
                     ' 0.1.
                     p1 = (pDiff + pSum) / 2
@@ -294,34 +294,34 @@ Module BivariateMath
                     If p2 > 0 Then
                         pRatio = p1 / p2
                     Else
-                        pRatio = -1.7E+308
-                        p1 = -1.7E+308
-                        p2 = -1.7E+308
+                        pRatio = AppGlobals.MinDoubleLimit
+                        p1 = AppGlobals.MinDoubleLimit
+                        p2 = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    p1 = -1.7E+308
-                    p2 = -1.7E+308
-                    pRatio = -1.7E+308
+                    p1 = AppGlobals.MinDoubleLimit
+                    p2 = AppGlobals.MinDoubleLimit
+                    pRatio = AppGlobals.MinDoubleLimit
                 End If
 
             Case Else
                 pRatio = input1
                 pSum = input2
-                If input1 <> -1.7E+308 And input2 <> -1.7E+308 Then
+                If input1 <> AppGlobals.MinDoubleLimit And input2 <> AppGlobals.MinDoubleLimit Then
                     ' Ratio and sum. For example, r = 2 and s = 0.3 give p1 = 0.2 and p2 = 0.1.
                     p1 = pSum * pRatio / (1 + pRatio)
                     p2 = pSum - p1
                     If p1 > 0 And p2 > 0 Then
                         pDiff = p1 - p2
                     Else
-                        p1 = -1.7E+308
-                        p2 = -1.7E+308
-                        pDiff = -1.7E+308
+                        p1 = AppGlobals.MinDoubleLimit
+                        p2 = AppGlobals.MinDoubleLimit
+                        pDiff = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    p1 = -1.7E+308
-                    p2 = -1.7E+308
-                    pDiff = -1.7E+308
+                    p1 = AppGlobals.MinDoubleLimit
+                    p2 = AppGlobals.MinDoubleLimit
+                    pDiff = AppGlobals.MinDoubleLimit
                 End If
 
         End Select

@@ -204,8 +204,8 @@ Partial Module BlendCalculator
 
         ' cr is never left below 1.
         If cr < 1 Then cr = 1
-        alpha = -1.7E+308
-        beta = -1.7E+308
+        alpha = AppGlobals.MinDoubleLimit
+        beta = AppGlobals.MinDoubleLimit
 
 
     End Sub

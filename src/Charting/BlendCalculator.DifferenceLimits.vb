@@ -51,10 +51,10 @@ Partial Module BlendCalculator
         ' -1.7E+308 marks a result that was not computed. It is tested by exact equality below, so
         ' the same literal must be used everywhere. Every early exit leaves all four fields at
         ' this mark.
-        limits.Value = -1.7E+308
-        limits.Lower = -1.7E+308
-        limits.Upper = -1.7E+308
-        limits.SE = -1.7E+308
+        limits.Value = AppGlobals.MinDoubleLimit
+        limits.Lower = AppGlobals.MinDoubleLimit
+        limits.Upper = AppGlobals.MinDoubleLimit
+        limits.SE = AppGlobals.MinDoubleLimit
 
         n1 = x1 + f1
         n2 = x2 + f2
@@ -160,7 +160,7 @@ Partial Module BlendCalculator
                     modeArg = 2
                     ComputeDifferenceInterval(modeArg, x1, f1, x2, f2, z, diffLim)
                     mid = limits.Value
-                    If diffLim.Lower = -1.7E+308 Then
+                    If diffLim.Lower = AppGlobals.MinDoubleLimit Then
                         lo = -0.9999999999
                     Else
                         ' Widens the first-pass limit by its gap from the estimate so the exact
@@ -172,7 +172,7 @@ Partial Module BlendCalculator
                     If lo < -0.9999999999 Then
                         lo = -0.9999999999
                     End If
-                    If diffLim.Upper = -1.7E+308 Then
+                    If diffLim.Upper = AppGlobals.MinDoubleLimit Then
                         hi = 0.9999999999
                     Else
                         hi = diffLim.Upper + Math.Abs(limits.Value - diffLim.Upper)
@@ -216,7 +216,7 @@ Partial Module BlendCalculator
 
                     ' A failed upper search is taken as 1 when the estimate is already above
                     ' 0.9999.
-                    If limits.Upper = -1.7E+308 Then
+                    If limits.Upper = AppGlobals.MinDoubleLimit Then
                         If limits.Value > 0.9999 Then
                             limits.Upper = 1
                         End If
@@ -226,9 +226,9 @@ Partial Module BlendCalculator
             Case 5
                 If x1 = 0 Then
                     If x2 = 0 Then
-                        limits.Value = -1.7E+308
+                        limits.Value = AppGlobals.MinDoubleLimit
                         limits.Lower = 0
-                        limits.Upper = -1.7E+308
+                        limits.Upper = AppGlobals.MinDoubleLimit
                     Else
                         ' A zero count in group 1 is replaced by 0.5. The ratio becomes
                         ' (0.5/n1)/p2, and the 1/x1 term of the log variance becomes 2.
@@ -241,7 +241,7 @@ Partial Module BlendCalculator
                         If logSE < 50 Then
                             limits.Upper = ratio * Math.Exp(logSE)
                         Else
-                            limits.Upper = -1.7E+308
+                            limits.Upper = AppGlobals.MinDoubleLimit
                         End If
                     End If
                 Else
@@ -251,7 +251,7 @@ Partial Module BlendCalculator
                         logSE = 1 / x1 - 1 / n1 + 2 - 1 / n2
                         logSE = Math.Sqrt(Math.Abs(logSE)) * Math.Abs(z)
                         limits.Lower = ratio * Math.Exp(-logSE)
-                        limits.Upper = -1.7E+308
+                        limits.Upper = AppGlobals.MinDoubleLimit
                     ElseIf f1 > 0 Or f2 > 0 Then
                         ratio = p1 / p2
                         limits.Value = ratio
@@ -261,7 +261,7 @@ Partial Module BlendCalculator
                         If logSE < 50 Then
                             limits.Upper = ratio * Math.Exp(logSE)
                         Else
-                            limits.Upper = -1.7E+308
+                            limits.Upper = AppGlobals.MinDoubleLimit
                         End If
                     Else
                         ' With no failures in either group, 0.5 is taken off each success count.
@@ -275,7 +275,7 @@ Partial Module BlendCalculator
                         If logSE < 50 Then
                             limits.Upper = ratio * Math.Exp(logSE)
                         Else
-                            limits.Upper = -1.7E+308
+                            limits.Upper = AppGlobals.MinDoubleLimit
                         End If
                     End If
                 End If
@@ -306,7 +306,7 @@ Partial Module BlendCalculator
                 If logSE < 50 Then
                     limits.Upper = ratio * Math.Exp(logSE)
                 Else
-                    limits.Upper = -1.7E+308
+                    limits.Upper = AppGlobals.MinDoubleLimit
                 End If
 
             Case 8
@@ -439,12 +439,12 @@ Partial Module BlendCalculator
                 ' unset.
                 If x1 = 0 And x2 > 0 And x2 < n2 Then
                     limits.Lower = 0
-                    limits.Upper = -1.7E+308
+                    limits.Upper = AppGlobals.MinDoubleLimit
                     limits.Value = 0
                 ElseIf x1 = 0 Or x1 = n1 Or x2 = 0 Or x2 = n2 Then
-                    limits.Lower = -1.7E+308
-                    limits.Upper = -1.7E+308
-                    limits.Value = -1.7E+308
+                    limits.Lower = AppGlobals.MinDoubleLimit
+                    limits.Upper = AppGlobals.MinDoubleLimit
+                    limits.Value = AppGlobals.MinDoubleLimit
                 Else
                     lo = 0.000000001
                     If p2 > 0 And q1 > 0 Then
@@ -461,7 +461,7 @@ Partial Module BlendCalculator
         End Select
 
         ' Orders the pair only when both limits exist.
-        If Not (limits.Lower = -1.7E+308) And Not (limits.Upper = -1.7E+308) Then
+        If Not (limits.Lower = AppGlobals.MinDoubleLimit) And Not (limits.Upper = AppGlobals.MinDoubleLimit) Then
             If limits.Lower > limits.Upper Then
                 SpecialFunctions.SwapDoubles(limits.Lower, limits.Upper)
             End If
@@ -470,12 +470,12 @@ Partial Module BlendCalculator
         ' Only these codes are clamped to [-1, 1] here.
         Select Case method
             Case 1, 2, 3, 4, 9
-                If limits.Lower <> -1.7E+308 Then
+                If limits.Lower <> AppGlobals.MinDoubleLimit Then
                     If limits.Lower < -1 Then
                         limits.Lower = -1
                     End If
                 End If
-                If limits.Upper <> -1.7E+308 Then
+                If limits.Upper <> AppGlobals.MinDoubleLimit Then
                     If limits.Upper > 1 Then
                         limits.Upper = 1
                     End If

@@ -278,8 +278,8 @@ SCAN:
             End If
 
             Value6Out = Value6
-            Result1 = -1.7E+308
-            Result2 = -1.7E+308
+            Result1 = AppGlobals.MinDoubleLimit
+            Result2 = AppGlobals.MinDoubleLimit
 
         End Sub
 
@@ -350,8 +350,8 @@ SCAN:
             Complement5 = 1 - Values(5, Col)
             Value6 = Values(6, Col)
             Value6Out = Value6
-            Result1 = -1.7E+308
-            Result2 = -1.7E+308
+            Result1 = AppGlobals.MinDoubleLimit
+            Result2 = AppGlobals.MinDoubleLimit
 
         End Sub
 

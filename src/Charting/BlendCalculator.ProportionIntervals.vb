@@ -6,9 +6,9 @@ Partial Module BlendCalculator
     ''' set below.
     ''' </summary>
     Public Sub ComputeRatioInterval(ByRef method As Integer, ByRef successes As Double, ByRef total As Double, ByRef alpha As Double, ByRef zValue As Double, ByRef result As IntervalEstimate)
-        result.Estimate = -1.7E+308
-        result.Lower = -1.7E+308
-        result.Upper = -1.7E+308
+        result.Estimate = AppGlobals.MinDoubleLimit
+        result.Lower = AppGlobals.MinDoubleLimit
+        result.Upper = AppGlobals.MinDoubleLimit
         ' Totals of zero or less, negative counts and counts above the total are rejected here.
         ' That is why the divisions by total further down never divide by zero.
         If total <= 0.0# Or successes < 0.0# Or successes > total Then Exit Sub
@@ -107,10 +107,10 @@ Partial Module BlendCalculator
         Dim subResult As ConfidenceTypes.ConLimType
         Dim highBound As Double
 
-        result.Value = -1.7E+308
-        result.Lower = -1.7E+308
-        result.Upper = -1.7E+308
-        result.SE = -1.7E+308
+        result.Value = AppGlobals.MinDoubleLimit
+        result.Lower = AppGlobals.MinDoubleLimit
+        result.Upper = AppGlobals.MinDoubleLimit
+        result.SE = AppGlobals.MinDoubleLimit
         Dim quadA, quadB, quadC, lowerDist As Double, spare As Double
         spare = 0.0#
 
@@ -228,13 +228,13 @@ Partial Module BlendCalculator
                 ' never starts at exactly ±1.
                 ComputeDifferenceInterval(2, successes1, failures1, successes2, failures2, zValue, subResult)
                 midBound = result.Value
-                If subResult.Lower <> -1.7E+308 Then
+                If subResult.Lower <> AppGlobals.MinDoubleLimit Then
                     lowBound = subResult.Lower - Math.Abs(result.Value - subResult.Lower)
                 Else
                     lowBound = -0.9999999999
                 End If
                 If lowBound < -0.9999999999 Then lowBound = -0.9999999999
-                If subResult.Upper <> -1.7E+308 Then
+                If subResult.Upper <> AppGlobals.MinDoubleLimit Then
                     highBound = subResult.Upper + Math.Abs(result.Value - subResult.Upper)
                     If highBound > 0.9999999999 Then highBound = 0.9999999999
                 Else
@@ -269,15 +269,15 @@ Partial Module BlendCalculator
                 End If
                 ' If the upper search fails and the estimate is essentially 1, the upper limit is
                 ' set to 1.
-                If result.Upper = -1.7E+308 Then If result.Value > 0.9999 Then result.Upper = 1.0#
+                If result.Upper = AppGlobals.MinDoubleLimit Then If result.Value > 0.9999 Then result.Upper = 1.0#
             Case 5 'log-scale limits for ratio of proportions
                 ' A zero success count is replaced by 0.5 in the ratio. Both groups at zero give
                 ' only Lower = 0.
                 If successes1 = 0.0# Then
                     If successes2 = 0.0# Then
-                        result.Value = -1.7E+308
+                        result.Value = AppGlobals.MinDoubleLimit
                         result.Lower = 0.0#
-                        result.Upper = -1.7E+308
+                        result.Upper = AppGlobals.MinDoubleLimit
                     Else
                         ratio = 0.5 / n1 / p2
                         result.Value = ratio
@@ -289,7 +289,7 @@ Partial Module BlendCalculator
                         If spread < 50.0# Then
                             result.Upper = ratio * Math.Exp(spread)
                         Else
-                            result.Upper = -1.7E+308
+                            result.Upper = AppGlobals.MinDoubleLimit
                         End If
                     End If
                 Else
@@ -299,7 +299,7 @@ Partial Module BlendCalculator
                         spread = 1.0# / successes1 - 1.0# / n1 + 2.0# - 1.0# / n2
                         spread = Math.Sqrt(Math.Abs(spread)) * Math.Abs(zValue)
                         result.Lower = ratio * Math.Exp(-spread)
-                        result.Upper = -1.7E+308
+                        result.Upper = AppGlobals.MinDoubleLimit
                     Else
                         If failures1 > 0.0# Or failures2 > 0.0# Then
                             ratio = p1 / p2
@@ -310,7 +310,7 @@ Partial Module BlendCalculator
                             If spread < 50.0# Then
                                 result.Upper = ratio * Math.Exp(spread)
                             Else
-                                result.Upper = -1.7E+308
+                                result.Upper = AppGlobals.MinDoubleLimit
                             End If
                         Else
                             ' Both groups have no failures, so 0.5 is taken from each success
@@ -325,7 +325,7 @@ Partial Module BlendCalculator
                             If spread < 50.0# Then
                                 result.Upper = ratio * Math.Exp(spread)
                             Else
-                                result.Upper = -1.7E+308
+                                result.Upper = AppGlobals.MinDoubleLimit
                             End If
                         End If
                     End If
@@ -360,7 +360,7 @@ Partial Module BlendCalculator
                 If spread < 50.0# Then
                     result.Upper = ratio * Math.Exp(spread)
                 Else
-                    result.Upper = -1.7E+308
+                    result.Upper = AppGlobals.MinDoubleLimit
                 End If
             Case 8 'iterated limits for ratio of proportions
                 If p2 > 0.0# Then result.Value = p1 / p2
@@ -478,13 +478,13 @@ Partial Module BlendCalculator
                 ' the sentinel.
                 If successes1 = 0 And successes2 > 0 And successes2 < n2 Then
                     result.Lower = 0
-                    result.Upper = -1.7E+308
+                    result.Upper = AppGlobals.MinDoubleLimit
                     result.Value = 0
                     Exit Select
                 ElseIf successes1 = 0 Or successes1 = n1 Or successes2 = 0 Or successes2 = n2 Then
-                    result.Lower = -1.7E+308
-                    result.Upper = -1.7E+308
-                    result.Value = -1.7E+308
+                    result.Lower = AppGlobals.MinDoubleLimit
+                    result.Upper = AppGlobals.MinDoubleLimit
+                    result.Value = AppGlobals.MinDoubleLimit
                     Exit Select
                 End If
                 lowBound = 0.000000001
@@ -500,14 +500,14 @@ Partial Module BlendCalculator
 
         ' The limits are put in ascending order only when both were computed, so a sentinel is
         ' never swapped into place.
-        If result.Lower <> -1.7E+308 And result.Upper <> -1.7E+308 Then If result.Lower > result.Upper Then SpecialFunctions.SwapDoubles(result.Lower, result.Upper)
+        If result.Lower <> AppGlobals.MinDoubleLimit And result.Upper <> AppGlobals.MinDoubleLimit Then If result.Lower > result.Upper Then SpecialFunctions.SwapDoubles(result.Lower, result.Upper)
 
         Select Case method
             ' Only these methods are clamped to [-1, 1]. The ratio and odds-ratio methods are left
             ' unclamped.
             Case 1, 2, 3, 4, 9
-                If result.Lower <> -1.7E+308 And result.Lower < -1.0# Then result.Lower = -1.0#
-                If result.Upper <> -1.7E+308 And result.Upper > 1.0# Then result.Upper = 1.0#
+                If result.Lower <> AppGlobals.MinDoubleLimit And result.Lower < -1.0# Then result.Lower = -1.0#
+                If result.Upper <> AppGlobals.MinDoubleLimit And result.Upper > 1.0# Then result.Upper = 1.0#
         End Select
     End Sub
 

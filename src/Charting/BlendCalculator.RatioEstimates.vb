@@ -60,10 +60,10 @@ Partial Module BlendCalculator
             Case 0
                 ' These values remain when any cell is zero, because the case then computes
                 ' nothing.
-                estimates.LimitType1.Lower = -1.7E+308
-                estimates.LimitType1.Upper = -1.7E+308
-                estimates.LimitType1.SE = -1.7E+308
-                estimates.LimitType1.Value = -1.7E+308
+                estimates.LimitType1.Lower = AppGlobals.MinDoubleLimit
+                estimates.LimitType1.Upper = AppGlobals.MinDoubleLimit
+                estimates.LimitType1.SE = AppGlobals.MinDoubleLimit
+                estimates.LimitType1.Value = AppGlobals.MinDoubleLimit
                 If estimates.Param1 > 0 And estimates.Param2 > 0 And estimates.Param3 > 0 And estimates.Param4 > 0 Then
 
                     estimates.LimitType1.Value = estimates.Param1 / estimates.Param2 * estimates.Param4 / estimates.Param3
@@ -77,10 +77,10 @@ Partial Module BlendCalculator
 
             Case 1
 
-                estimates.LimitType2.Lower = -1.7E+308
-                estimates.LimitType2.Upper = -1.7E+308
-                estimates.LimitType2.SE = -1.7E+308
-                estimates.LimitType2.Value = -1.7E+308
+                estimates.LimitType2.Lower = AppGlobals.MinDoubleLimit
+                estimates.LimitType2.Upper = AppGlobals.MinDoubleLimit
+                estimates.LimitType2.SE = AppGlobals.MinDoubleLimit
+                estimates.LimitType2.Value = AppGlobals.MinDoubleLimit
 
                 ' Always adds 0.5, whatever Param6 is, and there is no check for zero cells.
                 a1 = estimates.Param1 + 0.5
@@ -97,10 +97,10 @@ Partial Module BlendCalculator
                 End If
 
             Case 2
-                estimates.LimitType3.Lower = -1.7E+308
-                estimates.LimitType3.Upper = -1.7E+308
-                estimates.LimitType3.SE = -1.7E+308
-                estimates.LimitType3.Value = -1.7E+308
+                estimates.LimitType3.Lower = AppGlobals.MinDoubleLimit
+                estimates.LimitType3.Upper = AppGlobals.MinDoubleLimit
+                estimates.LimitType3.SE = AppGlobals.MinDoubleLimit
+                estimates.LimitType3.Value = AppGlobals.MinDoubleLimit
 
                 a1 = estimates.Param1 + 0.5
                 b1 = estimates.Param2 + 0.5
@@ -259,14 +259,14 @@ Partial Module BlendCalculator
                 ' LimitType3.Value is set in this routine only when estimateType is 2, so here it
                 ' carries whatever an earlier call left.
                 estimates.LimitType4.Value = estimates.LimitType3.Value
-                estimates.LimitType4.SE = -1.7E+308
+                estimates.LimitType4.SE = AppGlobals.MinDoubleLimit
 
             Case 6
 
-                estimates.LimitType5.Lower = -1.7E+308
-                estimates.LimitType5.Upper = -1.7E+308
-                estimates.LimitType5.SE = -1.7E+308
-                estimates.LimitType5.Value = -1.7E+308
+                estimates.LimitType5.Lower = AppGlobals.MinDoubleLimit
+                estimates.LimitType5.Upper = AppGlobals.MinDoubleLimit
+                estimates.LimitType5.SE = AppGlobals.MinDoubleLimit
+                estimates.LimitType5.Value = AppGlobals.MinDoubleLimit
                 If estimates.Param1 > 0 And estimates.Param2 > 0 And estimates.Param3 > 0 And estimates.Param4 > 0 Then
 
                     estimates.LimitType5.Value = System.Math.Log(estimates.Param1 / estimates.Param2 * estimates.Param4 / estimates.Param3)

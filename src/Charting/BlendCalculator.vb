@@ -152,20 +152,20 @@ Partial Module BlendCalculator
 
         ' -1.7E+308 marks a value that is not available. A missing correlation gives that marker
         ' in every output, and the same constant marks outputs that cannot be computed below.
-        If correlation = -1.7E+308 Then
-            lowerLimit = -1.7E+308
-            upperLimit = -1.7E+308
-            lowerApprox = -1.7E+308
-            upperApprox = -1.7E+308
-            tValue = -1.7E+308
-            pValue = -1.7E+308
+        If correlation = AppGlobals.MinDoubleLimit Then
+            lowerLimit = AppGlobals.MinDoubleLimit
+            upperLimit = AppGlobals.MinDoubleLimit
+            lowerApprox = AppGlobals.MinDoubleLimit
+            upperApprox = AppGlobals.MinDoubleLimit
+            tValue = AppGlobals.MinDoubleLimit
+            pValue = AppGlobals.MinDoubleLimit
             Exit Sub
         ElseIf correlation >= 1 Then
             lowerLimit = 1
             upperLimit = 1
             lowerApprox = 1
             upperApprox = 1
-            tValue = -1.7E+308
+            tValue = AppGlobals.MinDoubleLimit
             pValue = 0
             Exit Sub
         ElseIf correlation <= -1 Then
@@ -173,16 +173,16 @@ Partial Module BlendCalculator
             upperLimit = -1
             lowerApprox = -1
             upperApprox = -1
-            tValue = -1.7E+308
+            tValue = AppGlobals.MinDoubleLimit
             pValue = 0
             Exit Sub
         ElseIf sampleSize < 3 Then
-            lowerLimit = -1.7E+308
-            upperLimit = -1.7E+308
-            lowerApprox = -1.7E+308
-            upperApprox = -1.7E+308
-            tValue = -1.7E+308
-            pValue = -1.7E+308
+            lowerLimit = AppGlobals.MinDoubleLimit
+            upperLimit = AppGlobals.MinDoubleLimit
+            lowerApprox = AppGlobals.MinDoubleLimit
+            upperApprox = AppGlobals.MinDoubleLimit
+            tValue = AppGlobals.MinDoubleLimit
+            pValue = AppGlobals.MinDoubleLimit
             Exit Sub
         ElseIf sampleSize >= 3 Then
             ' t = |r| * sqrt(n - 2) / sqrt(1 - r^2), built in two steps. Example: r=0.5 and n=14
@@ -193,12 +193,12 @@ Partial Module BlendCalculator
                 ' Doubling the single tail gives a two-sided p-value.
                 pValue = (1 - SpecialFunctions2.IncompleteBetaProbability(tValue, (sampleSize - 2))) * 2
             Else
-                tValue = -1.7E+308
-                pValue = -1.7E+308
+                tValue = AppGlobals.MinDoubleLimit
+                pValue = AppGlobals.MinDoubleLimit
             End If
         Else
-            tValue = -1.7E+308
-            pValue = -1.7E+308
+            tValue = AppGlobals.MinDoubleLimit
+            pValue = AppGlobals.MinDoubleLimit
         End If
         halfAlpha = alpha / 2
 
@@ -550,8 +550,8 @@ Partial Module BlendCalculator
         Call ComputeWelchInterval(confidence, probability, n1, n2, degreesOfFreedom, halfWidth, value1, value2, sd1, sd2, standardError, settings)
 
         ' Only the width outputs are filled here; both limits get the not-available marker.
-        lowerLimit = -1.7E+308
-        upperLimit = -1.7E+308
+        lowerLimit = AppGlobals.MinDoubleLimit
+        upperLimit = AppGlobals.MinDoubleLimit
 
     End Sub
 
@@ -581,8 +581,8 @@ Partial Module BlendCalculator
 
         result = target
 
-        lowerLimit = -1.7E+308
-        upperLimit = -1.7E+308
+        lowerLimit = AppGlobals.MinDoubleLimit
+        upperLimit = AppGlobals.MinDoubleLimit
 
     End Sub
 
@@ -630,8 +630,8 @@ Partial Module BlendCalculator
 
         Call ComputePooledInterval(confidence, probability, n1, n2, degreesOfFreedom, halfWidth, value1, value2, sd1, sd2, standardError, settings)
 
-        lowerLimit = -1.7E+308
-        upperLimit = -1.7E+308
+        lowerLimit = AppGlobals.MinDoubleLimit
+        upperLimit = AppGlobals.MinDoubleLimit
 
     End Sub
 

@@ -100,8 +100,8 @@ Module BoundsCalculator
         ' Not (> 0) also catches NaN. -1.7E+308 is the failure sentinel that SearchClaimValue
         ' tests for.
         If Not (VarIP > 0) Then
-            BPP = -1.7E+308
-            PostVar = -1.7E+308
+            BPP = AppGlobals.MinDoubleLimit
+            PostVar = AppGlobals.MinDoubleLimit
         Else
             Dim Vn01 As Double
             If CK.AltHyp = 0 Then
@@ -172,7 +172,7 @@ Module BoundsCalculator
                     Foo = CDbl(StatTransferBridge.ReadVariableValue(IT, frm.Spreadsheet))
                     ' -1.7E+308 marks an empty cell. It is rejected when Sum01, the last accepted
                     ' value, is still 0.
-                    If Foo = -1.7E+308 Then
+                    If Foo = AppGlobals.MinDoubleLimit Then
                         If Sum01 = 0 Then
                             Call StatTransferBridge.ShowPanel(frm, "")
                             Message = "Kappa allows only one replication per claim in " & TermStr(i) & "."
@@ -295,8 +295,8 @@ Module BoundsCalculator
         Var12 = 1 - Var22
         ' n2 is floored at 1 only after it has been read from the table.
         If n2 < 1 Then n2 = 1
-        Inc = -1.7E+308
-        Verify = -1.7E+308
+        Inc = AppGlobals.MinDoubleLimit
+        Verify = AppGlobals.MinDoubleLimit
     End Sub
 
 
@@ -320,7 +320,7 @@ Module BoundsCalculator
             ' By position, VarZTerm receives the BPP output and TotVarZ receives the PostVar
             ' output.
             PosteriorProbability(SampleVar, Inc, mvalue, ClaimRho, SearchRho, PostVar, VarScore, TotVarZ, VarZTerm, CK)
-            If VarZTerm <> -1.7E+308 Then
+            If VarZTerm <> AppGlobals.MinDoubleLimit Then
 
                 oldBVarScore = SearchRho
                 Diff = VarZTerm - BPP

@@ -15,8 +15,8 @@ Module BoundsHelpers
         If minauxcrit < 1 Then
             minauxcrit = 1
         End If
-        umax = -1.7E+308
-        umin = -1.7E+308
+        umax = AppGlobals.MinDoubleLimit
+        umin = AppGlobals.MinDoubleLimit
 
     End Sub
 
@@ -33,8 +33,8 @@ Module BoundsHelpers
         If minauxcrit < 1 Then
             minauxcrit = 1
         End If
-        umax = -1.7E+308
-        umin = -1.7E+308
+        umax = AppGlobals.MinDoubleLimit
+        umin = AppGlobals.MinDoubleLimit
 
     End Sub
 

@@ -32,8 +32,8 @@ Namespace Charting
       End If
       ComplementProportion = 1.0 - Proportion
       ' -1.7E+308 is the value the routines here assign to results that could not be computed.
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 
@@ -53,8 +53,8 @@ Namespace Charting
       Proportion = InputValues(4, Column)
       SampleSize = Int(InputValues(5, Column))
       ComplementProportion = 1.0 - Proportion
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 
@@ -138,8 +138,8 @@ Namespace Charting
       Value5 = InputValues(5, Column)
       Proportion = InputValues(6, Column)
       ComplementProportion = 1.0 - Proportion
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 
@@ -418,8 +418,8 @@ Namespace Charting
 
       Call ComputeCriticalValue(Alpha, ZAlpha, LogRankType)
 
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 
@@ -465,9 +465,9 @@ Namespace Charting
         ' Power is recomputed from the rounded N, so ActualPower can differ from TargetPower.
         Call ComputePowerLogRank(N, Events, Survival1, Survival2, Proportion1, Alpha, HazardRatio, ActualBeta, ActualPower, LogRankType)
       Else
-        N = -1.7E+308
-        ActualPower = -1.7E+308
-        ActualBeta = -1.7E+308
+        N = AppGlobals.MinDoubleLimit
+        ActualPower = AppGlobals.MinDoubleLimit
+        ActualBeta = AppGlobals.MinDoubleLimit
       End If
     End Sub
 
@@ -538,8 +538,8 @@ Namespace Charting
       N = InputValues(5, Column)
       Proportion1 = InputValues(6, Column)
       Proportion2 = 1.0 - Proportion1
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 
@@ -590,13 +590,13 @@ Namespace Charting
         If 0.0 < P2 And P2 < 1.0 And 0.0 < P1 And P1 < 1.0 Then
           OddsRatio = P2 / (1.0 - P2) / (P1 / (1.0 - P1))
         Else
-          OddsRatio = -1.7E+308
+          OddsRatio = AppGlobals.MinDoubleLimit
         End If
       Else
         If 0.0 < P1 And P1 < 1.0 And OddsRatio > 0.0 Then
           P2 = OddsRatio * P1 / (1.0 - P1 * (1.0 - OddsRatio))
         Else
-          P2 = -1.7E+308
+          P2 = AppGlobals.MinDoubleLimit
         End If
       End If
 
@@ -638,8 +638,8 @@ Namespace Charting
       ' Row 7 is a percent, so 25 becomes 0.25.
       R2Other = InputValues(7, Column) / 100.0
       ComplementX = 1.0 - ProportionX
-      Result1 = -1.7E+308
-      Result2 = -1.7E+308
+      Result1 = AppGlobals.MinDoubleLimit
+      Result2 = AppGlobals.MinDoubleLimit
     End Sub
   End Module
 

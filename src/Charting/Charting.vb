@@ -19,7 +19,7 @@ Module PlotDataReader
     ErrMsg = ""
     NumReal = 0
     ' The bounds accept nearly the whole Double range.
-    TextUtilities.ProcessRangeRequest(InputText, StringTable5.GetResourceId(317740), -1.7E+308, 1.7E+308, NumReal, xStr, ErrMsg)
+    TextUtilities.ProcessRangeRequest(InputText, StringTable5.GetResourceId(317740), AppGlobals.MinDoubleLimit, 1.7E+308, NumReal, xStr, ErrMsg)
     ' When no number is read, Pos and Value are left unchanged.
     If (NumReal > 0) Then
       AppHelpers.ExtractUniqueSeries(NumReal, xStr, Pos, Value)

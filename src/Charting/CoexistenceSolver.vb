@@ -113,7 +113,7 @@ Module CoexistenceSolver
             Else
 
                 ' -1.7E+308, near the most negative Double, marks a limit that was not computed.
-                secondScore = -1.7E+308
+                secondScore = AppGlobals.MinDoubleLimit
 
                 Exit Sub
 
@@ -135,7 +135,7 @@ Module CoexistenceSolver
 
             Else
 
-                firstScore = -1.7E+308
+                firstScore = AppGlobals.MinDoubleLimit
 
             End If
 
@@ -153,14 +153,14 @@ Module CoexistenceSolver
 
                 Else
 
-                    secondScore = -1.7E+308
+                    secondScore = AppGlobals.MinDoubleLimit
 
                 End If
 
 
             Else
 
-                secondScore = -1.7E+308
+                secondScore = AppGlobals.MinDoubleLimit
 
             End If
 

@@ -18,9 +18,9 @@ Module ConfidenceLimits
         ComputeMarginals(values)
         ' All three outputs start at the sentinel, so an empty table or a negative discriminant
         ' leaves them marked unavailable rather than holding values from an earlier call.
-        limits.Lower = -1.7E+308
-        limits.Upper = -1.7E+308
-        limits.Value = -1.7E+308
+        limits.Lower = AppGlobals.MinDoubleLimit
+        limits.Upper = AppGlobals.MinDoubleLimit
+        limits.Value = AppGlobals.MinDoubleLimit
         If values.Epsilon <= 0 Then Exit Sub
         Select Case method
             Case 0
@@ -179,11 +179,11 @@ Module ConfidenceLimits
                     upperRoot = SpecialFunctions.Maximum(upperRoot, 0)
                     ' When both roots equal 1, there is no interval and both are marked
                     ' unavailable.
-                    If upperRoot = 1 And lowerRoot = 1 Then upperRoot = -1.7E+308 : lowerRoot = -1.7E+308
+                    If upperRoot = 1 And lowerRoot = 1 Then upperRoot = AppGlobals.MinDoubleLimit : lowerRoot = AppGlobals.MinDoubleLimit
                 Else
 
-                    lowerRoot = -1.7E+308
-                    upperRoot = -1.7E+308
+                    lowerRoot = AppGlobals.MinDoubleLimit
+                    upperRoot = AppGlobals.MinDoubleLimit
                 End If
                 limits.Lower = lowerRoot
                 limits.Upper = upperRoot
@@ -197,7 +197,7 @@ Module ConfidenceLimits
     Public Sub ComputeTestLimits(ByRef method As Int32, ByRef statistic As Double, ByRef values As ModelData.ValueSet, ByRef testBounds As ConfidenceTypes.Bounds)
         Dim lowerStatistic, upperStatistic, args() As Double, maxIterations As Int32, tolerance As Double, upperStart, lowerStart As Double
         ComputeConfidenceLimits(method, values, Math.Abs(statistic), testBounds.Limits)
-        If testBounds.Limits.Lower <> -1.7E+308 And testBounds.Limits.Upper <> -1.7E+308 Then
+        If testBounds.Limits.Lower <> AppGlobals.MinDoubleLimit And testBounds.Limits.Upper <> AppGlobals.MinDoubleLimit Then
             ' Lower must be strictly above LowerMargin, while Upper may equal UpperMargin.
             If testBounds.Limits.Lower > testBounds.LowerMargin And testBounds.Limits.Upper <= testBounds.UpperMargin Then
                 testBounds.Conclusion = StringTable5.GetResourceId(1170171)
@@ -208,7 +208,7 @@ Module ConfidenceLimits
             testBounds.Conclusion = StringTable5.GetResourceId(25330)
         End If
         ' UpperConclusion looks only at the upper limit.
-        If testBounds.Limits.Upper <> -1.7E+308 Then
+        If testBounds.Limits.Upper <> AppGlobals.MinDoubleLimit Then
             If testBounds.Limits.Upper <= testBounds.UpperMargin Then
                 testBounds.UpperConclusion = StringTable5.GetResourceId(1170171)
             Else
@@ -234,13 +234,13 @@ Module ConfidenceLimits
         ' For methods 1 and 5 the p-value is the lower normal tail at the root, otherwise the
         ' upper tail. Without a root these give 1 and 0 respectively.
         If method = 1 Or method = 5 Then
-            If lowerStatistic <> -1.7E+308 Then
+            If lowerStatistic <> AppGlobals.MinDoubleLimit Then
                 testBounds.LowerPValue = SpecialFunctions2.NormalCdf(lowerStatistic)
             Else
                 testBounds.LowerPValue = 1
             End If
         Else
-            If lowerStatistic <> -1.7E+308 Then
+            If lowerStatistic <> AppGlobals.MinDoubleLimit Then
                 testBounds.LowerPValue = 1 - SpecialFunctions2.NormalCdf(lowerStatistic)
             Else
                 testBounds.LowerPValue = 0
@@ -253,13 +253,13 @@ Module ConfidenceLimits
         ExactOddsMath.BracketOddsBounds(14, -10, 10, 1, lowerStart, upperStart, args, maxIterations)
         upperStatistic = ExactOddsMath.BrentRoot(14, 0, lowerStart, upperStart, tolerance, args, maxIterations)
         If method = 1 Or method = 5 Then
-            If upperStatistic <> -1.7E+308 Then
+            If upperStatistic <> AppGlobals.MinDoubleLimit Then
                 testBounds.UpperPValue = SpecialFunctions2.NormalCdf(upperStatistic)
             Else
                 testBounds.UpperPValue = 1
             End If
         Else
-            If upperStatistic <> -1.7E+308 Then
+            If upperStatistic <> AppGlobals.MinDoubleLimit Then
                 testBounds.UpperPValue = 1 - SpecialFunctions2.NormalCdf(upperStatistic)
             Else
                 testBounds.UpperPValue = 0
@@ -300,7 +300,7 @@ Module ConfidenceLimits
                 uncorrected.SE = Math.Sqrt(1 / values.Beta + 1 / values.Gamma)
                 ' SE holds exp(sqrt(1/Beta + 1/Gamma)), a factor on the ratio scale. Arguments of
                 ' 100 or more store the sentinel instead. Example: 10 and 5 give 1.729.
-                If uncorrected.SE < 100 Then uncorrected.SE = Math.Exp(uncorrected.SE) Else uncorrected.SE = -1.7E+308
+                If uncorrected.SE < 100 Then uncorrected.SE = Math.Exp(uncorrected.SE) Else uncorrected.SE = AppGlobals.MinDoubleLimit
                 corrected.SE = Math.Exp(Math.Sqrt(1 / (values.Beta + 1 / 2) + 1 / (1 / 2 + values.Gamma)))
             End If
         End If
@@ -336,9 +336,9 @@ Module ConfidenceLimits
     ''' </summary>
     Public Sub ComputeLogOddsInterval(ByRef method As Int32, ByRef events1 As Double, ByRef events2 As Double, ByRef alpha As Double, ByRef limits As ConfidenceTypes.ConLimType)
         Dim lowerRatio, level, degreesA, degreesB, logOdds, upperRatio, zValue, standardError As Double
-        limits.Upper = -1.7E+308
-        limits.Value = -1.7E+308
-        limits.Lower = -1.7E+308
+        limits.Upper = AppGlobals.MinDoubleLimit
+        limits.Value = AppGlobals.MinDoubleLimit
+        limits.Lower = AppGlobals.MinDoubleLimit
         level = 1 - alpha / 2
         If events2 > 0 And events1 > 0 Then
             Select Case method
@@ -367,13 +367,13 @@ Module ConfidenceLimits
                     If limits.Lower < 200 Then
                         limits.Lower = Math.Exp(limits.Lower)
                     Else
-                        limits.Lower = -1.7E+308
+                        limits.Lower = AppGlobals.MinDoubleLimit
                     End If
                     limits.Upper = logOdds + zValue * standardError
                     If limits.Upper < 200 Then
                         limits.Upper = Math.Exp(limits.Upper)
                     Else
-                        limits.Upper = -1.7E+308
+                        limits.Upper = AppGlobals.MinDoubleLimit
                     End If
             End Select
         End If
@@ -490,8 +490,8 @@ Module ConfidenceLimits
             If lowerScale > 0 Then
                 .PrimaryDist.Shape = 1 - SpecialFunctions2.NormalCdf(.PrimaryDist.Offset)
             Else
-                .PrimaryDist.Offset = -1.7E+308
-                .PrimaryDist.Shape = -1.7E+308
+                .PrimaryDist.Offset = AppGlobals.MinDoubleLimit
+                .PrimaryDist.Shape = AppGlobals.MinDoubleLimit
             End If
 
             .SecondaryDist.Spread = .Baseline.Psi
@@ -500,12 +500,12 @@ Module ConfidenceLimits
             If upperScale > 0 Then
                 .SecondaryDist.Shape = SpecialFunctions2.NormalCdf(.SecondaryDist.Offset)
             Else
-                .SecondaryDist.Offset = -1.7E+308
-                .SecondaryDist.Shape = -1.7E+308
+                .SecondaryDist.Offset = AppGlobals.MinDoubleLimit
+                .SecondaryDist.Shape = AppGlobals.MinDoubleLimit
             End If
             .UpperBound.MaxPValue = SpecialFunctions.Maximum(.PrimaryDist.Shape, .SecondaryDist.Shape)
             ComputeConfidenceLimits(0, .Baseline, Math.Abs(.Stretch), .UpperBound.Limits)
-            If .UpperBound.Limits.Lower <> -1.7E+308 And .UpperBound.Limits.Upper <> -1.7E+308 Then
+            If .UpperBound.Limits.Lower <> AppGlobals.MinDoubleLimit And .UpperBound.Limits.Upper <> AppGlobals.MinDoubleLimit Then
                 ' This is the widest limit in absolute value, used to judge the interval against
                 ' symmetric margins.
                 .UpperBound.MaxAbsLimit = SpecialFunctions.Maximum(Math.Abs(.UpperBound.Limits.Lower), Math.Abs(.UpperBound.Limits.Upper))
@@ -515,7 +515,7 @@ Module ConfidenceLimits
                     .UpperBound.Conclusion = StringTable5.GetResourceId(323453)
                 End If
             Else
-                .UpperBound.MaxAbsLimit = -1.7E+308
+                .UpperBound.MaxAbsLimit = AppGlobals.MinDoubleLimit
                 .UpperBound.Conclusion = StringTable5.GetResourceId(25330)
             End If
             .TertiaryDist.Skew = .LowerBound.LowerMargin
@@ -530,7 +530,7 @@ Module ConfidenceLimits
 
             ' A lower limit of 0 is excluded because its reciprocal follows. Taking 1/Lower puts
             ' limits on both sides of 1 on the same footing, e.g. 0.5 and 1.8 give 2.
-            If .LowerBound.Limits.Lower <> -1.7E+308 And .LowerBound.Limits.Lower <> 0 And .LowerBound.Limits.Upper <> -1.7E+308 Then
+            If .LowerBound.Limits.Lower <> AppGlobals.MinDoubleLimit And .LowerBound.Limits.Lower <> 0 And .LowerBound.Limits.Upper <> AppGlobals.MinDoubleLimit Then
                 .LowerBound.MaxAbsLimit = SpecialFunctions.Maximum(1 / .LowerBound.Limits.Lower, .LowerBound.Limits.Upper)
                 If .LowerBound.Limits.Lower > .LowerBound.LowerMargin And .LowerBound.Limits.Upper <= .LowerBound.UpperMargin Then
                     .LowerBound.Conclusion = StringTable5.GetResourceId(1170171)
@@ -538,7 +538,7 @@ Module ConfidenceLimits
                     .LowerBound.Conclusion = StringTable5.GetResourceId(323453)
                 End If
             Else
-                .LowerBound.MaxAbsLimit = -1.7E+308
+                .LowerBound.MaxAbsLimit = AppGlobals.MinDoubleLimit
                 .LowerBound.Conclusion = StringTable5.GetResourceId(25330)
             End If
             .ComponentDist2.Spread = .Baseline.Psi
@@ -555,8 +555,8 @@ Module ConfidenceLimits
                     .ComponentDist2.DistName = StringTable5.GetResourceId(1170191)
                 End If
             Else
-                .ComponentDist2.Offset = -1.7E+308
-                .ComponentDist2.Shape = -1.7E+308
+                .ComponentDist2.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist2.Shape = AppGlobals.MinDoubleLimit
             End If
             .ComponentDist3.Spread = .Baseline.Psi
             .ComponentDist1.Spread = .Baseline.Psi
@@ -582,10 +582,10 @@ Module ConfidenceLimits
                     .ComponentDist1.DistName = StringTable5.GetResourceId(1170191)
                 End If
             Else
-                .ComponentDist3.Offset = -1.7E+308
-                .ComponentDist3.Shape = -1.7E+308
-                .ComponentDist1.Offset = -1.7E+308
-                .ComponentDist1.Shape = -1.7E+308
+                .ComponentDist3.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist3.Shape = AppGlobals.MinDoubleLimit
+                .ComponentDist1.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist1.Shape = AppGlobals.MinDoubleLimit
             End If
 
             .ComponentDist5.Spread = .Baseline.Psi
@@ -600,8 +600,8 @@ Module ConfidenceLimits
                     .ComponentDist5.DistName = StringTable5.GetResourceId(1170191)
                 End If
             Else
-                .ComponentDist5.Offset = -1.7E+308
-                .ComponentDist5.Shape = -1.7E+308
+                .ComponentDist5.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist5.Shape = AppGlobals.MinDoubleLimit
             End If
             .ComponentDist6.Spread = .Baseline.Psi
             upperScale = 0
@@ -621,10 +621,10 @@ Module ConfidenceLimits
                     .ComponentDist4.DistName = StringTable5.GetResourceId(1170191)
                 End If
             Else
-                .ComponentDist6.Offset = -1.7E+308
-                .ComponentDist6.Shape = -1.7E+308
-                .ComponentDist4.Offset = -1.7E+308
-                .ComponentDist4.Shape = -1.7E+308
+                .ComponentDist6.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist6.Shape = AppGlobals.MinDoubleLimit
+                .ComponentDist4.Offset = AppGlobals.MinDoubleLimit
+                .ComponentDist4.Shape = AppGlobals.MinDoubleLimit
             End If
             SolveQuadraticRoot(.Baseline, .ComponentDist7.Skew, .ComponentDist7.Offset)
             .ComponentDist7.Shape = SpecialFunctions2.NormalCdf(.ComponentDist7.Offset)
@@ -636,7 +636,7 @@ Module ConfidenceLimits
             SolveQuadraticRoot(.Baseline, .ComponentDist8.Skew, .ComponentDist8.Offset)
             ' Shape and DistName are set only when the offset exceeds the sentinel. Otherwise
             ' Shape is marked unavailable and DistName is cleared.
-            If .ComponentDist8.Offset > -1.7E+308 Then
+            If .ComponentDist8.Offset > AppGlobals.MinDoubleLimit Then
                 .ComponentDist8.Shape = 1 - SpecialFunctions2.NormalCdf(.ComponentDist8.Offset)
                 If .ComponentDist8.Shape < .ComponentDist8.Location Then
                     .ComponentDist8.DistName = StringTable5.GetResourceId(1170265) & .ComponentDist8.Skew
@@ -649,8 +649,8 @@ Module ConfidenceLimits
                         .ComponentDist9.Offset = (Math.Abs(.Baseline.Beta - .Baseline.Gamma)) ^ 2 / (.Baseline.Beta + .Baseline.Gamma)
                         .ComponentDist9.Shape = 1 - SpecialFunctions2.ChiSquareCdf(.ComponentDist9.Offset, 1)
                     Else
-                        .ComponentDist9.Offset = -1.7E+308
-                        .ComponentDist9.Shape = -1.7E+308
+                        .ComponentDist9.Offset = AppGlobals.MinDoubleLimit
+                        .ComponentDist9.Shape = AppGlobals.MinDoubleLimit
                     End If
                 Else
                     .ComponentDist9.Offset = .ComponentDist8.Offset * .ComponentDist8.Offset
@@ -658,16 +658,16 @@ Module ConfidenceLimits
                 End If
                 If .ComponentDist9.Shape < .ComponentDist9.Location Then
                     ' DistName is left unchanged when Shape is unavailable.
-                    If .ComponentDist9.Shape > -1.7E+308 Then
+                    If .ComponentDist9.Shape > AppGlobals.MinDoubleLimit Then
                         .ComponentDist9.DistName = StringTable5.GetResourceId(1170278) & .ComponentDist9.Skew
                     End If
                 Else
-                    If .ComponentDist9.Shape > -1.7E+308 Then
+                    If .ComponentDist9.Shape > AppGlobals.MinDoubleLimit Then
                         .ComponentDist9.DistName = StringTable5.GetResourceId(1170191)
                     End If
                 End If
             Else
-                .ComponentDist8.Shape = -1.7E+308
+                .ComponentDist8.Shape = AppGlobals.MinDoubleLimit
                 .ComponentDist8.DistName = ""
             End If
         End With

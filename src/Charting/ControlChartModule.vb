@@ -295,8 +295,8 @@ Namespace Charting
 
 			' Old1 and Old2 get -1.7E+308, the value this module also uses to mark an unavailable
 			' bound.
-			Chart1.Old1 = -1.7E+308
-			Chart1.Old2 = -1.7E+308
+			Chart1.Old1 = AppGlobals.MinDoubleLimit
+			Chart1.Old2 = AppGlobals.MinDoubleLimit
 			' Parameters must be pushed into both setups before their means are estimated, because
 			' the estimates come from the updated components.
 			AssignDistributionParms(Chart1, SimParm.Sim(0))
@@ -983,8 +983,8 @@ NextComp:
 								If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 								UL1 = RunLengths(CInt(HiIdx))
 							Else
-								LL1 = -1.7E+308
-								UL1 = -1.7E+308
+								LL1 = AppGlobals.MinDoubleLimit
+								UL1 = AppGlobals.MinDoubleLimit
 							End If
 						End If
 
@@ -1021,8 +1021,8 @@ NextComp:
 								If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 								UL2 = RunLengths(CInt(HiIdx))
 							Else
-								LL2 = -1.7E+308
-								UL2 = -1.7E+308
+								LL2 = AppGlobals.MinDoubleLimit
+								UL2 = AppGlobals.MinDoubleLimit
 							End If
 						End If
 
@@ -1320,8 +1320,8 @@ StoreResults:
 							If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 							StatHi = RunLengths(CInt(HiIdx))
 						Else
-							StatLo = -1.7E+308
-							StatHi = -1.7E+308
+							StatLo = AppGlobals.MinDoubleLimit
+							StatHi = AppGlobals.MinDoubleLimit
 						End If
 					End If
 
@@ -1932,8 +1932,8 @@ StoreResults:
 								If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 								UL1 = RunLengths(CInt(HiIdx))
 							Else
-								LL1 = -1.7E+308
-								UL1 = -1.7E+308
+								LL1 = AppGlobals.MinDoubleLimit
+								UL1 = AppGlobals.MinDoubleLimit
 							End If
 						End If
 
@@ -1970,8 +1970,8 @@ StoreResults:
 								If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 								UL2 = RunLengths(CInt(HiIdx))
 							Else
-								LL2 = -1.7E+308
-								UL2 = -1.7E+308
+								LL2 = AppGlobals.MinDoubleLimit
+								UL2 = AppGlobals.MinDoubleLimit
 							End If
 						End If
 
@@ -2169,8 +2169,8 @@ StoreResults:
 							If HiIdx > CCSimParm.Sim(1).N Then HiIdx = CCSimParm.Sim(1).N
 							StatHi = RunLengths(CInt(HiIdx))
 						Else
-							StatLo = -1.7E+308
-							StatHi = -1.7E+308
+							StatLo = AppGlobals.MinDoubleLimit
+							StatHi = AppGlobals.MinDoubleLimit
 						End If
 					End If
 

@@ -156,8 +156,8 @@ Module CorrelationMath
     End Sub
 
     Public Sub InitializeCorrelationOutput(ByRef Iteration As Integer, ByRef Iteration2 As Integer, ByRef J As Integer, ByRef Beta As Double, ByRef Power As Double, ByRef PassForm As SampleSizeTypes.PASSCAType, ByRef Arr(,) As Double)
-        Beta = -1.7E+308
-        Power = -1.7E+308
+        Beta = AppGlobals.MinDoubleLimit
+        Power = AppGlobals.MinDoubleLimit
         Iteration = 0
         Iteration2 = 0
 
@@ -309,8 +309,8 @@ Module CorrelationMath
     End Sub
 
     Public Sub InitializeProp1Parameters(ByRef Iteration As Integer, ByRef Iteration2 As Integer, ByRef J As Integer, ByRef OldValue1 As Double, ByRef OldValue2 As Double, ByRef P1 As Double, ByRef P2 As Double, ByRef Alpha As Double, ByRef Beta As Double, ByRef N1 As Double, ByRef N2 As Double, ByRef Arr(,) As Double, ByRef Power As Double)
-        OldValue1 = -1.7E+308
-        OldValue2 = -1.7E+308
+        OldValue1 = AppGlobals.MinDoubleLimit
+        OldValue2 = AppGlobals.MinDoubleLimit
         Iteration = 0
         Iteration2 = 0
         ' Column J holds P1, P2, Alpha, Beta, N1 and N2 in rows 1 to 6.
@@ -346,8 +346,8 @@ Module CorrelationMath
         End If
         ' The bounds depend on N, so they are computed after N is floored at 1.
         ComputeProp1Bounds(Alpha, AlphaT, N, P0, Xa, Xa1, Xa2, PropForm)
-        OldValue1 = -1.7E+308
-        OldValue2 = -1.7E+308
+        OldValue1 = AppGlobals.MinDoubleLimit
+        OldValue2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

@@ -193,15 +193,15 @@ TooLittlePower:
             ComputePower(T1)
         Else
             'Couldn't possibly find a suitable sample size for these parameters
-            T1.N = -1.7E+308
-            T1.Alpha = -1.7E+308
-            T1.Power = -1.7E+308
-            T1.Beta = -1.7E+308
+            T1.N = AppGlobals.MinDoubleLimit
+            T1.Alpha = AppGlobals.MinDoubleLimit
+            T1.Power = AppGlobals.MinDoubleLimit
+            T1.Beta = AppGlobals.MinDoubleLimit
         End If
         ' After ComputePower the power is between 0 and 1, so this branch is taken only when the
         ' search found nothing.
-        If T1.Power = -1.7E+308 Then
-            T1.Beta = -1.7E+308
+        If T1.Power = AppGlobals.MinDoubleLimit Then
+            T1.Beta = AppGlobals.MinDoubleLimit
         Else
             'Ordinary to solve for beta (the type II error rate, because all of the action is in that part of the normal curve
             T1.Beta = 1.0 - T1.Power
@@ -262,13 +262,13 @@ TooLittlePower:
             ComputePower(T1)
         Else
             'Couldn't possibly find a suitable effect size for these parameters
-            T1.Delta = -1.7E+308
-            T1.Alpha = -1.7E+308
-            T1.Power = -1.7E+308
-            T1.Beta = -1.7E+308
+            T1.Delta = AppGlobals.MinDoubleLimit
+            T1.Alpha = AppGlobals.MinDoubleLimit
+            T1.Power = AppGlobals.MinDoubleLimit
+            T1.Beta = AppGlobals.MinDoubleLimit
         End If
-        If T1.Power = -1.7E+308 Then
-            T1.Beta = -1.7E+308
+        If T1.Power = AppGlobals.MinDoubleLimit Then
+            T1.Beta = AppGlobals.MinDoubleLimit
         Else
             'Ordinary to solve for beta (the type II error rate, because all of the action is in that part of the normal curve
             T1.Beta = 1.0 - T1.Power

@@ -22,9 +22,9 @@ Namespace Charting
             If sens.Se1 > 0 And sens.Se2 > 0 Then
                 sens.Diff = sens.Se1 - sens.Se2
             Else
-                sens.Diff = -1.7E+308
+                sens.Diff = AppGlobals.MinDoubleLimit
             End If
-            If sens.Diff <> -1.7E+308 And sens.Dis <> -1.7E+308 Then
+            If sens.Diff <> AppGlobals.MinDoubleLimit And sens.Dis <> AppGlobals.MinDoubleLimit Then
                 sens.P11 = (sens.Se1 + sens.Se2 - sens.Dis) / 2
                 sens.P10 = sens.Se1 - sens.P11
                 sens.P01 = sens.Se2 - sens.P11
@@ -32,14 +32,14 @@ Namespace Charting
                 If sens.P01 > 0 Then
                     sens.OddsRatio = sens.P10 / sens.P01
                 Else
-                    sens.OddsRatio = -1.7E+308
-                    sens.P10 = -1.7E+308
-                    sens.P01 = -1.7E+308
+                    sens.OddsRatio = AppGlobals.MinDoubleLimit
+                    sens.P10 = AppGlobals.MinDoubleLimit
+                    sens.P01 = AppGlobals.MinDoubleLimit
                 End If
             Else
-                sens.P10 = -1.7E+308
-                sens.P01 = -1.7E+308
-                sens.OddsRatio = -1.7E+308
+                sens.P10 = AppGlobals.MinDoubleLimit
+                sens.P01 = AppGlobals.MinDoubleLimit
+                sens.OddsRatio = AppGlobals.MinDoubleLimit
             End If
 
         End Sub
@@ -58,8 +58,8 @@ Namespace Charting
             sens.Prevalence = inputs(7, sens.Index)
             sens.NN = inputs(4, sens.Index)
             If sens.NN < 1 Then sens.NN = 1
-            sens.Old1 = -1.7E+308
-            sens.Old2 = -1.7E+308
+            sens.Old1 = AppGlobals.MinDoubleLimit
+            sens.Old2 = AppGlobals.MinDoubleLimit
         End Sub
     End Module
 End Namespace

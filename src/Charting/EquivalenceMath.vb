@@ -112,8 +112,8 @@ Module EquivalenceMath
         ed.Finish = 0
         ed.iter = 0
         ' Starts the previous values far below any result.
-        ed.Old1 = -1.7E+308
-        ed.Old2 = -1.7E+308
+        ed.Old1 = AppGlobals.MinDoubleLimit
+        ed.Old2 = AppGlobals.MinDoubleLimit
         ed.Power = 1.0 - ed.Beta
         If (ed.UseR = 1) Then
             ' With UseR = 1, N2 holds a ratio; it is kept in NRatio and N2 becomes N1 * ratio
@@ -166,8 +166,8 @@ Module EquivalenceMath
         Alpha = Arr(4, I)
         Beta = Arr(5, I)
         Power = 1.0 - Beta
-        OldValue1 = -1.7E+308
-        OldValue2 = -1.7E+308
+        OldValue1 = AppGlobals.MinDoubleLimit
+        OldValue2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

@@ -77,14 +77,14 @@ Partial Module Estimator
                     lines(lineIndex) = FormattingHelpers.ReplaceWithFallback(lines(lineIndex), StringTable5.GetResourceId(1344254), grid.ItemNames(grid.CurrentItem), StringTable5.GetResourceId(136506))
                     ' -1.7E+308 marks a missing percentage, which leaves the placeholder blank.
                     ' Stored values are fractions, so 0.25 prints as 25 in the LabelsB(0) format.
-                    If cell.ItemPercentages(grid.CurrentItem) <> -1.7E+308 Then
+                    If cell.ItemPercentages(grid.CurrentItem) <> AppGlobals.MinDoubleLimit Then
                         x = FormattingHelpers.FormatNumeric(100 * cell.ItemPercentages(grid.CurrentItem), AppGlobals.LabelsB(0))
                     Else
                         x = ""
                     End If
                     lines(lineIndex) = FormattingHelpers.ReplaceWithFallback(lines(lineIndex), StringTable5.GetResourceId(988278), x, StringTable5.GetResourceId(984866))
 
-                    If cell.OverallPercentage <> -1.7E+308 Then
+                    If cell.OverallPercentage <> AppGlobals.MinDoubleLimit Then
                         x = FormattingHelpers.FormatNumeric(100 * cell.OverallPercentage, AppGlobals.LabelsB(0))
                     Else
                         x = ""

@@ -115,8 +115,8 @@ Partial Module Estimator
             model.Stages(stageIndex).Result.EffectSize = System.Math.Sqrt(System.Math.Abs(model.Stages(stageIndex).Result.HypothesisSS / model.Stages(stageIndex).Result.SampleCount / model.VariableCount))
             model.Stages(stageIndex).Result.EffectScale = System.Math.Sqrt(System.Math.Abs(model.Stages(stageIndex).Result.SampleCount * model.Stages(stageIndex).Result.EffectSize * model.Stages(stageIndex).Result.EffectSize / model.Stages(stageIndex).Result.Noncentrality(1)))
         Else
-            model.Stages(stageIndex).Result.EffectSize = -1.7E+308
-            model.Stages(stageIndex).Result.EffectScale = -1.7E+308
+            model.Stages(stageIndex).Result.EffectSize = AppGlobals.MinDoubleLimit
+            model.Stages(stageIndex).Result.EffectScale = AppGlobals.MinDoubleLimit
         End If
 
         model.Stages(stageIndex).Result.CriticalValue(0) = SpecialFunctions2.CriticalValueBoxed(1 - model.Stages(stageIndex).Result.Alpha, model.Stages(stageIndex).Result.NumeratorDf(0), model.Stages(stageIndex).Result.DenominatorDf(0), 0)
@@ -126,8 +126,8 @@ Partial Module Estimator
             model.Stages(stageIndex).Result.BetaError(0) = SpecialFunctions2.RegularizedBetaCdf(model.Stages(stageIndex).Result.CriticalValue(0), model.Stages(stageIndex).Result.NumeratorDf(0), model.Stages(stageIndex).Result.DenominatorDf(0), model.Stages(stageIndex).Result.Noncentrality(0))
             model.Stages(stageIndex).Result.Power(0) = 1 - model.Stages(stageIndex).Result.BetaError(0)
         Else
-            model.Stages(stageIndex).Result.BetaError(0) = -1.7E+308
-            model.Stages(stageIndex).Result.Power(0) = -1.7E+308
+            model.Stages(stageIndex).Result.BetaError(0) = AppGlobals.MinDoubleLimit
+            model.Stages(stageIndex).Result.Power(0) = AppGlobals.MinDoubleLimit
         End If
 
         ' The critical value uses df scaled by AdjustedEpsilon, while power is evaluated with df
@@ -262,11 +262,11 @@ Partial Module Estimator
                     model.Stages(stageIndex).Result.BetaError(h) = SpecialFunctions2.RegularizedBetaCdf(model.Stages(stageIndex).Result.CriticalValue(h), model.Stages(stageIndex).Result.NumeratorDf(h), model.Stages(stageIndex).Result.DenominatorDf(h), model.Stages(stageIndex).Result.Noncentrality(h))
                     model.Stages(stageIndex).Result.Power(h) = 1 - model.Stages(stageIndex).Result.BetaError(h)
                 Else
-                    model.Stages(stageIndex).Result.FValue(h) = -1.7E+308
-                    model.Stages(stageIndex).Result.CriticalValue(h) = -1.7E+308
-                    model.Stages(stageIndex).Result.Noncentrality(h) = -1.7E+308
-                    model.Stages(stageIndex).Result.BetaError(h) = -1.7E+308
-                    model.Stages(stageIndex).Result.Power(h) = -1.7E+308
+                    model.Stages(stageIndex).Result.FValue(h) = AppGlobals.MinDoubleLimit
+                    model.Stages(stageIndex).Result.CriticalValue(h) = AppGlobals.MinDoubleLimit
+                    model.Stages(stageIndex).Result.Noncentrality(h) = AppGlobals.MinDoubleLimit
+                    model.Stages(stageIndex).Result.BetaError(h) = AppGlobals.MinDoubleLimit
+                    model.Stages(stageIndex).Result.Power(h) = AppGlobals.MinDoubleLimit
                 End If
             Next h
         End If

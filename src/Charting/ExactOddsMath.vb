@@ -69,15 +69,15 @@ Partial Module ExactOddsMath
         Dim pFX2 As Double
         Dim j As Integer
 
-        A = -1.7E+308
-        B = -1.7E+308
+        A = AppGlobals.MinDoubleLimit
+        B = AppGlobals.MinDoubleLimit
         pStep = pStepSize
 
         For j = 1 To 3
             For X2 = xL To xR Step pStep
                 pFX2 = EvaluateTargetFunction(pProblem, X2, pDat, kDat)
 
-                If pFX2 <> -1.7E+308 Then
+                If pFX2 <> AppGlobals.MinDoubleLimit Then
                     If pFX2 <= 0 Then
                         A = X2
                     End If
@@ -85,12 +85,12 @@ Partial Module ExactOddsMath
                         B = X2
                     End If
 
-                    If (A <> -1.7E+308) And (B <> -1.7E+308) Then Exit For
+                    If (A <> AppGlobals.MinDoubleLimit) And (B <> AppGlobals.MinDoubleLimit) Then Exit For
 
                 End If
 
             Next X2
-            If (A <> -1.7E+308) And (B <> -1.7E+308) Then Exit For
+            If (A <> AppGlobals.MinDoubleLimit) And (B <> AppGlobals.MinDoubleLimit) Then Exit For
             ' A failed pass is retried with a quarter of the step, so the three passes use pStep,
             ' pStep/4 and pStep/16.
             pStep = pStep / 4
@@ -98,8 +98,8 @@ Partial Module ExactOddsMath
 
         ' If no sign change is found, the bracket falls back to the full range. BrentRoot then
         ' returns -1.7E+308 when the ends share a sign.
-        If A = -1.7E+308 Then A = xL
-        If B = -1.7E+308 Then B = xR
+        If A = AppGlobals.MinDoubleLimit Then A = xL
+        If B = AppGlobals.MinDoubleLimit Then B = xR
 
         If A > B Then Call SpecialFunctions.SwapDoubles(A, B)
 
@@ -115,20 +115,20 @@ Partial Module ExactOddsMath
         Dim kPoint As Integer
         Dim pFX As Double
 
-        A = -1.7E+308
-        B = -1.7E+308
+        A = AppGlobals.MinDoubleLimit
+        B = AppGlobals.MinDoubleLimit
         For kPoint = 1 To nK
             pFX = EvaluateModelCase(pProblem, pPoints(kPoint), pDat, kDat, pForm)
-            If pFX <> -1.7E+308 Then
+            If pFX <> AppGlobals.MinDoubleLimit Then
                 If pFX <= 0 Then A = pPoints(kPoint)
                 If pFX > 0 Then B = pPoints(kPoint)
-                If (A <> -1.7E+308) And (B <> -1.7E+308) Then Exit For
+                If (A <> AppGlobals.MinDoubleLimit) And (B <> AppGlobals.MinDoubleLimit) Then Exit For
             End If
-            If (A <> -1.7E+308) And (B <> -1.7E+308) Then Exit For
+            If (A <> AppGlobals.MinDoubleLimit) And (B <> AppGlobals.MinDoubleLimit) Then Exit For
         Next kPoint
 
-        If A = -1.7E+308 Then A = pPoints(1)
-        If B = -1.7E+308 Then B = pPoints(nK)
+        If A = AppGlobals.MinDoubleLimit Then A = pPoints(1)
+        If B = AppGlobals.MinDoubleLimit Then B = pPoints(nK)
 
         If A > B Then Call SpecialFunctions.SwapDoubles(A, B)
     End Sub
@@ -170,7 +170,7 @@ Partial Module ExactOddsMath
         ' If the two ends have the same sign there is no bracket, and -1.7E+308 is returned
         ' without iterating. A zero at either end counts as a valid bracket.
         If ((pfa > 0) And (pFB > 0)) Or ((pfa < 0) And (pFB < 0)) Then
-            BrentRootWithLogging = -1.7E+308
+            BrentRootWithLogging = AppGlobals.MinDoubleLimit
             Exit Function
         End If
 
@@ -298,7 +298,7 @@ Partial Module ExactOddsMath
         pFB = EvaluateTargetFunction(pProblem, pb, XA, pMaxIter)
 
         If ((pfa > 0) And (pFB > 0)) Or ((pfa < 0) And (pFB < 0)) Then
-            BrentRoot = -1.7E+308
+            BrentRoot = AppGlobals.MinDoubleLimit
             Exit Function
         End If
 
@@ -392,7 +392,7 @@ Partial Module ExactOddsMath
         ' The scan runs only when the given ends do not bracket a root or either end fails. A
         ' 10-point grid (step = range/9) is tried first. If that returns exactly the original
         ' ends, it is taken as a failure and a 33-point grid (step = range/32) is tried.
-        If ((FX1 > 0) And (fx2 > 0)) Or ((FX1 < 0) And (fx2 < 0)) Or (FX1 = -1.7E+308) Or (fx2 = -1.7E+308) Then
+        If ((FX1 > 0) And (fx2 > 0)) Or ((FX1 < 0) And (fx2 < 0)) Or (FX1 = AppGlobals.MinDoubleLimit) Or (fx2 = AppGlobals.MinDoubleLimit) Then
             nSteps = 10
             pStep = (X2 - X1) / (nSteps - 1)
             Call BracketOddsBounds(pProblem, X1, X2, pStep, ax, bx, XA, kDat)
@@ -698,8 +698,8 @@ Partial Module ExactOddsMath
 
                 Call ProportionIntervals.ComputeCriticalValue(pProblem, XA(1), XA(2), XA(3), XA(4), X, pCrit, pSkew)
                 ' A failed critical value is passed on as -1.7E+308, which the bracket scans skip.
-                If pCrit = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pCrit = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = pCrit - XA(5)
                 End If
@@ -707,8 +707,8 @@ Partial Module ExactOddsMath
             Case 5
 
                 Call ProportionIntervals.ComputeCriticalValue(7, XA(1), XA(2), XA(3), XA(4), X, pCrit, pSkew)
-                If pCrit = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pCrit = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = pCrit - XA(5)
                 End If
@@ -716,8 +716,8 @@ Partial Module ExactOddsMath
             Case 6
 
                 Call ProportionIntervals.ComputeSkewTail(1, X, XA(1), XA(2), XA(3), XA(4), pTail, pSkew)
-                If pTail = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pTail = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     ' Case 6 uses the positive square root of pTail and case 8 the negative one.
                     ' Each applies the same pSkew adjustment before squaring.
@@ -727,8 +727,8 @@ Partial Module ExactOddsMath
             Case 7
 
                 Call ProportionIntervals.ComputeSkewTail(0, X, XA(1), XA(2), XA(3), XA(4), pTail, pSkew)
-                If pTail = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pTail = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = pTail - XA(5)
                 End If
@@ -736,8 +736,8 @@ Partial Module ExactOddsMath
             Case 8
 
                 Call ProportionIntervals.ComputeSkewTail(1, X, XA(1), XA(2), XA(3), XA(4), pTail, pSkew)
-                If pTail = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pTail = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = (-Sqrt(pTail) - pSkew * (XA(5) - 1) / 6) ^ 2 - XA(5)
                 End If
@@ -862,8 +862,8 @@ Partial Module ExactOddsMath
             Case 19, 119, 219
 
                 Call ProportionIntervals.ComputeCriticalValue(pProblem, XA(1), XA(2), XA(3), XA(4), X, pCrit, pSkew)
-                If pCrit = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pCrit = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = pCrit - XA(5)
                 End If
@@ -871,8 +871,8 @@ Partial Module ExactOddsMath
             Case 20, 120
 
                 Call ProportionIntervals.ComputeCriticalValue(pProblem, XA(1), XA(2), XA(3), XA(4), X, pCrit, pSkew)
-                If pCrit = -1.7E+308 Then
-                    FX1 = -1.7E+308
+                If pCrit = AppGlobals.MinDoubleLimit Then
+                    FX1 = AppGlobals.MinDoubleLimit
                 Else
                     FX1 = pCrit - XA(5)
                 End If

@@ -21,7 +21,7 @@ Namespace Charting
             If 1 - upperP <= tolerance Then invalid = 1
             If sampleSize <= 1 Then invalid = 1
             If invalid = 1 Then
-                result = -1.7E+308
+                result = AppGlobals.MinDoubleLimit
                 Exit Sub
             End If
 
@@ -45,7 +45,7 @@ Namespace Charting
                     ' Two-sided central area, 2*Phi(z) - 1.
                     result = area + area - 1
                 Else
-                    result = -1.7E+308
+                    result = AppGlobals.MinDoubleLimit
                 End If
             End If
         End Sub
@@ -64,8 +64,8 @@ Namespace Charting
             If alpha >= 1 Then alpha = 0.9999
             If alpha <= 0 Then alpha = 0.0001
             ' Both old values start at the missing-value marker.
-            old1 = -1.7E+308
-            old2 = -1.7E+308
+            old1 = AppGlobals.MinDoubleLimit
+            old2 = AppGlobals.MinDoubleLimit
         End Sub
 
     End Module

@@ -189,8 +189,8 @@ Module ExactTestMath2
         End If
 
         power = 1 - beta
-        lowerLimit = -1.7E+308
-        upperLimit = -1.7E+308
+        lowerLimit = AppGlobals.MinDoubleLimit
+        upperLimit = AppGlobals.MinDoubleLimit
 
     End Sub
 

@@ -155,17 +155,17 @@ Module ExpansionSolver
         stats.Tier = 4
         stats.Payload2 = 0.0
         stats.Payload6 = 1.0
-        stats.Payload4 = -1.7E+308
-        stats.Payload5 = -1.7E+308
-        stats.Payload10 = -1.7E+308
-        stats.Payload12 = -1.7E+308
+        stats.Payload4 = AppGlobals.MinDoubleLimit
+        stats.Payload5 = AppGlobals.MinDoubleLimit
+        stats.Payload10 = AppGlobals.MinDoubleLimit
+        stats.Payload12 = AppGlobals.MinDoubleLimit
         stats.Epsilon = 0
-        stats.Payload7 = -1.7E+308
-        stats.Payload8 = -1.7E+308
-        stats.Payload3 = -1.7E+308
-        stats.Payload9 = -1.7E+308
-        stats.Payload11 = -1.7E+308
-        stats.Payload1 = -1.7E+308
+        stats.Payload7 = AppGlobals.MinDoubleLimit
+        stats.Payload8 = AppGlobals.MinDoubleLimit
+        stats.Payload3 = AppGlobals.MinDoubleLimit
+        stats.Payload9 = AppGlobals.MinDoubleLimit
+        stats.Payload11 = AppGlobals.MinDoubleLimit
+        stats.Payload1 = AppGlobals.MinDoubleLimit
 
     End Sub
 

@@ -107,8 +107,8 @@ Module FisherMath
         ' ZAlpha must be set before the bounds use it.
         ComputeProp2Estimate(Alpha, ZAlpha, PropForm)
         ComputeProp2Bounds(ZAlpha, Z0, Z1, SigmaZ, Xa, Xa1, Xa2, PropForm)
-        OldValue1 = -1.7E+308
-        OldValue2 = -1.7E+308
+        OldValue1 = AppGlobals.MinDoubleLimit
+        OldValue2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

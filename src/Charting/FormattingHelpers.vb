@@ -147,7 +147,7 @@ Module FormattingHelpers
                 ' These cases use exact Double equality. A computed value that differs from these
                 ' constants in the last bit falls through to normal formatting.
                 Select Case vbExp
-                    Case -1.7E+308
+                    Case AppGlobals.MinDoubleLimit
                         FormatNumeric = ""
                         Exit Function
                     Case 9.876E+300
@@ -198,7 +198,7 @@ Module FormattingHelpers
             ' deVar3   : Formato para el resto de los valores
             '==================================================================
             If IsNumeric(deVar1) Then
-                If deVar1 = -1.7E+308 Then
+                If deVar1 = AppGlobals.MinDoubleLimit Then
                     FormatObjectValue = ""
                     Exit Function
                 End If
@@ -290,14 +290,14 @@ Module FormattingHelpers
             ' deVar7     : Valor formateado
             '==================================================================
 
-            If deVar2 = -1.7E+308 Then
+            If deVar2 = AppGlobals.MinDoubleLimit Then
                 ' A value of -1.7E+308 is passed through before deVar3 is checked, so it is never
                 ' scaled.
-                deVar6 = -1.7E+308
+                deVar6 = AppGlobals.MinDoubleLimit
             ElseIf deVar3 = 0 Then
                 deVar6 = deVar2
-            ElseIf deVar1 = -1.7E+308 Then
-                deVar6 = -1.7E+308
+            ElseIf deVar1 = AppGlobals.MinDoubleLimit Then
+                deVar6 = AppGlobals.MinDoubleLimit
             ElseIf deVar1 = 0 Then
                 ' A zero base returns the value unscaled rather than dividing by zero.
                 deVar6 = deVar2
@@ -889,7 +889,7 @@ Module FormattingHelpers
 
             ' A zero SubjectSigma would make the bar step zero, so this case short-circuits to a
             ' one-mark bar. The same happens when the value equals +1.7E+308.
-            If (deVar2.SubjectSigma = 0 Or deVar1 = Math.Abs(-1.7E+308)) Then
+            If (deVar2.SubjectSigma = 0 Or deVar1 = Math.Abs(AppGlobals.MinDoubleLimit)) Then
                 deVarX = 1
                 ' deVar3 must be at least 1. At least one "|" is always drawn, so a smaller deVar3
                 ' makes the dot count negative and New String throws.

@@ -95,7 +95,7 @@ Namespace Charting
                     ComputeTestStatistic(PassT.TestType, S.N1Subs(J), S.N2Subs(J), Mean1Orig, U1Master, U2Master, PassT.AltHypo, Mns, ZStats)
                     ' -1.7E+308 is the no-value marker used throughout this module. A cell is
                     ' written only when the statistic for that look exists.
-                    If Mns <> -1.7E+308 Then
+                    If Mns <> AppGlobals.MinDoubleLimit Then
                         AlphaStats(J, I) = Mns
                     End If
                 Next J
@@ -104,7 +104,7 @@ Namespace Charting
                     ' The same per-look prefixes are taken from the alternative samples. These
                     ' fill PowerStats, from which power, beta and the Za bound are taken.
                     ComputeTestStatistic(PassT.TestType, S.N1Subs(J), S.N2Subs(J), Mean1Orig, Zb1, Zb2, PassT.AltHypo, Mns, ZStats)
-                    If Mns <> -1.7E+308 Then
+                    If Mns <> AppGlobals.MinDoubleLimit Then
                         PowerStats(J, I) = Mns
                     End If
                 Next J
@@ -175,20 +175,20 @@ Namespace Charting
             ' skipping looks blanked by an early finish. If no look has one, the entry keeps the
             ' zero from the ReDim above.
             For J = S.NumLooks To 1 Step -1
-                If S.PowerCum(J) <> -1.7E+308 Then
+                If S.PowerCum(J) <> AppGlobals.MinDoubleLimit Then
                     PASS.H.PowerTrial(PassT.TestType) = S.PowerCum(J)
                     Exit For
                 End If
             Next
-            If PASS.H.PowerTrial(PassT.TestType) = -1.7E+308 Then
-                PASS.H.BetaTrial(PassT.TestType) = -1.7E+308
+            If PASS.H.PowerTrial(PassT.TestType) = AppGlobals.MinDoubleLimit Then
+                PASS.H.BetaTrial(PassT.TestType) = AppGlobals.MinDoubleLimit
             Else
                 ' Beta is the complement of that power; power 0.83 gives beta 0.17.
                 PASS.H.BetaTrial(PassT.TestType) = 1.0# - PASS.H.PowerTrial(PassT.TestType)
             End If
             ' Overall alpha is read the same way, from the last look with a cumulative value.
             For J = S.NumLooks To 1 Step -1
-                If S.AlphaSpentCum(J) <> -1.7E+308 Then
+                If S.AlphaSpentCum(J) <> AppGlobals.MinDoubleLimit Then
                     PASS.H.AlphaTrial(PassT.TestType) = S.AlphaSpentCum(J)
                     Exit For
                 End If
@@ -255,8 +255,8 @@ Namespace Charting
             PASS.Power = 1.0# - PASS.Beta
             ' ComputeAlphaBoundary reads N1, N2 and Alpha, so it must come after they are set.
             ComputeAlphaBoundary(PASS, PassT)
-            PASS.Old1 = -1.7E+308
-            PASS.Old2 = -1.7E+308
+            PASS.Old1 = AppGlobals.MinDoubleLimit
+            PASS.Old2 = AppGlobals.MinDoubleLimit
             ' All four components receive this column's settings before their means are estimated
             ' below.
             PowerSimulator.CopyDesignToComponents(PASS, PassT.Sim2(0))
@@ -332,8 +332,8 @@ Namespace Charting
             End If
             PASS.Power = 1.0# - PASS.Beta
             ComputeAlphaBoundary(PASS, PassT)
-            PASS.Old1 = -1.7E+308
-            PASS.Old2 = -1.7E+308
+            PASS.Old1 = AppGlobals.MinDoubleLimit
+            PASS.Old2 = AppGlobals.MinDoubleLimit
             PowerSimulator.CopyDesignToComponents(PASS, PassT.Sim2(0))
             PowerSimulator.CopyDesignToComponents(PASS, PassT.Sim2(1))
             PowerSimulator.CopyDesignToComponents(PASS, PassT.Sim(0))
@@ -415,7 +415,7 @@ Namespace Charting
                     ' At least three subjects in total and one per group are required, so the
                     ' pooled variance has at least one degree of freedom.
                     If N1 + N2 < 3 Or N1 < 1 Or N2 < 1 Then
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                         Exit Sub
                     End If
                     S1 = 0.0#
@@ -450,12 +450,12 @@ Namespace Charting
                         Mns = Mn1 - Mn2 - Mean1
                         Mns = Mns / SP
                     Else
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                     End If
 
                 Case 1
                     If N1 + N2 < 3 Or N1 < 1 Or N2 < 1 Then
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                         Exit Sub
                     End If
                     S1 = 0.0#
@@ -494,7 +494,7 @@ Namespace Charting
                         Mns = Mn1 - Mn2 - Mean1
                         Mns = Mns / SP
                     Else
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                     End If
 
                 Case 2
@@ -504,7 +504,7 @@ Namespace Charting
 
                 Case 3
                     If N1 + N2 < 3 Or N1 < 1 Or N2 < 1 Then
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                         Exit Sub
                     End If
                     S1 = 0.0#
@@ -536,7 +536,7 @@ Namespace Charting
                         Mns = Mn1 - Mn2 - Mean1
                         Mns = Mns / SP
                     Else
-                        Mns = -1.7E+308
+                        Mns = AppGlobals.MinDoubleLimit
                     End If
             End Select
 
@@ -624,8 +624,8 @@ Namespace Charting
             ' Skipped looks carry the no-value marker in both arrays, which later makes their Za
             ' the marker too.
             For K = 1 To NumSkipped
-                S.Betaa(K) = -1.7E+308
-                S.BetaaCum(K) = -1.7E+308
+                S.Betaa(K) = AppGlobals.MinDoubleLimit
+                S.BetaaCum(K) = AppGlobals.MinDoubleLimit
             Next K
             For K = NumSkipped + 1 To S.NumLooks
                 Select Case S.BetaSpendingFunc
@@ -674,24 +674,24 @@ Namespace Charting
             ReDim S.AlphabCum(S.NumLooks)
             ReDim S.Alphab(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.AlphaPercents(K) <> -1.7E+308 Then
+                If S.AlphaPercents(K) <> AppGlobals.MinDoubleLimit Then
                     S.Alphab(K) = S.AlphaPercents(K) * AlphaUsed
                 Else
-                    S.Alphab(K) = -1.7E+308
+                    S.Alphab(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ' Cumulative totals skip looks without a share, and a look with none is itself the
             ' marker.
             For K = 1 To S.NumLooks - 1
-                If S.Alphab(K) <> -1.7E+308 Then
+                If S.Alphab(K) <> AppGlobals.MinDoubleLimit Then
                     S.AlphabCum(K) = 0.0#
                     For M = 1 To K
-                        If S.Alphab(M) <> -1.7E+308 Then
+                        If S.Alphab(M) <> AppGlobals.MinDoubleLimit Then
                             S.AlphabCum(K) = S.AlphabCum(K) + S.Alphab(M)
                         End If
                     Next M
                 Else
-                    S.AlphabCum(K) = -1.7E+308
+                    S.AlphabCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ' The final total is forced to AlphaUsed even when the shares do not add to 1.
@@ -708,22 +708,22 @@ Namespace Charting
             ReDim S.BetaaCum(S.NumLooks)
             ReDim S.Betaa(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.BetaPercents(K) <> -1.7E+308 Then
+                If S.BetaPercents(K) <> AppGlobals.MinDoubleLimit Then
                     S.Betaa(K) = S.BetaPercents(K) * Beta
                 Else
-                    S.Betaa(K) = -1.7E+308
+                    S.Betaa(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             For K = 1 To S.NumLooks - 1
-                If S.Betaa(K) <> -1.7E+308 Then
+                If S.Betaa(K) <> AppGlobals.MinDoubleLimit Then
                     S.BetaaCum(K) = 0.0#
                     For M = 1 To K
-                        If S.Betaa(M) <> -1.7E+308 Then
+                        If S.Betaa(M) <> AppGlobals.MinDoubleLimit Then
                             S.BetaaCum(K) = S.BetaaCum(K) + S.Betaa(M)
                         End If
                     Next M
                 Else
-                    S.BetaaCum(K) = -1.7E+308
+                    S.BetaaCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             S.BetaaCum(S.NumLooks) = Beta
@@ -756,7 +756,7 @@ Namespace Charting
             ReDim S.ZbU(S.NumLooks)
             ReDim S.ZbActualCL(S.NumLooks)
             ReDim S.PowerInc(S.NumLooks)
-            If S.Alphab(1) <> -1.7E+308 Then
+            If S.Alphab(1) <> AppGlobals.MinDoubleLimit Then
                 For T = 1 To NTrials
                     Sorted(T - 1) = Stats(1, T)
                 Next T
@@ -805,22 +805,22 @@ Namespace Charting
                     S.ZbL(1) = Sorted(CInt(Lo))
                     S.ZbU(1) = Sorted(CInt(Hi))
                 Else
-                    S.ZbL(1) = -1.7E+308
-                    S.ZbU(1) = -1.7E+308
-                    S.ZbActualCL(1) = -1.7E+308
+                    S.ZbL(1) = AppGlobals.MinDoubleLimit
+                    S.ZbU(1) = AppGlobals.MinDoubleLimit
+                    S.ZbActualCL(1) = AppGlobals.MinDoubleLimit
                 End If
             Else
                 ' A look with no alpha share gets no bound at all.
-                S.Zb(1) = -1.7E+308
-                S.ZbL(1) = -1.7E+308
-                S.ZbU(1) = -1.7E+308
-                S.ZbActualCL(1) = -1.7E+308
+                S.Zb(1) = AppGlobals.MinDoubleLimit
+                S.ZbL(1) = AppGlobals.MinDoubleLimit
+                S.ZbU(1) = AppGlobals.MinDoubleLimit
+                S.ZbActualCL(1) = AppGlobals.MinDoubleLimit
             End If
             ' Later looks use only trials still running. A trial stops once it crosses the
             ' previous look's bound, and Active keeps it stopped through every later look.
             If S.NumLooks > 1 Then
                 For K = 2 To S.NumLooks
-                    If S.Alphab(K) <> -1.7E+308 Then
+                    If S.Alphab(K) <> AppGlobals.MinDoubleLimit Then
                         Count = 0
                         ReDim Sorted(NTrials - 1)
                         For T = 1 To NTrials
@@ -907,15 +907,15 @@ Namespace Charting
                             S.ZbL(K) = Sorted(CInt(Lo))
                             S.ZbU(K) = Sorted(CInt(Hi))
                         Else
-                            S.ZbL(K) = -1.7E+308
-                            S.ZbU(K) = -1.7E+308
-                            S.ZbActualCL(K) = -1.7E+308
+                            S.ZbL(K) = AppGlobals.MinDoubleLimit
+                            S.ZbU(K) = AppGlobals.MinDoubleLimit
+                            S.ZbActualCL(K) = AppGlobals.MinDoubleLimit
                         End If
                     Else
-                        S.Zb(K) = -1.7E+308
-                        S.ZbL(K) = -1.7E+308
-                        S.ZbU(K) = -1.7E+308
-                        S.ZbActualCL(K) = -1.7E+308
+                        S.Zb(K) = AppGlobals.MinDoubleLimit
+                        S.ZbL(K) = AppGlobals.MinDoubleLimit
+                        S.ZbU(K) = AppGlobals.MinDoubleLimit
+                        S.ZbActualCL(K) = AppGlobals.MinDoubleLimit
                     End If
                 Next K
             End If
@@ -923,15 +923,15 @@ Namespace Charting
             ' matches the bounds just set.
             ReDim S.AlphabCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.Alphab(K) <> -1.7E+308 Then
+                If S.Alphab(K) <> AppGlobals.MinDoubleLimit Then
                     S.AlphabCum(K) = 0.0#
                     For T = 1 To K
-                        If S.Alphab(T) <> -1.7E+308 Then
+                        If S.Alphab(T) <> AppGlobals.MinDoubleLimit Then
                             S.AlphabCum(K) = S.AlphabCum(K) + S.Alphab(T)
                         End If
                     Next T
                 Else
-                    S.AlphabCum(K) = -1.7E+308
+                    S.AlphabCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ' An efficacy-only design has no second bound, so Za, Betaa and BetaaCum hold the
@@ -941,9 +941,9 @@ Namespace Charting
             ReDim S.Betaa(S.NumLooks)
             ReDim S.BetaaCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                S.Za(K) = -1.7E+308
-                S.Betaa(K) = -1.7E+308
-                S.BetaaCum(K) = -1.7E+308
+                S.Za(K) = AppGlobals.MinDoubleLimit
+                S.Betaa(K) = AppGlobals.MinDoubleLimit
+                S.BetaaCum(K) = AppGlobals.MinDoubleLimit
             Next K
         End Sub
 
@@ -987,7 +987,7 @@ Namespace Charting
                 ReDim S.ZaL(S.NumLooks)
                 ReDim S.ZaU(S.NumLooks)
                 ReDim S.ZaActualCL(S.NumLooks)
-                If S.Betaa(1) <> -1.7E+308 Then
+                If S.Betaa(1) <> AppGlobals.MinDoubleLimit Then
                     For T = 1 To NTrials
                         Sorted(T - 1) = Stats(1, T)
                     Next T
@@ -1026,27 +1026,27 @@ Namespace Charting
                         S.ZaL(1) = Sorted(CInt(Lo))
                         S.ZaU(1) = Sorted(CInt(Hi))
                     Else
-                        S.ZaL(1) = -1.7E+308
-                        S.ZaU(1) = -1.7E+308
-                        S.ZaActualCL(1) = -1.7E+308
+                        S.ZaL(1) = AppGlobals.MinDoubleLimit
+                        S.ZaU(1) = AppGlobals.MinDoubleLimit
+                        S.ZaActualCL(1) = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    S.Za(1) = -1.7E+308
-                    S.ZaL(1) = -1.7E+308
-                    S.ZaU(1) = -1.7E+308
-                    S.ZaActualCL(1) = -1.7E+308
+                    S.Za(1) = AppGlobals.MinDoubleLimit
+                    S.ZaL(1) = AppGlobals.MinDoubleLimit
+                    S.ZaU(1) = AppGlobals.MinDoubleLimit
+                    S.ZaActualCL(1) = AppGlobals.MinDoubleLimit
                 End If
                 If S.NumLooks > 1 Then
                     For K = 2 To S.NumLooks
-                        If S.Betaa(K) <> -1.7E+308 Then
+                        If S.Betaa(K) <> AppGlobals.MinDoubleLimit Then
                             Count = 0
                             ReDim Sorted(NTrials - 1)
                             For T = 1 To NTrials
                                 If Active(T) Then
                                     If ReSearchPower Then
-                                        If S.Zb(K - 1) <> -1.7E+308 Then
+                                        If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K - 1, T) >= S.Zb(K - 1) Then
-                                                If S.Za(K - 1) <> -1.7E+308 Then
+                                                If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If Stats(K - 1, T) <= S.Za(K - 1) Then
                                                         Count += 1
                                                         Sorted(Count - 1) = Stats(K, T)
@@ -1075,9 +1075,9 @@ Namespace Charting
                                         ' Zb is checked.
                                         Select Case PassT.AltHypo
                                             Case 1
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If Stats(K - 1, T) <= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If Stats(K - 1, T) >= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 Sorted(Count - 1) = Stats(K, T)
@@ -1100,9 +1100,9 @@ Namespace Charting
                                                     End If
                                                 End If
                                             Case 2
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If Stats(K - 1, T) >= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If Stats(K - 1, T) <= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 Sorted(Count - 1) = Stats(K, T)
@@ -1126,9 +1126,9 @@ Namespace Charting
                                                 End If
                                             Case Else
                                                 If BeyondMaxN Then
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If Stats(K - 1, T) <= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If Stats(K - 1, T) >= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     Sorted(Count - 1) = Stats(K, T)
@@ -1151,9 +1151,9 @@ Namespace Charting
                                                         End If
                                                     End If
                                                 Else
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If Stats(K - 1, T) >= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If Stats(K - 1, T) <= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     Sorted(Count - 1) = Stats(K, T)
@@ -1186,10 +1186,10 @@ Namespace Charting
                             If Count <= CInt(S.Betaa(K) * NTrials) + 1 Then
                                 S.EarlyFinishFlag = 1
                                 For M = K To S.NumLooks
-                                    S.Za(M) = -1.7E+308
-                                    S.ZaL(M) = -1.7E+308
-                                    S.ZaU(M) = -1.7E+308
-                                    S.ZaActualCL(M) = -1.7E+308
+                                    S.Za(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaL(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaU(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaActualCL(M) = AppGlobals.MinDoubleLimit
                                 Next M
                                 ' Leaving the loop here keeps the cleared Za, ZaL, ZaU and
                                 ' ZaActualCL for the remaining looks; Zb is left as it was.
@@ -1227,15 +1227,15 @@ Namespace Charting
                                 S.ZaL(K) = Sorted(CInt(Lo))
                                 S.ZaU(K) = Sorted(CInt(Hi))
                             Else
-                                S.ZaL(K) = -1.7E+308
-                                S.ZaU(K) = -1.7E+308
-                                S.ZaActualCL(K) = -1.7E+308
+                                S.ZaL(K) = AppGlobals.MinDoubleLimit
+                                S.ZaU(K) = AppGlobals.MinDoubleLimit
+                                S.ZaActualCL(K) = AppGlobals.MinDoubleLimit
                             End If
                         Else
-                            S.Za(K) = -1.7E+308
-                            S.ZaL(K) = -1.7E+308
-                            S.ZaU(K) = -1.7E+308
-                            S.ZaActualCL(K) = -1.7E+308
+                            S.Za(K) = AppGlobals.MinDoubleLimit
+                            S.ZaL(K) = AppGlobals.MinDoubleLimit
+                            S.ZaU(K) = AppGlobals.MinDoubleLimit
+                            S.ZaActualCL(K) = AppGlobals.MinDoubleLimit
                         End If
                     Next K
                 End If
@@ -1307,15 +1307,15 @@ Namespace Charting
             ' BetaaCum is rebuilt from the final Betaa, skipping looks without a futility bound.
             ReDim S.BetaaCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.Betaa(K) <> -1.7E+308 Then
+                If S.Betaa(K) <> AppGlobals.MinDoubleLimit Then
                     S.BetaaCum(K) = 0.0#
                     For T = 1 To K
-                        If S.Betaa(T) <> -1.7E+308 Then
+                        If S.Betaa(T) <> AppGlobals.MinDoubleLimit Then
                             S.BetaaCum(K) = S.BetaaCum(K) + S.Betaa(T)
                         End If
                     Next T
                 Else
-                    S.BetaaCum(K) = -1.7E+308
+                    S.BetaaCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
         End Sub
@@ -1366,7 +1366,7 @@ Namespace Charting
                 ReDim S.ZaActualCL(S.NumLooks)
                 ' Look 1 bounds come from all trials of each set, as in ComputeFutilityBoundaries
                 ' and SearchEfficacyBoundaries.
-                If S.Alphab(1) <> -1.7E+308 Then
+                If S.Alphab(1) <> AppGlobals.MinDoubleLimit Then
                     For T = 1 To NTrials
                         SortedAlpha(T - 1) = AlphaStats(1, T)
                     Next T
@@ -1401,17 +1401,17 @@ Namespace Charting
                         S.ZbL(1) = SortedAlpha(CInt(Lo))
                         S.ZbU(1) = SortedAlpha(CInt(Hi))
                     Else
-                        S.ZbL(1) = -1.7E+308
-                        S.ZbU(1) = -1.7E+308
-                        S.ZbActualCL(1) = -1.7E+308
+                        S.ZbL(1) = AppGlobals.MinDoubleLimit
+                        S.ZbU(1) = AppGlobals.MinDoubleLimit
+                        S.ZbActualCL(1) = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    S.Zb(1) = -1.7E+308
-                    S.ZbL(1) = -1.7E+308
-                    S.ZbU(1) = -1.7E+308
-                    S.ZbActualCL(1) = -1.7E+308
+                    S.Zb(1) = AppGlobals.MinDoubleLimit
+                    S.ZbL(1) = AppGlobals.MinDoubleLimit
+                    S.ZbU(1) = AppGlobals.MinDoubleLimit
+                    S.ZbActualCL(1) = AppGlobals.MinDoubleLimit
                 End If
-                If S.Betaa(1) <> -1.7E+308 Then
+                If S.Betaa(1) <> AppGlobals.MinDoubleLimit Then
                     For T = 1 To NTrials
                         SortedPower(T - 1) = PowerStats(1, T)
                     Next T
@@ -1446,27 +1446,27 @@ Namespace Charting
                         S.ZaL(1) = SortedPower(CInt(Lo))
                         S.ZaU(1) = SortedPower(CInt(Hi))
                     Else
-                        S.ZaL(1) = -1.7E+308
-                        S.ZaU(1) = -1.7E+308
-                        S.ZaActualCL(1) = -1.7E+308
+                        S.ZaL(1) = AppGlobals.MinDoubleLimit
+                        S.ZaU(1) = AppGlobals.MinDoubleLimit
+                        S.ZaActualCL(1) = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    S.Za(1) = -1.7E+308
-                    S.ZaL(1) = -1.7E+308
-                    S.ZaU(1) = -1.7E+308
-                    S.ZaActualCL(1) = -1.7E+308
+                    S.Za(1) = AppGlobals.MinDoubleLimit
+                    S.ZaL(1) = AppGlobals.MinDoubleLimit
+                    S.ZaU(1) = AppGlobals.MinDoubleLimit
+                    S.ZaActualCL(1) = AppGlobals.MinDoubleLimit
                 End If
                 If S.NumLooks > 1 Then
                     For K = 2 To S.NumLooks
-                        If S.Alphab(K) <> -1.7E+308 Then
+                        If S.Alphab(K) <> AppGlobals.MinDoubleLimit Then
                             Count = 0
                             ReDim SortedAlpha(NTrials - 1)
                             For T = 1 To NTrials
                                 If ActiveAlpha(T) Then
                                     If ReSearchPower Then
-                                        If S.Zb(K - 1) <> -1.7E+308 Then
+                                        If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                             If AlphaStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                If S.Za(K - 1) <> -1.7E+308 Then
+                                                If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If AlphaStats(K - 1, T) <= S.Za(K - 1) Then
                                                         Count += 1
                                                         SortedAlpha(Count - 1) = AlphaStats(K, T)
@@ -1494,9 +1494,9 @@ Namespace Charting
                                         ' the alternative statistics on this pass.
                                         Select Case PassT.AltHypo
                                             Case 1
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If AlphaStats(K - 1, T) <= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If AlphaStats(K - 1, T) >= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 SortedAlpha(Count - 1) = AlphaStats(K, T)
@@ -1519,9 +1519,9 @@ Namespace Charting
                                                     End If
                                                 End If
                                             Case 2
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If AlphaStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If AlphaStats(K - 1, T) <= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 SortedAlpha(Count - 1) = AlphaStats(K, T)
@@ -1545,9 +1545,9 @@ Namespace Charting
                                                 End If
                                             Case Else
                                                 If BeyondMaxN Then
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If AlphaStats(K - 1, T) <= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If AlphaStats(K - 1, T) >= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     SortedAlpha(Count - 1) = AlphaStats(K, T)
@@ -1570,9 +1570,9 @@ Namespace Charting
                                                         End If
                                                     End If
                                                 Else
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If AlphaStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If AlphaStats(K - 1, T) <= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     SortedAlpha(Count - 1) = AlphaStats(K, T)
@@ -1606,13 +1606,13 @@ Namespace Charting
                             If Count < CInt(S.Alphab(K) * NTrials) + 1 Then
                                 S.EarlyFinishFlag = 1
                                 For M = K To S.NumLooks
-                                    S.Zb(M) = -1.7E+308
-                                    S.Za(M) = -1.7E+308
-                                    S.ZbL(M) = -1.7E+308
-                                    S.ZaL(M) = -1.7E+308
-                                    S.ZbU(M) = -1.7E+308
-                                    S.ZaU(M) = -1.7E+308
-                                    S.ZbActualCL(M) = -1.7E+308
+                                    S.Zb(M) = AppGlobals.MinDoubleLimit
+                                    S.Za(M) = AppGlobals.MinDoubleLimit
+                                    S.ZbL(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaL(M) = AppGlobals.MinDoubleLimit
+                                    S.ZbU(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaU(M) = AppGlobals.MinDoubleLimit
+                                    S.ZbActualCL(M) = AppGlobals.MinDoubleLimit
                                 Next M
                                 ' Leaving here also skips the Za of this look, which is why it is
                                 ' cleared above together with Zb.
@@ -1650,27 +1650,27 @@ Namespace Charting
                                 S.ZbL(K) = SortedAlpha(CInt(Lo))
                                 S.ZbU(K) = SortedAlpha(CInt(Hi))
                             Else
-                                S.ZbL(K) = -1.7E+308
-                                S.ZbU(K) = -1.7E+308
-                                S.ZbActualCL(K) = -1.7E+308
+                                S.ZbL(K) = AppGlobals.MinDoubleLimit
+                                S.ZbU(K) = AppGlobals.MinDoubleLimit
+                                S.ZbActualCL(K) = AppGlobals.MinDoubleLimit
                             End If
                         Else
-                            S.Zb(K) = -1.7E+308
-                            S.ZbL(K) = -1.7E+308
-                            S.ZbU(K) = -1.7E+308
-                            S.ZbActualCL(K) = -1.7E+308
+                            S.Zb(K) = AppGlobals.MinDoubleLimit
+                            S.ZbL(K) = AppGlobals.MinDoubleLimit
+                            S.ZbU(K) = AppGlobals.MinDoubleLimit
+                            S.ZbActualCL(K) = AppGlobals.MinDoubleLimit
                         End If
                         ' Za at look K is placed after Zb(K), but from the alternative trials that
                         ' survived look K - 1.
-                        If S.Betaa(K) <> -1.7E+308 Then
+                        If S.Betaa(K) <> AppGlobals.MinDoubleLimit Then
                             Count = 0
                             ReDim SortedPower(NTrials - 1)
                             For T = 1 To NTrials
                                 If ActivePower(T) Then
                                     If ReSearchPower Then
-                                        If S.Zb(K - 1) <> -1.7E+308 Then
+                                        If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                             If PowerStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                If S.Za(K - 1) <> -1.7E+308 Then
+                                                If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If PowerStats(K - 1, T) <= S.Za(K - 1) Then
                                                         Count += 1
                                                         SortedPower(Count - 1) = PowerStats(K, T)
@@ -1695,9 +1695,9 @@ Namespace Charting
                                     Else
                                         Select Case PassT.AltHypo
                                             Case 1
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If PowerStats(K - 1, T) <= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If PowerStats(K - 1, T) >= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 SortedPower(Count - 1) = PowerStats(K, T)
@@ -1720,9 +1720,9 @@ Namespace Charting
                                                     End If
                                                 End If
                                             Case 2
-                                                If S.Zb(K - 1) <> -1.7E+308 Then
+                                                If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                     If PowerStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                        If S.Za(K - 1) <> -1.7E+308 Then
+                                                        If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                             If PowerStats(K - 1, T) <= S.Za(K - 1) Then
                                                                 Count += 1
                                                                 SortedPower(Count - 1) = PowerStats(K, T)
@@ -1746,9 +1746,9 @@ Namespace Charting
                                                 End If
                                             Case Else
                                                 If BeyondMaxN Then
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If PowerStats(K - 1, T) <= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If PowerStats(K - 1, T) >= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     SortedPower(Count - 1) = PowerStats(K, T)
@@ -1771,9 +1771,9 @@ Namespace Charting
                                                         End If
                                                     End If
                                                 Else
-                                                    If S.Zb(K - 1) <> -1.7E+308 Then
+                                                    If S.Zb(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                         If PowerStats(K - 1, T) >= S.Zb(K - 1) Then
-                                                            If S.Za(K - 1) <> -1.7E+308 Then
+                                                            If S.Za(K - 1) <> AppGlobals.MinDoubleLimit Then
                                                                 If PowerStats(K - 1, T) <= S.Za(K - 1) Then
                                                                     Count += 1
                                                                     SortedPower(Count - 1) = PowerStats(K, T)
@@ -1805,13 +1805,13 @@ Namespace Charting
                             If Count <= CInt(S.Betaa(K) * NTrials) + 1 Then
                                 S.EarlyFinishFlag = 1
                                 For M = K To S.NumLooks
-                                    S.Zb(M) = -1.7E+308
-                                    S.Za(M) = -1.7E+308
-                                    S.ZbL(M) = -1.7E+308
-                                    S.ZaL(M) = -1.7E+308
-                                    S.ZbU(M) = -1.7E+308
-                                    S.ZaU(M) = -1.7E+308
-                                    S.ZaActualCL(M) = -1.7E+308
+                                    S.Zb(M) = AppGlobals.MinDoubleLimit
+                                    S.Za(M) = AppGlobals.MinDoubleLimit
+                                    S.ZbL(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaL(M) = AppGlobals.MinDoubleLimit
+                                    S.ZbU(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaU(M) = AppGlobals.MinDoubleLimit
+                                    S.ZaActualCL(M) = AppGlobals.MinDoubleLimit
                                 Next M
                                 Exit For
                             End If
@@ -1847,15 +1847,15 @@ Namespace Charting
                                 S.ZaL(K) = SortedPower(CInt(Lo))
                                 S.ZaU(K) = SortedPower(CInt(Hi))
                             Else
-                                S.ZaL(K) = -1.7E+308
-                                S.ZaU(K) = -1.7E+308
-                                S.ZaActualCL(K) = -1.7E+308
+                                S.ZaL(K) = AppGlobals.MinDoubleLimit
+                                S.ZaU(K) = AppGlobals.MinDoubleLimit
+                                S.ZaActualCL(K) = AppGlobals.MinDoubleLimit
                             End If
                         Else
-                            S.Za(K) = -1.7E+308
-                            S.ZaL(K) = -1.7E+308
-                            S.ZaU(K) = -1.7E+308
-                            S.ZaActualCL(K) = -1.7E+308
+                            S.Za(K) = AppGlobals.MinDoubleLimit
+                            S.ZaL(K) = AppGlobals.MinDoubleLimit
+                            S.ZaU(K) = AppGlobals.MinDoubleLimit
+                            S.ZaActualCL(K) = AppGlobals.MinDoubleLimit
                         End If
                     Next K
                 End If
@@ -1926,28 +1926,28 @@ Namespace Charting
             ' a value.
             ReDim S.AlphabCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.Alphab(K) <> -1.7E+308 Then
+                If S.Alphab(K) <> AppGlobals.MinDoubleLimit Then
                     S.AlphabCum(K) = 0.0#
                     For T = 1 To K
-                        If S.Alphab(T) <> -1.7E+308 Then
+                        If S.Alphab(T) <> AppGlobals.MinDoubleLimit Then
                             S.AlphabCum(K) = S.AlphabCum(K) + S.Alphab(T)
                         End If
                     Next T
                 Else
-                    S.AlphabCum(K) = -1.7E+308
+                    S.AlphabCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ReDim S.BetaaCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.Betaa(K) <> -1.7E+308 Then
+                If S.Betaa(K) <> AppGlobals.MinDoubleLimit Then
                     S.BetaaCum(K) = 0.0#
                     For T = 1 To K
-                        If S.Betaa(T) <> -1.7E+308 Then
+                        If S.Betaa(T) <> AppGlobals.MinDoubleLimit Then
                             S.BetaaCum(K) = S.BetaaCum(K) + S.Betaa(T)
                         End If
                     Next T
                 Else
-                    S.BetaaCum(K) = -1.7E+308
+                    S.BetaaCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
         End Sub
@@ -2115,11 +2115,11 @@ Namespace Charting
                 For T = 1 To NTrials
                     If Active(T) Then
                         If ReSearchPower Then
-                            If S.Zb(K) <> -1.7E+308 Then
+                            If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                 If Stats(K, T) < S.Zb(K) Then
                                     ZbCount += 1
                                     Active(T) = False
-                                ElseIf S.Za(K) <> -1.7E+308 Then
+                                ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                     If Stats(K, T) > S.Za(K) Then
                                         ZaCount += 1
                                         Active(T) = False
@@ -2136,11 +2136,11 @@ Namespace Charting
                                 Case 1
                                     ' Where Zb(K) is missing only Za is tested; where Za(K) is
                                     ' missing a trial can only cross Zb.
-                                    If S.Zb(K) <> -1.7E+308 Then
+                                    If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                         If Stats(K, T) > S.Zb(K) Then
                                             ZbCount += 1
                                             Active(T) = False
-                                        ElseIf S.Za(K) <> -1.7E+308 Then
+                                        ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) < S.Za(K) Then
                                                 ZaCount += 1
                                                 Active(T) = False
@@ -2151,11 +2151,11 @@ Namespace Charting
                                         Active(T) = False
                                     End If
                                 Case 2
-                                    If S.Zb(K) <> -1.7E+308 Then
+                                    If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                         If Stats(K, T) < S.Zb(K) Then
                                             ZbCount += 1
                                             Active(T) = False
-                                        ElseIf S.Za(K) <> -1.7E+308 Then
+                                        ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) > S.Za(K) Then
                                                 ZaCount += 1
                                                 Active(T) = False
@@ -2167,11 +2167,11 @@ Namespace Charting
                                     End If
                                 Case Else
                                     If BeyondMaxN Then
-                                        If S.Zb(K) <> -1.7E+308 Then
+                                        If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) > S.Zb(K) Then
                                                 ZbCount += 1
                                                 Active(T) = False
-                                            ElseIf S.Za(K) <> -1.7E+308 Then
+                                            ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                                 If Stats(K, T) < S.Za(K) Then
                                                     ZaCount += 1
                                                     Active(T) = False
@@ -2182,11 +2182,11 @@ Namespace Charting
                                             Active(T) = False
                                         End If
                                     Else
-                                        If S.Zb(K) <> -1.7E+308 Then
+                                        If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) < S.Zb(K) Then
                                                 ZbCount += 1
                                                 Active(T) = False
-                                            ElseIf S.Za(K) <> -1.7E+308 Then
+                                            ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                                 If Stats(K, T) > S.Za(K) Then
                                                     ZaCount += 1
                                                     Active(T) = False
@@ -2204,42 +2204,42 @@ Namespace Charting
                 ' A look with no bound reports the marker rather than 0, and its cumulative value
                 ' is the marker too. This is why ComputePowerTrials takes the last look that has a
                 ' value.
-                If S.Zb(K) <> -1.7E+308 Then
+                If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                     S.PowerInc(K) = ZbCount / NTrials
                 Else
-                    S.PowerInc(K) = -1.7E+308
+                    S.PowerInc(K) = AppGlobals.MinDoubleLimit
                 End If
-                If S.Za(K) <> -1.7E+308 Then
+                If S.Za(K) <> AppGlobals.MinDoubleLimit Then
                     S.BetaSpent(K) = ZaCount / NTrials
                 Else
-                    S.BetaSpent(K) = -1.7E+308
+                    S.BetaSpent(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ' Cumulative sums skip looks without a value.
             ReDim S.PowerCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.PowerInc(K) <> -1.7E+308 Then
+                If S.PowerInc(K) <> AppGlobals.MinDoubleLimit Then
                     S.PowerCum(K) = 0.0#
                     For T = 1 To K
-                        If S.PowerInc(T) <> -1.7E+308 Then
+                        If S.PowerInc(T) <> AppGlobals.MinDoubleLimit Then
                             S.PowerCum(K) = S.PowerCum(K) + S.PowerInc(T)
                         End If
                     Next T
                 Else
-                    S.PowerCum(K) = -1.7E+308
+                    S.PowerCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ReDim S.BetaSpentCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.BetaSpent(K) <> -1.7E+308 Then
+                If S.BetaSpent(K) <> AppGlobals.MinDoubleLimit Then
                     S.BetaSpentCum(K) = 0.0#
                     For T = 1 To K
-                        If S.BetaSpent(T) <> -1.7E+308 Then
+                        If S.BetaSpent(T) <> AppGlobals.MinDoubleLimit Then
                             S.BetaSpentCum(K) = S.BetaSpentCum(K) + S.BetaSpent(T)
                         End If
                     Next T
                 Else
-                    S.BetaSpentCum(K) = -1.7E+308
+                    S.BetaSpentCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
         End Sub
@@ -2266,11 +2266,11 @@ Namespace Charting
                 For T = 1 To NTrials
                     If Active(T) Then
                         If ReSearchPower Then
-                            If S.Zb(K) <> -1.7E+308 Then
+                            If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                 If Stats(K, T) < S.Zb(K) Then
                                     ZbCount += 1
                                     Active(T) = False
-                                ElseIf S.Za(K) <> -1.7E+308 Then
+                                ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                     If Stats(K, T) > S.Za(K) Then
                                         ZaCount += 1
                                         Active(T) = False
@@ -2283,11 +2283,11 @@ Namespace Charting
                         Else
                             Select Case PassT.AltHypo
                                 Case 1
-                                    If S.Zb(K) <> -1.7E+308 Then
+                                    If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                         If Stats(K, T) > S.Zb(K) Then
                                             ZbCount += 1
                                             Active(T) = False
-                                        ElseIf S.Za(K) <> -1.7E+308 Then
+                                        ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) < S.Za(K) Then
                                                 ZaCount += 1
                                                 Active(T) = False
@@ -2298,11 +2298,11 @@ Namespace Charting
                                         Active(T) = False
                                     End If
                                 Case 2
-                                    If S.Zb(K) <> -1.7E+308 Then
+                                    If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                         If Stats(K, T) < S.Zb(K) Then
                                             ZbCount += 1
                                             Active(T) = False
-                                        ElseIf S.Za(K) <> -1.7E+308 Then
+                                        ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) > S.Za(K) Then
                                                 ZaCount += 1
                                                 Active(T) = False
@@ -2314,11 +2314,11 @@ Namespace Charting
                                     End If
                                 Case Else
                                     If BeyondMaxN Then
-                                        If S.Zb(K) <> -1.7E+308 Then
+                                        If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) > S.Zb(K) Then
                                                 ZbCount += 1
                                                 Active(T) = False
-                                            ElseIf S.Za(K) <> -1.7E+308 Then
+                                            ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                                 If Stats(K, T) < S.Za(K) Then
                                                     ZaCount += 1
                                                     Active(T) = False
@@ -2329,11 +2329,11 @@ Namespace Charting
                                             Active(T) = False
                                         End If
                                     Else
-                                        If S.Zb(K) <> -1.7E+308 Then
+                                        If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                                             If Stats(K, T) < S.Zb(K) Then
                                                 ZbCount += 1
                                                 Active(T) = False
-                                            ElseIf S.Za(K) <> -1.7E+308 Then
+                                            ElseIf S.Za(K) <> AppGlobals.MinDoubleLimit Then
                                                 If Stats(K, T) > S.Za(K) Then
                                                     ZaCount += 1
                                                     Active(T) = False
@@ -2350,41 +2350,41 @@ Namespace Charting
                 Next T
                 ' As in ComputeBetaSpent, a look without a bound gets the marker in both the
                 ' increment and the cumulative arrays.
-                If S.Za(K) <> -1.7E+308 Then
+                If S.Za(K) <> AppGlobals.MinDoubleLimit Then
                     S.OneMinusAlphaInc(K) = ZaCount / NTrials
                 Else
-                    S.OneMinusAlphaInc(K) = -1.7E+308
+                    S.OneMinusAlphaInc(K) = AppGlobals.MinDoubleLimit
                 End If
-                If S.Zb(K) <> -1.7E+308 Then
+                If S.Zb(K) <> AppGlobals.MinDoubleLimit Then
                     S.AlphaSpent(K) = ZbCount / NTrials
                 Else
-                    S.AlphaSpent(K) = -1.7E+308
+                    S.AlphaSpent(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ReDim S.OneMinusAlphaCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.OneMinusAlphaInc(K) <> -1.7E+308 Then
+                If S.OneMinusAlphaInc(K) <> AppGlobals.MinDoubleLimit Then
                     S.OneMinusAlphaCum(K) = 0.0#
                     For T = 1 To K
-                        If S.OneMinusAlphaInc(T) <> -1.7E+308 Then
+                        If S.OneMinusAlphaInc(T) <> AppGlobals.MinDoubleLimit Then
                             S.OneMinusAlphaCum(K) = S.OneMinusAlphaCum(K) + S.OneMinusAlphaInc(T)
                         End If
                     Next T
                 Else
-                    S.OneMinusAlphaCum(K) = -1.7E+308
+                    S.OneMinusAlphaCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
             ReDim S.AlphaSpentCum(S.NumLooks)
             For K = 1 To S.NumLooks
-                If S.AlphaSpent(K) <> -1.7E+308 Then
+                If S.AlphaSpent(K) <> AppGlobals.MinDoubleLimit Then
                     S.AlphaSpentCum(K) = 0.0#
                     For T = 1 To K
-                        If S.AlphaSpent(T) <> -1.7E+308 Then
+                        If S.AlphaSpent(T) <> AppGlobals.MinDoubleLimit Then
                             S.AlphaSpentCum(K) = S.AlphaSpentCum(K) + S.AlphaSpent(T)
                         End If
                     Next T
                 Else
-                    S.AlphaSpentCum(K) = -1.7E+308
+                    S.AlphaSpentCum(K) = AppGlobals.MinDoubleLimit
                 End If
             Next K
         End Sub
@@ -2419,7 +2419,7 @@ Namespace Charting
                     GroupVal = 1.0#
                     ' A row is added only when its value is not the no-value marker, so a look
                     ' without a bound leaves a gap.
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2432,7 +2432,7 @@ Namespace Charting
                     XVal = Look
                     YVal = -Bounds(Look).TwoSidedSigZ
                     GroupVal = 2.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2444,7 +2444,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).OneSidedSigZ
                     GroupVal = 1.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2456,7 +2456,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).OneSidedSigZ
                     GroupVal = 1.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2467,7 +2467,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).OneSidedFutZ
                     GroupVal = 2.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2554,7 +2554,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).SigP
                     GroupVal = 1.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2566,7 +2566,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).SigP
                     GroupVal = 1.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2578,7 +2578,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).SigP
                     GroupVal = 1.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal
@@ -2589,7 +2589,7 @@ Namespace Charting
                     XVal = Look
                     YVal = Bounds(Look).OneSidedFutP
                     GroupVal = 2.0#
-                    If XVal <> -1.7E+308 And YVal <> -1.7E+308 And GroupVal <> -1.7E+308 Then
+                    If XVal <> AppGlobals.MinDoubleLimit And YVal <> AppGlobals.MinDoubleLimit And GroupVal <> AppGlobals.MinDoubleLimit Then
                         Parms.NumRows = Parms.NumRows + 1
                         Row = Parms.NumRows
                         PlotData(Row).X = XVal

@@ -6,8 +6,8 @@ Partial Module HistogramLayout
 		Dim prevValue As Double
 		Dim idx As Integer
 		' *** DETERMINES IF USER HAND DEFINED ENDS OF AXIS FOR HISTO ***
-		If axis.Ref.MinPlot = -1.7E+308 Then
-			If axis.Ref.MaxPlot = -1.7E+308 Then
+		If axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
+			If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
 				axis.Ref.Minimum = axis.Ref.DataMinNice
 				axis.Ref.Maximum = axis.Ref.DataMaxNice
 			Else
@@ -16,7 +16,7 @@ Partial Module HistogramLayout
 				axis.Ref.Maximum = axis.Ref.MaxPlot
 			End If
 		Else
-			If axis.Ref.MaxPlot = -1.7E+308 Then
+			If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
 				' *** USER HAND SCALE ***
 				axis.Ref.Minimum = axis.Ref.MinPlot
 				axis.Ref.Maximum = axis.Ref.DataMaxNice
@@ -365,7 +365,7 @@ Partial Module HistogramLayout
 		Dim grp As Integer
 		For grp = startGroup To histo.NumGroupsActive
 			' Groups whose mean is the unset value get no line.
-			If histo.Means(grp) <> -1.7E+308 Then
+			If histo.Means(grp) <> AppGlobals.MinDoubleLimit Then
 				' Example: LeftEdge 100, XMin 0, XMax 10, span 500 gives scale 50. A mean of 4
 				' lands at x 300.
 				xPos = CInt(histo.LeftEdge + (histo.Means(grp) - meta.XMin) * scale)
@@ -407,9 +407,9 @@ Partial Module HistogramLayout
 	Public Sub ParseBinLimits(ByRef parms As HistoParmsType)
 		
 		' *** SAVE THE STRING IN A DOUBLE
-        parms.BinIntMin = -1.7E+308 ' *** INITIALIZE TO NON CHOICE VALUE
-        parms.BinNumMin = -1.7E+308 ' *** INIT TO NONE SELECTED ... SAVE IN CASE OF NONE SPECIFIED ***
-        parms.BinNumMax = -1.7E+308 ' *** INIT TO NONE SELECTED ... SAVE IN CASE OF NONE SPECIFIED ***
+        parms.BinIntMin = AppGlobals.MinDoubleLimit ' *** INITIALIZE TO NON CHOICE VALUE
+        parms.BinNumMin = AppGlobals.MinDoubleLimit ' *** INIT TO NONE SELECTED ... SAVE IN CASE OF NONE SPECIFIED ***
+        parms.BinNumMax = AppGlobals.MinDoubleLimit ' *** INIT TO NONE SELECTED ... SAVE IN CASE OF NONE SPECIFIED ***
 
         ' Only the strings for the current BinType are read. Text that is not numeric leaves the
         ' limit unset.
@@ -455,8 +455,8 @@ Partial Module HistogramLayout
 				axis.Ref.MaxRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MaxRefPtStr)
 				axis.Ref.MinRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinRefPtStr)
 			Case Else
-				axis.Ref.MaxRefPt = -1.7E+308
-				axis.Ref.MinRefPt = -1.7E+308
+				axis.Ref.MaxRefPt = AppGlobals.MinDoubleLimit
+				axis.Ref.MinRefPt = AppGlobals.MinDoubleLimit
 		End Select
 	End Sub
 End Module

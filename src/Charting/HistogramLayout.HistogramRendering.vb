@@ -96,9 +96,9 @@ PlotLowerBound, PlotUpperBound, ValueCalc, ValueOK)
 							' -1.7E+308 marks an unset limit, and for that value the comparison is
 							' skipped. Rows rejected here affect neither the bins, the border plots nor DataMin and
 							' DataMax.
-							If hist.HP.BinIntMin = -1.7E+308 Then Else If ValueCalc < hist.HP.BinIntMin Then ValueOK = False
-							If hist.HP.BinNumMin = -1.7E+308 Then Else If ValueCalc < hist.HP.BinNumMin Then ValueOK = False
-							If hist.HP.BinNumMax = -1.7E+308 Then Else If ValueCalc > hist.HP.BinNumMax Then ValueOK = False
+							If hist.HP.BinIntMin = AppGlobals.MinDoubleLimit Then Else If ValueCalc < hist.HP.BinIntMin Then ValueOK = False
+							If hist.HP.BinNumMin = AppGlobals.MinDoubleLimit Then Else If ValueCalc < hist.HP.BinNumMin Then ValueOK = False
+							If hist.HP.BinNumMax = AppGlobals.MinDoubleLimit Then Else If ValueCalc > hist.HP.BinNumMax Then ValueOK = False
 							If ValueOK Then
 
 								NumData += 1
@@ -209,7 +209,7 @@ SortedTable, SortedGroup, trace)
 						' example, MaxPlot 100 and an upper edge of 105 give 100. The sentinel
 						' value means no cap.
 						For i = 0 To hist.HP.NumGroupsActive
-							If hist.AxisTop.Ref.MaxPlot = -1.7E+308 Then Else If hist.AxisTop.Ref.MaxPlot < hist.HP.Bins(i, hist.HP.NumBins).Upper Then hist.HP.Bins(i, hist.HP.NumBins).Upper = hist.AxisTop.Ref.MaxPlot
+							If hist.AxisTop.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then Else If hist.AxisTop.Ref.MaxPlot < hist.HP.Bins(i, hist.HP.NumBins).Upper Then hist.HP.Bins(i, hist.HP.NumBins).Upper = hist.AxisTop.Ref.MaxPlot
 						Next
 
 						Dim ya, yb As Double

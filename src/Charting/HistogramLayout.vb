@@ -127,7 +127,7 @@ Partial Module HistogramLayout
 						trialHist = AppHelpers.DeepClone(hist)
 						trialHist.BinType = 2
 						' -1.7E+308 is the "no fixed start" marker tested in Case 2.
-						trialHist.BinIntMin = -1.7E+308
+						trialHist.BinIntMin = AppGlobals.MinDoubleLimit
 						trialHist.XMin = primaryAxis.Ref.DataMinNice
 						trialHist.XMax = primaryAxis.Ref.DataMaxNice
 						trialHist.BinUnitType = 1
@@ -161,14 +161,14 @@ Partial Module HistogramLayout
 			Case 2
 				' A fixed start is used only if it lies at or below the data minimum, so no data
 				' falls left of the first bin.
-				If hist.BinIntMin <> -1.7E+308 AndAlso hist.BinIntMin <= primaryAxis.Ref.DataMin Then
+				If hist.BinIntMin <> AppGlobals.MinDoubleLimit AndAlso hist.BinIntMin <= primaryAxis.Ref.DataMin Then
 					primaryAxis.Ref.DataMinNice = hist.BinIntMin
 					secondaryAxis.Ref.DataMinNice = hist.BinIntMin
 				End If
 				hist.XMin = primaryAxis.Ref.DataMinNice
 				hist.XMax = primaryAxis.Ref.DataMaxNice
 				ComputeBins(hist)
-				If hist.BinIntMin <> -1.7E+308 Then
+				If hist.BinIntMin <> AppGlobals.MinDoubleLimit Then
 					intBinEnd = hist.XMin + hist.BinWidth * hist.NumBins
 					If intBinEnd > primaryAxis.Ref.DataMax Then
 						primaryAxis.Ref.DataMaxNice = intBinEnd
@@ -184,11 +184,11 @@ Partial Module HistogramLayout
 				End If
 			Case 1
 				' User bounds only widen the axis and are ignored if they would cut off data.
-				If hist.BinNumMin <> -1.7E+308 AndAlso hist.BinNumMin <= primaryAxis.Ref.DataMin Then
+				If hist.BinNumMin <> AppGlobals.MinDoubleLimit AndAlso hist.BinNumMin <= primaryAxis.Ref.DataMin Then
 					primaryAxis.Ref.DataMinNice = hist.BinNumMin
 					secondaryAxis.Ref.DataMinNice = hist.BinNumMin
 				End If
-				If hist.BinNumMax <> -1.7E+308 AndAlso hist.BinNumMax >= primaryAxis.Ref.DataMax Then
+				If hist.BinNumMax <> AppGlobals.MinDoubleLimit AndAlso hist.BinNumMax >= primaryAxis.Ref.DataMax Then
 					primaryAxis.Ref.DataMaxNice = hist.BinNumMax
 					secondaryAxis.Ref.DataMaxNice = hist.BinNumMax
 				End If

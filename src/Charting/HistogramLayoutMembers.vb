@@ -41,7 +41,7 @@ Partial Module HistogramLayout
         Dim points As Integer = Math.Max(lineFill.NumCalcs, 2)
         For group As Integer = If(histo.NumGroupsActive = 0, 0, 1) To histo.NumGroupsActive
             Dim sd As Double = histo.StdDevs(group), count As Double = histo.TotalCount(group) * histo.ScaleFactor(group)
-            If sd <= 0 Or histo.Means(group) = -1.7E+308 Then Continue For
+            If sd <= 0 Or histo.Means(group) = AppGlobals.MinDoubleLimit Then Continue For
             Dim xs(points) As Double, ys(points) As Double
             For pt As Integer = 1 To points
                 xs(pt) = meta.XMin + (meta.XMax - meta.XMin) * (pt - 1) / (points - 1)

@@ -693,8 +693,8 @@ HasArgs:
             calc.Loss1 = grid(12, calc.Index)
             calc.Loss2 = grid(13, calc.Index)
             calc.Z0 = GetCriticalValue(calc.Alpha, options.AltHypo)
-            calc.Old1 = -1.7E+308
-            calc.Old2 = -1.7E+308
+            calc.Old1 = AppGlobals.MinDoubleLimit
+            calc.Old2 = AppGlobals.MinDoubleLimit
         End Sub
 
         ''' <summary>

@@ -61,8 +61,8 @@ Module LogisticModule
         If Power > 0 Then
             Beta = 1 - Power
         End If
-        Lower = -1.7E+308
-        Upper = -1.7E+308
+        Lower = AppGlobals.MinDoubleLimit
+        Upper = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

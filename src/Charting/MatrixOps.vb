@@ -313,7 +313,7 @@ Module MatrixOps
                             End If
                             Cell = values(CurrentCol, CurrentRow)
                             ' -1.7E+308 marks a missing cell, which is passed on as DBNull.
-                            If Cell = -1.7E+308 Then Cell = System.DBNull.Value
+                            If Cell = AppGlobals.MinDoubleLimit Then Cell = System.DBNull.Value
 
                             If .FixedColumnFormat <> "" Then
                                 ReportWriter.AppendFormattedSegment(1, FormattingHelpers.FormatNumeric(Cell, .FixedColumnFormat), .Dbl, layout)
@@ -336,7 +336,7 @@ Module MatrixOps
                                 li = 1
                             End If
                             Cell = values(CurrentCol, CurrentRow)
-                            If Cell = -1.7E+308 Then Cell = System.DBNull.Value
+                            If Cell = AppGlobals.MinDoubleLimit Then Cell = System.DBNull.Value
 
                             ' cFlag 1 prints negative values as their absolute value followed by
                             ' resource text 78950 when a format is set. Any cFlag other than 0 or
@@ -351,7 +351,7 @@ Module MatrixOps
 
                                 Case 1
                                     ' Reads the array again because Cell may now be DBNull.
-                                    If values(CurrentCol, CurrentRow) = -1.7E+308 Or values(CurrentCol, CurrentRow) >= 0.0# Then
+                                    If values(CurrentCol, CurrentRow) = AppGlobals.MinDoubleLimit Or values(CurrentCol, CurrentRow) >= 0.0# Then
                                         If .ColFormat(OutCol) <> "" Then
                                             ReportWriter.AppendFormattedSegment(li, FormattingHelpers.FormatNumeric(Cell, .ColFormat(OutCol)), .Dbl, layout)
                                         Else

@@ -97,18 +97,18 @@ Namespace Charting
                 End Select
                 ComputeOrderPower(target)
             Else
-                target.N1 = -1.7E+308
-                target.Alpha = -1.7E+308
-                target.Power = -1.7E+308
-                target.Beta = -1.7E+308
+                target.N1 = AppGlobals.MinDoubleLimit
+                target.Alpha = AppGlobals.MinDoubleLimit
+                target.Power = AppGlobals.MinDoubleLimit
+                target.Beta = AppGlobals.MinDoubleLimit
             End If
 
             ' On failure Beta stays at the marker; otherwise it is derived from the achieved
             ' power.
             If target.Power = _
-                -1.7E+308 Then
+                AppGlobals.MinDoubleLimit Then
                 target.Beta = _
-                    -1.7E+308
+                    AppGlobals.MinDoubleLimit
             Else
                 target.Beta = _
                     1 - target.Power
@@ -189,14 +189,14 @@ Namespace Charting
                 target.N2 = upperN
                 ComputeOrderPower(target)
             Else
-                target.N2 = -1.7E+308
-                target.Alpha = -1.7E+308
-                target.Power = -1.7E+308
-                target.Beta = -1.7E+308
+                target.N2 = AppGlobals.MinDoubleLimit
+                target.Alpha = AppGlobals.MinDoubleLimit
+                target.Power = AppGlobals.MinDoubleLimit
+                target.Beta = AppGlobals.MinDoubleLimit
             End If
 
-            If target.Power = -1.7E+308 Then
-                target.Beta = -1.7E+308
+            If target.Power = AppGlobals.MinDoubleLimit Then
+                target.Beta = AppGlobals.MinDoubleLimit
             Else
                 target.Beta = 1.0 - target.Power
             End If
@@ -352,16 +352,16 @@ Namespace Charting
                 target.Power = trial.Power
                 target.Theta = trial.Theta
             Else
-                target.Alpha = -1.7E+308
-                target.Power = -1.7E+308
-                target.Beta = -1.7E+308
-                target.Theta = -1.7E+308
+                target.Alpha = AppGlobals.MinDoubleLimit
+                target.Power = AppGlobals.MinDoubleLimit
+                target.Beta = AppGlobals.MinDoubleLimit
+                target.Theta = AppGlobals.MinDoubleLimit
             End If
 
             If target.Power = _
-                -1.7E+308 Then
+                AppGlobals.MinDoubleLimit Then
                 target.Beta = _
-                -1.7E+308
+                AppGlobals.MinDoubleLimit
             Else
                 target.Beta = _
                 1 - target.Power
@@ -528,8 +528,8 @@ Namespace Charting
                 sigma = 0.1
             End If
 
-            primaryResult = -1.7E+308
-            secondaryResult = -1.7E+308
+            primaryResult = AppGlobals.MinDoubleLimit
+            secondaryResult = AppGlobals.MinDoubleLimit
 
         End Sub
 
@@ -695,9 +695,9 @@ Namespace Charting
             ' targetBeta keeps a copy of the requested beta from the table.
             targetBeta = beta
             power = 1 - beta
-            primaryResult = -1.7E+308
+            primaryResult = AppGlobals.MinDoubleLimit
 
-            secondaryResult = -1.7E+308
+            secondaryResult = AppGlobals.MinDoubleLimit
 
         End Sub
 
@@ -885,9 +885,9 @@ Namespace Charting
 
             power = 1.0 - beta
 
-            primaryResult = -1.7E+308
+            primaryResult = AppGlobals.MinDoubleLimit
 
-            secondaryResult = -1.7E+308
+            secondaryResult = AppGlobals.MinDoubleLimit
 
         End Sub
 

@@ -306,7 +306,7 @@ Namespace Charting
                 ' Sentinels at the largest Double magnitude, so the first member sets both the
                 ' maximum and the minimum.
                 iminval = 1.7E+308 'DBL_MAX
-                imaxval = -1.7E+308 ' - DBL_MAX
+                imaxval = AppGlobals.MinDoubleLimit ' - DBL_MAX
                 ''get the new vector components or trials
                 SortRoutines.BuildTestPermutation(2, model.DE.NumInd, trialOrder)
                 ReDim svals(model.DE.NumInd)
@@ -564,9 +564,9 @@ Namespace Charting
                 End If
             Else
                 model.InFlag = 0
-                model.Nr.BestLike = -1.7E+308 ' -DBL_MAX
-                model.Nr.LastLike = -1.7E+308 ' -DBL_MAX
-                bestStart = -1.7E+308 ' -DBL_MAX
+                model.Nr.BestLike = AppGlobals.MinDoubleLimit ' -DBL_MAX
+                model.Nr.LastLike = AppGlobals.MinDoubleLimit ' -DBL_MAX
+                bestStart = AppGlobals.MinDoubleLimit ' -DBL_MAX
                 bestTry = 1
                 ' The loop variable lives in model, so EvaluatePoolMember reads the current grid
                 ' point from it. Each pass overwrites Pool(0).
@@ -716,16 +716,16 @@ Namespace Charting
                     ' A non-estimable contrast gets every output set to the most negative finite
                     ' sentinel and is still marked active.
                     If test.LinearDetail.Estimable(0) = 0 Then
-                        test.FTestResult.DenDF = -1.7E+308 'most negative but not infinity
-                        test.FTestResult.NumDF = -1.7E+308
-                        test.FTestResult.ProbLevel = -1.7E+308
-                        test.FTestResult.Value = -1.7E+308
-                        test.LeastSquares.Mean = -1.7E+308
-                        test.LeastSquares.LCL = -1.7E+308
-                        test.LeastSquares.UCL = -1.7E+308
-                        test.LeastSquares.SE = -1.7E+308
-                        test.LeastSquares.T = -1.7E+308
-                        test.LeastSquares.ProbLevel = -1.7E+308
+                        test.FTestResult.DenDF = AppGlobals.MinDoubleLimit 'most negative but not infinity
+                        test.FTestResult.NumDF = AppGlobals.MinDoubleLimit
+                        test.FTestResult.ProbLevel = AppGlobals.MinDoubleLimit
+                        test.FTestResult.Value = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.Mean = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.LCL = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.UCL = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.SE = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.T = AppGlobals.MinDoubleLimit
+                        test.LeastSquares.ProbLevel = AppGlobals.MinDoubleLimit
                         test.Active = 1
                         Exit Sub
                     End If
@@ -874,8 +874,8 @@ Namespace Charting
                     test.FTestResult.LBMean = lb(0)
                     test.FTestResult.ProbLevel = 1 - SpecialFunctions2.BetaTailProbability(test.FTestResult.Value, test.FTestResult.NumDF, test.FTestResult.DenDF)
                 Else
-                    test.FTestResult.Value = -1.7E+308
-                    test.FTestResult.ProbLevel = -1.7E+308
+                    test.FTestResult.Value = AppGlobals.MinDoubleLimit
+                    test.FTestResult.ProbLevel = AppGlobals.MinDoubleLimit
                 End If
                 test.Active = 1
             End If

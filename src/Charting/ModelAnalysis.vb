@@ -450,7 +450,7 @@ Next_j:
                             ' Reset per row so each polynomial is scaled by its own smallest
                             ' positive entry. Linear and quadratic rows for 3 levels become
                             ' (-1,0,1) and (1,-2,1).
-                            minPositive = Abs(-1.7E+308)
+                            minPositive = Abs(AppGlobals.MinDoubleLimit)
                             For col = 1 To .NumLevels
                                 value = polys(n, col)
                                 If value > 0.000000001 Then

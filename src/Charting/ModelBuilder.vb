@@ -174,7 +174,7 @@ Module ModelBuilder
                    wr.Row = wr.Row + 1
                    v1 = StatTransferBridge.ReadVariableValue(wr, Sheet)
                    ' A missing value leaves Y(j) at the 0 it got from the ReDim.
-                   If v1 = -1.7E+308 Then
+                   If v1 = AppGlobals.MinDoubleLimit Then
                       v1 = 0
                    Else
                       d.Mdl.Combo(combo).Subject(sub1).Y(j) = v1
@@ -539,7 +539,7 @@ Module ModelBuilder
                    val1 = StatTransferBridge.ReadVariableValue(sr, Sheet.Spreadsheet)
                    ' A missing cell reads as -1.7E+308 and is taken as 0, which then fails the
                    ' diagonal check below.
-                   If val1 = -1.7E+308 Then val1 = 0
+                   If val1 = AppGlobals.MinDoubleLimit Then val1 = 0
                    If rd = ind Then
                       ' Diagonal entries must be strictly positive, zero included in the
                       ' rejection.

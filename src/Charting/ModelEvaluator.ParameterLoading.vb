@@ -49,8 +49,8 @@ Partial Module ModelEvaluator
         ComputeProjection(alpha, tailProbability, sampleSize, degreesOfFreedom, criticalValue, lowerBound, upperBound, standardError, settings)
 
         ' Both results start near the most negative Double.
-        result1 = -1.7E+308
-        result2 = -1.7E+308
+        result1 = AppGlobals.MinDoubleLimit
+        result2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

@@ -556,7 +556,7 @@ If (model.NumLVars > 0) Then
             model.Lvars(lVarIndex).Var.Row = col
             value = CDbl(StatTransferBridge.ReadVariableValue(model.Lvars(lVarIndex).Var, panel.Spreadsheet))
             ' Cells that read back as -1.7E+308 are stored as 0 and so add nothing to the test.
-            If (value = -1.7E+308) Then : value = 0.0# : End If
+            If (value = AppGlobals.MinDoubleLimit) Then : value = 0.0# : End If
             model.Tests(0).LinearDetail.XMatrix(lVarIndex, col) = value
         Next col
     Next lVarIndex

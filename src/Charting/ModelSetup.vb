@@ -969,7 +969,7 @@ Namespace Charting
                             Value = CDbl(StatTransferBridge.ReadVariableValue(Mx.SolInVar.Var, Frm.Spreadsheet))
                             ' -1.7E+308 is the value mode 1 writes to blank rows, and it is read
                             ' here as 0.
-                            If Value = -1.7E+308 Then
+                            If Value = AppGlobals.MinDoubleLimit Then
                                 Value = 0
                             End If
                             ' Values are stored as read; no TransformParameter is applied on this
@@ -986,7 +986,7 @@ Namespace Charting
                         ' Every row down to the current last filled row is blanked first, so a
                         ' shorter vector leaves no stale values below it.
                         For Component = 1 To LastRow
-                            StatTransferBridge.WriteCellValue(-1.7E+308, Component, Mx.SolOutVar.Var.VarNo)
+                            StatTransferBridge.WriteCellValue(AppGlobals.MinDoubleLimit, Component, Mx.SolOutVar.Var.VarNo)
                         Next Component
                         For p = 1 To Mx.NumPlist
                             With Mx.PList(p)

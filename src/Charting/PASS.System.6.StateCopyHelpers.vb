@@ -73,8 +73,8 @@ Namespace Charting
             End If
             Complement = (1 - Value6)
             ' Both bounds start near the most negative finite Double.
-            LowBound = -1.7E+308
-            HighBound = -1.7E+308
+            LowBound = AppGlobals.MinDoubleLimit
+            HighBound = AppGlobals.MinDoubleLimit
         End Sub
 
     End Module

@@ -49,8 +49,8 @@ Module PassPropertyCalculator
         Beta = PassResults(6, Row)
         Power = 1 - Beta
         ' These start near -Double.MaxValue so that the first iterate always differs from them.
-        Old1 = -1.7E+308
-        Old2 = -1.7E+308
+        Old1 = AppGlobals.MinDoubleLimit
+        Old2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 
@@ -64,8 +64,8 @@ Module EquivalenceLimitsCalculator
         'C. set values of variables marked Finish ,iter,OLD1,OLD2,Alpha,Power in the PASS table
         PassEquivR.Finish = 0
         PassEquivR.iter = 0
-        PassEquivR.Old1 = -1.7E+308
-        PassEquivR.Old2 = -1.7E+308
+        PassEquivR.Old1 = AppGlobals.MinDoubleLimit
+        PassEquivR.Old2 = AppGlobals.MinDoubleLimit
         ' A non-positive Alpha is treated as unset and defaults to 0.05.
         If PassEquivR.Alpha <= 0 Then PassEquivR.Alpha = 0.05
         PassEquivR.BetaTrial = PassEquivR.Beta
@@ -130,8 +130,8 @@ Module TestTypeCalculator
         'C. SET VALUES OF VARIABLES MARKED FINISH,ITER,OLD1,OLD2,ALPHA,POWER IN THE PASS TABLE
         PassEquivR.Finish = 0
         PassEquivR.iter = 0
-        PassEquivR.Old1 = -1.7E+308
-        PassEquivR.Old2 = -1.7E+308
+        PassEquivR.Old1 = AppGlobals.MinDoubleLimit
+        PassEquivR.Old2 = AppGlobals.MinDoubleLimit
         If PassEquivR.Alpha <= 0 Then PassEquivR.Alpha = 0.05
         PassEquivR.BetaTrial = PassEquivR.Beta
         PassEquivR.Power = 1 - PassEquivR.Beta
@@ -200,8 +200,8 @@ Module RatioLimitCalculator
         'C. set values of variables marked FINISH,Iter,OLD1,OLD2,ALPHA,POWER IN THE PASS TABLE
         PassEquivR.Finish = 0
         PassEquivR.iter = 0
-        PassEquivR.Old1 = -1.7E+308
-        PassEquivR.Old2 = -1.7E+308
+        PassEquivR.Old1 = AppGlobals.MinDoubleLimit
+        PassEquivR.Old2 = AppGlobals.MinDoubleLimit
         If PassEquivR.Alpha <= 0 Then PassEquivR.Alpha = 0.05
         PassEquivR.BetaTrial = PassEquivR.Beta
         PassEquivR.Power = 1 - PassEquivR.Beta

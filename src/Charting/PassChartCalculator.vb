@@ -31,8 +31,8 @@ Module PassChartCalculator
 		Dim ManProb As Double
 		' The unset marker passes through unchanged so callers can still recognise it; any other
 		' value becomes 1 - Pex (0.2 gives 0.8).
-		If Pex = -1.7E+308 Then
-			Complement = -1.7E+308
+		If Pex = AppGlobals.MinDoubleLimit Then
+			Complement = AppGlobals.MinDoubleLimit
 			Exit Function
 		Else
 			ManProb = 1 - Pex
@@ -45,7 +45,7 @@ Module PassChartCalculator
 
 		Dim ManProb As Double
 		' The unset marker becomes 0; other values are returned unchanged.
-		If Pex = -1.7E+308 Then
+		If Pex = AppGlobals.MinDoubleLimit Then
 			ClampSentinel = 0
 			Exit Function
 		Else
@@ -59,7 +59,7 @@ Module PassChartCalculator
 
 		Dim ManProb As Double
 		' Like Complement, but the unset marker becomes 0 instead of passing through.
-		If Pex = -1.7E+308 Then
+		If Pex = AppGlobals.MinDoubleLimit Then
 			ComplementOrZero = 0
 			Exit Function
 		Else
@@ -210,7 +210,7 @@ Module PassChartCalculator
 
 			' Parameters already named in the heading, and entries holding the unset marker, are
 			' left out of the value list.
-			If Not (jx1 = Mid) And Not (jx1 = ID1) And Not (jx1 = ID2) And ExpUsed(jx1, FlagUse) <> -1.7E+308 Then
+			If Not (jx1 = Mid) And Not (jx1 = ID1) And Not (jx1 = ID2) And ExpUsed(jx1, FlagUse) <> AppGlobals.MinDoubleLimit Then
 				If Not (Len(Labels(jx1)) <= 0) Then
 					st1 = st1 + StringTable5.GetResourceId(80413) + Labels(jx1) + StringTable5.GetResourceId(76574)
 					' Cases are tried in order, so if PowerId, KFlag and MFlag share an index, the
@@ -369,7 +369,7 @@ Module PassChartCalculator
 			' The indices left out here are j, RowZ and ID1Use, not the MaxId and ID2Use named in
 			' the heading.
 			If Not (k1 = j) And Not (k1 = RowZ) And Not (k1 = ID1Use) Then
-				If ExpUsed(k1, FlagUse) <> -1.7E+308 Then
+				If ExpUsed(k1, FlagUse) <> AppGlobals.MinDoubleLimit Then
 					' Indices 3 to 5 use their own label. Index 1 and every other index take a
 					' fixed label chosen by ID2, so all indices outside 1 and 3 to 5 share one
 					' label text.
@@ -508,7 +508,7 @@ Module PassChartCalculator
 			If k = Mid Then DumOut = 1
 			If k = ID1 Then DumOut = 1
 			If k = ID2 Then DumOut = 1
-			If ExpUsed(k, FlagUse) = -1.7E+308 Then DumOut = 1
+			If ExpUsed(k, FlagUse) = AppGlobals.MinDoubleLimit Then DumOut = 1
 			If k = Rt.IdSkip Then DumOut = 1
 			If DumOut = 0 Then
 				If Len(Names(k)) > 0 Then
@@ -752,7 +752,7 @@ Module PassChartCalculator
 			If k = Mid Then DumOut = 1
 			If k = ID1 Then DumOut = 1
 			If k = ID2 Then DumOut = 1
-			If ExpUsed(k, FlagUse) = -1.7E+308 Then DumOut = 1
+			If ExpUsed(k, FlagUse) = AppGlobals.MinDoubleLimit Then DumOut = 1
 			If k = Rt.IdSkip Then DumOut = 1
 			If DumOut = 0 Then
 				If Len(Names(k)) > 0 Then

@@ -153,8 +153,8 @@ Module PassMatSingleStageMath
         ComputeEffectBounds(alpha, quantileProb, n, df, limit, lowerLimit,
             upperLimit, stdErr, settings)
         ' -1.7E+308 lies just above Double.MinValue (about -1.797E+308).
-        result1 = -1.7E+308
-        result2 = -1.7E+308
+        result1 = AppGlobals.MinDoubleLimit
+        result2 = AppGlobals.MinDoubleLimit
     End Sub
 
 End Module

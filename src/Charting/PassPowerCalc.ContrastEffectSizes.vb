@@ -73,7 +73,7 @@ Partial Module PassPowerCalc
                 Call ModelAnalysis.BuildOrthogonalPolynomials(groups, degree, order, positions, polynomials)
                 ' Coefficients are rescaled so the smallest magnitude above 1E-9 becomes 1. The
                 ' start value is large enough for any such magnitude to replace it.
-                smallest = Math.Abs(-1.7E+308)
+                smallest = Math.Abs(AppGlobals.MinDoubleLimit)
                 For index = 1 To groups
                     coefficients(index) = polynomials(degree, index)
                     magnitude = Math.Abs(coefficients(index))

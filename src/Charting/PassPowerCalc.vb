@@ -8,8 +8,8 @@ Partial Module PassPowerCalc
         equiv.Finish = 0
         equiv.iter = 0
         equiv.Power = 1.0# - equiv.Beta
-        equiv.Old1 = -1.7E+308
-        equiv.Old2 = -1.7E+308
+        equiv.Old1 = AppGlobals.MinDoubleLimit
+        equiv.Old2 = AppGlobals.MinDoubleLimit
         ' With UseR = 1, N2 arrives as a ratio. It is kept in NRatio, and N2 becomes N1 times that
         ' ratio rounded up, because Int floors the negated product. Example: N1 = 10 with ratio
         ' 1.25 gives Int(-12.5) = -13, so N2 = 13.
@@ -139,7 +139,7 @@ Partial Module PassPowerCalc
     Public Sub RunSampleSizeSearch(ByRef equiv As PassEquivalenceTypes.PASSEquivRType, ByRef saved As PassEquivalenceTypes.PASSEquivRType, ByRef table As Double(,))
         equiv.Finish = 0
         equiv.iter = 0
-        equiv.Old1 = -1.7E+308 : equiv.Old2 = equiv.Old1
+        equiv.Old1 = AppGlobals.MinDoubleLimit : equiv.Old2 = equiv.Old1
         If (equiv.Alpha <= 0.0#) Then equiv.Alpha = 0.05
         equiv.BetaTrial = equiv.Beta
         equiv.Power = 1.0# - equiv.Beta
@@ -303,7 +303,7 @@ Partial Module PassPowerCalc
                     cellRef.Row = index
                     cellValue = StatTransferBridge.ReadVariableValue(cellRef, sheet)
                     ' A cell read back as -1.7E+308 is stored as 0.
-                    If cellValue = -1.7E+308 Then
+                    If cellValue = AppGlobals.MinDoubleLimit Then
                         cellValue = 0.0#
                     End If
                     values(index) = cellValue

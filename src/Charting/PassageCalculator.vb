@@ -104,8 +104,8 @@ Module PassageCalculator
 
         PTHETA = 1.0# - THEPHI
         ' Near the lowest Double, so any computed result replaces these.
-        PBEST = -1.7E+308
-        POWBEST = -1.7E+308
+        PBEST = AppGlobals.MinDoubleLimit
+        POWBEST = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

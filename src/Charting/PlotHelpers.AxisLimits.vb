@@ -86,11 +86,11 @@ Partial Module PlotHelpers
         Axis.Ref.NMinor = 0
         ' MaxLine widens the range only when it is neither the -1.7E+308 "not set" marker nor
         ' AppGlobals.LargeConstant.
-        If (Axis.Ref.MaxLine <> -1.7E+308) And (Axis.Ref.MaxLine <> AppGlobals.LargeConstant) Then dataMax = SpecialFunctions.Maximum(Axis.Ref.DataMaxNice, Axis.Ref.MaxLine)
-        If (Axis.Ref.MaxRefPt <> -1.7E+308) Then dataMax = SpecialFunctions.Maximum(dataMax, Axis.Ref.MaxRefPt)
+        If (Axis.Ref.MaxLine <> AppGlobals.MinDoubleLimit) And (Axis.Ref.MaxLine <> AppGlobals.LargeConstant) Then dataMax = SpecialFunctions.Maximum(Axis.Ref.DataMaxNice, Axis.Ref.MaxLine)
+        If (Axis.Ref.MaxRefPt <> AppGlobals.MinDoubleLimit) Then dataMax = SpecialFunctions.Maximum(dataMax, Axis.Ref.MaxRefPt)
 
-        If (Axis.Ref.MinLine <> -1.7E+308) And (Axis.Ref.MinLine <> AppGlobals.LargeConstant) Then dataMin = SpecialFunctions.Minimum(Axis.Ref.DataMinNice, Axis.Ref.MinLine)
-        If (Axis.Ref.MinRefPt <> -1.7E+308) Then dataMin = SpecialFunctions.Minimum(dataMin, Axis.Ref.MinRefPt)
+        If (Axis.Ref.MinLine <> AppGlobals.MinDoubleLimit) And (Axis.Ref.MinLine <> AppGlobals.LargeConstant) Then dataMin = SpecialFunctions.Minimum(Axis.Ref.DataMinNice, Axis.Ref.MinLine)
+        If (Axis.Ref.MinRefPt <> AppGlobals.MinDoubleLimit) Then dataMin = SpecialFunctions.Minimum(dataMin, Axis.Ref.MinRefPt)
         If Axis.Ref.MajorType = 3 Then
             ' With MajorType 3, the tick positions come from explicit lists. Only the first and
             ' last entries widen the range, so the lists are expected in ascending order and
@@ -108,26 +108,26 @@ Partial Module PlotHelpers
         End If
         Select Case Axis.Scale
             Case 1
-                If Axis.Ref.MinPlot = -1.7E+308 Then
+                If Axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
                     Axis.Ref.Minimum = dataMin
                 Else
                     Axis.Ref.Minimum = Axis.Ref.MinPlot
                     locked = 1
                 End If
-                If Axis.Ref.MaxPlot = -1.7E+308 Then
+                If Axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                     Axis.Ref.Maximum = dataMax
                 Else
                     Axis.Ref.Maximum = Axis.Ref.MaxPlot
                     locked = locked + 2
                 End If
             Case 2
-                If Axis.Ref.MinPlot = -1.7E+308 Then
+                If Axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
                     Axis.Ref.Minimum = dataMin
                 Else
                     Axis.Ref.Minimum = Axis.Ref.MinPlot
                     locked = 1
                 End If
-                If Axis.Ref.MaxPlot = -1.7E+308 Then
+                If Axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                     Axis.Ref.Maximum = dataMax
                 Else
                     Axis.Ref.Maximum = Axis.Ref.MaxPlot

@@ -62,7 +62,7 @@ Partial Module PlotHelpers
                     AppGlobals.DataSettings.UsePrevious = 0
                 End If
             Case ChartStructures.Def.Lines.Original, ChartStructures.Def.Lines.Mean
-                stats.RSquared = -1.7E+308
+                stats.RSquared = AppGlobals.MinDoubleLimit
                 ' The sums of two end and two start coordinates double both differences, so the
                 ' ratio equals the midpoint slope. A zero X difference leaves the slope at 0.
                 stats.Slope = dataSet.Curves(curve).EndPoint1.X + dataSet.Curves(curve).EndPoint2.X - dataSet.Curves(curve).StartPoint1.X - dataSet.Curves(curve).StartPoint2.X

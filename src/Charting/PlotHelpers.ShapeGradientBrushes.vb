@@ -78,7 +78,7 @@ Partial Module PlotHelpers
 
         ' Text that is not a number gives -1.7E+308, so callers can tell a failed parse from a
         ' parsed 0.
-        If IsNumeric(text) = True Then Return CDbl(text) Else Return -1.7E+308
+        If IsNumeric(text) = True Then Return CDbl(text) Else Return AppGlobals.MinDoubleLimit
 
     End Function
 

@@ -139,7 +139,7 @@ Public Function DoubleToStringOrEmpty(ByVal DblNum As Double) As String
     ' Matches the marker ParseAbsoluteDouble returns for non-numeric text, so invalid input shows
     ' as an empty box. Since valid results pass through Abs, they never equal this negative
     ' marker.
-    If DblNum = -1.7E+308 Then
+    If DblNum = AppGlobals.MinDoubleLimit Then
         DoubleToStringOrEmpty = ""
     Else
         DoubleToStringOrEmpty = CStr(DblNum)
@@ -161,7 +161,7 @@ Public Function ParseAbsoluteDouble(ByVal StrNum As String) As Double
     If IsNumeric(StrNum) Then
         ParseAbsoluteDouble = Abs(CDbl(StrNum))
     Else
-        ParseAbsoluteDouble = -1.7E+308
+        ParseAbsoluteDouble = AppGlobals.MinDoubleLimit
     End If
 End Function
 

@@ -1037,19 +1037,19 @@ Module PlotHelpers2
         dataBounds.MinMaxFixed = 0   ' initial code -> no Fixed Lines
 
         ' get hard limits for minimum
-        If axis.Ref.MinPlot = -1.7E+308 Then
+        If axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
             dataBounds.InMin = axis.Ref.Minimum
             ' A reference line set below the data minimum lowers the start of the range. Unset
             ' lines and LargeConstant are ignored.
             Select Case axis.Ref.MinLine
-                Case -1.7E+308, AppGlobals.LargeConstant
+                Case AppGlobals.MinDoubleLimit, AppGlobals.LargeConstant
                 Case Else
                     If axis.Ref.MinLine < dataBounds.InMin Then
                         dataBounds.InMin = axis.Ref.MinLine
                     End If
             End Select
             Select Case axis.Ref.MaxLine
-                Case -1.7E+308, AppGlobals.LargeConstant
+                Case AppGlobals.MinDoubleLimit, AppGlobals.LargeConstant
                 Case Else
                     If axis.Ref.MaxLine < dataBounds.InMin Then
                         dataBounds.InMin = axis.Ref.MaxLine
@@ -1063,19 +1063,19 @@ Module PlotHelpers2
         End If
 
         '  get hard limits for maximum
-        If axis.Ref.MaxPlot = -1.7E+308 Then
+        If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
             dataBounds.InMax = axis.Ref.Maximum
             ' In the same way, a reference line set above the data maximum raises the end of the
             ' range.
             Select Case axis.Ref.MinLine
-                Case -1.7E+308, AppGlobals.LargeConstant
+                Case AppGlobals.MinDoubleLimit, AppGlobals.LargeConstant
                 Case Else
                     If axis.Ref.MinLine > dataBounds.InMax Then
                         dataBounds.InMax = axis.Ref.MinLine
                     End If
             End Select
             Select Case axis.Ref.MaxLine
-                Case -1.7E+308, AppGlobals.LargeConstant
+                Case AppGlobals.MinDoubleLimit, AppGlobals.LargeConstant
                 Case Else
                     If axis.Ref.MaxLine > dataBounds.InMax Then
                         dataBounds.InMax = axis.Ref.MaxLine
@@ -1107,8 +1107,8 @@ Module PlotHelpers2
             Next i
         Else
             ' Unfixed ends take X(1) and X(NumTicks), the first and last entries after sorting.
-            If axis.Ref.MinPlot = -1.7E+308 Then
-                If axis.Ref.MaxPlot = -1.7E+308 Then
+            If axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
+                If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                     axis.Ref.Minimum = dataBounds.X(1)
                     axis.Ref.Maximum = dataBounds.X(dataBounds.NumTicks)
                 Else
@@ -1116,7 +1116,7 @@ Module PlotHelpers2
                     axis.Ref.Maximum = axis.Ref.MaxPlot
                 End If
             Else
-                If axis.Ref.MaxPlot = -1.7E+308 Then
+                If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                     axis.Ref.Minimum = axis.Ref.MinPlot
                     axis.Ref.Maximum = dataBounds.X(dataBounds.NumTicks)
                 Else
@@ -1182,8 +1182,8 @@ Module PlotHelpers2
         j = 0
 
         ' ensure that maximum > minimum; switch if needed
-        If (axis.Ref.MinRefPt <> -1.7E+308 _
-                    And axis.Ref.MaxRefPt <> -1.7E+308) Then
+        If (axis.Ref.MinRefPt <> AppGlobals.MinDoubleLimit _
+                    And axis.Ref.MaxRefPt <> AppGlobals.MinDoubleLimit) Then
             If (axis.Ref.MaxRefPt = axis.Ref.MinRefPt) Then
                 axis.Ref.MaxRefPt = axis.Ref.MinRefPt + 0.5
                 axis.Ref.MinRefPt = axis.Ref.MaxRefPt - 1
@@ -1197,9 +1197,9 @@ Module PlotHelpers2
             End If
         End If
 
-        If axis.Ref.MinRefPt = -1.7E+308 Then Bottom = axis.Ref.Minimum Else Bottom = axis.Ref.MinRefPt
+        If axis.Ref.MinRefPt = AppGlobals.MinDoubleLimit Then Bottom = axis.Ref.Minimum Else Bottom = axis.Ref.MinRefPt
 
-        If axis.Ref.MaxRefPt = -1.7E+308 Then Top = axis.Ref.Maximum Else Top = axis.Ref.MaxRefPt
+        If axis.Ref.MaxRefPt = AppGlobals.MinDoubleLimit Then Top = axis.Ref.Maximum Else Top = axis.Ref.MaxRefPt
 
         ' The same one-unit widening applies when the fallback limits make Top equal to Bottom.
         If Top = Bottom Then Top = Bottom + 0.5 : Bottom = Top - 1
@@ -1280,7 +1280,7 @@ Module PlotHelpers2
         Dim dataBounds As MetaRefNumbersType
 
         ' ensure that maximum > minimum; switch if needed
-        If axis.Ref.MinRefPt <> -1.7E+308 And axis.Ref.MaxRefPt <> -1.7E+308 Then
+        If axis.Ref.MinRefPt <> AppGlobals.MinDoubleLimit And axis.Ref.MaxRefPt <> AppGlobals.MinDoubleLimit Then
             If axis.Ref.MaxRefPt = axis.Ref.MinRefPt Then
                 axis.Ref.MaxRefPt = axis.Ref.MinRefPt + 0.5
                 axis.Ref.MinRefPt = axis.Ref.MaxRefPt - 1
@@ -1292,8 +1292,8 @@ Module PlotHelpers2
             End If
         End If
 
-        If axis.Ref.MinRefPt = -1.7E+308 Then Bottom = axis.Ref.Minimum Else Bottom = axis.Ref.MinRefPt
-        If axis.Ref.MaxRefPt = -1.7E+308 Then Top = axis.Ref.Maximum Else Top = axis.Ref.MaxRefPt
+        If axis.Ref.MinRefPt = AppGlobals.MinDoubleLimit Then Bottom = axis.Ref.Minimum Else Bottom = axis.Ref.MinRefPt
+        If axis.Ref.MaxRefPt = AppGlobals.MinDoubleLimit Then Top = axis.Ref.Maximum Else Top = axis.Ref.MaxRefPt
 
         If Top = Bottom Then Top = Bottom + 0.5 : Bottom = Top - 1
 
@@ -1608,12 +1608,12 @@ Module PlotHelpers2
 
             For i = 1 To axis.Ref.MinorCount
                 Inc = True
-                If axis.Ref.MinPlot <> -1.7E+308 Then
+                If axis.Ref.MinPlot <> AppGlobals.MinDoubleLimit Then
                     If axis.Ref.XMinor(i) < axis.Ref.MinPlot Then
                         Inc = False
                     End If
                 End If
-                If axis.Ref.MaxPlot <> -1.7E+308 Then
+                If axis.Ref.MaxPlot <> AppGlobals.MinDoubleLimit Then
                     If axis.Ref.XMinor(i) > axis.Ref.MaxPlot Then
                         Inc = False
                     End If
@@ -1652,8 +1652,8 @@ Module PlotHelpers2
 
         Count = 0
 
-        If axis.Ref.MinPlot = -1.7E+308 Then
-            If axis.Ref.MaxPlot = -1.7E+308 Then
+        If axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
+            If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                 axis.Ref.Minimum = axis.Ref.DataMinNice
                 axis.Ref.Maximum = axis.Ref.DataMaxNice
             Else
@@ -1661,7 +1661,7 @@ Module PlotHelpers2
                 axis.Ref.Maximum = axis.Ref.MaxPlot
             End If
         Else
-            If axis.Ref.MaxPlot = -1.7E+308 Then
+            If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
                 axis.Ref.Minimum = axis.Ref.MinPlot
                 axis.Ref.Maximum = axis.Ref.DataMaxNice
             Else
@@ -1685,10 +1685,10 @@ Module PlotHelpers2
         For Count = 1 To axis.Ref.MajorCount
             X = axis.Ref.XMajor(Count)
             Inc = True
-            If axis.Ref.MinPlot <> -1.7E+308 Then
+            If axis.Ref.MinPlot <> AppGlobals.MinDoubleLimit Then
                 If X < axis.Ref.MinPlot Then Inc = False
             End If
-            If axis.Ref.MaxPlot <> -1.7E+308 Then
+            If axis.Ref.MaxPlot <> AppGlobals.MinDoubleLimit Then
                 If X > axis.Ref.MaxPlot Then Inc = False
             End If
             If Inc Then
@@ -1727,12 +1727,12 @@ Module PlotHelpers2
 
         ' With an automatic lower limit, the axis widens to include a first tick below
         ' DataMinNice. The upper end is handled the same way.
-        If axis.Ref.MinPlot = -1.7E+308 Then
+        If axis.Ref.MinPlot = AppGlobals.MinDoubleLimit Then
             If axis.Ref.RefValue(1) < axis.Ref.DataMinNice Then
                 axis.Ref.Minimum = axis.Ref.RefValue(1)
             End If
         End If
-        If axis.Ref.MaxPlot = -1.7E+308 Then
+        If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
             If axis.Ref.RefValue(i) > axis.Ref.DataMaxNice Then
                 axis.Ref.Maximum = axis.Ref.RefValue(i)
             End If
@@ -1918,7 +1918,7 @@ Module PlotHelpers2
         ElseIf Trim(UCase(text)) = StringTable5.GetResourceId(321850) Then
             ParseNumberOrInfinity = AppGlobals.LargeConstant
         Else
-            ParseNumberOrInfinity = -1.7E+308
+            ParseNumberOrInfinity = AppGlobals.MinDoubleLimit
         End If
     End Function
 
@@ -1964,8 +1964,8 @@ Module PlotHelpers2
                 axis.Ref.MinRefPt = PlotHelpers.ParseDoubleOrSentinel(axis.Ref.MinRefPtStr)
             Case Else
                 ' set reference values to false values
-                axis.Ref.MaxRefPt = -1.7E+308
-                axis.Ref.MinRefPt = -1.7E+308
+                axis.Ref.MaxRefPt = AppGlobals.MinDoubleLimit
+                axis.Ref.MinRefPt = AppGlobals.MinDoubleLimit
         End Select
 
     End Sub

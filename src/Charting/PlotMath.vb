@@ -215,7 +215,7 @@ Namespace Charting
             Dim xi As Double
 
             If fit.NumPoints < 3 Or fit.NumNeighbors < 1 Then
-                EvaluateFit = -1.7E+308
+                EvaluateFit = AppGlobals.MinDoubleLimit
                 Exit Function
             End If
 
@@ -235,7 +235,7 @@ Namespace Charting
             Next k
 
             If hasLeft = 0 Or hasRight = 0 Then
-                EvaluateFit = -1.7E+308
+                EvaluateFit = AppGlobals.MinDoubleLimit
                 Exit Function
             End If
             Call SortRoutines.ArgSortDoubles(fit.NumPoints, distances, nearestOrder)
@@ -504,7 +504,7 @@ Namespace Charting
                 fitted = EvaluateFit(fit, xData, yData)
                 ' Points where the fit returned the missing marker are dropped, so xOut and yOut
                 ' are packed from index 1.
-                If fitted <> -1.7E+308 Then
+                If fitted <> AppGlobals.MinDoubleLimit Then
                     valid = valid + 1
                     xOut(valid) = fit.XValue
                     yOut(valid) = fitted
@@ -613,7 +613,7 @@ Namespace Charting
             For k = 1 To n
                 total = 0.0
                 lowest = 1.7E+308
-                highest = -1.7E+308
+                highest = AppGlobals.MinDoubleLimit
                 count = 0
 
                 For m = lo To hi
@@ -667,7 +667,7 @@ Namespace Charting
             Dim lowLog As Double
 
             ' missing values give a default range
-            If (Math.Abs(low) = Math.Abs(-1.7E+308)) Or (Math.Abs(high) = Math.Abs(-1.7E+308)) Then
+            If (Math.Abs(low) = Math.Abs(AppGlobals.MinDoubleLimit)) Or (Math.Abs(high) = Math.Abs(AppGlobals.MinDoubleLimit)) Then
                 ' -1.7E+308 of either sign marks a missing value.
                 lower = 0.0
                 upper = 1.0
@@ -746,7 +746,7 @@ Namespace Charting
             Dim inUnitRange As Boolean = False
 
             ' missing values give a default range
-            If (Math.Abs(low) = Math.Abs(-1.7E+308)) Or (Math.Abs(high) = Math.Abs(-1.7E+308)) Then
+            If (Math.Abs(low) = Math.Abs(AppGlobals.MinDoubleLimit)) Or (Math.Abs(high) = Math.Abs(AppGlobals.MinDoubleLimit)) Then
                 lower = 0.0
                 upper = 1.0
                 Exit Sub
@@ -877,7 +877,7 @@ Namespace Charting
             Dim logBase As Double
 
             ' missing values give a default range
-            If (Math.Abs(low) = Math.Abs(-1.7E+308)) Or (Math.Abs(high) = Math.Abs(-1.7E+308)) Then
+            If (Math.Abs(low) = Math.Abs(AppGlobals.MinDoubleLimit)) Or (Math.Abs(high) = Math.Abs(AppGlobals.MinDoubleLimit)) Then
                 lower = 0.0
                 upper = 1.0
                 Exit Sub
@@ -1445,7 +1445,7 @@ Namespace Charting
 
             ' accumulate means and centred cross products of the valid points
             For p = 1 To n
-                If Not (xData(p) = -1.7E+308) And Not (yData(p) = -1.7E+308) Then
+                If Not (xData(p) = AppGlobals.MinDoubleLimit) And Not (yData(p) = AppGlobals.MinDoubleLimit) Then
                     count = count + 1
                     xv = xData(p)
                     For k = 1 To degree

@@ -55,7 +55,7 @@ Partial Module HistogramLayout
         ReDim dTemp(size)
         ii = 0
         For i = 1 To size
-            If (data(i) <> -1.7E+308) Then
+            If (data(i) <> AppGlobals.MinDoubleLimit) Then
                 ii = ii + 1
                 dTemp(ii) = data(i)
             End If
@@ -272,8 +272,8 @@ Partial Module HistogramLayout
                 Next
                 h.StdDevs(g) = Math.Sqrt(Sum1 / (Sum2 - 1))
             Else
-                h.Means(g) = -1.7E+308
-                h.StdDevs(g) = -1.7E+308
+                h.Means(g) = AppGlobals.MinDoubleLimit
+                h.StdDevs(g) = AppGlobals.MinDoubleLimit
             End If
         Next
         ReDim h.TotalCount(h.NumGroupsActive)

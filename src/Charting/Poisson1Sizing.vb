@@ -187,17 +187,17 @@ case1:
 badexit:
         With poisson
             .N = -1
-            .AlphaActual = -1.7E+308
-            .Power = -1.7E+308
-            .Beta = -1.7E+308
-            .Mean1 = -1.7E+308
+            .AlphaActual = AppGlobals.MinDoubleLimit
+            .Power = AppGlobals.MinDoubleLimit
+            .Beta = AppGlobals.MinDoubleLimit
+            .Mean1 = AppGlobals.MinDoubleLimit
         End With
 
 endall:
         With poisson
             ' This keeps Beta as the marker instead of computing 1 minus the marker.
-            If (.Power = -1.7E+308) Then
-                .Beta = -1.7E+308
+            If (.Power = AppGlobals.MinDoubleLimit) Then
+                .Beta = AppGlobals.MinDoubleLimit
             Else
                 .Beta = 1 - .Power
             End If
@@ -335,9 +335,9 @@ case1:
 nosol:
         With poisson
             .N = -1
-            .AlphaActual = -1.7E+308
-            .Power = -1.7E+308
-            .Beta = -1.7E+308
+            .AlphaActual = AppGlobals.MinDoubleLimit
+            .Power = AppGlobals.MinDoubleLimit
+            .Beta = AppGlobals.MinDoubleLimit
         End With
         GoTo endall
 case2:
@@ -373,15 +373,15 @@ case2:
 nosol2:
         With poisson
             .N = -1
-            .AlphaActual = -1.7E+308
-            .Power = -1.7E+308
-            .Beta = -1.7E+308
+            .AlphaActual = AppGlobals.MinDoubleLimit
+            .Power = AppGlobals.MinDoubleLimit
+            .Beta = AppGlobals.MinDoubleLimit
         End With
 
 endall:
         With poisson
-            If (.Power = -1.7E+308) Then
-                .Beta = -1.7E+308
+            If (.Power = AppGlobals.MinDoubleLimit) Then
+                .Beta = AppGlobals.MinDoubleLimit
             Else
                 .Beta = 1 - .Power
             End If
@@ -656,8 +656,8 @@ Module PassLogRegSolver
             v1 = 1 - freq1
         End If
         ' -1.7E+308 marks both cut points as not yet found.
-        BCutL = -1.7E+308
-        BCutU = -1.7E+308
+        BCutL = AppGlobals.MinDoubleLimit
+        BCutU = AppGlobals.MinDoubleLimit
     End Sub
 
     Public Sub ComputeSampleSize(ByRef sampleSize As Double, _

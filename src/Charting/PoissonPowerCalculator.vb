@@ -83,16 +83,16 @@ Module PoissonPowerCalculator
                 ' achieved at the chosen size.
                 Call ComputePower(poisson)
             Else
-                .N1 = -1.7E+308
-                .Alpha = -1.7E+308
-                .Power = -1.7E+308
-                .Beta = -1.7E+308
+                .N1 = AppGlobals.MinDoubleLimit
+                .Alpha = AppGlobals.MinDoubleLimit
+                .Power = AppGlobals.MinDoubleLimit
+                .Beta = AppGlobals.MinDoubleLimit
             End If
             
             ' Checking for the sentinel keeps Beta at the sentinel, instead of becoming 1 minus
             ' it, when no size reaches the target.
-            If .Power = -1.7E+308 Then
-                .Beta = -1.7E+308
+            If .Power = AppGlobals.MinDoubleLimit Then
+                .Beta = AppGlobals.MinDoubleLimit
             Else
                 .Beta = 1 - .Power
             End If
@@ -150,14 +150,14 @@ Module PoissonPowerCalculator
                 poisson.N2 = upper
                 Call ComputePower(poisson)
             Else
-                .N2 = -1.7E+308
-                .Alpha = -1.7E+308
-                .Power = -1.7E+308
-                .Beta = -1.7E+308
+                .N2 = AppGlobals.MinDoubleLimit
+                .Alpha = AppGlobals.MinDoubleLimit
+                .Power = AppGlobals.MinDoubleLimit
+                .Beta = AppGlobals.MinDoubleLimit
             End If
             
-            If .Power = -1.7E+308 Then
-                .Beta = -1.7E+308
+            If .Power = AppGlobals.MinDoubleLimit Then
+                .Beta = AppGlobals.MinDoubleLimit
             Else
                 .Beta = 1 - .Power
             End If
@@ -373,12 +373,12 @@ Module PoissonPowerCalculator
                             ' 2 give DeltaA 1.
                             poisson.DeltaA = poisson.RhoA * poisson.Lambda1 - poisson.Lambda1
                         Else
-                            poisson.Alpha = -1.7E+308
-                            poisson.Power = -1.7E+308
-                            poisson.Beta = -1.7E+308
-                            poisson.RhoA = -1.7E+308
-                            poisson.DeltaA = -1.7E+308
-                            poisson.Lambda2 = -1.7E+308
+                            poisson.Alpha = AppGlobals.MinDoubleLimit
+                            poisson.Power = AppGlobals.MinDoubleLimit
+                            poisson.Beta = AppGlobals.MinDoubleLimit
+                            poisson.RhoA = AppGlobals.MinDoubleLimit
+                            poisson.DeltaA = AppGlobals.MinDoubleLimit
+                            poisson.Lambda2 = AppGlobals.MinDoubleLimit
                         End If
                         
                     End With
@@ -428,18 +428,18 @@ Module PoissonPowerCalculator
                             poisson.RhoA = lowerTrial.RhoA
                             poisson.DeltaA = poisson.RhoA * poisson.Lambda1 - poisson.Lambda1
                         Else
-                            poisson.Alpha = -1.7E+308
-                            poisson.Power = -1.7E+308
-                            poisson.Beta = -1.7E+308
-                            poisson.RhoA = -1.7E+308
-                            poisson.DeltaA = -1.7E+308
-                            poisson.Lambda2 = -1.7E+308
+                            poisson.Alpha = AppGlobals.MinDoubleLimit
+                            poisson.Power = AppGlobals.MinDoubleLimit
+                            poisson.Beta = AppGlobals.MinDoubleLimit
+                            poisson.RhoA = AppGlobals.MinDoubleLimit
+                            poisson.DeltaA = AppGlobals.MinDoubleLimit
+                            poisson.Lambda2 = AppGlobals.MinDoubleLimit
                         End If
                         
                     End With
             End Select
-            If poisson.Power = -1.7E+308 Then
-                poisson.Beta = -1.7E+308
+            If poisson.Power = AppGlobals.MinDoubleLimit Then
+                poisson.Beta = AppGlobals.MinDoubleLimit
             Else
                 poisson.Beta = 1 - poisson.Power
             End If

@@ -99,14 +99,14 @@ Module PowerCalculations
                 pPC.T(i).BetaTrial = Beta
                 pPC.T(i).PowerTrial = Power
                 ' Normal approximations give no actual alpha, so it holds the sentinel.
-                pPC.T(i).ActAlpha = -1.7E+308
+                pPC.T(i).ActAlpha = AppGlobals.MinDoubleLimit
 
                 ' Tests 0 and 1 are built only on difference margins, so they are blanked for
                 ' ratio or odds-ratio parameters.
                 If pPC.ParmType >= 2 And i <= 1 Then
-                    pPC.T(i).BetaTrial = -1.7E+308
-                    pPC.T(i).PowerTrial = -1.7E+308
-                    pPC.T(i).ActAlpha = -1.7E+308
+                    pPC.T(i).BetaTrial = AppGlobals.MinDoubleLimit
+                    pPC.T(i).PowerTrial = AppGlobals.MinDoubleLimit
+                    pPC.T(i).ActAlpha = AppGlobals.MinDoubleLimit
                 End If
             End If
         Next i
@@ -202,12 +202,12 @@ Module PowerCalculations
 
                 pPC.T(j).BetaTrial = Beta
                 pPC.T(j).PowerTrial = Power
-                pPC.T(j).ActAlpha = -1.7E+308
+                pPC.T(j).ActAlpha = AppGlobals.MinDoubleLimit
 
                 If pPC.ParmType >= 2 And j <= 1 Then
-                    pPC.T(j).BetaTrial = -1.7E+308
-                    pPC.T(j).PowerTrial = -1.7E+308
-                    pPC.T(j).ActAlpha = -1.7E+308
+                    pPC.T(j).BetaTrial = AppGlobals.MinDoubleLimit
+                    pPC.T(j).PowerTrial = AppGlobals.MinDoubleLimit
+                    pPC.T(j).ActAlpha = AppGlobals.MinDoubleLimit
                 End If
             End If
         Next j
@@ -329,15 +329,15 @@ Module PowerCalculations
 
                     pPC.T(j).BetaTrial = Beta
                     pPC.T(j).PowerTrial = Power
-                    pPC.T(j).ActAlpha = -1.7E+308
+                    pPC.T(j).ActAlpha = AppGlobals.MinDoubleLimit
 
                     ' For odds-ratio parameters test 7 has no statistic, because
                     ' ComputeTestStatistics gives it the sentinel. Its results are blanked to
                     ' match.
                     If pPC.ParmType = 3 And j = 7 Then
-                        pPC.T(j).BetaTrial = -1.7E+308
-                        pPC.T(j).PowerTrial = -1.7E+308
-                        pPC.T(j).ActAlpha = -1.7E+308
+                        pPC.T(j).BetaTrial = AppGlobals.MinDoubleLimit
+                        pPC.T(j).PowerTrial = AppGlobals.MinDoubleLimit
+                        pPC.T(j).ActAlpha = AppGlobals.MinDoubleLimit
                     End If
 
                 End If
@@ -350,13 +350,13 @@ Module PowerCalculations
                     Case 1
                         Call ExactTestMath2.ComputeExactProbability(CInt(Nr), CInt(Ns), pP2.P1H1.Value, pP2.P2, pP2.Alpha, pPC.T(0).PowerTrial)
                         pPC.T(0).BetaTrial = 1 - pPC.T(0).PowerTrial
-                        pPC.T(0).ActAlpha = -1.7E+308
+                        pPC.T(0).ActAlpha = AppGlobals.MinDoubleLimit
                     Case 2
                         ' Swapping the groups and their proportions lets the same routine evaluate
                         ' the opposite direction.
                         Call ExactTestMath2.ComputeExactProbability(CInt(Ns), CInt(Nr), pP2.P2, pP2.P1H1.Value, pP2.Alpha, pPC.T(0).PowerTrial)
                         pPC.T(0).BetaTrial = 1 - pPC.T(0).PowerTrial
-                        pPC.T(0).ActAlpha = -1.7E+308
+                        pPC.T(0).ActAlpha = AppGlobals.MinDoubleLimit
                     Case Else
                         PPow.N1 = Nr
                         PPow.N2 = Ns
@@ -369,13 +369,13 @@ Module PowerCalculations
                         pPC.T(0).BetaTrial = 1 - PPow.Power
                         pPC.T(0).PowerTrial = PPow.Power
                         pPC.T(0).ActAlpha = PPow.ActAlpha
-                        pPC.T(0).ZCrit = -1.7E+308
+                        pPC.T(0).ZCrit = AppGlobals.MinDoubleLimit
 
                 End Select
             Else
-                pPC.T(0).PowerTrial = -1.7E+308
-                pPC.T(0).BetaTrial = -1.7E+308
-                pPC.T(0).ActAlpha = -1.7E+308
+                pPC.T(0).PowerTrial = AppGlobals.MinDoubleLimit
+                pPC.T(0).BetaTrial = AppGlobals.MinDoubleLimit
+                pPC.T(0).ActAlpha = AppGlobals.MinDoubleLimit
             End If
 
             'Now set up for all other tests.
@@ -453,7 +453,7 @@ Module PowerCalculations
 
                     For k As Integer = 1 To pPC.NumTests
                         ' A test whose statistic is the sentinel for this table adds nothing.
-                        If pPC.T(k).ZCalc <> -1.7E+308 And pPC.T(k).Active Then
+                        If pPC.T(k).ZCalc <> AppGlobals.MinDoubleLimit And pPC.T(k).Active Then
                             Dim yy As Integer = 0
 
                             ' AltHypo 1 rejects in the lower tail and 2 in the upper tail; any
@@ -520,7 +520,7 @@ Module PowerCalculations
         Select Case pPC.SolveFor
             Case 2
                 ' A missing upper margin defaults to P2.
-                If Mean(7, Nx) = -1.7E+308 Then Mean(7, Nx) = pP2.P2
+                If Mean(7, Nx) = AppGlobals.MinDoubleLimit Then Mean(7, Nx) = pP2.P2
 
                 ' When solving for the proportion, P1 starts at the midpoint of (0, P2) or (P2, 1)
                 ' depending on Search. P2 = 0.4 gives 0.2 or 0.7.
@@ -535,7 +535,7 @@ Module PowerCalculations
 
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(23, Nx), pP2.P2, pP2.P1H0L.Value, ErrorCode)
             Case Else
-                If Mean(7, Nx) = -1.7E+308 Then Mean(7, Nx) = pP2.P2
+                If Mean(7, Nx) = AppGlobals.MinDoubleLimit Then Mean(7, Nx) = pP2.P2
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(1, Nx), pP2.P2, pP2.P1H1.Value, ErrorCode)
 
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(7, Nx), pP2.P2, pP2.P1H0U.Value, ErrorCode)
@@ -602,8 +602,8 @@ Module PowerCalculations
                     pPC.T(pPC.WhichTest).PowerTrial = 0
                 Else
                     pPC.T(pPC.WhichTest).Active = 0
-                    pPC.T(pPC.WhichTest).ActAlpha = -1.7E+308
-                    pPC.T(pPC.WhichTest).PowerTrial = -1.7E+308
+                    pPC.T(pPC.WhichTest).ActAlpha = AppGlobals.MinDoubleLimit
+                    pPC.T(pPC.WhichTest).PowerTrial = AppGlobals.MinDoubleLimit
                 End If
 
         End Select
@@ -611,8 +611,8 @@ Module PowerCalculations
         PowerFunctions.ComputeZCritical(pP2)
 
         ' The sentinels mean no range is reported.
-        Nminimum = -1.7E+308
-        NMaximum = -1.7E+308
+        Nminimum = AppGlobals.MinDoubleLimit
+        NMaximum = AppGlobals.MinDoubleLimit
     End Sub
 
     ''' <summary>
@@ -633,7 +633,7 @@ Module PowerCalculations
         Select Case pPC.SolveFor
             Case 2
                 pP2.P2 = Mean(2, Nx)
-                If Mean(7, Nx) = -1.7E+308 Then Mean(7, Nx) = pP2.P2
+                If Mean(7, Nx) = AppGlobals.MinDoubleLimit Then Mean(7, Nx) = pP2.P2
 
                 If pPC.Search = 0 Then
                     pP2.P1H1.Value = pP2.P2 / 2
@@ -645,7 +645,7 @@ Module PowerCalculations
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(7, Nx), pP2.P2, pP2.P1H0.Value, ErrorCode)
             Case Else
                 pP2.P2 = Mean(2, Nx)
-                If Mean(7, Nx) = -1.7E+308 Then Mean(7, Nx) = pP2.P2
+                If Mean(7, Nx) = AppGlobals.MinDoubleLimit Then Mean(7, Nx) = pP2.P2
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(1, Nx), pP2.P2, pP2.P1H1.Value, ErrorCode)
 
                 Call ProportionMath2.InvertTransform(0, pPC.ParmType, Mean(7, Nx), pP2.P2, pP2.P1H0.Value, ErrorCode)
@@ -696,16 +696,16 @@ Module PowerCalculations
                     pPC.T(pPC.WhichTest).PowerTrial = 0
                 Else
                     pPC.T(pPC.WhichTest).Active = 0
-                    pPC.T(pPC.WhichTest).ActAlpha = -1.7E+308
-                    pPC.T(pPC.WhichTest).PowerTrial = -1.7E+308
+                    pPC.T(pPC.WhichTest).ActAlpha = AppGlobals.MinDoubleLimit
+                    pPC.T(pPC.WhichTest).PowerTrial = AppGlobals.MinDoubleLimit
                 End If
 
         End Select
 
         PowerFunctions.ComputeZCritical(pP2)
 
-        Nminimum = -1.7E+308
-        NMaximum = -1.7E+308
+        Nminimum = AppGlobals.MinDoubleLimit
+        NMaximum = AppGlobals.MinDoubleLimit
     End Sub
 
     ''' <summary>
@@ -776,8 +776,8 @@ Module PowerCalculations
                             pPC.T(x).PowerTrial = 0
                         Else
                             pPC.T(x).Active = 0
-                            pPC.T(x).ActAlpha = -1.7E+308
-                            pPC.T(x).PowerTrial = -1.7E+308
+                            pPC.T(x).ActAlpha = AppGlobals.MinDoubleLimit
+                            pPC.T(x).PowerTrial = AppGlobals.MinDoubleLimit
                         End If
                     Case 3, 4
                         pPC.T(x).Active = 1
@@ -818,9 +818,9 @@ Module PowerCalculations
 
         ComputeCriticalValues(pP2)
 
-        NMaximum = -1.7E+308
+        NMaximum = AppGlobals.MinDoubleLimit
 
-        Nminimum = -1.7E+308
+        Nminimum = AppGlobals.MinDoubleLimit
     End Sub
 
     ''' <summary>
@@ -1062,7 +1062,7 @@ Module PowerCalculations
 
         NumValid = 0
         For k = 1 To Count
-            If Values(k) <> -1.7E+308 Then
+            If Values(k) <> AppGlobals.MinDoubleLimit Then
                 NumValid = NumValid + 1
                 Valid(NumValid) = Values(k)
             End If
@@ -1462,7 +1462,7 @@ Module PowerCalculations
         ' Every statistic starts as the sentinel. It stays the sentinel when the test is inactive
         ' or its standard error is zero, so no value from an earlier table survives.
         For k As Integer = 0 To pPC.NumTests
-            pPC.T(k).ZCalc = -1.7E+308
+            pPC.T(k).ZCalc = AppGlobals.MinDoubleLimit
         Next
 
         If pPC.T(0).Active Then
@@ -1579,7 +1579,7 @@ Module PowerCalculations
                     Stats.Psi = pP2.P1H0.OddsRatio
                     ' Test 7 has no odds-ratio statistic. The sentinel matches the blanking of
                     ' test 7 for ParmType 3 in ComputeExactPowerTrials.
-                    pPC.T(7).ZCalc = -1.7E+308
+                    pPC.T(7).ZCalc = AppGlobals.MinDoubleLimit
             End Select
         End If
     End Sub

@@ -126,8 +126,8 @@ Module PowerCalculator
         ' Needs Alpha, N1 and N2 from this row, so it must stay after them.
         ComputeCriticalValues(M1Sim, TSim)
 
-        M1Sim.Old1 = -1.7E+308
-        M1Sim.Old2 = -1.7E+308
+        M1Sim.Old1 = AppGlobals.MinDoubleLimit
+        M1Sim.Old2 = AppGlobals.MinDoubleLimit
 
         ' All four components receive this row's design before their mixture means are estimated
         ' below.
@@ -155,14 +155,14 @@ Module PowerCalculator
         If (M1Sim.Mean1 < 0) Then
             M1Sim.EqUpper = M1Sim.EqLower
             M1Sim.EqLower = M1Sim.Mean1
-            If (M1Sim.EqUpper = -1.7E+308) Then
+            If (M1Sim.EqUpper = AppGlobals.MinDoubleLimit) Then
                 M1Sim.EqUpper = Math.Abs(M1Sim.EqLower)
             Else
                 M1Sim.EqUpper = Math.Abs(M1Sim.EqUpper)
             End If
         Else
             M1Sim.EqUpper = M1Sim.Mean1
-            If (M1Sim.EqLower = -1.7E+308) Then
+            If (M1Sim.EqLower = AppGlobals.MinDoubleLimit) Then
                 M1Sim.EqLower = -(Math.Abs(M1Sim.EqUpper))
             Else
                 M1Sim.EqLower = -(Math.Abs(M1Sim.EqLower))
@@ -219,7 +219,7 @@ Module PowerCalculator
 
         ' Too-small samples return the sentinel, which every caller tests before counting a trial.
         If ((N1 + N2 < 3) Or (N1 < 1) Or (N2 < 1)) Then
-            z = -1.7E+308
+            z = AppGlobals.MinDoubleLimit
             Return
         End If
         Dim t1 As Integer = 1
@@ -361,7 +361,7 @@ Module PowerCalculator
         ' When every value is tied, the correction equals the whole variance and sigma is 0. The
         ' sentinel is returned instead of dividing by zero. The Not (> 0) form also catches NaN.
         If Not (mw.wnsigma > 0.0) Then
-            z = -1.7E+308
+            z = AppGlobals.MinDoubleLimit
             Exit Sub
         End If
         mw.Z = (mw.SumRanks(Choose) - mw.Wnmean(Choose)) / mw.wnsigma
@@ -420,7 +420,7 @@ Module PowerCalculator
             Case 0
 
                 If (NMean1 + NMean2 < 3 Or NMean1 < 1 Or NMean2 < 1) Then
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
 
@@ -455,13 +455,13 @@ Module PowerCalculator
                 If (Ss1 > 0) Then
                     Xs1 = (y1 - y2 - D0) / Ss1
                 Else
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                 End If
                 Exit Sub
 
             Case 1
                 If (NMean1 + NMean2 < 3 Or NMean1 < 1 Or NMean2 < 1) Then
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 y1 = 0
@@ -500,12 +500,12 @@ Module PowerCalculator
                 If (Se > 0) Then
                     Xs1 = (y1 - y2 - D0) / Se
                 Else
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                 End If
                 Exit Sub
             Case 2
                 If (NMean1 + NMean2 < 3 Or NMean1 < 1 Or NMean2 < 1) Then
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Dim oops As Integer = 0
@@ -577,15 +577,15 @@ Module PowerCalculator
                     If (Ss1 > 0) Then
                         Xs1 = (m(1).TMean - m(2).TMean - D0) / Ss1
                     Else
-                        Xs1 = -1.7E+308
+                        Xs1 = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                 End If
                 Exit Sub
             Case 3
                 If (NMean1 + NMean2 < 3 Or NMean1 < 1 Or NMean2 < 1) Then
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Dim oops = 0
@@ -650,10 +650,10 @@ Module PowerCalculator
                     If (Se > 0) Then
                         Xs1 = (m(1).TMean - m(2).TMean - D0) / Se
                     Else
-                        Xs1 = -1.7E+308
+                        Xs1 = AppGlobals.MinDoubleLimit
                     End If
                 Else
-                    Xs1 = -1.7E+308
+                    Xs1 = AppGlobals.MinDoubleLimit
                 End If
                 Exit Sub
             Case 4
@@ -738,7 +738,7 @@ CentralMoment:
                             ' A trial counts only when both values from ComputeBounds are valid.
                             ' It rejects only when the first value and the negated second value
                             ' both exceed the critical magnitude.
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 If ((Xsimtrial > (Math.Abs(M1Sim.Xa))) And ((-Nu) > Math.Abs(M1Sim.Xa))) Then Power_est(tj) = Power_est(tj) + 1
                             End If
@@ -746,7 +746,7 @@ CentralMoment:
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
                             ' An invalid null trial leaves the case early; the power count above
                             ' is already taken.
-                            If ((Xsimtrial = -1.7E+308) Or (Nu = -1.7E+308)) Then Exit Select
+                            If ((Xsimtrial = AppGlobals.MinDoubleLimit) Or (Nu = AppGlobals.MinDoubleLimit)) Then Exit Select
 
                             Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                             If ((Xsimtrial > (Math.Abs(M1Sim.Xa))) And ((-Nu) > Math.Abs(M1Sim.Xa))) Then
@@ -757,7 +757,7 @@ CentralMoment:
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
                             ' Tests 1 and 3 get their df per trial in Xstar1. Below 1 no t
                             ' quantile is formed and the trial is not counted.
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
 
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 Xstar = SpecialFunctions2.StudentTQuantile(M1Sim.Alpha1, Xstar1)
@@ -765,7 +765,7 @@ CentralMoment:
                             End If
                             Icol = 1
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 Xstar = SpecialFunctions2.StudentTQuantile(M1Sim.Alpha1, Xstar1)
                                 If ((Xsimtrial > (Math.Abs(Xstar))) And ((-Nu) > (Math.Abs(Xstar)))) Then
@@ -775,7 +775,7 @@ CentralMoment:
                         Case 2
                             Icol = 2
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 ' Test 2 compares with the fixed Xg, though Xstar1 must still be
                                 ' at least 1.
@@ -783,7 +783,7 @@ CentralMoment:
                             End If
                             Icol = 2
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 If ((Xsimtrial > (Math.Abs(M1Sim.Xg))) And ((-Nu) > (Math.Abs(M1Sim.Xg)))) Then
                                     Alpha_est(tj) = Alpha_est(tj) + 1
@@ -792,14 +792,14 @@ CentralMoment:
                         Case 3
                             Icol = 3
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 Xstar = SpecialFunctions2.StudentTQuantile(M1Sim.Alpha1, Xstar1)
                                 If ((Xsimtrial > (Math.Abs(Xstar))) And ((-Nu) > (Math.Abs(Xstar)))) Then Power_est(tj) = Power_est(tj) + 1
                             End If
                             Icol = 3
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) And (Xstar1 >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) And (Xstar1 >= 1)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 Xstar = SpecialFunctions2.StudentTQuantile(M1Sim.Alpha1, Xstar1)
                                 If ((Xsimtrial > (Math.Abs(Xstar))) And ((-Nu) > (Math.Abs(Xstar)))) Then Alpha_est(tj) = Alpha_est(tj) + 1
@@ -807,13 +807,13 @@ CentralMoment:
                         Case 4
                             Icol = 4
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If (Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308) Then
+                            If (Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 If ((Xsimtrial > Math.Abs(M1Sim.Za)) And ((-Nu) > Math.Abs(M1Sim.Za))) Then Power_est(tj) = Power_est(tj) + 1
                             End If
                             Icol = 4
                             StatisticsCalculator.ComputeBounds(Icol, Nmeans1, Nmeans2, M1Sim.EqLower, M1Sim.EqUpper, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, Nu, TSim.Trim_Renamed, Xstar1)
-                            If ((Xsimtrial <> -1.7E+308) And (Nu <> -1.7E+308)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Nu <> AppGlobals.MinDoubleLimit)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 If ((Xsimtrial > (Math.Abs(M1Sim.Za))) And ((-Nu) > (Math.Abs(M1Sim.Za)))) Then Alpha_est(tj) = Alpha_est(tj) + 1
                             End If
@@ -831,20 +831,20 @@ CentralMoment:
                     M1Sim.H.PowerTrial(tj) = CDbl(CDbl(Power_est(tj)) / CDbl(Power_Trials(tj)))
                     M1Sim.H.BetaTrial(tj) = 1 - M1Sim.H.PowerTrial(tj)
                 Else
-                    M1Sim.H.BetaTrial(tj) = -1.7E+308
-                    M1Sim.H.PowerTrial(tj) = -1.7E+308
+                    M1Sim.H.BetaTrial(tj) = AppGlobals.MinDoubleLimit
+                    M1Sim.H.PowerTrial(tj) = AppGlobals.MinDoubleLimit
                 End If
                 If (Alpha_Trials(tj) > 0) Then
                     M1Sim.H.AlphaTrial(tj) = CDbl(CDbl(Alpha_est(tj)) / CDbl(Alpha_Trials(tj)))
                 Else
-                    M1Sim.H.AlphaTrial(tj) = -1.7E+308
+                    M1Sim.H.AlphaTrial(tj) = AppGlobals.MinDoubleLimit
                 End If
             Next tj
         Else
             For tj = 0 To TSim.NumTests - 1
-                M1Sim.H.BetaTrial(tj) = -1.7E+308
-                M1Sim.H.PowerTrial(tj) = -1.7E+308
-                M1Sim.H.AlphaTrial(tj) = -1.7E+308
+                M1Sim.H.BetaTrial(tj) = AppGlobals.MinDoubleLimit
+                M1Sim.H.PowerTrial(tj) = AppGlobals.MinDoubleLimit
+                M1Sim.H.AlphaTrial(tj) = AppGlobals.MinDoubleLimit
             Next tj
         End If
     End Sub
@@ -865,7 +865,7 @@ CentralMoment:
         ReDim mw.SumRanks(2)
 
         If ((N1 + N2 < 3) Or (N1 < 1) Or (N2 < 1)) Then
-            z = -1.7E+308
+            z = AppGlobals.MinDoubleLimit
             Return
         End If
         Dim t1 As Integer = 1
@@ -984,7 +984,7 @@ CentralMoment:
         mw.wnsigma = mw.Wnmean(Choose) * mw.N(k) / 6.0
         mw.wnsigma = Math.Sqrt(Math.Abs(mw.wnsigma - mw.N(Choose) * mw.N(k) * mw.Multiplicity / 12.0 / nt / (nt - 1.0)))
         If Not (mw.wnsigma > 0.0) Then
-            z = -1.7E+308
+            z = AppGlobals.MinDoubleLimit
             Exit Sub
         End If
         mw.Z = (mw.SumRanks(Choose) - mw.Wnmean(Choose)) / mw.wnsigma
@@ -1082,7 +1082,7 @@ CentralMoment:
                         Case 0
                             Icol = 0
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If (Xsimtrial <> -1.7E+308) Then
+                            If (Xsimtrial <> AppGlobals.MinDoubleLimit) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 Select Case TSim.AltHypo
                                     Case 2
@@ -1101,7 +1101,7 @@ CentralMoment:
 
                             Icol = 0
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If (Xsimtrial = -1.7E+308) Then Exit Select
+                            If (Xsimtrial = AppGlobals.MinDoubleLimit) Then Exit Select
 
                             Alpha_Trials(tj) = Alpha_Trials(tj) + 1
 
@@ -1117,7 +1117,7 @@ CentralMoment:
                         Case 1
                             Icol = 1 '            icol is the output column
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 ' The critical value comes from this trial's df in Xstar; Nu only
                                 ' holds that quantile here.
@@ -1134,7 +1134,7 @@ CentralMoment:
 
                             Icol = 1
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If Not ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then Exit Select
+                            If Not ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then Exit Select
 
                             Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                             Nu = SpecialFunctions2.StudentTQuantile(ASim.Alpha1, Xstar)
@@ -1152,7 +1152,7 @@ CentralMoment:
                             Icol = 2 '                icol is the output column
 
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 Nu = SpecialFunctions2.StudentTQuantile(ASim.Alpha1, Xstar)
                                 Select Case TSim.AltHypo
@@ -1167,7 +1167,7 @@ CentralMoment:
 
                             Icol = 2
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 Nu = SpecialFunctions2.StudentTQuantile(ASim.Alpha1, Xstar)
                                 Select Case TSim.AltHypo
@@ -1183,7 +1183,7 @@ CentralMoment:
                         Case 3
                             Icol = 3 '                icol is the output column
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 Nu = SpecialFunctions2.StudentTQuantile(ASim.Alpha1, Xstar)
                                 Select Case TSim.AltHypo
@@ -1197,7 +1197,7 @@ CentralMoment:
                             End If
                             Icol = 3
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If ((Xsimtrial <> -1.7E+308) And (Xstar >= 1)) Then
+                            If ((Xsimtrial <> AppGlobals.MinDoubleLimit) And (Xstar >= 1)) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 Nu = SpecialFunctions2.StudentTQuantile(ASim.Alpha1, Xstar)
                                 Select Case TSim.AltHypo
@@ -1213,7 +1213,7 @@ CentralMoment:
                         Case 4
                             Icol = 4
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M1Array, M1YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If (Xsimtrial <> -1.7E+308) Then
+                            If (Xsimtrial <> AppGlobals.MinDoubleLimit) Then
                                 Power_Trials(tj) = Power_Trials(tj) + 1
                                 ' Test 4 compares against the normal quantile at Alpha1.
                                 Nu = SpecialFunctions2.NormalQuantileIterative(ASim.Alpha1)
@@ -1228,7 +1228,7 @@ CentralMoment:
                             End If
                             Icol = 4
                             ComputeTestStatistic(Icol, Nmeans1, Nmeans2, S1, M0Array, M0YArray, TSim.AltHypo, Xsimtrial, TSim.Trim_Renamed, Xstar)
-                            If (Xsimtrial <> -1.7E+308) Then
+                            If (Xsimtrial <> AppGlobals.MinDoubleLimit) Then
                                 Alpha_Trials(tj) = Alpha_Trials(tj) + 1
                                 Nu = SpecialFunctions2.NormalQuantileIterative(ASim.Alpha1)
                                 Select Case TSim.AltHypo
@@ -1258,8 +1258,8 @@ CentralMoment:
                     ASim.H.BetaTrial(tj) = CDbl(CDbl(Power_est(tj)) / CDbl(Power_Trials(tj)))
                     ASim.H.PowerTrial(tj) = 1 - ASim.H.BetaTrial(tj)
                 Else
-                    ASim.H.BetaTrial(tj) = -1.7E+308
-                    ASim.H.PowerTrial(tj) = -1.7E+308
+                    ASim.H.BetaTrial(tj) = AppGlobals.MinDoubleLimit
+                    ASim.H.PowerTrial(tj) = AppGlobals.MinDoubleLimit
                 End If
                 If (Alpha_Trials(tj) > 0) Then
                     ' The null counts are inverted the same way: non-rejections over trials,
@@ -1267,14 +1267,14 @@ CentralMoment:
                     ' inside the region gives 0.06.
                     ASim.H.AlphaTrial(tj) = 1 - (CDbl(Alpha_est(tj) / CDbl(Alpha_Trials(tj))))
                 Else
-                    ASim.H.AlphaTrial(tj) = -1.7E+308
+                    ASim.H.AlphaTrial(tj) = AppGlobals.MinDoubleLimit
                 End If
             Next tj
         Else
             For tj = 0 To TSim.NumTests - 1
-                ASim.H.BetaTrial(tj) = -1.7E+308
-                ASim.H.PowerTrial(tj) = -1.7E+308
-                ASim.H.AlphaTrial(tj) = -1.7E+308
+                ASim.H.BetaTrial(tj) = AppGlobals.MinDoubleLimit
+                ASim.H.PowerTrial(tj) = AppGlobals.MinDoubleLimit
+                ASim.H.AlphaTrial(tj) = AppGlobals.MinDoubleLimit
             Next tj
         End If
     End Sub
@@ -1312,8 +1312,8 @@ CentralMoment:
         M1Sim.Power = 1 - M1Sim.Beta
         SetCriticalAlpha(M1Sim, TSim)
 
-        M1Sim.Old1 = -1.7E+308
-        M1Sim.Old2 = -1.7E+308
+        M1Sim.Old1 = AppGlobals.MinDoubleLimit
+        M1Sim.Old2 = AppGlobals.MinDoubleLimit
 
         PowerSimulator.CopyDesignToComponents(M1Sim, TSim.Sim2(0))
         PowerSimulator.CopyDesignToComponents(M1Sim, TSim.Sim2(1))

@@ -168,8 +168,8 @@ Partial Module PowerCalculator2
         End If
         ' The sentinel is passed through as it is, because 1 minus it would become a huge positive
         ' value.
-        If stats.StdDev = -1.7E+308 Then
-            stats.ConfidenceLevel = -1.7E+308
+        If stats.StdDev = AppGlobals.MinDoubleLimit Then
+            stats.ConfidenceLevel = AppGlobals.MinDoubleLimit
         Else
             stats.ConfidenceLevel = 1.0 - stats.StdDev
         End If

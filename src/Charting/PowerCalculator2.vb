@@ -115,8 +115,8 @@ Partial Module PowerCalculator2
         current.Finish = 0
         current.iter = 0
         ' These near-minimum sentinels mark the previous search values as not yet set.
-        current.Old1 = -1.7E+308
-        current.Old2 = -1.7E+308
+        current.Old1 = AppGlobals.MinDoubleLimit
+        current.Old2 = AppGlobals.MinDoubleLimit
         If current.Alpha <= 0.0 Then current.Alpha = 0.05
         If current.OR0 <= 0.0 Then current.OR0 = 1.0
         If current.OR1 <= 0.0 Then current.OR1 = 1.1
@@ -293,7 +293,7 @@ Partial Module PowerCalculator2
             Else
                 ' The near-minimum sentinel keeps a one-sided design from ever passing a
                 ' lower-bound test.
-                zLower = -1.7E+308
+                zLower = AppGlobals.MinDoubleLimit
             End If
         Else
             ' The pooled estimate is a root of a quadratic in the cell fractions. The design 2
@@ -305,7 +305,7 @@ Partial Module PowerCalculator2
             If zUpper > 0.0 Then
                 zUpper = Sqrt(total) * (fracCD - ratio * fracBD) / zUpper
             Else
-                zUpper = -1.7E+308
+                zUpper = AppGlobals.MinDoubleLimit
             End If
             If (design = 2) Then
                 pooledInv = -fracCD + invRatioSq * (fracBD + fracC + fracC) + Sqrt(Abs((fracCD - invRatioSq * fracBD) ^ 2 + 4.0 * invRatioSq * fracC * fracB))
@@ -315,10 +315,10 @@ Partial Module PowerCalculator2
                 If zLower > 0.0 Then
                     zLower = Sqrt(total) * (fracCD - invRatio * fracBD) / zLower
                 Else
-                    zLower = -1.7E+308
+                    zLower = AppGlobals.MinDoubleLimit
                 End If
             Else
-                zLower = -1.7E+308
+                zLower = AppGlobals.MinDoubleLimit
             End If
         End If
     End Sub

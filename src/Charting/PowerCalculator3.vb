@@ -131,7 +131,7 @@ Namespace Charting
                     tests.T(tests.WhichTest).BetaTrial = betaValue
                     tests.T(tests.WhichTest).PowerTrial = powerValue
                     ' The approximation gives no attained alpha.
-                    tests.T(tests.WhichTest).ActAlpha = -1.7E+308
+                    tests.T(tests.WhichTest).ActAlpha = AppGlobals.MinDoubleLimit
                 End If
             Else
                 If tests.T(0).Active Then
@@ -141,7 +141,7 @@ Namespace Charting
                             exactN2 = CInt(size2)
                             ExactTestMath2.ComputeExactProbability(exactN1, exactN2, scenario.P1H1.Value, scenario.P2, scenario.Alpha, tests.T(0).PowerTrial)
                             tests.T(0).BetaTrial = 1 - tests.T(0).PowerTrial
-                            tests.T(0).ActAlpha = -1.7E+308
+                            tests.T(0).ActAlpha = AppGlobals.MinDoubleLimit
                         Case 2
                             exactN2 = CInt(size2)
                             exactN1 = CInt(size1)
@@ -150,7 +150,7 @@ Namespace Charting
                             ' alternative.
                             ExactTestMath2.ComputeExactProbability(exactN2, exactN1, scenario.P2, scenario.P1H1.Value, scenario.Alpha, tests.T(0).PowerTrial)
                             tests.T(0).BetaTrial = 1 - tests.T(0).PowerTrial
-                            tests.T(0).ActAlpha = -1.7E+308
+                            tests.T(0).ActAlpha = AppGlobals.MinDoubleLimit
                         Case 3
                             exactParams.N1 = size1
                             exactParams.N2 = size2
@@ -163,13 +163,13 @@ Namespace Charting
                             tests.T(0).BetaTrial = 1 - exactParams.Power
                             tests.T(0).PowerTrial = exactParams.Power
                             tests.T(0).ActAlpha = exactParams.ActAlpha
-                            tests.T(0).ZCrit = -1.7E+308
+                            tests.T(0).ZCrit = AppGlobals.MinDoubleLimit
                     End Select
                 Else
                     ' Sentinels mark test 0 as not computed.
-                    tests.T(0).PowerTrial = -1.7E+308
-                    tests.T(0).BetaTrial = -1.7E+308
-                    tests.T(0).ActAlpha = -1.7E+308
+                    tests.T(0).PowerTrial = AppGlobals.MinDoubleLimit
+                    tests.T(0).BetaTrial = AppGlobals.MinDoubleLimit
+                    tests.T(0).ActAlpha = AppGlobals.MinDoubleLimit
                 End If
                 If tests.WhichTest > 0 Then
                     testIndex = tests.WhichTest
@@ -227,7 +227,7 @@ Namespace Charting
                             End If
                             ComputeTestStatistics(count1, count2, n1, n2, scenario, tests)
                             ' A table whose statistic is undefined never counts as a rejection.
-                            If tests.T(tests.WhichTest).ZCalc <> -1.7E+308 And tests.T(tests.WhichTest).Active Then
+                            If tests.T(tests.WhichTest).ZCalc <> AppGlobals.MinDoubleLimit And tests.T(tests.WhichTest).Active Then
                                 rejected = 0
                                 Select Case scenario.AltHypo
                                     Case 1
@@ -305,8 +305,8 @@ Namespace Charting
             ProportionMath.ComputeProportionInterval(tests.CC, tests.CC1, tests.UseR, scenario.M, scenario.P1H1.Value, scenario.P2, inputs(6, column), scenario.N1, scenario.N2, scenario.M1, scenario.M2)
             scenario.Power = 1 - scenario.Beta
             ComputeCriticalZ(scenario)
-            old1 = -1.7E+308
-            old2 = -1.7E+308
+            old1 = AppGlobals.MinDoubleLimit
+            old2 = AppGlobals.MinDoubleLimit
         End Sub
         ''' <summary>
         ''' Keeps the sign: the lower and two-sided cases give a negative critical value, and the
@@ -347,7 +347,7 @@ Namespace Charting
             cells.Rho = tests.ZeroValue
             ExactOddsMath.UpdateCellTotals(cells)
             Dim difference As Double = cells.Epsilon - cells.Zeta
-            tests.T(tests.WhichTest).ZCalc = -1.7E+308
+            tests.T(tests.WhichTest).ZCalc = AppGlobals.MinDoubleLimit
             If tests.T(1).Active Then
                 standardError = PowerCalculations.ComputeStandardError(cells.Eta, cells.Eta, cells.Theta2, cells.Gamma, -1)
                 ' The difference is negated, so the sign follows Zeta - Epsilon.

@@ -303,8 +303,8 @@ Module PowerCalculator4
 		params.N = values(6, column)
 		If params.N < 1 Then params.N = 1
 		
-		params.Old1 = -1.7E+308
-		params.Old2 = -1.7E+308
+		params.Old1 = AppGlobals.MinDoubleLimit
+		params.Old2 = AppGlobals.MinDoubleLimit
 		' Called last so that every input row has been loaded before the split.
 		AllocateSample(params, settings)
 		

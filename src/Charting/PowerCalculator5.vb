@@ -204,7 +204,7 @@ Module PowerCalculator5
 			power = 1 - beta
 		Else
 			' With no error degrees of freedom left, the result is zero power.
-			prop2.Lambda = -1.7E+308
+			prop2.Lambda = AppGlobals.MinDoubleLimit
 			beta = 1.0
 			power = 0.0
 		End If
@@ -223,8 +223,8 @@ Module PowerCalculator5
 		prop2.R2(0) = gridValues(4, row)
 		' Counts all predictors plus one; Df2 is later N minus this.
 		prop2.NumDF = prop2.NumVars(0) + prop2.NumVars(1) + prop2.NumVars(2) + 1.0
-		resultA = -1.7E+308
-		resultB = -1.7E+308
+		resultA = AppGlobals.MinDoubleLimit
+		resultB = AppGlobals.MinDoubleLimit
 	End Sub
 
 End Module

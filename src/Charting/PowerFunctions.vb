@@ -30,7 +30,7 @@ Module PowerFunctions
                 P2.P2 = DTAR(2, CurrentStudy)
                 ' A missing H0 entry is replaced by P2 and written back into DTAR, so later reads
                 ' of row 7 see that default.
-                If DTAR(7, CurrentStudy) = (-1.7E+308) Then DTAR(7, CurrentStudy) = P2.P2
+                If DTAR(7, CurrentStudy) = (AppGlobals.MinDoubleLimit) Then DTAR(7, CurrentStudy) = P2.P2
                 Select Case Passed.Search
                     ' When solving for the H1 proportion, the search starts at the midpoint of the
                     ' range below or above P2. With P2 = 0.4 that is 0.2 for the first search or
@@ -44,7 +44,7 @@ Module PowerFunctions
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(7, CurrentStudy), P2.P2, P2.P1H0.Value, sctr)
             Case Else
                 P2.P2 = DTAR(2, CurrentStudy)
-                If DTAR(7, CurrentStudy) = (-1.7E+308) Then DTAR(7, CurrentStudy) = P2.P2
+                If DTAR(7, CurrentStudy) = (AppGlobals.MinDoubleLimit) Then DTAR(7, CurrentStudy) = P2.P2
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(1, CurrentStudy), P2.P2, P2.P1H1.Value, sctr)
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(7, CurrentStudy), P2.P2, P2.P1H0.Value, sctr)
         End Select
@@ -90,8 +90,8 @@ Module PowerFunctions
                                 Passed.T(Tt).PowerTrial = 0
                             Case Else
                                 Passed.T(Tt).Active = 0
-                                Passed.T(Tt).ActAlpha = (-1.7E+308)
-                                Passed.T(Tt).PowerTrial = (-1.7E+308)
+                                Passed.T(Tt).ActAlpha = (AppGlobals.MinDoubleLimit)
+                                Passed.T(Tt).PowerTrial = (AppGlobals.MinDoubleLimit)
                         End Select
                     Next Tt
                 Case Else
@@ -105,8 +105,8 @@ Module PowerFunctions
                                 Passed.T(Tt).PowerTrial = 0
                             Case Else
                                 Passed.T(Tt).Active = 0
-                                Passed.T(Tt).ActAlpha = (-1.7E+308)
-                                Passed.T(Tt).PowerTrial = (-1.7E+308)
+                                Passed.T(Tt).ActAlpha = (AppGlobals.MinDoubleLimit)
+                                Passed.T(Tt).PowerTrial = (AppGlobals.MinDoubleLimit)
                         End Select
                     Next Tt
             End Select
@@ -127,8 +127,8 @@ Module PowerFunctions
                             Passed.T(Passed.WhichTest).PowerTrial = 0
                         Case Else
                             Passed.T(Passed.WhichTest).Active = 0
-                            Passed.T(Passed.WhichTest).ActAlpha = (-1.7E+308)
-                            Passed.T(Passed.WhichTest).PowerTrial = (-1.7E+308)
+                            Passed.T(Passed.WhichTest).ActAlpha = (AppGlobals.MinDoubleLimit)
+                            Passed.T(Passed.WhichTest).PowerTrial = (AppGlobals.MinDoubleLimit)
                     End Select
                 Case Else
                     Select Case Passed.WhichTest
@@ -138,8 +138,8 @@ Module PowerFunctions
                             Passed.T(Passed.WhichTest).PowerTrial = 0
                         Case Else
                             Passed.T(Passed.WhichTest).Active = 0
-                            Passed.T(Passed.WhichTest).ActAlpha = (-1.7E+308)
-                            Passed.T(Passed.WhichTest).PowerTrial = (-1.7E+308)
+                            Passed.T(Passed.WhichTest).ActAlpha = (AppGlobals.MinDoubleLimit)
+                            Passed.T(Passed.WhichTest).PowerTrial = (AppGlobals.MinDoubleLimit)
                     End Select
             End Select
         End If
@@ -163,8 +163,8 @@ Module PowerFunctions
         ComputeCriticalValues(P2)
         ' ActAlpha and Beta are returned as missing; they are known only after the power routines
         ' run.
-        ActAlpha = -1.7E+308
-        Beta = -1.7E+308
+        ActAlpha = AppGlobals.MinDoubleLimit
+        Beta = AppGlobals.MinDoubleLimit
     End Sub
     'Calculation of the Z and T critical values
     Public Sub ComputeCriticalValues(ByRef P2 As SampleSizeTypes.P2Type)
@@ -224,7 +224,7 @@ Module PowerFunctions
         ' Every statistic starts as missing, so an inactive or undefined test is skipped for this
         ' table.
         For Tt = 0 To Passed.NumTests
-            Passed.T(Tt).ZCalc = (-1.7E+308)
+            Passed.T(Tt).ZCalc = (AppGlobals.MinDoubleLimit)
         Next Tt
         If Passed.T(1).Active Then
             SE = PowerCalculations.ComputeStandardError(Cells.Eta, Cells.Eta, Cells.Theta2, Cells.Gamma, -1)
@@ -433,12 +433,12 @@ Module PowerFunctions
                     End Select
                     PTA.T(Tests).BetaTrial = TT
                     PTA.T(Tests).PowerTrial = Zt
-                    PTA.T(Tests).ActAlpha = (-1.7E+308)
+                    PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                     ' With odds-ratio input, test 7 is always reported as missing here.
                     If PTA.ParmType = 3 And Tests = 7 Then
-                        PTA.T(Tests).BetaTrial = (-1.7E+308)
-                        PTA.T(Tests).PowerTrial = (-1.7E+308)
-                        PTA.T(Tests).ActAlpha = (-1.7E+308)
+                        PTA.T(Tests).BetaTrial = (AppGlobals.MinDoubleLimit)
+                        PTA.T(Tests).PowerTrial = (AppGlobals.MinDoubleLimit)
+                        PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                     End If
                 End If
             Next Tests
@@ -514,7 +514,7 @@ Module PowerFunctions
                     For Tests = 0 To PTA.NumTests
                         ' A test whose statistic is missing for this table is left out of both
                         ' sums, so that table never counts as significant for it.
-                        If (PTA.T(Tests).ZCalc <> (-1.7E+308)) And PTA.T(Tests).Active Then
+                        If (PTA.T(Tests).ZCalc <> (AppGlobals.MinDoubleLimit)) And PTA.T(Tests).Active Then
                             Significant = 0
                             Select Case P2.AltHypo
                                 Case 1
@@ -547,15 +547,15 @@ Module PowerFunctions
                 ' ZCalc here is whatever the last enumerated table (X1 = N1, X2 = N2) left behind.
                 ' A test whose statistic is undefined at that table is therefore reported as
                 ' missing even if other tables counted.
-                If PTA.T(Tests).Active And (PTA.T(Tests).ZCalc <> (-1.7E+308)) Then
+                If PTA.T(Tests).Active And (PTA.T(Tests).ZCalc <> (AppGlobals.MinDoubleLimit)) Then
                     PTA.T(Tests).BetaTrial = 1 - PTA.T(Tests).PowerTrial
                     ' Rounding in the summed exponentials can push the total slightly above 1, so
                     ' actual alpha is capped there.
                     If PTA.T(Tests).ActAlpha > 1 Then PTA.T(Tests).ActAlpha = 1
                 Else
-                    PTA.T(Tests).BetaTrial = (-1.7E+308)
-                    PTA.T(Tests).PowerTrial = (-1.7E+308)
-                    PTA.T(Tests).ActAlpha = (-1.7E+308)
+                    PTA.T(Tests).BetaTrial = (AppGlobals.MinDoubleLimit)
+                    PTA.T(Tests).PowerTrial = (AppGlobals.MinDoubleLimit)
+                    PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                 End If
             Next Tests
         End If
@@ -604,8 +604,8 @@ Module PowerFunctions
         Dim DiffHat As Double
 
         For Tt = 0 To Passed.NumTests
-            Passed.T(Tt).ZCalcU = (-1.7E+308)
-            Passed.T(Tt).ZCalcL = (-1.7E+308)
+            Passed.T(Tt).ZCalcU = (AppGlobals.MinDoubleLimit)
+            Passed.T(Tt).ZCalcL = (AppGlobals.MinDoubleLimit)
         Next Tt
         If Passed.T(0).Active Then
             ' Tests 0 and 2 take their error from the pooled Eta, tests 1 and 3 from the separate
@@ -758,7 +758,7 @@ Module PowerFunctions
                 ' Odds-ratio input gives test 7 no statistic, so it is skipped for every table.
                 Case Else
                     Stats.Psi = P2.P1H0U.OddsRatio
-                    Passed.T(7).ZCalcU = (-1.7E+308)
+                    Passed.T(7).ZCalcU = (AppGlobals.MinDoubleLimit)
             End Select
             Stats.Parameters.Kappa = Cells.Kappa
             Stats.Parameters.Lambda = Cells.Lambda
@@ -775,7 +775,7 @@ Module PowerFunctions
                     Passed.T(7).ZCalcL = -Stats.Tau 'Adjust the Directionality of the one sided alpha
                 Case Else
                     Stats.Psi = P2.P1H0L.OddsRatio
-                    Passed.T(7).ZCalcL = (-1.7E+308)
+                    Passed.T(7).ZCalcL = (AppGlobals.MinDoubleLimit)
             End Select
         End If
     End Sub
@@ -933,11 +933,11 @@ Module PowerFunctions
                     BetaVal = 1 - Power
                     PTA.T(Tests).BetaTrial = BetaVal
                     PTA.T(Tests).PowerTrial = Power
-                    PTA.T(Tests).ActAlpha = (-1.7E+308)
+                    PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                     If PTA.ParmType = 3 And Tests = 7 Then
-                        PTA.T(Tests).BetaTrial = (-1.7E+308)
-                        PTA.T(Tests).PowerTrial = (-1.7E+308)
-                        PTA.T(Tests).ActAlpha = (-1.7E+308)
+                        PTA.T(Tests).BetaTrial = (AppGlobals.MinDoubleLimit)
+                        PTA.T(Tests).PowerTrial = (AppGlobals.MinDoubleLimit)
+                        PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                     End If
                 End If
             Next Tests
@@ -997,7 +997,7 @@ Module PowerFunctions
                     End If
                     ComputeBoundedZStatistics(Row, Col, NRows, NCols, P2, PTA)
                     For Tests = 0 To PTA.NumTests 'NumTests are the number of statistical tests being done on this table
-                        If ((PTA.T(Tests).ZCalcL <> (-1.7E+308)) And (PTA.T(Tests).ZCalcU <> (-1.7E+308))) And PTA.T(Tests).Active Then
+                        If ((PTA.T(Tests).ZCalcL <> (AppGlobals.MinDoubleLimit)) And (PTA.T(Tests).ZCalcU <> (AppGlobals.MinDoubleLimit))) And PTA.T(Tests).Active Then
                             SigHigh = 0
                             SigLow = 0
                             ' For tests 0 to 3, -ZCalcL equals (PHat1 - PHat2 - lower bound)/SE.
@@ -1023,16 +1023,16 @@ Module PowerFunctions
                 Next Col
             Next Row
             For Tests = 0 To PTA.NumTests
-                If PTA.T(Tests).Active And (PTA.T(Tests).ZCalc <> (-1.7E+308)) Then
+                If PTA.T(Tests).Active And (PTA.T(Tests).ZCalc <> (AppGlobals.MinDoubleLimit)) Then
                     PTA.T(Tests).BetaTrial = 1 - PTA.T(Tests).PowerTrial
                     ' Each bound is tested at the full Alpha. The reported actual alpha is the
                     ' larger of the two attained sizes, not their sum.
                     PTA.T(Tests).ActAlpha = SpecialFunctions.Maximum(PTA.T(Tests).ActAlphaL, PTA.T(Tests).ActAlphaU)
                     If PTA.T(Tests).ActAlpha > 1 Then PTA.T(Tests).ActAlpha = 1
                 Else
-                    PTA.T(Tests).BetaTrial = (-1.7E+308)
-                    PTA.T(Tests).PowerTrial = (-1.7E+308)
-                    PTA.T(Tests).ActAlpha = (-1.7E+308)
+                    PTA.T(Tests).BetaTrial = (AppGlobals.MinDoubleLimit)
+                    PTA.T(Tests).PowerTrial = (AppGlobals.MinDoubleLimit)
+                    PTA.T(Tests).ActAlpha = (AppGlobals.MinDoubleLimit)
                 End If
             Next Tests
         End If
@@ -1052,7 +1052,7 @@ Module PowerFunctions
         P2.P2 = DTAR(2, CurrentStudy)
         Select Case Passed.SolveFor
             Case 2
-                If DTAR(7, CurrentStudy) = (-1.7E+308) Then DTAR(7, CurrentStudy) = P2.P2
+                If DTAR(7, CurrentStudy) = (AppGlobals.MinDoubleLimit) Then DTAR(7, CurrentStudy) = P2.P2
                 Select Case Passed.Search
                     Case 0 : P2.P1H1.Value = P2.P2 / 2 'First Search
                     Case Else : P2.P1H1.Value = (1 + P2.P2) / 2 'Second Search
@@ -1063,7 +1063,7 @@ Module PowerFunctions
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(7, CurrentStudy), P2.P2, P2.P1H0U.Value, sctr)
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(23, CurrentStudy), P2.P2, P2.P1H0L.Value, sctr)
             Case Else
-                If DTAR(7, CurrentStudy) = (-1.7E+308) Then DTAR(7, CurrentStudy) = P2.P2
+                If DTAR(7, CurrentStudy) = (AppGlobals.MinDoubleLimit) Then DTAR(7, CurrentStudy) = P2.P2
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(1, CurrentStudy), P2.P2, P2.P1H1.Value, sctr)
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(7, CurrentStudy), P2.P2, P2.P1H0U.Value, sctr)
                 ProportionMath2.InvertTransform(0, Passed.ParmType, DTAR(23, CurrentStudy), P2.P2, P2.P1H0L.Value, sctr)
@@ -1113,8 +1113,8 @@ Module PowerFunctions
                                 Passed.T(Tt).PowerTrial = 0
                             Case Else
                                 Passed.T(Tt).Active = 0
-                                Passed.T(Tt).ActAlpha = (-1.7E+308)
-                                Passed.T(Tt).PowerTrial = (-1.7E+308)
+                                Passed.T(Tt).ActAlpha = (AppGlobals.MinDoubleLimit)
+                                Passed.T(Tt).PowerTrial = (AppGlobals.MinDoubleLimit)
                         End Select
                     Next Tt
                 Case Else
@@ -1128,8 +1128,8 @@ Module PowerFunctions
                                 Passed.T(Tt).PowerTrial = 0
                             Case Else
                                 Passed.T(Tt).Active = 0
-                                Passed.T(Tt).ActAlpha = (-1.7E+308)
-                                Passed.T(Tt).PowerTrial = (-1.7E+308)
+                                Passed.T(Tt).ActAlpha = (AppGlobals.MinDoubleLimit)
+                                Passed.T(Tt).PowerTrial = (AppGlobals.MinDoubleLimit)
                         End Select
                     Next Tt
             End Select
@@ -1147,8 +1147,8 @@ Module PowerFunctions
                             Passed.T(Passed.WhichTest).PowerTrial = 0
                         Case Else
                             Passed.T(Passed.WhichTest).Active = 0
-                            Passed.T(Passed.WhichTest).ActAlpha = (-1.7E+308)
-                            Passed.T(Passed.WhichTest).PowerTrial = (-1.7E+308)
+                            Passed.T(Passed.WhichTest).ActAlpha = (AppGlobals.MinDoubleLimit)
+                            Passed.T(Passed.WhichTest).PowerTrial = (AppGlobals.MinDoubleLimit)
                     End Select
                 Case Else
                     Select Case Passed.WhichTest
@@ -1158,8 +1158,8 @@ Module PowerFunctions
                             Passed.T(Passed.WhichTest).PowerTrial = 0
                         Case Else
                             Passed.T(Passed.WhichTest).Active = 0
-                            Passed.T(Passed.WhichTest).ActAlpha = (-1.7E+308)
-                            Passed.T(Passed.WhichTest).PowerTrial = (-1.7E+308)
+                            Passed.T(Passed.WhichTest).ActAlpha = (AppGlobals.MinDoubleLimit)
+                            Passed.T(Passed.WhichTest).PowerTrial = (AppGlobals.MinDoubleLimit)
                     End Select
             End Select
         End If
@@ -1176,8 +1176,8 @@ Module PowerFunctions
         P2.Power = 1 - P2.Beta
         ' Absolute values, because each side of the equivalence test is checked at the full Alpha.
         ComputeAbsoluteCriticalValues(P2)
-        ActAlpha = -1.7E+308
-        Beta = -1.7E+308
+        ActAlpha = AppGlobals.MinDoubleLimit
+        Beta = AppGlobals.MinDoubleLimit
     End Sub
 #End Region
 

@@ -489,8 +489,8 @@ Friend Module PowerMath
                             sim.H.PowerTrial(testIndex, contrastIndex) = 1 - sim.H.BetaTrial(testIndex, contrastIndex)
                         Else
                             ' -1.7E+308 marks a rate with no counted trial.
-                            sim.H.BetaTrial(testIndex, contrastIndex) = -1.7E+308
-                            sim.H.PowerTrial(testIndex, contrastIndex) = -1.7E+308
+                            sim.H.BetaTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
+                            sim.H.PowerTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
                         End If
                         sim.H.BetaTrial(testIndex, contrastIndex) = sim.H.BetaTrial(testIndex, contrastIndex)
                         sim.H.PowerTrial(testIndex, contrastIndex) = sim.H.PowerTrial(testIndex, contrastIndex)
@@ -509,7 +509,7 @@ Friend Module PowerMath
                         If sim.H.Sim.Al(testIndex).NCount(contrastIndex) > 0 Then
                             sim.H.AlphaTrial(testIndex, contrastIndex) = 1 - sim.H.Sim.Al(testIndex).PCount(contrastIndex) / sim.H.Sim.Al(testIndex).NCount(contrastIndex)
                         Else
-                            sim.H.AlphaTrial(testIndex, contrastIndex) = -1.7E+308
+                            sim.H.AlphaTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
                         End If
                     Next contrastIndex
                     ' Share of null data sets with at least one rejection, the familywise error
@@ -522,9 +522,9 @@ Friend Module PowerMath
             For testIndex = 0 To design.NumTests - 1
                 ' Column 0 is not set here and keeps the 0 from the ReDim above.
                 For contrastIndex As Integer = 1 To design.Con.Iterations + 1
-                    sim.H.BetaTrial(testIndex, contrastIndex) = -1.7E+308
-                    sim.H.PowerTrial(testIndex, contrastIndex) = -1.7E+308
-                    sim.H.AlphaTrial(testIndex, contrastIndex) = -1.7E+308
+                    sim.H.BetaTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
+                    sim.H.PowerTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
+                    sim.H.AlphaTrial(testIndex, contrastIndex) = AppGlobals.MinDoubleLimit
                 Next
             Next
         End If
@@ -611,8 +611,8 @@ Friend Module PowerMath
         ' sim.N.
         ComputeAlphaAdjust(sim.Alpha, design.Alpha1, design.NGroups, design.Con.Iterations, sim.N, sim.Q)
 
-        sim.Old1 = -1.7E+308
-        sim.Old2 = -1.7E+308
+        sim.Old1 = AppGlobals.MinDoubleLimit
+        sim.Old2 = AppGlobals.MinDoubleLimit
 
         For groupIndex = 1 To design.NGroups
             PowerSimulator.CopyDesignToComponentsC(sim, nullGroups(groupIndex))

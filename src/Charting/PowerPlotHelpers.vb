@@ -34,7 +34,7 @@ Module PowerPlotHelpers
         Dim j As Integer
         Dim MaxValue, MeanValue As Double
         Dim MinValue As Double = 1.7E+308
-        MaxValue = -1.7E+308
+        MaxValue = AppGlobals.MinDoubleLimit
         Dim Total As Double
         For j = 1 To Count
             If MinValue > Data(j) Then MinValue = Data(j)
@@ -187,7 +187,7 @@ Module PowerPlotHelpers
                 ' are filled.
                 XX = PassChartCalculator.ResolveStep(MxM.HortAxis, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.HortAxis, p))
                 YY = PassChartCalculator.ResolveStep(MxM.SolveFor, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.SolveFor, p))
-                If XX <> -1.7E+308 And YY <> -1.7E+308 And XXX <> -1.7E+308 Then
+                If XX <> AppGlobals.MinDoubleLimit And YY <> AppGlobals.MinDoubleLimit And XXX <> AppGlobals.MinDoubleLimit Then
                     ChartInfo.NumRows = ChartInfo.NumRows + 1
                     With XYData(ChartInfo.NumRows)
                         .X = XX
@@ -316,7 +316,7 @@ Module PowerPlotHelpers
                     PlotArray(5, jI1) = MxM.Combo
                 ElseIf MxM.Mdl.MultipleDDiffTerm = 0 Then
                     ' This sets the missing-value marker where the other plots store 1.
-                    PlotArray(5, jI1) = -1.7E+308
+                    PlotArray(5, jI1) = AppGlobals.MinDoubleLimit
                 Else
                     PlotArray(5, jI1) = MxM.Mdl.Term(MxM.Mdl.MultipleDDiffTerm).DDiffCombo(MxM.Combo)
                 End If
@@ -325,7 +325,7 @@ Module PowerPlotHelpers
                 Dim XX, YY As Double
                 XX = PassChartCalculator.ResolveStep(MxM.HortAxis, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.HortAxis, jI1))
                 YY = PassChartCalculator.ResolveStep(MxM.SolveFor, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.SolveFor, jI1))
-                If XX <> -1.7E+308 And YY <> -1.7E+308 And XXX <> -1.7E+308 Then
+                If XX <> AppGlobals.MinDoubleLimit And YY <> AppGlobals.MinDoubleLimit And XXX <> AppGlobals.MinDoubleLimit Then
                     ChartInfo.NumRows = ChartInfo.NumRows + 1
                     With XYData(ChartInfo.NumRows)
                         .X = XX
@@ -459,7 +459,7 @@ Module PowerPlotHelpers
                 Dim XX, YY As Double
                 XX = PassChartCalculator.ResolveStep(MxM.HortAxis, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.HortAxis, jI1))
                 YY = PassChartCalculator.ResolveStep(MxM.SolveFor, 3, MxM.P(pn).PowerDisplay, PlotArray(MxM.SolveFor, jI1))
-                If XX <> -1.7E+308 And YY <> -1.7E+308 And XXX <> -1.7E+308 Then
+                If XX <> AppGlobals.MinDoubleLimit And YY <> AppGlobals.MinDoubleLimit And XXX <> AppGlobals.MinDoubleLimit Then
                     ChartInfo.NumRows = ChartInfo.NumRows + 1
                     With XYData(ChartInfo.NumRows)
                         .X = XX
@@ -530,7 +530,7 @@ Module PowerPlotHelpers
                 VV = CDbl(StatTransferBridge.ReadVariableValue(ValType, SpreadsheetFrm))
                 ' An empty cell is read as -1.7E+308 and stored as 0. It is still counted below,
                 ' so it pulls the means toward zero rather than being left out.
-                If VV = -1.7E+308 Then VV = 0.0# ' For Empty Cells
+                If VV = AppGlobals.MinDoubleLimit Then VV = 0.0# ' For Empty Cells
                 MxM.Mdl.Matrix_Renamed(i, RowWk) = VV
             Next
         Next

@@ -511,7 +511,7 @@ ReDim matrix(settings.NGroups, settings.NGroups + 1)
 For groupRow = 1 To settings.NGroups
 ' Each diagonal cell (g, g+1) gets the -1.7E+308 missing marker, because a group is never compared
 ' with itself.
-matrix(groupRow, groupRow + 1) = -1.7E+308
+matrix(groupRow, groupRow + 1) = AppGlobals.MinDoubleLimit
 matrix(groupRow, 1) = groupDataB(groupRow, index).Mean
 groupLabels(groupRow) = groupDataB(groupRow, index).Label
 Next groupRow
@@ -524,7 +524,7 @@ If groupRow <> groupCol Then
 matrix(groupRow, groupCol + 1) = simResults(index).H.PowerTrial(settings.TestType, groupRow, groupCol)
 ' Only real values get their sign flipped. Negating the -1.7E+308 missing marker would turn it
 ' into a huge positive number that no longer matches the marker.
-If matrix(groupRow, groupCol + 1) <> -1.7E+308 Then
+If matrix(groupRow, groupCol + 1) <> AppGlobals.MinDoubleLimit Then
 If simResults(index).H.Status(groupRow, groupCol) <> 0 Then
 ' A negative power value marks a pair whose Status is nonzero. The printed magnitude is unchanged;
 ' only the sign carries the status.
@@ -712,7 +712,7 @@ minValue = 2
 For groupRow = 1 To settings.NGroups - 1
 For groupCol = groupRow + 1 To settings.NGroups
 ratio = simResults(resIdx).H.PowerTrial(settings.TestType, groupRow, groupCol)
-If ratio <> -1.7E+308 Then
+If ratio <> AppGlobals.MinDoubleLimit Then
 validCount = validCount + 1
 meanValue = meanValue + ratio
 If ratio > maxValue Then maxValue = ratio
@@ -724,9 +724,9 @@ If validCount >= 1 Then
 meanValue = meanValue / validCount
 Else
 ' With no valid pair, all three cells get the missing marker rather than showing 0, -1 or 2.
-meanValue = -1.7E+308
-maxValue = -1.7E+308
-minValue = -1.7E+308
+meanValue = AppGlobals.MinDoubleLimit
+maxValue = AppGlobals.MinDoubleLimit
+minValue = AppGlobals.MinDoubleLimit
 End If
 cells(12) = FormattingHelpers.FormatNumeric(meanValue, AppGlobals.LabelsB(settings.DecimalRptProbs))
 cells(13) = FormattingHelpers.FormatNumeric(minValue, AppGlobals.LabelsB(settings.DecimalRptProbs))
@@ -825,7 +825,7 @@ minValue = 2
 For groupRow = 1 To settings.NGroups - 1
 For groupCol = groupRow + 1 To settings.NGroups
 ratio = simResults(resIdx).H.AlphaTrial(settings.TestType, groupRow, groupCol)
-If ratio <> -1.7E+308 Then
+If ratio <> AppGlobals.MinDoubleLimit Then
 validCount = validCount + 1
 meanValue = meanValue + ratio
 If ratio > maxValue Then maxValue = ratio
@@ -836,9 +836,9 @@ Next groupRow
 If validCount >= 1 Then
 meanValue = meanValue / validCount
 Else
-meanValue = -1.7E+308
-maxValue = -1.7E+308
-minValue = -1.7E+308
+meanValue = AppGlobals.MinDoubleLimit
+maxValue = AppGlobals.MinDoubleLimit
+minValue = AppGlobals.MinDoubleLimit
 End If
 cells(7) = FormattingHelpers.FormatNumeric(meanValue, AppGlobals.LabelsB(settings.DecimalRptProbs))
 cells(8) = FormattingHelpers.FormatNumeric(minValue, AppGlobals.LabelsB(settings.DecimalRptProbs))

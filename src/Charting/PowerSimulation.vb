@@ -212,8 +212,8 @@ Module PowerSimulation
                                 Sim.H.PowerTrial(Tst, i, jj) = 1 - Sim.H.BetaTrial(Tst, i, jj)
                             Else
                                 ' -1.7E+308 is the module's marker for a value with no result.
-                                Sim.H.BetaTrial(Tst, i, jj) = -1.7E+308
-                                Sim.H.PowerTrial(Tst, i, jj) = -1.7E+308
+                                Sim.H.BetaTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
+                                Sim.H.PowerTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
                             End If
 
                             Sim.H.BetaTrial(Tst, jj, i) = Sim.H.BetaTrial(Tst, i, jj)
@@ -237,7 +237,7 @@ Module PowerSimulation
                                 ' For null data, alpha is the complement of the PCount share.
                                 Sim.H.AlphaTrial(Tst, i, jj) = 1 - Sim.H.Sim.Al(Tst).PCount(i, jj) / Sim.H.Sim.Al(Tst).NCount(i, jj)
                             Else
-                                Sim.H.AlphaTrial(Tst, i, jj) = -1.7E+308
+                                Sim.H.AlphaTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
                             End If
                         Next jj
                     Next i
@@ -254,9 +254,9 @@ Module PowerSimulation
             For i = 0 To PInfo.NGroups
 
                 For jj = 0 To PInfo.NGroups
-                    Sim.H.BetaTrial(Tst, i, jj) = -1.7E+308
-                    Sim.H.PowerTrial(Tst, i, jj) = -1.7E+308
-                    Sim.H.AlphaTrial(Tst, i, jj) = -1.7E+308
+                    Sim.H.BetaTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
+                    Sim.H.PowerTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
+                    Sim.H.AlphaTrial(Tst, i, jj) = AppGlobals.MinDoubleLimit
                 Next jj
             Next i
         Next
@@ -329,8 +329,8 @@ Module PowerSimulation
         ' Q is sized 0..25.
         ReDim Sim.Q(Sim.NumQs)
         Call OneWayPassCalc.ComputeCategoryProbabilities(Sim.Alpha, (PInfo.NGroups), Sim.N(0), Sim.Q)
-        Sim.Old1 = -1.7E+308
-        Sim.Old2 = -1.7E+308
+        Sim.Old1 = AppGlobals.MinDoubleLimit
+        Sim.Old2 = AppGlobals.MinDoubleLimit
         For i = 1 To PInfo.NGroups
             Call PowerSimulator.CopyDesignToComponentsB(Sim, Summary0(i))
             Call PowerSimulator.CopyDesignToComponentsB(Sim, Summary1(i))
@@ -537,7 +537,7 @@ Module PowerSimulation
                             Call RankTests.ComputeAnovaStatistic(PInfo.NGroups, Data1S, Sim.N, F)
                             ' A statistic returned as -1.7E+308 could not be computed, so that
                             ' trial is left out of both counts.
-                            If F <> -1.7E+308 Then
+                            If F <> AppGlobals.MinDoubleLimit Then
                                 NumTrials1(Tst) = NumTrials1(Tst) + 1
                                 ' NumRejects counts statistics below the bound, i.e.
                                 ' non-rejections; with set 1 data their share is beta.
@@ -545,18 +545,18 @@ Module PowerSimulation
                             End If
 
                             Call RankTests.ComputeAnovaStatistic(PInfo.NGroups, Data0S, Sim.N, F)
-                            If F <> -1.7E+308 Then
+                            If F <> AppGlobals.MinDoubleLimit Then
                                 NumTrials0(Tst) = NumTrials0(Tst) + 1
                                 If F < Sim.FRatio0 Then NumRejects0(Tst) = NumRejects0(Tst) + 1
                             End If
                         Case 1
                             Call RankTests.ComputeKruskalWallis(PInfo.NGroups, Data1S, Sim.N, F)
-                            If F <> -1.7E+308 Then
+                            If F <> AppGlobals.MinDoubleLimit Then
                                 NumTrials1(Tst) = NumTrials1(Tst) + 1
                                 If F < Sim.CS0 Then NumRejects1(Tst) = NumRejects1(Tst) + 1
                             End If
                             Call RankTests.ComputeKruskalWallis(PInfo.NGroups, Data0S, Sim.N, F)
-                            If F <> -1.7E+308 Then
+                            If F <> AppGlobals.MinDoubleLimit Then
                                 NumTrials0(Tst) = NumTrials0(Tst) + 1
                                 If F < Sim.CS0 Then NumRejects0(Tst) = NumRejects0(Tst) + 1
                             End If
@@ -585,24 +585,24 @@ Module PowerSimulation
                     Sim.H.BetaTrial(Tst) = NumRejects1(Tst) / NumTrials1(Tst)
                     Sim.H.PowerTrial(Tst) = 1 - Sim.H.BetaTrial(Tst)
                 Else
-                    Sim.H.BetaTrial(Tst) = -1.7E+308
-                    Sim.H.PowerTrial(Tst) = -1.7E+308
+                    Sim.H.BetaTrial(Tst) = AppGlobals.MinDoubleLimit
+                    Sim.H.PowerTrial(Tst) = AppGlobals.MinDoubleLimit
                 End If
                 If NumTrials0(Tst) > 0 Then
                     ' For null data the share at or above the bound is the simulated alpha, e.g.
                     ' 190 of 200 below gives 0.05.
                     Sim.H.AlphaTrial(Tst) = 1 - NumRejects0(Tst) / NumTrials0(Tst)
                 Else
-                    Sim.H.AlphaTrial(Tst) = -1.7E+308
+                    Sim.H.AlphaTrial(Tst) = AppGlobals.MinDoubleLimit
                 End If
             Next Tst
             Exit Sub
         End If
 
         For Tst As Integer = 0 To PInfo.NumTests - 1
-            Sim.H.BetaTrial(Tst) = -1.7E+308
-            Sim.H.PowerTrial(Tst) = -1.7E+308
-            Sim.H.AlphaTrial(Tst) = -1.7E+308
+            Sim.H.BetaTrial(Tst) = AppGlobals.MinDoubleLimit
+            Sim.H.PowerTrial(Tst) = AppGlobals.MinDoubleLimit
+            Sim.H.AlphaTrial(Tst) = AppGlobals.MinDoubleLimit
         Next Tst
     End Sub
     Public Sub InitializeFRatioSimulationInputs(ByRef Data0(,) As Double, ByRef Data1(,) As Double, _
@@ -660,8 +660,8 @@ Module PowerSimulation
         ' The bounds depend on the total N(0), so they come after all group sizes are set.
         Call OneWayPassCalc.ComputePassBoundA(Sim.Alpha, (PInfo.NGroups), Sim.N(0), Sim.FRatio0, PInfo.CFlag)
         Call OneWayPassCalc.ComputePassBoundB(Sim.Alpha, (PInfo.NGroups), Sim.CS0, PInfo.CFlag)
-        Sim.Old1 = -1.7E+308
-        Sim.Old2 = -1.7E+308
+        Sim.Old1 = AppGlobals.MinDoubleLimit
+        Sim.Old2 = AppGlobals.MinDoubleLimit
         For i = 1 To PInfo.NGroups
             Call PowerSimulator.CopyDesignToComponents(Sim, Summary0(i))
             Call PowerSimulator.CopyDesignToComponents(Sim, Summary1(i))
@@ -773,8 +773,8 @@ Module PowerSimulation
         If Beta > 1 Then
             Beta = 1
         End If
-        ParmIn = -1.7E+308
-        ParmOut = -1.7E+308
+        ParmIn = AppGlobals.MinDoubleLimit
+        ParmOut = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

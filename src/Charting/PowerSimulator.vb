@@ -54,8 +54,8 @@ Module PowerSimulator
         ' each trial draws 12.
         Call ComputeCriticalValues(SimM1.Alpha, SimM1.Alpha1, SimM1.N1, SimM1.Xa, SimM1.CSLow, SimM1.CSHi, PassT)
         ' Same marker value that RunPowerTrials stores when no trial ran.
-        SimM1.Old1 = -1.7E+308
-        SimM1.Old2 = -1.7E+308
+        SimM1.Old1 = AppGlobals.MinDoubleLimit
+        SimM1.Old2 = AppGlobals.MinDoubleLimit
 
         ' Must run after X is filled and before EstimateMixtureMean, which reads the component
         ' parameters written here.
@@ -413,9 +413,9 @@ Module PowerSimulator
             For J = 0 To PassT.NumTests - 1
                 ' With no trials run, every rate is set to the -1.7E+308 marker instead of
                 ' dividing by zero.
-                SimM1.H.BetaTrial(J) = -1.7E+308
-                SimM1.H.PowerTrial(J) = -1.7E+308
-                SimM1.H.AlphaTrial(J) = -1.7E+308
+                SimM1.H.BetaTrial(J) = AppGlobals.MinDoubleLimit
+                SimM1.H.PowerTrial(J) = AppGlobals.MinDoubleLimit
+                SimM1.H.AlphaTrial(J) = AppGlobals.MinDoubleLimit
             Next J
         End If
     End Sub
@@ -461,8 +461,8 @@ Module PowerSimulator
         SimM1.Power = 1.0# - SimM1.Beta
 
         Call ComputeCriticalValues(SimM1.Alpha, SimM1.Alpha1, SimM1.N1, SimM1.Xa, SimM1.CSLow, SimM1.CSHi, PassT)
-        SimM1.Old1 = -1.7E+308
-        SimM1.Old2 = -1.7E+308
+        SimM1.Old1 = AppGlobals.MinDoubleLimit
+        SimM1.Old2 = AppGlobals.MinDoubleLimit
 
         Call CopyDesignToComponents(SimM1, PassT.Sim(0))
         Call CopyDesignToComponents(SimM1, PassT.Sim(1))

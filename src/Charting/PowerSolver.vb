@@ -207,8 +207,8 @@ DONEI:
         End Select
         copy6 = value6
         complement = 1 - value6
-        lowerValue = -1.7E+308
-        upperValue = -1.7E+308
+        lowerValue = AppGlobals.MinDoubleLimit
+        upperValue = AppGlobals.MinDoubleLimit
     End Sub
 
 End Module

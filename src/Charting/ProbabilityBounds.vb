@@ -148,8 +148,8 @@ Module ProbabilityBounds
         ComputeLowerBound(alpha, tailProb, n1, n2, df, criticalValue, lowerBound, upperBound, sd1, sd2, stdError, settings)
         ' Results start at the same near-minimum Double that SearchSampleSize writes when no size
         ' is found.
-        result1 = -1.7E+308
-        result2 = -1.7E+308
+        result1 = AppGlobals.MinDoubleLimit
+        result2 = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

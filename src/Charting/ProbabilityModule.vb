@@ -85,8 +85,8 @@ Module ProbabilityModule
         If RSquared >= 0.999999999 Then
             RSquared = 0.999999999
         End If
-        Lower = -1.7E+308
-        Upper = -1.7E+308
+        Lower = AppGlobals.MinDoubleLimit
+        Upper = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

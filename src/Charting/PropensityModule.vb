@@ -41,8 +41,8 @@ Module PropensityModule
         Alpha = Params(6, Row)
         Power = Params(7, Row)
         Beta = 1 - Power
-        Lower = -1.7E+308
-        Upper = -1.7E+308
+        Lower = AppGlobals.MinDoubleLimit
+        Upper = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

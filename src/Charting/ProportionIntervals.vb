@@ -60,8 +60,8 @@ Module ProportionIntervals
 
         ' This overload marks "no root" with -1.7E+308. Callers compare the returned roots against
         ' that value.
-        root1 = -1.7E+308
-        root2 = -1.7E+308
+        root1 = AppGlobals.MinDoubleLimit
+        root2 = AppGlobals.MinDoubleLimit
         If a = 0 Then
             If b = 0 Then Exit Sub
             root1 = -c / b
@@ -88,9 +88,9 @@ Module ProportionIntervals
         Dim prob, df1, df2 As Double
 
         With lim
-            .Value = -1.7E+308
-            .Lower = -1.7E+308
-            .Upper = -1.7E+308
+            .Value = AppGlobals.MinDoubleLimit
+            .Lower = AppGlobals.MinDoubleLimit
+            .Upper = AppGlobals.MinDoubleLimit
             ' On rejected input all three fields keep -1.7E+308, which callers test as "no value".
             If n <= 0 Or x < 0 Or x > n Then Exit Sub
 
@@ -400,7 +400,7 @@ Module ProportionIntervals
         If n2 > 0 Then p2 = b / n2
 
         stats.Tau = 0
-        If stats.UpperLimit = -1.7E+308 Then Exit Sub
+        If stats.UpperLimit = AppGlobals.MinDoubleLimit Then Exit Sub
 
         ' The restricted second-group probability under ratio R = UpperLimit solves N*R*p^2 - ((b
         ' + n1)*R + a + n2)*p + (a + b) = 0. The first-group value is R times it.
@@ -410,7 +410,7 @@ Module ProportionIntervals
         SolveQuadratic(qa, qb, qc, root1, root2)
         ' Without a real root, Tau stays 0. The root is clamped to [0, 1] before the first-group
         ' value is derived from it.
-        If root1 = -1.7E+308 Then Exit Sub
+        If root1 = AppGlobals.MinDoubleLimit Then Exit Sub
         If root1 < 0 Then root1 = 0
         If root1 > 1 Then root1 = 1
 
@@ -502,8 +502,8 @@ Module ProportionIntervals
         If qa = 0 Then root2 = root1
 
         Dim p1Restricted As Double
-        If root2 = -1.7E+308 Then
-            p1Restricted = -1.7E+308
+        If root2 = AppGlobals.MinDoubleLimit Then
+            p1Restricted = AppGlobals.MinDoubleLimit
         Else
             ' The clamps to [1e-10, 1 - 1e-10] keep both variances p*(1 - p) positive, so the
             ' divisions below are defined.
@@ -513,7 +513,7 @@ Module ProportionIntervals
             ' p2 = 0.25 give p1 = 0.4, and odds of 0.667 versus 0.333 give a ratio of 2.
             p1Restricted = 1 + root2 * (stats.Psi - 1)
             If p1Restricted = 0 Then
-                p1Restricted = -1.7E+308
+                p1Restricted = AppGlobals.MinDoubleLimit
             Else
                 p1Restricted = root2 * stats.Psi / p1Restricted
                 If p1Restricted > 0.9999999999 Then p1Restricted = 0.9999999999
@@ -838,7 +838,7 @@ Module ProportionIntervals
                     scale = Math.Sqrt(p1 * (1 - p1) / n1 + p2 * (1 - p2) / n2)
                     stat = diff / scale
                 Else
-                    stat = -1.7E+308
+                    stat = AppGlobals.MinDoubleLimit
                 End If
 
             Case 1
@@ -853,7 +853,7 @@ Module ProportionIntervals
                         stat = (diff - delta - 0.5 * (1 / n1 + 1 / n2)) / scale
                     End If
                 Else
-                    stat = -1.7E+308
+                    stat = AppGlobals.MinDoubleLimit
                 End If
 
             Case 3, 103, 203
@@ -913,7 +913,7 @@ Module ProportionIntervals
                     scale = (events2 - n2 * pB) / q2
                     stat = scale / (invRatio * sdRoot)
                 Else
-                    stat = -1.7E+308
+                    stat = AppGlobals.MinDoubleLimit
                 End If
 
             Case 8
@@ -955,7 +955,7 @@ Module ProportionIntervals
                     scale = (events2 - n2 * pB) / sdRoot
                     stat = scale / Math.Sqrt(diff)
                 Else
-                    stat = -1.7E+308
+                    stat = AppGlobals.MinDoubleLimit
                 End If
 
             Case 19, 119, 219

@@ -266,8 +266,8 @@ Module ProportionMath
 		ComputePowerBounds(alpha, tailAlpha, proportion1, proportion2, n1, n2, zCritical, center, lowerLimit, upperLimit, settings)
 
 		' The same marker denotes an unavailable result elsewhere in these modules.
-		resultValue1 = -1.7E+308
-		resultValue2 = -1.7E+308
+		resultValue1 = AppGlobals.MinDoubleLimit
+		resultValue2 = AppGlobals.MinDoubleLimit
 	End Sub
 
 End Module

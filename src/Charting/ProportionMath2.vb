@@ -7,8 +7,8 @@ Namespace Charting
         ''' </summary>
         Public Sub TransformEffect(ByRef mode As Integer, ByRef effectType As Integer, ByRef baseline As Double, ByRef effect As Double, ByRef proportion As Double)
             If mode = 0 Then
-                If effect = -1.7E+308 Or baseline = -1.7E+308 Then
-                    proportion = -1.7E+308
+                If effect = AppGlobals.MinDoubleLimit Or baseline = AppGlobals.MinDoubleLimit Then
+                    proportion = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Select Case effectType
@@ -35,9 +35,9 @@ Namespace Charting
         ''' </summary>
         Public Sub TransformEffectPair(ByRef mode As Integer, ByRef effectType As Integer, ByRef baseline As Double, ByRef effect As Double, ByRef lowerProportion As Double, ByRef upperProportion As Double)
             If mode = 0 Then
-                If effect = -1.7E+308 Or baseline = -1.7E+308 Then
-                    lowerProportion = -1.7E+308
-                    upperProportion = -1.7E+308
+                If effect = AppGlobals.MinDoubleLimit Or baseline = AppGlobals.MinDoubleLimit Then
+                    lowerProportion = AppGlobals.MinDoubleLimit
+                    upperProportion = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Select Case effectType
@@ -80,8 +80,8 @@ Namespace Charting
             state.Alpha = criteria(4, row)
             state.Beta = criteria(5, row)
             state.Power = 1 - state.Beta
-            state.Old1 = -1.7E+308
-            state.Old2 = -1.7E+308
+            state.Old1 = AppGlobals.MinDoubleLimit
+            state.Old2 = AppGlobals.MinDoubleLimit
             ' Must run last, because the bounds and critical values depend on P0, N and Alpha set
             ' above.
             ComputeMainResults(state, settings)
@@ -96,8 +96,8 @@ Namespace Charting
             boundFlag = 0
             If mode = 0 Then
                 'Proportion from effect and baseline
-                If effect = -1.7E+308 Then
-                    proportion = -1.7E+308
+                If effect = AppGlobals.MinDoubleLimit Then
+                    proportion = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Select Case effectType
@@ -136,8 +136,8 @@ Namespace Charting
                 End Select
             ElseIf mode = 1 Then
                 'Baseline from effect and proportion
-                If effect = -1.7E+308 Then
-                    baseline = -1.7E+308
+                If effect = AppGlobals.MinDoubleLimit Then
+                    baseline = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Select Case effectType
@@ -167,8 +167,8 @@ Namespace Charting
                 End If
             Else
                 'Effect from baseline and proportion
-                If baseline = -1.7E+308 Or proportion = -1.7E+308 Then
-                    effect = -1.7E+308
+                If baseline = AppGlobals.MinDoubleLimit Or proportion = AppGlobals.MinDoubleLimit Then
+                    effect = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 Select Case effectType
@@ -178,7 +178,7 @@ Namespace Charting
                         effect = proportion - baseline
                     Case 2
                         If baseline = 0 Then
-                            effect = -1.7E+308
+                            effect = AppGlobals.MinDoubleLimit
                         Else
                             effect = proportion / baseline
                         End If
@@ -189,7 +189,7 @@ Namespace Charting
                             effect = proportion / (1 - proportion)
                             effect = effect / (baseline / (1 - baseline))
                         Else
-                            effect = -1.7E+308
+                            effect = AppGlobals.MinDoubleLimit
                         End If
                 End Select
             End If
@@ -485,8 +485,8 @@ Namespace Charting
             ' The exact bounds are computed after the sample size is clamped, because FindQuantile
             ' depends on it.
             ComputeExactBounds(alpha, actualAlpha, sampleSize, p0, bound, lowerBound, upperBound, settings)
-            old1 = -1.7E+308
-            old2 = -1.7E+308
+            old1 = AppGlobals.MinDoubleLimit
+            old2 = AppGlobals.MinDoubleLimit
         End Sub
 
         Public Sub InitializeSearchState(ByRef row As Integer, ByRef criteria As Double(,), ByRef state As SampleSizeTypes.PASSProp1aType, ByRef settings As SampleSizeTypes.PassProp1Type)
@@ -514,8 +514,8 @@ Namespace Charting
             state.Alpha = criteria(4, row)
             state.Beta = criteria(5, row)
             state.Power = 1 - state.Beta
-            state.Old1 = -1.7E+308
-            state.Old2 = -1.7E+308
+            state.Old1 = AppGlobals.MinDoubleLimit
+            state.Old2 = AppGlobals.MinDoubleLimit
             ComputeMainResults(state, settings)
         End Sub
 

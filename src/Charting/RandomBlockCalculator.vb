@@ -582,10 +582,10 @@ Module RandomBlockCalculator
                             End If
                             ' A cell holding -1.7E+308 is not used. Its mirror cell is tried, then
                             ' 0.
-                            If D.VCinMat(K, Col) <> -1.7E+308 Then
+                            If D.VCinMat(K, Col) <> AppGlobals.MinDoubleLimit Then
                                 D.Vc(I, J) = D.VCinMat(K, Col)
                                 D.Vc(J, I) = D.VCinMat(K, Col)
-                            ElseIf D.VCinMat(Col, K) <> -1.7E+308 Then
+                            ElseIf D.VCinMat(Col, K) <> AppGlobals.MinDoubleLimit Then
                                 D.Vc(I, J) = D.VCinMat(Col, K)
                                 D.Vc(J, I) = D.VCinMat(Col, K)
                             Else
@@ -928,7 +928,7 @@ Module RandomBlockCalculator
                     If I <= NumVars Then
                         D.Means(J, I) = RowValues(Values(I).VarNo)
                         ' A cell holding -1.7E+308 is counted as 0.
-                        If D.Means(J, I) = -1.7E+308 Then
+                        If D.Means(J, I) = AppGlobals.MinDoubleLimit Then
                             D.Means(J, I) = 0.0
                         End If
                         D.Means(J, 0) = D.Means(J, 0) + D.Means(J, I)

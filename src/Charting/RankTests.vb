@@ -1218,7 +1218,7 @@ Module RankTests
 
                 sigu = Factor * Math.Sqrt(McState.DFerror * 0.5)
                 ' Starting near the largest Double makes the first ratio always replace it.
-                Minp = Math.Abs(-1.7E+308)
+                Minp = Math.Abs(AppGlobals.MinDoubleLimit)
                 s = 0
                 For G1 = 1 To n
                     s = s + qi(G1)

@@ -59,13 +59,13 @@ Module ReportModule
                 lines(row) = FormattingHelpers.ReplaceWithFallback(lines(row), StringTable5.GetResourceId(1344254), grid.TestNames(grid.TestIndex), StringTable5.GetResourceId(136506))
                 ' Power and alpha are shown as percentages, and the -1.7E+308 value prints as
                 ' empty text.
-                If results.Power(grid.TestIndex) = -1.7E+308 Then
+                If results.Power(grid.TestIndex) = AppGlobals.MinDoubleLimit Then
                     numText = ""
                 Else
                     numText = FormattingHelpers.FormatNumeric(100.0 * results.Power(grid.TestIndex), AppGlobals.LabelsB(0))
                 End If
                 lines(row) = FormattingHelpers.ReplaceWithFallback(lines(row), StringTable5.GetResourceId(988278), numText, StringTable5.GetResourceId(984866))
-                If results.Alpha = -1.7E+308 Then
+                If results.Alpha = AppGlobals.MinDoubleLimit Then
                     numText = ""
                 Else
                     numText = FormattingHelpers.FormatNumeric(100.0 * results.Alpha, AppGlobals.LabelsB(0))
@@ -317,11 +317,11 @@ Module ReportModule
                         .Beta(n) = SpecialFunctions2.RegularizedBetaCdf(.CriticalF(n), .NumeratorDf(n), .DenominatorDf(n), .Lambda(n))
                         .Power(n) = 1 - .Beta(n)
                     Else
-                        .EffectF(n) = -1.7E+308
-                        .CriticalF(n) = -1.7E+308
-                        .Lambda(n) = -1.7E+308
-                        .Beta(n) = -1.7E+308
-                        .Power(n) = -1.7E+308
+                        .EffectF(n) = AppGlobals.MinDoubleLimit
+                        .CriticalF(n) = AppGlobals.MinDoubleLimit
+                        .Lambda(n) = AppGlobals.MinDoubleLimit
+                        .Beta(n) = AppGlobals.MinDoubleLimit
+                        .Power(n) = AppGlobals.MinDoubleLimit
                     End If
                 Next
             End If
@@ -702,7 +702,7 @@ Module ReportModule
             For colNo = 1 To grid.GroupCount
                 grid.MeanMatrix(colNo, measureNo) = CDbl(record(varTypes(colNo).VarNo))
                 ' Missing cells, marked -1.7E+308, become a mean of 0.
-                If grid.MeanMatrix(colNo, measureNo) = -1.7E+308 Then
+                If grid.MeanMatrix(colNo, measureNo) = AppGlobals.MinDoubleLimit Then
                     grid.MeanMatrix(colNo, measureNo) = 0.0
                 End If
             Next
@@ -889,10 +889,10 @@ Module ReportModule
                             ' Each upper entry is taken from input(n, i1), then from its
                             ' transpose, then set to 0, and is always mirrored so the result stays
                             ' symmetric.
-                            If grid.CovarianceInput(n, i1) <> -1.7E+308 Then
+                            If grid.CovarianceInput(n, i1) <> AppGlobals.MinDoubleLimit Then
                                 grid.Covariance(rowNo, colNo) = grid.CovarianceInput(n, i1)
                                 grid.Covariance(colNo, rowNo) = grid.CovarianceInput(n, i1)
-                            ElseIf grid.CovarianceInput(i1, n) <> -1.7E+308 Then
+                            ElseIf grid.CovarianceInput(i1, n) <> AppGlobals.MinDoubleLimit Then
                                 grid.Covariance(rowNo, colNo) = grid.CovarianceInput(i1, n)
                                 grid.Covariance(colNo, rowNo) = grid.CovarianceInput(i1, n)
                             Else

@@ -54,7 +54,7 @@ Partial Module ReportWriter
                 ' A value equal to -1.7E+308 prints as an empty cell, the same as Empty, Null or
                 ' any non-numeric value. Strings are returned unchanged, even when they look like
                 ' numbers.
-                If (IsNumeric(v)) AndAlso v <> -1.7E+308 Then
+                If (IsNumeric(v)) AndAlso v <> AppGlobals.MinDoubleLimit Then
                     Select Case e
                         Case 2
                             ' Format type 2 narrows the value to Single, which keeps about 7
@@ -82,7 +82,7 @@ Partial Module ReportWriter
             Case VariantType.Empty, VariantType.Null
                 FormatValue = ""
             Case Else
-                If (IsNumeric(v)) AndAlso v <> -1.7E+308 Then
+                If (IsNumeric(v)) AndAlso v <> AppGlobals.MinDoubleLimit Then
                     Select Case struStyle.FormatType
                         Case 2
                             If v < 1.0E+31 Then
@@ -106,7 +106,7 @@ Partial Module ReportWriter
             Case VariantType.Empty, VariantType.Null
                 FormatValue = ""
             Case Else
-                If (IsNumeric(v)) AndAlso v <> -1.7E+308 Then
+                If (IsNumeric(v)) AndAlso v <> AppGlobals.MinDoubleLimit Then
                     Select Case struStyle.FormatType
                         Case 2
                             If v < 1.0E+31 Then

@@ -38,8 +38,8 @@ Module ReportWriter2
 			value2 = 0.1
 		End If
 		' -1.7E+308 marks both results as missing.
-		resultA = -1.7E+308
-		resultB = -1.7E+308
+		resultA = AppGlobals.MinDoubleLimit
+		resultB = AppGlobals.MinDoubleLimit
 
 	End Sub
 

@@ -81,8 +81,8 @@ Module RocMath
 		End If
 
 		beta = 1 - power
-		resultValue1 = -1.7E+308
-		resultValue2 = -1.7E+308
+		resultValue1 = AppGlobals.MinDoubleLimit
+		resultValue2 = AppGlobals.MinDoubleLimit
 
 	End Sub
 	Public Sub ComputeRocAreaDifference(ByRef area1 As Double, ByRef area0 As Double, ByRef sampleSize As Double, ByRef sampleSize2 As Double, ByRef ratio As Double, ByRef beta As Double, ByRef alpha As Double, ByRef settings As SampleSizeTypes.PassROC2Type, ByRef panel As PanelFrm)
@@ -141,8 +141,8 @@ Module RocMath
 				' Equal segments or a non-positive root1 leave the formula below without a usable
 				' denominator or spread, so both sizes get the unavailable marker.
 				If root1 <= 0 Or segment1 = segment0 Then
-					n1 = -1.7E+308
-					n2 = -1.7E+308
+					n1 = AppGlobals.MinDoubleLimit
+					n2 = AppGlobals.MinDoubleLimit
 					Exit Select
 				End If
 
@@ -187,8 +187,8 @@ Module RocMath
 				Else
 					' A non-positive result means no size was found, so both outputs get the
 					' unavailable marker.
-					n1 = -1.7E+308
-					ratio = -1.7E+308
+					n1 = AppGlobals.MinDoubleLimit
+					ratio = AppGlobals.MinDoubleLimit
 				End If
 
 			Case 2
@@ -203,8 +203,8 @@ Module RocMath
 				If n2 > 0 Then
 					ratio = n2 / n1
 				Else
-					n2 = -1.7E+308
-					ratio = -1.7E+308
+					n2 = AppGlobals.MinDoubleLimit
+					ratio = AppGlobals.MinDoubleLimit
 				End If
 
 		End Select

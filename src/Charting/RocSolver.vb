@@ -92,8 +92,8 @@ Module RocSolver
 
         Beta = 1 - Power
         ' N and NPos start at the unavailable marker until a solver fills them.
-        N = -1.7E+308
-        NPos = -1.7E+308
+        N = AppGlobals.MinDoubleLimit
+        NPos = AppGlobals.MinDoubleLimit
     End Sub
 
     Public Sub SearchOptimalThreshold(ByRef FindWhat As Integer, ByRef Rate0 As Double, ByRef Rate1 As Double, ByRef N As Double, ByRef NPos As Double, ByRef Prop As Double, ByRef Alpha As Double, ByRef Power As Double, ByRef Roc As SampleSizeTypes.PassROC2Type, ByRef PanelFrm As PanelFrm)
@@ -113,8 +113,8 @@ Module RocSolver
                 ' Without a positive null spread and distinct transformed rates no sample size can
                 ' be formed, so -1.7E+308 marks the result as unavailable.
                 If SD0 <= 0 Or SD1 < 0 Or Z0 = Z1 Then
-                    N = -1.7E+308
-                    NPos = -1.7E+308
+                    N = AppGlobals.MinDoubleLimit
+                    NPos = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
 
@@ -173,8 +173,8 @@ Module RocSolver
                         Prop = NPos / N
                         Exit Sub
                     End If
-                    N = -1.7E+308
-                    Prop = -1.7E+308
+                    N = AppGlobals.MinDoubleLimit
+                    Prop = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
 
@@ -193,8 +193,8 @@ Module RocSolver
                     Prop = NPos / N
                     Exit Sub
                 End If
-                NPos = -1.7E+308
-                Prop = -1.7E+308
+                NPos = AppGlobals.MinDoubleLimit
+                Prop = AppGlobals.MinDoubleLimit
         End Select
 
     End Sub

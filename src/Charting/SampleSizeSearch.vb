@@ -45,10 +45,10 @@ Module SampleSizeSearch
 
             ' When no size is accepted, every output gets the -1.7E+308 marker.
             If found = 0 Then
-                sampleSize = -1.7E+308
-                resultProb = -1.7E+308
-                achievedPower = -1.7E+308
-                criticalValue = -1.7E+308
+                sampleSize = AppGlobals.MinDoubleLimit
+                resultProb = AppGlobals.MinDoubleLimit
+                achievedPower = AppGlobals.MinDoubleLimit
+                criticalValue = AppGlobals.MinDoubleLimit
             Else
                 resultProb = 1 - TailProbability.ComputeTailBound(criticalValue, sampleSize, p1, props.PopN)
             End If

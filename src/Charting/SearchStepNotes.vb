@@ -63,7 +63,7 @@ Module SearchStepNotes
 
         ' When powerTrial is exactly -1.7E+308, all bound and history updates are skipped,
         ' betaTrial takes the same value and finish is set so the caller stops.
-        If powerTrial <> -1.7E+308 Then
+        If powerTrial <> AppGlobals.MinDoubleLimit Then
             ' betaTrial is the complement of the trial power, e.g. a trial power of 0.8 gives 0.2.
             betaTrial = 1.0 - powerTrial
 
@@ -94,7 +94,7 @@ Module SearchStepNotes
             old2 = old1
             old1 = parmDbl
         Else
-            betaTrial = -1.7E+308
+            betaTrial = AppGlobals.MinDoubleLimit
             finish = -1
         End If
         Call RichTextFormatter.SetFormattedText(panel.RichTextBox_Notes, "iter = " & iter & ",New2 = " & lower & ",New1 = " & upper)
@@ -107,7 +107,7 @@ Module SearchStepNotes
       ByRef finish As Integer, ByRef old2 As Double, ByRef old1 As Double, ByRef iter As Integer, ByRef maxIters As Double, _
       ByRef panel As PanelFrm)
 
-        If powerTrial <> -1.7E+308 Then
+        If powerTrial <> AppGlobals.MinDoubleLimit Then
             Dim upFlag As Integer = (power - powerTrial) > 0
             Dim downFlag As Integer = (power - powerTrial) < 0
             Select Case logicType
@@ -135,7 +135,7 @@ Module SearchStepNotes
             old2 = old1
             old1 = parmDbl
         Else
-            betaTrial = -1.7E+308
+            betaTrial = AppGlobals.MinDoubleLimit
             finish = -1
         End If
         Call RichTextFormatter.SetFormattedText(panel.RichTextBox_Notes, "iter = " & iter & ",New2 = " & lower & ",New1 = " & upper)

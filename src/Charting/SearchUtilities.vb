@@ -285,7 +285,7 @@ Module SearchUtilities
             Case 1
                 ComputeMedian = e(1)
             Case 0
-                ComputeMedian = -1.7E+308
+                ComputeMedian = AppGlobals.MinDoubleLimit
             Case Else
                 ' For odd d, d = 5 gives i = 2.5 and j = 2, so the median is e(3). For even d, d =
                 ' 4 averages e(2) and e(3).

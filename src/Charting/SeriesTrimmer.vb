@@ -74,7 +74,7 @@ Module SeriesTrimmer
 
 		Select Case solveFor
 			Case 1
-				If variance <> -1.7E+308 Then
+				If variance <> AppGlobals.MinDoubleLimit Then
 					total = n1 + n2
 					proportion = n1 / total
 					numerator = total * (difference ^ 2) * (proportion - proportion ^ 2)
@@ -93,10 +93,10 @@ Module SeriesTrimmer
 					' quantile(1 - probability).
 					probability = 1 - SpecialFunctions2.NormalCdf(arg)
 				Else
-					probability = -1.7E+308
+					probability = AppGlobals.MinDoubleLimit
 				End If
 			Case 2
-				If variance <> -1.7E+308 Then
+				If variance <> AppGlobals.MinDoubleLimit Then
 					If tad.TestType <> 0 Then
 						arg = 1 - alpha / 2
 						zAlpha = SpecialFunctions2.NormalQuantileIterative(arg)
@@ -125,14 +125,14 @@ Module SeriesTrimmer
 							n2 = Math.Abs(Int(-n1 * ratio))
 					End Select
 				Else
-					n1 = -1.7E+308
+					n1 = AppGlobals.MinDoubleLimit
 					' When UseR is 0, n2 is an input, so it is left alone.
 					If tad.UseR <> 0 Then
-						n2 = -1.7E+308
+						n2 = AppGlobals.MinDoubleLimit
 					End If
 				End If
 			Case Else
-				If variance <> -1.7E+308 Then
+				If variance <> AppGlobals.MinDoubleLimit Then
 					total = n1 + n2
 					proportion = n1 / total
 					If tad.TestType <> 0 Then
@@ -148,7 +148,7 @@ Module SeriesTrimmer
 					denominator = (proportion - proportion ^ 2) * total
 					difference = Math.Sqrt(numerator / denominator)
 				Else
-					difference = -1.7E+308
+					difference = AppGlobals.MinDoubleLimit
 				End If
 		End Select
 	End Sub

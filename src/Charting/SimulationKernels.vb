@@ -345,8 +345,8 @@ Module SimulationKernels
                     For first = 1 To settings.NGroups - 1
                         For second = first + 1 To settings.NGroups
                             If design.H.Sim.Pwr(test).NCount(first, second) <= 0 Then
-                                design.H.BetaTrial(test, first, second) = -1.7E+308
-                                design.H.PowerTrial(test, first, second) = -1.7E+308
+                                design.H.BetaTrial(test, first, second) = AppGlobals.MinDoubleLimit
+                                design.H.PowerTrial(test, first, second) = AppGlobals.MinDoubleLimit
                             Else
                                 ' For example, NCount 1000 and PCount 200 give beta 0.2 and power
                                 ' 0.8.
@@ -373,7 +373,7 @@ Module SimulationKernels
                     For first = 1 To settings.NGroups - 1
                         For second = first + 1 To settings.NGroups
                             If design.H.Sim.Al(test).NCount(first, second) <= 0 Then
-                                design.H.AlphaTrial(test, first, second) = -1.7E+308
+                                design.H.AlphaTrial(test, first, second) = AppGlobals.MinDoubleLimit
                             Else
                                 ' Rejection rate on null data, that is, 1 minus the share of
                                 ' non-rejections.
@@ -389,9 +389,9 @@ Module SimulationKernels
             For test = 0 To settings.NumTests - 1
                 For first = 0 To settings.NGroups
                     For second = 0 To settings.NGroups
-                        design.H.BetaTrial(test, first, second) = -1.7E+308
-                        design.H.PowerTrial(test, first, second) = -1.7E+308
-                        design.H.AlphaTrial(test, first, second) = -1.7E+308
+                        design.H.BetaTrial(test, first, second) = AppGlobals.MinDoubleLimit
+                        design.H.PowerTrial(test, first, second) = AppGlobals.MinDoubleLimit
+                        design.H.AlphaTrial(test, first, second) = AppGlobals.MinDoubleLimit
                     Next
                 Next
             Next
@@ -446,7 +446,7 @@ Module SimulationKernels
         SimulationKernels.ComputeCriticalValues(design.Alpha, settings.NGroups, design.N, design.Q)
 
         ' -1.7E+308 is the sentinel for a value not yet computed.
-        design.Old1 = -1.7E+308 : design.Old2 = -1.7E+308
+        design.Old1 = AppGlobals.MinDoubleLimit : design.Old2 = AppGlobals.MinDoubleLimit
 
         For grp = 1 To settings.NGroups
             PowerSimulator.CopyDesignToComponentsB(design, nullGroups(grp))
@@ -553,8 +553,8 @@ Module SimulationKernels
         ' The size is never below 1.
         If n < 1.0 Then n = 1.0
         ' Results start as the sentinel until computed.
-        result1 = -1.7E+308
-        result2 = -1.7E+308
+        result1 = AppGlobals.MinDoubleLimit
+        result2 = AppGlobals.MinDoubleLimit
     End Sub
 
 End Module

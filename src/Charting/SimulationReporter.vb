@@ -524,7 +524,7 @@ Keepgoing:
                         ' in column 2, so group j sits in column j + 1. The diagonal cell
                         ' matrix(i, i + 1) gets -1.7E+308, the value stages 10 and 11 skip as
                         ' having no result.
-                        matrix(groupEnd, groupEnd + 1) = -1.7E+308 : matrix(groupEnd, 1) = estGroups(groupEnd, simIndex).Mean
+                        matrix(groupEnd, groupEnd + 1) = AppGlobals.MinDoubleLimit : matrix(groupEnd, 1) = estGroups(groupEnd, simIndex).Mean
                         rowLabels(groupEnd) = estGroups(groupEnd, simIndex).Label
                     Next groupEnd
                     For groupEnd = 1 To sim.NGroups - 1
@@ -538,7 +538,7 @@ Keepgoing:
                                 ' A non-zero Status is recorded by negating the power, so the sign
                                 ' carries the status. The -1.7E+308 marker is left unnegated so it
                                 ' stays recognisable.
-                                If matrix(groupEnd, pairIdx + 1) <> -1.7E+308 Then
+                                If matrix(groupEnd, pairIdx + 1) <> AppGlobals.MinDoubleLimit Then
                                     If results(simIndex).H.Status(groupEnd, pairIdx) <> 0 Then matrix(groupEnd, pairIdx + 1) = -matrix(groupEnd, pairIdx + 1)
                                 End If
                                 matrix(pairIdx, groupEnd + 1) = results(simIndex).H.AlphaTrial(sim.TestType, groupEnd, pairIdx)
@@ -709,7 +709,7 @@ Keepgoing:
                             ratio = results(powerIdx).H.PowerTrial(sim.TestType, groupEnd, pairIdx)
                             ' -1.7E+308 marks a pair with no result. Jumping to x1 keeps it out of
                             ' the count, the sum, the min and the max.
-                            If ratio = -1.7E+308 Then GoTo x1
+                            If ratio = AppGlobals.MinDoubleLimit Then GoTo x1
                             sampleCount = sampleCount + 1 : average = average + ratio
                             If ratio > maxValue Then maxValue = ratio
                             If ratio < minValue Then minValue = ratio
@@ -719,7 +719,7 @@ x1:
                     ' In a single-line If, every colon-joined statement after Else belongs to the
                     ' Else branch. So maxValue and minValue become -1.7E+308 only when no pair was
                     ' counted. With one or more pairs, all three keep the real values.
-                    If sampleCount >= 1 Then average = average / sampleCount Else average = -1.7E+308 : maxValue = -1.7E+308 : minValue = -1.7E+308
+                    If sampleCount >= 1 Then average = average / sampleCount Else average = AppGlobals.MinDoubleLimit : maxValue = AppGlobals.MinDoubleLimit : minValue = AppGlobals.MinDoubleLimit
                     cells(12) = FormattingHelpers.FormatNumeric(average, AppGlobals.LabelsB(sim.DecimalRptProbs))
 
                     cells(13) = FormattingHelpers.FormatNumeric(minValue, AppGlobals.LabelsB(sim.DecimalRptProbs))
@@ -825,7 +825,7 @@ x1:
                     For groupEnd = 1 To 1
                         For pairIdx = groupEnd + 1 To sim.NGroups
                             ratio = results(powerIdx).H.AlphaTrial(sim.TestType, groupEnd, pairIdx)
-                            If ratio = -1.7E+308 Then GoTo x2
+                            If ratio = AppGlobals.MinDoubleLimit Then GoTo x2
                             sampleCount = sampleCount + 1 : average = average + ratio
                             If ratio > maxValue Then maxValue = ratio
                             If ratio < minValue Then minValue = ratio
@@ -834,7 +834,7 @@ x2:
                     Next groupEnd
                     ' The statements after Else all sit in the Else branch, as in stage 10. The
                     ' three cells get -1.7E+308 only when no pair had an alpha.
-                    If sampleCount >= 1 Then average = average / sampleCount Else average = -1.7E+308 : maxValue = -1.7E+308 : minValue = -1.7E+308
+                    If sampleCount >= 1 Then average = average / sampleCount Else average = AppGlobals.MinDoubleLimit : maxValue = AppGlobals.MinDoubleLimit : minValue = AppGlobals.MinDoubleLimit
                     cells(7) = FormattingHelpers.FormatNumeric(average, AppGlobals.LabelsB(sim.DecimalRptProbs))
 
                     cells(8) = FormattingHelpers.FormatNumeric(minValue, AppGlobals.LabelsB(sim.DecimalRptProbs))

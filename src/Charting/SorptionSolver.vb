@@ -87,14 +87,14 @@ Module SorptionSolver
                                 Else
                                     ' The threshold search gave no positive bound, so power is
                                     ' reported as the no-solution value.
-                                    power = -1.7E+308
+                                    power = AppGlobals.MinDoubleLimit
                                 End If
                             Case 2
                                 lowerBound = SpecialFunctions2.SolveForThreshold(1, alpha, sampleSize, mean1, totalTime, frm)
                                 If lowerBound > 0.0 Then
                                     power = 1.0 - SpecialFunctions2.SelectDistributionMethod(1, lowerBound, sampleSize, mean2, totalTime)
                                 Else
-                                    power = -1.7E+308
+                                    power = AppGlobals.MinDoubleLimit
                                 End If
                             Case Else
                                 lowerBound = SpecialFunctions2.SolveForThreshold(1, alpha / 2.0, sampleSize, mean1, totalTime, frm)
@@ -105,10 +105,10 @@ Module SorptionSolver
                                         powerUpper = SpecialFunctions2.SelectDistributionMethod(1, upperBound, sampleSize, mean2, totalTime)
                                         power = powerUpper - powerLower
                                     Else
-                                        power = -1.7E+308
+                                        power = AppGlobals.MinDoubleLimit
                                     End If
                                 Else
-                                    power = -1.7E+308
+                                    power = AppGlobals.MinDoubleLimit
                                 End If
                         End Select
                     Else
@@ -225,7 +225,7 @@ Module SorptionSolver
                     Case 1
                         ' The marker stays in place if no count from 1 to sampleSize brings the
                         ' type II error under beta.
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(1.0 - alpha, events, mean1))
                             actualBeta = SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -236,7 +236,7 @@ Module SorptionSolver
                             End If
                         Next
                     Case 2
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(alpha, events, mean1))
                             actualBeta = 1.0 - SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -249,9 +249,9 @@ Module SorptionSolver
                 End Select
                 ' No count met the target. Alpha and beta become the marker, and the routine
                 ' returns before the time or size step and before the alpha cap.
-                If lowerCrit = -1.7E+308 Then
-                    actualAlpha = -1.7E+308
-                    actualBeta = -1.7E+308
+                If lowerCrit = AppGlobals.MinDoubleLimit Then
+                    actualAlpha = AppGlobals.MinDoubleLimit
+                    actualBeta = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 If meanSelector = 0 Then
@@ -286,7 +286,7 @@ Module SorptionSolver
             Case Else
                 If testType = 0 Then
                     If solveFor = 2 Then
-                        sampleSize = -1.7E+308
+                        sampleSize = AppGlobals.MinDoubleLimit
                         progress = 0
                         ' Linear scan of sample sizes. The first candidate under beta is kept, so
                         ' the result is the smallest such size in range.
@@ -337,16 +337,16 @@ Module SorptionSolver
                                 Exit For
                             End If
                         Next
-                        If sampleSize = -1.7E+308 Then
-                            actualAlpha = -1.7E+308
-                            actualBeta = -1.7E+308
+                        If sampleSize = AppGlobals.MinDoubleLimit Then
+                            actualAlpha = AppGlobals.MinDoubleLimit
+                            actualBeta = AppGlobals.MinDoubleLimit
                         End If
                     Else
                         eventProb1 = 1.0 - Math.Exp(-totalTime / mean1)
                         eventProb2 = 1.0 - Math.Exp(-totalTime / mean2)
                         Select Case sides
                             Case 1
-                                sampleSize = -1.7E+308
+                                sampleSize = AppGlobals.MinDoubleLimit
                                 ' Starts at the given critical count, since fewer units could
                                 ' never produce that many failures.
                                 For candidate = lowerCrit To AppGlobals.OffsetY
@@ -360,7 +360,7 @@ Module SorptionSolver
                                     End If
                                 Next
                             Case 2
-                                sampleSize = -1.7E+308
+                                sampleSize = AppGlobals.MinDoubleLimit
                                 For candidate = lowerCrit To AppGlobals.OffsetY
                                     actualAlpha = 1.0 - TailProbability.RegularizedBeta(0, lowerCrit - 1.0, candidate, eventProb1)
                                     If actualAlpha < alpha Then
@@ -376,7 +376,7 @@ Module SorptionSolver
                 Else
                     Select Case sides
                         Case 1
-                            sampleSize = -1.7E+308
+                            sampleSize = AppGlobals.MinDoubleLimit
                             progress = 0
                             For candidate = 2.0 To AppGlobals.OffsetY
                                 progress += 1
@@ -427,12 +427,12 @@ Module SorptionSolver
                                 Next
                                 ' Stops the outer scan at the first candidate the inner loop
                                 ' accepted.
-                                If sampleSize <> -1.7E+308 Then
+                                If sampleSize <> AppGlobals.MinDoubleLimit Then
                                     Exit For
                                 End If
                             Next
                         Case 2
-                            sampleSize = -1.7E+308
+                            sampleSize = AppGlobals.MinDoubleLimit
                             progress = 0
                             For candidate = 2.0 To AppGlobals.OffsetY
                                 progress += 1
@@ -483,12 +483,12 @@ Module SorptionSolver
                                         Exit For
                                     End If
                                 Next
-                                If sampleSize <> -1.7E+308 Then
+                                If sampleSize <> AppGlobals.MinDoubleLimit Then
                                     Exit For
                                 End If
                             Next
                         Case Else
-                            sampleSize = -1.7E+308
+                            sampleSize = AppGlobals.MinDoubleLimit
                             For candidate = 2.0 To AppGlobals.OffsetY
                                 progress += 1
                                 If progress = 10 Then
@@ -516,9 +516,9 @@ Module SorptionSolver
                             Next
                     End Select
                     ' Alpha and beta are also marked when no candidate met the targets.
-                    If sampleSize = -1.7E+308 Then
-                        actualAlpha = -1.7E+308
-                        actualBeta = -1.7E+308
+                    If sampleSize = AppGlobals.MinDoubleLimit Then
+                        actualAlpha = AppGlobals.MinDoubleLimit
+                        actualBeta = AppGlobals.MinDoubleLimit
                     End If
                 End If
         End Select
@@ -551,7 +551,7 @@ Module SorptionSolver
             Case 0, 1
                 Select Case sides
                     Case 1
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(1.0 - alpha, events, mean1))
                             actualBeta = SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -562,7 +562,7 @@ Module SorptionSolver
                             End If
                         Next
                     Case 2
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(alpha, events, mean1))
                             actualBeta = 1.0 - SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -573,9 +573,9 @@ Module SorptionSolver
                             End If
                         Next
                 End Select
-                If lowerCrit = -1.7E+308 Then
-                    actualAlpha = -1.7E+308
-                    actualBeta = -1.7E+308
+                If lowerCrit = AppGlobals.MinDoubleLimit Then
+                    actualAlpha = AppGlobals.MinDoubleLimit
+                    actualBeta = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 If meanSelector = 0 Then
@@ -614,7 +614,7 @@ Module SorptionSolver
                         eventProb2 = 1.0 - Math.Exp(-totalTime / mean2)
                         Select Case sides
                             Case 1
-                                lowerCrit = -1.7E+308
+                                lowerCrit = AppGlobals.MinDoubleLimit
                                 For events = 1.0 To sampleSize
                                     ' Each step checks alpha first; beta is evaluated only for
                                     ' counts already under the alpha target.
@@ -628,7 +628,7 @@ Module SorptionSolver
                                     End If
                                 Next
                             Case 2
-                                lowerCrit = -1.7E+308
+                                lowerCrit = AppGlobals.MinDoubleLimit
                                 For events = 1.0 To sampleSize
                                     actualAlpha = 1.0 - TailProbability.RegularizedBeta(0, events - 1.0, sampleSize, eventProb1)
                                     If actualAlpha < alpha Then
@@ -646,7 +646,7 @@ Module SorptionSolver
                     lambda2 = sampleSize * totalTime / mean2
                     Select Case sides
                         Case 1
-                            lowerCrit = -1.7E+308
+                            lowerCrit = AppGlobals.MinDoubleLimit
                             For events = 1.0 To sampleSize
                                 actualAlpha = SpecialFunctions2.PoissonCdf(0, events, lambda1)
                                 If actualAlpha < alpha Then
@@ -658,7 +658,7 @@ Module SorptionSolver
                                 End If
                             Next
                         Case 2
-                            lowerCrit = -1.7E+308
+                            lowerCrit = AppGlobals.MinDoubleLimit
                             For events = 1.0 To sampleSize
                                 actualAlpha = SpecialFunctions2.PoissonCdf(1, events, lambda1)
                                 If actualAlpha < alpha Then
@@ -699,7 +699,7 @@ Module SorptionSolver
             Case 0, 1
                 Select Case sides
                     Case 1
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(1.0 - alpha, events, mean1))
                             actualBeta = SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -710,7 +710,7 @@ Module SorptionSolver
                             End If
                         Next
                     Case 2
-                        lowerCrit = -1.7E+308
+                        lowerCrit = AppGlobals.MinDoubleLimit
                         For events = 1.0 To sampleSize
                             quantile = CDbl(SpecialFunctions2.ScaledGammaQuantile(alpha, events, mean1))
                             actualBeta = 1.0 - SpecialFunctions2.ScaledGammaCdf(quantile, events, mean2)
@@ -721,9 +721,9 @@ Module SorptionSolver
                             End If
                         Next
                 End Select
-                If lowerCrit = -1.7E+308 Then
-                    actualAlpha = -1.7E+308
-                    actualBeta = -1.7E+308
+                If lowerCrit = AppGlobals.MinDoubleLimit Then
+                    actualAlpha = AppGlobals.MinDoubleLimit
+                    actualBeta = AppGlobals.MinDoubleLimit
                     Exit Sub
                 End If
                 If meanSelector = 0 Then
@@ -851,9 +851,9 @@ Module SorptionSolver
                         Else
                             mean2 = ExactOddsMath.BrentRootWithLogging(14, 0, mean1 * 1.000000001, mean1 * 100.0, 0.00000001, values, iterations, frm)
                         End If
-                        If mean2 = -1.7E+308 Then
-                            actualBeta = -1.7E+308
-                            actualAlpha = -1.7E+308
+                        If mean2 = AppGlobals.MinDoubleLimit Then
+                            actualBeta = AppGlobals.MinDoubleLimit
+                            actualAlpha = AppGlobals.MinDoubleLimit
                         Else
                             ' The array is passed to the solver, and these slots are taken as the
                             ' results of its last evaluation.
@@ -882,9 +882,9 @@ Module SorptionSolver
                                 eventRoot = TailProbability.ComputeRoot(lowerCrit, sampleSize, 1.0 - beta)
                                 actualBeta = 1.0 - TailProbability.RegularizedBeta(0, lowerCrit, sampleSize, eventRoot)
                                 If eventRoot <= 0.0 Then
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 ElseIf eventRoot >= 1.0 Then
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 Else
                                     ' Inverts p = 1 - exp(-T/m) to get m = -T / ln(1 - p).
                                     ' Example: p = 0.3935, T = 50 gives 100. A p of 0 would divide
@@ -901,9 +901,9 @@ Module SorptionSolver
                                 eventRoot = TailProbability.ComputeRoot(lowerCrit - 1.0, sampleSize, beta)
                                 actualBeta = TailProbability.RegularizedBeta(0, lowerCrit - 1.0, sampleSize, eventRoot)
                                 If eventRoot <= 0.0 Then
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 ElseIf eventRoot >= 1.0 Then
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 Else
                                     mean2 = -totalTime / Math.Log(1.0 - eventRoot)
                                 End If
@@ -940,14 +940,14 @@ Module SorptionSolver
                                     powerUpper = 1.0 - TailProbability.RegularizedBeta(0, upperCrit - 1.0, sampleSize, eventRoot)
                                     actualBeta = 1.0 - (powerUpper + powerLower)
                                     If eventRoot <= 0.0 Then
-                                        mean2 = -1.7E+308
+                                        mean2 = AppGlobals.MinDoubleLimit
                                     ElseIf eventRoot >= 1.0 Then
-                                        mean2 = -1.7E+308
+                                        mean2 = AppGlobals.MinDoubleLimit
                                     Else
                                         mean2 = -totalTime / Math.Log(1.0 - eventRoot)
                                     End If
                                 Else
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 End If
                         End Select
                     End If
@@ -967,7 +967,7 @@ Module SorptionSolver
                                 ' gives 50.
                                 mean2 = sampleSize * totalTime / rootLambda
                             Else
-                                mean2 = -1.7E+308
+                                mean2 = AppGlobals.MinDoubleLimit
                             End If
                         Case 2
                             lowerCrit = SpecialFunctions2.PoissonQuantile(1, alpha, lambda)
@@ -977,7 +977,7 @@ Module SorptionSolver
                             If rootLambda > 0.0 Then
                                 mean2 = sampleSize * totalTime / rootLambda
                             Else
-                                mean2 = -1.7E+308
+                                mean2 = AppGlobals.MinDoubleLimit
                             End If
                         Case Else
                             lowerCrit = SpecialFunctions2.PoissonQuantile(0, alpha / 2.0, lambda)
@@ -1006,10 +1006,10 @@ Module SorptionSolver
                                 If rootLambda > 0.0 Then
                                     mean2 = sampleSize * totalTime / rootLambda
                                 Else
-                                    mean2 = -1.7E+308
+                                    mean2 = AppGlobals.MinDoubleLimit
                                 End If
                             Else
-                                mean2 = -1.7E+308
+                                mean2 = AppGlobals.MinDoubleLimit
                             End If
                     End Select
                 End If
@@ -1148,9 +1148,9 @@ Module SorptionSolver
                                 eventRoot = TailProbability.ComputeRoot(lowerCrit, sampleSize, alpha)
                                 actualAlpha = TailProbability.RegularizedBeta(0, lowerCrit, sampleSize, eventRoot)
                                 If eventRoot <= 0.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 ElseIf eventRoot >= 1.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 Else
                                     mean1 = -totalTime / Math.Log(1.0 - eventRoot)
                                 End If
@@ -1163,9 +1163,9 @@ Module SorptionSolver
                                 eventRoot = TailProbability.ComputeRoot(lowerCrit - 1.0, sampleSize, 1.0 - alpha)
                                 actualAlpha = 1.0 - TailProbability.RegularizedBeta(0, lowerCrit - 1.0, sampleSize, eventRoot)
                                 If eventRoot <= 0.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 ElseIf eventRoot >= 1.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 Else
                                     mean1 = -totalTime / Math.Log(1.0 - eventRoot)
                                 End If
@@ -1193,9 +1193,9 @@ Module SorptionSolver
                                 upperPart = 1.0 - TailProbability.RegularizedBeta(0, upperCrit - 1.0, sampleSize, eventRoot)
                                 actualAlpha = lowerPart + upperPart
                                 If eventRoot <= 0.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 ElseIf eventRoot >= 1.0 Then
-                                    mean1 = -1.7E+308
+                                    mean1 = AppGlobals.MinDoubleLimit
                                 Else
                                     mean1 = -totalTime / Math.Log(1.0 - eventRoot)
                                 End If
@@ -1216,7 +1216,7 @@ Module SorptionSolver
                             If rootLambda > 0.0 Then
                                 mean1 = sampleSize * totalTime / rootLambda
                             Else
-                                mean1 = -1.7E+308
+                                mean1 = AppGlobals.MinDoubleLimit
                             End If
                         Case 2
                             lowerCrit = SpecialFunctions2.PoissonQuantile(1, 1.0 - beta, lambda)
@@ -1226,7 +1226,7 @@ Module SorptionSolver
                             If rootLambda > 0.0 Then
                                 mean1 = sampleSize * totalTime / rootLambda
                             Else
-                                mean1 = -1.7E+308
+                                mean1 = AppGlobals.MinDoubleLimit
                             End If
                         Case Else
                             If direction = 0 Then
@@ -1281,7 +1281,7 @@ Module SorptionSolver
                             If rootLambda > 0.0 Then
                                 mean1 = sampleSize * totalTime / rootLambda
                             Else
-                                mean1 = -1.7E+308
+                                mean1 = AppGlobals.MinDoubleLimit
                             End If
                     End Select
                 End If

@@ -168,11 +168,11 @@ Module SpecialFunctions
         Dim number1 As Double
         Dim number2 As Double
 
-        AddNumericObjects = -1.7E+308
+        AddNumericObjects = AppGlobals.MinDoubleLimit
         number1 = ToOADateOrNumber(value1)
         number2 = ToOADateOrNumber(value2)
 
-        If number1 <> -1.7E+308 And number2 <> -1.7E+308 Then AddNumericObjects = number1 + number2
+        If number1 <> AppGlobals.MinDoubleLimit And number2 <> AppGlobals.MinDoubleLimit Then AddNumericObjects = number1 + number2
 
     End Function
 
@@ -183,11 +183,11 @@ Module SpecialFunctions
         Dim number2 As Double
 
         ' This follows the same marker rule as AddNumericObjects.
-        SubtractNumericObjects = -1.7E+308
+        SubtractNumericObjects = AppGlobals.MinDoubleLimit
         number1 = ToOADateOrNumber(value1)
         number2 = ToOADateOrNumber(value2)
 
-        If number1 <> -1.7E+308 And number2 <> -1.7E+308 Then SubtractNumericObjects = number1 - number2
+        If number1 <> AppGlobals.MinDoubleLimit And number2 <> AppGlobals.MinDoubleLimit Then SubtractNumericObjects = number1 - number2
 
     End Function
 
@@ -308,7 +308,7 @@ Module SpecialFunctions
         ' -4.
         Dim rounded, whole As Integer
 
-        If value <> -1.7E+308 And Math.Abs(value) <= 2147483647 Then
+        If value <> AppGlobals.MinDoubleLimit And Math.Abs(value) <= 2147483647 Then
             Select Case value
                 Case Is >= 0
                     whole = CInt((Int(value)))
@@ -451,7 +451,7 @@ Module SpecialFunctions
 
         ' The result is -1 for the marker and 0 for any other value, including NaN.
         Select Case value
-            Case -1.7E+308 : IsMissingFlag = -1
+            Case AppGlobals.MinDoubleLimit : IsMissingFlag = -1
             Case Else : IsMissingFlag = 0
         End Select
 
@@ -513,7 +513,7 @@ Module SpecialFunctions
 
         Select Case number
             'unique error value
-            Case -1.7E+308
+            Case AppGlobals.MinDoubleLimit
                 'no number
                 number = 0
             Case Else
@@ -538,9 +538,9 @@ Module SpecialFunctions
                         Try
                             source = CDate(source).ToOADate
                         Catch ex As Exception
-                            source = -1.7E+308
+                            source = AppGlobals.MinDoubleLimit
                         End Try
-                    Case Else : number = -1.7E+308
+                    Case Else : number = AppGlobals.MinDoubleLimit
 
                 End Select
         End Select
@@ -570,7 +570,7 @@ Module SpecialFunctions
                     Case numberBase ^ lower : IntegerLogBase = lower
                     Case numberBase ^ floorLog : IntegerLogBase = floorLog
                 End Select
-            Case Else : IntegerLogBase = -1.7E+308
+            Case Else : IntegerLogBase = AppGlobals.MinDoubleLimit
         End Select
 
     End Function
@@ -594,7 +594,7 @@ Module SpecialFunctions
                     Case 10 ^ lower : exponent = lower
                     Case 10 ^ floorExponent : exponent = floorExponent
                 End Select
-            Case Else : exponent = -1.7E+308
+            Case Else : exponent = AppGlobals.MinDoubleLimit
         End Select
 
     End Sub
@@ -627,7 +627,7 @@ Module SpecialFunctions
 
         Select Case value
             Case Is > 0 : SafeLog10 = Math.Log(value) / 2.30258509299405
-            Case Else : SafeLog10 = -1.7E+308
+            Case Else : SafeLog10 = AppGlobals.MinDoubleLimit
         End Select
 
     End Function
@@ -638,7 +638,7 @@ Module SpecialFunctions
         Select Case value
             ' 0.693147180559945 is ln 2.
             Case Is > 0 : SafeLog2 = Math.Log(value) / 0.693147180559945
-            Case Else : SafeLog2 = -1.7E+308
+            Case Else : SafeLog2 = AppGlobals.MinDoubleLimit
         End Select
     End Function
 
@@ -653,9 +653,9 @@ Module SpecialFunctions
                     ' Base 1 divides by Math.Log(1) = 0. That gives infinity, or NaN when value is
                     ' also 1.
                     Case Is > 0 : SafeLogBase = Math.Log(value) / Math.Log(numberBase)
-                    Case Else : SafeLogBase = -1.7E+308
+                    Case Else : SafeLogBase = AppGlobals.MinDoubleLimit
                 End Select
-            Case Else : SafeLogBase = -1.7E+308
+            Case Else : SafeLogBase = AppGlobals.MinDoubleLimit
         End Select
 
     End Function
@@ -819,7 +819,7 @@ Module SpecialFunctions
 
         ' Index 1 to 6 selects sinh, cosh, tanh, arsinh, arcosh and artanh. Any other index, or an
         ' argument outside the domain, returns the marker.
-        HyperbolicFunction = -1.7E+308
+        HyperbolicFunction = AppGlobals.MinDoubleLimit
         Select Case functionIndex
 
             'sinh
@@ -870,7 +870,7 @@ Module SpecialFunctions
                 End Select
 
             Case Else
-                HyperbolicFunction = -1.7E+308
+                HyperbolicFunction = AppGlobals.MinDoubleLimit
 
         End Select
     End Function
@@ -961,13 +961,13 @@ Module SpecialFunctions
         ' unset and takes the value first. Start both bounds at the marker: then 5 gives 5..5, and
         ' a later 2 gives 2..5.
         Select Case value
-            Case -1.7E+308
+            Case AppGlobals.MinDoubleLimit
             Case Else
                 Select Case Math.Abs(lower)
-                    Case Math.Abs(-1.7E+308) : lower = value
+                    Case Math.Abs(AppGlobals.MinDoubleLimit) : lower = value
                 End Select
                 Select Case Math.Abs(upper)
-                    Case Math.Abs(-1.7E+308) : upper = value
+                    Case Math.Abs(AppGlobals.MinDoubleLimit) : upper = value
                 End Select
                 Select Case value
                     Case Is < lower : lower = value

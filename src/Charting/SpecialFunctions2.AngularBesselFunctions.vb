@@ -12,7 +12,7 @@ Partial Module SpecialFunctions2
         Dim sign As Integer
 
         ' -1.7E+308 is the shared no-value marker and yields 0.
-        If threshold = -1.7E+308 Then
+        If threshold = AppGlobals.MinDoubleLimit Then
             result = 0#
             GoTo Label0700
         End If
@@ -85,7 +85,7 @@ Label0700:
         Dim result As Double
         result = 0#
 
-        If threshold = -1.7E+308 Then
+        If threshold = AppGlobals.MinDoubleLimit Then
             GoTo Label0700
         End If
 
@@ -211,7 +211,7 @@ Label0700:
         result = ExactOddsMath.BrentRootWithLogging(11, 0, lowerValue, upperValue, tolerance, parameters, maxIterations, panel)
 
         ' A result of -1.7E+308 is taken as a failed search and replaced by the closed form.
-        If result = -1.7E+308 Then
+        If result = AppGlobals.MinDoubleLimit Then
             result = SolveForThreshold(0, probability, target, mean, rate, panel)
         End If
 

@@ -388,7 +388,7 @@ Namespace Charting
         '--------------------------------------------------------------------------
         Public Function BetaBinomialDensity(ByRef x As Double, ByRef k As Integer, ByRef n As Double) As Double
             If x <= 0.0 Or n < 1.0 Or k < 1 Then Return 0.0
-            If x >= 1.0 Then Return Math.Abs(-1.7E+308)
+            If x >= 1.0 Then Return Math.Abs(AppGlobals.MinDoubleLimit)
 
             Dim a As Double = k
             Dim b As Double = n - k + 1.0
@@ -408,7 +408,7 @@ Namespace Charting
             Dim bracketA As Double
             Dim maxIterations As Integer
 
-            If lowerLimit >= upperLimit Then Return -1.7E+308
+            If lowerLimit >= upperLimit Then Return AppGlobals.MinDoubleLimit
 
             ' Slots 1 to 5 carry the inputs to function 22; slots 0 and 6 are not set here.
             Dim parameters(6) As Double
@@ -471,7 +471,7 @@ Namespace Charting
             ' 1, inside the range the series accepts.
             If x > 0.99999 Then x = 0.99999
 
-            If exponent1 >= exponent2 Then Return -1.7E+308
+            If exponent1 >= exponent2 Then Return AppGlobals.MinDoubleLimit
 
             Dim maxTerms As Integer = 100000000
             Dim tolerance As Double = 1.0E-10
@@ -562,11 +562,11 @@ Namespace Charting
             Dim tolerance As Double = 1.0E-13
             Dim root As Double = ExactOddsMath.BrentRootWithLogging(23, 0, bracketLow, bracketHigh, tolerance, parameters, maxIterations, panel)
 
-            If root = -1.7E+308 Then
-                shape = -1.7E+308
-                power = -1.7E+308
-                location = -1.7E+308
-                scale = -1.7E+308
+            If root = AppGlobals.MinDoubleLimit Then
+                shape = AppGlobals.MinDoubleLimit
+                power = AppGlobals.MinDoubleLimit
+                location = AppGlobals.MinDoubleLimit
+                scale = AppGlobals.MinDoubleLimit
                 Exit Sub
             End If
 
@@ -736,7 +736,7 @@ Namespace Charting
         Public Function SelectDistributionMethod(ByRef method As Integer, ByRef value As Double, ByRef param1 As Double, _
                 ByRef param2 As Double, ByRef param3 As Double) As Double
             Dim result As Double
-            If value = -1.7E+308 Then Return 1.0
+            If value = AppGlobals.MinDoubleLimit Then Return 1.0
 
             ' Method 0 takes the asymptotic term; any other value takes the integral.
             If method = 0 Then

@@ -28,7 +28,7 @@ Partial Module SpecialFunctions2
 		End If
 		invalid = prob < 0 Or prob > 1.0#
 		If invalid Then
-			result = -1.7E+308
+			result = AppGlobals.MinDoubleLimit
 			Return result
 		End If
 
@@ -738,11 +738,11 @@ FINIS:
 		'-----------------------------------------------------------------------
 
 		If rate <= 0.0# Then
-			WeibullCdf = -1.7E+308
+			WeibullCdf = AppGlobals.MinDoubleLimit
 		ElseIf shape <= 0.0# Then
-			WeibullCdf = -1.7E+308
+			WeibullCdf = AppGlobals.MinDoubleLimit
 		ElseIf x < 0.0# Then
-			WeibullCdf = -1.7E+308
+			WeibullCdf = AppGlobals.MinDoubleLimit
 		ElseIf shape = 1.0# Then
 			WeibullCdf = 1.0# - System.Math.Exp(0 - rate * x)
 		Else
@@ -754,12 +754,12 @@ FINIS:
 	Public Function WeibullQuantile(ByRef prob As Double, ByRef rate As Double, ByRef shape As Double) As Double
 
 		If (rate <= 0.0#) Then
-			WeibullQuantile = -1.7E+308
+			WeibullQuantile = AppGlobals.MinDoubleLimit
 		ElseIf (shape <= 0.0#) Then
-			WeibullQuantile = -1.7E+308
+			WeibullQuantile = AppGlobals.MinDoubleLimit
 
 		ElseIf (prob < 0.0#) Or (prob >= 1.0#) Then
-			WeibullQuantile = -1.7E+308
+			WeibullQuantile = AppGlobals.MinDoubleLimit
 		ElseIf shape = 1.0# Then
 			WeibullQuantile = (-Log(1.0# - prob)) / rate
 		Else

@@ -11,7 +11,7 @@ Partial Module SpecialFunctions2
         Dim maxRank As Integer
         Dim ga As Single
         Dim k As Integer
-        WilcoxonSignedRankProbability = -1.7E+308
+        WilcoxonSignedRankProbability = AppGlobals.MinDoubleLimit
         ' Only n <= 38 is evaluated; larger n returns the -1.7E+308 marker.
         If n <= 38 Then
             total = n * (n + 1) / 2
@@ -201,7 +201,7 @@ Partial Module SpecialFunctions2
     End Function
     Public Function ComputeBinomialTail(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Double
         ' d or e below 1 returns the -1.7E+308 marker.
-        ComputeBinomialTail = -1.7E+308
+        ComputeBinomialTail = AppGlobals.MinDoubleLimit
         If (d < 1.0#) Or (e < 1.0#) Then Exit Function
         ' Index 0 is never read; cells 1 to e+1 hold one row of the lattice.
         Dim c(CInt(e + 1.0#)) As Double

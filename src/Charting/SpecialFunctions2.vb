@@ -124,7 +124,7 @@ Namespace Charting
                 Case Is > 500
                     lowerTail = 1
                     upperTail = 0
-                    negLog10Upper = -1.7E+308
+                    negLog10Upper = AppGlobals.MinDoubleLimit
                     Exit Select
                 Case Is > 50
                     logX = Math.Log(absX)
@@ -725,10 +725,10 @@ Namespace Charting
                         End Select
                     End If
                 Else
-                    result = -1.7E+308
+                    result = AppGlobals.MinDoubleLimit
                 End If
             Else
-                result = -1.7E+308
+                result = AppGlobals.MinDoubleLimit
             End If
             Return result
         End Function

@@ -123,7 +123,7 @@ Module SpecialFunctions3
         ' Out-of-range input returns -1.7E+308, and callers treat a result of 0 or less as
         ' unusable.
         If (ratio <= 0.0# Or area <= 0.0# Or area >= 1.0#) Then
-            Return -1.7E+308
+            Return AppGlobals.MinDoubleLimit
         End If
         Dim alpha As Double
         Select Case dataType
@@ -184,7 +184,7 @@ Module SpecialFunctions3
 
     Public Function ComputeBoundedSqrt(ByRef dataType As Integer, ByRef area0 As Double, ByRef area1 As Double, ByRef ratio As Double, ByRef b1 As Double, ByRef b2 As Double, ByRef corrP As Double, ByRef corrN As Double, ByRef fpr1 As Double, ByRef fpr2 As Double, ByRef maxIters As Integer, ByRef panel As PASS_2010.PanelFrm) As Double
         If (ratio <= 0 Or area0 <= 0 Or area0 >= 1 Or area1 <= 0 Or area1 >= 1 Or corrP <= -1 Or corrP >= 1 Or corrN <= -1 Or corrN >= 1) Then
-            Return -1.7E+308
+            Return AppGlobals.MinDoubleLimit
         End If
         Dim variance As Double
         ' Arguments are reordered. This routine's ratio, required positive, is passed on as the callee's ratio,

@@ -600,7 +600,7 @@ Module SpreadHelpers
                         value = CDbl(value)
                         ' The exact value -1.7E+308 becomes Nothing in every kind, as does empty
                         ' text.
-                        If (value = -1.7E+308) Then value = Nothing
+                        If (value = AppGlobals.MinDoubleLimit) Then value = Nothing
                     Else
                         value = CStr(value)
                         If (value = "") Then value = Nothing
@@ -608,7 +608,7 @@ Module SpreadHelpers
 
                 Case SpreadDefaults.ValueKind.Text
                     If IsNumeric(value) Then
-                        If (CDbl(value) = -1.7E+308) Then
+                        If (CDbl(value) = AppGlobals.MinDoubleLimit) Then
                             value = Nothing
                         Else
                             value = CStr(value)
@@ -625,7 +625,7 @@ Module SpreadHelpers
                     If IsDate(value) Then
                         value = CDate(value)
                     ElseIf IsNumeric(value) Then
-                        If (CDbl(value) = -1.7E+308) Then
+                        If (CDbl(value) = AppGlobals.MinDoubleLimit) Then
                             value = Nothing
                         Else
                             Try

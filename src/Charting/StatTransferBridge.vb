@@ -279,17 +279,17 @@ Module StatTransferBridge
                                         ' number, and the check after the limits turns it into
                                         ' IsMissing. A cell that holds exactly that number is
                                         ' therefore also read as missing.
-                                        answer = -1.7E+308
+                                        answer = AppGlobals.MinDoubleLimit
                                     End If
                                 End If
 
                                 If variable.ValueSelect.minactive Then
                                     If number < variable.ValueSelect.minimum Then
-                                        answer = -1.7E+308
+                                        answer = AppGlobals.MinDoubleLimit
                                     End If
                                 End If
 
-                                If answer = -1.7E+308 Then
+                                If answer = AppGlobals.MinDoubleLimit Then
                                     variable.IsMissing = True
                                 End If
                             Case 2
@@ -300,25 +300,25 @@ Module StatTransferBridge
                                     answer = cellText
                                     If variable.ValueSelect.maxactive Then
                                         If answer > variable.ValueSelect.maximum Then
-                                            answer = -1.7E+308
+                                            answer = AppGlobals.MinDoubleLimit
                                         End If
                                     End If
 
                                     If variable.ValueSelect.minactive Then
                                         If answer < variable.ValueSelect.minimum Then
-                                            answer = -1.7E+308
+                                            answer = AppGlobals.MinDoubleLimit
                                         End If
                                     End If
                                 Else
-                                    answer = -1.7E+308
+                                    answer = AppGlobals.MinDoubleLimit
                                 End If
 
-                                If answer = -1.7E+308 Then
+                                If answer = AppGlobals.MinDoubleLimit Then
                                     variable.IsMissing = True
                                 End If
 
                             Case 0
-                                answer = -1.7E+308
+                                answer = AppGlobals.MinDoubleLimit
                                 variable.IsMissing = True
                         End Select
 
@@ -327,7 +327,7 @@ Module StatTransferBridge
                             ' The constant is added only to values that are present. A constant of
                             ' 0 or of the missing value is ignored. For example, 12 with
                             ' addconstant 3 gives 15.
-                            If variable.addconstant <> 0.0 And variable.addconstant <> -1.7E+308 Then
+                            If variable.addconstant <> 0.0 And variable.addconstant <> AppGlobals.MinDoubleLimit Then
                                 answer = answer + variable.addconstant
                             Else
                             End If
@@ -341,17 +341,17 @@ Module StatTransferBridge
                                 answer = number
                                 If variable.ValueSelect.maxactive Then
                                     If number > variable.ValueSelect.maximum Then
-                                        answer = -1.7E+308
+                                        answer = AppGlobals.MinDoubleLimit
                                     End If
                                 End If
 
                                 If variable.ValueSelect.minactive Then
                                     If number < variable.ValueSelect.minimum Then
-                                        answer = -1.7E+308
+                                        answer = AppGlobals.MinDoubleLimit
                                     End If
                                 End If
 
-                                If answer = -1.7E+308 Then
+                                If answer = AppGlobals.MinDoubleLimit Then
                                     variable.IsMissing = True
                                 End If
 
@@ -360,23 +360,23 @@ Module StatTransferBridge
                                 Select Case textLength
                                     Case Is > 0
                                         If Len(cellText) = 0 Then
-                                            answer = -1.7E+308
+                                            answer = AppGlobals.MinDoubleLimit
                                             variable.IsMissing = True
                                         Else
                                             answer = cellText
                                         End If
                                     Case Else
                                         variable.IsMissing = True
-                                        answer = -1.7E+308
+                                        answer = AppGlobals.MinDoubleLimit
                                 End Select
                             Case Else
-                                answer = -1.7E+308
+                                answer = AppGlobals.MinDoubleLimit
                                 variable.IsMissing = True
                         End Select
 
                         If variable.IsMissing Then
                         Else
-                            If variable.addconstant <> 0.0 And variable.addconstant <> -1.7E+308 Then
+                            If variable.addconstant <> 0.0 And variable.addconstant <> AppGlobals.MinDoubleLimit Then
                                 answer = answer + variable.addconstant
                             Else
                             End If
@@ -389,7 +389,7 @@ Module StatTransferBridge
                         Select Case valueClass
                             Case 1
                                 Select Case number
-                                    Case -1.7E+308
+                                    Case AppGlobals.MinDoubleLimit
                                         answer = ""
                                         variable.IsMissing = True
                                     Case Else

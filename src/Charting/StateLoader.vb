@@ -28,8 +28,8 @@ Module StateLoader
 			count = 1
 		End If
 		complement = 1 - probability
-		result1 = -1.7E+308
-		result2 = -1.7E+308
+		result1 = AppGlobals.MinDoubleLimit
+		result2 = AppGlobals.MinDoubleLimit
 	End Sub
 End Module
 End Namespace

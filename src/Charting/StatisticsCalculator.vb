@@ -29,8 +29,8 @@ Namespace Charting
                     ' Each group needs at least one value and both together at least three, so the
                     ' pooled df N1 + N2 - 2 is at least 1.
                     If (N1 + N2) < 3 Or N1 < 1 Or N2 < 1 Then
-                        ZTest = -1.7E+308
-                        TTest = -1.7E+308
+                        ZTest = AppGlobals.MinDoubleLimit
+                        TTest = AppGlobals.MinDoubleLimit
                     Else
                         SumX1 = 0
                         Var1 = 0
@@ -65,14 +65,14 @@ Namespace Charting
                             ZTest = ZTest / VN
                             TTest = TTest / VN
                         Else
-                            ZTest = -1.7E+308
-                            TTest = -1.7E+308
+                            ZTest = AppGlobals.MinDoubleLimit
+                            TTest = AppGlobals.MinDoubleLimit
                         End If
                     End If
                 Case 1
                     If (N1 + N2) < 3 Or N1 < 1 Or N2 < 1 Then
-                        ZTest = -1.7E+308
-                        TTest = -1.7E+308
+                        ZTest = AppGlobals.MinDoubleLimit
+                        TTest = AppGlobals.MinDoubleLimit
                     Else
                         SumX1 = 0
                         Var1 = 0
@@ -111,14 +111,14 @@ Namespace Charting
                             ZTest = ZTest / VN
                             TTest = TTest / VN
                         Else
-                            ZTest = -1.7E+308
-                            TTest = -1.7E+308
+                            ZTest = AppGlobals.MinDoubleLimit
+                            TTest = AppGlobals.MinDoubleLimit
                         End If
                     End If
                 Case 2
                     If (N1 + N2) < 3 Or N1 < 1 Or N2 < 1 Then
-                        ZTest = -1.7E+308
-                        TTest = -1.7E+308
+                        ZTest = AppGlobals.MinDoubleLimit
+                        TTest = AppGlobals.MinDoubleLimit
                     Else
                         Adet = 0
                         ReDim Winsor0(2)
@@ -172,8 +172,8 @@ Namespace Charting
                             Next R22
                         Next J
                         If Adet <> 0 Then
-                            ZTest = -1.7E+308
-                            TTest = -1.7E+308
+                            ZTest = AppGlobals.MinDoubleLimit
+                            TTest = AppGlobals.MinDoubleLimit
                         Else
                             ' The pooled df uses the trimmed sizes. Example: H = 6 and 8 give Adf
                             ' = 12.
@@ -187,15 +187,15 @@ Namespace Charting
                                 ZTest = ZTest / VN
                                 TTest = TTest / VN
                             Else
-                                ZTest = -1.7E+308
-                                TTest = -1.7E+308
+                                ZTest = AppGlobals.MinDoubleLimit
+                                TTest = AppGlobals.MinDoubleLimit
                             End If
                         End If
                     End If
                 Case 3
                     If (N1 + N2) < 3 Or N1 < 1 Or N2 < 1 Then
-                        ZTest = -1.7E+308
-                        TTest = -1.7E+308
+                        ZTest = AppGlobals.MinDoubleLimit
+                        TTest = AppGlobals.MinDoubleLimit
                     Else
                         Adet = 0
                         ReDim Winsor0(2)
@@ -238,8 +238,8 @@ Namespace Charting
                             Next R22
                         Next J
                         If Adet <> 0 Then
-                            ZTest = -1.7E+308
-                            TTest = -1.7E+308
+                            ZTest = AppGlobals.MinDoubleLimit
+                            TTest = AppGlobals.MinDoubleLimit
                         Else
                             VN = (Winsor0(1).Ss + Winsor0(2).Ss) / Adf
                             VN = VN * (1 / (Winsor0(1).H) + 1 / (Winsor0(2).H))
@@ -260,8 +260,8 @@ Namespace Charting
                                 ZTest = ZTest / VN
                                 TTest = TTest / VN
                             Else
-                                ZTest = -1.7E+308
-                                TTest = -1.7E+308
+                                ZTest = AppGlobals.MinDoubleLimit
+                                TTest = AppGlobals.MinDoubleLimit
                             End If
                         End If
                     End If
@@ -315,7 +315,7 @@ Namespace Charting
 
             'Start off the search routine
 
-            T.Old1 = -1.7E+308 : T.Old2 = -1.7E+308
+            T.Old1 = AppGlobals.MinDoubleLimit : T.Old2 = AppGlobals.MinDoubleLimit
 
             ' The design must be copied into every component before the mixture means are
             ' estimated from them.
@@ -341,7 +341,7 @@ Namespace Charting
                 ' with EqLower unset gives bounds -0.5 and 0.5.
                 T.EqUpper = T.EqLower
                 T.EqLower = T.Mean1
-                If T.EqUpper = -1.7E+308 Then
+                If T.EqUpper = AppGlobals.MinDoubleLimit Then
                     T.EqUpper = System.Math.Abs(T.EqLower)
                 Else
                     T.EqUpper = System.Math.Abs(T.EqUpper)
@@ -349,7 +349,7 @@ Namespace Charting
             Else
                 ' Example: Mean1 = 0.3 with EqLower = -0.2 gives bounds -0.2 and 0.3.
                 T.EqUpper = T.Mean1
-                If T.EqLower = -1.7E+308 Then
+                If T.EqLower = AppGlobals.MinDoubleLimit Then
                     T.EqLower = -System.Math.Abs(T.EqUpper)
                 Else
                     T.EqLower = -System.Math.Abs(T.EqLower)
@@ -577,9 +577,9 @@ Namespace Charting
             Else
                 For Test = 0 To S1.NumTests - 1
 
-                    T.H.BetaTrial(Test) = -1.7E+308
-                    T.H.PowerTrial(Test) = -1.7E+308
-                    T.H.AlphaTrial(Test) = -1.7E+308
+                    T.H.BetaTrial(Test) = AppGlobals.MinDoubleLimit
+                    T.H.PowerTrial(Test) = AppGlobals.MinDoubleLimit
+                    T.H.AlphaTrial(Test) = AppGlobals.MinDoubleLimit
 
                 Next Test
             End If
@@ -744,7 +744,7 @@ Namespace Charting
                     Call StatTransferBridge.FillRecordValues(Row, ColCount, Vars, Record, RecordCount, PanelForm1.Spreadsheet)
                     P.Means(Row) = CDbl(Record(Vars(1).VarNo))
                     ' An empty cell, read as -1.7E+308, becomes a mean of 0.
-                    If P.Means(Row) = -1.7E+308 Then P.Means(Row) = 0
+                    If P.Means(Row) = AppGlobals.MinDoubleLimit Then P.Means(Row) = 0
                 Next Row
             Else
                 P.MeansFromColumns = 0
@@ -969,10 +969,10 @@ Namespace Charting
                                 ' The upper-triangle entry is preferred, then its transpose, then
                                 ' 0. A matrix given in only one triangle still comes out
                                 ' symmetric.
-                                If P.CovInput(I, Col) <> -1.7E+308 Then
+                                If P.CovInput(I, Col) <> AppGlobals.MinDoubleLimit Then
                                     P.Covariance(Row, Col2) = P.CovInput(I, Col)
                                     P.Covariance(Col2, Row) = P.CovInput(I, Col)
-                                ElseIf P.CovInput(Col, I) <> -1.7E+308 Then
+                                ElseIf P.CovInput(Col, I) <> AppGlobals.MinDoubleLimit Then
                                     P.Covariance(Row, Col2) = P.CovInput(Col, I)
                                     P.Covariance(Col2, Row) = P.CovInput(Col, I)
                                 Else

@@ -61,7 +61,7 @@ Module StepCalculator
 					criticalRatio = alphaCritical / betaCritical
 					ratio0 = ratio1 / criticalRatio
 				Else
-					ratio0 = -1.7E+308
+					ratio0 = AppGlobals.MinDoubleLimit
 				End If
 			Case 2
 				probability = 1 - alpha
@@ -72,7 +72,7 @@ Module StepCalculator
 					criticalRatio = alphaCritical / betaCritical
 					ratio0 = ratio1 / criticalRatio
 				Else
-					ratio0 = -1.7E+308
+					ratio0 = AppGlobals.MinDoubleLimit
 				End If
 			Case Else
 				parameters(1) = ratio1
@@ -114,7 +114,7 @@ ExitProc:
 					criticalRatio = alphaCritical / betaCritical
 					ratio1 = ratio0 * criticalRatio
 				Else
-					ratio1 = -1.7E+308
+					ratio1 = AppGlobals.MinDoubleLimit
 				End If
 			Case 2
 				probability = 1 - alpha
@@ -125,7 +125,7 @@ ExitProc:
 					criticalRatio = alphaCritical / betaCritical
 					ratio1 = ratio0 * criticalRatio
 				Else
-					ratio1 = -1.7E+308
+					ratio1 = AppGlobals.MinDoubleLimit
 				End If
 			Case Else
 				parameters(1) = ratio1
@@ -241,8 +241,8 @@ ExitProc:
 		End If
 		' When the final pass found no hit, n2 and targetBeta are both set to the -1.7E+308
 		' sentinel.
-		n2 = -1.7E+308
-		targetBeta = -1.7E+308
+		n2 = AppGlobals.MinDoubleLimit
+		targetBeta = AppGlobals.MinDoubleLimit
 ExitProc: 
 	End Sub
 	''' <summary>
@@ -302,8 +302,8 @@ ExitProc:
 			n2 = 1
 		End If
 		complement = 1 - probability
-		result1 = -1.7E+308
-		result2 = -1.7E+308
+		result1 = AppGlobals.MinDoubleLimit
+		result2 = AppGlobals.MinDoubleLimit
 	End Sub
 End Module
 End Namespace

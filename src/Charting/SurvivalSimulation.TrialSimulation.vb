@@ -118,7 +118,7 @@ Partial Module SurvivalSimulation
                 Trial1(zK).CumTime2 = Trial1(zK).CumTime2 + sum.CumTime2
                 ' A z equal to the -1.7E+308 marker is not stored, and that cell keeps its initial
                 ' 0.
-                If Simz1 <> -1.7E+308 Then Simz(zK, n) = Simz1
+                If Simz1 <> AppGlobals.MinDoubleLimit Then Simz(zK, n) = Simz1
             Next zK
             For zK = 1 To Seq.NumLooks    'Do this for every look subset
                 ComputeLogRankZ(AccrualTime, TotalFollow, N1, N2, SimulationSeq.TestType, Seq.TimeSubs(zK), _
@@ -129,7 +129,7 @@ Partial Module SurvivalSimulation
                 Trial2(zK).Events2 = Trial2(zK).Events2 + sum1.Events2
                 Trial2(zK).CumTime1 = Trial2(zK).CumTime1 + sum1.CumTime1
                 Trial2(zK).CumTime2 = Trial2(zK).CumTime2 + sum1.CumTime2
-                If Simz1 <> -1.7E+308 Then SimZoverNSamplesForEveryLookIwant(zK, n) = Simz1
+                If Simz1 <> AppGlobals.MinDoubleLimit Then SimZoverNSamplesForEveryLookIwant(zK, n) = Simz1
             Next zK
         Next n
         ' Divides the sums by the number of trials to give per-trial averages for each look.
@@ -197,21 +197,21 @@ Partial Module SurvivalSimulation
         ' Power is taken from the latest look that has a value, skipping looks that hold the
         ' -1.7E+308 marker. If no look has a value, PowerTrial stays at 0 from the ReDim above.
         For zK = Seq.NumLooks To 1 Step -1
-            If Seq.PowerCum(zK) <> -1.7E+308 Then
+            If Seq.PowerCum(zK) <> AppGlobals.MinDoubleLimit Then
                 SimulationData.H.PowerTrial(SimulationSeq.TestType) = Seq.PowerCum(zK)
                 Exit For
             End If
         Next zK
         ' Beta is 1 - power, so a power of 0.82 gives 0.18. A marker power carries the marker into
         ' beta.
-        If SimulationData.H.PowerTrial(SimulationSeq.TestType) = -1.7E+308 Then
-            SimulationData.H.BetaTrial(SimulationSeq.TestType) = -1.7E+308
+        If SimulationData.H.PowerTrial(SimulationSeq.TestType) = AppGlobals.MinDoubleLimit Then
+            SimulationData.H.BetaTrial(SimulationSeq.TestType) = AppGlobals.MinDoubleLimit
         Else
             SimulationData.H.BetaTrial(SimulationSeq.TestType) = 1 - SimulationData.H.PowerTrial(SimulationSeq.TestType)
         End If
         ' Alpha is likewise taken from the latest look that has a value.
         For zK = Seq.NumLooks To 1 Step -1
-            If Seq.AlphaSpentCum(zK) <> -1.7E+308 Then
+            If Seq.AlphaSpentCum(zK) <> AppGlobals.MinDoubleLimit Then
                 SimulationData.H.AlphaTrial(SimulationSeq.TestType) = Seq.AlphaSpentCum(zK)
                 Exit For
             End If

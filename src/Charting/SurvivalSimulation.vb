@@ -156,8 +156,8 @@ Partial Module SurvivalSimulation
         PASSSurv2.Power = 1 - PASSSurv2.Beta
         ' SetAlphaBoundaries uses N1, N2 and Alpha, so it must follow their assignment above.
         SetAlphaBoundaries(PASSSurv2, TSim)
-        PASSSurv2.Old1 = -1.7E+308 'this makes sure that the boundary routines get called
-        PASSSurv2.Old2 = -1.7E+308
+        PASSSurv2.Old1 = AppGlobals.MinDoubleLimit 'this makes sure that the boundary routines get called
+        PASSSurv2.Old2 = AppGlobals.MinDoubleLimit
 
         'Group 1 hazards
         ReDim Sofar.HazardColVals(FirstHazard)

@@ -94,7 +94,7 @@ RcProbs:
         P1 = Params(6, Row)
         P2 = Params(5, Row)
         ' An unusable P2 falls back to P1, giving OddsRatio 1 and Diff 0.
-        If P2 <= 0 Or P2 >= 1 Or P2 = -1.7E+308 Then
+        If P2 <= 0 Or P2 >= 1 Or P2 = AppGlobals.MinDoubleLimit Then
             P2 = P1
         End If
         Rho = Params(7, Row)
@@ -121,8 +121,8 @@ RcProbs:
             Sd1 = 1 / Sqrt(VarAlt)
         End If
         Beta = 1 - Power
-        Lower = -1.7E+308
-        Upper = -1.7E+308
+        Lower = AppGlobals.MinDoubleLimit
+        Upper = AppGlobals.MinDoubleLimit
     End Sub
 End Module
 End Namespace

@@ -131,8 +131,8 @@ RcProbs:
         Beta = 1 - Power
         ' Both bounds start at the -1.7E+308 marker, the same value ComputeStandardError returns
         ' when no standard error can be formed.
-        Lower = -1.7E+308
-        Upper = -1.7E+308
+        Lower = AppGlobals.MinDoubleLimit
+        Upper = AppGlobals.MinDoubleLimit
     End Sub
     ''' <summary>
     ''' Power for a normal test: Beta = NormalCdf((Se0 * ZAlpha - |Diff|) / Se1). With Se0 = Se1 =
@@ -199,7 +199,7 @@ RcProbs:
             ComputeStandardError(DesignType, Se0, Se1, Sd0, Sd1, N1, N2, ClusterSize, Rho)
             ' Without a usable standard error, IterCount jumps to MaxIter, so the loop ends after
             ' one more pass; Gap keeps its previous value for this step.
-            If Se0 <> -1.7E+308 And Se1 <> -1.7E+308 Then
+            If Se0 <> AppGlobals.MinDoubleLimit And Se1 <> AppGlobals.MinDoubleLimit Then
                 Term1 = (ZPower - Se0 * ZAlpha / Se1) ^ 2
                 Term2 = (Diff / Se1) ^ 2
                 Gap = Term1 - Term2
@@ -278,8 +278,8 @@ RcProbs:
             Se0 = Factor * Sd0
             Se1 = Factor * Sd1
         Else
-            Se0 = -1.7E+308
-            Se1 = -1.7E+308
+            Se0 = AppGlobals.MinDoubleLimit
+            Se1 = AppGlobals.MinDoubleLimit
         End If
     End Sub
 End Module

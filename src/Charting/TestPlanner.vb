@@ -1025,11 +1025,11 @@ Module TestPlanner
         If Res.Variance < AppGlobals.MinValue Then Res.Variance = 0
         Res.StdDev = Math.Sqrt(Res.Variance)
         ' -1.7E+308 marks a statistic that has not been computed.
-        Res.DispersionStat = -1.7E+308
-        Res.ADStat = -1.7E+308
-        Res.ADProb = -1.7E+308
-        Res.SWStat = -1.7E+308
-        Res.SWProb = -1.7E+308
+        Res.DispersionStat = AppGlobals.MinDoubleLimit
+        Res.ADStat = AppGlobals.MinDoubleLimit
+        Res.ADProb = AppGlobals.MinDoubleLimit
+        Res.SWStat = AppGlobals.MinDoubleLimit
+        Res.SWProb = AppGlobals.MinDoubleLimit
 
         ComputeDispersion(N, Sorted, Res.Median, Res.DispersionStat)
         If AppGlobals.NormalityTests(0).NTest(4).Active <> 0 Then
@@ -1159,8 +1159,8 @@ Module TestPlanner
         If TSim.Sim(1).P.P(6) <> 0 Then SimParms.X(6) = Values(9, Col)
         SimParms.Power = 1 - SimParms.Beta
         ComputeAlphaLevels(SimParms.Alpha, SimParms.Alpha1, SimParms.N1, SimParms.Xa, SimParms.CSLow, SimParms.CSHi, TSim)
-        SimParms.Old1 = -1.7E+308
-        SimParms.Old2 = -1.7E+308
+        SimParms.Old1 = AppGlobals.MinDoubleLimit
+        SimParms.Old2 = AppGlobals.MinDoubleLimit
         CopyDataToSim(SimParms, TSim.Sim(1))
         Values(1, Col) = SimParms.Mean1
         Values(2, Col) = SimParms.Mean2
@@ -1243,11 +1243,11 @@ Module TestPlanner
                 End If
             Else
                 ' Tests whose NMin exceeds N get the not-computed sentinel in every output.
-                SimParms.H.PowerTrial(K) = -1.7E+308
-                SimParms.H.BetaTrial(K) = -1.7E+308
-                SimParms.H.SimCI(K).Lower = -1.7E+308
-                SimParms.H.SimCI(K).Upper = -1.7E+308
-                SimParms.H.SimCI(K).Value = -1.7E+308
+                SimParms.H.PowerTrial(K) = AppGlobals.MinDoubleLimit
+                SimParms.H.BetaTrial(K) = AppGlobals.MinDoubleLimit
+                SimParms.H.SimCI(K).Lower = AppGlobals.MinDoubleLimit
+                SimParms.H.SimCI(K).Upper = AppGlobals.MinDoubleLimit
+                SimParms.H.SimCI(K).Value = AppGlobals.MinDoubleLimit
             End If
         Next
     End Sub

@@ -796,7 +796,7 @@ Module TestSetupRoutines
                                     readValue = CDbl(StatTransferBridge.ReadVariableValue(cellValue, panel.Spreadsheet))
                                     ' A cell read as -1.7E+308 takes the previous level's value,
                                     ' or 0 if it is the first level.
-                                    If readValue = -1.7E+308 Then
+                                    If readValue = AppGlobals.MinDoubleLimit Then
                                         values(levelIndex) = lastValue
                                     Else
                                         values(levelIndex) = readValue
@@ -1178,7 +1178,7 @@ Module TestSetupRoutines
         d.Min.Lowest = 1.7E+308
         ' Lowest starts at 1.7E+308 and Highest at -1.7E+308, so the first mean found replaces
         ' both. When UniformScaling is not 1 they stay at these values.
-        d.Min.Highest = -1.7E+308
+        d.Min.Highest = AppGlobals.MinDoubleLimit
         If d.ShowLSMeans = 1 Or d.ShowComp = 1 Then
             For varIndex = 1 To d.MdlF.NumXVars
                 If d.MdlF.Vars(varIndex).MxM.COV.NumCovItems > 0 Then

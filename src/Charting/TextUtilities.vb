@@ -567,7 +567,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 							If datA > dblUpperLimit _
 								Then datA = dblUpperLimit
 						Else
-							datA = -1.7E+308
+							datA = AppGlobals.MinDoubleLimit
 						End If
 						datZ = datA
 						datStep = 1
@@ -582,7 +582,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								If datA > dblUpperLimit _
 									Then datA = dblUpperLimit
 							Else
-								datA = -1.7E+308
+								datA = AppGlobals.MinDoubleLimit
 							End If
 							If IsNumeric(saWork(2)) Then
 								datZ = SpecialFunctions.NormalizeNumericString(saWork(2))
@@ -591,7 +591,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								If datZ > dblUpperLimit _
 									Then datZ = dblUpperLimit
 							Else
-								datZ = -1.7E+308
+								datZ = AppGlobals.MinDoubleLimit
 							End If
 						Else
 							intParts = SplitByAnyChar(saWork(2), _
@@ -603,7 +603,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								If datA > dblUpperLimit _
 									Then datA = dblUpperLimit
 							Else
-								datA = -1.7E+308
+								datA = AppGlobals.MinDoubleLimit
 							End If
 							If IsNumeric(saSub(1)) Then
 								datZ = SpecialFunctions.NormalizeNumericString(saSub(1))
@@ -612,7 +612,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 								If datZ > dblUpperLimit _
 									Then datZ = dblUpperLimit
 							Else
-								datZ = -1.7E+308
+								datZ = AppGlobals.MinDoubleLimit
 							End If
 							If IsNumeric(saSub(2)) Then
 								datStep = SpecialFunctions.NormalizeNumericString(saSub(2))
@@ -621,8 +621,8 @@ Public Function ParseClampedValues(intAction As Integer, _
 							End If
 						End If
 					Case Else
-						datA = -1.7E+308
-						datZ = -1.7E+308
+						datA = AppGlobals.MinDoubleLimit
+						datZ = AppGlobals.MinDoubleLimit
 				End Select
 				' After this swap datA is never above datZ, so the step is always made positive.
 				If datA > datZ Then
@@ -630,7 +630,7 @@ Public Function ParseClampedValues(intAction As Integer, _
 				End If
 				' -1.7E+308 marks a part that was not numeric. An item with such a part, or with
 				' more than two parts, adds no values.
-				If datA <> -1.7E+308 And datZ <> -1.7E+308 Then
+				If datA <> AppGlobals.MinDoubleLimit And datZ <> AppGlobals.MinDoubleLimit Then
 					If datA <= datZ Then
 						datStep = Math.Abs(datStep)
 					Else

@@ -77,11 +77,11 @@ Namespace Charting
 					Call ComputeTestStatistic(SeqInfo.TestType, Parms.N1Subs(J), Parms.N2Subs(J), U, U2Sim, SeqInfo.AltHypo, t0, ZeroCorrection, CorrectionValue)
 					' An undefined statistic is not stored, so that cell keeps the 0 the array
 					' starts with.
-					If Not t0 = -1.7E+308 Then Temp(J, I) = t0
+					If Not t0 = AppGlobals.MinDoubleLimit Then Temp(J, I) = t0
 				Next J
 				For J = 1 To Parms.NumLooks
 					Call ComputeTestStatistic(SeqInfo.TestType, Parms.N1Subs(J), Parms.N2Subs(J), u1Vary, U2Vary, SeqInfo.AltHypo, t0, ZeroCorrection, CorrectionValue)
-					If Not t0 = -1.7E+308 Then INt1(J, I) = t0
+					If Not t0 = AppGlobals.MinDoubleLimit Then INt1(J, I) = t0
 				Next J
 
 			Next I
@@ -135,20 +135,20 @@ Namespace Charting
 			' Results are stored under index TestType, so TestType must lie in 0..NumTests-1. The
 			' last look with a defined cumulative power is the one used.
 			For J = Parms.NumLooks To 1 Step -1
-				If Parms.PowerCum(J) <> -1.7E+308 Then
+				If Parms.PowerCum(J) <> AppGlobals.MinDoubleLimit Then
 					SimParms.H.PowerTrial(SeqInfo.TestType) = Parms.PowerCum(J)
 					Exit For
 				End If
 			Next J
 			' If every look was undefined, PowerTrial keeps the 0 set by the ReDim above, and
 			' BetaTrial becomes 1.
-			If SimParms.H.PowerTrial(SeqInfo.TestType) = -1.7E+308 Then
-				SimParms.H.BetaTrial(SeqInfo.TestType) = -1.7E+308
+			If SimParms.H.PowerTrial(SeqInfo.TestType) = AppGlobals.MinDoubleLimit Then
+				SimParms.H.BetaTrial(SeqInfo.TestType) = AppGlobals.MinDoubleLimit
 			Else
 				SimParms.H.BetaTrial(SeqInfo.TestType) = 1 - SimParms.H.PowerTrial(SeqInfo.TestType)
 			End If
 			For J = Parms.NumLooks To 1 Step -1
-				If Parms.AlphaSpentCum(J) <> -1.7E+308 Then
+				If Parms.AlphaSpentCum(J) <> AppGlobals.MinDoubleLimit Then
 					SimParms.H.AlphaTrial(SeqInfo.TestType) = Parms.AlphaSpentCum(J)
 					Exit For
 				End If
@@ -241,23 +241,23 @@ Namespace Charting
 			Select Case TestType
 				Case 0
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE > 0 Then
 						Statistic = (Pi1Hat - Pi2Hat) / SE
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 1
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE0 > 0 Then
 						Statistic = (Pi1Hat - Pi2Hat) / SE0
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 2
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE > 0 Then
 						' AltHypo 1 subtracts nbar and 2 adds it. Any other value moves the
 						' difference toward zero.
@@ -274,11 +274,11 @@ Namespace Charting
 								End If
 						End Select
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 3
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE0 > 0 Then
 						Select Case AltHypo
 							Case 1
@@ -293,7 +293,7 @@ Namespace Charting
 								End If
 						End Select
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 4
 					' Compares the group 1 response count with its expectation under fixed
@@ -306,16 +306,16 @@ Namespace Charting
 						If SE1 > 0 Then
 							Statistic = (N1 - n01) / SE1
 						Else
-							Statistic = -1.7E+308
+							Statistic = AppGlobals.MinDoubleLimit
 						End If
 					End If
 				Case 5
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf NTotal * (N5 * N1 * N2 + DOF * N3 * N4) > 0 Then
 						Statistic = (N1 * N4 - N3 * N2) * Math.Sqrt((NTotal - 2) / (NTotal * (N5 * N1 * N2 + DOF * N3 * N4)))
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 6
 					T1 = New ModelData.ParameterSet()
@@ -327,7 +327,7 @@ Namespace Charting
 					' Only a result with Count = 1 is accepted. AltHypo 1 reads Param8, 2 reads
 					' Param7, and any other value reads Param9.
 					If T1.Count <> 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					Else
 						Select Case AltHypo
 							Case 1
@@ -396,8 +396,8 @@ Namespace Charting
 			End If
 			SimParms.Power = 1 - SimParms.Beta
 			Call GroupSequentialCalc.ComputeAlphaBoundary(SimParms, SeqInfo)
-			SimParms.Old1 = -1.7E+308
-			SimParms.Old2 = -1.7E+308
+			SimParms.Old1 = AppGlobals.MinDoubleLimit
+			SimParms.Old2 = AppGlobals.MinDoubleLimit
 
 		End Sub
 
@@ -449,8 +449,8 @@ Namespace Charting
 			End If
 			SimParms.Power = 1 - SimParms.Beta
 			Call GroupSequentialCalc.ComputeAlphaBoundary(SimParms, SeqInfo)
-			SimParms.Old1 = -1.7E+308
-			SimParms.Old2 = -1.7E+308
+			SimParms.Old1 = AppGlobals.MinDoubleLimit
+			SimParms.Old2 = AppGlobals.MinDoubleLimit
 
 		End Sub
 
@@ -533,7 +533,7 @@ Namespace Charting
 						Case Else
 							Call ComputeStatisticSimple(SeqInfo.TestType, Parms.N1Subs(J), Parms.N2Subs(J), U, U2Sim, SeqInfo.AltHypo, t0, ZeroCorrection, CorrectionValue, NIM)
 					End Select
-					If Not t0 = -1.7E+308 Then Temp(J, I) = t0
+					If Not t0 = AppGlobals.MinDoubleLimit Then Temp(J, I) = t0
 				Next J
 
 				For J = 1 To Parms.NumLooks
@@ -545,7 +545,7 @@ Namespace Charting
 						Case Else
 							Call ComputeStatisticSimple(SeqInfo.TestType, Parms.N1Subs(J), Parms.N2Subs(J), u1Vary, U2Vary, SeqInfo.AltHypo, t0, ZeroCorrection, CorrectionValue, NIM)
 					End Select
-					If Not t0 = -1.7E+308 Then INt1(J, I) = t0
+					If Not t0 = AppGlobals.MinDoubleLimit Then INt1(J, I) = t0
 				Next J
 
 			Next I
@@ -595,18 +595,18 @@ Namespace Charting
 					End If
 			End Select
 			For J = Parms.NumLooks To 1 Step -1
-				If Parms.PowerCum(J) <> -1.7E+308 Then
+				If Parms.PowerCum(J) <> AppGlobals.MinDoubleLimit Then
 					SimParms.H.PowerTrial(SeqInfo.TestType) = Parms.PowerCum(J)
 					Exit For
 				End If
 			Next J
-			If SimParms.H.PowerTrial(SeqInfo.TestType) = -1.7E+308 Then
-				SimParms.H.BetaTrial(SeqInfo.TestType) = -1.7E+308
+			If SimParms.H.PowerTrial(SeqInfo.TestType) = AppGlobals.MinDoubleLimit Then
+				SimParms.H.BetaTrial(SeqInfo.TestType) = AppGlobals.MinDoubleLimit
 			Else
 				SimParms.H.BetaTrial(SeqInfo.TestType) = 1 - SimParms.H.PowerTrial(SeqInfo.TestType)
 			End If
 			For J = Parms.NumLooks To 1 Step -1
-				If Parms.AlphaSpentCum(J) <> -1.7E+308 Then
+				If Parms.AlphaSpentCum(J) <> AppGlobals.MinDoubleLimit Then
 					SimParms.H.AlphaTrial(SeqInfo.TestType) = Parms.AlphaSpentCum(J)
 					Exit For
 				End If
@@ -692,23 +692,23 @@ Namespace Charting
 			Select Case TestType
 				Case 0
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE > 0 Then
 						Statistic = (Pi1Hat - Pi2Hat - Delta) / SE
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 1
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE0 > 0 Then
 						Statistic = (Pi1Hat - Pi2Hat - Delta) / SE0
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 2
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE > 0 Then
 						' Only AltHypo 1 subtracts nbar; every other value adds it.
 						If AltHypo = 1 Then
@@ -717,11 +717,11 @@ Namespace Charting
 							Statistic = (Pi1Hat - Pi2Hat - Delta + nbar) / SE
 						End If
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 3
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf SE0 > 0 Then
 						If AltHypo = 1 Then
 							Statistic = (Pi1Hat - Pi2Hat - Delta - nbar) / SE0
@@ -729,17 +729,17 @@ Namespace Charting
 							Statistic = (Pi1Hat - Pi2Hat - Delta + nbar) / SE0
 						End If
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 				Case 4
 					If DOF + N5 < 3 Or DOF < 1 Or N5 < 1 Then
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					ElseIf NTotal * (N5 * N1 * N2 + DOF * N3 * N4) > 0 Then
 						' (N1*N4 - N3*N2)/(DOF*N5) equals Pi1Hat - Pi2Hat. This line shifts that
 						' difference by Delta and then scales it back by DOF*N5.
 						Statistic = ((N1 * N4 - N3 * N2) / (DOF * N5) - Delta) * (DOF * N5) * Math.Sqrt((NTotal - 2) / (NTotal * (N5 * N1 * N2 + DOF * N3 * N4)))
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 
 				Case 5, 6, 7
@@ -817,7 +817,7 @@ Namespace Charting
 								End If
 						End Select
 					Else
-						Statistic = -1.7E+308
+						Statistic = AppGlobals.MinDoubleLimit
 					End If
 			End Select
 		End Sub
@@ -890,13 +890,13 @@ Namespace Charting
 			c3 = N4
 			' Starting at -1.7E+308 means that an unusable ratio or root, one subject or none, or
 			' another TestType all return that mark.
-			Statistic = -1.7E+308
-			If Ratio <> -1.7E+308 Then
+			Statistic = AppGlobals.MinDoubleLimit
+			If Ratio <> AppGlobals.MinDoubleLimit Then
 				QuadA = NTotal * Ratio
 				QuadB = -((b1 + DOF) * Ratio + a1 + N5)
 				QuadC = X0
 				Call ProportionIntervals.SolveQuadratic(QuadA, QuadB, QuadC, pi2, pi2Alt)
-				If pi2 <> -1.7E+308 Then
+				If pi2 <> AppGlobals.MinDoubleLimit Then
 					If pi2 < 0 Then pi2 = 0
 					If pi2 > 1 Then pi2 = 1
 					pi1 = Ratio * pi2
@@ -975,12 +975,12 @@ Namespace Charting
 			End If
 			' Tau starts at 0, not at -1.7E+308, so any unmet condition below returns 0.
 			Stats.Tau = 0
-			If Stats.UpperLimit <> -1.7E+308 Then
+			If Stats.UpperLimit <> AppGlobals.MinDoubleLimit Then
 				QuadA = NTotal * Stats.UpperLimit
 				QuadB = -((N3 + N1Tot) * Stats.UpperLimit + N1 + N2Tot)
 				QuadC = X0
 				Call ProportionIntervals.SolveQuadratic(QuadA, QuadB, QuadC, PRange, Root0)
-				If PRange <> -1.7E+308 Then
+				If PRange <> AppGlobals.MinDoubleLimit Then
 					If PRange < 0 Then PRange = 0
 					If PRange > 1 Then PRange = 1
 					PMin = Stats.UpperLimit * PRange
@@ -1093,14 +1093,14 @@ Namespace Charting
 			b1 = N3
 			c1 = N2
 			c3 = N4
-			Statistic = -1.7E+308
+			Statistic = AppGlobals.MinDoubleLimit
 			If OddsRatio > 0 Then
 				QuadA = N5 * (OddsRatio - 1)
 				QuadB = DOF * OddsRatio + N5 - X0 * (OddsRatio - 1)
 				QuadC = -X0
 				Call ProportionIntervals.SolveQuadratic(QuadA, QuadB, QuadC, Root1, p2)
-				If p2 = -1.7E+308 Then
-					p1 = -1.7E+308
+				If p2 = AppGlobals.MinDoubleLimit Then
+					p1 = AppGlobals.MinDoubleLimit
 				Else
 					' Clamping to [1e-10, 1 - 1e-10] keeps v1 and v2 positive, so the divisions
 					' below are defined. For example, OR 2 with p2 0.3 gives p1 = 0.6/1.3, about
@@ -1109,7 +1109,7 @@ Namespace Charting
 					If p2 > 0.9999999999 Then p2 = 0.9999999999
 					p1 = 1 + p2 * (OddsRatio - 1)
 					If p1 = 0 Then
-						p1 = -1.7E+308
+						p1 = AppGlobals.MinDoubleLimit
 					Else
 						p1 = p2 * OddsRatio / p1
 						If p1 > 0.9999999999 Then p1 = 0.9999999999
@@ -1179,14 +1179,14 @@ Namespace Charting
 				QuadB = N1Tot * Stats.Psi + N2Tot - X0 * (Stats.Psi - 1)
 				QuadC = -X0
 				Call ProportionIntervals.SolveQuadratic(QuadA, QuadB, QuadC, Root0, p2)
-				If p2 = -1.7E+308 Then
-					p1 = -1.7E+308
+				If p2 = AppGlobals.MinDoubleLimit Then
+					p1 = AppGlobals.MinDoubleLimit
 				Else
 					If p2 < 0.0000000001 Then p2 = 0.0000000001
 					If p2 > 0.9999999999 Then p2 = 0.9999999999
 					p1 = 1 + p2 * (Stats.Psi - 1)
 					If p1 = 0 Then
-						p1 = -1.7E+308
+						p1 = AppGlobals.MinDoubleLimit
 					Else
 						p1 = p2 * Stats.Psi / p1
 						If p1 > 0.9999999999 Then p1 = 0.9999999999

@@ -32,49 +32,49 @@ Partial Public NotInheritable Class OddsRatioFrm
         End Select
 
         'set bad data values to missing
-        If _firstWeight <= 0 Or _firstWeight >= 1 Then _firstWeight = -1.7E+308
+        If _firstWeight <= 0 Or _firstWeight >= 1 Then _firstWeight = AppGlobals.MinDoubleLimit
         ' Proportions must lie strictly between 0 and 1 so that p/(1-p) is finite and positive.
         ' Anything else becomes the -1.7E+308 missing marker, which later shows as an empty box.
-        If _orInput2Value <= 0 Or _orInput2Value >= 1 Then _orInput2Value = -1.7E+308
+        If _orInput2Value <= 0 Or _orInput2Value >= 1 Then _orInput2Value = AppGlobals.MinDoubleLimit
         ' The odds ratio must be positive. Zero or a negative value is marked missing.
-        If _oddsRatio <= 0 Then _oddsRatio = -1.7E+308
+        If _oddsRatio <= 0 Then _oddsRatio = AppGlobals.MinDoubleLimit
 
         'Calculate the current effect size
         Select Case _calcMode
             Case ViewMode2.Option1
                 ' A missing input makes the result missing too, so no arithmetic runs on the
                 ' marker value.
-                If _orInput2Value <> -1.7E+308 And Not _oddsRatio = -1.7E+308 Then
+                If _orInput2Value <> AppGlobals.MinDoubleLimit And Not _oddsRatio = AppGlobals.MinDoubleLimit Then
                     ' Solves OR = odds2/odds1 for p1. With p2 = 0.5 and OR = 2, p1 = 0.5/(2 - 1 +
                     ' 0.5) = 0.333, so the odds are 0.5 and 1.
                     _firstWeight = _orInput2Value / (_oddsRatio - _oddsRatio * _orInput2Value + _orInput2Value)
-                Else : _firstWeight = -1.7E+308
+                Else : _firstWeight = AppGlobals.MinDoubleLimit
                 End If
             Case ViewMode2.Option2
-                If _firstWeight <> -1.7E+308 And _oddsRatio <> -1.7E+308 Then
+                If _firstWeight <> AppGlobals.MinDoubleLimit And _oddsRatio <> AppGlobals.MinDoubleLimit Then
                     ' Solves OR = odds2/odds1 for p2. With p1 = 0.2 and OR = 3, p2 = 0.6/(0.8 +
                     ' 0.6) = 0.4286, so the odds are 0.25 and 0.75.
                     _orInput2Value = _oddsRatio * _firstWeight / (1 - _firstWeight + _oddsRatio * _firstWeight)
-                Else : _orInput2Value = -1.7E+308
+                Else : _orInput2Value = AppGlobals.MinDoubleLimit
                 End If
             Case ViewMode2.Option0
-                If _firstWeight <> -1.7E+308 And _orInput2Value <> -1.7E+308 Then
+                If _firstWeight <> AppGlobals.MinDoubleLimit And _orInput2Value <> AppGlobals.MinDoubleLimit Then
                     ' With p1 = 0.2 and p2 = 0.5 the odds are 0.25 and 1, so OR = 4.
                     _oddsRatio = _orInput2Value / (1 - _orInput2Value) / (_firstWeight / (1 - _firstWeight))
                 Else
-                    _oddsRatio = -1.7E+308
+                    _oddsRatio = AppGlobals.MinDoubleLimit
                 End If
         End Select
 
         ' This runs after the derived proportion is filled in, so both odds reflect the current
         ' result.
-        If _firstWeight <> -1.7E+308 Then
+        If _firstWeight <> AppGlobals.MinDoubleLimit Then
             _oddsOne = _firstWeight / (1 - _firstWeight)
-        Else : _oddsOne = -1.7E+308
+        Else : _oddsOne = AppGlobals.MinDoubleLimit
         End If
-        If _orInput2Value <> -1.7E+308 Then
+        If _orInput2Value <> AppGlobals.MinDoubleLimit Then
             _oddsTwo = _orInput2Value / (1 - _orInput2Value)
-        Else : _oddsTwo = -1.7E+308
+        Else : _oddsTwo = AppGlobals.MinDoubleLimit
         End If
         ' The derived value goes into InputTextBox. The two odds go into UpperTextBox and
         ' LowerTextBox.
@@ -95,11 +95,11 @@ Partial Public NotInheritable Class OddsRatioFrm
     Private Sub ShowOddsValues(ByVal Value As Double, ByVal Value2 As Double, _
                                              ByVal Value3 As Double)
 
-        InputTextBox.Text = If(Value = -1.7E+308, "", _
+        InputTextBox.Text = If(Value = AppGlobals.MinDoubleLimit, "", _
                 Format(Value, _numberFormat))
-        UpperTextBox.Text = If(Value2 = -1.7E+308, "", _
+        UpperTextBox.Text = If(Value2 = AppGlobals.MinDoubleLimit, "", _
                 Format(Value2, _numberFormat))
-        LowerTextBox.Text = If(Value3 = -1.7E+308, "", _
+        LowerTextBox.Text = If(Value3 = AppGlobals.MinDoubleLimit, "", _
                 Format(Value3, _numberFormat))
     End Sub
     ''' <summary>
@@ -107,9 +107,9 @@ Partial Public NotInheritable Class OddsRatioFrm
     ''' </summary>
     Private Sub ShowProportions(ByVal Value As Double, ByVal Value2 As Double)
 
-        SecondTextBox.Text = If(Value = -1.7E+308, "", _
+        SecondTextBox.Text = If(Value = AppGlobals.MinDoubleLimit, "", _
                 Format(Value, _numberFormat))
-        ValueTextBox.Text = If(Value2 = -1.7E+308, "", _
+        ValueTextBox.Text = If(Value2 = AppGlobals.MinDoubleLimit, "", _
                 Format(Value2, _numberFormat))
     End Sub
 #End Region

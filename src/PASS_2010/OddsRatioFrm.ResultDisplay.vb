@@ -12,16 +12,16 @@ Partial Public NotInheritable Class OddsRatioFrm
         ' is exact equality, so callers must pass this exact constant. IIf evaluates both
         ' branches, so Format still runs on the marker. Boxes are filled by argument position, not
         ' by name order: the first value goes to GetTextBox2.
-        TextBox2.Text = IIf(firstValue <> -1.7E+308, Format(firstValue, _numberFormat), "")
-        TextBox1.Text = IIf(secondValue <> -1.7E+308, Format(secondValue, _numberFormat), "")
-        DescriptionTextBox.Text = IIf(thirdValue <> -1.7E+308, Format(thirdValue, _numberFormat), "")
-        TextBox5.Text = IIf(fourthValue <> -1.7E+308, Format(fourthValue, _numberFormat), "")
+        TextBox2.Text = IIf(firstValue <> Charting.AppGlobals.MinDoubleLimit, Format(firstValue, _numberFormat), "")
+        TextBox1.Text = IIf(secondValue <> Charting.AppGlobals.MinDoubleLimit, Format(secondValue, _numberFormat), "")
+        DescriptionTextBox.Text = IIf(thirdValue <> Charting.AppGlobals.MinDoubleLimit, Format(thirdValue, _numberFormat), "")
+        TextBox5.Text = IIf(fourthValue <> Charting.AppGlobals.MinDoubleLimit, Format(fourthValue, _numberFormat), "")
     End Sub
     '==============================================================================================================================
     Private Sub ShowTwoValues(ByVal firstValue As Double, ByVal secondValue As Double)
         ' Same empty-box rule for -1.7E+308 as in ShowFourValues.
-        TextBox3.Text = IIf(firstValue <> -1.7E+308, Format(firstValue, _numberFormat), "")
-        TextBox4.Text = IIf(secondValue <> -1.7E+308, Format(secondValue, _numberFormat), "")
+        TextBox3.Text = IIf(firstValue <> Charting.AppGlobals.MinDoubleLimit, Format(firstValue, _numberFormat), "")
+        TextBox4.Text = IIf(secondValue <> Charting.AppGlobals.MinDoubleLimit, Format(secondValue, _numberFormat), "")
     End Sub
     '==============================================================================================================================
     Private Enum AnalysisMode As Integer

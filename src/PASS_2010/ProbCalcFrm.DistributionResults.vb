@@ -250,7 +250,7 @@ Partial Public NotInheritable Class ProbCalcFrm
                         Per = SpecialFunctions2.SolveParameterBound(PVal1(1), PVal(1), PVal(2), PVal(3), PVal(4), Me)
                         ' A root search without a bracket (x below a bounded lower end, or above the 0.99999
                         ' quantile where ComputePowerLawIntegral holds) gives no result, as in the SD estimator.
-                        If Per = -1.7E+308 Then Exit Select
+                        If Per = AppGlobals.MinDoubleLimit Then Exit Select
                         CType(RegOutputBoxes(1), TextBox).Text = CStr(Per)
                         CType(RegOutputBoxes(2), TextBox).Text = CStr(1 - Per)
                     End If

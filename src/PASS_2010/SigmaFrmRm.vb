@@ -73,7 +73,7 @@ Partial Public NotInheritable Class SigmaFrm
                 rangeStr = TextBoxNc3.Text
                 nStr = TextBoxNc2.Text
                 TextBoxNc1.Text = ""
-                sd = -1.7E+308
+                sd = AppGlobals.MinDoubleLimit
                 ' Whichever option is selected, the typed range and count are stored before any
                 ' check, even when the inputs later prove invalid.
                 If RadioButtonNc1.Checked Then
@@ -212,7 +212,7 @@ Partial Public NotInheritable Class SigmaFrm
                                                 v2 = msWithin / v2 : NoteTextBox.Text = Math.Sqrt(Math.Abs(v2))
                                                 ' -1.7E+308 is treated as no result, and the SD is
                                                 ' still shown.
-                                                If rho <> -1.7E+308 Then InputTextBox.Text = rho
+                                                If rho <> AppGlobals.MinDoubleLimit Then InputTextBox.Text = rho
                                             End If
                                         End If
                                     End If

@@ -240,7 +240,7 @@ Partial Public NotInheritable Class SurviveFrm
         If IsNumeric(_textBoxes(d).Text) Then
             ParseBoxValue = Math.Abs(CType(_textBoxes(d).Text, Double))
         Else
-            ParseBoxValue = -1.7E+308
+            ParseBoxValue = AppGlobals.MinDoubleLimit
         End If
     End Function
 
