@@ -11,12 +11,12 @@ Partial Module PolynomialRootFinder
         Dim result As Double
 
         If value >= 1.0# Then
-            result = 1.57079632679489
+            result = AppGlobals.HalfPiValue
             GoTo L004f
         End If
 
         If value <= -1.0# Then
-            result = -1.57079632679489
+            result = -AppGlobals.HalfPiValue
             GoTo L004f
         End If
 

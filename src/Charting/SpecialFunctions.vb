@@ -807,7 +807,7 @@ Module SpecialFunctions
             Case Else
                 Select Case angle
                     Case 1
-                        angle = 1.57079632679489
+                        angle = AppGlobals.HalfPiValue
                     Case Else : angle = 0
                 End Select
         End Select
@@ -882,10 +882,10 @@ Module SpecialFunctions
         ' values here. For example -0.5 gives 2*pi/3.
         Select Case value
             Case Is >= 0
-                ArcCosine = 1.57079632679489 - ArcSineFull(value)
+                ArcCosine = AppGlobals.HalfPiValue - ArcSineFull(value)
             Case Else
                 'use the absolute value of the argument
-                ArcCosine = 3.14159265358979 - (1.57079632679489 - ArcSineFull(Math.Abs(value)))
+                ArcCosine = 3.14159265358979 - (AppGlobals.HalfPiValue - ArcSineFull(Math.Abs(value)))
         End Select
 
     End Function
@@ -898,10 +898,10 @@ Module SpecialFunctions
         Select Case value
             Case Is >= 1
                 'max is Pi/2 radians
-                ArcSineFull = 1.57079632679489
+                ArcSineFull = AppGlobals.HalfPiValue
             Case Is <= -1
                 'at or below -1, -Pi/2 radians
-                ArcSineFull = -1.57079632679489
+                ArcSineFull = -AppGlobals.HalfPiValue
             Case 0
                 ArcSineFull = 0
             Case Is > 0
