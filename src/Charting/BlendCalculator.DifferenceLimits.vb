@@ -161,7 +161,7 @@ Partial Module BlendCalculator
                     ComputeDifferenceInterval(modeArg, x1, f1, x2, f2, z, diffLim)
                     mid = limits.Value
                     If diffLim.Lower = AppGlobals.MinDoubleLimit Then
-                        lo = -0.9999999999
+                        lo = -AppGlobals.NearOne
                     Else
                         ' Widens the first-pass limit by its gap from the estimate so the exact
                         ' root should fall inside the bracket. For example, an estimate of 0.1 and
@@ -169,19 +169,19 @@ Partial Module BlendCalculator
                         lo = diffLim.Lower - Math.Abs(limits.Value - diffLim.Lower)
                     End If
                     ' Keeps the search strictly inside (-1, 1).
-                    If lo < -0.9999999999 Then
-                        lo = -0.9999999999
+                    If lo < -AppGlobals.NearOne Then
+                        lo = -AppGlobals.NearOne
                     End If
                     If diffLim.Upper = AppGlobals.MinDoubleLimit Then
-                        hi = 0.9999999999
+                        hi = AppGlobals.NearOne
                     Else
                         hi = diffLim.Upper + Math.Abs(limits.Value - diffLim.Upper)
-                        If hi > 0.9999999999 Then
-                            hi = 0.9999999999
+                        If hi > AppGlobals.NearOne Then
+                            hi = AppGlobals.NearOne
                         End If
                     End If
-                    If hi > 0.9999999999 Then
-                        hi = 0.9999999999
+                    If hi > AppGlobals.NearOne Then
+                        hi = AppGlobals.NearOne
                     End If
 
                     ReDim searchParams(6)
@@ -192,7 +192,7 @@ Partial Module BlendCalculator
                     ' Index 0 is not filled. Counts go in slots 1 to 4 and the deviate in slot 5.
                     searchParams(5) = Math.Abs(z)
                     maxIter = 500
-                    tol = 0.0000000001
+                    tol = AppGlobals.Epsilon10
 
                     If limits.Value = -1 Then
                         limits.Lower = -1
@@ -325,7 +325,7 @@ Partial Module BlendCalculator
                     ' and 8 for the two sides.
                     searchParams(5) = z * z
                     maxIter = 500
-                    tol = 0.0000000001
+                    tol = AppGlobals.Epsilon10
                     lo = 0.000000001
                     hi = p1 / p2
                     modeArg = 6
@@ -380,14 +380,14 @@ Partial Module BlendCalculator
                 searchParams(4) = f2
                 searchParams(5) = Math.Abs(z)
                 maxIter = 500
-                tol = 0.0000000001
+                tol = AppGlobals.Epsilon10
                 If x1 = 0 Then
                     If x2 = 0 Then
                         limits.Value = 0
                         limits.Lower = 0
                         ' 9.876E+300 stands for an unbounded limit, kept distinct from the
                         ' not-computed mark.
-                        limits.Upper = 9.876E+300
+                        limits.Upper = AppGlobals.LargeValue1
                     Else
                         limits.Value = 0
                         limits.Lower = 0
@@ -405,8 +405,8 @@ Partial Module BlendCalculator
                         hi = 1000
                         subArg = 0
                         limits.Lower = ExactOddsMath.SolveOddsBound(method, subArg, lo, hi, tol, searchParams, maxIter)
-                        limits.Upper = 9.876E+300
-                        limits.Value = 9.876E+300
+                        limits.Upper = AppGlobals.LargeValue1
+                        limits.Value = AppGlobals.LargeValue1
                     Else
                         lo = 0.000000001
                         hi = p1 / p2
@@ -433,7 +433,7 @@ Partial Module BlendCalculator
                 searchParams(4) = f2
                 searchParams(5) = Math.Abs(z)
                 maxIter = 500
-                tol = 0.0000000001
+                tol = AppGlobals.Epsilon10
                 ' If group 1 has no successes and group 2 is mixed, the estimate and lower limit
                 ' are 0 and the upper limit is unset. Any other boundary table leaves all three
                 ' unset.

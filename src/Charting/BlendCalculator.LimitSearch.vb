@@ -8,7 +8,7 @@ Namespace Charting
 
             ' UL is read from index 1. Index 0 is left unused.
             Dim UL(7) As Double
-            Dim XREF1 As Double = 0.000000000001
+            Dim XREF1 As Double = AppGlobals.Epsilon12
             Dim ITREF1 As Integer = 500
             Dim TL, TU As Double
 
@@ -22,26 +22,26 @@ Namespace Charting
             UL(7) = EI.Sigma1
 
             If i = 0 Then
-                TL = -0.9999999999
+                TL = -AppGlobals.NearOne
                 ' The 1e-10 offsets keep each bracket strictly on one side of the point estimate
                 ' and inside (-1, 1).
-                TU = EI.Limits.Value - 0.0000000001
+                TU = EI.Limits.Value - AppGlobals.Epsilon10
                 EI.Limits.Lower = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
-                TL = EI.Limits.Value + 0.0000000001
-                TU = 0.9999999999
+                TL = EI.Limits.Value + AppGlobals.Epsilon10
+                TU = AppGlobals.NearOne
                 EI.Limits.Upper = ExactOddsMath.BrentRoot(17, 0, TL, TU, XREF1, UL, ITREF1)
 
             ElseIf EI.Parameters.Kappa = 0 Then
                 If EI.Parameters.Lambda = 0 Then
                     EI.Limits.Lower = 0
-                    EI.Limits.Upper = 9.876E+300
-                    EI.Limits.Value = 9.8888E+300
+                    EI.Limits.Upper = AppGlobals.LargeValue1
+                    EI.Limits.Value = AppGlobals.LargeValue2
                 Else
                     ' Value is set to 0 before TL is formed, so the upper search starts just above
                     ' zero. The incoming Upper is used as the bracket end.
                     EI.Limits.Lower = 0
                     EI.Limits.Value = 0
-                    TL = EI.Limits.Value + 0.0000000001
+                    TL = EI.Limits.Value + AppGlobals.Epsilon10
                     TU = EI.Limits.Upper
                     EI.Limits.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
                 End If
@@ -50,18 +50,18 @@ Namespace Charting
                 ' The incoming Lower serves as the bracket start, so the caller must set it before
                 ' calling.
                 TL = EI.Limits.Lower
-                TU = EI.Limits.Value - 0.0000000001
+                TU = EI.Limits.Value - AppGlobals.Epsilon10
                 EI.Limits.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
 
-                EI.Limits.Value = 9.876E+300
-                EI.Limits.Upper = 9.876E+300
+                EI.Limits.Value = AppGlobals.LargeValue1
+                EI.Limits.Upper = AppGlobals.LargeValue1
 
             Else
                 TL = EI.Limits.Lower
-                TU = EI.Limits.Value - 0.0000000001
+                TU = EI.Limits.Value - AppGlobals.Epsilon10
                 EI.Limits.Lower = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
 
-                TL = EI.Limits.Value + 0.0000000001
+                TL = EI.Limits.Value + AppGlobals.Epsilon10
                 TU = EI.Limits.Upper
                 EI.Limits.Upper = ExactOddsMath.BrentRoot(18, 0, TL, TU, XREF1, UL, ITREF1)
             End If
@@ -90,7 +90,7 @@ Namespace Charting
             Dim Values() As Double
             Dim Side As Integer = 0
 
-            RangeB = -0.9999999999
+            RangeB = -AppGlobals.NearOne
             RangeA = EI.Parameters.Epsilon - EI.Parameters.Zeta
             EI.Limits.Value = RangeA
             Pass = 1
@@ -101,7 +101,7 @@ Namespace Charting
 LOWER_FOUND:
             EI.Limits.Lower = Result
             RangeB = EI.Parameters.Epsilon - EI.Parameters.Zeta
-            RangeA = 0.9999999999
+            RangeA = AppGlobals.NearOne
             Side = 1
             Pass = 2
             GoTo SCAN

@@ -231,16 +231,16 @@ Partial Module BlendCalculator
                 If subResult.Lower <> AppGlobals.MinDoubleLimit Then
                     lowBound = subResult.Lower - Math.Abs(result.Value - subResult.Lower)
                 Else
-                    lowBound = -0.9999999999
+                    lowBound = -AppGlobals.NearOne
                 End If
-                If lowBound < -0.9999999999 Then lowBound = -0.9999999999
+                If lowBound < -AppGlobals.NearOne Then lowBound = -AppGlobals.NearOne
                 If subResult.Upper <> AppGlobals.MinDoubleLimit Then
                     highBound = subResult.Upper + Math.Abs(result.Value - subResult.Upper)
-                    If highBound > 0.9999999999 Then highBound = 0.9999999999
+                    If highBound > AppGlobals.NearOne Then highBound = AppGlobals.NearOne
                 Else
-                    highBound = 0.9999999999
+                    highBound = AppGlobals.NearOne
                 End If
-                If highBound > 0.9999999999 Then highBound = 0.9999999999
+                If highBound > AppGlobals.NearOne Then highBound = AppGlobals.NearOne
 
                 ' Element 0 is not filled. Elements 1 to 4 hold the cell counts and element 5
                 ' holds the signed z. It is |z| for the lower limit and -|z| for the upper limit,
@@ -253,7 +253,7 @@ Partial Module BlendCalculator
                 solverArgs(5) = Math.Abs(zValue)
 
                 maxIter = 500
-                tolerance = 0.0000000001
+                tolerance = AppGlobals.Epsilon10
                 If result.Value <> -1.0# Then
                     ' `method` is passed through unchanged, so 103 and 203 reach the solver as
                     ' distinct values.
@@ -375,7 +375,7 @@ Partial Module BlendCalculator
                     solverArgs(5) = zValue * zValue
 
                     maxIter = 500
-                    tolerance = 0.0000000001
+                    tolerance = AppGlobals.Epsilon10
                     lowBound = 0.000000001
                     highBound = p1 / p2
                     ' The lower and upper searches are told method 6 and method 8 respectively,
@@ -425,14 +425,14 @@ Partial Module BlendCalculator
                 solverArgs(5) = Math.Abs(zValue)
 
                 maxIter = 500
-                tolerance = 0.0000000001
+                tolerance = AppGlobals.Epsilon10
 
                 ' 9.876E+300 marks an unbounded side, as distinct from the -1.7E+308 "not
                 ' computed" value.
                 If successes1 = 0 And successes2 = 0 Then
                     result.Value = 0
                     result.Lower = 0
-                    result.Upper = 9.876E+300
+                    result.Upper = AppGlobals.LargeValue1
                 ElseIf successes1 = 0 Then
                     result.Value = 0
                     result.Lower = 0
@@ -447,8 +447,8 @@ Partial Module BlendCalculator
                     lowBound = 0.000000001
                     highBound = 1000.0#
                     result.Lower = ExactOddsMath.SolveOddsBound(method, 0, lowBound, highBound, tolerance, solverArgs, maxIter)
-                    result.Upper = 9.876E+300
-                    result.Value = 9.876E+300
+                    result.Upper = AppGlobals.LargeValue1
+                    result.Value = AppGlobals.LargeValue1
                 Else
                     lowBound = 0.000000001
                     highBound = p1 / p2
@@ -471,7 +471,7 @@ Partial Module BlendCalculator
                 solverArgs(5) = Math.Abs(zValue)
 
                 maxIter = 500
-                tolerance = 0.0000000001
+                tolerance = AppGlobals.Epsilon10
 
                 ' A zero in group 1 with group 2 not at either extreme gives odds ratio 0, with
                 ' Lower = 0 and no upper limit. Any other zero or full cell leaves all three at

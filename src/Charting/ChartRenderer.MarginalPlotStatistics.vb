@@ -185,7 +185,7 @@ Partial Friend Module ChartRenderer
 
         DTrace.MaxDensity = 0
         DTrace.DSum = 0
-        TwoPi = 6.28318530717958
+        TwoPi = AppGlobals.TwoPiValue
 
 
         ' Row 0 pools all the data and is used only when there are no groups.

@@ -37,7 +37,7 @@ Module ConfidenceLimits
                 args(5) = zValue
                 args(6) = 0
                 maxIterations = 500
-                tolerance = 0.0000000001
+                tolerance = AppGlobals.Epsilon10
                 With limits
                     codeA = 9
                     codeB = 0
@@ -149,7 +149,7 @@ Module ConfidenceLimits
                 args(8) = values.Cutoff
                 args(9) = values.Upsilon
                 maxIterations = 500
-                tolerance = 0.0000000001
+                tolerance = AppGlobals.Epsilon10
                 With limits
                     codeA = 10
                     codeB = 0
@@ -228,7 +228,7 @@ Module ConfidenceLimits
         args(6) = values.Gamma
         args(7) = values.Delta
         maxIterations = 500
-        tolerance = 0.000000000001
+        tolerance = AppGlobals.Epsilon12
         ExactOddsMath.BracketOddsBounds(14, -10, 10, 1, lowerStart, upperStart, args, maxIterations)
         lowerStatistic = ExactOddsMath.BrentRoot(14, 0, lowerStart, upperStart, tolerance, args, maxIterations)
         ' For methods 1 and 5 the p-value is the lower normal tail at the root, otherwise the

@@ -31,7 +31,7 @@ Module EquivalenceMath
         ' prevent from dividing by zero when lnr0val-lnrval=0
         If ((ed.LnR0Val - ed.LnRVal) = 0) Then
             ' The nudge is scaled by Sigma, so when COV is 0 the difference stays 0.
-            ed.LnRVal = ed.LnR0Val + (0.0000000001 * (ed.Sigma + ed.Sigma))
+            ed.LnRVal = ed.LnR0Val + (AppGlobals.Epsilon10 * (ed.Sigma + ed.Sigma))
         End If
 
         Dim LnRDelta As Double

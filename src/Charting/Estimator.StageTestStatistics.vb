@@ -122,7 +122,7 @@ Partial Module Estimator
         model.Stages(stageIndex).Result.CriticalValue(0) = SpecialFunctions2.CriticalValueBoxed(1 - model.Stages(stageIndex).Result.Alpha, model.Stages(stageIndex).Result.NumeratorDf(0), model.Stages(stageIndex).Result.DenominatorDf(0), 0)
         ' Uncorrected power is reported only when Epsilon is 1 within 1e-10. Otherwise the
         ' -1.7E+308 sentinel marks it as not available.
-        If System.Math.Abs(model.Stages(stageIndex).Result.Epsilon - 1) < 0.0000000001 Then
+        If System.Math.Abs(model.Stages(stageIndex).Result.Epsilon - 1) < AppGlobals.Epsilon10 Then
             model.Stages(stageIndex).Result.BetaError(0) = SpecialFunctions2.RegularizedBetaCdf(model.Stages(stageIndex).Result.CriticalValue(0), model.Stages(stageIndex).Result.NumeratorDf(0), model.Stages(stageIndex).Result.DenominatorDf(0), model.Stages(stageIndex).Result.Noncentrality(0))
             model.Stages(stageIndex).Result.Power(0) = 1 - model.Stages(stageIndex).Result.BetaError(0)
         Else

@@ -371,7 +371,7 @@ Partial Module Estimator
 
 
             ' Rejects a zero or near-zero result, such as a single zero or a list of equal values.
-            If Not (sigma >= 0.000000000001) Then
+            If Not (sigma >= AppGlobals.Epsilon12) Then
 
                 message = StringTable5.GetResourceId(1424014)
                 Exit Sub

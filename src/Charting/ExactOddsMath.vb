@@ -987,7 +987,7 @@ Partial Module ExactOddsMath
         Dim cc As Double
         Dim dd As Double
 
-        tol = 0.000000000001
+        tol = AppGlobals.Epsilon12
         pMaxIter = 500
         pHalf = pAlpha / 2
         z = Abs(SpecialFunctions2.NormalQuantileIterative(pHalf))

@@ -117,7 +117,7 @@ Module ExpansionSolver
                         copyBack = New Boolean() {True}
                         value = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), args, Nothing, Nothing, copyBack)
                         If copyBack(0) Then stats.Payload5 = args(0)
-                        Dim cubeRoot As Object = value ^ 0.333333333333333
+                        Dim cubeRoot As Object = value ^ AppGlobals.OneThird
                         args = New Object() {stats.Payload5}
                         copyBack = New Boolean() {True}
                         value = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(1182839), args, Nothing, Nothing, copyBack)

@@ -150,13 +150,13 @@ Module FormattingHelpers
                     Case AppGlobals.MinDoubleLimit
                         FormatNumeric = ""
                         Exit Function
-                    Case 9.876E+300
+                    Case AppGlobals.LargeValue1
                         FormatNumeric = StringTable5.GetResourceId(320820)
                         Exit Function
-                    Case -9.876E+300
+                    Case -AppGlobals.LargeValue1
                         FormatNumeric = StringTable5.GetResourceId(320839)
                         Exit Function
-                    Case 9.8888E+300
+                    Case AppGlobals.LargeValue2
                         FormatNumeric = StringTable5.GetResourceId(320858)
                         Exit Function
                 End Select
@@ -203,17 +203,17 @@ Module FormattingHelpers
                     Exit Function
                 End If
 
-                If deVar1 = 9.876E+300 Then
+                If deVar1 = AppGlobals.LargeValue1 Then
                     FormatObjectValue = StringTable5.GetResourceId(320820)
                     Exit Function
                 End If
 
-                If deVar1 = -9.876E+300 Then
+                If deVar1 = -AppGlobals.LargeValue1 Then
                     FormatObjectValue = StringTable5.GetResourceId(320839)
                     Exit Function
                 End If
 
-                If deVar1 = 9.8888E+300 Then
+                If deVar1 = AppGlobals.LargeValue2 Then
                     FormatObjectValue = StringTable5.GetResourceId(320858)
                     Exit Function
                 End If

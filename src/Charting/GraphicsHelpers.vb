@@ -14,29 +14,29 @@ Module GraphicsHelpers
 
     Public Function CosDegrees(ByVal angle As Double) As Double
         ' VB's `/` always divides in floating point, so 60 becomes π/3 and gives 0.5.
-        Dim result As Double = Math.Cos(angle / 180 * 3.14159265358979)
+        Dim result As Double = Math.Cos(angle / 180 * AppGlobals.PiValue)
         Return result
     End Function
     Public Function CosDegrees(ByVal angle As Single) As Double
-        Dim result As Double = Math.Cos(angle / 180.0 * 3.14159265358979)
+        Dim result As Double = Math.Cos(angle / 180.0 * AppGlobals.PiValue)
         Return result
     End Function
 
     Public Function CosDegrees(ByVal angle As Integer) As Double
         ' The Integer overload is not truncated: 90 / 180 is 0.5, not 0.
-        Dim result As Double = Math.Cos(angle / 180 * 3.14159265358979)
+        Dim result As Double = Math.Cos(angle / 180 * AppGlobals.PiValue)
         Return result
     End Function
     Public Function SinDegrees(ByVal angle As Double) As Double
-        Dim result As Double = Math.Sin(angle / 180 * 3.14159265358979)
+        Dim result As Double = Math.Sin(angle / 180 * AppGlobals.PiValue)
         Return result
     End Function
     Public Function SinDegrees(ByVal angle As Single) As Double
-        Dim result As Double = Math.Sin(angle / 180.0 * 3.14159265358979)
+        Dim result As Double = Math.Sin(angle / 180.0 * AppGlobals.PiValue)
         Return result
     End Function
     Public Function SinDegrees(ByVal angle As Integer) As Double
-        Dim result As Double = Math.Sin(angle / 180 * 3.14159265358979)
+        Dim result As Double = Math.Sin(angle / 180 * AppGlobals.PiValue)
         Return result
     End Function
     ''' <summary>

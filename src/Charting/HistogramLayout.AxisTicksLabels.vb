@@ -95,7 +95,7 @@ Partial Module HistogramLayout
 			' the first tick (edge or midpoint) at or above Minimum, as the axis has no tick before it,
 			' short of passing Maximum.
 			prevValue = refVal
-			Do While axis.Ref.Minimum - refVal < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
+			Do While axis.Ref.Minimum - refVal < Math.Max(increment * 0.000000001, AppGlobals.Epsilon12) And count < 5000
 				count = count + 1
 				prevValue = refVal
 				refVal = refVal - increment
@@ -103,7 +103,7 @@ Partial Module HistogramLayout
 			refVal = prevValue
 			idx = 0
 			Dim half As Double = If(axis.Ref.MajorType = 5, histo.BinWidth / 2, 0)
-			Do While axis.Ref.Minimum - refVal - half > Math.Max(increment * 0.000000001, 1.0E-12) And prevValue + (idx + 1) * increment + half - axis.Ref.Maximum < Math.Max(increment * 0.000000001, 1.0E-12)
+			Do While axis.Ref.Minimum - refVal - half > Math.Max(increment * 0.000000001, AppGlobals.Epsilon12) And prevValue + (idx + 1) * increment + half - axis.Ref.Maximum < Math.Max(increment * 0.000000001, AppGlobals.Epsilon12)
 				idx = idx + 1
 				refVal = prevValue + idx * increment
 			Loop
@@ -113,7 +113,7 @@ Partial Module HistogramLayout
 			maxRef = refVal
 			' The count of steps until maxRef passes Maximum becomes the tick count. Example:
 			' start -2, step 1, Maximum 3 gives 6 ticks, -2 through 3.
-			Do While maxRef - axis.Ref.Maximum < Math.Max(increment * 0.000000001, 1.0E-12) And count < 5000
+			Do While maxRef - axis.Ref.Maximum < Math.Max(increment * 0.000000001, AppGlobals.Epsilon12) And count < 5000
 				count = count + 1
 				maxRef = refVal + count * increment
 			Loop
@@ -139,7 +139,7 @@ Partial Module HistogramLayout
 				' *** KILL THE LAST TICS IF MAX IS GREATER THAN MAX FOR SOME REASON
 				' (past it by more than the rounding allowance of the walks above: 0.35 on bins of 0.1
 				' from 0 comes out 0.35000000000000003)
-				If axis.Ref.RefValue(axis.Ref.MajorCount) - axis.Ref.Maximum > Math.Max(increment * 0.000000001, 1.0E-12) Then
+				If axis.Ref.RefValue(axis.Ref.MajorCount) - axis.Ref.Maximum > Math.Max(increment * 0.000000001, AppGlobals.Epsilon12) Then
 					axis.Ref.MajorCount = axis.Ref.MajorCount - 1
 					ReDim Preserve axis.Ref.RefValue(axis.Ref.MajorCount)
 					ReDim Preserve axis.Ref.RefLab(axis.Ref.MajorCount)

@@ -95,7 +95,7 @@ Partial Module HistogramLayout
             BinUnitOld = 1.0#
             P.NumBins = 1
         Else
-            Ep = 0.0000000001
+            Ep = AppGlobals.Epsilon10
             ' CInt rounds to nearest, so adding one less Ep rounds any fractional bin up. For
             ' example, a path of 10 with unit 2 gives 5.9999999999, so 6 bins, which the checks
             ' below trim to 5.

@@ -89,7 +89,7 @@ Partial Module HistogramLayout
         stepSize = range / (trace.NumDensities - 1)
         trace.MaxDensity = 0
         trace.DSum = 0
-        twoPi = 6.28318530717958
+        twoPi = AppGlobals.TwoPiValue
         startGroup = 1
         ' With no groups, only pass 0 runs, over all rows. Otherwise row 0 of XY stays empty.
         If numGroups = 0 Then

@@ -1144,7 +1144,7 @@ Module MatrixOps
         Dim product(0, 0) As Double
         Dim inverse(0, 0) As Double
 
-        tolerance = 1.0E-12
+        tolerance = AppGlobals.Epsilon12
         If mode = 0 And n = m Then
             ' rank first receives the deficient count from InvertWithRankCheck.
             InvertWithRankCheck(0, A, inverse, n, det, rank, tolerance)

@@ -770,7 +770,7 @@ Namespace Charting
 
                 ' The root is 2·radius·Cos((pi + angle)/3) - shift, where radius carries the sign
                 ' of halfQ set above.
-                angle = (3.14159265358979 + angle) / 3.0
+                angle = (AppGlobals.PiValue + angle) / 3.0
                 restrictedP1 = (radius + radius) * Math.Cos(angle) - shift
                 restrictedP2 = restrictedP1 - delta
 

@@ -341,11 +341,11 @@ Module ModelBuilder
              varname = "correlation between adjcent time points"
              ' The first list supplies the first time's variance and the second the last time's,
              ' each per group.
-             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, 0.0000000001, 1.0E+20, var, k, d.FormError, Sheet.Spreadsheet)
+             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, AppGlobals.Epsilon10, 1.0E+20, var, k, d.FormError, Sheet.Spreadsheet)
              If Len(d.FormError) > 0 Then Exit Sub
              cn = varNames(246).Values(0)
              varname = "correlation at last time point"
-             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, 0.0000000001, 1.0E+20, s2, j, d.FormError, Sheet.Spreadsheet)
+             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, AppGlobals.Epsilon10, 1.0E+20, s2, j, d.FormError, Sheet.Spreadsheet)
              If Len(d.FormError) > 0 Then Exit Sub
              For g = 1 To d.Mdl.NumVCGrps
                 If g <= k Then
@@ -384,7 +384,7 @@ Module ModelBuilder
           Case Else
              cn = varNames(295).Values(0)
              varname = "correlation distance parameters"
-             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, 0.0000000001, 1.0E+20, var, i, d.FormError, Sheet.Spreadsheet)
+             Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, AppGlobals.Epsilon10, 1.0E+20, var, i, d.FormError, Sheet.Spreadsheet)
              If Len(d.FormError) > 0 Then Exit Sub
              ' col runs on across groups, so each group takes the next NumRows entries of the
              ' list. With 3 rows, group 2 uses entries 4 to 6; a short list repeats its last
@@ -560,7 +560,7 @@ Module ModelBuilder
        Case 1
           cn = varNames(161).Values(0)
           varname = "variance component"
-          Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, 0.0000000001, 1.0E+20, var, i, d.FormError, Sheet.Spreadsheet)
+          Call PassPowerCalc.ParseSpreadsheetRange(cn, varname, AppGlobals.Epsilon10, 1.0E+20, var, i, d.FormError, Sheet.Spreadsheet)
           If Len(d.FormError) > 0 Then Exit Sub
           ' A list shorter than the group count reuses its last value.
           For g = 1 To d.Mdl.NumVCGrps

@@ -86,7 +86,7 @@ Module ModelKernels
         'not the best way to do this
         treal = CInt(NofAs)
         A2 = Math.Abs(NofAs - treal)
-        Max = 0.0000000001
+        Max = AppGlobals.Epsilon10
         If A2 < Max Then
             CheckIntegral = -1
         Else

@@ -886,7 +886,7 @@ Namespace Charting
                     Else
                         Part1 = .LnV
                         Part2 = .EVE
-                        .Likelihood = Part1 + Part2 + TotalObs * Math.Log(6.28318530717958)
+                        .Likelihood = Part1 + Part2 + TotalObs * Math.Log(AppGlobals.TwoPiValue)
                         .Likelihood = -.Likelihood / 2
                     End If
                 Else
@@ -896,7 +896,7 @@ Namespace Charting
                         Part1 = .LnV
                         Part2 = .EVE
                         Part3 = Math.Log(Det2)
-                        Part4 = (TotalObs - RankDef) * Math.Log(6.28318530717958)
+                        Part4 = (TotalObs - RankDef) * Math.Log(AppGlobals.TwoPiValue)
                         .Likelihood = Part1 + Part2 + Part3 + Part4
                         .Likelihood = -.Likelihood / 2
                     End If

@@ -238,7 +238,7 @@ Module NumericalRoutines
     Public Function NormalDensity(ByRef z As Double) As Double
         Dim result As Double
         ' 1/sqrt(2π) ≈ 0.3989 at z = 0.
-        result = Math.Exp(-0.5 * z * z) / Math.Sqrt(3.14159265358979 * 2)
+        result = Math.Exp(-0.5 * z * z) / Math.Sqrt(AppGlobals.PiValue * 2)
         NormalDensity = result
     End Function
 

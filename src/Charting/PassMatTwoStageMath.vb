@@ -15,7 +15,7 @@ Module PassMatTwoStageMath
         If mubar1 - mubar2 = 0 Then
             ' Identical means get a 1e-10·(sigma1 + sigma2) nudge, so the difference is never
             ' exactly zero unless both sigmas are zero.
-            mubar2 = mubar1 + 1.0E-10 * (sigma1 + sigma2)
+            mubar2 = mubar1 + AppGlobals.Epsilon10 * (sigma1 + sigma2)
         End If
 
         'set noncentrality

@@ -112,7 +112,7 @@ Partial Module PassPowerCalc
         ' Equal logs are pulled apart by a tiny multiple of Sigma so the log difference is never
         ' exactly zero.
         If (lnHistoric - lnProposed = 0) Then
-            lnProposed = lnHistoric + 0.0000000001 * (equiv.Sigma + equiv.Sigma)
+            lnProposed = lnHistoric + AppGlobals.Epsilon10 * (equiv.Sigma + equiv.Sigma)
         End If
 
         shift = (lnHistoric - lnProposed) / (equiv.Sigma * System.Math.Sqrt(1.0# / equiv.N1 + 1.0# / equiv.N2))

@@ -5,8 +5,8 @@ Module PassageCalculator
 	
 	Public Sub ComputeBoundaryProbabilities(ByRef THETA As Double, ByRef PI As Double, ByRef RHO As Double, ByRef N As Double, ByRef MU As Double, ByRef Z As Double, ByRef SIGLEV As Double, ByRef PROB As Double, ByRef MCC As SampleSizeTypes.PASSMCCType)
         ' Keeps RHO just inside (-1, 1). RHO is ByRef, so the caller's value changes too.
-        If RHO = 1 Then RHO = 0.9999999999
-        If RHO = -1 Then RHO = -0.9999999999
+        If RHO = 1 Then RHO = AppGlobals.NearOne
+        If RHO = -1 Then RHO = -AppGlobals.NearOne
         Dim INTPI, ONEMP, THETAPI, T1OT, SQR34T As Double
         Dim ALPHHAT, BETAHAT, ALPIHA, ALPIHA1, BETA, BETAHAT1, T1OT1, ALPHA As Double
         ONEMP = 1.0# - PI

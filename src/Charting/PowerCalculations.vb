@@ -1352,7 +1352,7 @@ Module PowerCalculations
                         Failed = 1
                     Else
                         Dim Cosine As Double = V / Cube
-                        Cube = 0.3333333333333333 * (3.14159265358979 + SpecialFunctions.ArcCosine(Cosine))
+                        Cube = 0.3333333333333333 * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(Cosine))
                         Root1 = 2 * U * Cos(Cube) - Shift
                         Root2 = Root1 - Margin
                     End If

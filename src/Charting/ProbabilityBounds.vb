@@ -15,7 +15,7 @@ Module ProbabilityBounds
         ' Equal means are nudged apart on the local copy only, scaled by sd1 + sd2, so m1 - m2 is
         ' not exactly zero unless both SDs are zero. mean1 and mean2 keep their values.
         If m1 - m2 = 0 Then
-            m2 = m1 + 1.0E-10 * (sd1 + sd2)
+            m2 = m1 + AppGlobals.Epsilon10 * (sd1 + sd2)
         End If
         Select Case testType
             Case 1

@@ -210,7 +210,7 @@ Module ProportionIntervals
         Dim golden As Double = 0.381966
         Dim pointX, pointU, pointV, pointW, xm, lo, hi, mid, stepE, eTemp As Double
         Dim fX, fU, fV, fW, tol1, tol2 As Double
-        Dim absTol As Double = 1.0E-10
+        Dim absTol As Double = AppGlobals.Epsilon10
         Dim relTol As Double
         Dim parabolic As Boolean
         Dim tableMethod As Integer
@@ -507,8 +507,8 @@ Module ProportionIntervals
         Else
             ' The clamps to [1e-10, 1 - 1e-10] keep both variances p*(1 - p) positive, so the
             ' divisions below are defined.
-            If root2 < 1.0E-10 Then root2 = 1.0E-10
-            If root2 > 0.9999999999 Then root2 = 0.9999999999
+            If root2 < AppGlobals.Epsilon10 Then root2 = AppGlobals.Epsilon10
+            If root2 > AppGlobals.NearOne Then root2 = AppGlobals.NearOne
             ' p1 = p2*psi / (1 + p2*(psi - 1)) keeps the odds ratio at psi. Example: psi = 2 and
             ' p2 = 0.25 give p1 = 0.4, and odds of 0.667 versus 0.333 give a ratio of 2.
             p1Restricted = 1 + root2 * (stats.Psi - 1)
@@ -516,8 +516,8 @@ Module ProportionIntervals
                 p1Restricted = AppGlobals.MinDoubleLimit
             Else
                 p1Restricted = root2 * stats.Psi / p1Restricted
-                If p1Restricted > 0.9999999999 Then p1Restricted = 0.9999999999
-                If p1Restricted < 1.0E-10 Then p1Restricted = 1.0E-10
+                If p1Restricted > AppGlobals.NearOne Then p1Restricted = AppGlobals.NearOne
+                If p1Restricted < AppGlobals.Epsilon10 Then p1Restricted = AppGlobals.Epsilon10
             End If
         End If
 
@@ -608,10 +608,10 @@ Module ProportionIntervals
         ' estimate is -L2 / (3N).
         If u <> 0 Then
             ratio = w / u / u / u
-            angle = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(ratio))
+            angle = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(ratio))
         Else
             ratio = 0
-            angle = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(ratio))
+            angle = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(ratio))
         End If
 
         p2Restricted = 2 * u * Math.Cos(angle) - coefL2 / threeN
@@ -765,7 +765,7 @@ Module ProportionIntervals
                 ' Rho holds the observed statistic, set before the loop. A table counts when its
                 ' statistic is at least as extreme in absolute value. The 1e-10 slack keeps ties
                 ' that rounding would otherwise drop.
-                If Math.Abs(work.Rho) <= Math.Abs(work.Tau) + 1.0E-10 Then
+                If Math.Abs(work.Rho) <= Math.Abs(work.Tau) + AppGlobals.Epsilon10 Then
                     AccumulateLogIntegral(work)
                     stats.SkewValue = stats.SkewValue + work.Phi
                 End If
@@ -882,7 +882,7 @@ Module ProportionIntervals
                 coef(2) = -((events1 + n2) * invRatio + events2 + n1)
                 coef(1) = events1 + events2
                 rootMode = 1
-                tolerance = 1.0E-10
+                tolerance = AppGlobals.Epsilon10
                 PolynomialRootFinder.FindRoots(rootMode, degree, tolerance, coef, realParts, imagParts, status)
                 best = 0
                 bestDist = 100
@@ -923,7 +923,7 @@ Module ProportionIntervals
                 coef(2) = -((events1 + n2) * invRatio + events2 + n1)
                 coef(1) = events1 + events2
                 rootMode = 1
-                tolerance = 1.0E-10
+                tolerance = AppGlobals.Epsilon10
                 PolynomialRootFinder.FindRoots(rootMode, degree, tolerance, coef, realParts, imagParts, status)
                 best = 0
                 bestDist = 100

@@ -992,7 +992,7 @@ Module RankTests
                 ' Substituting z = Sqrt(2)*x turns the Hermite weight exp(-x^2) into a standard
                 ' normal density up to 1/Sqrt(pi), which this division supplies. Cases 2 and 4
                 ' work the same way.
-                CF12 = Mxl / Math.Sqrt(3.14159265358979)
+                CF12 = Mxl / Math.Sqrt(AppGlobals.PiValue)
             Case 2
                 ReDim B(McState.PD)
                 ReDim ArbSum(McState.PD + McState.PD)
@@ -1019,7 +1019,7 @@ Module RankTests
                 For n1 = 1 To McState.PD
                     Mxl = Mxl + AlphaSigma(n1) * McState.Wh(n1)
                 Next n1
-                CF12 = Mxl / Math.Sqrt(3.14159265358979)
+                CF12 = Mxl / Math.Sqrt(AppGlobals.PiValue)
 
             Case 3
                 NPts = 576
@@ -1058,7 +1058,7 @@ Module RankTests
                 Next n1
                 ' Each of the two Hermite dimensions contributes 1/Sqrt(pi), so this divides by pi
                 ' instead of Sqrt(pi).
-                CF12 = Mxl / 3.14159265358979
+                CF12 = Mxl / AppGlobals.PiValue
 
             Case 4
                 ReDim B(McState.PD + McState.PD)
@@ -1087,7 +1087,7 @@ Module RankTests
                 For n1 = 1 To McState.PD
                     Mxl = Mxl + (AlphaProduct(n1) * McState.Wh(n1))
                 Next n1
-                CF12 = Mxl / Math.Sqrt(3.14159265358979)
+                CF12 = Mxl / Math.Sqrt(AppGlobals.PiValue)
 
             Case Else
                 CF12 = 0

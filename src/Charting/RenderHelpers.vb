@@ -437,7 +437,7 @@ Namespace Charting
             intensity = entry.Channels(source).Values(2) / 255
             degrees = hue * 360
             ' Hue as an angle in radians, 2 pi per full turn.
-            angle = hue * 6.28318530717958
+            angle = hue * AppGlobals.TwoPiValue
             If degrees < 120 Then
                 low = intensity * (1 - saturation)
                 cosine = saturation * System.Math.Cos(angle)
@@ -849,10 +849,10 @@ Namespace Charting
                 ' When blue exceeds green the angle is mirrored to 2 pi - hue, which tells the two
                 ' halves of the hue circle apart.
                 If blueShare > greenShare Then
-                    hue = 6.28318530717958 - hue
+                    hue = AppGlobals.TwoPiValue - hue
                 End If
                 ' Hue becomes a fraction of a full turn before it is scaled to 0..255.
-                hue = hue / 6.28318530717958
+                hue = hue / AppGlobals.TwoPiValue
                 hue = CShort(hue * 255)
                 saturation = CShort(saturation * 255)
                 intensity = CShort(intensity * 255)

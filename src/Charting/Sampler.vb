@@ -789,7 +789,7 @@ GammaDone:
                         ' one pair of uniforms.
                         radius = Math.Abs(Math.Log(MersenneRandom.NextDouble()))
                         radius = Math.Sqrt(radius + radius)
-                        angle = 6.28318530717958 * MersenneRandom.NextDouble()
+                        angle = AppGlobals.TwoPiValue * MersenneRandom.NextDouble()
                         k = radius * Math.Cos(angle)
                         valGauss = radius * Math.Sin(angle)
                         result = k : flagGauss = 1

@@ -277,7 +277,7 @@ Done:
     Public Function NormalDensity(ByRef x As Double) As Double
 
         ' 6.28318530717958 is 2π, which gives the standard normal density.
-        Dim density As Double = Math.Exp(-0.5 * x * x) / Math.Sqrt(6.28318530717958)
+        Dim density As Double = Math.Exp(-0.5 * x * x) / Math.Sqrt(AppGlobals.TwoPiValue)
         Return density
     End Function
     Public Sub ComputeIntervals(ByRef count As Integer, ByRef times() As Double, ByRef lowerBounds() As Double, ByRef upperBounds() As Double, ByRef drift As Double, ByRef exitProbs() As Double, ByRef upperProbs() As Double, ByRef lowerProbs() As Double, ByRef unusedValue As Double, ByRef total As Double, ByRef panel As PASS_2010.PanelFrm)

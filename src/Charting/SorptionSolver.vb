@@ -847,7 +847,7 @@ Module SorptionSolver
                         ' above it, up to 100 times mean1. Both brackets stop just short of mean1,
                         ' so the search stays strictly on one side of the null value.
                         If direction = 0 Then
-                            mean2 = ExactOddsMath.BrentRootWithLogging(14, 0, 1.0E-10, mean1 * 0.9999999, 0.00000001, values, iterations, frm)
+                            mean2 = ExactOddsMath.BrentRootWithLogging(14, 0, AppGlobals.Epsilon10, mean1 * 0.9999999, 0.00000001, values, iterations, frm)
                         Else
                             mean2 = ExactOddsMath.BrentRootWithLogging(14, 0, mean1 * 1.000000001, mean1 * 100.0, 0.00000001, values, iterations, frm)
                         End If

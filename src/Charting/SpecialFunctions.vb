@@ -605,7 +605,7 @@ Module SpecialFunctions
         ' 2.30258509299405 is ln 10. Non-positive input gives 0, which cannot be told apart from
         ' log10(1). SafeLog10 returns the marker instead.
         Select Case value
-            Case Is > 0 : Log10Value = Math.Log(value) / 2.30258509299405
+            Case Is > 0 : Log10Value = Math.Log(value) / AppGlobals.LnTen
             Case Else : Log10Value = 0
         End Select
 
@@ -626,7 +626,7 @@ Module SpecialFunctions
     Function SafeLog10(ByRef value As Double) As Double
 
         Select Case value
-            Case Is > 0 : SafeLog10 = Math.Log(value) / 2.30258509299405
+            Case Is > 0 : SafeLog10 = Math.Log(value) / AppGlobals.LnTen
             Case Else : SafeLog10 = AppGlobals.MinDoubleLimit
         End Select
 
@@ -637,7 +637,7 @@ Module SpecialFunctions
 
         Select Case value
             ' 0.693147180559945 is ln 2.
-            Case Is > 0 : SafeLog2 = Math.Log(value) / 0.693147180559945
+            Case Is > 0 : SafeLog2 = Math.Log(value) / AppGlobals.LnTwo
             Case Else : SafeLog2 = AppGlobals.MinDoubleLimit
         End Select
     End Function
@@ -734,14 +734,14 @@ Module SpecialFunctions
             Case 0
                 Select Case yValue
                     Case 0 : angle = 0
-                    Case Is > 0 : angle = 3.14159265358979 / 2
-                    Case Else : angle = -(3.14159265358979 / 2)
+                    Case Is > 0 : angle = AppGlobals.PiValue / 2
+                    Case Else : angle = -(AppGlobals.PiValue / 2)
                 End Select
-            Case Is < 0 : angle = Math.Atan(yValue / xValue) + 3.14159265358979
+            Case Is < 0 : angle = Math.Atan(yValue / xValue) + AppGlobals.PiValue
             Case Else
                 Select Case yValue
                     Case Is >= 0 : angle = Math.Atan(yValue / xValue)
-                    Case Else : angle = Math.Atan(yValue / xValue) + 3.14159265358979 + 3.14159265358979
+                    Case Else : angle = Math.Atan(yValue / xValue) + AppGlobals.PiValue + AppGlobals.PiValue
                 End Select
         End Select
         Atan2Object = angle
@@ -760,14 +760,14 @@ Module SpecialFunctions
             Case 0
                 Select Case yValue
                     Case 0 : angle = 0
-                    Case Is > 0 : angle = 3.14159265358979 / 2
-                    Case Else : angle = -(3.14159265358979 / 2)
+                    Case Is > 0 : angle = AppGlobals.PiValue / 2
+                    Case Else : angle = -(AppGlobals.PiValue / 2)
                 End Select
             Case Is > 0 : angle = Math.Atan(yValue / xValue)
             Case Else
                 Select Case yValue
-                    Case Is >= 0 : angle = 3.14159265358979 + Math.Atan(yValue / xValue)
-                    Case Else : angle = -3.14159265358979 + Math.Atan(yValue / xValue)
+                    Case Is >= 0 : angle = AppGlobals.PiValue + Math.Atan(yValue / xValue)
+                    Case Else : angle = -AppGlobals.PiValue + Math.Atan(yValue / xValue)
                 End Select
         End Select
 
@@ -885,7 +885,7 @@ Module SpecialFunctions
                 ArcCosine = AppGlobals.HalfPiValue - ArcSineFull(value)
             Case Else
                 'use the absolute value of the argument
-                ArcCosine = 3.14159265358979 - (AppGlobals.HalfPiValue - ArcSineFull(Math.Abs(value)))
+                ArcCosine = AppGlobals.PiValue - (AppGlobals.HalfPiValue - ArcSineFull(Math.Abs(value)))
         End Select
 
     End Function

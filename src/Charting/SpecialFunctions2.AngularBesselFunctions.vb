@@ -96,7 +96,7 @@ Label0700:
 
         ' This keeps Math.Log(decay) finite when exp underflows.
         If decay = 0# Then
-            decay = 1.0E-10
+            decay = AppGlobals.Epsilon10
         End If
 
         complement = Math.Abs(1# - decay)
@@ -453,7 +453,7 @@ Label1440:
         'compute the integral of the distribution function between
         'al and beta
 
-        cps = 6.28318530717958
+        cps = AppGlobals.TwoPiValue
 
         If info = 0 Then
             'distance
@@ -481,14 +481,14 @@ Label1440:
 
         ' Shifting by π, reducing modulo 2π and shifting back puts theta in [−π, π) for any span.
         ' The remainder keeps the sign of its input, so a negative one needs cps added.
-        xlam = ComputeRemainderFromPeriod(span + 3.14159265358979, cps)
+        xlam = ComputeRemainderFromPeriod(span + AppGlobals.PiValue, cps)
 
         If xlam < 0 Then
             xlam += cps
         End If
 
         'entre cps et pi avant
-        theta = xlam - 3.14159265358979
+        theta = xlam - AppGlobals.PiValue
 
         ' Above 10.5 a normal approximation in sin(theta/2) replaces the series.
         If rtc > f2 Then
@@ -541,7 +541,7 @@ Label1440:
         End If
 
         ' xlam/(2π) is the uniform share; the series adds the concentration effect.
-        result = (xlam * 0.5 + sumTerm) / 3.14159265358979
+        result = (xlam * 0.5 + sumTerm) / AppGlobals.PiValue
 
 Label1650:
 
@@ -565,7 +565,7 @@ Label1650:
         parameters(1) = location
         parameters(2) = concentration
         parameters(3) = probability
-        result = ExactOddsMath.BrentRoot(21, 0, -3.14159265358979, 3.14159265358979, 1.0E-13, parameters, 100)
+        result = ExactOddsMath.BrentRoot(21, 0, -AppGlobals.PiValue, AppGlobals.PiValue, 1.0E-13, parameters, 100)
 
         Return result
     End Function
@@ -746,7 +746,7 @@ Label2060:
     Public Function NormalizeAngleTwoPi(ByRef angle As Double) As Double
 
         Dim twoPi, normalized As Double
-        twoPi = 6.28318530717958
+        twoPi = AppGlobals.TwoPiValue
 
         normalized = angle
 
@@ -877,7 +877,7 @@ Label2650:
 
         accuracy = 40
         bigNumber = 10000000000.0
-        smallNumber = 0.0000000001
+        smallNumber = AppGlobals.Epsilon10
         ' twoOverX needs a nonzero x, and x = 0 returned above.
         twoOverX = 2.0# / x
 

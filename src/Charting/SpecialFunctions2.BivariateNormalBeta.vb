@@ -15,7 +15,7 @@ Partial Module SpecialFunctions2
         Dim invSqrtTwoPi As Double, invTwoPi As Double, piScale As Double, upperIndex As Double
         Dim parity As Integer, k As Integer
         Dim rootB As Double, seriesSum As Double, owenTerm As Double
-        piScale = 6.28318530717958
+        piScale = AppGlobals.TwoPiValue
         invTwoPi = 1 / piScale
         invSqrtTwoPi = 1 / Math.Sqrt(piScale)
         ' From here piScale holds √(2π), not 2π, and the even-df return depends on that.
@@ -428,7 +428,7 @@ Partial Module SpecialFunctions2
         logInvSqrtTwoPi = -0.918938533204672
         ' Terms whose log is below −90 (about 8e−40) count as 0 rather than being passed to Exp.
         underflowLimit = 90
-        logConstant = Math.Log(2) + df * Math.Log(Math.Sqrt(3.14159265358979 * df) / 4.0#) - SpecialFunctions.LogGamma(df / 2)
+        logConstant = Math.Log(2) + df * Math.Log(Math.Sqrt(AppGlobals.PiValue * df) / 4.0#) - SpecialFunctions.LogGamma(df / 2)
         ' The window narrows by the log of df, with df capped at 100·ln(q+1).
         logBound = Math.Log(q + 1) * 100.0#
         If df <= logBound Then

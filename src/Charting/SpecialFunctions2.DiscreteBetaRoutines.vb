@@ -453,7 +453,7 @@ Namespace Charting
             End If
 
             maxIterations = 500
-            Dim tolerance As Double = 1.0E-10
+            Dim tolerance As Double = AppGlobals.Epsilon10
             ' Because target is passed ByRef, the caller's target is overwritten with the root
             ' found here as well as being returned.
             target = ExactOddsMath.BrentRootWithLogging(22, 0, bracketA, bracketB, tolerance, parameters, maxIterations, owner)
@@ -474,7 +474,7 @@ Namespace Charting
             If exponent1 >= exponent2 Then Return AppGlobals.MinDoubleLimit
 
             Dim maxTerms As Integer = 100000000
-            Dim tolerance As Double = 1.0E-10
+            Dim tolerance As Double = AppGlobals.Epsilon10
             Dim power1 As Double = 1.0 - exponent1
             ' A zero power1 would divide by zero in the result, so the tolerance stands in.
             If power1 = 0.0 Then power1 = tolerance

@@ -369,7 +369,7 @@ Partial Module SpecialFunctions2
 		maxIterations = 1000
 		' This is LogGamma(2), so targets below it lie in (0, 2).
 		threshold = 0.422784335098467
-		tolerance = 0.0000000001
+		tolerance = AppGlobals.Epsilon10
 		If value < threshold Then
 			lower = 0.0#
 			upper = 2.0#

@@ -465,7 +465,7 @@ Partial Module SpecialFunctions2
         Dim Gam, s As Double
         ' d = 2 is returned in closed form; d < 2 returns 0.
         If d = 2.0# Then
-            GammaHalfRatio = Math.Sqrt(2.0# / 3.14159265358979)
+            GammaHalfRatio = Math.Sqrt(2.0# / AppGlobals.PiValue)
             Exit Function
         ElseIf d < 2.0# Then
             GammaHalfRatio = 0.0#
@@ -550,12 +550,12 @@ Partial Module SpecialFunctions2
                 End If
             Case 5
                 r = GammaQuantile(prob, shape)
-                r = r ^ 0.333333333333333
+                r = r ^ AppGlobals.OneThird
             Case 6
                 r = GammaQuantile(prob, shape)
                 ' Doubles the gamma quantile before the cube root, unlike case 5.
                 r += r
-                r = r ^ 0.333333333333333
+                r = r ^ AppGlobals.OneThird
             Case 7
                 q = prob / 2.0# + 0.5
                 r = NormalQuantileIterative(q)

@@ -89,7 +89,7 @@ Namespace Charting
                 t3 = t2 * t
                 t4 = t3 * t
                 t5 = t4 * t
-                density = Math.Exp(-x * x / 2) / Math.Sqrt(6.28318530717958)
+                density = Math.Exp(-x * x / 2) / Math.Sqrt(AppGlobals.TwoPiValue)
                 tail = 0.31938153 * t - 0.356563782 * t2 + 1.781477937 * t3
                 tail = tail - 1.821255978 * t4 + 1.330274429 * t5
                 tail = density * tail
@@ -251,7 +251,7 @@ Namespace Charting
             Dim limit As Double
             Dim term As Double
 
-            twoPi = 6.28318530717958
+            twoPi = AppGlobals.TwoPiValue
             sumHK = h + k
             result = 0
             precision = 15

@@ -220,7 +220,7 @@ Module SpecialFunctions3
 
         Dim alphaSquared, betaSquared, expTerm, onePlusBetaSquared, twoPi As Double
         ' twoPi is 2 pi.
-        twoPi = 6.28318530717958
+        twoPi = AppGlobals.TwoPiValue
         betaSquared = beta * beta
         alphaSquared = alpha * alpha
         onePlusBetaSquared = 1.0# + betaSquared

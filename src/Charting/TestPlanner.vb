@@ -262,7 +262,7 @@ Module TestPlanner
                         Slots.Payload5 = (1 - 2 / AParam) / (1 + StdB2 * Math.Sqrt(2 / (AParam - 4)))
                         ' In .NET, ^ with a fractional exponent returns NaN for a negative base,
                         ' so its operand here must not be negative.
-                        Slots.Payload5 = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {Slots.Payload5}, Nothing, Nothing, Nothing) ^ 0.333333333333333 * NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(1182839), New Object() {Slots.Payload5}, Nothing, Nothing, Nothing)
+                        Slots.Payload5 = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {Slots.Payload5}, Nothing, Nothing, Nothing) ^ AppGlobals.OneThird * NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(1182839), New Object() {Slots.Payload5}, Nothing, Nothing, Nothing)
                         Slots.Payload5 = (1 - 2 / (9 * AParam) - Slots.Payload5) / Math.Sqrt(2 / (9 * AParam))
                         Slots.Payload6 = SpecialFunctions2.NormalCdf(CDbl(NewLateBinding.LateGet(Nothing, GetType(Math), StringTable5.GetResourceId(314095), New Object() {Slots.Payload5}, Nothing, Nothing, Nothing)))
                         Slots.Payload6 = 2 * (1 - Slots.Payload6)

@@ -771,9 +771,9 @@ Namespace Charting
 						End If
 
 						If Sigma <> 0 Then
-							a2 = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(Sigma3 / Sigma / Sigma / Sigma))
+							a2 = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(Sigma3 / Sigma / Sigma / Sigma))
 						Else
-							a2 = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(0.0))
+							a2 = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(0.0))
 						End If
 						Pi2 = 2 * Sigma * Math.Cos(a2) - Coef2 / Coef3
 						If Pi2 > 1 Then Pi2 = 1
@@ -1105,15 +1105,15 @@ Namespace Charting
 					' Clamping to [1e-10, 1 - 1e-10] keeps v1 and v2 positive, so the divisions
 					' below are defined. For example, OR 2 with p2 0.3 gives p1 = 0.6/1.3, about
 					' 0.4615.
-					If p2 < 0.0000000001 Then p2 = 0.0000000001
-					If p2 > 0.9999999999 Then p2 = 0.9999999999
+					If p2 < AppGlobals.Epsilon10 Then p2 = AppGlobals.Epsilon10
+					If p2 > AppGlobals.NearOne Then p2 = AppGlobals.NearOne
 					p1 = 1 + p2 * (OddsRatio - 1)
 					If p1 = 0 Then
 						p1 = AppGlobals.MinDoubleLimit
 					Else
 						p1 = p2 * OddsRatio / p1
-						If p1 > 0.9999999999 Then p1 = 0.9999999999
-						If p1 < 0.0000000001 Then p1 = 0.0000000001
+						If p1 > AppGlobals.NearOne Then p1 = AppGlobals.NearOne
+						If p1 < AppGlobals.Epsilon10 Then p1 = AppGlobals.Epsilon10
 					End If
 				End If
 				If p1 > 0 And p2 > 0 Then
@@ -1182,15 +1182,15 @@ Namespace Charting
 				If p2 = AppGlobals.MinDoubleLimit Then
 					p1 = AppGlobals.MinDoubleLimit
 				Else
-					If p2 < 0.0000000001 Then p2 = 0.0000000001
-					If p2 > 0.9999999999 Then p2 = 0.9999999999
+					If p2 < AppGlobals.Epsilon10 Then p2 = AppGlobals.Epsilon10
+					If p2 > AppGlobals.NearOne Then p2 = AppGlobals.NearOne
 					p1 = 1 + p2 * (Stats.Psi - 1)
 					If p1 = 0 Then
 						p1 = AppGlobals.MinDoubleLimit
 					Else
 						p1 = p2 * Stats.Psi / p1
-						If p1 > 0.9999999999 Then p1 = 0.9999999999
-						If p1 < 0.0000000001 Then p1 = 0.0000000001
+						If p1 > AppGlobals.NearOne Then p1 = AppGlobals.NearOne
+						If p1 < AppGlobals.Epsilon10 Then p1 = AppGlobals.Epsilon10
 					End If
 				End If
 				If p1 > 0 And p2 > 0 Then
@@ -1267,9 +1267,9 @@ Namespace Charting
 				If Sigma <> 0 Then
 					' N1 is reused for the angle, so after this line it no longer holds the cell
 					' count.
-					N1 = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(Sigma3 / Sigma / Sigma / Sigma))
+					N1 = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(Sigma3 / Sigma / Sigma / Sigma))
 				Else
-					N1 = (1 / 3) * (3.14159265358979 + SpecialFunctions.ArcCosine(0.0))
+					N1 = (1 / 3) * (AppGlobals.PiValue + SpecialFunctions.ArcCosine(0.0))
 				End If
 				Pi2 = 2 * Sigma * Math.Cos(N1) - Coef2 / Coef3
 				If Pi2 > 1 Then Pi2 = 1

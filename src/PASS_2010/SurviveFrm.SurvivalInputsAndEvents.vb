@@ -173,7 +173,7 @@ Partial Public NotInheritable Class SurviveFrm
 
                 ' 0.693147180559945 is ln 2, so exp(-H1 * T0) with T0 = 1 gives 0.5, the value
                 ' placed in S1.
-                _state.H1 = 0.693147180559945
+                _state.H1 = AppGlobals.LnTwo
                 _state.MST1 = 1.0#
                 _state.S1 = 0.5
                 ' Group 2 copies group 1, so every hazard and acceleration ratio starts at 1.
