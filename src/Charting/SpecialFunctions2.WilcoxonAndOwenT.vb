@@ -7,9 +7,9 @@ Partial Module SpecialFunctions2
         Dim res As Double
         Dim total As Double
         Dim j As Integer
-        Dim ge As Double = w
+        Dim wBelow As Double = w
         Dim maxRank As Integer
-        Dim ga As Single
+        Dim cumulative As Single
         Dim k As Integer
         WilcoxonSignedRankProbability = AppGlobals.MinDoubleLimit
         ' Only n <= 38 is evaluated; larger n returns the -1.7E+308 marker.
@@ -19,46 +19,46 @@ Partial Module SpecialFunctions2
             If tail = 0 Then
                 res = WilcoxonCumulative(0, n, w)
             Else
-                ge -= 1.0#
-                If ge < 0 Then
+                wBelow -= 1.0#
+                If wBelow < 0 Then
                     res = 1.0#
                 Else
                     ' Uses rank-sum symmetry: when the mirrored index is smaller, it evaluates
-                    ' there and complements. Example: n = 10, w = 40 gives maxRank 55 and ge 39,
+                    ' there and complements. Example: n = 10, w = 40 gives maxRank 55 and wBelow 39,
                     ' so j = 15 and the result equals WilcoxonCumulative(0, 10, 15).
-                    j = CInt(maxRank - ge)
-                    If j < ge Then
+                    j = CInt(maxRank - wBelow)
+                    If j < wBelow Then
                         k = -1
                         j -= 1
                     Else
                         k = 0
-                        j = CInt(ge)
+                        j = CInt(wBelow)
                     End If
                     ' A negative mirrored index skips the call, and res keeps its default of 0.
                     If j >= 0 Then
-                        ' ga is Single, so this result carries only single precision.
-                        ga = CSng(WilcoxonCumulative(0, n, j))
+                        ' cumulative is Single, so this result carries only single precision.
+                        cumulative = CSng(WilcoxonCumulative(0, n, j))
                         If k = -1 Then
-                            ga = 1.0F - ga
+                            cumulative = 1.0F - cumulative
                         End If
-                        res = 1.0F - ga
+                        res = 1.0F - cumulative
                     End If
                 End If
             End If
             WilcoxonSignedRankProbability = res
         End If
     End Function
-    Public Function ComputeTailProbability(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Double
-        ' The series' terms rise to a peak near k = (e - 3)/2 * g^2/(1 - g^2) before they fall, so it needs
-        ' about 6000 terms at g = 0.97 and 97000 at g = 0.999 before (1 - g^2)^((e-1)/2) underflows.
+    Public Function ComputeTailProbability(ByRef correlation As Double, ByRef sampleSize As Double, ByRef rho As Double) As Double
+        ' The series' terms rise to a peak near k = (sampleSize - 3)/2 * rho^2/(1 - rho^2) before they fall, so it needs
+        ' about 6000 terms at rho = 0.97 and 97000 at rho = 0.999 before (1 - rho^2)^((sampleSize-1)/2) underflows.
         Dim maxIter As Integer = 100000
         Dim ab, area, gamma, c, di As Double
-        ' A zero d is replaced before the ±1 checks. Later only ab carries it, but the normal
-        ' approximation and the final sign test still read the original d.
-        If d = 0.0# Then
+        ' A zero correlation is replaced before the ±1 checks. Later only ab carries it, but the normal
+        ' approximation and the final sign test still read the original correlation.
+        If correlation = 0.0# Then
             ab = AppGlobals.MaxValue
         Else
-            ab = d
+            ab = correlation
         End If
         ' Exact ±1 must return here, because 1 - ab*ab is zero in the divisions below.
         If ab = 1.0# Then
@@ -69,18 +69,18 @@ Partial Module SpecialFunctions2
             ComputeTailProbability = 0.0#
             Exit Function
         End If
-        If g = 0.0# Then
-            gamma = e - 2.0#
-            ' Example: ab = 0.5, e = 11 gives tv = 0.5 * 3 / 0.866 = 1.732, with gamma = 9 degrees
+        If rho = 0.0# Then
+            gamma = sampleSize - 2.0#
+            ' Example: ab = 0.5, sampleSize = 11 gives tv = 0.5 * 3 / 0.866 = 1.732, with gamma = 9 degrees
             ' of freedom.
-            Dim tv As Double = ab * Math.Sqrt(e - 2.0#) / Math.Sqrt(1.0# - ab * ab)
+            Dim tv As Double = ab * Math.Sqrt(sampleSize - 2.0#) / Math.Sqrt(1.0# - ab * ab)
             ComputeTailProbability = IncompleteBetaProbability(tv, gamma)
             Exit Function
         End If
         Dim tt, t2, c0, tn As Double
-        tt = g
+        tt = rho
         ' The series works on a nonnegative ab, so a negative correlation flips the sign of tt
-        ' too. The final step reads the sign of the original d and swaps which half of sfbar goes
+        ' too. The final step reads the sign of the original correlation and swaps which half of sfbar goes
         ' into f.
         If ab < 0.0# Then
             ab = -ab
@@ -88,18 +88,18 @@ Partial Module SpecialFunctions2
         End If
         area = 1.77245385090552
         t2 = tt * tt
-        c0 = (e - 1.0#) * 0.5
+        c0 = (sampleSize - 1.0#) * 0.5
         c = ab * ab
-        di = (e - 2.0#) * c / (1.0# - c)
+        di = (sampleSize - 2.0#) * c / (1.0# - c)
         tn = (1.0# - t2) ^ c0
-        ' When (1 - g^2)^((e-1)/2) underflows to zero the series below is useless, so for e > 3 a
-        ' normal approximation on atanh(d) - atanh(g) with scale sqrt(1/(e-3)) is used instead.
-        ' Example: d = 0.5, g = 0.3, e = 28 gives (0.5493 - 0.3095) / 0.2 = 1.199.
+        ' When (1 - rho^2)^((sampleSize-1)/2) underflows to zero the series below is useless, so for sampleSize > 3 a
+        ' normal approximation on atanh(correlation) - atanh(rho) with scale sqrt(1/(sampleSize-3)) is used instead.
+        ' Example: correlation = 0.5, rho = 0.3, sampleSize = 28 gives (0.5493 - 0.3095) / 0.2 = 1.199.
         If tn = 0.0# Then
-            If e > 3.0# Then
+            If sampleSize > 3.0# Then
                 Dim f1, scale As Double
-                f1 = (Math.Log((1.0# + d) / (1.0# - d)) - Math.Log((1.0# + g) / (1.0# - g))) / 2.0#
-                scale = Math.Sqrt(1.0# / (e - 3.0#))
+                f1 = (Math.Log((1.0# + correlation) / (1.0# - correlation)) - Math.Log((1.0# + rho) / (1.0# - rho))) / 2.0#
+                scale = Math.Sqrt(1.0# / (sampleSize - 3.0#))
                 f1 /= scale
                 ComputeTailProbability = NormalCdf(f1)
                 Exit Function
@@ -107,17 +107,17 @@ Partial Module SpecialFunctions2
         End If
         Dim lgA, lgB, pTerm, qTerm, betaP, betaQ, x1, x2, sfbar, f, risum As Double
         Dim k1, rn, pNext, qNext, a1, a2, term As Double
-        gamma = e * 0.5
+        gamma = sampleSize * 0.5
         lgA = SpecialFunctions.LogGamma(gamma)
         lgB = SpecialFunctions.LogGamma(c0)
         pTerm = 0.5 * tn
         qTerm = Math.Exp(lgA - lgB) / area * tt * tn
-        gamma = e - 2.0#
+        gamma = sampleSize - 2.0#
         betaP = BetaTailProbability(di, 1.0#, gamma)
         x1 = di * 0.5
         betaQ = BetaTailProbability(x1, 2.0#, gamma)
-        x1 = (e - 1.0#) * t2 / (1.0# - t2)
-        sfbar = BetaTailProbability(x1, 1.0#, e - 1.0#)
+        x1 = (sampleSize - 1.0#) * t2 / (1.0# - t2)
+        sfbar = BetaTailProbability(x1, 1.0#, sampleSize - 1.0#)
         If tt < 0.0# Then
             f = 0.5 * (1.0# - sfbar)
         Else
@@ -129,8 +129,8 @@ Partial Module SpecialFunctions2
         Do
             k1 += 1.0#
             rn = k1 + k1
-            pNext = pTerm * (rn + e - 3.0#) / rn * t2
-            qNext = qTerm * (rn + e - 2.0#) / (rn + 1.0#) * t2
+            pNext = pTerm * (rn + sampleSize - 3.0#) / rn * t2
+            qNext = qTerm * (rn + sampleSize - 2.0#) / (rn + 1.0#) * t2
             a1 = rn + 1.0#
             a2 = rn + 2.0#
             x1 = di / a1
@@ -145,7 +145,7 @@ Partial Module SpecialFunctions2
             pTerm = pNext
             qTerm = qNext
         Loop Until (k1 > maxIter) Or ((Math.Abs(term) < AppGlobals.MaxValue) And (n = 1))
-        If d >= 0.0# Then
+        If correlation >= 0.0# Then
             risum = 1.0# - f + risum
         Else
             If tt > 0.0# Then
@@ -157,17 +157,17 @@ Partial Module SpecialFunctions2
         End If
         ComputeTailProbability = risum
     End Function
-    Public Function FindRootBisection(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Object
+    Public Function FindRootBisection(ByRef target As Double, ByRef sampleSize As Double, ByRef rho As Double) As Object
         Dim r As Double
-        If d <= 0.0# Then
+        If target <= 0.0# Then
             FindRootBisection = -1.0#
             Exit Function
         End If
-        If d >= 1.0# Then
+        If target >= 1.0# Then
             FindRootBisection = 1.0#
             Exit Function
         End If
-        If Math.Abs(g) > 1.0# Then
+        If Math.Abs(rho) > 1.0# Then
             FindRootBisection = -1.0#
             Exit Function
         End If
@@ -176,7 +176,7 @@ Partial Module SpecialFunctions2
         np = 1000
         aj = 1.0#
         j = 0
-        If e < 3.0# Then
+        If sampleSize < 3.0# Then
             FindRootBisection = 1.0#
             Exit Function
         End If
@@ -186,182 +186,182 @@ Partial Module SpecialFunctions2
         ' at most np + 1 evaluations and returns the last midpoint, not the bracket.
         Do
             r = (upr + ib) / 2.0#
-            aj = ComputeTailProbability(r, e, g)
+            aj = ComputeTailProbability(r, sampleSize, rho)
             j += 1
-            If aj < d Then
+            If aj < target Then
                 ib = r
-            ElseIf aj > d Then
+            ElseIf aj > target Then
                 upr = r
             Else
                 ib = r
                 upr = r
             End If
-        Loop While (Math.Abs(d - aj) > AppGlobals.MaxValue) And (j <= np)
+        Loop While (Math.Abs(target - aj) > AppGlobals.MaxValue) And (j <= np)
         FindRootBisection = r
     End Function
-    Public Function ComputeBinomialTail(ByRef d As Double, ByRef e As Double, ByRef g As Double) As Double
-        ' d or e below 1 returns the -1.7E+308 marker.
+    Public Function ComputeBinomialTail(ByRef size1 As Double, ByRef size2 As Double, ByRef statistic As Double) As Double
+        ' size1 or size2 below 1 returns the -1.7E+308 marker.
         ComputeBinomialTail = AppGlobals.MinDoubleLimit
-        If (d < 1.0#) Or (e < 1.0#) Then Exit Function
-        ' Index 0 is never read; cells 1 to e+1 hold one row of the lattice.
-        Dim c(CInt(e + 1.0#)) As Double
+        If (size1 < 1.0#) Or (size2 < 1.0#) Then Exit Function
+        ' Index 0 is never read; cells 1 to size2+1 hold one row of the lattice.
+        Dim c(CInt(size2 + 1.0#)) As Double
         Dim bn As Double
         Dim lam As Double
-        ' Example: d = 5, e = 4, g = 0.5 gives Int(10.5) - 1 = 9. Lattice cells with |e*t - d*r|
+        ' Example: size1 = 5, size2 = 4, statistic = 0.5 gives Int(10.5) - 1 = 9. Lattice cells with |size2*t - size1*r|
         ' above bn are zeroed.
-        bn = Int(d * e * g + 0.5#) - 1.0#
+        bn = Int(size1 * size2 * statistic + 0.5#) - 1.0#
         c(1) = 1.0#
         Dim m As Integer
-        For m = 1 To CInt(e)
+        For m = 1 To CInt(size2)
             c(m + 1) = 1.0#
-            If CDbl(m) * d > bn Then
+            If CDbl(m) * size1 > bn Then
                 c(m + 1) = 0
             End If
         Next m
         Dim t As Integer
-        For t = 1 To CInt(d)
-            lam = CDbl(t) / (CDbl(t) + e)
-            If e * CDbl(t) > bn Then
+        For t = 1 To CInt(size1)
+            lam = CDbl(t) / (CDbl(t) + size2)
+            If size2 * CDbl(t) > bn Then
                 c(1) = 0
             Else
                 c(1) = lam * c(1)
             End If
             Dim r As Integer
-            For r = 1 To CInt(e)
-                If Math.Abs(e * CDbl(t) - d * CDbl(r)) > bn Then
+            For r = 1 To CInt(size2)
+                If Math.Abs(size2 * CDbl(t) - size1 * CDbl(r)) > bn Then
                     c(r + 1) = 0
                 Else
                     c(r + 1) = c(r) + c(r + 1) * lam
                 End If
             Next r
         Next t
-        ComputeBinomialTail = 1.0# - c(CInt(e + 1.0#))
+        ComputeBinomialTail = 1.0# - c(CInt(size2 + 1.0#))
         Array.Clear(c, 0, c.Length)
     End Function
-    Public Sub ComputeIncompleteBetaTerms(ByRef d As Double, ByRef e As Double, ByRef g As Double, ByRef i As Double, ByRef j As Double, ByRef o As Double)
-        o = 0.0#
-        Dim r As Double = d * e
-        Dim x As Double = 1.0# - g
-        Dim q As Double = 1.0# - e
+    Public Sub ComputeIncompleteBetaTerms(ByRef sampleSize As Double, ByRef prob As Double, ByRef alpha As Double, ByRef lo As Double, ByRef hi As Double, ByRef coverage As Double)
+        coverage = 0.0#
+        Dim meanRank As Double = sampleSize * prob
+        Dim level As Double = 1.0# - alpha
+        Dim q As Double = 1.0# - prob
         Dim px1, px2, term, termLow, termHigh, odds, invOdds, sumUp, sumDown, sumBoth, fk As Double
         Dim upFlag, downFlag As Integer
         Dim k As Integer
-        Dim y As Integer
-        ' If (1 - e)^d already exceeds g, the search is not attempted and all outputs are zeroed.
-        If q ^ d > g Then
-            y = -1
+        Dim failFlag As Integer
+        ' If (1 - prob)^sampleSize already exceeds alpha, the search is not attempted and all outputs are zeroed.
+        If q ^ sampleSize > alpha Then
+            failFlag = -1
         Else
-            y = 0
+            failFlag = 0
         End If
-        ' For positive r these are floor(r) and ceil(r): r = 3.4 gives 3 and 4. An integer r = 3
+        ' For positive meanRank these are floor(meanRank) and ceil(meanRank): meanRank = 3.4 gives 3 and 4. An integer meanRank = 3
         ' gives the same value twice, so the pair is widened to 2 and 4.
-        i = Math.Abs(Fix(-r))
-        j = Math.Abs(Int(-r))
-        If i = j Then
-            i = i - 1.0#
-            j = j + 1.0#
+        lo = Math.Abs(Fix(-meanRank))
+        hi = Math.Abs(Int(-meanRank))
+        If lo = hi Then
+            lo = lo - 1.0#
+            hi = hi + 1.0#
         End If
         k = 0
-        If i < 1.0# Then
-            i = 1.0#
+        If lo < 1.0# Then
+            lo = 1.0#
         End If
-        If j > d Then
-            j = d
+        If hi > sampleSize Then
+            hi = sampleSize
         End If
-        If (i < d) And (j > 1.0#) And (r >= 1.0#) And (y = 0) Then
+        If (lo < sampleSize) And (hi > 1.0#) And (meanRank >= 1.0#) And (failFlag = 0) Then
             Dim b1, b2 As Double
-            b1 = IncompleteBetaSeries(q, d - i, i + 1.0#)
-            b2 = IncompleteBetaSeries(q, d - i + 1.0#, i)
-            o = b1 - b2
-            term = o
+            b1 = IncompleteBetaSeries(q, sampleSize - lo, lo + 1.0#)
+            b2 = IncompleteBetaSeries(q, sampleSize - lo + 1.0#, lo)
+            coverage = b1 - b2
+            term = coverage
             termLow = term
-            odds = e / q
-            invOdds = q / e
+            odds = prob / q
+            invOdds = q / prob
             termHigh = term
-            For fk = i + 1.0# To j - 1.0#
-                term = term * odds * (d - (fk - 1.0#)) / fk
-                o = o + term
-                If fk = j - 1.0# Then
+            For fk = lo + 1.0# To hi - 1.0#
+                term = term * odds * (sampleSize - (fk - 1.0#)) / fk
+                coverage = coverage + term
+                If fk = hi - 1.0# Then
                     termHigh = term
                 End If
             Next fk
-            ' Grows [i, j] outward using the term ratio odds*(d-k+1)/k. It takes both ends while
-            ' the total stays below x, otherwise the larger single side that reaches x. It stops
-            ' above x, when neither end can move, or after AppGlobals.ScaleValue passes.
+            ' Grows [lo, hi] outward using the term ratio odds*(sampleSize-k+1)/k. It takes both ends while
+            ' the total stays below level, otherwise the larger single side that reaches level. It stops
+            ' above level, when neither end can move, or after AppGlobals.ScaleValue passes.
             Do
-                If j < d Then
-                    termHigh = termHigh * odds * (d - j + 1.0#) / j
+                If hi < sampleSize Then
+                    termHigh = termHigh * odds * (sampleSize - hi + 1.0#) / hi
                     upFlag = -1
                 Else
                     upFlag = 0
                 End If
-                If i > 1.0# Then
-                    termLow = termLow * invOdds * i / (d - i + 1.0#)
+                If lo > 1.0# Then
+                    termLow = termLow * invOdds * lo / (sampleSize - lo + 1.0#)
                     downFlag = -1
                 Else
                     downFlag = 0
                 End If
-                sumUp = o + termHigh
-                sumDown = o + termLow
+                sumUp = coverage + termHigh
+                sumDown = coverage + termLow
                 sumBoth = sumDown + termHigh
                 If upFlag = -1 Then
                     If downFlag = -1 Then
-                        If sumBoth < x Then
-                            j = j + 1.0#
-                            i = i - 1.0#
-                            o = sumBoth
-                        ElseIf (sumUp >= x) Or (sumDown >= x) Then
+                        If sumBoth < level Then
+                            hi = hi + 1.0#
+                            lo = lo - 1.0#
+                            coverage = sumBoth
+                        ElseIf (sumUp >= level) Or (sumDown >= level) Then
                             If sumUp > sumDown Then
-                                o = sumUp
-                                j = j + 1.0#
+                                coverage = sumUp
+                                hi = hi + 1.0#
                             Else
-                                o = sumDown
-                                i = i - 1.0#
+                                coverage = sumDown
+                                lo = lo - 1.0#
                             End If
                         Else
-                            j = j + 1.0#
-                            i = i - 1.0#
-                            o = sumBoth
+                            hi = hi + 1.0#
+                            lo = lo - 1.0#
+                            coverage = sumBoth
                         End If
                     Else
-                        j = j + 1.0#
-                        o = sumUp
+                        hi = hi + 1.0#
+                        coverage = sumUp
                     End If
                 ElseIf downFlag = -1 Then
-                    i = i - 1.0#
-                    o = sumDown
+                    lo = lo - 1.0#
+                    coverage = sumDown
                 Else
-                    y = -1
+                    failFlag = -1
                 End If
                 k = k + 1
                 If k > AppGlobals.ScaleValue Then
-                    y = -1
+                    failFlag = -1
                 End If
-            Loop Until (o > x) Or (y = -1)
+            Loop Until (coverage > level) Or (failFlag = -1)
             ' Tries dropping the lowest value by recomputing the mass exactly, and keeps the
-            ' narrower interval only if it still exceeds x.
-            If i < (j - 1.0#) Then
-                i = i + 1.0#
-                px1 = 1.0# - IncompleteBetaSeries(e, i, d - i + 1.0#)
-                px2 = 1.0# - IncompleteBetaSeries(e, j, d - j + 1.0#)
+            ' narrower interval only if it still exceeds level.
+            If lo < (hi - 1.0#) Then
+                lo = lo + 1.0#
+                px1 = 1.0# - IncompleteBetaSeries(prob, lo, sampleSize - lo + 1.0#)
+                px2 = 1.0# - IncompleteBetaSeries(prob, hi, sampleSize - hi + 1.0#)
                 sumUp = px2 - px1
-                If sumUp > x Then
-                    o = sumUp
+                If sumUp > level Then
+                    coverage = sumUp
                 Else
-                    i = i - 1.0#
+                    lo = lo - 1.0#
                 End If
             End If
         Else
-            y = -1
+            failFlag = -1
         End If
-        ' Every failure path reports i = j = 0 and o = 0.
-        If y = -1 Then
-            i = 0
-            j = 0
-            o = 0.0#
+        ' Every failure path reports lo = hi = 0 and coverage = 0.
+        If failFlag = -1 Then
+            lo = 0
+            hi = 0
+            coverage = 0.0#
         End If
     End Sub
-    Public Function ApproximateQuantile(ByRef d As Double, ByRef e As Integer, ByRef g As Double) As Double
+    Public Function ApproximateQuantile(ByRef prob As Double, ByRef groups As Integer, ByRef df As Double) As Double
         Dim arg As Double = 120.0#
         Dim term1 As Double = 0.8843
         Dim term2 As Double = 0.2368
@@ -369,19 +369,19 @@ Partial Module SpecialFunctions2
         Dim term4 As Double = 1.208
         Dim rt2 As Double = 1.4142
         Dim para, r, ApproxInv, t3 As Double
-        ' Maps a two-sided level to one tail: d = 0.95 gives 0.975. Below 120 for g, small-g
+        ' Maps a two-sided level to one tail: prob = 0.95 gives 0.975. Below 120 for df, small-df
         ' correction terms are added.
-        r = 0.5 + 0.5 * d
+        r = 0.5 + 0.5 * prob
         t3 = NormalQuantileIterative(r)
-        If g < arg Then t3 += (t3 ^ 3 + t3) / g / 4.0#
+        If df < arg Then t3 += (t3 ^ 3 + t3) / df / 4.0#
         ApproxInv = term1 - term2 * t3
-        If g < arg Then ApproxInv = ApproxInv - term3 / g + term4 * t3 / g
-        para = t3 * (ApproxInv * Math.Log(CDbl(e - 1.0#)) + rt2)
+        If df < arg Then ApproxInv = ApproxInv - term3 / df + term4 * t3 / df
+        para = t3 * (ApproxInv * Math.Log(CDbl(groups - 1.0#)) + rt2)
         ApproximateQuantile = para
     End Function
-    Public Function ComputeNormalIntegral(ByRef d As Double, ByRef e As Double, ByRef g As Double, ByRef i As Double) As Double
-        ' d <= 1 or i <= 0 returns 0 without evaluating.
-        If (d <= 1.0#) Or (i <= 0.0#) Then
+    Public Function ComputeNormalIntegral(ByRef df As Double, ByRef critical As Double, ByRef delta As Double, ByRef slope As Double) As Double
+        ' df <= 1 or slope <= 0 returns 0 without evaluating.
+        If (df <= 1.0#) Or (slope <= 0.0#) Then
             Return 0.0#
         End If
         Dim area, invRoot, k, todom1, angle, b_x, a_x, tm1, mdm, exnu, fmdx, shift, dens As Double
@@ -389,17 +389,17 @@ Partial Module SpecialFunctions2
         Dim parity, mode As Integer
         area = 2.506628274631
         invRoot = 0.398942280401433
-        k = e / Math.Sqrt(d)
-        todom1 = d / (d + e * e)
+        k = critical / Math.Sqrt(df)
+        todom1 = df / (df + critical * critical)
         angle = Math.Sqrt(todom1)
-        b_x = g * angle
-        a_x = g * k
+        b_x = delta * angle
+        a_x = delta * k
         tm1 = a_x * todom1
-        mdm = tm1 - i
+        mdm = tm1 - slope
         exnu = a_x * angle
-        fmdx = k * i
-        shift = fmdx - g
-        dens = invRoot * Math.Exp(-0.5 * i * i)
+        fmdx = k * slope
+        shift = fmdx - delta
+        dens = invRoot * Math.Exp(-0.5 * slope * slope)
         t1 = NormalCdf(exnu)
         u = mdm / angle
         t3 = NormalCdf(u)
@@ -409,30 +409,30 @@ Partial Module SpecialFunctions2
         t3 = invRoot * Math.Exp(-0.5 * b_x * b_x)
         z = todom1 * (a_x * ft + k * t3 * (t2 - t1))
         w = -dens * NormalCdf(shift)
-        nu = i * w
-        ' Even and odd d use different starting values and scales (sqrt(2*pi) versus 2). The
+        nu = slope * w
+        ' Even and odd df use different starting values and scales (sqrt(2*pi) versus 2). The
         ' recurrence adds only terms whose fk parity matches.
-        If (d Mod 2.0#) = 0.0# Then
-            t1 = -g
+        If (df Mod 2.0#) = 0.0# Then
+            t1 = -delta
             cumt = NormalCdf(t1)
             r = w + ft
             parity = 0
             mode = 1
         Else
-            cumt = NormalCdf(i)
-            t1 = shift / i
-            t2 = OwenT(i, t1)
-            t1 = mdm / (todom1 * g)
+            cumt = NormalCdf(slope)
+            t1 = shift / slope
+            t2 = OwenT(slope, t1)
+            t1 = mdm / (todom1 * delta)
             t3 = OwenT(b_x, t1)
             t4 = OwenT(b_x, k)
             cumt -= 2.0# * (t2 + t3 - t4)
-            If g >= 0.0# Then cumt -= 1.0#
+            If delta >= 0.0# Then cumt -= 1.0#
             r = nu + z
             parity = 1
             mode = 2
         End If
         fk = 1.0#
-        Do While fk <= d - 2.0#
+        Do While fk <= df - 2.0#
             fk += 1.0#
             ratio = (fk - 1.0#) / fk
             If fk <= 3.0# Then
@@ -441,9 +441,9 @@ Partial Module SpecialFunctions2
                 om = 1.0# / ((fk - 2.0#) * om)
             End If
             tm = om * ratio
-            nu = tm * i * nu
+            nu = tm * slope * nu
             If fk > 2.0# Then
-                hterm = tm * i * hterm
+                hterm = tm * slope * hterm
             Else
                 ' The first pass (fk = 2) seeds hterm; later passes scale it, so this branch must
                 ' come first.
@@ -461,23 +461,23 @@ Partial Module SpecialFunctions2
                 ComputeNormalIntegral = cumt + 2.0# * r
         End Select
     End Function
-    Public Function GammaHalfRatio(ByRef d As Double) As Double
+    Public Function GammaHalfRatio(ByRef n As Double) As Double
         Dim Gam, s As Double
-        ' d = 2 is returned in closed form; d < 2 returns 0.
-        If d = 2.0# Then
+        ' n = 2 is returned in closed form; n < 2 returns 0.
+        If n = 2.0# Then
             GammaHalfRatio = Math.Sqrt(2.0# / AppGlobals.PiValue)
             Exit Function
-        ElseIf d < 2.0# Then
+        ElseIf n < 2.0# Then
             GammaHalfRatio = 0.0#
             Exit Function
         End If
         Dim kper As Integer
         Dim half, arg, j As Double
-        half = (d - 2.0#) / 2.0#
+        half = (n - 2.0#) / 2.0#
         kper = CInt(half)
         arg = CDbl(kper)
         Dim SqrtPi As Double = 0.886226925452758
-        ' Builds the gamma ratio by an exact product. Example: d = 5 gives half = 1.5, Gam =
+        ' Builds the gamma ratio by an exact product. Example: n = 5 gives half = 1.5, Gam =
         ' 0.8862 * 1.5 = 1.3293, and s = sqrt(0.5) * 1.3293 = 0.9400.
         If half = arg Then
             Gam = 1.0# / SqrtPi
@@ -490,39 +490,39 @@ Partial Module SpecialFunctions2
                 Gam *= ((j + 0.5) / j)
             Next j
         End If
-        s = Math.Sqrt(2.0# / (d - 1.0#)) * Gam
+        s = Math.Sqrt(2.0# / (n - 1.0#)) * Gam
         GammaHalfRatio = s
     End Function
-    Public Function ApproximateLogCoefficient(ByRef d As Integer, ByRef e() As Double) As Double
+    Public Function ApproximateLogCoefficient(ByRef n As Integer, ByRef table() As Double) As Double
         Dim z As Double
-        ' Table e must cover indices 2 to 25. Larger d uses a cubic in ln(d); d <= 1 gives 0.
-        If (d <= 25) And (d > 1) Then
-            z = e(d)
-        ElseIf d > 25 Then
+        ' The table must cover indices 2 to 25. Larger n uses a cubic in ln(n); n <= 1 gives 0.
+        If (n <= 25) And (n > 1) Then
+            z = table(n)
+        ElseIf n > 25 Then
             Dim fac As Double
-            fac = Math.Log(d)
+            fac = Math.Log(n)
             z = 0.05857215 + 1.672633 * fac + -0.1843744 * fac * fac + 0.01195142 * fac * fac * fac
         Else
             z = 0.0#
         End If
         ApproximateLogCoefficient = z
     End Function
-    Public Function ApproximateExpCoefficient(ByRef d As Integer, ByRef e() As Double) As Double
+    Public Function ApproximateExpCoefficient(ByRef n As Integer, ByRef table() As Double) As Double
         Dim w As Double
-        ' Table e must cover indices 2 to 25. Larger d uses a power of d; d <= 1 gives 0.
-        If (d <= 25) And (d > 1) Then
-            w = e(d)
-        ElseIf d > 25 Then
-            w = Math.Exp(0.05352445 - 0.1231331 * Math.Log(d))
+        ' The table must cover indices 2 to 25. Larger n uses a power of n; n <= 1 gives 0.
+        If (n <= 25) And (n > 1) Then
+            w = table(n)
+        ElseIf n > 25 Then
+            w = Math.Exp(0.05352445 - 0.1231331 * Math.Log(n))
         Else
             w = 0.0#
         End If
         ApproximateExpCoefficient = w
     End Function
-    Public Function SqrtComplement(ByRef d As Integer, ByRef e As Double) As Double
+    Public Function SqrtComplement(ByRef d As Integer, ByRef value As Double) As Double
         Dim res As Double
-        res = 1.0# - e * e
-        ' A negative 1 - e^2, from |e| > 1, is clamped to 0 so Sqrt never sees it.
+        res = 1.0# - value * value
+        ' A negative 1 - value^2, from |value| > 1, is clamped to 0 so Sqrt never sees it.
         If res > 0.0# Then
             res = Math.Sqrt(res)
         ElseIf res < 0.0# Then
