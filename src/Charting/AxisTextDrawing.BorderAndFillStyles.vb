@@ -1,149 +1,149 @@
 Namespace Charting
     Partial Module AxisTextDrawing
         ''' <summary>
-        ''' Passes g to the dialog picked by e and resets that dialog. If d is False, nothing
+        ''' Passes style to the dialog picked by dialogIndex and resets that dialog. If enabled is False, nothing
         ''' happens.
         ''' </summary>
-        Public Sub ApplyBarTypeStyle(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.BarType)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyBarTypeStyle(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal style As Charting2.BarType)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
                     ' My.Forms returns the form's default instance and creates it if none exists
                     ' yet, so this works even when the dialog is not open.
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
                     ' This is zeroed before each style is stored. Every scatter-plot branch in
                     ' this module except fill structure does the same.
-                    i._borderWidth = 0
-                    i._barSettings = AppHelpers.DeepClone(g)
+                    dialog._borderWidth = 0
+                    dialog._barSettings = AppHelpers.DeepClone(style)
                     ' The reset runs only after the field is set, so it runs with the new value
                     ' already in place.
-                    i.GhostReset()
+                    dialog.GhostReset()
                     ' This drops only the local reference; the default instance in My.Forms stays
                     ' alive.
-                    i = Nothing
+                    dialog = Nothing
                 Case 9
-                    Dim k As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
-                    k._intField11 = 0
-                    k._barType = AppHelpers.DeepClone(g)
-                    k.GhostReset()
-                    k = Nothing
-                ' Any other e value is ignored without error.
+                    Dim dialog As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+                    dialog._intField11 = 0
+                    dialog._barType = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
+                ' Any other dialogIndex value is ignored without error.
                 Case Else
 
             End Select
         End Sub
         ''' <summary>
         ''' This follows the same pattern as ApplyBarTypeStyle: a scatter plot for 14, a histogram
-        ''' for 9, and every other e ignored.
+        ''' for 9, and every other dialogIndex ignored.
         ''' </summary>
-        Public Sub ApplyBorderBoxPlotStyle(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.BorderBoxPlotType)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyBorderBoxPlotStyle(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal style As Charting2.BorderBoxPlotType)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
-                    i._borderWidth = 0
-                    i._borderBoxPlot = AppHelpers.DeepClone(g)
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    dialog._borderWidth = 0
+                    dialog._borderBoxPlot = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 9
-                    Dim k As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
-                    k._intField11 = 0
-                    k._borderBoxPlotType = AppHelpers.DeepClone(g)
-                    k.GhostReset()
-                    k = Nothing
+                    Dim dialog As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+                    dialog._intField11 = 0
+                    dialog._borderBoxPlotType = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
         End Sub
-        Public Sub ApplyBorderDotPlotStyle(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.BorderDotPlotType)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyBorderDotPlotStyle(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal style As Charting2.BorderDotPlotType)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
-                    i._borderWidth = 0
-                    i._borderDotPlot = AppHelpers.DeepClone(g)
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    dialog._borderWidth = 0
+                    dialog._borderDotPlot = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 9
-                    Dim k As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
-                    k._intField11 = 0
-                    k._borderDotPlotType = AppHelpers.DeepClone(g)
-                    k.GhostReset()
-                    k = Nothing
+                    Dim dialog As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+                    dialog._intField11 = 0
+                    dialog._borderDotPlotType = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
         End Sub
         ''' <summary>
-        ''' Only e = 14 is handled; for any other value this does nothing.
+        ''' Only dialogIndex = 14 is handled; for any other value this does nothing.
         ''' </summary>
-        Public Sub ApplyBorderDTraceStyle(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.BorderDTraceType)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyBorderDTraceStyle(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal style As Charting2.BorderDTraceType)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
-                    i._borderWidth = 0
-                    i._borderDTrace = AppHelpers.DeepClone(g)
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    dialog._borderWidth = 0
+                    dialog._borderDTrace = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
         End Sub
-        Public Sub ApplyBorderHistoStyle(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.BorderHistoType)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyBorderHistoStyle(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal style As Charting2.BorderHistoType)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
-                    i._borderWidth = 0
-                    i._borderHisto = AppHelpers.DeepClone(g)
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    dialog._borderWidth = 0
+                    dialog._borderHisto = AppHelpers.DeepClone(style)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
         End Sub
         ''' <summary>
-        ''' g is written unchanged as an Integer with no range check. Each dialog takes it into a
+        ''' color is written unchanged as an Integer with no range check. Each dialog takes it into a
         ''' different field.
         ''' </summary>
-        Public Sub ApplyFillColor(ByVal d As Boolean, ByVal e As Integer, ByVal g As Integer)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyFillColor(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal color As Integer)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 3
-                    Dim i As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
-                    i._unusedWidth = g
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
+                    dialog._unusedWidth = color
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 7
-                    Dim k As PASS_2010.FillColorFrm = My.Forms.FillColorFrm
-                    k._fillIndex = g
-                    k.GhostReset()
-                    k = Nothing
+                    Dim dialog As PASS_2010.FillColorFrm = My.Forms.FillColorFrm
+                    dialog._fillIndex = color
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 1
-                    Dim m As PASS_2010.BarsFrm = My.Forms.BarsFrm
-                    m._defaultBorderColor = g
+                    Dim dialog As PASS_2010.BarsFrm = My.Forms.BarsFrm
+                    dialog._defaultBorderColor = color
                     ' BarsFrm gets 1 here but 0 in ApplyFillStructure. Keep each argument paired
                     ' with the field set just before it.
-                    m.GhostReset(1)
-                    m = Nothing
+                    dialog.GhostReset(1)
+                    dialog = Nothing
                 Case 17
-                    Dim o As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
-                    o._defaultColor = g
-                    o.GhostReset()
-                    o = Nothing
+                    Dim dialog As PASS_2010.TextFormatFrm = My.Forms.TextFormatFrm
+                    dialog._defaultColor = color
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 16
-                    Dim q As PASS_2010.SymbolFrm = My.Forms.SymbolFrm
-                    q._defaultBorderArgb = g
+                    Dim dialog As PASS_2010.SymbolFrm = My.Forms.SymbolFrm
+                    dialog._defaultBorderArgb = color
                     ' SymbolFrm gets 2 here but 0 in ApplyFillStructure. Keep each argument paired
                     ' with the field set just before it.
-                    q.GhostReset(2)
-                    q = Nothing
+                    dialog.GhostReset(2)
+                    dialog = Nothing
                 Case 2
-                    Dim w As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
-                    w.OutColorValue = g
-                    w.GhostReset()
-                    w = Nothing
+                    Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+                    dialog.OutColorValue = color
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
@@ -151,66 +151,66 @@ Namespace Charting
         ''' <summary>
         ''' Unlike the border and bar methods, no width field is zeroed before the fill is stored.
         ''' </summary>
-        Public Sub ApplyFillStructure(ByVal d As Boolean, ByVal e As Integer, ByVal g As Charting2.FillStructure)
-            If Not d Then Exit Sub
-            Select Case e
+        Public Sub ApplyFillStructure(ByVal enabled As Boolean, ByVal dialogIndex As Integer, ByVal fill As Charting2.FillStructure)
+            If Not enabled Then Exit Sub
+            Select Case dialogIndex
                 Case 14
-                    Dim i As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
-                    i._fillData = AppHelpers.DeepClone(g)
-                    i.GhostReset()
-                    i = Nothing
+                    Dim dialog As PASS_2010.ScatterPlotFrm1 = My.Forms.ScatterPlotFrm1
+                    dialog._fillData = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 9
-                    Dim k As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
-                    k._fillStructure = AppHelpers.DeepClone(g)
-                    k.GhostReset()
-                    k = Nothing
+                    Dim dialog As PASS_2010.HistogramFrm = My.Forms.HistogramFrm
+                    dialog._fillStructure = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 11
-                    Dim m As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
-                    m._fillStyle = AppHelpers.DeepClone(g)
-                    m.GhostReset()
-                    m = Nothing
+                    Dim dialog As PASS_2010.LineDefaultStyleFrm = My.Forms.LineDefaultStyleFrm
+                    dialog._fillStyle = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 10
-                    Dim o As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
-                    o._fill = AppHelpers.DeepClone(g)
-                    o.GhostReset()
-                    o = Nothing
+                    Dim dialog As PASS_2010.LineDetailFrm = My.Forms.LineDetailFrm
+                    dialog._fill = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 16
-                    Dim q As PASS_2010.SymbolFrm = My.Forms.SymbolFrm
-                    q._fill = AppHelpers.DeepClone(g)
-                    q.GhostReset(0)
-                    q = Nothing
+                    Dim dialog As PASS_2010.SymbolFrm = My.Forms.SymbolFrm
+                    dialog._fill = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset(0)
+                    dialog = Nothing
                 Case 20
-                    Dim s As PASS_2010.TickmarksFrm = My.Forms.TickmarksFrm
-                    s._fillData = AppHelpers.DeepClone(g)
-                    s.GhostReset()
-                    s = Nothing
+                    Dim dialog As PASS_2010.TickmarksFrm = My.Forms.TickmarksFrm
+                    dialog._fillData = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 1
-                    Dim u As PASS_2010.BarsFrm = My.Forms.BarsFrm
-                    u._defaultFill = AppHelpers.DeepClone(g)
-                    u.GhostReset(0)
-                    u = Nothing
+                    Dim dialog As PASS_2010.BarsFrm = My.Forms.BarsFrm
+                    dialog._defaultFill = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset(0)
+                    dialog = Nothing
                 Case 2
-                    Dim w As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
+                    Dim dialog As PASS_2010.BorderBoxFrm = My.Forms.BorderBoxFrm
                     ' BorderBoxFrm and BorderDTraceFrm take the fill through a member named
                     ' FillSnapshot or FillSettings, not an underscored field.
-                    w.FillSnapshot = AppHelpers.DeepClone(g)
-                    w.GhostReset()
-                    w = Nothing
+                    dialog.FillSnapshot = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 3
-                    Dim y As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
-                    y._fillSettings = AppHelpers.DeepClone(g)
-                    y.GhostReset()
-                    y = Nothing
+                    Dim dialog As PASS_2010.BorderDotFrm = My.Forms.BorderDotFrm
+                    dialog._fillSettings = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 4
-                    Dim aa As PASS_2010.BorderDTraceFrm = My.Forms.BorderDTraceFrm
-                    aa.FillSettings = AppHelpers.DeepClone(g)
-                    aa.GhostReset()
-                    aa = Nothing
+                    Dim dialog As PASS_2010.BorderDTraceFrm = My.Forms.BorderDTraceFrm
+                    dialog.FillSettings = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case 5
-                    Dim cb As PASS_2010.BorderHistoFrm = My.Forms.BorderHistoFrm
-                    cb._fillSettings = AppHelpers.DeepClone(g)
-                    cb.GhostReset()
-                    cb = Nothing
+                    Dim dialog As PASS_2010.BorderHistoFrm = My.Forms.BorderHistoFrm
+                    dialog._fillSettings = AppHelpers.DeepClone(fill)
+                    dialog.GhostReset()
+                    dialog = Nothing
                 Case Else
 
             End Select
