@@ -128,7 +128,7 @@ Partial Public NotInheritable Class SurviveFrm
     Private Sub InitializeValueBoxes()
         'Collects the measurement textboxes, loads the starting values
         'and joins each textbox's TextChanged event.
-        Dim d As Integer
+        Dim index As Integer
 
         ' Indexes 0 to 17, matching the loop bound below.
         ReDim _textBoxes(17)
@@ -156,19 +156,19 @@ Partial Public NotInheritable Class SurviveFrm
         LoadPreset(1)
         LoadPreset(2)
 
-        For d = 0 To 17
-            AddHandler _textBoxes(d).TextChanged, AddressOf HandleValueTextChanged
-        Next d
+        For index = 0 To 17
+            AddHandler _textBoxes(index).TextChanged, AddressOf HandleValueTextChanged
+        Next index
     End Sub
 
-	Private Sub LoadPreset(ByVal d As Integer)
+	Private Sub LoadPreset(ByVal preset As Integer)
         'This procedure sets the structure to some initial
 		'values and puts those values into the text boxes on the front panel.
 
         _state.Init = True
         _state.Recalc = True
 
-		Select Case d
+		Select Case preset
             Case 1
 
                 ' 0.693147180559945 is ln 2, so exp(-H1 * T0) with T0 = 1 gives 0.5, the value
@@ -236,18 +236,18 @@ Partial Public NotInheritable Class SurviveFrm
     ''' zero. Non-numeric text returns -1.7E+308 instead, and callers can detect it as any negative
     ''' result.
     ''' </summary>
-    Private Function ParseBoxValue(ByRef d As Integer) As Double 'gets values from textboxes and checks that they are numbers.
-        If IsNumeric(_textBoxes(d).Text) Then
-            ParseBoxValue = Math.Abs(CType(_textBoxes(d).Text, Double))
+    Private Function ParseBoxValue(ByRef boxIndex As Integer) As Double 'gets values from textboxes and checks that they are numbers.
+        If IsNumeric(_textBoxes(boxIndex).Text) Then
+            ParseBoxValue = Math.Abs(CType(_textBoxes(boxIndex).Text, Double))
         Else
             ParseBoxValue = AppGlobals.MinDoubleLimit
         End If
     End Function
 
-    Private Function ComputeUnitRate(ByVal d As Double, ByVal e As Double) As Double
-        ' A duration of zero or less gives 0 when e is also zero or less, and 1 otherwise.
-        If d <= 0.0# Then
-            If e <= 0.0# Then
+    Private Function ComputeUnitRate(ByVal periods As Double, ByVal prob As Double) As Double
+        ' A duration of zero or less gives 0 when prob is also zero or less, and 1 otherwise.
+        If periods <= 0.0# Then
+            If prob <= 0.0# Then
                 ComputeUnitRate = 0.0#
                 Exit Function
             Else
@@ -256,16 +256,16 @@ Partial Public NotInheritable Class SurviveFrm
             End If
         End If
 
-        ' Clamping e to 0 and 1 keeps 1 - e from going negative, which a fractional power would
+        ' Clamping prob to 0 and 1 keeps 1 - prob from going negative, which a fractional power would
         ' turn into NaN.
-        If e <= 0.0# Then
+        If prob <= 0.0# Then
             ComputeUnitRate = 0.0#
-        ElseIf e >= 1.0# Then
+        ElseIf prob >= 1.0# Then
             ComputeUnitRate = 1.0#
         Else
-            ' Turns a probability e over d periods into a per-period probability, e.g. e = 0.75, d
+            ' Turns a probability prob over the given number of periods into a per-period probability, e.g. prob = 0.75, periods
             ' = 2 gives 1 - 0.25 ^ 0.5 = 0.5.
-            ComputeUnitRate = 1.0# - (1 - e) ^ (1 / d)
+            ComputeUnitRate = 1.0# - (1 - prob) ^ (1 / periods)
         End If
     End Function
 
@@ -280,25 +280,25 @@ Partial Public NotInheritable Class SurviveFrm
     ''' </summary>
     Private Sub HandleValueTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If _state.Recalc Then Exit Sub
-        Dim d As Integer = Array.IndexOf(_textBoxes, sender)
-        If d < 0 Then Exit Sub
-        Dim v As Double = ParseBoxValue(d)
+        Dim boxIndex As Integer = Array.IndexOf(_textBoxes, sender)
+        If boxIndex < 0 Then Exit Sub
+        Dim v As Double = ParseBoxValue(boxIndex)
         If v <= 0.0# Then Exit Sub
 
         With _state
-            Select Case d
+            Select Case boxIndex
                 Case 3 : .T0 = v
                 Case 0 : .H1 = v
                 Case 4 : .H2 = v
                 Case 1, 11
                     If v >= 1.0# Then Exit Sub
-                    If d = 11 Then v = 1.0# - v
+                    If boxIndex = 11 Then v = 1.0# - v
                     ' 0 - ln 1 is +0 where -ln 1 is -0, which a mortality that rounds 1 - M to 1 turned into
                     ' median times and ratios of -Infinity.
                     .H1 = (0.0# - Math.Log(v)) / .T0
                 Case 6, 12
                     If v >= 1.0# Then Exit Sub
-                    If d = 12 Then v = 1.0# - v
+                    If boxIndex = 12 Then v = 1.0# - v
                     .H2 = (0.0# - Math.Log(v)) / .T0
                 Case 2 : .H1 = Math.Log(2.0#) / v
                 Case 5 : .H2 = Math.Log(2.0#) / v
@@ -329,7 +329,7 @@ Partial Public NotInheritable Class SurviveFrm
                                       .NumUnits, .RateMain, .RateSub, .PropMain, .PropSub}
             .Recalc = True
             For i As Integer = 0 To 17
-                If i <> d Then _textBoxes(i).Text = CStr(values(i))
+                If i <> boxIndex Then _textBoxes(i).Text = CStr(values(i))
             Next i
             .Recalc = False
         End With
