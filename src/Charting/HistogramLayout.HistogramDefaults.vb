@@ -5,14 +5,14 @@ Namespace Charting
 Partial Module HistogramLayout
 
     ''' <summary>
-    ''' Overwrites the settings in e with the histogram defaults. Every array is re-created with
+    ''' Overwrites the settings in histogram with the histogram defaults. Every array is re-created with
     ''' ReDim, so any lengths or entries the caller had are lost. Counts such as NumOrder, NumSyms
     ''' and NumLines hold the highest index, not the number of entries: ReDim x(n) makes n + 1
     ''' slots, 0 to n.
     ''' </summary>
-    Public Sub ApplyHistogramDefaults(ByVal d As Integer, ByRef e As HistogramType)
+    Public Sub ApplyHistogramDefaults(ByVal histogramId As Integer, ByRef histogram As HistogramType)
 
-        With e
+        With histogram
             .HP.HistoType = 2
             .HP.BinType = 0
             .HP.BinCountIn = 7
