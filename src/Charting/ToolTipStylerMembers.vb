@@ -6,13 +6,13 @@ Partial Module ToolTipStyler
     ''' textAreaWidth leaves, and sets the tip's size to hold them all. OnDrawToolTip draws each
     ''' segment at the X and Y set here.
     ''' </summary>
-    Private Sub MeasureSegments(ByRef d As RichTextFormatter.FormatBuffer)
+    Private Sub MeasureSegments(ByRef buffer As RichTextFormatter.FormatBuffer)
         Dim margin As Integer = (maxTipWidth - textAreaWidth) \ 2
         Dim y As Single = margin
         Dim width As Single = 0
         Using canvas As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(canvas)
-            For i As Integer = 1 To d.LastSegment
-                With d.Segments(i)
+            For i As Integer = 1 To buffer.LastSegment
+                With buffer.Segments(i)
                     If .TextFont Is Nothing Then .TextFont = SystemFonts.DefaultFont
                     Dim size As SizeF = g.MeasureString(.Text, .TextFont)
                     .X = margin + .Indent
@@ -22,7 +22,7 @@ Partial Module ToolTipStyler
                 End With
             Next
         End Using
-        d.PageSize = New Size(CInt(Math.Min(width + margin, maxTipWidth)), CInt(y + margin))
+        buffer.PageSize = New Size(CInt(Math.Min(width + margin, maxTipWidth)), CInt(y + margin))
     End Sub
 
 End Module
