@@ -3,7 +3,7 @@ Partial Module HistogramLayout
 
     ''' <summary>
     ''' Fills HS from a delimited settings string whose fields must appear in exactly the order read
-    ''' below. A string that splits into 10 or fewer parts, or too few to hold every field read
+    ''' below. A string that splits into 22 or fewer parts, too few to hold the 23 fields read
     ''' below, is treated as absent, and HS gets the defaults instead. sParms is only read.
     ''' </summary>
     Public Sub ParseHistoParms(ByRef sParms As String, ByRef HS As HistoParmsType)
@@ -18,7 +18,7 @@ Partial Module HistogramLayout
         nP = TextUtilities.SplitByString(sParms, StringTable5.GetResourceId(322388), p)
         ' Returning right after SetHistoDefaults means a short or empty string never leaves HS
         ' partly parsed.
-        If nP <= 10 OrElse UBound(p) < 23 Then
+        If nP <= 22 Then
             Call SetHistoDefaults(HS)
             Exit Sub
         End If
