@@ -1015,7 +1015,8 @@ Namespace Charting
                         ' Pairs(3), the second by the sum of all four counts. Example: with counts
                         ' 50, 10, 5 and 35, the second cell is 45/100 = 0.45.
                         cells(3) = FormattingHelpers.FormatNumeric(If(simResults(current).H.Sim.Al(testType).Pairs(3) <> 0, (simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / simResults(current).H.Sim.Al(testType).Pairs(3), 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
-                        cells(4) = FormattingHelpers.FormatNumeric(If((simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)) <> 0, (simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / (simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)), 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
+                        totalPairs = simResults(current).H.Sim.Al(testType).Cnt(0, 0) + simResults(current).H.Sim.Al(testType).Cnt(0, 1) + simResults(current).H.Sim.Al(testType).Cnt(1, 0) + simResults(current).H.Sim.Al(testType).Cnt(1, 1)
+                        cells(4) = FormattingHelpers.FormatNumeric(If(totalPairs <> 0, (simResults(current).H.Sim.Al(testType).Cnt(1, 1) + simResults(current).H.Sim.Al(testType).Cnt(0, 1)) / totalPairs, 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                         'Size
                         cells(5) = FormattingHelpers.FormatNumeric(simResults(index).H.AlphaTrial(sim.TestType, 0), AppGlobals.LabelsB(sim.DecimalRptProbs))
                         ' Nominal alpha of the scenario, shown beside the simulated size in the
