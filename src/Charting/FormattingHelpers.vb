@@ -331,8 +331,8 @@ Module FormattingHelpers
             Do
                 apcVarTxtX = ReplaceWithCompareMode(0, apcVarTxt1, deVar2, deVar3)
                 ' The loop stops after a pass that changes nothing, or after one pass when deVar3
-                ' contains deVar2. Repeated passes catch
-                ' matches that appear once earlier replacements join neighbouring text.
+                ' contains deVar2. Repeated passes catch matches that appear once earlier replacements
+                ' join neighbouring text.
                 If (apcVarTxt1 = apcVarTxtX) OrElse (Len(deVar2) > 0 AndAlso InStr(deVar3, deVar2) > 0) Then
                     apcVarFlag = 1
                 Else
