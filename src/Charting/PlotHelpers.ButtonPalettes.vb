@@ -36,7 +36,7 @@ Partial Module PlotHelpers
         For tertiaryIndex = 1 To AppGlobals.PrintSettings.TertiaryCount
             Call RenderSwatchImage(0, swatchWidth, swatchHeight, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.TertiaryFormats(tertiaryIndex)), button.DDWT.B(tertiaryIndex + AppGlobals.PrintSettings.PrimaryCount).Image)
         Next tertiaryIndex
-        For secondaryIndex = 1 To AppGlobals.PrintSettings.TertiaryCount
+        For secondaryIndex = 1 To AppGlobals.PrintSettings.SecondaryCount
             ' The third block starts after the first P+T buttons.
             Call RenderSwatchImage(0, swatchWidth, swatchHeight, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.SecondaryFormats(secondaryIndex)), button.DDWT.B(secondaryIndex + AppGlobals.PrintSettings.PrimaryCount + AppGlobals.PrintSettings.TertiaryCount).Image)
         Next secondaryIndex

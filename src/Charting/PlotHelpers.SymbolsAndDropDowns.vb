@@ -342,7 +342,7 @@ Partial Module PlotHelpers
         For J = 1 To AppGlobals.PrintSettings.SecondaryCount
             PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.SecondaryFormats(J)), B.DDWT.B(J + AppGlobals.PrintSettings.PrimaryCount).Image)
         Next J
-        For J = 1 To AppGlobals.PrintSettings.SecondaryCount
+        For J = 1 To AppGlobals.PrintSettings.TertiaryCount
             PlotHelpers.RenderSwatchImage(0, K, I1, Color.LightGray, RenderHelpers.ToFillStructure(AppGlobals.PrintSettings.TertiaryFormats(J)), B.DDWT.B(J + AppGlobals.PrintSettings.PrimaryCount + AppGlobals.PrintSettings.SecondaryCount).Image)
         Next J
 
