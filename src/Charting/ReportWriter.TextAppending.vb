@@ -220,25 +220,23 @@ Partial Module ReportWriter
             ArrVal(1) = v(1)
             tmpStr = newVal(1) + oldVal
             For i = 2 To lb
-                If Len(tmpStr) <= trCol Then
-                    NewStr = tmpStr + newVal(i)
+                NewStr = tmpStr + newVal(i)
+                If i < lb Then
+                    NewStr = NewStr + oldVal
+                End If
+                ' Example: with trCol = 10, a space separator and "alpha beta gamma", adding
+                ' "beta " would make 11 characters, so "alpha " is written first. Later lines
+                ' have an empty first cell and start with the resource prefix.
+                If Len(NewStr) > trCol Then
+                    ArrVal(2) = tmpStr
+                    InvokeLateCall(ArrVal(1), 0, ArrVal(2), 0, struForeColor)
+                    ArrVal(1) = ""
+                    tmpStr = StringTable5.GetResourceId(317429) + newVal(i)
                     If i < lb Then
-                        NewStr = NewStr + oldVal
+                        tmpStr = tmpStr + oldVal
                     End If
-                    ' Example: with trCol = 10, a space separator and "alpha beta gamma", adding
-                    ' "beta " would make 11 characters, so "alpha " is written first. Later lines
-                    ' have an empty first cell and start with the resource prefix.
-                    If Len(NewStr) > trCol Then
-                        ArrVal(2) = tmpStr
-                        InvokeLateCall(ArrVal(1), 0, ArrVal(2), 0, struForeColor)
-                        ArrVal(1) = ""
-                        tmpStr = StringTable5.GetResourceId(317429) + newVal(i)
-                        If i < lb Then
-                            tmpStr = tmpStr + oldVal
-                        End If
-                    Else
-                        tmpStr = NewStr
-                    End If
+                Else
+                    tmpStr = NewStr
                 End If
                 ' The last piece always writes whatever is still held in tmpStr.
                 If i = lb Then
