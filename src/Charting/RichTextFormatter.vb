@@ -106,7 +106,7 @@ Module RichTextFormatter
                 End If
 
 DefaultKey:
-                If keepTags = False Then lines(k) = StringTable5.GetResourceId(314343) & lines(k)
+                If keepTags = True Then lines(k) = StringTable5.GetResourceId(314343) & lines(k)
                 key = StringTable5.GetResourceId(314343)
 
 KeyFound:
