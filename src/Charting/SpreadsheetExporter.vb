@@ -129,6 +129,7 @@ Friend NotInheritable Class SpreadsheetExporter
             For VariableCounter = 1 To CellCount3
                 CellInfo.VarNo = VariableCounter
                 ExportType(VariableCounter) = SpreadDefaults.ConditionFlags.Start
+                SampleCount = 0
 
                 For RowCounter = 1 To EndRow
                     CellInfo.Row = RowCounter
