@@ -480,7 +480,7 @@ Module StatTransferBridge
                 values(variables(index).VarNo) = ReadVariableValue(variables(index), sheetForm)
             Else
                 values(0) = ""
-                variables(0).IsMissing = True
+                variables(index).IsMissing = True
 
             End If
 
