@@ -39,13 +39,13 @@ Partial Public NotInheritable Class HistogramFrm
     End Sub
     Private Sub OnAcceptClick(ByVal d As System.Object, ByVal e As System.EventArgs)
 
-        ApplyChanges = False
+        ApplyChanges = True
         ChartData.InString = HistogramLayout.BuildDescription(_histogram)
         Me.Close()
     End Sub
     Private Sub OnCancelClick(ByVal d As System.Object, ByVal e As System.EventArgs)
 
-        ApplyChanges = True
+        ApplyChanges = False
         Me.Close()
     End Sub
     Private Sub ShowHelpTopic(ByVal d As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
