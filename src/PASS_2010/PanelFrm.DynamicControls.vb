@@ -75,7 +75,7 @@ Partial Public NotInheritable Class PanelFrm
                     ' back colour. Any other value leaves it enabled.
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
 
@@ -139,7 +139,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Combobox1(PanelNum))
                     AddHandler .SelectedIndexChanged, AddressOf OnComboBoxIndexChanged
@@ -176,7 +176,7 @@ Partial Public NotInheritable Class PanelFrm
                     .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Checkbox1(PanelNum))
                     AddHandler .CheckStateChanged, AddressOf OnCheckBoxChanged
@@ -204,7 +204,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxChanged
@@ -231,7 +231,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Combobox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnComboBoxTextChanged
@@ -265,7 +265,7 @@ Partial Public NotInheritable Class PanelFrm
 
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxValidated
@@ -406,7 +406,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
 
@@ -432,7 +432,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxChanged
@@ -483,7 +483,7 @@ Partial Public NotInheritable Class PanelFrm
                     .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Checkbox1(PanelNum))
                     'handle the check changed here.
@@ -548,7 +548,7 @@ Partial Public NotInheritable Class PanelFrm
 
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxChanged
@@ -887,7 +887,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxChanged
@@ -939,7 +939,7 @@ Partial Public NotInheritable Class PanelFrm
                     .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Textbox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnTextboxChanged
@@ -1064,7 +1064,7 @@ Partial Public NotInheritable Class PanelFrm
                     .TabIndex = Records(PanelNum).TabIndex * DynamicControlsTop
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Checkbox1(PanelNum))
                     'handle the check changed here.
@@ -1185,7 +1185,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Combobox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnComboBoxTextChanged
@@ -1257,7 +1257,7 @@ Partial Public NotInheritable Class PanelFrm
                     .Visible = True
                     If Records(PanelNum).IsLocked = 1 Then
                         .Enabled = False
-                        .BackColor = Color.FromArgb(&H8000000F)
+                        .BackColor = SystemColors.Control
                     End If
                     LayoutPanel1(LayPanelNum).Controls.Add(Combobox1(PanelNum))
                     AddHandler .TextChanged, AddressOf OnComboBoxTextChanged
