@@ -62,13 +62,12 @@ Partial Public NotInheritable Class HistogramFrm
             Case get_ComboBox1().Name : _histogram.AxisLeft.CrossesAxis = get_ComboBox1().Text
             Case get_ComboBox2().Name : _histogram.AxisRight.CrossesAxis = get_ComboBox2().Text
             Case GetComboBox18().Name
-                ' The flag is set before the conversion, and CType throws InvalidCastException
-                ' when the text is empty or not a number.
+                ' Text that is empty or not a number (yet) leaves the limit as it was.
                 ExpressionChanged = 1
-                _histogram.Ex.XMin = CType(GetComboBox18().Text, Double)
+                If IsNumeric(GetComboBox18().Text) Then _histogram.Ex.XMin = CType(GetComboBox18().Text, Double)
             Case GetComboBox162().Name
                 ExpressionChanged = 1
-                _histogram.Ex.XMax = CType(GetComboBox162().Text, Double)
+                If IsNumeric(GetComboBox162().Text) Then _histogram.Ex.XMax = CType(GetComboBox162().Text, Double)
             ' All four reference lines are passed each time, so the extra lines are rebuilt in
             ' full; the legend labels are rebuilt afterward.
             Case GetComboBox27().Name : _histogram.Line1Hort.Txt = GetComboBox27().Text : Charting.AxisTextDrawing.BuildExtraLines(_histogram.NumExtraLines, _histogram.ExtraLines, _histogram.ExtraLineAddEnds, _histogram.Line1Hort, _histogram.Line2Hort, _histogram.Line1Vert, _histogram.Line2Vert) : BuildLegendLabels()

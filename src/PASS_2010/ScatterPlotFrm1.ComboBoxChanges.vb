@@ -94,19 +94,18 @@ Partial Public NotInheritable Class ScatterPlotFrm1
             Case GetComboBox82().Name
                 _plot.AxisRight.CrossesAxis = GetComboBox82().Text
             Case GetColorComboBox().Name
-                ' _activeTab is set before the conversion, so it stays 1 even if CDbl throws on
-                ' text that is not a number.
+                ' Text that is empty or not a number (yet) leaves the limit as it was.
                 _activeTab = 1
-                _plot.Ex.XMin = CDbl(GetColorComboBox().Text)
+                If IsNumeric(GetColorComboBox().Text) Then _plot.Ex.XMin = CDbl(GetColorComboBox().Text)
             Case GetSeriesComboBox2().Name
                 _activeTab = 1
-                _plot.Ex.XMax = CDbl(GetSeriesComboBox2().Text)
+                If IsNumeric(GetSeriesComboBox2().Text) Then _plot.Ex.XMax = CDbl(GetSeriesComboBox2().Text)
             Case GetStyleComboBox().Name
                 _activeTab = 1
-                _plot.Ex.YMin = CDbl(GetStyleComboBox().Text)
+                If IsNumeric(GetStyleComboBox().Text) Then _plot.Ex.YMin = CDbl(GetStyleComboBox().Text)
             Case GetFontComboBox().Name
                 _activeTab = 1
-                _plot.Ex.YMax = CDbl(GetFontComboBox().Text)
+                If IsNumeric(GetFontComboBox().Text) Then _plot.Ex.YMax = CDbl(GetFontComboBox().Text)
             Case GetYAxisComboBox().Name
                 _plot.Line1Hort.Txt = GetYAxisComboBox().Text
                 ' Extra lines are rebuilt from all four reference lines, not only the changed one,
