@@ -1905,6 +1905,65 @@ Public Class ChartDialogTests
         End Try
     End Sub
 
+    ' The histogram editor's OK button (OnAcceptClick) sets ApplyChanges, which tells its caller to take the
+    ' edited chart, and its Cancel button (OnCancelClick) clears it.
+    <Fact>
+    Public Sub HistogramEditorAppliesTheChangesOnOkOnly()
+        For Each ok As Boolean In {True, False}
+            Dim editor As New PASS_2010.HistogramFrm
+            Try
+                Dim histogram As HistogramLayout.HistogramType
+                HistogramLayout.ApplyHistogramDefaults(1, histogram)
+                SetUpHistogramEditor(editor, histogram)
+                editor.ApplyChanges = Not ok
+                Click(If(ok, editor.Btn_OK, editor.Btn_Cancel))
+                Assert.Equal(ok, editor.ApplyChanges)
+            Finally
+                editor.Dispose()
+            End Try
+        Next
+    End Sub
+
+    ' An axis-limit box of the histogram editor (its X minimum's, ComboBoxSelectionChanged) and of the
+    ' scatter-plot editor (its four, OnSettingChanged) holding "-", as when a negative number is begun, keeps its
+    ' limit; "-5" then sets it.
+    <Fact>
+    Public Sub ChartEditorLimitBoxKeepsItsLimitUntilANumberIsTyped()
+        Dim histogramEditor As New PASS_2010.HistogramFrm
+        Try
+            Dim histogram As HistogramLayout.HistogramType
+            HistogramLayout.ApplyHistogramDefaults(1, histogram)
+            histogram.Ex.XMin = 2
+            SetUpHistogramEditor(histogramEditor, histogram)
+            For Each text As String In {"-", "-5"}
+                histogramEditor.ComboBox18.Text = text
+                CallHidden(histogramEditor, "ComboBoxSelectionChanged", histogramEditor.ComboBox18, EventArgs.Empty)
+                histogram = GetHidden(histogramEditor, "_histogram")
+                Assert.Equal(If(text = "-", 2.0, -5.0), histogram.Ex.XMin)
+            Next
+        Finally
+            histogramEditor.Dispose()
+        End Try
+        Dim scatterEditor As New PASS_2010.ScatterPlotFrm1
+        Try
+            Dim plot As Charting2.ScatterPlotType
+            PlotHelpers.ApplyDefaults(plot)
+            plot.Ex.XMin = 1 : plot.Ex.XMax = 2 : plot.Ex.YMin = 3 : plot.Ex.YMax = 4
+            SetHidden(scatterEditor, "_plot", plot)
+            MakeScatterEditorReady(scatterEditor)
+            For Each box As ComboBox In {scatterEditor.ColorComboBox, scatterEditor.SeriesComboBox2, scatterEditor.StyleComboBox, scatterEditor.FontComboBox}
+                box.Text = "-"
+                CallHidden(scatterEditor, "OnSettingChanged", box, EventArgs.Empty)
+            Next
+            scatterEditor.FontComboBox.Text = "-5"
+            CallHidden(scatterEditor, "OnSettingChanged", scatterEditor.FontComboBox, EventArgs.Empty)
+            plot = GetHidden(scatterEditor, "_plot")
+            Assert.Equal({1.0, 2.0, 3.0, -5.0}, {plot.Ex.XMin, plot.Ex.XMax, plot.Ex.YMin, plot.Ex.YMax})
+        Finally
+            scatterEditor.Dispose()
+        End Try
+    End Sub
+
     ' The text-format dialog as the chart editors open it on a title (PlotHelpers.EditTextLine): its preview shows the
     ' title's text with its ampersand, as the chart draws it, not as a mnemonic (which hid it).
     <Fact>

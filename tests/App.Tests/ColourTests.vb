@@ -488,6 +488,29 @@ Public Class ColourTests
         Assert.Equal(Color.Aquamarine.ToArgb, chosen.ToArgb)
     End Sub
 
+    ' The gradient palettes with fewer recent gradients (10) than saved ones (20): the fill dialog's colour drop-down
+    ' (PlotHelpers.FillStandardPalette) and the fill split button's (ConfigureAltSplitButton) draw each block over its
+    ' own count, so the 30 presets and the 30 gradients fill buttons 1 to 60, and no more.
+    <Fact>
+    Public Sub GradientPalettesDrawEachBlockOverItsOwnCount()
+        Dim saved = AppGlobals.PrintSettings
+        Try
+            PlotParameterReader.InitializeGradients()
+            AppGlobals.PrintSettings.SecondaryCount = 10
+            ReDim Preserve AppGlobals.PrintSettings.SecondaryFormats(10)
+            Dim splitButton As New Controls.SplitButton
+            PlotHelpers.ConfigureAltSplitButton(splitButton)
+            Using dialog As New PASS_2010.FillColorFrm
+                Click(dialog.ColorDropDownButton)
+                For Each grid In {splitButton.DDWT, dialog.ColorDropDownButton.DDWT}
+                    Assert.Equal(Enumerable.Range(1, 60), Enumerable.Range(1, 70).Where(Function(i) grid.B(i).Image IsNot Nothing))
+                Next
+            End Using
+        Finally
+            AppGlobals.PrintSettings = saved
+        End Try
+    End Sub
+
     ' The fill tables the chooser's Load reads, and the help tables that its tagged controls look up.
     Private Sub SetUpChooserTables()
         PlotParameterReader.InitializeFills()

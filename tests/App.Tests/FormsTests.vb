@@ -136,6 +136,23 @@ Public Class FormsTests
         Assert.Equal("GreenButton", reached.Name)
     End Sub
 
+    ' A procedure panel's locked field (its record's IsLocked 1) is built disabled: the panel's build stopped at a locked
+    ' text box, given a see-through back colour that text boxes refuse. (The Load stops at hidden texts, so the row is
+    ' added by name as Panel_Init adds each record's.)
+    <Fact>
+    Public Sub PanelBuildsALockedTextFieldDisabled()
+        Dim fields(1) As Charting.PassStructures.WorksheetData
+        fields(1).ControlKind = 0
+        fields(1).IsLocked = 1
+        Using panel As New PASS_2010.PanelFrm
+            ReDim panel.LayoutPanel1(1), panel.Textbox1(1), panel.Label1(1), panel.Button1(1)
+            panel.LayoutPanel1(1) = New Global.Controls.PanelNC
+            SetHidden(panel, "Records", fields)
+            CallHidden(panel, "AddRowControls", 1, 0, 1, "Value", 10, 10, 0, 30, 100)
+            Assert.False(panel.Textbox1(1).Enabled)
+        End Using
+    End Sub
+
     ' The output window's text stays its first stop; after it Tab takes the strips docked at the top from the top down
     ' (the menu bar with its tool bar toggle, the tool bar with its PDF button before Help, the page and zoom bar), and
     ' the tree's heading with its buttons before the tree.

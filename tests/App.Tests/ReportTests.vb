@@ -999,4 +999,28 @@ Public Class ReportTests
         Assert.Contains("Boundaries", AppGlobals.ActiveOutputForm.textControl1.Text)
     End Sub
 
+    ' A value wrapped into rows of the column width (AppendWrappedLines) whose first piece is already longer than the
+    ' width keeps the pieces after it in the report; they were passed by up to the last piece and lost.
+    <Fact>
+    Public Sub WrappedValueWithAFirstPieceWiderThanTheColumnKeepsTheLaterPieces()
+        Dim position As ReportPosition = AppGlobals.ProcessData
+        AppGlobals.ColumnWidth = 1
+        AppGlobals.PageLayoutSettings.ViewMode = 1
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.LabelText = "Black"
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim layout As PassStructures.PlotLayout
+        layout.PageTitle.Title = "Sample Size"
+        ReportWriter.SetRulerTabs(layout.Ruler, 2, 0.5, 3.0, 0, 1)
+        ReportWriter.WriteReport(layout)
+        Dim v() As Object = {Nothing, "Note", "abcdefghijkl mno pqr"}
+        ReportWriter.AppendWrappedLines(10, v, " ", layout)
+        Dim text As String = AppGlobals.ActiveOutputForm.textControl1.Text
+        Assert.Contains("abcdefghijkl", text)
+        Assert.Contains("mno", text)
+        Assert.Contains("pqr", text)
+        AppGlobals.ProcessData = position
+    End Sub
+
 End Class

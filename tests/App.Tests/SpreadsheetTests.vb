@@ -124,6 +124,19 @@ Public Class SpreadsheetTests
         End Using
     End Sub
 
+    ' A procedure reading a row (FillRecordValues) counts a variable with no column as missing; it marked slot 0 instead,
+    ' so the count went by the variable's flag from the row before (0 here).
+    <Fact>
+    Public Sub VariableWithoutAColumnCountsAsMissing()
+        Using sheet As PASS_2010.SpreadsheetFrm = NewSheet()
+            Dim variables(1) As SpreadDefaults.ValueType
+            Dim values(0) As Object
+            Dim missingCount As Integer
+            StatTransferBridge.FillRecordValues(1, 1, variables, values, missingCount, sheet)
+            Assert.Equal(1, missingCount)
+        End Using
+    End Sub
+
     ' The Delete key runs the clear action that StatTransferBridge.ConfigureKeyMap binds to it; Undo brings the
     ' value back.
     <Fact>

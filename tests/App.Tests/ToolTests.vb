@@ -717,6 +717,24 @@ Public Class ToolTests
         End Using
     End Sub
 
+    ' Pointing at the chi-square window's reset button shows its help text (KeyList, by the button's tag) in the
+    ' window's notes (RichTextFormatter.OnPageEnter, joined by the Load): a line without a tag shows as it is, with no
+    ' default tag before it.
+    <Fact>
+    Public Sub ChiSquareHelpLineWithoutATagShowsAsItIs()
+        Using f As New PASS_2010.ChiSquareFrm
+            f.Show()
+            Dim index As Integer = CInt(f.CalculateButton.Tag), before As String = AppGlobals.KeyList(index)
+            Try
+                AppGlobals.KeyList(index) = "plain words"
+                CallHidden(f.CalculateButton, "OnMouseEnter", EventArgs.Empty)
+                Assert.Equal("plain words", f.RichTextBox_Notes.Text)
+            Finally
+                AppGlobals.KeyList(index) = before
+            End Try
+        End Using
+    End Sub
+
     ' Goodness of fit: counts 10 20 30 against equal weights expect 20 each, chi-square 10 on 2 df, p = exp(-5). Its copy
     ' button puts the result on the clipboard, its reset button empties the table.
     <Fact>
