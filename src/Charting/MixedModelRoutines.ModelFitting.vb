@@ -212,7 +212,9 @@ Namespace Charting
                 Next iEffect
                 ' Repeated-effect values are redrawn up to NumGReTries times until
                 ' FactorPoolMatrices reports ROKay = 1.
+                tIndexSave = tIndex
                 For iTry = 1 To model.NumGReTries
+                    tIndex = tIndexSave
                     For iEffect = 1 To model.NumRepeated
                         For ma1 = 1 To model.Pool(ns).ParmR(iEffect).NumGroups
                             model.Pool(ns).ParmR(iEffect).Groups(ma1).RDimension = model.NTmU

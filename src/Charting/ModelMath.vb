@@ -312,7 +312,7 @@ Next randomIndex
 End Sub
 Public Sub EvaluatePoolMember(ByRef poolIndex As Integer, ByRef model As MixedModelData.MxM_Type, ByRef panel As PASS_2010.PanelFrm)
 Dim paramValue As Double, guRow As Integer, guCol As Integer, groupIndex As Integer, gMatrix As Double(,), rank As Integer, randomIndex As Integer, levelIndex As Integer, guIndex As Integer, retry As Integer, itemIndex As Integer, det As Double
-Dim gInverse As Double(,), repeatedIndex As Integer, bestIndex As Integer, candidate As Integer, paramCounter As Integer
+Dim gInverse As Double(,), repeatedIndex As Integer, bestIndex As Integer, candidate As Integer, paramCounter As Integer, firstCounter As Integer
 
 ' Parameters are taken from TmU2 in a fixed order. First, for each random effect and level, come
 ' the diagonal units and then the off-diagonal pairs. Then, for each repeated-measures group, come
@@ -320,9 +320,11 @@ Dim gInverse As Double(,), repeatedIndex As Integer, bestIndex As Integer, candi
 model.Pool(poolIndex).GOkay = 1 : paramCounter = 0
 For randomIndex = 1 To model.NumRandom
     For levelIndex = 1 To model.GR(randomIndex).NumGrpLevels
-        ' paramCounter is not reset between retries, so with InFlag not 0 each retry reads the
-        ' next entries of TmU2. With InFlag 0 every retry fills the same starting values.
+        ' Each retry rewinds paramCounter, so with InFlag not 0 every retry reads the same
+        ' entries of TmU2. With InFlag 0 every retry fills the same starting values.
+        firstCounter = paramCounter
         For retry = 1 To model.NumGReTries
+            paramCounter = firstCounter
             gMatrix = New Double(model.GR(randomIndex).NumGUDiag, model.GR(randomIndex).NumGUDiag) {}
             For guIndex = 1 To model.GR(randomIndex).NumGU
                 ' Single-term units are variances on the diagonal. Two-term units below are
@@ -374,7 +376,9 @@ For randomIndex = 1 To model.NumRandom
 Next randomIndex
 ' Repeated-measures parameters are rebuilt until FactorPoolMatrices sets ROKay to 1 or the retries
 ' run out.
+firstCounter = paramCounter
 For retry = 1 To model.NumGReTries
+    paramCounter = firstCounter
     For repeatedIndex = 1 To model.NumRepeated
         For groupIndex = 1 To model.Pool(poolIndex).ParmR(repeatedIndex).NumGroups
             With model.Pool(poolIndex).ParmR(repeatedIndex)

@@ -131,4 +131,35 @@ Public Class ComputeTests
         Assert.True(t.Power >= 0.9)
     End Sub
 
+    ' A supplied solution (InFlag 1) whose G matrix for a random effect with one level has variances 1 and 1 and
+    ' covariance 2 (determinant 1 - 4 = -3) is rejected on each of its two tries; every try reads the same three
+    ' supplied values, so the level keeps them, the pool is marked bad and its likelihood is -1E+20. The second try
+    ' read on past the three values and the end of TmU2.
+    <Fact>
+    Public Sub RejectedSuppliedGIsReadAgainFromTheSameValuesOnEachTry()
+        Dim model As MixedModelData.MxM_Type
+        model.InFlag = 1 : model.NumGReTries = 2 : model.NumRandom = 1 : model.Azero = 0.000000000001
+        ReDim model.GR(1)
+        With model.GR(1)
+            .NumGrpLevels = 1 : .NumGU = 3 : .NumGUDiag = 2 : .OffDiag = 1
+            ReDim .Guids(3)
+            For unit As Integer = 1 To 3
+                .Guids(unit).NumTrms = If(unit = 3, 2, 1)
+                ReDim .Guids(unit).Terms2(2)
+                .Guids(unit).Terms2(1).GUid = If(unit = 3, 1, unit)
+                .Guids(unit).Terms2(2).GUid = 2
+            Next
+        End With
+        ReDim model.Pool(0)
+        model.Pool(0).TmU2 = {0, 1, 1, 2}
+        ReDim model.Pool(0).GR(1)
+        ReDim model.Pool(0).GR(1).Groups(1)
+        ReDim model.Pool(0).GR(1).Groups(1).ParmG(3)
+        Dim panel As PASS_2010.PanelFrm = Nothing
+        ModelMath.EvaluatePoolMember(0, model, panel)
+        Assert.Equal({0.0, 0.0, 0.0, 2.0}, model.Pool(0).GR(1).Groups(1).ParmG)
+        Assert.Equal(0, model.Pool(0).GOkay)
+        Assert.Equal(-1.0E+20, model.Pool(0).Likelihood)
+    End Sub
+
 End Class
