@@ -81,16 +81,15 @@ Partial Module PlotHelpers
         ' This is True for modes 0, 3 and 2, so the full build also draws the tertiary block.
         If MatchesAny(mode, 0, 3, 2) Then
             For tertiaryIndex = 1 To AppGlobals.ColumnSettings.TertiaryCount
-                ' Tertiary buttons come straight after the primary block. Their offset is counted
-                ' with ChartSettings.FillCount.
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + tertiaryIndex).Image)
+                ' Tertiary buttons come straight after the primary block.
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount + tertiaryIndex).Image)
             Next tertiaryIndex
         End If
         If MatchesAny(mode, 0, 3, 1) Then
             For secondaryIndex = 1 To AppGlobals.ColumnSettings.SecondaryCount
                 ' Secondary buttons follow the primary and tertiary blocks. For example, with 10
                 ' primary and 20 tertiary, the first secondary image goes to B(31).
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.ExtraFillCount + secondaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount + AppGlobals.ColumnSettings.TertiaryCount + secondaryIndex).Image)
             Next secondaryIndex
         End If
     End Sub
@@ -131,12 +130,12 @@ Partial Module PlotHelpers
         End If
         If MatchesAny(mode, 0, 3, 2) Then
             For tertiaryIndex = 1 To AppGlobals.ColumnSettings.TertiaryCount
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + tertiaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.TertiaryFormats(tertiaryIndex), button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount + tertiaryIndex).Image)
             Next tertiaryIndex
         End If
         If MatchesAny(mode, 0, 3, 1) Then
             For secondaryIndex = 1 To AppGlobals.ColumnSettings.SecondaryCount
-                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ChartSettings.FillCount + AppGlobals.ChartSettings.ExtraFillCount + secondaryIndex).Image)
+                RenderArrowImage(height, width, margin, Color.LightGray, 1, AppGlobals.ColumnSettings.SecondaryFormats(secondaryIndex), button.DDWT.B(AppGlobals.ColumnSettings.PrimaryCount + AppGlobals.ColumnSettings.TertiaryCount + secondaryIndex).Image)
             Next secondaryIndex
         End If
     End Sub
@@ -171,7 +170,7 @@ Partial Module PlotHelpers
             .BorderWidth = 1
             .CustomButtonShow = False
         End With
-        For lineIndex = 0 To 41
+        For lineIndex = 0 To 40
             ' Line styles count from 0 while buttons count from 1, so style n is drawn into button
             ' n + 1.
             RenderLineBitmap(lineIndex, False, button.ButtonWidth, button.ButtonHeight, button.DDWT.B(lineIndex + 1).Image)

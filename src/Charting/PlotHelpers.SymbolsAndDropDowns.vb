@@ -236,7 +236,7 @@ Partial Module PlotHelpers
         Do
             DrawSeparatorIconSized(I, False, B.ButtonWidth, B.ButtonHeight, B.DDWT.B(I + 1).Image)
             I = I + 1
-        Loop Until I > 41
+        Loop Until I > 40
 
     End Sub
 

@@ -2757,4 +2757,34 @@ Public Class ChartTests
         Next
     End Sub
 
+    ' A line button's preset grid (PlotHelpers.ConfigureButtonMode, both overloads) lays the line presets' blocks
+    ' back to back over their own counts, and the line-cap grids (ConfigureNumberedMenu, ConfigureDropDownButton) draw
+    ' their 41 caps into their 41 buttons and no more.
+    <Fact>
+    Public Sub LinePresetAndCapGridsDrawEachBlockIntoItsOwnButtons()
+        Dim savedColumns = AppGlobals.ColumnSettings, savedChart = AppGlobals.ChartSettings
+        Try
+            PlotParameterReader.InitializeMarkers()
+            PlotParameterReader.DrawLegend()
+            PlotParameterReader.InitializeFills()
+            AppGlobals.ColumnSettings.PrimaryCount = 50
+            Dim splitButton As New Controls.SplitButton, dropDown As New Controls.DropDownButton
+            PlotHelpers.ConfigureButtonMode(0, splitButton)
+            PlotHelpers.ConfigureButtonMode(0, dropDown)
+            For Each grid In {splitButton.DDWT, dropDown.DDWT}
+                Assert.Equal(Enumerable.Range(1, 90), Enumerable.Range(1, 100).Where(Function(i) grid.B(i).Image IsNot Nothing))
+            Next
+            Dim capButton As New Controls.DropDownButton
+            PlotHelpers.ConfigureNumberedMenu(capButton)
+            Dim endCapButton As New Controls.DropDownButton
+            PlotHelpers.ConfigureDropDownButton(endCapButton)
+            For Each grid In {capButton.DDWT, endCapButton.DDWT}
+                Assert.Equal(Enumerable.Range(1, 41), Enumerable.Range(0, grid.B.Length).Where(Function(i) grid.B(i).Image IsNot Nothing))
+            Next
+        Finally
+            AppGlobals.ColumnSettings = savedColumns
+            AppGlobals.ChartSettings = savedChart
+        End Try
+    End Sub
+
 End Class
