@@ -621,8 +621,12 @@ hist.AxisTop, hist.Symbols, hist.Meta, g1)
 														xSpinesH = True
 													End If
 
-													PlotHelpers.DrawAxisPart(6,
+													If xSpinesH Then
+
+														PlotHelpers.DrawAxisPart(6,
 hist.AxisBottom, hist.Symbols, hist.Meta, g1)
+
+													End If
 
 												Case 2
 													Dim gggg As Boolean = False
@@ -764,8 +768,12 @@ hist.AxisRight, hist.Symbols, hist.Meta, g1)
 														ggg = True
 													End If
 
-													PlotHelpers.DrawAxisPart(3,
+													If ggg Then
+
+														PlotHelpers.DrawAxisPart(3,
 hist.AxisLeft, hist.Symbols, hist.Meta, g1)
+
+													End If
 
 													ggg = False
 
@@ -781,8 +789,12 @@ hist.AxisLeft, hist.Symbols, hist.Meta, g1)
 														ggg = True
 													End If
 
-													PlotHelpers.DrawAxisPart(3,
+													If ggg Then
+
+														PlotHelpers.DrawAxisPart(3,
 hist.AxisRight, hist.Symbols, hist.Meta, g1)
+
+													End If
 
 													AxisTextDrawing.DrawExtraLines(5, hist.Meta,
 hist.NumExtraLines, hist.ExtraLines, hist.ExtraLineAddEnds, hist.AxisLeft, hist.AxisTop, hist.Symbols, g1)
