@@ -1721,7 +1721,7 @@ Module PlotHelpers2
 
         'Set N
         axis.Ref.NumRefs = axis.Ref.MajorCount
-        For Count = 1 To i
+        For Count = 1 To axis.Ref.MajorCount
             axis.Ref.RefLab(Count) = Format(axis.Ref.RefValue(Count), labelFormat)
         Next
 
@@ -1733,8 +1733,8 @@ Module PlotHelpers2
             End If
         End If
         If axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit Then
-            If axis.Ref.RefValue(i) > axis.Ref.DataMaxNice Then
-                axis.Ref.Maximum = axis.Ref.RefValue(i)
+            If axis.Ref.RefValue(axis.Ref.MajorCount) > axis.Ref.DataMaxNice Then
+                axis.Ref.Maximum = axis.Ref.RefValue(axis.Ref.MajorCount)
             End If
         End If
 
@@ -2824,7 +2824,7 @@ Module PlotHelpers2
                         ByRef value1 As Integer, _
                         ByRef value2 As Integer)
         ' Purpose: Fills the rectangle defined by the upper left point and size
-        Dim FillBrush As Brush
+        Dim FillBrush As Brush = Brushes.Black
         gr.FillRectangle(FillBrush, CSng(x), CSng(y), CSng(width), CSng(height))
 
     End Sub

@@ -3025,4 +3025,30 @@ Public Class ChartDialogTests
         Next
     End Sub
 
+    ' Plot helpers on plain input: FillArea fills its rectangle (its brush was never set, so
+    ' FillRectangle threw), and an axis whose listed ticks all lie past its fixed limits gets labels
+    ' on its two fallback ticks at those limits (the label loop ran to the count of kept ticks, 0,
+    ' and the upper end was compared with the unused tick slot 0).
+    <Fact>
+    Public Sub PlotHelpersFillAnAreaAndLabelFallbackTicks()
+        Using bmp As New Drawing.Bitmap(10, 10), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+            PlotHelpers2.FillArea(g, 2, 2, 5, 5, 0, 0)
+            Assert.Equal(Drawing.Color.Black.ToArgb(), bmp.GetPixel(4, 4).ToArgb())
+        End Using
+
+        Dim axis As Charting2.AxisParmsType
+        axis.Ref.MinPlot = 0 : axis.Ref.MaxPlot = 10
+        axis.Ref.NMajor = 2 : axis.Ref.XMajor = {0.0, 20, 30}
+        PlotHelpers2.SetupDataAxis(axis, "")
+        Assert.Equal(2, axis.Ref.MajorCount)
+        Dim pattern As String = PlotMath.BuildDigitPattern(axis.Ref.Decimals, 20, True)
+        Assert.Equal({Format(0.0, pattern), Format(10.0, pattern)}, axis.Ref.RefLab.Skip(1))
+
+        ' With only the lower limit fixed, the axis keeps its upper end at the data's (-5), not 0.
+        axis.Ref.MaxPlot = AppGlobals.MinDoubleLimit : axis.Ref.MinPlot = -20 : axis.Ref.DataMaxNice = -5
+        axis.Ref.XMajor = {0.0, -30, -40}
+        PlotHelpers2.SetupDataAxis(axis, "")
+        Assert.Equal(-5.0, axis.Ref.Maximum)
+    End Sub
+
 End Class
