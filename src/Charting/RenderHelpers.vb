@@ -108,8 +108,7 @@ Namespace Charting
         End Sub
 
         ''' <summary>
-        ''' ReDim to 10 gives indexes 0..10. Groups(0) and Levels(0) are set up once and then copied
-        ''' into 1..10.
+        ''' ReDim to 10 gives indexes 0..10. Each group and level gets arrays of its own.
         ''' </summary>
         Public Sub AllocatePageArrays(ByRef options As PassStructures.ProjectOptions)
             ReDim options.Groups(10)
@@ -117,8 +116,8 @@ Namespace Charting
             ReDim options.Levels(10)
             ReDim options.Levels(0).Values(2)
             For index As Integer = 1 To 10
-                options.Groups(index) = options.Groups(0)
-                options.Levels(index) = options.Levels(0)
+                AllocateRowCells(options.Groups(index))
+                ReDim options.Levels(index).Values(2)
             Next
         End Sub
 
@@ -548,11 +547,11 @@ Namespace Charting
             Dim startTime, currentTime As Double
             Select Case colorKey
                 Case StringTable5.GetResourceId(321430)
-                    savedColor = CObj(panel.Controls(StringTable5.GetResourceId(321430)))(index).BackColor
+                    savedColor = ColorTranslator.ToOle(CObj(panel.Controls(StringTable5.GetResourceId(321430)))(index).BackColor)
                 Case StringTable5.GetResourceId(321435)
-                    savedColor = CObj(panel.Controls(StringTable5.GetResourceId(321356)))(index).BackColor
+                    savedColor = ColorTranslator.ToOle(CObj(panel.Controls(StringTable5.GetResourceId(321356)))(index).BackColor)
                 Case StringTable5.GetResourceId(321442)
-                    savedColor = CObj(panel.Controls(StringTable5.GetResourceId(321412)))(index).BackColor
+                    savedColor = ColorTranslator.ToOle(CObj(panel.Controls(StringTable5.GetResourceId(321412)))(index).BackColor)
             End Select
             Select Case colorKey
                 Case StringTable5.GetResourceId(321430)
@@ -1072,12 +1071,12 @@ Namespace Charting
             Dim groups(AppGlobals.LineSettings.GroupCount) As PassStructures.GroupEntry
             AllocateRowCells(groups(0))
             For index As Integer = 1 To AppGlobals.LineSettings.GroupCount
-                groups(index) = groups(0)
+                AllocateRowCells(groups(index))
             Next
             Dim pair(2) As PassStructures.GroupEntry
             AllocateRowCells(pair(0))
             For index As Integer = 1 To 2
-                groups(index) = groups(0)
+                AllocateRowCells(pair(index))
             Next
             groups(0).ColorValue = baseColor
             SetCounterBounds(-1, 1, groups(0))

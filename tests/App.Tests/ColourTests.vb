@@ -72,6 +72,29 @@ Public Class ColourTests
         Assert.Equal({0, RGB(0, 0, 0), RGB(100, 50, 125), RGB(200, 100, 250)}, colors)
     End Sub
 
+    ' Each group and level of a colour page keeps its own values: setting one group's colour and one
+    ' level leaves the others as they were (RenderHelpers.AllocatePageArrays).
+    <Fact>
+    Public Sub PageGroupsAndLevelsKeepTheirOwnValues()
+        Dim options As PassStructures.ProjectOptions
+        RenderHelpers.AllocatePageArrays(options)
+        options.Groups(2).ColorValue = RGB(200, 40, 90)
+        RenderHelpers.SetCounterBounds(-1, 1, options.Groups(2))
+        options.Levels(2).Values(0) = 7
+        Assert.Equal({200, 40, 90}, options.Groups(2).Channels(1).Values)
+        Assert.Equal({0, 0, 0}, options.Groups(1).Channels(1).Values)
+        Assert.Equal({0, 0, 0}, options.Levels(1).Values)
+    End Sub
+
+    ' The palette groups' rebuild, the last step of the colour page's palette rebuilds
+    ' (RenderHelpers.BuildPaletteGroups), runs through; it set up its blend pair in the groups list,
+    ' past that list's end.
+    <Fact>
+    Public Sub PaletteGroupsRebuildRunsThrough()
+        Dim options As PassStructures.ProjectOptions
+        Assert.Null(Record.Exception(Sub() RenderHelpers.BuildPaletteGroups(options, Nothing)))
+    End Sub
+
     ' The windows' heading panels (ScreenLayoutHelper.ApplyPanelBackground: GradientImages' panel style 2) take a
     ' background that runs from opaque grey 247 at the top to 220 at the bottom.
     <Fact>
