@@ -19,6 +19,9 @@ Partial Module ReportWriter
 
         segStyle.Font.Bold = struForeColor.BoldHeaders
         segStyle.Font.Italics = struForeColor.UnderlineHeaders
+        segStyle.Font.FontName = AppGlobals.LineStructure.Font.FontName
+        segStyle.Font.Size = AppGlobals.LineStructure.Font.Size
+        segStyle.Color = Drawing.Color.FromName(AppGlobals.LabelText)
         ApplySelectionFormat(iLine, segStyle)
         ' Only columns 2 and above advance the shared cursor position.
         If iCol < 2 Then

@@ -1023,4 +1023,26 @@ Public Class ReportTests
         AppGlobals.ProcessData = position
     End Sub
 
+    ' A matrix heading cell (AppendFormattedSegment) is written in the report's font, size and label colour, as the
+    ' report's rows are: its style carried only bold and italics, so the cell kept the size and font of the text
+    ' before it and took an empty colour.
+    <Fact>
+    Public Sub MatrixHeadingCellTakesTheReportsFontSizeAndColour()
+        AppGlobals.LineStructure.Font.FontName = "DejaVu Sans"
+        AppGlobals.LineStructure.Font.Size = 10
+        AppGlobals.LabelText = "Blue"
+        AppGlobals.ActiveOutputForm = New OutputFrm(ScreenLayoutHelper.DpiMode.Unaware, 0)
+        Dim selection = AppGlobals.ActiveOutputForm.textControl1.Selection
+        selection.FontName = "DejaVu Serif"
+        selection.FontSize = 400
+        selection.ForeColor = Drawing.Color.Red
+        selection.Text = "Title"
+        Dim layout As PassStructures.PlotLayout
+        ReportWriter.AppendFormattedSegment(0, "Alpha", 0, layout)
+        Assert.Contains("Alpha", AppGlobals.ActiveOutputForm.textControl1.Text)
+        Assert.Equal("DejaVu Sans", selection.FontName)
+        Assert.Equal(200, selection.FontSize)
+        Assert.Equal(Drawing.Color.Blue.ToArgb(), selection.ForeColor.ToArgb())
+    End Sub
+
 End Class
