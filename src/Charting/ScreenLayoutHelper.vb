@@ -418,14 +418,16 @@ Module ScreenLayoutHelper
     Public Sub DetectWindowsVersion()
         AppGlobals.SummaryData.Version.Major = Environment.OSVersion.Version.Major
         AppGlobals.SummaryData.Version.Minor = Environment.OSVersion.Version.Minor
-        ' Minor versions other than 0 and 1 for majors 6 to 9 leave OsName as it was. Major 10 and
-        ' above go to Case Else.
+        ' Minor versions other than 0 and 1 for majors 6 to 9 get the same name as Case Else. Major
+        ' 10 and above go to Case Else.
         Select Case AppGlobals.SummaryData.Version.Major
             Case 6 To 9
                 If AppGlobals.SummaryData.Version.Minor = 0 Then
                     AppGlobals.SummaryData.OsName = StringTable5.GetResourceId(312650)
                 ElseIf AppGlobals.SummaryData.Version.Minor = 1 Then
                     AppGlobals.SummaryData.OsName = StringTable5.GetResourceId(1643)
+                Else
+                    AppGlobals.SummaryData.OsName = StringTable5.GetResourceId(312817) & CStr(AppGlobals.SummaryData.Version.Major) & StringTable5.GetResourceId(80413) & CStr(AppGlobals.SummaryData.Version.Minor)
                 End If
             Case 5
                 If AppGlobals.SummaryData.Version.Minor = 0 Then
