@@ -646,7 +646,7 @@ Module ScriptRunner
                                 .NumItems = 1
                                 .ItemIds(1) = 10
                             ElseIf .ControlKind = 23 Then
-                                .NumItems = 1
+                                .NumItems = 2
                                 .ItemIds(1) = 10
                                 .ItemIds(2) = 11
                             Else
